@@ -1,0 +1,57 @@
+Partial Class FRM_FK02_001
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents btnAlphaH As System.Windows.Forms.Button
+    Friend WithEvents btnAlphaI As System.Windows.Forms.Button
+    Friend WithEvents btnAlphaJ As System.Windows.Forms.Button
+    Friend WithEvents btnAlphaK As System.Windows.Forms.Button
+    Friend WithEvents btnAlphaL As System.Windows.Forms.Button
+    Friend WithEvents btnAlphaM As System.Windows.Forms.Button
+    Friend WithEvents btnAlphaN As System.Windows.Forms.Button
+    Friend WithEvents btnAlphaO As System.Windows.Forms.Button
+    Friend WithEvents btnAlphaP As System.Windows.Forms.Button
+    Friend WithEvents btnAlphaQ As System.Windows.Forms.Button
+    Friend WithEvents btnAlphaR As System.Windows.Forms.Button
+    Friend WithEvents btnAlphaS As System.Windows.Forms.Button
+    Friend WithEvents btnAlphaT As System.Windows.Forms.Button
+    Friend WithEvents btnAlphaU As System.Windows.Forms.Button
+    Friend WithEvents btnAlphaV As System.Windows.Forms.Button
+    Friend WithEvents btnAlphaW As System.Windows.Forms.Button
+    Friend WithEvents btnAlphaX As System.Windows.Forms.Button
+    Friend WithEvents btnAlphaY As System.Windows.Forms.Button
+    Friend WithEvents btnAlphaZ As System.Windows.Forms.Button
+    Friend WithEvents btnKanaHenko As System.Windows.Forms.Button
+    Friend WithEvents btnNum6 As System.Windows.Forms.Button
+    Friend WithEvents btnNum5 As System.Windows.Forms.Button
+    Friend WithEvents btnNum7 As System.Windows.Forms.Button
+    Friend WithEvents btnNum4 As System.Windows.Forms.Button
+    Friend WithEvents btnNum8 As System.Windows.Forms.Button
+    Friend WithEvents btnNum3 As System.Windows.Forms.Button
+    Friend WithEvents btnNum9 As System.Windows.Forms.Button
+    Friend WithEvents btnNum2 As System.Windows.Forms.Button
+    Friend WithEvents btnNum1 As System.Windows.Forms.Button
+    Friend WithEvents btnNum0 As System.Windows.Forms.Button
+    Friend WithEvents grpHinSyosai As GroupBox
+    Friend WithEvents picGazo As PictureBox
+    Friend WithEvents lblTel As Label
+    Friend WithEvents txtTel As Ctl_GcColorText
+    Friend WithEvents cboSortKey As Ctl_GcColorCombo
+    Friend WithEvents cboBasyo As Ctl_GcColorCombo
+    Friend WithEvents cboSortType As Ctl_GcColorCombo
+    Friend WithEvents Label1 As Label
+    Friend WithEvents Label2 As Label
+    Friend WithEvents Panel1 As Panel
+    Friend WithEvents Panel2 As Panel
+    Friend WithEvents pnlSyokeihi As Panel
+    Friend WithEvents chkSyokeihiOn As Ctl_ColorCheck
+    Friend WithEvents chkSyokeihiOff As Ctl_ColorCheck
+    Friend WithEvents lblSyokeihiTitle As Label
+    Friend WithEvents Panel3 As Panel
+    Friend WithEvents lblSrsrchTop As Label
+    Friend WithEvents spdSub As FarPoint.Win.Spread.FpSpread
+    Friend WithEvents spdSub_Sheet1 As FarPoint.Win.Spread.SheetView
+    Friend WithEvents btnKettei As Button
+    Friend WithEvents pnlJoken As Panel
+    Friend WithEvents pnlFoot As Panel
+    Friend WithEvents Splitter1 As Splitter
+End Class

@@ -1,0 +1,53 @@
+Partial Class FRM_LU43_001
+    Inherits MiteRio.FRM_COM01_001
+
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents txtKikanFr As Ctl_GcColorDate
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents txtKikanTo As Ctl_GcColorDate
+    Friend WithEvents GcShortcut1 As GrapeCity.Win.Editors.GcShortcut
+    Friend WithEvents txtKikanTo2 As Ctl_GcColorDate
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents txtKikanFr2 As Ctl_GcColorDate
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents cboJigyou As Ctl_GcColorCombo
+    Friend WithEvents cboPrinter As Ctl_GcColorCombo
+    Friend WithEvents lblNoUsed14 As System.Windows.Forms.Label
+    Friend WithEvents lblPrinter As System.Windows.Forms.Label
+    Friend WithEvents chkAllZero As Ctl_ColorCheck
+    Friend WithEvents radSeq As Ctl_ColorRadio
+    Friend WithEvents radTok As Ctl_ColorRadio
+    Friend WithEvents radTan_Hin As Ctl_ColorRadio
+    Friend WithEvents radTan_HinBnr As Ctl_ColorRadio
+    Friend WithEvents radTan As Ctl_ColorRadio
+    Friend WithEvents radTan_Tok As Ctl_ColorRadio
+    Friend WithEvents radTan_Seq As Ctl_ColorRadio
+    Friend WithEvents radHinBnr_Hin As Ctl_ColorRadio
+    Friend WithEvents radHin As Ctl_ColorRadio
+    Friend WithEvents radHinBnr As Ctl_ColorRadio
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents txtTitleCdTo2 As Ctl_GcCdBox
+    Friend WithEvents lblTitleRmTo2 As System.Windows.Forms.Label
+    Friend WithEvents lblTitle2 As System.Windows.Forms.Label
+    Friend WithEvents txtTitleCdFr2 As Ctl_GcCdBox
+    Friend WithEvents lblTitleRmFr2 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents txtTitleCdTo As Ctl_GcCdBox
+    Friend WithEvents lblTitleRmTo As System.Windows.Forms.Label
+    Friend WithEvents lblTitle As System.Windows.Forms.Label
+    Friend WithEvents txtTitleCdFr As Ctl_GcCdBox
+    Friend WithEvents lblTitleRmFr As System.Windows.Forms.Label
+    Friend WithEvents chkKaiSheet As Ctl_ColorCheck
+    Friend WithEvents chkPreview As Ctl_ColorCheck
+    Friend WithEvents pnlMark As System.Windows.Forms.Panel
+    Friend WithEvents chkKikanSiyo As Ctl_ColorCheck
+    Friend WithEvents radTokHin As Ctl_ColorRadio
+    Friend WithEvents XlsxReport1 As AdvanceSoftware.VBReport.CellReport
+    Friend WithEvents chkSaleOther As Ctl_ColorCheck
+    Friend WithEvents chkRental As Ctl_ColorCheck
+    Friend WithEvents Label5 As Label
+End Class

@@ -1,0 +1,4 @@
+Partial Class FRM_FK03_SYU
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,54 @@
+Partial Class frmSysMenu
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Button100 As System.Windows.Forms.Button
+    Friend WithEvents Button101 As System.Windows.Forms.Button
+    Friend WithEvents Button102 As System.Windows.Forms.Button
+    Friend WithEvents Button103 As System.Windows.Forms.Button
+    Friend WithEvents Button104 As System.Windows.Forms.Button
+    Friend WithEvents Button105 As System.Windows.Forms.Button
+    Friend WithEvents Button106 As System.Windows.Forms.Button
+    Friend WithEvents Button108 As System.Windows.Forms.Button
+    Friend WithEvents pnlfoot As System.Windows.Forms.Panel
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents Button24 As System.Windows.Forms.Button
+    Friend WithEvents Button23 As System.Windows.Forms.Button
+    Friend WithEvents Button19 As System.Windows.Forms.Button
+    Friend WithEvents Button18 As System.Windows.Forms.Button
+    Friend WithEvents Button17 As System.Windows.Forms.Button
+    Friend WithEvents Button16 As System.Windows.Forms.Button
+    Friend WithEvents Button35 As System.Windows.Forms.Button
+    Friend WithEvents Button25 As System.Windows.Forms.Button
+    Friend WithEvents Button49 As System.Windows.Forms.Button
+    Friend WithEvents Button48 As System.Windows.Forms.Button
+    Friend WithEvents Button45 As System.Windows.Forms.Button
+    Friend WithEvents Button38 As System.Windows.Forms.Button
+    Friend WithEvents その他SToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menuItemTanmatu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Button58 As System.Windows.Forms.Button
+    Friend WithEvents Button71 As System.Windows.Forms.Button
+    Friend WithEvents Button70 As System.Windows.Forms.Button
+    Friend WithEvents Button89 As System.Windows.Forms.Button
+    Friend WithEvents Button82 As System.Windows.Forms.Button
+    Friend WithEvents Button81 As System.Windows.Forms.Button
+    Friend WithEvents Button109 As System.Windows.Forms.Button
+    Friend WithEvents Button112 As System.Windows.Forms.Button
+    Friend WithEvents Button111 As System.Windows.Forms.Button
+    Friend WithEvents Button113 As System.Windows.Forms.Button
+    Friend WithEvents Button114 As System.Windows.Forms.Button
+    Friend WithEvents Button115 As System.Windows.Forms.Button
+    Friend WithEvents menuItemAutoUpdate As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Button130 As System.Windows.Forms.Button
+    Friend WithEvents Button129 As System.Windows.Forms.Button
+    Friend WithEvents Button128 As System.Windows.Forms.Button
+    Friend WithEvents Button126 As System.Windows.Forms.Button
+    Friend WithEvents lblCloudMsg As System.Windows.Forms.Label
+    Friend WithEvents Button138 As System.Windows.Forms.Button
+    Friend WithEvents Button140 As System.Windows.Forms.Button
+    Friend WithEvents Button141 As System.Windows.Forms.Button
+    Friend WithEvents menuItemInsKaisya As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menuItemDelKaisya As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Button142 As System.Windows.Forms.Button
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents pnlMain As System.Windows.Forms.Panel
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class frmSysMenu
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,49 @@
+Partial Class frmSysMenu
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents btnZaiDoc As Button
+    Friend WithEvents TabPage8 As TabPage
+    Friend WithEvents LinkLabel19 As LinkLabel
+    Friend WithEvents 帳票ToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents 貸出管理帳票ToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ハンディ管理帳票ToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents 請求管理帳票ToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents 在庫管理帳票ToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents 仕入管理帳票ToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU03 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU06 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU01 As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Friend WithEvents ToolStrip_LG01 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LG02 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LG03 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LG04 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU05 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_DL15 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU81 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU82 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LZ15 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LG82 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LG81 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LG83 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LG84 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU83 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU02 As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As ToolStripSeparator
+    Friend WithEvents ToolStrip_LU11 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU14 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU20 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU21 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU19 As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As ToolStripSeparator
+    Friend WithEvents ToolStrip_LU30 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU31 As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As ToolStripSeparator
+    Friend WithEvents ToolStrip_LU52 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU22 As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As ToolStripSeparator
+    Friend WithEvents ToolStrip_LU08 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU07 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU61 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU43 As ToolStripMenuItem
+End Class

@@ -1,0 +1,299 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FRM_D13_002
+	Inherits System.Windows.Forms.Form
+
+	'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
+	<System.Diagnostics.DebuggerNonUserCode()> _
+	Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+		If disposing AndAlso components IsNot Nothing Then
+			components.Dispose()
+		End If
+		MyBase.Dispose(disposing)
+	End Sub
+
+	'Windows フォーム デザイナーで必要です。
+	Private components As System.ComponentModel.IContainer
+
+	'メモ: 以下のプロシージャは Windows フォーム デザイナーで必要です。
+	'Windows フォーム デザイナーを使用して変更できます。  
+	'コード エディターを使って変更しないでください。
+	<System.Diagnostics.DebuggerStepThrough()> _
+	Private Sub InitializeComponent()
+		Me.components = New System.ComponentModel.Container()
+		Dim CurrencyCellType1 As FarPoint.Win.Spread.CellType.CurrencyCellType = New FarPoint.Win.Spread.CellType.CurrencyCellType()
+		Dim CheckBoxCellType1 As FarPoint.Win.Spread.CellType.CheckBoxCellType = New FarPoint.Win.Spread.CellType.CheckBoxCellType()
+		Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FRM_D13_002))
+		Me.tlpFoot = New System.Windows.Forms.TableLayoutPanel()
+		Me.btnOk = New System.Windows.Forms.Button()
+		Me.btnCancel = New System.Windows.Forms.Button()
+		Me.pnlTitle = New System.Windows.Forms.Panel()
+		Me.Ani_ProgressRev1 = New Ani_ProgressRev()
+		Me.pnl1 = New System.Windows.Forms.Panel()
+		Me.pnlDenpyo_Spd = New System.Windows.Forms.Panel()
+		Me.spd1 = New FarPoint.Win.Spread.FpSpread()
+		Me.spd1_Main = New FarPoint.Win.Spread.SheetView()
+		Me.pnlFooter = New System.Windows.Forms.Panel()
+		Me.GcShortcut1 = New GrapeCity.Win.Editors.GcShortcut(Me.components)
+		Me.tlpFoot.SuspendLayout
+		Me.pnlTitle.SuspendLayout
+		Me.pnl1.SuspendLayout
+		Me.pnlDenpyo_Spd.SuspendLayout
+		CType(Me.spd1,System.ComponentModel.ISupportInitialize).BeginInit
+		CType(Me.spd1_Main,System.ComponentModel.ISupportInitialize).BeginInit
+		Me.SuspendLayout
+		'
+		'tlpFoot
+		'
+		Me.tlpFoot.BackColor = System.Drawing.Color.Transparent
+		Me.tlpFoot.ColumnCount = 3
+		Me.tlpFoot.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100!))
+		Me.tlpFoot.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 124!))
+		Me.tlpFoot.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 124!))
+		Me.tlpFoot.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20!))
+		Me.tlpFoot.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20!))
+		Me.tlpFoot.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20!))
+		Me.tlpFoot.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20!))
+		Me.tlpFoot.Controls.Add(Me.btnOk, 1, 0)
+		Me.tlpFoot.Controls.Add(Me.btnCancel, 2, 0)
+		Me.tlpFoot.Dock = System.Windows.Forms.DockStyle.Bottom
+		Me.tlpFoot.Location = New System.Drawing.Point(0, 202)
+		Me.tlpFoot.Name = "tlpFoot"
+		Me.tlpFoot.RowCount = 1
+		Me.tlpFoot.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100!))
+		Me.tlpFoot.Size = New System.Drawing.Size(397, 34)
+		Me.tlpFoot.TabIndex = 3
+		'
+		'btnOk
+		'
+		Me.btnOk.Anchor = System.Windows.Forms.AnchorStyles.None
+		Me.btnOk.BackColor = System.Drawing.Color.FromArgb(CType(CType(51,Byte),Integer), CType(CType(153,Byte),Integer), CType(CType(153,Byte),Integer))
+		Me.btnOk.ForeColor = System.Drawing.Color.White
+		Me.btnOk.Location = New System.Drawing.Point(152, 3)
+		Me.btnOk.Name = "btnOk"
+		Me.btnOk.Size = New System.Drawing.Size(117, 27)
+		Me.btnOk.TabIndex = 0
+		Me.btnOk.Text = "OK(F5)"
+		Me.btnOk.UseVisualStyleBackColor = false
+		'
+		'btnCancel
+		'
+		Me.btnCancel.Anchor = System.Windows.Forms.AnchorStyles.None
+		Me.btnCancel.BackColor = System.Drawing.Color.FromArgb(CType(CType(51,Byte),Integer), CType(CType(153,Byte),Integer), CType(CType(153,Byte),Integer))
+		Me.btnCancel.ForeColor = System.Drawing.Color.White
+		Me.btnCancel.Location = New System.Drawing.Point(276, 3)
+		Me.btnCancel.Name = "btnCancel"
+		Me.btnCancel.Size = New System.Drawing.Size(117, 27)
+		Me.btnCancel.TabIndex = 1
+		Me.btnCancel.Text = "ｷｬﾝｾﾙ(Esc)"
+		Me.btnCancel.UseVisualStyleBackColor = false
+		'
+		'pnlTitle
+		'
+		Me.pnlTitle.BackColor = System.Drawing.Color.Transparent
+		Me.pnlTitle.Controls.Add(Me.Ani_ProgressRev1)
+		Me.pnlTitle.Dock = System.Windows.Forms.DockStyle.Top
+		Me.pnlTitle.Location = New System.Drawing.Point(0, 0)
+		Me.pnlTitle.Name = "pnlTitle"
+		Me.pnlTitle.Size = New System.Drawing.Size(397, 22)
+		Me.pnlTitle.TabIndex = 0
+		'
+		'Ani_ProgressRev1
+		'
+		Me.Ani_ProgressRev1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right),System.Windows.Forms.AnchorStyles)
+		Me.Ani_ProgressRev1.BackColor = System.Drawing.Color.Transparent
+		Me.Ani_ProgressRev1.Font = New System.Drawing.Font("ＭＳ ゴシック", 9!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128,Byte))
+		Me.Ani_ProgressRev1.Location = New System.Drawing.Point(293, 4)
+		Me.Ani_ProgressRev1.Name = "Ani_ProgressRev1"
+		Me.Ani_ProgressRev1.Size = New System.Drawing.Size(100, 15)
+		Me.Ani_ProgressRev1.StepInterval = 100
+		Me.Ani_ProgressRev1.TabIndex = 2
+		Me.Ani_ProgressRev1.TopDotColor = System.Drawing.Color.OrangeRed
+		Me.Ani_ProgressRev1.Visible = false
+		'
+		'pnl1
+		'
+		Me.pnl1.Controls.Add(Me.pnlDenpyo_Spd)
+		Me.pnl1.Dock = System.Windows.Forms.DockStyle.Fill
+		Me.pnl1.Location = New System.Drawing.Point(0, 22)
+		Me.pnl1.Name = "pnl1"
+		Me.pnl1.Size = New System.Drawing.Size(397, 158)
+		Me.pnl1.TabIndex = 1
+		'
+		'pnlDenpyo_Spd
+		'
+		Me.pnlDenpyo_Spd.Controls.Add(Me.spd1)
+		Me.pnlDenpyo_Spd.Dock = System.Windows.Forms.DockStyle.Fill
+		Me.pnlDenpyo_Spd.Location = New System.Drawing.Point(0, 0)
+		Me.pnlDenpyo_Spd.Name = "pnlDenpyo_Spd"
+		Me.pnlDenpyo_Spd.Size = New System.Drawing.Size(397, 158)
+		Me.pnlDenpyo_Spd.TabIndex = 1
+		'
+		'spd1
+		'
+		Me.spd1.AccessibleDescription = "spd1, Main, Row 0, Column 0, "
+		Me.spd1.AllowUserZoom = false
+		Me.spd1.AutoClipboard = false
+		Me.spd1.BorderStyle = System.Windows.Forms.BorderStyle.None
+		Me.spd1.Dock = System.Windows.Forms.DockStyle.Fill
+		Me.spd1.HorizontalScrollBarPolicy = FarPoint.Win.Spread.ScrollBarPolicy.Always
+		Me.spd1.ImeMode = System.Windows.Forms.ImeMode.Disable
+		Me.spd1.Location = New System.Drawing.Point(0, 0)
+		Me.spd1.Name = "spd1"
+		Me.spd1.RightToLeft = System.Windows.Forms.RightToLeft.No
+		Me.spd1.SelectionBlockOptions = FarPoint.Win.Spread.SelectionBlockOptions.None
+		Me.spd1.Sheets.AddRange(New FarPoint.Win.Spread.SheetView() {Me.spd1_Main})
+		Me.spd1.Size = New System.Drawing.Size(397, 158)
+		Me.spd1.TabIndex = 8
+		Me.spd1.VisualStyles = FarPoint.Win.VisualStyles.Off
+		'
+		'spd1_Main
+		'
+		Me.spd1_Main.Reset()
+		Me.spd1_Main.SheetName = "Main"
+		Me.spd1_Main.ReferenceStyle = FarPoint.Win.Spread.Model.ReferenceStyle.A1
+		Me.spd1_Main.ColumnCount = 6
+		Me.spd1_Main.RowCount = 5
+		Me.spd1_Main.ActiveSkin = New FarPoint.Win.Spread.SheetSkin("FKMultiLineSkin", System.Drawing.SystemColors.AppWorkspace, System.Drawing.Color.White, System.Drawing.Color.Black, System.Drawing.Color.LightGray, FarPoint.Win.Spread.GridLines.Both, System.Drawing.Color.FromArgb(CType(CType(153,Byte),Integer), CType(CType(221,Byte),Integer), CType(CType(187,Byte),Integer)), System.Drawing.Color.Empty, System.Drawing.Color.Black, System.Drawing.Color.Empty, System.Drawing.Color.FromArgb(CType(CType(204,Byte),Integer), CType(CType(51,Byte),Integer), CType(CType(51,Byte),Integer)), System.Drawing.Color.White, System.Drawing.Color.Empty, System.Drawing.Color.Empty, false, false, false, false, false, true, false, true, "HeaderDefault", "HeaderDefault", "HeaderDefault", "DataAreaDefault", "HeaderDefault")
+		Me.spd1_Main.Cells.Get(0, 0).BackColor = System.Drawing.Color.FromArgb(CType(CType(219,Byte),Integer), CType(CType(255,Byte),Integer), CType(CType(150,Byte),Integer))
+		Me.spd1_Main.Cells.Get(0, 0).Value = "YYYY/MM/DD"
+		Me.spd1_Main.Cells.Get(0, 1).BackColor = System.Drawing.Color.FromArgb(CType(CType(219,Byte),Integer), CType(CType(255,Byte),Integer), CType(CType(150,Byte),Integer))
+		Me.spd1_Main.Cells.Get(0, 1).Value = 9999999999D
+		Me.spd1_Main.Cells.Get(1, 0).BackColor = System.Drawing.Color.FromArgb(CType(CType(219,Byte),Integer), CType(CType(255,Byte),Integer), CType(CType(150,Byte),Integer))
+		Me.spd1_Main.Cells.Get(1, 1).BackColor = System.Drawing.Color.FromArgb(CType(CType(219,Byte),Integer), CType(CType(255,Byte),Integer), CType(CType(150,Byte),Integer))
+		Me.spd1_Main.Cells.Get(2, 0).BackColor = System.Drawing.Color.FromArgb(CType(CType(219,Byte),Integer), CType(CType(255,Byte),Integer), CType(CType(150,Byte),Integer))
+		Me.spd1_Main.Cells.Get(2, 1).BackColor = System.Drawing.Color.FromArgb(CType(CType(219,Byte),Integer), CType(CType(255,Byte),Integer), CType(CType(150,Byte),Integer))
+		Me.spd1_Main.Cells.Get(3, 0).BackColor = System.Drawing.Color.FromArgb(CType(CType(219,Byte),Integer), CType(CType(255,Byte),Integer), CType(CType(150,Byte),Integer))
+		Me.spd1_Main.Cells.Get(3, 1).BackColor = System.Drawing.Color.FromArgb(CType(CType(219,Byte),Integer), CType(CType(255,Byte),Integer), CType(CType(150,Byte),Integer))
+		Me.spd1_Main.Cells.Get(4, 0).BackColor = System.Drawing.Color.FromArgb(CType(CType(219,Byte),Integer), CType(CType(255,Byte),Integer), CType(CType(150,Byte),Integer))
+		Me.spd1_Main.Cells.Get(4, 1).BackColor = System.Drawing.Color.FromArgb(CType(CType(219,Byte),Integer), CType(CType(255,Byte),Integer), CType(CType(150,Byte),Integer))
+		CType(Me.spd1_Main.ColumnFooter.Columns.Default,FarPoint.Win.Spread.Column).VisualStyles = FarPoint.Win.VisualStyles.Auto
+		Me.spd1_Main.ColumnFooter.DefaultStyle.NoteIndicatorColor = System.Drawing.Color.Red
+		Me.spd1_Main.ColumnFooter.DefaultStyle.Parent = "HeaderDefault"
+		CType(Me.spd1_Main.ColumnFooter.Rows.Default,FarPoint.Win.Spread.Row).VisualStyles = FarPoint.Win.VisualStyles.Auto
+		Me.spd1_Main.ColumnFooterSheetCornerStyle.NoteIndicatorColor = System.Drawing.Color.Red
+		Me.spd1_Main.ColumnFooterSheetCornerStyle.Parent = "HeaderDefault"
+		Me.spd1_Main.ColumnHeader.Cells.Get(0, 0).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+		Me.spd1_Main.ColumnHeader.Cells.Get(0, 0).Value = "返却日"
+		Me.spd1_Main.ColumnHeader.Cells.Get(0, 0).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+		Me.spd1_Main.ColumnHeader.Cells.Get(0, 1).BackColor = System.Drawing.Color.FromArgb(CType(CType(153,Byte),Integer), CType(CType(221,Byte),Integer), CType(CType(187,Byte),Integer))
+		Me.spd1_Main.ColumnHeader.Cells.Get(0, 1).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+		Me.spd1_Main.ColumnHeader.Cells.Get(0, 1).Value = "返却数"
+		Me.spd1_Main.ColumnHeader.Cells.Get(0, 1).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+		Me.spd1_Main.ColumnHeader.Cells.Get(0, 2).Value = "削除"
+		CType(Me.spd1_Main.ColumnHeader.Columns.Default,FarPoint.Win.Spread.Column).VisualStyles = FarPoint.Win.VisualStyles.Off
+		Me.spd1_Main.ColumnHeader.DefaultStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(153,Byte),Integer), CType(CType(221,Byte),Integer), CType(CType(187,Byte),Integer))
+		Me.spd1_Main.ColumnHeader.DefaultStyle.ForeColor = System.Drawing.Color.Black
+		Me.spd1_Main.ColumnHeader.DefaultStyle.NoteIndicatorColor = System.Drawing.Color.Red
+		Me.spd1_Main.ColumnHeader.DefaultStyle.Parent = "HeaderDefault"
+		Me.spd1_Main.ColumnHeader.DefaultStyle.VisualStyles = FarPoint.Win.VisualStyles.Off
+		CType(Me.spd1_Main.ColumnHeader.Rows.Default,FarPoint.Win.Spread.Row).VisualStyles = FarPoint.Win.VisualStyles.Off
+		Me.spd1_Main.ColumnHeader.Rows.Get(0).Height = 21!
+		Me.spd1_Main.Columns.Get(0).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+		Me.spd1_Main.Columns.Get(0).Label = "返却日"
+		Me.spd1_Main.Columns.Get(0).Locked = false
+		Me.spd1_Main.Columns.Get(0).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+		Me.spd1_Main.Columns.Get(0).Width = 90!
+		CurrencyCellType1.DecimalPlaces = 0
+		CurrencyCellType1.MaximumValue = 9999999999D
+		CurrencyCellType1.MinimumValue = -9999999999D
+		CurrencyCellType1.Separator = ","
+		CurrencyCellType1.ShowCurrencySymbol = false
+		CurrencyCellType1.ShowSeparator = true
+		Me.spd1_Main.Columns.Get(1).CellType = CurrencyCellType1
+		Me.spd1_Main.Columns.Get(1).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+		Me.spd1_Main.Columns.Get(1).Label = "返却数"
+		Me.spd1_Main.Columns.Get(1).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+		Me.spd1_Main.Columns.Get(1).Width = 110!
+		Me.spd1_Main.Columns.Get(2).CellType = CheckBoxCellType1
+		Me.spd1_Main.Columns.Get(2).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+		Me.spd1_Main.Columns.Get(2).Label = "削除"
+		Me.spd1_Main.Columns.Get(2).Width = 45!
+		Me.spd1_Main.DefaultStyle.BackColor = System.Drawing.Color.White
+		Me.spd1_Main.DefaultStyle.ForeColor = System.Drawing.Color.Black
+		Me.spd1_Main.DefaultStyle.NoteIndicatorColor = System.Drawing.Color.Red
+		Me.spd1_Main.DefaultStyle.Parent = "DataAreaDefault"
+		Me.spd1_Main.FilterBar.DefaultStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(153,Byte),Integer), CType(CType(221,Byte),Integer), CType(CType(187,Byte),Integer))
+		Me.spd1_Main.FilterBar.DefaultStyle.ForeColor = System.Drawing.Color.Black
+		Me.spd1_Main.FilterBar.DefaultStyle.NoteIndicatorColor = System.Drawing.Color.Red
+		Me.spd1_Main.FilterBar.DefaultStyle.Parent = "FilterBarDefault"
+		Me.spd1_Main.FilterBar.DefaultStyle.VisualStyles = FarPoint.Win.VisualStyles.Off
+		Me.spd1_Main.FilterBarHeaderStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(153,Byte),Integer), CType(CType(221,Byte),Integer), CType(CType(187,Byte),Integer))
+		Me.spd1_Main.FilterBarHeaderStyle.NoteIndicatorColor = System.Drawing.Color.Red
+		Me.spd1_Main.FilterBarHeaderStyle.Parent = "RowHeaderDefault"
+		Me.spd1_Main.FilterBarHeaderStyle.VisualStyles = FarPoint.Win.VisualStyles.Off
+		CType(Me.spd1_Main.RowHeader.Columns.Default,FarPoint.Win.Spread.Column).Resizable = false
+		CType(Me.spd1_Main.RowHeader.Columns.Default,FarPoint.Win.Spread.Column).VisualStyles = FarPoint.Win.VisualStyles.Off
+		Me.spd1_Main.RowHeader.Columns.Get(0).Width = 36!
+		Me.spd1_Main.RowHeader.DefaultStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(153,Byte),Integer), CType(CType(221,Byte),Integer), CType(CType(187,Byte),Integer))
+		Me.spd1_Main.RowHeader.DefaultStyle.ForeColor = System.Drawing.Color.Black
+		Me.spd1_Main.RowHeader.DefaultStyle.HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+		Me.spd1_Main.RowHeader.DefaultStyle.NoteIndicatorColor = System.Drawing.Color.Red
+		Me.spd1_Main.RowHeader.DefaultStyle.Parent = "HeaderDefault"
+		Me.spd1_Main.RowHeader.DefaultStyle.VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+		Me.spd1_Main.RowHeader.DefaultStyle.VisualStyles = FarPoint.Win.VisualStyles.Off
+		CType(Me.spd1_Main.RowHeader.Rows.Default,FarPoint.Win.Spread.Row).VisualStyles = FarPoint.Win.VisualStyles.Off
+		Me.spd1_Main.SelectionPolicy = FarPoint.Win.Spread.Model.SelectionPolicy.Single
+		Me.spd1_Main.SheetCornerStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(153,Byte),Integer), CType(CType(221,Byte),Integer), CType(CType(187,Byte),Integer))
+		Me.spd1_Main.SheetCornerStyle.ForeColor = System.Drawing.Color.Black
+		Me.spd1_Main.SheetCornerStyle.NoteIndicatorColor = System.Drawing.Color.Red
+		Me.spd1_Main.SheetCornerStyle.Parent = "HeaderDefault"
+		Me.spd1_Main.SheetCornerStyle.VisualStyles = FarPoint.Win.VisualStyles.Off
+		'
+		'pnlFooter
+		'
+		Me.pnlFooter.BackColor = System.Drawing.Color.Transparent
+		Me.pnlFooter.Dock = System.Windows.Forms.DockStyle.Bottom
+		Me.pnlFooter.Location = New System.Drawing.Point(0, 180)
+		Me.pnlFooter.Name = "pnlFooter"
+		Me.pnlFooter.Size = New System.Drawing.Size(397, 22)
+		Me.pnlFooter.TabIndex = 2
+		'
+		'FRM_D13_002
+		'
+		Me.AutoScaleDimensions = New System.Drawing.SizeF(7!, 13!)
+		Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+		Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(240,Byte),Integer), CType(CType(245,Byte),Integer), CType(CType(240,Byte),Integer))
+		Me.ClientSize = New System.Drawing.Size(397, 236)
+		Me.Controls.Add(Me.pnl1)
+		Me.Controls.Add(Me.pnlFooter)
+		Me.Controls.Add(Me.pnlTitle)
+		Me.Controls.Add(Me.tlpFoot)
+		Me.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128,Byte))
+		Me.Icon = CType(resources.GetObject("$this.Icon"),System.Drawing.Icon)
+		Me.KeyPreview = true
+		Me.MinimizeBox = false
+		Me.MinimumSize = New System.Drawing.Size(314, 200)
+		Me.Name = "FRM_D13_002"
+		Me.ShowInTaskbar = false
+		Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
+		Me.Text = "返却入力 - 返却履歴"
+		Me.tlpFoot.ResumeLayout(false)
+		Me.pnlTitle.ResumeLayout(false)
+		Me.pnl1.ResumeLayout(false)
+		Me.pnlDenpyo_Spd.ResumeLayout(false)
+		CType(Me.spd1,System.ComponentModel.ISupportInitialize).EndInit
+		Me.spd1_Main.FilterBarHeaderStyle.Locked = false
+		Me.spd1_Main.FilterBar.DefaultStyle.Locked = false
+		Me.spd1_Main.ColumnFooterSheetCornerStyle.Locked = false
+		Me.spd1_Main.SheetCornerStyle.Locked = false
+		Me.spd1_Main.ColumnFooter.DefaultStyle.Locked = false
+		Me.spd1_Main.RowHeader.DefaultStyle.Locked = false
+		Me.spd1_Main.ColumnHeader.DefaultStyle.Locked = false
+		Me.spd1_Main.DefaultStyle.Locked = false
+		Me.spd1_Main.Protect = true
+		CType(Me.spd1_Main,System.ComponentModel.ISupportInitialize).EndInit
+		Me.ResumeLayout(false)
+
+	End Sub
+	Friend WithEvents tlpFoot As System.Windows.Forms.TableLayoutPanel
+	Friend WithEvents btnOk As System.Windows.Forms.Button
+	Friend WithEvents btnCancel As System.Windows.Forms.Button
+	Friend WithEvents pnlTitle As System.Windows.Forms.Panel
+	Friend WithEvents pnl1 As System.Windows.Forms.Panel
+	Friend WithEvents Ani_ProgressRev1 As Ani_ProgressRev
+	Friend WithEvents pnlFooter As System.Windows.Forms.Panel
+	Friend WithEvents pnlDenpyo_Spd As System.Windows.Forms.Panel
+	Friend WithEvents spd1 As FarPoint.Win.Spread.FpSpread
+	Friend WithEvents spd1_Main As FarPoint.Win.Spread.SheetView
+	Friend WithEvents GcShortcut1 As GrapeCity.Win.Editors.GcShortcut
+End Class

@@ -1,0 +1,49 @@
+Partial Class DeliveryListForm
+    Inherits CommonBaseForm
+
+    Friend WithEvents Label1 As Label
+    Friend WithEvents Label4 As Label
+    Friend WithEvents btnSyosai As Button
+    Friend WithEvents btnSearch As Button
+    Friend WithEvents chkPreview As Ctl_ColorCheck
+    Friend WithEvents Label2 As Label
+    Friend WithEvents lblUnsoTanRm As Label
+    Friend WithEvents txtHaisoTanCd As Ctl_GcCdBox
+    Friend WithEvents txtKikanFr As Ctl_GcColorDate
+    Friend WithEvents XlsxReport1 As AdvanceSoftware.VBReport.CellReport
+    Friend WithEvents GcShortcut1 As GrapeCity.Win.Editors.GcShortcut
+    Friend WithEvents ResultSpread As FarPoint.Win.Spread.FpSpread
+    Friend WithEvents spd1_Sheet1 As FarPoint.Win.Spread.SheetView
+    Friend WithEvents cboItiranHaisoTanto As Ctl_GcColorCombo
+    Friend WithEvents txtItiranDummy As Ctl_GcColorText
+    Friend WithEvents ContextMenuStrip1 As ContextMenuStrip
+    Friend WithEvents ToolStripMenuItem_ShowTizu As ToolStripMenuItem
+    Friend WithEvents txtItiranTime As Ctl_GcColorDate_NoFormat
+    Friend WithEvents Label3 As Label
+    Friend WithEvents txtKikanTo As Ctl_GcColorDate
+    Friend WithEvents btnTizu As Button
+    Friend WithEvents Panel2 As Panel
+    Friend WithEvents Panel1 As Panel
+    Friend WithEvents txtItiranMemo1 As Ctl_GcColorText
+    Friend WithEvents cboJigyoCd As Ctl_GcColorCombo
+    Friend WithEvents Label6 As Label
+    Friend WithEvents lblGotantouHukumu As Label
+    Friend WithEvents lblGotantouTitle As Label
+    Friend WithEvents txtHaisoNm As Ctl_GcColorText
+    Friend WithEvents chkGetHaisoOnly As Ctl_ColorCheck
+    Friend WithEvents chkGetIn As Ctl_ColorCheck
+    Friend WithEvents chkGetOut As Ctl_ColorCheck
+    Friend WithEvents Label7 As Label
+    Friend WithEvents chkNoHaiYmdPri As Ctl_ColorCheck
+    Friend WithEvents Panel5 As Panel
+    Friend WithEvents rdoHaiTanBetu As Ctl_ColorRadio
+    Friend WithEvents rdoHaiNoBetu As Ctl_ColorRadio
+    Friend WithEvents Label8 As Label
+    Friend WithEvents Label5 As Label
+    Friend WithEvents btnMeisai As Button
+    Friend WithEvents btnCheck As Button
+    Friend WithEvents txtItiranMemo2 As Ctl_GcColorText
+    Friend WithEvents txtItiranHaisoNo As Ctl_GcColorNum
+    Friend WithEvents txtItiranHaisoJyun As Ctl_GcColorNum
+    Friend WithEvents txtItiranHaisoYmd As Ctl_GcColorDate
+End Class

@@ -1,0 +1,53 @@
+Partial Class CustomerMasterForm
+    Inherits MiteRio.BaseForm
+
+    Friend WithEvents cboTkaSyurui As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents Label34 As System.Windows.Forms.Label
+    Friend WithEvents lblSoufu As System.Windows.Forms.Label
+    Friend WithEvents Label38 As System.Windows.Forms.Label
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents txtSoufuCd As MiteRio.Ctl_GcCdBox
+    Friend WithEvents lblSoufuRm As System.Windows.Forms.Label
+    Friend WithEvents Label40 As System.Windows.Forms.Label
+    Friend WithEvents Label41 As System.Windows.Forms.Label
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents txtTkaKakeRate As MiteRio.Ctl_GcColorNum
+    Friend WithEvents lblUnsou As System.Windows.Forms.Label
+    Friend WithEvents txtTegataSite As MiteRio.Ctl_GcColorNum
+    Friend WithEvents Label44 As System.Windows.Forms.Label
+    Friend WithEvents yayoiVoucherLabel As System.Windows.Forms.Label
+    Friend WithEvents AccountingCodeBox As MiteRio.Ctl_GcColorText
+    Friend WithEvents deliveryPrintFlagCombo As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents Label65 As System.Windows.Forms.Label
+    Friend WithEvents invoicePrintFlagCombo As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents Label66 As System.Windows.Forms.Label
+    Friend WithEvents Label73 As System.Windows.Forms.Label
+    Friend WithEvents Label71 As System.Windows.Forms.Label
+    Friend WithEvents cboTesuuryoFl As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents cboSimeYmd1 As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents Label45 As System.Windows.Forms.Label
+    Friend WithEvents pnlSime As System.Windows.Forms.Panel
+    Friend WithEvents Label53 As System.Windows.Forms.Label
+    Friend WithEvents Label52 As System.Windows.Forms.Label
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents txtUnsouCd As MiteRio.Ctl_GcCdBox
+    Friend WithEvents lblUnsouRm As System.Windows.Forms.Label
+    Friend WithEvents Ani_ProgressRev1 As MiteRio.Ani_ProgressRev
+    Friend WithEvents txtKeisyoNm As MiteRio.Ctl_GcColorText
+    Friend WithEvents cboItiranJigyou As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents businessCombo As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents accountCodeBox As MiteRio.Ctl_GcCdBox
+    Friend WithEvents accountNameLabel As System.Windows.Forms.Label
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents radSimeTuki As MiteRio.Ctl_ColorRadio
+    Friend WithEvents radSimeTudo As MiteRio.Ctl_ColorRadio
+    Friend WithEvents radSearchKm As MiteRio.Ctl_ColorRadio
+    Friend WithEvents radSearchCd As MiteRio.Ctl_ColorRadio
+    Friend WithEvents radSearchNm As MiteRio.Ctl_ColorRadio
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents bgWorkerHyoji As System.ComponentModel.BackgroundWorker
+    Friend WithEvents cboKeisyoNm As MiteRio.Ctl_GcColorCombo
+End Class

@@ -1,0 +1,51 @@
+Partial Class ProductMasterForm
+    Inherits CommonFormBase
+
+    Friend WithEvents txtMessonTnkKomi As Ctl_GcColorNum
+    Friend WithEvents Label51 As System.Windows.Forms.Label
+    Friend WithEvents txtZaikoTnkNuki As Ctl_GcColorNum
+    Friend WithEvents txtMessonTnkNuki As Ctl_GcColorNum
+    Friend WithEvents Label53 As System.Windows.Forms.Label
+    Friend WithEvents Label54 As System.Windows.Forms.Label
+    Friend WithEvents txtGazoPath As Ctl_GcColorText
+    Friend WithEvents txtGazoSansyo As Button
+    Friend WithEvents Label30 As Label
+    Friend WithEvents txtItiranMultiLine As Ctl_GcColorText
+    Friend WithEvents DropDownButton34 As GrapeCity.Win.Editors.DropDownButton
+    Friend WithEvents txtItiranHinBnr2 As Ctl_GcCdBox
+    Friend WithEvents txtItiranHinBnr1 As Ctl_GcCdBox
+    Friend WithEvents txtItiranHinBnr3 As Ctl_GcCdBox
+    Friend WithEvents btnKaitenritu As System.Windows.Forms.Button
+    Friend WithEvents cboHanBnrFl As Ctl_GcColorCombo
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents pnlKobetu7 As System.Windows.Forms.Panel
+    Friend WithEvents pnlKobetu6 As System.Windows.Forms.Panel
+    Friend WithEvents pnlKobetu5 As System.Windows.Forms.Panel
+    Friend WithEvents pnlKobetu3 As System.Windows.Forms.Panel
+    Friend WithEvents pnlKobetu4_Kamoku As System.Windows.Forms.Panel
+    Friend WithEvents DeptDebitSubsidiary As Ctl_GcColorText
+    Friend WithEvents YayoiDebitSubsidiary As Ctl_GcColorText
+    Friend WithEvents DeptDebitAccount As Ctl_GcColorText
+    Friend WithEvents YayoiDebitAccount As Ctl_GcColorText
+    Friend WithEvents chkKariHjoFl As Ctl_ColorCheck
+    Friend WithEvents Label55 As Label
+    Friend WithEvents Label31 As Label
+    Friend WithEvents pnlKobetu2 As Panel
+    Friend WithEvents pnlKobetu1 As Panel
+    Friend WithEvents ExpenseFlagCheck As Ctl_ColorCheck
+    Friend WithEvents lblSyokeihiTitle As Label
+    Friend WithEvents txtItiranYayoiHjo As Ctl_GcColorText
+    Friend WithEvents txtItiranBugyoHjo As Ctl_GcColorText
+    Friend WithEvents txtItiranBugyoKmk As Ctl_GcColorText
+    Friend WithEvents btnJokenSyosai As Button
+    Friend WithEvents grpJokenSyosai As GroupBox
+    Friend WithEvents Panel6 As Panel
+    Friend WithEvents chkFindSiyoOff As Ctl_ColorCheck
+    Friend WithEvents chkFindSiyoOn As Ctl_ColorCheck
+    Friend WithEvents Panel4 As Panel
+    Friend WithEvents chkFindZaikoHi As Ctl_ColorCheck
+    Friend WithEvents chkFindZaikoYou As Ctl_ColorCheck
+    Friend WithEvents Label56 As Label
+    Friend WithEvents Label68 As Label
+    Friend WithEvents txtFindHinBnrCd3 As Ctl_GcCdBox
+End Class
