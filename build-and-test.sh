@@ -1,0 +1,11 @@
+#!/usr/bin/env bash
+# Builds every project of MiteRio.sln (programs into bin/), brings up the database stand-in,
+# and runs all tests under Mono (under Xvfb when there is no display).
+set -euo pipefail
+cd "$(dirname "$0")"
+export MONO_IOMAP=all
+dotnet build MiteRio.sln -nologo -v:q -clp:ErrorsOnly
+runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
+run=(mono "$runner" tests/bin/MiteRio.Tests.dll -parallel none)
+if [ -z "${DISPLAY:-}" ]; then run=(xvfb-run -a "${run[@]}"); fi
+"${run[@]}"

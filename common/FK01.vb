@@ -1,0 +1,3 @@
+Public Module FK01
+    Public gstrPgID As String = ""
+End Module
