@@ -480,7 +480,7 @@ Partial Module PurchaseConversionModule
             udtRet = AppSettings.gcnnMain.ExecuteAdapter(strSql.ToString, objDS, "")
             Select Case udtRet
                 ' Only whether rows exist is used. The rows themselves are never read.
-                Case CommonDefinitions.Com01Err.Nml
+                Case CommonDefinitions.Com01Err.Ok
                     intStatus = 0
                 Case CommonDefinitions.Com01Err.Inv
                     ' Inv is reported as 15, which the caller takes as no matching data.
@@ -542,7 +542,7 @@ Partial Module PurchaseConversionModule
             objDS = New DataSet
             udtRet = AppSettings.gcnnMain.ExecuteAdapter(strSql.ToString, objDS, "")
             Select Case udtRet
-                Case CommonDefinitions.Com01Err.Nml
+                Case CommonDefinitions.Com01Err.Ok
                     intStatus = 0
                 Case CommonDefinitions.Com01Err.Inv
                     ' Inv is reported as 15, which the caller takes as no matching data.

@@ -91,7 +91,7 @@ Partial Module PurchaseConversionModule
 
             DsHtus = New DataSet
             Select Case gcnnMain.ExecuteAdapter(SqlSb.ToString(), DsHtus, "")
-                Case CommonDefinitions.Com01Err.Suc
+                Case CommonDefinitions.Com01Err.Ok
                     ' 処理なし
                 Case CommonDefinitions.Com01Err.Inv
                     ' Returning from inside Try still runs Finally, so the DataSet is disposed.

@@ -283,7 +283,7 @@ Partial Module PurchaseConversionModule
             ds = New DataSet
             intCOM01Err = AppSettings.gcnnMain.ExecuteAdapter(strSQL, ds, "")
             Select Case intCOM01Err
-                Case CommonDefinitions.Com01Err.Nml
+                Case CommonDefinitions.Com01Err.Ok
                 ' Inv returns 15 with an empty message. Other read failures return -255 with a
                 ' message.
                 Case CommonDefinitions.Com01Err.Inv

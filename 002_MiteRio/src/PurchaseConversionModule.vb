@@ -150,7 +150,7 @@ Partial Module PurchaseConversionModule
 
             ' The transaction starts only after the sales list is built, so reading the order
             ' data, and a cancel during it, hold no transaction.
-            If (AppSettings.gcnnMain.BeginTrans() <> CommonDefinitions.Com01Err.Suc) Then
+            If (AppSettings.gcnnMain.BeginTrans() <> CommonDefinitions.Com01Err.Ok) Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 GoTo proc_end
             Else
@@ -344,7 +344,7 @@ proc_end:
 
             dst = New DataSet
             intResult = AppSettings.gcnnMain.ExecuteAdapter(strSql, dst, "")
-            If (intResult) <> (CommonDefinitions.Com01Err.Suc) Then
+            If (intResult) <> (CommonDefinitions.Com01Err.Ok) Then
                 If (intResult = CommonDefinitions.Com01Err.Inv) Then
                     ' No matching rows is reported as a failure: the function returns -255
                     ' with this message, not 0.

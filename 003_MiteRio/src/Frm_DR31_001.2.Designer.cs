@@ -90,7 +90,7 @@ namespace MiteRio
 
                 // データ取得
                 Com01Err = FK01.gcnnMain.ExecuteAdapter(strSql.ToString(), ref dstRead, "");
-                if (Com01Err != Com01Def.Com01Err.Norm)
+                if (Com01Err != Com01Def.Com01Err.Ok)
                 {
                     switch (Com01Err)
                     {
@@ -301,7 +301,7 @@ namespace MiteRio
 
                 // データ取得
                 Com01Err = FK01.gcnnMain.ExecuteAdapter(strSql.ToString(), ref dstRead, "");
-                if (Com01Err != Com01Def.Com01Err.Norm)
+                if (Com01Err != Com01Def.Com01Err.Ok)
                 {
                     switch (Com01Err)
                     {
@@ -434,7 +434,7 @@ namespace MiteRio
 
                 // データ取得
                 Com01Err = FK01.gcnnMain.ExecuteAdapter(strSql.ToString(), ref dstRead, "");
-                if (Com01Err != Com01Def.Com01Err.Norm)
+                if (Com01Err != Com01Def.Com01Err.Ok)
                 {
                     switch (Com01Err)
                     {

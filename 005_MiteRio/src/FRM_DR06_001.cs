@@ -80,7 +80,7 @@ namespace MiteRio
 				ds = new DataSet();
 				// The returned DataSet is expected to hold the query result as Tables[0].
 				cErrLevel = FK01.gcnnMain.ExecuteAdapter(sb.ToString(), ref ds, "");
-				if (cErrLevel != Com01Def.Com01Err.Nml)
+				if (cErrLevel != Com01Def.Com01Err.Ok)
 				{
 					if (cErrLevel == Com01Def.Com01Err.Inv)
 					{
@@ -330,7 +330,7 @@ namespace MiteRio
 				sb.AppendLine(" JH.KAISYA_CD = '" + EscapeSqlText(FK01.gstrKaiCd) + "' ");
 				ds = new DataSet();
 				cErrLevel = FK01.gcnnMain.ExecuteAdapter(sb.ToString(), ref ds, "");
-				if (cErrLevel != Com01Def.Com01Err.Nml)
+				if (cErrLevel != Com01Def.Com01Err.Ok)
 				{
 					if (cErrLevel == Com01Def.Com01Err.Inv)
 					{
@@ -431,7 +431,7 @@ namespace MiteRio
 				sb.AppendLine(" JB.LINE_NO ");
 				ds = new DataSet();
 				cErrLevel = FK01.gcnnMain.ExecuteAdapter(sb.ToString(), ref ds, "");
-				if (cErrLevel != Com01Def.Com01Err.Nml)
+				if (cErrLevel != Com01Def.Com01Err.Ok)
 				{
 					if (cErrLevel == Com01Def.Com01Err.Inv)
 					{

@@ -125,7 +125,7 @@ Module StockDataAccess
 
             'トランザクションを開始する
             werrRtn = gcnnMain.BeginTrans()
-            If werrRtn <> Com01Def.Com01Err.NoErr Then
+            If werrRtn <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If

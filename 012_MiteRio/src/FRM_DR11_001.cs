@@ -88,7 +88,7 @@ namespace MiteRio
 						default:
 							PO_ErrMsg = "売上履歴データボディの読み込みに失敗しました。";
 							return functionReturnValue;
-						case Com01Def.Com01Err.None:
+						case Com01Def.Com01Err.Ok:
 							break;
 					}
 
@@ -281,7 +281,7 @@ namespace MiteRio
 						default:
 							PO_ErrMsg = "売上データヘッダの読み込みに失敗しました。";
 							return functionReturnValue;
-						case Com01Def.Com01Err.None:
+						case Com01Def.Com01Err.Ok:
 							break;
 					}
 
@@ -380,7 +380,7 @@ namespace MiteRio
 						default:
 							PO_ErrMsg = "売上データボディの読み込みに失敗しました。";
 							return functionReturnValue;
-						case Com01Def.Com01Err.None:
+						case Com01Def.Com01Err.Ok:
 							break;
 					}
 

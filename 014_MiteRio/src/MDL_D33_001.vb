@@ -254,7 +254,7 @@ Module MDL_D33_001
             Ds = New DataSet()
             Cm01Err = FK01.gcnnMain.ExecuteAdapter(SqlStr, Ds, "")
 
-            If Cm01Err <> Com01Def.Com01Err.Nml Then
+            If Cm01Err <> Com01Def.Com01Err.Ok Then
                 If Cm01Err = Com01Def.Com01Err.Inv Then
                     ' 15 is the not-found result from the summary. PO_ErrMsg stays empty in that
                     ' case.
@@ -726,7 +726,7 @@ Module MDL_D33_001
             '================================
             ' トランザクション開始
             '================================
-            If FK01.gcnnMain.BeginTrans() <> Com01Def.Com01Err.Nml Then
+            If FK01.gcnnMain.BeginTrans() <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If

@@ -187,7 +187,7 @@ Err_Exit:
 
             '商品別期間単価マスタのレコードを取得（Function）
             sqlErr = FK01.gcnnMain.ExecuteAdapter(sbSQL, PO_ds, "")
-            If sqlErr <> Com01Def.Com01Err.Suc Then
+            If sqlErr <> Com01Def.Com01Err.Ok Then
                 If sqlErr = Com01Def.Com01Err.Inv Then
                     ' 15 is returned with an empty message when ExecuteAdapter reports Inv; other
                     ' failures give -255 and a message.
@@ -537,7 +537,7 @@ Err_Exit:
                 dsGet = New DataSet
 
                 sqlErr = FK01.gcnnMain.ExecuteAdapter(sbSQL, dsGet, "")
-                If sqlErr <> Com01Def.Com01Err.Suc Then
+                If sqlErr <> Com01Def.Com01Err.Ok Then
                     If sqlErr = Com01Def.Com01Err.Inv Then
                         ' Inv gives 15 without a message. The GoTo leaves the Try block, so
                         ' Finally still runs, disposing dsGet and showing any message.

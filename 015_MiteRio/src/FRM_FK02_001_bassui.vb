@@ -159,7 +159,7 @@ Partial Public Class FRM_FK02_001
             RtnDs = gcnnMain.ExecuteAdapter(Q_Sql_Full, m_ds, "")
 
             '引く引数と違う場合（データがない場合はエラーとしない）
-            If Not RtnDs = Com01Def.Com01Err.Suc Then
+            If Not RtnDs = Com01Def.Com01Err.Ok Then
                 If Not RtnDs = Com01Def.Com01Err.Inv Then
                     'ｴﾗｰ番号=0(正常）#0以外(エラーコード）/= Invalid
                     T_Err = "仕入先マスタの読み込みに失敗しました。"
@@ -312,7 +312,7 @@ Partial Public Class FRM_FK02_001
             RtnDs = gcnnMain.ExecuteAdapter(Q_Sql_Full, m_ds, "")
 
             '引く引数と違う場合（データがない場合はエラーとしない）
-            If Not RtnDs = Com01Def.Com01Err.Suc Then
+            If Not RtnDs = Com01Def.Com01Err.Ok Then
                 If Not RtnDs = Com01Def.Com01Err.Inv Then
                     'ｴﾗｰ番号=0(正常）#0以外(エラーコード）/= Invalid
                     T_Err = "仕入先マスタの読み込みに失敗しました。（支払先取得）"
@@ -449,7 +449,7 @@ Partial Public Class FRM_FK02_001
             RtnDs = gcnnMain.ExecuteAdapter(Q_Sql_Full, m_ds, "")
 
             '引く引数と違う場合（データがない場合はエラーとしない）
-            If Not RtnDs = Com01Def.Com01Err.Suc Then
+            If Not RtnDs = Com01Def.Com01Err.Ok Then
                 If Not RtnDs = Com01Def.Com01Err.Inv Then
                     'ｴﾗｰ番号=0(正常）#0以外(エラーコード）/= Invalid
                     T_Err = "納入先マスタの読み込みに失敗しました。"
@@ -589,7 +589,7 @@ Partial Public Class FRM_FK02_001
             RtnDs = gcnnMain.ExecuteAdapter(Q_Sql_Full, m_ds, "")
 
             '引く引数と違う場合（データがない場合はエラーとしない）
-            If Not RtnDs = Com01Def.Com01Err.Suc Then
+            If Not RtnDs = Com01Def.Com01Err.Ok Then
                 If Not RtnDs = Com01Def.Com01Err.Inv Then
                     'ｴﾗｰ番号=0(正常）#0以外(エラーコード）/= Invalid
                     T_Err = "直送先マスタの読み込みに失敗しました。"
@@ -713,7 +713,7 @@ Partial Public Class FRM_FK02_001
             RtnDs = gcnnMain.ExecuteAdapter(Q_Sql_Full, m_ds, "")
 
             '引く引数と違う場合（データがない場合はエラーとしない）
-            If Not RtnDs = Com01Def.Com01Err.Suc Then
+            If Not RtnDs = Com01Def.Com01Err.Ok Then
                 If Not RtnDs = Com01Def.Com01Err.Inv Then
                     'ｴﾗｰ番号=0(正常）#0以外(エラーコード）/= Invalid
                     T_Err = "運送会社マスタの読み込みに失敗しました。"

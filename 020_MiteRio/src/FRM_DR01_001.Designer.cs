@@ -66,7 +66,7 @@ namespace MiteRio
 				
 				dbReadRet = FK01.gcnnMain.ExecuteAdapter(sb.ToString(), ref ds, "");
 				
-				if (dbReadRet != Com01Def.Com01Err.Suc) {
+				if (dbReadRet != Com01Def.Com01Err.Ok) {
 					
 					if (dbReadRet == Com01Def.Com01Err.Inv) {
 						//見積履歴データボディが読み込めません。
@@ -225,7 +225,7 @@ namespace MiteRio
 				
 				dbReadRet = FK01.gcnnMain.ExecuteAdapter(sb.ToString(), ref ds, "");
 				
-				if (dbReadRet != Com01Def.Com01Err.Suc) {
+				if (dbReadRet != Com01Def.Com01Err.Ok) {
 					
 					if (dbReadRet == Com01Def.Com01Err.Inv) {
 						//見積データヘッダが読み込めません。
@@ -326,7 +326,7 @@ namespace MiteRio
 				
 				dbReadRet = FK01.gcnnMain.ExecuteAdapter(sb.ToString(), ref ds, "");
 				
-				if (dbReadRet != Com01Def.Com01Err.Suc) {
+				if (dbReadRet != Com01Def.Com01Err.Ok) {
 					
 					if (dbReadRet == Com01Def.Com01Err.Inv) {
 						//見積データボディが読み込めません。

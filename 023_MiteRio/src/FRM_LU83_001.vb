@@ -1006,7 +1006,7 @@ ExitPoint:
 
             retCd = FK01.gcnnMain.ExecuteAdapter(strSql, objDs, "")
 
-            If retCd < Com01Err.Suc Then
+            If retCd < Com01Err.Ok Then
                 PO_ErrMsg = "起動PGテーブルの読み込みに失敗しました。"
                 GoTo ExitPoint
             ElseIf retCd = Com01Err.Inv Then

@@ -103,7 +103,7 @@ Partial Public Class OrderReferenceForm
             objDs = New DataSet
             ErrStatus = gcnnMain.ExecuteAdapter(strSQL.ToString, objDs, "")
 
-            If ErrStatus <> Com01Def.Com01Err.Nml Then
+            If ErrStatus <> Com01Def.Com01Err.Ok Then
                 '一覧表示レコードなし
                 If ErrStatus = Com01Def.Com01Err.Inv Then
                     ' Inv returns 15 with an empty message. Other failures keep -255 and set the
@@ -294,7 +294,7 @@ Partial Public Class OrderReferenceForm
             objDs = New DataSet
             ErrStatus = gcnnMain.ExecuteAdapter(strSQL.ToString, objDs, "")
 
-            If ErrStatus <> Com01Def.Com01Err.Nml Then
+            If ErrStatus <> Com01Def.Com01Err.Ok Then
                 '読込対象データなし
                 If ErrStatus = Com01Def.Com01Err.Inv Then
                     ' Inv returns 15 and nothing is added to m_Rireki.
@@ -428,7 +428,7 @@ Partial Public Class OrderReferenceForm
             objDs = New DataSet
             ErrStatus = gcnnMain.ExecuteAdapter(strSQL.ToString, objDs, "")
 
-            If ErrStatus <> Com01Def.Com01Err.Nml Then
+            If ErrStatus <> Com01Def.Com01Err.Ok Then
                 '一覧表示レコードなし
                 If ErrStatus = Com01Def.Com01Err.Inv Then
                     ' Inv returns 15 with an empty message. Other failures keep -255 and set the

@@ -363,7 +363,7 @@ namespace MiteRio
                 PO_ErrMsg = argPO_ErrMsg;
                 // Inv means the supplier was not found. That is not treated as an error: the
                 // record is reset so the screen can flag a deleted supplier master.
-                if (iRet == (int)Com01Def.Com01Err.Suc)
+                if (iRet == (int)Com01Def.Com01Err.Ok)
                 {
                     m_Sirsk = m_clsSirsk.myData;
                 }
@@ -443,7 +443,7 @@ namespace MiteRio
                 var argNM_FL = m_clsSirsk.GetOneSirsk(m_Rireki[m_nRirekiPos].SIRSK_CD, ref argPO_ErrMsg, ref argSiyoKbn);
                 iRet = argNM_FL;
                 PO_ErrMsg = argPO_ErrMsg;
-                if (iRet == (int)Com01Def.Com01Err.Suc)
+                if (iRet == (int)Com01Def.Com01Err.Ok)
                 {
                     m_Sirsk = m_clsSirsk.myData;
                 }
@@ -529,7 +529,7 @@ namespace MiteRio
                 strSQL = strSQL + " SHL.MNT_YMD ";
                 objDSet = new DataSet();
                 mcls_Happy = FK01.gcnnMain.ExecuteAdapter(strSQL, ref objDSet, "");
-                if (mcls_Happy != Com01Def.Com01Err.Suc)
+                if (mcls_Happy != Com01Def.Com01Err.Ok)
                 {
                     // Inv from the adapter means the query returned no rows. It is passed back as
                     // its own code, with no message, so callers can tell "not found" apart from a
@@ -562,7 +562,7 @@ namespace MiteRio
                     // 履歴リストに追加
                     m_Rireki.Add(typOneHd);
                 }
-                functionReturnValue = (int)Com01Def.Com01Err.Suc;
+                functionReturnValue = (int)Com01Def.Com01Err.Ok;
             }
             catch (Exception ex)
             {
@@ -633,7 +633,7 @@ namespace MiteRio
                 strSQL = strSQL + " SBL.LINE_NO ";
                 objDSet = new DataSet();
                 mcls_Happy = FK01.gcnnMain.ExecuteAdapter(strSQL, ref objDSet, "");
-                if (mcls_Happy != Com01Def.Com01Err.Suc)
+                if (mcls_Happy != Com01Def.Com01Err.Ok)
                 {
                     if (mcls_Happy == Com01Def.Com01Err.Inv)
                     {
@@ -655,7 +655,7 @@ namespace MiteRio
                     P_OneHd.GokeiKin = decimal.Add(P_OneHd.GokeiKin, typOneBd.KIN);
                     P_OneHd.Bd.Add(typOneBd);
                 }
-                functionReturnValue = (int)Com01Def.Com01Err.Suc;
+                functionReturnValue = (int)Com01Def.Com01Err.Ok;
             }
             catch (Exception ex)
             {
@@ -725,7 +725,7 @@ namespace MiteRio
                 strSQL = strSQL + " SH.KAISYA_CD = " + "'" + EscapeSqlText(FK01.gstrKaiCd) + "' ";
                 objDSet = new DataSet();
                 mcls_Happy = FK01.gcnnMain.ExecuteAdapter(strSQL, ref objDSet, "");
-                if (mcls_Happy != Com01Def.Com01Err.Suc)
+                if (mcls_Happy != Com01Def.Com01Err.Ok)
                 {
                     if (mcls_Happy == Com01Def.Com01Err.Inv)
                     {
@@ -752,7 +752,7 @@ namespace MiteRio
 
                 // 履歴リストに追加
                 m_Rireki.Add(typOneHd);
-                functionReturnValue = (int)Com01Def.Com01Err.Suc;
+                functionReturnValue = (int)Com01Def.Com01Err.Ok;
             }
             catch (Exception ex)
             {
@@ -819,7 +819,7 @@ namespace MiteRio
                 strSQL = strSQL + " SB.LINE_NO ";
                 objDSet = new DataSet();
                 mcls_Happy = FK01.gcnnMain.ExecuteAdapter(strSQL, ref objDSet, "");
-                if (mcls_Happy != Com01Def.Com01Err.Suc)
+                if (mcls_Happy != Com01Def.Com01Err.Ok)
                 {
                     if (mcls_Happy == Com01Def.Com01Err.Inv)
                     {
@@ -841,7 +841,7 @@ namespace MiteRio
                     P_OneHd.GokeiKin = decimal.Add(P_OneHd.GokeiKin, typOneBd.KIN);
                     P_OneHd.Bd.Add(typOneBd);
                 }
-                functionReturnValue = (int)Com01Def.Com01Err.Suc;
+                functionReturnValue = (int)Com01Def.Com01Err.Ok;
             }
             catch (Exception ex)
             {

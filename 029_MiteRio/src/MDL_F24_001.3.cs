@@ -167,7 +167,7 @@ namespace MiteRio
 
                 lngDBRet = FK01.gcnnMain.ExecuteAdapter(in_SQL.ToString(), ref objDs, "");
 
-                if (lngDBRet != Com01Def.Com01Err.OK) {
+                if (lngDBRet != Com01Def.Com01Err.Ok) {
                     if (lngDBRet == Com01Def.Com01Err.Inv) {
                         lngRetCode = 15;       // error message off.
                     }

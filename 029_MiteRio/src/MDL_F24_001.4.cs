@@ -179,7 +179,7 @@ namespace MiteRio
                 // 大臣仕訳ワーク(売上)検索
                 dsList = new System.Data.DataSet();
                 com01Err = FK01.gcnnMain.ExecuteAdapter(sbSql.ToString(), ref dsList, "");
-                if (com01Err != Com01Def.Com01Err.cNML)
+                if (com01Err != Com01Def.Com01Err.Ok)
                 {
                     if (com01Err == Com01Def.Com01Err.Inv)
                     {

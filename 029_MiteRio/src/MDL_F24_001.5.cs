@@ -180,7 +180,7 @@ namespace MiteRio {
                 dsReadData = new DataSet();
                 nRet = FK01.gcnnMain.ExecuteAdapter(sbSQL.ToString(), ref dsReadData, "");
 
-                if (nRet != Com01Def.Com01Err.Normal)
+                if (nRet != Com01Def.Com01Err.Ok)
                 {
                     if (nRet == Com01Def.Com01Err.Inv)
                     {

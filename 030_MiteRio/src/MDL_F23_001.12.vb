@@ -137,7 +137,7 @@ Partial Module MDL_F23_001
             'SQL文実行（DataSet取得）
             ds = New DataSet
             result = gcnnMain.ExecuteAdapter(SQLcmd, ds, "")
-            If result <> Com01Def.Com01Err.Seikou Then
+            If result <> Com01Def.Com01Err.Ok Then
                 If result = Com01Def.Com01Err.Inv Then
                     ' A result of Inv returns 15 with PO_ErrMsg left empty. Any other failure
                     ' returns -255 with a message.

@@ -165,7 +165,7 @@ Partial Module MDL_F23_001
 
             ' Inv is reported as ShortWrkData with no message. Other failures set a message and
             ' keep rtn at -255.
-            If uErr <> Com01Def.Com01Err.Suc Then
+            If uErr <> Com01Def.Com01Err.Ok Then
                 If uErr = Com01Def.Com01Err.Inv Then
                     rtn = FKDef.enmFormErr.ShortWrkData
                 Else

@@ -169,7 +169,7 @@ Partial Module MDL_F23_001
             '売上ワークひとまとめSQL実行
             ds = New DataSet
             iRet = gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "")
-            If iRet <> Com01Def.Com01Err.None Then
+            If iRet <> Com01Def.Com01Err.Ok Then
                 If iRet = Com01Def.Com01Err.Inv Then
                     Return 15
                 Else

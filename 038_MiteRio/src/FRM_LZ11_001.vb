@@ -637,7 +637,7 @@ PROC_EXIT:
 
             ds = New DataSet()
             ErrCode = FK01.gcnnMain.ExecuteAdapter(SqlErrMsg, ds, "")
-            If ErrCode < Com01Err.Nml Then
+            If ErrCode < Com01Err.Ok Then
                 PO_ErrMsg = "起動PGテーブルの読み込みに失敗しました。"
                 Exit Function
             ElseIf ErrCode = Com01Err.Inv Then

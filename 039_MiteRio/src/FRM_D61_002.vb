@@ -1105,7 +1105,7 @@ Public Class FRM_D61_002
     ''' </summary>
     Private Sub bgwKnsk_DoWork(sender As Object, e As DoWorkEventArgs) Handles bgwKnsk.DoWork
         Try
-            e.Result = Com01Def.Com01Err.Err
+            e.Result = Com01Def.Com01Err.Ers
             m_sBgErrMsg = ""
 
             ' Inv means zero rows. That is not an error: the result stays bound, the sheet shows

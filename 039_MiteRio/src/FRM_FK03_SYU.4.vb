@@ -730,7 +730,7 @@ Partial Public Class FRM_FK03_SYU
         ' reports Ok or Inv. Other statuses and exceptions leave a message in m_sBgErrMsg.
         Try
 
-            e.Result = Com01Def.Com01Err.Err
+            e.Result = Com01Def.Com01Err.Ers
 
             'エラーメッセージ初期化(一応)
             m_sBgErrMsg = ""

@@ -309,7 +309,7 @@ Public Class frmDelKaisyaData
 
                     Exit Function
 
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                     '正常の場合、以下の処理へ
                 Case Else
 
@@ -386,7 +386,7 @@ Public Class frmDelKaisyaData
 
                         Exit Function
 
-                    Case Com01Def.Com01Err.Success
+                    Case Com01Def.Com01Err.Ok
                         '正常の場合、以下の処理へ
                     Case Else
 

@@ -298,7 +298,7 @@ Module UriReturnModule
 
             iDbRtn = CommonFunctions.gcnnMain.ExecuteAdapter(strSQL, ds, "")
 
-            If iDbRtn <> CommonDefinitions.Com01Err.Nml Then
+            If iDbRtn <> CommonDefinitions.Com01Err.Ok Then
                 If iDbRtn = CommonDefinitions.Com01Err.Inv Then
                     ' 15 comes back with PO_ErrMsg empty, so callers must check the result, not
                     ' only the message.
@@ -730,7 +730,7 @@ Module UriReturnModule
             ds = New DataSet
             iDbRtn = CommonFunctions.gcnnMain.ExecuteAdapter(strSQL.ToString(), ds, "")
 
-            If iDbRtn <> CommonDefinitions.Com01Err.Nml Then
+            If iDbRtn <> CommonDefinitions.Com01Err.Ok Then
                 ' An Inv result counts as success here and leaves the tracking columns empty; in
                 ' Read_UriHenData the same result gives 15.
                 If iDbRtn = CommonDefinitions.Com01Err.Inv Then
@@ -955,7 +955,7 @@ Module UriReturnModule
         Try
             PO_ErrMsg = ""
 
-            If CommonFunctions.gcnnMain.BeginTrans() <> CommonDefinitions.Com01Err.Nml Then
+            If CommonFunctions.gcnnMain.BeginTrans() <> CommonDefinitions.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If

@@ -212,7 +212,7 @@ Partial Module MDL_F21_001
 
             errFlg = gcnnMain.ExecuteAdapter(stbSql.ToString, objDs, "")
 
-            If errFlg <> Com01Def.Com01Err.Non Then
+            If errFlg <> Com01Def.Com01Err.Ok Then
                 If errFlg = Com01Def.Com01Err.Inv Then
                     ' Returns without setting PO_ErrMsg.
                     intRet = 15

@@ -207,7 +207,7 @@ Partial Module MDL_F21_001
                      strSqlMsg.ToString, DsWk, "")
 
             Select Case RecStat
-                Case Is = Com01Def.Com01Err.Nrm
+                Case Is = Com01Def.Com01Err.Ok
                 Case Is = Com01Def.Com01Err.Inv
                     ' Return inside Try still runs Finally, so the dataset is disposed and
                     ' progress advances by 100. The caller gets 15 instead of RtnCode.

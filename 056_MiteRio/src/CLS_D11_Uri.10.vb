@@ -170,7 +170,7 @@ Partial Public Class CLS_D11_Uri
 				PO_ErrMsg = "他で処理中のため、追加処理ができませんでした。" & vbCrLf & "(売上履歴データボディ　データNo[" & PI_DataNo & "]　明細SEQ[全て]　更新日時[" & PI_MntYmd & "])"
 				GoTo EndProc
 
-			ElseIf SqlErr <> Com01Err.Com01OK Then
+			ElseIf SqlErr <> Com01Err.Ok Then
 				PO_ErrMsg = "売上履歴データボディの追加に失敗しました。" & vbCrLf & "(売上履歴データボディ　データNo[" & PI_DataNo & "]　明細SEQ[全て]　更新日時[" & PI_MntYmd & "])"
 				GoTo EndProc
 
@@ -225,7 +225,7 @@ Partial Public Class CLS_D11_Uri
 				PO_ErrMsg = PO_ErrMsg & vbCrLf & "(配送データ(売上)　データNo[" & PI_DataNo & "]　)"
 				GoTo EndProc
 
-			ElseIf SqlErr <> Com01Err.Com01OK Then
+			ElseIf SqlErr <> Com01Err.Ok Then
 				PO_ErrMsg = "配送データの削除に失敗しました。"
 				PO_ErrMsg = PO_ErrMsg & vbCrLf & "(配送データ(売上)　データNo[" & PI_DataNo & "]　)"
 				GoTo EndProc
@@ -278,7 +278,7 @@ Partial Public Class CLS_D11_Uri
 				PO_ErrMsg = "他で処理中のため、更新処理ができませんでした。" & vbCrLf & "(売上データヘッダ　データNo[" & PI_DataNo & "])"
 				GoTo EndProc
 
-			ElseIf SqlErr <> Com01Err.Com01OK Then
+			ElseIf SqlErr <> Com01Err.Ok Then
 				PO_ErrMsg = "売上データヘッダの更新に失敗しました。" & vbCrLf & "(売上データヘッダ　データNo[" & PI_DataNo & "])"
 				GoTo EndProc
 
@@ -343,7 +343,7 @@ Partial Public Class CLS_D11_Uri
 				End If
 				GoTo EndProc
 
-			ElseIf SqlErr <> Com01Err.Com01OK Then
+			ElseIf SqlErr <> Com01Err.Ok Then
 				PO_ErrMsg = "売上消込データの更新に失敗しました。"
 				If PI_UriMeiSeq <> -1 Then
 					PO_ErrMsg = PO_ErrMsg & vbCrLf & "(売上消込データ　売上データNo[" & PI_UriDataNo & "]　売上明細SEQ[" & PI_UriMeiSeq & "])"
@@ -524,7 +524,7 @@ Partial Public Class CLS_D11_Uri
 				PO_ErrMsg = "他で処理中のため、追加処理ができませんでした。" & vbCrLf & "(売上返却データ　返却データNo[" & PI_UriHenkyak.HENK_DATA_NO & "]　)"
 				GoTo EndProc
 
-			ElseIf SqlErr <> Com01Err.Com01OK Then
+			ElseIf SqlErr <> Com01Err.Ok Then
 				PO_ErrMsg = "売上返却データの追加に失敗しました。" & vbCrLf & "(売上返却データ　返却データNo[" & PI_UriHenkyak.HENK_DATA_NO & "]　)"
 				GoTo EndProc
 
@@ -587,7 +587,7 @@ Partial Public Class CLS_D11_Uri
 				PO_ErrMsg &= ")"
 				GoTo EndProc
 
-			ElseIf SqlErr <> Com01Err.Com01OK Then
+			ElseIf SqlErr <> Com01Err.Ok Then
 				PO_ErrMsg = "売上返却データの更新に失敗しました。" & vbCrLf & "(売上返却データ　売上データNo[" & PI_UriDataNo & "]"
 				If PI_UriMeiSeq <> -1 Then
 					PO_ErrMsg &= "　売上明細SEQ[" & PI_UriMeiSeq & "]"
@@ -686,7 +686,7 @@ Partial Public Class CLS_D11_Uri
 
 			' This insert runs through FK01.gcnnMain, not m_Com01. Any non-OK result, including a
 			' duplicate key, gets the same message.
-			If FK01.gcnnMain.RunSql(objSBsql.ToString(), updCount) <> Com01Err.Com01OK Then
+			If FK01.gcnnMain.RunSql(objSBsql.ToString(), updCount) <> Com01Err.Ok Then
 				PO_ErrMsg = "返却分の追跡データの登録に失敗しました（売上データNo=" & PI_SyukkaTuiseki.URI_DATA_NO & "、追跡番号=" & PI_SyukkaTuiseki.TUISEKI_CD
 				GoTo EndProc
 			End If

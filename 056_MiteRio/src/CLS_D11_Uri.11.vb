@@ -84,7 +84,7 @@ Partial Public Class CLS_D11_Uri
                     ' Exit Try skips the assignment of 0 below, so the caller receives -255.
                     Exit Try
 
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
 
                 Case Else
                     If PI_HenkDataNo = -1 Then
@@ -245,7 +245,7 @@ Partial Public Class CLS_D11_Uri
                     PO_ErrMsg = "他で処理中のため、追加処理ができませんでした。" & vbCrLf & "(得意先売上入金累計　売上データNo[" & PI_DataNo & "])"
                     Exit Try
 
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
 
                 Case Else
                     PO_ErrMsg = "得意先売上入金累計の追加に失敗しました。" & vbCrLf & "(得意先売上入金累計　売上データNo[" & PI_DataNo & "])"
@@ -314,7 +314,7 @@ Partial Public Class CLS_D11_Uri
                     PO_ErrMsg = PO_ErrMsg & vbCrLf & "(得意先売上入金累計　売上データNo[" & PI_DataNo & "])"
                     Exit Try
 
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
 
                 Case Else
                     PO_ErrMsg = "得意先売上入金累計の更新に失敗しました。"
@@ -444,7 +444,7 @@ Partial Public Class CLS_D11_Uri
                     PO_ErrMsg = "他で処理中のため、追加処理ができませんでした。" & vbCrLf & "(得意先請求累計　売上データNo[" & PI_DataNo & "])"
                     Exit Try
 
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
 
                 Case Else
                     PO_ErrMsg = "得意先請求累計の追加に失敗しました。" & vbCrLf & "(得意先請求累計　売上データNo[" & PI_DataNo & "])"
@@ -508,7 +508,7 @@ Partial Public Class CLS_D11_Uri
                     PO_ErrMsg = PO_ErrMsg & vbCrLf & "(得意先請求累計　売上データNo[" & PI_DataNo & "])"
                     Exit Try
 
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
 
                 Case Else
                     PO_ErrMsg = "得意先請求累計の更新に失敗しました。"
@@ -642,7 +642,7 @@ Partial Public Class CLS_D11_Uri
                     PO_ErrMsg = "他で処理中のため、追加処理ができませんでした。" & vbCrLf & "(得意先売上入金前受累計　売上データNo[" & PI_DataNo & "])"
                     Exit Try
 
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
 
                 Case Else
                     PO_ErrMsg = "得意先売上入金前受累計の追加に失敗しました。" & vbCrLf & "(得意先売上入金前受累計　売上データNo[" & PI_DataNo & "])"
@@ -707,7 +707,7 @@ Partial Public Class CLS_D11_Uri
                     PO_ErrMsg = PO_ErrMsg & vbCrLf & "(得意先売上入金前受累計　売上データNo[" & PI_DataNo & "])"
                     Exit Try
 
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
 
                 Case Else
                     PO_ErrMsg = "得意先売上入金前受累計の更新に失敗しました。"

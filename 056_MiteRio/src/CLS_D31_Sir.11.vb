@@ -185,7 +185,7 @@ Partial Public Class CLS_D31_Sir
                     PO_ErrMsg = "他で処理中のため、追加処理ができませんでした。" &
                                 vbCrLf & "(仕入先仕入支払累計　仕入データNo[" & PI_DataNo & "])"
 
-                Case Com01Def.Com01Err.NomalErr
+                Case Com01Def.Com01Err.Ok
                     Insert_R21_SIRSHA = 0
 
                 Case Else
@@ -255,7 +255,7 @@ Partial Public Class CLS_D31_Sir
                     PO_ErrMsg = "他で処理中のため、更新処理ができませんでした。"
                     PO_ErrMsg = PO_ErrMsg & vbCrLf & "(仕入先仕入支払累計　仕入データNo[" & PI_DataNo & "])"
 
-                Case Com01Def.Com01Err.NomalErr
+                Case Com01Def.Com01Err.Ok
                     Delete_R21_SIRSHA = 0
 
                 Case Else
@@ -383,7 +383,7 @@ Partial Public Class CLS_D31_Sir
                     PO_ErrMsg = "他で処理中のため、追加処理ができませんでした。" &
                                 vbCrLf & "(仕入先支払累計　仕入データNo[" & PI_DataNo & "])"
 
-                Case Com01Def.Com01Err.NomalErr
+                Case Com01Def.Com01Err.Ok
                     Insert_R22_SIHA = 0
 
                 Case Else
@@ -446,7 +446,7 @@ Partial Public Class CLS_D31_Sir
                     PO_ErrMsg = "他で処理中のため、更新処理ができませんでした。"
                     PO_ErrMsg = PO_ErrMsg & vbCrLf & "(仕入先支払累計　仕入データNo[" & PI_DataNo & "])"
 
-                Case Com01Def.Com01Err.NomalErr
+                Case Com01Def.Com01Err.Ok
                     Delete_R22_SIHA = 0
 
                 Case Else
@@ -577,7 +577,7 @@ Partial Public Class CLS_D31_Sir
                     PO_ErrMsg = "他で処理中のため、追加処理ができませんでした。" &
                                 vbCrLf & "(仕入先仕入支払前払累計　仕入データNo[" & PI_DataNo & "])"
 
-                Case Com01Def.Com01Err.NomalErr
+                Case Com01Def.Com01Err.Ok
                     Insert_R24_SIRSHAMAE = 0
 
                 Case Else
@@ -642,7 +642,7 @@ Partial Public Class CLS_D31_Sir
                     PO_ErrMsg = "他で処理中のため、更新処理ができませんでした。"
                     PO_ErrMsg = PO_ErrMsg & vbCrLf & "(仕入先仕入支払前払累計　仕入データNo[" & PI_DataNo & "])"
 
-                Case Com01Def.Com01Err.NomalErr
+                Case Com01Def.Com01Err.Ok
                     Delete_R24_SIRSHAMAE = 0
 
                 Case Else

@@ -152,7 +152,7 @@ Partial Public Class CLS_D31_Sir
                 PO_ErrMsg = "他で処理中のため、追加処理ができませんでした。" & vbCrLf &
                             "(倉庫商品累計(仕入データ分)　仕入データNo[" & CStr(PI_DataNo) & "])"
                 Exit Try
-            ElseIf Com01Err <> Com01Def.Com01Err.None Then
+            ElseIf Com01Err <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "倉庫商品累計の追加に失敗しました。" & vbCrLf &
                             "(倉庫商品累計(仕入データ分)　仕入データNo[" & CStr(PI_DataNo) & "])"
                 Exit Try
@@ -276,7 +276,7 @@ Partial Public Class CLS_D31_Sir
                 PO_ErrMsg = "他で処理中のため、追加処理ができませんでした。" & vbCrLf &
                             "(倉庫商品累計(返却データ分)　仕入データNo[" & CStr(PI_DataNo) & "])"
                 Exit Try
-            ElseIf Com01Err <> Com01Def.Com01Err.None Then
+            ElseIf Com01Err <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "倉庫商品累計の追加に失敗しました。" & vbCrLf &
                             "(倉庫商品累計(返却データ分)　仕入データNo[" & CStr(PI_DataNo) & "])"
                 Exit Try
@@ -328,7 +328,7 @@ Partial Public Class CLS_D31_Sir
                 PO_ErrMsg = "他で処理中のため、更新処理ができませんでした。"
                 PO_ErrMsg &= vbNewLine & "(倉庫商品累計(仕入データ分)　仕入データNo[" & PI_DataNo & "])"
                 Exit Try
-            ElseIf Com01Err <> Com01Def.Com01Err.None Then
+            ElseIf Com01Err <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "倉庫商品累計の更新に失敗しました。"
                 PO_ErrMsg &= vbNewLine & "(倉庫商品累計(仕入データ分)　仕入データNo[" & PI_DataNo & "])"
                 Exit Try
@@ -377,7 +377,7 @@ Partial Public Class CLS_D31_Sir
                 PO_ErrMsg = "他で処理中のため、更新処理ができませんでした。"
                 PO_ErrMsg &= vbNewLine & "(倉庫商品累計(返却データ分)　仕入データNo[" & PI_DataNo & "])"
                 Exit Try
-            ElseIf Com01Err <> Com01Def.Com01Err.None Then
+            ElseIf Com01Err <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "倉庫商品累計の更新に失敗しました。"
                 PO_ErrMsg &= vbNewLine & "(倉庫商品累計(返却データ分)　仕入データNo[" & PI_DataNo & "])"
                 Exit Try
@@ -456,7 +456,7 @@ Partial Public Class CLS_D31_Sir
                 PO_ErrMsg = "他で処理中のため、追加処理ができませんでした。" & vbCrLf &
                             "(決済予定データ　支払先コード[" & PI_Struct.SIHSK_CD & "]　仕入データNo[" & PI_Struct.DATA_NO & "]　支払締日[" & PI_Struct.SIME_YMD & "]　回収予定日[" & PI_Struct.KAISYU_YMD & "])"
                 Exit Try
-            ElseIf Com01Err <> Com01Def.Com01Err.None Then
+            ElseIf Com01Err <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "決済予定データの追加に失敗しました。" & vbCrLf &
                             "(決済予定データ　支払先コード[" & PI_Struct.SIHSK_CD & "]　仕入データNo[" & PI_Struct.DATA_NO & "]　支払締日[" & PI_Struct.SIME_YMD & "]　回収予定日[" & PI_Struct.KAISYU_YMD & "])"
                 Exit Try
@@ -508,7 +508,7 @@ Partial Public Class CLS_D31_Sir
                 PO_ErrMsg = "他で処理中のため、更新処理ができませんでした。" & vbCrLf &
                             "(決済予定データ　支払先コード[" & PI_SihskCd & "]　支払締日[" & PI_SimeYmd & "])"
                 Exit Try
-            ElseIf Com01Err <> Com01Def.Com01Err.None Then
+            ElseIf Com01Err <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "決済予定データの更新に失敗しました。" & vbCrLf &
                             "(決済予定データ　支払先コード[" & PI_SihskCd & "]　支払締日[" & PI_SimeYmd & "])"
                 Exit Try
@@ -556,7 +556,7 @@ Partial Public Class CLS_D31_Sir
                 PO_ErrMsg = "他で処理中のため、更新処理ができませんでした。" & vbCrLf &
                             "(決済予定データ　仕入データNo[" & PI_DataNo & "])"
                 Exit Try
-            ElseIf Com01Err <> Com01Def.Com01Err.None Then
+            ElseIf Com01Err <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "決済予定データの更新に失敗しました。" & vbCrLf &
                             "(決済予定データ　仕入データNo[" & PI_DataNo & "])"
                 Exit Try
@@ -609,7 +609,7 @@ Partial Public Class CLS_D31_Sir
                 PO_ErrMsg = "他で処理中のため、更新処理ができませんでした。" & vbCrLf &
                             "(直送先マスタ　直送先コード[" & PI_ChokusoCd & "])"
                 Exit Try
-            ElseIf Com01Err <> Com01Def.Com01Err.None Then
+            ElseIf Com01Err <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "直送先マスタの更新に失敗しました。" & vbCrLf &
                             "(直送先マスタ　直送先コード[" & PI_ChokusoCd & "])"
                 Exit Try

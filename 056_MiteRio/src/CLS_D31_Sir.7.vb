@@ -72,7 +72,7 @@ Partial Public Class CLS_D31_Sir
             Dim err As Com01Def.Com01Err = m_Com01.RunSql(strSQL, iUpdCnt)
 
             Select Case err
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                     ' Success with zero rows is treated as failure, because the key matched
                     ' nothing.
                     If iUpdCnt = 0 Then
@@ -173,7 +173,7 @@ Partial Public Class CLS_D31_Sir
             Dim err As Com01Def.Com01Err = m_Com01.RunSql(strSQL, iUpdCnt)
 
             Select Case err
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                     If iUpdCnt = 0 Then
                         PO_ErrMsg = "更新データがありませんでした。" &
                                     vbCrLf &
@@ -310,7 +310,7 @@ Partial Public Class CLS_D31_Sir
                                 "(発注入荷履歴　データNo[" & PI_HDataNo & "]　発注明細SEQ[" & PI_HMeiSeq & "]　入荷No[" & PI_NyuukaNo & "])"
                     Exit Try
                 ' Success falls through to iRtn = 0.
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                     '処理なし
                 Case Else
                     PO_ErrMsg = "発注入荷履歴の追加に失敗しました。" &
@@ -392,7 +392,7 @@ Partial Public Class CLS_D31_Sir
             Dim err As Com01Def.Com01Err = m_Com01.RunSql(strSQL, iUpdCnt)
 
             Select Case err
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                     If iUpdCnt = 0 Then
                         PO_ErrMsg = "更新データがありませんでした。" &
                                     vbCrLf &
@@ -474,7 +474,7 @@ Partial Public Class CLS_D31_Sir
 
             ' No row count is read, so deleting zero rows still counts as success.
             Select Case err
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                     '処理なし
                 Case Com01Def.Com01Err.LockErr
                     ' The lock message is built in two parts. The detail line depends on whether a
@@ -566,7 +566,7 @@ Partial Public Class CLS_D31_Sir
             Dim err As Com01Def.Com01Err = m_Com01.RunSql(strSQL, iUpdCnt)
 
             Select Case err
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                     ' The same zero-row rule as the order header applies: no match means failure.
                     If iUpdCnt = 0 Then
                         PO_ErrMsg = "更新データがありませんでした。" & _
@@ -658,7 +658,7 @@ Partial Public Class CLS_D31_Sir
             Dim err As Com01Def.Com01Err = m_Com01.RunSql(strSQL, iUpdCnt)
 
             Select Case err
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                     ' Zero rows means no sales line matched the data No, line SEQ and company, so
                     ' the method returns -255.
                     If iUpdCnt = 0 Then

@@ -239,7 +239,7 @@ Partial Public Class CLS_D31_Sir
                                 "(仕入データヘッダ　データNo[" & PI_HdStruct.DATA_NO & "])"
                     Exit Try
 
-                Case Com01Def.Com01Err.NomalEnd 'Nomal
+                Case Com01Def.Com01Err.Ok 'Nomal
                     'メッセージなし
 
                 Case Else 'Error
@@ -408,7 +408,7 @@ Partial Public Class CLS_D31_Sir
                                 "(仕入データヘッダ　データNo[" & PI_HdStruct.DATA_NO & "])"
                     Exit Try
 
-                Case Com01Def.Com01Err.NomalEnd
+                Case Com01Def.Com01Err.Ok
                     ' A normal end with zero rows changed means no header matched DATA_NO and
                     ' KAISYA_CD. This is reported as an error and returns -255.
                     If iUpCnt = 0 Then
@@ -491,7 +491,7 @@ Partial Public Class CLS_D31_Sir
 
                 ' Unlike an update, a delete that matches no row still returns 0, because
                 ' iUpCnt is not checked here.
-                Case Com01Def.Com01Err.NomalEnd
+                Case Com01Def.Com01Err.Ok
 
                     'データが削除されていること
 

@@ -158,7 +158,7 @@ Partial Public Class CLS_D31_Sir
                     PO_ErrMsg = "他で処理中のため、追加処理ができませんでした。" & Chr(13) & Chr(10) & _
                                 "(仕入データボディ" & ChrW(12288) & "データNo[" & PI_DataNo & "]" & ChrW(12288) & "明細SEQ[" & PI_BdStruct.MEI_SEQ & "])"
                     Exit Function
-                Case Com01Def.Com01Err.Normal
+                Case Com01Def.Com01Err.Ok
                     Insert_D32_SIR_BD = 0
                     Exit Function
                 Case Else
@@ -263,7 +263,7 @@ Partial Public Class CLS_D31_Sir
                     PO_ErrMsg = "他で処理中のため、更新処理ができませんでした。" & Chr(13) & Chr(10) & _
                                 "(仕入データボディ" & ChrW(12288) & "データNo[" & PI_DataNo & "]" & ChrW(12288) & "明細SEQ[" & PI_BdStruct.MEI_SEQ & "])"
                     Exit Function
-                Case Com01Def.Com01Err.Normal
+                Case Com01Def.Com01Err.Ok
                     ' No row matched, so the method still returns -255 with a message even though
                     ' SQL ran without error.
                     If SelectDataCnt = 0 Then
@@ -340,7 +340,7 @@ Partial Public Class CLS_D31_Sir
                     Exit Function
                 ' Deleting zero rows still counts as success. A data number with no lines returns
                 ' 0.
-                Case Com01Def.Com01Err.Normal
+                Case Com01Def.Com01Err.Ok
                     Delete_D32_SIR_BD = 0
                     Exit Function
                 Case Else
@@ -566,7 +566,7 @@ Partial Public Class CLS_D31_Sir
                     PO_ErrMsg = "他で処理中のため、追加処理ができませんでした。" & Chr(13) & Chr(10) & _
                                 "(仕入履歴データヘッダ" & ChrW(12288) & "データNo[" & PI_DataNo & "]" & ChrW(12288) & "更新日時[" & PI_MntYmd & "])"
                     Exit Function
-                Case Com01Def.Com01Err.Normal
+                Case Com01Def.Com01Err.Ok
                     Insert_DR31_SIR_HD_LOG = 0
                     Exit Function
                 Case Else

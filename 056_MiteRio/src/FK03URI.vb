@@ -300,7 +300,7 @@ PROC_RTN:
             ' is a read error.
             l_retsts = gcnnMain.ExecuteAdapter(lw_SQL, lw_rs, "")
 
-            If Not l_retsts = Com01Def.Com01Err.Suc Then
+            If Not l_retsts = Com01Def.Com01Err.Ok Then
                 If l_retsts = Com01Def.Com01Err.Inv Then
                     lw_rtn = 15
                 Else
@@ -368,7 +368,7 @@ PROC_RTN:
             lw_rs = New DataSet
             l_retsts = gcnnMain.ExecuteAdapter(lw_SQL, lw_rs, "")
 
-            If Not l_retsts = Com01Def.Com01Err.Suc Then
+            If Not l_retsts = Com01Def.Com01Err.Ok Then
                 If l_retsts = Com01Def.Com01Err.Inv Then
                     lw_rtn = 15
                 Else

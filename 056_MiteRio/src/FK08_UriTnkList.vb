@@ -1198,7 +1198,7 @@ Partial Public Module FK08
 
          ds = New DataSet
          iReadRet = gcnnMain.ExecuteAdapter(strSelSQL, ds, "")
-         If iReadRet <> Com01Def.Com01Err.Suc Then
+         If iReadRet <> Com01Def.Com01Err.Ok Then
             ' Inv is treated as no matching row, which callers take as a cue to try the next
             ' source. Only other codes produce a message.
             If iReadRet = Com01Def.Com01Err.Inv Then
@@ -1295,7 +1295,7 @@ Partial Public Module FK08
 
          ds = New DataSet
          iReadRet = gcnnMain.ExecuteAdapter(strSelSQL, ds, "")
-         If iReadRet <> Com01Def.Com01Err.Suc Then
+         If iReadRet <> Com01Def.Com01Err.Ok Then
             If iReadRet = Com01Def.Com01Err.Inv Then
                iRet = 15
             Else
@@ -2033,7 +2033,7 @@ Partial Public Module FK08
 
          ds = New DataSet
          iReadRet = gcnnMain.ExecuteAdapter(strSelSQL, ds, "")
-         If iReadRet <> Com01Def.Com01Err.Suc Then
+         If iReadRet <> Com01Def.Com01Err.Ok Then
             If iReadRet = Com01Def.Com01Err.Inv Then
                iRet = 15
             Else

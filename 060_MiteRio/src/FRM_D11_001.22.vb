@@ -483,7 +483,7 @@ Partial Public Class FRM_D11_001
 
             ' An Inv result returns 15 with an empty message. Other non-normal results return -255
             ' with a message. Callers tell them apart by the return value.
-            If WK_APRErrDef <> Com01Def.Com01Err.Nml Then
+            If WK_APRErrDef <> Com01Def.Com01Err.Ok Then
 
                 If WK_APRErrDef = Com01Def.Com01Err.Inv Then
                     GetNounyusaki_HindoMax = 15
@@ -563,7 +563,7 @@ Partial Public Class FRM_D11_001
             WK_APRErrDef = gcnnMain.ExecuteAdapter(WK_SQL, WK_Ds, "")
 
             ' Only the adapter result is checked. The rows read are never inspected.
-            If WK_APRErrDef <> Com01Def.Com01Err.Nml Then
+            If WK_APRErrDef <> Com01Def.Com01Err.Ok Then
 
                 If WK_APRErrDef = Com01Def.Com01Err.Inv Then
                     Seek_D31_SIR_HD_2 = 15
@@ -697,7 +697,7 @@ Partial Public Class FRM_D11_001
             WK_Ds = New DataSet
             WK_APRErrDef = gcnnMain.ExecuteAdapter(WK_SQL, WK_Ds, "")
 
-            If WK_APRErrDef <> Com01Def.Com01Err.Nml Then
+            If WK_APRErrDef <> Com01Def.Com01Err.Ok Then
 
                 ' Inv is treated as success with price 0, matching the rule that having no data is
                 ' normal.

@@ -224,7 +224,7 @@ Partial Public Class FRM_D11_001
             cr = gcnnMain.ExecuteAdapter(SQLSTR.ToString, Ds_Get, "")
 
             Select Case cr
-                Case Com01Def.Com01Err.Normal
+                Case Com01Def.Com01Err.Ok
                     Dim MeiJLineNoInput As typMeiJLineNoInput = Nothing
 
                     'レコード読み込み'

@@ -67,7 +67,7 @@ Partial Public Class FRM_D11_001
             ' values are not returned.
             Ret = gcnnMain.ExecuteAdapter(strSQL.ToString(), dstRead, "")
 
-            If Ret <> Com01Def.Com01Err.Suc Then
+            If Ret <> Com01Def.Com01Err.Ok Then
                 If Ret = Com01Def.Com01Err.Inv Then
                     Return 15
                 Else
@@ -160,7 +160,7 @@ Partial Public Class FRM_D11_001
             dstRead = New DataSet
             Ret = gcnnMain.ExecuteAdapter(strSQL.ToString(), dstRead, "")
 
-            If Ret <> Com01Def.Com01Err.Suc Then
+            If Ret <> Com01Def.Com01Err.Ok Then
                 If Ret = Com01Def.Com01Err.Inv Then
                     ' No rows leaves P_DoujiHtuSir unchanged.
                     Return 15
@@ -270,7 +270,7 @@ Partial Public Class FRM_D11_001
                     Case -150, -100
                         '削除行が権限以上であるか警告割込
                         m_BgKousin.Result = bgKousinResult.Warikomi
-                    Case Com01Def.Com01Err.Suc
+                    Case Com01Def.Com01Err.Ok
                         m_BgKousin.Result = bgKousinResult.Ok
 
                         '伝票No自動採番時のメッセージ
@@ -292,7 +292,7 @@ Partial Public Class FRM_D11_001
                     Case -150, -100
                         '削除行が権限以上であるか警告割込
                         m_BgKousin.Result = bgKousinResult.Warikomi
-                    Case Com01Def.Com01Err.Suc
+                    Case Com01Def.Com01Err.Ok
                         m_BgKousin.Result = bgKousinResult.Ok
                         '連続起動用データ受け渡し
                         m_DataNo = m_UriNew.DATA_NO
@@ -306,7 +306,7 @@ Partial Public Class FRM_D11_001
                     Case -150, -100
                         '削除行が権限以上であるか警告割込
                         m_BgKousin.Result = bgKousinResult.Warikomi
-                    Case Com01Def.Com01Err.Suc
+                    Case Com01Def.Com01Err.Ok
                         m_BgKousin.Result = bgKousinResult.Ok
                     Case Else
                         m_BgKousin.Result = bgKousinResult.Err
@@ -318,7 +318,7 @@ Partial Public Class FRM_D11_001
                     Case -150, -100
                         '削除行が権限以上であるか警告割込
                         m_BgKousin.Result = bgKousinResult.Warikomi
-                    Case Com01Def.Com01Err.Suc
+                    Case Com01Def.Com01Err.Ok
                         m_BgKousin.Result = bgKousinResult.Ok
                     Case Else
                         m_BgKousin.Result = bgKousinResult.Err
@@ -330,7 +330,7 @@ Partial Public Class FRM_D11_001
                     Case -150, -100
                         '削除行が権限以上であるか警告割込
                         m_BgKousin.Result = bgKousinResult.Warikomi
-                    Case Com01Def.Com01Err.Suc
+                    Case Com01Def.Com01Err.Ok
                         m_BgKousin.Result = bgKousinResult.Ok
                     Case Else
                         m_BgKousin.Result = bgKousinResult.Err

@@ -345,7 +345,7 @@ RtnCheckFromIdx:
             dstRet = New DataSet
 
             objRet = gcnnMain.ExecuteAdapter(strSQL, dstRet, "")
-            If objRet <> Com01Def.Com01Err.Suc Then
+            If objRet <> Com01Def.Com01Err.Ok Then
                 If objRet = Com01Def.Com01Err.Inv Then
                     ReadPgHandle = 15
                 Else

@@ -49,7 +49,7 @@ Partial Public Class FRM_D11_001
             ' Loads every skip row for slip class 5 that is both checked and in use for the
             ' current company.
             tklErr = gcnnMain.ExecuteAdapter(strSQL, dsSkip, "")
-            If tklErr <> Com01Def.Com01Err.Suc Then
+            If tklErr <> Com01Def.Com01Err.Ok Then
                 ' Inv means the table has no matching rows: every field keeps its tab stop and
                 ' this counts as success.
                 If tklErr = Com01Def.Com01Err.Inv Then

@@ -711,7 +711,7 @@ Module QuotationReportData
             PO_ErrMsg = ""
             lclsErr = gcnnMain.BeginTrans
 
-            If lclsErr <> Com01Def.Com01Err.None Then
+            If lclsErr <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -734,7 +734,7 @@ Module QuotationReportData
                     ' the whole batch with that quotation's number in the message.
                     lclsErr = gcnnMain.ExecuteAdapter(str_sql.ToString, ds, "")
                     Select Case lclsErr
-                        Case Com01Def.Com01Err.None
+                        Case Com01Def.Com01Err.Ok
                             'OK
                         Case Com01Def.Com01Err.LockErr
                             PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません（見積データNo= " & mitno & "）"
@@ -756,7 +756,7 @@ Module QuotationReportData
                     ' '1' selects already issued.
                     str_sql.AppendLine("UPDATE D01_MIT_HD SET DENHA_FL = 1 WHERE MDATA_NO = " & mitno & " AND KAISYA_CD = '" & gstrKaiCd & "'")
                     lclsErr = gcnnMain.RunSql(str_sql.ToString, lintRows)
-                    If lclsErr <> Com01Def.Com01Err.None Then
+                    If lclsErr <> Com01Def.Com01Err.Ok Then
                         PO_ErrMsg = "見積書発行フラグの更新に失敗しました（見積データNo= " & mitno & "）"
                         Exit Try
                     End If
@@ -767,7 +767,7 @@ Module QuotationReportData
                 Dim ds As New DataSet
                 lclsErr = gcnnMain.ExecuteAdapter(str_sql.ToString, ds, "")
                 Select Case lclsErr
-                    Case Com01Def.Com01Err.None
+                    Case Com01Def.Com01Err.Ok
                         'OK
                     Case Com01Def.Com01Err.LockErr
                         PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません（見積データNo= " & m_Joken.MDataNo & "）"
@@ -787,7 +787,7 @@ Module QuotationReportData
                 str_sql.Length = 0
                 str_sql.AppendLine("UPDATE D01_MIT_HD SET DENHA_FL = 1 WHERE MDATA_NO = '" & m_Joken.MDataNo.Replace("'", "''") & "' AND KAISYA_CD = '" & gstrKaiCd & "'")
                 lclsErr = gcnnMain.RunSql(str_sql.ToString, lintRows)
-                If lclsErr <> Com01Def.Com01Err.None Then
+                If lclsErr <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "見積書発行フラグの更新に失敗しました（見積データNo= " & m_Joken.MDataNo & "）"
                     Exit Try
                 End If
@@ -834,7 +834,7 @@ Module QuotationReportData
             PO_ErrMsg = ""
             lclsErr = gcnnMain.BeginTrans
 
-            If lclsErr <> Com01Def.Com01Err.None Then
+            If lclsErr <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -849,7 +849,7 @@ Module QuotationReportData
             Dim ds As New DataSet
             lclsErr = gcnnMain.ExecuteAdapter(str_sql.ToString, ds, "")
             Select Case lclsErr
-                Case Com01Def.Com01Err.None
+                Case Com01Def.Com01Err.Ok
                     'OK
                 Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません（見積データNo= " & mitno & "）"
@@ -869,7 +869,7 @@ Module QuotationReportData
             str_sql.Length = 0
             str_sql.AppendLine("UPDATE D01_MIT_HD SET DENHA_FL = 1 WHERE MDATA_NO = " & mitno & " AND KAISYA_CD = '" & gstrKaiCd & "'")
             lclsErr = gcnnMain.RunSql(str_sql.ToString, lintRows)
-            If lclsErr <> Com01Def.Com01Err.None Then
+            If lclsErr <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "見積書発行フラグの更新に失敗しました（見積データNo= " & mitno & "）"
                 Exit Try
             End If

@@ -583,7 +583,7 @@ Module MDL_DL06_001
             'トランザクション開始
             rtn = gcnnMain.BeginTrans
 
-            If rtn <> Com01Def.Com01Err.Success Then
+            If rtn <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -612,7 +612,7 @@ Module MDL_DL06_001
                     rtn = gcnnMain.ExecuteAdapter(SQL.ToString, ds, "")
 
                     Select Case rtn
-                        Case Com01Def.Com01Err.Success
+                        Case Com01Def.Com01Err.Ok
                             '処理中なし
                         Case Com01Def.Com01Err.Inv
                             PO_ErrMsg = "他の端末または他の処理により削除されています（受注データNo= " & strJNO & "）"
@@ -637,7 +637,7 @@ Module MDL_DL06_001
 
                     rtn = gcnnMain.RunSql(SQL.ToString, 0)
 
-                    If rtn <> Com01Def.Com01Err.Success Then
+                    If rtn <> Com01Def.Com01Err.Ok Then
                         PO_ErrMsg = "出荷指示書発行フラグの更新に失敗しました（受注データNo= " & strJNO & "）"
                         Exit Try
                     End If
@@ -656,7 +656,7 @@ Module MDL_DL06_001
                 rtn = gcnnMain.ExecuteAdapter(SQL.ToString, ds, "")
 
                 Select Case rtn
-                    Case Com01Def.Com01Err.Success
+                    Case Com01Def.Com01Err.Ok
                         '処理中なし
                     Case Com01Def.Com01Err.Inv
                         PO_ErrMsg = "他の端末または他の処理により削除されています（受注データNo= " & m_Joken.JDataNo & "）"
@@ -681,7 +681,7 @@ Module MDL_DL06_001
 
                 rtn = gcnnMain.RunSql(SQL.ToString, 0)
 
-                If rtn <> Com01Def.Com01Err.Success Then
+                If rtn <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "出荷指示書発行フラグの更新に失敗しました（受注データNo= " & m_Joken.JDataNo & "）"
                     Exit Try
                 End If

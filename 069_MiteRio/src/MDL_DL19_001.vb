@@ -210,7 +210,7 @@ Module MDL_DL19_001
 
             ' Any code other than Successful counts as failure here, while the sales and payment
             ' loads treat only negative codes as failure.
-            If gcnnMain.ExecuteAdapter(strSQL.ToString, m_dsSeq, "SeqInfo") <> Com01Def.Com01Err.Successful Then
+            If gcnnMain.ExecuteAdapter(strSQL.ToString, m_dsSeq, "SeqInfo") <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "請求先情報等のデータ読み込みに失敗しました"
                 Exit Function
             End If
@@ -455,7 +455,7 @@ Module MDL_DL19_001
 
             'トランザクション開始
             udtError = gcnnMain.BeginTrans()
-            If udtError <> Com01Def.Com01Err.Successful Then
+            If udtError <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Function
             End If
@@ -473,7 +473,7 @@ Module MDL_DL19_001
                 dsWk = New DataSet
                 udtError = gcnnMain.ExecuteAdapter(strSQL.ToString, dsWk)
                 Select Case udtError
-                    Case Com01Def.Com01Err.Successful
+                    Case Com01Def.Com01Err.Ok
                     Case Com01Def.Com01Err.LockErr
                         PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません（得意先コード= " & strTokskCd & "）"
                         Exit Function
@@ -491,7 +491,7 @@ Module MDL_DL19_001
                 ' Setting the flag to 1 again is harmless, so a duplicate code does no damage.
                 strSQL.AppendLine("UPDATE M32_TOKSK SET SEIQ_FL = 1 WHERE TOKSK_CD = '" & Replace(strTokskCd, "'", "''") & "' AND KAISYA_CD = '" & gstrKaiCd & "'")
                 udtError = gcnnMain.RunSql(strSQL.ToString)
-                If udtError <> Com01Def.Com01Err.Successful Then
+                If udtError <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "請求書発行フラグの更新に失敗しました"
                     Exit Function
                 End If
@@ -528,7 +528,7 @@ Module MDL_DL19_001
 
             'トランザクション開始
             udtError = gcnnMain.BeginTrans()
-            If udtError <> Com01Def.Com01Err.Successful Then
+            If udtError <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Function
             End If
@@ -546,7 +546,7 @@ Module MDL_DL19_001
                 dsWk = New DataSet
                 udtError = gcnnMain.ExecuteAdapter(strSQL.ToString, dsWk)
                 Select Case udtError
-                    Case Com01Def.Com01Err.Successful
+                    Case Com01Def.Com01Err.Ok
                     Case Com01Def.Com01Err.LockErr
                         PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません（得意先コード= " & strTokskCd & "）"
                         Exit Function
@@ -563,7 +563,7 @@ Module MDL_DL19_001
                 strSQL.Length = 0
                 strSQL.AppendLine("UPDATE M32_TOKSK SET SEIQ_FL = 1 WHERE TOKSK_CD = '" & Replace(strTokskCd, "'", "''") & "' AND KAISYA_CD = '" & gstrKaiCd & "'")
                 udtError = gcnnMain.RunSql(strSQL.ToString)
-                If udtError <> Com01Def.Com01Err.Successful Then
+                If udtError <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "請求書発行フラグの更新に失敗しました"
                     Exit Function
                 End If
