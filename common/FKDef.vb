@@ -1385,6 +1385,13 @@ Public Module FKDef
     End Enum
 
     ''' <summary>
+    ''' 処理権限: the permission bits that FK01_Kengen_CanExecute checks (127 every right).
+    ''' </summary>
+    Enum genmProcKengen
+        msseiWrite = 127
+    End Enum
+
+    ''' <summary>
     ''' The values are Nyuryoku 1, Tuki 2, Nen 3 and EikyuRenban 4. 0 is not a member.
     ''' </summary>
     Enum genmSaibanHou

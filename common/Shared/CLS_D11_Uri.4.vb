@@ -97,18 +97,18 @@ Partial Public Class CLS_D11_Uri
             End If
 
             Select Case gunyHAISO_SET_DEFAULT_TIME
-                Case FKCommon.FKDef.genmHaisoDefaultTime.FromMst
-                Case FKCommon.FKDef.genmHaisoDefaultTime.FromDen
+                Case FKDef.genmHaisoDefaultTime.SyouhinBetu
+                Case FKDef.genmHaisoDefaultTime.HeadOnly
             End Select
 
             Select Case gunyHAISO_SET_DEFAULT_TANTO
-                Case FKCommon.FKDef.genmHaisoDefaultTanto.FromMaster
+                Case FKDef.genmHaisoDefaultTanto.FromMaster
                     If PI_HdStruct.M27_TAN_CD.Trim <> "" Then
                         PI_HdStruct.M27_TAN_CD.Trim()
                     Else
                         PI_HdStruct.M32_TAN_CD.Trim()
                     End If
-                Case FKCommon.FKDef.genmHaisoDefaultTanto.FromDenpyo
+                Case FKDef.genmHaisoDefaultTanto.FromDenpyo
             End Select
 
 
@@ -169,7 +169,7 @@ Partial Public Class CLS_D11_Uri
             '----------------------------------------------
             '   マスタをロック
             If PI_HdStruct.KEIJO_FL = FKDef.genmKeijoFl.Sumi _
-                         AndAlso PI_HdStruct.SIME_TYPE = FKDef.genmSimeTypeKbn.Daibiki _
+                         AndAlso PI_HdStruct.SIME_TYPE = FKDef.genmSimeType.Tuki _
             Then
                 Ret = Lock_M32_TOKSK(PI_HdStruct.KAISYA_CD, PI_HdStruct.TOKSK_CD, True, PO_ErrMsg, PI_HdStruct.CNTER_Tok, PI_HdStruct.SIME_YMD)
             Else
@@ -266,7 +266,7 @@ Partial Public Class CLS_D11_Uri
 
             ' Collection schedules are deleted only when automatic creation is not No. The rebuild
             ' after the line loop depends on the same field.
-            If PI_HdStruct.AutoMake_KaisyuYoteiData <> enmAutoMakeKaisyuYotei.No Then
+            If PI_HdStruct.AutoMake_KaisyuYoteiData <> enmAutoMakeKaisyuYotei.None Then
                 Ret = Delete_R13_KAISYU_YOTEI(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PO_ErrMsg)
                 If Ret <> 0 Then
                     GoTo RTN
@@ -526,7 +526,7 @@ Partial Public Class CLS_D11_Uri
             '----------------------------------------------
             '   D16を削除して販社未集計のURI_KESIレコードを作成
             '----------------------------------------------
-            If PI_HdStruct.KEIJO_FL <> FKCommon.FKDef.genmKeijoFl.Sumi Then
+            If PI_HdStruct.KEIJO_FL <> FKDef.genmKeijoFl.Sumi Then
                 Ret = Delete_D16_URI_KESI(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PO_ErrMsg, -1)
                 If Ret <> 0 Then
                     GoTo RTN
@@ -552,12 +552,12 @@ Partial Public Class CLS_D11_Uri
 
             ' History rows are written last, so they hold the header and all lines as saved by
             ' this call. They are written only when the global history setting is Yes.
-            If FK01.gunyRIREKI_KBN = FKCommon.FKDef.genmRirekiKbn.Yes Then
+            If FK01.gunyRIREKI_KBN = FKDef.genmRirekiKbn.Yes Then
                 '----------------------------------------------
                 '   ヘッダー履歴データ作成
                 '----------------------------------------------
                 Ret = Insert_DR11_URI_HD_LOG(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO,
-                                             FKCommon.FKDef.genmLogKbn.Update, PI_MntYmd, PO_ErrMsg)
+                                             FKDef.genmLogKbn.Update, PI_MntYmd, PO_ErrMsg)
                 If Ret <> 0 Then
                     GoTo RTN
                 End If
@@ -566,7 +566,7 @@ Partial Public Class CLS_D11_Uri
                 '   ボディー履歴データ作成
                 '----------------------------------------------
                 Ret = Insert_DR12_URI_BD_LOG_All(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO,
-                                                 FKCommon.FKDef.genmLogKbn.Update, PI_MntYmd, PO_ErrMsg)
+                                                 FKDef.genmLogKbn.Update, PI_MntYmd, PO_ErrMsg)
                 If Ret <> 0 Then
                     GoTo RTN
                 End If
@@ -715,7 +715,7 @@ RTN:
             '----------------------------------------------
             '   マスタをロック
             If PI_HdStruct.KEIJO_FL = FKDef.genmKeijoFl.Sumi _
-                      AndAlso PI_HdStruct.SIME_TYPE = FKDef.genmSimeTypeKbn.Daibiki _
+                      AndAlso PI_HdStruct.SIME_TYPE = FKDef.genmSimeType.Tuki _
             Then
                 ' PI_NeedTokskLock is passed through to the customer lock; UpdateOneDenpyo always
                 ' passes True.
@@ -784,7 +784,7 @@ RTN:
                 GoTo RTN
             End If
 
-            If PI_HdStruct.AutoMake_KaisyuYoteiData <> enmAutoMakeKaisyuYotei.No Then
+            If PI_HdStruct.AutoMake_KaisyuYoteiData <> enmAutoMakeKaisyuYotei.None Then
                 Ret = Delete_R13_KAISYU_YOTEI(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PO_ErrMsg)
                 If Ret <> 0 Then
                     GoTo RTN
@@ -856,12 +856,12 @@ RTN:
                 End If
             End If
 
-            If FK01.gunyRIREKI_KBN = FKCommon.FKDef.genmRirekiKbn.Yes Then
+            If FK01.gunyRIREKI_KBN = FKDef.genmRirekiKbn.Yes Then
                 '----------------------------------------------
                 '   ヘッダー履歴データ作成
                 '----------------------------------------------
                 Ret = Insert_DR11_URI_HD_LOG(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO,
-                                             FKCommon.FKDef.genmLogKbn.Update, PI_MntYmd, PO_ErrMsg)
+                                             FKDef.genmLogKbn.Update, PI_MntYmd, PO_ErrMsg)
                 If Ret <> 0 Then
                     GoTo RTN
                 End If
@@ -870,7 +870,7 @@ RTN:
                 '   ボディー履歴データ作成
                 '----------------------------------------------
                 Ret = Insert_DR12_URI_BD_LOG_All(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO,
-                                                 FKCommon.FKDef.genmLogKbn.Update, PI_MntYmd, PO_ErrMsg)
+                                                 FKDef.genmLogKbn.Update, PI_MntYmd, PO_ErrMsg)
                 If Ret <> 0 Then
                     GoTo RTN
                 End If

@@ -139,7 +139,7 @@ Partial Public Class CLS_D11_Uri
 
             'M32_TOKSK(得意先マスタ）のロック
             '以下の場合は、TorihikiOK_DTM列に値が設定されている
-            If PI_HdStruct.KEIJO_FL = FKDef.genmKeijoFl.Sumi AndAlso PI_HdStruct.SIME_TYPE = FKDef.genmSimeType.Seikyu Then
+            If PI_HdStruct.KEIJO_FL = FKDef.genmKeijoFl.Sumi AndAlso PI_HdStruct.SIME_TYPE = FKDef.genmSimeType.Tuki Then
                 ' The closing date is passed only for a posted slip of a billing-type customer.
                 ' Otherwise an empty string is passed. CNTER_Tok is the counter checked for the
                 ' customer row.
@@ -460,7 +460,7 @@ PROC_EXIT:
 
             'M32_TOKSK(得意先マスタ）のロック
             '以下の場合は、TorihikiOK_DTM列に値が設定されている
-            If PI_HdStruct.KEIJO_FL = FKDef.genmKeijoFl.Sumi AndAlso PI_HdStruct.SIME_TYPE = FKDef.genmSimeType.Seikyu Then
+            If PI_HdStruct.KEIJO_FL = FKDef.genmKeijoFl.Sumi AndAlso PI_HdStruct.SIME_TYPE = FKDef.genmSimeType.Tuki Then
                 ' DeleteOneDenpyo always passes True for the lock flag. The closing date is passed
                 ' under the same posted, billing-type rule as there.
                 iRet = Lock_M32_TOKSK(PI_HdStruct.KAISYA_CD, PI_HdStruct.TOKSK_CD, PI_NeedTokskLock, PO_ErrMsg, PI_HdStruct.CNTER_Tok, PI_HdStruct.SIME_YMD)

@@ -23,7 +23,7 @@ Partial Public Class CLS_D31_Sir
     ''' </remarks>
     Public Function Insert_DR32_SIR_BD_LOG_All(ByVal PI_KaisyaCd As String, _
                                                ByVal PI_DataNo As Integer, _
-                                               ByVal PI_LogKbn As FKCom.Config.FKDef.genmLogKbn, _
+                                               ByVal PI_LogKbn As FKDef.genmLogKbn, _
                                                ByVal PI_MntYmd As String, _
                                                ByRef PO_ErrMsg As String _
                                                 ) As Integer

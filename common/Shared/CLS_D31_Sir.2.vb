@@ -258,7 +258,7 @@ Partial Public Class CLS_D31_Sir
 
             If PI_CanCommit = True Then
                 'トランザクション開始
-                If m_Com01.BeginTrans() <> RtnSeverity.RtnNomal Then
+                If m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 Else

@@ -171,7 +171,7 @@ Partial Public Class CLS_D31_Sir
                 ' With PI_CanCommit False, the caller owns the transaction. This function then
                 ' neither commits nor rolls back, and every write below joins the caller's
                 ' transaction.
-                If m_Com01.BeginTrans <> FKCommonClass.STS_OK Then
+                If m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Function
                 End If
@@ -279,7 +279,7 @@ Partial Public Class CLS_D31_Sir
             '---------------------------------------------------------------------
             '   削除（Ｒ２３期間内支払予定）[再作成/更新の時、すなわち、支払が入力された時だけ]
             '---------------------------------------------------------------------
-            If PI_HdStruct.AutoMake_KesaiYoteiData <> enmAutoMakeKesaiYotei.CreateNew Then
+            If PI_HdStruct.AutoMake_KesaiYoteiData <> enmAutoMakeKesaiYotei.None Then
                 ' Schedule rows are deleted for every mode except CreateNew. They are written
                 ' again below only for ReMake, so any other non-CreateNew mode leaves this slip
                 ' with no R23 rows.
@@ -669,7 +669,7 @@ Partial Public Class CLS_D31_Sir
             '   トランザクション開始
             '------------------------------------ ---------------------------------
             If PI_CanCommit Then
-                If m_Com01.BeginTrans <> FKCommonClass.STS_OK Then
+                If m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Function
                 End If
@@ -731,7 +731,7 @@ Partial Public Class CLS_D31_Sir
             '---------------------------------------------------------------------
             '   削除（Ｒ２３期間内支払予定）[再作成/更新の時、すなわち、支払が入力された時だけ]
             '------------------------------------ ---------------------------------
-            If PI_HdStruct.AutoMake_KesaiYoteiData <> enmAutoMakeKesaiYotei.CreateNew Then
+            If PI_HdStruct.AutoMake_KesaiYoteiData <> enmAutoMakeKesaiYotei.None Then
                 ' As in UpdateOneDenpyo, schedules are deleted for any mode other than CreateNew
                 ' and recreated only for ReMake.
                 status = Delete_R23_KESAI_YOTEI(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PO_ErrMsg)

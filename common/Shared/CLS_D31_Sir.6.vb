@@ -194,7 +194,7 @@ Partial Public Class CLS_D31_Sir
                 procRtn = Delete_R23_KESAI_YOTEI(PI_KaisyaCd, PI_DataNo, PO_ErrMsg)
             End If
 
-            If procRtn <> Com01Def.RTN_OK Then
+            If procRtn <> Com01Def.Com01Err.Ok Then
                 Exit Try
             End If
 
@@ -203,7 +203,7 @@ Partial Public Class CLS_D31_Sir
             If PI_SirKin <> 0 Then
                 For i As Integer = 0 To rKesaiYotei.Count - 1
                     procRtn = Insert_R23_KESAI_YOTEI(rKesaiYotei(i), PI_MntYmd, PO_ErrMsg)
-                    If procRtn <> Com01Def.RTN_OK Then
+                    If procRtn <> Com01Def.Com01Err.Ok Then
                         Exit Try
                     End If
                 Next
@@ -216,7 +216,7 @@ Partial Public Class CLS_D31_Sir
                 bolTransOK = False
             End If
 
-            InsertKesaiYoteiDataToDB = Com01Def.RTN_OK
+            InsertKesaiYoteiDataToDB = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             ' Frame 0 is this method, so the message names this class and function along with the
@@ -311,7 +311,7 @@ Partial Public Class CLS_D31_Sir
                     Exit Try
             End Select
 
-            Lock_D21_HTU_HD = Com01Def.RTN_OK
+            Lock_D21_HTU_HD = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -396,7 +396,7 @@ Partial Public Class CLS_D31_Sir
                     Exit Try
             End Select
 
-            Lock_D06_JYU_HD = Com01Def.RTN_OK
+            Lock_D06_JYU_HD = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -481,7 +481,7 @@ Partial Public Class CLS_D31_Sir
                     Exit Try
             End Select
 
-            Lock_D11_URI_HD = Com01Def.RTN_OK
+            Lock_D11_URI_HD = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -569,7 +569,7 @@ Partial Public Class CLS_D31_Sir
                     Exit Try
             End Select
 
-            Lock_M42_SIRSK = Com01Def.RTN_OK
+            Lock_M42_SIRSK = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -644,7 +644,7 @@ Partial Public Class CLS_D31_Sir
                     Exit Try
             End Select
 
-            Lock_D31_SIR_HD = Com01Def.RTN_OK
+            Lock_D31_SIR_HD = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -803,7 +803,7 @@ Partial Public Class CLS_D31_Sir
                     Exit Try
             End Select
 
-            Update_D06_JYU_HD = Com01Def.RTN_OK
+            Update_D06_JYU_HD = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)

@@ -442,7 +442,7 @@ Public Class CLS_D41_Nsk
             PO_DenkuFugo.Zaik = CType(WW_DS.Tables(0).Rows(0).Item("ZAIK_FUGO"), Integer)
 
 
-            WW_RtnCd = Com01Def.C_NORMAL
+            WW_RtnCd = Com01Def.Com01Err.Ok
             Exit Try
 
         Catch ex As Exception
@@ -551,7 +551,7 @@ Public Class CLS_D41_Nsk
 
             WW_DT = Nothing
 
-            WW_RtnCd = Com01Def.C_NORMAL
+            WW_RtnCd = Com01Def.Com01Err.Ok
             Exit Try
 
         Catch ex As Exception
@@ -660,7 +660,7 @@ Public Class CLS_D41_Nsk
 
             WW_DT = Nothing
 
-            WW_RtnCd = Com01Def.C_NORMAL
+            WW_RtnCd = Com01Def.Com01Err.Ok
             Exit Try
 
         Catch ex As Exception
@@ -1057,12 +1057,12 @@ Public Class CLS_D41_Nsk
             PO_ErrMsg = ""
             ' A Nothing or empty list returns normally and opens no transaction.
             If PI_HdList Is Nothing Then
-                WW_RtnCd = Com01Def.C_NORMAL
+                WW_RtnCd = Com01Def.Com01Err.Ok
                 Exit Try
             End If
 
             If PI_HdList.Count = 0 Then
-                WW_RtnCd = Com01Def.C_NORMAL
+                WW_RtnCd = Com01Def.Com01Err.Ok
                 Exit Try
             End If
 
@@ -1090,7 +1090,7 @@ Public Class CLS_D41_Nsk
                                               , PO_SaiWrnMsg _
                                               )
                         Select Case WW_Cd
-                            Case Com01Def.C_NORMAL
+                            Case Com01Def.Com01Err.Ok
                             Case Else
                                 Exit Try
                         End Select
@@ -1101,7 +1101,7 @@ Public Class CLS_D41_Nsk
                                               , PO_ErrMsg _
                                               )
                         Select Case WW_Cd
-                            Case Com01Def.C_NORMAL
+                            Case Com01Def.Com01Err.Ok
                             ' -150 and -100 are passed on so the caller can tell a deleted or
                             ' concurrently changed slip from other failures. Every other failure
                             ' returns -255.
@@ -1118,7 +1118,7 @@ Public Class CLS_D41_Nsk
                                               , PO_ErrMsg _
                                               )
                         Select Case WW_Cd
-                            Case Com01Def.C_NORMAL
+                            Case Com01Def.Com01Err.Ok
                             Case -150, -100
                                 WW_RtnCd = WW_Cd
                                 Exit Try
@@ -1136,7 +1136,7 @@ Public Class CLS_D41_Nsk
                 bTrans = False
             End If
 
-            WW_RtnCd = Com01Def.C_NORMAL
+            WW_RtnCd = Com01Def.Com01Err.Ok
             Exit Try
 
         Catch ex As Exception
@@ -1232,7 +1232,7 @@ Public Class CLS_D41_Nsk
             End If
 
             '採番（採番範囲は伝票分類＝'7'(入出庫)とする）
-            If FK01.FK01_GetSaiban(True, "7", PI_HdStruct.DEN_YMD, WW_Saiban.SAIBANHOU, WW_Saiban.DATA_NO, WW_Saiban.DEN_NO, PO_ErrMsg, WW_Saiban.MIN_NO, WW_Saiban.MAX_NO) <> Com01Def.C_NORMAL Then Exit Try
+            If FK01.FK01_GetSaiban(True, "7", PI_HdStruct.DEN_YMD, WW_Saiban.SAIBANHOU, WW_Saiban.DATA_NO, WW_Saiban.DEN_NO, PO_ErrMsg, WW_Saiban.MIN_NO, WW_Saiban.MAX_NO) <> Com01Def.Com01Err.Ok Then Exit Try
 
             'データNoの設定
             PI_HdStruct.DATA_NO = WW_Saiban.DATA_NO
@@ -1389,7 +1389,7 @@ Public Class CLS_D41_Nsk
                                "システム担当者に連絡して下さい。"
             End If
 
-            WW_RtnCd = Com01Def.C_NORMAL
+            WW_RtnCd = Com01Def.Com01Err.Ok
             Exit Try
 
         Catch ex As Exception
@@ -1479,7 +1479,7 @@ Public Class CLS_D41_Nsk
                                      , PI_HdStruct.CNTER _
                                      )
             Select Case WW_Cd
-                Case Com01Def.C_NORMAL
+                Case Com01Def.Com01Err.Ok
                 Case -150, -100
                     WW_RtnCd = WW_Cd
                     Exit Try
@@ -1636,7 +1636,7 @@ Public Class CLS_D41_Nsk
                 bTrans = False
             End If
 
-            WW_RtnCd = Com01Def.C_NORMAL
+            WW_RtnCd = Com01Def.Com01Err.Ok
             Exit Try
 
         Catch ex As Exception
@@ -1715,7 +1715,7 @@ Public Class CLS_D41_Nsk
                                      , PI_HdStruct.CNTER _
                                      )
             Select Case WW_Cd
-                Case Com01Def.C_NORMAL
+                Case Com01Def.Com01Err.Ok
                 Case -150, -100
                     WW_RtnCd = WW_Cd
                     Exit Try
@@ -1771,7 +1771,7 @@ Public Class CLS_D41_Nsk
                 bTrans = False
             End If
 
-            WW_RtnCd = Com01Def.C_NORMAL
+            WW_RtnCd = Com01Def.Com01Err.Ok
             Exit Try
 
         Catch ex As Exception
@@ -1868,7 +1868,7 @@ Public Class CLS_D41_Nsk
                 Exit Try
             End If
 
-            WW_RtnCd = Com01Def.C_NORMAL
+            WW_RtnCd = Com01Def.Com01Err.Ok
             Exit Try
 
         Catch ex As Exception
@@ -2040,7 +2040,7 @@ Public Class CLS_D41_Nsk
 
             End Select
 
-            WW_RtnCd = Com01Def.C_NORMAL
+            WW_RtnCd = Com01Def.Com01Err.Ok
             Exit Try
 
         Catch ex As Exception
@@ -2163,7 +2163,7 @@ Public Class CLS_D41_Nsk
                     Exit Try
             End Select
 
-            WW_RtnCd = Com01Def.C_NORMAL
+            WW_RtnCd = Com01Def.Com01Err.Ok
             Exit Try
 
         Catch ex As Exception
@@ -2219,7 +2219,7 @@ Public Class CLS_D41_Nsk
                     Exit Try
             End Select
 
-            WW_RtnCd = Com01Def.C_NORMAL
+            WW_RtnCd = Com01Def.Com01Err.Ok
             Exit Try
 
         Catch ex As Exception
@@ -2356,7 +2356,7 @@ Public Class CLS_D41_Nsk
 
             End Select
 
-            WW_RtnCd = Com01Def.C_NORMAL
+            WW_RtnCd = Com01Def.Com01Err.Ok
             Exit Try
 
         Catch ex As Exception
@@ -2459,7 +2459,7 @@ Public Class CLS_D41_Nsk
 
             End Select
 
-            WW_RtnCd = Com01Def.C_NORMAL
+            WW_RtnCd = Com01Def.Com01Err.Ok
             Exit Try
 
         Catch ex As Exception
@@ -2534,7 +2534,7 @@ Public Class CLS_D41_Nsk
                     Exit Try
             End Select
 
-            WW_RtnCd = Com01Def.C_NORMAL
+            WW_RtnCd = Com01Def.Com01Err.Ok
             Exit Try
 
         Catch ex As Exception
@@ -2706,7 +2706,7 @@ Public Class CLS_D41_Nsk
 
             End Select
 
-            WW_RtnCd = Com01Def.C_NORMAL
+            WW_RtnCd = Com01Def.Com01Err.Ok
             Exit Try
 
         Catch ex As Exception
@@ -2864,7 +2864,7 @@ Public Class CLS_D41_Nsk
 
             End Select
 
-            WW_RtnCd = Com01Def.C_NORMAL
+            WW_RtnCd = Com01Def.Com01Err.Ok
             Exit Try
 
         Catch ex As Exception
@@ -3075,7 +3075,7 @@ Public Class CLS_D41_Nsk
 
             End Select
 
-            WW_RtnCd = Com01Def.C_NORMAL
+            WW_RtnCd = Com01Def.Com01Err.Ok
             Exit Try
 
         Catch ex As Exception
@@ -3136,7 +3136,7 @@ Public Class CLS_D41_Nsk
                     Exit Try
             End Select
 
-            WW_RtnCd = Com01Def.C_NORMAL
+            WW_RtnCd = Com01Def.Com01Err.Ok
             Exit Try
 
         Catch ex As Exception

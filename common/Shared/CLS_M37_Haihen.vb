@@ -602,7 +602,7 @@ Public Class CLS_M37_Haihen
     Public Function FncLockMyRec(PI_Cd As String, PI_HaihenFl As genmHaihenFl, ByRef PO_ErrMsg As String,
             Optional PI_OldCnter As Integer = -1) As Integer
 
-        Dim iRtn As FKCom.Com01Def.Com01Err
+        Dim iRtn As Com01Def.Com01Err
         Dim sqlStr As String = ""
         Dim ds As DataSet = Nothing
 
@@ -622,7 +622,7 @@ Public Class CLS_M37_Haihen
             ds = New DataSet
             iRtn = Me.m_Com01.ExecuteAdapter(sqlStr, ds, "")
             ' A lock conflict returns -255 here, not -115.
-            If iRtn = FKCom.Com01Def.Com01Err.LockErr Then
+            If iRtn = Com01Def.Com01Err.LockErr Then
                 'レコードが他の端末でロックされている
                 'ロックエラー
                 PO_ErrMsg = "他の端末で処理中のため更新できません。"

@@ -158,7 +158,7 @@ Public Class CLS_M55_SirskTnk
                 PO_ErrMsg = "仕入先別商品単価マスタの読み込みに失敗しました。"
                 Exit Try
             ElseIf PW_Result = Com01Def.Com01Err.Inv Then
-                PW_Rtn = FKDef.Etc_Power.TaisyoNashi
+                PW_Rtn = 15
                 PW_Ds.Dispose() : PW_Ds = Nothing
                 Exit Try
             End If
@@ -175,7 +175,7 @@ Public Class CLS_M55_SirskTnk
             'Dataset破棄
             PW_Ds.Dispose() : PW_Ds = Nothing
 
-            PW_Rtn = FKDef.Etc_Power.Normal_End
+            PW_Rtn = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             ' Frame 0 of a StackTrace created here is this method, so the message names this class
@@ -320,11 +320,11 @@ Public Class CLS_M55_SirskTnk
                 PO_ErrMsg = "仕入先別商品単価マスタの読み込みに失敗しました。"
                 Exit Try
             ElseIf PW_Result = Com01Def.Com01Err.Inv Then
-                PW_Rtn = FKDef.Etc_Power.TaisyoNashi
+                PW_Rtn = 15
                 Exit Try
             End If
 
-            PW_Rtn = FKDef.Etc_Power.Normal_End
+            PW_Rtn = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim st As New System.Diagnostics.StackTrace()
@@ -420,13 +420,13 @@ Public Class CLS_M55_SirskTnk
                 '順位
                 PW_Sql &= "ORDER BY M.SIRSK_CD ASC, "
                 Select Case .Junjo
-                    Case FKDef.ordHIN_CD '商品コード順
+                    Case 0 '商品コード順
                         PW_Sql &= "HN.HIN_CD ASC "
-                    Case FKDef.ordHIN_KM
+                    Case 1
                         PW_Sql &= "HN.HIN_KM ASC "
-                    Case FKDef.ordTOUROKU
+                    Case 2
                         PW_Sql &= "TRK_YMD_Sir ASC "
-                    Case FKDef.ordHINBNR
+                    Case 3
                         PW_Sql &= "HN.HIN_BNR_CD1 ASC, HN.HIN_CD ASC "
                 End Select
 
@@ -571,13 +571,13 @@ Public Class CLS_M55_SirskTnk
 
                 '順位
                 Select Case m_Joken.Junjo
-                    Case FKDef.ordHIN_CD '商品コード順
+                    Case 0 '商品コード順
                         PW_Sql &= "HIN_CD ASC "
-                    Case FKDef.ordHIN_KM
+                    Case 1
                         PW_Sql &= "HIN_KM ASC "
-                    Case FKDef.ordTOUROKU
+                    Case 2
                         PW_Sql &= "TRK_YMD_Sir ASC "
-                    Case FKDef.ordHINBNR
+                    Case 3
                         PW_Sql &= "HIN_BNR_CD1 ASC, HIN_CD ASC "
                 End Select
             End If
@@ -635,7 +635,7 @@ Public Class CLS_M55_SirskTnk
                 PO_ErrMsg = "仕入先別商品単価マスタの読み込みに失敗しました。"
                 Exit Try
             ElseIf PW_Result = Com01Def.Com01Err.Inv Then
-                PW_Rtn = FKDef.Etc_Power.TaisyoNashi
+                PW_Rtn = 15
                 PW_Ds.Dispose() : PW_Ds = Nothing
                 Exit Try
             End If
@@ -648,7 +648,7 @@ Public Class CLS_M55_SirskTnk
             'Dataset破棄
             PW_Ds.Dispose() : PW_Ds = Nothing
 
-            PW_Rtn = FKDef.Etc_Power.Normal_End
+            PW_Rtn = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim st As New System.Diagnostics.StackTrace()
@@ -759,7 +759,7 @@ Public Class CLS_M55_SirskTnk
                     m_Com01.Commit()
                     PW_Trans = False
                 End If
-                PW_Rtn = FKDef.Etc_Power.Normal_End
+                PW_Rtn = Com01Def.Com01Err.Ok
                 Exit Try
             End If
 
@@ -772,7 +772,7 @@ Public Class CLS_M55_SirskTnk
         Finally
             ' Rollback happens only when this method began the transaction and did not reach
             ' Normal_End.
-            If PW_Rtn <> FKDef.Etc_Power.Normal_End And PI_CanCommit = True Then
+            If PW_Rtn <> Com01Def.Com01Err.Ok And PI_CanCommit = True Then
                 If PW_Trans Then
                     m_Com01.RollBack()
                     PW_Trans = False
@@ -826,7 +826,7 @@ Public Class CLS_M55_SirskTnk
 
             '更新行のロックを取る
             PW_LockRtn = FncLockMyRec(PI_UpdStruct, PO_ErrMsg, PI_UpdStruct.CNTER)
-            If PW_LockRtn <> FKDef.Etc_Power.Normal_End Then
+            If PW_LockRtn <> Com01Def.Com01Err.Ok Then
                 'ロック取得失敗
                 PW_Rtn = PW_LockRtn
                 Exit Try
@@ -875,7 +875,7 @@ Public Class CLS_M55_SirskTnk
                     m_Com01.Commit()
                     PW_Trans = False
                 End If
-                PW_Rtn = FKDef.Etc_Power.Normal_End
+                PW_Rtn = Com01Def.Com01Err.Ok
                 Exit Try
             End If
 
@@ -886,7 +886,7 @@ Public Class CLS_M55_SirskTnk
                         sf.GetMethod().ReflectedType.ToString & vbCrLf & _
                         sf.GetMethod().Name
         Finally
-            If PW_Rtn <> FKDef.Etc_Power.Normal_End And PI_CanCommit = True Then
+            If PW_Rtn <> Com01Def.Com01Err.Ok And PI_CanCommit = True Then
                 If PW_Trans Then
                     m_Com01.RollBack()
                     PW_Trans = False
@@ -966,7 +966,7 @@ Public Class CLS_M55_SirskTnk
                     m_Com01.Commit()
                     PW_Trans = False
                 End If
-                PW_Rtn = FKDef.Etc_Power.Normal_End
+                PW_Rtn = Com01Def.Com01Err.Ok
                 Exit Try
             End If
 
@@ -977,7 +977,7 @@ Public Class CLS_M55_SirskTnk
                         sf.GetMethod().ReflectedType.ToString & vbCrLf & _
                         sf.GetMethod().Name
         Finally
-            If PW_Rtn <> FKDef.Etc_Power.Normal_End And PI_CanCommit = True Then
+            If PW_Rtn <> Com01Def.Com01Err.Ok And PI_CanCommit = True Then
                 If PW_Trans Then
                     m_Com01.RollBack()
                     PW_Trans = False
@@ -1025,7 +1025,7 @@ Public Class CLS_M55_SirskTnk
                         CInt(PW_Ds.Tables(0).Rows(0).Item("CNTER")) = PI_OldCnter Then
                         '同一 or チェックなし
                         PW_Ds.Dispose() : PW_Ds = Nothing
-                        FncLockMyRec = FKDef.Etc_Power.Normal_End
+                        FncLockMyRec = Com01Def.Com01Err.Ok
                     Else
                         '更新されている
                         PO_ErrMsg = "他の端末または他の処理から更新処理が行われています。"

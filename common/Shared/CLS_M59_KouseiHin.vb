@@ -7,30 +7,30 @@ Public Class CLS_M59_KouseiHin
     ''' </summary>
     Public Structure gtypKouseiHinBd
         Public KANSEIHIN_CD As String
-        Public KOUSEIHIN_FL As Definitions.genmKouseiHinFl
+        Public KOUSEIHIN_FL As FKDef.genmKouseiHinFl
         Public LINE_NO As Integer
-        Public ProductCode As String
-        Public ProductName As String
-        Public ProductNameAlt As String
+        Public HIN_CD As String
+        Public HIN_NM As String
+        Public HIN_NM2 As String
         Public TANI_NM As String
         Public SOUKO_RM As String
         Public KOUSEI_SUR As Decimal
-        Public RegisteredAt As String
-        Public ModifiedAt As String
+        Public TRK_YMD As String
+        Public MNT_YMD As String
         Public INPMAN As String
         Public CNTER As Integer
         Public Sub Initialize()
             KANSEIHIN_CD = ""
-            KOUSEIHIN_FL = Definitions.genmKouseiHinFl.SetHin
+            KOUSEIHIN_FL = FKDef.genmKouseiHinFl.SetHin
             LINE_NO = 0
-            ProductCode = ""
-            ProductName = ""
-            ProductNameAlt = ""
+            HIN_CD = ""
+            HIN_NM = ""
+            HIN_NM2 = ""
             TANI_NM = ""
             SOUKO_RM = ""
             KOUSEI_SUR = 0
-            RegisteredAt = ""
-            ModifiedAt = ""
+            TRK_YMD = ""
+            MNT_YMD = ""
             INPMAN = ""
             CNTER = -1
 
@@ -38,42 +38,42 @@ Public Class CLS_M59_KouseiHin
     End Structure
 
     ''' <summary>
-    ''' A set header with its components. Details holds the rows to write, and dell_bd holds removed
+    ''' A set header with its components. bd holds the rows to write, and dell_bd holds removed
     ''' components whose product flags FncUpdate resets to 0. CNTER carries the version read for
     ''' FncLockMyRec; the -1 left by Initialize skips that check.
     ''' </summary>
     Public Structure gtypKouseiHin
         Public KANSEIHIN_CD As String
-        Public KOUSEIHIN_FL As Definitions.genmKouseiHinFl
+        Public KOUSEIHIN_FL As FKDef.genmKouseiHinFl
         Public KANSEIHIN_Nm As String
         Public KANSEIHIN_Nm2 As String
         Public KANSEIHIN_TaniNm As String
         Public KANSEIHIN_SoukoRm As String
-        Public Details As List(Of gtypKouseiHinBd)
+        Public bd As List(Of gtypKouseiHinBd)
         Public dell_bd As List(Of gtypKouseiHinBd)
-        Public RegisteredAt As String
-        Public ModifiedAt As String
+        Public TRK_YMD As String
+        Public MNT_YMD As String
         Public INPMAN As String
         Public CNTER As Integer
-        Public KousinSiji As MasterDefinitions.defKousin
+        Public KousinSiji As MstDef.defKousin
         Public Sub Initialize()
             KANSEIHIN_CD = ""
-            KOUSEIHIN_FL = Definitions.genmKouseiHinFl.SetHin
+            KOUSEIHIN_FL = FKDef.genmKouseiHinFl.SetHin
             KANSEIHIN_Nm = ""
             KANSEIHIN_Nm2 = ""
             KANSEIHIN_TaniNm = ""
             KANSEIHIN_SoukoRm = ""
-            Details = New List(Of gtypKouseiHinBd)
+            bd = New List(Of gtypKouseiHinBd)
             dell_bd = New List(Of gtypKouseiHinBd)
-            RegisteredAt = ""
-            ModifiedAt = ""
+            TRK_YMD = ""
+            MNT_YMD = ""
             INPMAN = ""
             CNTER = -1
-            KousinSiji = MasterDefinitions.defKousin.Skip
+            KousinSiji = MstDef.defKousin.Skip
         End Sub
     End Structure
 
-    Public Database As Com01
+    Public m_Com01 As Com01
 
     ''' <summary>
     ''' All SQL and transaction calls in this class go through this Com01, so it must not be
@@ -83,7 +83,7 @@ Public Class CLS_M59_KouseiHin
         If PI_Com01 Is Nothing Then
             Throw New Exception(C_CLASS_NAME & "初期化エラー  PI_Com01がNothingです")
         End If
-        Database = PI_Com01
+        m_Com01 = PI_Com01
     End Sub
 
     '*****************************************************************************************
@@ -143,13 +143,13 @@ Public Class CLS_M59_KouseiHin
             'レコードロック
             ds = New DataSet
             ' This read takes no lock hint; only FncLockMyRec uses UPDLOCK.
-            Dim ComErr As CommonDefinitions.Com01Err = Database.ExecuteAdapter(strSQL, ds, "")
+            Dim ComErr As Com01Def.Com01Err = m_Com01.ExecuteAdapter(strSQL, ds, "")
 
             ' A negative Com01Err is a failure, and the method returns -255.
             If ComErr < 0 Then
                 PO_ErrMsg = "セット品マスタの読み込みに失敗しました。"
                 Exit Try
-            ElseIf ComErr = CommonDefinitions.Com01Err.Inv Then
+            ElseIf ComErr = Com01Def.Com01Err.Inv Then
                 ' 15 means no rows. It is positive, so callers that test only for negative results
                 ' treat an empty read as success, and PO_DataList stays empty.
                 rtn = 15
@@ -164,7 +164,7 @@ Public Class CLS_M59_KouseiHin
                 ' Rows arrive sorted by KANSEIHIN_CD, then LINE_NO, so a change of code marks the
                 ' first row of a new set. The RCnt = 0 test also makes SetToStruct, and its
                 ' Initialize, run before the first SetToStructBd. This matters because
-                ' KouseiStruct starts with Details as Nothing.
+                ' KouseiStruct starts with bd as Nothing.
                 If RCnt = 0 Or KouseiStruct.KANSEIHIN_CD <> CStr(ds.Tables(0).Rows(RCnt)("KANSEIHIN_CD")) Then
                     'ヘッダー情報
                     KouseiRow = ds.Tables(0).Rows(RCnt)
@@ -210,7 +210,7 @@ Public Class CLS_M59_KouseiHin
     Private Sub SetToStruct(ByRef PI_DataRow As DataRow,
                             ByRef PO_Struct As gtypKouseiHin)
 
-        ' Initialize gives a new empty Details list, so components of the previous set are not
+        ' Initialize gives a new empty bd list, so components of the previous set are not
         ' carried into this one.
         PO_Struct.Initialize()
 
@@ -227,8 +227,8 @@ Public Class CLS_M59_KouseiHin
             ' The invariant culture keeps the separators as / and : whatever the user's culture.
             ' These strings are written back into TRK_YMD and MNT_YMD by FncInsertHd, FncUpdateHd
             ' and FncUpdateHinSetKbnOya when they are not empty.
-            PO_Struct.RegisteredAt = CDate(.Item("TRK_YMD")).ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo)
-            PO_Struct.ModifiedAt = CDate(.Item("MNT_YMD")).ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo)
+            PO_Struct.TRK_YMD = CDate(.Item("TRK_YMD")).ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo)
+            PO_Struct.MNT_YMD = CDate(.Item("MNT_YMD")).ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo)
             PO_Struct.INPMAN = CStr(.Item("INPMAN"))
             PO_Struct.CNTER = CInt(.Item("CNTER"))
         End With
@@ -247,15 +247,15 @@ Public Class CLS_M59_KouseiHin
             ' row from the component alone.
             KouseiStructBd.KANSEIHIN_CD = CStr(.Item("KANSEIHIN_CD"))
             KouseiStructBd.KOUSEIHIN_FL = CInt(.Item("KOUSEIHIN_FL"))
-            KouseiStructBd.ProductCode = CStr(.Item("HIN_CD"))
-            KouseiStructBd.ProductName = CStr(.Item("HIN_NM"))
-            KouseiStructBd.ProductNameAlt = CStr(.Item("HIN_NM2"))
+            KouseiStructBd.HIN_CD = CStr(.Item("HIN_CD"))
+            KouseiStructBd.HIN_NM = CStr(.Item("HIN_NM"))
+            KouseiStructBd.HIN_NM2 = CStr(.Item("HIN_NM2"))
             KouseiStructBd.TANI_NM = CStr(.Item("TANI_NM"))
             KouseiStructBd.SOUKO_RM = CStr(.Item("SOUKO_RM"))
             KouseiStructBd.KOUSEI_SUR = CDec(.Item("KOUSEI_SUR"))
         End With
 
-        PO_Struct.Details.Add(KouseiStructBd)
+        PO_Struct.bd.Add(KouseiStructBd)
 
     End Sub
 
@@ -297,12 +297,12 @@ Public Class CLS_M59_KouseiHin
             strSQL = FncMakeSqlRead(PI_KanseiHinCd)
 
             'レコードロック
-            Dim ComErr As CommonDefinitions.Com01Err = Database.ExecuteAdapter(strSQL, PO_Ds, PI_TableNm)
+            Dim ComErr As Com01Def.Com01Err = m_Com01.ExecuteAdapter(strSQL, PO_Ds, PI_TableNm)
 
             If ComErr < 0 Then
                 PO_ErrMsg = "セット商品マスタの読み込みに失敗しました。"
                 Exit Try
-            ElseIf ComErr = CommonDefinitions.Com01Err.Inv Then
+            ElseIf ComErr = Com01Def.Com01Err.Inv Then
                 ' 15 means no set matched; PO_Ds gets no rows from this read.
                 rtn = 15
                 'データがない
@@ -384,7 +384,7 @@ Public Class CLS_M59_KouseiHin
         End If
 
         '会社コードを取得する
-        strSQL_Main &= " H.KAISYA_CD = '" & FncEscSql(AppCore.gstrKaiCd) & "' "
+        strSQL_Main &= " H.KAISYA_CD = '" & FncEscSql(FK01.gstrKaiCd) & "' "
 
         'ORDER BY文
         strSQL_Main &= "ORDER BY H.KANSEIHIN_CD ASC , B.LINE_NO ASC "
@@ -427,12 +427,12 @@ Public Class CLS_M59_KouseiHin
 
             'レコードロック
             ds = New DataSet
-            Dim ComErr As CommonDefinitions.Com01Err = Database.ExecuteAdapter(strSQL, ds, "")
+            Dim ComErr As Com01Def.Com01Err = m_Com01.ExecuteAdapter(strSQL, ds, "")
 
             If ComErr < 0 Then
                 PO_ErrMsg = "セット品マスタの読み込みに失敗しました。"
                 Exit Try
-            ElseIf ComErr = CommonDefinitions.Com01Err.Inv Then
+            ElseIf ComErr = Com01Def.Com01Err.Inv Then
                 rtn = 15
                 ds.Dispose()
                 ds = Nothing
@@ -440,7 +440,7 @@ Public Class CLS_M59_KouseiHin
                 Exit Try
             End If
 
-            ' Only the header columns of the first row are copied, and Details stays empty. With
+            ' Only the header columns of the first row are copied, and bd stays empty. With
             ' an empty code, this is the set with the lowest code.
             Dim OneKouseiRow As DataRow = ds.Tables(0).Rows(0)
             SetToStruct(OneKouseiRow, PO_Data)
@@ -497,7 +497,7 @@ Public Class CLS_M59_KouseiHin
             ' With PI_CanCommit False no transaction is opened here. The caller must have one open
             ' for the header, flags and body rows to succeed or fail together.
             If PI_CanCommit = True Then
-                If Database.BeginTrans <> CommonDefinitions.Com01Err.Ok Then
+                If m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -511,19 +511,19 @@ Public Class CLS_M59_KouseiHin
             If FncUpdateHinSetKbnOya(PI_AddStruct, PO_ErrMsg) < 0 Then Exit Try
 
             'ボディ追加処理
-            For i As Integer = 0 To PI_AddStruct.Details.Count - 1
+            For i As Integer = 0 To PI_AddStruct.bd.Count - 1
 
                 ' Each component's own KANSEIHIN_CD and KOUSEIHIN_FL are written, so they must
-                ' match the header. An empty Details list inserts only the header.
-                If FncInsertBd(PI_AddStruct.Details(i), PO_ErrMsg) < 0 Then Exit Try
+                ' match the header. An empty bd list inserts only the header.
+                If FncInsertBd(PI_AddStruct.bd(i), PO_ErrMsg) < 0 Then Exit Try
                 '子品区分更新処理
-                If FncUpdateHinSetKbnKo(PI_AddStruct.Details(i), PO_ErrMsg) < 0 Then Exit Try
+                If FncUpdateHinSetKbnKo(PI_AddStruct.bd(i), PO_ErrMsg) < 0 Then Exit Try
 
             Next
 
             If PI_CanCommit = True Then
                 'Commitを行う
-                Database.Commit()
+                m_Com01.Commit()
                 TransFlg = False
             End If
 
@@ -535,7 +535,7 @@ Public Class CLS_M59_KouseiHin
         Finally
             '戻り値がエラーの場合はRollback
             If rtn <> 0 And PI_CanCommit And TransFlg Then
-                Database.RollBack()
+                m_Com01.RollBack()
                 TransFlg = False
             End If
         End Try
@@ -559,7 +559,7 @@ Public Class CLS_M59_KouseiHin
     Private Function FncInsertHd(ByRef PI_AddStruct As gtypKouseiHin,
                                  ByRef PO_ErrMsg As String) As Integer
 
-        Dim intRtn As CommonDefinitions.Com01Err
+        Dim intRtn As Com01Def.Com01Err
         Dim rtn As Integer = -255
         Dim strSQL As String
 
@@ -577,41 +577,41 @@ Public Class CLS_M59_KouseiHin
             strSQL &= " INPMAN, "
             strSQL &= " CNTER "
             strSQL &= ") VALUES ("
-            strSQL &= "'" & FncEscSql(AppCore.gstrKaiCd) & "', "
+            strSQL &= "'" & FncEscSql(FK01.gstrKaiCd) & "', "
             strSQL &= "'" & FncEscSql(PI_AddStruct.KANSEIHIN_CD) & "', "
             strSQL &= CStr(PI_AddStruct.KOUSEIHIN_FL) & ", "
-            ' A non-empty RegisteredAt or ModifiedAt is written as given, for example a value
+            ' A non-empty TRK_YMD or MNT_YMD is written as given, for example a value
             ' copied from a read. Otherwise the server time is used.
-            If PI_AddStruct.RegisteredAt <> "" Then
-                strSQL &= "'" & FncEscSql(PI_AddStruct.RegisteredAt) & "', "
+            If PI_AddStruct.TRK_YMD <> "" Then
+                strSQL &= "'" & FncEscSql(PI_AddStruct.TRK_YMD) & "', "
             Else
-                strSQL &= " '" & AppCore.gcnnMain.GetSvrTime(False) & "', "
+                strSQL &= " '" & FK01.gcnnMain.GetSvrTime(False) & "', "
             End If
-            If PI_AddStruct.ModifiedAt <> "" Then
-                strSQL &= "'" & FncEscSql(PI_AddStruct.ModifiedAt) & "', "
+            If PI_AddStruct.MNT_YMD <> "" Then
+                strSQL &= "'" & FncEscSql(PI_AddStruct.MNT_YMD) & "', "
             Else
-                strSQL &= " '" & AppCore.gcnnMain.GetSvrTime(False) & "', "
+                strSQL &= " '" & FK01.gcnnMain.GetSvrTime(False) & "', "
             End If
             ' The header takes INPMAN from the struct, while component rows and component flag
-            ' updates take AppCore.gstrInpMan.
+            ' updates take FK01.gstrInpMan.
             strSQL &= "'" & FncEscSql(PI_AddStruct.INPMAN) & "', "
             ' A new header always starts at CNTER 0, and FncUpdateHd adds 1 per update.
             strSQL &= "0 "
             strSQL &= ") "
 
-            intRtn = Database.RunSql(strSQL, 0)
+            intRtn = m_Com01.RunSql(strSQL, 0)
 
             ' -100 means the set code already exists for this company, -115 means the row is
             ' locked, and -255 covers any other failure.
-            If intRtn = CommonDefinitions.Com01Err.PrKeyErr Then
+            If intRtn = Com01Def.Com01Err.PrKeyErr Then
                 PO_ErrMsg = "他の端末で同じ主キーをもつデータが登録されたため登録できませんでした。"
                 PO_ErrMsg &= "(セット品マスタヘッダ　セット品コード[" & PI_AddStruct.KANSEIHIN_CD & "])"
                 rtn = -100
-            ElseIf intRtn = CommonDefinitions.Com01Err.LockErr Then
+            ElseIf intRtn = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末で処理中のため、追加処理ができませんでした。"
                 PO_ErrMsg &= "(セット品マスタヘッダ　セット品コード[" & PI_AddStruct.KANSEIHIN_CD & "])"
                 rtn = -115
-            ElseIf intRtn <> CommonDefinitions.Com01Err.Ok Then
+            ElseIf intRtn <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "構成商品マスタの追加に失敗しました。"
                 PO_ErrMsg &= "(セット品マスタヘッダ　セット品コード[" & PI_AddStruct.KANSEIHIN_CD & "])"
             Else
@@ -642,7 +642,7 @@ Public Class CLS_M59_KouseiHin
     Private Function FncInsertBd(ByRef PI_AddBd As gtypKouseiHinBd,
                                  ByRef PO_ErrMsg As String) As Integer
 
-        Dim intRtn As CommonDefinitions.Com01Err
+        Dim intRtn As Com01Def.Com01Err
         Dim rtn As Integer = -255
         Dim strSQL As String
 
@@ -662,31 +662,31 @@ Public Class CLS_M59_KouseiHin
             strSQL &= " MNT_YMD, "
             strSQL &= " INPMAN "
             strSQL &= ") VALUES ("
-            strSQL &= "'" & FncEscSql(AppCore.gstrKaiCd) & "', "
+            strSQL &= "'" & FncEscSql(FK01.gstrKaiCd) & "', "
             strSQL &= "'" & FncEscSql(PI_AddBd.KANSEIHIN_CD) & "', "
             strSQL &= CStr(PI_AddBd.KOUSEIHIN_FL) & ", "
             ' LINE_NO is written as given; Initialize leaves it at 0.
             strSQL &= CStr(PI_AddBd.LINE_NO) & ", "
-            strSQL &= "'" & FncEscSql(PI_AddBd.ProductCode) & "', "
+            strSQL &= "'" & FncEscSql(PI_AddBd.HIN_CD) & "', "
             strSQL &= CStr(PI_AddBd.KOUSEI_SUR) & ", "
-            strSQL &= "'" & AppCore.gcnnMain.GetSvrTime(False) & "', "
-            strSQL &= "'" & AppCore.gcnnMain.GetSvrTime(False) & "', "
-            strSQL &= "'" & FncEscSql(AppCore.gstrInpMan) & "' "
+            strSQL &= "'" & FK01.gcnnMain.GetSvrTime(False) & "', "
+            strSQL &= "'" & FK01.gcnnMain.GetSvrTime(False) & "', "
+            strSQL &= "'" & FncEscSql(FK01.gstrInpMan) & "' "
             strSQL &= ") "
 
-            intRtn = Database.RunSql(strSQL, 0)
+            intRtn = m_Com01.RunSql(strSQL, 0)
 
-            If intRtn = CommonDefinitions.Com01Err.PrKeyErr Then
+            If intRtn = Com01Def.Com01Err.PrKeyErr Then
                 PO_ErrMsg = "他の端末で同じ主キーをもつデータが登録されたため登録できませんでした。"
-                PO_ErrMsg &= "(セット品マスタボディ　商品コード[" & PI_AddBd.ProductCode & "])"
+                PO_ErrMsg &= "(セット品マスタボディ　商品コード[" & PI_AddBd.HIN_CD & "])"
                 rtn = -100
-            ElseIf intRtn = CommonDefinitions.Com01Err.LockErr Then
+            ElseIf intRtn = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末で処理中のため、追加処理ができませんでした。"
-                PO_ErrMsg &= "(セット品マスタボディ　商品コード[" & PI_AddBd.ProductCode & "])"
+                PO_ErrMsg &= "(セット品マスタボディ　商品コード[" & PI_AddBd.HIN_CD & "])"
                 rtn = -115
-            ElseIf intRtn <> CommonDefinitions.Com01Err.Ok Then
+            ElseIf intRtn <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "構成商品マスタの追加に失敗しました。"
-                PO_ErrMsg &= "(セット品マスタボディ　商品コード[" & PI_AddBd.ProductCode & "])"
+                PO_ErrMsg &= "(セット品マスタボディ　商品コード[" & PI_AddBd.HIN_CD & "])"
             Else
                 rtn = 0
             End If
@@ -731,7 +731,7 @@ Public Class CLS_M59_KouseiHin
             PO_ErrMsg = ""
 
             If PI_CanCommit = True Then
-                If Database.BeginTrans <> CommonDefinitions.Com01Err.Ok Then
+                If m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -767,22 +767,22 @@ Public Class CLS_M59_KouseiHin
 
             '削除処理
             rtn = FncDeleteBd(PI_UpdStruct.KANSEIHIN_CD, PO_ErrMsg)
-            ' Every existing component row of the set is deleted and Details is reinserted in
-            ' full. Details must therefore hold the complete new list, not only the changed rows.
-            ' LINE_NO values are written as Details gives them.
+            ' Every existing component row of the set is deleted and bd is reinserted in
+            ' full. bd must therefore hold the complete new list, not only the changed rows.
+            ' LINE_NO values are written as bd gives them.
             If rtn < 0 Then
                 Exit Try
             End If
 
             'ボディ情報更新処理
-            For i As Integer = 0 To PI_UpdStruct.Details.Count - 1
+            For i As Integer = 0 To PI_UpdStruct.bd.Count - 1
 
-                rtn = FncInsertBd(PI_UpdStruct.Details(i), PO_ErrMsg)
+                rtn = FncInsertBd(PI_UpdStruct.bd(i), PO_ErrMsg)
                 If rtn < 0 Then
                     Exit Try
                 End If
                 '子品区分更新処理
-                rtn = FncUpdateHinSetKbnKo(PI_UpdStruct.Details(i), PO_ErrMsg)
+                rtn = FncUpdateHinSetKbnKo(PI_UpdStruct.bd(i), PO_ErrMsg)
                 If rtn < 0 Then
                     Exit Try
                 End If
@@ -792,7 +792,7 @@ Public Class CLS_M59_KouseiHin
             For i As Integer = 0 To PI_UpdStruct.dell_bd.Count - 1
                 '子品区分更新処理
                 rtn = FncUpdateHinSetKbnKoNasi(PI_UpdStruct.dell_bd(i), PO_ErrMsg)
-                ' dell_bd is handled after the reinsert loop, so a product listed in both Details
+                ' dell_bd is handled after the reinsert loop, so a product listed in both bd
                 ' and dell_bd ends with SET_OYAKO_FL 0. These rows only drive the flag reset;
                 ' their M60 rows were already removed by FncDeleteBd.
                 If rtn < 0 Then
@@ -803,7 +803,7 @@ Public Class CLS_M59_KouseiHin
 
             If PI_CanCommit = True Then
                 'Commitを行う
-                Database.Commit()
+                m_Com01.Commit()
                 TransFlg = False
             End If
 
@@ -816,7 +816,7 @@ Public Class CLS_M59_KouseiHin
             ' Rollback happens only when this call opened the transaction. With PI_CanCommit
             ' False, a failure leaves the open transaction for the caller to roll back.
             If rtn_int <> 0 And PI_CanCommit And TransFlg Then
-                Database.RollBack()
+                m_Com01.RollBack()
                 TransFlg = False
             End If
         End Try
@@ -842,7 +842,7 @@ Public Class CLS_M59_KouseiHin
     Private Function FncUpdateHd(ByRef PI_UpdStruct As gtypKouseiHin,
                                  ByRef PO_ErrMsg As String) As Integer
 
-        Dim intRtn As CommonDefinitions.Com01Err
+        Dim intRtn As Com01Def.Com01Err
         Dim rtn As Integer = -255
         Dim strSQL As String
 
@@ -853,10 +853,10 @@ Public Class CLS_M59_KouseiHin
             strSQL = ""
             strSQL = "UPDATE M59_KOUSEI_HIN_H SET "
             strSQL &= " KOUSEIHIN_FL = " & CStr(PI_UpdStruct.KOUSEIHIN_FL) & ", "
-            If PI_UpdStruct.ModifiedAt <> "" Then
-                strSQL &= " MNT_YMD = '" & FncEscSql(PI_UpdStruct.ModifiedAt) & "', "
+            If PI_UpdStruct.MNT_YMD <> "" Then
+                strSQL &= " MNT_YMD = '" & FncEscSql(PI_UpdStruct.MNT_YMD) & "', "
             Else
-                strSQL &= " MNT_YMD = '" & AppCore.gcnnMain.GetSvrTime(False) & "',"
+                strSQL &= " MNT_YMD = '" & FK01.gcnnMain.GetSvrTime(False) & "',"
             End If
             strSQL &= " INPMAN = '" & FncEscSql(PI_UpdStruct.INPMAN) & "', "
             ' CNTER is incremented inside the statement, so the server adds 1 to the row's current
@@ -866,19 +866,19 @@ Public Class CLS_M59_KouseiHin
             ' Nothing here tests that a row changed; FncLockMyRec has already found and locked
             ' this header.
             strSQL &= " KANSEIHIN_CD = '" & FncEscSql(PI_UpdStruct.KANSEIHIN_CD) & "' AND "
-            strSQL &= " KAISYA_CD = '" & FncEscSql(AppCore.gstrKaiCd) & "' "
+            strSQL &= " KAISYA_CD = '" & FncEscSql(FK01.gstrKaiCd) & "' "
 
-            intRtn = Database.RunSql(strSQL, 0)
+            intRtn = m_Com01.RunSql(strSQL, 0)
 
-            If intRtn = CommonDefinitions.Com01Err.PrKeyErr Then
+            If intRtn = Com01Def.Com01Err.PrKeyErr Then
                 PO_ErrMsg = "他の端末で同じ主キーをもつデータが登録されたため登録できませんでした。"
                 PO_ErrMsg &= "(セット品マスタヘッダ　セット品コード[" & PI_UpdStruct.KANSEIHIN_CD & "])"
                 rtn = -100
-            ElseIf intRtn = CommonDefinitions.Com01Err.LockErr Then
+            ElseIf intRtn = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末で処理中のため、更新処理ができませんでした。"
                 PO_ErrMsg &= "(セット品マスタヘッダ　セット品コード[" & PI_UpdStruct.KANSEIHIN_CD & "])"
                 rtn = -115
-            ElseIf intRtn <> CommonDefinitions.Com01Err.Ok Then
+            ElseIf intRtn <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "構成商品マスタの更新に失敗しました。"
                 PO_ErrMsg &= "(セット品マスタヘッダ　セット品コード[" & PI_UpdStruct.KANSEIHIN_CD & "])"
             Else
@@ -923,7 +923,7 @@ Public Class CLS_M59_KouseiHin
             PO_ErrMsg = ""
 
             If PI_CanCommit = True Then
-                If Database.BeginTrans <> CommonDefinitions.Com01Err.Ok Then
+                If m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -941,7 +941,7 @@ Public Class CLS_M59_KouseiHin
 
             If PI_CanCommit = True Then
                 'Commitを行う
-                Database.Commit()
+                m_Com01.Commit()
                 TransFlg = False
             End If
 
@@ -952,7 +952,7 @@ Public Class CLS_M59_KouseiHin
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod.ReflectedType.ToString & vbCrLf & st.GetMethod.Name
         Finally
             If rtn <> 0 And PI_CanCommit And TransFlg Then
-                Database.RollBack()
+                m_Com01.RollBack()
                 TransFlg = False
             End If
         End Try
@@ -979,7 +979,7 @@ Public Class CLS_M59_KouseiHin
     Private Function FncDeleteHd(PI_KanseiHinCd As String,
                                ByRef PO_ErrMsg As String) As Integer
 
-        Dim intRtn As CommonDefinitions.Com01Err
+        Dim intRtn As Com01Def.Com01Err
         Dim rtn As Integer = -255
         Dim strSQL As String
 
@@ -992,13 +992,13 @@ Public Class CLS_M59_KouseiHin
 
             strSQL &= "WHERE "
             strSQL &= " KANSEIHIN_CD = '" & FncEscSql(PI_KanseiHinCd) & "' AND "
-            strSQL &= " KAISYA_CD = '" & FncEscSql(AppCore.gstrKaiCd) & "' "
+            strSQL &= " KAISYA_CD = '" & FncEscSql(FK01.gstrKaiCd) & "' "
 
-            intRtn = Database.RunSql(strSQL, 0)
+            intRtn = m_Com01.RunSql(strSQL, 0)
 
             ' LockErr gives -115, and every other failure gives -255.
-            If intRtn <> CommonDefinitions.Com01Err.Ok Then
-                If intRtn = CommonDefinitions.Com01Err.LockErr Then
+            If intRtn <> Com01Def.Com01Err.Ok Then
+                If intRtn = Com01Def.Com01Err.LockErr Then
                     PO_ErrMsg = "他の端末で処理中のため、更新処理ができませんでした。"
                     PO_ErrMsg &= "(セット品マスタヘッダ　セット品コード[" & PI_KanseiHinCd & "])"
                     rtn = -115
@@ -1038,7 +1038,7 @@ Public Class CLS_M59_KouseiHin
     Private Function FncDeleteBd(PI_KanseiHinCd As String,
                                ByRef PO_ErrMsg As String) As Integer
 
-        Dim intRtn As CommonDefinitions.Com01Err
+        Dim intRtn As Com01Def.Com01Err
         Dim rtn As Integer = -255
         Dim strSQL As String
 
@@ -1049,13 +1049,13 @@ Public Class CLS_M59_KouseiHin
             strSQL = "DELETE FROM M60_KOUSEI_HIN_B "
             strSQL &= "WHERE "
             strSQL &= " KANSEIHIN_CD = '" & FncEscSql(PI_KanseiHinCd) & "' AND "
-            strSQL &= " KAISYA_CD = '" & FncEscSql(AppCore.gstrKaiCd) & "' "
+            strSQL &= " KAISYA_CD = '" & FncEscSql(FK01.gstrKaiCd) & "' "
 
-            intRtn = Database.RunSql(strSQL, 0)
+            intRtn = m_Com01.RunSql(strSQL, 0)
 
             ' LockErr gives -115, and every other failure gives -255.
-            If intRtn <> CommonDefinitions.Com01Err.Ok Then
-                If intRtn = CommonDefinitions.Com01Err.LockErr Then
+            If intRtn <> Com01Def.Com01Err.Ok Then
+                If intRtn = Com01Def.Com01Err.LockErr Then
                     PO_ErrMsg = "他の端末で処理中のため、削除処理ができませんでした。"
                     PO_ErrMsg &= "(セット品マスタボディ　セット品コード[" & PI_KanseiHinCd & "])"
                     rtn = -115
@@ -1103,7 +1103,7 @@ Public Class CLS_M59_KouseiHin
         ' -150 when there is no header row, and -255 when the row is locked elsewhere or any other
         ' error occurs.
         Dim strSQL As String
-        Dim intRtn As CommonDefinitions.Com01Err
+        Dim intRtn As Com01Def.Com01Err
         Dim ds As DataSet = Nothing
         Dim rtn As Integer = -255
 
@@ -1116,13 +1116,13 @@ Public Class CLS_M59_KouseiHin
             strSQL = "SELECT CNTER FROM M59_KOUSEI_HIN_H WITH (UPDLOCK) "
             strSQL &= "WHERE "
             strSQL &= " KANSEIHIN_CD = '" & FncEscSql(PI_KanseiHinCd) & "' AND "
-            strSQL &= " KAISYA_CD = '" & FncEscSql(AppCore.gstrKaiCd) & "' "
+            strSQL &= " KAISYA_CD = '" & FncEscSql(FK01.gstrKaiCd) & "' "
 
             ds = New DataSet
-            intRtn = Database.ExecuteAdapter(strSQL, ds, "")
+            intRtn = m_Com01.ExecuteAdapter(strSQL, ds, "")
 
             ' Ok means at least one row came back, so Rows(0) exists; Inv means there was none.
-            If intRtn = CommonDefinitions.Com01Err.Ok Then
+            If intRtn = Com01Def.Com01Err.Ok Then
                 'レコードあり
                 If PI_OldCnter = -1 OrElse CInt(ds.Tables(0).Rows(0).Item("CNTER")) = PI_OldCnter Then
                     'CNTER（排他用）も一致。ロック完了
@@ -1134,14 +1134,14 @@ Public Class CLS_M59_KouseiHin
                     Exit Try
                 End If
 
-            ElseIf intRtn = CommonDefinitions.Com01Err.Inv Then
+            ElseIf intRtn = Com01Def.Com01Err.Inv Then
                 'レコードなし
                 PO_ErrMsg = "他の端末により削除されています。"
                 PO_ErrMsg &= "(セット品データヘッダ　セット品コード[" & PI_KanseiHinCd & "])"
                 rtn = -150
                 Exit Try
 
-            ElseIf intRtn = CommonDefinitions.Com01Err.LockErr Then
+            ElseIf intRtn = Com01Def.Com01Err.LockErr Then
                 'ロック中
                 PO_ErrMsg = "他の端末で処理中のため更新できません。"
                 ' LockErr leaves rtn at -255, the same result as any other SQL error.
@@ -1190,7 +1190,7 @@ Public Class CLS_M59_KouseiHin
                                         ByRef PO_ErrMsg As String) As Integer
 
 
-        Dim intRtn As CommonDefinitions.Com01Err
+        Dim intRtn As Com01Def.Com01Err
         Dim rtn As Integer = -255
         Dim strSQL As String
 
@@ -1203,10 +1203,10 @@ Public Class CLS_M59_KouseiHin
             ' 1 marks the product as a set parent. FncUpdateHinSetKbnKo sets 2 for a component,
             ' and the Nasi functions set 0.
             strSQL &= " SET_OYAKO_FL = 1, "
-            If PI_UpdStruct.ModifiedAt <> "" Then
-                strSQL &= " MNT_YMD = '" & FncEscSql(PI_UpdStruct.ModifiedAt) & "', "
+            If PI_UpdStruct.MNT_YMD <> "" Then
+                strSQL &= " MNT_YMD = '" & FncEscSql(PI_UpdStruct.MNT_YMD) & "', "
             Else
-                strSQL &= " MNT_YMD = '" & AppCore.gcnnMain.GetSvrTime(False) & "',"
+                strSQL &= " MNT_YMD = '" & FK01.gcnnMain.GetSvrTime(False) & "',"
             End If
             strSQL &= " INPMAN = '" & FncEscSql(PI_UpdStruct.INPMAN) & "', "
             ' The product row's own CNTER is raised as well, so its version changes with every
@@ -1215,19 +1215,19 @@ Public Class CLS_M59_KouseiHin
             strSQL &= "WHERE "
             ' The product updated is the one whose HIN_CD equals the set code.
             strSQL &= " HIN_CD = '" & FncEscSql(PI_UpdStruct.KANSEIHIN_CD) & "' AND "
-            strSQL &= " KAISYA_CD = '" & FncEscSql(AppCore.gstrKaiCd) & "' "
+            strSQL &= " KAISYA_CD = '" & FncEscSql(FK01.gstrKaiCd) & "' "
 
-            intRtn = Database.RunSql(strSQL, 0)
+            intRtn = m_Com01.RunSql(strSQL, 0)
 
-            If intRtn = CommonDefinitions.Com01Err.PrKeyErr Then
+            If intRtn = Com01Def.Com01Err.PrKeyErr Then
                 PO_ErrMsg = "他の端末で同じ主キーをもつデータが登録されたため登録できませんでした。"
                 PO_ErrMsg &= "(商品マスタ　完成商品コード[" & PI_UpdStruct.KANSEIHIN_CD & "])"
                 rtn = -100
-            ElseIf intRtn = CommonDefinitions.Com01Err.LockErr Then
+            ElseIf intRtn = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末で処理中のため、更新処理ができませんでした。"
                 PO_ErrMsg &= "(商品マスタ　完成商品コード[" & PI_UpdStruct.KANSEIHIN_CD & "])"
                 rtn = -115
-            ElseIf intRtn <> CommonDefinitions.Com01Err.Ok Then
+            ElseIf intRtn <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "商品マスタの更新に失敗しました。"
                 PO_ErrMsg &= "(商品マスタ　完成商品コード[" & PI_UpdStruct.KANSEIHIN_CD & "])"
             Else
@@ -1259,7 +1259,7 @@ Public Class CLS_M59_KouseiHin
                                         ByRef PO_ErrMsg As String) As Integer
 
 
-        Dim intRtn As CommonDefinitions.Com01Err
+        Dim intRtn As Com01Def.Com01Err
         Dim rtn As Integer = -255
         Dim strSQL As String
 
@@ -1271,26 +1271,26 @@ Public Class CLS_M59_KouseiHin
             strSQL = "UPDATE M52_HIN SET "
             ' 2 marks the product as a component of a set.
             strSQL &= " SET_OYAKO_FL = 2, "
-            strSQL &= " MNT_YMD = '" & AppCore.gcnnMain.GetSvrTime(False) & "',"
-            strSQL &= " INPMAN = '" & FncEscSql(AppCore.gstrInpMan) & "', "
+            strSQL &= " MNT_YMD = '" & FK01.gcnnMain.GetSvrTime(False) & "',"
+            strSQL &= " INPMAN = '" & FncEscSql(FK01.gstrInpMan) & "', "
             strSQL &= " CNTER = (CNTER + 1) "
             strSQL &= "WHERE "
-            strSQL &= " HIN_CD = '" & FncEscSql(PI_AddBd.ProductCode) & "' AND "
-            strSQL &= " KAISYA_CD = '" & FncEscSql(AppCore.gstrKaiCd) & "' "
+            strSQL &= " HIN_CD = '" & FncEscSql(PI_AddBd.HIN_CD) & "' AND "
+            strSQL &= " KAISYA_CD = '" & FncEscSql(FK01.gstrKaiCd) & "' "
 
-            intRtn = Database.RunSql(strSQL, 0)
+            intRtn = m_Com01.RunSql(strSQL, 0)
 
-            If intRtn = CommonDefinitions.Com01Err.PrKeyErr Then
+            If intRtn = Com01Def.Com01Err.PrKeyErr Then
                 PO_ErrMsg = "他の端末で同じ主キーをもつデータが登録されたため登録できませんでした。"
-                PO_ErrMsg &= "(商品マスタ　商品コード[" & PI_AddBd.ProductCode & "])"
+                PO_ErrMsg &= "(商品マスタ　商品コード[" & PI_AddBd.HIN_CD & "])"
                 rtn = -100
-            ElseIf intRtn = CommonDefinitions.Com01Err.LockErr Then
+            ElseIf intRtn = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末で処理中のため、更新処理ができませんでした。"
-                PO_ErrMsg &= "(商品マスタ　商品コード[" & PI_AddBd.ProductCode & "])"
+                PO_ErrMsg &= "(商品マスタ　商品コード[" & PI_AddBd.HIN_CD & "])"
                 rtn = -115
-            ElseIf intRtn <> CommonDefinitions.Com01Err.Ok Then
+            ElseIf intRtn <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "商品マスタの更新に失敗しました。"
-                PO_ErrMsg &= "(商品マスタ　商品コード[" & PI_AddBd.ProductCode & "])"
+                PO_ErrMsg &= "(商品マスタ　商品コード[" & PI_AddBd.HIN_CD & "])"
             Else
                 rtn = 0
             End If
@@ -1320,7 +1320,7 @@ Public Class CLS_M59_KouseiHin
     Private Function FncUpdateHinSetKbnNasi(ByRef PI_KanseiHinCd As String,
                                             ByRef PO_ErrMsg As String) As Integer
 
-        Dim intRtn As CommonDefinitions.Com01Err
+        Dim intRtn As Com01Def.Com01Err
         Dim rtn As Integer = -255
         Dim strSQL As String
         Dim ds As DataSet = Nothing
@@ -1339,18 +1339,18 @@ Public Class CLS_M59_KouseiHin
             strSQL &= "WHERE "
             strSQL &= " B.KANSEIHIN_CD = '" & FncEscSql(PI_KanseiHinCd) & "' AND "
             '会社コードを取得する
-            strSQL &= " B.KAISYA_CD = '" & FncEscSql(AppCore.gstrKaiCd) & "' "
+            strSQL &= " B.KAISYA_CD = '" & FncEscSql(FK01.gstrKaiCd) & "' "
 
             'ORDER BY文
             strSQL &= "ORDER BY B.HIN_CD ASC "
 
             ds = New DataSet
-            intRtn = AppCore.gcnnMain.ExecuteAdapter(strSQL, ds, "")
+            intRtn = FK01.gcnnMain.ExecuteAdapter(strSQL, ds, "")
 
             If intRtn < 0 Then
                 PO_ErrMsg = "商品マスタの読み込みに失敗しました。"
                 Exit Try
-            ElseIf intRtn = CommonDefinitions.Com01Err.Inv Then
+            ElseIf intRtn = Com01Def.Com01Err.Inv Then
                 rtn = 15
                 ds.Dispose()
                 ds = Nothing
@@ -1368,26 +1368,26 @@ Public Class CLS_M59_KouseiHin
                     strSQL = ""
                     strSQL = "UPDATE M52_HIN SET "
                     strSQL &= " SET_OYAKO_FL = 0, "
-                    strSQL &= " MNT_YMD = '" & AppCore.gcnnMain.GetSvrTime(False) & "',"
-                    strSQL &= " INPMAN = '" & FncEscSql(AppCore.gstrInpMan) & "', "
+                    strSQL &= " MNT_YMD = '" & FK01.gcnnMain.GetSvrTime(False) & "',"
+                    strSQL &= " INPMAN = '" & FncEscSql(FK01.gstrInpMan) & "', "
                     strSQL &= " CNTER = (CNTER + 1) "
                     strSQL &= "WHERE "
                     strSQL &= " HIN_CD = '" & FncEscSql(ds.Tables(0).Rows(RCnt).Item("HIN_CD").ToString) & "' AND "
-                    strSQL &= " KAISYA_CD = '" & FncEscSql(AppCore.gstrKaiCd) & "' "
+                    strSQL &= " KAISYA_CD = '" & FncEscSql(FK01.gstrKaiCd) & "' "
 
-                    intRtn = Database.RunSql(strSQL, 0)
+                    intRtn = m_Com01.RunSql(strSQL, 0)
 
-                    If intRtn = CommonDefinitions.Com01Err.PrKeyErr Then
+                    If intRtn = Com01Def.Com01Err.PrKeyErr Then
                         PO_ErrMsg = "他の端末で同じ主キーをもつデータが登録されたため登録できませんでした。"
                         PO_ErrMsg &= "(商品マスタ　商品コード[" & ds.Tables(0).Rows(RCnt).Item("HIN_CD").ToString & "])"
                         rtn = -100
                         Exit Try
-                    ElseIf intRtn = CommonDefinitions.Com01Err.LockErr Then
+                    ElseIf intRtn = Com01Def.Com01Err.LockErr Then
                         PO_ErrMsg = "他の端末で処理中のため、更新処理ができませんでした。"
                         PO_ErrMsg &= "(商品マスタ　商品コード[" & ds.Tables(0).Rows(RCnt).Item("HIN_CD").ToString & "])"
                         rtn = -115
                         Exit Try
-                    ElseIf intRtn <> CommonDefinitions.Com01Err.Ok Then
+                    ElseIf intRtn <> Com01Def.Com01Err.Ok Then
                         PO_ErrMsg = "商品マスタの更新に失敗しました。"
                         PO_ErrMsg &= "(商品マスタ　商品コード[" & ds.Tables(0).Rows(RCnt).Item("HIN_CD").ToString & "])"
                         Exit Try
@@ -1402,26 +1402,26 @@ Public Class CLS_M59_KouseiHin
             ' After the components, the set product itself is reset to 0.
             strSQL = "UPDATE M52_HIN SET "
             strSQL &= " SET_OYAKO_FL = 0, "
-            strSQL &= " MNT_YMD = '" & AppCore.gcnnMain.GetSvrTime(False) & "',"
-            strSQL &= " INPMAN = '" & FncEscSql(AppCore.gstrInpMan) & "', "
+            strSQL &= " MNT_YMD = '" & FK01.gcnnMain.GetSvrTime(False) & "',"
+            strSQL &= " INPMAN = '" & FncEscSql(FK01.gstrInpMan) & "', "
             strSQL &= " CNTER = (CNTER + 1) "
             strSQL &= "WHERE "
             strSQL &= " HIN_CD = '" & FncEscSql(PI_KanseiHinCd) & "' AND "
-            strSQL &= " KAISYA_CD = '" & FncEscSql(AppCore.gstrKaiCd) & "' "
+            strSQL &= " KAISYA_CD = '" & FncEscSql(FK01.gstrKaiCd) & "' "
 
-            intRtn = Database.RunSql(strSQL, 0)
+            intRtn = m_Com01.RunSql(strSQL, 0)
 
-            If intRtn = CommonDefinitions.Com01Err.PrKeyErr Then
+            If intRtn = Com01Def.Com01Err.PrKeyErr Then
                 PO_ErrMsg = "他の端末で同じ主キーをもつデータが登録されたため登録できませんでした。"
                 PO_ErrMsg &= "(商品マスタ　完成商品コード[" & PI_KanseiHinCd & "])"
                 rtn = -100
                 Exit Try
-            ElseIf intRtn = CommonDefinitions.Com01Err.LockErr Then
+            ElseIf intRtn = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末で処理中のため、更新処理ができませんでした。"
                 PO_ErrMsg &= "(商品マスタ　完成商品コード[" & PI_KanseiHinCd & "])"
                 rtn = -115
                 Exit Try
-            ElseIf intRtn <> CommonDefinitions.Com01Err.Ok Then
+            ElseIf intRtn <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "商品マスタの更新に失敗しました。"
                 PO_ErrMsg &= "(商品マスタ　完成商品コード[" & PI_KanseiHinCd & "])"
                 Exit Try
@@ -1463,7 +1463,7 @@ Public Class CLS_M59_KouseiHin
 
 
         ' Resets one removed component's product to 0; FncUpdate calls this for each dell_bd row.
-        Dim intRtn As CommonDefinitions.Com01Err
+        Dim intRtn As Com01Def.Com01Err
         Dim rtn As Integer = -255
         Dim strSQL As String
 
@@ -1474,26 +1474,26 @@ Public Class CLS_M59_KouseiHin
             strSQL = ""
             strSQL = "UPDATE M52_HIN SET "
             strSQL &= " SET_OYAKO_FL = 0, "
-            strSQL &= " MNT_YMD = '" & AppCore.gcnnMain.GetSvrTime(False) & "',"
-            strSQL &= " INPMAN = '" & FncEscSql(AppCore.gstrInpMan) & "', "
+            strSQL &= " MNT_YMD = '" & FK01.gcnnMain.GetSvrTime(False) & "',"
+            strSQL &= " INPMAN = '" & FncEscSql(FK01.gstrInpMan) & "', "
             strSQL &= " CNTER = (CNTER + 1) "
             strSQL &= "WHERE "
-            strSQL &= " HIN_CD = '" & FncEscSql(PI_AddBd.ProductCode) & "' AND "
-            strSQL &= " KAISYA_CD = '" & FncEscSql(AppCore.gstrKaiCd) & "' "
+            strSQL &= " HIN_CD = '" & FncEscSql(PI_AddBd.HIN_CD) & "' AND "
+            strSQL &= " KAISYA_CD = '" & FncEscSql(FK01.gstrKaiCd) & "' "
 
-            intRtn = Database.RunSql(strSQL, 0)
+            intRtn = m_Com01.RunSql(strSQL, 0)
 
-            If intRtn = CommonDefinitions.Com01Err.PrKeyErr Then
+            If intRtn = Com01Def.Com01Err.PrKeyErr Then
                 PO_ErrMsg = "他の端末で同じ主キーをもつデータが登録されたため登録できませんでした。"
-                PO_ErrMsg &= "(商品マスタ　商品コード[" & PI_AddBd.ProductCode & "])"
+                PO_ErrMsg &= "(商品マスタ　商品コード[" & PI_AddBd.HIN_CD & "])"
                 rtn = -100
-            ElseIf intRtn = CommonDefinitions.Com01Err.LockErr Then
+            ElseIf intRtn = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末で処理中のため、更新処理ができませんでした。"
-                PO_ErrMsg &= "(商品マスタ　商品コード[" & PI_AddBd.ProductCode & "])"
+                PO_ErrMsg &= "(商品マスタ　商品コード[" & PI_AddBd.HIN_CD & "])"
                 rtn = -115
-            ElseIf intRtn <> CommonDefinitions.Com01Err.Ok Then
+            ElseIf intRtn <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "商品マスタの更新に失敗しました。"
-                PO_ErrMsg &= "(商品マスタ　商品コード[" & PI_AddBd.ProductCode & "])"
+                PO_ErrMsg &= "(商品マスタ　商品コード[" & PI_AddBd.HIN_CD & "])"
             Else
                 rtn = 0
             End If

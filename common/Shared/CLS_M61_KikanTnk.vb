@@ -108,7 +108,7 @@ Public Class CLS_M61_KikanTnk
         ' gtypKikanTnk is a Structure, so each Add stores a copy. Reusing one variable across rows
         ' leaves earlier list entries unchanged.
         Dim wKikanTnk As gtypKikanTnk = Nothing         '期間単価データ取得用
-        Dim rtn As Integer = Com01Def.RET_ERR
+        Dim rtn As Integer = -255
 
         Try
             'エラーメッセージクリア
@@ -165,7 +165,7 @@ Public Class CLS_M61_KikanTnk
                 Ds.Dispose()
                 Ds = Nothing
 
-                rtn = Com01Def.RET_SUCCESS
+                rtn = Com01Def.Com01Err.Ok
             End If
 
         Catch ex As Exception
@@ -208,7 +208,7 @@ Public Class CLS_M61_KikanTnk
         Dim wSql As String
         Dim Ds As DataSet = Nothing
         Dim wKikanTnk As gtypKikanTnk = Nothing                   '期間単価データ取得用
-        Dim rtn As Integer = Com01Def.RET_ERR
+        Dim rtn As Integer = -255
 
         Try
             'エラーメッセージクリア
@@ -262,7 +262,7 @@ Public Class CLS_M61_KikanTnk
                 Ds.Dispose()
                 Ds = Nothing
 
-                rtn = Com01Def.RET_SUCCESS
+                rtn = Com01Def.Com01Err.Ok
             End If
 
         Catch ex As Exception
@@ -303,7 +303,7 @@ Public Class CLS_M61_KikanTnk
 
         Dim wErr As Com01Def.Com01Err
         Dim wSql As String
-        Dim rtn As Integer = Com01Def.RET_ERR
+        Dim rtn As Integer = -255
 
         Try
             'エラーメッセージクリア
@@ -333,7 +333,7 @@ Public Class CLS_M61_KikanTnk
                 Exit Try
             Else
                 ' PO_Ds belongs to the caller; this method never disposes it.
-                rtn = Com01Def.RET_SUCCESS
+                rtn = Com01Def.Com01Err.Ok
             End If
 
         Catch ex As Exception
@@ -363,7 +363,7 @@ Public Class CLS_M61_KikanTnk
 
         Dim wErr As Com01Def.Com01Err
         Dim wSql As String
-        Dim rtn As Integer = Com01Def.RET_ERR
+        Dim rtn As Integer = -255
 
         Try
             'エラーメッセージクリア
@@ -393,7 +393,7 @@ Public Class CLS_M61_KikanTnk
                 rtn = Com01Def.Com01Err.Inv
                 Exit Try
             Else
-                rtn = Com01Def.RET_SUCCESS
+                rtn = Com01Def.Com01Err.Ok
             End If
 
         Catch ex As Exception
@@ -524,7 +524,7 @@ Public Class CLS_M61_KikanTnk
         Dim wSql As String
         Dim rtn As Integer
 
-        rtn = Com01Def.RET_ERR
+        rtn = -255
 
         Try
             'エラーメッセージクリア
@@ -613,7 +613,7 @@ Public Class CLS_M61_KikanTnk
                 TranStart = False
             End If
 
-            rtn = Com01Def.RET_SUCCESS
+            rtn = Com01Def.Com01Err.Ok
             Exit Try
 
         Catch ex As Exception
@@ -623,7 +623,7 @@ Public Class CLS_M61_KikanTnk
 
         Finally
             '失敗していた場合、トランザクションが開始されていたらロールバックする。
-            If rtn <> Com01Def.RET_SUCCESS And PI_CanCommit And TranStart Then
+            If rtn <> Com01Def.Com01Err.Ok And PI_CanCommit And TranStart Then
                 m_Com01.RollBack()
                 TranStart = False
             End If
@@ -651,7 +651,7 @@ Public Class CLS_M61_KikanTnk
         Dim wSqlDelete As String
         Dim rtn As Integer
 
-        rtn = Com01Def.RET_ERR
+        rtn = -255
 
         Try
             'エラーメッセージクリア
@@ -685,7 +685,7 @@ Public Class CLS_M61_KikanTnk
                 Exit Try
             End If
 
-            rtn = Com01Def.RET_SUCCESS
+            rtn = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
 
@@ -720,7 +720,7 @@ Public Class CLS_M61_KikanTnk
         Dim Ds As DataSet = Nothing
         Dim rtn As Integer
 
-        rtn = Com01Def.RET_ERR
+        rtn = -255
 
         Try
             'エラーメッセージクリア
@@ -785,7 +785,7 @@ Public Class CLS_M61_KikanTnk
             Ds.Dispose()
             Ds = Nothing
 
-            rtn = Com01Def.RET_SUCCESS
+            rtn = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim StackFrame As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)

@@ -101,9 +101,9 @@ Partial Public Module FK02
 
                 If gblnFK02_Select Then
                     '選択したら
-                    intRtn = FKComFunction.RTN_OK   '0
+                    intRtn = 0   '0
                 Else
-                    intRtn = FKComFunction.RTN_CANCEL   '100
+                    intRtn = 100   '100
                 End If
 
             Else
@@ -147,7 +147,7 @@ Partial Public Module FK02
 
                 dsList.Dispose()
                 dsList = Nothing
-                intRtn = FKComFunction.RTN_OK   '0
+                intRtn = 0   '0
             End If
 
         Catch ex As Exception
@@ -264,9 +264,9 @@ Partial Public Module FK02
                 '
                 If gblnFK02_Select Then
                     '選択したら
-                    intRtn = FKComFunction.RTN_OK   '0
+                    intRtn = 0   '0
                 Else
-                    intRtn = FKComFunction.RTN_CANCEL   '100
+                    intRtn = 100   '100
                 End If
 
             Else
@@ -321,7 +321,7 @@ Partial Public Module FK02
 
                 dsList.Dispose()
                 dsList = Nothing
-                intRtn = FKComFunction.RTN_OK   '0
+                intRtn = 0   '0
             End If
 
         Catch ex As Exception

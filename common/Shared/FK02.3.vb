@@ -37,7 +37,7 @@ Partial Public Module FK02
             sbSQL = sbSQL & " HN.*,"
             ' Every part row is tagged Kousei_FL_Use here; for parts the flag is not read from
             ' M59.
-            sbSQL = sbSQL & " " & CInt(genmKouseiHinFl.Kousei_FL_Use) & " AS M59_KOUSEIHIN_FL,"
+            sbSQL = sbSQL & " " & CInt(genmKouseiHinFl.SetHin) & " AS M59_KOUSEIHIN_FL,"
             sbSQL = sbSQL & " ISNULL(HNB1.HIN_BNR_NM, '') AS HIN_BNR_NM1,"
             sbSQL = sbSQL & " ISNULL(HNB2.HIN_BNR_NM, '') AS HIN_BNR_NM2,"
             sbSQL = sbSQL & " ISNULL(HNB3.HIN_BNR_NM, '') AS HIN_BNR_NM3,"
@@ -460,9 +460,9 @@ Err_Exit:
         ' out. Other values add no condition.
         If PI_KouseihinFL >= 0 Then
             Select Case CType(PI_KouseihinFL, genmKouseiHinFl)
-                Case genmKouseiHinFl.Kousei_FL_Off  '0
+                Case genmKouseiHinFl.Ippan  '0
                     PO_sbSql.AppendLine(" HN.HIN_CD NOT IN (SELECT KANSEIHIN_CD FROM M59_KOUSEI_HIN_H WHERE KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "') AND")
-                Case genmKouseiHinFl.Kousei_FL_On, genmKouseiHinFl.Kousei_FL_Use    '1, 2
+                Case genmKouseiHinFl.KouseiHin, genmKouseiHinFl.SetHin    '1, 2
                     PO_sbSql.AppendLine(" KO.KOUSEIHIN_FL = " & CStr(PI_KouseihinFL) & " AND")
             End Select
         End If

@@ -10,7 +10,7 @@ Imports GrapeCity.Win.Editors
 ''' on a failed read or any exception. Their message goes back through PO_ErrMsg, while the lookup
 ''' and printer helpers show theirs in a message box.
 ''' </summary>
-Module FK04
+Public Module FK04
 
     ''' <summary>
     ''' Used as the caption of the message boxes this module shows.

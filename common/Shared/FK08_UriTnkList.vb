@@ -91,7 +91,7 @@ Partial Public Module FK08
          End If
 
          '①得意先納入先数量別単価情報を探し、単価を得る
-         If PI_UriTnkArg.TOKHIN_TANKA_KBN >= genmTokhinTankaKbn.TokhinNoAndSuryo Then
+         If PI_UriTnkArg.TOKHIN_TANKA_KBN >= genmTokhinTankaKbn.TokNouHin Then
 
             ' The site-specific quantity price is only looked up when a delivery site is given.
             ' Blank or space-only codes go straight to the site-independent row.
@@ -714,7 +714,7 @@ Partial Public Module FK08
             ' The row without a site is read before the row with a site, so a non-zero site price
             ' takes the cursor last. This matches the priority in GetUriTnk_Hanbai. Both reads use
             ' PI_UriSur to pick the quantity band.
-            If PI_UriTnkArg.TOKHIN_TANKA_KBN >= genmTokhinTankaKbn.TokhinNoAndSuryo Then
+            If PI_UriTnkArg.TOKHIN_TANKA_KBN >= genmTokhinTankaKbn.TokNouHin Then
                '得意先納入先数量別単価を取得する(納入先無)
                i_Ret = Read_M56_T_N_HIN_SUR_TNK(PI_UriTnkArg.TOKSK_CD, Space(14), PI_HinCd, PI_UriSur, udtMstTnk_SurTnk, strErrMsg)
                If i_Ret = 0 Then

@@ -232,7 +232,7 @@ Public Class FRM_FK08
                     cboKikanTnk.SelectedIndex = FK08.m_FK08Info.KikanIdx   ' 構造体フィールド.KikanIdxを直接参照すると、SelectedIndexChangedイベントが発生しない
                     ' Combo item indexes match KikanTnkLst indexes because SetCombo_KikanTnk adds
                     ' the names in list order.
-                    If FK08.m_FK08Info.KikanTnkLst(FK08.m_FK08Info.KikanIdx).KIKAN_TNK_FL = FKDef.genmKikanTnkFl.Kak Then
+                    If FK08.m_FK08Info.KikanTnkLst(FK08.m_FK08Info.KikanIdx).KIKAN_TNK_FL = FKDef.genmKikanTnkFl.Rit Then
                         txtKakerit.Value = FK08.m_FK08Info.KikanTnkLst(FK08.m_FK08Info.KikanIdx).KAKERIT
                     Else
                         ' A multiplier of 1 leaves the registered price unchanged when the period
@@ -363,7 +363,7 @@ Public Class FRM_FK08
                     ' A multiplier period bases the price on the selected cell. For example, 1,200
                     ' × 1.50 gives 1,800. The result is rounded to the display digits in the mode
                     ' KNG_HSU_FL selects, so the stored value equals the shown value.
-                    If .KikanTnkLst(cboKikanTnk.SelectedIndex).KIKAN_TNK_FL = FKDef.genmKikanTnkFl.Kak Then
+                    If .KikanTnkLst(cboKikanTnk.SelectedIndex).KIKAN_TNK_FL = FKDef.genmKikanTnkFl.Rit Then
                         m_nKihonTnk = m_SelTnk.Kin * txtKakerit.Value.Value
                         m_nKihonTnk = Com07.COM07_RoundDecimal(m_nKihonTnk, FK01.gKetaTANKA_SYOSU_DISP, FK08.m_FK08Info.KNG_HSU_FL, False)
                         If m_SelTnk.CanSelect Then
@@ -436,7 +436,7 @@ Public Class FRM_FK08
 
         If cboKikanTnk.Visible Then
             With FK08.m_FK08Info
-                If .KikanTnkLst(cboKikanTnk.SelectedIndex).KIKAN_TNK_FL = FKDef.genmKikanTnkFl.Kak Then
+                If .KikanTnkLst(cboKikanTnk.SelectedIndex).KIKAN_TNK_FL = FKDef.genmKikanTnkFl.Rit Then
                     txtKakerit.Value = .KikanTnkLst(cboKikanTnk.SelectedIndex).KAKERIT
                     lblKakerit_Title.Visible = True
                     With txtKakerit

@@ -7,7 +7,7 @@ Imports FKDef
 ''' m_F23_HyojiHinSouko and m_NowYmd; outputs are m_kikanList, m_meiRent and m_SetHin, rebuilt by
 ''' each GetData call. Two overlapping calls would share all of these fields.
 ''' </summary>
-Module MDL_FK23
+Public Module MDL_FK23
 #Region " 変数定義 "
     ' 検索条件
     Public m_Joken As New Joken
@@ -291,7 +291,7 @@ Module MDL_FK23
         Dim nowMonth As Integer = 0
 
 
-        GetData = Com01Def.CON_FUNCTION_ERR
+        GetData = -255
         Try
             PO_ErrMsg = ""
             '1.変数の初期化処理
@@ -342,7 +342,7 @@ Module MDL_FK23
             If (errSts < Com01Def.Com01Err.Ok) Then Exit Try
             ' Finding no target items is treated as success, leaving m_meiRent empty.
             If (errSts = Com01Def.Com01Err.Inv) Then
-                GetData = Com01Def.CON_FUNCTION_OK
+                GetData = Com01Def.Com01Err.Ok
                 Exit Try
             End If
             '2.１. 表示データの取得
@@ -365,7 +365,7 @@ Module MDL_FK23
 
 
             '正常終了
-            GetData = Com01Def.CON_FUNCTION_OK
+            GetData = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             ' The StackTrace is taken here in the Catch, so frame 0 is this method. The message
@@ -417,7 +417,7 @@ Module MDL_FK23
         Dim dsHin As DataSet = Nothing
         Dim dsTmp As DataSet = Nothing
 
-        GetTaisyoHinCd = Com01Def.CON_FUNCTION_ERR
+        GetTaisyoHinCd = -255
         Dim sttStartYmd As String = ""
 
         Try
@@ -455,7 +455,7 @@ Module MDL_FK23
             errSts = gcnnMain.ExecuteAdapter(strSql.ToString, dsHin, "")
             If errSts <> Com01Err.Ok Then
                 If errSts = Com01Err.Inv Then
-                    GetTaisyoHinCd = Com01Def.CON_FUNCTION_INV
+                    GetTaisyoHinCd = Com01Def.Com01Err.Inv
                     Exit Try
                 Else
                     Select Case m_DenBnrCd
@@ -519,7 +519,7 @@ Module MDL_FK23
             Next
 
             '正常終了
-            GetTaisyoHinCd = Com01Def.CON_FUNCTION_OK
+            GetTaisyoHinCd = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim stk As New System.Diagnostics.StackTrace()
@@ -768,7 +768,7 @@ Module MDL_FK23
         Dim sbSql As New StringBuilder
 
 
-        GetKasi = Com01Def.CON_FUNCTION_ERR
+        GetKasi = -255
         Try
             PO_ErrMsg = ""
             Dim hinCd As String = SqlStr(PI_TaisyoHin.HIN_CD)
@@ -810,7 +810,7 @@ Module MDL_FK23
             sbSql.AppendLine("  ) AS SYUKKA ON ")
             sbSql.AppendLine("  SYUKKA.JDATA_NO = B.JDATA_NO AND SYUKKA.JMEI_SEQ = B.JMEI_SEQ ")
             sbSql.AppendLine("WHERE ")
-            sbSql.AppendLine(" B.SYUKKA_FL <> " & CON_JYUSYUKKA_1 & " AND ")
+            sbSql.AppendLine(" B.SYUKKA_FL <> " & CInt(FKDef.genmSyukkaFl.All) & " AND ")
             sbSql.AppendLine(" (B.DENKU_CD = '410' OR ")
             sbSql.AppendLine("  B.DENKU_CD = '420' OR ")
             sbSql.AppendLine("  B.DENKU_CD = '491') AND ")
@@ -1050,7 +1050,7 @@ Module MDL_FK23
             End If
 
             '正常終了
-            GetKasi = Com01Def.CON_FUNCTION_OK
+            GetKasi = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim stk As New System.Diagnostics.StackTrace()
@@ -1082,7 +1082,7 @@ Module MDL_FK23
         Dim sbSql As New StringBuilder
 
 
-        GetKasiIgai = Com01Def.CON_FUNCTION_ERR
+        GetKasiIgai = -255
         Try
             PO_ErrMsg = ""
             Dim hinCd As String = SqlStr(PI_TaisyoHin.HIN_CD)
@@ -1114,7 +1114,7 @@ Module MDL_FK23
             sbSql.AppendLine("  ) AS SYUKKA ON ")
             sbSql.AppendLine("  SYUKKA.JDATA_NO = B.JDATA_NO AND SYUKKA.JMEI_SEQ = B.JMEI_SEQ ")
             sbSql.AppendLine("WHERE ")
-            sbSql.AppendLine(" B.SYUKKA_FL <> " & CON_JYUSYUKKA_1 & " AND ")
+            sbSql.AppendLine(" B.SYUKKA_FL <> " & CInt(FKDef.genmSyukkaFl.All) & " AND ")
             sbSql.AppendLine(" (B.DENKU_CD = '410' OR ")
             sbSql.AppendLine("  B.DENKU_CD = '420' OR ")
             sbSql.AppendLine("  B.DENKU_CD = '491') AND ")
@@ -1188,7 +1188,7 @@ Module MDL_FK23
                 sbSql.AppendLine("  ) AS NYUUKA ON ")
                 sbSql.AppendLine("  NYUUKA.HDATA_NO = B.HDATA_NO AND NYUUKA.HMEI_SEQ = B.HMEI_SEQ ")
                 sbSql.AppendLine("WHERE ")
-                sbSql.AppendLine(" B.NYUUKA_FL <> " & CON_JYUSYUKKA_1 & " AND ")
+                sbSql.AppendLine(" B.NYUUKA_FL <> " & CInt(FKDef.genmSyukkaFl.All) & " AND ")
                 sbSql.AppendLine(" (B.DENKU_CD = '010' OR ")
                 sbSql.AppendLine("  B.DENKU_CD = '020') AND ")
                 sbSql.AppendLine(" B.HIN_CD = '" & hinCd & "' AND ")
@@ -1416,7 +1416,7 @@ Module MDL_FK23
             End If
 
             '正常終了
-            GetKasiIgai = Com01Def.CON_FUNCTION_OK
+            GetKasiIgai = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim stk As New System.Diagnostics.StackTrace()
@@ -1450,7 +1450,7 @@ Module MDL_FK23
         Dim errSts As Com01Def.Com01Err
 
 
-        SetRentalData = Com01Def.CON_FUNCTION_ERR
+        SetRentalData = -255
         Try
             PO_ErrMsg = ""
 
@@ -1516,7 +1516,7 @@ Module MDL_FK23
                     m_meiRent.Add(meiRent)
                     '構造体の初期化処理
                     meiRent.Initialize()
-                    Return CON_FUNCTION_OK
+                    Return Com01Def.Com01Err.Ok
 
                 End If
             End If
@@ -1770,7 +1770,7 @@ Module MDL_FK23
 
 
             '正常終了
-            SetRentalData = Com01Def.CON_FUNCTION_OK
+            SetRentalData = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim stk As New System.Diagnostics.StackTrace()
@@ -1801,7 +1801,7 @@ Module MDL_FK23
         ' exclusive at Fr and inclusive at To.
         Const CON_FUNCTION_NAME As String = "FncGetRuikeiSum"
         'WORK変数
-        FncGetRuikeiSum = Com01Def.CON_FUNCTION_ERR
+        FncGetRuikeiSum = -255
         Dim oErr As Com01Def.Com01Err
         Dim StrSQL As String = ""
         Dim oRs As DataSet = Nothing
@@ -1906,7 +1906,7 @@ Module MDL_FK23
 
 
         '関数処理結果
-        GetHinKaisiZan = Com01Def.CON_FUNCTION_ERR
+        GetHinKaisiZan = -255
         Try
             PO_ErrMsg = ""
 
@@ -1990,7 +1990,7 @@ Module MDL_FK23
             End If
 
             '正常終了
-            GetHinKaisiZan = Com01Def.CON_FUNCTION_OK
+            GetHinKaisiZan = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim stk As New System.Diagnostics.StackTrace()
@@ -2023,7 +2023,7 @@ Module MDL_FK23
         Dim errSts As Com01Def.Com01Err
 
 
-        SetKaisiSur = Com01Def.CON_FUNCTION_ERR
+        SetKaisiSur = -255
         Try
             PO_ErrMsg = ""
             m_kaisiSur = 0
@@ -2066,7 +2066,7 @@ Module MDL_FK23
                 m_zaikoSur + m_keizokuUri - m_keizokuSir - m_keizokuSyuri - m_zanJyu + m_zanHtu
 
             '正常終了
-            SetKaisiSur = Com01Def.CON_FUNCTION_OK
+            SetKaisiSur = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim stk As New System.Diagnostics.StackTrace()
@@ -2101,7 +2101,7 @@ Module MDL_FK23
         Dim oRs As DataSet = Nothing
 
         '関数処理結果
-        GetKaisi_SoukoHin = Com01Def.CON_FUNCTION_ERR
+        GetKaisi_SoukoHin = -255
 
         Try
             PO_ErrMsg = ""
@@ -2138,7 +2138,7 @@ Module MDL_FK23
             End If
 
             '正常終了
-            GetKaisi_SoukoHin = Com01Def.CON_FUNCTION_OK
+            GetKaisi_SoukoHin = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim stk As New System.Diagnostics.StackTrace()
@@ -2178,7 +2178,7 @@ Module MDL_FK23
         Dim oRs As DataSet = Nothing
 
         '関数処理結果
-        GetKaisi_JyuZan = Com01Def.CON_FUNCTION_ERR
+        GetKaisi_JyuZan = -255
 
         Try
             PO_ErrMsg = ""
@@ -2196,7 +2196,7 @@ Module MDL_FK23
             sbSql.AppendLine("  ) AS SYUKKA ON ")
             sbSql.AppendLine("  SYUKKA.JDATA_NO = B.JDATA_NO AND SYUKKA.JMEI_SEQ = B.JMEI_SEQ ")
             sbSql.AppendLine("WHERE ")
-            sbSql.AppendLine(" B.SYUKKA_FL <> " & CON_JYUSYUKKA_1 & " AND ")
+            sbSql.AppendLine(" B.SYUKKA_FL <> " & CInt(FKDef.genmSyukkaFl.All) & " AND ")
             sbSql.AppendLine(" (B.DENKU_CD = '410' OR ")
             sbSql.AppendLine("  B.DENKU_CD = '420' OR ")
             sbSql.AppendLine("  B.DENKU_CD = '491') AND ")
@@ -2223,7 +2223,7 @@ Module MDL_FK23
             End If
 
             '正常終了
-            GetKaisi_JyuZan = Com01Def.CON_FUNCTION_OK
+            GetKaisi_JyuZan = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim stk As New System.Diagnostics.StackTrace()
@@ -2263,7 +2263,7 @@ Module MDL_FK23
         Dim oRs As DataSet = Nothing
 
         '関数処理結果
-        GetKaisi_HtuZan = Com01Def.CON_FUNCTION_ERR
+        GetKaisi_HtuZan = -255
         Try
             PO_ErrMsg = ""
             'SQL文の組立て
@@ -2285,7 +2285,7 @@ Module MDL_FK23
                 ' company code other than 'ZZZZZ'. No rows then match, and m_zanHtu ends as 0.
                 sbSql.AppendLine(" H.KAISYA_CD = 'ZZZZZ' AND ")
             End If
-            sbSql.AppendLine(" B.NYUUKA_FL <> " & CON_JYUSYUKKA_1 & " AND ")
+            sbSql.AppendLine(" B.NYUUKA_FL <> " & CInt(FKDef.genmSyukkaFl.All) & " AND ")
             sbSql.AppendLine(" (B.DENKU_CD = '010' OR ")
             sbSql.AppendLine("  B.DENKU_CD = '020' OR ")
             sbSql.AppendLine("  B.DENKU_CD = '030') AND ")
@@ -2310,7 +2310,7 @@ Module MDL_FK23
             End If
 
             '正常終了
-            GetKaisi_HtuZan = Com01Def.CON_FUNCTION_OK
+            GetKaisi_HtuZan = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim stk As New System.Diagnostics.StackTrace()
@@ -2349,7 +2349,7 @@ Module MDL_FK23
         Dim oRs As DataSet = Nothing
 
         '関数処理結果
-        GetMaxStKaznYmd = Com01Def.CON_FUNCTION_ERR
+        GetMaxStKaznYmd = -255
 
         Try
             PO_ErrMsg = ""
@@ -2381,7 +2381,7 @@ Module MDL_FK23
             End Select
 
             '正常終了
-            GetMaxStKaznYmd = Com01Def.CON_FUNCTION_OK
+            GetMaxStKaznYmd = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim stk As New System.Diagnostics.StackTrace()

@@ -1,0 +1,76 @@
+Imports System.ComponentModel
+
+''' <summary>
+''' 選択入力（InputMan GcComboBox）: AddList adds an item with its text and its value (Tag).
+''' While it has the focus its background is CtlDef.focusBackColor.
+''' </summary>
+Public Class Ctl_GcColorCombo
+    Inherits GrapeCity.Win.Editors.GcComboBox
+
+    Private m_backColor As Color = Color.Empty
+    Private m_focusColored As Boolean = False
+
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    Public Sub New(ByVal container As System.ComponentModel.IContainer)
+        MyBase.New()
+        If container IsNot Nothing Then container.Add(Me)
+    End Sub
+
+    ''' <summary>
+    ''' 項目を追加する。
+    ''' </summary>
+    ''' <param name="PI_Text">表示する文字</param>
+    ''' <param name="PI_Value">項目の値（SelectedItem.Tag）</param>
+    ''' <returns>追加した項目の位置</returns>
+    Public Function AddList(ByVal PI_Text As String, ByVal PI_Value As Object) As Integer
+        Dim item As New GrapeCity.Win.Editors.ListItem()
+        item.SubItems.AddRange(New GrapeCity.Win.Editors.SubItem() {New GrapeCity.Win.Editors.SubItem(If(PI_Text, ""))})
+        item.Tag = PI_Value
+        Return MyBase.Items.Add(item)
+    End Function
+
+    ''' <summary>背景色（フォーカス中の色ではなく、設定された色）</summary>
+    Public Overrides Property BackColor() As Color
+        Get
+            If m_focusColored Then Return m_backColor
+            Return MyBase.BackColor
+        End Get
+        Set(ByVal value As Color)
+            If m_focusColored Then
+                m_backColor = value
+            Else
+                MyBase.BackColor = value
+            End If
+        End Set
+    End Property
+
+    Protected Overrides Sub OnEnter(ByVal e As System.EventArgs)
+        If Not m_focusColored AndAlso Not Me.ReadOnly Then
+            m_backColor = MyBase.BackColor
+            m_focusColored = True
+            MyBase.BackColor = CtlDef.focusBackColor
+        End If
+        MyBase.OnEnter(e)
+    End Sub
+
+    Protected Overrides Sub OnLeave(ByVal e As System.EventArgs)
+        MyBase.OnLeave(e)
+        RestoreBackColor()
+    End Sub
+
+    Protected Overrides Sub OnReadOnlyChanged(ByVal e As System.EventArgs)
+        If Me.ReadOnly Then RestoreBackColor()
+        MyBase.OnReadOnlyChanged(e)
+    End Sub
+
+    Private Sub RestoreBackColor()
+        If m_focusColored Then
+            m_focusColored = False
+            MyBase.BackColor = m_backColor
+        End If
+    End Sub
+
+End Class

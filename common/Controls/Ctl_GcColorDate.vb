@@ -1,0 +1,121 @@
+Imports System.ComponentModel
+Imports System.Globalization
+Imports GrapeCity.Win.Editors
+
+''' <summary>
+''' 日付入力（InputMan GcDate, yyyy/MM/dd）: the range orgMinValue..orgMaxValue ("yyyy/MM/dd"; a
+''' date out of it that the user leaves is handled as orgInvalidValueAction says). While it has the
+''' focus its background is CtlDef.focusBackColor.
+''' </summary>
+Public Class Ctl_GcColorDate
+    Inherits GrapeCity.Win.Editors.GcDate
+
+    Private m_backColor As Color = Color.Empty
+    Private m_focusColored As Boolean = False
+    Private m_minValue As String = "0001/01/01"
+    Private m_maxValue As String = "9999/12/31"
+    Private m_invalidValueAction As ValueProcessOption = ValueProcessOption.Default
+
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    Public Sub New(ByVal container As System.ComponentModel.IContainer)
+        MyBase.New()
+        If container IsNot Nothing Then container.Add(Me)
+    End Sub
+
+#Region "プロパティ"
+    ''' <summary>最小値（yyyy/MM/dd）</summary>
+    <DefaultValue("0001/01/01")>
+    Public Property orgMinValue() As String
+        Get
+            Return m_minValue
+        End Get
+        Set(ByVal value As String)
+            m_minValue = If(value, "")
+        End Set
+    End Property
+
+    ''' <summary>最大値（yyyy/MM/dd）</summary>
+    <DefaultValue("9999/12/31")>
+    Public Property orgMaxValue() As String
+        Get
+            Return m_maxValue
+        End Get
+        Set(ByVal value As String)
+            m_maxValue = If(value, "")
+        End Set
+    End Property
+
+    ''' <summary>範囲外の日付のまま離れたときの扱い（Clear 系: 空に, Restore 系: 前の値, ほか: 範囲の端に）</summary>
+    Public Property orgInvalidValueAction() As ValueProcessOption
+        Get
+            Return m_invalidValueAction
+        End Get
+        Set(ByVal value As ValueProcessOption)
+            m_invalidValueAction = value
+        End Set
+    End Property
+
+    ''' <summary>背景色（フォーカス中の色ではなく、設定された色）</summary>
+    Public Overrides Property BackColor() As Color
+        Get
+            If m_focusColored Then Return m_backColor
+            Return MyBase.BackColor
+        End Get
+        Set(ByVal value As Color)
+            If m_focusColored Then
+                m_backColor = value
+            Else
+                MyBase.BackColor = value
+            End If
+        End Set
+    End Property
+
+    ''' <summary>カレンダーが開いていれば True</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public ReadOnly Property IsDropDownOpen() As Boolean
+        Get
+            Return MyBase.IsDroppedDown
+        End Get
+    End Property
+#End Region
+
+#Region "動作"
+    Protected Overrides Function TakeText(ByVal text As String, ByVal final As Boolean) As Boolean
+        If Not final Then Return MyBase.TakeText(text, final)
+        Dim prev As DateTime? = MyBase.Value
+        Dim ok As Boolean = MyBase.TakeText(text, final)
+        If ok Then CtlDef.CheckDateRange(Me, prev, m_minValue, m_maxValue, m_invalidValueAction)
+        Return ok
+    End Function
+
+    Protected Overrides Sub OnEnter(ByVal e As System.EventArgs)
+        If Not m_focusColored AndAlso Not Me.ReadOnly Then
+            m_backColor = MyBase.BackColor
+            m_focusColored = True
+            MyBase.BackColor = CtlDef.focusBackColor
+        End If
+        MyBase.OnEnter(e)
+    End Sub
+
+    Protected Overrides Sub OnLeave(ByVal e As System.EventArgs)
+        MyBase.OnLeave(e)
+        RestoreBackColor()
+    End Sub
+
+    Protected Overrides Sub OnReadOnlyChanged(ByVal e As System.EventArgs)
+        If Me.ReadOnly Then RestoreBackColor()
+        MyBase.OnReadOnlyChanged(e)
+    End Sub
+
+    Private Sub RestoreBackColor()
+        If m_focusColored Then
+            m_focusColored = False
+            MyBase.BackColor = m_backColor
+        End If
+    End Sub
+#End Region
+
+End Class

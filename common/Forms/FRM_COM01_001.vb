@@ -1,0 +1,442 @@
+''' <summary>
+''' 業務画面の基底フォーム: the title band (pnlTitle with lblFrmTitle and the title menu titleMenu),
+''' the work area pnl1 that a derived designer fills, and the function-key band pnlFoot with the
+''' buttons btnF5..btnF12 and their key labels lblF5..lblF12.
+''' A function key (F5..F12, no modifier) presses its button when the button can be pressed:
+''' the focus moves to the button first, so the field being edited is validated, then the click
+''' runs SubF5Syori..SubF12Syori, which a derived form overrides. F12 closes the form unless
+''' overridden. A derived form's own KeyDown handler runs first and keeps a key it marks Handled.
+''' </summary>
+Public Class FRM_COM01_001
+    Inherits System.Windows.Forms.Form
+
+#Region "列挙"
+    ''' <summary>ファンクションボタンの番号（値はキーの番号）</summary>
+    Public Enum SyoriBtnIdxCom As Integer
+        F5 = 5
+        F6 = 6
+        F7 = 7
+        F8 = 8
+        F9 = 9
+        F10 = 10
+        F11 = 11
+        F12 = 12
+    End Enum
+
+    ''' <summary>ファンクションボタンの状態</summary>
+    Public Enum SyoriBtnState As Integer
+        ''' <summary>使用可能（押せる）</summary>
+        CanUse = 0
+        ''' <summary>処理中（押されて実行中。押せない、処理中の色）</summary>
+        InUse = 1
+        ''' <summary>使用不可（押せない）</summary>
+        OutOfUse = 2
+    End Enum
+#End Region
+
+#Region "定数"
+    ''' <summary>ファンクションボタンの色（通常・処理中）</summary>
+    Public Shared ReadOnly C_BTN_BACKCOLOR As Color = Color.FromArgb(51, 153, 153)
+    Public Shared ReadOnly C_BTN_FORECOLOR As Color = Color.White
+    Public Shared ReadOnly C_BTN_INUSE_BACKCOLOR As Color = Color.FromArgb(255, 153, 0)
+    ''' <summary>タイトル帯の色</summary>
+    Public Shared ReadOnly C_TITLE_BACKCOLOR As Color = Color.FromArgb(40, 74, 102)
+    Public Shared ReadOnly C_TITLE_FORECOLOR As Color = Color.White
+    ''' <summary>画面の背景色</summary>
+    Public Shared ReadOnly C_FORM_BACKCOLOR As Color = Color.FromArgb(240, 245, 240)
+
+    Private Const C_TITLE_HEIGHT As Integer = 34
+    Private Const C_FOOT_HEIGHT As Integer = 42
+    Private Const C_BTN_WIDTH As Integer = 94
+    Private Const C_BTN_HEIGHT As Integer = 26
+    Private Const C_BTN_TOP As Integer = 2
+    Private Const C_BTN_LEFT As Integer = 9
+    Private Const C_BTN_LEFT_LAST As Integer = 685
+#End Region
+
+#Region "コントロール"
+    Private components As System.ComponentModel.IContainer
+
+    ''' <summary>タイトル帯</summary>
+    Public WithEvents pnlTitle As System.Windows.Forms.Panel
+    ''' <summary>画面タイトル</summary>
+    Public WithEvents lblFrmTitle As System.Windows.Forms.Label
+    ''' <summary>タイトルメニュー（既定は非表示。FK01_SetTitleMenu が項目を作る）</summary>
+    Public WithEvents titleMenu As System.Windows.Forms.MenuStrip
+    ''' <summary>業務領域（派生フォームのコントロールを置く）</summary>
+    Public WithEvents pnl1 As System.Windows.Forms.Panel
+    ''' <summary>ファンクションキー帯</summary>
+    Public WithEvents pnlFoot As System.Windows.Forms.Panel
+
+    Public WithEvents btnF5 As System.Windows.Forms.Button
+    Public WithEvents btnF6 As System.Windows.Forms.Button
+    Public WithEvents btnF7 As System.Windows.Forms.Button
+    Public WithEvents btnF8 As System.Windows.Forms.Button
+    Public WithEvents btnF9 As System.Windows.Forms.Button
+    Public WithEvents btnF10 As System.Windows.Forms.Button
+    Public WithEvents btnF11 As System.Windows.Forms.Button
+    Public WithEvents btnF12 As System.Windows.Forms.Button
+
+    Public WithEvents lblF5 As System.Windows.Forms.Label
+    Public WithEvents lblF6 As System.Windows.Forms.Label
+    Public WithEvents lblF7 As System.Windows.Forms.Label
+    Public WithEvents lblF8 As System.Windows.Forms.Label
+    Public WithEvents lblF9 As System.Windows.Forms.Label
+    Public WithEvents lblF10 As System.Windows.Forms.Label
+    Public WithEvents lblF11 As System.Windows.Forms.Label
+    Public WithEvents lblF12 As System.Windows.Forms.Label
+#End Region
+
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+    End Sub
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Builds the three bands. pnl1 is not docked: a derived designer docks it (Fill) or places
+    ''' it, and sets the form's size.
+    ''' </summary>
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Me.pnlTitle = New System.Windows.Forms.Panel()
+        Me.lblFrmTitle = New System.Windows.Forms.Label()
+        Me.titleMenu = New System.Windows.Forms.MenuStrip()
+        Me.pnl1 = New System.Windows.Forms.Panel()
+        Me.pnlFoot = New System.Windows.Forms.Panel()
+        Me.btnF5 = New System.Windows.Forms.Button()
+        Me.btnF6 = New System.Windows.Forms.Button()
+        Me.btnF7 = New System.Windows.Forms.Button()
+        Me.btnF8 = New System.Windows.Forms.Button()
+        Me.btnF9 = New System.Windows.Forms.Button()
+        Me.btnF10 = New System.Windows.Forms.Button()
+        Me.btnF11 = New System.Windows.Forms.Button()
+        Me.btnF12 = New System.Windows.Forms.Button()
+        Me.lblF5 = New System.Windows.Forms.Label()
+        Me.lblF6 = New System.Windows.Forms.Label()
+        Me.lblF7 = New System.Windows.Forms.Label()
+        Me.lblF8 = New System.Windows.Forms.Label()
+        Me.lblF9 = New System.Windows.Forms.Label()
+        Me.lblF10 = New System.Windows.Forms.Label()
+        Me.lblF11 = New System.Windows.Forms.Label()
+        Me.lblF12 = New System.Windows.Forms.Label()
+        Me.pnlTitle.SuspendLayout()
+        Me.pnlFoot.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'pnlTitle
+        '
+        Me.pnlTitle.BackColor = C_TITLE_BACKCOLOR
+        Me.pnlTitle.Controls.Add(Me.titleMenu)
+        Me.pnlTitle.Controls.Add(Me.lblFrmTitle)
+        Me.pnlTitle.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlTitle.Location = New System.Drawing.Point(0, 0)
+        Me.pnlTitle.Name = "pnlTitle"
+        Me.pnlTitle.Size = New System.Drawing.Size(792, C_TITLE_HEIGHT)
+        Me.pnlTitle.TabIndex = 0
+        '
+        'lblFrmTitle
+        '
+        Me.lblFrmTitle.AutoSize = True
+        Me.lblFrmTitle.BackColor = System.Drawing.Color.Transparent
+        Me.lblFrmTitle.Font = New System.Drawing.Font("ＭＳ ゴシック", 14.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.lblFrmTitle.ForeColor = C_TITLE_FORECOLOR
+        Me.lblFrmTitle.Location = New System.Drawing.Point(8, 8)
+        Me.lblFrmTitle.Name = "lblFrmTitle"
+        Me.lblFrmTitle.Size = New System.Drawing.Size(120, 19)
+        Me.lblFrmTitle.TabIndex = 0
+        Me.lblFrmTitle.Text = "画面タイトル"
+        '
+        'titleMenu
+        '
+        Me.titleMenu.AutoSize = True
+        Me.titleMenu.BackColor = System.Drawing.Color.Transparent
+        Me.titleMenu.Dock = System.Windows.Forms.DockStyle.None
+        Me.titleMenu.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
+        Me.titleMenu.Location = New System.Drawing.Point(200, 6)
+        Me.titleMenu.Name = "titleMenu"
+        Me.titleMenu.TabIndex = 1
+        Me.titleMenu.Visible = False
+        '
+        'pnl1
+        '
+        Me.pnl1.Location = New System.Drawing.Point(0, C_TITLE_HEIGHT)
+        Me.pnl1.Name = "pnl1"
+        Me.pnl1.Size = New System.Drawing.Size(792, 490)
+        Me.pnl1.TabIndex = 1
+        '
+        'pnlFoot
+        '
+        Me.pnlFoot.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.pnlFoot.Location = New System.Drawing.Point(0, 524)
+        Me.pnlFoot.Name = "pnlFoot"
+        Me.pnlFoot.Size = New System.Drawing.Size(792, C_FOOT_HEIGHT)
+        Me.pnlFoot.TabIndex = 2
+        Dim btns() As Button = FuncButtons()
+        Dim lbls() As Label = FuncLabels()
+        Dim texts() As String = {"更新", "取消", "新規", "修正", "削除", "印刷", "エクセル", "終了"}
+        For i As Integer = 0 To btns.Length - 1
+            Dim x As Integer = C_BTN_LEFT + CInt(Math.Round(i * (C_BTN_LEFT_LAST - C_BTN_LEFT) / (btns.Length - 1)))
+            With btns(i)
+                .BackColor = C_BTN_BACKCOLOR
+                .ForeColor = C_BTN_FORECOLOR
+                .Location = New System.Drawing.Point(x, C_BTN_TOP)
+                .Name = "btnF" & CStr(i + 5)
+                .Size = New System.Drawing.Size(C_BTN_WIDTH, C_BTN_HEIGHT)
+                .TabIndex = i
+                .TabStop = False
+                .Text = texts(i)
+                .UseVisualStyleBackColor = False
+            End With
+            With lbls(i)
+                .AutoSize = False
+                .BackColor = System.Drawing.Color.Transparent
+                .Font = New System.Drawing.Font("ＭＳ ゴシック", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+                .Location = New System.Drawing.Point(x, C_BTN_TOP + C_BTN_HEIGHT + 1)
+                .Name = "lblF" & CStr(i + 5)
+                .Size = New System.Drawing.Size(C_BTN_WIDTH, 12)
+                .Text = "F" & CStr(i + 5)
+                .TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+            End With
+            Me.pnlFoot.Controls.Add(lbls(i))
+        Next
+        For i As Integer = 0 To btns.Length - 1
+            Me.pnlFoot.Controls.Add(btns(i))
+        Next
+        '
+        'FRM_COM01_001
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.BackColor = C_FORM_BACKCOLOR
+        Me.ClientSize = New System.Drawing.Size(792, 566)
+        Me.Controls.Add(Me.pnl1)
+        Me.Controls.Add(Me.pnlFoot)
+        Me.Controls.Add(Me.pnlTitle)
+        Me.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.KeyPreview = True
+        Me.Name = "FRM_COM01_001"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.pnlTitle.ResumeLayout(False)
+        Me.pnlTitle.PerformLayout()
+        Me.pnlFoot.ResumeLayout(False)
+        Me.ResumeLayout(False)
+    End Sub
+
+#Region "ファンクションボタン"
+    ''' <summary>btnF5..btnF12 の順の配列</summary>
+    Private Function FuncButtons() As Button()
+        Return New Button() {btnF5, btnF6, btnF7, btnF8, btnF9, btnF10, btnF11, btnF12}
+    End Function
+
+    ''' <summary>lblF5..lblF12 の順の配列</summary>
+    Private Function FuncLabels() As Label()
+        Return New Label() {lblF5, lblF6, lblF7, lblF8, lblF9, lblF10, lblF11, lblF12}
+    End Function
+
+    ''' <summary>ファンクションボタン（番号から）。該当なしは Nothing。</summary>
+    Protected Function GetSyoriBtn(ByVal PI_Idx As SyoriBtnIdxCom) As Button
+        Select Case PI_Idx
+            Case SyoriBtnIdxCom.F5 : Return btnF5
+            Case SyoriBtnIdxCom.F6 : Return btnF6
+            Case SyoriBtnIdxCom.F7 : Return btnF7
+            Case SyoriBtnIdxCom.F8 : Return btnF8
+            Case SyoriBtnIdxCom.F9 : Return btnF9
+            Case SyoriBtnIdxCom.F10 : Return btnF10
+            Case SyoriBtnIdxCom.F11 : Return btnF11
+            Case SyoriBtnIdxCom.F12 : Return btnF12
+        End Select
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' ファンクションボタンの状態を変える。CanUse: 押せる; InUse: 実行中の色で押せない（処理の
+    ''' 終わりに CanUse へ戻す）; OutOfUse: 押せない。表示・非表示は変えない。
+    ''' </summary>
+    ''' <param name="PI_Idx">ボタン</param>
+    ''' <param name="PI_State">状態</param>
+    Public Sub SyoriBtnChg(ByVal PI_Idx As SyoriBtnIdxCom, ByVal PI_State As SyoriBtnState)
+        Dim btn As Button = GetSyoriBtn(PI_Idx)
+        If btn Is Nothing Then Exit Sub
+        Select Case PI_State
+            Case SyoriBtnState.CanUse
+                btn.BackColor = C_BTN_BACKCOLOR
+                btn.Enabled = True
+            Case SyoriBtnState.InUse
+                btn.BackColor = C_BTN_INUSE_BACKCOLOR
+                btn.Enabled = False
+            Case Else
+                btn.BackColor = C_BTN_BACKCOLOR
+                btn.Enabled = False
+        End Select
+        ' The click that ends a run may come after the form was re-enabled; the band repaints at once.
+        btn.Refresh()
+    End Sub
+
+    ''' <summary>
+    ''' ファンクションキー（F5..F12）を押したときと同じ: the button must be visible and enabled;
+    ''' the focus moves to it (so the edited field validates and may refuse), then it is clicked.
+    ''' Returns True when the click ran.
+    ''' </summary>
+    Public Function PressSyoriBtn(ByVal PI_Idx As SyoriBtnIdxCom) As Boolean
+        Dim btn As Button = GetSyoriBtn(PI_Idx)
+        If btn Is Nothing OrElse Not btn.CanSelect Then Return False
+        If Not btn.Focused Then
+            btn.Focus()
+            ' A Validating handler that cancels keeps the focus in the field: the key does nothing.
+            If Not btn.Focused AndAlso Me.ContainsFocus Then Return False
+        End If
+        If Not btn.CanSelect Then Return False
+        btn.PerformClick()
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Raises KeyDown first (the derived form's handlers, KeyPreview is on); a function key that
+    ''' none of them handled presses its button.
+    ''' </summary>
+    Protected Overrides Sub OnKeyDown(ByVal e As System.Windows.Forms.KeyEventArgs)
+        MyBase.OnKeyDown(e)
+        If e.Handled OrElse e.Modifiers <> Keys.None Then Exit Sub
+        Dim idx As Integer = FuncKeyIdx(e.KeyCode)
+        If idx = 0 Then Exit Sub
+        Dim btn As Button = GetSyoriBtn(CType(idx, SyoriBtnIdxCom))
+        If btn Is Nothing OrElse Not btn.CanSelect Then Exit Sub
+        ' A list that is dropped down keeps its keys.
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) Then Exit Sub
+        e.Handled = True
+        e.SuppressKeyPress = True
+        PressSyoriBtn(CType(idx, SyoriBtnIdxCom))
+    End Sub
+
+    ''' <summary>F5..F12 → 5..12; other keys → 0</summary>
+    Private Shared Function FuncKeyIdx(ByVal PI_Key As Keys) As Integer
+        Select Case PI_Key
+            Case Keys.F5 : Return 5
+            Case Keys.F6 : Return 6
+            Case Keys.F7 : Return 7
+            Case Keys.F8 : Return 8
+            Case Keys.F9 : Return 9
+            Case Keys.F10 : Return 10
+            Case Keys.F11 : Return 11
+            Case Keys.F12 : Return 12
+        End Select
+        Return 0
+    End Function
+
+    Private Sub btnFunc_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnF5.Click, btnF6.Click, btnF7.Click, btnF8.Click, btnF9.Click, btnF10.Click, btnF11.Click, btnF12.Click
+        Select Case True
+            Case sender Is btnF5 : SubF5Syori()
+            Case sender Is btnF6 : SubF6Syori()
+            Case sender Is btnF7 : SubF7Syori()
+            Case sender Is btnF8 : SubF8Syori()
+            Case sender Is btnF9 : SubF9Syori()
+            Case sender Is btnF10 : SubF10Syori()
+            Case sender Is btnF11 : SubF11Syori()
+            Case sender Is btnF12 : SubF12Syori()
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' The function-key band spreads its eight buttons (and their key labels) evenly over its
+    ''' width, so they fit whatever the form's width and font scaling are; tops and heights stay.
+    ''' </summary>
+    Private Sub pnlFoot_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles pnlFoot.Resize
+        LayoutFuncButtons()
+    End Sub
+
+
+    Private Sub LayoutFuncButtons()
+        If pnlFoot Is Nothing Then Exit Sub
+        Dim btns() As Button = FuncButtons()
+        Dim lbls() As Label = FuncLabels()
+        Const GAP As Integer = 3
+        Dim pitch As Double = (pnlFoot.ClientSize.Width - 2 * C_BTN_LEFT + GAP) / btns.Length
+        If pitch < 20 Then Exit Sub
+        For i As Integer = 0 To btns.Length - 1
+            Dim x As Integer = C_BTN_LEFT + CInt(Math.Round(i * pitch))
+            Dim w As Integer = CInt(Math.Round((i + 1) * pitch)) - CInt(Math.Round(i * pitch)) - GAP
+            If btns(i) IsNot Nothing Then btns(i).SetBounds(x, 0, w, 0, BoundsSpecified.X Or BoundsSpecified.Width)
+            If lbls(i) IsNot Nothing Then lbls(i).SetBounds(x, 0, w, 0, BoundsSpecified.X Or BoundsSpecified.Width)
+        Next
+    End Sub
+
+    ''' <summary>A click on a key label presses the button above it.</summary>
+    Private Sub lblFunc_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblF5.Click, lblF6.Click, lblF7.Click, lblF8.Click, lblF9.Click, lblF10.Click, lblF11.Click, lblF12.Click
+        Dim lbls() As Label = FuncLabels()
+        For i As Integer = 0 To lbls.Length - 1
+            If sender Is lbls(i) Then
+                PressSyoriBtn(CType(i + 5, SyoriBtnIdxCom))
+                Exit For
+            End If
+        Next
+    End Sub
+
+    ''' <summary>F5 の処理（派生フォームが上書きする）</summary>
+    Protected Overridable Sub SubF5Syori()
+    End Sub
+
+    ''' <summary>F6 の処理（派生フォームが上書きする）</summary>
+    Protected Overridable Sub SubF6Syori()
+    End Sub
+
+    ''' <summary>F7 の処理（派生フォームが上書きする）</summary>
+    Protected Overridable Sub SubF7Syori()
+    End Sub
+
+    ''' <summary>F8 の処理（派生フォームが上書きする）</summary>
+    Protected Overridable Sub SubF8Syori()
+    End Sub
+
+    ''' <summary>F9 の処理（派生フォームが上書きする）</summary>
+    Protected Overridable Sub SubF9Syori()
+    End Sub
+
+    ''' <summary>F10 の処理（派生フォームが上書きする）</summary>
+    Protected Overridable Sub SubF10Syori()
+    End Sub
+
+    ''' <summary>F11 の処理（派生フォームが上書きする）</summary>
+    Protected Overridable Sub SubF11Syori()
+    End Sub
+
+    ''' <summary>F12 の処理: 画面を閉じる（FormClosing で止められる）</summary>
+    Protected Overridable Sub SubF12Syori()
+        Me.Close()
+    End Sub
+#End Region
+
+#Region "タイトル"
+    ''' <summary>
+    ''' The window caption, when the derived form set none, is the screen title and the company
+    ''' (FK01.gstrFormCaption).
+    ''' </summary>
+    Protected Overrides Sub OnLoad(ByVal e As System.EventArgs)
+        If Not Me.DesignMode AndAlso String.IsNullOrEmpty(Me.Text) Then
+            Me.Text = Trim(lblFrmTitle.Text & "    " & FK01.gstrFormCaption)
+        End If
+        PlaceTitleMenu()
+        MyBase.OnLoad(e)
+    End Sub
+
+    ''' <summary>タイトルメニューはタイトルの右に置く</summary>
+    Private Sub PlaceTitleMenu()
+        If titleMenu Is Nothing OrElse lblFrmTitle Is Nothing Then Exit Sub
+        titleMenu.Location = New Point(lblFrmTitle.Right + 16, Math.Max(0, (pnlTitle.Height - titleMenu.Height) \ 2))
+    End Sub
+
+    Private Sub lblFrmTitle_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblFrmTitle.SizeChanged, lblFrmTitle.LocationChanged, titleMenu.VisibleChanged
+        PlaceTitleMenu()
+    End Sub
+#End Region
+
+End Class

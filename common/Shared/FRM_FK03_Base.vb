@@ -1,0 +1,458 @@
+Option Strict Off
+Option Explicit On
+
+''' <summary>
+''' 伝票参照（売上・受注・発注・仕入）の共通画面
+''' </summary>
+''' <remarks>
+''' The FK03 modules (FK03Uri, FK03Jyu, FK03Htu, FK03Sir) build one of the derived forms once in
+''' ShowSansyo and show it again on every call, then read their m_SansyoInfo. The form lists the
+''' slips of the company by slip date, number, partner and state (and, when the caller allows it,
+''' the deleted slips kept in the log table); "選択" hands the picked slips to m_SansyoInfo
+''' through the module's GetOneDenpyoWithLog and closes. Closing only hides the form until the
+''' module's EndSansyo sets LetFormClose.
+''' </remarks>
+Public MustInherit Class FRM_FK03_Base
+    Inherits System.Windows.Forms.Form
+
+#Region "派生画面が決める内容"
+    ''' <summary>一覧の1列</summary>
+    Protected Structure typListCol
+        Public DataCol As String
+        Public Header As String
+        Public Width As Integer
+        Public Sub New(ByVal PI_DataCol As String, ByVal PI_Header As String, ByVal PI_Width As Integer)
+            DataCol = PI_DataCol
+            Header = PI_Header
+            Width = PI_Width
+        End Sub
+    End Structure
+
+    ''' <summary>検索条件</summary>
+    Protected Structure typJoken
+        Public DenYmdFr As String       '伝票日付（yyyy/MM/dd、""=指定なし）
+        Public DenYmdTo As String
+        Public DenNo As String          '伝票番号（""=指定なし）
+        Public ToriskCd As String       '取引先コード（""=指定なし）
+        Public StateIdx As Integer      '状態（StateItems の番号）
+        Public WithLog As Boolean       '削除済み（履歴）伝票を含む
+    End Structure
+
+    ''' <summary>画面タイトル（"売上参照"等）</summary>
+    Protected MustOverride ReadOnly Property GamenNm As String
+    ''' <summary>取引先の見出し（"得意先"等）</summary>
+    Protected MustOverride ReadOnly Property ToriskNm As String
+    ''' <summary>状態の見出し（"計上"等）</summary>
+    Protected MustOverride ReadOnly Property StateNm As String
+    ''' <summary>状態の選択肢（先頭は "全て"）</summary>
+    Protected MustOverride Function StateItems() As String()
+    ''' <summary>一覧のキー列（データNO）</summary>
+    Protected MustOverride ReadOnly Property KeyCol As String
+    ''' <summary>一覧の列</summary>
+    Protected MustOverride Function ListCols() As typListCol()
+    ''' <summary>
+    ''' 一覧の SELECT。値は @p0（会社コード）からの順で PO_Values に入れる。
+    ''' 列には KeyCol、LOG_FL（0=現行、履歴はその値）を含める。
+    ''' </summary>
+    Protected MustOverride Function MakeListSql(ByVal PI_Joken As typJoken, ByVal PO_Values As List(Of Object)) As String
+    ''' <summary>選択された伝票をモジュールの選択リストに加える（0=正常）</summary>
+    Protected MustOverride Function AddSelected(ByVal PI_DataNo As Integer, ByRef PO_ErrMsg As String) As Integer
+    ''' <summary>選択リストを空にする</summary>
+    Protected MustOverride Sub ClearSelected()
+    ''' <summary>選択リストの件数</summary>
+    Protected MustOverride Function SelectedCount() As Integer
+    ''' <summary>選択済みにする</summary>
+    Protected MustOverride Sub SetIsSelected()
+    ''' <summary>モジュールが閉じることを指示したか</summary>
+    Protected MustOverride Function LetFormClose() As Boolean
+#End Region
+
+#Region "メンバー変数"
+    Private m_CanMultiSelect As Boolean
+    Private m_LogUsable As Boolean
+    Private m_ds As DataSet
+
+    Private WithEvents pnlJoken As Panel
+    Private WithEvents lblDenYmd As Label
+    Private WithEvents txtDenYmdFr As TextBox
+    Private WithEvents lblKara As Label
+    Private WithEvents txtDenYmdTo As TextBox
+    Private WithEvents lblDenNo As Label
+    Private WithEvents txtDenNo As TextBox
+    Private WithEvents lblTorisk As Label
+    Private WithEvents txtToriskCd As TextBox
+    Private WithEvents lblState As Label
+    Private WithEvents cboState As ComboBox
+    Private WithEvents chkLog As CheckBox
+    Private WithEvents btnSearch As Button
+    Private WithEvents grdMain As DataGridView
+    Private WithEvents pnlFoot As Panel
+    Private WithEvents lblCount As Label
+    Private WithEvents btnAll As Button
+    Private WithEvents btnNone As Button
+    Private WithEvents btnSelect As Button
+    Private WithEvents btnCancel As Button
+#End Region
+
+#Region "初期化"
+    ''' <summary>
+    ''' 派生画面のコンストラクタから呼ぶ初期設定
+    ''' </summary>
+    ''' <param name="PI_CanMultiSelect">複数選択可</param>
+    ''' <param name="PI_StateIdx">状態の初期値（StateItems の番号）</param>
+    ''' <param name="PI_StateLock">状態を変更不可にする</param>
+    ''' <param name="PI_LogUsable">削除済み伝票を表示できる</param>
+    ''' <param name="PI_LogCheck">削除済み伝票を含めるの初期値</param>
+    Protected Sub InitSansyo(ByVal PI_CanMultiSelect As Boolean, ByVal PI_StateIdx As Integer, ByVal PI_StateLock As Boolean,
+                             ByVal PI_LogUsable As Boolean, ByVal PI_LogCheck As Boolean)
+        Dim msgText As String = ""
+        Try
+            InitializeComponent()
+
+            m_CanMultiSelect = PI_CanMultiSelect
+            m_LogUsable = PI_LogUsable
+
+            Me.Text = GamenNm
+            lblTorisk.Text = ToriskNm
+            lblState.Text = StateNm
+            cboState.Items.Clear()
+            cboState.Items.AddRange(StateItems())
+            cboState.SelectedIndex = If(PI_StateIdx >= 0 AndAlso PI_StateIdx < cboState.Items.Count, PI_StateIdx, 0)
+            cboState.Enabled = Not PI_StateLock
+            chkLog.Visible = PI_LogUsable
+            chkLog.Checked = PI_LogUsable AndAlso PI_LogCheck
+            grdMain.MultiSelect = PI_CanMultiSelect
+            btnAll.Visible = PI_CanMultiSelect
+            btnNone.Visible = PI_CanMultiSelect
+
+            ' The first list covers the last month up to today, by the server's date.
+            Dim strToday As String = FK01.gcnnMain.GetSvrTime(True)
+            txtDenYmdTo.Text = strToday
+            txtDenYmdFr.Text = CDate(strToday).AddMonths(-1).ToString("yyyy/MM/dd", Globalization.DateTimeFormatInfo.InvariantInfo)
+
+            grdMain.Columns.Clear()
+            For Each col As typListCol In ListCols()
+                Dim gcol As New DataGridViewTextBoxColumn
+                gcol.DataPropertyName = col.DataCol
+                gcol.Name = col.DataCol
+                gcol.HeaderText = col.Header
+                gcol.Width = col.Width
+                grdMain.Columns.Add(gcol)
+            Next
+
+        Catch ex As Exception
+            Dim st As StackFrame = New StackTrace().GetFrame(0)
+            msgText = ex.Message & vbCrLf & vbCrLf & st.GetMethod.ReflectedType.ToString & vbCrLf & st.GetMethod.Name
+        Finally
+            If msgText <> "" Then
+                MessageBox.Show(msgText, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                ' The module drops the form when it reports Abort after construction.
+                Me.DialogResult = DialogResult.Abort
+            End If
+        End Try
+    End Sub
+
+    Private Sub InitializeComponent()
+        pnlJoken = New Panel
+        lblDenYmd = New Label
+        txtDenYmdFr = New TextBox
+        lblKara = New Label
+        txtDenYmdTo = New TextBox
+        lblDenNo = New Label
+        txtDenNo = New TextBox
+        lblTorisk = New Label
+        txtToriskCd = New TextBox
+        lblState = New Label
+        cboState = New ComboBox
+        chkLog = New CheckBox
+        btnSearch = New Button
+        grdMain = New DataGridView
+        pnlFoot = New Panel
+        lblCount = New Label
+        btnAll = New Button
+        btnNone = New Button
+        btnSelect = New Button
+        btnCancel = New Button
+
+        Me.SuspendLayout()
+
+        pnlJoken.Dock = DockStyle.Top
+        pnlJoken.Height = 64
+        lblDenYmd.Text = "伝票日付" : lblDenYmd.AutoSize = True : lblDenYmd.Location = New Point(8, 10)
+        txtDenYmdFr.Location = New Point(72, 6) : txtDenYmdFr.Width = 90 : txtDenYmdFr.ImeMode = ImeMode.Disable
+        lblKara.Text = "～" : lblKara.AutoSize = True : lblKara.Location = New Point(166, 10)
+        txtDenYmdTo.Location = New Point(188, 6) : txtDenYmdTo.Width = 90 : txtDenYmdTo.ImeMode = ImeMode.Disable
+        lblDenNo.Text = "伝票番号" : lblDenNo.AutoSize = True : lblDenNo.Location = New Point(296, 10)
+        txtDenNo.Location = New Point(360, 6) : txtDenNo.Width = 100 : txtDenNo.ImeMode = ImeMode.Disable
+        lblTorisk.AutoSize = True : lblTorisk.Location = New Point(8, 38)
+        txtToriskCd.Location = New Point(72, 34) : txtToriskCd.Width = 120 : txtToriskCd.ImeMode = ImeMode.Disable
+        lblState.AutoSize = True : lblState.Location = New Point(206, 38)
+        cboState.DropDownStyle = ComboBoxStyle.DropDownList : cboState.Location = New Point(250, 34) : cboState.Width = 80
+        chkLog.Text = "削除伝票を含む" : chkLog.AutoSize = True : chkLog.Location = New Point(340, 36)
+        btnSearch.Text = "検索(F1)" : btnSearch.Size = New Size(90, 28) : btnSearch.Location = New Point(480, 18)
+        pnlJoken.Controls.AddRange(New Control() {lblDenYmd, txtDenYmdFr, lblKara, txtDenYmdTo, lblDenNo, txtDenNo,
+                                                  lblTorisk, txtToriskCd, lblState, cboState, chkLog, btnSearch})
+
+        grdMain.Dock = DockStyle.Fill
+        grdMain.AllowUserToAddRows = False
+        grdMain.AllowUserToDeleteRows = False
+        grdMain.AllowUserToResizeRows = False
+        grdMain.ReadOnly = True
+        grdMain.SelectionMode = DataGridViewSelectionMode.FullRowSelect
+        grdMain.RowHeadersVisible = False
+        grdMain.AutoGenerateColumns = False
+        grdMain.StandardTab = True
+
+        pnlFoot.Dock = DockStyle.Bottom
+        pnlFoot.Height = 40
+        lblCount.AutoSize = True : lblCount.Location = New Point(8, 14)
+        btnAll.Text = "全選択" : btnAll.Size = New Size(80, 28) : btnAll.Location = New Point(160, 6)
+        btnNone.Text = "全解除" : btnNone.Size = New Size(80, 28) : btnNone.Location = New Point(244, 6)
+        btnSelect.Text = "選択(F5)" : btnSelect.Size = New Size(90, 28) : btnSelect.Anchor = AnchorStyles.Top Or AnchorStyles.Right
+        btnCancel.Text = "ｷｬﾝｾﾙ(Esc)" : btnCancel.Size = New Size(90, 28) : btnCancel.Anchor = AnchorStyles.Top Or AnchorStyles.Right
+        pnlFoot.Controls.AddRange(New Control() {lblCount, btnAll, btnNone, btnSelect, btnCancel})
+
+        Me.Controls.Add(grdMain)
+        Me.Controls.Add(pnlJoken)
+        Me.Controls.Add(pnlFoot)
+
+        Me.ClientSize = New Size(820, 480)
+        btnSelect.Location = New Point(Me.ClientSize.Width - 196, 6)
+        btnCancel.Location = New Point(Me.ClientSize.Width - 100, 6)
+        Me.MinimizeBox = False
+        Me.ShowInTaskbar = False
+        Me.StartPosition = FormStartPosition.CenterParent
+        Me.KeyPreview = True
+
+        Me.ResumeLayout(False)
+    End Sub
+#End Region
+
+#Region "検索・選択"
+    ''' <summary>
+    ''' 条件の確認と検索
+    ''' </summary>
+    Private Sub SearchData()
+        Dim strMSG As String = ""
+        Dim joken As typJoken
+        Try
+            joken.DenYmdFr = ""
+            joken.DenYmdTo = ""
+            If txtDenYmdFr.Text.Trim <> "" Then
+                If Not IsDate(txtDenYmdFr.Text.Trim) Then
+                    strMSG = "伝票日付（開始）が正しくありません。"
+                    Me.ActiveControl = txtDenYmdFr
+                    Exit Try
+                End If
+                joken.DenYmdFr = CDate(txtDenYmdFr.Text.Trim).ToString("yyyy/MM/dd", Globalization.DateTimeFormatInfo.InvariantInfo)
+                txtDenYmdFr.Text = joken.DenYmdFr
+            End If
+            If txtDenYmdTo.Text.Trim <> "" Then
+                If Not IsDate(txtDenYmdTo.Text.Trim) Then
+                    strMSG = "伝票日付（終了）が正しくありません。"
+                    Me.ActiveControl = txtDenYmdTo
+                    Exit Try
+                End If
+                joken.DenYmdTo = CDate(txtDenYmdTo.Text.Trim).ToString("yyyy/MM/dd", Globalization.DateTimeFormatInfo.InvariantInfo)
+                txtDenYmdTo.Text = joken.DenYmdTo
+            End If
+            If joken.DenYmdFr <> "" AndAlso joken.DenYmdTo <> "" AndAlso joken.DenYmdFr > joken.DenYmdTo Then
+                strMSG = "伝票日付の範囲が正しくありません。"
+                Me.ActiveControl = txtDenYmdFr
+                Exit Try
+            End If
+            joken.DenNo = txtDenNo.Text.Trim
+            joken.ToriskCd = txtToriskCd.Text.Trim
+            joken.StateIdx = cboState.SelectedIndex
+            joken.WithLog = m_LogUsable AndAlso chkLog.Checked
+
+            Me.Cursor = Cursors.WaitCursor
+            Dim lstValues As New List(Of Object)
+            lstValues.Add(FK01.gstrKaiCd)
+            Dim strSql As String = MakeListSql(joken, lstValues)
+
+            Dim dsNew As New DataSet
+            Dim typComErr As Com01Def.Com01Err = FK01.gcnnMain.ExecuteAdapter(strSql, dsNew, "", lstValues.ToArray())
+            If typComErr <> Com01Def.Com01Err.Ok AndAlso typComErr <> Com01Def.Com01Err.Inv Then
+                strMSG = GamenNm.Replace("参照", "") & "データの読み込みに失敗しました。" & vbCrLf & FK01.gcnnMain.ErrorMessage
+                dsNew.Dispose()
+                Exit Try
+            End If
+
+            grdMain.DataSource = Nothing
+            If m_ds IsNot Nothing Then m_ds.Dispose()
+            m_ds = dsNew
+            If m_ds.Tables.Count > 0 Then
+                grdMain.DataSource = m_ds.Tables(0)
+            End If
+            lblCount.Text = CStr(grdMain.Rows.Count) & "件"
+            btnSelect.Enabled = (grdMain.Rows.Count > 0)
+            If grdMain.Rows.Count > 0 Then Me.ActiveControl = grdMain
+
+        Catch ex As Exception
+            Dim st As StackFrame = New StackTrace().GetFrame(0)
+            strMSG = ex.Message & vbCrLf & vbCrLf & st.GetMethod.ReflectedType.ToString & vbCrLf & st.GetMethod.Name
+        Finally
+            Me.Cursor = Cursors.Default
+            If strMSG <> "" Then
+                MessageBox.Show(strMSG, GamenNm, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End If
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' 選択行（複数選択可の場合は選択中の全行、一覧の順）を渡して閉じる
+    ''' </summary>
+    Private Sub SelectData()
+        Dim strMSG As String = ""
+        Try
+            ClearSelected()
+            If m_ds Is Nothing OrElse m_ds.Tables.Count = 0 OrElse grdMain.Rows.Count = 0 Then Exit Try
+
+            Dim lstRows As New List(Of Integer)
+            If m_CanMultiSelect Then
+                For Each r As DataGridViewRow In grdMain.SelectedRows
+                    lstRows.Add(r.Index)
+                Next
+                lstRows.Sort()
+            End If
+            If lstRows.Count = 0 AndAlso grdMain.CurrentRow IsNot Nothing Then
+                lstRows.Add(grdMain.CurrentRow.Index)
+            End If
+
+            ' A slip number can appear twice (its current row and a deleted version); it is handed
+            ' over once.
+            Dim lstDone As New List(Of Integer)
+            For Each intRow As Integer In lstRows
+                Dim dr As DataRow = CType(grdMain.Rows(intRow).DataBoundItem, DataRowView).Row
+                Dim intDataNo As Integer = CInt(dr.Item(KeyCol))
+                If lstDone.Contains(intDataNo) Then Continue For
+                lstDone.Add(intDataNo)
+                If AddSelected(intDataNo, strMSG) <> 0 Then
+                    ClearSelected()
+                    Exit Try
+                End If
+            Next
+
+            If SelectedCount() > 0 Then
+                SetIsSelected()
+                Me.Close()
+            End If
+
+        Catch ex As Exception
+            Dim st As StackFrame = New StackTrace().GetFrame(0)
+            strMSG = ex.Message & vbCrLf & vbCrLf & st.GetMethod.ReflectedType.ToString & vbCrLf & st.GetMethod.Name
+        Finally
+            If strMSG <> "" Then
+                MessageBox.Show(strMSG, GamenNm, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End If
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' 共通の伝票条件（日付・番号・取引先）を WHERE に加える。値は PO_Values の後ろに足す。
+    ''' </summary>
+    Protected Function MakeWhereCommon(ByVal PI_Alias As String, ByVal PI_Joken As typJoken, ByVal PI_NoCol As String,
+                                       ByVal PI_ToriskCol As String, ByVal PO_Values As List(Of Object)) As String
+        Dim strWhere As String = " " & PI_Alias & ".KAISYA_CD = @p0 "
+        If PI_Joken.DenYmdFr <> "" Then
+            strWhere &= " AND " & PI_Alias & ".DEN_YMD >= @p" & PO_Values.Count & " "
+            PO_Values.Add(PI_Joken.DenYmdFr)
+        End If
+        If PI_Joken.DenYmdTo <> "" Then
+            strWhere &= " AND " & PI_Alias & ".DEN_YMD <= @p" & PO_Values.Count & " "
+            PO_Values.Add(PI_Joken.DenYmdTo)
+        End If
+        If PI_Joken.DenNo <> "" Then
+            ' Slip numbers are numbers for sales and purchases and text for orders.
+            strWhere &= " AND LTRIM(RTRIM(CAST(" & PI_Alias & "." & PI_NoCol & " AS VARCHAR(20)))) = @p" & PO_Values.Count & " "
+            PO_Values.Add(PI_Joken.DenNo)
+        End If
+        If PI_Joken.ToriskCd <> "" Then
+            strWhere &= " AND " & PI_Alias & "." & PI_ToriskCol & " = @p" & PO_Values.Count & " "
+            PO_Values.Add(PI_Joken.ToriskCd)
+        End If
+        Return strWhere
+    End Function
+#End Region
+
+#Region "イベントプロシージャ"
+    Private Sub FRM_FK03_Base_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+        If m_ds Is Nothing Then SearchData()
+    End Sub
+
+    Private Sub btnSearch_Click(sender As Object, e As EventArgs) Handles btnSearch.Click
+        SearchData()
+    End Sub
+
+    Private Sub btnSelect_Click(sender As Object, e As EventArgs) Handles btnSelect.Click
+        SelectData()
+    End Sub
+
+    Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
+        Me.Close()
+    End Sub
+
+    Private Sub btnAll_Click(sender As Object, e As EventArgs) Handles btnAll.Click
+        grdMain.SelectAll()
+    End Sub
+
+    Private Sub btnNone_Click(sender As Object, e As EventArgs) Handles btnNone.Click
+        grdMain.ClearSelection()
+    End Sub
+
+    Private Sub grdMain_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles grdMain.CellDoubleClick
+        If e.RowIndex < 0 Then Exit Sub
+        grdMain.ClearSelection()
+        grdMain.Rows(e.RowIndex).Selected = True
+        SelectData()
+    End Sub
+
+    ''' <summary>
+    ''' F1=検索、F5=選択、Enter=（一覧で）選択・（条件で）次へ、Esc=キャンセル
+    ''' </summary>
+    Protected Overrides Function ProcessCmdKey(ByRef msg As Message, keyData As Keys) As Boolean
+        Select Case keyData
+            Case Keys.F1
+                SearchData()
+                Return True
+            Case Keys.F5
+                SelectData()
+                Return True
+            Case Keys.Escape
+                Me.Close()
+                Return True
+            Case Keys.Return
+                If Me.ActiveControl Is grdMain Then
+                    SelectData()
+                Else
+                    Me.SelectNextControl(Me.ActiveControl, True, True, True, True)
+                End If
+                Return True
+        End Select
+        Return MyBase.ProcessCmdKey(msg, keyData)
+    End Function
+
+    ''' <summary>
+    ''' 閉じる操作では隠すだけ（モジュールの EndSansyo 後に本当に閉じる）
+    ''' </summary>
+    Private Sub FRM_FK03_Base_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        Select Case e.CloseReason
+            Case CloseReason.WindowsShutDown, CloseReason.MdiFormClosing, CloseReason.TaskManagerClosing, CloseReason.FormOwnerClosing
+                Exit Sub
+        End Select
+        If Not LetFormClose() Then
+            e.Cancel = True
+            Me.Hide()
+        End If
+    End Sub
+
+    Private Sub FRM_FK03_Base_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        If m_ds IsNot Nothing Then
+            m_ds.Dispose()
+            m_ds = Nothing
+        End If
+    End Sub
+#End Region
+
+End Class
