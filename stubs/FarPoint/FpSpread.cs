@@ -274,6 +274,13 @@ namespace FarPoint.Win.Spread
 
         internal void RaiseDoubleClick(EventArgs e) => OnDoubleClick(e);
 
+        protected override void OnContextMenuStripChanged(EventArgs e)
+        {
+            // the grid inside gets the right click, so it shows the spread's menu
+            grid.ContextMenuStrip = ContextMenuStrip;
+            base.OnContextMenuStripChanged(e);
+        }
+
         protected override void OnEnabledChanged(EventArgs e)
         {
             if (!Enabled) EndEdit(true);

@@ -57,8 +57,8 @@ namespace FarPoint.Win.Spread
             FooterArea = new CellArea(FooterRows, DataColumns) { Kind = AreaKind.ColumnFooter };
             HeaderRows.Count = 1;
             HeaderColumns.Count = 1;
-            DataRows.Count = 3;
-            DataColumns.Count = 3;
+            DataRows.Count = 500;     // a new sheet: 500 rows, columns A..Z (designers leave these counts out)
+            DataColumns.Count = 26;
             DataRows.Inserted += (i, n) => { if (activeRow >= i && activeRow < DataRows.Count - n) activeRow += n; Layout(); };
             DataRows.Removed += (i, n) => { if (activeRow >= i + n) activeRow -= n; else if (activeRow >= i) activeRow = Math.Max(0, Math.Min(i, DataRows.Count - 1)); Layout(); };
             DataColumns.Inserted += (i, n) => Layout();
@@ -73,7 +73,7 @@ namespace FarPoint.Win.Spread
             ColumnFooter = new ColumnFooter(this);
             FilterBar = new FilterBar();
             Models = new SheetModels(Selection);
-            DefaultStyle = Watch(new NamedStyle("DataAreaDefault") { Locked = false });
+            defaultStyle = Watch(new NamedStyle("DataAreaDefault") { Locked = false });
             SheetCornerStyle = Watch(new NamedStyle("CornerDefault"));
             FilterBarHeaderStyle = new NamedStyle("RowHeaderDefault");
             ColumnFooterSheetCornerStyle = new NamedStyle("CornerFooterDefault");
@@ -91,8 +91,8 @@ namespace FarPoint.Win.Spread
 
         // ---- identity and parts -------------------------------------------------------------
 
-        public string SheetName { get; set; }
-        public bool Visible { get; set; } = true;
+        public string SheetName { get => sheetName; set { sheetName = value; Layout(); } }
+        public bool Visible { get => visible; set { visible = value; Layout(); } }
         public FpSpread FpSpread => Owner;
         public Cells Cells { get; private set; }
         public Columns Columns { get; private set; }
@@ -102,7 +102,8 @@ namespace FarPoint.Win.Spread
         public ColumnFooter ColumnFooter { get; private set; }
         public FilterBar FilterBar { get; private set; }
         public SheetModels Models { get; private set; }
-        public NamedStyle DefaultStyle { get; set; }
+        private NamedStyle defaultStyle;
+        public NamedStyle DefaultStyle { get => defaultStyle; set { defaultStyle = value == null ? null : Watch(value); Repaint(); } }
         public NamedStyle SheetCornerStyle { get; set; }
         public NamedStyle FilterBarHeaderStyle { get; set; }
         public NamedStyle ColumnFooterSheetCornerStyle { get; set; }
@@ -112,20 +113,25 @@ namespace FarPoint.Win.Spread
 
         // ---- appearance kept for the view --------------------------------------------------
 
-        public GridLine HorizontalGridLine { get; set; }
-        public GridLine VerticalGridLine { get; set; }
+        private GridLine hGrid, vGrid;
+        private Color selBack = Color.Empty, selFore = Color.Empty, grayArea = SystemColors.AppWorkspace;
+        private bool protect = true, visible = true;
+        private string sheetName;
+
+        public GridLine HorizontalGridLine { get => hGrid; set { hGrid = value; Repaint(); } }
+        public GridLine VerticalGridLine { get => vGrid; set { vGrid = value; Repaint(); } }
         public GridLine SheetCornerHorizontalGridLine { get; set; }
         public GridLine SheetCornerVerticalGridLine { get; set; }
         public GridLine FilterBarHeaderHorizontalGridLine { get; set; }
         public GridLine FilterBarHeaderVerticalGridLine { get; set; }
         public GridLine ColumnFooterSheetCornerHorizontalGridLine { get; set; }
         public GridLine ColumnFooterSheetCornerVerticalGridLine { get; set; }
-        public Color SelectionBackColor { get; set; } = Color.Empty;
-        public Color SelectionForeColor { get; set; } = Color.Empty;
-        public Color GrayAreaBackColor { get; set; } = SystemColors.AppWorkspace;
+        public Color SelectionBackColor { get => selBack; set { selBack = value; Repaint(); } }
+        public Color SelectionForeColor { get => selFore; set { selFore = value; Repaint(); } }
+        public Color GrayAreaBackColor { get => grayArea; set { grayArea = value; Layout(); } }
         public VisualStyles VisualStyles { get; set; } = VisualStyles.Auto;
         public ReferenceStyle ReferenceStyle { get; set; } = ReferenceStyle.A1;
-        public bool Protect { get; set; } = true;
+        public bool Protect { get => protect; set { protect = value; Repaint(); } }
 
         public SheetSkin ActiveSkin
         {
@@ -725,10 +731,11 @@ namespace FarPoint.Win.Spread
             foreach (var it in t.DataColumns.Items) it.DataField = null;
             CopyArea(Data, t.Data, true); CopyArea(HeaderArea, t.HeaderArea, false);
             CopyArea(RowHeaderArea, t.RowHeaderArea, false); CopyArea(FooterArea, t.FooterArea, false);
-            t.DefaultStyle = t.Watch(DefaultStyle.Clone());
-            t.ColumnHeader.DefaultStyle = t.Watch(ColumnHeader.DefaultStyle.Clone());
-            t.RowHeader.DefaultStyle = t.Watch(RowHeader.DefaultStyle.Clone());
+            t.DefaultStyle = DefaultStyle.Clone();
+            t.ColumnHeader.DefaultStyle = ColumnHeader.DefaultStyle.Clone();
+            t.RowHeader.DefaultStyle = RowHeader.DefaultStyle.Clone();
             t.ColumnHeader.Visible = ColumnHeader.Visible; t.RowHeader.Visible = RowHeader.Visible;
+            t.ColumnHeader.AutoText = ColumnHeader.AutoText; t.RowHeader.AutoText = RowHeader.AutoText;
             t.ColumnFooter.Visible = ColumnFooter.Visible;
             t.HorizontalGridLine = HorizontalGridLine; t.VerticalGridLine = VerticalGridLine;
             t.SelectionBackColor = SelectionBackColor; t.SelectionForeColor = SelectionForeColor;
@@ -833,12 +840,13 @@ namespace FarPoint.Win.Spread
             Cells = new Cells(s, s.HeaderArea);
             Rows = new Rows(s, s.HeaderRows, AreaKind.ColumnHeader);
             Columns = new Columns(s, s.DataColumns, AreaKind.ColumnHeader);
-            DefaultStyle = s.Watch(new NamedStyle("HeaderDefault"));
+            defaultStyle = s.Watch(new NamedStyle("HeaderDefault"));
         }
         public Cells Cells { get; }
         public Rows Rows { get; }
         public Columns Columns { get; }
-        public NamedStyle DefaultStyle { get; set; }
+        private NamedStyle defaultStyle;
+        public NamedStyle DefaultStyle { get => defaultStyle; set { defaultStyle = value == null ? null : sheet.Watch(value); sheet.Repaint(); } }
         public int RowCount { get => sheet.HeaderRows.Count; set { sheet.HeaderRows.Count = Math.Max(0, value); sheet.Layout(); } }
         private bool visible = true;
         public bool Visible { get => visible; set { visible = value; sheet.Layout(); } }
@@ -857,12 +865,13 @@ namespace FarPoint.Win.Spread
             Cells = new Cells(s, s.RowHeaderArea);
             Rows = new Rows(s, s.DataRows, AreaKind.RowHeader);
             Columns = new Columns(s, s.HeaderColumns, AreaKind.RowHeader);
-            DefaultStyle = s.Watch(new NamedStyle("RowHeaderDefault"));
+            defaultStyle = s.Watch(new NamedStyle("RowHeaderDefault"));
         }
         public Cells Cells { get; }
         public Rows Rows { get; }
         public Columns Columns { get; }
-        public NamedStyle DefaultStyle { get; set; }
+        private NamedStyle defaultStyle;
+        public NamedStyle DefaultStyle { get => defaultStyle; set { defaultStyle = value == null ? null : sheet.Watch(value); sheet.Repaint(); } }
         public int ColumnCount { get => sheet.HeaderColumns.Count; set { sheet.HeaderColumns.Count = Math.Max(0, value); sheet.Layout(); } }
         private bool visible = true;
         public bool Visible { get => visible; set { visible = value; sheet.Layout(); } }

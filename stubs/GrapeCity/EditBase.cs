@@ -9,7 +9,7 @@ using System.Windows.Forms;
 
 namespace GrapeCity.Win.Editors
 {
-    public class EditBase : TextBox
+    public class EditBase : TextBox, ISupportInitialize
     {
         private readonly SideButtonCollection _sideButtons;
         private readonly DropDownArrow _dropButton;
@@ -25,6 +25,10 @@ namespace GrapeCity.Win.Editors
         private string _lastText = "";
         private bool _settingText;
         private int _closedAt;
+
+        // The designers bracket their settings with BeginInit/EndInit; nothing waits on them here.
+        public void BeginInit() { }
+        public void EndInit() { }
 
         public EditBase()
         {
