@@ -45,47 +45,60 @@ Partial Public Class FRM_FK02_001
     ''' </remarks>
     Private Sub bgWorker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgWorker.DoWork
 
-        Dim strBassui() As String = SplitBassui(txtAimai.Text)
+        Dim strMSG As String = ""
+        Try
+            Dim strBassui() As String = SplitBassui(txtAimai.Text)
 
-        m_Aimai = SelectedAimai()
-        If cboBasyo.SelectedIndex = enmBasyo.Hajimaru Then
-            m_TopWiidCard = ""
-        Else
-            m_TopWiidCard = "%"
-        End If
-        If m_kensakuKana Is Nothing Then m_kensakuKana = New String() {}
+            m_Aimai = SelectedAimai()
+            If cboBasyo.SelectedIndex = enmBasyo.Hajimaru Then
+                m_TopWiidCard = ""
+            Else
+                m_TopWiidCard = "%"
+            End If
+            If m_kensakuKana Is Nothing Then m_kensakuKana = New String() {}
 
-        Select Case m_iniFK02Mode
-            Case FK02.FK02Mode.Toksk
-                SearchToksk(strBassui)
-            Case FK02.FK02Mode.Seqsk
-                SearchSeqsk(strBassui)
-            Case FK02.FK02Mode.Sirsk
-                SearchSirsk(strBassui)
-            Case FK02.FK02Mode.Sihsk
-                SearchSihsk(strBassui)
-            Case FK02.FK02Mode.Nounyu
-                SearchNounyu(strBassui)
-            Case FK02.FK02Mode.Chokuso
-                SearchChokuso(strBassui)
-            Case FK02.FK02Mode.Unsou
-                SearchUnsou(strBassui)
-            Case FK02.FK02Mode.Soufu
-                SearchSoufu(strBassui)
-            Case FK02.FK02Mode.Hin, FK02.FK02Mode.Hin_Multi
-                SearchHin(strBassui)
-            Case FK02.FK02Mode.Tekiyou
-                SearchTekiyou(strBassui)
-            Case FK02.FK02Mode.Koza
-                SearchKoza(strBassui)
-        End Select
+            Select Case m_iniFK02Mode
+                Case FK02.FK02Mode.Toksk
+                    SearchToksk(strBassui)
+                Case FK02.FK02Mode.Seqsk
+                    SearchSeqsk(strBassui)
+                Case FK02.FK02Mode.Sirsk
+                    SearchSirsk(strBassui)
+                Case FK02.FK02Mode.Sihsk
+                    SearchSihsk(strBassui)
+                Case FK02.FK02Mode.Nounyu
+                    SearchNounyu(strBassui)
+                Case FK02.FK02Mode.Chokuso
+                    SearchChokuso(strBassui)
+                Case FK02.FK02Mode.Unsou
+                    SearchUnsou(strBassui)
+                Case FK02.FK02Mode.Soufu
+                    SearchSoufu(strBassui)
+                Case FK02.FK02Mode.Hin, FK02.FK02Mode.Hin_Multi
+                    SearchHin(strBassui)
+                Case FK02.FK02Mode.Tekiyou
+                    SearchTekiyou(strBassui)
+                Case FK02.FK02Mode.Koza
+                    SearchKoza(strBassui)
+            End Select
 
-        ' ImportRow copies values only into columns the target table has, so the pick list takes
-        ' the columns of the first result; rows picked earlier keep theirs.
-        If m_iniFK02Mode = FK02.FK02Mode.Hin_Multi AndAlso m_ds.Tables.Count > 0 _
-            AndAlso m_dtHinMulti.Columns.Count = 0 Then
-            m_dtHinMulti = m_ds.Tables(0).Clone()
-        End If
+            ' ImportRow copies values only into columns the target table has, so the pick list takes
+            ' the columns of the first result; rows picked earlier keep theirs.
+            If m_iniFK02Mode = FK02.FK02Mode.Hin_Multi AndAlso m_ds.Tables.Count > 0 _
+                AndAlso m_dtHinMulti.Columns.Count = 0 Then
+                m_dtHinMulti = m_ds.Tables(0).Clone()
+            End If
+
+        Catch ex As Exception
+            ' RunWorkerCompleted binds nothing when m_ds has no table, so the error is shown here.
+            Dim st As StackFrame = (New StackTrace).GetFrame(0)
+            strMSG = ex.Message & vbCrLf & vbCrLf & st.GetMethod.ReflectedType.ToString & vbCrLf & st.GetMethod.Name
+            m_ds.Tables.Clear()
+        Finally
+            If strMSG <> "" Then
+                MessageBox.Show(strMSG, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End If
+        End Try
 
         e.Result = C_OK
 
@@ -96,7 +109,8 @@ Partial Public Class FRM_FK02_001
     ''' </summary>
     Private Function SplitBassui(ByVal PI_Text As String) As String()
         Dim lst As New List(Of String)
-        For Each strWord As String In Replace(PI_Text, "　", " ").Split(" "c)
+        ' An empty box can give Nothing, and Replace keeps Nothing as it is.
+        For Each strWord As String In If(PI_Text, "").Replace("　", " ").Split(" "c)
             If strWord.Trim <> "" Then lst.Add(strWord.Trim)
         Next
         Return lst.ToArray()

@@ -30,8 +30,10 @@ Friend Module MstDataUtil
     ''' <summary>
     ''' DataRow の列を構造体の同名（対応表）項目に入れる。行にない列・構造体にない項目は飛ばす。
     ''' </summary>
-    Friend Sub RowToStruct(Of T)(ByVal PI_Row As DataRow, ByRef PO_Struct As T, ByVal PI_Cols As IEnumerable(Of typCol))
-        Dim boxed As Object = PO_Struct
+    Friend Sub RowToStruct(Of T As Structure)(ByVal PI_Row As DataRow, ByRef PO_Struct As T, ByVal PI_Cols As IEnumerable(Of typCol))
+        ' Held as ValueType, not Object: Visual Basic copies a boxed structure whenever an Object
+        ' holding it is passed on, so SetValue would change a copy.
+        Dim boxed As ValueType = CType(CObj(PO_Struct), ValueType)
         Dim tp As Type = GetType(T)
         For Each col As typCol In PI_Cols
             If Not PI_Row.Table.Columns.Contains(col.ColNm) Then Continue For
@@ -39,7 +41,7 @@ Friend Module MstDataUtil
             If fi Is Nothing Then Continue For
             fi.SetValue(boxed, ToFieldValue(PI_Row.Item(col.ColNm), fi.FieldType))
         Next
-        PO_Struct = CType(boxed, T)
+        PO_Struct = CType(CObj(boxed), T)
     End Sub
 
     ''' <summary>

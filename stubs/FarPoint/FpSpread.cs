@@ -1,5 +1,5 @@
 // Stands in for FarPoint Spread for Windows Forms (outside code that cannot be had here):
-// the spread control. It shows its active sheet through a DataGridView that it paints itself
+// the spread control. It shows its active sheet through its own grid control (SpreadGrid), painted
 // (cell types, spans, colours, borders, multi-row headers), moves the active cell with the
 // keyboard and mouse (LeaveCell/EnterCell), lets the user type into unlocked cells through a
 // text box laid over the cell, and raises the events that the project handles.
