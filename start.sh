@@ -8,6 +8,6 @@ cd "$(dirname "$0")"
 bash tools/db.sh
 export MONO_IOMAP=all
 cd bin
-run=(mono FkHb_MENU.exe 0001 9999 T01 PC01)
+run=(mono FkHb_C00.exe 0001 9999 T01 PC01)
 if [ -z "${DISPLAY:-}" ]; then run=(xvfb-run -a -s "-screen 0 1280x1024x24" "${run[@]}"); fi
 exec "${run[@]}"

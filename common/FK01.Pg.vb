@@ -64,10 +64,12 @@ Partial Public Module FK01
             If ClearDeadEntries(PO_ErrMsg) < 0 Then Exit Function
 
             ' One statement checks and registers, so two terminals cannot both pass the check.
+            ' The values in the SELECT list carry their column's type, so each parameter has one type
+            ' wherever it stands (a server that types parameters by use needs it).
             Dim intRows As Integer = 0
             Dim strSql As String =
                 "INSERT INTO C14_ACTIVE_PG (KAISYA_CD, TANID, PG_ID, HWND, PROCESS_ID, TANMATU_NM, TAN_CD, TRK_YMD)" &
-                " SELECT @p0, @p1, @p2, 0, 0, @p3, @p4, GETDATE()" &
+                " SELECT CAST(@p0 AS NVARCHAR(4)), CAST(@p1 AS NVARCHAR(20)), CAST(@p2 AS NVARCHAR(10)), 0, 0, CAST(@p3 AS NVARCHAR(64)), CAST(@p4 AS NVARCHAR(4)), GETDATE()" &
                 " WHERE NOT EXISTS (SELECT 1 FROM C14_ACTIVE_PG AS A WHERE A.KAISYA_CD = @p0 AND A.TANID = @p1 AND A.PG_ID = @p2)" &
                 " AND NOT EXISTS (SELECT 1 FROM C14_ACTIVE_PG AS A" &
                 "   INNER JOIN C12_PROGRAM AS P ON P.PG_ID = A.PG_ID" &

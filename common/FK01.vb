@@ -56,7 +56,7 @@ Partial Public Module FK01
     Public gunyCHECK_YOSINGAKU As FKDef.genmCheck3Type
     Public gunyCHECK_ZAIKO As FKDef.genmCheck3Type
     Public gunyDEN_SEARCH_TOP As Integer
-    Public gunyFB_HIKI_NYUKIN_OPTION As Integer
+    Public gunyFB_HIKI_NYUKIN_OPTION As FKDef.genmFbHikiNyukinOption
     Public gunyGENKA_HOU As FKDef.genmGenkaHou
     Public gunyHAISO_SET_DEFAULT_TANTO As FKDef.genmHaisoDefaultTanto
     Public gunyHAISO_SET_DEFAULT_TIME As Integer
@@ -340,6 +340,10 @@ Partial Public Module FK01
         Try
             Dim lst As New List(Of gtypUnyoInfo)
             If FK01_GetUnyoInfo("", "", "", lst, PO_ErrMsg) < 0 Then Exit Function
+            ' A company without a row of a setting gets the empty value, not the previous company's.
+            For Each fld As FieldInfo In GetType(FK01).GetFields()
+                If fld.Name.StartsWith("guny") Then fld.SetValue(Nothing, If(fld.FieldType Is GetType(String), "", Activator.CreateInstance(fld.FieldType)))
+            Next
             For Each udtUnyo As gtypUnyoInfo In lst
                 Dim fld As FieldInfo = GetType(FK01).GetField("guny" & udtUnyo.UNYO_KEY)
                 If fld Is Nothing Then

@@ -1387,6 +1387,14 @@ Public Module FKDef
     ''' <summary>
     ''' 処理権限: the permission bits that FK01_Kengen_CanExecute checks (127 every right).
     ''' </summary>
+    ''' <summary>
+    ''' FB引落入金オプション（運用設定 FB_HIKI_NYUKIN_OPTION）
+    ''' </summary>
+    Enum genmFbHikiNyukinOption
+        Nasi
+        Ari
+    End Enum
+
     Enum genmProcKengen
         msseiWrite = 127
     End Enum

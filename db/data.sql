@@ -308,3 +308,9 @@ INSERT INTO M61_KIKAN_TNK (KAISYA_CD, HIN_CD, KIKAN_TNK_FL, LINE_NO, KIKAN_NM, T
     ('0001', '', 0, 1, N'1日', 0, 1, 100, 0, 0, '9999', 0),
     ('0001', '', 0, 2, N'1週間', 0, 7, 250, 0, 0, '9999', 0),
     ('0001', '', 0, 3, N'上限', 999, 999, 500, 0, 0, '9999', 0);
+
+-- Programs that the menu names and no part builds yet: its items show, and a start says the exe is missing.
+INSERT INTO C12_PROGRAM (PG_ID, PG_NM, KYOKA_KBN, HAITA_KEY) VALUES
+ ('C02', N'ライセンス追加・延長', 127, ''), ('C16', N'操作ログ照会', 127, ''),
+ ('C83', N'奉行i仕訳データ作成', 127, ''), ('C84', N'会計大臣仕訳データ作成', 127, ''),
+ ('F23', N'奉行i連携設定', 127, ''), ('F24', N'会計大臣連携設定', 127, '');

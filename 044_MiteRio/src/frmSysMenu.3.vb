@@ -395,7 +395,7 @@ Partial Public Class frmSysMenu
 
             If GcnnMain.m_DBServerFl = Com01Def.genmDBServerFl.Cloud Then
                 LnkName = "ﾛｰｶﾙﾏｼｰﾝ名 : " & gstrTanmatuName & "  /Connection : SQL Azure"
-            ElseIf GcnnMain.m_DBServerFl = Com01Def.genmDBServerFl.Cloud Then
+            ElseIf GcnnMain.m_DBServerFl = Com01Def.genmDBServerFl.Self Then
                 LnkName = "ﾛｰｶﾙﾏｼｰﾝ名 : " & gstrTanmatuName & "  /Connection : SQL Azure(Self)"
             Else
                 LnkName = "ﾛｰｶﾙﾏｼｰﾝ名 : " & gstrTanmatuName & "  /Connection : LAN"
