@@ -4,19 +4,20 @@
 Public Module Com01Def
 
     ''' <summary>
-    ''' Result of a Com01 call. Ok is 0, so callers may also test "&lt;&gt; 0".
+    ''' Result of a Com01 call: Ok is 0, no rows is the positive 15 (the "no data" code that the
+    ''' callers pass on), and the failures are negative, so callers test "&lt; 0" for an error.
     ''' </summary>
     Public Enum Com01Err
         ''' <summary>正常</summary>
         Ok = 0
         ''' <summary>該当データなし</summary>
-        Inv = 1
-        ''' <summary>ロックタイムアウト・デッドロック</summary>
-        LockErr = 2
+        Inv = 15
         ''' <summary>キー重複</summary>
-        PrKeyErr = 3
+        PrKeyErr = -100
+        ''' <summary>ロックタイムアウト・デッドロック</summary>
+        LockErr = -115
         ''' <summary>その他のエラー</summary>
-        Ers = 9
+        Ers = -255
     End Enum
 
     ''' <summary>

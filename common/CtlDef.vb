@@ -11,7 +11,7 @@ Public Module CtlDef
     ''' <summary>入力できない項目・列の背景色</summary>
     Public ReadOnly lockedBackColor As Color = Color.FromArgb(224, 224, 224)
     ''' <summary>フォーカスのある入力項目の背景色</summary>
-    Public ReadOnly focusBackColor As Color = Color.FromArgb(255, 255, 192)
+    Friend ReadOnly focusBackColor As Color = Color.FromArgb(255, 255, 192)
     ''' <summary>メモボタンの色（メモあり）</summary>
     Public ReadOnly btnColorMemoOn As Color = Color.FromArgb(255, 153, 0)
     ''' <summary>メモボタンの色（メモなし）</summary>
@@ -20,16 +20,12 @@ Public Module CtlDef
 
 #Region "列挙"
     ''' <summary>
-    ''' 商品コード入力（Ctl_GcCdBox.orgNeedHinKouseihinFl）の構成品フラグ条件。値は
-    ''' FK02.FK02_Search_Hin の PI_KouseihinFL と同じ（-1: 条件なし）。
+    ''' 商品コード入力（Ctl_GcCdBox.orgNeedHinKouseihinFl）の構成品フラグ条件: no_Need (-1) reads every
+    ''' product; 0 and up are the values of FKDef.genmKouseiHinFl, as FK02_Search_Hin takes them.
     ''' </summary>
     Public Enum enmNeedHinKouseihinFlag As Integer
         ''' <summary>構成品フラグで絞らない</summary>
         no_Need = -1
-        ''' <summary>構成品でない商品だけ</summary>
-        NotKouseihin = 0
-        ''' <summary>構成品（セット品）だけ</summary>
-        Kouseihin = 1
     End Enum
 #End Region
 

@@ -364,14 +364,21 @@ Public Module SpdComm
         PI_Map.Put(New Keystroke(Keys.Enter, Keys.Shift), SpreadActions.MoveToPreviousColumnWrap)
     End Sub
 
-    ''' <summary>セルの位置と大きさ（スプレッドの中の座標。見えていなければ空）。エディタを重ねるのに使う。</summary>
+    ''' <summary>
+    ''' セルの位置と大きさ（スプレッドの親の座標。見えていなければ空）。エディタを重ねるのに使う:
+    ''' the callers place their editors beside the spread in the same container and set the
+    ''' editor's Top / Left from this rectangle as it is.
+    ''' </summary>
     Public Function GetCellRectangle(ByRef PI_Spd As FpSpread, ByRef PI_Sheet As SheetView, ByVal PI_Row As Integer, ByVal PI_Col As Integer) As Rectangle
         If PI_Spd Is Nothing Then Return Rectangle.Empty
         If PI_Sheet IsNot Nothing AndAlso PI_Spd.ActiveSheet IsNot PI_Sheet Then
             Dim idx As Integer = PI_Spd.Sheets.IndexOf(PI_Sheet)
             If idx >= 0 Then PI_Spd.ActiveSheetIndex = idx
         End If
-        Return PI_Spd.GetCellRectangle(0, 0, PI_Row, PI_Col)
+        Dim rect As Rectangle = PI_Spd.GetCellRectangle(0, 0, PI_Row, PI_Col)
+        If rect.IsEmpty Then Return rect
+        rect.Offset(PI_Spd.Left, PI_Spd.Top)
+        Return rect
     End Function
 
     ''' <summary>

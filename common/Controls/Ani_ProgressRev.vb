@@ -15,7 +15,8 @@ Public Class Ani_ProgressRev
     Private WithEvents m_timer As System.Windows.Forms.Timer
     Private m_topDot As Integer = 0
     Private m_topDotColor As Color = Color.OrangeRed
-    Private m_dotColor As Color = Color.FromArgb(200, 200, 200)
+    ''' <summary>点灯していない点の色</summary>
+    Private ReadOnly m_dotColor As Color = Color.FromArgb(200, 200, 200)
 
     Public Sub New()
         MyBase.New()
@@ -59,17 +60,6 @@ Public Class Ani_ProgressRev
         End Set
     End Property
 
-    ''' <summary>点灯していない点の色</summary>
-    Public Property DotColor() As Color
-        Get
-            Return m_dotColor
-        End Get
-        Set(ByVal value As Color)
-            m_dotColor = value
-            Invalidate()
-        End Set
-    End Property
-
     ''' <summary>表示して動かし始める</summary>
     Public Sub StartDsp()
         m_topDot = 0
@@ -84,14 +74,6 @@ Public Class Ani_ProgressRev
         m_timer.Stop()
         Me.Visible = False
     End Sub
-
-    ''' <summary>動いている間 True</summary>
-    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public ReadOnly Property IsRunning() As Boolean
-        Get
-            Return m_timer.Enabled
-        End Get
-    End Property
 
     Private Sub m_timer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles m_timer.Tick
         m_topDot = (m_topDot + 1) Mod (C_DOT_COUNT + C_TAIL)

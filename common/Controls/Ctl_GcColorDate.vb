@@ -75,7 +75,7 @@ Public Class Ctl_GcColorDate
 
     ''' <summary>カレンダーが開いていれば True</summary>
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public ReadOnly Property IsDropDownOpen() As Boolean
+    Friend ReadOnly Property IsDropDownOpen() As Boolean
         Get
             Return MyBase.IsDroppedDown
         End Get

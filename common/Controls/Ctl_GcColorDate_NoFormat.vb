@@ -92,7 +92,7 @@ Public Class Ctl_GcColorDate_NoFormat
 
     ''' <summary>カレンダーが開いていれば True</summary>
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public ReadOnly Property IsDropDownOpen() As Boolean
+    Friend ReadOnly Property IsDropDownOpen() As Boolean
         Get
             Return MyBase.IsDroppedDown
         End Get

@@ -113,7 +113,7 @@ Public Class Ctl_GcColorNum
 
     ''' <summary>一覧（ドロップダウン）が開いていれば True</summary>
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public ReadOnly Property IsDropDownOpen() As Boolean
+    Friend ReadOnly Property IsDropDownOpen() As Boolean
         Get
             Return MyBase.IsDroppedDown
         End Get

@@ -36,7 +36,7 @@ Public Class Ctl_GcColorText
 
     ''' <summary>一覧（ドロップダウン）が開いていれば True</summary>
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public ReadOnly Property IsDropDownOpen() As Boolean
+    Friend ReadOnly Property IsDropDownOpen() As Boolean
         Get
             Return MyBase.IsDroppedDown
         End Get

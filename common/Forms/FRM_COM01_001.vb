@@ -36,14 +36,14 @@ Public Class FRM_COM01_001
 
 #Region "定数"
     ''' <summary>ファンクションボタンの色（通常・処理中）</summary>
-    Public Shared ReadOnly C_BTN_BACKCOLOR As Color = Color.FromArgb(51, 153, 153)
-    Public Shared ReadOnly C_BTN_FORECOLOR As Color = Color.White
-    Public Shared ReadOnly C_BTN_INUSE_BACKCOLOR As Color = Color.FromArgb(255, 153, 0)
+    Friend Shared ReadOnly C_BTN_BACKCOLOR As Color = Color.FromArgb(51, 153, 153)
+    Friend Shared ReadOnly C_BTN_FORECOLOR As Color = Color.White
+    Friend Shared ReadOnly C_BTN_INUSE_BACKCOLOR As Color = Color.FromArgb(255, 153, 0)
     ''' <summary>タイトル帯の色</summary>
-    Public Shared ReadOnly C_TITLE_BACKCOLOR As Color = Color.FromArgb(40, 74, 102)
-    Public Shared ReadOnly C_TITLE_FORECOLOR As Color = Color.White
+    Friend Shared ReadOnly C_TITLE_BACKCOLOR As Color = Color.FromArgb(40, 74, 102)
+    Friend Shared ReadOnly C_TITLE_FORECOLOR As Color = Color.White
     ''' <summary>画面の背景色</summary>
-    Public Shared ReadOnly C_FORM_BACKCOLOR As Color = Color.FromArgb(240, 245, 240)
+    Friend Shared ReadOnly C_FORM_BACKCOLOR As Color = Color.FromArgb(240, 245, 240)
 
     Private Const C_TITLE_HEIGHT As Integer = 34
     Private Const C_FOOT_HEIGHT As Integer = 42
@@ -278,7 +278,7 @@ Public Class FRM_COM01_001
                 btn.BackColor = C_BTN_BACKCOLOR
                 btn.Enabled = False
         End Select
-        ' The click that ends a run may come after the form was re-enabled; the band repaints at once.
+        ' Repainted at once: the run that follows often keeps the UI thread busy.
         btn.Refresh()
     End Sub
 
@@ -287,7 +287,7 @@ Public Class FRM_COM01_001
     ''' the focus moves to it (so the edited field validates and may refuse), then it is clicked.
     ''' Returns True when the click ran.
     ''' </summary>
-    Public Function PressSyoriBtn(ByVal PI_Idx As SyoriBtnIdxCom) As Boolean
+    Protected Function PressSyoriBtn(ByVal PI_Idx As SyoriBtnIdxCom) As Boolean
         Dim btn As Button = GetSyoriBtn(PI_Idx)
         If btn Is Nothing OrElse Not btn.CanSelect Then Return False
         If Not btn.Focused Then

@@ -81,7 +81,7 @@ Public Class FRM_COM01_Preview
         Me.pnlFoot.Controls.Add(Me.btnExcel)
         Me.pnlFoot.Controls.Add(Me.btnClose)
         Me.pnlFoot.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.pnlFoot.Height = 40
+        Me.pnlFoot.Size = New System.Drawing.Size(716, 40)
         Me.pnlFoot.Name = "pnlFoot"
         Me.pnlFoot.TabIndex = 0
         '

@@ -254,22 +254,13 @@ Public Class FRM_COM09_001
         End If
     End Sub
 
-    ''' <summary>The user cannot close the window; the run closes it (Close from code).</summary>
-    Protected Overrides Sub OnFormClosing(ByVal e As System.Windows.Forms.FormClosingEventArgs)
-        If e.CloseReason = CloseReason.UserClosing AndAlso m_blnCanCancel AndAlso Not m_blnCancel AndAlso Not m_closeFromCode Then
-            e.Cancel = True
-            btnCancel_Click(btnCancel, EventArgs.Empty)
-            Exit Sub
-        End If
-        MyBase.OnFormClosing(e)
-    End Sub
-
-    Private m_closeFromCode As Boolean = False
-
-    ''' <summary>画面を閉じる（呼び出し元から）</summary>
-    Public Shadows Sub Close()
-        m_closeFromCode = True
-        If Not Me.IsDisposed Then MyBase.Close()
+    ''' <summary>
+    ''' A window that goes away before the run ends (the owner closes, Alt+F4) stops the run: the
+    ''' caller's next CancelClicked is True. Calls after that do nothing.
+    ''' </summary>
+    Protected Overrides Sub OnFormClosed(ByVal e As System.Windows.Forms.FormClosedEventArgs)
+        m_blnCancel = True
+        MyBase.OnFormClosed(e)
     End Sub
 
 End Class
