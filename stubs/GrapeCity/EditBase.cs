@@ -15,6 +15,7 @@ namespace GrapeCity.Win.Editors
         private readonly DropDownArrow _dropButton;
         private bool _showDropButton;
         private ToolStripDropDown _popup;
+        private ToolStripDropDown _closedPopup;
         private Color _disabledBackColor = SystemColors.Control;
         private Color _disabledForeColor = SystemColors.GrayText;
         private Color _enabledBackColor = Color.Empty;
@@ -133,13 +134,15 @@ namespace GrapeCity.Win.Editors
             if (e.Cancel) return;
             Control content = CreateDropDownContent();
             if (content == null) return;
+            if (_closedPopup != null) { _closedPopup.Dispose(); _closedPopup = null; }
             var popup = new EditorPopup(this) { AutoSize = true, Padding = Padding.Empty };
             var host = new ToolStripControlHost(content) { Margin = Padding.Empty, Padding = Padding.Empty, AutoSize = false, Size = content.Size };
             popup.Items.Add(host);
             popup.Closed += (s, ev) =>
             {
-                // disposed here, not by a finalizer after the display is gone
-                BeginInvoke(new Action(popup.Dispose));
+                // Mono's message loop still refers to a closed drop-down after the click that closed
+                // it, so it is disposed only when the next one opens or the editor goes.
+                _closedPopup = popup;
                 if (_popup == popup) _popup = null;
                 _closedAt = Environment.TickCount;
                 OnDropDownClosed(EventArgs.Empty);
@@ -231,6 +234,7 @@ namespace GrapeCity.Win.Editors
             if (disposing)
             {
                 if (_popup != null) { _popup.Dispose(); _popup = null; }
+                if (_closedPopup != null) { _closedPopup.Dispose(); _closedPopup = null; }
                 _dropButton.Parent?.Controls.Remove(_dropButton);
                 _dropButton.Dispose();
             }
