@@ -15,7 +15,6 @@ Namespace M61
 
         Private m_host As Control
         Private m_context As SynchronizationContext
-        Private ReadOnly m_hostLock As New Object
 
         ''' <summary>
         ''' The synchronization context of the tests' UI thread: what a background worker reports is
@@ -44,60 +43,19 @@ Namespace M61
         End Class
 
         ''' <summary>
-        ''' Runs PI_Body on the tests' UI thread and waits; an exception there fails the caller. All
-        ''' tests share one UI thread with a message loop, as a program has, and its own
-        ''' synchronization context (HostContext) while a body runs.
+        ''' Runs PI_Body on the tests' UI thread (TestUiThread) and waits, with its own
+        ''' synchronization context (HostContext) while the body runs.
         ''' </summary>
         Public Sub Run(ByVal PI_Body As Action)
-            Dim host As Control = UiHost()
-            Dim err As Exception = Nothing
-            Dim done As New ManualResetEvent(False)
-            host.BeginInvoke(New Action(Sub()
-                                            Dim autoInstall As Boolean = WindowsFormsSynchronizationContext.AutoInstall
-                                            Dim previous As SynchronizationContext = SynchronizationContext.Current
-                                            Try
-                                                ' New controls must not put Windows Forms' own context back.
-                                                WindowsFormsSynchronizationContext.AutoInstall = False
-                                                SynchronizationContext.SetSynchronizationContext(m_context)
-                                                PI_Body()
-                                            Catch ex As Exception
-                                                err = ex
-                                            Finally
-                                                SynchronizationContext.SetSynchronizationContext(previous)
-                                                WindowsFormsSynchronizationContext.AutoInstall = autoInstall
-                                                done.Set()
-                                            End Try
-                                        End Sub))
-            If Not done.WaitOne(TimeSpan.FromMinutes(3)) Then
-                Throw New TimeoutException("UI test did not end within 3 minutes")
+            If m_host Is Nothing Then
+                m_host = UiHost()
+                m_context = New HostContext()
             End If
-            If err IsNot Nothing Then
-                Throw New Exception(err.GetType().Name & ": " & err.Message, err)
-            End If
+            RunOnUiThread(Sub()
+                              SynchronizationContext.SetSynchronizationContext(m_context)
+                              PI_Body()
+                          End Sub)
         End Sub
-
-        ''' <summary>The control of the UI thread (started on first use, a background thread).</summary>
-        Private Function UiHost() As Control
-            SyncLock m_hostLock
-                If m_host IsNot Nothing Then Return m_host
-                Dim ready As New ManualResetEvent(False)
-                Dim t As New Thread(Sub()
-                                        Dim c As New Control()
-                                        c.CreateControl()
-                                        Dim h As IntPtr = c.Handle
-                                        m_host = c
-                                        m_context = New HostContext()
-                                        ready.Set()
-                                        Application.Run()
-                                    End Sub)
-                t.IsBackground = True
-                t.SetApartmentState(ApartmentState.STA)
-                t.Name = "Tests UI"
-                t.Start()
-                ready.WaitOne()
-                Return m_host
-            End SyncLock
-        End Function
 
         ''' <summary>Runs the message loop until PI_Until is True (fails after PI_TimeoutMs).</summary>
         Public Sub Pump(ByVal PI_Until As Func(Of Boolean), Optional ByVal PI_TimeoutMs As Integer = 20000, Optional ByVal PI_What As String = "")

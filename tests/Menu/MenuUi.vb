@@ -3,8 +3,8 @@ Imports System.Threading
 Imports System.Windows.Forms
 
 ''' <summary>
-''' Runs the menu's Windows Forms code without a person at the screen: Run gives the test body an
-''' STA thread of its own with a message loop and a synchronization context of its own, Pump lets
+''' Runs the menu's Windows Forms code without a person at the screen: Run gives the test body a
+''' UI thread with a message loop and a synchronization context of its own, Pump lets
 ''' that loop run until a condition holds, Member reads a control or field of a form that code
 ''' outside the form cannot reach, ClickControl and ClickItem raise a Click as the mouse does.
 ''' </summary>
@@ -13,35 +13,21 @@ Public Module MenuUi
     <ThreadStatic> Private m_context As PumpContext
 
     ''' <summary>
-    ''' Runs PI_Body on a new STA thread and waits; an exception there fails the caller. The thread
-    ''' gets a PumpContext that Pump and PumpFor run: Mono's Windows Forms context sends every
-    ''' report of a background worker to the first UI thread of the process (one that an earlier
-    ''' test ended), so without it the menu's background worker would never report back to the
-    ''' thread of its form as it does in the program.
+    ''' Runs PI_Body on the tests' UI thread (TestUiThread) and waits, with a PumpContext that Pump
+    ''' and PumpFor run: Mono's Windows Forms context sends every report of a background worker to
+    ''' the first UI thread that used it, so without it the menu's background worker would not
+    ''' report back to the thread of its form as it does in the program.
     ''' </summary>
     Public Sub Run(ByVal PI_Body As Action)
-        Dim err As Exception = Nothing
-        Dim autoInstall As Boolean = WindowsFormsSynchronizationContext.AutoInstall
-        WindowsFormsSynchronizationContext.AutoInstall = False
-        Try
-            Dim t As New Thread(Sub()
-                                    Try
-                                        m_context = New PumpContext()
-                                        SynchronizationContext.SetSynchronizationContext(m_context)
-                                        PI_Body()
-                                    Catch ex As Exception
-                                        err = ex
-                                    Finally
-                                        m_context = Nothing
-                                    End Try
-                                End Sub)
-            t.SetApartmentState(ApartmentState.STA)
-            t.Start()
-            If Not t.Join(TimeSpan.FromMinutes(3)) Then Throw New TimeoutException("UI test did not end within 3 minutes")
-        Finally
-            WindowsFormsSynchronizationContext.AutoInstall = autoInstall
-        End Try
-        If err IsNot Nothing Then Throw New Exception(err.GetType().Name & ": " & err.Message & vbLf & err.StackTrace, err)
+        RunOnUiThread(Sub()
+                          Try
+                              m_context = New PumpContext()
+                              SynchronizationContext.SetSynchronizationContext(m_context)
+                              PI_Body()
+                          Finally
+                              m_context = Nothing
+                          End Try
+                      End Sub)
     End Sub
 
     ''' <summary>Runs the Windows Forms messages and the callbacks posted to this thread once.</summary>
