@@ -107,6 +107,20 @@ Public Module CtlDef
         End If
     End Sub
 
+    ''' <summary>↑↓←→ のキー（修飾キーは問わない）なら True</summary>
+    Friend Function IsArrowKey(ByVal PI_KeyData As Keys) As Boolean
+        Select Case PI_KeyData And Keys.KeyCode
+            Case Keys.Up, Keys.Down, Keys.Left, Keys.Right
+                Return True
+        End Select
+        Return False
+    End Function
+
+    ''' <summary>Alt なしで押された ↑↓←→ なら True（orgDisableArrowKeys の入力項目が KeyDownArrow を起こすキー）</summary>
+    Friend Function IsArrowKey(ByVal e As KeyEventArgs) As Boolean
+        Return Not e.Alt AndAlso IsArrowKey(e.KeyCode)
+    End Function
+
     ''' <summary>名前が除外リストにあれば True</summary>
     Private Function IsExcept(ByVal PI_Control As Control, ByVal PI_ExceptCtlNm() As String) As Boolean
         If PI_ExceptCtlNm Is Nothing OrElse PI_Control Is Nothing Then Return False

@@ -179,10 +179,17 @@ Partial Public Module FK01
     ''' settings. Returns 0, or -1 with PO_ErrMsg (shown first when PI_MsgFl).
     ''' </summary>
     Public Function FK01_Initialize(ByVal PI_MsgFl As Boolean, ByRef PO_ErrMsg As String) As Integer
+        Return FK01_Initialize(PI_MsgFl, PO_ErrMsg, Environment.GetCommandLineArgs().Skip(1).ToArray())
+    End Function
+
+    ''' <summary>
+    ''' FK01_Initialize with the start arguments given instead of this process's command line.
+    ''' </summary>
+    Public Function FK01_Initialize(ByVal PI_MsgFl As Boolean, ByRef PO_ErrMsg As String, ByVal PI_Args() As String) As Integer
         FK01_Initialize = -1
         PO_ErrMsg = ""
         Try
-            Dim strArgs() As String = Environment.GetCommandLineArgs().Skip(1).SelectMany(Function(s) s.Split(" "c)).Where(Function(s) s <> "").ToArray()
+            Dim strArgs() As String = PI_Args.SelectMany(Function(s) s.Split(" "c)).Where(Function(s) s <> "").ToArray()
             If strArgs.Length < 4 Then
                 PO_ErrMsg = "起動引数が不足しています。メインメニューから起動して下さい。"
                 Exit Try
@@ -258,11 +265,12 @@ Partial Public Module FK01
     End Function
 
     ''' <summary>
-    ''' Folders under the program folder (where MiteRio.Common.dll lies): Xls templates, Img,
+    ''' Folders under the program folder (where MiteRio.Common.dll was loaded from): Xls templates, Img,
     ''' Rep output, Reg settings, and per-terminal settings, temporary files and logs.
     ''' </summary>
     Private Sub SetFolders()
-        gstrExeDirNm = Path.GetDirectoryName(GetType(FK01).Assembly.Location)
+        ' CodeBase, not Location: a test runner's shadow copy of the assembly lies elsewhere.
+        gstrExeDirNm = Path.GetDirectoryName(New Uri(GetType(FK01).Assembly.CodeBase).LocalPath)
         gstrDirNm = gstrExeDirNm
         gstrXlsDirNm = Path.Combine(gstrExeDirNm, "Xls")
         gstrImgDirNm = Path.Combine(gstrExeDirNm, "Img")

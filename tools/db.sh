@@ -101,7 +101,7 @@ start_pg() {
   fi
   as_pg "$PGBIN/pg_ctl" -D "$PGDATA" -l "$PGLOG" -w -t 60 \
     -o "-p $PGPORT -c listen_addresses=127.0.0.1 -c unix_socket_directories='' -c fsync=off -c synchronous_commit=off -c full_page_writes=off -c max_connections=200 -c deadlock_timeout=1s" \
-    start >/dev/null 9>&- || { tail -20 "$PGLOG" >&2; exit 1; }
+    start >/dev/null 3>&- 4>&- 5>&- 6>&- 7>&- 8>&- 9>&- || { tail -20 "$PGLOG" >&2; exit 1; }
 }
 
 stop_pg() {
@@ -148,7 +148,8 @@ start_stub() {
   fi
   if [ -z "$pid" ]; then
     if port_answers; then log "port $TDSPORT is taken by another process"; exit 1; fi
-    setsid nohup dotnet "$DLL" "${stub_args[@]}" >>"$RUN/sqlserver.log" 2>&1 </dev/null 9>&- &
+    # The servers keep no descriptor of the caller (a flock held by whoever ran this script).
+    setsid nohup dotnet "$DLL" "${stub_args[@]}" >>"$RUN/sqlserver.log" 2>&1 </dev/null 3>&- 4>&- 5>&- 6>&- 7>&- 8>&- 9>&- &
     echo "$! $stamp" >"$RUN/sqlserver.pid"
     pid=$!
   fi

@@ -1,43 +1,30 @@
 ''' <summary>
-''' 選択肢（ラジオボタン）: while it has the focus its background is CtlDef.focusBackColor; BackColor keeps
-''' (and returns) the colour that code or the designer set.
+''' 選択肢（ラジオボタン）: while it has the focus its background is CtlDef.focusBackColor; a BackColor set
+''' meanwhile is kept and comes back when the focus leaves.
 ''' </summary>
 Public Class Ctl_ColorRadio
     Inherits System.Windows.Forms.RadioButton
 
-    Private m_backColor As Color = Color.Empty
-    Private m_focusColored As Boolean = False
+    Private m_focus As CtlFocusColor
 
     ''' <summary>背景色（フォーカス中の色ではなく、設定された色）</summary>
     Public Overrides Property BackColor() As Color
         Get
-            If m_focusColored Then Return m_backColor
             Return MyBase.BackColor
         End Get
         Set(ByVal value As Color)
-            If m_focusColored Then
-                m_backColor = value
-            Else
-                MyBase.BackColor = value
-            End If
+            If Not m_focus.Keep(value) Then MyBase.BackColor = value
         End Set
     End Property
 
     Protected Overrides Sub OnEnter(ByVal e As System.EventArgs)
-        If Not m_focusColored Then
-            m_backColor = MyBase.BackColor
-            m_focusColored = True
-            MyBase.BackColor = CtlDef.focusBackColor
-        End If
+        If m_focus.Enter(MyBase.BackColor) Then MyBase.BackColor = CtlDef.focusBackColor
         MyBase.OnEnter(e)
     End Sub
 
     Protected Overrides Sub OnLeave(ByVal e As System.EventArgs)
         MyBase.OnLeave(e)
-        If m_focusColored Then
-            m_focusColored = False
-            MyBase.BackColor = m_backColor
-        End If
+        m_focus.Restore(Me)
     End Sub
 
 End Class

@@ -13,8 +13,7 @@ Public Class Ctl_GcColorDate_NoFormat
     ''' <summary>矢印キー（orgDisableArrowKeys のとき、KeyDown の代わり）</summary>
     Public Event KeyDownArrow As KeyEventHandler
 
-    Private m_backColor As Color = Color.Empty
-    Private m_focusColored As Boolean = False
+    Private m_focus As CtlFocusColor
     Private m_minValue As String = "0001/01/01"
     Private m_maxValue As String = "9999/12/31"
     Private m_invalidValueAction As ValueProcessOption = ValueProcessOption.Default
@@ -78,15 +77,10 @@ Public Class Ctl_GcColorDate_NoFormat
     ''' <summary>背景色（フォーカス中の色ではなく、設定された色）</summary>
     Public Overrides Property BackColor() As Color
         Get
-            If m_focusColored Then Return m_backColor
             Return MyBase.BackColor
         End Get
         Set(ByVal value As Color)
-            If m_focusColored Then
-                m_backColor = value
-            Else
-                MyBase.BackColor = value
-            End If
+            If Not m_focus.Keep(value) Then MyBase.BackColor = value
         End Set
     End Property
 
@@ -109,7 +103,7 @@ Public Class Ctl_GcColorDate_NoFormat
     End Function
 
     Protected Overrides Sub OnKeyDown(ByVal e As System.Windows.Forms.KeyEventArgs)
-        If m_disableArrowKeys AndAlso Ctl_GcColorNum.IsArrowKey(e) Then
+        If m_disableArrowKeys AndAlso CtlDef.IsArrowKey(e) Then
             RaiseEvent KeyDownArrow(Me, e)
             e.Handled = True
             Exit Sub
@@ -118,39 +112,23 @@ Public Class Ctl_GcColorDate_NoFormat
     End Sub
 
     Protected Overrides Function IsInputKey(ByVal keyData As System.Windows.Forms.Keys) As Boolean
-        If m_disableArrowKeys Then
-            Select Case keyData And Keys.KeyCode
-                Case Keys.Up, Keys.Down, Keys.Left, Keys.Right
-                    Return True
-            End Select
-        End If
+        If m_disableArrowKeys AndAlso CtlDef.IsArrowKey(keyData) Then Return True
         Return MyBase.IsInputKey(keyData)
     End Function
 
     Protected Overrides Sub OnEnter(ByVal e As System.EventArgs)
-        If Not m_focusColored AndAlso Not Me.ReadOnly Then
-            m_backColor = MyBase.BackColor
-            m_focusColored = True
-            MyBase.BackColor = CtlDef.focusBackColor
-        End If
+        If Not Me.ReadOnly AndAlso m_focus.Enter(MyBase.BackColor) Then MyBase.BackColor = CtlDef.focusBackColor
         MyBase.OnEnter(e)
     End Sub
 
     Protected Overrides Sub OnLeave(ByVal e As System.EventArgs)
         MyBase.OnLeave(e)
-        RestoreBackColor()
+        m_focus.Restore(Me)
     End Sub
 
     Protected Overrides Sub OnReadOnlyChanged(ByVal e As System.EventArgs)
-        If Me.ReadOnly Then RestoreBackColor()
+        If Me.ReadOnly Then m_focus.Restore(Me)
         MyBase.OnReadOnlyChanged(e)
-    End Sub
-
-    Private Sub RestoreBackColor()
-        If m_focusColored Then
-            m_focusColored = False
-            MyBase.BackColor = m_backColor
-        End If
     End Sub
 #End Region
 

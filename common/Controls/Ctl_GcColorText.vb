@@ -2,13 +2,13 @@ Imports System.ComponentModel
 
 ''' <summary>
 ''' 文字入力（InputMan GcTextBox）: while it has the focus and can be typed in, its background is
-''' CtlDef.focusBackColor; BackColor keeps (and returns) the colour that code or the designer set.
+''' CtlDef.focusBackColor; a BackColor
+''' set meanwhile is kept and comes back when the focus leaves.
 ''' </summary>
 Public Class Ctl_GcColorText
     Inherits GrapeCity.Win.Editors.GcTextBox
 
-    Private m_backColor As Color = Color.Empty
-    Private m_focusColored As Boolean = False
+    Private m_focus As CtlFocusColor
 
     Public Sub New()
         MyBase.New()
@@ -22,15 +22,10 @@ Public Class Ctl_GcColorText
     ''' <summary>背景色（フォーカス中の色ではなく、設定された色）</summary>
     Public Overrides Property BackColor() As Color
         Get
-            If m_focusColored Then Return m_backColor
             Return MyBase.BackColor
         End Get
         Set(ByVal value As Color)
-            If m_focusColored Then
-                m_backColor = value
-            Else
-                MyBase.BackColor = value
-            End If
+            If Not m_focus.Keep(value) Then MyBase.BackColor = value
         End Set
     End Property
 
@@ -43,29 +38,18 @@ Public Class Ctl_GcColorText
     End Property
 
     Protected Overrides Sub OnEnter(ByVal e As System.EventArgs)
-        If Not m_focusColored AndAlso Not Me.ReadOnly Then
-            m_backColor = MyBase.BackColor
-            m_focusColored = True
-            MyBase.BackColor = CtlDef.focusBackColor
-        End If
+        If Not Me.ReadOnly AndAlso m_focus.Enter(MyBase.BackColor) Then MyBase.BackColor = CtlDef.focusBackColor
         MyBase.OnEnter(e)
     End Sub
 
     Protected Overrides Sub OnLeave(ByVal e As System.EventArgs)
         MyBase.OnLeave(e)
-        RestoreBackColor()
+        m_focus.Restore(Me)
     End Sub
 
     Protected Overrides Sub OnReadOnlyChanged(ByVal e As System.EventArgs)
-        If Me.ReadOnly Then RestoreBackColor()
+        If Me.ReadOnly Then m_focus.Restore(Me)
         MyBase.OnReadOnlyChanged(e)
-    End Sub
-
-    Private Sub RestoreBackColor()
-        If m_focusColored Then
-            m_focusColored = False
-            MyBase.BackColor = m_backColor
-        End If
     End Sub
 
 End Class

@@ -15,7 +15,7 @@ Namespace M61
 
         Public Sub Seed()
             M61Env.Init()
-            Dim kai As String = M61Env.KaiCd
+            Dim kai As String = TestEnv.KaiCd
             Exec("DELETE FROM M61_KIKAN_TNK WHERE KAISYA_CD = @p0 AND HIN_CD IN (@p1, @p2, @p3, '')", kai, HinTnk, HinRit, HinNone)
             Exec("DELETE FROM M52_HIN WHERE KAISYA_CD = @p0 AND HIN_CD IN (@p1, @p2, @p3)", kai, HinTnk, HinRit, HinNone)
             Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = @p1", kai, FK01.gstrTanmatu)
@@ -30,7 +30,7 @@ Namespace M61
                     New String() {HinRit, "テスト足場", "幅 1.8m"},
                     New String() {HinNone, "テスト発電機", "2kVA"}}
                 Exec("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_KM, HIN_NM, HIN_NM2, HIN_RM, KAZEI_URICD, KAZEI_SIRCD, KNG_HSU_FL, SIYO_KBN, INPMAN)" &
-                     " VALUES (@p0, @p1, @p2, @p3, @p4, @p3, '110', '210', 0, 1, @p5)", kai, hin(0), hin(0), hin(1), hin(2), M61Env.InpMan)
+                     " VALUES (@p0, @p1, @p2, @p3, @p4, @p3, '110', '210', 0, 1, @p5)", kai, hin(0), hin(0), hin(1), hin(2), TestEnv.InpMan)
             Next
 
             ' T61A: prices (flag 1); T61B: rates (flag 0); '': the rates for every product without a set.
@@ -50,13 +50,13 @@ Namespace M61
                            ByVal PI_Mon As Integer, ByVal PI_Day As Integer, ByVal PI_Rit As Decimal, ByVal PI_Nuki As Decimal, ByVal PI_Komi As Decimal)
             Exec("INSERT INTO M61_KIKAN_TNK (KAISYA_CD, HIN_CD, KIKAN_TNK_FL, LINE_NO, KIKAN_NM, TO_MON, TO_DAY, KAKERIT, TNK_NUKI, TNK_KOMI, INPMAN, CNTER)" &
                  " VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9, @p10, 0)",
-                 M61Env.KaiCd, PI_Hin, PI_Fl, PI_LineNo, PI_Nm, PI_Mon, PI_Day, PI_Rit, PI_Nuki, PI_Komi, M61Env.InpMan)
+                 TestEnv.KaiCd, PI_Hin, PI_Fl, PI_LineNo, PI_Nm, PI_Mon, PI_Day, PI_Rit, PI_Nuki, PI_Komi, TestEnv.InpMan)
         End Sub
 
         ''' <summary>The saved periods of a product as "line:name:mon/day" joined by spaces, in line order.</summary>
         Public Function Saved(ByVal PI_Hin As String) As String
             Dim dt As DataTable = Query("SELECT LINE_NO, KIKAN_NM, TO_MON, TO_DAY FROM M61_KIKAN_TNK WHERE KAISYA_CD = @p0 AND HIN_CD = @p1 ORDER BY LINE_NO",
-                                        M61Env.KaiCd, PI_Hin)
+                                        TestEnv.KaiCd, PI_Hin)
             Dim parts As New List(Of String)
             For Each dr As DataRow In dt.Rows
                 parts.Add(CStr(dr("LINE_NO")) & ":" & CStr(dr("KIKAN_NM")) & ":" & CStr(dr("TO_MON")) & "/" & CStr(dr("TO_DAY")))
@@ -67,7 +67,7 @@ Namespace M61
         ''' <summary>The saved rows of a product, in line order.</summary>
         Public Function SavedRows(ByVal PI_Hin As String) As DataTable
             Return Query("SELECT LINE_NO, KIKAN_NM, TO_MON, TO_DAY, KAKERIT, TNK_NUKI, TNK_KOMI, KIKAN_TNK_FL, INPMAN FROM M61_KIKAN_TNK" &
-                         " WHERE KAISYA_CD = @p0 AND HIN_CD = @p1 ORDER BY LINE_NO", M61Env.KaiCd, PI_Hin)
+                         " WHERE KAISYA_CD = @p0 AND HIN_CD = @p1 ORDER BY LINE_NO", TestEnv.KaiCd, PI_Hin)
         End Function
 
     End Module

@@ -25,9 +25,9 @@ Namespace M61
             M61Env.Init()
             Dim exe As String = Path.Combine(FK01.gstrExeDirNm, "FkHb_M61.exe")
             Assert.True(File.Exists(exe), exe)
-            M61Env.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'T61'", M61Env.KaiCd)
+            TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'T61'", TestEnv.KaiCd)
             ' The menu starts "FkHb_<PG_ID>.exe <KaiCd> <InpMan> <Tanmatu> <TanmatuName>".
-            Dim psi As New ProcessStartInfo("mono", """" & exe & """ " & M61Env.KaiCd & " " & M61Env.InpMan & " T61 PCT61")
+            Dim psi As New ProcessStartInfo("mono", """" & exe & """ " & TestEnv.KaiCd & " " & TestEnv.InpMan & " T61 PCT61")
             psi.UseShellExecute = False
             psi.WorkingDirectory = FK01.gstrExeDirNm
             psi.EnvironmentVariables("MONO_IOMAP") = "all"
@@ -37,7 +37,7 @@ Namespace M61
                     Dim shown As Boolean = False
                     Do While sw.Elapsed.TotalSeconds < 60 AndAlso Not p.HasExited
                         ' The screen records its window in the running-program table when it shows.
-                        If M61Env.Query("SELECT HWND FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'T61' AND PG_ID = 'M61' AND HWND <> 0", M61Env.KaiCd).Rows.Count > 0 Then
+                        If TestEnv.Query("SELECT HWND FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'T61' AND PG_ID = 'M61' AND HWND <> 0", TestEnv.KaiCd).Rows.Count > 0 Then
                             shown = True
                             Exit Do
                         End If
@@ -47,7 +47,7 @@ Namespace M61
                 Finally
                     If Not p.HasExited Then p.Kill()
                     p.WaitForExit(10000)
-                    M61Env.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'T61'", M61Env.KaiCd)
+                    TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'T61'", TestEnv.KaiCd)
                 End Try
             End Using
         End Sub
@@ -166,7 +166,7 @@ Namespace M61
                            s.TypeInCell("1日")
                            s.TypeInCell(10D)
                            ' Enter on the row's last cell goes on to the next row.
-                           Assert.Equal(2, CInt(Ui.GetPrivate(s.Form, "m_curRow")))
+                           Assert.Equal(2, Ui.Member(Of Integer)(s.Form, "m_curRow"))
                            s.TypeInCell(0D)
                            s.TypeInCell(7D)
                            s.TypeInCell("1週間")
@@ -249,7 +249,7 @@ Namespace M61
                        For Each dr As DataRow In rows.Rows
                            Assert.Equal(1, CInt(dr("KIKAN_TNK_FL")))
                            Assert.Equal(0D, CDec(dr("KAKERIT")))
-                           Assert.Equal(M61Env.InpMan, CStr(dr("INPMAN")))
+                           Assert.Equal(TestEnv.InpMan, CStr(dr("INPMAN")))
                        Next
                    End Sub)
         End Sub
@@ -434,8 +434,8 @@ Namespace M61
         ''' </summary>
         Friend Shared Sub GoToCell(ByVal s As M61Screen, ByVal PI_Row As Integer, ByVal PI_Col As Integer)
             For i As Integer = 1 To 40
-                Dim r As Integer = CInt(Ui.GetPrivate(s.Form, "m_curRow"))
-                Dim c As Integer = CInt(Ui.GetPrivate(s.Form, "m_curCol"))
+                Dim r As Integer = Ui.Member(Of Integer)(s.Form, "m_curRow")
+                Dim c As Integer = Ui.Member(Of Integer)(s.Form, "m_curCol")
                 If r = PI_Row AndAlso c = PI_Col AndAlso s.Editor IsNot Nothing Then Exit Sub
                 Dim k As Keys
                 If r < PI_Row Then

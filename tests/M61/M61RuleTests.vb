@@ -170,7 +170,7 @@ Namespace M61
                                            Sub(s)
                                                M61JobTests.GoToCell(s, 0, M61Screen.ColRit)
                                                s.TypeInCell(150D)
-                                               M61Env.Exec("UPDATE M61_KIKAN_TNK SET CNTER = CNTER + 1 WHERE KAISYA_CD = @p0 AND HIN_CD = @p1", M61Env.KaiCd, M61Data.HinRit)
+                                               TestEnv.Exec("UPDATE M61_KIKAN_TNK SET CNTER = CNTER + 1 WHERE KAISYA_CD = @p0 AND HIN_CD = @p1", TestEnv.KaiCd, M61Data.HinRit)
                                            End Sub, inInput)
             Assert.Contains("他の端末または他の処理から更新処理が行われています。", msgs)
             Assert.True(inInput)

@@ -78,7 +78,7 @@ Namespace M61
         ''' <summary>The overlay editor over the active cell (the visible txtItiran* box), or Nothing.</summary>
         Public ReadOnly Property Editor As Control
             Get
-                Return CType(Ui.GetPrivate(Form, "m_curEditor"), Control)
+                Return Ui.Member(Of Control)(Form, "m_curEditor")
             End Get
         End Property
 

@@ -9,20 +9,17 @@ Imports MiteRio
 ''' that its rows of C01_TANMATU / C14_ACTIVE_PG touch no other test), program C00; folders in a
 ''' temporary folder, where the program folder (gstrExeDirNm) holds stand-in programs
 ''' FkHb_&lt;PG_ID&gt;.exe (shell scripts that write their arguments to FkHb_&lt;PG_ID&gt;.args);
-''' FK01.gcnnMain on the database stand-in named by FkHb.ini. Begin keeps every FK01 global and End
-''' puts them back, so other tests in this process see what they set. Db is a second connection for
-''' the tests' own rows and checks.
+''' FK01.gcnnMain on the database stand-in named by FkHb.ini (TestEnv, whose Db, Exec and Query
+''' the tests use for their own rows and checks). Begin keeps every FK01 global and End puts them
+''' back, so other tests in this process see what they set.
 ''' </summary>
 Public Module MenuEnv
 
-    Public Const KaiCd As String = "0001"
-    Public Const InpMan As String = "9999"
     Public Const Tanmatu As String = "TMENU"
     Public Const TanmatuName As String = "PCMENU"
     ''' <summary>A company of the tests' own (switch, delete), removed again by End.</summary>
     Public Const TestKaiCd As String = "0T99"
 
-    Private m_db As Com01
     Private m_saved As Dictionary(Of FieldInfo, Object)
     Public WorkDir As String
     Public ExeDir As String
@@ -31,21 +28,6 @@ Public Module MenuEnv
     Public ReadOnly Property MenuAsm As Assembly
         Get
             Return GetType(frmSysMenu).Assembly
-        End Get
-    End Property
-
-    ''' <summary>A connection of the tests' own (not FK01.gcnnMain).</summary>
-    Public ReadOnly Property Db As Com01
-        Get
-            If m_db Is Nothing Then m_db = Connect()
-            Return m_db
-        End Get
-    End Property
-
-    ''' <summary>The tests' build folder (where FkHb.ini is), also when the runner shadow-copies.</summary>
-    Private ReadOnly Property BinDir As String
-        Get
-            Return Path.GetDirectoryName(New Uri(GetType(MenuEnv).Assembly.CodeBase).LocalPath)
         End Get
     End Property
 
@@ -61,31 +43,9 @@ Public Module MenuEnv
         Directory.CreateDirectory(ExeDir)
         Directory.CreateDirectory(Path.Combine(WorkDir, "Manual"))
 
-        FK01.gstrKaiCd = KaiCd
-        FK01.gstrInpMan = InpMan
-        FK01.gstrTanmatu = Tanmatu
-        FK01.gstrTanmatuName = TanmatuName
-        FK01.gstrPgID = "C00"
-        FK01.gstrExeDirNm = ExeDir
-        FK01.gstrDirNm = ExeDir
-        FK01.gstrXlsDirNm = Path.Combine(ExeDir, "Xls")
-        FK01.gstrImgDirNm = Path.Combine(ExeDir, "Img")
-        FK01.gstrRepDirNm = Path.Combine(WorkDir, "Rep")
-        FK01.gstrRegDirNm = Path.Combine(WorkDir, "Reg")
-        FK01.gstrMyRegDirNm = Path.Combine(FK01.gstrRegDirNm, Tanmatu)
-        FK01.gstrMyTmpDirNm = Path.Combine(WorkDir, "Tmp")
-        FK01.gstrMyLogDirNm = Path.Combine(WorkDir, "Log")
-        For Each d As String In New String() {FK01.gstrRepDirNm, FK01.gstrMyRegDirNm, FK01.gstrMyTmpDirNm, FK01.gstrMyLogDirNm}
-            Directory.CreateDirectory(d)
-        Next
-
-        FK01.gcnnMain = Connect()
-        Dim dt As DataTable = Query("SELECT KAISYA_NM, KAISYA_RYK FROM M02_KAISYA WHERE KAISYA_CD = @p0", KaiCd)
-        If dt.Rows.Count = 0 Then Throw New InvalidOperationException("company " & KaiCd & " is not in the database (db/data.sql)")
-        FK01.gstrKaiRyk = CStr(dt.Rows(0)("KAISYA_RYK"))
-        FK01.gstrFormCaption = "[" & KaiCd & "] " & CStr(dt.Rows(0)("KAISYA_NM"))
-        Dim strErr As String = ""
-        If FK01.FK01_GetUnyoInfoComm(strErr) < 0 Then Throw New InvalidOperationException(strErr)
+        TestEnv.SetStartValues(Tanmatu, TanmatuName, "C00", ExeDir, WorkDir)
+        FK01.gcnnMain = TestEnv.Connect()
+        TestEnv.ReadCompany()
 
         ' What MDL_Main.Main does before the form: the login's name, the terminal logged in.
         If CInt(CallModule("MDL_Menu_001", "ReadLoginInfo", "")) < 0 Then Throw New InvalidOperationException("ReadLoginInfo")
@@ -119,40 +79,6 @@ Public Module MenuEnv
         Exec("DELETE FROM C14_ACTIVE_PG WHERE TANID = @p0", Tanmatu)
         Exec("DELETE FROM C16_OPERATION_LOG WHERE TANMATU = @p0", Tanmatu)
     End Sub
-
-    Private Function Connect() As Com01
-        Dim ini As String = Path.Combine(BinDir, "FkHb.ini")
-        Dim server As String = "", database As String = "", user As String = "", pass As String = ""
-        Com05.Com05_IniGet(ini, "DB", "Server", server)
-        Com05.Com05_IniGet(ini, "DB", "Database", database)
-        Com05.Com05_IniGet(ini, "DB", "UserID", user)
-        Com05.Com05_IniGet(ini, "DB", "Password", pass)
-        Dim cnn As New Com01
-        If cnn.SetConnectionString("Data Source=" & server & ";Initial Catalog=" & database & ";User ID=" & user & ";Password=" & pass & ";Connect Timeout=15") <> 0 Then
-            Throw New InvalidOperationException(cnn.ErrorMessage)
-        End If
-        Return cnn
-    End Function
-
-    ''' <summary>Runs a statement on Db; fails the test when it fails.</summary>
-    Public Function Exec(ByVal PI_Sql As String, ParamArray PI_Values() As Object) As Integer
-        Dim rows As Integer = 0
-        Dim r As Com01Def.Com01Err = Db.RunSql(PI_Sql, rows, PI_Values)
-        If r <> Com01Def.Com01Err.Ok Then Throw New InvalidOperationException(PI_Sql & ": " & r.ToString() & " " & Db.ErrorMessage)
-        Return rows
-    End Function
-
-    ''' <summary>The rows of a SELECT on Db (an empty table when none).</summary>
-    Public Function Query(ByVal PI_Sql As String, ParamArray PI_Values() As Object) As DataTable
-        Dim ds As New DataSet
-        Dim r As Com01Def.Com01Err = Db.ExecuteAdapter(PI_Sql, ds, "T", PI_Values)
-        If r = Com01Def.Com01Err.Inv Then
-            If ds.Tables.Contains("T") Then Return ds.Tables("T")
-            Return New DataTable("T")
-        End If
-        If r <> Com01Def.Com01Err.Ok Then Throw New InvalidOperationException(PI_Sql & ": " & r.ToString() & " " & Db.ErrorMessage)
-        Return ds.Tables("T")
-    End Function
 
     ''' <summary>The test company TestKaiCd (with login 9999 in it).</summary>
     Public Sub AddTestKaisya()
@@ -188,7 +114,7 @@ Public Module MenuEnv
     ''' </summary>
     Public Function ShowScreenWhenStarted(ByVal PI_PgID As String) As Thread
         Dim t As New Thread(Sub()
-                                Dim cnn As Com01 = Connect()
+                                Dim cnn As Com01 = TestEnv.Connect()
                                 Try
                                     Dim sw As Stopwatch = Stopwatch.StartNew()
                                     Do While sw.ElapsedMilliseconds < 20000

@@ -47,12 +47,12 @@ Public Class MenuTests
     End Function
 
     ''' <summary>Clicks a launch control and waits until the menu is usable again.</summary>
-    Private Shared Sub Launch(ByVal PI_Frm As frmSysMenu, ByVal PI_Md As MenuModal, ByVal PI_Click As Action)
+    Private Shared Sub Launch(ByVal PI_Frm As frmSysMenu, ByVal PI_Md As ModalDriver, ByVal PI_Click As Action)
         PI_Click()
         Pump(Function() PI_Frm.Enabled AndAlso Not Member(Of System.ComponentModel.BackgroundWorker)(PI_Frm, "bgWorker").IsBusy, 30000,
              "the menu after a start (messages: " & PI_Md.AllMessages() & "; program folder: " & String.Join(", ", Directory.GetFiles(MenuEnv.ExeDir)) &
              "; enabled " & PI_Frm.Enabled & ", worker busy " & Member(Of System.ComponentModel.BackgroundWorker)(PI_Frm, "bgWorker").IsBusy &
-             ", started " & Member(Of String)(PI_Frm, "mstrPgid") & ", rows " & MenuEnv.Query("SELECT PG_ID, HWND FROM C14_ACTIVE_PG WHERE TANID = @p0", MenuEnv.Tanmatu).Rows.Count & ")")
+             ", started " & Member(Of String)(PI_Frm, "mstrPgid") & ", rows " & TestEnv.Query("SELECT PG_ID, HWND FROM C14_ACTIVE_PG WHERE TANID = @p0", MenuEnv.Tanmatu).Rows.Count & ")")
     End Sub
 
 #Region "jobs"
@@ -60,7 +60,7 @@ Public Class MenuTests
     <Fact>
     Public Sub Start_ShowsTheMenuWithItsButtons()
         Run(Sub()
-                Using md As New MenuModal
+                Using md As New ModalDriver
                     Dim frm As frmSysMenu = OpenMenu()
                     Try
                         Assert.Equal("", md.AllMessages())
@@ -90,7 +90,7 @@ Public Class MenuTests
     Public Sub Button_StartsItsProgramWithTheFourArguments()
         MenuEnv.AddProgram("M61")
         Run(Sub()
-                Using md As New MenuModal
+                Using md As New ModalDriver
                     Dim frm As frmSysMenu = OpenMenu()
                     Try
                         Dim t = MenuEnv.ShowScreenWhenStarted("M61")
@@ -98,7 +98,7 @@ Public Class MenuTests
                         Pump(Function() MenuEnv.ProgramArgs("M61") <> "", 10000, "FkHb_M61.exe")
                         t.Join()
                         Assert.Equal("0001 9999 " & MenuEnv.Tanmatu & " " & MenuEnv.TanmatuName, MenuEnv.ProgramArgs("M61"))
-                        Assert.Equal(1, MenuEnv.Query("SELECT PG_ID FROM C14_ACTIVE_PG WHERE TANID = @p0 AND PG_ID = 'M61'", MenuEnv.Tanmatu).Rows.Count)
+                        Assert.Equal(1, TestEnv.Query("SELECT PG_ID FROM C14_ACTIVE_PG WHERE TANID = @p0 AND PG_ID = 'M61'", MenuEnv.Tanmatu).Rows.Count)
                         Assert.Equal("", md.AllMessages())
                     Finally
                         CloseMenu(frm)
@@ -112,7 +112,7 @@ Public Class MenuTests
         MenuEnv.AddProgram("LU03")
         MenuEnv.AddProgram("LS01")
         Run(Sub()
-                Using md As New MenuModal
+                Using md As New ModalDriver
                     Dim frm As frmSysMenu = OpenMenu()
                     Try
                         Dim t = MenuEnv.ShowScreenWhenStarted("LU03")
@@ -135,7 +135,7 @@ Public Class MenuTests
     <Fact>
     Public Sub CategoryButton_SelectsItsTabAndReports()
         Run(Sub()
-                Using md As New MenuModal
+                Using md As New ModalDriver
                     Dim frm As frmSysMenu = OpenMenu()
                     Try
                         ClickControl(Ctl(Of Button)(frm, "btnMenuSir"))
@@ -157,7 +157,7 @@ Public Class MenuTests
     <Fact>
     Public Sub ReportButton_OpensAndClosesTheReportPanel()
         Run(Sub()
-                Using md As New MenuModal
+                Using md As New ModalDriver
                     Dim frm As frmSysMenu = OpenMenu()
                     Try
                         Dim pnl As Panel = Ctl(Of Panel)(frm, "pnlDoc")
@@ -192,7 +192,7 @@ Public Class MenuTests
                           "2" & vbTab & "古いお知らせ" & vbTab & "2000/01/01" & vbTab & "終わったもの" & vbTab & "表示されない" & vbTab & vbCrLf,
                           Text.Encoding.GetEncoding(932))
         Run(Sub()
-                Using md As New MenuModal
+                Using md As New ModalDriver
                     Dim frm As frmSysMenu = OpenMenu()
                     Try
                         Assert.Equal("", md.AllMessages())
@@ -212,7 +212,7 @@ Public Class MenuTests
     Public Sub CompanySwitch_MakesTheChosenCompanyCurrent()
         MenuEnv.AddTestKaisya()
         Run(Sub()
-                Using md As New MenuModal
+                Using md As New ModalDriver
                     Dim frm As frmSysMenu = OpenMenu()
                     Try
                         md.When(Of frmKaisyaSet)(Sub(f) f.BeginInvoke(New Action(Sub()
@@ -225,8 +225,8 @@ Public Class MenuTests
                         Assert.Equal(MenuEnv.TestKaiCd, FK01.gstrKaiCd)
                         Assert.Contains("[" & MenuEnv.TestKaiCd & "]", frm.Text)
                         Assert.Contains("テスト管理者", Member(Of ToolStripStatusLabel)(frm, "stlblTanmatu").Text)
-                        Assert.Equal(MenuEnv.TestKaiCd, CStr(MenuEnv.Query("SELECT KAISYA_CD FROM C01_TANMATU WHERE TANMATU = @p0", MenuEnv.Tanmatu).Rows(0)(0)))
-                        Assert.Equal(1, MenuEnv.Query("SELECT SYORI FROM C16_OPERATION_LOG WHERE TANMATU = @p0 AND SYORI = @p1", MenuEnv.Tanmatu, "会社切替").Rows.Count)
+                        Assert.Equal(MenuEnv.TestKaiCd, CStr(TestEnv.Query("SELECT KAISYA_CD FROM C01_TANMATU WHERE TANMATU = @p0", MenuEnv.Tanmatu).Rows(0)(0)))
+                        Assert.Equal(1, TestEnv.Query("SELECT SYORI FROM C16_OPERATION_LOG WHERE TANMATU = @p0 AND SYORI = @p1", MenuEnv.Tanmatu, "会社切替").Rows.Count)
                     Finally
                         CloseMenu(frm)
                     End Try
@@ -237,7 +237,7 @@ Public Class MenuTests
     <Fact>
     Public Sub TerminalStatus_ListsThisTerminalAsLoggedIn()
         Run(Sub()
-                Using md As New MenuModal
+                Using md As New ModalDriver
                     Dim frm As frmSysMenu = OpenMenu()
                     Try
                         Dim rows As New List(Of String)
@@ -260,18 +260,18 @@ Public Class MenuTests
     <Fact>
     Public Sub CompanyDataDelete_DeletesTheChosenCompanysRows()
         MenuEnv.AddTestKaisya()
-        MenuEnv.Exec("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM) VALUES (@p0, 'X1', N'削除される商品')", MenuEnv.TestKaiCd)
+        TestEnv.Exec("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM) VALUES (@p0, 'X1', N'削除される商品')", MenuEnv.TestKaiCd)
         Run(Sub()
-                Using md As New MenuModal
+                Using md As New ModalDriver
                     Dim frm As frmSysMenu = OpenMenu()
                     Try
                         md.Answer(DialogResult.Yes, DialogResult.Yes)
                         md.When(Of frmDelKaisyaData)(Sub(f) f.BeginInvoke(New Action(Sub() DelKaisya(f, MenuEnv.TestKaiCd, "@MAGIC@"))))
                         ClickItem(Item(frm, "menuItemDelKaisya"))
                         Assert.Contains("の会社データを削除しました", md.AllMessages())
-                        Assert.Equal(0, MenuEnv.Query("SELECT KAISYA_CD FROM M02_KAISYA WHERE KAISYA_CD = @p0", MenuEnv.TestKaiCd).Rows.Count)
-                        Assert.Equal(0, MenuEnv.Query("SELECT HIN_CD FROM M52_HIN WHERE KAISYA_CD = @p0", MenuEnv.TestKaiCd).Rows.Count)
-                        Assert.Equal(1, MenuEnv.Query("SELECT KAISYA_CD FROM M02_KAISYA WHERE KAISYA_CD = '0001'").Rows.Count)
+                        Assert.Equal(0, TestEnv.Query("SELECT KAISYA_CD FROM M02_KAISYA WHERE KAISYA_CD = @p0", MenuEnv.TestKaiCd).Rows.Count)
+                        Assert.Equal(0, TestEnv.Query("SELECT HIN_CD FROM M52_HIN WHERE KAISYA_CD = @p0", MenuEnv.TestKaiCd).Rows.Count)
+                        Assert.Equal(1, TestEnv.Query("SELECT KAISYA_CD FROM M02_KAISYA WHERE KAISYA_CD = '0001'").Rows.Count)
                     Finally
                         CloseMenu(frm)
                     End Try
@@ -293,11 +293,11 @@ Public Class MenuTests
     <Fact>
     Public Sub TestDataDelete_DeletesTheSlipsOfTheCompanyAndKeepsItsMasters()
         MenuEnv.AddTestKaisya()
-        MenuEnv.Exec("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM) VALUES (@p0, 'X1', N'残る商品')", MenuEnv.TestKaiCd)
-        MenuEnv.Exec("INSERT INTO D01_MIT_HD (KAISYA_CD, MDATA_NO) VALUES (@p0, 1)", MenuEnv.TestKaiCd)
-        MenuEnv.Exec("INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD) VALUES (@p0, '0001', 'X1')", MenuEnv.TestKaiCd)
+        TestEnv.Exec("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM) VALUES (@p0, 'X1', N'残る商品')", MenuEnv.TestKaiCd)
+        TestEnv.Exec("INSERT INTO D01_MIT_HD (KAISYA_CD, MDATA_NO) VALUES (@p0, 1)", MenuEnv.TestKaiCd)
+        TestEnv.Exec("INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD) VALUES (@p0, '0001', 'X1')", MenuEnv.TestKaiCd)
         Run(Sub()
-                Using md As New MenuModal
+                Using md As New ModalDriver
                     Dim frm As frmSysMenu = OpenMenu()
                     Try
                         md.When(Of frmKaisyaSet)(Sub(f) f.BeginInvoke(New Action(Sub()
@@ -314,10 +314,10 @@ Public Class MenuTests
                                                                                    End Sub)))
                         ClickItem(Item(frm, "menuItemDelDenData"))
                         Assert.Contains("の伝票データを削除しました", md.AllMessages())
-                        Assert.Equal(0, MenuEnv.Query("SELECT MDATA_NO FROM D01_MIT_HD WHERE KAISYA_CD = @p0", MenuEnv.TestKaiCd).Rows.Count)
-                        Assert.Equal(0, MenuEnv.Query("SELECT HIN_CD FROM R31_SOUKO_HIN WHERE KAISYA_CD = @p0", MenuEnv.TestKaiCd).Rows.Count)
-                        Assert.Equal(1, MenuEnv.Query("SELECT HIN_CD FROM M52_HIN WHERE KAISYA_CD = @p0", MenuEnv.TestKaiCd).Rows.Count)
-                        Assert.Equal(1, MenuEnv.Query("SELECT KAISYA_CD FROM M02_KAISYA WHERE KAISYA_CD = @p0", MenuEnv.TestKaiCd).Rows.Count)
+                        Assert.Equal(0, TestEnv.Query("SELECT MDATA_NO FROM D01_MIT_HD WHERE KAISYA_CD = @p0", MenuEnv.TestKaiCd).Rows.Count)
+                        Assert.Equal(0, TestEnv.Query("SELECT HIN_CD FROM R31_SOUKO_HIN WHERE KAISYA_CD = @p0", MenuEnv.TestKaiCd).Rows.Count)
+                        Assert.Equal(1, TestEnv.Query("SELECT HIN_CD FROM M52_HIN WHERE KAISYA_CD = @p0", MenuEnv.TestKaiCd).Rows.Count)
+                        Assert.Equal(1, TestEnv.Query("SELECT KAISYA_CD FROM M02_KAISYA WHERE KAISYA_CD = @p0", MenuEnv.TestKaiCd).Rows.Count)
                     Finally
                         CloseMenu(frm)
                     End Try
@@ -330,7 +330,7 @@ Public Class MenuTests
         ' The pages are opened by the system's handler for .htm files. Where there is none (Mono
         ' on a server), the handler's message names it; it never ends the menu.
         Run(Sub()
-                Using md As New MenuModal
+                Using md As New ModalDriver
                     Dim frm As frmSysMenu = OpenMenu()
                     Try
                         Dim cwd As String = Directory.GetCurrentDirectory()
@@ -359,7 +359,7 @@ Public Class MenuTests
         MenuEnv.AddProgram("C02")
         MenuEnv.AddProgram("C01")
         Run(Sub()
-                Using md As New MenuModal
+                Using md As New ModalDriver
                     Dim frm As frmSysMenu = OpenMenu()
                     Try
                         Dim t = MenuEnv.ShowScreenWhenStarted("C16")
@@ -387,10 +387,10 @@ Public Class MenuTests
     <Fact>
     Public Sub CompanyMenu_EnablesSwitchAndDeleteOnlyWithAnotherCompany()
         Run(Sub()
-                Using md As New MenuModal
+                Using md As New ModalDriver
                     Dim frm As frmSysMenu = OpenMenu()
                     Try
-                        Dim others As Integer = MenuEnv.Query("SELECT KAISYA_CD FROM M02_KAISYA WHERE KAISYA_CD <> '0001'").Rows.Count
+                        Dim others As Integer = TestEnv.Query("SELECT KAISYA_CD FROM M02_KAISYA WHERE KAISYA_CD <> '0001'").Rows.Count
                         ClickItem(Item(frm, "処理会社CToolStripMenuItem"))
                         Assert.Equal(others > 0, Item(frm, "menuItemKaisya").Enabled)
                         Assert.Equal(others > 0, Item(frm, "menuItemDelKaisya").Enabled)
@@ -414,7 +414,7 @@ Public Class MenuTests
         Directory.CreateDirectory(src)
         File.WriteAllText(Path.Combine(src, "Ver1.2.0.txt"), "")
         Run(Sub()
-                Using md As New MenuModal
+                Using md As New ModalDriver
                     Using f As New frmAutoUpdate
                         Member(Of CheckBox)(f, "chkAutoUpdate").Checked = True
                         Member(Of TextBox)(f, "txtUpdateDir").Text = Path.Combine(MenuEnv.WorkDir, "nothere")
@@ -436,14 +436,14 @@ Public Class MenuTests
 
     <Fact>
     Public Sub Close_EndsTheMenuWithItsLog()
-        MenuEnv.Exec("INSERT INTO C16_OPERATION_LOG (KAISYA_CD, LOG_YMD, TANMATU, PG_ID, SYORI) VALUES ('0001', @p0, @p1, 'C00', N'古い')", Now.AddYears(-2), MenuEnv.Tanmatu)
+        TestEnv.Exec("INSERT INTO C16_OPERATION_LOG (KAISYA_CD, LOG_YMD, TANMATU, PG_ID, SYORI) VALUES ('0001', @p0, @p1, 'C00', N'古い')", Now.AddYears(-2), MenuEnv.Tanmatu)
         Run(Sub()
-                Using md As New MenuModal
+                Using md As New ModalDriver
                     Dim frm As frmSysMenu = OpenMenu()
                     ClickControl(Ctl(Of Button)(frm, "btnEnd0"))
                     Pump(Function() frm.IsDisposed OrElse Not frm.Visible, 10000, "the menu to close")
                     Assert.Equal("", md.AllMessages())
-                    Dim log As DataTable = MenuEnv.Query("SELECT SYORI FROM C16_OPERATION_LOG WHERE TANMATU = @p0 ORDER BY LOG_YMD", MenuEnv.Tanmatu)
+                    Dim log As DataTable = TestEnv.Query("SELECT SYORI FROM C16_OPERATION_LOG WHERE TANMATU = @p0 ORDER BY LOG_YMD", MenuEnv.Tanmatu)
                     Assert.Equal(1, log.Rows.Count)
                     Assert.Equal("終了", CStr(log.Rows(0)(0)))
                 End Using
@@ -457,7 +457,7 @@ Public Class MenuTests
     <Fact>
     Public Sub Close_IsRefusedWhileALaunchedScreenIsShown()
         Run(Sub()
-                Using md As New MenuModal
+                Using md As New ModalDriver
                     Dim frm As frmSysMenu = OpenMenu()
                     Dim scr As Form = MenuEnv.ShowScreen("M61")
                     Try
@@ -466,12 +466,12 @@ Public Class MenuTests
                         Assert.False(frm.IsDisposed)
                         Assert.True(frm.Visible)
                         Assert.Contains("表示中の画面があります", md.AllMessages())
-                        Assert.Equal(0, MenuEnv.Query("SELECT SYORI FROM C16_OPERATION_LOG WHERE TANMATU = @p0 AND SYORI = @p1", MenuEnv.Tanmatu, "終了").Rows.Count)
+                        Assert.Equal(0, TestEnv.Query("SELECT SYORI FROM C16_OPERATION_LOG WHERE TANMATU = @p0 AND SYORI = @p1", MenuEnv.Tanmatu, "終了").Rows.Count)
                         ' The company cannot be switched either.
                         Dim n As Integer = md.Messages.Count
                         ClickItem(Item(frm, "menuItemKaisya"))
                         Assert.Contains("表示中の画面があります", md.Messages(n))
-                        Assert.Equal(MenuEnv.KaiCd, FK01.gstrKaiCd)
+                        Assert.Equal(TestEnv.KaiCd, FK01.gstrKaiCd)
                     Finally
                         scr.Close()
                         CloseMenu(frm)
@@ -483,14 +483,14 @@ Public Class MenuTests
     <Fact>
     Public Sub MissingProgram_SaysSoAndReleasesTheStart()
         Run(Sub()
-                Using md As New MenuModal
+                Using md As New ModalDriver
                     Dim frm As frmSysMenu = OpenMenu()
                     Try
                         ' D01 has its program row but no FkHb_D01.exe in the program folder.
                         Launch(frm, md, Sub() ClickControl(Ctl(Of Button)(frm, "btnD01")))
                         Assert.Equal(1, md.Messages.Count)
                         Assert.Contains("btnSyori_Click", md.Messages(0))
-                        Assert.Equal(0, MenuEnv.Query("SELECT PG_ID FROM C14_ACTIVE_PG WHERE TANID = @p0", MenuEnv.Tanmatu).Rows.Count)
+                        Assert.Equal(0, TestEnv.Query("SELECT PG_ID FROM C14_ACTIVE_PG WHERE TANID = @p0", MenuEnv.Tanmatu).Rows.Count)
 
                         ' A control whose program has no row.
                         Dim lnk As New LinkLabel With {.Tag = "ZZ99"}
@@ -507,15 +507,15 @@ Public Class MenuTests
     <Fact>
     Public Sub Visibility_FollowsTheLoginsPermissionsOptionsAndProgramRows()
         FK01.gstrInpMan = "0T01"
-        MenuEnv.Exec("INSERT INTO M30_KENGEN (KAISYA_CD, TAN_CD, PG_ID, KYOKA_KBN) VALUES ('0001', '0T01', 'D01', 0)")
-        MenuEnv.Exec("INSERT INTO M30_KENGEN (KAISYA_CD, TAN_CD, PG_ID, KYOKA_KBN) VALUES ('0001', '0T01', 'D06', 1)")
-        MenuEnv.Exec("INSERT INTO M30_KENGEN (KAISYA_CD, TAN_CD, PG_ID, KYOKA_KBN) VALUES ('0001', '0T01', 'LU03', 0)")
-        MenuEnv.Exec("INSERT INTO M30_KENGEN (KAISYA_CD, TAN_CD, PG_ID, KYOKA_KBN) VALUES ('0001', '0T01', 'C16', 0)")
-        Dim lg85 As DataTable = MenuEnv.Query("SELECT PG_ID, PG_NM, KYOKA_KBN, HAITA_KEY FROM C12_PROGRAM WHERE PG_ID = 'LG85'")
-        MenuEnv.Exec("DELETE FROM C12_PROGRAM WHERE PG_ID = 'LG85'")
+        TestEnv.Exec("INSERT INTO M30_KENGEN (KAISYA_CD, TAN_CD, PG_ID, KYOKA_KBN) VALUES ('0001', '0T01', 'D01', 0)")
+        TestEnv.Exec("INSERT INTO M30_KENGEN (KAISYA_CD, TAN_CD, PG_ID, KYOKA_KBN) VALUES ('0001', '0T01', 'D06', 1)")
+        TestEnv.Exec("INSERT INTO M30_KENGEN (KAISYA_CD, TAN_CD, PG_ID, KYOKA_KBN) VALUES ('0001', '0T01', 'LU03', 0)")
+        TestEnv.Exec("INSERT INTO M30_KENGEN (KAISYA_CD, TAN_CD, PG_ID, KYOKA_KBN) VALUES ('0001', '0T01', 'C16', 0)")
+        Dim lg85 As DataTable = TestEnv.Query("SELECT PG_ID, PG_NM, KYOKA_KBN, HAITA_KEY FROM C12_PROGRAM WHERE PG_ID = 'LG85'")
+        TestEnv.Exec("DELETE FROM C12_PROGRAM WHERE PG_ID = 'LG85'")
         Try
             Run(Sub()
-                    Using md As New MenuModal
+                    Using md As New ModalDriver
                         Dim frm As frmSysMenu = OpenMenu()
                         Try
                             Assert.Equal("", md.AllMessages())
@@ -540,7 +540,7 @@ Public Class MenuTests
                 End Sub)
         Finally
             Dim r As DataRow = lg85.Rows(0)
-            MenuEnv.Exec("INSERT INTO C12_PROGRAM (PG_ID, PG_NM, KYOKA_KBN, HAITA_KEY) VALUES (@p0, @p1, @p2, @p3)", r(0), r(1), r(2), r(3))
+            TestEnv.Exec("INSERT INTO C12_PROGRAM (PG_ID, PG_NM, KYOKA_KBN, HAITA_KEY) VALUES (@p0, @p1, @p2, @p3)", r(0), r(1), r(2), r(3))
         End Try
     End Sub
 
@@ -548,22 +548,22 @@ Public Class MenuTests
     Public Sub CompanyDataDelete_ChecksBeforeDeleting()
         MenuEnv.AddTestKaisya()
         Run(Sub()
-                Using md As New MenuModal
+                Using md As New ModalDriver
                     ' The company logged in.
                     Dim f As New frmDelKaisyaData
                     f.Show()
-                    DelKaisya(f, MenuEnv.KaiCd, "@MAGIC@")
+                    DelKaisya(f, TestEnv.KaiCd, "@MAGIC@")
                     Assert.Contains("ログイン中の会社データは削除できません", md.AllMessages())
 
                     ' A company another terminal is logged in to.
-                    MenuEnv.Exec("INSERT INTO C01_TANMATU (TANMATU, KAISYA_CD, TANMATU_NM, TAN_CD, ACTKBN) VALUES ('TOTHER', @p0, 'PC2', '9999', 1)", MenuEnv.TestKaiCd)
+                    TestEnv.Exec("INSERT INTO C01_TANMATU (TANMATU, KAISYA_CD, TANMATU_NM, TAN_CD, ACTKBN) VALUES ('TOTHER', @p0, 'PC2', '9999', 1)", MenuEnv.TestKaiCd)
                     Try
                         f = New frmDelKaisyaData
                         f.Show()
                         DelKaisya(f, MenuEnv.TestKaiCd, "@MAGIC@")
                         Assert.Contains("ログインしているユーザーがいる為", md.AllMessages())
                     Finally
-                        MenuEnv.Exec("DELETE FROM C01_TANMATU WHERE TANMATU = 'TOTHER'")
+                        TestEnv.Exec("DELETE FROM C01_TANMATU WHERE TANMATU = 'TOTHER'")
                     End Try
 
                     ' A wrong password, not tried again: nothing deleted.
@@ -572,7 +572,7 @@ Public Class MenuTests
                     f.Show()
                     DelKaisya(f, MenuEnv.TestKaiCd, "WRONG")
                     Assert.Contains("パスワードが違います", md.AllMessages())
-                    Assert.Equal(1, MenuEnv.Query("SELECT KAISYA_CD FROM M02_KAISYA WHERE KAISYA_CD = @p0", MenuEnv.TestKaiCd).Rows.Count)
+                    Assert.Equal(1, TestEnv.Query("SELECT KAISYA_CD FROM M02_KAISYA WHERE KAISYA_CD = @p0", MenuEnv.TestKaiCd).Rows.Count)
                 End Using
             End Sub)
     End Sub
@@ -600,11 +600,11 @@ Public Class MenuTests
                         MenuEnv.ClearRows()
                     End Try
 
-                    MenuEnv.Exec("INSERT INTO C01_TANMATU (TANMATU, KAISYA_CD, TANMATU_NM, TAN_CD, ACTKBN) VALUES ('TOTHER', @p0, 'PC2', '9999', 1)", MenuEnv.TestKaiCd)
+                    TestEnv.Exec("INSERT INTO C01_TANMATU (TANMATU, KAISYA_CD, TANMATU_NM, TAN_CD, ACTKBN) VALUES ('TOTHER', @p0, 'PC2', '9999', 1)", MenuEnv.TestKaiCd)
                     Try
                         Assert.Contains("他の端末（TOTHER）", f.CheckDelete(focus))
                     Finally
-                        MenuEnv.Exec("DELETE FROM C01_TANMATU WHERE TANMATU = 'TOTHER'")
+                        TestEnv.Exec("DELETE FROM C01_TANMATU WHERE TANMATU = 'TOTHER'")
                     End Try
                 End Using
             End Sub)
@@ -612,9 +612,9 @@ Public Class MenuTests
 
     <Fact>
     Public Sub RunningProgramCheck_WaitsForTheScreen()
-        MenuEnv.Exec("INSERT INTO C14_ACTIVE_PG (KAISYA_CD, TANID, PG_ID, HWND, PROCESS_ID) VALUES ('0001', @p0, 'M61', 0, @p1)", MenuEnv.Tanmatu, Process.GetCurrentProcess().Id)
+        TestEnv.Exec("INSERT INTO C14_ACTIVE_PG (KAISYA_CD, TANID, PG_ID, HWND, PROCESS_ID) VALUES ('0001', @p0, 'M61', 0, @p1)", MenuEnv.Tanmatu, Process.GetCurrentProcess().Id)
         Assert.Equal(15, CInt(MenuEnv.CallModule("MDL_Menu_001", "ReadPgHandle", "M61", "")))
-        MenuEnv.Exec("UPDATE C14_ACTIVE_PG SET HWND = 5 WHERE TANID = @p0 AND PG_ID = 'M61'", MenuEnv.Tanmatu)
+        TestEnv.Exec("UPDATE C14_ACTIVE_PG SET HWND = 5 WHERE TANID = @p0 AND PG_ID = 'M61'", MenuEnv.Tanmatu)
         Assert.Equal(0, CInt(MenuEnv.CallModule("MDL_Menu_001", "ReadPgHandle", "M61", "")))
         Assert.Equal(-255, CInt(MenuEnv.CallModule("MDL_Menu_001", "ReadPgHandle", "", "")))
     End Sub
