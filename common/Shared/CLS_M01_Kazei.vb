@@ -11,10 +11,7 @@ Imports System.Diagnostics
 ''' percent from SEKOU to END_YMD (both yyyyMMdd). Results: 0 正常, 15 該当なし, -255 エラー.
 ''' </remarks>
 Public Class CLS_M01_Kazei
-
-#Region "メンバー定数の宣言"
-    Private Const C_CLASS_NAME As String = "CLS_M01_Kazei"
-#End Region
+    Inherits CLS_MstBase
 
 #Region "構造体"
     ''' <summary>税率（施行期間ごと）</summary>
@@ -44,16 +41,9 @@ Public Class CLS_M01_Kazei
     End Structure
 #End Region
 
-#Region "メンバー変数の宣言"
-    Public m_Com01 As Com01
-#End Region
-
 #Region "初期設定"
     Public Sub New(ByRef PI_Com01 As Com01)
-        If PI_Com01 Is Nothing Then
-            Throw New Exception(C_CLASS_NAME & "初期化エラー  PI_Com01がNothingです")
-        End If
-        m_Com01 = PI_Com01
+        MyBase.New(PI_Com01)
     End Sub
 #End Region
 

@@ -14,14 +14,7 @@ Imports System.Diagnostics
 ''' KAISYU_MON_n months on day KAISYU_DAY_n (99 = month end).
 ''' </remarks>
 Public Class CLS_M23_Kaisyu
-
-#Region "メンバー定数の宣言"
-    Private Const C_CLASS_NAME As String = "CLS_M23_Kaisyu"      'クラス名
-#End Region
-
-#Region "メンバー変数の宣言"
-    Public m_Com01 As Com01                                       'FKCom01クラス
-#End Region
+    Inherits CLS_MstBase
 
 #Region "構造体"
     ''' <summary>
@@ -74,11 +67,7 @@ Public Class CLS_M23_Kaisyu
     ''' </summary>
     ''' <param name="PI_Com01">FKCom01クラス</param>
     Public Sub New(ByRef PI_Com01 As Com01)
-        ' Every method here uses m_Com01, so a missing instance is rejected at construction.
-        If PI_Com01 Is Nothing Then
-            Throw New Exception(C_CLASS_NAME & "初期化エラー  PI_Com01がNothingです")
-        End If
-        m_Com01 = PI_Com01
+        MyBase.New(PI_Com01)
     End Sub
 #End Region
 

@@ -1,7 +1,5 @@
 Option Explicit On
 
-Imports System.Diagnostics
-
 ''' <summary>
 ''' 口座マスタ（M24_KOZA）操作クラス
 ''' </summary>
@@ -10,10 +8,7 @@ Imports System.Diagnostics
 ''' offices print (M20_JIGYOUSYO.KOZA_CD_n). Results: 0 正常, 15 該当なし, -255 エラー.
 ''' </remarks>
 Public Class CLS_M24_Koza
-
-#Region "メンバー定数の宣言"
-    Private Const C_CLASS_NAME As String = "CLS_M24_Koza"
-#End Region
+    Inherits CLS_MstBase
 
 #Region "構造体"
     ''' <summary>口座 1件</summary>
@@ -44,8 +39,6 @@ Public Class CLS_M24_Koza
 #End Region
 
 #Region "メンバー変数の宣言"
-    Public m_Com01 As Com01
-
     Private Shared ReadOnly m_Cols As MstDataUtil.typCol() = {
         New MstDataUtil.typCol("KOZA_CD", "CD"), New MstDataUtil.typCol("KOZA_NM", "NM"),
         New MstDataUtil.typCol("BANK_CD"), New MstDataUtil.typCol("BANK_KM"),
@@ -57,10 +50,7 @@ Public Class CLS_M24_Koza
 
 #Region "初期設定"
     Public Sub New(ByRef PI_Com01 As Com01)
-        If PI_Com01 Is Nothing Then
-            Throw New Exception(C_CLASS_NAME & "初期化エラー  PI_Com01がNothingです")
-        End If
-        m_Com01 = PI_Com01
+        MyBase.New(PI_Com01)
     End Sub
 #End Region
 
@@ -70,37 +60,16 @@ Public Class CLS_M24_Koza
     ''' </summary>
     ''' <returns>0:正常 15:該当なし -255:エラー</returns>
     Public Function GetKoza(ByRef PO_DataList As List(Of gtypKoza), ByRef PO_ErrMsg As String) As Integer
-        Dim intRtn As Integer = -255
-        Dim ds As DataSet = Nothing
-        Try
-            PO_ErrMsg = ""
-            If PO_DataList Is Nothing Then
-                PO_ErrMsg = "口座データを設定するリストがNothingです"
-                Exit Try
-            End If
-            PO_DataList.Clear()
-            ds = New DataSet
-            Dim ret As Com01Def.Com01Err = m_Com01.ExecuteAdapter("SELECT * FROM M24_KOZA WHERE KAISYA_CD = @p0 ORDER BY KOZA_CD", ds, "", FK01.gstrKaiCd)
-            If ret = Com01Def.Com01Err.Inv Then
-                intRtn = 15
-                Exit Try
-            ElseIf ret <> Com01Def.Com01Err.Ok Then
-                PO_ErrMsg = "口座マスタの読み込みに失敗しました。"
-                Exit Try
-            End If
-            Dim rec As New gtypKoza
-            For Each dr As DataRow In ds.Tables(0).Rows
-                rec.Initialize()
-                MstDataUtil.RowToStruct(dr, rec, m_Cols)
-                PO_DataList.Add(rec)
-            Next
-            intRtn = 0
-        Catch ex As Exception
-            PO_ErrMsg = MstDataUtil.ExMessage(ex, New StackTrace().GetFrame(0))
-        Finally
-            If ds IsNot Nothing Then ds.Dispose()
-        End Try
-        Return intRtn
+        Return FncReadList(NameOf(GetKoza), "口座", "SELECT * FROM M24_KOZA WHERE KAISYA_CD = @p0 ORDER BY KOZA_CD", {FK01.gstrKaiCd},
+                           PO_DataList, AddressOf ToData, PO_ErrMsg)
+    End Function
+
+    ''' <summary>読み込んだ1行を1件にする</summary>
+    Private Function ToData(ByVal PI_Row As DataRow) As gtypKoza
+        Dim rec As New gtypKoza
+        rec.Initialize()
+        MstDataUtil.RowToStruct(PI_Row, rec, m_Cols)
+        Return rec
     End Function
 #End Region
 

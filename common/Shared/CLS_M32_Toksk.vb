@@ -12,11 +12,13 @@ Imports System.Diagnostics
 ''' record refers to (office, staff, area, collection methods, ...) are read with it and are not
 ''' written back. Results: 0 正常, 15 該当なし, -100 他で更新済み/キー重複, -115 排他, -150 削除済み,
 ''' -255 その他のエラー (PO_ErrMsg).
+''' The record lock, adding, updating and deleting (FncLockMyRec, FncInsert, FncUpdate, FncDelete)
+''' are CLS_MstRecBase's, over the columns of m_Cols.
 ''' </remarks>
 Public Class CLS_M32_Toksk
+    Inherits CLS_MstRecBase(Of CLS_M32_Toksk.gtypToksk)
 
 #Region "メンバー定数の宣言"
-    Private Const C_CLASS_NAME As String = "CLS_M32_Toksk"
     Private Const C_TABLE As String = "M32_TOKSK"
     Private Const C_MST_NM As String = "得意先マスタ"
 #End Region
@@ -243,7 +245,6 @@ Public Class CLS_M32_Toksk
 #End Region
 
 #Region "メンバー変数の宣言"
-    Public m_Com01 As Com01
     ''' <summary>GetToksk の条件</summary>
     Public m_Joken As gtypSearch
     ''' <summary>GetOneToksk で読んだ得意先</summary>
@@ -300,16 +301,15 @@ Public Class CLS_M32_Toksk
         New MstDataUtil.typCol("UNSOU_NM"), New MstDataUtil.typCol("SOUFU_RM"), New MstDataUtil.typCol("KOZA_NM"),
         New MstDataUtil.typCol("SOUSAI_SIRSK_RM"),
         New MstDataUtil.typCol("TRK_YMD"), New MstDataUtil.typCol("MNT_YMD"), New MstDataUtil.typCol("INPMAN"), New MstDataUtil.typCol("CNTER")}
-
-    Private Shared ReadOnly m_KeyCols As MstDataUtil.typCol() = {New MstDataUtil.typCol("TOKSK_CD", "CD")}
 #End Region
 
 #Region "初期設定"
     Public Sub New(ByRef PI_Com01 As Com01)
-        If PI_Com01 Is Nothing Then
-            Throw New Exception(C_CLASS_NAME & "初期化エラー  PI_Com01がNothingです")
-        End If
-        m_Com01 = PI_Com01
+        ' Deleting a record deletes its 請求先残高 row first.
+        MyBase.New(PI_Com01,
+                   New typRecDef With {.TableNm = C_TABLE, .KeyCol = New MstDataUtil.typCol("TOKSK_CD", "CD"),
+                   .MstNm = C_MST_NM, .CdNm = "得意先コード", .Cols = m_Cols, .LockFailMsg = "ロックに失敗しました。",
+                   .DelChildTables = {New typChildTable("M63_SEQSK_ZAN", "SEQSK_CD")}})
         m_Joken.Initialize()
         myData.Initialize(False)
         OyaData.Initialize(False)
@@ -349,18 +349,13 @@ Public Class CLS_M32_Toksk
         Return sb.ToString
     End Function
 
-    Private Sub SetToStruct(ByVal PI_Row As DataRow, ByRef PO_Struct As gtypToksk)
-        PO_Struct.Initialize(False)
-        MstDataUtil.RowToStruct(PI_Row, PO_Struct, m_Cols)
-        MstDataUtil.RowToStruct(PI_Row, PO_Struct, m_ReadCols)
-    End Sub
-
-    ''' <summary>
-    ''' 使用区分の条件
-    ''' </summary>
-    Private Function FncWhereSiyoKbn(ByVal PI_FindSiyoKbn As MstDef.defFindSiyoKbn) As String
-        If PI_FindSiyoKbn = MstDef.defFindSiyoKbn.All Then Return ""
-        Return " AND TK.SIYO_KBN = " & CInt(PI_FindSiyoKbn) & " "
+    ''' <summary>読み込んだ1行（書く列と読むだけの列）を1件にする</summary>
+    Private Function ToData(ByVal PI_Row As DataRow) As gtypToksk
+        Dim typData As New gtypToksk
+        typData.Initialize(False)
+        MstDataUtil.RowToStruct(PI_Row, typData, m_Cols)
+        MstDataUtil.RowToStruct(PI_Row, typData, m_ReadCols)
+        Return typData
     End Function
 
     ''' <summary>
@@ -381,7 +376,7 @@ Public Class CLS_M32_Toksk
             OyaData.Initialize(False)
 
             ds = New DataSet
-            Dim ret As Com01Def.Com01Err = m_Com01.ExecuteAdapter(FncMakeSqlRead() & " AND TK.TOKSK_CD = @p1 " & FncWhereSiyoKbn(PI_FindSiyoKbn),
+            Dim ret As Com01Def.Com01Err = m_Com01.ExecuteAdapter(FncMakeSqlRead() & " AND TK.TOKSK_CD = @p1 " & MstDataUtil.WhereSiyoKbn("TK", PI_FindSiyoKbn),
                                                                   ds, "", FK01.gstrKaiCd, Trim(PI_TokskCd))
             If ret = Com01Def.Com01Err.Inv Then
                 intRtn = 15
@@ -390,7 +385,7 @@ Public Class CLS_M32_Toksk
                 PO_ErrMsg = C_MST_NM & "の読み込みに失敗しました。(得意先コード[" & PI_TokskCd & "])"
                 Exit Try
             End If
-            SetToStruct(ds.Tables(0).Rows(0), myData)
+            myData = ToData(ds.Tables(0).Rows(0))
 
             ' The billing party is read whatever its usage state, since old slips still refer to
             ' it; a customer with no or its own billing code is its own billing party.
@@ -400,7 +395,7 @@ Public Class CLS_M32_Toksk
                 Dim dsOya As New DataSet
                 ret = m_Com01.ExecuteAdapter(FncMakeSqlRead() & " AND TK.TOKSK_CD = @p1 ", dsOya, "", FK01.gstrKaiCd, myData.SEQSK_CD)
                 If ret = Com01Def.Com01Err.Ok Then
-                    SetToStruct(dsOya.Tables(0).Rows(0), OyaData)
+                    OyaData = ToData(dsOya.Tables(0).Rows(0))
                 ElseIf ret <> Com01Def.Com01Err.Inv Then
                     PO_ErrMsg = C_MST_NM & "の読み込みに失敗しました。(請求先コード[" & myData.SEQSK_CD & "])"
                     dsOya.Dispose()
@@ -423,43 +418,10 @@ Public Class CLS_M32_Toksk
     ''' </summary>
     ''' <returns>0:正常 15:該当なし -255:エラー</returns>
     Public Function GetToksk(ByRef PO_DataList As List(Of gtypToksk), ByRef PO_ErrMsg As String) As Integer
-        Dim intRtn As Integer = -255
-        Dim ds As DataSet = Nothing
-        Try
-            PO_ErrMsg = ""
-            If PO_DataList Is Nothing Then
-                PO_ErrMsg = "得意先データを設定するリストがNothingです"
-                Exit Try
-            End If
-            PO_DataList.Clear()
-
-            Dim lstValues As New List(Of Object)
-            lstValues.Add(FK01.gstrKaiCd)
-            Dim strSql As String = FncMakeSqlRead() & FncMakeWhereJoken(lstValues) & " ORDER BY TK.TOKSK_CD"
-
-            ds = New DataSet
-            Dim ret As Com01Def.Com01Err = m_Com01.ExecuteAdapter(strSql, ds, "", lstValues.ToArray())
-            If ret = Com01Def.Com01Err.Inv Then
-                intRtn = 15
-                Exit Try
-            ElseIf ret <> Com01Def.Com01Err.Ok Then
-                PO_ErrMsg = C_MST_NM & "の読み込みに失敗しました。"
-                Exit Try
-            End If
-
-            Dim rec As New gtypToksk
-            For Each dr As DataRow In ds.Tables(0).Rows
-                SetToStruct(dr, rec)
-                PO_DataList.Add(rec)
-            Next
-            intRtn = 0
-
-        Catch ex As Exception
-            PO_ErrMsg = MstDataUtil.ExMessage(ex, New StackTrace().GetFrame(0))
-        Finally
-            If ds IsNot Nothing Then ds.Dispose()
-        End Try
-        Return intRtn
+        Dim lstValues As New List(Of Object)
+        lstValues.Add(FK01.gstrKaiCd)
+        Dim strSql As String = FncMakeSqlRead() & FncMakeWhereJoken(lstValues) & " ORDER BY TK.TOKSK_CD"
+        Return FncReadList(NameOf(GetToksk), "得意先", strSql, lstValues.ToArray(), PO_DataList, AddressOf ToData, PO_ErrMsg)
     End Function
 
     ''' <summary>
@@ -468,7 +430,7 @@ Public Class CLS_M32_Toksk
     Private Function FncMakeWhereJoken(ByVal PO_Values As List(Of Object)) As String
         Dim sb As New System.Text.StringBuilder
         With m_Joken
-            sb.Append(FncWhereSiyoKbn(.SiyoKbn))
+            sb.Append(MstDataUtil.WhereSiyoKbn("TK", .SiyoKbn))
             If .SimeType <> 0 Then
                 Dim lst As New List(Of String)
                 For Each typ As FKDef.genmSimeType In [Enum].GetValues(GetType(FKDef.genmSimeType))
@@ -491,7 +453,7 @@ Public Class CLS_M32_Toksk
                 sb.Append(" AND TK.SIME_YMD1 = @p" & PO_Values.Count & " ") : PO_Values.Add(CInt(.SimeYmd1))
             End If
             If Trim(.Adr_Like) <> "" Then
-                sb.Append(" AND (TK.ADR1 + TK.ADR2) LIKE @p" & PO_Values.Count & " ") : PO_Values.Add("%" & EscLike(.Adr_Like) & "%")
+                sb.Append(" AND (TK.ADR1 + TK.ADR2) LIKE @p" & PO_Values.Count & " ") : PO_Values.Add("%" & MstDataUtil.EscLike(.Adr_Like) & "%")
             End If
             If Trim(.TokskBnrCd) <> "" Then
                 sb.Append(" AND TK.TOKSK_BNR_CD = @p" & PO_Values.Count & " ") : PO_Values.Add(Trim(.TokskBnrCd))
@@ -503,23 +465,19 @@ Public Class CLS_M32_Toksk
                 sb.Append(" AND (TK.JIGYOU_CD = @p" & PO_Values.Count & " OR TK.JIGYOU_CD = '') ") : PO_Values.Add(Trim(.JigyouCd))
             End If
             If Trim(.Cd_Like) <> "" Then
-                sb.Append(" AND TK.TOKSK_CD LIKE @p" & PO_Values.Count & " ") : PO_Values.Add(EscLike(Trim(.Cd_Like)) & "%")
+                sb.Append(" AND TK.TOKSK_CD LIKE @p" & PO_Values.Count & " ") : PO_Values.Add(MstDataUtil.EscLike(Trim(.Cd_Like)) & "%")
             End If
             If Trim(.Km_Like) <> "" Then
-                sb.Append(" AND TK.TOKSK_KM LIKE @p" & PO_Values.Count & " ") : PO_Values.Add("%" & EscLike(Trim(.Km_Like)) & "%")
+                sb.Append(" AND TK.TOKSK_KM LIKE @p" & PO_Values.Count & " ") : PO_Values.Add("%" & MstDataUtil.EscLike(Trim(.Km_Like)) & "%")
             End If
             If Trim(.Nm_Like) <> "" Then
                 sb.Append(" AND (TK.TOKSK_NM1 LIKE @p" & PO_Values.Count & " OR TK.TOKSK_NM2 LIKE @p" & PO_Values.Count & ") ")
-                PO_Values.Add("%" & EscLike(Trim(.Nm_Like)) & "%")
+                PO_Values.Add("%" & MstDataUtil.EscLike(Trim(.Nm_Like)) & "%")
             End If
         End With
         Return sb.ToString
     End Function
 
-    ''' <summary>LIKE の特別な文字を括る</summary>
-    Private Function EscLike(ByVal PI_Value As String) As String
-        Return PI_Value.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]")
-    End Function
 #End Region
 
 #Region "チェック"
@@ -528,64 +486,25 @@ Public Class CLS_M32_Toksk
     ''' </summary>
     ''' <returns>0:正常 -1:小文字あり</returns>
     Public Function CheckCd_Lower(ByVal PI_Cd As String, ByRef PO_ErrMsg As String) As Integer
-        PO_ErrMsg = ""
-        If PI_Cd <> PI_Cd.ToUpperInvariant Then
-            PO_ErrMsg = "得意先コードに英小文字は使用できません。(得意先コード[" & PI_Cd & "])"
-            Return -1
-        End If
-        Return 0
-    End Function
-
-    ''' <summary>
-    ''' 会計ソフトの補助・取引先コードが他の得意先で使われていないか
-    ''' </summary>
-    ''' <returns>0:未使用 1:使用中（PO_UserName に使っている得意先） -255:エラー</returns>
-    Private Function FncCheckKaikeiCd(ByVal PI_Col As String, ByVal PI_TokskCd As String, ByVal PI_Value As String,
-                                      ByRef PO_UserName As String, ByRef PO_ErrMsg As String) As Integer
-        Dim intRtn As Integer = -255
-        Dim ds As DataSet = Nothing
-        Try
-            PO_ErrMsg = ""
-            PO_UserName = ""
-            If Trim(PI_Value) = "" Then Return 0
-            ds = New DataSet
-            Dim ret As Com01Def.Com01Err = m_Com01.ExecuteAdapter(
-                "SELECT TOKSK_CD, TOKSK_RM FROM M32_TOKSK WHERE KAISYA_CD = @p0 AND " & PI_Col & " = @p1 AND TOKSK_CD <> @p2 ORDER BY TOKSK_CD",
-                ds, "", FK01.gstrKaiCd, Trim(PI_Value), Trim(PI_TokskCd))
-            If ret = Com01Def.Com01Err.Inv Then
-                intRtn = 0
-            ElseIf ret = Com01Def.Com01Err.Ok Then
-                With ds.Tables(0).Rows(0)
-                    PO_UserName = Trim(CStr(.Item("TOKSK_CD"))) & " " & Trim(CStr(.Item("TOKSK_RM")))
-                End With
-                intRtn = 1
-            Else
-                PO_ErrMsg = C_MST_NM & "の読み込みに失敗しました。"
-            End If
-        Catch ex As Exception
-            PO_ErrMsg = MstDataUtil.ExMessage(ex, New StackTrace().GetFrame(0))
-        Finally
-            If ds IsNot Nothing Then ds.Dispose()
-        End Try
-        Return intRtn
+        Return FncCheckLower(PI_Cd, PO_ErrMsg)
     End Function
 
     ''' <summary>勘定奉行の取引先コードの重複チェック（0:未使用 1:使用中 -255:エラー）</summary>
     Public Function FncCheckBugyoTorisk(ByVal PI_TokskCd As String, ByVal PI_BugyoTorisk As String,
                                         ByRef PO_UserName As String, ByRef PO_ErrMsg As String) As Integer
-        Return FncCheckKaikeiCd("BUGYO_TORISK", PI_TokskCd, PI_BugyoTorisk, PO_UserName, PO_ErrMsg)
+        Return FncCheckKaikeiCd("BUGYO_TORISK", "TOKSK_RM", PI_TokskCd, PI_BugyoTorisk, PO_UserName, PO_ErrMsg)
     End Function
 
     ''' <summary>会計大臣の補助科目の重複チェック（0:未使用 1:使用中 -255:エラー）</summary>
     Public Function FncCheckDaijinHjo(ByVal PI_TokskCd As String, ByVal PI_DaijinHjo As String,
                                       ByRef PO_UserName As String, ByRef PO_ErrMsg As String) As Integer
-        Return FncCheckKaikeiCd("DAIJIN_HJO", PI_TokskCd, PI_DaijinHjo, PO_UserName, PO_ErrMsg)
+        Return FncCheckKaikeiCd("DAIJIN_HJO", "TOKSK_RM", PI_TokskCd, PI_DaijinHjo, PO_UserName, PO_ErrMsg)
     End Function
 
     ''' <summary>弥生会計の補助科目の重複チェック（0:未使用 1:使用中 -255:エラー）</summary>
     Public Function FncCheckYayoiHjo(ByVal PI_TokskCd As String, ByVal PI_YayoiHjo As String,
                                      ByRef PO_UserName As String, ByRef PO_ErrMsg As String) As Integer
-        Return FncCheckKaikeiCd("YAYOI_HJO", PI_TokskCd, PI_YayoiHjo, PO_UserName, PO_ErrMsg)
+        Return FncCheckKaikeiCd("YAYOI_HJO", "TOKSK_RM", PI_TokskCd, PI_YayoiHjo, PO_UserName, PO_ErrMsg)
     End Function
 
     ''' <summary>
@@ -593,29 +512,7 @@ Public Class CLS_M32_Toksk
     ''' </summary>
     ''' <returns>0:使われていない 1:使われている（PO_KoCd に子の得意先コード） -255:エラー</returns>
     Public Function FncCheckOyaSiyo(ByVal PI_TokskCd As String, ByRef PO_KoCd As String, ByRef PO_ErrMsg As String) As Integer
-        Dim intRtn As Integer = -255
-        Dim ds As DataSet = Nothing
-        Try
-            PO_ErrMsg = ""
-            PO_KoCd = ""
-            ds = New DataSet
-            Dim ret As Com01Def.Com01Err = m_Com01.ExecuteAdapter(
-                "SELECT TOKSK_CD FROM M32_TOKSK WHERE KAISYA_CD = @p0 AND SEQSK_CD = @p1 AND TOKSK_CD <> @p1 ORDER BY TOKSK_CD",
-                ds, "", FK01.gstrKaiCd, Trim(PI_TokskCd))
-            If ret = Com01Def.Com01Err.Inv Then
-                intRtn = 0
-            ElseIf ret = Com01Def.Com01Err.Ok Then
-                PO_KoCd = Trim(CStr(ds.Tables(0).Rows(0).Item("TOKSK_CD")))
-                intRtn = 1
-            Else
-                PO_ErrMsg = C_MST_NM & "の読み込みに失敗しました。"
-            End If
-        Catch ex As Exception
-            PO_ErrMsg = MstDataUtil.ExMessage(ex, New StackTrace().GetFrame(0))
-        Finally
-            If ds IsNot Nothing Then ds.Dispose()
-        End Try
-        Return intRtn
+        Return FncCheckKo(NameOf(FncCheckOyaSiyo), "SEQSK_CD", PI_TokskCd, PO_KoCd, PO_ErrMsg)
     End Function
 
     ''' <summary>
@@ -661,157 +558,6 @@ Public Class CLS_M32_Toksk
             PO_ErrMsg = MstDataUtil.ExMessage(ex, New StackTrace().GetFrame(0))
         End Try
         Return lst
-    End Function
-#End Region
-
-#Region "更新"
-    ''' <summary>
-    ''' 自レコードをロックし、カウンタを確かめる（PI_OldCnter=-1 は確かめない）
-    ''' </summary>
-    ''' <returns>0:正常 -100:他で更新済み -150:削除済み -255:エラー</returns>
-    Public Function FncLockMyRec(ByVal PI_Cd As String, ByRef PO_ErrMsg As String, Optional ByVal PI_OldCnter As Integer = -1) As Integer
-        Dim intRtn As Integer = -255
-        Dim ds As DataSet = Nothing
-        Try
-            PO_ErrMsg = ""
-            ds = New DataSet
-            Dim ret As Com01Def.Com01Err = m_Com01.ExecuteAdapter(
-                "SELECT CNTER FROM M32_TOKSK WITH (UPDLOCK) WHERE KAISYA_CD = @p0 AND TOKSK_CD = @p1", ds, "", FK01.gstrKaiCd, Trim(PI_Cd))
-            If ret = Com01Def.Com01Err.LockErr Then
-                PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません。(" & C_MST_NM & "　得意先コード[" & PI_Cd & "])"
-            ElseIf ret = Com01Def.Com01Err.Inv Then
-                PO_ErrMsg = "他の端末または他の処理により削除されています。(" & C_MST_NM & "　得意先コード[" & PI_Cd & "])"
-                intRtn = -150
-            ElseIf ret <> Com01Def.Com01Err.Ok Then
-                PO_ErrMsg = "ロックに失敗しました。(" & C_MST_NM & "　得意先コード[" & PI_Cd & "])"
-            ElseIf PI_OldCnter <> -1 AndAlso CInt(ds.Tables(0).Rows(0).Item("CNTER")) <> PI_OldCnter Then
-                PO_ErrMsg = "他の端末または他の処理から更新処理が行われています。(" & C_MST_NM & "　得意先コード[" & PI_Cd & "])"
-                intRtn = -100
-            Else
-                intRtn = 0
-            End If
-        Catch ex As Exception
-            PO_ErrMsg = MstDataUtil.ExMessage(ex, New StackTrace().GetFrame(0))
-        Finally
-            If ds IsNot Nothing Then ds.Dispose()
-        End Try
-        Return intRtn
-    End Function
-
-    ''' <summary>
-    ''' 追加（PI_CanCommit=True なら自分でトランザクションを開始・確定する）
-    ''' </summary>
-    ''' <returns>0:正常 -100:キー重複 -115:排他 -255:エラー</returns>
-    Public Function FncInsert(ByRef PI_AddStruct As gtypToksk, ByVal PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
-        Dim lstValues As New List(Of Object)
-        Dim strSql As String = MstDataUtil.MakeInsert(C_TABLE, PI_AddStruct, m_Cols, PI_AddStruct.TRK_YMD, PI_AddStruct.MNT_YMD, PI_AddStruct.INPMAN, lstValues)
-        Return FncRunWrite(strSql, lstValues, PI_AddStruct.CD, PI_CanCommit, "追加", PO_ErrMsg, -1)
-    End Function
-
-    ''' <summary>
-    ''' 更新（カウンタ PI_UpdStruct.CNTER を確かめてから）
-    ''' </summary>
-    ''' <returns>0:正常 -100:他で更新済み -115:排他 -150:削除済み -255:エラー</returns>
-    Public Function FncUpdate(ByRef PI_UpdStruct As gtypToksk, ByVal PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
-        Dim lstValues As New List(Of Object)
-        Dim strSql As String = MstDataUtil.MakeUpdate(C_TABLE, PI_UpdStruct, m_Cols, m_KeyCols, PI_UpdStruct.MNT_YMD, PI_UpdStruct.INPMAN, lstValues)
-        Return FncRunWrite(strSql, lstValues, PI_UpdStruct.CD, PI_CanCommit, "更新", PO_ErrMsg, PI_UpdStruct.CNTER, True)
-    End Function
-
-    ''' <summary>
-    ''' 削除（得意先と請求先残高）
-    ''' </summary>
-    ''' <returns>0:正常 -115:排他 -150:削除済み -255:エラー</returns>
-    Public Function FncDelete(ByVal PI_Cd As String, ByVal PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
-        Dim intRtn As Integer = -255
-        Dim bTran As Boolean = False
-        Try
-            PO_ErrMsg = ""
-            If PI_CanCommit Then
-                If m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
-                    PO_ErrMsg = "トランザクションの開始に失敗しました。"
-                    Exit Try
-                End If
-                bTran = True
-            End If
-            intRtn = FncLockMyRec(PI_Cd, PO_ErrMsg)
-            If intRtn <> 0 Then Exit Try
-            intRtn = -255
-
-            Dim ret As Com01Def.Com01Err = m_Com01.RunSql("DELETE FROM M63_SEQSK_ZAN WHERE KAISYA_CD = @p0 AND SEQSK_CD = @p1", 0, FK01.gstrKaiCd, Trim(PI_Cd))
-            If ret = Com01Def.Com01Err.Ok Then
-                ret = m_Com01.RunSql("DELETE FROM M32_TOKSK WHERE KAISYA_CD = @p0 AND TOKSK_CD = @p1", 0, FK01.gstrKaiCd, Trim(PI_Cd))
-            End If
-            If ret = Com01Def.Com01Err.LockErr Then
-                PO_ErrMsg = "他の端末または他の処理で処理中のため、削除できませんでした。(" & C_MST_NM & "　得意先コード[" & PI_Cd & "])"
-                intRtn = -115
-                Exit Try
-            ElseIf ret <> Com01Def.Com01Err.Ok Then
-                PO_ErrMsg = C_MST_NM & "の削除に失敗しました。(得意先コード[" & PI_Cd & "])"
-                Exit Try
-            End If
-
-            If PI_CanCommit Then
-                m_Com01.Commit()
-                bTran = False
-            End If
-            intRtn = 0
-        Catch ex As Exception
-            PO_ErrMsg = MstDataUtil.ExMessage(ex, New StackTrace().GetFrame(0))
-        Finally
-            If bTran Then m_Com01.RollBack()
-        End Try
-        Return intRtn
-    End Function
-
-    ''' <summary>
-    ''' INSERT・UPDATE の実行（更新はロックとカウンタ確認のあと）
-    ''' </summary>
-    Private Function FncRunWrite(ByVal PI_Sql As String, ByVal PI_Values As List(Of Object), ByVal PI_Cd As String,
-                                 ByVal PI_CanCommit As Boolean, ByVal PI_SyoriNm As String, ByRef PO_ErrMsg As String,
-                                 ByVal PI_OldCnter As Integer, Optional ByVal PI_Lock As Boolean = False) As Integer
-        Dim intRtn As Integer = -255
-        Dim bTran As Boolean = False
-        Try
-            PO_ErrMsg = ""
-            If PI_CanCommit Then
-                If m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
-                    PO_ErrMsg = "トランザクションの開始に失敗しました。"
-                    Exit Try
-                End If
-                bTran = True
-            End If
-            If PI_Lock Then
-                intRtn = FncLockMyRec(PI_Cd, PO_ErrMsg, PI_OldCnter)
-                If intRtn <> 0 Then Exit Try
-                intRtn = -255
-            End If
-
-            Dim ret As Com01Def.Com01Err = m_Com01.RunSql(PI_Sql, 0, PI_Values.ToArray())
-            If ret = Com01Def.Com01Err.PrKeyErr Then
-                PO_ErrMsg = "他の端末または他の処理で同じ主キーをもつデータが登録されたため登録できませんでした。(" & C_MST_NM & "　得意先コード[" & PI_Cd & "])"
-                intRtn = -100
-                Exit Try
-            ElseIf ret = Com01Def.Com01Err.LockErr Then
-                PO_ErrMsg = "他の端末または他の処理で処理中のため、" & PI_SyoriNm & "できませんでした。(" & C_MST_NM & "　得意先コード[" & PI_Cd & "])"
-                intRtn = -115
-                Exit Try
-            ElseIf ret <> Com01Def.Com01Err.Ok Then
-                PO_ErrMsg = C_MST_NM & "の" & PI_SyoriNm & "に失敗しました。(得意先コード[" & PI_Cd & "])"
-                Exit Try
-            End If
-
-            If PI_CanCommit Then
-                m_Com01.Commit()
-                bTran = False
-            End If
-            intRtn = 0
-        Catch ex As Exception
-            PO_ErrMsg = MstDataUtil.ExMessage(ex, New StackTrace().GetFrame(0))
-        Finally
-            If bTran Then m_Com01.RollBack()
-        End Try
-        Return intRtn
     End Function
 #End Region
 

@@ -11,6 +11,10 @@ Option Explicit On
 ''' the deleted slips kept in the log table); "選択" hands the picked slips to m_SansyoInfo
 ''' through the module's GetOneDenpyoWithLog and closes. Closing only hides the form until the
 ''' module's EndSansyo sets LetFormClose.
+''' The list, its SQL (slip table and log table, common conditions, partner's short name) and
+''' the "no such slip" message are here; a derived form gives its captions, tables and columns in
+''' typSansyoDef and adds only its own columns (ListColsSql), its state condition (ListWhereSql)
+''' and the module's selection list (AddDenpyo, ClearSelected, ...).
 ''' </remarks>
 Public MustInherit Class FRM_FK03_Base
     Inherits System.Windows.Forms.Form
@@ -38,25 +42,37 @@ Public MustInherit Class FRM_FK03_Base
         Public WithLog As Boolean       '削除済み（履歴）伝票を含む
     End Structure
 
-    ''' <summary>画面タイトル（"売上参照"等）</summary>
-    Protected MustOverride ReadOnly Property GamenNm As String
-    ''' <summary>取引先の見出し（"得意先"等）</summary>
-    Protected MustOverride ReadOnly Property ToriskNm As String
-    ''' <summary>状態の見出し（"計上"等）</summary>
-    Protected MustOverride ReadOnly Property StateNm As String
-    ''' <summary>状態の選択肢（先頭は "全て"）</summary>
-    Protected MustOverride Function StateItems() As String()
-    ''' <summary>一覧のキー列（データNO）</summary>
-    Protected MustOverride ReadOnly Property KeyCol As String
-    ''' <summary>一覧の列</summary>
-    Protected MustOverride Function ListCols() As typListCol()
     ''' <summary>
-    ''' 一覧の SELECT。値は @p0（会社コード）からの順で PO_Values に入れる。
-    ''' 列には KeyCol、LOG_FL（0=現行、履歴はその値）を含める。
+    ''' 画面と一覧の定義。一覧の各行はキー列・伝票番号・伝票日付・取引先コード・取引先略称、
+    ''' 派生画面の列（ListColsSql）、LOG_FL・LOG_NM（削除伝票）の順。
     ''' </summary>
-    Protected MustOverride Function MakeListSql(ByVal PI_Joken As typJoken, ByVal PO_Values As List(Of Object)) As String
-    ''' <summary>選択された伝票をモジュールの選択リストに加える（0=正常）</summary>
-    Protected MustOverride Function AddSelected(ByVal PI_DataNo As Integer, ByRef PO_ErrMsg As String) As Integer
+    Protected Structure typSansyoDef
+        Public GamenNm As String            '画面タイトル（"売上参照" 等。"参照" を除いた名前がメッセージのデータ名）
+        Public ToriskNm As String           '取引先の見出し（"得意先" 等）
+        Public StateNm As String            '状態の見出し（"計上" 等）
+        Public StateItems() As String       '状態の選択肢（先頭は "全て"）
+        Public ListCols() As typListCol     '一覧の列
+        Public TableNm As String            '伝票（ヘッダ）のテーブル（"D11_URI_HD" 等）
+        Public LogTableNm As String         '削除伝票（履歴）のテーブル（"DR11_URI_HD_LOG" 等）
+        Public TableAlias As String         'SQL の別名（"UH" 等。履歴は末尾 "L"、全体は末尾 "A" を足す）
+        Public KeyCol As String             'キー列（データNO、"DATA_NO" 等）
+        Public NoCol As String              '伝票番号の列（"DEN_NO" 等）
+        Public ToriskCol As String          '取引先コードの列（"TOKSK_CD" / "SIRSK_CD"）
+        Public ToriskTableNm As String      '取引先のマスタ（"M32_TOKSK" / "M42_SIRSK"、略称は ToriskCol の _CD を _RM にした列）
+    End Structure
+
+    ''' <summary>
+    ''' 一覧の、取引先略称に続く派生画面の列（別名 PI_Alias の伝票から。各列の後に ", "）
+    ''' </summary>
+    Protected MustOverride Function ListColsSql(ByVal PI_Alias As String) As String
+    ''' <summary>
+    ''' 派生画面の条件（状態等、" AND ..." の形。なければ ""）
+    ''' </summary>
+    Protected MustOverride Function ListWhereSql(ByVal PI_Alias As String, ByVal PI_Joken As typJoken) As String
+    ''' <summary>
+    ''' 伝票をモジュールの GetOneDenpyoWithLog で読み、選択リストに加える（その結果を返す。0=正常、15=なし）
+    ''' </summary>
+    Protected MustOverride Function AddDenpyo(ByVal PI_DataNo As Integer, ByRef PO_ErrMsg As String) As Integer
     ''' <summary>選択リストを空にする</summary>
     Protected MustOverride Sub ClearSelected()
     ''' <summary>選択リストの件数</summary>
@@ -68,6 +84,7 @@ Public MustInherit Class FRM_FK03_Base
 #End Region
 
 #Region "メンバー変数"
+    Private m_Def As typSansyoDef
     Private m_CanMultiSelect As Boolean
     Private m_LogUsable As Boolean
     Private m_ds As DataSet
@@ -98,25 +115,27 @@ Public MustInherit Class FRM_FK03_Base
     ''' <summary>
     ''' 派生画面のコンストラクタから呼ぶ初期設定
     ''' </summary>
+    ''' <param name="PI_Def">画面と一覧の定義</param>
     ''' <param name="PI_CanMultiSelect">複数選択可</param>
     ''' <param name="PI_StateIdx">状態の初期値（StateItems の番号）</param>
     ''' <param name="PI_StateLock">状態を変更不可にする</param>
     ''' <param name="PI_LogUsable">削除済み伝票を表示できる</param>
     ''' <param name="PI_LogCheck">削除済み伝票を含めるの初期値</param>
-    Protected Sub InitSansyo(ByVal PI_CanMultiSelect As Boolean, ByVal PI_StateIdx As Integer, ByVal PI_StateLock As Boolean,
+    Protected Sub InitSansyo(ByVal PI_Def As typSansyoDef, ByVal PI_CanMultiSelect As Boolean, ByVal PI_StateIdx As Integer, ByVal PI_StateLock As Boolean,
                              ByVal PI_LogUsable As Boolean, ByVal PI_LogCheck As Boolean)
         Dim msgText As String = ""
         Try
+            m_Def = PI_Def
             InitializeComponent()
 
             m_CanMultiSelect = PI_CanMultiSelect
             m_LogUsable = PI_LogUsable
 
-            Me.Text = GamenNm
-            lblTorisk.Text = ToriskNm
-            lblState.Text = StateNm
+            Me.Text = m_Def.GamenNm
+            lblTorisk.Text = m_Def.ToriskNm
+            lblState.Text = m_Def.StateNm
             cboState.Items.Clear()
-            cboState.Items.AddRange(StateItems())
+            cboState.Items.AddRange(m_Def.StateItems)
             cboState.SelectedIndex = If(PI_StateIdx >= 0 AndAlso PI_StateIdx < cboState.Items.Count, PI_StateIdx, 0)
             cboState.Enabled = Not PI_StateLock
             chkLog.Visible = PI_LogUsable
@@ -131,7 +150,7 @@ Public MustInherit Class FRM_FK03_Base
             txtDenYmdFr.Text = CDate(strToday).AddMonths(-1).ToString("yyyy/MM/dd", Globalization.DateTimeFormatInfo.InvariantInfo)
 
             grdMain.Columns.Clear()
-            For Each col As typListCol In ListCols()
+            For Each col As typListCol In m_Def.ListCols
                 Dim gcol As New DataGridViewTextBoxColumn
                 gcol.DataPropertyName = col.DataCol
                 gcol.Name = col.DataCol
@@ -274,7 +293,7 @@ Public MustInherit Class FRM_FK03_Base
             Dim dsNew As New DataSet
             Dim typComErr As Com01Def.Com01Err = FK01.gcnnMain.ExecuteAdapter(strSql, dsNew, "", lstValues.ToArray())
             If typComErr <> Com01Def.Com01Err.Ok AndAlso typComErr <> Com01Def.Com01Err.Inv Then
-                strMSG = GamenNm.Replace("参照", "") & "データの読み込みに失敗しました。" & vbCrLf & FK01.gcnnMain.ErrorMessage
+                strMSG = m_Def.GamenNm.Replace("参照", "") & "データの読み込みに失敗しました。" & vbCrLf & FK01.gcnnMain.ErrorMessage
                 dsNew.Dispose()
                 Exit Try
             End If
@@ -295,7 +314,7 @@ Public MustInherit Class FRM_FK03_Base
         Finally
             Me.Cursor = Cursors.Default
             If strMSG <> "" Then
-                MessageBox.Show(strMSG, GamenNm, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(strMSG, m_Def.GamenNm, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
     End Sub
@@ -325,7 +344,7 @@ Public MustInherit Class FRM_FK03_Base
             Dim lstDone As New List(Of Integer)
             For Each intRow As Integer In lstRows
                 Dim dr As DataRow = CType(grdMain.Rows(intRow).DataBoundItem, DataRowView).Row
-                Dim intDataNo As Integer = CInt(dr.Item(KeyCol))
+                Dim intDataNo As Integer = CInt(dr.Item(m_Def.KeyCol))
                 If lstDone.Contains(intDataNo) Then Continue For
                 lstDone.Add(intDataNo)
                 If AddSelected(intDataNo, strMSG) <> 0 Then
@@ -344,16 +363,51 @@ Public MustInherit Class FRM_FK03_Base
             strMSG = ex.Message & vbCrLf & vbCrLf & st.GetMethod.ReflectedType.ToString & vbCrLf & st.GetMethod.Name
         Finally
             If strMSG <> "" Then
-                MessageBox.Show(strMSG, GamenNm, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(strMSG, m_Def.GamenNm, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
     End Sub
 
     ''' <summary>
-    ''' 共通の伝票条件（日付・番号・取引先）を WHERE に加える。値は PO_Values の後ろに足す。
+    ''' 一覧の SELECT（伝票、削除伝票を含む時は履歴テーブルとの UNION ALL）。伝票日付・番号の新しい順、
+    ''' 同じ番号では現行が先。値は @p0（会社コード）からの順で PO_Values に入れる。
     ''' </summary>
-    Protected Function MakeWhereCommon(ByVal PI_Alias As String, ByVal PI_Joken As typJoken, ByVal PI_NoCol As String,
-                                       ByVal PI_ToriskCol As String, ByVal PO_Values As List(Of Object)) As String
+    Private Function MakeListSql(ByVal PI_Joken As typJoken, ByVal PO_Values As List(Of Object)) As String
+        Dim a As String = m_Def.TableAlias
+        Dim strSql As String = MakeOneSql(m_Def.TableNm, a, False, PI_Joken, PO_Values)
+        If PI_Joken.WithLog Then
+            strSql &= " UNION ALL " & MakeOneSql(m_Def.LogTableNm, a & "L", True, PI_Joken, PO_Values)
+        End If
+        Return "SELECT * FROM (" & strSql & ") AS " & a & "A ORDER BY " & a & "A.DEN_YMD DESC, " & a & "A." & m_Def.NoCol & " DESC, " & a & "A.LOG_FL"
+    End Function
+
+    ''' <summary>
+    ''' 現行テーブルまたは履歴テーブル（削除伝票 LOG_FL=Delete）の SELECT
+    ''' </summary>
+    Private Function MakeOneSql(ByVal PI_Table As String, ByVal PI_Alias As String, ByVal PI_IsLog As Boolean,
+                                ByVal PI_Joken As typJoken, ByVal PO_Values As List(Of Object)) As String
+        Dim a As String = PI_Alias
+        Dim strRmCol As String = m_Def.ToriskCol.Replace("_CD", "_RM")
+        Dim strSql As String = "SELECT " & a & "." & m_Def.KeyCol & ", " & a & "." & m_Def.NoCol & ", " & a & ".DEN_YMD, " & a & "." & m_Def.ToriskCol & ", " &
+            " ISNULL(TK." & strRmCol & ", '') AS " & strRmCol & ", " & ListColsSql(a)
+        If PI_IsLog Then
+            strSql &= a & ".LOG_FL AS LOG_FL, '削除' AS LOG_NM "
+        Else
+            strSql &= "0 AS LOG_FL, '' AS LOG_NM "
+        End If
+        strSql &= "FROM " & PI_Table & " AS " & a & " " &
+            " LEFT JOIN " & m_Def.ToriskTableNm & " AS TK ON TK.KAISYA_CD = " & a & ".KAISYA_CD AND TK." & m_Def.ToriskCol & " = " & a & "." & m_Def.ToriskCol & " " &
+            "WHERE " & MakeWhereCommon(a, PI_Joken, PO_Values) & ListWhereSql(a, PI_Joken)
+        If PI_IsLog Then
+            strSql &= " AND " & a & ".LOG_FL = " & CInt(FKDef.genmLogKbn.Delete) & " "
+        End If
+        Return strSql
+    End Function
+
+    ''' <summary>
+    ''' 共通の伝票条件（会社・日付・番号・取引先）。値は PO_Values の後ろに足す。
+    ''' </summary>
+    Private Function MakeWhereCommon(ByVal PI_Alias As String, ByVal PI_Joken As typJoken, ByVal PO_Values As List(Of Object)) As String
         Dim strWhere As String = " " & PI_Alias & ".KAISYA_CD = @p0 "
         If PI_Joken.DenYmdFr <> "" Then
             strWhere &= " AND " & PI_Alias & ".DEN_YMD >= @p" & PO_Values.Count & " "
@@ -365,14 +419,45 @@ Public MustInherit Class FRM_FK03_Base
         End If
         If PI_Joken.DenNo <> "" Then
             ' Slip numbers are numbers for sales and purchases and text for orders.
-            strWhere &= " AND LTRIM(RTRIM(CAST(" & PI_Alias & "." & PI_NoCol & " AS VARCHAR(20)))) = @p" & PO_Values.Count & " "
+            strWhere &= " AND LTRIM(RTRIM(CAST(" & PI_Alias & "." & m_Def.NoCol & " AS VARCHAR(20)))) = @p" & PO_Values.Count & " "
             PO_Values.Add(PI_Joken.DenNo)
         End If
         If PI_Joken.ToriskCd <> "" Then
-            strWhere &= " AND " & PI_Alias & "." & PI_ToriskCol & " = @p" & PO_Values.Count & " "
+            strWhere &= " AND " & PI_Alias & "." & m_Def.ToriskCol & " = @p" & PO_Values.Count & " "
             PO_Values.Add(PI_Joken.ToriskCd)
         End If
         Return strWhere
+    End Function
+
+    ''' <summary>
+    ''' 計上区分の列（売上・仕入の ListColsSql）："計上済" / "未計上"
+    ''' </summary>
+    Protected Shared Function KeijoColSql(ByVal PI_Alias As String) As String
+        Return " CASE " & PI_Alias & ".KEIJO_FL WHEN " & CInt(FKDef.genmKeijoFl.Sumi) & " THEN '計上済' ELSE '未計上' END AS KEIJO_NM, "
+    End Function
+
+    ''' <summary>
+    ''' 計上区分の条件（売上・仕入の ListWhereSql）：状態 1=未計上 2=計上済
+    ''' </summary>
+    Protected Shared Function KeijoWhereSql(ByVal PI_Alias As String, ByVal PI_Joken As typJoken) As String
+        Select Case PI_Joken.StateIdx
+            Case 1
+                Return " AND " & PI_Alias & ".KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Mi) & " "
+            Case 2
+                Return " AND " & PI_Alias & ".KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Sumi) & " "
+        End Select
+        Return ""
+    End Function
+
+    ''' <summary>
+    ''' 伝票を選択リストに加える。ない時のメッセージは "（データ名）データがありません。（データNO=n）"。
+    ''' </summary>
+    Private Function AddSelected(ByVal PI_DataNo As Integer, ByRef PO_ErrMsg As String) As Integer
+        Dim intRtn As Integer = AddDenpyo(PI_DataNo, PO_ErrMsg)
+        If intRtn = 15 Then
+            PO_ErrMsg = m_Def.GamenNm.Replace("参照", "") & "データがありません。（データNO=" & PI_DataNo & "）"
+        End If
+        Return intRtn
     End Function
 #End Region
 

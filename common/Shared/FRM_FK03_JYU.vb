@@ -16,94 +16,44 @@ Public Class FRM_FK03_JYU
     Public Sub New(ByVal PI_InitialCond As FK03Jyu.gtypFK03JyuInitialCond)
         MyBase.New()
         Dim intState As Integer = If(PI_InitialCond.Default_SyukkaFl = FK03Jyu.genmFK03InitialCond_SyukkaFl.Mi, 1, 0)
-        InitSansyo(PI_InitialCond.CanMultiSelect, intState, False,
+        Dim typDef As New typSansyoDef With {
+            .GamenNm = "受注参照", .ToriskNm = "得意先", .StateNm = "出荷",
+            .StateItems = {"全て", "未出荷"},
+            .ListCols = {New typListCol("JYU_NO", "受注番号", 85),
+                         New typListCol("DEN_YMD", "受注日", 85),
+                         New typListCol("TOKSK_CD", "得意先", 90),
+                         New typListCol("TOKSK_RM", "得意先略称", 140),
+                         New typListCol("NOUNYU_NM1", "納入先", 140),
+                         New typListCol("KENMEI", "件名", 140),
+                         New typListCol("SYUKKA_NM", "出荷", 55),
+                         New typListCol("LOG_NM", "削除", 45)},
+            .TableNm = "D06_JYU_HD", .LogTableNm = "DR06_JYU_HD_LOG", .TableAlias = "JH",
+            .KeyCol = "JDATA_NO", .NoCol = "JYU_NO", .ToriskCol = "TOKSK_CD", .ToriskTableNm = "M32_TOKSK"}
+        InitSansyo(typDef, PI_InitialCond.CanMultiSelect, intState, False,
                    PI_InitialCond.Default_LogData <> FK03Jyu.genmFK03JyuInitialCond_LogData.OutOfUse,
                    PI_InitialCond.Default_LogData = FK03Jyu.genmFK03JyuInitialCond_LogData.Include)
     End Sub
 
-    Protected Overrides ReadOnly Property GamenNm As String
-        Get
-            Return "受注参照"
-        End Get
-    End Property
-
-    Protected Overrides ReadOnly Property ToriskNm As String
-        Get
-            Return "得意先"
-        End Get
-    End Property
-
-    Protected Overrides ReadOnly Property StateNm As String
-        Get
-            Return "出荷"
-        End Get
-    End Property
-
-    Protected Overrides Function StateItems() As String()
-        Return New String() {"全て", "未出荷"}
+    ''' <summary>売上伝票が受注を参照しているか</summary>
+    Private Shared Function SyukkaSql(ByVal PI_Alias As String) As String
+        Return "EXISTS (SELECT 1 FROM D11_URI_HD AS U WHERE U.KAISYA_CD = " & PI_Alias & ".KAISYA_CD AND U.JDATA_NO = " & PI_Alias & ".JDATA_NO)"
     End Function
 
-    Protected Overrides ReadOnly Property KeyCol As String
-        Get
-            Return "JDATA_NO"
-        End Get
-    End Property
-
-    Protected Overrides Function ListCols() As typListCol()
-        Return New typListCol() {
-            New typListCol("JYU_NO", "受注番号", 85),
-            New typListCol("DEN_YMD", "受注日", 85),
-            New typListCol("TOKSK_CD", "得意先", 90),
-            New typListCol("TOKSK_RM", "得意先略称", 140),
-            New typListCol("NOUNYU_NM1", "納入先", 140),
-            New typListCol("KENMEI", "件名", 140),
-            New typListCol("SYUKKA_NM", "出荷", 55),
-            New typListCol("LOG_NM", "削除", 45)}
+    Protected Overrides Function ListColsSql(ByVal PI_Alias As String) As String
+        Return PI_Alias & ".NOUNYU_NM1, " & PI_Alias & ".KENMEI, " &
+            " CASE WHEN " & SyukkaSql(PI_Alias) & " THEN '出荷済' ELSE '未出荷' END AS SYUKKA_NM, "
     End Function
 
-    Protected Overrides Function MakeListSql(ByVal PI_Joken As typJoken, ByVal PO_Values As List(Of Object)) As String
-        Dim strSql As String = MakeOneSql("D06_JYU_HD", "JH", False, PI_Joken, PO_Values)
-        If PI_Joken.WithLog Then
-            strSql &= " UNION ALL " & MakeOneSql("DR06_JYU_HD_LOG", "JHL", True, PI_Joken, PO_Values)
-        End If
-        Return "SELECT * FROM (" & strSql & ") AS JHA ORDER BY JHA.DEN_YMD DESC, JHA.JYU_NO DESC, JHA.LOG_FL"
+    Protected Overrides Function ListWhereSql(ByVal PI_Alias As String, ByVal PI_Joken As typJoken) As String
+        If PI_Joken.StateIdx = 1 Then Return " AND NOT " & SyukkaSql(PI_Alias) & " "
+        Return ""
     End Function
 
-    Private Function MakeOneSql(ByVal PI_Table As String, ByVal PI_Alias As String, ByVal PI_IsLog As Boolean,
-                                ByVal PI_Joken As typJoken, ByVal PO_Values As List(Of Object)) As String
-        Dim a As String = PI_Alias
-        Dim strSyukka As String = "EXISTS (SELECT 1 FROM D11_URI_HD AS U WHERE U.KAISYA_CD = " & a & ".KAISYA_CD AND U.JDATA_NO = " & a & ".JDATA_NO)"
-        Dim strSql As String = "SELECT " & a & ".JDATA_NO, " & a & ".JYU_NO, " & a & ".DEN_YMD, " & a & ".TOKSK_CD, " &
-            " ISNULL(TK.TOKSK_RM, '') AS TOKSK_RM, " & a & ".NOUNYU_NM1, " & a & ".KENMEI, " &
-            " CASE WHEN " & strSyukka & " THEN '出荷済' ELSE '未出荷' END AS SYUKKA_NM, "
-        If PI_IsLog Then
-            strSql &= a & ".LOG_FL AS LOG_FL, '削除' AS LOG_NM "
-        Else
-            strSql &= "0 AS LOG_FL, '' AS LOG_NM "
-        End If
-        strSql &= "FROM " & PI_Table & " AS " & a & " " &
-            " LEFT JOIN M32_TOKSK AS TK ON TK.KAISYA_CD = " & a & ".KAISYA_CD AND TK.TOKSK_CD = " & a & ".TOKSK_CD " &
-            "WHERE " & MakeWhereCommon(a, PI_Joken, "JYU_NO", "TOKSK_CD", PO_Values)
-        If PI_Joken.StateIdx = 1 Then
-            strSql &= " AND NOT " & strSyukka & " "
-        End If
-        If PI_IsLog Then
-            strSql &= " AND " & a & ".LOG_FL = " & CInt(FKDef.genmLogKbn.Delete) & " "
-        End If
-        Return strSql
-    End Function
-
-    Protected Overrides Function AddSelected(ByVal PI_DataNo As Integer, ByRef PO_ErrMsg As String) As Integer
+    Protected Overrides Function AddDenpyo(ByVal PI_DataNo As Integer, ByRef PO_ErrMsg As String) As Integer
         Dim typData As FK03Jyu.gtypFK03Jyu = Nothing
         Dim intRtn As Integer = FK03Jyu.GetOneDenpyoWithLog(PI_DataNo, typData, PO_ErrMsg)
-        If intRtn = 15 Then
-            PO_ErrMsg = "受注データがありません。（データNO=" & PI_DataNo & "）"
-            Return intRtn
-        ElseIf intRtn <> 0 Then
-            Return intRtn
-        End If
-        FK03Jyu.m_SansyoInfo.SelLst.Add(typData)
-        Return 0
+        If intRtn = 0 Then FK03Jyu.m_SansyoInfo.SelLst.Add(typData)
+        Return intRtn
     End Function
 
     Protected Overrides Sub ClearSelected()

@@ -22,97 +22,37 @@ Public Class FRM_FK03_SIR
         Dim blnLock As Boolean = (PI_InitialCond.Default_KeijoFl = FK03Sir.genmFK03InitialCond_KeijoFl.Mi_Lock _
                                   OrElse PI_InitialCond.Default_KeijoFl = FK03Sir.genmFK03InitialCond_KeijoFl.Sumi_Lock _
                                   OrElse PI_InitialCond.Default_KeijoFl = FK03Sir.genmFK03InitialCond_KeijoFl.Any_Lock)
-        InitSansyo(PI_InitialCond.CanMultiSelect, intState, blnLock,
+        Dim typDef As New typSansyoDef With {
+            .GamenNm = "仕入参照", .ToriskNm = "仕入先", .StateNm = "計上",
+            .StateItems = {"全て", "未計上", "計上済"},
+            .ListCols = {New typListCol("DEN_NO", "伝票番号", 80),
+                         New typListCol("DEN_YMD", "伝票日付", 85),
+                         New typListCol("SIRSK_CD", "仕入先", 90),
+                         New typListCol("SIRSK_RM", "仕入先略称", 140),
+                         New typListCol("CHOKUSO_NM1", "直送先", 140),
+                         New typListCol("KENMEI", "件名", 140),
+                         New typListCol("KEIJO_NM", "計上", 55),
+                         New typListCol("LOG_NM", "削除", 45)},
+            .TableNm = "D31_SIR_HD", .LogTableNm = "DR31_SIR_HD_LOG", .TableAlias = "SH",
+            .KeyCol = "DATA_NO", .NoCol = "DEN_NO", .ToriskCol = "SIRSK_CD", .ToriskTableNm = "M42_SIRSK"}
+        InitSansyo(typDef, PI_InitialCond.CanMultiSelect, intState, blnLock,
                    PI_InitialCond.Default_LogData <> FK03Sir.genmFK03SirInitialCond_LogData.OutOfUse,
                    PI_InitialCond.Default_LogData = FK03Sir.genmFK03SirInitialCond_LogData.Include)
     End Sub
 
-    Protected Overrides ReadOnly Property GamenNm As String
-        Get
-            Return "仕入参照"
-        End Get
-    End Property
-
-    Protected Overrides ReadOnly Property ToriskNm As String
-        Get
-            Return "仕入先"
-        End Get
-    End Property
-
-    Protected Overrides ReadOnly Property StateNm As String
-        Get
-            Return "計上"
-        End Get
-    End Property
-
-    Protected Overrides Function StateItems() As String()
-        Return New String() {"全て", "未計上", "計上済"}
+    Protected Overrides Function ListColsSql(ByVal PI_Alias As String) As String
+        Return PI_Alias & ".CHOKUSO_NM1, " & PI_Alias & ".KENMEI, " & KeijoColSql(PI_Alias)
     End Function
 
-    Protected Overrides ReadOnly Property KeyCol As String
-        Get
-            Return "DATA_NO"
-        End Get
-    End Property
-
-    Protected Overrides Function ListCols() As typListCol()
-        Return New typListCol() {
-            New typListCol("DEN_NO", "伝票番号", 80),
-            New typListCol("DEN_YMD", "伝票日付", 85),
-            New typListCol("SIRSK_CD", "仕入先", 90),
-            New typListCol("SIRSK_RM", "仕入先略称", 140),
-            New typListCol("CHOKUSO_NM1", "直送先", 140),
-            New typListCol("KENMEI", "件名", 140),
-            New typListCol("KEIJO_NM", "計上", 55),
-            New typListCol("LOG_NM", "削除", 45)}
+    Protected Overrides Function ListWhereSql(ByVal PI_Alias As String, ByVal PI_Joken As typJoken) As String
+        Return KeijoWhereSql(PI_Alias, PI_Joken)
     End Function
 
-    Protected Overrides Function MakeListSql(ByVal PI_Joken As typJoken, ByVal PO_Values As List(Of Object)) As String
-        Dim strSql As String = MakeOneSql("D31_SIR_HD", "SH", False, PI_Joken, PO_Values)
-        If PI_Joken.WithLog Then
-            strSql &= " UNION ALL " & MakeOneSql("DR31_SIR_HD_LOG", "SHL", True, PI_Joken, PO_Values)
-        End If
-        Return "SELECT * FROM (" & strSql & ") AS SHA ORDER BY SHA.DEN_YMD DESC, SHA.DEN_NO DESC, SHA.LOG_FL"
-    End Function
-
-    ''' <summary>現行テーブルまたは履歴テーブル（削除伝票 LOG_FL=4）の SELECT</summary>
-    Private Function MakeOneSql(ByVal PI_Table As String, ByVal PI_Alias As String, ByVal PI_IsLog As Boolean,
-                                ByVal PI_Joken As typJoken, ByVal PO_Values As List(Of Object)) As String
-        Dim a As String = PI_Alias
-        Dim strSql As String = "SELECT " & a & ".DATA_NO, " & a & ".DEN_NO, " & a & ".DEN_YMD, " & a & ".SIRSK_CD, " &
-            " ISNULL(TK.SIRSK_RM, '') AS SIRSK_RM, " & a & ".CHOKUSO_NM1, " & a & ".KENMEI, " &
-            " CASE " & a & ".KEIJO_FL WHEN " & CInt(FKDef.genmKeijoFl.Sumi) & " THEN '計上済' ELSE '未計上' END AS KEIJO_NM, "
-        If PI_IsLog Then
-            strSql &= a & ".LOG_FL AS LOG_FL, '削除' AS LOG_NM "
-        Else
-            strSql &= "0 AS LOG_FL, '' AS LOG_NM "
-        End If
-        strSql &= "FROM " & PI_Table & " AS " & a & " " &
-            " LEFT JOIN M42_SIRSK AS TK ON TK.KAISYA_CD = " & a & ".KAISYA_CD AND TK.SIRSK_CD = " & a & ".SIRSK_CD " &
-            "WHERE " & MakeWhereCommon(a, PI_Joken, "DEN_NO", "SIRSK_CD", PO_Values)
-        Select Case PI_Joken.StateIdx
-            Case 1
-                strSql &= " AND " & a & ".KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Mi) & " "
-            Case 2
-                strSql &= " AND " & a & ".KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Sumi) & " "
-        End Select
-        If PI_IsLog Then
-            strSql &= " AND " & a & ".LOG_FL = " & CInt(FKDef.genmLogKbn.Delete) & " "
-        End If
-        Return strSql
-    End Function
-
-    Protected Overrides Function AddSelected(ByVal PI_DataNo As Integer, ByRef PO_ErrMsg As String) As Integer
+    Protected Overrides Function AddDenpyo(ByVal PI_DataNo As Integer, ByRef PO_ErrMsg As String) As Integer
         Dim typData As FK03Sir.gtypFK03Sir = Nothing
         Dim intRtn As Integer = FK03Sir.GetOneDenpyoWithLog(PI_DataNo, typData, PO_ErrMsg)
-        If intRtn = 15 Then
-            PO_ErrMsg = "仕入データがありません。（データNO=" & PI_DataNo & "）"
-            Return intRtn
-        ElseIf intRtn <> 0 Then
-            Return intRtn
-        End If
-        FK03Sir.m_SansyoInfo.SelLst.Add(typData)
-        Return 0
+        If intRtn = 0 Then FK03Sir.m_SansyoInfo.SelLst.Add(typData)
+        Return intRtn
     End Function
 
     Protected Overrides Sub ClearSelected()

@@ -144,10 +144,33 @@ Friend Module MstDataUtil
     End Function
 
     ''' <summary>
-    ''' 例外のメッセージ（内容・クラス・メソッド）
+    ''' 使用区分の条件（" AND 別名.SIYO_KBN = n "、All は条件なし ""）
+    ''' </summary>
+    Friend Function WhereSiyoKbn(ByVal PI_Alias As String, ByVal PI_FindSiyoKbn As MstDef.defFindSiyoKbn) As String
+        If PI_FindSiyoKbn = MstDef.defFindSiyoKbn.All Then Return ""
+        Return " AND " & PI_Alias & ".SIYO_KBN = " & CInt(PI_FindSiyoKbn) & " "
+    End Function
+
+    ''' <summary>LIKE の特別な文字（[ % _）を括る</summary>
+    Friend Function EscLike(ByVal PI_Value As String) As String
+        Return PI_Value.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]")
+    End Function
+
+    ''' <summary>
+    ''' 例外のメッセージ（内容・クラス・メソッド）。PI_Frame は例外を受けたメソッドの New StackTrace().GetFrame(0)。
     ''' </summary>
     Friend Function ExMessage(ByVal ex As Exception, ByVal PI_Frame As StackFrame) As String
-        Return ex.Message & vbCrLf & vbCrLf & PI_Frame.GetMethod.ReflectedType.ToString & vbCrLf & PI_Frame.GetMethod.Name
+        Return ExMessage(ex, PI_Frame.GetMethod.ReflectedType, PI_Frame.GetMethod.Name)
+    End Function
+
+    ''' <summary>
+    ''' 例外のメッセージ（内容・クラス・メソッド）
+    ''' </summary>
+    ''' <param name="ex">例外</param>
+    ''' <param name="PI_Class">例外を受けたクラス（基底クラスのメソッドでは、呼び出されたクラス）</param>
+    ''' <param name="PI_MethodNm">例外を受けたメソッドの名前</param>
+    Friend Function ExMessage(ByVal ex As Exception, ByVal PI_Class As Type, ByVal PI_MethodNm As String) As String
+        Return ex.Message & vbCrLf & vbCrLf & PI_Class.ToString & vbCrLf & PI_MethodNm
     End Function
 
 End Module
