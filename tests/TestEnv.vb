@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Reflection
 Imports MiteRio
 
 ''' <summary>
@@ -68,6 +69,26 @@ Public Module TestEnv
         FK01.gstrFormCaption = "[" & KaiCd & "] " & CStr(dt.Rows(0)("KAISYA_NM"))
         Dim strErr As String = ""
         If FK01.FK01_GetUnyoInfoComm(strErr) < 0 Then Throw New InvalidOperationException(strErr)
+    End Sub
+
+    ''' <summary>Every FK01 global as it is now (RestoreGlobals puts them back).</summary>
+    Public Function SaveGlobals() As Dictionary(Of FieldInfo, Object)
+        Dim saved As New Dictionary(Of FieldInfo, Object)
+        For Each f As FieldInfo In GetType(FK01).GetFields(BindingFlags.Public Or BindingFlags.Static)
+            If Not f.IsLiteral AndAlso Not f.IsInitOnly Then saved(f) = f.GetValue(Nothing)
+        Next
+        Return saved
+    End Function
+
+    ''' <summary>
+    ''' Puts the FK01 globals of SaveGlobals back, after closing FK01.gcnnMain when the test made a
+    ''' new one.
+    ''' </summary>
+    Public Sub RestoreGlobals(ByVal PI_Saved As Dictionary(Of FieldInfo, Object))
+        If FK01.gcnnMain IsNot Nothing AndAlso Not PI_Saved.ContainsValue(FK01.gcnnMain) Then FK01.gcnnMain.Close()
+        For Each kv As KeyValuePair(Of FieldInfo, Object) In PI_Saved
+            kv.Key.SetValue(Nothing, kv.Value)
+        Next
     End Sub
 
     ''' <summary>A new connection to the database that FkHb.ini names.</summary>

@@ -33,10 +33,7 @@ Public Module MenuEnv
 
     ''' <summary>Sets up the menu's globals and folders (keeping the globals that were there).</summary>
     Public Sub Begin()
-        m_saved = New Dictionary(Of FieldInfo, Object)
-        For Each f As FieldInfo In GetType(FK01).GetFields(BindingFlags.Public Or BindingFlags.Static)
-            If Not f.IsLiteral AndAlso Not f.IsInitOnly Then m_saved(f) = f.GetValue(Nothing)
-        Next
+        m_saved = TestEnv.SaveGlobals()
 
         WorkDir = Path.Combine(Path.GetTempPath(), "MiteRio.Tests.Menu." & Process.GetCurrentProcess().Id & "." & Guid.NewGuid().ToString("N").Substring(0, 8))
         ExeDir = Path.Combine(WorkDir, "bin")
@@ -63,10 +60,7 @@ Public Module MenuEnv
             Next
             Exec("DELETE FROM M30_KENGEN WHERE TAN_CD = @p0", "0T01")
         Finally
-            If FK01.gcnnMain IsNot Nothing AndAlso Not m_saved.ContainsValue(FK01.gcnnMain) Then FK01.gcnnMain.Close()
-            For Each kv As KeyValuePair(Of FieldInfo, Object) In m_saved
-                kv.Key.SetValue(Nothing, kv.Value)
-            Next
+            TestEnv.RestoreGlobals(m_saved)
             Try
                 Directory.Delete(WorkDir, True)
             Catch ex As Exception
