@@ -176,7 +176,7 @@ Partial Public Module FK01
     ''' システム共通の初期処理: reads the start arguments "&lt;KaiCd&gt; &lt;InpMan&gt; &lt;Tanmatu&gt;
     ''' &lt;TanmatuName&gt; [more]" that the menu passes, sets the folders, opens gcnnMain from
     ''' FkHb.ini, and loads the company, the login's unit, the program name and the operating
-    ''' settings. Returns 0, or -1 with PO_ErrMsg (shown first when PI_MsgFl).
+    ''' settings. Returns 0, or -1 with PO_ErrMsg, which every caller (PI_MsgFl True) shows itself.
     ''' </summary>
     Public Function FK01_Initialize(ByVal PI_MsgFl As Boolean, ByRef PO_ErrMsg As String) As Integer
         Return FK01_Initialize(PI_MsgFl, PO_ErrMsg, Environment.GetCommandLineArgs().Skip(1).ToArray())
@@ -257,10 +257,6 @@ Partial Public Module FK01
             FK01_Initialize = 0
         Catch ex As Exception
             PO_ErrMsg = "初期処理に失敗しました。" & vbCrLf & ex.Message
-        Finally
-            If FK01_Initialize <> 0 AndAlso PI_MsgFl Then
-                MessageBox.Show(PO_ErrMsg, "システム共通", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            End If
         End Try
     End Function
 
