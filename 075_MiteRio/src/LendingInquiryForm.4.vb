@@ -45,7 +45,7 @@ Partial Public Class LendingInquiryForm
             Rep.Cell("**期間", 0, 0).Value = "期間：" & Com06_DayFmt(m_Joken.KikanFr) & "～" & Com06_DayFmt(m_Joken.KikanTo)
 
             'タイトル
-            If m_Joken.Syuyaku = 0 Then
+            If m_Joken.GroupByCustomer = 0 Then
                 strJoken = "集約：商品別"
                 Rep.Cell("**得意先商品タイトル", 0, 0).Value = "商品/得意先"
             Else
@@ -58,15 +58,15 @@ Partial Public Class LendingInquiryForm
                 strJoken += ", 明細：なし"
             End If
 
-            If m_Joken.Syokai = 0 Then
+            If m_Joken.InquiryMode = 0 Then
                 strJoken += ", 照会内容：全て"
-            ElseIf m_Joken.Syokai = 1 Then
+            ElseIf m_Joken.InquiryMode = 1 Then
                 strJoken += ", 照会内容：貸出予定のみ"
             Else
                 strJoken += ", 照会内容：貸出実績のみ"
             End If
 
-            If m_Joken.HenYmd = 0 Then
+            If m_Joken.ReturnDateFlag = 0 Then
                 strJoken += ", 返却予定日：考慮しない "
             Else
                 strJoken += ", 返却予定日：考慮する "
@@ -78,7 +78,7 @@ Partial Public Class LendingInquiryForm
                 strJoken += ", セット品：セット品・構成品のみ "
             End If
 
-            If m_Joken.HenYmd = 0 Then
+            If m_Joken.ReturnDateFlag = 0 Then
                 strJoken += ", 返却予定日：考慮しない "
             Else
                 strJoken += ", 返却予定日：考慮する "
@@ -87,7 +87,7 @@ Partial Public Class LendingInquiryForm
             Rep.Cell("**選択", 0, 0).Value = strJoken
 
             '受注残
-            If m_Joken.SyuZan = 0 Then
+            If m_Joken.ShowRemaining = 0 Then
                 ' ■ marks a status that was selected and □ one that was not. ChrW(12288) is a
                 ' full-width space. The font colour matches the colour used for that status in the
                 ' calendar.
@@ -120,7 +120,7 @@ Partial Public Class LendingInquiryForm
 
             '修理予約
             strMsg = ""
-            If m_Joken.SyuSyuYoyaku = 0 Then
+            If m_Joken.ShowRepairReserved = 0 Then
                 strMsg += "□修理予約" & ChrW(12288)
             Else
                 strMsg += "■修理予約" & ChrW(12288)
@@ -130,7 +130,7 @@ Partial Public Class LendingInquiryForm
 
             '修理中
             strMsg = ""
-            If m_Joken.SyuSyu = 0 Then
+            If m_Joken.ShowRepairing = 0 Then
                 strMsg += "□修理中" & ChrW(12288)
             Else
                 strMsg += "■修理中" & ChrW(12288)
@@ -152,7 +152,7 @@ Partial Public Class LendingInquiryForm
             ' the first condition never starts with one.
             strMsg = ""
             '商品コード
-            If m_Joken.HinCd <> "" Then
+            If m_Joken.ItemCode <> "" Then
                 intHin = "商品：" & txtHinCd.Text & " " & lblHinRm.Text
             End If
 
@@ -164,21 +164,21 @@ Partial Public Class LendingInquiryForm
                 intHin += "商品名：" & txtHinmei.Text & ChrW(12288) & "含む "
             End If
 
-            If m_Joken.HinBnrCd1 <> "" Then
+            If m_Joken.ItemCategoryCode1 <> "" Then
                 If intHin.Trim <> "" Then
                     intHin += ","
                 End If
                 intHin += FK01.gstrHIN_BNR1 & "：" & txtHinBnrCd1.Text & " " & lblHinBnrNm1.Text & " "
             End If
 
-            If m_Joken.HinBnrCd2 <> "" Then
+            If m_Joken.ItemCategoryCode2 <> "" Then
                 If intHin.Trim <> "" Then
                     intHin += ","
                 End If
                 intHin += FK01.gstrHIN_BNR2 & "：" & txtHinBnrCd2.Text & " " & lblHinBnrNm2.Text & " "
             End If
 
-            If m_Joken.HinBnrCd3 <> "" Then
+            If m_Joken.ItemCategoryCode3 <> "" Then
                 If intHin.Trim <> "" Then
                     intHin += ","
                 End If
@@ -186,35 +186,35 @@ Partial Public Class LendingInquiryForm
             End If
 
             '商品区分1
-            If m_Joken.HinKbn1 <> "" Then
+            If m_Joken.ItemTypeCode1 <> "" Then
                 If intHin.Trim <> "" Then
                     intHin += ","
                 End If
                 intHin += FK01.gstrHIN_KBN1 & ":" & txtHinKbn1.Text & " "
             End If
             '商品区分2
-            If m_Joken.HinKbn2 <> "" Then
+            If m_Joken.ItemTypeCode2 <> "" Then
                 If intHin.Trim <> "" Then
                     intHin += ","
                 End If
                 intHin += FK01.gstrHIN_KBN2 & ":" & txtHinKbn2.Text & " "
             End If
             '商品区分3
-            If m_Joken.HinKbn3 <> "" Then
+            If m_Joken.ItemTypeCode3 <> "" Then
                 If intHin.Trim <> "" Then
                     intHin += ","
                 End If
                 intHin += FK01.gstrHIN_KBN3 & ":" & txtHinKbn3.Text & " "
             End If
             '商品区分4
-            If m_Joken.HinKbn4 <> "" Then
+            If m_Joken.ItemTypeCode4 <> "" Then
                 If intHin.Trim <> "" Then
                     intHin += ","
                 End If
                 intHin += FK01.gstrHIN_KBN4 & ":" & txtHinKbn4.Text & " "
             End If
             '商品区分5
-            If m_Joken.HinKbn5 <> "" Then
+            If m_Joken.ItemTypeCode5 <> "" Then
                 If intHin.Trim <> "" Then
                     intHin += ","
                 End If
@@ -453,7 +453,7 @@ ExcelOut_EXT:
 
                     ' Grouping by item shows the customer on each detail row, and grouping by
                     ' customer shows the item.
-                    If m_Joken.Syuyaku = 0 Then
+                    If m_Joken.GroupByCustomer = 0 Then
                         Rep.Cell("**コード", 0, iRow).Value = PI_Data.TOKSK_CD
                         Rep.Cell("**名称１＋２", 0, iRow).Value = PI_Data.TOKSK_NM
                     Else

@@ -32,16 +32,10 @@ Partial Public Class LendingInquiryForm
 
     '【コマンドライン取得】
     Private Const C_JYU_PGID As String = "D06"     '受注入力プログラムID
-    ''' <summary>
-    ''' Each program ID goes with the exe name beside it, so change the pair together.
-    ''' </summary>
-    Private Const C_JYU_EXENAME As String = "SeldaFen_D06.exe" '受注exe名
 
     Private Const C_URI_PGID As String = "D11"     '売上入力プログラムID
-    Private Const C_URI_EXENAME As String = "SeldaFen_D11.exe" '売上exe名
 
     Private Const C_SYU_PGID As String = "D61"     '出庫入力プログラムID
-    Private Const C_SYU_EXENAME As String = "SeldaFen_D61.exe" '出庫exe名
 
     ''' <summary>
     ''' The launch permission division and the exe path are kept separately for each of the three

@@ -116,7 +116,7 @@ Partial Public Class LendingInquiryForm
 
                     ' Syuyaku = 0 shows customer code and name in columns 3 and 4. Any other value
                     ' shows item code and name in the same two columns.
-                    If MDL_LG03_Main.m_Joken.Syuyaku = 0 Then           ''得意先別にて集約する場合
+                    If MDL_LG03_Main.m_Joken.GroupByCustomer = 0 Then           ''得意先別にて集約する場合
                         m_sht.Cells(w_CurRow, 3).Text = PI_Data.TOKSK_CD
                         m_sht.Cells(w_CurRow, 4).Text = PI_Data.TOKSK_NM
                     Else
