@@ -350,7 +350,7 @@ Partial Class DailyStockInquiryForm
         Me.txtHinBnrCd3.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd3.orgNeedValidCheck = True
         Me.txtHinBnrCd3.orgNeedZaikoYou = False
-        Me.txtHinBnrCd3.orgSiyoFlg = UsageCodes.UsageKind.SiyoAll
+        Me.txtHinBnrCd3.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd3.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr3
         Me.txtHinBnrCd3.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd3.TabIndex = 7
@@ -382,7 +382,7 @@ Partial Class DailyStockInquiryForm
         Me.txtHinBnrCd1.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd1.orgNeedValidCheck = True
         Me.txtHinBnrCd1.orgNeedZaikoYou = False
-        Me.txtHinBnrCd1.orgSiyoFlg = UsageCodes.UsageKind.SiyoAll
+        Me.txtHinBnrCd1.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd1.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr1
         Me.txtHinBnrCd1.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd1.TabIndex = 5
@@ -414,7 +414,7 @@ Partial Class DailyStockInquiryForm
         Me.txtHinBnrCd2.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd2.orgNeedValidCheck = True
         Me.txtHinBnrCd2.orgNeedZaikoYou = False
-        Me.txtHinBnrCd2.orgSiyoFlg = UsageCodes.UsageKind.SiyoAll
+        Me.txtHinBnrCd2.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd2.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr2
         Me.txtHinBnrCd2.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd2.TabIndex = 6
@@ -755,7 +755,7 @@ Partial Class DailyStockInquiryForm
         Me.txtSoukoCd.orgNeedKeyDownSansyo = True
         Me.txtSoukoCd.orgNeedValidCheck = True
         Me.txtSoukoCd.orgNeedZaikoYou = False
-        Me.txtSoukoCd.orgSiyoFlg = UsageCodes.UsageKind.SiyoAll
+        Me.txtSoukoCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtSoukoCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Souko
         Me.txtSoukoCd.Size = New System.Drawing.Size(55, 19)
         Me.txtSoukoCd.TabIndex = 4
@@ -787,7 +787,7 @@ Partial Class DailyStockInquiryForm
         Me.txtHinCd.orgNeedKeyDownSansyo = True
         Me.txtHinCd.orgNeedValidCheck = True
         Me.txtHinCd.orgNeedZaikoYou = False
-        Me.txtHinCd.orgSiyoFlg = UsageCodes.UsageKind.SiyoAll
+        Me.txtHinCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCd.Size = New System.Drawing.Size(126, 19)
         Me.txtHinCd.TabIndex = 2

@@ -148,7 +148,7 @@ Public Class DailyStockInquiryForm
                 Me.ConsiderReturnDateCheck.Checked = True
             End If
             '------------------------------------------------------------
-            Me.m_ExcelTemplateNm = "FkHb_ListFmt" & SessionContext.ProgramId & "_日別在庫照会.xlsx"
+            Me.m_ExcelTemplateNm = "FkHb_ListFmt" & SessionContext.gstrPgID & "_日別在庫照会.xlsx"
 
             '-------------------------------------------------------------------------------
             '   ローカル変数の初期化
@@ -264,7 +264,7 @@ Public Class DailyStockInquiryForm
             '-------------------------------------------------------------------------------
             '   画面更新処理
             '-------------------------------------------------------------------------------
-            If SessionContext.FK01_UpdateActivePG(SessionContext.ProgramId, Me.Handle, STR_ProcName) < 0 Then
+            If SessionContext.FK01_UpdateActivePG(SessionContext.gstrPgID, Me.Handle, STR_ProcName) < 0 Then
 
                 ' A negative result leaves Load early. The switch to InitErr happens only when a
                 ' message came back.

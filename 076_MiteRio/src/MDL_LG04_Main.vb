@@ -47,7 +47,7 @@ Module MDL_LG04_Main
       Application.EnableVisualStyles()
       'テキストの描画方法を既定の方法に設定する
       Application.SetCompatibleTextRenderingDefault(False)
-      SessionContext.ProgramId = ProgramId
+      SessionContext.gstrPgID = ProgramId
       ' A nonzero result returns through Finally, which shows any message in strMsg and skips
       ' FK01_Finalize.
       If SessionContext.FK01_Initialize(True, strMsg) <> 0 Then Return

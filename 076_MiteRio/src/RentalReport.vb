@@ -63,6 +63,22 @@ Module RentalReport
 
     Public m_kikanList As New List(Of typKikan)
 
+    ''' <summary>Joken.SetHin: 全て (0) or セット品・構成品のみ (1).</summary>
+    Public Enum ENUM_HIN_SETHIN As Integer
+        HIN_ALL = 0
+        SETHIN = 1
+    End Enum
+    ''' <summary>Joken.HtuData: 発注残を含めない (0) / 含める (1).</summary>
+    Public Enum HTU_INCULDE As Integer
+        NO = 0
+        YES = 1
+    End Enum
+    ''' <summary>Joken.HenYmd: 本日以降の返却予定日を考慮しない (0) / する (1).</summary>
+    Public Enum HENYMD_UM As Integer
+        NG = 0
+        OK = 1
+    End Enum
+
     ''' <summary>
     ''' Search conditions for the report. KikanFr and KikanTo are compared as text against the
     ''' same date columns as the yyyyMMdd day keys. dateKikanFr and dateKikanTo drive the day
