@@ -149,12 +149,17 @@ Namespace LG03
         End Sub
 
         <Fact>
-        Public Sub Close_KeepsTheChoicesAndColours()
+        Public Sub ColourLabel_AndClose_KeepTheChoicesAndColours()
             Ui.Run(Sub()
                        Using s As New LG03Screen
+                           ' 貸出中's colour label: the colour dialog's choice becomes the colour of its rows.
+                           LG.LgEnv.PickColour(System.Drawing.Color.Green)
+                           Ui.ClickControl(s.Ctl(Of Label)("lblColorJyuSumi"))
+                           Assert.Equal(System.Drawing.Color.Green.ToArgb(), s.Ctl(Of Label)("lblColorJyuSumi").BackColor.ToArgb())
+                           s.Search("2026/12/01")
+                           Assert.Equal(System.Drawing.Color.Green.ToArgb(), s.Sheet.Cells(4, 1).ForeColor.ToArgb())
                            s.Ctl(Of RadioButton)("rdoTokskBetsu").Checked = True
                            s.Ctl(Of CheckBox)("chkHenYmd").Checked = False
-                           GetType(LendingInquiryForm).Assembly.GetType("MiteRio.MDL_LG03_Main").GetField("m_colorKasi").SetValue(Nothing, System.Drawing.Color.Green)
                        End Using
                        Using s As New LG03Screen(False)
                            Assert.True(s.Ctl(Of RadioButton)("rdoTokskBetsu").Checked)

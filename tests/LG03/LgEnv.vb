@@ -87,6 +87,25 @@ Namespace LG
             tm.Start()
         End Sub
 
+
+        ''' <summary>Answers the next colour dialog with PI_Color, as a user picks the colour and presses OK.</summary>
+        Public Sub PickColour(ByVal PI_Color As Drawing.Color)
+            Dim tm As New Windows.Forms.Timer With {.Interval = 50}
+            AddHandler tm.Tick, Sub()
+                                    For Each f As Windows.Forms.Form In Windows.Forms.Application.OpenForms
+                                        If f.GetType().Name <> "DialogForm" OrElse Not f.Visible Then Continue For
+                                        Dim owner As Object = Ui.Member(Of Object)(f, "owner")
+                                        If Not TypeOf owner Is Windows.Forms.ColorDialog Then Continue For
+                                        tm.Stop()
+                                        tm.Dispose()
+                                        Ui.Member(Of Windows.Forms.Panel)(owner, "selectedColorPanel").BackColor = PI_Color
+                                        Ui.Member(Of Windows.Forms.Button)(owner, "okButton").PerformClick()
+                                        Exit For
+                                    Next
+                                End Sub
+            tm.Start()
+        End Sub
+
     End Module
 
 End Namespace
