@@ -82,8 +82,8 @@ Partial Public Class FRM_D11_001
                 'スプレッドのレイアウトの設定項目 "SPREADの入力モード=新規可能"の場合
                 'データがあるかぎり行挿入可
 
-                WW_SetOyakoFl1 = SpdComm.GetCellValue_Integer(spd1_Main, WW_RowI + m_SpdInfo.Fld(FRM_D11_001_SPDINFO.SetOyakoFl).Dan, m_SpdInfo.Fld(FRM_D11_001_SPDINFO.SetOyakoFl).Retu)
-                WW_GoukeiFlI = SpdComm.GetCellValue_Integer(spd1_Main, WW_RowI + m_SpdInfo.Fld(FRM_D11_001_SPDINFO.GoukeiFl).Dan, m_SpdInfo.Fld(FRM_D11_001_SPDINFO.GoukeiFl).Retu)
+                WW_SetOyakoFl1 = SpdComm.GetCellValue_Integer(spd1_Main, WW_RowI + m_SpdInfo.Fld(fldId.SET_OYAKO_FL).Dan, m_SpdInfo.Fld(fldId.SET_OYAKO_FL).Retu)
+                WW_GoukeiFlI = SpdComm.GetCellValue_Integer(spd1_Main, WW_RowI + m_SpdInfo.Fld(fldId.SET_OYA_MEI_KEY).Dan, m_SpdInfo.Fld(fldId.SET_OYA_MEI_KEY).Retu)
 
                 ' Only a child block whose total flag is nonzero blocks insert. Every other block
                 ' kind allows it.
@@ -109,8 +109,8 @@ Partial Public Class FRM_D11_001
                m_SpdInfo.DanSuu - 1 < PI_Row And
                PI_Row <= WW_LastRow Then
 
-                WW_SetOyakoFlL = SpdComm.GetCellValue_Integer(spd1_Main, WW_RowI + m_SpdInfo.Fld(FRM_D11_001_SPDINFO.SetOyakoFl).Dan, m_SpdInfo.Fld(FRM_D11_001_SPDINFO.SetOyakoFl).Retu)
-                WW_SetOyakoFlL2 = SpdComm.GetCellValue_Integer(spd1_Main, WW_RowI - m_SpdInfo.DanSuu + m_SpdInfo.Fld(FRM_D11_001_SPDINFO.SetOyakoFl).Dan, m_SpdInfo.Fld(FRM_D11_001_SPDINFO.SetOyakoFl).Retu)
+                WW_SetOyakoFlL = SpdComm.GetCellValue_Integer(spd1_Main, WW_RowI + m_SpdInfo.Fld(fldId.SET_OYAKO_FL).Dan, m_SpdInfo.Fld(fldId.SET_OYAKO_FL).Retu)
+                WW_SetOyakoFlL2 = SpdComm.GetCellValue_Integer(spd1_Main, WW_RowI - m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.SET_OYAKO_FL).Dan, m_SpdInfo.Fld(fldId.SET_OYAKO_FL).Retu)
 
                 ' There is no Case Else, so for any other SetOyakoFl value mnuRowUp keeps whatever
                 ' Enabled state it had before this call.
@@ -140,10 +140,10 @@ Partial Public Class FRM_D11_001
                0 <= PI_Row And
                PI_Row <= WW_LastRow - m_SpdInfo.DanSuu Then
 
-                WW_SetOyakoFlL = SpdComm.GetCellValue_Integer(spd1_Main, WW_RowI + m_SpdInfo.Fld(FRM_D11_001_SPDINFO.SetOyakoFl).Dan, m_SpdInfo.Fld(FRM_D11_001_SPDINFO.SetOyakoFl).Retu)
+                WW_SetOyakoFlL = SpdComm.GetCellValue_Integer(spd1_Main, WW_RowI + m_SpdInfo.Fld(fldId.SET_OYAKO_FL).Dan, m_SpdInfo.Fld(fldId.SET_OYAKO_FL).Retu)
                 ' In the parent case this value is overwritten by the loop. Only the child case
                 ' uses it as read here.
-                WW_SetOyakoFlL2 = SpdComm.GetCellValue_Integer(spd1_Main, WW_RowI + m_SpdInfo.DanSuu + m_SpdInfo.Fld(FRM_D11_001_SPDINFO.SetOyakoFl).Dan, m_SpdInfo.Fld(FRM_D11_001_SPDINFO.SetOyakoFl).Retu)
+                WW_SetOyakoFlL2 = SpdComm.GetCellValue_Integer(spd1_Main, WW_RowI + m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.SET_OYAKO_FL).Dan, m_SpdInfo.Fld(fldId.SET_OYAKO_FL).Retu)
 
                 Select Case WW_SetOyakoFlL
                     Case FKDef.genmSetOyakoFl.Oya
@@ -152,7 +152,7 @@ Partial Public Class FRM_D11_001
                         ' later block is a child, the menu ends up disabled. The range check above
                         ' ensures this loop runs at least once.
                         For I As Integer = WW_RowI + m_SpdInfo.DanSuu To WW_LastRow Step m_SpdInfo.DanSuu
-                            WW_SetOyakoFlL2 = SpdComm.GetCellValue_Integer(spd1_Main, I + m_SpdInfo.Fld(FRM_D11_001_SPDINFO.SetOyakoFl).Dan, m_SpdInfo.Fld(FRM_D11_001_SPDINFO.SetOyakoFl).Retu)
+                            WW_SetOyakoFlL2 = SpdComm.GetCellValue_Integer(spd1_Main, I + m_SpdInfo.Fld(fldId.SET_OYAKO_FL).Dan, m_SpdInfo.Fld(fldId.SET_OYAKO_FL).Retu)
                             If WW_SetOyakoFlL2 <> FKDef.genmSetOyakoFl.Ko Then
                                 mnuRowDown.Enabled = True   'この行の行下移動メニュー=押せる
                                 Exit For
@@ -430,7 +430,7 @@ Partial Public Class FRM_D11_001
                     '消費税額の時
                     If PI_Mode <> MyMode.Add_2 And m_UriOld.DEN_NO = 999999999 Then
 
-                        spd1_Main.ColumnHeader.Cells(m_SpdInfo.Fld(FRM_D11_001_SPDINFO.ZeiGaku).Dan, m_SpdInfo.Fld(FRM_D11_001_SPDINFO.ZeiGaku).Retu).Value = "消費税額"
+                        spd1_Main.ColumnHeader.Cells(m_SpdInfo.Fld(fldId.KIN).Dan, m_SpdInfo.Fld(fldId.KIN).Retu).Value = "消費税額"
 
                         lblRentalSum_Title.Visible = False
                         lblRentalSum.Visible = False
@@ -452,7 +452,7 @@ Partial Public Class FRM_D11_001
                         lblJurSum_Kg.Visible = False
 
                     Else
-                        spd1_Main.ColumnHeader.Cells(m_SpdInfo.Fld(FRM_D11_001_SPDINFO.ZeiGaku).Dan, m_SpdInfo.Fld(FRM_D11_001_SPDINFO.ZeiGaku).Retu).Value = "売上金額"
+                        spd1_Main.ColumnHeader.Cells(m_SpdInfo.Fld(fldId.KIN).Dan, m_SpdInfo.Fld(fldId.KIN).Retu).Value = "売上金額"
 
                         lblRentalSum_Title.Visible = True
                         lblRentalSum.Visible = True

@@ -250,7 +250,7 @@ Partial Public Class FRM_D11_001
 
                             ' A failure here exits quietly apart from any text left in strMsg,
                             ' which the Finally block shows.
-                            If .ChangeMenuEnabled(.m_curRow, strMsg) <> RtCodeOK Then
+                            If .ChangeMenuEnabled(.m_curRow, strMsg) <> Com01Err.Ok Then
                                 Exit Try
 
                             End If
@@ -271,7 +271,7 @@ Partial Public Class FRM_D11_001
                                 e.Shift = False) Then
                             e.Handled = True
 
-                            If .ChangeMenuEnabled(.m_curRow, strMsg) <> RtCodeOK Then
+                            If .ChangeMenuEnabled(.m_curRow, strMsg) <> Com01Err.Ok Then
                                 Exit Try
 
                             End If
@@ -291,7 +291,7 @@ Partial Public Class FRM_D11_001
                                 e.Shift = False) Then
                             e.Handled = True
 
-                            If .ChangeMenuEnabled(.m_curRow, strMsg) <> RtCodeOK Then
+                            If .ChangeMenuEnabled(.m_curRow, strMsg) <> Com01Err.Ok Then
                                 Exit Try
 
                             End If
@@ -514,77 +514,77 @@ Partial Public Class FRM_D11_001
                     Call SpdComm2.GetSpdFldIdx(.m_SpdInfo, PI_Row, PI_Col, strColName, intIdx)
 
                     Select Case strColName
-                        Case D11_spd1_Main.ToKESI   '行削除
+                        Case fldId.DelChk.ToString()   '行削除
                             .lblSetumei.Text = "【行削除】この行を削除する場合はチェックをつけて下さい。セット品の場合、返却入力済は行削除できません。先に返却取消を行ってください"
 
-                        Case D11_spd1_Main.JyutyuNO   '受注No＆受注行No
+                        Case fldId.JYU_NO.ToString()   '受注No＆受注行No
                             .lblSetumei.Text = "【(明細)受注No＆受注行No】明細ごとに異なる受注伝票からのリレー入力を行う場合に入力します。F4(space)=受注明細検索画面"
 
-                        Case D11_spd1_Main.DenKbn   '伝区
+                        Case fldId.DENKU_RM.ToString()   '伝区
                             .lblSetumei.Text = "【伝区】リストから選択して下さい"
 
-                        Case D11_spd1_Main.ShnCd   '商品コード
+                        Case fldId.HIN_CD.ToString()   '商品コード
                             .lblSetumei.Text = "【商品コード】摘要以外の伝区で必須入力です。入力することで他の項目を入力できるようになります。ダブルクリックまはたＦ３ボタン押下すると商品登録画面が表示されます。"
 
-                        Case D11_spd1_Main.ShnNm   '品名
+                        Case fldId.HIN_NM1.ToString()   '品名
                             .lblSetumei.Text = "【品名】商品コード入力時にマスタの品名１が自動設定されます"
 
-                        Case D11_spd1_Main.Kata  '型番・規格
+                        Case fldId.KIKAKU.ToString()  '型番・規格
                             .lblSetumei.Text = "【型番・規格】商品コード入力時にマスタの品名２が自動設定されます"
 
-                        Case D11_spd1_Main.SokoCd  '倉庫コード
+                        Case fldId.SOUKO_RM.ToString()  '倉庫コード
                             ' The warehouse text is shown only when gunyUSE_SOUKO is Ari.
                             ' Otherwise the label stays empty.
                             If gunyUSE_SOUKO = genmKyokaKbn.Ari Then
                                 .lblSetumei.Text = "【倉庫】商品コード入力時にマスタの倉庫が自動設定されます。F2=予定在庫一覧表、F3=商品予定表、F4(space)=倉庫参照画面"
                             End If
 
-                        Case D11_spd1_Main.ShnKBN  '商品種別
+                        Case fldId.HIN_SYU_RM.ToString()  '商品種別
                             .lblSetumei.Text = "【商品種別】商品コード入力時にマスタの商品種別が自動設定されます"
 
-                        Case D11_spd1_Main.Suryo    '数量
+                        Case fldId.SUR.ToString()    '数量
                             .lblSetumei.Text = "【売上数量】入力すると原価および金額が自動的に再計算されます。F2=予定在庫一覧表、F3=商品予定表"
 
-                        Case D11_spd1_Main.Tani    '単位
+                        Case fldId.TANI_NM.ToString()    '単位
                             .lblSetumei.Text = "【単位】商品コード入力時にマスタの単位が自動設定されます"
 
-                        Case D11_spd1_Main.Rent_Kikan_Kan_End    '明細終了日
+                        Case fldId.MEI_END_YMD.ToString()    '明細終了日
                             .lblSetumei.Text = "【明細終了日】ヘッダの終了日が自動設定されますので、明細ごとに終了日が異なる場合のみ訂正入力して下さい"
 
-                        Case D11_spd1_Main.Rent_Kikan  '期間
+                        Case fldId.KIKAN.ToString()  '期間
                             .lblSetumei.Text = "【明細期間】開始日～明細終了日までの期間が自動表示されます"
 
-                        Case D11_spd1_Main.SouTanka    '売上原単価
+                        Case fldId.GENTANKA.ToString()    '売上原単価
                             .lblSetumei.Text = "【売上原単価】商品コード入力時にマスタの原価計算法に応じて自動設定されます"
 
-                        Case D11_spd1_Main.SouKnk    '売上原価
+                        Case fldId.GENKA.ToString()    '売上原価
                             .lblSetumei.Text = "【売上原価】自動的に計算されますので基本的には入力不要です"
 
-                        Case D11_spd1_Main.Tanka    '単価
+                        Case fldId.TANKA.ToString()    '単価
                             .lblSetumei.Text = "【売上単価】商品コード入力時に運用設定や得意先の単価種類などに応じて自動設定されます。F3=売上単価履歴画面、F4(space)=売上単価計算画面"
 
-                        Case D11_spd1_Main.Kingaku    '金額
+                        Case fldId.KIN.ToString()    '金額
                             .lblSetumei.Text = "【売上金額】自動的に計算されますので基本的には入力不要です"
 
-                        Case D11_spd1_Main.ChuKi1, D11_spd1_Main.ChuKi2  '注記１、２
+                        Case fldId.BIKOU.ToString(), fldId.BIKOU2.ToString()  '注記１、２
                             .lblSetumei.Text = "【備考】この明細に関するコメント等を入力します"
 
-                        Case D11_spd1_Main.SiiresakiCD   '仕入先
+                        Case fldId.SIRSK_RM.ToString()   '仕入先
                             .lblSetumei.Text = "【仕入先】この明細の商品の仕入先を入力します。仕入先を入力することで同時仕入処理の対象になります"
 
-                        Case D11_spd1_Main.Set_Shn   'セット
+                        Case fldId.SET_FL.ToString()   'セット
                             .lblSetumei.Text = "【セット】この明細の商品がセット品の場合、「セット」と表示します"
 
-                        Case D11_spd1_Main.SetHin_Su    'セット品数量
+                        Case fldId.KOUSEI_SUR.ToString()    'セット品数量
                             .lblSetumei.Text = "【構成数量】この明細の商品がセット品の構成品の場合、構成数量を入力します。１以上の数を指定してください"
 
-                        Case D11_spd1_Main.ZeiKbn   '課税区分
+                        Case fldId.KAZEI_RM.ToString()   '課税区分
                             .lblSetumei.Text = "【課税区分】商品コード入力時にマスタの売上用課税区分が自動設定されます"
 
-                        Case D11_spd1_Main.BikouKbn   '漢字備考フラグ
+                        Case fldId.CHECK_MK.ToString()   '漢字備考フラグ
                             .lblSetumei.Text = "【チェックマーク】付箋代わりとして利用します"
 
-                        Case D11_spd1_Main.KenpinFl     '検品済
+                        Case fldId.MEI_SYUKKA_KENPIN_FL.ToString()     '検品済
                             .lblSetumei.Text = "【検品済】検品済みの場合、ﾁｪｯｸONになります。画面上で変更もできます。検品が必要な明細がすべてONになると伝票（基本情報）の出荷検品が済になります。直送倉庫は検品対象外です。返却済みは変更できません"
 
                     End Select
@@ -616,7 +616,7 @@ Partial Public Class FRM_D11_001
                 '伝票No採番
                 If FK01_GetSaiban(False, "5", m_KjnDate.DefaultDenYmd,
                                   m_Saiban.SAIBANHOU, m_Saiban.DATA_NO, m_Saiban.DEN_NO,
-                                  strMsg, m_Saiban.MIN_NO, m_Saiban.MAX_NO) <> RtCodeOK Then
+                                  strMsg, m_Saiban.MIN_NO, m_Saiban.MAX_NO) <> Com01Err.Ok Then
 
                     ' Exit Sub still runs Finally. The form is shown with no fields cleared and no
                     ' mode change. ctlSetFocus is still Nothing, so focus goes to the next control

@@ -116,13 +116,13 @@ Partial Public Class FRM_D11_001
                 '→配時間
                 txtHaitTime.Text = .HAIT_TIME
                 '→配区分
-                FK04.FK04_GetComboSelectIndex(cboHaitKbn, .HAIT_KBN)
+                FK04.FK04_GetComboSelectIndex(cboHaitKbn, .HAIT_KBN, True)
                 '→配条件
                 txtHaitJoken.Text = .HAIT_JOKEN
                 '→返時間
                 txtHenkTime.Text = .HENK_TIME
                 '→返区分
-                FK04.FK04_GetComboSelectIndex(cboHenkKbn, .HENK_KBN)
+                FK04.FK04_GetComboSelectIndex(cboHenkKbn, .HENK_KBN, True)
                 '→返条件
                 txtHenkJoken.Text = .HENK_JOKEN
                 '→期間
@@ -213,7 +213,7 @@ Partial Public Class FRM_D11_001
                 txtTikuCd.Text = .TIKU_CD
                 ' The area lookup runs on the code just put in the box. A negative result stops
                 ' the load before the area name is set.
-                If FK02.FK02_Search_Tiku(txtTikuCd.Text) < 0 Then
+                If FK02.FK02_Search_Tiku(txtTikuCd.Text, False) < 0 Then
                     Exit Sub
                 End If
                 m_Tiku = FK02.gusrFK02_Tiku
@@ -262,9 +262,9 @@ Partial Public Class FRM_D11_001
                 '->取引方法
                 txtTorihikiHou.Text = .TORIHIKI_HOU
                 '->支払区分
-                FK04.FK04_GetComboSelectIndex(cboSiharai, .SIHARAI_CD)
+                FK04.FK04_GetComboSelectIndex(cboSiharai, .SIHARAI_CD, True)
                 '->目的区分
-                FK04.FK04_GetComboSelectIndex(cboMokuteki, .MOKUTEKI_CD)
+                FK04.FK04_GetComboSelectIndex(cboMokuteki, .MOKUTEKI_CD, True)
 
                 ChangeVisible_cboDenkuList(m_Target.GENKAKE_FL)
                 ' The initial slip-type index depends on GENKAKE_FL: Cash uses "520", Mae uses

@@ -538,7 +538,7 @@ Partial Public Class FRM_D11_001
                 .Checked = False
 
                 If PI_Mode = MyMode.Add_2 OrElse PI_Mode = MyMode.Edit_2 Then
-                    If m_Toksk.NHN_PRN_FL <> FKDef.genmNhnPrnFl.OutputOff Then
+                    If m_Toksk.NHN_PRN_FL <> FKDef.genmNhnPrnFl.Nasi Then
 
                         '2013.04.02 納品書印刷（作成／印刷／保存）
                         If FK01_Kengen_CanUse(m_nKyokaKbn_NhnLst) Then

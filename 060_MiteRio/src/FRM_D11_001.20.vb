@@ -210,7 +210,7 @@ Partial Public Class FRM_D11_001
                     Dim blnSpdHasune As Boolean
 
                     'レンタル時
-                    If intTaxProcSyu = FKDef.genmTSyu.RENTAL AndAlso strEndYmd <> "" Then
+                    If intTaxProcSyu = FKDef.genmHinSyuBnr.Rent_Ikkatu AndAlso strEndYmd <> "" Then
 
                         Call SpdComm.SetCellValue_Date(Me.spd1_Main, _
                                                        intDetailRow + .Fld(FK09.gsFLD_ENDYMD).Dan, _
@@ -345,7 +345,7 @@ Partial Public Class FRM_D11_001
                                                                                 intDetailRow + .Fld(FK09.gsFLD_TAX_PROC_NO_SYU).Dan, _
                                                                                 .Fld(FK09.gsFLD_TAX_PROC_NO_SYU).Retu)
 
-                    If intTaxProcSyu = FKDef.genmTSyu.RENTAL Then
+                    If intTaxProcSyu = FKDef.genmHinSyuBnr.Rent_Ikkatu Then
                         Call SpdComm.SetCellValue_Date(Me.spd1_Main, _
                                                        intDetailRow + .Fld(FK09.gsFLD_ENDYMD).Dan, _
                                                        .Fld(FK09.gsFLD_ENDYMD).Retu, _

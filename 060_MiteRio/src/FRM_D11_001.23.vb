@@ -84,7 +84,7 @@ Partial Public Class FRM_D11_001
             SQLSTR.AppendLine(" ISNULL(M62.HIN_SYU_RM, '') AS HIN_SYU_RM, ")
             ' When no M62 row exists, the classification falls back to the Jyutyu enum value
             ' instead of NULL.
-            SQLSTR.AppendLine(" ISNULL(M62.HIN_SYU_BNR, " & CInt(FKDef.genmHinSyuBnr.Jyutyu) & ") AS HIN_SYU_BNR, ")
+            SQLSTR.AppendLine(" ISNULL(M62.HIN_SYU_BNR, " & CInt(FKDef.genmHinSyuBnr.Hanbai) & ") AS HIN_SYU_BNR, ")
             SQLSTR.AppendLine(" ISNULL(M42.SIRSK_RM, '') AS SIRSK_RM, ")
             SQLSTR.AppendLine(" ISNULL(M01.KAZEI_RM, '') AS KAZEI_RM, ")
             ' The LEFT JOIN to D08 gives one row per shipment, and GROUP BY folds them back into
@@ -103,10 +103,10 @@ Partial Public Class FRM_D11_001
             SQLSTR.AppendLine(" ISNULL(M52.MESSON_TNK_KOMI, 0) AS Hin_MESSON_TNK_KOMI, ")
             SQLSTR.AppendLine(" ISNULL(M52.LEAD_TIME, 0) AS Hin_LEAD_TIME, ")
             SQLSTR.AppendLine(" ISNULL(M52.TANI_JUR, 0) AS Hin_TANI_JUR, ")
-            ' Missing M52 rows fall back to the Susume and Irai enum values, so these fields are
+            ' Missing M52 rows fall back to the Need and StandardCost enum values, so these fields are
             ' never NULL.
-            SQLSTR.AppendLine(" ISNULL(M52.ZAIKO_YOUHI, " & CInt(FKDef.genmZaikoYouhi.Susume) & ") AS Hin_ZAIKO_YOUHI, ")
-            SQLSTR.AppendLine(" ISNULL(M52.GENKA_HOU, " & CInt(FKDef.genmGenkaHou.Irai) & ") AS Hin_GENKA_HOU ")
+            SQLSTR.AppendLine(" ISNULL(M52.ZAIKO_YOUHI, " & CInt(FKDef.genmZaikoYouhi.Need) & ") AS Hin_ZAIKO_YOUHI, ")
+            SQLSTR.AppendLine(" ISNULL(M52.GENKA_HOU, " & CInt(FKDef.genmGenkaHou.StandardCost) & ") AS Hin_GENKA_HOU ")
             SQLSTR.AppendLine("FROM ")
             SQLSTR.AppendLine(" D06_JYU_HD AS D06 ")
             SQLSTR.AppendLine(" INNER JOIN D07_JYU_BD AS D07 ON ")
@@ -149,7 +149,7 @@ Partial Public Class FRM_D11_001
             SQLSTR.AppendLine(" D07.DENKU_CD IN ('410', '420', '430', '412', '422', '432', '413', '423', '433', '491') AND ")
             ' Only lines not flagged as shipped are read. A partly shipped line still comes back,
             ' with its shipped count, quantity and amount from D08.
-            SQLSTR.AppendLine(" D07.SYUKKA_FL <> " & CInt(FKDef.genmSyukkaFl.Syukka) & " AND ")
+            SQLSTR.AppendLine(" D07.SYUKKA_FL <> " & CInt(FKDef.genmSyukkaFl.All) & " AND ")
             ' Single quotes in the company code are doubled so they cannot end the SQL literal.
             ' PI_JDataNo and PI_JMeiSeq are Integers, so only digits are concatenated.
             SQLSTR.AppendLine(" D07.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")

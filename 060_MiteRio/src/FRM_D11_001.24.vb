@@ -50,94 +50,94 @@ Partial Public Class FRM_D11_001
                     'シート表示位置にセット
                     spd1_Main.RowHeader.Cells(r_base, 0).Value = PI_Bd(ii).LINE_NO
                     ' Every loaded row starts with the row-operation flag cleared.
-                    SetCellValue_Boolean(spd1_Main, r_base + .Fld(BLANK).Dan, .Fld(BLANK).Retu, False, False)         '行操作可フラグ    'ADD 2013/02/13 共通 New
-                    SetCellValue_Integer(spd1_Main, r_base + .Fld(JDATA_NO).Dan, .Fld(JDATA_NO).Retu, PI_Bd(ii).JDATA_NO, False)
-                    SetCellValue_String(spd1_Main, r_base + .Fld(JYU_NO).Dan, .Fld(JYU_NO).Retu, PI_Bd(ii).JYU_NO, False)     'ADD 2013/02/08 共通 New
-                    SetCellValue_Integer(spd1_Main, r_base + .Fld(CNTER_Jyu).Dan, .Fld(CNTER_Jyu).Retu, PI_Bd(ii).CNTER_Jyu, False) 'ADD 2013/02/06 共通 No.471か所問屋
-                    SetCellValue_Integer(spd1_Main, r_base + .Fld(JMEI_SEQ).Dan, .Fld(JMEI_SEQ).Retu, PI_Bd(ii).JMEI_SEQ, False)       'ADD 2013/02/06 共通 No.471か所問屋
-                    SetCellValue_Integer(spd1_Main, r_base + .Fld(JLINE_NO).Dan, .Fld(JLINE_NO).Retu, PI_Bd(ii).JLINE_NO, False)       'ADD 2013/02/08 共通 New
-                    SetCellValue_String(spd1_Main, r_base + .Fld(DENKU_CD).Dan, .Fld(DENKU_CD).Retu, PI_Bd(ii).DENKU_CD, False)
-                    SetCellValue_String(spd1_Main, r_base + .Fld(DENKU_RM).Dan, .Fld(DENKU_RM).Retu, PI_Bd(ii).DENKU_RM, False)
-                    SetCellValue_Integer(spd1_Main, r_base + .Fld(SYUKKA_FL).Dan, .Fld(SYUKKA_FL).Retu, PI_Bd(ii).SYUKKA_FL, False)       'ADD 2013/02/07 共通 No.521 要件②No.54
-                    SetCellValue_String(spd1_Main, r_base + .Fld(HIN_CD).Dan, .Fld(HIN_CD).Retu, PI_Bd(ii).HIN_CD, False)
-                    SetCellValue_String(spd1_Main, r_base + .Fld(HIN_NM1).Dan, .Fld(HIN_NM1).Retu, PI_Bd(ii).HIN_NM1, False)
-                    SetCellValue_String(spd1_Main, r_base + .Fld(KIKAKU).Dan, .Fld(KIKAKU).Retu, PI_Bd(ii).KIKAKU, False)
+                    SetCellValue_Boolean(spd1_Main, r_base + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu, False, False)         '行操作可フラグ    'ADD 2013/02/13 共通 New
+                    SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.JDATA_NO).Dan, .Fld(fldId.JDATA_NO).Retu, PI_Bd(ii).JDATA_NO, False)
+                    SetCellValue_String(spd1_Main, r_base + .Fld(fldId.JYU_NO).Dan, .Fld(fldId.JYU_NO).Retu, PI_Bd(ii).JYU_NO, False)     'ADD 2013/02/08 共通 New
+                    SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.JCNTER).Dan, .Fld(fldId.JCNTER).Retu, PI_Bd(ii).CNTER_Jyu, False) 'ADD 2013/02/06 共通 No.471か所問屋
+                    SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.JMEI_SEQ).Dan, .Fld(fldId.JMEI_SEQ).Retu, PI_Bd(ii).JMEI_SEQ, False)       'ADD 2013/02/06 共通 No.471か所問屋
+                    SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.JLINE_NO).Dan, .Fld(fldId.JLINE_NO).Retu, PI_Bd(ii).JLINE_NO, False)       'ADD 2013/02/08 共通 New
+                    SetCellValue_String(spd1_Main, r_base + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu, PI_Bd(ii).DENKU_CD, False)
+                    SetCellValue_String(spd1_Main, r_base + .Fld(fldId.DENKU_RM).Dan, .Fld(fldId.DENKU_RM).Retu, PI_Bd(ii).DENKU_RM, False)
+                    SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.SYUKKA_FL).Dan, .Fld(fldId.SYUKKA_FL).Retu, PI_Bd(ii).SYUKKA_FL, False)       'ADD 2013/02/07 共通 No.521 要件②No.54
+                    SetCellValue_String(spd1_Main, r_base + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, PI_Bd(ii).HIN_CD, False)
+                    SetCellValue_String(spd1_Main, r_base + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, PI_Bd(ii).HIN_NM1, False)
+                    SetCellValue_String(spd1_Main, r_base + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, PI_Bd(ii).KIKAKU, False)
                     ' The warehouse columns are filled only when warehouse use is enabled.
                     ' Otherwise they keep their new-row contents.
                     If gunyUSE_SOUKO = genmKyokaKbn.Ari Then                                                            'ADD 2015/04/17 採用区分(倉庫) START
-                        SetCellValue_String(spd1_Main, r_base + .Fld(SOUKO_CD).Dan, .Fld(SOUKO_CD).Retu, PI_Bd(ii).SOUKO_CD, False)
-                        SetCellValue_String(spd1_Main, r_base + .Fld(SOUKO_RM).Dan, .Fld(SOUKO_RM).Retu, PI_Bd(ii).SOUKO_RM, False)
-                        SetCellValue_Integer(spd1_Main, r_base + .Fld(Sou_SOUKO_KBN).Dan, .Fld(Sou_SOUKO_KBN).Retu, PI_Bd(ii).Sou_SOUKO_KBN, False)        'ADD 2015/04/09 
+                        SetCellValue_String(spd1_Main, r_base + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu, PI_Bd(ii).SOUKO_CD, False)
+                        SetCellValue_String(spd1_Main, r_base + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, PI_Bd(ii).SOUKO_RM, False)
+                        SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.Sou_SOUKO_KBN).Dan, .Fld(fldId.Sou_SOUKO_KBN).Retu, PI_Bd(ii).Sou_SOUKO_KBN, False)        'ADD 2015/04/09 
                     End If                                                                                              'ADD 2015/04/17 採用区分(倉庫) END
 
-                    SetCellValue_String(spd1_Main, r_base + .Fld(HIN_SYU_CD).Dan, .Fld(HIN_SYU_CD).Retu, PI_Bd(ii).HIN_SYU_CD, False)         'ADD 2015/12/14 
-                    SetCellValue_String(spd1_Main, r_base + .Fld(HIN_SYU_RM).Dan, .Fld(HIN_SYU_RM).Retu, PI_Bd(ii).HIN_SYU_RM, False)         'ADD 2015/12/14 
-                    SetCellValue_Integer(spd1_Main, r_base + .Fld(HIN_SYU_BNR).Dan, .Fld(HIN_SYU_BNR).Retu, PI_Bd(ii).HIN_SYU_BNR, False)         'ADD 2015/12/14 '   'ADD 2019/06/06 CM麺設定 麺側は分類を非活性
+                    SetCellValue_String(spd1_Main, r_base + .Fld(fldId.HIN_SYU_CD).Dan, .Fld(fldId.HIN_SYU_CD).Retu, PI_Bd(ii).HIN_SYU_CD, False)         'ADD 2015/12/14 
+                    SetCellValue_String(spd1_Main, r_base + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, PI_Bd(ii).HIN_SYU_RM, False)         'ADD 2015/12/14 
+                    SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu, PI_Bd(ii).HIN_SYU_BNR, False)         'ADD 2015/12/14 '   'ADD 2019/06/06 CM麺設定 麺側は分類を非活性
 
-                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(SUR).Dan, .Fld(SUR).Retu, PI_Bd(ii).SUR, False)
-                    SetCellValue_String(spd1_Main, r_base + .Fld(TANI_NM).Dan, .Fld(TANI_NM).Retu, PI_Bd(ii).TANI_NM, False)
-                    SetCellValue_Date(spd1_Main, r_base + .Fld(MEI_END_YMD).Dan, .Fld(MEI_END_YMD).Retu, PI_Bd(ii).MEI_END_YMD, False)   'ADD 2013/11/27 共通 No.1143
-                    SetCellValue_String(spd1_Main, r_base + .Fld(KIKAN).Dan, .Fld(KIKAN).Retu, PI_Bd(ii).KIKAN, False)                   'ADD 2013/02/06 共通 賞味期限機能
-                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(GENTANKA).Dan, .Fld(GENTANKA).Retu, PI_Bd(ii).GENTANKA, False)
-                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(GENKA).Dan, .Fld(GENKA).Retu, PI_Bd(ii).GENKA, False)
-                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(TANKA).Dan, .Fld(TANKA).Retu, PI_Bd(ii).TANKA, False)
+                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu, PI_Bd(ii).SUR, False)
+                    SetCellValue_String(spd1_Main, r_base + .Fld(fldId.TANI_NM).Dan, .Fld(fldId.TANI_NM).Retu, PI_Bd(ii).TANI_NM, False)
+                    SetCellValue_Date(spd1_Main, r_base + .Fld(fldId.MEI_END_YMD).Dan, .Fld(fldId.MEI_END_YMD).Retu, PI_Bd(ii).MEI_END_YMD, False)   'ADD 2013/11/27 共通 No.1143
+                    SetCellValue_String(spd1_Main, r_base + .Fld(fldId.KIKAN).Dan, .Fld(fldId.KIKAN).Retu, PI_Bd(ii).KIKAN, False)                   'ADD 2013/02/06 共通 賞味期限機能
+                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, PI_Bd(ii).GENTANKA, False)
+                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, PI_Bd(ii).GENKA, False)
+                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, PI_Bd(ii).TANKA, False)
                     ' On a new slip the amount cell shows IKKATUZEI instead of the stored KIN.
                     If m_UriNew.DEN_NO = 999999999 Then                                                               'UPD 2013/02/08 共通 BUGNo.-
-                        SetCellValue_Decimal(spd1_Main, r_base + .Fld(KIN).Dan, .Fld(KIN).Retu, PI_Bd(ii).IKKATUZEI, False)
+                        SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, PI_Bd(ii).IKKATUZEI, False)
                     Else
-                        SetCellValue_Decimal(spd1_Main, r_base + .Fld(KIN).Dan, .Fld(KIN).Retu, PI_Bd(ii).KIN, False)
+                        SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, PI_Bd(ii).KIN, False)
                     End If
-                    SetCellValue_String(spd1_Main, r_base + .Fld(BIKOU).Dan, .Fld(BIKOU).Retu, PI_Bd(ii).BIKOU, False)
-                    SetCellValue_String(spd1_Main, r_base + .Fld(BIKOU2).Dan, .Fld(BIKOU2).Retu, PI_Bd(ii).BIKOU2, False)       'ADD 2013/02/08 共通 BUGNo.-
-                    SetCellValue_String(spd1_Main, r_base + .Fld(SIRSK_CD).Dan, .Fld(SIRSK_CD).Retu, PI_Bd(ii).SIRSK_CD, False) 'ADD 2014/12/24 No.2080困）セット品の仕入先表示
-                    SetCellValue_String(spd1_Main, r_base + .Fld(SIRSK_RM).Dan, .Fld(SIRSK_RM).Retu, PI_Bd(ii).SIRSK_RM, False) 'ADD 2013/02/08 共通 BUGNo.-
+                    SetCellValue_String(spd1_Main, r_base + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu, PI_Bd(ii).BIKOU, False)
+                    SetCellValue_String(spd1_Main, r_base + .Fld(fldId.BIKOU2).Dan, .Fld(fldId.BIKOU2).Retu, PI_Bd(ii).BIKOU2, False)       'ADD 2013/02/08 共通 BUGNo.-
+                    SetCellValue_String(spd1_Main, r_base + .Fld(fldId.SIRSK_CD).Dan, .Fld(fldId.SIRSK_CD).Retu, PI_Bd(ii).SIRSK_CD, False) 'ADD 2014/12/24 No.2080困）セット品の仕入先表示
+                    SetCellValue_String(spd1_Main, r_base + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, PI_Bd(ii).SIRSK_RM, False) 'ADD 2013/02/08 共通 BUGNo.-
                     ' Only set parents get the visible label. Children and ordinary lines show an
                     ' empty string.
                     If PI_Bd(ii).SET_OYAKO_FL = genmSetOyakoFl.Oya Then                                                         'ADD 2013/02/07 共通 要件シートNo.54
-                        SetCellValue_String(spd1_Main, r_base + .Fld(SET_OYAKO_FL_STR).Dan, .Fld(SET_OYAKO_FL_STR).Retu, "セット", False)
+                        SetCellValue_String(spd1_Main, r_base + .Fld(fldId.SET_FL).Dan, .Fld(fldId.SET_FL).Retu, "セット", False)
                     Else
-                        SetCellValue_String(spd1_Main, r_base + .Fld(SET_OYAKO_FL_STR).Dan, .Fld(SET_OYAKO_FL_STR).Retu, "", False)
+                        SetCellValue_String(spd1_Main, r_base + .Fld(fldId.SET_FL).Dan, .Fld(fldId.SET_FL).Retu, "", False)
                     End If                                                                                                  'ADD 2013/02/07 共通 要件シートNo.54
-                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(KOUSEI_SUR).Dan, .Fld(KOUSEI_SUR).Retu, PI_Bd(ii).KOUSEI_SUR, False)  'ADD 2012/12/04 賞味期限機能
+                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.KOUSEI_SUR).Dan, .Fld(fldId.KOUSEI_SUR).Retu, PI_Bd(ii).KOUSEI_SUR, False)  'ADD 2012/12/04 賞味期限機能
                     ' Any nonzero CHECK_MK shows as checked.
-                    SetCellValue_Boolean(spd1_Main, r_base + .Fld(CHECK_MK).Dan, .Fld(CHECK_MK).Retu, PI_Bd(ii).CHECK_MK <> 0, False)      'UPD 2013/02/08 共通 New ハンディ関連 判定にラジオボタン追加
+                    SetCellValue_Boolean(spd1_Main, r_base + .Fld(fldId.CHECK_MK).Dan, .Fld(fldId.CHECK_MK).Retu, PI_Bd(ii).CHECK_MK <> 0, False)      'UPD 2013/02/08 共通 New ハンディ関連 判定にラジオボタン追加
                     ' The shipment inspection flag is filled only when the handheld option is on.
                     ' It is checked only for the Sumi state.
                     If gunyHANDY_OPTION = genmHandyOption.Ari Then                                                          'ADD 2015/02/06 ハンディ関連 START
-                        SetCellValue_Boolean(spd1_Main, r_base + .Fld(MEI_SYUKKA_KENPIN_FL).Dan, .Fld(MEI_SYUKKA_KENPIN_FL).Retu, PI_Bd(ii).MEI_SYUKKA_KENPIN_FL = genmSyukkaKenpinFl.Sumi, False)
+                        SetCellValue_Boolean(spd1_Main, r_base + .Fld(fldId.MEI_SYUKKA_KENPIN_FL).Dan, .Fld(fldId.MEI_SYUKKA_KENPIN_FL).Retu, PI_Bd(ii).MEI_SYUKKA_KENPIN_FL = genmSyukkaKenpinFl.Sumi, False)
                     End If                                                                                                  'ADD 2015/02/06 ハンディ関連 END
-                    SetCellValue_Date(spd1_Main, r_base + .Fld(HENK_YMD_Min).Dan, .Fld(HENK_YMD_Min).Retu, PI_Bd(ii).HENK_YMD_Min, False)      'ADD 2013/02/07 売上修正 返品数不備
-                    SetCellValue_Date(spd1_Main, r_base + .Fld(HENK_YMD_Max).Dan, .Fld(HENK_YMD_Max).Retu, PI_Bd(ii).HENK_YMD_Max, False)      'ADD 2013/02/07 売上修正 返品数不備
-                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(HENK_SUR_Total).Dan, .Fld(HENK_SUR_Total).Retu, PI_Bd(ii).HENK_SUR_Total, False)  'ADD 2013/02/08 BUGNo.- 売上修正 返品数反映無し
-                    SetCellValue_Integer(spd1_Main, r_base + .Fld(MEI_SEQ).Dan, .Fld(MEI_SEQ).Retu, PI_Bd(ii).MEI_SEQ, False)               'ADD 2013/02/07 売上修正 返品数不備
-                    SetCellValue_String(spd1_Main, r_base + .Fld(KAZEI_CD).Dan, .Fld(KAZEI_CD).Retu, PI_Bd(ii).KAZEI_CD, False)             'ADD 2013/02/07 BUGNo.- KAZEI_CDをセットしないと登録されない
-                    SetCellValue_String(spd1_Main, r_base + .Fld(KAZEI_RM).Dan, .Fld(KAZEI_RM).Retu, PI_Bd(ii).KAZEI_RM, False)             'ADD 2013/02/07 BUGNo.- KAZEI_RMもセットしたほうが親切
-                    SetCellValue_Integer(spd1_Main, r_base + .Fld(ZEIRIT).Dan, .Fld(ZEIRIT).Retu, PI_Bd(ii).ZEIRIT, False)                  'ADD 2013/02/07 BUGNo.-
-                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(ZEIOFF).Dan, .Fld(ZEIOFF).Retu, PI_Bd(ii).ZEIOFF, False)                  'ADD 2013/02/08 BUGNo.-
+                    SetCellValue_Date(spd1_Main, r_base + .Fld(fldId.HENK_YMD_Min).Dan, .Fld(fldId.HENK_YMD_Min).Retu, PI_Bd(ii).HENK_YMD_Min, False)      'ADD 2013/02/07 売上修正 返品数不備
+                    SetCellValue_Date(spd1_Main, r_base + .Fld(fldId.HENK_YMD_Max).Dan, .Fld(fldId.HENK_YMD_Max).Retu, PI_Bd(ii).HENK_YMD_Max, False)      'ADD 2013/02/07 売上修正 返品数不備
+                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.HENK_SUR_Total).Dan, .Fld(fldId.HENK_SUR_Total).Retu, PI_Bd(ii).HENK_SUR_Total, False)  'ADD 2013/02/08 BUGNo.- 売上修正 返品数反映無し
+                    SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.MEI_SEQ).Dan, .Fld(fldId.MEI_SEQ).Retu, PI_Bd(ii).MEI_SEQ, False)               'ADD 2013/02/07 売上修正 返品数不備
+                    SetCellValue_String(spd1_Main, r_base + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu, PI_Bd(ii).KAZEI_CD, False)             'ADD 2013/02/07 BUGNo.- KAZEI_CDをセットしないと登録されない
+                    SetCellValue_String(spd1_Main, r_base + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu, PI_Bd(ii).KAZEI_RM, False)             'ADD 2013/02/07 BUGNo.- KAZEI_RMもセットしたほうが親切
+                    SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu, PI_Bd(ii).ZEIRIT, False)                  'ADD 2013/02/07 BUGNo.-
+                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.ZEIOFF).Dan, .Fld(fldId.ZEIOFF).Retu, PI_Bd(ii).ZEIOFF, False)                  'ADD 2013/02/08 BUGNo.-
                     If m_UriNew.DEN_NO = 999999999 Then                                                                               'UPD 2013/02/08 BUGNo.- 新規モードの場合は未消費税に0をセットする
-                        SetCellValue_Decimal(spd1_Main, r_base + .Fld(ZEI).Dan, .Fld(ZEI).Retu, 0, False)
+                        SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.ZEI).Dan, .Fld(fldId.ZEI).Retu, 0, False)
                     Else
-                        SetCellValue_Decimal(spd1_Main, r_base + .Fld(ZEI).Dan, .Fld(ZEI).Retu, PI_Bd(ii).ZEI, False)
+                        SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.ZEI).Dan, .Fld(fldId.ZEI).Retu, PI_Bd(ii).ZEI, False)
                     End If
-                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(GEN_ZEIOFF).Dan, .Fld(GEN_ZEIOFF).Retu, PI_Bd(ii).GEN_ZEIOFF, False)      'ADD 2019/10/01 軽減税率
-                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(GEN_ZEI).Dan, .Fld(GEN_ZEI).Retu, PI_Bd(ii).GEN_ZEI, False)               'ADD 2019/10/01 軽減税率
-                    SetCellValue_Integer(spd1_Main, r_base + .Fld(SIR_DATA_NO).Dan, .Fld(SIR_DATA_NO).Retu, PI_Bd(ii).SIR_DATA_NO, False)    'ADD 2013/02/08 共通 BUGNo.シリアル対象の返品処理が残る
-                    SetCellValue_Integer(spd1_Main, r_base + .Fld(SyukkaCnt_Other).Dan, .Fld(SyukkaCnt_Other).Retu, PI_Bd(ii).SyukkaCnt_Other, False)   'ADD 2013/02/13 他の出荷済数を持つ場合は、合計出荷数の集計をスプレッドから行う(++でスプレッドの'出荷済'は初期化する)
-                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(SyukkaSur_Other).Dan, .Fld(SyukkaSur_Other).Retu, PI_Bd(ii).SyukkaSur_Other, False)           'ADD 2013/02/13     
-                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(SyukkaKin_Other).Dan, .Fld(SyukkaKin_Other).Retu, PI_Bd(ii).SyukkaKin_Other, False)           'ADD 2013/02/13     
-                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(JyuSur).Dan, .Fld(JyuSur).Retu, PI_Bd(ii).JyuSur, False)          'ADD 2013/02/19 受注数自動反映処理
-                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(JyuKin).Dan, .Fld(JyuKin).Retu, PI_Bd(ii).JyuKin, False)          'ADD 2013/02/19 受注数自動反映処理
-                    SetCellValue_String(spd1_Main, r_base + .Fld(Hin_JIGYOU_CD).Dan, .Fld(Hin_JIGYOU_CD).Retu, PI_Bd(ii).Hin_JIGYOU_CD, False)          'ADD 2015/04/22
-                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(Hin_TANI_JUR).Dan, .Fld(Hin_TANI_JUR).Retu, PI_Bd(ii).Hin_TANI_JUR, False)            'ADD 2015/04/22
-                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(Hin_HGEN_TNK_NUKI_RENT).Dan, .Fld(Hin_HGEN_TNK_NUKI_RENT).Retu, PI_Bd(ii).Hin_HGEN_TNK_NUKI_RENT, False)    'ADD 2015/04/22
-                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(Hin_MESSON_TNK_NUKI).Dan, .Fld(Hin_MESSON_TNK_NUKI).Retu, PI_Bd(ii).Hin_MESSON_TNK_NUKI, False)        'ADD 2015/04/22
-                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(Hin_MESSON_TNK_KOMI).Dan, .Fld(Hin_MESSON_TNK_KOMI).Retu, PI_Bd(ii).Hin_MESSON_TNK_KOMI, False)        'ADD 2015/04/22
-                    SetCellValue_Integer(spd1_Main, r_base + .Fld(Hin_ZAIKO_YOUHI).Dan, .Fld(Hin_ZAIKO_YOUHI).Retu, PI_Bd(ii).Hin_ZAIKO_YOUHI, False)             'ADD 2015/04/22
-                    SetCellValue_Integer(spd1_Main, r_base + .Fld(Hin_GENKA_HOU).Dan, .Fld(Hin_GENKA_HOU).Retu, PI_Bd(ii).Hin_GENKA_HOU, False)                   'ADD 2015/04/22
-                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(GenTnk_Standard).Dan, .Fld(GenTnk_Standard).Retu, PI_Bd(ii).GenTnk_Standard, False)    'ADD 2015/04/22 
-                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(GenTnk_LastSir).Dan, .Fld(GenTnk_LastSir).Retu, PI_Bd(ii).GenTnk_LastSir, False)    'ADD 2015/04/22 
-                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(GenTnk_SoukoAvg).Dan, .Fld(GenTnk_SoukoAvg).Retu, PI_Bd(ii).GenTnk_SoukoAvg, False)    'ADD 2015/04/22 
-                    SetCellValue_Integer(spd1_Main, r_base + .Fld(SET_OYAKO_FL).Dan, .Fld(SET_OYAKO_FL).Retu, PI_Bd(ii).SET_OYAKO_FL, False)          'ADD 2015/04/23
+                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.GEN_ZEIOFF).Dan, .Fld(fldId.GEN_ZEIOFF).Retu, PI_Bd(ii).GEN_ZEIOFF, False)      'ADD 2019/10/01 軽減税率
+                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.GEN_ZEI).Dan, .Fld(fldId.GEN_ZEI).Retu, PI_Bd(ii).GEN_ZEI, False)               'ADD 2019/10/01 軽減税率
+                    SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.SIR_DATA_NO).Dan, .Fld(fldId.SIR_DATA_NO).Retu, PI_Bd(ii).SIR_DATA_NO, False)    'ADD 2013/02/08 共通 BUGNo.シリアル対象の返品処理が残る
+                    SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.SyukkaCnt_Other).Dan, .Fld(fldId.SyukkaCnt_Other).Retu, PI_Bd(ii).SyukkaCnt_Other, False)   'ADD 2013/02/13 他の出荷済数を持つ場合は、合計出荷数の集計をスプレッドから行う(++でスプレッドの'出荷済'は初期化する)
+                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.SyukkaSur_Other).Dan, .Fld(fldId.SyukkaSur_Other).Retu, PI_Bd(ii).SyukkaSur_Other, False)           'ADD 2013/02/13     
+                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.SyukkaKin_Other).Dan, .Fld(fldId.SyukkaKin_Other).Retu, PI_Bd(ii).SyukkaKin_Other, False)           'ADD 2013/02/13     
+                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.JyuSur).Dan, .Fld(fldId.JyuSur).Retu, PI_Bd(ii).JyuSur, False)          'ADD 2013/02/19 受注数自動反映処理
+                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.JyuKin).Dan, .Fld(fldId.JyuKin).Retu, PI_Bd(ii).JyuKin, False)          'ADD 2013/02/19 受注数自動反映処理
+                    SetCellValue_String(spd1_Main, r_base + .Fld(fldId.Hin_JIGYOU_CD).Dan, .Fld(fldId.Hin_JIGYOU_CD).Retu, PI_Bd(ii).Hin_JIGYOU_CD, False)          'ADD 2015/04/22
+                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.Hin_TANI_JUR).Dan, .Fld(fldId.Hin_TANI_JUR).Retu, PI_Bd(ii).Hin_TANI_JUR, False)            'ADD 2015/04/22
+                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT).Retu, PI_Bd(ii).Hin_HGEN_TNK_NUKI_RENT, False)    'ADD 2015/04/22
+                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.Hin_MESSON_TNK_NUKI).Dan, .Fld(fldId.Hin_MESSON_TNK_NUKI).Retu, PI_Bd(ii).Hin_MESSON_TNK_NUKI, False)        'ADD 2015/04/22
+                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.Hin_MESSON_TNK_KOMI).Dan, .Fld(fldId.Hin_MESSON_TNK_KOMI).Retu, PI_Bd(ii).Hin_MESSON_TNK_KOMI, False)        'ADD 2015/04/22
+                    SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.Hin_ZAIKO_YOUHI).Dan, .Fld(fldId.Hin_ZAIKO_YOUHI).Retu, PI_Bd(ii).Hin_ZAIKO_YOUHI, False)             'ADD 2015/04/22
+                    SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.Hin_GENKA_HOU).Dan, .Fld(fldId.Hin_GENKA_HOU).Retu, PI_Bd(ii).Hin_GENKA_HOU, False)                   'ADD 2015/04/22
+                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.GenTnk_Standard).Dan, .Fld(fldId.GenTnk_Standard).Retu, PI_Bd(ii).GenTnk_Standard, False)    'ADD 2015/04/22 
+                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.GenTnk_LastSir).Dan, .Fld(fldId.GenTnk_LastSir).Retu, PI_Bd(ii).GenTnk_LastSir, False)    'ADD 2015/04/22 
+                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.GenTnk_SoukoAvg).Dan, .Fld(fldId.GenTnk_SoukoAvg).Retu, PI_Bd(ii).GenTnk_SoukoAvg, False)    'ADD 2015/04/22 
+                    SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.SET_OYAKO_FL).Dan, .Fld(fldId.SET_OYAKO_FL).Retu, PI_Bd(ii).SET_OYAKO_FL, False)          'ADD 2015/04/23
 
                     'ADD 2015/05/01 START
                     '--------------------
@@ -151,7 +151,7 @@ Partial Public Class FRM_D11_001
                         ' "".
                         retc_s = PI_Bd(ii).DENKU_CD
                     End If
-                    SetCellValue_String(spd1_Main, r_base + .Fld(SET_OYAKO_DENKU_CD).Dan, .Fld(SET_OYAKO_DENKU_CD).Retu, retc_s, False)
+                    SetCellValue_String(spd1_Main, r_base + .Fld(fldId.SET_OYA_DENKU_CD).Dan, .Fld(fldId.SET_OYA_DENKU_CD).Retu, retc_s, False)
 
                     If PI_Bd(ii).SET_OYAKO_FL <> genmSetOyakoFl.Ko Then
                         ' RN_SYUK works the same way as retc_s. A child row receives the parent's
@@ -160,17 +160,17 @@ Partial Public Class FRM_D11_001
                         ' row receives 0.
                         RN_SYUK = PI_Bd(ii).SUR
                     End If
-                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(SET_OYAKO_SUR).Dan, .Fld(SET_OYAKO_SUR).Retu, RN_SYUK, False)
+                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.SET_OYA_SUR).Dan, .Fld(fldId.SET_OYA_SUR).Retu, RN_SYUK, False)
 
                     ' Unlike the slip type code and quantity above, the product category code
                     ' comes from each row's own data, children included.
-                    SetCellValue_String(spd1_Main, r_base + .Fld(SET_OYAKO_HIN_SYU_CD).Dan, .Fld(SET_OYAKO_HIN_SYU_CD).Retu, PI_Bd(ii).HIN_SYU_CD, False)
+                    SetCellValue_String(spd1_Main, r_base + .Fld(fldId.SET_OYA_HIN_SYU_CD).Dan, .Fld(fldId.SET_OYA_HIN_SYU_CD).Retu, PI_Bd(ii).HIN_SYU_CD, False)
                     If PI_Bd(ii).SET_OYAKO_FL <> genmSetOyakoFl.Ko Then
                         ' Child rows get no value written here. They keep whatever SpdAddNewRow
                         ' left in this cell.
-                        SetCellValue_Integer(spd1_Main, r_base + .Fld(SET_OYAKO_HIN_SYU_BNR).Dan, .Fld(SET_OYAKO_HIN_SYU_BNR).Retu, PI_Bd(ii).HIN_SYU_BNR, False)
+                        SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.SET_OYA_HIN_SYU_BNR).Dan, .Fld(fldId.SET_OYA_HIN_SYU_BNR).Retu, PI_Bd(ii).HIN_SYU_BNR, False)
                     End If
-                    SetCellValue_Integer(spd1_Main, r_base + .Fld(SET_MEI_SEQ).Dan, .Fld(SET_MEI_SEQ).Retu, PI_Bd(ii).SET_MEI_SEQ, False)
+                    SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.SET_OYA_MEI_SEQ).Dan, .Fld(fldId.SET_OYA_MEI_SEQ).Retu, PI_Bd(ii).SET_MEI_SEQ, False)
 
                     If PI_Bd(ii).SET_OYAKO_FL = genmSetOyakoFl.Oya Then
                         ' m_SetOyaMaxSeq is not reset here, so numbering continues from its
@@ -178,11 +178,11 @@ Partial Public Class FRM_D11_001
                         ' that number until the next parent. Starting from 0, the sequence parent,
                         ' child, child, normal line, parent, child gives 1, 1, 1, 0, 2, 2.
                         m_SetOyaMaxSeq += 1
-                        SetCellValue_Integer(spd1_Main, r_base + .Fld(SET_OYAKO_SEQ).Dan, .Fld(SET_OYAKO_SEQ).Retu, m_SetOyaMaxSeq, False)
+                        SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.SET_OYA_MEI_KEY).Dan, .Fld(fldId.SET_OYA_MEI_KEY).Retu, m_SetOyaMaxSeq, False)
                     ElseIf PI_Bd(ii).SET_OYAKO_FL = genmSetOyakoFl.Ko Then
-                        SetCellValue_Integer(spd1_Main, r_base + .Fld(SET_OYAKO_SEQ).Dan, .Fld(SET_OYAKO_SEQ).Retu, m_SetOyaMaxSeq, False)
+                        SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.SET_OYA_MEI_KEY).Dan, .Fld(fldId.SET_OYA_MEI_KEY).Retu, m_SetOyaMaxSeq, False)
                     Else
-                        SetCellValue_Integer(spd1_Main, r_base + .Fld(SET_OYAKO_SEQ).Dan, .Fld(SET_OYAKO_SEQ).Retu, 0, False)
+                        SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.SET_OYA_MEI_KEY).Dan, .Fld(fldId.SET_OYA_MEI_KEY).Retu, 0, False)
                     End If
                     'ADD 2015/05/01 END
 
@@ -190,8 +190,8 @@ Partial Public Class FRM_D11_001
                     If m_GamenKyoka.RowDel = True AndAlso m_UriNew.DEN_NO <> 999999999 Then
                         ' The row-delete flag is opened only when row deletion is permitted and
                         ' the slip is not new. A DEN_NO of 999999999 marks a new slip here.
-                        spd1_Main.Cells(r_base + .Fld(BLANK).Dan, .Fld(BLANK).Retu).Locked = False
-                        SetCellState_Editable(spd1_Main, r_base + .Fld(BLANK).Dan, .Fld(BLANK).Retu, True)
+                        spd1_Main.Cells(r_base + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu).Locked = False
+                        SetCellState_Editable(spd1_Main, r_base + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu, True)
 
                         '2015/02/25-----------
 
@@ -205,8 +205,8 @@ Partial Public Class FRM_D11_001
                             ' correction slip, the row-delete flag is switched back to
                             ' non-editable. This happens even though deletion is otherwise
                             ' allowed.
-                            spd1_Main.Cells(r_base + .Fld(BLANK).Dan, .Fld(BLANK).Retu).Locked = False
-                            SetCellState_Editable(spd1_Main, r_base + .Fld(BLANK).Dan, .Fld(BLANK).Retu, False)
+                            spd1_Main.Cells(r_base + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu).Locked = False
+                            SetCellState_Editable(spd1_Main, r_base + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu, False)
 
                         End If
                         ''ADD 2013/06/21 セット伝票 END
@@ -217,8 +217,8 @@ Partial Public Class FRM_D11_001
 
                     Else
                         '2015/02/25-----------
-                        spd1_Main.Cells(r_base + .Fld(BLANK).Dan, .Fld(BLANK).Retu).Locked = True
-                        SetCellState_Editable(spd1_Main, r_base + .Fld(BLANK).Dan, .Fld(BLANK).Retu, False)
+                        spd1_Main.Cells(r_base + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu).Locked = True
+                        SetCellState_Editable(spd1_Main, r_base + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu, False)
                         '---------------------
                     End If
 

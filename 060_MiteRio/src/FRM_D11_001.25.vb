@@ -53,23 +53,23 @@ Partial Public Class FRM_D11_001
             With m_SpdInfo
                 Call SpdComm2.AddNewRow(m_SpdInfo, spd1_Main, PI_RowPos, SpdComm2.cellBorderType.Meisai_Top, "*")     '・・・・グレーにする範囲は都度手動設定
 
-                SpdComm.SetCellValue_String(spd1_Main, PI_RowPos + .Fld(FldPos_Meisai.DENKU_CD).Dan, .Fld(FldPos_Meisai.DENKU_CD).Retu, m_DenkuUri(m_nInitDenkuIdx).DENKU_CD, False)   '伝区NO.
-                SpdComm.SetCellValue_String(spd1_Main, PI_RowPos + .Fld(FldPos_Meisai.DENKU_RM).Dan, .Fld(FldPos_Meisai.DENKU_RM).Retu, m_DenkuUri(m_nInitDenkuIdx).DENKU_RM, False)   '伝区略称
+                SpdComm.SetCellValue_String(spd1_Main, PI_RowPos + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu, m_DenkuUri(m_nInitDenkuIdx).DENKU_CD, False)   '伝区NO.
+                SpdComm.SetCellValue_String(spd1_Main, PI_RowPos + .Fld(fldId.DENKU_RM).Dan, .Fld(fldId.DENKU_RM).Retu, m_DenkuUri(m_nInitDenkuIdx).DENKU_RM, False)   '伝区略称
                 ' Customer code becomes editable only for a nonzero JDATA_NO; otherwise this
                 ' method leaves that cell as AddNewRow set it.
                 If m_Target.JDATA_NO <> 0 Then
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_RowPos + .Fld(FldPos_Meisai.KYAKU_CD).Dan, .Fld(FldPos_Meisai.KYAKU_CD).Retu, True)       '得意先CD
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_RowPos + .Fld(fldId.JYU_NO).Dan, .Fld(fldId.JYU_NO).Retu, True)       '得意先CD
                 End If
 
                 '行番号列 検索中は、削除を非表示する
                 If m_GamenKyoka.RowDel = True AndAlso PI_RowPos < (spd1_Main.RowCount - .DanSuu) Then
                     ' The row-number cell is unlocked only when deletion is permitted and the row
                     ' lies above the trailing DanSuu rows. The new-entry block keeps it locked.
-                    spd1_Main.Cells(PI_RowPos + .Fld(FldPos_Meisai.ROWNO).Dan, .Fld(FldPos_Meisai.ROWNO).Retu).Locked = False
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_RowPos + .Fld(FldPos_Meisai.ROWNO).Dan, .Fld(FldPos_Meisai.ROWNO).Retu, True)
+                    spd1_Main.Cells(PI_RowPos + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu).Locked = False
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_RowPos + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu, True)
                 Else
-                    spd1_Main.Cells(PI_RowPos + .Fld(FldPos_Meisai.ROWNO).Dan, .Fld(FldPos_Meisai.ROWNO).Retu).Locked = True
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_RowPos + .Fld(FldPos_Meisai.ROWNO).Dan, .Fld(FldPos_Meisai.ROWNO).Retu, False)
+                    spd1_Main.Cells(PI_RowPos + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu).Locked = True
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_RowPos + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu, False)
                 End If
             End With
         Catch ex As Exception
@@ -105,30 +105,30 @@ Partial Public Class FRM_D11_001
 
                 ' Child lines always take the denku entry found for "591". Both denku cells are
                 ' made read-only, so the user cannot change it.
-                SpdComm.SetCellValue_String(spd1_Main, PI_RowPos + .Fld(FldPos_Meisai.DENKU_CD).Dan, .Fld(FldPos_Meisai.DENKU_CD).Retu, m_DenkuUri(FK07.FK07_GetDenkuIdx(m_DenkuUri, "591")).DENKU_CD, False)     '伝区NO.
-                SpdComm.SetCellState_Editable(spd1_Main, PI_RowPos + .Fld(FldPos_Meisai.DENKU_CD).Dan, .Fld(FldPos_Meisai.DENKU_CD).Retu, False)
-                SpdComm.SetCellValue_String(spd1_Main, PI_RowPos + .Fld(FldPos_Meisai.DENKU_RM).Dan, .Fld(FldPos_Meisai.DENKU_RM).Retu, m_DenkuUri(FK07.FK07_GetDenkuIdx(m_DenkuUri, "591")).DENKU_RM, False)     '伝区略称
-                SpdComm.SetCellState_Editable(spd1_Main, PI_RowPos + .Fld(FldPos_Meisai.DENKU_RM).Dan, .Fld(FldPos_Meisai.DENKU_RM).Retu, False)
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_RowPos + .Fld(FldPos_Meisai.SET_OYAKO_FL).Dan, .Fld(FldPos_Meisai.SET_OYAKO_FL).Retu, 2, False)            'セット子フラグ
-                SpdComm.SetCellValue_String(spd1_Main, PI_RowPos + .Fld(FldPos_Meisai.SET_OYA_DENPYO_NO).Dan, .Fld(FldPos_Meisai.SET_OYA_DENPYO_NO).Retu, PI_SetOyaDenkuCd, False)   'セット親伝票番号（伝区）
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_RowPos + .Fld(FldPos_Meisai.SET_OYA_SUR).Dan, .Fld(FldPos_Meisai.SET_OYA_SUR).Retu, PI_SetOyaSur, False)                  'セット親数量
-                SpdComm.SetCellValue_String(spd1_Main, PI_RowPos + .Fld(FldPos_Meisai.SET_OYA_HINSYU_CD).Dan, .Fld(FldPos_Meisai.SET_OYA_HINSYU_CD).Retu, PI_SetOyaHinSyuCd, False)  'セット親品種コード
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_RowPos + .Fld(FldPos_Meisai.SET_OYA_HINSYU_BNR).Dan, .Fld(FldPos_Meisai.SET_OYA_HINSYU_BNR).Retu, CInt(PI_SetOyaHinSyuBnr), False)  'セット親品種枝番
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_RowPos + .Fld(FldPos_Meisai.SET_OYA_MEI_SEQ).Dan, .Fld(FldPos_Meisai.SET_OYA_MEI_SEQ).Retu, PI_SetOyaMeiSeq, False)      'セット親明細SEQ
+                SpdComm.SetCellValue_String(spd1_Main, PI_RowPos + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu, m_DenkuUri(FK07.FK07_GetDenkuIdx(m_DenkuUri, "591")).DENKU_CD, False)     '伝区NO.
+                SpdComm.SetCellState_Editable(spd1_Main, PI_RowPos + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu, False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_RowPos + .Fld(fldId.DENKU_RM).Dan, .Fld(fldId.DENKU_RM).Retu, m_DenkuUri(FK07.FK07_GetDenkuIdx(m_DenkuUri, "591")).DENKU_RM, False)     '伝区略称
+                SpdComm.SetCellState_Editable(spd1_Main, PI_RowPos + .Fld(fldId.DENKU_RM).Dan, .Fld(fldId.DENKU_RM).Retu, False)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_RowPos + .Fld(fldId.SET_OYAKO_FL).Dan, .Fld(fldId.SET_OYAKO_FL).Retu, 2, False)            'セット子フラグ
+                SpdComm.SetCellValue_String(spd1_Main, PI_RowPos + .Fld(fldId.SET_OYA_DENKU_CD).Dan, .Fld(fldId.SET_OYA_DENKU_CD).Retu, PI_SetOyaDenkuCd, False)   'セット親伝票番号（伝区）
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_RowPos + .Fld(fldId.SET_OYA_SUR).Dan, .Fld(fldId.SET_OYA_SUR).Retu, PI_SetOyaSur, False)                  'セット親数量
+                SpdComm.SetCellValue_String(spd1_Main, PI_RowPos + .Fld(fldId.SET_OYA_HIN_SYU_CD).Dan, .Fld(fldId.SET_OYA_HIN_SYU_CD).Retu, PI_SetOyaHinSyuCd, False)  'セット親品種コード
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_RowPos + .Fld(fldId.SET_OYA_HIN_SYU_BNR).Dan, .Fld(fldId.SET_OYA_HIN_SYU_BNR).Retu, CInt(PI_SetOyaHinSyuBnr), False)  'セット親品種枝番
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_RowPos + .Fld(fldId.SET_OYA_MEI_SEQ).Dan, .Fld(fldId.SET_OYA_MEI_SEQ).Retu, PI_SetOyaMeiSeq, False)      'セット親明細SEQ
                 ' SpdInput_On_DelChk compares this value with the parent row's own SET_OYA_MEI_KEY
                 ' to find its children, so the two must be equal for the child to follow the
                 ' parent.
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_RowPos + .Fld(FldPos_Meisai.SET_OYA_MEI_KEY).Dan, .Fld(FldPos_Meisai.SET_OYA_MEI_KEY).Retu, PI_SetOyaMeiKey, False)      'セット親明細キー
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_RowPos + .Fld(fldId.SET_OYA_MEI_KEY).Dan, .Fld(fldId.SET_OYA_MEI_KEY).Retu, PI_SetOyaMeiKey, False)      'セット親明細キー
 
                 '行番号列 検索中は、削除を非表示する
                 If m_GamenKyoka.RowDel = True AndAlso PI_RowPos < (spd1_Main.RowCount - .DanSuu) Then
                     ' Same rule as for a normal line: the trailing new-entry block keeps its
                     ' row-number cell locked.
-                    spd1_Main.Cells(PI_RowPos + .Fld(FldPos_Meisai.ROWNO).Dan, .Fld(FldPos_Meisai.ROWNO).Retu).Locked = False
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_RowPos + .Fld(FldPos_Meisai.ROWNO).Dan, .Fld(FldPos_Meisai.ROWNO).Retu, True)
+                    spd1_Main.Cells(PI_RowPos + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu).Locked = False
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_RowPos + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu, True)
                 Else
-                    spd1_Main.Cells(PI_RowPos + .Fld(FldPos_Meisai.ROWNO).Dan, .Fld(FldPos_Meisai.ROWNO).Retu).Locked = True
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_RowPos + .Fld(FldPos_Meisai.ROWNO).Dan, .Fld(FldPos_Meisai.ROWNO).Retu, False)
+                    spd1_Main.Cells(PI_RowPos + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu).Locked = True
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_RowPos + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu, False)
                 End If
 
             End With
@@ -197,9 +197,9 @@ Partial Public Class FRM_D11_001
                     WW_MaxRow -= m_SpdInfo.DanSuu
                 End If
 
-                Dim WW_Val_Chk As Boolean = SpdComm.GetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(FldPos_Meisai.CHK).Dan, .Fld(FldPos_Meisai.CHK).Retu)           'om_Del状態チェック
-                WW_ChkSetOyakoFl = CInt(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(FldPos_Meisai.SET_OYAKO_FL).Dan, .Fld(FldPos_Meisai.SET_OYAKO_FL).Retu))         'セット親子フラグ
-                WW_ChkMeiKey = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(FldPos_Meisai.SET_OYA_MEI_KEY).Dan, .Fld(FldPos_Meisai.SET_OYA_MEI_KEY).Retu)         'セット親明細キー
+                Dim WW_Val_Chk As Boolean = SpdComm.GetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)           'om_Del状態チェック
+                WW_ChkSetOyakoFl = CInt(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.SET_OYAKO_FL).Dan, .Fld(fldId.SET_OYAKO_FL).Retu))         'セット親子フラグ
+                WW_ChkMeiKey = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.SET_OYA_MEI_KEY).Dan, .Fld(fldId.SET_OYA_MEI_KEY).Retu)         'セット親明細キー
 
                 ' The CHK value decides the direction. True marks the line, and a parent's
                 ' children with it, for deletion; False undoes that.
@@ -213,31 +213,31 @@ Partial Public Class FRM_D11_001
                         ' RowAdd permitted, WW_MaxRow is 7, so blocks 0, 2, 4 and 6 are visited
                         ' and the trailing block at 8 never is.
                         For WW_row As Integer = PI_FirstRow To WW_MaxRow - 1 Step .DanSuu
-                            WW_ChkSetOyakoFl_add = CInt(SpdComm.GetCellValue_Integer(spd1_Main, WW_row + .Fld(FldPos_Meisai.SET_OYAKO_FL).Dan, .Fld(FldPos_Meisai.SET_OYAKO_FL).Retu))         'セット親子フラグ
-                            WW_ChkMeiKey_add = SpdComm.GetCellValue_Integer(spd1_Main, WW_row + .Fld(FldPos_Meisai.SET_OYA_MEI_KEY).Dan, .Fld(FldPos_Meisai.SET_OYA_MEI_KEY).Retu)         'セット親明細キー
+                            WW_ChkSetOyakoFl_add = CInt(SpdComm.GetCellValue_Integer(spd1_Main, WW_row + .Fld(fldId.SET_OYAKO_FL).Dan, .Fld(fldId.SET_OYAKO_FL).Retu))         'セット親子フラグ
+                            WW_ChkMeiKey_add = SpdComm.GetCellValue_Integer(spd1_Main, WW_row + .Fld(fldId.SET_OYA_MEI_KEY).Dan, .Fld(fldId.SET_OYA_MEI_KEY).Retu)         'セット親明細キー
 
                             If WW_ChkMeiKey <> WW_ChkMeiKey_add Then Exit For
 
-                            SpdComm.SetCellValue_Boolean(spd1_Main, WW_row + m_SpdInfo.Fld(FldPos_Meisai.CHK).Dan, m_SpdInfo.Fld(FldPos_Meisai.CHK).Retu, True, True)
+                            SpdComm.SetCellValue_Boolean(spd1_Main, WW_row + m_SpdInfo.Fld(fldId.DelChk).Dan, m_SpdInfo.Fld(fldId.DelChk).Retu, True, True)
                             If WW_ChkSetOyakoFl_add = FKDef.genmSetOyakoFl.Ko Then
                                 ' Once its parent is marked, a child's CHK cell is locked, so the
                                 ' child cannot be unmarked apart from the parent.
-                                spd1_Main.Cells(WW_row + m_SpdInfo.Fld(FldPos_Meisai.CHK).Dan, m_SpdInfo.Fld(FldPos_Meisai.CHK).Retu).Locked = True      'hidden
-                                SpdComm.SetCellState_Editable(spd1_Main, WW_row + m_SpdInfo.Fld(FldPos_Meisai.CHK).Dan, m_SpdInfo.Fld(FldPos_Meisai.CHK).Retu, False)       '編集状態
+                                spd1_Main.Cells(WW_row + m_SpdInfo.Fld(fldId.DelChk).Dan, m_SpdInfo.Fld(fldId.DelChk).Retu).Locked = True      'hidden
+                                SpdComm.SetCellState_Editable(spd1_Main, WW_row + m_SpdInfo.Fld(fldId.DelChk).Dan, m_SpdInfo.Fld(fldId.DelChk).Retu, False)       '編集状態
                             End If
 
                             For WW_row2 As Integer = WW_row To WW_row + .DanSuu - 1
-                                For WW_dan As Integer = .Fld(FldPos_Meisai.CHK).Retu + 1 To .ColCnt_Dsp - 1
+                                For WW_dan As Integer = .Fld(fldId.DelChk).Retu + 1 To .ColCnt_Dsp - 1
                                     SpdComm.SetCellState_Editable(spd1_Main, WW_row2, WW_dan, False)
                                 Next
                             Next
-                            spd1_Main.Cells(WW_row + m_SpdInfo.Fld(FldPos_Meisai.HINSYU_NAME_RK).Dan, m_SpdInfo.Fld(FldPos_Meisai.HINSYU_NAME_RK).Retu).Locked = True        '品種
-                            spd1_Main.Cells(WW_row + m_SpdInfo.Fld(FldPos_Meisai.HINSYU_BNR).Dan, m_SpdInfo.Fld(FldPos_Meisai.HINSYU_BNR).Retu).Locked = True                '品種
+                            spd1_Main.Cells(WW_row + m_SpdInfo.Fld(fldId.HIN_SYU_RM).Dan, m_SpdInfo.Fld(fldId.HIN_SYU_RM).Retu).Locked = True        '品種
+                            spd1_Main.Cells(WW_row + m_SpdInfo.Fld(fldId.HIN_SYU_BNR).Dan, m_SpdInfo.Fld(fldId.HIN_SYU_BNR).Retu).Locked = True                '品種
 
                             ' The range always starts at PI_FirstRow and grows with each pass.
                             ' With DanSuu 2 and a parent at row 0 followed by one child, the
                             ' second pass colors rows 0 to 3.
-                            With spd1_Main.Cells(PI_FirstRow, .Fld(FldPos_Meisai.CHK).Retu + 1, WW_row + .DanSuu - 1, .ColCnt_Dsp - 1)
+                            With spd1_Main.Cells(PI_FirstRow, .Fld(fldId.DelChk).Retu + 1, WW_row + .DanSuu - 1, .ColCnt_Dsp - 1)
                                 .BackColor = SpdComm.spdDeathRowBackColor
                             End With
 
@@ -246,11 +246,11 @@ Partial Public Class FRM_D11_001
                         ' A line that is not a set parent greys only its own block; no children
                         ' are searched.
                         For WW_row2 As Integer = PI_FirstRow To PI_FirstRow + .DanSuu - 1
-                            For WW_dan As Integer = .Fld(FldPos_Meisai.CHK).Retu + 1 To .ColCnt_Dsp - 1
+                            For WW_dan As Integer = .Fld(fldId.DelChk).Retu + 1 To .ColCnt_Dsp - 1
                                 SpdComm.SetCellState_Editable(spd1_Main, WW_row2, WW_dan, False)
                             Next
                         Next
-                        With spd1_Main.Cells(PI_FirstRow, .Fld(FldPos_Meisai.CHK).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1)
+                        With spd1_Main.Cells(PI_FirstRow, .Fld(fldId.DelChk).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1)
                             .BackColor = SpdComm.spdDeathRowBackColor
                         End With
                     End If
@@ -261,22 +261,22 @@ Partial Public Class FRM_D11_001
                         ' Unmarking walks up to RowCount - 1 rather than WW_MaxRow. It stops at
                         ' the first block whose SET_OYA_MEI_KEY differs from the parent's.
                         For WW_row As Integer = PI_FirstRow To spd1_Main.RowCount - 1 Step .DanSuu
-                            WW_ChkSetOyakoFl_add = CInt(SpdComm.GetCellValue_Integer(spd1_Main, WW_row + .Fld(FldPos_Meisai.SET_OYAKO_FL).Dan, .Fld(FldPos_Meisai.SET_OYAKO_FL).Retu))         'セット親子フラグ
-                            WW_ChkMeiKey_add = SpdComm.GetCellValue_Integer(spd1_Main, WW_row + .Fld(FldPos_Meisai.SET_OYA_MEI_KEY).Dan, .Fld(FldPos_Meisai.SET_OYA_MEI_KEY).Retu)         'セット親明細キー
+                            WW_ChkSetOyakoFl_add = CInt(SpdComm.GetCellValue_Integer(spd1_Main, WW_row + .Fld(fldId.SET_OYAKO_FL).Dan, .Fld(fldId.SET_OYAKO_FL).Retu))         'セット親子フラグ
+                            WW_ChkMeiKey_add = SpdComm.GetCellValue_Integer(spd1_Main, WW_row + .Fld(fldId.SET_OYA_MEI_KEY).Dan, .Fld(fldId.SET_OYA_MEI_KEY).Retu)         'セット親明細キー
 
                             If WW_ChkMeiKey <> WW_ChkMeiKey_add Then Exit For
 
-                            SpdComm.SetCellValue_Boolean(spd1_Main, WW_row + m_SpdInfo.Fld(FldPos_Meisai.CHK).Dan, m_SpdInfo.Fld(FldPos_Meisai.CHK).Retu, False, True)
+                            SpdComm.SetCellValue_Boolean(spd1_Main, WW_row + m_SpdInfo.Fld(fldId.DelChk).Dan, m_SpdInfo.Fld(fldId.DelChk).Retu, False, True)
 
                             ' Child CHK cells are unlocked again only when row deletion is
                             ' permitted; otherwise they stay locked after unmarking.
                             If m_GamenKyoka.RowDel = True Then
                                 If WW_ChkSetOyakoFl_add = FKDef.genmSetOyakoFl.Ko Then
-                                    spd1_Main.Cells(WW_row + m_SpdInfo.Fld(FldPos_Meisai.CHK).Dan, m_SpdInfo.Fld(FldPos_Meisai.CHK).Retu).Locked = False      'hidden
-                                    SpdComm.SetCellState_Editable(spd1_Main, WW_row + m_SpdInfo.Fld(FldPos_Meisai.CHK).Dan, m_SpdInfo.Fld(FldPos_Meisai.CHK).Retu, True)       '編集状態
+                                    spd1_Main.Cells(WW_row + m_SpdInfo.Fld(fldId.DelChk).Dan, m_SpdInfo.Fld(fldId.DelChk).Retu).Locked = False      'hidden
+                                    SpdComm.SetCellState_Editable(spd1_Main, WW_row + m_SpdInfo.Fld(fldId.DelChk).Dan, m_SpdInfo.Fld(fldId.DelChk).Retu, True)       '編集状態
                                 End If
                             End If
-                            With spd1_Main.Cells(WW_row, .Fld(FldPos_Meisai.CHK).Retu + 1, WW_row + .DanSuu - 1, .ColCnt_Dsp - 1)
+                            With spd1_Main.Cells(WW_row, .Fld(fldId.DelChk).Retu + 1, WW_row + .DanSuu - 1, .ColCnt_Dsp - 1)
                                 .BackColor = CtlDef.lockedBackColor
                             End With
                             ' This restores the line's editable state, which marking turned off
@@ -284,7 +284,7 @@ Partial Public Class FRM_D11_001
                             Call SpdSetCellState_OneLine(WW_row)
                         Next
                     Else
-                        With spd1_Main.Cells(PI_FirstRow, .Fld(FldPos_Meisai.CHK).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1)
+                        With spd1_Main.Cells(PI_FirstRow, .Fld(fldId.DelChk).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1)
                             .BackColor = CtlDef.lockedBackColor
                         End With
                         Call SpdSetCellState_OneLine(PI_FirstRow)
@@ -353,13 +353,13 @@ Partial Public Class FRM_D11_001
                 ' 6 are read.
                 For pr_Cnt As Integer = 0 To WW_MaxRow Step 2
 
-                    Dim WW_Val_Chk As Boolean = SpdComm.GetCellValue_Boolean(spd1_Main, pr_Cnt + .Fld(FldPos_Meisai.CHK).Dan, .Fld(FldPos_Meisai.CHK).Retu)           'om_Del状態チェック
-                    WW_eigyou = SpdComm.GetCellValue_String(spd1_Main, pr_Cnt + .Fld(FldPos_Meisai.DENKU_CD).Dan, .Fld(FldPos_Meisai.DENKU_CD).Retu)
-                    WW_bumon = SpdComm.GetCellValue_String(spd1_Main, pr_Cnt + .Fld(FldPos_Meisai.KICK_BUMON_CD).Dan, .Fld(FldPos_Meisai.KICK_BUMON_CD).Retu)
-                    WW_souko_kbn = CInt(SpdComm.GetCellValue_Integer(spd1_Main, pr_Cnt + .Fld(FldPos_Meisai.SOUK_CD).Dan, .Fld(FldPos_Meisai.SOUK_CD).Retu))
-                    WW_ChkSetOyakoFl = CInt(SpdComm.GetCellValue_Integer(spd1_Main, pr_Cnt + .Fld(FldPos_Meisai.SET_OYAKO_FL).Dan, .Fld(FldPos_Meisai.SET_OYAKO_FL).Retu))         'セット親子フラグ
+                    Dim WW_Val_Chk As Boolean = SpdComm.GetCellValue_Boolean(spd1_Main, pr_Cnt + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)           'om_Del状態チェック
+                    WW_eigyou = SpdComm.GetCellValue_String(spd1_Main, pr_Cnt + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
+                    WW_bumon = SpdComm.GetCellValue_String(spd1_Main, pr_Cnt + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu)
+                    WW_souko_kbn = CInt(SpdComm.GetCellValue_Integer(spd1_Main, pr_Cnt + .Fld(fldId.Sou_SOUKO_KBN).Dan, .Fld(fldId.Sou_SOUKO_KBN).Retu))
+                    WW_ChkSetOyakoFl = CInt(SpdComm.GetCellValue_Integer(spd1_Main, pr_Cnt + .Fld(fldId.SET_OYAKO_FL).Dan, .Fld(fldId.SET_OYAKO_FL).Retu))         'セット親子フラグ
                     ' The inspection flag is read from the TANAORI_KBN column.
-                    WW_Skfl = SpdComm.GetCellValue_Boolean(spd1_Main, pr_Cnt + .Fld(FldPos_Meisai.TANAORI_KBN).Dan, .Fld(FldPos_Meisai.TANAORI_KBN).Retu)                   '出荷検品fl
+                    WW_Skfl = SpdComm.GetCellValue_Boolean(spd1_Main, pr_Cnt + .Fld(fldId.MEI_SYUKKA_KENPIN_FL).Dan, .Fld(fldId.MEI_SYUKKA_KENPIN_FL).Retu)                   '出荷検品fl
 
                     ' Lines marked for deletion are skipped.
                     If WW_Val_Chk = False Then

@@ -166,71 +166,71 @@ Partial Public Class FRM_D11_001
                 ''-------------------------------------
 
                 '' 受注データNo
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(COL_JDATA_NO).Dan, .Fld(COL_JDATA_NO).Retu, PI_MeiJLineNoInput.Hd_JDATA_NO, False)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.JDATA_NO).Dan, .Fld(fldId.JDATA_NO).Retu, PI_MeiJLineNoInput.Hd_JDATA_NO, False)
                 '' 受注No
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_JYU_NO).Dan, .Fld(COL_JYU_NO).Retu, PI_MeiJLineNoInput.Hd_JYU_NO, False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.JYU_NO).Dan, .Fld(fldId.JYU_NO).Retu, PI_MeiJLineNoInput.Hd_JYU_NO, False)
                 '' 受注伝票Cnt ※新規の売上データなので順番に採番する
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(COL_JCNTER).Dan, .Fld(COL_JCNTER).Retu, PI_MeiJLineNoInput.Hd_CNTER, False)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.JCNTER).Dan, .Fld(fldId.JCNTER).Retu, PI_MeiJLineNoInput.Hd_CNTER, False)
                 '' 受注明細SEQ
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(COL_JMEI_SEQ).Dan, .Fld(COL_JMEI_SEQ).Retu, PI_MeiJLineNoInput.JMEI_SEQ, False)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.JMEI_SEQ).Dan, .Fld(fldId.JMEI_SEQ).Retu, PI_MeiJLineNoInput.JMEI_SEQ, False)
                 ' 行番号
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(COL_LINE_NO).Dan, .Fld(COL_LINE_NO).Retu, PI_MeiJLineNoInput.LINE_NO, False)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.JLINE_NO).Dan, .Fld(fldId.JLINE_NO).Retu, PI_MeiJLineNoInput.LINE_NO, False)
                 '' 伝区コード
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_DENKU_CD).Dan, .Fld(COL_DENKU_CD).Retu, WW_NewDENKU_CD, False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu, WW_NewDENKU_CD, False)
                 '' 伝区略称
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_DENKU_RM).Dan, .Fld(COL_DENKU_RM).Retu, m_DenkuUri(WW_DenkuIdx).DENKU_RM, False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_RM).Dan, .Fld(fldId.DENKU_RM).Retu, m_DenkuUri(WW_DenkuIdx).DENKU_RM, False)
                 ''仮上代の設定
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(COL_KARI_DATA_GAMEN_INPUT_FL).Dan, .Fld(COL_KARI_DATA_GAMEN_INPUT_FL).Retu, 1, False)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.JCNTER).Dan, .Fld(fldId.JCNTER).Retu, 1, False)
 
                 ''-------------------------------------
                 ''倉庫の使用が許可されている場合
                 ''-------------------------------------
                 If FK01.gunyUSE_SOUKO = genmKyokaKbn.Ari Then
                     ' 倉庫コード
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_SOUKO_CD).Dan, .Fld(COL_SOUKO_CD).Retu, PI_MeiJLineNoInput.SOUKO_CD, False)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu, PI_MeiJLineNoInput.SOUKO_CD, False)
                     ' 倉庫略称
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_SOUKO_RM).Dan, .Fld(COL_SOUKO_RM).Retu, PI_MeiJLineNoInput.SOUKO_RM, False)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, PI_MeiJLineNoInput.SOUKO_RM, False)
                     ' 倉庫区分
-                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(COL_SOUKO_KBN).Dan, .Fld(COL_SOUKO_KBN).Retu, PI_MeiJLineNoInput.Sou_SOUKO_KBN, False)
+                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Sou_SOUKO_KBN).Dan, .Fld(fldId.Sou_SOUKO_KBN).Retu, PI_MeiJLineNoInput.Sou_SOUKO_KBN, False)
                 End If
 
                 ' 品コード
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_HIN_CD).Dan, .Fld(COL_HIN_CD).Retu, PI_MeiJLineNoInput.HIN_CD, False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, PI_MeiJLineNoInput.HIN_CD, False)
                 ' 品　名
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_HIN_NM).Dan, .Fld(COL_HIN_NM).Retu, PI_MeiJLineNoInput.HIN_NM1, False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, PI_MeiJLineNoInput.HIN_NM1, False)
                 ' 規　格	
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_KIKAKU).Dan, .Fld(COL_KIKAKU).Retu, PI_MeiJLineNoInput.KIKAKU, False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, PI_MeiJLineNoInput.KIKAKU, False)
                 ' 地区
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_CHIKU_CD).Dan, .Fld(COL_CHIKU_CD).Retu, PI_MeiJLineNoInput.Hin_JIGYOU_CD, False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_JIGYOU_CD).Dan, .Fld(fldId.Hin_JIGYOU_CD).Retu, PI_MeiJLineNoInput.Hin_JIGYOU_CD, False)
                 ' 単位入数
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(COL_TANI_IRISU).Dan, .Fld(COL_TANI_IRISU).Retu, PI_MeiJLineNoInput.Hin_TANI_JUR, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_TANI_JUR).Dan, .Fld(fldId.Hin_TANI_JUR).Retu, PI_MeiJLineNoInput.Hin_TANI_JUR, False)
                 ' 品次元原単価（レンタルより）
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(COL_HIN_GEN_TNK_NUKI_RENT).Dan, .Fld(COL_HIN_GEN_TNK_NUKI_RENT).Retu, PI_MeiJLineNoInput.Hin_HGEN_TNK_NUKI_RENT, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT).Retu, PI_MeiJLineNoInput.Hin_HGEN_TNK_NUKI_RENT, False)
                 ' 品別メッソン値段（税抜き）
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(COL_HIN_MESSON_TNK_NUKI).Dan, .Fld(COL_HIN_MESSON_TNK_NUKI).Retu, PI_MeiJLineNoInput.Hin_MESSON_TNK_NUKI, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_MESSON_TNK_NUKI).Dan, .Fld(fldId.Hin_MESSON_TNK_NUKI).Retu, PI_MeiJLineNoInput.Hin_MESSON_TNK_NUKI, False)
                 ' 品別メッソン値段（税込み）
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(COL_HIN_MESSON_TNK_KOMI).Dan, .Fld(COL_HIN_MESSON_TNK_KOMI).Retu, PI_MeiJLineNoInput.Hin_MESSON_TNK_KOMI, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_MESSON_TNK_KOMI).Dan, .Fld(fldId.Hin_MESSON_TNK_KOMI).Retu, PI_MeiJLineNoInput.Hin_MESSON_TNK_KOMI, False)
                 ' 品別在庫要否
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(COL_HIN_ZAIKO_YOUHI).Dan, .Fld(COL_HIN_ZAIKO_YOUHI).Retu, PI_MeiJLineNoInput.Hin_ZAIKO_YOUHI, False)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_ZAIKO_YOUHI).Dan, .Fld(fldId.Hin_ZAIKO_YOUHI).Retu, PI_MeiJLineNoInput.Hin_ZAIKO_YOUHI, False)
                 ' 品別原価法
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(COL_HIN_GENKA_HOU).Dan, .Fld(COL_HIN_GENKA_HOU).Retu, PI_MeiJLineNoInput.Hin_GENKA_HOU, False)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_GENKA_HOU).Dan, .Fld(fldId.Hin_GENKA_HOU).Retu, PI_MeiJLineNoInput.Hin_GENKA_HOU, False)
                 ' 品種区分
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_HIN_SYU_CD).Dan, .Fld(COL_HIN_SYU_CD).Retu, PI_MeiJLineNoInput.HIN_SYU_CD, False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_CD).Dan, .Fld(fldId.HIN_SYU_CD).Retu, PI_MeiJLineNoInput.HIN_SYU_CD, False)
                 ' 品種略称
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_HIN_SYU_RM).Dan, .Fld(COL_HIN_SYU_RM).Retu, PI_MeiJLineNoInput.HIN_SYU_RM, False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, PI_MeiJLineNoInput.HIN_SYU_RM, False)
                 ' 品種分類
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(COL_HIN_SYU_BNR).Dan, .Fld(COL_HIN_SYU_BNR).Retu, PI_MeiJLineNoInput.HIN_SYU_BNR, False)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu, PI_MeiJLineNoInput.HIN_SYU_BNR, False)
 
                 ' Remaining quantity is ordered minus shipped, e.g. 10 - 4 = 6. It fills the
                 ' quantity cell and is the multiplier for both cost and amount below.
                 WW_TANSUU = PI_MeiJLineNoInput.SUR - PI_MeiJLineNoInput.SyukkaSur
 
                 '' 数量(出荷済を考慮した数量）
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(COL_SUR).Dan, .Fld(COL_SUR).Retu, WW_TANSUU, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu, WW_TANSUU, False)
                 ' 単位名
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_TANI_NM).Dan, .Fld(COL_TANI_NM).Retu, PI_MeiJLineNoInput.TANI_NM, False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.TANI_NM).Dan, .Fld(fldId.TANI_NM).Retu, PI_MeiJLineNoInput.TANI_NM, False)
                 '　納品年月日
-                SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(COL_URI_YMD).Dan, .Fld(COL_URI_YMD).Retu, PI_MeiJLineNoInput.MEI_END_YMD, False)
+                SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.MEI_END_YMD).Dan, .Fld(fldId.MEI_END_YMD).Retu, PI_MeiJLineNoInput.MEI_END_YMD, False)
 
                 ' When the order's start date matches the screen's, the order's period is kept.
                 ' Otherwise the period is looked up again for the screen start date and the line's
@@ -276,37 +276,37 @@ Partial Public Class FRM_D11_001
                 ''品単位期間マスタの値を反映
                 ''--------------------------------------
                 '' 期間
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_KIKAN).Dan, .Fld(COL_KIKAN).Retu, WW_Kikantnk, False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAN).Dan, .Fld(fldId.KIKAN).Retu, WW_Kikantnk, False)
                 '' 備考
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_BIKOU).Dan, .Fld(COL_BIKOU).Retu, PI_MeiJLineNoInput.BIKOU, False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu, PI_MeiJLineNoInput.BIKOU, False)
                 '' 備考2
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_BIKOU2).Dan, .Fld(COL_BIKOU2).Retu, PI_MeiJLineNoInput.BIKOU2, False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.BIKOU2).Dan, .Fld(fldId.BIKOU2).Retu, PI_MeiJLineNoInput.BIKOU2, False)
                 ' 仕入先コード
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_SIRSK_CD).Dan, .Fld(COL_SIRSK_CD).Retu, PI_MeiJLineNoInput.SIRSK_CD, False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_CD).Dan, .Fld(fldId.SIRSK_CD).Retu, PI_MeiJLineNoInput.SIRSK_CD, False)
                 ' 仕入先略称
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_SIRSK_RM).Dan, .Fld(COL_SIRSK_RM).Retu, PI_MeiJLineNoInput.SIRSK_RM, False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, PI_MeiJLineNoInput.SIRSK_RM, False)
                 ' セット・子の表示
                 If PI_MeiJLineNoInput.SET_OYAKO_FL = genmSetOyakoFl.Oya Then
                     ' Only parent lines show this label. Children and single items get an empty
                     ' string.
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_SET_OYAKO).Dan, .Fld(COL_SET_OYAKO).Retu, "セット", False)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SET_OYAKO_FL).Dan, .Fld(fldId.SET_OYAKO_FL).Retu, "セット", False)
                 Else
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_SET_OYAKO).Dan, .Fld(COL_SET_OYAKO).Retu, "", False)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SET_OYAKO_FL).Dan, .Fld(fldId.SET_OYAKO_FL).Retu, "", False)
                 End If
                 ' 構成数量
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(COL_KOUSEI_SUR).Dan, .Fld(COL_KOUSEI_SUR).Retu, PI_MeiJLineNoInput.KOUSEI_SUR, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KOUSEI_SUR).Dan, .Fld(fldId.KOUSEI_SUR).Retu, PI_MeiJLineNoInput.KOUSEI_SUR, False)
                 ' 親子区分
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(COL_SET_OYAKO_FL).Dan, .Fld(COL_SET_OYAKO_FL).Retu, PI_MeiJLineNoInput.SET_OYAKO_FL, False)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.SET_OYAKO_FL).Dan, .Fld(fldId.SET_OYAKO_FL).Retu, PI_MeiJLineNoInput.SET_OYAKO_FL, False)
                 ' 親伝区コード
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_SET_OYA_DENKU_CD).Dan, .Fld(COL_SET_OYA_DENKU_CD).Retu, PI_SetOyaDenkuCd, False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SET_OYA_DENKU_CD).Dan, .Fld(fldId.SET_OYA_DENKU_CD).Retu, PI_SetOyaDenkuCd, False)
                 ' 親数量
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(COL_SET_OYA_SUR).Dan, .Fld(COL_SET_OYA_SUR).Retu, PI_SetOyaSur, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SET_OYA_SUR).Dan, .Fld(fldId.SET_OYA_SUR).Retu, PI_SetOyaSur, False)
                 ' 親品種コード
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_SET_OYA_HIN_SYU_CD).Dan, .Fld(COL_SET_OYA_HIN_SYU_CD).Retu, PI_SetOyaHinSyuCd, False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SET_OYA_HIN_SYU_CD).Dan, .Fld(fldId.SET_OYA_HIN_SYU_CD).Retu, PI_SetOyaHinSyuCd, False)
                 ' 親品種分類
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(COL_SET_OYA_HIN_SYU_BNR).Dan, .Fld(COL_SET_OYA_HIN_SYU_BNR).Retu, PI_SetOyaHinSyuBnr, False)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.SET_OYA_HIN_SYU_BNR).Dan, .Fld(fldId.SET_OYA_HIN_SYU_BNR).Retu, PI_SetOyaHinSyuBnr, False)
                 ' 親受注明細SEQ
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(COL_SET_JMEI_SEQ).Dan, .Fld(COL_SET_JMEI_SEQ).Retu, PI_MeiJLineNoInput.SET_JMEI_SEQ, False)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.SET_OYA_MEI_SEQ).Dan, .Fld(fldId.SET_OYA_MEI_SEQ).Retu, PI_MeiJLineNoInput.SET_JMEI_SEQ, False)
 
                 '' 親子関連付けコード
                 If PI_MeiJLineNoInput.SET_OYAKO_FL = genmSetOyakoFl.Oya Then
@@ -317,21 +317,21 @@ Partial Public Class FRM_D11_001
                     ' this for a child first would give it the previous set's code.
                     m_SetOyaMaxSeq += 1
                 End If
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(COL_SET_OYAKO_RENKAKUCD).Dan, .Fld(COL_SET_OYAKO_RENKAKUCD).Retu, m_SetOyaMaxSeq, False)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.SET_OYA_MEI_KEY).Dan, .Fld(fldId.SET_OYA_MEI_KEY).Retu, m_SetOyaMaxSeq, False)
 
                 ' 納品先コード
-                SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(COL_URI_SAKI_CD).Dan, .Fld(COL_URI_SAKI_CD).Retu, "", False)
+                SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD_Max).Dan, .Fld(fldId.HENK_YMD_Max).Retu, "", False)
                 ' 納品形態
-                SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(COL_URI_KEITAI).Dan, .Fld(COL_URI_KEITAI).Retu, "", False)
+                SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD_Min).Dan, .Fld(fldId.HENK_YMD_Min).Retu, "", False)
                 ' 金額（変換用）
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(COL_KINGAKU_CONVERT).Dan, .Fld(COL_KINGAKU_CONVERT).Retu, 0, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HENK_SUR_Total).Dan, .Fld(fldId.HENK_SUR_Total).Retu, 0, False)
 
                 ' 課税区分コード（売上時の値を初期値にセットする）
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_KAZEI_KBN_CD).Dan, .Fld(COL_KAZEI_KBN_CD).Retu, PI_MeiJLineNoInput.KAZEI_CD, False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu, PI_MeiJLineNoInput.KAZEI_CD, False)
                 ' 課税区分名称（売上時の値を初期値にセットする）
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_KAZEI_KBN_RM).Dan, .Fld(COL_KAZEI_KBN_RM).Retu, PI_MeiJLineNoInput.KAZEI_RM, False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu, PI_MeiJLineNoInput.KAZEI_RM, False)
                 ' 課税区分コード(課税モジュールからの取得した税率を初期値にセットする）
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(COL_ZEI_RITU).Dan, .Fld(COL_ZEI_RITU).Retu, WW_KazeiZeiKbn, False)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu, WW_KazeiZeiKbn, False)
 
                 '---------------------------
                 '品_原単価（税抜き）を計算値へセット
@@ -345,7 +345,7 @@ Partial Public Class FRM_D11_001
                     WW_HEIKIN_GENTANKA = PI_MeiJLineNoInput.Hin_HGEN_TNK_NUKI
                 End If
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(COL_HEIKIN_GENTANKA).Dan, .Fld(COL_HEIKIN_GENTANKA).Retu, WW_HEIKIN_GENTANKA, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GenTnk_SoukoAvg).Dan, .Fld(fldId.GenTnk_SoukoAvg).Retu, WW_HEIKIN_GENTANKA, False)
 
                 '---------------------------
                 '品_仕入単価（税抜き）を計算値へセット
@@ -358,10 +358,10 @@ Partial Public Class FRM_D11_001
                 Else
                     WW_LAST_SIRTANKA = 0
                 End If
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(COL_LAST_SIRTANKA).Dan, .Fld(COL_LAST_SIRTANKA).Retu, WW_LAST_SIRTANKA, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GenTnk_LastSir).Dan, .Fld(fldId.GenTnk_LastSir).Retu, WW_LAST_SIRTANKA, False)
                 ' A new sales line always starts with a purchase unit price of 0.
                 WW_SIRTANKA = 0
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(COL_SIRTANKA).Dan, .Fld(COL_SIRTANKA).Retu, WW_SIRTANKA, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GenTnk_Standard).Dan, .Fld(fldId.GenTnk_Standard).Retu, WW_SIRTANKA, False)
 
                 '### 2024.05.13 運用ドキュメント修正対応START
                 '品_原単価（計算値）
@@ -407,7 +407,7 @@ Partial Public Class FRM_D11_001
                 End If
                 '### 2024.05.13 運用ドキュメント修正対応END
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(COL_GENTANKA).Dan, .Fld(COL_GENTANKA).Retu, WW_GENTANKA, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, WW_GENTANKA, False)
 
                 ' 出荷区分
                 '' 単価（単価マスタより）
@@ -448,19 +448,19 @@ Partial Public Class FRM_D11_001
                 End If
 
                 '' 単価
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(COL_TANKA).Dan, .Fld(COL_TANKA).Retu, WW_TANKA, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, WW_TANKA, False)
 
                 '' 出荷回数
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(COL_SYUKKA_CNT).Dan, .Fld(COL_SYUKKA_CNT).Retu, PI_MeiJLineNoInput.SyukkaCnt, False)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.SyukkaCnt_Other).Dan, .Fld(fldId.SyukkaCnt_Other).Retu, PI_MeiJLineNoInput.SyukkaCnt, False)
                 '' 出荷数量
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(COL_SYUKKA_SUR).Dan, .Fld(COL_SYUKKA_SUR).Retu, PI_MeiJLineNoInput.SyukkaSur, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SyukkaSur_Other).Dan, .Fld(fldId.SyukkaSur_Other).Retu, PI_MeiJLineNoInput.SyukkaSur, False)
                 '' 出荷金額
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(COL_SYUKKA_KIN).Dan, .Fld(COL_SYUKKA_KIN).Retu, PI_MeiJLineNoInput.SyukkaKin, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SyukkaKin_Other).Dan, .Fld(fldId.SyukkaKin_Other).Retu, PI_MeiJLineNoInput.SyukkaKin, False)
 
                 '' 受注数量
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(COL_JYU_SUR).Dan, .Fld(COL_JYU_SUR).Retu, PI_MeiJLineNoInput.SUR, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.JyuSur).Dan, .Fld(fldId.JyuSur).Retu, PI_MeiJLineNoInput.SUR, False)
                 '' 受注金額
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(COL_JYU_KIN).Dan, .Fld(COL_JYU_KIN).Retu, PI_MeiJLineNoInput.KIN, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.JyuKin).Dan, .Fld(fldId.JyuKin).Retu, PI_MeiJLineNoInput.KIN, False)
 
                 '' 原価
                 '' 出荷済が存在する場合は計算値をセットする、それ以外はデフォルト値をセット
@@ -472,7 +472,7 @@ Partial Public Class FRM_D11_001
                 Else
                     WW_GENKIN = Com07.COM07_RoundDecimal(WW_TANSUU * WW_GENTANKA, 0, Com07.Com07_RoundKbn.UpDown, False)
                 End If
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(COL_GENKA).Dan, .Fld(COL_GENKA).Retu, WW_GENKIN, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, WW_GENKIN, False)
 
 
                 '' 金額
@@ -488,7 +488,7 @@ Partial Public Class FRM_D11_001
                 Else
                     WW_KIN = Com07.COM07_RoundDecimal(WW_TANSUU * WW_TANKA, 0, m_Toksk.KNG_HSU_FL, True)
                 End If
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(COL_KIN).Dan, .Fld(COL_KIN).Retu, WW_KIN, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, WW_KIN, False)
 
                 ' These are called only after this row's amount and cost cells hold their final
                 ' values.
@@ -507,8 +507,8 @@ Partial Public Class FRM_D11_001
                 If PI_FirstRow = (spd1_Main.RowCount - m_SpdInfo.DanSuu) Then
                     If m_GamenKyoka.RowDel Then
                         ' 削除ボタン領域を入力可とする
-                        Me.spd1_Main.Cells(PI_FirstRow + m_SpdInfo.Fld(COL_SAKUJO).Dan, m_SpdInfo.Fld(COL_SAKUJO).Retu).Locked = False
-                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(COL_SAKUJO).Dan, m_SpdInfo.Fld(COL_SAKUJO).Retu, True)
+                        Me.spd1_Main.Cells(PI_FirstRow + m_SpdInfo.Fld(fldId.DelChk).Dan, m_SpdInfo.Fld(fldId.DelChk).Retu).Locked = False
+                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.DelChk).Dan, m_SpdInfo.Fld(fldId.DelChk).Retu, True)
                     End If
                     '次の行を追加する
                     SpdAddNewRow(spd1_Main.RowCount)

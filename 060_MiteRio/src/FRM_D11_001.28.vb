@@ -22,7 +22,7 @@ Partial Public Class FRM_D11_001
     '************************************************************************************************
     Private Sub SpdInput_On_Denku(ByVal PI_FirstRow As Integer, Optional ByVal PI_RefreshTotal As Boolean = True)
 
-        Const LW_PROCNAME As String = GSUB_NAME
+        Const LW_PROCNAME As String = "SpdInput_On_Denku"
 
         Dim LW_ERRMSG As String = ""  'エラーメッセージ
 

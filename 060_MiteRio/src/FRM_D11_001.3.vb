@@ -370,9 +370,9 @@ EXIT_SUB:
     Private Sub cboSimeType_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboSimeType.SelectedIndexChanged
         ' Every closing-method item's Tag must be a genmSimeType.
         m_Target.SIME_TYPE = CType(cboSimeType.SelectedItem.Tag, genmSimeType)
-        ' The Jyutyu closing method moves tax handling off the first entry to the second. That
+        ' The Tudo closing method moves tax handling off the first entry to the second. That
         ' change also updates m_Target.TAX_PROC_FL through the tax combo's handler.
-        If (CType(cboSimeType.SelectedItem.Tag, genmSimeType) = genmSimeType.Jyutyu) And (cboTaxProcFl.SelectedIndex = 0) Then
+        If (CType(cboSimeType.SelectedItem.Tag, genmSimeType) = genmSimeType.Tudo) And (cboTaxProcFl.SelectedIndex = 0) Then
             cboTaxProcFl.SelectedIndex = 1
         End If
     End Sub

@@ -52,114 +52,114 @@ Partial Public Class FRM_D11_001
             With m_SpdInfo
                 ' These cells are read before the row is overwritten below. Reading them later
                 ' would return the cleared values.
-                Dim DENKU_SYU As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.DENKU_SYU).Dan, .Fld(D11_SPD_COL.DENKU_SYU).Retu)
+                Dim DENKU_SYU As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                 Dim DenkuIdx As Integer = FK07.FK07_GetDenkuIdx(m_DenkuUri, DENKU_SYU)
                 ' The stock quantity is captured here because the same cell is reset to 0 further
                 ' down. This captured value is the quantity passed to the sales price lookup.
-                Dim TanaSur As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.SIIRE_SUR).Dan, .Fld(D11_SPD_COL.SIIRE_SUR).Retu)
+                Dim TanaSur As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
                 ' This is read before the parent branch below can rewrite the same cell. Case
                 ' "591" decides the product kind from this value.
-                Dim OyaDenkuSyu As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.SET_OYA_DENKU_SYU).Dan, .Fld(D11_SPD_COL.SET_OYA_DENKU_SYU).Retu)
-                Dim SoukoKbn As Integer = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.SOUKO_KBN).Dan, .Fld(D11_SPD_COL.SOUKO_KBN).Retu)
+                Dim OyaDenkuSyu As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SET_OYA_DENKU_CD).Dan, .Fld(fldId.SET_OYA_DENKU_CD).Retu)
+                Dim SoukoKbn As Integer = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Sou_SOUKO_KBN).Dan, .Fld(fldId.Sou_SOUKO_KBN).Retu)
 
                 Dim UtiTaxKbn As String = Trim(PI_HinStruct.KAZEI_URICD)
                 ' The tax rate comes from the product's sales tax code, evaluated at the tax base
                 ' date of the slip.
                 Dim UtiTaxRitu As Integer = MDL_FK14.FK14_GetZeirit(m_KazeiAll, UtiTaxKbn, m_KjnDate.TaxKjnYmd)
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.HIN_NM).Dan, .Fld(D11_SPD_COL.HIN_NM).Retu, Trim(PI_HinStruct.HIN_NM))
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.HIN_NM2).Dan, .Fld(D11_SPD_COL.HIN_NM2).Retu, Trim(PI_HinStruct.HIN_NM2))
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, Trim(PI_HinStruct.HIN_NM))
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, Trim(PI_HinStruct.HIN_NM2))
 
                 ' Start with no warehouse and warehouse class 1. Slip types 510–530, 511–531 and
                 ' 591 then overwrite these with the staff member's warehouse.
                 If gunyUSE_SOUKO = genmKyokaKbn.Ari Then
                     '倉庫システムが使用可能な場合
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.SOUKO_CD).Dan, .Fld(D11_SPD_COL.SOUKO_CD).Retu, "")
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.SOUKO_NM).Dan, .Fld(D11_SPD_COL.SOUKO_NM).Retu, "")
-                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.SOUKO_KBN).Dan, .Fld(D11_SPD_COL.SOUKO_KBN).Retu, 1)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu, "")
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, "")
+                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Sou_SOUKO_KBN).Dan, .Fld(fldId.Sou_SOUKO_KBN).Retu, 1)
                 End If
 
                 ' Start with an empty product kind. Each slip-type branch below sets its own kind,
                 ' and a type that matches no branch keeps it empty.
                 Dim HinsyuCd As String = ""
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.HIN_SYU_CD).Dan,
-                                   .Fld(D11_SPD_COL.HIN_SYU_CD).Retu, HinsyuCd)
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.HIN_SYU_RM).Dan,
-                                   .Fld(D11_SPD_COL.HIN_SYU_RM).Retu, "")
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.HIN_SYU_BNR).Dan,
-                                   .Fld(D11_SPD_COL.HIN_SYU_BNR).Retu, 0)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_CD).Dan,
+                                   .Fld(fldId.HIN_SYU_CD).Retu, HinsyuCd)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan,
+                                   .Fld(fldId.HIN_SYU_RM).Retu, "")
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan,
+                                   .Fld(fldId.HIN_SYU_BNR).Retu, 0)
 
                 ' This clears the quantity so a new product never inherits the previous line's
                 ' amount. The old value was already captured in TanaSur.
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.SIIRE_SUR).Dan,
-                                   .Fld(D11_SPD_COL.SIIRE_SUR).Retu, 0)
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.TANI_NM).Dan,
-                                   .Fld(D11_SPD_COL.TANI_NM).Retu, Trim(PI_HinStruct.TANI_NM))
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan,
+                                   .Fld(fldId.SUR).Retu, 0)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.TANI_NM).Dan,
+                                   .Fld(fldId.TANI_NM).Retu, Trim(PI_HinStruct.TANI_NM))
                 ' The end date stays empty unless a bulk rental branch fills it from the header
                 ' end date.
                 Dim EndYmd As String = ""
-                SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.END_YMD).Dan,
-                                   .Fld(D11_SPD_COL.END_YMD).Retu, EndYmd)
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.KIKAN_TNK).Dan,
-                                   .Fld(D11_SPD_COL.KIKAN_TNK).Retu, "")
+                SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.MEI_END_YMD).Dan,
+                                   .Fld(fldId.MEI_END_YMD).Retu, EndYmd)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAN).Dan,
+                                   .Fld(fldId.KIKAN).Retu, "")
                 ' The reference price defaults to 0. It stays 0 for slip types and product kinds
                 ' that do not compute it below.
                 Dim RefTnk As Decimal = 0
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.INP_TNK).Dan,
-                                   .Fld(D11_SPD_COL.INP_TNK).Retu, RefTnk)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan,
+                                   .Fld(fldId.GENTANKA).Retu, RefTnk)
                 ' All price cells are zeroed first. Slip types that do no price lookup
                 ' (512/522/532, 513/523/533, 591 and any other type) are left with zero prices.
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.INP_TNK_BEF_NUKI).Dan,
-                                   .Fld(D11_SPD_COL.INP_TNK_BEF_NUKI).Retu, Decimal.Zero)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.INP_TNK_NUKI).Dan,
-                                   .Fld(D11_SPD_COL.INP_TNK_NUKI).Retu, Decimal.Zero)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.INP_TNK_KOMI).Dan,
-                                   .Fld(D11_SPD_COL.INP_TNK_KOMI).Retu, Decimal.Zero)
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.SIRSK_CD).Dan,
-                                   .Fld(D11_SPD_COL.SIRSK_CD).Retu, Trim(PI_HinStruct.SIRSK_CD))
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.SIRSK_RM).Dan,
-                                   .Fld(D11_SPD_COL.SIRSK_RM).Retu, Trim(PI_HinStruct.SIRSK_RM))
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan,
+                                   .Fld(fldId.TANKA).Retu, Decimal.Zero)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan,
+                                   .Fld(fldId.TANKA).Retu, Decimal.Zero)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan,
+                                   .Fld(fldId.TANKA).Retu, Decimal.Zero)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_CD).Dan,
+                                   .Fld(fldId.SIRSK_CD).Retu, Trim(PI_HinStruct.SIRSK_CD))
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan,
+                                   .Fld(fldId.SIRSK_RM).Retu, Trim(PI_HinStruct.SIRSK_RM))
                 ' Only a parent set row gets the set label. Every other row has the label cleared.
                 If PI_SetOyakoFl = genmSetOyakoFl.Oya Then
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.HIN_SET_KBN).Dan, .Fld(D11_SPD_COL.HIN_SET_KBN).Retu, "セット")
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SET_FL).Dan, .Fld(fldId.SET_FL).Retu, "セット")
                 Else
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.HIN_SET_KBN).Dan, .Fld(D11_SPD_COL.HIN_SET_KBN).Retu, "")
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SET_FL).Dan, .Fld(fldId.SET_FL).Retu, "")
                 End If
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.UTI_KAZEI_URICD).Dan, .Fld(D11_SPD_COL.UTI_KAZEI_URICD).Retu, UtiTaxKbn)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu, UtiTaxKbn)
                 ' This index is used directly on m_KazeiUri, so the lookup must return a valid
                 ' position for the product's tax code.
                 Dim KazeiIdx As Integer = FK07.FK07_GetKazeiIdx(m_KazeiUri, PI_HinStruct.KAZEI_URICD.Trim)
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.UTI_KAZEI_NM).Dan, .Fld(D11_SPD_COL.UTI_KAZEI_NM).Retu, m_KazeiUri(KazeiIdx).KAZEI_RM)
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.UTI_KAZEI_RT).Dan, .Fld(D11_SPD_COL.UTI_KAZEI_RT).Retu, UtiTaxRitu)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu, m_KazeiUri(KazeiIdx).KAZEI_RM)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu, UtiTaxRitu)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.UTI_TNK_BEF_NUKI).Dan, .Fld(D11_SPD_COL.UTI_TNK_BEF_NUKI).Retu, Decimal.Zero)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.UTI_TNK_NUKI).Dan, .Fld(D11_SPD_COL.UTI_TNK_NUKI).Retu, Decimal.Zero)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.UTI_TNK_KOMI).Dan, .Fld(D11_SPD_COL.UTI_TNK_KOMI).Retu, Decimal.Zero)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.GENKA_TNK).Dan, .Fld(D11_SPD_COL.GENKA_TNK).Retu, Decimal.Zero)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, Decimal.Zero)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, Decimal.Zero)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, Decimal.Zero)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, Decimal.Zero)
 
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.JIGYOU_CD).Dan, .Fld(D11_SPD_COL.JIGYOU_CD).Retu, Trim(PI_HinStruct.JIGYOU_CD))
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_JIGYOU_CD).Dan, .Fld(fldId.Hin_JIGYOU_CD).Retu, Trim(PI_HinStruct.JIGYOU_CD))
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.TANI_JUR).Dan, .Fld(D11_SPD_COL.TANI_JUR).Retu, PI_HinStruct.TANI_JUR)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.RENT_KAKAKU).Dan, .Fld(D11_SPD_COL.RENT_KAKAKU).Retu, PI_HinStruct.HGEN_TNK_NUKI_RENT)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.MESSON_TNK_NUKI).Dan, .Fld(D11_SPD_COL.MESSON_TNK_NUKI).Retu, PI_HinStruct.MESSON_TNK_NUKI)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.MESSON_TNK_KOMI).Dan, .Fld(D11_SPD_COL.MESSON_TNK_KOMI).Retu, PI_HinStruct.MESSON_TNK_KOMI)
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.ZAIKO_YOUHI).Dan, .Fld(D11_SPD_COL.ZAIKO_YOUHI).Retu, PI_HinStruct.ZAIKO_YOUHI)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_TANI_JUR).Dan, .Fld(fldId.Hin_TANI_JUR).Retu, PI_HinStruct.TANI_JUR)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT).Retu, PI_HinStruct.HGEN_TNK_NUKI_RENT)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_MESSON_TNK_NUKI).Dan, .Fld(fldId.Hin_MESSON_TNK_NUKI).Retu, PI_HinStruct.MESSON_TNK_NUKI)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_MESSON_TNK_KOMI).Dan, .Fld(fldId.Hin_MESSON_TNK_KOMI).Retu, PI_HinStruct.MESSON_TNK_KOMI)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_ZAIKO_YOUHI).Dan, .Fld(fldId.Hin_ZAIKO_YOUHI).Retu, PI_HinStruct.ZAIKO_YOUHI)
 
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.GENKA_HOU).Dan, .Fld(D11_SPD_COL.GENKA_HOU).Retu, PI_HinStruct.GENKA_HOU)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_GENKA_HOU).Dan, .Fld(fldId.Hin_GENKA_HOU).Retu, PI_HinStruct.GENKA_HOU)
                 ' The set flag and parent key are written for every row. The parent key is 0 when
                 ' the row is not part of a set.
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.SET_OYAKO_FL).Dan, .Fld(D11_SPD_COL.SET_OYAKO_FL).Retu, PI_SetOyakoFl)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.SET_OYAKO_FL).Dan, .Fld(fldId.SET_OYAKO_FL).Retu, PI_SetOyakoFl)
                 If PI_SetOyakoFl = genmSetOyakoFl.Oya Then
                     ' Only a parent row records its own slip type here. For other rows the cell
                     ' keeps whatever it already held.
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.SET_OYA_DENKU_SYU).Dan, .Fld(D11_SPD_COL.SET_OYA_DENKU_SYU).Retu, DENKU_SYU)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SET_OYA_DENKU_CD).Dan, .Fld(fldId.SET_OYA_DENKU_CD).Retu, DENKU_SYU)
                 End If
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.SET_OYA_MEI_KEY).Dan, .Fld(D11_SPD_COL.SET_OYA_MEI_KEY).Retu, PI_SetOyaMeiKey)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.SET_OYA_MEI_KEY).Dan, .Fld(fldId.SET_OYA_MEI_KEY).Retu, PI_SetOyaMeiKey)
 
 
                 '------------------------------------------------------
                 Dim GenkaTnk_Nuki As Decimal = PI_HinStruct.HGEN_TNK_NUKI
                 '------------------------------------------------------
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.GENKA_TNK_NUKI).Dan, .Fld(D11_SPD_COL.GENKA_TNK_NUKI).Retu, GenkaTnk_Nuki)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GenTnk_Standard).Dan, .Fld(fldId.GenTnk_Standard).Retu, GenkaTnk_Nuki)
 
 
                 Dim LastSir As Decimal
@@ -174,10 +174,10 @@ Partial Public Class FRM_D11_001
                 Else
                     LastSir = 0
                 End If
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.LAST_GENKATNK).Dan, .Fld(D11_SPD_COL.LAST_GENKATNK).Retu, LastSir)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GenTnk_LastSir).Dan, .Fld(fldId.GenTnk_LastSir).Retu, LastSir)
 
                 Dim GenkaArari As Decimal = 0
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.GENKA_ARARI).Dan, .Fld(D11_SPD_COL.GENKA_ARARI).Retu, GenkaArari)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, GenkaArari)
 
                 Dim UriTnk As Decimal
                 Dim HinsyuIdx As Integer
@@ -189,19 +189,19 @@ Partial Public Class FRM_D11_001
                     ' kind from the product, and the sales price depends on the product kind.
                     Case "510", "520", "530"
                         If gunyUSE_SOUKO = genmKyokaKbn.Ari Then
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.SOUKO_CD).Dan, .Fld(D11_SPD_COL.SOUKO_CD).Retu, Trim(m_Tanto.SOUKO_CD))
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.SOUKO_NM).Dan, .Fld(D11_SPD_COL.SOUKO_NM).Retu, Trim(m_Tanto.SOUKO_RM))
-                            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.SOUKO_KBN).Dan, .Fld(D11_SPD_COL.SOUKO_KBN).Retu, m_Tanto.SOUKO_KBN)
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu, Trim(m_Tanto.SOUKO_CD))
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, Trim(m_Tanto.SOUKO_RM))
+                            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Sou_SOUKO_KBN).Dan, .Fld(fldId.Sou_SOUKO_KBN).Retu, m_Tanto.SOUKO_KBN)
                         End If
 
                         HinsyuCd = Trim(PI_HinStruct.HIN_SYU_CD)
                         ' A product without its own kind is treated as kind "001".
                         If HinsyuCd = "" Then HinsyuCd = "001"
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.HIN_SYU_CD).Dan, .Fld(D11_SPD_COL.HIN_SYU_CD).Retu, HinsyuCd)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_CD).Dan, .Fld(fldId.HIN_SYU_CD).Retu, HinsyuCd)
                         HinsyuIdx = FK07.FK07_GetHinsyuIdx(m_Hinsyu, HinsyuCd, 0)
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.HIN_SYU_RM).Dan, .Fld(D11_SPD_COL.HIN_SYU_RM).Retu, m_Hinsyu(HinsyuIdx).HIN_SYU_RM)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, m_Hinsyu(HinsyuIdx).HIN_SYU_RM)
                         HinsyuBnr = m_Hinsyu(HinsyuIdx).HIN_SYU_BNR
-                        SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.HIN_SYU_BNR).Dan, .Fld(D11_SPD_COL.HIN_SYU_BNR).Retu, m_Hinsyu(HinsyuIdx).HIN_SYU_BNR)
+                        SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu, m_Hinsyu(HinsyuIdx).HIN_SYU_BNR)
 
 
                         Select Case HinsyuBnr
@@ -225,7 +225,7 @@ Partial Public Class FRM_D11_001
                                 Dim KikanEndYmd As String = Trim(txtKikanEndYmd.Text)
 
                                 EndYmd = Trim(txtEndYmd.Text)
-                                SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.END_YMD).Dan, .Fld(D11_SPD_COL.END_YMD).Retu, EndYmd)
+                                SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.MEI_END_YMD).Dan, .Fld(fldId.MEI_END_YMD).Retu, EndYmd)
 
                                 '一括賃貸のときは 個別の期間単価テーブル（契約終了日）から単価を取得する
                                 '------------------------------------------------------
@@ -262,7 +262,7 @@ Partial Public Class FRM_D11_001
                                 End If
 
                                 'xxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxx
-                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.KIKAN_TNK).Dan, .Fld(D11_SPD_COL.KIKAN_TNK).Retu, SetOmoteTanka)
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAN).Dan, .Fld(fldId.KIKAN).Retu, SetOmoteTanka)
                                 'xxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxx
 
                                 '-------------------------------------------------------------------------
@@ -297,28 +297,28 @@ Partial Public Class FRM_D11_001
                         ' The slip type decides the sign, whatever the sign of the stored price.
                         ' With TANKA_FUGO = -1, both 1200 and -1200 become -1200; with +1, both
                         ' become 1200.
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.INP_TNK).Dan, .Fld(D11_SPD_COL.INP_TNK).Retu, RefTnk)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, RefTnk)
 
                         UriTnk = System.Math.Abs(UriTnk) * m_DenkuUri(DenkuIdx).TANKA_FUGO
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.INP_TNK_NUKI).Dan, .Fld(D11_SPD_COL.INP_TNK_NUKI).Retu, UriTnk)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, UriTnk)
 
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.HON_SET_KOUSEI_SUR).Dan, .Fld(D11_SPD_COL.HON_SET_KOUSEI_SUR).Retu, PI_HinStruct.M60_KOUSEI_SUR)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KOUSEI_SUR).Dan, .Fld(fldId.KOUSEI_SUR).Retu, PI_HinStruct.M60_KOUSEI_SUR)
 
                     ' Kind "002" is always used here. The reference price is the cost, and the
                     ' sales price is looked up as for sales.
                     Case "511", "521", "531"
                         If gunyUSE_SOUKO = genmKyokaKbn.Ari Then
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.SOUKO_CD).Dan, .Fld(D11_SPD_COL.SOUKO_CD).Retu, Trim(m_Tanto.SOUKO_CD))
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.SOUKO_NM).Dan, .Fld(D11_SPD_COL.SOUKO_NM).Retu, Trim(m_Tanto.SOUKO_RM))
-                            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.SOUKO_KBN).Dan, .Fld(D11_SPD_COL.SOUKO_KBN).Retu, m_Tanto.SOUKO_KBN)
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu, Trim(m_Tanto.SOUKO_CD))
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, Trim(m_Tanto.SOUKO_RM))
+                            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Sou_SOUKO_KBN).Dan, .Fld(fldId.Sou_SOUKO_KBN).Retu, m_Tanto.SOUKO_KBN)
                         End If
 
                         HinsyuCd = "002"
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.HIN_SYU_CD).Dan, .Fld(D11_SPD_COL.HIN_SYU_CD).Retu, HinsyuCd)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_CD).Dan, .Fld(fldId.HIN_SYU_CD).Retu, HinsyuCd)
                         HinsyuIdx = FK07.FK07_GetHinsyuIdx(m_Hinsyu, HinsyuCd, 0)
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.HIN_SYU_RM).Dan, .Fld(D11_SPD_COL.HIN_SYU_RM).Retu, m_Hinsyu(HinsyuIdx).HIN_SYU_RM)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, m_Hinsyu(HinsyuIdx).HIN_SYU_RM)
                         HinsyuBnr = m_Hinsyu(HinsyuIdx).HIN_SYU_BNR
-                        SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.HIN_SYU_BNR).Dan, .Fld(D11_SPD_COL.HIN_SYU_BNR).Retu, m_Hinsyu(HinsyuIdx).HIN_SYU_BNR)
+                        SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu, m_Hinsyu(HinsyuIdx).HIN_SYU_BNR)
 
                         Select Case PI_HinStruct.GENKA_HOU
                             Case genmGenkaHou.LastSir
@@ -330,7 +330,7 @@ Partial Public Class FRM_D11_001
                         ' The sign rule is the same as for sales: the absolute value times the
                         ' slip type's TANKA_FUGO.
                         RefTnk = System.Math.Abs(RefTnk) * m_DenkuUri(DenkuIdx).TANKA_FUGO
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.INP_TNK).Dan, .Fld(D11_SPD_COL.INP_TNK).Retu, RefTnk)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, RefTnk)
 
                         '----------------------------------------------------------------------------------------------------
                         FK08.GetUriTnk_Hanbai(m_FK08UriTnkArg, Me.txtNounyuCd.Text, PI_HinStruct.HIN_CD, TanaSur,
@@ -338,39 +338,39 @@ Partial Public Class FRM_D11_001
                         '----------------------------------------------------------------------------------------------------
 
                         UriTnk = System.Math.Abs(UriTnk) * m_DenkuUri(DenkuIdx).TANKA_FUGO
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.INP_TNK_NUKI).Dan, .Fld(D11_SPD_COL.INP_TNK_NUKI).Retu, UriTnk)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, UriTnk)
 
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.HON_SET_KOUSEI_SUR).Dan, .Fld(D11_SPD_COL.HON_SET_KOUSEI_SUR).Retu, PI_HinStruct.M60_KOUSEI_SUR)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KOUSEI_SUR).Dan, .Fld(fldId.KOUSEI_SUR).Retu, PI_HinStruct.M60_KOUSEI_SUR)
 
                     ' Only the kind and the component quantity are set here. No warehouse is set,
                     ' and the prices stay at the zeros written above.
                     Case "512", "522", "532"
                         HinsyuCd = "002"
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.HIN_SYU_CD).Dan, .Fld(D11_SPD_COL.HIN_SYU_CD).Retu, HinsyuCd)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_CD).Dan, .Fld(fldId.HIN_SYU_CD).Retu, HinsyuCd)
                         HinsyuIdx = FK07.FK07_GetHinsyuIdx(m_Hinsyu, HinsyuCd, 0)
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.HIN_SYU_RM).Dan, .Fld(D11_SPD_COL.HIN_SYU_RM).Retu, m_Hinsyu(HinsyuIdx).HIN_SYU_RM)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, m_Hinsyu(HinsyuIdx).HIN_SYU_RM)
                         HinsyuBnr = m_Hinsyu(HinsyuIdx).HIN_SYU_BNR
-                        SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.HIN_SYU_BNR).Dan, .Fld(D11_SPD_COL.HIN_SYU_BNR).Retu, m_Hinsyu(HinsyuIdx).HIN_SYU_BNR)
+                        SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu, m_Hinsyu(HinsyuIdx).HIN_SYU_BNR)
 
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.HON_SET_KOUSEI_SUR).Dan, .Fld(D11_SPD_COL.HON_SET_KOUSEI_SUR).Retu, PI_HinStruct.M60_KOUSEI_SUR)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KOUSEI_SUR).Dan, .Fld(fldId.KOUSEI_SUR).Retu, PI_HinStruct.M60_KOUSEI_SUR)
 
                     Case "513", "523", "533"
                         HinsyuCd = "002"
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.HIN_SYU_CD).Dan, .Fld(D11_SPD_COL.HIN_SYU_CD).Retu, HinsyuCd)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_CD).Dan, .Fld(fldId.HIN_SYU_CD).Retu, HinsyuCd)
                         HinsyuIdx = FK07.FK07_GetHinsyuIdx(m_Hinsyu, HinsyuCd, 0)
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.HIN_SYU_RM).Dan, .Fld(D11_SPD_COL.HIN_SYU_RM).Retu, m_Hinsyu(HinsyuIdx).HIN_SYU_RM)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, m_Hinsyu(HinsyuIdx).HIN_SYU_RM)
                         HinsyuBnr = m_Hinsyu(HinsyuIdx).HIN_SYU_BNR
-                        SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.HIN_SYU_BNR).Dan, .Fld(D11_SPD_COL.HIN_SYU_BNR).Retu, m_Hinsyu(HinsyuIdx).HIN_SYU_BNR)
+                        SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu, m_Hinsyu(HinsyuIdx).HIN_SYU_BNR)
 
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.HON_SET_KOUSEI_SUR).Dan, .Fld(D11_SPD_COL.HON_SET_KOUSEI_SUR).Retu, PI_HinStruct.M60_KOUSEI_SUR)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KOUSEI_SUR).Dan, .Fld(fldId.KOUSEI_SUR).Retu, PI_HinStruct.M60_KOUSEI_SUR)
 
                     ' The product kind follows the product only when the parent slip type read
                     ' earlier is 510 or 520. Otherwise the empty kind code from above is written.
                     Case "591"
                         If gunyUSE_SOUKO = genmKyokaKbn.Ari Then
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.SOUKO_CD).Dan, .Fld(D11_SPD_COL.SOUKO_CD).Retu, Trim(m_Tanto.SOUKO_CD))
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.SOUKO_NM).Dan, .Fld(D11_SPD_COL.SOUKO_NM).Retu, Trim(m_Tanto.SOUKO_RM))
-                            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.SOUKO_KBN).Dan, .Fld(D11_SPD_COL.SOUKO_KBN).Retu, m_Tanto.SOUKO_KBN)
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu, Trim(m_Tanto.SOUKO_CD))
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, Trim(m_Tanto.SOUKO_RM))
+                            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Sou_SOUKO_KBN).Dan, .Fld(fldId.Sou_SOUKO_KBN).Retu, m_Tanto.SOUKO_KBN)
                         End If
 
                         If OyaDenkuSyu = "520" Or OyaDenkuSyu = "510" Then
@@ -378,12 +378,12 @@ Partial Public Class FRM_D11_001
                             If HinsyuCd = "" Then HinsyuCd = "001"
                             HinsyuIdx = FK07.FK07_GetHinsyuIdx(m_Hinsyu, HinsyuCd, 0)
                         End If
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.HIN_SYU_CD).Dan, .Fld(D11_SPD_COL.HIN_SYU_CD).Retu, HinsyuCd)
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.HIN_SYU_RM).Dan, .Fld(D11_SPD_COL.HIN_SYU_RM).Retu, m_Hinsyu(HinsyuIdx).HIN_SYU_RM)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_CD).Dan, .Fld(fldId.HIN_SYU_CD).Retu, HinsyuCd)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, m_Hinsyu(HinsyuIdx).HIN_SYU_RM)
                         HinsyuBnr = m_Hinsyu(HinsyuIdx).HIN_SYU_BNR
-                        SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.HIN_SYU_BNR).Dan, .Fld(D11_SPD_COL.HIN_SYU_BNR).Retu, m_Hinsyu(HinsyuIdx).HIN_SYU_BNR)
+                        SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu, m_Hinsyu(HinsyuIdx).HIN_SYU_BNR)
 
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.HON_SET_KOUSEI_SUR).Dan, .Fld(D11_SPD_COL.HON_SET_KOUSEI_SUR).Retu, PI_HinStruct.M60_KOUSEI_SUR)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KOUSEI_SUR).Dan, .Fld(fldId.KOUSEI_SUR).Retu, PI_HinStruct.M60_KOUSEI_SUR)
 
                         ' Only bulk rental does any work here, and it sets only the period display
                         ' price. The sales and reference prices stay 0 for every kind.
@@ -397,7 +397,7 @@ Partial Public Class FRM_D11_001
                                 Dim i As Integer
                                 Dim j As Integer
                                 Dim SetOmoteTanka As String
-                                SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.END_YMD).Dan, .Fld(D11_SPD_COL.END_YMD).Retu, EndYmd)
+                                SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.MEI_END_YMD).Dan, .Fld(fldId.MEI_END_YMD).Retu, EndYmd)
 
                                 SetOmoteTanka = ""
 
@@ -414,12 +414,12 @@ Partial Public Class FRM_D11_001
                                     End If
                                 End If
 
-                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.KIKAN_TNK).Dan, .Fld(D11_SPD_COL.KIKAN_TNK).Retu, SetOmoteTanka)
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAN).Dan, .Fld(fldId.KIKAN).Retu, SetOmoteTanka)
                         End Select
 
                     ' Unlisted slip types keep the cleared values and get no component quantity.
                     Case Else
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(D11_SPD_COL.HON_SET_KOUSEI_SUR).Dan, .Fld(D11_SPD_COL.HON_SET_KOUSEI_SUR).Retu, Decimal.Zero)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KOUSEI_SUR).Dan, .Fld(fldId.KOUSEI_SUR).Retu, Decimal.Zero)
                 End Select
 
             End With
@@ -437,7 +437,7 @@ Partial Public Class FRM_D11_001
                 ' When row deletion is allowed, the product code of this row is unlocked and
                 ' editable before the new row is added.
                 If m_GamenKyoka.RowDel Then
-                    With m_SpdInfo.Fld(D11_SPD_COL.SYOHIN_CD)
+                    With m_SpdInfo.Fld(fldId.HIN_CD)
                         spd1_Main.Cells(PI_FirstRow + .Dan, .Retu).Locked = False
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
                     End With

@@ -80,7 +80,7 @@ Partial Public Class FRM_D11_001
             ' read before the slip type check, which may still end the call.
             With m_SpdInfo
                 '伝区PTR
-                With .Fld(FldDef.JUC_DENKU)
+                With .Fld(fldId.DENKU_CD)
                     WW_DENKU = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
@@ -88,53 +88,53 @@ Partial Public Class FRM_D11_001
                 WW_DenkuUriIdx = FK07.FK07_GetDenkuIdx(m_DenkuUri, WW_DENKU)
 
                 '商品ＰＴＲ
-                With .Fld(FldDef.SYO_HIN_PTR)
+                With .Fld(fldId.HIN_CD)
                     WW_SYOHIN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 '商品CD
-                With .Fld(FldDef.SYO_CODE)
+                With .Fld(fldId.HIN_CD)
                     WW_SYO_CODE = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 '品種区分
-                With .Fld(FldDef.HIN_SYU_BNR)
+                With .Fld(fldId.HIN_SYU_BNR)
                     ' Option Strict Off lets the Integer cell value convert implicitly to the
                     ' enum.
                     WW_HINSYU_KBN = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 '数量
-                With .Fld(FldDef.SURYO)
+                With .Fld(fldId.SUR)
                     WW_SURY = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 '受注原価税抜
-                With .Fld(FldDef.JUC_TNKA_NG)
+                With .Fld(fldId.GENTANKA)
                     WW_JTNKA_TNKG = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 '契約料（税抜）
-                With .Fld(FldDef.KEIYAKU_RYOUG)
+                With .Fld(fldId.TANKA)
                     WW_KEIYAKU_RYOUG = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 '契約料（税込）
-                With .Fld(FldDef.KEIYAKU_RYOUI)
+                With .Fld(fldId.TANKA)
                     WW_KEIYAKU_RYOUI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 '原価方法
-                With .Fld(FldDef.GENKA_HOUHOU)
+                With .Fld(fldId.Hin_GENKA_HOU)
                     WW_GENKA_HOUHOU = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 '原単価税抜
-                With .Fld(FldDef.GENTANKA_TNKG)
+                With .Fld(fldId.GenTnk_Standard)
                     WW_GENTNK_TNKG = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 '原単価税込
-                With .Fld(FldDef.GENTANKA_TNKI)
+                With .Fld(fldId.GenTnk_LastSir)
                     WW_GENTNK_TNKI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 '基本単価
-                With .Fld(FldDef.KIHON_TANKA)
+                With .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT)
                     WW_KIHON_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 '親子区分
-                With .Fld(FldDef.SET_OYAKO_FL)
+                With .Fld(fldId.SET_OYAKO_FL)
                     WW_SET_OYAKO_FL = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
@@ -156,7 +156,7 @@ Partial Public Class FRM_D11_001
                         WW_KikanEndYmd = Trim(txtKikanEndYmd.Text)
                         WW_EndYmd = Trim(txtEndYmd.Text)
                         '終了日用に入力された値をセットする
-                        With .Fld(FldDef.END_DATE)
+                        With .Fld(fldId.MEI_END_YMD)
                             ' Rent_Ikkatu rows take the end date from the header. All other item
                             ' types clear it.
                             SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu, _
@@ -214,7 +214,7 @@ Partial Public Class FRM_D11_001
                         End If
 
                         '期間CD（単価マーク2）にセットする
-                        With .Fld(FldDef.KIKAN_CD)
+                        With .Fld(fldId.KIKAN)
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, _
                                                         WW_TNK_MARK2, False)
                         End With
@@ -228,13 +228,13 @@ Partial Public Class FRM_D11_001
                                               FKDef.genmKakerituYouhi.NotNeed)
                     Case FKDef.genmHinSyuBnr.Messon
                         '終了日は空をセット
-                        With .Fld(FldDef.END_DATE)
+                        With .Fld(fldId.MEI_END_YMD)
                             SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu, _
                                                       "", False)
                         End With
 
                         '期間CD=空をセット
-                        With .Fld(FldDef.KIKAN_CD)
+                        With .Fld(fldId.KIKAN)
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, _
                                                         "", False)
                         End With
@@ -249,12 +249,12 @@ Partial Public Class FRM_D11_001
                         End If
                     Case Else
                         '終了日は空をセット
-                        With .Fld(FldDef.END_DATE)
+                        With .Fld(fldId.MEI_END_YMD)
                             SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu, _
                                                       "", False)
                         End With
                         '期間CD=空をセット
-                        With .Fld(FldDef.KIKAN_CD)
+                        With .Fld(fldId.KIKAN)
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, _
                                                         "", False)
                         End With
@@ -286,7 +286,7 @@ Partial Public Class FRM_D11_001
 
                 '上記で算出した原単価・売上単価に伝区符号を乗算する
                 WW_GENTANKA_TNKP = Math.Abs(WW_GENTANKA_TNKP) * m_DenkuUri(WW_DenkuUriIdx).TANKA_FUGO
-                With .Fld(FldDef.GENTANKA_TNKP)
+                With .Fld(fldId.GENTANKA)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, _
                                                  WW_GENTANKA_TNKP, WW_FlgAutoPriceCalc)
                 End With
@@ -299,7 +299,7 @@ Partial Public Class FRM_D11_001
                 ' TANKA_FUGO for this slip type.
                 WW_UriTnk = Math.Abs(WW_UriTnk) * m_DenkuUri(WW_DenkuUriIdx).TANKA_FUGO
 
-                With .Fld(FldDef.TANKA_TNKP)
+                With .Fld(fldId.TANKA)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, _
                                                  WW_UriTnk, WW_FlgAutoPriceCalc)
                 End With
@@ -351,21 +351,21 @@ Partial Public Class FRM_D11_001
         Try
             With m_SpdInfo
                 '商品Cd
-                With .Fld(FldDef.SYO_CODE)
+                With .Fld(fldId.HIN_CD)
                     ' These are read before the parent is recalculated. The recalculation does not
                     ' write these four cells.
                     WW_syoCode = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 '商品名
-                With .Fld(FldDef.SYO_NAME)
+                With .Fld(fldId.HIN_NM1)
                     WW_syoName = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 '品種区分
-                With .Fld(FldDef.HIN_SYU_BNR)
+                With .Fld(fldId.HIN_SYU_BNR)
                     WW_hinSyuKbn = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 'セット番号
-                With .Fld(FldDef.SET_NO)
+                With .Fld(fldId.SET_OYA_MEI_KEY)
                     WW_setNo = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
@@ -378,11 +378,11 @@ Partial Public Class FRM_D11_001
                                     (spd1_Main.RowCount - 1) Step .DanSuu
 
                     '親子区分
-                    With .Fld(FldDef.SET_OYAKO_FL)
+                    With .Fld(fldId.SET_OYAKO_FL)
                         WW_setOya = SpdComm.GetCellValue_Integer(spd1_Main, WW_RowDAN + .Dan, .Retu)
                     End With
                     'セット番号
-                    With .Fld(FldDef.SET_NO)
+                    With .Fld(fldId.SET_OYA_MEI_KEY)
                         WW_setNo2 = SpdComm.GetCellValue_Integer(spd1_Main, WW_RowDAN + .Dan, .Retu)
                     End With
 
@@ -393,17 +393,17 @@ Partial Public Class FRM_D11_001
                     End If
 
                     '商品CD複写
-                    With .Fld(FldDef.SYO_CODE)
+                    With .Fld(fldId.HIN_CD)
                         SpdComm.SetCellValue_String(spd1_Main, WW_RowDAN + .Dan, .Retu, WW_syoCode, False)
                     End With
                     '商品名複写
-                    With m_SpdInfo.Fld(FldDef.SYO_NAME)
+                    With m_SpdInfo.Fld(fldId.HIN_NM1)
                         SpdComm.SetCellValue_String(spd1_Main, WW_RowDAN + .Dan, .Retu, WW_syoName, False)
                     End With
-                    With .Fld(FldDef.SET_OYA_CODE)
+                    With .Fld(fldId.SET_OYA_DENKU_CD)
                         SpdComm.SetCellValue_String(spd1_Main, WW_RowDAN + .Dan, .Retu, WW_syoCode, False)
                     End With
-                    With .Fld(FldDef.MEISAI_TYP_R)
+                    With .Fld(fldId.DENKU_RM)
                         ' The parent's item type goes into MEISAI_TYP_R, not HIN_SYU_BNR. The
                         ' recalculation below reads the child's own HIN_SYU_BNR, which this loop
                         ' does not write.
@@ -465,12 +465,12 @@ Partial Public Class FRM_D11_001
 
             With m_SpdInfo
                 '出荷完納区分（自動計算） = 0の場合出荷区分の計算は行わない 
-                With .Fld(FldDef.SYUK_KBN_AUTO)
+                With .Fld(fldId.SYUKKA_FL)
                     ' A value of 0 turns off the automatic shipment completion flag for this row.
                     WW_AutoSyukkaKbn = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 'データ伝区取得
-                With .Fld(FldDef.JUC_DENKU)
+                With .Fld(fldId.DENKU_CD)
                     WW_denku = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
@@ -478,47 +478,47 @@ Partial Public Class FRM_D11_001
                 WW_DenkuUriIdx = FK07.FK07_GetDenkuIdx(m_DenkuUri, WW_denku)
 
                 '商品ptr（明細）
-                With .Fld(FldDef.SYO_HIN_PTR)
+                With .Fld(fldId.HIN_CD)
                     WW_SYOHIN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 '商品CD
-                With .Fld(FldDef.SYO_CODE)
+                With .Fld(fldId.HIN_CD)
                     WW_syoCode = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 '品種（明細）
-                With .Fld(FldDef.HIN_SYU_BNR)
+                With .Fld(fldId.HIN_SYU_BNR)
                     WW_housiki = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 '数量
-                With .Fld(FldDef.SURYO)
+                With .Fld(fldId.SUR)
                     WW_SURY = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 '原単価
-                With .Fld(FldDef.GENTANKA_TNKP)
+                With .Fld(fldId.GENTANKA)
                     WW_janTnkaG = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 '売上単価
-                With .Fld(FldDef.TANKA_TNKP)
+                With .Fld(fldId.TANKA)
                     WW_KBNTNK_TNKG = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 '出荷完納区分
-                With .Fld(FldDef.SYUK_KBN)
+                With .Fld(fldId.SYUKKA_FL)
                     WW_syuKaFl = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 '手動出荷数
-                With .Fld(FldDef.SYUK_SURY)
+                With .Fld(fldId.SyukkaSur_Other)
                     WW_SYUSURY = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 '予定数
-                With .Fld(FldDef.YOTEI2)
+                With .Fld(fldId.HENK_YMD_Min)
                     WW_yoteiSur = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 '親子区分
-                With .Fld(FldDef.SET_OYAKO_FL)
+                With .Fld(fldId.SET_OYAKO_FL)
                     WW_todouFukenKbn = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 'セット番号
-                With .Fld(FldDef.SET_NO)
+                With .Fld(fldId.SET_OYA_MEI_KEY)
                     WW_SetNo = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
@@ -540,7 +540,7 @@ Partial Public Class FRM_D11_001
                         '自動設定区分＝0の場合、一部はセットしない
                         If Not (gunyURI_AUTO_SYUKKAKBN = 0 AndAlso WW_SYUKKAKBN = FKDef.genmSyukkaFl.Itibu) Then
                             'セット
-                            With .Fld(FldDef.SYUK_KBN)
+                            With .Fld(fldId.SYUKKA_FL)
                                 SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu,
                                                              WW_SYUKKAKBN, False)
                             End With
@@ -584,7 +584,7 @@ Partial Public Class FRM_D11_001
                                 ' well.
                                 WW_KBNTNK_TNKG = Math.Abs(WW_KBNTNK_TNKG_Sub) * m_DenkuUri(WW_DenkuUriIdx).TANKA_FUGO
                                 '売上単価セット
-                                With .Fld(FldDef.TANKA_TNKP)
+                                With .Fld(fldId.TANKA)
                                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_KBNTNK_TNKG, False)
                                 End With
                             End If
@@ -600,7 +600,7 @@ Partial Public Class FRM_D11_001
 
                 ' Cost uses the cost price read from the grid. Sales uses either the refetched
                 ' price or the grid price. Both are rounded by the customer's KNG_HSU_FL.
-                With .Fld(FldDef.KIN_GENKA_NG)
+                With .Fld(fldId.GENKA)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, _
                                                  WW_kinGK, WW_FlgAutoPriceCalc)
                 End With
@@ -611,7 +611,7 @@ Partial Public Class FRM_D11_001
                     Call SpdInput_On_Genka(PI_FirstRow, False)
                 End If
 
-                With .Fld(FldDef.KIN_GENKA_R)
+                With .Fld(fldId.KIN)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, _
                                                  WW_kinRI, WW_FlgAutoPriceCalc)
                 End With
@@ -625,7 +625,7 @@ Partial Public Class FRM_D11_001
                 ' parent and on each of its children.
                 If WW_todouFukenKbn = FKDef.genmSetOyakoFl.Oya Then
                     '親の数量を予定数にセット
-                    With .Fld(FldDef.YOTEI_SU)
+                    With .Fld(fldId.JyuSur)
                         SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, _
                                                      WW_SURY, False)
                     End With
@@ -636,11 +636,11 @@ Partial Public Class FRM_D11_001
                     For WW_RowDAN = (PI_FirstRow + m_SpdInfo.DanSuu) To _
                                         (spd1_Main.RowCount - 1) Step m_SpdInfo.DanSuu
                         '親子区分
-                        With .Fld(FldDef.SET_OYAKO_FL)
+                        With .Fld(fldId.SET_OYAKO_FL)
                             WW_SetOya = SpdComm.GetCellValue_Integer(spd1_Main, WW_RowDAN + .Dan, .Retu)
                         End With
                         'セット番号
-                        With .Fld(FldDef.SET_NO)
+                        With .Fld(fldId.SET_OYA_MEI_KEY)
                             WW_SetNo2 = SpdComm.GetCellValue_Integer(spd1_Main, WW_RowDAN + .Dan, .Retu)
                         End With
 
@@ -654,7 +654,7 @@ Partial Public Class FRM_D11_001
                                 '自動設定区分＝0の場合、一部はセットしない
                                 If Not (gunyURI_AUTO_SYUKKAKBN = 0 AndAlso WW_SYUKKAKBN = FKDef.genmSyukkaFl.Itibu) Then
                                     'セット
-                                    With .Fld(FldDef.SYUK_KBN)
+                                    With .Fld(fldId.SYUKKA_FL)
                                         ' Children take the parent's computed flag only when the
                                         ' parent computed one and it differed from the parent's
                                         ' own original flag. The children's own flags are not
@@ -710,7 +710,7 @@ Partial Public Class FRM_D11_001
         Try
             With m_SpdInfo
                 '使用数
-                With .Fld(FldDef.SIYOU_SU)
+                With .Fld(fldId.KOUSEI_SUR)
                     WW_suryou = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 ' This is a Decimal product, so usage counts with fractions keep their digits
@@ -721,13 +721,13 @@ Partial Public Class FRM_D11_001
                 WW_kobanSu = COM07_RoundDecimal(WW_newSuryou, gKetaSUR_SYOSU_CALC, COM07.Com07_RoundKbn.UpDown, False)
 
                 '数量に設定値セット
-                With .Fld(FldDef.SURYO)
+                With .Fld(fldId.SUR)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, _
                                                  WW_kobanSu, WW_RowErr)
                 End With
 
                 '予定数セット
-                With .Fld(FldDef.YOTEI_SU)
+                With .Fld(fldId.JyuSur)
                     ' The planned quantity is the parent's quantity, not this row's computed
                     ' quantity.
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, _

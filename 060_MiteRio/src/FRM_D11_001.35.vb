@@ -299,10 +299,10 @@ Partial Public Class FRM_D11_001
                         .ZEIOFF += cellZeiOffKin
                         .ZEI += cellZei
 
-                        ' Only Hinmk_no and Rent_Ikkatu have their own labels; every other product
+                        ' Only Hanbai and Rent_Ikkatu have their own labels; every other product
                         ' type falls into KIN_Other.
                         Select Case cellHinSyuBnr
-                            Case FKDef.genmHinSyuBnr.Hinmk_no  '通常品
+                            Case FKDef.genmHinSyuBnr.Hanbai  '通常品
                                 .KIN_Hanbai += cellKin
 
                             Case FKDef.genmHinSyuBnr.Rent_Ikkatu  'レンタル

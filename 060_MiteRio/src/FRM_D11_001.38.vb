@@ -56,7 +56,7 @@ Partial Public Class FRM_D11_001
                 ' loop does not run and an empty list is returned with 0.
                 For W_Dan = 0 To W_Dan2 - .DanSuu + 1 Step .DanSuu
                     '端数キーの読込み
-                    W_IX = SpdComm.GetCellValue_Integer(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_MEI_SEQ).Dan, .Fld(GS_D11Uri_spd_MEI_SEQ).Retu)
+                    W_IX = SpdComm.GetCellValue_Integer(spd1_Main, W_Dan + .Fld(fldId.MEI_SEQ).Dan, .Fld(fldId.MEI_SEQ).Retu)
 
                     ' A MEI_SEQ of 0 marks a row typed in on this screen. Any other value must
                     ' match a row loaded earlier, and that record is the starting point, so fields
@@ -86,7 +86,7 @@ Partial Public Class FRM_D11_001
                     End If
 
                     '選択[chk]------------------------------------------------------
-                    W_Uri.DelChk = SpdComm.GetCellValue_Boolean(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_sel).Dan, .Fld(GS_D11Uri_spd_sel).Retu)
+                    W_Uri.DelChk = SpdComm.GetCellValue_Boolean(spd1_Main, W_Dan + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
 
                     'No.-----------------------------------------------------------
                     '枝番No(自動計算) 読込み時の枝番を行NO扱いとする(2)
@@ -101,25 +101,25 @@ Partial Public Class FRM_D11_001
                     End With
 
                     '受注データ番号
-                    W_Uri.JDATA_NO = SpdComm.GetCellValue_Integer(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_JDATA_NO).Dan, .Fld(GS_D11Uri_spd_JDATA_NO).Retu)
+                    W_Uri.JDATA_NO = SpdComm.GetCellValue_Integer(spd1_Main, W_Dan + .Fld(fldId.JDATA_NO).Dan, .Fld(fldId.JDATA_NO).Retu)
 
                     '受注No
-                    W_Uri.JYU_NO = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_JYU_NO).Dan, .Fld(GS_D11Uri_spd_JYU_NO).Retu)
+                    W_Uri.JYU_NO = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(fldId.JYU_NO).Dan, .Fld(fldId.JYU_NO).Retu)
 
 
                     '受注センター
-                    W_Uri.CNTER_Jyu = SpdComm.GetCellValue_Integer(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_CNTER_Jyu).Dan, .Fld(GS_D11Uri_spd_CNTER_Jyu).Retu)
+                    W_Uri.CNTER_Jyu = SpdComm.GetCellValue_Integer(spd1_Main, W_Dan + .Fld(fldId.JCNTER).Dan, .Fld(fldId.JCNTER).Retu)
 
                     '受注明細SEQ
-                    W_Uri.JMEI_SEQ = SpdComm.GetCellValue_Integer(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_JMEI_SEQ).Dan, .Fld(GS_D11Uri_spd_JMEI_SEQ).Retu)
+                    W_Uri.JMEI_SEQ = SpdComm.GetCellValue_Integer(spd1_Main, W_Dan + .Fld(fldId.JMEI_SEQ).Dan, .Fld(fldId.JMEI_SEQ).Retu)
 
                     '受注行No
-                    W_Uri.JLINE_NO = SpdComm.GetCellValue_Integer(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_JLINE_NO).Dan, .Fld(GS_D11Uri_spd_JLINE_NO).Retu)
+                    W_Uri.JLINE_NO = SpdComm.GetCellValue_Integer(spd1_Main, W_Dan + .Fld(fldId.JLINE_NO).Dan, .Fld(fldId.JLINE_NO).Retu)
 
                     '伝区 CD
-                    W_Uri.DENKU_CD = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_DENKU_CD).Dan, .Fld(GS_D11Uri_spd_DENKU_CD).Retu)
+                    W_Uri.DENKU_CD = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                     '伝区 名
-                    W_Uri.DENKU_RM = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_DENKU_RM).Dan, .Fld(GS_D11Uri_spd_DENKU_RM).Retu)
+                    W_Uri.DENKU_RM = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(fldId.DENKU_RM).Dan, .Fld(fldId.DENKU_RM).Retu)
                     '単価参照区分
                     RtnInt = FK07.FK07_GetDenkuIdx(m_DenkuUri, CStr(W_Uri.DENKU_CD))
                     ' The price-update flag comes from the denku master for the code just read,
@@ -127,71 +127,71 @@ Partial Public Class FRM_D11_001
                     W_Uri.TANKA_UPD_FL = m_DenkuUri(RtnInt).TANKA_UPD_FL
 
                     '出荷区分FL
-                    W_Uri.SYUKKA_FL = SpdComm.GetCellValue_Integer(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_SYUKKA_FL).Dan, .Fld(GS_D11Uri_spd_SYUKKA_FL).Retu)
+                    W_Uri.SYUKKA_FL = SpdComm.GetCellValue_Integer(spd1_Main, W_Dan + .Fld(fldId.SYUKKA_FL).Dan, .Fld(fldId.SYUKKA_FL).Retu)
                     '品   CD
-                    W_Uri.HIN_CD = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_HIN_CD).Dan, .Fld(GS_D11Uri_spd_HIN_CD).Retu)
+                    W_Uri.HIN_CD = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
                     '品    名1
-                    W_Uri.HIN_NM1 = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_HIN_NM1).Dan, .Fld(GS_D11Uri_spd_HIN_NM1).Retu)
+                    W_Uri.HIN_NM1 = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu)
                     '規   格
-                    W_Uri.KIKAKU = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_KIKAKU).Dan, .Fld(GS_D11Uri_spd_KIKAKU).Retu)
+                    W_Uri.KIKAKU = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu)
                     '倉庫ｺｰﾄﾞ
                     If gunyUSE_SOUKO = genmKyokaKbn.Ari Then
-                        W_Uri.SOUKO_CD = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_SOUKO_CD).Dan, .Fld(GS_D11Uri_spd_SOUKO_CD).Retu)
+                        W_Uri.SOUKO_CD = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu)
                         '倉庫名
-                        W_Uri.SOUKO_RM = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_SOUKO_RM).Dan, .Fld(GS_D11Uri_spd_SOUKO_RM).Retu)
+                        W_Uri.SOUKO_RM = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu)
                         '倉庫区分
-                        W_Uri.Sou_SOUKO_KBN = SpdComm.GetCellValue_Integer(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_SOUKO_KBN).Dan, .Fld(GS_D11Uri_spd_SOUKO_KBN).Retu)
+                        W_Uri.Sou_SOUKO_KBN = SpdComm.GetCellValue_Integer(spd1_Main, W_Dan + .Fld(fldId.Sou_SOUKO_KBN).Dan, .Fld(fldId.Sou_SOUKO_KBN).Retu)
                     End If
                     '品種CD
-                    W_Uri.HIN_SYU_CD = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_HIN_SYU_CD).Dan, .Fld(GS_D11Uri_spd_HIN_SYU_CD).Retu)
+                    W_Uri.HIN_SYU_CD = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(fldId.HIN_SYU_CD).Dan, .Fld(fldId.HIN_SYU_CD).Retu)
                     '品種名
-                    W_Uri.HIN_SYU_RM = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_HIN_SYU_RM).Dan, .Fld(GS_D11Uri_spd_HIN_SYU_RM).Retu)
+                    W_Uri.HIN_SYU_RM = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu)
                     '品種呼名区分
-                    W_Uri.HIN_SYU_BNR = SpdComm.GetCellValue_Integer(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_HIN_SYU_BNR).Dan, .Fld(GS_D11Uri_spd_HIN_SYU_BNR).Retu)
+                    W_Uri.HIN_SYU_BNR = SpdComm.GetCellValue_Integer(spd1_Main, W_Dan + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
 
                     '数量
-                    W_Uri.SUR = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_SUR).Dan, .Fld(GS_D11Uri_spd_SUR).Retu)
+                    W_Uri.SUR = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
                     '単位　名
-                    W_Uri.TANI_NM = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_TANI_NM).Dan, .Fld(GS_D11Uri_spd_TANI_NM).Retu)
+                    W_Uri.TANI_NM = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(fldId.TANI_NM).Dan, .Fld(fldId.TANI_NM).Retu)
 
                     '出荷終了予定日(納品期限)
-                    W_Uri.MEI_END_YMD = SpdComm.GetCellValue_Date(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_MEI_END_YMD).Dan, .Fld(GS_D11Uri_spd_MEI_END_YMD).Retu)
+                    W_Uri.MEI_END_YMD = SpdComm.GetCellValue_Date(spd1_Main, W_Dan + .Fld(fldId.MEI_END_YMD).Dan, .Fld(fldId.MEI_END_YMD).Retu)
 
                     '期間
-                    W_Uri.KIKAN = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_KIKAN).Dan, .Fld(GS_D11Uri_spd_KIKAN).Retu)
+                    W_Uri.KIKAN = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(fldId.KIKAN).Dan, .Fld(fldId.KIKAN).Retu)
 
                     '原単価
-                    W_Uri.GENTANKA = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_GENTANKA).Dan, .Fld(GS_D11Uri_spd_GENTANKA).Retu)
+                    W_Uri.GENTANKA = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu)
                     '原価
-                    W_Uri.GENKA = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_GENKA).Dan, .Fld(GS_D11Uri_spd_GENKA).Retu)
+                    W_Uri.GENKA = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu)
                     '単価
-                    W_Uri.TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_TANKA).Dan, .Fld(GS_D11Uri_spd_TANKA).Retu)
+                    W_Uri.TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu)
                     '金額
-                    W_Uri.KIN = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_KIN).Dan, .Fld(GS_D11Uri_spd_KIN).Retu)
+                    W_Uri.KIN = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu)
 
                     '備考
-                    W_Uri.BIKOU = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_BIKOU).Dan, .Fld(GS_D11Uri_spd_BIKOU).Retu)
+                    W_Uri.BIKOU = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu)
                     '備考2
-                    W_Uri.BIKOU2 = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_BIKOU2).Dan, .Fld(GS_D11Uri_spd_BIKOU2).Retu)
+                    W_Uri.BIKOU2 = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(fldId.BIKOU2).Dan, .Fld(fldId.BIKOU2).Retu)
 
                     '仕入先CD
-                    W_Uri.SIRSK_CD = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_SIRSK_CD).Dan, .Fld(GS_D11Uri_spd_SIRSK_CD).Retu)
+                    W_Uri.SIRSK_CD = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(fldId.SIRSK_CD).Dan, .Fld(fldId.SIRSK_CD).Retu)
                     '仕入先名
-                    W_Uri.SIRSK_RM = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_SIRSK_RM).Dan, .Fld(GS_D11Uri_spd_SIRSK_RM).Retu)
+                    W_Uri.SIRSK_RM = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu)
 
 
                     '構成数量
-                    W_Uri.KOUSEI_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_KOUSEI_SUR).Dan, .Fld(GS_D11Uri_spd_KOUSEI_SUR).Retu)
+                    W_Uri.KOUSEI_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(fldId.KOUSEI_SUR).Dan, .Fld(fldId.KOUSEI_SUR).Retu)
 
                     'チェック区分
-                    If SpdComm.GetCellValue_Boolean(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_CHECK_MK).Dan, .Fld(GS_D11Uri_spd_CHECK_MK).Retu) = True Then
+                    If SpdComm.GetCellValue_Boolean(spd1_Main, W_Dan + .Fld(fldId.CHECK_MK).Dan, .Fld(fldId.CHECK_MK).Retu) = True Then
                         W_Uri.CHECK_MK = 1
                     Else
                         W_Uri.CHECK_MK = 0
                     End If
 
                     'HANDY有りの場合、HANDY端末での作業の有無を更新内容にセットする
-                    With .Fld(GS_D11Uri_spd_Sel_Kenpin)
+                    With .Fld(fldId.MEI_SYUKKA_KENPIN_FL)
                         ' With the handheld option, a ticked box means inspected. An unticked but
                         ' editable box means still to inspect. A locked box means no inspection is
                         ' needed.
@@ -215,7 +215,7 @@ Partial Public Class FRM_D11_001
                                 W_Uri.DENKU_CD = "520" OrElse W_Uri.DENKU_CD = "523" OrElse _
                                 W_Uri.DENKU_CD = "530" OrElse W_Uri.DENKU_CD = "533" OrElse _
                                 W_Uri.DENKU_CD = "591" Then
-                                If W_Uri.SOUKO_CD.Trim <> "" AndAlso W_Uri.Sou_SOUKO_KBN <> genmSoukoKbn.NotSelect AndAlso _
+                                If W_Uri.SOUKO_CD.Trim <> "" AndAlso W_Uri.Sou_SOUKO_KBN <> genmSoukoKbn.ZaikoNotNeed AndAlso _
                                                                                     W_Uri.SET_OYAKO_FL <> genmSetOyakoFl.Oya Then
                                     '在庫管理区分が「する」で、倉庫の入力がある明細と売上系明細の場合は必ず出荷検品済としてセットする.
                                     W_Uri.MEI_SYUKKA_KENPIN_FL = genmSyukkaKenpinFl.Sumi
@@ -230,63 +230,63 @@ Partial Public Class FRM_D11_001
                     End With
 
                     '変換 終了予定日(納品期限)(小)
-                    W_Uri.HENK_YMD_Min = SpdComm.GetCellValue_Date(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_HENK_YMD_Min).Dan, .Fld(GS_D11Uri_spd_HENK_YMD_Min).Retu)
+                    W_Uri.HENK_YMD_Min = SpdComm.GetCellValue_Date(spd1_Main, W_Dan + .Fld(fldId.HENK_YMD_Min).Dan, .Fld(fldId.HENK_YMD_Min).Retu)
                     '変換 終了予定日(納品期限)(大)
-                    W_Uri.HENK_YMD_Max = SpdComm.GetCellValue_Date(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_HENK_YMD_Max).Dan, .Fld(GS_D11Uri_spd_HENK_YMD_Max).Retu)
+                    W_Uri.HENK_YMD_Max = SpdComm.GetCellValue_Date(spd1_Main, W_Dan + .Fld(fldId.HENK_YMD_Max).Dan, .Fld(fldId.HENK_YMD_Max).Retu)
                     '変換 数量合計
-                    W_Uri.HENK_SUR_Total = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_HENK_SUR_Total).Dan, .Fld(GS_D11Uri_spd_HENK_SUR_Total).Retu)
+                    W_Uri.HENK_SUR_Total = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(fldId.HENK_SUR_Total).Dan, .Fld(fldId.HENK_SUR_Total).Retu)
 
                     '明細SEQ
-                    W_Uri.MEI_SEQ = SpdComm.GetCellValue_Integer(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_MEI_SEQ).Dan, .Fld(GS_D11Uri_spd_MEI_SEQ).Retu)
+                    W_Uri.MEI_SEQ = SpdComm.GetCellValue_Integer(spd1_Main, W_Dan + .Fld(fldId.MEI_SEQ).Dan, .Fld(fldId.MEI_SEQ).Retu)
 
                     '課税区分CD
-                    W_Uri.KAZEI_CD = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_KAZEI_CD).Dan, .Fld(GS_D11Uri_spd_KAZEI_CD).Retu)
+                    W_Uri.KAZEI_CD = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu)
                     '課税区分名
-                    W_Uri.KAZEI_RM = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_KAZEI_RM).Dan, .Fld(GS_D11Uri_spd_KAZEI_RM).Retu)
+                    W_Uri.KAZEI_RM = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu)
 
                     '税率
-                    W_Uri.ZEIRIT = SpdComm.GetCellValue_Integer(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_ZEIRIT).Dan, .Fld(GS_D11Uri_spd_ZEIRIT).Retu)
+                    W_Uri.ZEIRIT = SpdComm.GetCellValue_Integer(spd1_Main, W_Dan + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu)
                     '消費税率変更時の税込金額
-                    W_Uri.ZEIOFF = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_ZEIOFF).Dan, .Fld(GS_D11Uri_spd_ZEIOFF).Retu)
+                    W_Uri.ZEIOFF = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(fldId.ZEIOFF).Dan, .Fld(fldId.ZEIOFF).Retu)
                     '消費税額
-                    W_Uri.ZEI = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_ZEI).Dan, .Fld(GS_D11Uri_spd_ZEI).Retu)
+                    W_Uri.ZEI = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(fldId.ZEI).Dan, .Fld(fldId.ZEI).Retu)
                     'WS_一括消費税額ｸﾘｱ
                     W_Uri.IKKATUZEI = 0
                     '軽減税率変更時の消費税額
-                    W_Uri.GEN_ZEIOFF = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_GEN_ZEIOFF).Dan, .Fld(GS_D11Uri_spd_GEN_ZEIOFF).Retu)
+                    W_Uri.GEN_ZEIOFF = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(fldId.GEN_ZEIOFF).Dan, .Fld(fldId.GEN_ZEIOFF).Retu)
                     '軽減消費税額
-                    W_Uri.GEN_ZEI = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_GEN_ZEI).Dan, .Fld(GS_D11Uri_spd_GEN_ZEI).Retu)
+                    W_Uri.GEN_ZEI = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(fldId.GEN_ZEI).Dan, .Fld(fldId.GEN_ZEI).Retu)
 
                     '出荷数量(売上以外)
-                    W_Uri.SyukkaCnt_Other = SpdComm.GetCellValue_Integer(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_SyukkaCnt_Other).Dan, .Fld(GS_D11Uri_spd_SyukkaCnt_Other).Retu)
+                    W_Uri.SyukkaCnt_Other = SpdComm.GetCellValue_Integer(spd1_Main, W_Dan + .Fld(fldId.SyukkaCnt_Other).Dan, .Fld(fldId.SyukkaCnt_Other).Retu)
                     '出荷数量(売上以外)
-                    W_Uri.SyukkaSur_Other = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_SyukkaSur_Other).Dan, .Fld(GS_D11Uri_spd_SyukkaSur_Other).Retu)
+                    W_Uri.SyukkaSur_Other = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(fldId.SyukkaSur_Other).Dan, .Fld(fldId.SyukkaSur_Other).Retu)
                     '出荷金額(売上以外)
-                    W_Uri.SyukkaKin_Other = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_SyukkaKin_Other).Dan, .Fld(GS_D11Uri_spd_SyukkaKin_Other).Retu)
+                    W_Uri.SyukkaKin_Other = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(fldId.SyukkaKin_Other).Dan, .Fld(fldId.SyukkaKin_Other).Retu)
 
                     '受注数量
-                    W_Uri.JyuSur = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_JyuSur).Dan, .Fld(GS_D11Uri_spd_JyuSur).Retu)
+                    W_Uri.JyuSur = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(fldId.JyuSur).Dan, .Fld(fldId.JyuSur).Retu)
                     '受注金額
-                    W_Uri.JyuKin = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_JyuKin).Dan, .Fld(GS_D11Uri_spd_JyuKin).Retu)
+                    W_Uri.JyuKin = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(fldId.JyuKin).Dan, .Fld(fldId.JyuKin).Retu)
                     '品目事業CD(請求の為、品テーブル項目セットのみ)
-                    W_Uri.Hin_JIGYOU_CD = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_Hin_JIGYOU_CD).Dan, .Fld(GS_D11Uri_spd_Hin_JIGYOU_CD).Retu)
+                    W_Uri.Hin_JIGYOU_CD = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(fldId.Hin_JIGYOU_CD).Dan, .Fld(fldId.Hin_JIGYOU_CD).Retu)
                     '品単位重量(請求の為、品テーブル項目セットのみ)
-                    W_Uri.Hin_TANI_JUR = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_Hin_TANI_JUR).Dan, .Fld(GS_D11Uri_spd_Hin_TANI_JUR).Retu)
+                    W_Uri.Hin_TANI_JUR = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(fldId.Hin_TANI_JUR).Dan, .Fld(fldId.Hin_TANI_JUR).Retu)
                     '品原価(減価償却抜きレンタル)(請求の為、品テーブル項目セットのみ)
-                    W_Uri.Hin_HGEN_TNK_NUKI_RENT = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_Hin_HGEN_TNK_NUKI_RENT).Dan, .Fld(GS_D11Uri_spd_Hin_HGEN_TNK_NUKI_RENT).Retu)
+                    W_Uri.Hin_HGEN_TNK_NUKI_RENT = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT).Retu)
                     '品売価(税抜)(請求の為、品テーブル項目セットのみ)
-                    W_Uri.Hin_MESSON_TNK_NUKI = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_Hin_MESSON_TNK_NUKI).Dan, .Fld(GS_D11Uri_spd_Hin_MESSON_TNK_NUKI).Retu)
+                    W_Uri.Hin_MESSON_TNK_NUKI = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(fldId.Hin_MESSON_TNK_NUKI).Dan, .Fld(fldId.Hin_MESSON_TNK_NUKI).Retu)
                     '品売価(税込)(請求の為、品テーブル項目セットのみ)
-                    W_Uri.Hin_MESSON_TNK_KOMI = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_Hin_MESSON_TNK_KOMI).Dan, .Fld(GS_D11Uri_spd_Hin_MESSON_TNK_KOMI).Retu)
+                    W_Uri.Hin_MESSON_TNK_KOMI = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(fldId.Hin_MESSON_TNK_KOMI).Dan, .Fld(fldId.Hin_MESSON_TNK_KOMI).Retu)
                     '品在庫要否区分(請求の為、品テーブル項目セットのみ)
-                    W_Uri.Hin_ZAIKO_YOUHI = SpdComm.GetCellValue_Integer(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_Hin_ZAIKO_YOUHI).Dan, .Fld(GS_D11Uri_spd_Hin_ZAIKO_YOUHI).Retu)
+                    W_Uri.Hin_ZAIKO_YOUHI = SpdComm.GetCellValue_Integer(spd1_Main, W_Dan + .Fld(fldId.Hin_ZAIKO_YOUHI).Dan, .Fld(fldId.Hin_ZAIKO_YOUHI).Retu)
                     '品原価方法CD(請求の為、品テーブル項目セットのみ)
-                    W_Uri.Hin_GENKA_HOU = SpdComm.GetCellValue_Integer(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_Hin_GENKA_HOU).Dan, .Fld(GS_D11Uri_spd_Hin_GENKA_HOU).Retu)
+                    W_Uri.Hin_GENKA_HOU = SpdComm.GetCellValue_Integer(spd1_Main, W_Dan + .Fld(fldId.Hin_GENKA_HOU).Dan, .Fld(fldId.Hin_GENKA_HOU).Retu)
                     '親子セット区分FL
-                    W_Uri.SET_OYAKO_FL = SpdComm.GetCellValue_Integer(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_SET_OYAKO_FL).Dan, .Fld(GS_D11Uri_spd_SET_OYAKO_FL).Retu)
+                    W_Uri.SET_OYAKO_FL = SpdComm.GetCellValue_Integer(spd1_Main, W_Dan + .Fld(fldId.SET_OYAKO_FL).Dan, .Fld(fldId.SET_OYAKO_FL).Retu)
                     'セット品or構成品FLセット
                     '0:一般,2:セット品・・・セット品扱いとする
-                    If W_Uri.SET_OYAKO_FL = genmSetOyakoFl.NotSelect Then
+                    If W_Uri.SET_OYAKO_FL = genmSetOyakoFl.Nasi Then
                         W_Uri.KOUSEIHIN_FL = genmKouseiHinFl.Ippan
                     Else
                         W_Uri.KOUSEIHIN_FL = genmKouseiHinFl.SetHin
@@ -371,7 +371,7 @@ Partial Public Class FRM_D11_001
                 ' there.
                 For W_Dan = 0 To W_Dan2 - .DanSuu + 1 Step .DanSuu
                     '端数キーの読込み
-                    W_IX = SpdComm.GetCellValue_Integer(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_MEI_SEQ).Dan, .Fld(GS_D11Uri_spd_MEI_SEQ).Retu)
+                    W_IX = SpdComm.GetCellValue_Integer(spd1_Main, W_Dan + .Fld(fldId.MEI_SEQ).Dan, .Fld(fldId.MEI_SEQ).Retu)
 
                     ' This mode never adds rows, so every grid entry must already exist in the
                     ' loaded list.
@@ -399,22 +399,22 @@ Partial Public Class FRM_D11_001
                     W_Uri = m_UriOld.Bd(RtnInt)
 
                     '品   名1
-                    W_Uri.HIN_NM1 = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_HIN_NM1).Dan, .Fld(GS_D11Uri_spd_HIN_NM1).Retu)
+                    W_Uri.HIN_NM1 = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu)
                     '規   格
-                    W_Uri.KIKAKU = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_KIKAKU).Dan, .Fld(GS_D11Uri_spd_KIKAKU).Retu)
+                    W_Uri.KIKAKU = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu)
                     '一括消費税
-                    W_Uri.IKKATUZEI = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_KIN).Dan, .Fld(GS_D11Uri_spd_KIN).Retu)
+                    W_Uri.IKKATUZEI = SpdComm.GetCellValue_Decimal(spd1_Main, W_Dan + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu)
                     '課税区分RT
-                    W_Uri.ZEIRIT = SpdComm.GetCellValue_Integer(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_ZEIRIT).Dan, .Fld(GS_D11Uri_spd_ZEIRIT).Retu)
+                    W_Uri.ZEIRIT = SpdComm.GetCellValue_Integer(spd1_Main, W_Dan + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu)
                     '課税区分CD
-                    W_Uri.KAZEI_CD = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_KAZEI_CD).Dan, .Fld(GS_D11Uri_spd_KAZEI_CD).Retu)
+                    W_Uri.KAZEI_CD = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu)
                     '備考
-                    W_Uri.BIKOU = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_BIKOU).Dan, .Fld(GS_D11Uri_spd_BIKOU).Retu)
+                    W_Uri.BIKOU = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu)
                     '備考2
-                    W_Uri.BIKOU2 = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_BIKOU2).Dan, .Fld(GS_D11Uri_spd_BIKOU2).Retu)
+                    W_Uri.BIKOU2 = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(fldId.BIKOU2).Dan, .Fld(fldId.BIKOU2).Retu)
 
                     'チェック区分
-                    If SpdComm.GetCellValue_Boolean(spd1_Main, W_Dan + .Fld(GS_D11Uri_spd_CHECK_MK).Dan, .Fld(GS_D11Uri_spd_CHECK_MK).Retu) = True Then
+                    If SpdComm.GetCellValue_Boolean(spd1_Main, W_Dan + .Fld(fldId.CHECK_MK).Dan, .Fld(fldId.CHECK_MK).Retu) = True Then
                         W_Uri.CHECK_MK = 1
                     Else
                         W_Uri.CHECK_MK = 0

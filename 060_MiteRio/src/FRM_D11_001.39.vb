@@ -126,8 +126,8 @@ Partial Public Class FRM_D11_001
                     Exit Try
                 End If
                 ' A collection date is required, and must not precede the closing date, only for
-                ' closing type Kai.
-                If CInt(cboSimeType.SelectedItem.Tag) = genmSimeType.Kai Then
+                ' closing type Tudo.
+                If CInt(cboSimeType.SelectedItem.Tag) = genmSimeType.Tudo Then
                     If txtKaisyuYmd.Value Is Nothing Then
                         PO_FocusCtl = txtKaisyuYmd
                         PO_ErrMsg = "回収予定日を入力して下さい。"

@@ -667,9 +667,7 @@ RtnCheckFromIdx:
                                     "　しますので、そこで[更新]ボタンを押せば削除されます。）", C_GAMEN_NAME, _
                                     MessageBoxButtons.YesNo, MessageBoxIcon.Information) = Windows.Forms.DialogResult.Yes Then
 
-                            If SubModeQuickEdit_2(MDL_Main.g_CopySetting.Old_DATA_NO, MyMode.Delete_2) <> 0 Then
-                                Exit Sub
-                            End If
+                            SubModeQuickEdit_2(MDL_Main.g_CopySetting.Old_DATA_NO, MyMode.Delete_2)
                             ' Exit Sub inside Try still runs Finally, so focus and messages are
                             ' handled either way.
                             Exit Sub

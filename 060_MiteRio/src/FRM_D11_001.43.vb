@@ -27,7 +27,7 @@ Partial Public Class FRM_D11_001
 
             ' When the closing type is not per transaction, this returns 0 with an empty date, so
             ' callers must treat "" as "no date".
-            If CInt(cboSimeType.SelectedItem.Tag) <> FKDef.genmSimeKbn.gcSime_T Then
+            If CInt(cboSimeType.SelectedItem.Tag) <> FKDef.genmSimeType.Tudo Then
                 RtnCode = 0
                 Exit Try
             End If
@@ -197,7 +197,7 @@ Partial Public Class FRM_D11_001
                         Call HideEditor(True)
                         ' Focus moves to the NO column of the current row before columns may be
                         ' hidden or changed.
-                        spd1.ActiveSheet.SetActiveCell(m_curRow, m_SpdInfo.Fld(eCol.NO).Retu)
+                        spd1.ActiveSheet.SetActiveCell(m_curRow, m_SpdInfo.Fld(fldId.DelChk).Retu)
 
                         Dim dlg As FRM_D11_005 = New FRM_D11_005()
                         If dlg.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then
@@ -454,8 +454,8 @@ GetSeqskExit:
 
                         Case 15
                             Dim spdHdFld As New List(Of SpdComm2.gtypSpdFldInfo)
-                            spdHdFld.Add(m_SpdInfo.Fld(eCol.URSK_CD))
-                            spdHdFld.Add(m_SpdInfo.Fld(eCol.URSK_NM))
+                            spdHdFld.Add(m_SpdInfo.Fld(fldId.GENTANKA))
+                            spdHdFld.Add(m_SpdInfo.Fld(fldId.GENKA))
 
                             For j As Integer = 0 To spdHdFld.Count - 1
                                 ' Only the header text is made transparent, so the columns keep
@@ -465,22 +465,22 @@ GetSeqskExit:
                             Next j
 
                         Case 16
-                            spd1_Main.Columns(m_SpdInfo.Fld(eCol.TEGATA_KIJITU_YMD).Retu).Visible = iVal
+                            spd1_Main.Columns(m_SpdInfo.Fld(fldId.MEI_END_YMD).Retu).Visible = iVal
 
                         Case 17
-                            spd1_Main.Columns(m_SpdInfo.Fld(eCol.BICO).Retu).Visible = iVal
+                            spd1_Main.Columns(m_SpdInfo.Fld(fldId.BIKOU2).Retu).Visible = iVal
 
                         Case 18
-                            spd1_Main.Columns(m_SpdInfo.Fld(eCol.CHEKKU_NO).Retu).Visible = iVal
+                            spd1_Main.Columns(m_SpdInfo.Fld(fldId.CHECK_MK).Retu).Visible = iVal
 
                         Case 19
-                            spd1_Main.Columns(m_SpdInfo.Fld(eCol.DAIHYO_BANK_CD).Retu).Visible = iVal
+                            spd1_Main.Columns(m_SpdInfo.Fld(fldId.SIRSK_RM).Retu).Visible = iVal
 
                         Case 20
-                            spd1_Main.Columns(m_SpdInfo.Fld(eCol.TEGATA_KBN).Retu).Visible = iVal
+                            spd1_Main.Columns(m_SpdInfo.Fld(fldId.KAZEI_RM).Retu).Visible = iVal
 
                         Case 21
-                            spd1_Main.Columns(m_SpdInfo.Fld(eCol.HORYU_KBN).Retu).Visible = iVal
+                            spd1_Main.Columns(m_SpdInfo.Fld(fldId.HENK_YMD_Max).Retu).Visible = iVal
                     End Select
 
                     ' A parent is made visible when an item is turned on; turning an item off
@@ -557,7 +557,7 @@ GetSeqskExit:
         Try
             'エディターが表示されていたら隠す
             Call HideEditor(True)
-            spd1.ActiveSheet.SetActiveCell(m_curRow, m_SpdInfo.Fld(eCol.NO).Retu)
+            spd1.ActiveSheet.SetActiveCell(m_curRow, m_SpdInfo.Fld(fldId.DelChk).Retu)
 
             Dim font As Font = Me.Font
             ' Only the name and size are kept; the new Font has regular style.

@@ -104,20 +104,20 @@ Partial Public Class FRM_D11_001
                 For lngRow = 0 To lngMaxRow - .DanSuu + 1 Step .DanSuu
 
                     '備考欄列
-                    With .Fld(EnmCol.comeLin_Bikou)
+                    With .Fld(fldId.BIKOU)
                         WW_Bikou = SpdComm.GetCellValue_Boolean(spd1_Main, lngRow + .Dan, .Retu)
                     End With
                     '品名列
-                    With .Fld(EnmCol.Str_HinMei)
+                    With .Fld(fldId.HIN_NM1)
                         WW_hinKigo = SpdComm.GetCellValue_String(spd1_Main, lngRow + .Dan, .Retu)
                     End With
                     '貸出区分
                     Dim WW_taisyounissuuStartKbn As Integer
-                    With .Fld(EnmCol.taisyounissuuStartKbn)
+                    With .Fld(fldId.KIKAN)
                         WW_taisyounissuuStartKbn = SpdComm.GetCellValue_Integer(spd1_Main, lngRow + .Dan, .Retu)
                     End With
                     If WW_taisyounissuuStartKbn = FKDef.genmTaisyouNissuuStartKbn.Start Then
-                        With .Fld(EnmCol.REN_END_YMD)
+                        With .Fld(fldId.MEI_END_YMD)
                             '貸出区分がスタートの場合のみ
                             'レンタル終了日が編集可能
                             SpdComm.SetCellValue_Date(spd1_Main, lngRow + .Dan, .Retu,
@@ -279,7 +279,7 @@ Partial Public Class FRM_D11_001
             WW_SetRow = PI_firstRow
             With m_SpdInfo
                 '親小品区分(隠し)
-                With .Fld(EnmCol.oyakoKbn)
+                With .Fld(fldId.SET_OYAKO_FL)
                     WW_OyaKoFl = SpdComm.GetCellValue_Integer(spd1_Main, WW_SetRow + .Dan, .Retu)
                 End With
 
@@ -291,7 +291,7 @@ Partial Public Class FRM_D11_001
                         Dim WW_OyaKoFl_Chk As Integer
                         Do
                             WW_SetRow = WW_SetRow - m_SpdInfo.DanSuu
-                            With .Fld(EnmCol.oyakoKbn)
+                            With .Fld(fldId.SET_OYAKO_FL)
                                 WW_OyaKoFl_Chk = SpdComm.GetCellValue_Integer(spd1_Main, WW_SetRow + .Dan, .Retu)
                             End With
                         Loop Until WW_OyaKoFl_Chk = 1 OrElse WW_SetRow = 0
@@ -299,7 +299,7 @@ Partial Public Class FRM_D11_001
 
                     '子品スタート行
                     '起動セットプログラムNo列(固定)
-                    With .Fld(EnmCol.kidouSetPr)
+                    With .Fld(fldId.SET_FL)
                         WW_SetPr_Bk = SpdComm.GetCellValue_Integer(spd1_Main, WW_SetRow + .Dan, .Retu)
                     End With
 
@@ -308,18 +308,18 @@ Partial Public Class FRM_D11_001
                     ' each other.
                     For i As Integer = WW_SetRow To spd1_Main.RowCount - 1 Step .DanSuu
 
-                        With .Fld(EnmCol.oyakoKbn)
+                        With .Fld(fldId.SET_OYAKO_FL)
                             WW_OyaKoFl = SpdComm.GetCellValue_Integer(spd1_Main, i + .Dan, .Retu)
                         End With
 
-                        With .Fld(EnmCol.kidouSetPr)
+                        With .Fld(fldId.SET_FL)
                             WW_SetPr = SpdComm.GetCellValue_Integer(spd1_Main, i + .Dan, .Retu)
                         End With
 
                         If (WW_OyaKoFl = FKDef.genmSetOyakoFl.Oya Or WW_OyaKoFl = FKDef.genmSetOyakoFl.Ko) And
                             WW_SetPr_Bk = WW_SetPr Then
 
-                            With .Fld(EnmCol.hinCd)
+                            With .Fld(fldId.HIN_CD)
                                 '画面表示品コード
                                 WW_hyojiHinSouko.HIN_CD = SpdComm.GetCellValue_String(spd1_Main, i + .Dan, .Retu)
 
@@ -332,13 +332,13 @@ Partial Public Class FRM_D11_001
                             End With
 
                             '貸倉庫コード
-                            With .Fld(EnmCol.souko_Cd)
+                            With .Fld(fldId.SOUKO_CD)
                                 WW_hyojiHinSouko.SOUKO_CD = SpdComm.GetCellValue_String(spd1_Main, i + .Dan, .Retu)
                             End With
                             '完成品コード(親品行のみ入る)
                             WW_hyojiHinSouko.KANSEIHIN_CD = WW_KanseihinCd
                             '構成数
-                            With .Fld(EnmCol.kouseiSuu)
+                            With .Fld(fldId.KOUSEI_SUR)
                                 WW_hyojiHinSouko.KOUSEI_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Dan, .Retu)
                             End With
                             'リストに保存
@@ -353,13 +353,13 @@ Partial Public Class FRM_D11_001
 
                 Else
                     '単品のの場合
-                    With .Fld(EnmCol.hinCd)
+                    With .Fld(fldId.HIN_CD)
                         '画面表示品コード
                         WW_hyojiHinSouko.HIN_CD = SpdComm.GetCellValue_String(spd1_Main, WW_SetRow + .Dan, .Retu)
 
                     End With
                     '貸倉庫コード
-                    With .Fld(EnmCol.souko_Cd)
+                    With .Fld(fldId.SOUKO_CD)
                         WW_hyojiHinSouko.SOUKO_CD = SpdComm.GetCellValue_String(spd1_Main, WW_SetRow + .Dan, .Retu)
                     End With
 

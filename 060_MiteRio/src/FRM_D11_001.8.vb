@@ -66,47 +66,40 @@ Partial Public Class FRM_D11_001
                     .IsSkip = False
                     .CanEditAsNewRow = False
                     Select Case i_
-                        ' It spans both rows of column 0, so no other field may use Retu 0.
-                        Case fldId.chkSentaku : .Retu = 0 : .Dan = 0 : .RowSpan = 2 : .IsSkip = True : .CellStyleNm = C_STYLENAME_CHK : .ValueAsNewRow = False        ''//選択ﾁｪｯｸ
-                        Case fldId.HonNum : .Retu = 1 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT_RIGHT : .ValueAsNewRow = ""                  ''本番号
-                        Case fldId.EdaNum : .Retu = 1 : .Dan = 1 : .CellStyleNm = C_STYLENAME_INTEGER_HIDE_ZERO : .ValueAsNewRow = 0            ''枝番号
-                        Case fldId.TorCd : .Retu = 2 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = "" : .CanEditAsNewRow = True         ''取引先コード
-                        Case fldId.TorNm : .Retu = 3 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = "" : .CanEditAsNewRow = True          ''取引先名
-                        ' It spans columns 3 and 4 of row 1, so Retu 4, Dan 1 must stay empty.
-                        Case fldId.TorRyakuNm : .Retu = 3 : .Dan = 1 : .ColSpan = 2 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""        ''取引先略称名
-                        Case fldId.SireCd : .Retu = 4 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""       ''仕入先コード
-                        Case fldId.SoukoCd : .Retu = 5 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""       ''倉庫コード
-                        Case fldId.TanCd : .Retu = 6 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""       ''担当者コード
-                        Case fldId.SoukoNm : .Retu = 5 : .Dan = 1 : .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 0D      ''倉庫名
-                        Case fldId.TanNm : .Retu = 6 : .Dan = 1 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""      ''担当者名
-                        ' It keeps column 7, row 0 in the layout but is hidden and skipped. Column
-                        ' 7, row 1 has no field.
-                        Case fldId.Siwak_Date : .Retu = 7 : .Dan = 0 : .CellStyleNm = C_STYLENAME_YMD : .ValueAsNewRow = "" : .IsYuko = False : .IsDisp = False : .IsSkip = True ''仕訳伝票日付
-                        Case fldId.GenkaTanka : .Retu = 8 : .Dan = 0 : .CellStyleNm = C_STYLENAME_GEN_TANKA : .ValueAsNewRow = 0D                   ''原価単価
-                        Case fldId.Genka : .Retu = 9 : .Dan = 0 : .CellStyleNm = C_STYLENAME_GENKA : .ValueAsNewRow = 0D                   ''原価金額
-                        Case fldId.ZeikomiTanka : .Retu = 8 : .Dan = 1 : .CellStyleNm = C_STYLENAME_TANKA : .ValueAsNewRow = 0D                   ''単価（税込クラス)
-                        Case fldId.ZeikomiKin : .Retu = 9 : .Dan = 1 : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D                   ''金額（税込クラス)
-                        Case fldId.KariKanjyouKmk : .Retu = 10 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = "" : .CanEditAsNewRow = True         ''借方勘定科目
-                        Case fldId.KariHojyo : .Retu = 10 : .Dan = 1 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = "" : .CanEditAsNewRow = True          ''借方補助科目
-                        Case fldId.KariKazei : .Retu = 11 : .Dan = 1 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""          ''課税区分
-                        Case fldId.KashiKanjyouKmk : .Retu = 12 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT_MID : .ValueAsNewRow = ""       ''貸方勘定科目
-                        ' New rows start with 1 here, while the other quantity fields start at 0.
-                        Case fldId.tugiAddNum : .Retu = 12 : .Dan = 1 : .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 1D      ''追加数
-                        Case fldId.KashiHojyo : .Retu = 13 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT_MID : .ValueAsNewRow = "" : .IsSkip = True       ''貸方補助科目
-                        Case fldId.KashiKazei : .Retu = 13 : .Dan = 1 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case fldId.KanriKbn : .Retu = 14 : .Dan = 0 : .CellStyleNm = C_STYLENAME_CHK : .ValueAsNewRow = False : .CanEditAsNewRow = True         ''完納管理区分
-                        Case fldId.Handy_FixeFl
-                            ' The same cell is a checkbox with a False default when the handy
-                            ' option is on, and plain text with "" otherwise.
-                            ' DispSetting_By_DenpyoKinou also hides it in the second case.
+                        Case fldId.DelChk : .Retu = 0 : .Dan = 0 : .RowSpan = 2 : .CellStyleNm = C_STYLENAME_CHK : .ValueAsNewRow = False                ''//削除
+                        Case fldId.JYU_NO : .Retu = 1 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT_RIGHT : .ValueAsNewRow = "" : .CanEditAsNewRow = True  ''//受注No
+                        Case fldId.JLINE_NO : .Retu = 1 : .Dan = 1 : .CellStyleNm = C_STYLENAME_INTEGER_HIDE_ZERO : .ValueAsNewRow = 0 : .CanEditAsNewRow = True  ''//受注行No
+                        Case fldId.DENKU_RM : .Retu = 2 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = "" : .CanEditAsNewRow = True       ''//伝区
+                        Case fldId.HIN_CD : .Retu = 3 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = "" : .CanEditAsNewRow = True         ''//商品コード
+                        Case fldId.HIN_NM1 : .Retu = 3 : .Dan = 1 : .ColSpan = 2 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""                  ''//品名
+                        Case fldId.KIKAKU : .Retu = 4 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""                  ''//型番・規格
+                        Case fldId.SOUKO_RM : .Retu = 5 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""                ''//倉庫
+                        Case fldId.HIN_SYU_RM : .Retu = 6 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""              ''//種別
+                        Case fldId.SUR : .Retu = 5 : .Dan = 1 : .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 0D                      ''//売上数量
+                        Case fldId.TANI_NM : .Retu = 6 : .Dan = 1 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = "" : .IsSkip = True  ''//単位
+                        Case fldId.MEI_END_YMD : .Retu = 7 : .Dan = 0 : .CellStyleNm = C_STYLENAME_YMD : .ValueAsNewRow = ""              ''//終了日
+                        Case fldId.GENTANKA : .Retu = 8 : .Dan = 0 : .CellStyleNm = C_STYLENAME_GEN_TANKA : .ValueAsNewRow = 0D           ''//売上原単価
+                        Case fldId.GENKA : .Retu = 9 : .Dan = 0 : .CellStyleNm = C_STYLENAME_GENKA : .ValueAsNewRow = 0D                  ''//売上原価
+                        Case fldId.TANKA : .Retu = 8 : .Dan = 1 : .CellStyleNm = C_STYLENAME_TANKA : .ValueAsNewRow = 0D                  ''//売上単価
+                        Case fldId.KIN : .Retu = 9 : .Dan = 1 : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D                      ''//売上金額
+                        Case fldId.BIKOU : .Retu = 10 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""                  ''//備考１
+                        Case fldId.BIKOU2 : .Retu = 10 : .Dan = 1 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""                 ''//備考２
+                        Case fldId.SIRSK_RM : .Retu = 11 : .Dan = 1 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = "" : .IsSkip = True  ''//仕入先
+                        Case fldId.SET_FL : .Retu = 12 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT_MID : .ValueAsNewRow = "" : .IsSkip = True  ''//セット
+                        Case fldId.KOUSEI_SUR : .Retu = 12 : .Dan = 1 : .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 0D : .IsSkip = True  ''//構成数
+                        Case fldId.KIKAN : .Retu = 13 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT_MID : .ValueAsNewRow = "" : .IsSkip = True  ''//期間
+                        Case fldId.KAZEI_RM : .Retu = 13 : .Dan = 1 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""              ''//税区分
+                        Case fldId.CHECK_MK : .Retu = 14 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT_MID : .ValueAsNewRow = "" : .IsSkip = True  ''//ﾏｰｸ
+                        Case fldId.MEI_SYUKKA_KENPIN_FL
+                            ' The same cell is a checkbox when the handy option is on, and plain
+                            ' text otherwise. DispSetting_By_DenpyoKinou also hides it then.
                             If gunyHANDY_OPTION = genmHandyOption.Ari Then
-                                .Retu = 14 : .Dan = 1 : .CellStyleNm = C_STYLENAME_CHK : .ValueAsNewRow = False         ''//出庫/返品可否区分
+                                .Retu = 14 : .Dan = 1 : .CellStyleNm = C_STYLENAME_CHK : .ValueAsNewRow = False         ''//検品済
                             Else
-                                .Retu = 14 : .Dan = 1 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""     ''//出庫/返品可否区分
+                                .Retu = 14 : .Dan = 1 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""     ''//検品済
                             End If
-
-                        Case fldId.SireDenNum : .Retu = 15 : .Dan = 0 : .IsSkip = True : .CellStyleNm = C_STYLENAME_YMD : .ValueAsNewRow = ""
-                        Case fldId.TougetuNonyuSuu : .Retu = 15 : .Dan = 1 : .IsSkip = True : .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 0D
+                        Case fldId.HENK_YMD_Max : .Retu = 15 : .Dan = 0 : .IsSkip = True : .CellStyleNm = C_STYLENAME_YMD : .ValueAsNewRow = ""  ''//最終返却日
+                        Case fldId.HENK_SUR_Total : .Retu = 15 : .Dan = 1 : .IsSkip = True : .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 0D  ''//返却済数量
                         Case Else
                             ' The function returns -255 with this message, and the fields before
                             ' this index are already filled. It fires when fldId and these Case
@@ -149,49 +142,47 @@ Partial Public Class FRM_D11_001
                     .IsSkip = True
                     .CanEditAsNewRow = False
                     Select Case i_
-                        Case fldId.TougetuNonyuKingaku : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
-                        Case fldId.ZennoNonyuSuu : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
-                        ' New rows start with -1 here, while the neighbouring hidden amounts start
-                        ' at 0.
-                        Case fldId.ZennoNonyuKingaku : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = -1
-                        Case fldId.ZenzenNonyuSuu : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
-                        Case fldId.SireTorCd : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case fldId.Siire_ASURecoFLAG : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case fldId.Siire_GotanRecoFLAG : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 1
-                        Case fldId.LotNumber : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case fldId.LotAddNum : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
-                        Case fldId.chuKeikakuSuu : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
-                        Case fldId.ryStockSuu : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
-                        Case fldId.StockSuu : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
-                        Case fldId.callSyukkaSuu : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
-                        Case fldId.Siwak_DenNo : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case fldId.ZaiKbn : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = genmHinSyuBnr.Hanbai
-                        Case fldId.syohinCode : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case fldId.syohinRevNo : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
-                        Case fldId.SyukkaFl : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = genmSyukkaFl.Mi
-                        Case fldId.SyukkaKenpinFl : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
-                        Case fldId.Zeikomikingaku : .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 0D
-                        Case fldId.ZeinukiKingaku : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
-                        Case fldId.Zeinuki_SyoriKin : .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 0D
-                        Case fldId.Zeikomi_SyoriKin : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D  ' 20200729 add
-                        Case fldId.HacYoteiNum : .CellStyleNm = C_STYLENAME_YMD : .ValueAsNewRow = ""
-                        Case fldId.kikakuTitle : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case fldId.zanTanka : .CellStyleNm = C_STYLENAME_JUR : .ValueAsNewRow = 0D
-                        Case fldId.GenTankaInputKbn : .CellStyleNm = C_STYLENAME_TANKA : .ValueAsNewRow = 0D
-                        Case fldId.syohinBetuGenTanka : .CellStyleNm = C_STYLENAME_TANKA : .ValueAsNewRow = 0D
-                        Case fldId.syohinGen : .CellStyleNm = C_STYLENAME_TANKA : .ValueAsNewRow = 0D
-                        Case fldId.zaiMasterSakuseiKbn : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = genmZaikoYouhi.NotNeed
-                        Case fldId.GenkaHouhou : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = genmGenkaHou.StandardCost
-                        Case fldId.oyakoSetKbn : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = genmSetOyakoFl.Nasi
-                        Case fldId.syohinKongoCode : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case fldId.HinnTen_Suuryou : .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 0D
-                        Case fldId.HinnTen_ToriCode : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case fldId.HinnTen_ZaiKbn : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = genmHinSyuBnr.Hanbai
-                        Case fldId.HinnTen_NohinSaki : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0D
-                        Case fldId.HinnTen_NohinPrintKbn : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
-                        Case fldId.HinnTen_Tanka : .CellStyleNm = C_STYLENAME_TANKA : .ValueAsNewRow = 0D
-                        Case fldId.HinnTen_Budomari : .CellStyleNm = C_STYLENAME_TANKA : .ValueAsNewRow = 0D
-                        Case fldId.HinnTen_Genka : .CellStyleNm = C_STYLENAME_TANKA : .ValueAsNewRow = 0D
+                        Case fldId.MEI_SEQ : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
+                        Case fldId.JDATA_NO : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
+                        Case fldId.JCNTER : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
+                        Case fldId.JMEI_SEQ : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
+                        Case fldId.DENKU_CD : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
+                        Case fldId.SOUKO_CD : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
+                        Case fldId.Sou_SOUKO_KBN : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
+                        Case fldId.KAZEI_CD : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
+                        Case fldId.ZEIRIT : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
+                        Case fldId.ZEIOFF : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
+                        Case fldId.ZEI : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
+                        Case fldId.GEN_ZEIOFF : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
+                        Case fldId.GEN_ZEI : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
+                        Case fldId.HIN_SYU_CD : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
+                        Case fldId.HIN_SYU_BNR : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
+                        Case fldId.SIRSK_CD : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
+                        Case fldId.SIR_DATA_NO : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
+                        Case fldId.SYUKKA_FL : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
+                        Case fldId.SyukkaCnt_Other : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
+                        Case fldId.SyukkaSur_Other : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
+                        Case fldId.SyukkaKin_Other : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
+                        Case fldId.JyuSur : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
+                        Case fldId.JyuKin : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
+                        Case fldId.HENK_YMD_Min : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
+                        Case fldId.Hin_JIGYOU_CD : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
+                        Case fldId.Hin_TANI_JUR : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
+                        Case fldId.Hin_HGEN_TNK_NUKI_RENT : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
+                        Case fldId.Hin_MESSON_TNK_NUKI : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
+                        Case fldId.Hin_MESSON_TNK_KOMI : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
+                        Case fldId.Hin_ZAIKO_YOUHI : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
+                        Case fldId.Hin_GENKA_HOU : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
+                        Case fldId.SET_OYAKO_FL : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
+                        Case fldId.SET_OYA_DENKU_CD : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
+                        Case fldId.SET_OYA_SUR : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
+                        Case fldId.SET_OYA_HIN_SYU_CD : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
+                        Case fldId.SET_OYA_HIN_SYU_BNR : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
+                        Case fldId.SET_OYA_MEI_SEQ : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
+                        Case fldId.SET_OYA_MEI_KEY : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
+                        Case fldId.GenTnk_Standard : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
+                        Case fldId.GenTnk_LastSir : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
+                        Case fldId.GenTnk_SoukoAvg : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
                         Case Else
                             PO_ErrMsg = "スプレッド項目情報の設定ロジックに不具合がありました。（→ SetSpdFldInfo）" & vbNewLine & _
                                         "fldId列挙体の定義内容とSetSpdFldInfo関数の内部ロジックとの間で不整合が生じています。"
@@ -264,18 +255,18 @@ Partial Public Class FRM_D11_001
 
             With m_SpdInfo
                 ''//規格タイトル設定
-                spd1_Main.ColumnHeader.Cells(.Fld(fldId.SireCd).Dan, .Fld(fldId.SireCd).Retu).Value = gstrKIKAKU_TITLE
+                spd1_Main.ColumnHeader.Cells(.Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu).Value = gstrKIKAKU_TITLE
 
                 ''//棚番機能利用区分
                 If gunyUSE_SOUKO <> genmKyokaKbn.Ari Then
-                    With .Fld(fldId.SoukoCd)
+                    With .Fld(fldId.SOUKO_RM)
                         .IsYuko = False
                         .IsDisp = False
                         .IsSkip = True
                         spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
                     End With
-                    .Fld(fldId.Siire_ASURecoFLAG).IsYuko = False
-                    .Fld(fldId.Siire_GotanRecoFLAG).IsYuko = False
+                    .Fld(fldId.SOUKO_CD).IsYuko = False
+                    .Fld(fldId.Sou_SOUKO_KBN).IsYuko = False
                 End If
 
                 ''ハンディオプション対応有無区分 （必須）
@@ -287,8 +278,8 @@ Partial Public Class FRM_D11_001
                 Else
                     lblSyuKenpinFl_Title.Visible = False
                     lblSyukkaKenpinFl.Visible = False
-                    ' Blanks the header at Handy_FixeFl's position, column 14, row 1.
-                    With .Fld(fldId.Handy_FixeFl)
+                    ' Blanks the header at MEI_SYUKKA_KENPIN_FL's position, column 14, row 1.
+                    With .Fld(fldId.MEI_SYUKKA_KENPIN_FL)
                         .IsYuko = False
                         .IsDisp = False
                         .IsSkip = True

@@ -308,7 +308,7 @@ Partial Public Class FRM_D11_001
 
                 ' Types with no cash/credit setting stay visible for both cash and credit. All
                 ' others show only for the matching setting.
-                Case FKDef.genmGenKakeFl.gPGK_None, PI_GenkakeFl       '現掛区分が指定なしまたは指定区分と一致していれば表示
+                Case FKDef.genmGenKakeFl.None, PI_GenkakeFl       '現掛区分が指定なしまたは指定区分と一致していれば表示
 
                     cboEditor_Denku.Items(i).Visible = True
 
