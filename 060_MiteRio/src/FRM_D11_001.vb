@@ -163,7 +163,7 @@ Partial Public Class FRM_D11_001
     Private m_KazeiAll() As MDL_FK14.gtypFK14Kazei
 
     '期間単価マスタから読み込んだ単価一覧　Ver2.36で追加
-    Private m_KikanTnk As List(Of typKikanTnkOneHin)
+    Private m_KikanTnk As New List(Of typKikanTnkOneHin)
 
     '■採番された番号
     Private m_Saiban As typSaiban
@@ -190,7 +190,7 @@ Partial Public Class FRM_D11_001
     Private m_KazeiUri() As FK07.gtypFK07Kazei
 
     'Ver3.72
-    Private m_MeisaiInput_JLineNo As List(Of typMeiJLineNoInput)    '明細単位の自動設定
+    Private m_MeisaiInput_JLineNo As New List(Of typMeiJLineNoInput)    '明細単位の自動設定
     Private m_MeisaiInput_Hin As FK02.gtypHin_Rec                   'Ver5.49 追加入力フォームの位置とサイズ保存対応(m_MeisaiInput_Hin.HinMei削除) 
     Private m_MeisaiInput_Souko As FK02.gtypSouko_Rec
     Private m_MeisaiInput_Sirsk As FK02.gtypSirsk_Rec
@@ -202,7 +202,7 @@ Partial Public Class FRM_D11_001
     Private m_BdTotal As typBdTotal
 
     '金額端数計算用　前データバッファ　Ver2.01で追加
-    Private m_TaxLineOldData As List(Of CLS_D11_Uri.gtypUriBd)
+    Private m_TaxLineOldData As New List(Of CLS_D11_Uri.gtypUriBd)
 
     'Ver4.38 同時入力元情報バッファ
     Private m_DoujiSir_New As typDoujiSir()
