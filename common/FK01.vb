@@ -171,6 +171,8 @@ Partial Public Module FK01
 
     ''' <summary>設定ファイル（bin の FkHb.ini）</summary>
     Private Const C_SYS_INI As String = "FkHb.ini"
+    ''' <summary>会社なしの起動（メニューの会社データ作成 C01 が渡す会社コード）</summary>
+    Public Const C_KAISYA_NONE As String = "9999"
 
     ''' <summary>
     ''' システム共通の初期処理: reads the start arguments "&lt;KaiCd&gt; &lt;InpMan&gt; &lt;Tanmatu&gt;
@@ -227,8 +229,11 @@ Partial Public Module FK01
                     gstrKaiRyk = CStr(ds.Tables(0).Rows(0)("KAISYA_RYK"))
                     gstrFormCaption = "[" & gstrKaiCd & "] " & CStr(ds.Tables(0).Rows(0)("KAISYA_NM"))
                 Case Com01Def.Com01Err.Inv
-                    PO_ErrMsg = "会社コード[" & gstrKaiCd & "]は登録されていません。"
-                    Exit Try
+                    ' 9999: the menu's start of the company-data creation (C01), before any company of its own.
+                    If gstrKaiCd <> C_KAISYA_NONE Then
+                        PO_ErrMsg = "会社コード[" & gstrKaiCd & "]は登録されていません。"
+                        Exit Try
+                    End If
                 Case Else
                     PO_ErrMsg = "データベースに接続できませんでした。" & vbCrLf & gcnnMain.ErrorMessage
                     Exit Try
