@@ -97,7 +97,7 @@ Public Module FK11
     ''' </summary>
     Public Function GetRuikeiSum(ByVal PI_SoukoCd As String, ByVal PI_HinCd As String, ByVal PI_FromYmd As String, ByVal PI_ToYmd As String,
                                  ByRef PO_Sum As gtypFK11RuikeiSum, ByRef PO_ErrMsg As String, ByVal PI_DenBnr As String, ByVal PI_DataNo As Integer,
-                                 ByVal PI_Jogai As Boolean, ByVal PI_SirOnly As Boolean) As Integer
+                                 ByVal PI_Jogai As Boolean, Optional ByVal PI_SirOnly As Boolean = False) As Integer
         PO_ErrMsg = ""
         PO_Sum.Initialize()
         Try
