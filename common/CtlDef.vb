@@ -199,7 +199,7 @@ Public Module CtlDef
         Dim dMax As DateTime = DateTime.MaxValue
         Dim d As DateTime
         If DateTime.TryParseExact(PI_Min, New String() {"yyyy/MM/dd", "yyyyMMdd", "yyyy/MM/dd HH:mm:ss"}, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d) Then dMin = d
-        If DateTime.TryParseExact(PI_Max, New String() {"yyyy/MM/dd", "yyyyMMdd", "yyyy/MM/dd HH:mm:ss"}, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d) Then dMax = d.Date.AddDays(1).AddTicks(-1)
+        If DateTime.TryParseExact(PI_Max, New String() {"yyyy/MM/dd", "yyyyMMdd", "yyyy/MM/dd HH:mm:ss"}, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d) Then dMax = If(d.Date = DateTime.MaxValue.Date, DateTime.MaxValue, d.Date.AddDays(1).AddTicks(-1))
         If v >= dMin AndAlso v <= dMax Then Exit Sub
         Select Case InvalidValueKind(PI_Action)
             Case enmInvalidValueKind.Clear
