@@ -21,7 +21,7 @@ Module DeliveryData
     ''' </summary>
     Public Function GetData(ByRef PO_ErrMsg As String) As Integer
         ' Any Exit Try leaves this at Ret_Err.
-        Dim RtnInt As Integer = CommonDefs.Ret_Err
+        Dim RtnInt As Integer = Com01Rtn.C_ERROR
 
         Try
             PO_ErrMsg = ""
@@ -60,7 +60,7 @@ Module DeliveryData
 
             m_allData = Deliveries.Tables("AllData")
 
-            RtnInt = CommonDefs.Ret_Normal
+            RtnInt = Com01Rtn.C_NORMAL
 
         Catch ex As Exception
             ' Frame 0 is this method, so the message names GetData and its declaring type.
@@ -81,7 +81,7 @@ Module DeliveryData
     ''' </summary>
     Public Function GetData_Denpyo(ByRef PO_ErrMsg As String) As Integer
         Dim sql As New System.Text.StringBuilder
-        Dim RtnInt As Integer = CommonDefs.Ret_Err
+        Dim RtnInt As Integer = Com01Rtn.C_ERROR
 
         Try
             PO_ErrMsg = ""
@@ -128,7 +128,7 @@ Module DeliveryData
             sql.AppendLine(" ELSE 0 END AS HAISO_SORT_NO, ")
             ' This setting only affects lines that have no D91 row yet. Once a row is saved, its
             ' stored time is always shown.
-            If AppCommon.gunyHAISO_SET_DEFAULT_TIME = FKDef.genmHaisoDefaultTime.Empty Then
+            If AppCommon.gunyHAISO_SET_DEFAULT_TIME = FKDef.genmHaisoDefaultTime.None Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) = 0 THEN '' ")
                 sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(D91.HAISO_TIME,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TIME, ")
@@ -141,7 +141,7 @@ Module DeliveryData
             ' Default driver for lines without a D91 row: none, the slip's TAN_CD (FromDenpyo), or
             ' otherwise the district's staff member from M27_TIKU, falling back to the customer's
             ' EIG_TNT_CD when the district has none.
-            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Empty Then
+            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) = 0 THEN '' ")
                 sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(D91.HAISO_TAN_CD,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_CD, ")
@@ -158,7 +158,7 @@ Module DeliveryData
 
             ' The name column must follow the same setting and the same fallback order as
             ' HAISO_TAN_CD above, or the shown name will not belong to the shown code.
-            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Empty Then
+            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) = 0 THEN '' ")
                 ' The stored driver's name comes through HAI_TN, which is joined on
                 ' D91.HAISO_TAN_CD and not on the slip's staff member.
@@ -314,7 +314,7 @@ Module DeliveryData
             sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(D91.HAISO_SORT_NO, 1) ")
             sql.AppendLine(" ELSE 0 END AS HAISO_SORT_NO, ")
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TIME = FKDef.genmHaisoDefaultTime.Empty Then
+            If AppCommon.gunyHAISO_SET_DEFAULT_TIME = FKDef.genmHaisoDefaultTime.None Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) = 0 THEN '' ")
                 sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(D91.HAISO_TIME,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TIME, ")
@@ -324,7 +324,7 @@ Module DeliveryData
                 sql.AppendLine(" ELSE '' END AS HAISO_TIME, ")
             End If
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Empty Then
+            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) = 0 THEN '' ")
                 sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(D91.HAISO_TAN_CD,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_CD, ")
@@ -339,7 +339,7 @@ Module DeliveryData
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_CD, ")
             End If
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Empty Then
+            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) = 0 THEN '' ")
                 sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(HAI_TN.TAN_NM,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_RM, ")
@@ -479,7 +479,7 @@ Module DeliveryData
             sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN 1 ELSE ISNULL(D91_JYU.HAISO_SORT_NO, 1)  END) ")
             sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(D91_URI.HAISO_SORT_NO, 1) ")
             sql.AppendLine(" ELSE 0 END AS HAISO_SORT_NO, ")
-            If AppCommon.gunyHAISO_SET_DEFAULT_TIME = FKDef.genmHaisoDefaultTime.Empty Then
+            If AppCommon.gunyHAISO_SET_DEFAULT_TIME = FKDef.genmHaisoDefaultTime.None Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) = 0 THEN ")
                 sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN '' ELSE ISNULL(D91_JYU.HAISO_TIME,'') END) ")
                 sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(D91_URI.HAISO_TIME,'') ")
@@ -491,7 +491,7 @@ Module DeliveryData
                 sql.AppendLine(" ELSE '' END AS HAISO_TIME, ")
             End If
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Empty Then
+            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) = 0 THEN ")
                 sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN '' ELSE ISNULL(D91_JYU.HAISO_TAN_CD,'') END) ")
                 sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(D91_URI.HAISO_TAN_CD,'') ")
@@ -509,7 +509,7 @@ Module DeliveryData
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_CD, ")
             End If
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Empty Then
+            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) = 0 THEN ")
                 sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN '' ELSE ISNULL(HAI_TN_JYU.TAN_NM,'') END) ")
                 ' HAI_TN is joined on the sale's own D91 row and HAI_TN_JYU on the order's row.
@@ -656,7 +656,7 @@ Module DeliveryData
             sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN 1 ELSE ISNULL(D91_JYU.HAISO_SORT_NO, 1)  END) ")
             sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(D91_URI.HAISO_SORT_NO, 1) ")
             sql.AppendLine(" ELSE 0 END AS HAISO_SORT_NO, ")
-            If AppCommon.gunyHAISO_SET_DEFAULT_TIME = FKDef.genmHaisoDefaultTime.Empty Then
+            If AppCommon.gunyHAISO_SET_DEFAULT_TIME = FKDef.genmHaisoDefaultTime.None Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) = 0 THEN ")
                 sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN '' ELSE ISNULL(D91_JYU.HAISO_TIME,'') END) ")
                 sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(D91_URI.HAISO_TIME,'') ")
@@ -668,7 +668,7 @@ Module DeliveryData
                 sql.AppendLine(" ELSE '' END AS HAISO_TIME, ")
             End If
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Empty Then
+            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) = 0 THEN ")
                 sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN '' ELSE ISNULL(D91_JYU.HAISO_TAN_CD,'') END) ")
                 sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(D91_URI.HAISO_TAN_CD,'') ")
@@ -686,7 +686,7 @@ Module DeliveryData
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_CD, ")
             End If
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Empty Then
+            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) = 0 THEN ")
                 sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN '' ELSE ISNULL(HAI_TN_JYU.TAN_NM,'') END) ")
                 sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(HAI_TN.TAN_NM,'') ")
@@ -818,7 +818,7 @@ Module DeliveryData
             sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(D91.HAISO_SORT_NO, 1) ")
             sql.AppendLine(" ELSE 0 END AS HAISO_SORT_NO, ")
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TIME = FKDef.genmHaisoDefaultTime.Empty Then
+            If AppCommon.gunyHAISO_SET_DEFAULT_TIME = FKDef.genmHaisoDefaultTime.None Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) = 0 THEN '' ")
                 sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(D91.HAISO_TIME,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TIME, ")
@@ -829,7 +829,7 @@ Module DeliveryData
                 sql.AppendLine(" ELSE '' END AS HAISO_TIME, ")
             End If
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Empty Then
+            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) = 0 THEN '' ")
                 sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(D91.HAISO_TAN_CD,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_CD, ")
@@ -844,7 +844,7 @@ Module DeliveryData
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_CD, ")
             End If
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Empty Then
+            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) = 0 THEN '' ")
                 sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(HAI_TN.TAN_NM,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_RM, ")
@@ -991,7 +991,7 @@ Module DeliveryData
             sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN 1 ELSE ISNULL(D91_JYU.HAISO_SORT_NO, 1)  END) ")
             sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(D91_URI.HAISO_SORT_NO, 1) ")
             sql.AppendLine(" ELSE 0 END AS HAISO_SORT_NO, ")
-            If AppCommon.gunyHAISO_SET_DEFAULT_TIME = FKDef.genmHaisoDefaultTime.Empty Then
+            If AppCommon.gunyHAISO_SET_DEFAULT_TIME = FKDef.genmHaisoDefaultTime.None Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) = 0 THEN ")
                 sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN '' ELSE ISNULL(D91_JYU.HAISO_TIME,'') END) ")
                 sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(D91_URI.HAISO_TIME,'') ")
@@ -1003,7 +1003,7 @@ Module DeliveryData
                 sql.AppendLine(" ELSE '' END AS HAISO_TIME, ")
             End If
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Empty Then
+            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) = 0 THEN ")
                 sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN '' ELSE ISNULL(D91_JYU.HAISO_TAN_CD,'') END) ")
                 sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(D91_URI.HAISO_TAN_CD,'') ")
@@ -1021,7 +1021,7 @@ Module DeliveryData
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_CD, ")
             End If
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Empty Then
+            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) = 0 THEN ")
                 sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN '' ELSE ISNULL(HAI_TN_JYU.TAN_NM,'') END) ")
                 sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(HAI_TN.TAN_NM,'') ")
@@ -1175,7 +1175,7 @@ Module DeliveryData
             sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(D91.HAISO_SORT_NO, 1) ")
             sql.AppendLine(" ELSE 0 END AS HAISO_SORT_NO, ")
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TIME = FKDef.genmHaisoDefaultTime.Empty Then
+            If AppCommon.gunyHAISO_SET_DEFAULT_TIME = FKDef.genmHaisoDefaultTime.None Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) = 0 THEN '' ")
                 sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(D91.HAISO_TIME,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TIME, ")
@@ -1186,7 +1186,7 @@ Module DeliveryData
                 sql.AppendLine(" ELSE '' END AS HAISO_TIME, ")
             End If
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Empty Then
+            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) = 0 THEN '' ")
                 sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(D91.HAISO_TAN_CD,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_CD, ")
@@ -1201,7 +1201,7 @@ Module DeliveryData
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_CD, ")
             End If
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Empty Then
+            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) = 0 THEN '' ")
                 sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(HAI_TN.TAN_NM,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_RM, ")
@@ -1330,7 +1330,7 @@ Module DeliveryData
             sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN 1 ELSE ISNULL(D91_JYU.HAISO_SORT_NO, 1)  END) ")
             sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(D91_URI.HAISO_SORT_NO, 1) ")
             sql.AppendLine(" ELSE 0 END AS HAISO_SORT_NO, ")
-            If AppCommon.gunyHAISO_SET_DEFAULT_TIME = FKDef.genmHaisoDefaultTime.Empty Then
+            If AppCommon.gunyHAISO_SET_DEFAULT_TIME = FKDef.genmHaisoDefaultTime.None Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) = 0 THEN ")
                 sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN '' ELSE ISNULL(D91_JYU.HAISO_TIME,'') END) ")
                 sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(D91_URI.HAISO_TIME,'') ")
@@ -1342,7 +1342,7 @@ Module DeliveryData
                 sql.AppendLine(" ELSE '' END AS HAISO_TIME, ")
             End If
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Empty Then
+            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) = 0 THEN ")
                 sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN '' ELSE ISNULL(D91_JYU.HAISO_TAN_CD,'') END) ")
                 sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(D91_URI.HAISO_TAN_CD,'') ")
@@ -1360,7 +1360,7 @@ Module DeliveryData
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_CD, ")
             End If
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Empty Then
+            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) = 0 THEN ")
                 sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN '' ELSE ISNULL(HAI_TN_JYU.TAN_NM,'') END) ")
                 sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(HAI_TN.TAN_NM,'') ")
@@ -1525,7 +1525,7 @@ Module DeliveryData
                 Exit Try
             End If
 
-            RtnInt = CommonDefs.Ret_Normal
+            RtnInt = Com01Rtn.C_NORMAL
 
         Catch ex As Exception
             Dim sf As StackFrame = New StackTrace().GetFrame(0)
@@ -1546,7 +1546,7 @@ Module DeliveryData
         Dim sql As New System.Text.StringBuilder
         Dim Rtn As CommonDefs.Com01Err
         Dim RtnChk As Integer
-        Dim RtnInt As Integer = CommonDefs.Ret_Err
+        Dim RtnInt As Integer = Com01Rtn.C_ERROR
 
         Dim blnTrn As Boolean
 
@@ -1572,10 +1572,10 @@ Module DeliveryData
                     ' Ret_DataArean is reported as another terminal having inserted the row since
                     ' the search; any other value is reported as a read error.
                     RtnChk = Exist_D91_HAISO(PI_List(i), PO_ErrMsg)
-                    If RtnChk = CommonDefs.Ret_DataArean Then
+                    If RtnChk = Com01Rtn.C_NORMAL Then
                         PO_ErrMsg = PI_List(i).MESSAGE & "のデータは作業中に他の端末より同時更新されました。" & vbCrLf & "再検索して値を再設定してから更新してください。"
                         Exit Try
-                    ElseIf RtnChk <> CommonDefs.Ret_NoData Then
+                    ElseIf RtnChk <> Com01Rtn.C_ERROR_NOTFOUND Then
                         PO_ErrMsg = "配送データの読込でエラーが発生しました"
                         Exit Try
                     End If
@@ -1648,8 +1648,8 @@ Module DeliveryData
                     RtnChk = Exist_D91_HAISO(PI_List(i), PO_ErrMsg)
                     ' Ret_NoData means the row read at search time has since been deleted. Any
                     ' value other than Ret_DataArean stops the save.
-                    If RtnChk <> CommonDefs.Ret_DataArean Then
-                        If RtnChk = CommonDefs.Ret_NoData Then
+                    If RtnChk <> Com01Rtn.C_NORMAL Then
+                        If RtnChk = Com01Rtn.C_ERROR_NOTFOUND Then
                             PO_ErrMsg = PI_List(i).MESSAGE & "のデータは他の端末より削除されました。" & vbCrLf & "再検索して値を再設定してから更新してください。"
                         Else
                             PO_ErrMsg = "配送データの読込でエラーが発生しました"
@@ -1698,7 +1698,7 @@ Module DeliveryData
             ' and the Finally block rolls back.
             blnTrn = False
 
-            RtnInt = CommonDefs.Ret_Normal
+            RtnInt = Com01Rtn.C_NORMAL
 
         Catch ex As Exception
             Dim sf As StackFrame = New StackTrace().GetFrame(0)
@@ -1710,7 +1710,7 @@ Module DeliveryData
             ' Rollback happens only while a transaction is open and the method has not succeeded.
             ' That covers every Exit Try after BeginTrans and any exception, including one thrown
             ' by Commit.
-            If RtnInt <> CommonDefs.Ret_Normal And blnTrn Then
+            If RtnInt <> Com01Rtn.C_NORMAL And blnTrn Then
                 '# ロールバック
                 AppCommon.gcnnMain.RollBack()
                 blnTrn = False
@@ -1725,7 +1725,7 @@ Module DeliveryData
     Public Function Exist_D91_HAISO(ByRef PI_List As DeliveryRow, ByRef PO_ErrMsg As String) As Integer
         ' Reads the D91_HAISO row keyed by DEN_BNR_CD, DATA_NO, OUT_IN_KBN and the company code.
         ' The DataSet is always disposed in Finally.
-        Dim RtnInt As Integer = CommonDefs.Ret_Err
+        Dim RtnInt As Integer = Com01Rtn.C_ERROR
         Dim Rtn As CommonDefs.Com01Err
         Dim strSql As String
         Dim ds As DataSet = Nothing
@@ -1753,11 +1753,11 @@ Module DeliveryData
             Select Case Rtn
                 Case CommonDefs.Com01Err.Ok
                     If ds.Tables(0).Rows.Count > 0 Then
-                        RtnInt = CommonDefs.Ret_Normal
+                        RtnInt = Com01Rtn.C_NORMAL
                         Exit Try
                     End If
                 Case CommonDefs.Com01Err.Inv
-                    RtnInt = CommonDefs.Ret_NoData
+                    RtnInt = Com01Rtn.C_ERROR_NOTFOUND
             End Select
 
         Catch ex As Exception
@@ -1787,7 +1787,7 @@ Module DeliveryData
         ' same four key columns as the UPDATE.
         Dim Rtn As CommonDefs.Com01Err
         Dim sql As New System.Text.StringBuilder
-        Dim RtnInt As Integer = CommonDefs.Ret_Err
+        Dim RtnInt As Integer = Com01Rtn.C_ERROR
         Dim DS As DataSet = Nothing
 
         Try
@@ -1810,7 +1810,7 @@ Module DeliveryData
                 ' Inv, meaning no row was found, counts as success even though no lock is held.
                 ' Only LockErr and other errors stop the save.
                 If Rtn = CommonDefs.Com01Err.Inv Then
-                    RtnInt = CommonDefs.Ret_Normal
+                    RtnInt = Com01Rtn.C_NORMAL
                 Else
                     PO_ErrMsg = "ロックに失敗しました。"
                 End If
@@ -1818,7 +1818,7 @@ Module DeliveryData
                 ' DS is cleared after disposing here, so the Finally block skips a second Dispose.
                 DS.Dispose()
                 DS = Nothing
-                RtnInt = CommonDefs.Ret_Normal
+                RtnInt = Com01Rtn.C_NORMAL
             End If
 
 

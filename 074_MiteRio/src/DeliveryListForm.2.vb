@@ -9,7 +9,7 @@ Imports VBReportPaperManger
 Partial Public Class DeliveryListForm
     Inherits CommonBaseForm
 
-    Private m_SpdMouseDownFlg As Boolean = False
+    Private m_SpdMouseDownFlg As Boolean = False     'クリックにてセル編集できた時にはDOWNイベント後にENTERイベントがくるため
     Private m_SumiBackColor As Color = Color.LightGray
 
 #Region "コンストラクタ"

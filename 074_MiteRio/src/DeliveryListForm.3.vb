@@ -21,8 +21,8 @@ Partial Public Class DeliveryListForm
             txtHaisoTanCd.CdCheck()
 
 
-            m_Joken.SetKikanFr(Trim(txtKikanFr.Text))
-            m_Joken.SetKikanTo(Trim(txtKikanTo.Text))
+            m_Joken.SetKikanFr(Trim(txtKikanFr.Text.Replace("/", "")))
+            m_Joken.SetKikanTo(Trim(txtKikanTo.Text.Replace("/", "")))
             m_Joken.JigyouCd = CStr(cboJigyoCd.SelectedItem.Tag)
             m_Joken.HaisoTanCd = txtHaisoTanCd.Text
             m_Joken.HaisoNm_Like = Trim(txtHaisoNm.Text)
@@ -30,9 +30,9 @@ Partial Public Class DeliveryListForm
             m_Joken.chkGetIn = chkGetIn.Checked '処理区分[1:入荷]
             m_Joken.chkGetHaisoOnly = chkGetHaisoOnly.Checked '対象区分[0:配送伝票]
 
-            m_Joken.chkNoHaiYmdPri = chkNoHaiYmdPri.Checked
+            m_Joken.SkipDeliveryDatePriority = chkNoHaiYmdPri.Checked
 
-            m_Joken.chkNoHaiYmdPri = chkNoHaiYmdPri.Checked
+            m_Joken.SkipDeliveryDatePriority = chkNoHaiYmdPri.Checked
 
             ' chkKaiPage is the opposite of rdoHaiNoBetu. When it is True, ShowData adds the
             ' driver code to the group key.

@@ -57,7 +57,7 @@ Partial Public Class DeliveryListForm
             Else
                 ' On success gusrFK02_Tanto holds the staff record. The staff name is also
                 ' added to the sheet name.
-                If FK02_Search_Tanto(PI_dr("HAISO_TAN_CD"), False, FK02.FK02Siyokbn.SiyoAll, "", "") = COM_SUCCESS Then
+                If FK02_Search_Tanto(PI_dr("HAISO_TAN_CD"), False, FK02.FK02Siyokbn.SiyoAll, "", "") = C_NORMAL Then
                     .Cell("**改ページ_配送担当者名").Value = "配送担当者： " & gusrFK02_Tanto.TAN_NM
                     If PI_ReplaceKaiSheetNm Then                                       '改シート名称に設定値を書き込むかのFlag
                         .Cell("**エクセル出力時改シート名").Value = PI_dr("HAISO_YMD") & "-" & PI_dr("HAISO_NO") & "-" _
@@ -95,14 +95,14 @@ Partial Public Class DeliveryListForm
     ''' <summary>
     ''' レジストリ読込
     ''' </summary>
-    ''' <returns>COM_SUCCESS:成功 COM_ERR:失敗</returns>
+    ''' <returns>C_NORMAL:成功 C_ERROR:失敗</returns>
     Private Function ReadIni() As Integer
         Dim strMSG As String = ""
-        Dim rtn As Integer = COM_ERR
+        Dim rtn As Integer = C_ERROR
 
         Try
 
-            rtn = COM_SUCCESS
+            rtn = C_NORMAL
 
         Catch ex As Exception
             ' Frame 0 of a stack trace taken here is this method, so the message names the
@@ -122,14 +122,14 @@ Partial Public Class DeliveryListForm
     ''' <summary>
     ''' レジストリ書込
     ''' </summary>
-    ''' <returns>COM_SUCCESS:成功 COM_ERR:失敗</returns>
+    ''' <returns>C_NORMAL:成功 C_ERROR:失敗</returns>
     Private Function WriteIni() As Integer
         Dim strMSG As String = ""
-        Dim rtn As Integer = COM_ERR
+        Dim rtn As Integer = C_ERROR
 
         Try
 
-            rtn = COM_SUCCESS
+            rtn = C_NORMAL
 
         Catch ex As Exception
             strMSG = ex.Message & vbCrLf & vbCrLf _
@@ -212,7 +212,7 @@ Partial Public Class DeliveryListForm
             ' 権限チェック
             rtn = AppCommon.FK01_GetKengen(strStartPGID, AppCommon.gstrInpMan, prog, strMSG)
             ' On failure FK01_GetKengen leaves its reason in strMSG, which Finally shows.
-            If rtn <> COM_SUCCESS Then Exit Sub
+            If rtn <> C_NORMAL Then Exit Sub
 
             ' EXE実行パスの取得
             strPath = ""
@@ -240,7 +240,7 @@ Partial Public Class DeliveryListForm
             ' プログラム起動
             Dim hWnd As IntPtr
             rtn = AppCommon.FK01_FncCheckHyojiPG(strStartPGID, hWnd, strMSG)
-            If rtn < COM_SUCCESS Then
+            If rtn < C_NORMAL Then
                 Exit Sub
             End If
             ' 15 means the target entry screen is already shown on this terminal.
@@ -253,10 +253,10 @@ Partial Public Class DeliveryListForm
             Dim errFActiveTaskName As String = ""
             Dim errStartPGID As String = ""
             rtn = AppCommon.FK01_FncEntry_PGID(strStartPGID, errFActiveTaskName, errStartPGID, strMSG, False)
-            If rtn <> COM_SUCCESS Then
+            If rtn <> C_NORMAL Then
                 ' A positive return means another terminal holds the program. A negative one
                 ' keeps the message from the call.
-                If rtn > COM_SUCCESS Then
+                If rtn > C_NORMAL Then
                     strMSG = "他の端末で 『" & errStartPGID & "』 が起動されているため、" & vbCrLf & _
                              "この端末で 『" & strPGTitle & "入力』 を起動することはできません。"
                 End If
@@ -279,7 +279,7 @@ Partial Public Class DeliveryListForm
             While (True)
                 Threading.Thread.Sleep(100)
                 rtn = ReadPgHandle(strStartPGID, strMSG)
-                If rtn = COM_SUCCESS Then
+                If rtn = C_NORMAL Then
                     Exit While
                 ElseIf rtn = 15 Then
                     Count = Count + 1

@@ -52,7 +52,6 @@ Partial Public Class DeliveryListForm
     Private Const C_DSN_MEISAI_CNT2 As Integer = 20
 
     ' 紙リセット用定数
-    Public Const C_XLS_CONVERT_FILENM As String = "\SeldaFen_HenkanMacro.xlsm"
     ''' <summary>
     ''' Public, so other forms can read these two names as well as this one.
     ''' </summary>
@@ -94,10 +93,6 @@ Partial Public Class DeliveryListForm
     Private m_curRow As Integer
     Private m_curCol As Integer
     Private m_curEditor As Control
-    Private m_SpdMouseDownFlg As Boolean     'クリックにてセル編集できた時にはDOWNイベント後にENTERイベントがくるため
-
-    Private m_SumiBackColor As Color
-
     Public m_ExcelTemplateNm As String
 
 #End Region

@@ -66,7 +66,7 @@ Module MDL_LG02_Main
                 AppCommon.gstrPgID = C_PG_ID
                 ' On failure, Exit Try skips the log, the window and FK01_Finalize. The ErrMsg
                 ' filled here is shown in Finally, and the mutex is still released.
-                If AppCommon.FK01_Initialize(True, ErrMsg) <> AppCommon.ExitStatus.Normal Then
+                If AppCommon.FK01_Initialize(True, ErrMsg) <> Com01Rtn.C_NORMAL Then
                     '戻る
                     Exit Try
                 End If
