@@ -8,10 +8,19 @@ Namespace LG01
 
     ''' <summary>
     ''' 商品予定表 (LG01): one test per job of the screen, on the rental slips and opening stock of
-    ''' db/data.sql (R0001: 5 in stock, 売上 900002 returned 12/05, 受注 900001 for 12/03..12/10).
+    ''' LgData (LG001: 5 in stock, 売上 910002 returned 12/05, 受注 910001 for 12/03..12/10).
     ''' </summary>
     <Collection("LG")>
     Public Class LG01JobTests
+        Implements IDisposable
+
+        Private ReadOnly m_pgId As String = FK01.gstrPgID
+
+        ''' <summary>Puts the program id back as the test found it and takes the test's rows away.</summary>
+        Public Sub Dispose() Implements IDisposable.Dispose
+            FK01.gstrPgID = m_pgId
+            LG.LgData.Clear()
+        End Sub
 
         <Fact>
         Public Sub Start_FromTheMenusCommandLine_ShowsTheScreen()
@@ -33,9 +42,9 @@ Namespace LG01
                            s.Search("2026/12/01")
                            s.Driver.Check()
                            Assert.Equal("", s.Driver.AllMessages())
-                           Assert.Equal("電動ドリル", s.Ctl(Of Label)("lblHinRm").Text)
-                           Assert.Equal("返済|売No.900002|000001|山田建設|2026/12/02|2026/12/05|本社倉庫", s.Cells(0, 1, 7))
-                           Assert.Equal("受残|受No.900001|000001|山田建設|2026/12/03|2026/12/10|本社倉庫", s.Cells(1, 1, 7))
+                           Assert.Equal("LG試験ドリル", s.Ctl(Of Label)("lblHinRm").Text)
+                           Assert.Equal("返済|売No.910002|LG0001|LG試験建設|2026/12/02|2026/12/05|本社倉庫", s.Cells(0, 1, 7))
+                           Assert.Equal("受残|受No.910001|LG0001|LG試験建設|2026/12/03|2026/12/10|本社倉庫", s.Cells(1, 1, 7))
                            ' Days 12/01..12/07 from column 8: lent, returned on 12/05, ordered from 12/03.
                            Assert.Equal("|1.00|1.00|1.00|1.00||", s.Cells(0, 8, 7))
                            Assert.Equal("||2.00|2.00|2.00|2.00|2.00", s.Cells(1, 8, 7))
@@ -93,7 +102,7 @@ Namespace LG01
                                Dim ws As ExcelWorksheet = pkg.Workbook.Worksheets(1)
                                Assert.Equal("期間：2026/12/01～2026/12/08", CStr(ws.Cells("B2").Value))
                                Assert.Equal("返済", CStr(ws.Cells("B10").Value))
-                               Assert.Equal("売No.900002", CStr(ws.Cells("C10").Value))
+                               Assert.Equal("売No.910002", CStr(ws.Cells("C10").Value))
                                Assert.Equal("受残", CStr(ws.Cells("B11").Value))
                                Assert.Equal(1D, CDec(ws.Cells("J10").Value))
                                Assert.Equal(2D, CDec(ws.Cells("K11").Value))

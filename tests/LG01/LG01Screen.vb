@@ -17,7 +17,10 @@ Namespace LG01
         ''' <summary>The screen as a new user sees it (PI_Fresh: no settings kept from an earlier close).</summary>
         Public Sub New(Optional ByVal PI_Fresh As Boolean = True)
             LG.LgEnv.Init("LG01")
-            If PI_Fresh Then IO.File.Delete(FK01.gstrMyPgIniFullPath)
+            If PI_Fresh Then
+                IO.File.Delete(FK01.gstrMyPgIniFullPath)
+                LG.LgData.Seed()
+            End If
             Form = New ProductScheduleForm()
             Form.Show()
             Ui.Pump(Function() Form.Visible AndAlso Form.IsHandleCreated, 10000, "the screen to show")
@@ -35,7 +38,7 @@ Namespace LG01
         End Property
 
         ''' <summary>Product PI_HinCd, period from PI_Fr (yyyy/MM/dd), the period radio PI_Radio checked, then 検索 clicked.</summary>
-        Public Sub Search(ByVal PI_Fr As String, Optional ByVal PI_Radio As String = "radKikan1Week", Optional ByVal PI_To As String = Nothing, Optional ByVal PI_HinCd As String = "R0001")
+        Public Sub Search(ByVal PI_Fr As String, Optional ByVal PI_Radio As String = "radKikan1Week", Optional ByVal PI_To As String = Nothing, Optional ByVal PI_HinCd As String = "LG001")
             Ctl(Of Control)("txtHinCd").Text = PI_HinCd
             Ctl(Of RadioButton)(PI_Radio).Checked = True
             Ctl(Of Control)("txtKikanFr").Text = PI_Fr

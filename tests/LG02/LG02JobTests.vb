@@ -13,6 +13,15 @@ Namespace LG02
     ''' </summary>
     <Collection("LG")>
     Public Class LG02JobTests
+        Implements IDisposable
+
+        Private ReadOnly m_pgId As String = FK01.gstrPgID
+
+        ''' <summary>Puts the program id back as the test found it and takes the test's slips away.</summary>
+        Public Sub Dispose() Implements IDisposable.Dispose
+            FK01.gstrPgID = m_pgId
+            LG02Data.Clear()
+        End Sub
 
         Private Const ColMemo1 As Integer = 17
 
@@ -33,7 +42,7 @@ Namespace LG02
                            ' Per day a heading, then its slips: out on day 1 (order), day 2 (sale), in on day 5.
                            Assert.Equal(LG02Data.Day(1) & " - [配達・引取] No.1", s.Cells(0, 5, 1))
                            Assert.Equal("900201|0||4|出||受注|900201|" & LG02Data.Day(1) & "|1|1", s.Cells(1, 3, 11))
-                           Assert.Equal("現場A|東京都千代田区丸の内1-1", s.Cells(1, 22, 2))
+                           Assert.Equal("LG配送現場A|東京都千代田区丸の内1-1", s.Cells(1, 22, 2))
                            Assert.Equal("売上|900201|" & LG02Data.Day(2), s.Cells(3, 9, 3))
                            Assert.Equal("入||受注|900201|" & LG02Data.Day(5), s.Cells(5, 7, 5))
                            Assert.Equal(6, s.Sheet.RowCount)
@@ -144,7 +153,7 @@ Namespace LG02
                 Assert.Equal("配送・引取リスト", ws.Name)
                 ' One page (57 rows) per day and delivery No after the template's first page.
                 Assert.Equal("配送日： " & Today.AddDays(1).ToString("yyyy年MM月dd日"), CStr(ws.Cells("B60").Value))
-                Assert.Equal("出|現場A|午前中に搬入|受注|高所作業台", String.Join("|", New String() {"C68", "F68", "M68", "O68", "R68"}.Select(Function(a) CStr(ws.Cells(a).Value).Trim())))
+                Assert.Equal("出|LG配送現場A|午前中に搬入|受注|高所作業台", String.Join("|", New String() {"C68", "F68", "M68", "O68", "R68"}.Select(Function(a) CStr(ws.Cells(a).Value).Trim())))
                 Assert.Equal("配送日： " & Today.AddDays(2).ToString("yyyy年MM月dd日"), CStr(ws.Cells("B117").Value))
                 Assert.Equal("売上", CStr(ws.Cells("O125").Value))
             End Using
@@ -166,7 +175,7 @@ Namespace LG02
                            Ui.PumpFor(300)
                            Using pkg As New ExcelPackage(New FileInfo(file))
                                Dim ws As ExcelWorksheet = pkg.Workbook.Worksheets(1)
-                               Assert.Equal("現場A", CStr(ws.Cells("F68").Value).Trim())
+                               Assert.Equal("LG配送現場A", CStr(ws.Cells("F68").Value).Trim())
                                Assert.Equal("900201-1", CStr(ws.Cells("P68").Value))
                            End Using
                        End Using

@@ -40,8 +40,9 @@ Namespace LG02
             End Get
         End Property
 
-        ''' <summary>Period PI_Fr..PI_To (yyyy/MM/dd), then 表示 clicked.</summary>
+        ''' <summary>The test's slips (配送/引取先名 LG配送), period PI_Fr..PI_To (yyyy/MM/dd), then 表示 clicked.</summary>
         Public Sub Search(ByVal PI_Fr As String, ByVal PI_To As String)
+            Ctl(Of Control)("txtHaisoNm").Text = LG02Data.NameLike
             Ctl(Of Control)("txtKikanFr").Text = PI_Fr
             Ctl(Of Control)("txtKikanTo").Text = PI_To
             Ctl(Of Button)("btnSearch").PerformClick()

@@ -7,11 +7,20 @@ Imports Xunit
 Namespace LG03
 
     ''' <summary>
-    ''' 貸出照会 (LG03): one test per job of the screen, on the rental slips of db/data.sql (受注
-    ''' 900001 受残, 売上 900001 貸中, 売上 900002 返済, 修理 900001 修中, December 2026).
+    ''' 貸出照会 (LG03): one test per job of the screen, on the rental slips of LgData (受注 910001
+    ''' 受残, 売上 910001 貸中, 売上 910002 返済, 修理 910001 修中, December 2026).
     ''' </summary>
     <Collection("LG")>
     Public Class LG03JobTests
+        Implements IDisposable
+
+        Private ReadOnly m_pgId As String = FK01.gstrPgID
+
+        ''' <summary>Puts the program id back as the test found it and takes the test's rows away.</summary>
+        Public Sub Dispose() Implements IDisposable.Dispose
+            FK01.gstrPgID = m_pgId
+            LG.LgData.Clear()
+        End Sub
 
         <Fact>
         Public Sub Start_FromTheMenusCommandLine_ShowsTheScreen()
@@ -26,7 +35,7 @@ Namespace LG03
                            s.Search("2026/12/01")
                            s.Driver.Check()
                            Assert.Equal("", s.Driver.AllMessages())
-                           Assert.Equal("#:R0001 電動ドリル 充電式 18V 返済:売No.900002 受残:受No.900001 #:R0002 高所作業台 天板高さ 1.5m 貸中:売No.900001 #:R0003 発電機　２ｋＶＡ インバーター式 修中:修No.900001", s.Rows())
+                           Assert.Equal("#:LG001 LG試験ドリル 充電式 返済:売No.910002 受残:受No.910001 #:LG002 LG試験作業台 1.5m 貸中:売No.910001 #:LG003 LG試験発電機 2kVA 修中:修No.910001", s.Rows())
                            ' 12/01 onwards: returned 12/02..12/05, ordered 12/03..12/10, on loan 12/01..12/15.
                            Assert.Equal(".■■■■...............", s.Days(1, 20))
                            Assert.Equal("..■■■■■■■■..........", s.Days(2, 20))
@@ -34,10 +43,10 @@ Namespace LG03
                            ' One month from 12/01: 31 day columns after the 12 fixed ones.
                            Assert.Equal(12 + 31, s.Sheet.ColumnCount)
 
-                           ' Per customer: one heading for 山田建設 with its three slips; repairs are left out.
+                           ' Per customer: one heading for LG試験建設 with its three slips; repairs are left out.
                            s.Ctl(Of RadioButton)("rdoTokskBetsu").Checked = True
                            s.Search("2026/12/01")
-                           Assert.Equal("#:000001 山田建設株式会社 貸中:売No.900001 返済:売No.900002 受残:受No.900001", s.Rows())
+                           Assert.Equal("#:LG0001 LG試験建設 貸中:売No.910001 返済:売No.910002 受残:受No.910001", s.Rows())
                        End Using
                    End Sub)
         End Sub
@@ -88,9 +97,9 @@ Namespace LG03
                                Assert.Equal("期間：2026/12/01～2026/12/08", CStr(ws.Cells("B2").Value))
                                Assert.Equal("01", CStr(ws.Cells("M8").Value))
                                ' The first product's heading, then its returned slip with its days.
-                               Assert.Equal("R0001 電動ドリル 充電式 18V", CStr(ws.Cells("B10").Value).Trim())
+                               Assert.Equal("LG001 LG試験ドリル 充電式", CStr(ws.Cells("B10").Value).Trim())
                                Assert.Equal("返済", CStr(ws.Cells("B11").Value))
-                               Assert.Equal("売No.900002", CStr(ws.Cells("C11").Value))
+                               Assert.Equal("売No.910002", CStr(ws.Cells("C11").Value))
                                Assert.Equal("■", CStr(ws.Cells("N11").Value))
                                Assert.Null(ws.Cells("M11").Value)
                            End Using
@@ -136,14 +145,14 @@ Namespace LG03
                            Assert.False(s.Ctl(Of CheckBox)("chkSyuKasi").Enabled)
                            Assert.True(s.Ctl(Of CheckBox)("chkSyuZan").Checked)
                            s.Search("2026/12/01")
-                           Assert.Equal("#:R0001 電動ドリル 充電式 18V 受残:受No.900001", s.Rows())
+                           Assert.Equal("#:LG001 LG試験ドリル 充電式 受残:受No.910001", s.Rows())
                            ' 貸出実績: the loans, returns and repairs, not the order balance.
                            s.Ctl(Of RadioButton)("rdoKasiJisk").Checked = True
                            Assert.False(s.Ctl(Of CheckBox)("chkSyuZan").Checked)
                            s.Search("2026/12/01")
                            Assert.DoesNotContain("受残", s.Rows())
-                           Assert.Contains("貸中:売No.900001", s.Rows())
-                           Assert.Contains("修中:修No.900001", s.Rows())
+                           Assert.Contains("貸中:売No.910001", s.Rows())
+                           Assert.Contains("修中:修No.910001", s.Rows())
                        End Using
                    End Sub)
         End Sub

@@ -17,7 +17,10 @@ Namespace LG03
         ''' <summary>The screen as a new user sees it (PI_Fresh: no settings kept from an earlier close).</summary>
         Public Sub New(Optional ByVal PI_Fresh As Boolean = True)
             LG.LgEnv.Init("LG03")
-            If PI_Fresh Then IO.File.Delete(FK01.gstrMyPgIniFullPath)
+            If PI_Fresh Then
+                IO.File.Delete(FK01.gstrMyPgIniFullPath)
+                LG.LgData.Seed()
+            End If
             Form = New LendingInquiryForm()
             Form.Show()
             Ui.Pump(Function() Form.Visible AndAlso Form.IsHandleCreated, 10000, "the screen to show")
@@ -34,8 +37,9 @@ Namespace LG03
             End Get
         End Property
 
-        ''' <summary>Period from PI_Fr (yyyy/MM/dd), the period radio PI_Radio checked, then 検索 clicked.</summary>
+        ''' <summary>The test's products (品名 LG試験), period from PI_Fr (yyyy/MM/dd), the period radio PI_Radio checked, then 検索 clicked.</summary>
         Public Sub Search(ByVal PI_Fr As String, Optional ByVal PI_Radio As String = "radKikan1Month", Optional ByVal PI_To As String = Nothing)
+            Ctl(Of Control)("txtHinmei").Text = LG.LgData.NameLike
             Ctl(Of RadioButton)(PI_Radio).Checked = True
             Ctl(Of Control)("txtKikanFr").Text = PI_Fr
             If PI_To IsNot Nothing Then Ctl(Of Control)("txtKikanTo").Text = PI_To

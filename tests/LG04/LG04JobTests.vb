@@ -8,12 +8,21 @@ Namespace LG04
 
     ''' <summary>
     ''' 日別在庫照会 (LG04): one test per job of the screen, on the rental slips and opening stock of
-    ''' db/data.sql (R0001: 5 in stock, 1 lent 12/02..12/05, 2 ordered for 12/03..12/10).
+    ''' LgData (LG001: 5 in stock, 1 lent 12/02..12/05, 2 ordered for 12/03..12/10).
     ''' </summary>
     <Collection("LG")>
     Public Class LG04JobTests
+        Implements IDisposable
 
-        Private Const RowR0001 As Integer = 4
+        Private ReadOnly m_pgId As String = FK01.gstrPgID
+
+        ''' <summary>Puts the program id back as the test found it and takes the test's rows away.</summary>
+        Public Sub Dispose() Implements IDisposable.Dispose
+            FK01.gstrPgID = m_pgId
+            LG.LgData.Clear()
+        End Sub
+
+        Private Const RowLG001 As Integer = 0
 
         <Fact>
         Public Sub Start_FromTheMenusCommandLine_ShowsTheScreen()
@@ -30,19 +39,19 @@ Namespace LG04
                            Assert.Equal("", s.Driver.AllMessages())
                            ' Two rows per product: its code, names and stock, then the lent quantity
                            ' and (second row) the expected stock of each day 12/01..12/07.
-                           Assert.Equal(10, s.Sheet.RowCount)
-                           Assert.Equal("R0001|電動ドリル|充電式 18V", s.Cells(RowR0001, 2, 3))
-                           Assert.Equal("5.00|0.00|1.00|3.00|3.00|3.00|2.00|2.00", s.Cells(RowR0001, 6, 8))
-                           Assert.Equal("5.00|4.00|2.00|2.00|2.00|3.00|3.00", s.Cells(RowR0001 + 1, 7, 7))
-                           ' On loan 12/01..12/15: the stock of R0002 is 3 - 1 every day.
-                           Assert.Equal("2.00|2.00|2.00|2.00|2.00|2.00|2.00", s.Cells(RowR0001 + 3, 7, 7))
+                           Assert.Equal(6, s.Sheet.RowCount)
+                           Assert.Equal("LG001|LG試験ドリル|充電式", s.Cells(RowLG001, 2, 3))
+                           Assert.Equal("5.00|0.00|1.00|3.00|3.00|3.00|2.00|2.00", s.Cells(RowLG001, 6, 8))
+                           Assert.Equal("5.00|4.00|2.00|2.00|2.00|3.00|3.00", s.Cells(RowLG001 + 1, 7, 7))
+                           ' On loan 12/01..12/15: the stock of LG002 is 3 - 1 every day.
+                           Assert.Equal("2.00|2.00|2.00|2.00|2.00|2.00|2.00", s.Cells(RowLG001 + 3, 7, 7))
 
                            ' Without the order balance and the return dates ahead, and for one product.
                            s.Ctl(Of CheckBox)("chkHtuData").Checked = False
-                           s.Ctl(Of Control)("txtHinCd").Text = "R0001"
+                           s.Ctl(Of Control)("txtHinCd").Text = "LG001"
                            s.Search("2026/12/01")
                            Assert.Equal(2, s.Sheet.RowCount)
-                           Assert.Equal("R0001", s.Cells(0, 2, 1))
+                           Assert.Equal("LG001", s.Cells(0, 2, 1))
                        End Using
                    End Sub)
         End Sub
@@ -56,11 +65,11 @@ Namespace LG04
                                         TestEnv.KaiCd, FK01.gstrTanmatu, Process.GetCurrentProcess().Id)
                            Try
                                Dim spd As FarPoint.Win.Spread.FpSpread = s.Ctl(Of FarPoint.Win.Spread.FpSpread)("spdMain")
-                               Ui.CallPrivate(s.Form, "spdMain_CellDoubleClick", spd, New FarPoint.Win.Spread.CellClickEventArgs(Nothing, RowR0001, 2, 0, 0, MouseButtons.Left, False, False))
+                               Ui.CallPrivate(s.Form, "spdMain_CellDoubleClick", spd, New FarPoint.Win.Spread.CellClickEventArgs(Nothing, RowLG001, 2, 0, 0, MouseButtons.Left, False, False))
                                Ui.PumpFor(100)
                                Assert.Equal("商品予定表は表示中です。先に閉じてください", s.Driver.AllMessages())
                                ' The second row of a product (no code) starts nothing.
-                               Ui.CallPrivate(s.Form, "spdMain_CellDoubleClick", spd, New FarPoint.Win.Spread.CellClickEventArgs(Nothing, RowR0001 + 1, 2, 0, 0, MouseButtons.Left, False, False))
+                               Ui.CallPrivate(s.Form, "spdMain_CellDoubleClick", spd, New FarPoint.Win.Spread.CellClickEventArgs(Nothing, RowLG001 + 1, 2, 0, 0, MouseButtons.Left, False, False))
                                Ui.PumpFor(100)
                                Assert.Equal(1, s.Driver.Messages.Count)
                            Finally
@@ -74,7 +83,7 @@ Namespace LG04
         Public Sub F10_SavesTheStockAsExcel()
             Ui.Run(Sub()
                        Using s As New LG04Screen
-                           s.Ctl(Of Control)("txtHinCd").Text = "R0001"
+                           s.Ctl(Of Control)("txtHinCd").Text = "LG001"
                            s.Search("2026/12/01")
                            Dim file As String = Path.Combine(LG.LgEnv.WorkDir, "lg04_out.xlsx")
                            IO.File.Delete(file)
@@ -86,8 +95,8 @@ Namespace LG04
                            Using pkg As New ExcelPackage(New FileInfo(file))
                                Dim ws As ExcelWorksheet = pkg.Workbook.Worksheets(1)
                                Assert.Equal("期間：2026/12/01～2026/12/08", CStr(ws.Cells("B2").Value))
-                               Assert.Equal("R0001", CStr(ws.Cells("B9").Value))
-                               Assert.Equal("電動ドリル", CStr(ws.Cells("C9").Value))
+                               Assert.Equal("LG001", CStr(ws.Cells("B9").Value))
+                               Assert.Equal("LG試験ドリル", CStr(ws.Cells("C9").Value))
                                Assert.Equal("5.00", CStr(ws.Cells("F9").Value))
                                ' 12/02: 1 lent, 4 expected in stock.
                                Assert.Equal("1.00", CStr(ws.Cells("H9").Value))
