@@ -80,6 +80,45 @@ Namespace LG04
         End Sub
 
         <Fact>
+        Public Sub DoubleClick_StartsTheProductScheduleOfThatProduct()
+            ' The programs start each other by their exe names, from the program folder (the menu's).
+            Dim cwd As String = Environment.CurrentDirectory
+            Dim pid As Integer = 0
+            Try
+                Environment.CurrentDirectory = TestEnv.BinDir
+                Ui.Run(Sub()
+                           Using s As New LG04Screen
+                               s.Search("2026/12/01")
+                               Ui.CallPrivate(s.Form, "spdMain_CellDoubleClick", s.Ctl(Of FarPoint.Win.Spread.FpSpread)("spdMain"), New FarPoint.Win.Spread.CellClickEventArgs(Nothing, RowLG001, 2, 0, 0, MouseButtons.Left, False, False))
+                               Ui.PumpFor(100)
+                               s.Driver.Check()
+                               Assert.Equal("", s.Driver.AllMessages())
+                           End Using
+                       End Sub)
+                ' FkHb_LG01.exe shows its screen (for LG001, searched) and registers it on this terminal.
+                Dim sw As Stopwatch = Stopwatch.StartNew()
+                Dim dt As DataTable
+                Do
+                    dt = TestEnv.Query("SELECT PROCESS_ID FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TLG04' AND PG_ID = 'LG01' AND HWND <> 0", TestEnv.KaiCd)
+                    If dt.Rows.Count > 0 OrElse sw.Elapsed.TotalSeconds > 60 Then Exit Do
+                    Threading.Thread.Sleep(200)
+                Loop
+                Assert.Equal(1, dt.Rows.Count)
+                pid = CInt(dt.Rows(0)(0))
+                Assert.Equal(1, TestEnv.Query("SELECT 1 FROM C16_OPERATION_LOG WHERE KAISYA_CD = @p0 AND TANMATU = 'TLG04' AND PG_ID = 'LG01' AND SYORI = N'検索'", TestEnv.KaiCd).Rows.Count)
+            Finally
+                Environment.CurrentDirectory = cwd
+                If pid <> 0 Then
+                    Try
+                        Process.GetProcessById(pid).Kill()
+                    Catch ex As ArgumentException
+                    End Try
+                End If
+                TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TLG04'", TestEnv.KaiCd)
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub F10_SavesTheStockAsExcel()
             Ui.Run(Sub()
                        Using s As New LG04Screen
