@@ -14,9 +14,15 @@ Namespace F02
         Implements IDisposable
 
         Private ReadOnly m_saved As Dictionary(Of Reflection.FieldInfo, Object) = TestEnv.SaveGlobals()
+        ' The opening stock of db/data.sql, which the other programs' tests read: put back after each test.
+        Private ReadOnly m_opening As DataTable = TestEnv.Query("SELECT SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, HIN_SYU_CD, SUR, INPMAN FROM R31_SOUKO_HIN WHERE KAISYA_CD = @p0 AND DEN_BNR_CD = '' AND DATA_NO = 0", TestEnv.KaiCd)
 
         Public Sub Dispose() Implements IDisposable.Dispose
             F02Screen.ClearOpening()
+            For Each r As DataRow In m_opening.Rows
+                TestEnv.Exec("INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, DEN_BNR_CD, DATA_NO, HIN_SYU_CD, SUR, INPMAN) VALUES (@p0, @p1, @p2, @p3, @p4, '', 0, @p5, @p6, @p7)",
+                             TestEnv.KaiCd, r("SOUKO_CD"), r("HIN_CD"), r("DEN_YMD"), r("INOUT_YMD"), r("HIN_SYU_CD"), r("SUR"), r("INPMAN"))
+            Next
             TestEnv.RestoreGlobals(m_saved)
         End Sub
 

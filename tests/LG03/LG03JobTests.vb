@@ -12,6 +12,14 @@ Namespace LG03
     ''' </summary>
     <Collection("LG")>
     Public Class LG03JobTests
+        Implements IDisposable
+
+        Private ReadOnly m_pgId As String = FK01.gstrPgID
+
+        ''' <summary>Gives the program id back as the test found it (other tests read the globals).</summary>
+        Public Sub Dispose() Implements IDisposable.Dispose
+            FK01.gstrPgID = m_pgId
+        End Sub
 
         <Fact>
         Public Sub Start_FromTheMenusCommandLine_ShowsTheScreen()

@@ -12,6 +12,14 @@ Namespace LG04
     ''' </summary>
     <Collection("LG")>
     Public Class LG04JobTests
+        Implements IDisposable
+
+        Private ReadOnly m_pgId As String = FK01.gstrPgID
+
+        ''' <summary>Gives the program id back as the test found it (other tests read the globals).</summary>
+        Public Sub Dispose() Implements IDisposable.Dispose
+            FK01.gstrPgID = m_pgId
+        End Sub
 
         Private Const RowR0001 As Integer = 4
 
@@ -30,7 +38,7 @@ Namespace LG04
                            Assert.Equal("", s.Driver.AllMessages())
                            ' Two rows per product: its code, names and stock, then the lent quantity
                            ' and (second row) the expected stock of each day 12/01..12/07.
-                           Assert.Equal(10, s.Sheet.RowCount)
+                           Assert.Equal(2 * CInt(TestEnv.Query("SELECT COUNT(*) AS N FROM M52_HIN WHERE KAISYA_CD = @p0", TestEnv.KaiCd).Rows(0)("N")), s.Sheet.RowCount)
                            Assert.Equal("R0001|電動ドリル|充電式 18V", s.Cells(RowR0001, 2, 3))
                            Assert.Equal("5.00|0.00|1.00|3.00|3.00|3.00|2.00|2.00", s.Cells(RowR0001, 6, 8))
                            Assert.Equal("5.00|4.00|2.00|2.00|2.00|3.00|3.00", s.Cells(RowR0001 + 1, 7, 7))
