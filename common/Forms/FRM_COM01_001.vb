@@ -23,14 +23,17 @@ Public Class FRM_COM01_001
         F12 = 12
     End Enum
 
-    ''' <summary>ファンクションボタンの状態</summary>
+    ''' <summary>
+    ''' ファンクションボタンの状態。画面は権限（Boolean）から CInt(権限) * -1 で状態を作る（True → 1
+    ''' 押せる、False → 0 押せない）、CInt(今のモード) で処理中（True → -1）を作る。
+    ''' </summary>
     Public Enum SyoriBtnState As Integer
         ''' <summary>使用可能（押せる）</summary>
-        CanUse = 0
+        CanUse = 1
         ''' <summary>処理中（押されて実行中。押せない、処理中の色）</summary>
-        InUse = 1
+        InUse = -1
         ''' <summary>使用不可（押せない）</summary>
-        OutOfUse = 2
+        OutOfUse = 0
     End Enum
 #End Region
 
