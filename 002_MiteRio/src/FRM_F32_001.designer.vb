@@ -402,7 +402,7 @@ Partial Class FRM_F32_001
         Me.txtTanCd.orgNeedKeyDownSansyo = True
         Me.txtTanCd.orgNeedValidCheck = True
         Me.txtTanCd.orgNeedZaikoYou = False
-        Me.txtTanCd.orgSiyoFlg = DirectShipRepository.UsageScope.SiyoAll
+        Me.txtTanCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTanCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Tanto
         Me.txtTanCd.Size = New System.Drawing.Size(54, 19)
         Me.txtTanCd.TabIndex = 5
@@ -505,7 +505,7 @@ Partial Class FRM_F32_001
         Me.txtTokskCd_To.orgNeedKeyDownSansyo = True
         Me.txtTokskCd_To.orgNeedValidCheck = True
         Me.txtTokskCd_To.orgNeedZaikoYou = False
-        Me.txtTokskCd_To.orgSiyoFlg = DirectShipRepository.UsageScope.SiyoAll
+        Me.txtTokskCd_To.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokskCd_To.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Toksk
         Me.txtTokskCd_To.Size = New System.Drawing.Size(125, 19)
         Me.txtTokskCd_To.TabIndex = 3
@@ -551,7 +551,7 @@ Partial Class FRM_F32_001
         Me.txtTokskCd_Fr.orgNeedKeyDownSansyo = True
         Me.txtTokskCd_Fr.orgNeedValidCheck = True
         Me.txtTokskCd_Fr.orgNeedZaikoYou = False
-        Me.txtTokskCd_Fr.orgSiyoFlg = DirectShipRepository.UsageScope.SiyoAll
+        Me.txtTokskCd_Fr.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokskCd_Fr.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Toksk
         Me.txtTokskCd_Fr.Size = New System.Drawing.Size(125, 19)
         Me.txtTokskCd_Fr.TabIndex = 2

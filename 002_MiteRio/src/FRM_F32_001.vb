@@ -62,9 +62,9 @@ Public Class FRM_F32_001
             End If
 
             g_clsUri = New CLS_D11_Uri(gcnnMain)
-            HtuAccess = New OrderData(gcnnMain)
-            PurchaseSlipService = New PurchaseData(gcnnMain)
-            CollectionRecords = New CollectionMaster(gcnnMain)
+            HtuAccess = New CLS_D21_Htu(gcnnMain)
+            PurchaseSlipService = New CLS_D31_Sir(gcnnMain)
+            CollectionRecords = New CLS_M23_Kaisyu(gcnnMain)
             g_clsSirsk = New CLS_M42_Sirsk(gcnnMain)
 
         Catch ex As Exception
@@ -91,7 +91,7 @@ Public Class FRM_F32_001
         Dim sErrMsg As String = ""
         Dim LastSizeState As String = ""
 
-        Dim nSaibanHou As Definitions.genmSaibanHou
+        Dim nSaibanHou As FKDef.genmSaibanHou
         Dim IsInit As Boolean = False
 
         Try
@@ -148,7 +148,7 @@ Public Class FRM_F32_001
             '****************************
             ' 商品コード
             '****************************
-            RtnCode = FK02_Search_Hin(gunyZEI_CD, False, DirectShipRepository.UsageScope.SiyoAll, "", "", "", 0, -1, 0, 0)
+            RtnCode = FK02_Search_Hin(gunyZEI_CD, False, FK02.FK02Siyokbn.SiyoAll, "", "", "", 0, -1, 0, 0)
             ' A positive return is tolerated and leaves TaxItemCategoryCode unchanged; only a
             ' negative return stops loading.
             If RtnCode = 0 Then
@@ -166,7 +166,7 @@ Public Class FRM_F32_001
                 Exit Try
             End If
 
-            If nSaibanHou = Definitions.genmSaibanHou.Nyuryoku Then
+            If nSaibanHou = FKDef.genmSaibanHou.Nyuryoku Then
                 sErrMsg = "システムエラーです。" & vbCrLf &
                           "（採番管理マスタで売上伝票Noの採番方法が手入力に設定されています。）"
             End If
@@ -177,7 +177,7 @@ Public Class FRM_F32_001
                 Exit Try
             End If
 
-            If nSaibanHou = Definitions.genmSaibanHou.Nyuryoku Then
+            If nSaibanHou = FKDef.genmSaibanHou.Nyuryoku Then
                 sErrMsg = "システムエラーです。" & vbCrLf &
                           "（採番管理マスタで仕入伝票Noの採番方法が手入力に設定されています。）"
             End If
@@ -831,9 +831,9 @@ Public Class FRM_F32_001
             With typSijiJoken
                 .Initialize()
 
-                .HAIT_YMD_Fr = txtHaitYmd_Fr.Text.Trim
-                .HAIT_YMD_To = txtHaitYmd_To.Text.Trim
-                .DEN_YMD = txtDenYmd.Text.Trim
+                .HAIT_YMD_Fr = txtHaitYmd_Fr.Text.Replace("/", "").Trim
+                .HAIT_YMD_To = txtHaitYmd_To.Text.Replace("/", "").Trim
+                .DEN_YMD = txtDenYmd.Text.Replace("/", "").Trim
                 .DOUJI_SIR = chkDoujiSir.Checked
                 .SOKUDEN_FL = chkDoujiSir.Checked
 
@@ -956,17 +956,17 @@ Public Class FRM_F32_001
             ' limit. They are compared as text, so they must be in the same year-first form as the
             ' date box.
             If Trim(gunyINP_MIN_YMD) <> "" Then
-                If gunyINP_MIN_YMD > txtDenYmd.Text Then
+                If gunyINP_MIN_YMD > txtDenYmd.Text.Replace("/", "") Then
                     PO_FocusCtl = txtDenYmd
-                    PO_ErrMsg = "売上日には、入力可能年月日自(" & DateFormatting.ToYMDFormat(gunyINP_MIN_YMD, DateFormatting.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ入力可能です。"
+                    PO_ErrMsg = "売上日には、入力可能年月日自(" & Com06.ToYMDFormat(gunyINP_MIN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ入力可能です。"
                     Exit Try
                 End If
             End If
 
             If Trim(gunyINP_MAX_YMD) <> "" Then
-                If txtDenYmd.Text > gunyINP_MAX_YMD Then
+                If txtDenYmd.Text.Replace("/", "") > gunyINP_MAX_YMD Then
                     PO_FocusCtl = txtDenYmd
-                    PO_ErrMsg = "売上日には、入力可能年月日至(" & DateFormatting.ToYMDFormat(gunyINP_MAX_YMD, DateFormatting.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ入力可能です。"
+                    PO_ErrMsg = "売上日には、入力可能年月日至(" & Com06.ToYMDFormat(gunyINP_MAX_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ入力可能です。"
                     Exit Try
                 End If
             End If

@@ -26,7 +26,7 @@ Partial Module PurchaseConversionModule
     ' The run time in the header comes from the database server clock via GetSvrTime, not the
     ' local PC.
     PI_swResultFile.WriteLine("********************************************************************")
-    PI_swResultFile.WriteLine("* 一括出荷処理（実行日時：" & AppSettings.gcnnMain.GetSvrTime(False) & "）")
+    PI_swResultFile.WriteLine("* 一括出荷処理（実行日時：" & FK01.gcnnMain.GetSvrTime(False) & "）")
     PI_swResultFile.WriteLine("********************************************************************")
     PI_swResultFile.WriteLine("")
     PI_swResultFile.WriteLine("")
@@ -205,7 +205,7 @@ Partial Module PurchaseConversionModule
     Dim TOKSK_NM1 As String         ' 得意先名１
     Dim TOKSK_NM2 As String         ' 得意先名２
     Dim TOKSK_RM As String          ' 得意先略名
-    Dim NHN_PRN_FL As Definitions.genmNhnPrnFl  ' 納品書発行有無
+    Dim NHN_PRN_FL As FKDef.genmNhnPrnFl  ' 納品書発行有無
 
     ''' <summary>
     ''' Initialize sets NHN_PRN_FL to Nasi explicitly. A structure never initialized holds the enum
@@ -216,7 +216,7 @@ Partial Module PurchaseConversionModule
       Me.TOKSK_NM1 = ""
       Me.TOKSK_NM2 = ""
       Me.TOKSK_RM = ""
-      Me.NHN_PRN_FL = Definitions.genmNhnPrnFl.Nasi
+      Me.NHN_PRN_FL = FKDef.genmNhnPrnFl.Nasi
     End Sub
 
   End Structure
@@ -226,10 +226,10 @@ Partial Module PurchaseConversionModule
     Dim SEQSK_NM1 As String         ' 請求先名１
     Dim SEQSK_NM2 As String         ' 請求先名２
     Dim SEQSK_RM As String          ' 請求先略名
-    Dim SIME_TYPE As Definitions.genmSimeType   ' 締めTYPE
-    Dim SEK_PRN_FL As Definitions.genmSekPrnFl  ' 請求書種類
+    Dim SIME_TYPE As FKDef.genmSimeType   ' 締めTYPE
+    Dim SEK_PRN_FL As FKDef.genmSekPrnFl  ' 請求書種類
     Dim SEIQ_SIM_YMD As String      ' 請求日(今回締日)
-    Dim SEIQ_FL As Definitions.genmSeiqFl       ' 請求状況
+    Dim SEIQ_FL As FKDef.genmSeiqFl       ' 請求状況
 
     ''' <summary>
     ''' The enum defaults Tuki, Nasi and Mi are set here on purpose. Skipping Initialize leaves the
@@ -240,10 +240,10 @@ Partial Module PurchaseConversionModule
       Me.SEQSK_NM1 = ""
       Me.SEQSK_NM2 = ""
       Me.SEQSK_RM = ""
-      Me.SIME_TYPE = Definitions.genmSimeType.Tuki
-      Me.SEK_PRN_FL = Definitions.genmSekPrnFl.Nasi
+      Me.SIME_TYPE = FKDef.genmSimeType.Tuki
+      Me.SEK_PRN_FL = FKDef.genmSekPrnFl.Nasi
       Me.SEIQ_SIM_YMD = ""
-      Me.SEIQ_FL = Definitions.genmSeiqFl.Mi
+      Me.SEIQ_FL = FKDef.genmSeiqFl.Mi
     End Sub
   End Structure
 
@@ -372,14 +372,14 @@ Partial Module PurchaseConversionModule
     Dim JYU_NO As String          ' 受注№
     Dim JMEI_SEQ As Integer       ' 受注明細ＳＥＱ
     Dim JLINE_NO As Integer       ' 受注行番号
-    Dim NYUUKA_FL As Definitions.ReceiptFlag ' 入荷フラグ
+    Dim NYUUKA_FL As FKDef.genmNyuukaFl ' 入荷フラグ
 
     Dim SOUKO_CD As String          ' 倉庫コード
     Dim HIN_CD As String            ' 品名コード
     Dim HIN_NM1 As String           ' 品名１
     Dim KIKAKU As String            ' 規格
     Dim HIN_SYU_CD As String        ' 品種コード
-    Dim KOUSEIHIN_FL As Definitions.genmKouseiHinFl   ' 構成品FLG
+    Dim KOUSEIHIN_FL As FKDef.genmKouseiHinFl   ' 構成品FLG
     Dim KAZEI_CD As String          ' 課税区分
     ''' <summary>
     ''' ZEIRIT is Integer here but Decimal in typTotalByZeirit. Under Option Strict, moving a value
@@ -404,7 +404,7 @@ Partial Module PurchaseConversionModule
     Dim DENKU_RM As String          ' 適用
     Dim SOUKO_RM As String          ' 倉庫略名
     Dim HIN_SYU_RM As String        ' 品種略名
-    Dim HIN_SYU_BNR As Definitions.genmHinSyuBnr  ' 品種分類
+    Dim HIN_SYU_BNR As FKDef.genmHinSyuBnr  ' 品種分類
 
     Dim NyuukaCnt As Integer        ' 実入荷数
     Dim NyuukaSur As Decimal        ' 実入荷数量
@@ -415,7 +415,7 @@ Partial Module PurchaseConversionModule
     Dim Hin_MESSON_TNK_NUKI As Decimal   '外税単価（表示用）
     Dim Hin_MESSON_TNK_KOMI As Decimal   '内税単価（表示用）
     Dim Hin_TANI_JUR As Decimal        '単位重量（単位当り重量）
-    Dim Hin_ZAIKO_YOUHI As Definitions.StockRequirementFlag ' 在庫用品フラグ
+    Dim Hin_ZAIKO_YOUHI As FKDef.genmZaikoYouhi ' 在庫用品フラグ
 
     Public Sub Initialize()
 
@@ -433,14 +433,14 @@ Partial Module PurchaseConversionModule
       JYU_NO = ""
       JMEI_SEQ = 0
       JLINE_NO = 0
-      NYUUKA_FL = Definitions.ReceiptFlag.Mi
+      NYUUKA_FL = FKDef.genmNyuukaFl.Mi
 
       SOUKO_CD = ""
       HIN_CD = ""
       HIN_NM1 = ""
       KIKAKU = ""
       HIN_SYU_CD = ""
-      KOUSEIHIN_FL = Definitions.genmKouseiHinFl.Ippan
+      KOUSEIHIN_FL = FKDef.genmKouseiHinFl.Ippan
       KAZEI_CD = ""
       ZEIRIT = 0
 
@@ -461,7 +461,7 @@ Partial Module PurchaseConversionModule
       DENKU_RM = ""
       SOUKO_RM = ""
       HIN_SYU_RM = ""
-      HIN_SYU_BNR = Definitions.genmHinSyuBnr.Hanbai
+      HIN_SYU_BNR = FKDef.genmHinSyuBnr.Hanbai
       NyuukaCnt = 0
       NyuukaSur = 0
       NyuukaKin = 0
@@ -471,7 +471,7 @@ Partial Module PurchaseConversionModule
       Hin_MESSON_TNK_NUKI = 0
       Hin_MESSON_TNK_KOMI = 0
       Hin_TANI_JUR = 0
-      Hin_ZAIKO_YOUHI = Definitions.StockRequirementFlag.NotNeed
+      Hin_ZAIKO_YOUHI = FKDef.genmZaikoYouhi.NotNeed
 
     End Sub
 

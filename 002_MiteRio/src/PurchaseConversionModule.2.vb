@@ -15,7 +15,7 @@ Partial Module PurchaseConversionModule
 
         ' Builds one SELECT that returns one row per open order line, with its order header,
         ' customer and billing-party master data, product master data and shipment totals. Every
-        ' table is tied to the company code in AppSettings.gstrKaiCd, and the optional filters in
+        ' table is tied to the company code in FK01.gstrKaiCd, and the optional filters in
         ' PI_SijiJoken narrow the result.
         Dim strSQL As New System.Text.StringBuilder
 
@@ -167,50 +167,50 @@ Partial Module PurchaseConversionModule
 
         strSQL.AppendLine(" LEFT JOIN M27_TIKU AS M27 ON ")
         strSQL.AppendLine("   M27.TIKU_CD = D06.TIKU_CD AND ")
-        strSQL.AppendLine("   M27.KAISYA_CD = '" & AppSettings.gstrKaiCd & "' ")
+        strSQL.AppendLine("   M27.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
         ' INNER JOIN: an order whose customer code has no M32 row for this company is dropped from
         ' the result. It is not returned with blank names.
         strSQL.AppendLine(" INNER JOIN M32_TOKSK AS M32 ON ")
         strSQL.AppendLine("   M32.TOKSK_CD = D06.TOKSK_CD AND ")
-        strSQL.AppendLine("   M32.KAISYA_CD = '" & AppSettings.gstrKaiCd & "' ")
+        strSQL.AppendLine("   M32.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
         ' M32 is joined a second time, for the billing party, through D06.SEQSK_CD. Without a
         ' matching row the order is dropped. The M32_ and M32S_ aliases in the SELECT keep the two
         ' sets of identical column names apart in the DataRow.
         strSQL.AppendLine(" INNER JOIN M32_TOKSK AS M32S ON ")
         strSQL.AppendLine("   M32S.TOKSK_CD = D06.SEQSK_CD AND ")
-        strSQL.AppendLine("   M32S.KAISYA_CD = '" & AppSettings.gstrKaiCd & "' ")
+        strSQL.AppendLine("   M32S.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
         ' INNER JOIN: orders with no lines return nothing. The line table is tied to the company
         ' constant instead of D06.KAISYA_CD. This gives the same rows because D06 is limited to
         ' that constant in the WHERE clause.
         strSQL.AppendLine(" INNER JOIN D07_JYU_BD AS D07 ON ")
         strSQL.AppendLine("   D07.JDATA_NO = D06.JDATA_NO AND ")
-        strSQL.AppendLine("   D07.KAISYA_CD = '" & AppSettings.gstrKaiCd & "' ")
+        strSQL.AppendLine("   D07.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
         strSQL.AppendLine(" LEFT JOIN M52_HIN AS M52 ON ")
         strSQL.AppendLine("   M52.HIN_CD = D07.HIN_CD AND ")
-        strSQL.AppendLine("   M52.KAISYA_CD = '" & AppSettings.gstrKaiCd & "' ")
+        strSQL.AppendLine("   M52.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
         '取り込もうとしている出荷伝票の出荷が「すでに取り込んでいるかどうか分からない」ので、
         '取れた出荷伝票を残してデータを作ることとする。
         strSQL.AppendLine(" LEFT JOIN D08_JYU_SYUKKA AS D08 ON ")
         strSQL.AppendLine("   D08.JDATA_NO = D07.JDATA_NO AND ")
         strSQL.AppendLine("   D08.JMEI_SEQ = D07.JMEI_SEQ AND ")
-        strSQL.AppendLine("   D08.KAISYA_CD = '" & AppSettings.gstrKaiCd & "' ")
+        strSQL.AppendLine("   D08.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
         strSQL.AppendLine(" LEFT JOIN M62_HIN_SYU AS HNS ON ")
-        strSQL.AppendLine("   D07.HIN_SYU_CD = HNS.HIN_SYU_CD AND HNS.KAISYA_CD = '" & AppSettings.gstrKaiCd & "' ")
+        strSQL.AppendLine("   D07.HIN_SYU_CD = HNS.HIN_SYU_CD AND HNS.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
         strSQL.AppendLine("WHERE ")
 
         ' Lines flagged 1 are left out. In SQL, NULL <> 1 is not true, so lines with a NULL flag
         ' are left out as well.
         strSQL.AppendLine(" D07.SYUKKA_FL <> " & 1 & " AND ")
-        ' Only lines numbered below AppSettings.gunyTAX_LAST_LINE_NO are read. Lines at or above
+        ' Only lines numbered below FK01.gunyTAX_LAST_LINE_NO are read. Lines at or above
         ' that number never appear in the result.
-        strSQL.AppendLine(" D07.LINE_NO < " & AppSettings.gunyTAX_LAST_LINE_NO & " AND ")
+        strSQL.AppendLine(" D07.LINE_NO < " & FK01.gunyTAX_LAST_LINE_NO & " AND ")
 
         ' Each optional filter ends in AND, so the unconditional company condition below must stay
         ' the last WHERE term to close the chain. An empty value means no bound on that side.
@@ -242,7 +242,7 @@ Partial Module PurchaseConversionModule
 
         ' This must remain the final WHERE condition with no trailing AND. It also pins D06 to the
         ' same company that every joined table is limited to.
-        strSQL.AppendLine(" D06.KAISYA_CD = '" & AppSettings.gstrKaiCd & "' ")
+        strSQL.AppendLine(" D06.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
         ' This list must hold every column the SELECT reads outside an aggregate. A column added
         ' to the SELECT without being added here makes the query fail. The M52 and M27 columns are
@@ -401,7 +401,7 @@ Partial Module PurchaseConversionModule
     ''' <param name="PO_SimeYmdChkArgs"></param>
     ''' <remarks></remarks>
     Private Sub SetTokskStruct(ByRef PI_dr As DataRow, ByRef PO_Toksk As typToksk, ByRef PO_Seqsk As BillingCustomerInfo _
-                             , ByRef PO_SimeYmdChkArgs As AppSettings.gtypSimeYmdChkArgs)
+                             , ByRef PO_SimeYmdChkArgs As FK01.gtypSimeYmdChkArgs)
 
         ' Copies the customer, billing-party and closing-date settings from one row returned by
         ' MakeSqlRead into the three output structures. Each structure is initialized first, so no
@@ -414,7 +414,7 @@ Partial Module PurchaseConversionModule
         PO_Toksk.TOKSK_NM1 = CStr(PI_dr("M32_TOKSK_NM1")).Trim        '名称１
         PO_Toksk.TOKSK_NM2 = CStr(PI_dr("M32_TOKSK_NM2")).Trim        '名称２
         PO_Toksk.TOKSK_RM = CStr(PI_dr("M32_TOKSK_RM")).Trim          '略称
-        PO_Toksk.NHN_PRN_FL = CType(PI_dr("M32_NHN_PRN_FL"), Definitions.genmNhnPrnFl)       '納品書区分
+        PO_Toksk.NHN_PRN_FL = CType(PI_dr("M32_NHN_PRN_FL"), FKDef.genmNhnPrnFl)       '納品書区分
 
         '請求先・取引先
         PO_Seqsk.Initialize()
@@ -423,14 +423,14 @@ Partial Module PurchaseConversionModule
         PO_Seqsk.SEQSK_NM1 = CStr(PI_dr("M32S_TOKSK_NM1")).Trim        '請求名１
         PO_Seqsk.SEQSK_NM2 = CStr(PI_dr("M32S_TOKSK_NM2")).Trim        '請求名２
         PO_Seqsk.SEQSK_RM = CStr(PI_dr("M32S_TOKSK_RM")).Trim          '請求略称
-        PO_Seqsk.SIME_TYPE = CType(PI_dr("M32S_SIME_TYPE"), Definitions.genmSimeType)              '締タイプ
-        PO_Seqsk.SEK_PRN_FL = CType(PI_dr("M32S_SEK_PRN_FL"), Definitions.genmSekPrnFl)            '請求書区分
+        PO_Seqsk.SIME_TYPE = CType(PI_dr("M32S_SIME_TYPE"), FKDef.genmSimeType)              '締タイプ
+        PO_Seqsk.SEK_PRN_FL = CType(PI_dr("M32S_SEK_PRN_FL"), FKDef.genmSekPrnFl)            '請求書区分
         PO_Seqsk.SEIQ_SIM_YMD = CStr(PI_dr("M32S_SEIQ_SIM_YMD")).Trim          '請求締日付
-        PO_Seqsk.SEIQ_FL = CType(PI_dr("M32S_SEIQ_FL"), Definitions.genmSeiqFl)                  '請求区分
+        PO_Seqsk.SEIQ_FL = CType(PI_dr("M32S_SEIQ_FL"), FKDef.genmSeiqFl)                  '請求区分
 
         PO_SimeYmdChkArgs.Initialize()
         ' This is the same source column as PO_Seqsk.SIME_TYPE, so both structures always agree.
-        PO_SimeYmdChkArgs.SIME_TYPE = CType(PI_dr("M32S_SIME_TYPE"), Definitions.genmSimeType)   '締タイプ
+        PO_SimeYmdChkArgs.SIME_TYPE = CType(PI_dr("M32S_SIME_TYPE"), FKDef.genmSimeType)   '締タイプ
 
         '月度計用締日最優先の回収予定日
         PO_SimeYmdChkArgs.KAISYU_CD(0) = CStr(PI_dr("M32S_KAISYU_CD_TUDO")).Trim                    '月度計用回収予定日-回収予定コード

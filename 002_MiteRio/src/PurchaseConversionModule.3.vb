@@ -99,27 +99,27 @@ Partial Module PurchaseConversionModule
             PO_UriHd.GOTANTOU = CStr(PI_dr("GOTANTOU")).Trim
 
             '処理対象データ　⇒　締めタイプ
-            PO_UriHd.SIME_TYPE = CType(PI_dr("SIME_TYPE"), Definitions.genmSimeType)
+            PO_UriHd.SIME_TYPE = CType(PI_dr("SIME_TYPE"), FKDef.genmSimeType)
 
             '課税区分　⇒　課税処理フラグの設定
-            PO_UriHd.TAX_PROC_FL = CType(PI_dr("TAX_PROC_FL"), Definitions.genmTaxProcFl)
+            PO_UriHd.TAX_PROC_FL = CType(PI_dr("TAX_PROC_FL"), FKDef.genmTaxProcFl)
 
             '締め毎に課税がデフォルトクリアされる。売上時は伝区に該当するようにデフォルト値設定
-            If (PI_SimeYmdChkArgs.SIME_TYPE = Definitions.genmSimeType.Tudo) AndAlso (PO_UriHd.TAX_PROC_FL = 0) Then
+            If (PI_SimeYmdChkArgs.SIME_TYPE = FKDef.genmSimeType.Tudo) AndAlso (PO_UriHd.TAX_PROC_FL = 0) Then
                 ' This test reads the close type from PI_SimeYmdChkArgs, not the record's
                 ' SIME_TYPE. It must run before the cash/credit rule, which reads TAX_PROC_FL
                 ' after this default.
-                PO_UriHd.TAX_PROC_FL = Definitions.genmTaxProcFl.DenSoto
+                PO_UriHd.TAX_PROC_FL = FKDef.genmTaxProcFl.DenSoto
             End If
 
             '現掛区分　⇒　現金掛金フラグの設定
-            PO_UriHd.GENKAKE_FL = CType(PI_dr("GENKAKE_FL"), Definitions.genmGenKakeFl)
+            PO_UriHd.GENKAKE_FL = CType(PI_dr("GENKAKE_FL"), FKDef.genmGenKakeFl)
 
             '現掛区分は無課税時に常に現金となるが内部にも反映
-            If (PO_UriHd.TAX_PROC_FL = 0) AndAlso (PO_UriHd.GENKAKE_FL = Definitions.genmGenKakeFl.Cash) Then
+            If (PO_UriHd.TAX_PROC_FL = 0) AndAlso (PO_UriHd.GENKAKE_FL = FKDef.genmGenKakeFl.Cash) Then
                 ' Only a Cash flag is changed, and only while TAX_PROC_FL is still 0. Every other
                 ' combination keeps the value from the record.
-                PO_UriHd.GENKAKE_FL = Definitions.genmGenKakeFl.Kake
+                PO_UriHd.GENKAKE_FL = FKDef.genmGenKakeFl.Kake
             End If
 
             '受注・見積データNo．
@@ -160,7 +160,7 @@ Partial Module PurchaseConversionModule
 
             '請求締日/入金予定日
             '請求締日初期設定
-            intRtn = FK01_CalcSimeYmd(PO_UriHd.DEN_YMD, CType(PI_dr("M32S_SIME_TYPE"), Definitions.genmSimeType), _
+            intRtn = FK01_CalcSimeYmd(PO_UriHd.DEN_YMD, CType(PI_dr("M32S_SIME_TYPE"), FKDef.genmSimeType), _
                                          PI_SimeYmdChkArgs.SIME_YMD, PI_SimeYmdChkArgs.KET_MD, PO_UriHd.SIME_YMD)
             ' SIME_YMD is converted only after a successful calculation. On failure the function
             ' returns before any collection date is worked out.
@@ -173,7 +173,7 @@ Partial Module PurchaseConversionModule
             End If
 
             '請求締日の入力があれば回収情報を読込み、回収予定日を許容するか判定
-            If PO_UriHd.SIME_TYPE = Definitions.genmSimeType.Tudo Then
+            If PO_UriHd.SIME_TYPE = FKDef.genmSimeType.Tudo Then
                 Dim strYoteiYmd As String = ""
 
                 '回収グループマスタの該当レコード読み込み
@@ -203,7 +203,7 @@ Partial Module PurchaseConversionModule
             End If
 
             '記帳フラグ=未記帳
-            PO_UriHd.KEIJO_FL = Definitions.genmKeijoFl.Mi
+            PO_UriHd.KEIJO_FL = FKDef.genmKeijoFl.Mi
 
 
             '摘要ＣＤ
@@ -226,7 +226,7 @@ Partial Module PurchaseConversionModule
 
             PO_UriHd.BATCH_JYU_RELAY_FL = 1
 
-            PO_UriHd.TENSO_FL = Definitions.genmTensoFl.Mi
+            PO_UriHd.TENSO_FL = FKDef.genmTensoFl.Mi
             PO_UriHd.SEIQ_FL = 0
 
             PO_UriHd.INPMAN = gstrInpMan
@@ -240,12 +240,12 @@ Partial Module PurchaseConversionModule
             End If
             PO_UriHd.M32_TAN_CD = CStr(PI_dr("M32_TAN_CD")).Trim   '得意先マスタ担当ＣＤ
 
-            PO_UriHd.KNG_HSU_FL = CType(PI_dr("M32_KNG_HSU_FL"), Definitions.genmKngHsuFl)
-            PO_UriHd.TAX_HSU_FL = CType(PI_dr("M32_TAX_HSU_FL"), Definitions.genmTaxHsuFl)
+            PO_UriHd.KNG_HSU_FL = CType(PI_dr("M32_KNG_HSU_FL"), FKDef.genmKngHsuFl)
+            PO_UriHd.TAX_HSU_FL = CType(PI_dr("M32_TAX_HSU_FL"), FKDef.genmTaxHsuFl)
             PO_UriHd.CNTER_Tok = CInt(PI_dr("M32_CNTER"))
 
             'データ更新区分
-            PO_UriHd.KousinSiji = CLS_D11_Uri.UpdateInstruction.Add
+            PO_UriHd.KousinSiji = CLS_D11_Uri.enmKouSiji.Add
 
             PO_UriHd.TOKSK_RM = CStr(PI_dr("M32_TOKSK_RM")).Trim    '得意先 略名
 

@@ -56,7 +56,7 @@ Partial Module PurchaseConversionModule
             ' A set heading row records its own sequence here so that the component rows after it
             ' can copy it. The heading must therefore come before its components in the input
             ' order.
-            If CInt(PI_dr.Item("SET_OYAKO_FL")) = Definitions.genmSetOyakoFl.Koumoku Then
+            If CInt(PI_dr.Item("SET_OYAKO_FL")) = FKDef.genmSetOyakoFl.Oya Then
                 m_SetMeiSeq = L_intMaxBdRowCount
             End If
 
@@ -77,11 +77,11 @@ Partial Module PurchaseConversionModule
 
                     Select Case P_UriHd.GENKAKE_FL
 
-                        Case Definitions.genmGenKakeFl.Cash
+                        Case FKDef.genmGenKakeFl.Cash
 
                             L_sinDat.DENKU_CD = "520"
 
-                        Case Definitions.genmGenKakeFl.Mae
+                        Case FKDef.genmGenKakeFl.Mae
 
                             L_sinDat.DENKU_CD = "530"
 
@@ -96,11 +96,11 @@ Partial Module PurchaseConversionModule
 
                     Select Case P_UriHd.GENKAKE_FL
 
-                        Case Definitions.genmGenKakeFl.Cash
+                        Case FKDef.genmGenKakeFl.Cash
 
                             L_sinDat.DENKU_CD = "522"
 
-                        Case Definitions.genmGenKakeFl.Mae
+                        Case FKDef.genmGenKakeFl.Mae
 
                             L_sinDat.DENKU_CD = "532"
 
@@ -114,11 +114,11 @@ Partial Module PurchaseConversionModule
 
                     Select Case P_UriHd.GENKAKE_FL
 
-                        Case Definitions.genmGenKakeFl.Cash
+                        Case FKDef.genmGenKakeFl.Cash
 
                             L_sinDat.DENKU_CD = "523"
 
-                        Case Definitions.genmGenKakeFl.Mae
+                        Case FKDef.genmGenKakeFl.Mae
 
                             L_sinDat.DENKU_CD = "533"
 
@@ -155,7 +155,7 @@ Partial Module PurchaseConversionModule
 
             '＜伝区コード＞
             '　　伝区マスタの名称取得
-            L_intDenkuIdx = DenkuMaster.FK07_GetDenkuIdx(g_DenkuUriAll, L_sinDat.DENKU_CD)
+            L_intDenkuIdx = FK07.FK07_GetDenkuIdx(g_DenkuUriAll, L_sinDat.DENKU_CD)
             ' The mapped code must exist in the sales slip master. -1 means it is missing.
             If L_intDenkuIdx = -1 Then
                 PO_ErrMsg = "システムエラーです。" & vbCrLf & _
@@ -236,8 +236,8 @@ Partial Module PurchaseConversionModule
                 L_sinDat.KOUSEI_SUR = PI_dr("KOUSEI_SUR")
 
                 '＜セット内のSEQ＞
-                If CInt(PI_dr.Item("SET_OYAKO_FL")) = Definitions.genmSetOyakoFl.Koumoku Or
-                    CInt(PI_dr.Item("SET_OYAKO_FL")) = Definitions.genmSetOyakoFl.Kousei Then
+                If CInt(PI_dr.Item("SET_OYAKO_FL")) = FKDef.genmSetOyakoFl.Oya Or
+                    CInt(PI_dr.Item("SET_OYAKO_FL")) = FKDef.genmSetOyakoFl.Ko Then
                     ' Copies the sequence saved by the most recent heading row. This value is
                     ' module state, so it carries over between calls until another heading row
                     ' replaces it.
@@ -271,7 +271,7 @@ Partial Module PurchaseConversionModule
                 L_sinDat.KAZEI_CD = CStr(PI_dr.Item("KAZEI_CD"))
 
                 '＜消費税率＞
-                L_sinDat.ZEIRIT = TaxModule.FK14_GetZeirit(TaxRates, L_sinDat.KAZEI_CD, P_UriHd.DEN_YMD)
+                L_sinDat.ZEIRIT = MDL_FK14.FK14_GetZeirit(TaxRates, L_sinDat.KAZEI_CD, P_UriHd.DEN_YMD)
 
                 '＜消費税率複数適用＞
                 '税区分の最も古い施行日を取得
@@ -287,7 +287,7 @@ Partial Module PurchaseConversionModule
                 '税区分の施行日より売上日が古い日付の場合は登録しない
                 If P_UriHd.DEN_YMD < L_strTekiYmd Then
                     PO_ErrMsg = "システムエラーです。" & vbCrLf _
-                        & "指定した税区分の施工日(" & DateFormatting.Com06_DayFmt(L_strTekiYmd) & ")より売上日が古い日付になっているため、登録できません。" & vbCrLf _
+                        & "指定した税区分の施工日(" & Com06.Com06_DayFmt(L_strTekiYmd) & ")より売上日が古い日付になっているため、登録できません。" & vbCrLf _
                         & "（受注No＝" & P_UriHd.JYU_NO & vbCrLf _
                         & "  受注データNo＝" & P_UriHd.JDATA_NO & vbCrLf _
                         & "　受注明細SEQ＝" & CInt(PI_dr.Item("JMEI_SEQ")) & vbCrLf _
@@ -311,7 +311,7 @@ Partial Module PurchaseConversionModule
 
                         ' When the setting to use order cost is on, the order line's cost unit
                         ' price is used and the product master is not consulted.
-                        If AppSettings.gunyURI_USE_JYUGENKA = Definitions.genmKyokaKbn.Ari Then
+                        If FK01.gunyURI_USE_JYUGENKA = FKDef.genmKyokaKbn.Ari Then
 
                             L_sinDat.GENTANKA = PI_dr("GENTANKA")
 
@@ -319,11 +319,11 @@ Partial Module PurchaseConversionModule
 
                             Select Case L_sinDat.HIN_SYU_BNR
 
-                                Case Definitions.genmHinSyuBnr.Messon
+                                Case FKDef.genmHinSyuBnr.Messon
 
                                     L_sinDat.GENTANKA = L_sinDat.Hin_MESSON_TNK_NUKI        'メッソン単価（税抜）
 
-                                Case Definitions.genmHinSyuBnr.Rent_Ikkatu
+                                Case FKDef.genmHinSyuBnr.Rent_Ikkatu
 
                                     L_sinDat.GENTANKA = L_sinDat.Hin_HGEN_TNK_NUKI_RENT
 
@@ -336,7 +336,7 @@ Partial Module PurchaseConversionModule
                                         ' Passes the sales date as the cost base date, so only
                                         ' purchases up to that date count. A failure leaves the
                                         ' reason in PO_ErrMsg and no row is added.
-                                        Case Definitions.genmGenkaHou.LastSir
+                                        Case FKDef.genmGenkaHou.LastSir
 
                                             '------------------------------------
                                             ' 最終仕入単価を取得
@@ -379,7 +379,7 @@ Partial Module PurchaseConversionModule
                 L_sinDat.SyukkaSur_Other = PI_dr.Item("SyukkaSur")
                 L_sinDat.SyukkaKin_Other = PI_dr.Item("SyukkaKin")
 
-                L_sinDat.SYUKKA_FL = Definitions.genmSyukkaFl.All
+                L_sinDat.SYUKKA_FL = FKDef.genmSyukkaFl.All
 
                 '＜残数量金額＞
                 L_sinDat.SUR = L_sinDat.JyuSur - L_sinDat.SyukkaSur_Other
@@ -396,15 +396,15 @@ Partial Module PurchaseConversionModule
                     L_sinDat.KIN = L_sinDat.JyuKin - L_sinDat.SyukkaKin_Other
 
                 Else
-                    L_sinDat.KIN = RoundingHelper.COM07_RoundDecimal(L_sinDat.SUR * L_sinDat.TANKA, 0, CType(P_UriHd.KNG_HSU_FL, RoundingHelper.Com07_RoundKbn), True)
+                    L_sinDat.KIN = Com07.COM07_RoundDecimal(L_sinDat.SUR * L_sinDat.TANKA, 0, CType(P_UriHd.KNG_HSU_FL, Com07.Com07_RoundKbn), True)
                 End If
 
                 '消費税計算
                 Select Case P_UriHd.TAX_PROC_FL
-                    Case Definitions.genmTaxProcFl.DenUti
-                        RoundingHelper.COM07_CalcZeiOff(L_sinDat.KIN, CDec(L_sinDat.ZEIRIT), RoundingHelper.TaxSideKind.Uti, CType(P_UriHd.TAX_HSU_FL, RoundingHelper.Com07_RoundKbn), L_sinDat.ZEIOFF, L_sinDat.ZEI)
-                    Case Definitions.genmTaxProcFl.SeiqSoto, Definitions.genmTaxProcFl.DenSoto, Definitions.genmTaxProcFl.DenMeisaiSoto
-                        RoundingHelper.COM07_CalcZeiOff(L_sinDat.KIN, CDec(L_sinDat.ZEIRIT), RoundingHelper.TaxSideKind.Soto, CType(P_UriHd.TAX_HSU_FL, RoundingHelper.Com07_RoundKbn), L_sinDat.ZEIOFF, L_sinDat.ZEI)
+                    Case FKDef.genmTaxProcFl.DenUti
+                        Com07.COM07_CalcZeiOff(L_sinDat.KIN, CDec(L_sinDat.ZEIRIT), Com07.Com07_Zeikbn.Uti, CType(P_UriHd.TAX_HSU_FL, Com07.Com07_RoundKbn), L_sinDat.ZEIOFF, L_sinDat.ZEI)
+                    Case FKDef.genmTaxProcFl.SeiqSoto, FKDef.genmTaxProcFl.DenSoto, FKDef.genmTaxProcFl.DenMeisaiSoto
+                        Com07.COM07_CalcZeiOff(L_sinDat.KIN, CDec(L_sinDat.ZEIRIT), Com07.Com07_Zeikbn.Soto, CType(P_UriHd.TAX_HSU_FL, Com07.Com07_RoundKbn), L_sinDat.ZEIOFF, L_sinDat.ZEI)
                     Case Else
                         L_sinDat.ZEIOFF = L_sinDat.KIN
                         L_sinDat.ZEI = 0
@@ -416,14 +416,14 @@ Partial Module PurchaseConversionModule
                 ' Otherwise it is the remainder quantity times the cost unit price, rounded to
                 ' whole units.
                 If L_sinDat.SyukkaCnt_Other = 0 _
-                        AndAlso AppSettings.gunyURI_USE_JYUGENKA = Definitions.genmKyokaKbn.Ari Then
+                        AndAlso FK01.gunyURI_USE_JYUGENKA = FKDef.genmKyokaKbn.Ari Then
 
                     L_sinDat.GENKA = PI_dr("GENKA")     '受注明細の原価を引き継ぐ
 
                 Else
 
                     '出荷済がある場合、または受注原価を使用しない場合は再計算
-                    L_sinDat.GENKA = RoundingHelper.COM07_RoundDecimal(L_sinDat.SUR * L_sinDat.GENTANKA, 0, RoundingHelper.Com07_RoundKbn.UpDown, False)
+                    L_sinDat.GENKA = Com07.COM07_RoundDecimal(L_sinDat.SUR * L_sinDat.GENTANKA, 0, Com07.Com07_RoundKbn.UpDown, False)
 
                 End If
 
@@ -436,7 +436,7 @@ Partial Module PurchaseConversionModule
 
             End If
 
-            L_sinDat.INPMAN = AppSettings.gstrInpMan    '子画面の処理で勝手に更新されるが、ヘッダの担当者は親画面の担当者だという認識があり、設定
+            L_sinDat.INPMAN = FK01.gstrInpMan    '子画面の処理で勝手に更新されるが、ヘッダの担当者は親画面の担当者だという認識があり、設定
 
             '＜履歴年月日(MIN)＞
             L_sinDat.HENK_YMD_Min = ""
@@ -449,7 +449,7 @@ Partial Module PurchaseConversionModule
             L_sinDat.HENK_SUR_Total = 0
 
             '画面処理指示＝追加
-            L_sinDat.KousinSiji = CLS_D11_Uri.UpdateInstruction.Add
+            L_sinDat.KousinSiji = CLS_D11_Uri.enmKouSiji.Add
 
             '請求明細トータル数加算
             PO_BdTotal.LineCnt += 1
@@ -520,7 +520,7 @@ Partial Module PurchaseConversionModule
 
     Private Function GetLastSirTnk(
                 ByVal PI_HinCd As String,
-                ByVal PI_TaxProcFl As Definitions.genmTaxProcFl,
+                ByVal PI_TaxProcFl As FKDef.genmTaxProcFl,
                 ByVal PI_Zeirit As Integer,
                 ByVal PI_GenkaKjnYmd As String,
                 ByRef PO_LastSirTnk As Decimal,
@@ -529,7 +529,7 @@ Partial Module PurchaseConversionModule
 
         Dim L_intRtn As Integer
 
-        Dim L_errCOM As CommonDefinitions.Com01Err
+        Dim L_errCOM As Com01Def.Com01Err
 
         Dim L_SQL As String
         Dim L_Ds As DataSet = Nothing
@@ -557,7 +557,7 @@ Partial Module PurchaseConversionModule
             L_SQL = L_SQL & "LEFT JOIN "
             L_SQL = L_SQL & "( "
             L_SQL = L_SQL & "SELECT TOP 1 "
-            L_SQL = L_SQL & " '" & AppSettings.gstrKaiCd & "' AS KAISYA_CD, "
+            L_SQL = L_SQL & " '" & FK01.gstrKaiCd & "' AS KAISYA_CD, "
             ' Single quotes are doubled because the value is written directly into the SQL text.
             L_SQL = L_SQL & " '" & Replace(Trim(PI_HinCd), "'", "''") & "' AS HIN_CD, "
             L_SQL = L_SQL & " SB.TANKA_ZEIOFF "
@@ -578,7 +578,7 @@ Partial Module PurchaseConversionModule
             L_SQL = L_SQL & "   SH.SIRSK_CD = SR.SIRSK_CD) "
 
             L_SQL = L_SQL & " LEFT JOIN M62_HIN_SYU AS HNS ON "
-            L_SQL = L_SQL & " SB.HIN_SYU_CD = HNS.HIN_SYU_CD AND HNS.KAISYA_CD = '" & AppSettings.gstrKaiCd & "' "
+            L_SQL = L_SQL & " SB.HIN_SYU_CD = HNS.HIN_SYU_CD AND HNS.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             L_SQL = L_SQL & "WHERE "
             L_SQL = L_SQL & " SB.HIN_CD = '" & Replace(Trim(PI_HinCd), "'", "''") & "' AND "
@@ -590,9 +590,9 @@ Partial Module PurchaseConversionModule
 
             ' An empty base date applies no date limit.
             If Trim(PI_GenkaKjnYmd) <> "" Then
-                L_SQL = L_SQL & " SH.DEN_YMD <= '" & Replace(DateFormatting.Com06_99toDD(PI_GenkaKjnYmd), "'", "''") & "' AND "
+                L_SQL = L_SQL & " SH.DEN_YMD <= '" & Replace(Com06.Com06_99toDD(PI_GenkaKjnYmd), "'", "''") & "' AND "
             End If
-            L_SQL = L_SQL & " SH.KAISYA_CD = '" & AppSettings.gstrKaiCd & "' "
+            L_SQL = L_SQL & " SH.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             L_SQL = L_SQL & "ORDER BY "
             ' Date comes first, so a later-dated price change wins over a higher slip number. Ties
@@ -603,17 +603,17 @@ Partial Module PurchaseConversionModule
             L_SQL = L_SQL & "LST_T.KAISYA_CD=M52.KAISYA_CD "
             L_SQL = L_SQL & "WHERE "
             L_SQL = L_SQL & "M52.HIN_CD = '" & Replace(Trim(PI_HinCd), "'", "''") & "' AND "
-            L_SQL = L_SQL & "M52.KAISYA_CD = '" & AppSettings.gstrKaiCd & "' "
+            L_SQL = L_SQL & "M52.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             L_Ds = New DataSet
 
             '==================================================================================================
             'SQLの発行・実行
             '==================================================================================================
-            L_errCOM = AppSettings.gcnnMain.ExecuteAdapter(L_SQL, L_Ds, "")
+            L_errCOM = FK01.gcnnMain.ExecuteAdapter(L_SQL, L_Ds, "")
             If L_errCOM <> 0 Then
                 ' No matching data is not an error: 0 is returned with the price left at 0.
-                If L_errCOM = CommonDefinitions.Com01Err.Inv Then
+                If L_errCOM = Com01Def.Com01Err.Inv Then
                     '合致データ無し
                     L_intRtn = 0
                     Exit Try
@@ -644,7 +644,7 @@ Partial Module PurchaseConversionModule
             L_Row = Nothing
 
             '算出された単価の丸め処理（小数点以下桁数はパラメータ）
-            L_decTanka = RoundingHelper.COM07_RoundDecimal(L_decTanka, AppSettings.gKetaTANKA_SYOSU_CALC, RoundingHelper.Com07_RoundKbn.UpDown, False)
+            L_decTanka = Com07.COM07_RoundDecimal(L_decTanka, FK01.gKetaTANKA_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown, False)
 
             '戻り値に単価を設定
             PO_LastSirTnk = L_decTanka
@@ -679,7 +679,7 @@ Partial Module PurchaseConversionModule
     Private Function CalcWarehouseAvgPrice(
                 ByVal PI_SoukoCd As String,
                 ByVal PI_HinCd As String,
-                ByVal PI_TaxProcFl As Definitions.genmTaxProcFl,
+                ByVal PI_TaxProcFl As FKDef.genmTaxProcFl,
                 ByVal PI_Zeirit As Integer,
                 ByVal PI_GenkaKjnYmd As String,
                 ByRef PO_SoukoAvgTnk As Decimal,
@@ -688,9 +688,9 @@ Partial Module PurchaseConversionModule
 
         Dim L_intRtn As Integer
         Dim L_intZaiRtn As Integer
-        Dim L_tyZaikoM As StockModule.gtypFK11ZaikoM
-        Dim L_tyRuikei As StockModule.gtypFK11RuikeiSum
-        Dim L_genmZaikoYouhi As Definitions.StockRequirementFlag
+        Dim L_tyZaikoM As FK11.gtypFK11ZaikoM
+        Dim L_tyRuikei As FK11.gtypFK11RuikeiSum
+        Dim L_genmZaikoYouhi As FKDef.genmZaikoYouhi
 
         Dim L_decTanka As Decimal
 
@@ -700,8 +700,8 @@ Partial Module PurchaseConversionModule
             L_intRtn = -255
 
             '変数初期化
-            L_tyZaikoM = New StockModule.gtypFK11ZaikoM
-            L_tyRuikei = New StockModule.gtypFK11RuikeiSum
+            L_tyZaikoM = New FK11.gtypFK11ZaikoM
+            L_tyRuikei = New FK11.gtypFK11RuikeiSum
             PO_SoukoAvgTnk = 0
             PO_ErrMsg = ""
 
@@ -720,16 +720,16 @@ Partial Module PurchaseConversionModule
             '==================================================================================================
             '期首の総平均（仮単価）を取得
             '==================================================================================================
-            L_intZaiRtn = StockModule.Read_M53_SOUKO_HIN(PI_SoukoCd, PI_HinCd, L_tyZaikoM, L_genmZaikoYouhi, PO_ErrMsg)
+            L_intZaiRtn = FK11.Read_M53_SOUKO_HIN(PI_SoukoCd, PI_HinCd, L_tyZaikoM, L_genmZaikoYouhi, PO_ErrMsg)
             Select Case L_intZaiRtn
                 ' A missing warehouse product record is not an error. Any other result from the
                 ' read falls through and returns -255.
-                Case 0, CommonDefinitions.Com01Err.Inv
+                Case 0, Com01Def.Com01Err.Inv
 
                     '対象期間の取引を読み込み
 
                     '起算日から指定日までの入力取引の実績がある受払履歴があれば加重平均結果に売上取引も反映
-                    L_intRtn = StockModule.GetRuikeiSum(PI_SoukoCd, PI_HinCd, L_tyZaikoM.ST_KAZN_YMD, PI_GenkaKjnYmd, L_tyRuikei, PO_ErrMsg, "", 0, True)
+                    L_intRtn = FK11.GetRuikeiSum(PI_SoukoCd, PI_HinCd, L_tyZaikoM.ST_KAZN_YMD, PI_GenkaKjnYmd, L_tyRuikei, PO_ErrMsg, "", 0, True)
                     '-----------------------------------------------------------------------------------'
                     If L_intRtn < 0 Then
                         '取引数が取得できない場合
@@ -745,10 +745,10 @@ Partial Module PurchaseConversionModule
                     End If
                     '消費税設定が「伝票内税」の場合、消費税を掛けた単価に
 
-                    If PI_TaxProcFl = Definitions.genmTaxProcFl.DenUti Then L_decTanka = L_decTanka * (1 + (PI_Zeirit / 100))
+                    If PI_TaxProcFl = FKDef.genmTaxProcFl.DenUti Then L_decTanka = L_decTanka * (1 + (PI_Zeirit / 100))
 
                     '小数点第三位で四捨五入
-                    L_decTanka = RoundingHelper.COM07_RoundDecimal(L_decTanka, AppSettings.gKetaTANKA_SYOSU_CALC, RoundingHelper.Com07_RoundKbn.UpDown, False)
+                    L_decTanka = Com07.COM07_RoundDecimal(L_decTanka, FK01.gKetaTANKA_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown, False)
 
                     PO_SoukoAvgTnk = L_decTanka
                     L_intRtn = 0

@@ -69,7 +69,7 @@ Partial Module PurchaseConversionModule
     Private Function UpdateUriStruct(ByRef P_UriHd As CLS_D11_Uri.gtypUriHd _
                                 , ByVal PI_Toksk As typToksk _
                                 , ByVal PI_Seqsk As BillingCustomerInfo _
-                                , ByVal PI_SimeYmdChkArgs As AppSettings.gtypSimeYmdChkArgs _
+                                , ByVal PI_SimeYmdChkArgs As FK01.gtypSimeYmdChkArgs _
                                 , ByRef PO_TotalByZeirit As List(Of typTotalByZeirit) _
                                 , ByRef PO_ErrMsg As String _
                                    ) As Integer
@@ -81,7 +81,7 @@ Partial Module PurchaseConversionModule
         Dim intMeiSeq As Integer = P_UriHd.Bd.Count + 1
         ' Tax lines are numbered from this value up. JudgeDoujiSirType_On_UriAdd skips lines at or
         ' above it, so tax lines never add supplier codes.
-        Dim intLineNo As Integer = AppSettings.gunyTAX_LAST_LINE_NO
+        Dim intLineNo As Integer = FK01.gunyTAX_LAST_LINE_NO
         Try
             PO_ErrMsg = ""
 
@@ -90,9 +90,9 @@ Partial Module PurchaseConversionModule
             Dim Syuturyokuzei_list As typTotalByZeirit() '出力用消費税格納
             Dim zei_cnt As Integer
             '伝区売上ごとに配分する。
-            If P_UriHd.TAX_PROC_FL = Definitions.genmTaxProcFl.DenSoto OrElse
-               P_UriHd.TAX_PROC_FL = Definitions.genmTaxProcFl.DenUti OrElse
-               P_UriHd.TAX_PROC_FL = Definitions.genmTaxProcFl.DenMeisaiSoto Then
+            If P_UriHd.TAX_PROC_FL = FKDef.genmTaxProcFl.DenSoto OrElse
+               P_UriHd.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti OrElse
+               P_UriHd.TAX_PROC_FL = FKDef.genmTaxProcFl.DenMeisaiSoto Then
 
                 If PO_TotalByZeirit.Count > 0 Then
                     For KNT_Zei = 0 To PO_TotalByZeirit.Count - 1
@@ -100,7 +100,7 @@ Partial Module PurchaseConversionModule
                             udtBd = P_UriHd.Bd(KNT_D)
                             If PO_TotalByZeirit(KNT_Zei).KAZEI_CD = udtBd.KAZEI_CD AndAlso
                                PO_TotalByZeirit(KNT_Zei).ZEIRIT = udtBd.ZEIRIT Then
-                                If P_UriHd.TAX_PROC_FL = Definitions.genmTaxProcFl.DenUti Then
+                                If P_UriHd.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
                                     ' On a tax-inclusive slip the difference moves from ZEIOFF
                                     ' into ZEI, so ZEIOFF plus ZEI stays the same. For example,
                                     ' with a difference of 1, ZEIOFF goes down by 1 and ZEI goes
@@ -123,9 +123,9 @@ Partial Module PurchaseConversionModule
 
             '元掛区分毎の伝区コード
             Select Case P_UriHd.GENKAKE_FL
-                Case Definitions.genmGenKakeFl.Cash
+                Case FKDef.genmGenKakeFl.Cash
                     strHinCd = "971"
-                Case Definitions.genmGenKakeFl.Mae
+                Case FKDef.genmGenKakeFl.Mae
                     strHinCd = "981"
                 Case Else
                     strHinCd = "961"
@@ -133,8 +133,8 @@ Partial Module PurchaseConversionModule
 
             ' Separate tax lines are added only for the two tax-exclusive kinds. A tax-inclusive
             ' slip gets none.
-            If (P_UriHd.TAX_PROC_FL = Definitions.genmTaxProcFl.DenSoto OrElse
-                P_UriHd.TAX_PROC_FL = Definitions.genmTaxProcFl.DenMeisaiSoto) Then
+            If (P_UriHd.TAX_PROC_FL = FKDef.genmTaxProcFl.DenSoto OrElse
+                P_UriHd.TAX_PROC_FL = FKDef.genmTaxProcFl.DenMeisaiSoto) Then
                 '出力用消費税格納
                 If PO_TotalByZeirit.Count > 0 Then
                     ' Sorting by tax code and then rate gives the same tax line order on every
@@ -157,7 +157,7 @@ Partial Module PurchaseConversionModule
                             'デフォルトのKeyは取引区分だけれど
                             'とりあえず画面から変更はないものとして。
                             udtBd.DENKU_CD = strHinCd
-                            udtBd.HIN_CD = AppSettings.gunyZEI_CD
+                            udtBd.HIN_CD = FK01.gunyZEI_CD
                             udtBd.HIN_NM1 = (C_DENPYOUZEI_HINMEI)
                             udtBd.HIN_SYU_CD = TaxItemCategoryCode
                             udtBd.KAZEI_CD = Syuturyokuzei_list(zei_cnt).KAZEI_CD
@@ -165,8 +165,8 @@ Partial Module PurchaseConversionModule
                             ' The tax line carries the slip-level tax in IKKATUZEI. ZEI is left at
                             ' its initialized value.
                             udtBd.IKKATUZEI = (Syuturyokuzei_list(zei_cnt).IKKATUZEI)
-                            udtBd.INPMAN = AppSettings.gstrInpMan
-                            udtBd.KousinSiji = CLS_D11_Uri.UpdateInstruction.Add
+                            udtBd.INPMAN = FK01.gstrInpMan
+                            udtBd.KousinSiji = CLS_D11_Uri.enmKouSiji.Add
 
                             P_UriHd.Bd.Add(udtBd)
                         End If
@@ -183,8 +183,8 @@ Partial Module PurchaseConversionModule
     End Function
 
     Private Sub CalcDenpyoZei(ByRef PO_TotalByZeirit As List(Of typTotalByZeirit) _
-                        , ByVal PI_TaxProcFl As Definitions.genmTaxProcFl _
-                        , ByVal PI_TaxHsuFl As Definitions.genmTaxHsuFl _
+                        , ByVal PI_TaxProcFl As FKDef.genmTaxProcFl _
+                        , ByVal PI_TaxHsuFl As FKDef.genmTaxHsuFl _
                         , Optional ByVal blnHasuuOnly As Boolean = False _
                           )
         Dim strErrMsg As String = ""                'エラーメッセージ
@@ -200,11 +200,11 @@ Partial Module PurchaseConversionModule
                     '端数処理のみでない場合
                     If Not blnHasuuOnly Then
                         Select Case PI_TaxProcFl
-                            Case Definitions.genmTaxProcFl.DenUti
+                            Case FKDef.genmTaxProcFl.DenUti
                                 ' Tax-inclusive slip: the tax is taken out of the gross amount.
                                 ' For example, KIN 1100 at rate 10 gives 1100*10/110 = 100.
                                 decZei = (udt.KIN * udt.ZEIRIT) / (100 + udt.ZEIRIT)
-                            Case Definitions.genmTaxProcFl.DenMeisaiSoto
+                            Case FKDef.genmTaxProcFl.DenMeisaiSoto
                                 ' Per-line exclusive tax: the summed line tax is used as it
                                 ' stands, so only rounding can change it.
                                 decZei = udt.ZEI
@@ -221,7 +221,7 @@ Partial Module PurchaseConversionModule
 
                     dec_PrevZei = udt.ZEI
                     '消費税の端数処理
-                    decZei = CDec(RoundingHelper.COM07_RoundDecimal(decZei, 0, CType(PI_TaxHsuFl, RoundingHelper.Com07_RoundKbn), False))
+                    decZei = CDec(Com07.COM07_RoundDecimal(decZei, 0, CType(PI_TaxHsuFl, Com07.Com07_RoundKbn), False))
                     ' HasuuZei is the rounded slip tax minus the summed line tax. For example, a
                     ' slip tax of 100 over lines whose tax adds up to 99 gives a difference of 1.
                     dec_Hasuu = decZei - dec_PrevZei
@@ -243,7 +243,7 @@ Partial Module PurchaseConversionModule
         End Try
     End Sub
 
-    Private Function InsertUriDataFromList(ByRef PI_frmSyori As ProgressForm _
+    Private Function InsertUriDataFromList(ByRef PI_frmSyori As FRM_COM09_001 _
                                          , ByVal PI_MntYmd As String _
                                          , ByRef PO_ErrMsg As String _
                                          , ByRef PO_SaiWrnMsg As String _
@@ -286,7 +286,7 @@ Partial Module PurchaseConversionModule
         Return intStatus
     End Function
 
-    Private Function MakeSirLst(ByRef PI_frmSyori As ProgressForm _
+    Private Function MakeSirLst(ByRef PI_frmSyori As FRM_COM09_001 _
                               , ByRef PO_ErrMsg As String _
                                 ) As Integer
         Dim intStatus As Integer = -255
@@ -370,7 +370,7 @@ Partial Module PurchaseConversionModule
             '売上確定済みの仕入先を収集
             For intCntBd As Integer = 0 To PI_UriHd.Bd.Count - 1
                 ' Tax lines are skipped, and so are lines with no supplier.
-                If PI_UriHd.Bd(intCntBd).LINE_NO >= AppSettings.gunyTAX_LAST_LINE_NO Then Continue For
+                If PI_UriHd.Bd(intCntBd).LINE_NO >= FK01.gunyTAX_LAST_LINE_NO Then Continue For
                 If PI_UriHd.Bd(intCntBd).SIRSK_CD.Trim = "" Then Continue For
                 Dim strCheckCd As String = PI_UriHd.Bd(intCntBd).SIRSK_CD.Trim
                 Dim blnExist As Boolean = False
@@ -452,7 +452,7 @@ Partial Module PurchaseConversionModule
                                           ) As Integer
         Dim intStatus As Integer = -255
         Dim strSql As New StringBuilder
-        Dim udtRet As CommonDefinitions.Com01Err
+        Dim udtRet As Com01Def.Com01Err
         Dim objDS As DataSet = Nothing
         Try
             PO_ErrMsg = ""
@@ -474,15 +474,15 @@ Partial Module PurchaseConversionModule
             strSql.AppendLine(" ) AND ")
             ' Single quotes in the company code are doubled so the code stays one SQL string
             ' literal.
-            strSql.AppendLine(" D21.KAISYA_CD = '" & Replace(AppSettings.gstrKaiCd, "'", "''") & "' ")
+            strSql.AppendLine(" D21.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
 
             objDS = New DataSet
-            udtRet = AppSettings.gcnnMain.ExecuteAdapter(strSql.ToString, objDS, "")
+            udtRet = FK01.gcnnMain.ExecuteAdapter(strSql.ToString, objDS, "")
             Select Case udtRet
                 ' Only whether rows exist is used. The rows themselves are never read.
-                Case CommonDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     intStatus = 0
-                Case CommonDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     ' Inv is reported as 15, which the caller takes as no matching data.
                     intStatus = 15
                 Case Else
@@ -517,7 +517,7 @@ Partial Module PurchaseConversionModule
                                           ) As Integer
         Dim intStatus As Integer = -255
         Dim strSql As New StringBuilder
-        Dim udtRet As CommonDefinitions.Com01Err
+        Dim udtRet As Com01Def.Com01Err
         Dim objDS As DataSet = Nothing
         Try
             PO_ErrMsg = ""
@@ -537,14 +537,14 @@ Partial Module PurchaseConversionModule
             strSql.AppendLine("  (D32.JDATA_NO = " & PI_JDataNo & ") OR ")
             strSql.AppendLine("  ((D31.JDATA_NO = " & PI_JDataNo & ") AND (D32.JDATA_NO = 0)) ")
             strSql.AppendLine(" ) AND ")
-            strSql.AppendLine(" D31.KAISYA_CD = '" & Replace(AppSettings.gstrKaiCd, "'", "''") & "' ")
+            strSql.AppendLine(" D31.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
 
             objDS = New DataSet
-            udtRet = AppSettings.gcnnMain.ExecuteAdapter(strSql.ToString, objDS, "")
+            udtRet = FK01.gcnnMain.ExecuteAdapter(strSql.ToString, objDS, "")
             Select Case udtRet
-                Case CommonDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     intStatus = 0
-                Case CommonDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     ' Inv is reported as 15, which the caller takes as no matching data.
                     intStatus = 15
                 Case Else

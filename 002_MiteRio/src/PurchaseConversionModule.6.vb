@@ -91,9 +91,9 @@ Partial Module PurchaseConversionModule
 
             DsHtus = New DataSet
             Select Case gcnnMain.ExecuteAdapter(SqlSb.ToString(), DsHtus, "")
-                Case CommonDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     ' 処理なし
-                Case CommonDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     ' Returning from inside Try still runs Finally, so the DataSet is disposed.
                     Return 15
                 Case Else
@@ -213,11 +213,11 @@ Partial Module PurchaseConversionModule
             Dim NyuukoDate As Integer
             Dim SirskRec As New CLS_M42_Sirsk.gtypSirsk
             Dim OyaSirRec As New CLS_M42_Sirsk.gtypSirsk
-            Dim SimeYmdChkArgs As New AppSettings.gtypSimeYmdChkArgs
-            Dim GetTkaArg As New PurchaseUnitPriceData.gtypFK08SirTnkArg
-            Dim HtuHd As New OrderData.OrderHeader
+            Dim SimeYmdChkArgs As New FK01.gtypSimeYmdChkArgs
+            Dim GetTkaArg As New FK08.gtypFK08SirTnkArg
+            Dim HtuHd As New CLS_D21_Htu.gtypHtuHd
             Dim HtuLst As New List(Of PendingOrderLine)
-            Dim NewSirHd As New PurchaseData.PurchaseHeader
+            Dim NewSirHd As New CLS_D31_Sir.gtypSirHd
             Dim BdTotal As New typBdTotal
             Dim ByZeiItemTotal As New List(Of typTotalByZeirit)
 
@@ -239,11 +239,11 @@ Partial Module PurchaseConversionModule
             '一覧から単価取得時のパラメータ取得
             GetTkaArg.SIRSK_CD = SirskRec.CD
             GetTkaArg.TKA_SYURUI = SirskRec.TKA_SYURUI
-            GetTkaArg.TKA_KAKE_RATE = SirskRec.TKA_KAKE_RATE
-            If SirskRec.TAX_PROC_FL = Definitions.genmTaxProcFl.DenUti Then
-                GetTkaArg.ZeiType = PurchaseUnitPriceData.FK08ZeiType.Komi
+            GetTkaArg.TKA_KAKE_RATE = CInt(SirskRec.TKA_KAKE_RATE)
+            If SirskRec.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
+                GetTkaArg.ZeiType = FK08.FK08ZeiType.Komi
             Else
-                GetTkaArg.ZeiType = PurchaseUnitPriceData.FK08ZeiType.Nuki
+                GetTkaArg.ZeiType = FK08.FK08ZeiType.Nuki
             End If
             GetTkaArg.TAX_HSU_FL = SirskRec.TAX_HSU_FL
             GetTkaArg.KNG_HSU_FL = SirskRec.KNG_HSU_FL
@@ -332,9 +332,9 @@ Partial Module PurchaseConversionModule
         Try
             Dim SirskRec As New CLS_M42_Sirsk.gtypSirsk
             Dim OyaSirRec As New CLS_M42_Sirsk.gtypSirsk
-            Dim SimeYmdChkArgs As New AppSettings.gtypSimeYmdChkArgs
-            Dim GetTkaArg As New PurchaseUnitPriceData.gtypFK08SirTnkArg
-            Dim NewSirHd As New PurchaseData.PurchaseHeader
+            Dim SimeYmdChkArgs As New FK01.gtypSimeYmdChkArgs
+            Dim GetTkaArg As New FK08.gtypFK08SirTnkArg
+            Dim NewSirHd As New CLS_D31_Sir.gtypSirHd
             Dim BdTotal As New typBdTotal
             Dim ByZeiItemTotal As New List(Of typTotalByZeirit)
 
@@ -352,12 +352,12 @@ Partial Module PurchaseConversionModule
             '一覧から単価取得時のパラメータ取得
             GetTkaArg.SIRSK_CD = SirskRec.CD
             GetTkaArg.TKA_SYURUI = SirskRec.TKA_SYURUI
-            GetTkaArg.TKA_KAKE_RATE = SirskRec.TKA_KAKE_RATE
+            GetTkaArg.TKA_KAKE_RATE = CInt(SirskRec.TKA_KAKE_RATE)
             ' ZeiType is Komi only when TAX_PROC_FL is DenUti. Every other value gives Nuki.
-            If SirskRec.TAX_PROC_FL = Definitions.genmTaxProcFl.DenUti Then
-                GetTkaArg.ZeiType = PurchaseUnitPriceData.FK08ZeiType.Komi
+            If SirskRec.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
+                GetTkaArg.ZeiType = FK08.FK08ZeiType.Komi
             Else
-                GetTkaArg.ZeiType = PurchaseUnitPriceData.FK08ZeiType.Nuki
+                GetTkaArg.ZeiType = FK08.FK08ZeiType.Nuki
             End If
             GetTkaArg.TAX_HSU_FL = SirskRec.TAX_HSU_FL
             GetTkaArg.KNG_HSU_FL = SirskRec.KNG_HSU_FL
@@ -380,7 +380,7 @@ Partial Module PurchaseConversionModule
                     ' These are non-tax lines, DENKU_CD other than "590", not yet turned into
                     ' purchases (SIR_DATA_NO = 0) and for this supplier. The supplier match here
                     ' is exact, with no Trim.
-                    If .LINE_NO < AppSettings.gunyTAX_LAST_LINE_NO _
+                    If .LINE_NO < FK01.gunyTAX_LAST_LINE_NO _
                         AndAlso .DENKU_CD <> "590" _
                         AndAlso .SIR_DATA_NO = 0 _
                         AndAlso .SIRSK_CD = PI_SirskCd Then
@@ -436,9 +436,9 @@ Partial Module PurchaseConversionModule
     Private Function SetSirskStruct(ByVal PI_SirskCd As String _
                                     , ByRef PO_SirskRec As CLS_M42_Sirsk.gtypSirsk _
                                     , ByRef PO_SihskRec As CLS_M42_Sirsk.gtypSirsk _
-                                    , ByRef PO_SimeYmdChkArgs As AppSettings.gtypSimeYmdChkArgs _
+                                    , ByRef PO_SimeYmdChkArgs As FK01.gtypSimeYmdChkArgs _
                                     , ByRef PO_ErrMsg As String _
-                                    , Optional ByVal PI_FindSiyoKbn As MasterDefinitions.defFindSiyoKbn = MasterDefinitions.defFindSiyoKbn.SiyoOn _
+                                    , Optional ByVal PI_FindSiyoKbn As MstDef.defFindSiyoKbn = MstDef.defFindSiyoKbn.SiyoOn _
                                     ) As Integer
 
         SetSirskStruct = -255

@@ -36,7 +36,7 @@ Partial Module PurchaseConversionModule
         '********************************************************************************
 
         Dim intRtn As Integer = -255 ' 関数戻り値
-        Dim errStatus As CommonDefinitions.Com01Err ' エラー受取用
+        Dim errStatus As Com01Def.Com01Err ' エラー受取用
         Dim strSQL As String
         Dim ds As DataSet = Nothing
         Dim typHtuBd As PendingOrderLine
@@ -148,7 +148,7 @@ Partial Module PurchaseConversionModule
             strSQL = strSQL & " HH.HTU_STATE = " & 0 & " AND "
             strSQL = strSQL & " HB.DENKU_CD IN ('010', '020', '030', '012', '022', '032', '013', '023', '033') AND "
             strSQL = strSQL & " HB.NYUUKA_FL <> " & 1 & " AND "
-            strSQL = strSQL & " HB.KAISYA_CD = '" & Replace(AppSettings.gstrKaiCd, "'", "''") & "' "
+            strSQL = strSQL & " HB.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
             ' Every non-aggregated column in the SELECT must also appear here. Adding a column
             ' above without listing it here makes the query fail, which returns -255 with the
             ' load-failure message.
@@ -202,12 +202,12 @@ Partial Module PurchaseConversionModule
             strSQL = strSQL & " HH.HDATA_NO, HB.LINE_NO "
 
             ds = New DataSet()
-            errStatus = AppSettings.gcnnMain.ExecuteAdapter(strSQL, ds, "")
+            errStatus = FK01.gcnnMain.ExecuteAdapter(strSQL, ds, "")
 
             If (errStatus <> 0) Then
                 ' Com01Err.Inv is reported as return code 15 with no message. Any other failure
                 ' keeps -255 and sets the load-failure text.
-                If errStatus = CommonDefinitions.Com01Err.Inv Then
+                If errStatus = Com01Def.Com01Err.Inv Then
                     ' データがない
                     intRtn = 15
 
@@ -337,10 +337,10 @@ Partial Module PurchaseConversionModule
                                         ByVal PI_UriHd As CLS_D11_Uri.gtypUriHd,
                                         ByVal PI_SirskRec As CLS_M42_Sirsk.gtypSirsk,
                                         ByVal PI_SihskRec As CLS_M42_Sirsk.gtypSirsk,
-                                        ByRef PI_HtuHd As OrderData.OrderHeader,
+                                        ByRef PI_HtuHd As CLS_D21_Htu.gtypHtuHd,
                                         ByVal PI_HDataNoCnt As Integer,
-                                        ByVal PI_SimeYmdChkArgs As AppSettings.gtypSimeYmdChkArgs,
-                                        ByRef PO_SirHd As PurchaseData.PurchaseHeader,
+                                        ByVal PI_SimeYmdChkArgs As FK01.gtypSimeYmdChkArgs,
+                                        ByRef PO_SirHd As CLS_D31_Sir.gtypSirHd,
                                         ByRef PO_ErrMsg As String) As Integer
         '**********************************************************************************
         '   機能）HTUのHD情報をもとにSIRのHD1レコードデータに変換します。
@@ -370,7 +370,7 @@ Partial Module PurchaseConversionModule
             PO_SirHd.DEN_YMD = PI_UriHd.DEN_YMD
 
             '決算期算出処理 
-            Dim intCalcRtn As Integer = AppSettings.FK01_CalcKessanYmd(PO_SirHd.DEN_YMD, PO_SirHd.SETL_YMD)
+            Dim intCalcRtn As Integer = FK01.FK01_CalcKessanYmd(PO_SirHd.DEN_YMD, PO_SirHd.SETL_YMD)
             ' -100 means the slip date falls before the oldest registered fiscal year. Any other
             ' nonzero value is a generic calculation failure.
             If intCalcRtn <> 0 Then
@@ -385,17 +385,17 @@ Partial Module PurchaseConversionModule
 
 
             '月次処理年月日算出
-            AppSettings.FK01_CalcMonSimYmd(PO_SirHd.DEN_YMD, PO_SirHd.MON_SIMYMD)
+            FK01.FK01_CalcMonSimYmd(PO_SirHd.DEN_YMD, PO_SirHd.MON_SIMYMD)
 
             '税区分
             '仕入先マスターから仕入先情報を取得
             PO_SirHd.TAX_PROC_FL = PI_SirskRec.TAX_PROC_FL
             ' Only the Tudo closing type turns an unset tax flag (0) into DenSoto. For other
             ' closing types, 0 is kept and handled by the cash/credit rule below.
-            If (PI_SimeYmdChkArgs.SIME_TYPE = Definitions.genmSimeType.Tudo) Then
+            If (PI_SimeYmdChkArgs.SIME_TYPE = FKDef.genmSimeType.Tudo) Then
                 If (PO_SirHd.TAX_PROC_FL = 0) Then
                     '税区分未設定の場合は伝票課税
-                    PO_SirHd.TAX_PROC_FL = Definitions.genmTaxProcFl.DenSoto
+                    PO_SirHd.TAX_PROC_FL = FKDef.genmTaxProcFl.DenSoto
                 End If
             End If
 
@@ -405,13 +405,13 @@ Partial Module PurchaseConversionModule
             ' reach it, and their cash setting is forced to Kake.
             If (PO_SirHd.TAX_PROC_FL = 0) Then
                 '税区分が未設定の場合、現金は設定不可能な為、現掛区分を"掛け"に設定
-                If (PO_SirHd.GENKAKE_FL = Definitions.genmGenKakeFl.Cash) Then
-                    PO_SirHd.GENKAKE_FL = Definitions.genmGenKakeFl.Kake
+                If (PO_SirHd.GENKAKE_FL = FKDef.genmGenKakeFl.Cash) Then
+                    PO_SirHd.GENKAKE_FL = FKDef.genmGenKakeFl.Kake
                 End If
             End If
 
             '仕入締日
-            intCalcRtn = AppSettings.FK01_CalcSimeYmd(
+            intCalcRtn = FK01.FK01_CalcSimeYmd(
                                     PO_SirHd.DEN_YMD,
                                     PI_SimeYmdChkArgs.SIME_TYPE,
                                     PI_SimeYmdChkArgs.SIME_YMD,
@@ -421,14 +421,14 @@ Partial Module PurchaseConversionModule
             ' stops with -255.
             If (intCalcRtn = 0) Then
                 '締日を'01'～'99'に変換
-                PO_SirHd.SIME_YMD = DateFormatting.Com06_DDto99(PO_SirHd.SIME_YMD)
+                PO_SirHd.SIME_YMD = Com06.Com06_DDto99(PO_SirHd.SIME_YMD)
             Else
                 PO_ErrMsg = "支払締日の算出に失敗しました。"
                 Exit Try
             End If
 
             '計上区分
-            PO_SirHd.KEIJO_FL = Definitions.genmKeijoFl.Mi
+            PO_SirHd.KEIJO_FL = FKDef.genmKeijoFl.Mi
 
             ' When more than one order is combined, dates, area and staff come from the sales
             ' header and fresh lookups. A count of 0 or 1 takes them from the order header
@@ -454,11 +454,11 @@ Partial Module PurchaseConversionModule
                 ' M27_TAN_CD on the next line is taken from gusrFK02_Tiku after this search, so
                 ' the search must come first. A negative result leaves intRtn at -255 with
                 ' PO_ErrMsg empty.
-                If DirectShipRepository.FK02_Search_Tiku(PO_SirHd.TIKU_CD, False) < 0 Then
+                If FK02.FK02_Search_Tiku(PO_SirHd.TIKU_CD, False) < 0 Then
                     Exit Try
                 End If
 
-                PO_SirHd.M27_TAN_CD = DirectShipRepository.gusrFK02_Tiku.TAN_CD.Trim
+                PO_SirHd.M27_TAN_CD = FK02.gusrFK02_Tiku.TAN_CD.Trim
 
                 'SIHSK_CD
                 PO_SirHd.SIHSK_CD = PI_SihskRec.CD.Trim
@@ -480,11 +480,11 @@ Partial Module PurchaseConversionModule
                 Dim strTanCd As String
                 ' The staff member is the logged-in user or the supplier's sales staff, depending
                 ' on gunyINP_TAN_KBN.
-                If AppSettings.gunyINP_TAN_KBN = Definitions.genmInpTanKbn.Login Then
+                If FK01.gunyINP_TAN_KBN = FKDef.genmInpTanKbn.Login Then
                     'ログインユーザーの場合
 
                     'ログインユーザー
-                    strTanCd = AppSettings.gstrInpMan
+                    strTanCd = FK01.gstrInpMan
 
                 Else
                     strTanCd = Trim(PI_SirskRec.EIG_TNT_CD)
@@ -493,15 +493,15 @@ Partial Module PurchaseConversionModule
 
                 ' TAN_CD through JIGYOU_RM below are read from gusrFK02_Tanto after this search. A
                 ' negative result aborts with -255 and an empty PO_ErrMsg.
-                If DirectShipRepository.FK02_Search_Tanto(strTanCd, False, DirectShipRepository.UsageScope.SiyoAll, "", "") < 0 Then
+                If FK02.FK02_Search_Tanto(strTanCd, False, FK02.FK02Siyokbn.SiyoAll, "", "") < 0 Then
                     Exit Try
                 End If
 
-                PO_SirHd.TAN_CD = DirectShipRepository.gusrFK02_Tanto.TAN_CD
-                PO_SirHd.TAN_RM = DirectShipRepository.gusrFK02_Tanto.TAN_RM
-                PO_SirHd.BUKA_CD = DirectShipRepository.gusrFK02_Tanto.BUKA_CD
-                PO_SirHd.JIGYOU_CD = DirectShipRepository.gusrFK02_Tanto.JIGYOU_CD
-                PO_SirHd.JIGYOU_RM = DirectShipRepository.gusrFK02_Tanto.JIGYOU_RM
+                PO_SirHd.TAN_CD = FK02.gusrFK02_Tanto.TAN_CD
+                PO_SirHd.TAN_RM = FK02.gusrFK02_Tanto.TAN_RM
+                PO_SirHd.BUKA_CD = FK02.gusrFK02_Tanto.BUKA_CD
+                PO_SirHd.JIGYOU_CD = FK02.gusrFK02_Tanto.JIGYOU_CD
+                PO_SirHd.JIGYOU_RM = FK02.gusrFK02_Tanto.JIGYOU_RM
 
                 PO_SirHd.KENMEI = PI_UriHd.KENMEI
                 PO_SirHd.CHOKUSO_CD = PI_HtuHd.CHOKUSO_CD
@@ -583,13 +583,13 @@ Partial Module PurchaseConversionModule
             '伝票№
             PO_SirHd.DEN_FL = 0
             '転送ﾌﾗｸﾞ
-            PO_SirHd.TENSO_FL = Definitions.genmTensoFl.Mi
+            PO_SirHd.TENSO_FL = FKDef.genmTensoFl.Mi
             '支払ﾌﾗｸﾞ
             PO_SirHd.SIH_FL = 0
 
-            PO_SirHd.INPMAN = AppSettings.gstrInpMan
+            PO_SirHd.INPMAN = FK01.gstrInpMan
             '更新指示
-            PO_SirHd.KousinSiji = PurchaseData.PurchaseUpdateKind.Add
+            PO_SirHd.KousinSiji = CLS_D31_Sir.enmKouSiji.Add
 
             ' Trim on a supplier field that is Nothing throws, and the Catch returns -255.
             PO_SirHd.M42_TAN_CD = PI_SirskRec.EIG_TNT_CD.Trim

@@ -14,7 +14,7 @@ Partial Module PurchaseConversionModule
     '　　　：-255 = エラー
     '--------------------------------------------------------------------------------
     Private Function MakeSirBd_from_HtuBd(ByVal PI_HtuBd As PendingOrderLine, _
-                                          ByRef P_SirHd As PurchaseData.PurchaseHeader, _
+                                          ByRef P_SirHd As CLS_D31_Sir.gtypSirHd, _
                                           ByRef PO_BdTotal As typBdTotal, _
                                           ByRef PO_TotalByZeirit As List(Of typTotalByZeirit), _
                                           ByRef PO_ErrMsg As String) As Integer
@@ -26,7 +26,7 @@ Partial Module PurchaseConversionModule
 
         ' The return value starts as -255, so every Exit Function and the Catch report failure;
         ' only the Return 0 at the end reports success.
-        Dim usrSirBd As PurchaseData.PurchaseDetail = Nothing
+        Dim usrSirBd As CLS_D31_Sir.gtypSirBd = Nothing
 
         ' The new line is numbered one past the lines already on the header, so repeated calls on
         ' one header give 1, 2, 3 in call order. MEI_SEQ and LINE_NO both take this value.
@@ -57,10 +57,10 @@ Partial Module PurchaseConversionModule
                 ' gives 11x, so "022" with Cash becomes "122".
                 Case "010", "020", "030"        '通常発注
                     Select Case P_SirHd.GENKAKE_FL
-                        Case Definitions.genmGenKakeFl.Cash
+                        Case FKDef.genmGenKakeFl.Cash
                             usrSirBd.DENKU_CD = "120"
 
-                        Case Definitions.genmGenKakeFl.Mae
+                        Case FKDef.genmGenKakeFl.Mae
                             usrSirBd.DENKU_CD = "130"
 
                         Case Else
@@ -70,10 +70,10 @@ Partial Module PurchaseConversionModule
 
                 Case "012", "022", "032"        '現場発注
                     Select Case P_SirHd.GENKAKE_FL
-                        Case Definitions.genmGenKakeFl.Cash
+                        Case FKDef.genmGenKakeFl.Cash
                             usrSirBd.DENKU_CD = "122"
 
-                        Case Definitions.genmGenKakeFl.Mae
+                        Case FKDef.genmGenKakeFl.Mae
                             usrSirBd.DENKU_CD = "132"
 
                         Case Else
@@ -83,10 +83,10 @@ Partial Module PurchaseConversionModule
 
                 Case "013", "023", "033"        '別勘定発注
                     Select Case P_SirHd.GENKAKE_FL
-                        Case Definitions.genmGenKakeFl.Cash
+                        Case FKDef.genmGenKakeFl.Cash
                             usrSirBd.DENKU_CD = "123"
 
-                        Case Definitions.genmGenKakeFl.Mae
+                        Case FKDef.genmGenKakeFl.Mae
                             usrSirBd.DENKU_CD = "133"
 
                         Case Else
@@ -109,7 +109,7 @@ Partial Module PurchaseConversionModule
 
             ' FK07_GetDenkuIdx gives -1 when the mapped code is absent from g_DenkuSirAll. That
             ' table must therefore hold every purchase code the mapping above can produce.
-            Dim denkuIdx As Integer = DenkuMaster.FK07_GetDenkuIdx(g_DenkuSirAll, usrSirBd.DENKU_CD)
+            Dim denkuIdx As Integer = FK07.FK07_GetDenkuIdx(g_DenkuSirAll, usrSirBd.DENKU_CD)
             If denkuIdx = -1 Then
                 PO_ErrMsg = "システムエラーです。" & vbNewLine _
                                & "伝区マスタに伝区コード＝" & usrSirBd.DENKU_CD & "のレコードがありません。"
@@ -207,7 +207,7 @@ Partial Module PurchaseConversionModule
             usrSirBd.KAZEI_CD = PI_HtuBd.KAZEI_CD
 
             '税率
-            usrSirBd.ZEIRIT = TaxModule.FK14_GetZeirit(TaxRates, usrSirBd.KAZEI_CD, P_SirHd.DEN_YMD)
+            usrSirBd.ZEIRIT = MDL_FK14.FK14_GetZeirit(TaxRates, usrSirBd.KAZEI_CD, P_SirHd.DEN_YMD)
 
             '仕入日付と税区分の施工日との関連性をチェックする
             Dim minSekou As String = ""
@@ -224,7 +224,7 @@ Partial Module PurchaseConversionModule
             ' MinSEKOU use the same zero-padded digit format.
             If P_SirHd.DEN_YMD < minSekou Then
                 PO_ErrMsg = "システムエラーです。" & vbNewLine _
-                                  & "指定した税区分の施工日(" & DateFormatting.Com06_DayFmt(minSekou) & ")より仕入日が古い日付になっているため、登録できません。" & vbNewLine _
+                                  & "指定した税区分の施工日(" & Com06.Com06_DayFmt(minSekou) & ")より仕入日が古い日付になっているため、登録できません。" & vbNewLine _
                                   & "（発注No＝" & P_SirHd.HTU_NO & vbNewLine _
                                   & "  発注データNo＝" & P_SirHd.HDATA_NO & vbNewLine _
                                   & "　発注明細SEQ＝" & PI_HtuBd.HMEI_SEQ & vbNewLine _
@@ -261,7 +261,7 @@ Partial Module PurchaseConversionModule
             usrSirBd.SUR = usrSirBd.HtuSur - usrSirBd.NyuukaSur_Other
 
             '納品フラグ
-            usrSirBd.NYUUKA_FL = Definitions.ReceiptFlag.All
+            usrSirBd.NYUUKA_FL = FKDef.genmNyuukaFl.All
 
 
             ' SUR is the order quantity minus the quantity already received, e.g. 10 - 4 = 6. With
@@ -284,7 +284,7 @@ Partial Module PurchaseConversionModule
 
                 Else
                     '金額 = 数量　*　単価(金額端数計上区分で端数処理)
-                    usrSirBd.KIN = CDec(RoundingHelper.COM07_RoundDecimal((usrSirBd.SUR * usrSirBd.TANKA), 0, CType(P_SirHd.KNG_HSU_FL, RoundingHelper.Com07_RoundKbn), True))
+                    usrSirBd.KIN = CDec(Com07.COM07_RoundDecimal((usrSirBd.SUR * usrSirBd.TANKA), 0, CType(P_SirHd.KNG_HSU_FL, Com07.Com07_RoundKbn), True))
                 End If
             End If
 
@@ -295,20 +295,20 @@ Partial Module PurchaseConversionModule
                 ' DenUti treats KIN as tax-included and splits it into ZEIOFF and ZEI. The
                 ' exclusive kinds below treat KIN as tax-excluded. Both round tax by the header's
                 ' TAX_HSU_FL.
-                Case Definitions.genmTaxProcFl.DenUti         '伝票毎消費税計算（内税）
-                    RoundingHelper.COM07_CalcZeiOff(usrSirBd.KIN, CDec(usrSirBd.ZEIRIT), _
-                                           RoundingHelper.TaxSideKind.Uti, _
-                                           CType(P_SirHd.TAX_HSU_FL, RoundingHelper.Com07_RoundKbn), _
+                Case FKDef.genmTaxProcFl.DenUti         '伝票毎消費税計算（内税）
+                    Com07.COM07_CalcZeiOff(usrSirBd.KIN, CDec(usrSirBd.ZEIRIT), _
+                                           Com07.Com07_Zeikbn.Uti, _
+                                           CType(P_SirHd.TAX_HSU_FL, Com07.Com07_RoundKbn), _
                                            usrSirBd.ZEIOFF, _
                                            usrSirBd.ZEI)
 
-                Case Definitions.genmTaxProcFl.SeiqSoto, _
-                     Definitions.genmTaxProcFl.DenSoto, _
-                     Definitions.genmTaxProcFl.DenMeisaiSoto      '外税
+                Case FKDef.genmTaxProcFl.SeiqSoto, _
+                     FKDef.genmTaxProcFl.DenSoto, _
+                     FKDef.genmTaxProcFl.DenMeisaiSoto      '外税
 
-                    RoundingHelper.COM07_CalcZeiOff(usrSirBd.KIN, CDec(usrSirBd.ZEIRIT), _
-                                           RoundingHelper.TaxSideKind.Soto, _
-                                           CType(P_SirHd.TAX_HSU_FL, RoundingHelper.Com07_RoundKbn), _
+                    Com07.COM07_CalcZeiOff(usrSirBd.KIN, CDec(usrSirBd.ZEIRIT), _
+                                           Com07.Com07_Zeikbn.Soto, _
+                                           CType(P_SirHd.TAX_HSU_FL, Com07.Com07_RoundKbn), _
                                            usrSirBd.ZEIOFF, _
                                            usrSirBd.ZEI)
                 ' Any other tax processing, including an unset 0, books no tax, and the pre-tax
@@ -323,7 +323,7 @@ Partial Module PurchaseConversionModule
             usrSirBd.IKKATUZEI = 0
 
             '入力担当者コード
-            usrSirBd.INPMAN = AppSettings.gstrInpMan
+            usrSirBd.INPMAN = FK01.gstrInpMan
 
             '返却年月日(最小)
             usrSirBd.HENK_YMD_Min = ""
@@ -333,7 +333,7 @@ Partial Module PurchaseConversionModule
             usrSirBd.HENK_SUR_Total = 0
 
             '更新指示
-            usrSirBd.KousinSiji = PurchaseData.PurchaseUpdateKind.Add
+            usrSirBd.KousinSiji = CLS_D31_Sir.enmKouSiji.Add
 
             '-------------------------------------------------------------
             '作成した仕入BD情報を仕入HDに追加する
@@ -384,8 +384,8 @@ Partial Module PurchaseConversionModule
     Private Function MakeSirHd_from_UriHd(ByVal PI_UriHd As CLS_D11_Uri.gtypUriHd, _
                                           ByVal PI_SirskRec As CLS_M42_Sirsk.gtypSirsk, _
                                           ByVal PI_SihskRec As CLS_M42_Sirsk.gtypSirsk, _
-                                          ByVal PI_SimeYmdChkArgs As AppSettings.gtypSimeYmdChkArgs, _
-                                          ByRef PO_SirHd As PurchaseData.PurchaseHeader, _
+                                          ByVal PI_SimeYmdChkArgs As FK01.gtypSimeYmdChkArgs, _
+                                          ByRef PO_SirHd As CLS_D31_Sir.gtypSirHd, _
                                           ByRef PO_ErrMsg As String) As Integer
 
         '----------------------------------------------------------------------------
@@ -411,7 +411,7 @@ Partial Module PurchaseConversionModule
             PO_SirHd.DEN_YMD = PI_UriHd.DEN_YMD
 
             '決算年月日
-            Select Case AppSettings.FK01_CalcKessanYmd(PO_SirHd.DEN_YMD, PO_SirHd.SETL_YMD)
+            Select Case FK01.FK01_CalcKessanYmd(PO_SirHd.DEN_YMD, PO_SirHd.SETL_YMD)
                 ' FK01_CalcKessanYmd writes SETL_YMD. A result of -100 means the slip date is
                 ' older than the oldest registered fiscal period; any other non-zero result is a
                 ' general failure.
@@ -428,16 +428,16 @@ Partial Module PurchaseConversionModule
                     Exit Function
             End Select
 
-            AppSettings.FK01_CalcMonSimYmd(PO_SirHd.DEN_YMD, PO_SirHd.MON_SIMYMD)
+            FK01.FK01_CalcMonSimYmd(PO_SirHd.DEN_YMD, PO_SirHd.MON_SIMYMD)
 
             '税処理区分
             PO_SirHd.TAX_PROC_FL = PI_SirskRec.TAX_PROC_FL
             ' This default must run before the cash check below. On per-occasion closing, an unset
             ' tax processing becomes per-slip exclusive tax, so the cash-to-credit switch can then
             ' happen only for other closing types.
-            If PI_SimeYmdChkArgs.SIME_TYPE = Definitions.genmSimeType.Tudo AndAlso PO_SirHd.TAX_PROC_FL = 0 Then
+            If PI_SimeYmdChkArgs.SIME_TYPE = FKDef.genmSimeType.Tudo AndAlso PO_SirHd.TAX_PROC_FL = 0 Then
                 '都度締で税処理区分が未入力の場合、伝票単位の外税とする
-                PO_SirHd.TAX_PROC_FL = Definitions.genmTaxProcFl.DenSoto
+                PO_SirHd.TAX_PROC_FL = FKDef.genmTaxProcFl.DenSoto
 
             End If
 
@@ -446,17 +446,17 @@ Partial Module PurchaseConversionModule
 
             ' Only an unset tax processing forces Cash to Kake; Mae and Kake pass through
             ' unchanged.
-            If PO_SirHd.TAX_PROC_FL = 0 AndAlso PO_SirHd.GENKAKE_FL = Definitions.genmGenKakeFl.Cash Then
+            If PO_SirHd.TAX_PROC_FL = 0 AndAlso PO_SirHd.GENKAKE_FL = FKDef.genmGenKakeFl.Cash Then
                 '税処理区分が未入力かつ現金掛区分が現金の場合、現金掛区分は「掛」とする
-                PO_SirHd.GENKAKE_FL = Definitions.genmGenKakeFl.Kake
+                PO_SirHd.GENKAKE_FL = FKDef.genmGenKakeFl.Kake
             End If
 
             '締年月日
-            Select Case AppSettings.FK01_CalcSimeYmd(PO_SirHd.DEN_YMD, PI_SimeYmdChkArgs.SIME_TYPE, PI_SimeYmdChkArgs.SIME_YMD, PI_SimeYmdChkArgs.KET_MD, PO_SirHd.SIME_YMD)
+            Select Case FK01.FK01_CalcSimeYmd(PO_SirHd.DEN_YMD, PI_SimeYmdChkArgs.SIME_TYPE, PI_SimeYmdChkArgs.SIME_YMD, PI_SimeYmdChkArgs.KET_MD, PO_SirHd.SIME_YMD)
                 Case 0
                     ' The day part is replaced by 99, so the stored closing date always ends in 99
                     ' whatever day the calculation returned.
-                    PO_SirHd.SIME_YMD = DateFormatting.Com06_DDto99(PO_SirHd.SIME_YMD)    'DDの値は99をセットする
+                    PO_SirHd.SIME_YMD = Com06.Com06_DDto99(PO_SirHd.SIME_YMD)    'DDの値は99をセットする
 
                 Case Else
                     PO_ErrMsg = "支払締日の算出に失敗しました。"
@@ -464,7 +464,7 @@ Partial Module PurchaseConversionModule
             End Select
 
             '計上区分
-            PO_SirHd.KEIJO_FL = Definitions.genmKeijoFl.Mi
+            PO_SirHd.KEIJO_FL = FKDef.genmKeijoFl.Mi
 
             '売上配達先情報の設定
             PO_SirHd.START_YMD = PI_UriHd.START_YMD
@@ -497,13 +497,13 @@ Partial Module PurchaseConversionModule
             PO_SirHd.TIKU_NM = PI_SirskRec.TIKU_NM.Trim
 
             '支店存在チェック・担当者コードの設定
-            If DirectShipRepository.FK02_Search_Tiku(PO_SirHd.TIKU_CD, False) < 0 Then
+            If FK02.FK02_Search_Tiku(PO_SirHd.TIKU_CD, False) < 0 Then
                 'エラー
                 Exit Function
             End If
             ' gusrFK02_Tiku is read only after the branch search succeeded. On failure the method
             ' returns -255 with PO_ErrMsg left empty.
-            PO_SirHd.M27_TAN_CD = DirectShipRepository.gusrFK02_Tiku.TAN_CD.Trim
+            PO_SirHd.M27_TAN_CD = FK02.gusrFK02_Tiku.TAN_CD.Trim
 
             '支払先コード
             PO_SirHd.SIHSK_CD = PI_SihskRec.CD.Trim
@@ -537,24 +537,24 @@ Partial Module PurchaseConversionModule
             ' The staff code comes from the login user or from the supplier's sales rep, depending
             ' on the input staff setting. The stored TAN_CD is taken from the lookup result, not
             ' from this variable.
-            If AppSettings.gunyINP_TAN_KBN = Definitions.genmInpTanKbn.Login Then
+            If FK01.gunyINP_TAN_KBN = FKDef.genmInpTanKbn.Login Then
                 'ログインユーザを担当者とする
-                Tmp_Tantousya = AppSettings.gstrInpMan
+                Tmp_Tantousya = FK01.gstrInpMan
             Else
                 Tmp_Tantousya = Trim(PI_SirskRec.EIG_TNT_CD)
             End If
 
             '担当者の存在チェック
-            If DirectShipRepository.FK02_Search_Tanto(Tmp_Tantousya, False, DirectShipRepository.UsageScope.SiyoAll, "", "") < 0 Then
+            If FK02.FK02_Search_Tanto(Tmp_Tantousya, False, FK02.FK02Siyokbn.SiyoAll, "", "") < 0 Then
                 ' A failed staff lookup also returns -255 with an empty PO_ErrMsg.
                 Exit Function
             End If
 
-            PO_SirHd.TAN_CD = DirectShipRepository.gusrFK02_Tanto.TAN_CD
-            PO_SirHd.TAN_RM = DirectShipRepository.gusrFK02_Tanto.TAN_RM
-            PO_SirHd.BUKA_CD = DirectShipRepository.gusrFK02_Tanto.BUKA_CD       '部コード
-            PO_SirHd.JIGYOU_CD = DirectShipRepository.gusrFK02_Tanto.JIGYOU_CD   '事業コード
-            PO_SirHd.JIGYOU_RM = DirectShipRepository.gusrFK02_Tanto.JIGYOU_RM   '事業略称
+            PO_SirHd.TAN_CD = FK02.gusrFK02_Tanto.TAN_CD
+            PO_SirHd.TAN_RM = FK02.gusrFK02_Tanto.TAN_RM
+            PO_SirHd.BUKA_CD = FK02.gusrFK02_Tanto.BUKA_CD       '部コード
+            PO_SirHd.JIGYOU_CD = FK02.gusrFK02_Tanto.JIGYOU_CD   '事業コード
+            PO_SirHd.JIGYOU_RM = FK02.gusrFK02_Tanto.JIGYOU_RM   '事業略称
 
             '件名
             PO_SirHd.KENMEI = PI_UriHd.KENMEI
@@ -605,16 +605,16 @@ Partial Module PurchaseConversionModule
             PO_SirHd.DEN_FL = 0
 
             '伝送データフラグ
-            PO_SirHd.TENSO_FL = Definitions.genmTensoFl.Mi
+            PO_SirHd.TENSO_FL = FKDef.genmTensoFl.Mi
 
             '支払済フラグ
             PO_SirHd.SIH_FL = 0
 
             '入力担当者コード
-            PO_SirHd.INPMAN = AppSettings.gstrInpMan
+            PO_SirHd.INPMAN = FK01.gstrInpMan
 
             '更新指示
-            PO_SirHd.KousinSiji = PurchaseData.PurchaseUpdateKind.Add
+            PO_SirHd.KousinSiji = CLS_D31_Sir.enmKouSiji.Add
 
 
             '------------------------------------------------------------------------

@@ -8,15 +8,15 @@ Partial Module PurchaseConversionModule
     Private Function MakeSirBd_from_UriBd(
             ByVal PI_UriHd As CLS_D11_Uri.gtypUriHd,
             ByVal PI_UriBd As CLS_D11_Uri.gtypUriBd,
-            ByRef P_SirHd As PurchaseData.PurchaseHeader,
-            ByVal PI_FK08SirTnkArgs As PurchaseUnitPriceData.gtypFK08SirTnkArg,
+            ByRef P_SirHd As CLS_D31_Sir.gtypSirHd,
+            ByVal PI_FK08SirTnkArgs As FK08.gtypFK08SirTnkArg,
             ByRef PO_BdTotal As typBdTotal,
             ByRef PO_TotalByZeirit As List(Of typTotalByZeirit),
             ByRef PO_ErrMsg As String
         ) As Integer
 
         Dim intRtn As Integer = -255
-        Dim rtypSirBd As PurchaseData.PurchaseDetail = Nothing
+        Dim rtypSirBd As CLS_D31_Sir.gtypSirBd = Nothing
         Dim intDenkuIdx As Integer
         Dim intSirBdSEQ As Integer = P_SirHd.Bd.Count + 1
 
@@ -36,36 +36,36 @@ Partial Module PurchaseConversionModule
             Select Case PI_UriBd.DENKU_CD
                 Case "510", "520", "530"
                     Select Case P_SirHd.GENKAKE_FL
-                        Case Definitions.genmGenKakeFl.Cash
+                        Case FKDef.genmGenKakeFl.Cash
                             rtypSirBd.DENKU_CD = "120"
-                        Case Definitions.genmGenKakeFl.Mae
+                        Case FKDef.genmGenKakeFl.Mae
                             rtypSirBd.DENKU_CD = "130"
                         Case Else
                             rtypSirBd.DENKU_CD = "110"
                     End Select
                 Case "511", "521", "531"
                     Select Case P_SirHd.GENKAKE_FL
-                        Case Definitions.genmGenKakeFl.Cash
+                        Case FKDef.genmGenKakeFl.Cash
                             rtypSirBd.DENKU_CD = "121"
-                        Case Definitions.genmGenKakeFl.Mae
+                        Case FKDef.genmGenKakeFl.Mae
                             rtypSirBd.DENKU_CD = "131"
                         Case Else
                             rtypSirBd.DENKU_CD = "111"
                     End Select
                 Case "512", "522", "532"
                     Select Case P_SirHd.GENKAKE_FL
-                        Case Definitions.genmGenKakeFl.Cash
+                        Case FKDef.genmGenKakeFl.Cash
                             rtypSirBd.DENKU_CD = "122"
-                        Case Definitions.genmGenKakeFl.Mae
+                        Case FKDef.genmGenKakeFl.Mae
                             rtypSirBd.DENKU_CD = "132"
                         Case Else
                             rtypSirBd.DENKU_CD = "112"
                     End Select
                 Case "513", "523", "533"
                     Select Case P_SirHd.GENKAKE_FL
-                        Case Definitions.genmGenKakeFl.Cash
+                        Case FKDef.genmGenKakeFl.Cash
                             rtypSirBd.DENKU_CD = "123"
-                        Case Definitions.genmGenKakeFl.Mae
+                        Case FKDef.genmGenKakeFl.Mae
                             rtypSirBd.DENKU_CD = "133"
                         Case Else
                             rtypSirBd.DENKU_CD = "113"
@@ -83,7 +83,7 @@ Partial Module PurchaseConversionModule
             End Select
 
             ' -1 means the code is missing from g_DenkuSirAll.
-            intDenkuIdx = DenkuMaster.FK07_GetDenkuIdx(g_DenkuSirAll, rtypSirBd.DENKU_CD)
+            intDenkuIdx = FK07.FK07_GetDenkuIdx(g_DenkuSirAll, rtypSirBd.DENKU_CD)
             If intDenkuIdx = -1 Then
                 PO_ErrMsg = "システムエラーです。" & vbCrLf &
                             "伝区マスタに伝区コード＝" & rtypSirBd.DENKU_CD & "のレコードがありません。"
@@ -130,7 +130,7 @@ Partial Module PurchaseConversionModule
             End If
 
             ' The rate is chosen by the purchase slip date, not the sales date.
-            rtypSirBd.ZEIRIT = TaxModule.FK14_GetZeirit(TaxRates, rtypSirBd.KAZEI_CD, P_SirHd.DEN_YMD)
+            rtypSirBd.ZEIRIT = MDL_FK14.FK14_GetZeirit(TaxRates, rtypSirBd.KAZEI_CD, P_SirHd.DEN_YMD)
 
             strMinSEKOU = ""
             For i As Integer = 0 To TaxClassTable.Length - 1
@@ -144,7 +144,7 @@ Partial Module PurchaseConversionModule
             ' same KAZEI decides the date.
             If P_SirHd.DEN_YMD < strMinSEKOU Then
                 PO_ErrMsg = "システムエラーです。" & vbCrLf _
-                            & "指定した税区分の施工日(" & DateFormatting.Com06_DayFmt(strMinSEKOU) & ")より仕入日が古い日付になっているため、登録できません。" & vbCrLf _
+                            & "指定した税区分の施工日(" & Com06.Com06_DayFmt(strMinSEKOU) & ")より仕入日が古い日付になっているため、登録できません。" & vbCrLf _
                             & "（受注No＝" & P_SirHd.JYU_NO & vbCrLf _
                             & "  受注データNo＝" & P_SirHd.JDATA_NO & vbCrLf _
                             & "　受注明細SEQ＝" & rtypSirBd.JMEI_SEQ & vbCrLf _
@@ -156,21 +156,21 @@ Partial Module PurchaseConversionModule
             ' set. Every other code keeps the sales unit price.
             Select Case rtypSirBd.DENKU_CD
                 Case "110", "120", "130", "111", "121", "131"                              '素材
-                    If (AppSettings.gunyUSE_GENKA_TO_TANKA = Definitions.genmKyokaKbn.Ari) Then '元単価を単価として採用するか
+                    If (FK01.gunyUSE_GENKA_TO_TANKA = FKDef.genmKyokaKbn.Ari) Then '元単価を単価として採用するか
                         rtypSirBd.TANKA = PI_UriBd.GENTANKA
                     Else
                         Select Case rtypSirBd.HIN_SYU_BNR
-                            Case Definitions.genmHinSyuBnr.Messon                                'Messon品
-                                If P_SirHd.TAX_PROC_FL = Definitions.genmTaxProcFl.DenUti Then   '内税の場合は内単価を設定
+                            Case FKDef.genmHinSyuBnr.Messon                                'Messon品
+                                If P_SirHd.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then   '内税の場合は内単価を設定
                                     rtypSirBd.TANKA = rtypSirBd.Hin_MESSON_TNK_KOMI
                                 Else                                                       '外税、内税以外の場合は外単価を設定
                                     rtypSirBd.TANKA = rtypSirBd.Hin_MESSON_TNK_NUKI
                                 End If
 
-                            Case Definitions.genmHinSyuBnr.Rent_Ikkatu           'レンタル一括品
-                                PurchaseUnitPriceData.GetSirTnk_Rental(PI_FK08SirTnkArgs, rtypSirBd.HIN_CD, rtypSirBd.TANKA)
+                            Case FKDef.genmHinSyuBnr.Rent_Ikkatu           'レンタル一括品
+                                FK08.GetSirTnk_Rental(PI_FK08SirTnkArgs, rtypSirBd.HIN_CD, rtypSirBd.TANKA)
                             Case Else
-                                PurchaseUnitPriceData.GetSirTnk_Hanbai(PI_FK08SirTnkArgs, rtypSirBd.HIN_CD, rtypSirBd.TANKA, Definitions.genmKakerituYouhi.NotNeed)
+                                FK08.GetSirTnk_Hanbai(PI_FK08SirTnkArgs, rtypSirBd.HIN_CD, rtypSirBd.TANKA, FKDef.genmKakerituYouhi.NotNeed)
                         End Select
                     End If
                 Case Else
@@ -181,34 +181,34 @@ Partial Module PurchaseConversionModule
                 Case "110", "120", "130", "111", "121", "131"
                     ' The rounding comes from the header's KNG_HSU_FL. For example, 3 × 333.5 =
                     ' 1000.5, and the flag decides whether that becomes 1000 or 1001.
-                    rtypSirBd.KIN = RoundingHelper.COM07_RoundDecimal(rtypSirBd.SUR * rtypSirBd.TANKA, 0, P_SirHd.KNG_HSU_FL, True)
+                    rtypSirBd.KIN = Com07.COM07_RoundDecimal(rtypSirBd.SUR * rtypSirBd.TANKA, 0, P_SirHd.KNG_HSU_FL, True)
                 Case Else
                     ' When the price or quantity is zero on a non-material line, the sales amount
                     ' is kept so the line is not zeroed out.
                     If rtypSirBd.TANKA = 0 OrElse rtypSirBd.SUR = 0 Then
                         rtypSirBd.KIN = PI_UriBd.KIN '単価または数量が0の場合は売上明細の金額を設定
                     Else
-                        rtypSirBd.KIN = RoundingHelper.COM07_RoundDecimal(rtypSirBd.SUR * rtypSirBd.TANKA, 0, P_SirHd.KNG_HSU_FL, True)
+                        rtypSirBd.KIN = Com07.COM07_RoundDecimal(rtypSirBd.SUR * rtypSirBd.TANKA, 0, P_SirHd.KNG_HSU_FL, True)
                     End If
             End Select
             ' Inclusive slips split KIN into ZEIOFF and ZEI. The three exclusive kinds add tax on
             ' top of KIN. Any other kind carries no tax.
             Select Case P_SirHd.TAX_PROC_FL
-                Case Definitions.genmTaxProcFl.DenUti                                                '伝票内税
-                    RoundingHelper.COM07_CalcZeiOff(rtypSirBd.KIN, rtypSirBd.ZEIRIT, RoundingHelper.TaxSideKind.Uti, P_SirHd.TAX_HSU_FL, rtypSirBd.ZEIOFF, rtypSirBd.ZEI)
-                Case Definitions.genmTaxProcFl.SeiqSoto, Definitions.genmTaxProcFl.DenSoto, Definitions.genmTaxProcFl.DenMeisaiSoto  '伝票外税
-                    RoundingHelper.COM07_CalcZeiOff(rtypSirBd.KIN, rtypSirBd.ZEIRIT, RoundingHelper.TaxSideKind.Soto, P_SirHd.TAX_HSU_FL, rtypSirBd.ZEIOFF, rtypSirBd.ZEI)
+                Case FKDef.genmTaxProcFl.DenUti                                                '伝票内税
+                    Com07.COM07_CalcZeiOff(rtypSirBd.KIN, rtypSirBd.ZEIRIT, Com07.Com07_Zeikbn.Uti, P_SirHd.TAX_HSU_FL, rtypSirBd.ZEIOFF, rtypSirBd.ZEI)
+                Case FKDef.genmTaxProcFl.SeiqSoto, FKDef.genmTaxProcFl.DenSoto, FKDef.genmTaxProcFl.DenMeisaiSoto  '伝票外税
+                    Com07.COM07_CalcZeiOff(rtypSirBd.KIN, rtypSirBd.ZEIRIT, Com07.Com07_Zeikbn.Soto, P_SirHd.TAX_HSU_FL, rtypSirBd.ZEIOFF, rtypSirBd.ZEI)
                 Case Else
                     rtypSirBd.ZEIOFF = rtypSirBd.KIN
                     rtypSirBd.ZEI = 0
             End Select
             ' IKKATUZEI starts at 0 and is set later by UpdateSirStruct on inclusive slips only.
             rtypSirBd.IKKATUZEI = 0
-            rtypSirBd.INPMAN = AppSettings.gstrInpMan
+            rtypSirBd.INPMAN = FK01.gstrInpMan
             rtypSirBd.HENK_YMD_Min = ""
             rtypSirBd.HENK_YMD_Max = ""
             rtypSirBd.HENK_SUR_Total = 0
-            rtypSirBd.KousinSiji = PurchaseData.PurchaseUpdateKind.Add
+            rtypSirBd.KousinSiji = CLS_D31_Sir.enmKouSiji.Add
 
 
             '5. 合計額更新
@@ -240,10 +240,10 @@ Partial Module PurchaseConversionModule
 
     End Function
 
-    Private Function GetChokusosaki_HindoMax(ByVal PI_SirskCd As String, ByRef PO_Chokuso As DirectShipRepository.gtypChokuso_Rec, ByRef PO_ErrMsg As String) As Integer
+    Private Function GetChokusosaki_HindoMax(ByVal PI_SirskCd As String, ByRef PO_Chokuso As FK02.gtypChokuso_Rec, ByRef PO_ErrMsg As String) As Integer
 
         Dim intRtn As Integer = -255
-        Dim intCOM01Err As CommonDefinitions.Com01Err
+        Dim intCOM01Err As Com01Def.Com01Err
         Dim strSQL As String
         Dim ds As DataSet = Nothing
 
@@ -275,18 +275,18 @@ Partial Module PurchaseConversionModule
             strSQL += "WHERE"
             ' Single quotes are doubled because the value is placed inside a SQL string literal.
             strSQL += " CS.SIRSK_CD = '" & Replace(Trim(PI_SirskCd), "'", "''") & "' AND"
-            strSQL += " CS.SIYO_KBN = " & CInt(Definitions.genmSiyoKbn.Siyo) & " AND"
-            strSQL += " CS.KAISYA_CD = '" & Replace(AppSettings.gstrKaiCd, "'", "''") & "' "
+            strSQL += " CS.SIYO_KBN = " & CInt(FKDef.genmSiyoKbn.SiyoOn) & " AND"
+            strSQL += " CS.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
             strSQL += "ORDER BY"
             strSQL += " CS.HINDO DESC, CS.CHOKUSO_CD ASC "
 
             ds = New DataSet
-            intCOM01Err = AppSettings.gcnnMain.ExecuteAdapter(strSQL, ds, "")
+            intCOM01Err = FK01.gcnnMain.ExecuteAdapter(strSQL, ds, "")
             Select Case intCOM01Err
-                Case CommonDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                 ' Inv returns 15 with an empty message. Other read failures return -255 with a
                 ' message.
-                Case CommonDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     intRtn = 15
                     Exit Try
                 Case Else
@@ -330,7 +330,7 @@ Partial Module PurchaseConversionModule
     End Function
 
     Private Function UpdateSirStruct(
-        ByRef P_SirHd As PurchaseData.PurchaseHeader,
+        ByRef P_SirHd As CLS_D31_Sir.gtypSirHd,
         ByRef PO_TotalByZeirit As List(Of typTotalByZeirit),
         ByRef PO_ErrMsg As String) As Integer
 
@@ -338,12 +338,12 @@ Partial Module PurchaseConversionModule
 
         Dim strDenkuCd As String = ""
 
-        Dim rtypSirBd As PurchaseData.PurchaseDetail = Nothing
+        Dim rtypSirBd As CLS_D31_Sir.gtypSirBd = Nothing
         ' Tax lines continue the SEQ after the last detail line.
         Dim intSirEndNum As Integer = P_SirHd.Bd.Count + 1
         ' The tax lines' LINE_NO starts at the gunyTAX_LAST_LINE_NO setting, not at the detail
         ' count.
-        Dim intSirLineNum As Integer = AppSettings.gunyTAX_LAST_LINE_NO
+        Dim intSirLineNum As Integer = FK01.gunyTAX_LAST_LINE_NO
 
         Try
             PO_ErrMsg = ""
@@ -352,7 +352,7 @@ Partial Module PurchaseConversionModule
             '------------------------------
             Call CalcDenpyoZei(PO_TotalByZeirit, P_SirHd.TAX_PROC_FL, P_SirHd.TAX_HSU_FL, False)
 
-            If P_SirHd.TAX_PROC_FL <> Definitions.genmTaxProcFl.Nasi _
+            If P_SirHd.TAX_PROC_FL <> FKDef.genmTaxProcFl.Nasi _
                     AndAlso PO_TotalByZeirit.Count > 0 Then
 
                 '仕入データの明細部の消費税を一括消費税分だけ更新する
@@ -361,7 +361,7 @@ Partial Module PurchaseConversionModule
                         rtypSirBd = P_SirHd.Bd(j)
                         If PO_TotalByZeirit(i).KAZEI_CD = rtypSirBd.KAZEI_CD AndAlso
                                 PO_TotalByZeirit(i).ZEIRIT = rtypSirBd.ZEIRIT Then
-                            If P_SirHd.TAX_PROC_FL = Definitions.genmTaxProcFl.DenUti Then
+                            If P_SirHd.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
                                 rtypSirBd.ZEIOFF -= PO_TotalByZeirit(i).HasuuZei
                                 rtypSirBd.ZEI += PO_TotalByZeirit(i).HasuuZei
                                 rtypSirBd.IKKATUZEI = PO_TotalByZeirit(i).IKKATUZEI
@@ -379,9 +379,9 @@ Partial Module PurchaseConversionModule
 
             '消費税明細の伝区を決める
             Select Case P_SirHd.GENKAKE_FL
-                Case Definitions.genmGenKakeFl.Cash
+                Case FKDef.genmGenKakeFl.Cash
                     strDenkuCd = "975"
-                Case Definitions.genmGenKakeFl.Mae
+                Case FKDef.genmGenKakeFl.Mae
                     strDenkuCd = "985"
                 Case Else
                     strDenkuCd = "965"
@@ -390,7 +390,7 @@ Partial Module PurchaseConversionModule
             ' Separate tax lines are written only for DenSoto and DenMeisaiSoto slips. SeiqSoto,
             ' DenUti and Nasi slips get none, and zero-rate groups are skipped. Each line carries
             ' the group's IKKATUZEI, not KIN or ZEI.
-            If P_SirHd.TAX_PROC_FL = Definitions.genmTaxProcFl.DenSoto OrElse P_SirHd.TAX_PROC_FL = Definitions.genmTaxProcFl.DenMeisaiSoto Then
+            If P_SirHd.TAX_PROC_FL = FKDef.genmTaxProcFl.DenSoto OrElse P_SirHd.TAX_PROC_FL = FKDef.genmTaxProcFl.DenMeisaiSoto Then
 
                 If PO_TotalByZeirit.Count > 0 Then
 
@@ -406,14 +406,14 @@ Partial Module PurchaseConversionModule
                             rtypSirBd.MEI_SEQ = intSirEndNum
                             rtypSirBd.LINE_NO = intSirLineNum
                             rtypSirBd.DENKU_CD = strDenkuCd
-                            rtypSirBd.HIN_CD = AppSettings.gunyZEI_CD
+                            rtypSirBd.HIN_CD = FK01.gunyZEI_CD
                             rtypSirBd.HIN_NM1 = C_DENPYOUZEI_HINMEI
                             rtypSirBd.HIN_SYU_CD = TaxItemCategoryCode
                             rtypSirBd.KAZEI_CD = PO_TotalByZeirit(i).KAZEI_CD
                             rtypSirBd.ZEIRIT = PO_TotalByZeirit(i).ZEIRIT
                             rtypSirBd.IKKATUZEI = PO_TotalByZeirit(i).IKKATUZEI
-                            rtypSirBd.INPMAN = AppSettings.gstrInpMan
-                            rtypSirBd.KousinSiji = PurchaseData.PurchaseUpdateKind.Add
+                            rtypSirBd.INPMAN = FK01.gstrInpMan
+                            rtypSirBd.KousinSiji = CLS_D31_Sir.enmKouSiji.Add
                             P_SirHd.Bd.Add(rtypSirBd)
                         End If
 
@@ -449,7 +449,7 @@ Partial Module PurchaseConversionModule
     '''    処理結果コード</returns>
     '''------------------------------------------------------------------
     Private Function InsertSirDataFromList(
-            ByRef PI_frmSyori As ProgressForm,
+            ByRef PI_frmSyori As FRM_COM09_001,
             ByVal PI_MntYmd As String,
             ByRef PO_ErrMsg As String,
             ByRef PO_SaiWrnMsg As String) As Integer

@@ -32,9 +32,9 @@ Partial Module PurchaseConversionModule
 #Region "モジュール内で使うクラスのインスタンス生成"
 
     Public g_clsUri As CLS_D11_Uri
-    Public HtuAccess As OrderData
-    Public PurchaseSlipService As PurchaseData
-    Public CollectionRecords As CollectionMaster
+    Public HtuAccess As CLS_D21_Htu
+    Public PurchaseSlipService As CLS_D31_Sir
+    Public CollectionRecords As CLS_M23_Kaisyu
     Public g_clsSirsk As CLS_M42_Sirsk
 
 #End Region
@@ -45,17 +45,17 @@ Partial Module PurchaseConversionModule
 
 #Region "モジュール内で使う変数宣言"
 
-    Public TaxRates() As TaxModule.TaxRateRecord
-    Public g_DenkuUriAll() As DenkuMaster.gtypFK07Denku
-    Public g_DenkuSirAll() As DenkuMaster.gtypFK07Denku
+    Public TaxRates() As MDL_FK14.gtypFK14Kazei
+    Public g_DenkuUriAll() As FK07.gtypFK07Denku
+    Public g_DenkuSirAll() As FK07.gtypFK07Denku
 
-    Private m_KazeiUri() As DenkuMaster.TaxClassRow
-    Private TaxClassTable() As DenkuMaster.TaxClassRow
+    Private m_KazeiUri() As FK07.gtypFK07Kazei
+    Private TaxClassTable() As FK07.gtypFK07Kazei
 
     '      売上管理マスタ(出荷すべき対象データのみ)を受注SEQ単位に読み込んだ内容を保持
     Private m_UriHdLst As New List(Of CLS_D11_Uri.gtypUriHd)
     '      仕入管理マスタを同時仕入SEQ単位に読み込んだ内容を保持
-    Private _pendingHeaders As New List(Of PurchaseData.PurchaseHeader)
+    Private _pendingHeaders As New List(Of CLS_D31_Sir.gtypSirHd)
     '   背景色にて表示するために 即伝の連番(売上管理マスタのインデックス)を保持
     Private m_SokudenIdxLst As New List(Of Integer)
 
@@ -92,7 +92,7 @@ Partial Module PurchaseConversionModule
         MakeJyuRelayData = -255
         Dim intRtn As Integer
         Dim strNowDateTime As String
-        Dim PW_frmSyori As ProgressForm = Nothing
+        Dim PW_frmSyori As FRM_COM09_001 = Nothing
         Dim sAddMsgUri As String = ""
         Dim sAddMsgSir As String = ""
         Dim bFlagTrans As Boolean = False
@@ -114,11 +114,11 @@ Partial Module PurchaseConversionModule
 
             ' A negative return from either tax class load stops the run with -255 before any
             ' window is shown.
-            intRtn = DenkuMaster.FK07_SetKazeiLst(Definitions.genmZeibun.ePTubani_Uri, m_KazeiUri, Nothing, PO_ErrMsg, False)
+            intRtn = FK07.FK07_SetKazeiLst(FKDef.genmZeibun.Uri, m_KazeiUri, Nothing, PO_ErrMsg, False)
             If (intRtn < 0) Then
                 GoTo proc_end
             End If
-            intRtn = DenkuMaster.FK07_SetKazeiLst(Definitions.genmZeibun.ePTubani_Sir, TaxClassTable, Nothing, PO_ErrMsg, False)
+            intRtn = FK07.FK07_SetKazeiLst(FKDef.genmZeibun.Sir, TaxClassTable, Nothing, PO_ErrMsg, False)
             If (intRtn < 0) Then
                 GoTo proc_end
             End If
@@ -127,14 +127,14 @@ Partial Module PurchaseConversionModule
             ' stage 0 in both layouts.
             If PI_SijiJoken.DOUJI_SIR Then
                 '   処理の進行状態表示（同時仕入有りの場合）
-                PW_frmSyori = New ProgressForm(PI_OwnerForm, True _
+                PW_frmSyori = New FRM_COM09_001(PI_OwnerForm, True _
                                                 , New String() {C_NOTICE_MAKE_URIDATA_FROM_JYUDATA _
                                                               , C_NOTICE_INSERT_URIDATA _
                                                               , C_NOTICE_MAKE_DOUJI_SIRDATA _
                                                               , C_NOTICE_INSERT_SIRDATA})
             Else
                 '   処理の進行状態表示（同時仕入無しの場合）
-                PW_frmSyori = New ProgressForm(PI_OwnerForm, True _
+                PW_frmSyori = New FRM_COM09_001(PI_OwnerForm, True _
                                                 , New String() {C_NOTICE_MAKE_URIDATA_FROM_JYUDATA _
                                                               , C_NOTICE_INSERT_URIDATA})
             End If
@@ -150,7 +150,7 @@ Partial Module PurchaseConversionModule
 
             ' The transaction starts only after the sales list is built, so reading the order
             ' data, and a cancel during it, hold no transaction.
-            If (AppSettings.gcnnMain.BeginTrans() <> CommonDefinitions.Com01Err.Ok) Then
+            If (FK01.gcnnMain.BeginTrans() <> Com01Def.Com01Err.Ok) Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 GoTo proc_end
             Else
@@ -159,7 +159,7 @@ Partial Module PurchaseConversionModule
 
             ' Read once so the sales and purchase records of this run share the same server
             ' time.
-            strNowDateTime = AppSettings.gcnnMain.GetSvrTime(False)
+            strNowDateTime = FK01.gcnnMain.GetSvrTime(False)
 
             '   売上データ追加
             intRtn = InsertUriDataFromList(PW_frmSyori, strNowDateTime, PO_ErrMsg, sAddMsgUri)
@@ -220,7 +220,7 @@ Partial Module PurchaseConversionModule
                 PO_SirTrkHdCnt = _pendingHeaders.Count
             End If
 
-            AppSettings.gcnnMain.Commit()
+            FK01.gcnnMain.Commit()
             ' Cleared right after Commit so the Finally block cannot roll back; a failure from
             ' here on leaves the sales and purchase records in place.
             bFlagTrans = False
@@ -263,7 +263,7 @@ Partial Module PurchaseConversionModule
             ' including a cancel, an error code or an exception, so nothing from this run is
             ' kept in those cases.
             If (bFlagTrans) Then
-                AppSettings.gcnnMain.RollBack()
+                FK01.gcnnMain.RollBack()
                 bFlagTrans = False
             End If
             Try
@@ -296,7 +296,7 @@ proc_end:
     '　　　　　　　　　　売上管理マスタが出荷すべきデータかどうかを判定し、
     '　　　　　　　　　　出荷すべきデータを受注SEQ単位に集めたリストを作成する
     '****************************************************************************
-    Private Function MakeUriLst(ByRef PI_frmSyori As ProgressForm _
+    Private Function MakeUriLst(ByRef PI_frmSyori As FRM_COM09_001 _
                 , ByVal PI_SijiJoken As gtypSijiJoken _
                 , ByRef PO_ErrMsg As String _
                 ) As Integer          'Return
@@ -307,7 +307,7 @@ proc_end:
         Dim intRtn As Integer
         Dim strSql As String
         Dim dst As DataSet = Nothing
-        Dim intResult As CommonDefinitions.Com01Err
+        Dim intResult As Com01Def.Com01Err
 
         '   次の受注SEQの塊の売上内容を保持
         Dim stUriHd As New CLS_D11_Uri.gtypUriHd
@@ -316,7 +316,7 @@ proc_end:
         '   次の受注SEQの塊の入力順序情報を保持
         Dim stSort As New BillingCustomerInfo
         '   請求締日算出の為の特殊関数呼出しの為のパラメータを保持
-        Dim stArgs As New AppSettings.gtypSimeYmdChkArgs
+        Dim stArgs As New FK01.gtypSimeYmdChkArgs
 
         '   1売上明細(入力明細)の金額情報を保持
         Dim stBd As New typBdTotal
@@ -343,9 +343,9 @@ proc_end:
             strSql = MakeSqlRead(PI_SijiJoken)
 
             dst = New DataSet
-            intResult = AppSettings.gcnnMain.ExecuteAdapter(strSql, dst, "")
-            If (intResult) <> (CommonDefinitions.Com01Err.Ok) Then
-                If (intResult = CommonDefinitions.Com01Err.Inv) Then
+            intResult = FK01.gcnnMain.ExecuteAdapter(strSql, dst, "")
+            If (intResult) <> (Com01Def.Com01Err.Ok) Then
+                If (intResult = Com01Def.Com01Err.Inv) Then
                     ' No matching rows is reported as a failure: the function returns -255
                     ' with this message, not 0.
                     PO_ErrMsg = "出荷対象となる受注データはありませんでした。"
