@@ -339,6 +339,12 @@ Public Module SpdComm
         PI_Spd.FocusRenderer = New SolidFocusIndicatorRenderer(C_FOCUS_COLOR, 2)
     End Sub
 
+    ''' <summary>子スプレッド（階層表示の子）のフォーカス枠も同じにする</summary>
+    Public Sub SetFocusIndicator(ByVal PI_View As SpreadView)
+        If PI_View Is Nothing Then Exit Sub
+        PI_View.FocusRenderer = New SolidFocusIndicatorRenderer(C_FOCUS_COLOR, 2)
+    End Sub
+
     ''' <summary>
     ''' キーの割り当てを業務用にする: Enter / Shift+Enter は右・左のセルへ（行末で次の行へ）移る。
     ''' The screens' own KeyDown handlers come first.
