@@ -67,6 +67,21 @@ Public Class Ctl_GcColorDate
         End Set
     End Property
 
+    ''' <summary>
+    ''' 入力の値を "yyyyMMdd" で（画面は yyyy/MM/dd のまま）: the callers put this text into their
+    ''' conditions and compare it with the yyyyMMdd columns. Text that holds no date is given as it is.
+    ''' </summary>
+    Public Overrides Property Text() As String
+        Get
+            Dim v As DateTime? = MyBase.Value
+            If v.HasValue Then Return v.Value.ToString("yyyyMMdd", CultureInfo.InvariantCulture)
+            Return MyBase.Text
+        End Get
+        Set(ByVal value As String)
+            MyBase.Text = value
+        End Set
+    End Property
+
     ''' <summary>カレンダーが開いていれば True</summary>
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Friend ReadOnly Property IsDropDownOpen() As Boolean
