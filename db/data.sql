@@ -314,3 +314,25 @@ INSERT INTO C12_PROGRAM (PG_ID, PG_NM, KYOKA_KBN, HAITA_KEY) VALUES
  ('C02', N'ライセンス追加・延長', 127, ''), ('C16', N'操作ログ照会', 127, ''),
  ('C83', N'奉行i仕訳データ作成', 127, ''), ('C84', N'会計大臣仕訳データ作成', 127, ''),
  ('F23', N'奉行i連携設定', 127, ''), ('F24', N'会計大臣連携設定', 127, '');
+
+-- [part-055 DL15] 領収書 (also read by the other slip prints DL16, DL11): the company's address,
+-- two customers and three sales slips with their lines (DENKU_CD 591 = a line that prints no
+-- receipt; DEN_NO 999999999 = a slip that no list shows).
+UPDATE M02_KAISYA SET POST_NO = '100-0001', ADR1 = N'東京都千代田区千代田1-1', ADR2 = N'サンプルビル3F',
+    TELNO = '03-1234-5678', FAXNO = '03-1234-5679' WHERE KAISYA_CD = '0001';
+
+INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_NM2, TOKSK_RM, KEISYO_NM, POST_NO, ADR1, ADR2, TELNO, FAXNO, SEQSK_CD, JIGYOU_CD, EIG_TNT_CD, SIYO_KBN, INPMAN) VALUES
+    ('0001', 'T1001', N'株式会社テスト商店', N'', N'テスト商店', N'御中', '530-0001', N'大阪府大阪市北区梅田1-1', N'', '06-1111-2222', '06-1111-2223', 'T1001', '01', '9999', 1, '9999'),
+    ('0001', 'T1002', N'山田工務店', N'資材部', N'山田工務店', N'様', '460-0001', N'愛知県名古屋市中区三の丸1-1', N'', '052-333-4444', '', 'T1002', '01', '9999', 1, '9999');
+
+INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, SETL_YMD, MON_SIMYMD, DEN_YMD, START_YMD, HAIT_YMD, END_YMD, DEN_NO, SEQSK_CD, TOKSK_CD, TOKSK_NM1, TOKSK_NM2, JIGYOU_CD, TAN_CD, NOUNYU_NM1, KENMEI, TEKI_NM, TAX_PROC_FL, TOTAL_KIN, LINE_CNT, INPMAN, CHG_YMD) VALUES
+    ('0001', 1101, '20260401', '20261231', '20261201', '', '20261202', '', 1101, 'T1001', 'T1001', N'株式会社テスト商店', N'', '01', '9999', N'テスト商店 本店', N'事務用品', N'定期納品', 0, 11000, 2, '9999', '2026-12-01 10:00:00'),
+    ('0001', 1102, '20260401', '20261231', '20261205', '20261205', '20261205', '20261220', 1102, 'T1002', 'T1002', N'山田工務店', N'資材部', '01', '9999', N'', N'足場レンタル', N'', 0, 5500, 1, '9999', '2026-12-05 10:00:00'),
+    ('0001', 1103, '20260401', '20261231', '20261210', '', '', '', 999999999, 'T1001', 'T1001', N'株式会社テスト商店', N'', '01', '9999', N'', N'', N'', 0, 0, 1, '9999', '2026-12-10 10:00:00');
+
+INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, SOUKO_CD, HIN_CD, HIN_NM1, HIN_SYU_CD, KAZEI_CD, ZEIRIT, SUR, TANI_NM, TANKA, KIN, ZEIOFF, ZEI, IKKATUZEI, BIKOU, INPMAN) VALUES
+    ('0001', 1101, 1, 1, '011', '0001', 'A0002', N'コピー用紙A4', '001', '110', 10, 10, N'箱', 600, 6000, 6000, 600, 600, N'', '9999'),
+    ('0001', 1101, 2, 2, '011', '0001', 'A0001', N'ボールペン黒', '001', '110', 10, 40, N'本', 100, 4000, 4000, 400, 400, N'至急', '9999'),
+    ('0001', 1101, 3, 3, '591', '0001', '', N'（値引）', '001', '110', 10, 0, N'', 0, 0, 0, 0, 0, N'', '9999'),
+    ('0001', 1102, 1, 1, '011', '0001', 'R0001', N'電動ドリル', '101', '110', 10, 10, N'本', 500, 5000, 5000, 500, 500, N'', '9999'),
+    ('0001', 1103, 1, 1, '011', '0001', 'A0002', N'コピー用紙A4', '001', '110', 10, 1, N'箱', 600, 600, 600, 60, 60, N'', '9999');

@@ -93,6 +93,10 @@ Public Class FRM_DL15_002
         Dim strErrMsg As String = ""
 
         Try
+            If ErrCheck(strErrMsg) < 0 Then
+                Exit Try
+            End If
+
             'フォーカスをはずす為の処理
             txtJyuNoFr_Validated(Nothing, Nothing)
             txtJyuNoTo_Validated(Nothing, Nothing)
