@@ -2775,3 +2775,6 @@ CREATE TABLE C11_KOUMOKU (
 -- [part-075 LG03] 貸出照会: the repair slip's number and repairer name that the inquiry shows
 ALTER TABLE D61_SYURI ADD DEN_NO INT NOT NULL DEFAULT 0;
 ALTER TABLE D61_SYURI ADD SYRSK_NM1 NVARCHAR(60) NOT NULL DEFAULT '';
+
+-- [part-004 DL16] 得意先ご案内: the customer's own product code that the notice prints.
+ALTER TABLE M09_TOKSK_HIN_INSATU ADD OUTHIN_CD NVARCHAR(14) NOT NULL DEFAULT '';

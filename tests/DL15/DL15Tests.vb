@@ -25,6 +25,9 @@ Namespace DL15
             SlipEnv.Show(f)
             Ctl(Of Ctl_GcColorDate)(f, "txtDenYmdFr").Text = PI_Fr
             Ctl(Of Ctl_GcColorDate)(f, "txtDenYmdTo").Text = PI_To
+            ' The customers of these tests' slips only (other programs' tests add slips of their own).
+            Ctl(Of Ctl_GcCdBox)(f, "txtTokskCdFr").Text = "T1001"
+            Ctl(Of Ctl_GcCdBox)(f, "txtTokskCdTo").Text = "T1002"
             Ctl(Of Button)(f, "btnSearch").PerformClick()
             Ui.PumpFor(50)
             Return f
@@ -130,8 +133,8 @@ Namespace DL15
                            f.btnF10.PerformClick()
                            Ui.PumpFor(100)
                            drv.Check()
-                           Assert.True(drv.ScriptsDone)
                            Assert.Equal("", drv.AllMessages())
+                           Assert.True(drv.ScriptsDone)
                            saved = Path.Combine(FK01.gstrMyTmpDirNm, "領収書.xlsx")
                            SlipEnv.Close(f)
                        End Using
