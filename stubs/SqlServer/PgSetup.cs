@@ -17,6 +17,12 @@ DO $$ BEGIN CREATE DOMAIN tsql_tinyint AS smallint; EXCEPTION WHEN duplicate_obj
 -- 'a' + 'b': string concatenation (NULL when either side is NULL, as SQL Server does).
 DO $$ BEGIN CREATE OPERATOR + (LEFTARG = text, RIGHTARG = text, FUNCTION = textcat); EXCEPTION WHEN duplicate_function THEN NULL; END $$;
 
+-- code_col <> 591: SQL Server compares a string column with a number as a number.
+CREATE OR REPLACE FUNCTION tsql_txt_eq_int(text, integer) RETURNS boolean LANGUAGE sql IMMUTABLE STRICT AS $$ SELECT $1::numeric = $2 $$;
+CREATE OR REPLACE FUNCTION tsql_txt_ne_int(text, integer) RETURNS boolean LANGUAGE sql IMMUTABLE STRICT AS $$ SELECT $1::numeric <> $2 $$;
+DO $$ BEGIN CREATE OPERATOR = (LEFTARG = text, RIGHTARG = integer, FUNCTION = tsql_txt_eq_int); EXCEPTION WHEN duplicate_function THEN NULL; END $$;
+DO $$ BEGIN CREATE OPERATOR <> (LEFTARG = text, RIGHTARG = integer, FUNCTION = tsql_txt_ne_int); EXCEPTION WHEN duplicate_function THEN NULL; END $$;
+
 CREATE OR REPLACE FUNCTION getdate() RETURNS timestamp LANGUAGE sql STABLE AS
 $$ SELECT date_trunc('milliseconds', statement_timestamp()::timestamp) $$;
 CREATE OR REPLACE FUNCTION sysdatetime() RETURNS timestamp LANGUAGE sql STABLE AS
