@@ -314,3 +314,24 @@ INSERT INTO C12_PROGRAM (PG_ID, PG_NM, KYOKA_KBN, HAITA_KEY) VALUES
  ('C02', N'ライセンス追加・延長', 127, ''), ('C16', N'操作ログ照会', 127, ''),
  ('C83', N'奉行i仕訳データ作成', 127, ''), ('C84', N'会計大臣仕訳データ作成', 127, ''),
  ('F23', N'奉行i連携設定', 127, ''), ('F24', N'会計大臣連携設定', 127, '');
+
+-- [part-053 LS05] 仕入返却一覧表: a rental supplier, the delivery/return kinds, three rental purchase
+-- lines (DATA_NO 53001..53003): one not returned (overdue), one partly returned, one fully returned
+-- in two returns
+INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIYO_KBN, INPMAN) VALUES
+    ('0001', 'LS0501', N'東京レンタル機材株式会社', N'東京レンタル', 1, '9999');
+INSERT INTO M37_HAIHEN (KAISYA_CD, HAIHEN_FL, HAIHEN_CD, HAIHEN_NM, INPMAN) VALUES
+    ('0001', 2, '51', N'配達', '9999'),
+    ('0001', 3, '52', N'引取', '9999');
+INSERT INTO D31_SIR_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, SIRSK_CD, JIGYOU_CD, TAN_CD, CHOKUSO_NM1, HAIT_YMD, HAIT_KBN, END_YMD, HENK_KBN, KEIJO_FL, INPMAN) VALUES
+    ('0001', 53001, 5301, '20261201', 'LS0501', '01', '9999', N'新宿現場', '20261201', '51', '20261210', '52', 1, '9999'),
+    ('0001', 53002, 5302, '20261202', 'LS0501', '01', '9999', N'渋谷現場', '20261202', '51', '20271231', '52', 1, '9999'),
+    ('0001', 53003, 5303, '20261203', 'LS0501', '01', '9999', N'品川現場', '20261203', '51', '20261220', '52', 1, '9999');
+INSERT INTO D32_SIR_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, HIN_NM1, HIN_SYU_CD, SOUKO_CD, SUR, TANKA, KIN, INPMAN) VALUES
+    ('0001', 53001, 1, 1, 'R0001', N'電動ドリル', '101', '0001', 2, 15000, 30000, '9999'),
+    ('0001', 53002, 1, 1, 'R0002', N'高所作業台', '101', '0001', 10, 30000, 300000, '9999'),
+    ('0001', 53003, 1, 1, 'R0003', N'発電機　２ｋＶＡ', '101', '0001', 3, 80000, 240000, '9999');
+INSERT INTO D33_SIR_HENKYAK (KAISYA_CD, DATA_NO, MEI_SEQ, HENK_YMD, HENK_SUR, INPMAN) VALUES
+    ('0001', 53002, 1, '20261205', 4, '9999'),
+    ('0001', 53003, 1, '20261210', 1, '9999'),
+    ('0001', 53003, 1, '20261212', 2, '9999');

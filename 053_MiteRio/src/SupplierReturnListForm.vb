@@ -305,7 +305,7 @@ Public Class SupplierReturnListForm
         Dim strErrMsg As String = ""
         ' Saves the same keys the constructor reads. Width, height and position are written even
         ' when the window is maximized or minimized; the constructor skips them in those states.
-        Call FK01_WriteOpeLog("終了")
+        Call FK01_WriteOpeLog("終了", "")
         Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(WindowState))
         Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Width))
         Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Height))
@@ -563,7 +563,7 @@ Public Class SupplierReturnListForm
         Finally
             Try
                 If Not m_frmSyori Is Nothing Then
-                    Call FK01_FncToTopGamen(Me.Handle)
+                    Call FK01_FncToTopGamen(Me.Handle, "")
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
                 End If
@@ -645,8 +645,9 @@ Public Class SupplierReturnListForm
             Else
                 m_Joken.ChkAllHen = 0
             End If
-            m_Joken.HenkYmdFr = Trim(txtHenkYmdFr.Text)
-            m_Joken.HenkYmdTo = Trim(txtHenkYmdTo.Text)
+            ' The date boxes show yyyy/MM/dd; END_YMD is stored as yyyyMMdd.
+            m_Joken.HenkYmdFr = Replace(Trim(txtHenkYmdFr.Text), "/", "")
+            m_Joken.HenkYmdTo = Replace(Trim(txtHenkYmdTo.Text), "/", "")
             m_Joken.SirDenNo = txtSirDenNo.Text
             ' BranchComboBox must have a selected item. With none, SelectedItem is Nothing and the
             ' catch reports the exception.
@@ -1293,7 +1294,7 @@ Public Class SupplierReturnListForm
             FK01_SetDefaultPrinter(gstrDefaultPrinterNm)
             Try
                 If Not m_frmSyori Is Nothing Then
-                    Call FK01_FncToTopGamen(Me.Handle)
+                    Call FK01_FncToTopGamen(Me.Handle, "")
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
                 End If
