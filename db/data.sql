@@ -381,3 +381,28 @@ INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, DEN_
     ('0001', '0001', 'R0001', '20261101', '20261101', '', 0, '101', 5, '9999'),
     ('0001', '0001', 'R0002', '20261101', '20261101', '', 0, '101', 3, '9999'),
     ('0001', '0001', 'R0003', '20261101', '20261101', '', 0, '101', 2, '9999');
+
+-- [part-080 LU82] 売上日計表: a department 0080 with one person and a November budget (TUKI_YSN_8 of
+-- the year closing 2027/03/31), and its November 2026 sales slips (DATA_NO 80001..80004): a sale over
+-- the counter, a rental delivered, a rental bought in from a supplier, one not yet posted
+INSERT INTO M28_BUKA (KAISYA_CD, BUKA_CD, BUKA_NM, BUKA_RM, JIGYOU_CD) VALUES
+    ('0001', '0080', N'レンタル営業課', N'レンタル課', '01');
+INSERT INTO M29_TANTO (KAISYA_CD, TAN_CD, TAN_NM, TAN_RM, BUKA_CD, JIGYOU_CD, PASS, SIYO_KBN, INPMAN) VALUES
+    ('0001', 'T080', N'日計　太郎', N'日計', '0080', '01', '', 1, '9999');
+INSERT INTO M93_TANTO_YOSAN (KAISYA_CD, TAN_CD, SETL_YMD, URI_ARA_FL, TUKI_YSN_7, TUKI_YSN_8) VALUES
+    ('0001', 'T080', '20270331', 0, 800, 1000),
+    ('0001', 'T080', '20270331', 1, 0, 300);
+INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, KEIJO_FL, HAIT_KBN, JIGYOU_CD, BUKA_CD, TAN_CD, INPMAN) VALUES
+    ('0001', 80001, 80001, '20261102', 1, '1000', '01', '0080', 'T080', '9999'),
+    ('0001', 80002, 80002, '20261102', 1, '2000', '01', '0080', 'T080', '9999'),
+    ('0001', 80003, 80003, '20261105', 1, '1000', '01', '0080', 'T080', '9999'),
+    ('0001', 80004, 80004, '20261106', 0, '1000', '01', '0080', 'T080', '9999');
+INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, HIN_SYU_CD, SIRSK_CD, SUR, KIN, ZEIOFF, IKKATUZEI, INPMAN) VALUES
+    ('0001', 80001, 1, 1, 'A0001', '001', '', 10, 1000, 1000, 100, '9999'),
+    ('0001', 80002, 1, 1, 'R0001', '101', '', 1, 5000, 5000, 500, '9999'),
+    ('0001', 80003, 1, 1, 'R0002', '101', 'LS0501', 1, 3000, 3000, 300, '9999'),
+    ('0001', 80004, 1, 1, 'A0001', '001', '', 5, 500, 500, 50, '9999');
+-- 年末年始の休業日数（詳細設定で変える）
+INSERT INTO C15_UNYO (KAISYA_CD, PG_ID, TAN_CD, UNYO_KEY, UNYO_VAL, KEY_NM, HENKO_OK, HYOJI_OK, INPMAN) VALUES
+    ('0001', 'LU82', '', '12Holiday', '3', N'12月休日日数', 1, 1, '9999'),
+    ('0001', 'LU82', '', '1Holiday', '3', N'1月休日日数', 1, 1, '9999');

@@ -1,0 +1,117 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports MiteRio
+Imports OfficeOpenXml
+Imports Xunit
+
+Namespace LU82
+
+    ''' <summary>
+    ''' 売上日計表 (LU82): one test per job of the screen, driven as a user drives it, on the rows of
+    ''' db/data.sql: department 0080's November 2026 slips (11/02 a counter sale 1,000 and a rental
+    ''' delivered 5,000; 11/05 a rental bought in 3,000; 11/06 one not posted) and its budget 1,000,000.
+    ''' </summary>
+    <Collection("LU82")>
+    Public Class LU82JobTests
+
+        <Fact>
+        Public Sub Start_FromTheMenusCommandLine_ShowsTheScreen()
+            LU82Screen.Init()
+            Dim exe As String = Path.Combine(FK01.gstrExeDirNm, "FkHb_LU82.exe")
+            Assert.True(File.Exists(exe), exe)
+            TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TL8'", TestEnv.KaiCd)
+            Dim psi As New ProcessStartInfo("mono", """" & exe & """ " & TestEnv.KaiCd & " " & TestEnv.InpMan & " TL8 PCTL8")
+            psi.UseShellExecute = False
+            psi.WorkingDirectory = FK01.gstrExeDirNm
+            psi.EnvironmentVariables("MONO_IOMAP") = "all"
+            Using p As Process = Process.Start(psi)
+                Try
+                    Dim sw As Stopwatch = Stopwatch.StartNew()
+                    Dim shown As Boolean = False
+                    Do While sw.Elapsed.TotalSeconds < 60 AndAlso Not p.HasExited
+                        If TestEnv.Query("SELECT HWND FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TL8' AND PG_ID = 'LU82' AND HWND <> 0", TestEnv.KaiCd).Rows.Count > 0 Then
+                            shown = True
+                            Exit Do
+                        End If
+                        Threading.Thread.Sleep(200)
+                    Loop
+                    Assert.True(shown, "FkHb_LU82.exe did not show its screen" & If(p.HasExited, " (exited " & p.ExitCode & ")", ""))
+                Finally
+                    If Not p.HasExited Then p.Kill()
+                    p.WaitForExit(10000)
+                    TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TL8'", TestEnv.KaiCd)
+                End Try
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub Excel_WritesTheDailySalesOfTheMonth()
+            Ui.Run(Sub()
+                       Using s As New LU82Screen
+                           Dim outPath As String = Path.Combine(FK01.gstrMyTmpDirNm, "日計_" & Guid.NewGuid().ToString("N") & ".xlsx")
+                           s.Conditions("202611", "202611", "0080")
+                           Assert.Equal("202611/202611", s.Ctl(Of Control)("txtDenYmFr").Text & "/" & s.Ctl(Of Control)("txtDenYmTo").Text)
+                           s.Excel(outPath)
+                           s.Driver.Check()
+                           Assert.Equal("", s.Driver.AllMessages())
+                           ' Without Excel the macro book does not run: the work data is the sheet.
+                           Assert.True(File.Exists(outPath), outPath)
+                           Dim lines() As String = File.ReadAllLines(Path.Combine(FK01.gstrMyTmpDirNm, "wk_売上日計表.txt"), Text.Encoding.GetEncoding("shift_jis"))
+                           Assert.Equal(outPath, lines(0))
+                           Assert.StartsWith("2026年11月度" & vbTab & "レンタル課", lines(1))
+                           ' One row per day of the month, then a blank line and the month's total.
+                           Assert.Equal(1 + 1 + 30 + 2, lines.Length)
+                           Dim day1() As String = lines(2).Split(ControlChars.Tab)
+                           Dim total() As String = lines(lines.Length - 1).Split(ControlChars.Tab)
+                           Assert.Contains("5000", lines(3))
+                           Assert.Contains("1000", lines(3))
+                           Assert.Contains("3000", lines(6))
+                           Assert.DoesNotContain("500" & vbTab, lines(7))
+                           ' The month's budget (thousands of yen) spread over its days, the last day taking the rest.
+                           Assert.Equal(33333D, CDec(day1(3 + 2)))
+                           Assert.Equal(33343D, CDec(lines(lines.Length - 3).Split(ControlChars.Tab)(3 + 2)))
+                           Assert.Equal(1000000D, CDec(total(3 + 2)))
+                           Using pkg As New ExcelPackage(New FileInfo(outPath))
+                               Assert.Equal(lines.Length - 1, pkg.Workbook.Worksheets(1).Dimension.End.Row)
+                           End Using
+                           Assert.True(TestEnv.Query("SELECT 1 FROM C16_OPERATION_LOG WHERE PG_ID = 'LU82' AND TANMATU = 'TLU82' AND SYORI = @p0", "エクセル").Rows.Count > 0)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub DetailSettings_OkSavesTheHolidays_EscKeepsThem()
+            Ui.Run(Sub()
+                       Using s As New LU82Screen
+                           s.Driver.When(Of FRM_LU82_002)(
+                               Sub(d)
+                                   Assert.Equal("3", Ui.Find(Of Control)(d, "txt12Holiday").Text)
+                                   Ui.Find(Of Control)(d, "txt12Holiday").Text = "5"
+                                   Ui.Find(Of Control)(d, "txt1Holiday").Text = ""
+                                   Ui.PressKey(d, Keys.F5)
+                               End Sub)
+                           s.Ctl(Of Button)("btnSyosai").PerformClick()
+                           Ui.PumpFor(100)
+                           s.Driver.When(Of FRM_LU82_002)(
+                               Sub(d)
+                                   Ui.Find(Of Control)(d, "txt12Holiday").Text = "9"
+                                   Ui.PressKey(d, Keys.Escape)
+                               End Sub)
+                           s.Ctl(Of Button)("btnSyosai").PerformClick()
+                           Ui.PumpFor(100)
+                           s.Driver.Check()
+                           Assert.True(s.Driver.ScriptsDone, s.Driver.AllMessages())
+                           Dim v As New List(Of String)
+                           For Each k As String In New String() {"12Holiday", "1Holiday"}
+                               v.Add(CStr(TestEnv.Query("SELECT UNYO_VAL FROM C15_UNYO WHERE KAISYA_CD = @p0 AND PG_ID = 'LU82' AND UNYO_KEY = @p1", TestEnv.KaiCd, k).Rows(0)(0)))
+                           Next
+                           ' A blank day count is saved as 0.
+                           Assert.Equal("5 0", String.Join(" ", v))
+                           TestEnv.Exec("UPDATE C15_UNYO SET UNYO_VAL = '3' WHERE KAISYA_CD = @p0 AND PG_ID = 'LU82'", TestEnv.KaiCd)
+                       End Using
+                   End Sub)
+        End Sub
+
+    End Class
+
+End Namespace
