@@ -406,3 +406,24 @@ INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, HIN_SYU_CD
 INSERT INTO C15_UNYO (KAISYA_CD, PG_ID, TAN_CD, UNYO_KEY, UNYO_VAL, KEY_NM, HENKO_OK, HYOJI_OK, INPMAN) VALUES
     ('0001', 'LU82', '', '12Holiday', '3', N'12月休日日数', 1, 1, '9999'),
     ('0001', 'LU82', '', '1Holiday', '3', N'1月休日日数', 1, 1, '9999');
+
+-- [part-048 LU05] 返却一覧表: a rental customer, the delivery/return kinds of sales slips, three rental
+-- sales lines (DATA_NO 48001..48003): one not returned (overdue), one partly returned, one returned in
+-- full in two returns
+INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SIYO_KBN, INPMAN) VALUES
+    ('0001', 'LU0501', N'横浜建機リース株式会社', N'横浜建機', 1, '9999');
+INSERT INTO M37_HAIHEN (KAISYA_CD, HAIHEN_FL, HAIHEN_CD, HAIHEN_NM, INPMAN) VALUES
+    ('0001', 0, '53', N'配送', '9999'),
+    ('0001', 1, '54', N'回収', '9999');
+INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, TOKSK_CD, JIGYOU_CD, TAN_CD, NOUNYU_NM1, HAIT_YMD, HAIT_KBN, END_YMD, HENK_KBN, KEIJO_FL, INPMAN) VALUES
+    ('0001', 48001, 4801, '20261201', 'LU0501', '01', '9999', N'みなとみらい現場', '20261201', '53', '20261210', '54', 1, '9999'),
+    ('0001', 48002, 4802, '20261202', 'LU0501', '01', '9999', N'関内現場', '20261202', '53', '20271231', '54', 1, '9999'),
+    ('0001', 48003, 4803, '20261203', 'LU0501', '01', '9999', N'戸塚現場', '20261203', '53', '20261220', '54', 1, '9999');
+INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, HIN_NM1, HIN_SYU_CD, SOUKO_CD, SUR, KIN, ZEIOFF, INPMAN) VALUES
+    ('0001', 48001, 1, 1, 'R0001', N'電動ドリル', '101', '0001', 2, 5000, 5000, '9999'),
+    ('0001', 48002, 1, 1, 'R0002', N'高所作業台', '101', '0001', 10, 30000, 30000, '9999'),
+    ('0001', 48003, 1, 1, 'R0003', N'発電機　２ｋＶＡ', '101', '0001', 3, 24000, 24000, '9999');
+INSERT INTO D13_URI_HENKYAK (KAISYA_CD, HENK_DATA_NO, DATA_NO, MEI_SEQ, HENK_YMD, HENK_SUR, INPMAN) VALUES
+    ('0001', 48101, 48002, 1, '20261205', 4, '9999'),
+    ('0001', 48102, 48003, 1, '20261210', 1, '9999'),
+    ('0001', 48103, 48003, 1, '20261212', 2, '9999');

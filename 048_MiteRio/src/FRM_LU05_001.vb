@@ -786,8 +786,9 @@ Public Class FRM_LU05_001
             Else
                 m_Joken.ChkAllHen = 0
             End If
-            m_Joken.HenkYmdFr = Trim(txtHenkYmdFr.Text)
-            m_Joken.HenkYmdTo = Trim(txtHenkYmdTo.Text)
+            ' The date boxes show yyyy/MM/dd; END_YMD is stored as yyyyMMdd.
+            m_Joken.HenkYmdFr = Replace(Trim(txtHenkYmdFr.Text), "/", "")
+            m_Joken.HenkYmdTo = Replace(Trim(txtHenkYmdTo.Text), "/", "")
 
             m_Joken.UriDenNo = txtUriDenNo.Text
             ' The office code is taken from the Tag of the selected combo item, so an item must be

@@ -53,10 +53,12 @@ Namespace LS05
             End Get
         End Property
 
-        ''' <summary>The return-date range typed as the user types it (yyyyMMdd).</summary>
+        ''' <summary>The return-date range typed as the user types it (yyyyMMdd), supplier LS0501.</summary>
         Public Sub Dates(ByVal PI_Fr As String, ByVal PI_To As String)
             Ctl(Of Control)("txtHenkYmdFr").Text = PI_Fr
             Ctl(Of Control)("txtHenkYmdTo").Text = PI_To
+            ' The supplier of db/data.sql's rows (other parts' slips stay out of the list).
+            Ctl(Of Control)("txtSirskCd").Text = "LS0501"
         End Sub
 
         Public Sub Statuses(ByVal PI_Mi As Boolean, ByVal PI_Ichibu As Boolean, ByVal PI_All As Boolean)
