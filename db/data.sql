@@ -336,6 +336,26 @@ INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, SOUKO_CD
     ('0001', 1101, 3, 3, '591', '0001', '', N'（値引）', '001', '110', 10, 0, N'', 0, 0, 0, 0, 0, N'', '9999'),
     ('0001', 1102, 1, 1, '011', '0001', 'R0001', N'電動ドリル', '101', '110', 10, 10, N'本', 500, 5000, 5000, 500, 500, N'', '9999'),
     ('0001', 1103, 1, 1, '011', '0001', 'A0002', N'コピー用紙A4', '001', '110', 10, 1, N'箱', 600, 600, 600, 60, 60, N'', '9999');
+-- [part-053 LS05] 仕入返却一覧表: a rental supplier, the delivery/return kinds, three rental purchase
+-- lines (DATA_NO 53001..53003): one not returned (overdue), one partly returned, one fully returned
+-- in two returns
+INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIYO_KBN, INPMAN) VALUES
+    ('0001', 'LS0501', N'東京レンタル機材株式会社', N'東京レンタル', 1, '9999');
+INSERT INTO M37_HAIHEN (KAISYA_CD, HAIHEN_FL, HAIHEN_CD, HAIHEN_NM, INPMAN) VALUES
+    ('0001', 2, '51', N'配達', '9999'),
+    ('0001', 3, '52', N'引取', '9999');
+INSERT INTO D31_SIR_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, SIRSK_CD, JIGYOU_CD, TAN_CD, CHOKUSO_NM1, HAIT_YMD, HAIT_KBN, END_YMD, HENK_KBN, KEIJO_FL, INPMAN) VALUES
+    ('0001', 53001, 5301, '20261201', 'LS0501', '01', '9999', N'新宿現場', '20261201', '51', '20261210', '52', 1, '9999'),
+    ('0001', 53002, 5302, '20261202', 'LS0501', '01', '9999', N'渋谷現場', '20261202', '51', '20271231', '52', 1, '9999'),
+    ('0001', 53003, 5303, '20261203', 'LS0501', '01', '9999', N'品川現場', '20261203', '51', '20261220', '52', 1, '9999');
+INSERT INTO D32_SIR_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, HIN_NM1, HIN_SYU_CD, SOUKO_CD, SUR, TANKA, KIN, INPMAN) VALUES
+    ('0001', 53001, 1, 1, 'R0001', N'電動ドリル', '101', '0001', 2, 15000, 30000, '9999'),
+    ('0001', 53002, 1, 1, 'R0002', N'高所作業台', '101', '0001', 10, 30000, 300000, '9999'),
+    ('0001', 53003, 1, 1, 'R0003', N'発電機　２ｋＶＡ', '101', '0001', 3, 80000, 240000, '9999');
+INSERT INTO D33_SIR_HENKYAK (KAISYA_CD, DATA_NO, MEI_SEQ, HENK_YMD, HENK_SUR, INPMAN) VALUES
+    ('0001', 53002, 1, '20261205', 4, '9999'),
+    ('0001', 53003, 1, '20261210', 1, '9999'),
+    ('0001', 53003, 1, '20261212', 2, '9999');
 -- [part-060 D11] 売上入力: 配送・返却区分、支払方法、目的、売上の伝区（伝票分類 5）、得意先 2 件
 -- （D11001 掛売・月末締・請求時外税、D11002 現金・都度締・伝票外税）
 INSERT INTO M37_HAIHEN (KAISYA_CD, HAIHEN_CD, HAIHEN_FL, HAIHEN_NM, INPMAN) VALUES
@@ -399,3 +419,49 @@ INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, SETL_YMD, DEN_YMD, START_YM
 INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, JYU_NO, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, HIN_SYU_CD, SOUKO_CD, KAZEI_CD, ZEIRIT, SUR, TANI_NM, TANKA, KIN, ZEIOFF, ZEI, GENTANKA, GENKA, SYUKKA_FL, SET_OYAKO_FL, SET_JMEI_SEQ, MEI_START_YMD, MEI_END_YMD, SIRSK_CD) VALUES
     ('0001', 320001, 1, '320001', 1, '410', 'A0001', N'ボールペン　黒', '001', '0001', '110', 10, 10, N'本', 100, 1000, 1000, 100, 60, 600, 0, 0, 0, '20261220', '20261220', ''),
     ('0001', 320002, 1, '320002', 1, '410', 'A0002', N'コピー用紙　Ａ４', '001', '0001', '110', 10, 2, N'箱', 500, 1000, 1000, 100, 350, 700, 0, 0, 0, '20261220', '20261220', 'F32S01');
+
+-- [part-080 LU82] 売上日計表: a department 0080 with one person and a November budget (TUKI_YSN_8 of
+-- the year closing 2027/03/31), and its November 2026 sales slips (DATA_NO 80001..80004): a sale over
+-- the counter, a rental delivered, a rental bought in from a supplier, one not yet posted
+INSERT INTO M28_BUKA (KAISYA_CD, BUKA_CD, BUKA_NM, BUKA_RM, JIGYOU_CD) VALUES
+    ('0001', '0080', N'レンタル営業課', N'レンタル課', '01');
+INSERT INTO M29_TANTO (KAISYA_CD, TAN_CD, TAN_NM, TAN_RM, BUKA_CD, JIGYOU_CD, PASS, SIYO_KBN, INPMAN) VALUES
+    ('0001', 'T080', N'日計　太郎', N'日計', '0080', '01', '', 1, '9999');
+INSERT INTO M93_TANTO_YOSAN (KAISYA_CD, TAN_CD, SETL_YMD, URI_ARA_FL, TUKI_YSN_7, TUKI_YSN_8) VALUES
+    ('0001', 'T080', '20270331', 0, 800, 1000),
+    ('0001', 'T080', '20270331', 1, 0, 300);
+INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, KEIJO_FL, HAIT_KBN, JIGYOU_CD, BUKA_CD, TAN_CD, INPMAN) VALUES
+    ('0001', 80001, 80001, '20261102', 1, '1000', '01', '0080', 'T080', '9999'),
+    ('0001', 80002, 80002, '20261102', 1, '2000', '01', '0080', 'T080', '9999'),
+    ('0001', 80003, 80003, '20261105', 1, '1000', '01', '0080', 'T080', '9999'),
+    ('0001', 80004, 80004, '20261106', 0, '1000', '01', '0080', 'T080', '9999');
+INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, HIN_SYU_CD, SIRSK_CD, SUR, KIN, ZEIOFF, IKKATUZEI, INPMAN) VALUES
+    ('0001', 80001, 1, 1, 'A0001', '001', '', 10, 1000, 1000, 100, '9999'),
+    ('0001', 80002, 1, 1, 'R0001', '101', '', 1, 5000, 5000, 500, '9999'),
+    ('0001', 80003, 1, 1, 'R0002', '101', 'LS0501', 1, 3000, 3000, 300, '9999'),
+    ('0001', 80004, 1, 1, 'A0001', '001', '', 5, 500, 500, 50, '9999');
+-- 年末年始の休業日数（詳細設定で変える）
+INSERT INTO C15_UNYO (KAISYA_CD, PG_ID, TAN_CD, UNYO_KEY, UNYO_VAL, KEY_NM, HENKO_OK, HYOJI_OK, INPMAN) VALUES
+    ('0001', 'LU82', '', '12Holiday', '3', N'12月休日日数', 1, 1, '9999'),
+    ('0001', 'LU82', '', '1Holiday', '3', N'1月休日日数', 1, 1, '9999');
+
+-- [part-048 LU05] 返却一覧表: a rental customer, the delivery/return kinds of sales slips, three rental
+-- sales lines (DATA_NO 48001..48003): one not returned (overdue), one partly returned, one returned in
+-- full in two returns
+INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SIYO_KBN, INPMAN) VALUES
+    ('0001', 'LU0501', N'横浜建機リース株式会社', N'横浜建機', 1, '9999');
+INSERT INTO M37_HAIHEN (KAISYA_CD, HAIHEN_FL, HAIHEN_CD, HAIHEN_NM, INPMAN) VALUES
+    ('0001', 0, '53', N'配送', '9999'),
+    ('0001', 1, '54', N'回収', '9999');
+INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, TOKSK_CD, JIGYOU_CD, TAN_CD, NOUNYU_NM1, HAIT_YMD, HAIT_KBN, END_YMD, HENK_KBN, KEIJO_FL, INPMAN) VALUES
+    ('0001', 48001, 4801, '20261201', 'LU0501', '01', '9999', N'みなとみらい現場', '20261201', '53', '20261210', '54', 1, '9999'),
+    ('0001', 48002, 4802, '20261202', 'LU0501', '01', '9999', N'関内現場', '20261202', '53', '20271231', '54', 1, '9999'),
+    ('0001', 48003, 4803, '20261203', 'LU0501', '01', '9999', N'戸塚現場', '20261203', '53', '20261220', '54', 1, '9999');
+INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, HIN_NM1, HIN_SYU_CD, SOUKO_CD, SUR, KIN, ZEIOFF, INPMAN) VALUES
+    ('0001', 48001, 1, 1, 'R0001', N'電動ドリル', '101', '0001', 2, 5000, 5000, '9999'),
+    ('0001', 48002, 1, 1, 'R0002', N'高所作業台', '101', '0001', 10, 30000, 30000, '9999'),
+    ('0001', 48003, 1, 1, 'R0003', N'発電機　２ｋＶＡ', '101', '0001', 3, 24000, 24000, '9999');
+INSERT INTO D13_URI_HENKYAK (KAISYA_CD, HENK_DATA_NO, DATA_NO, MEI_SEQ, HENK_YMD, HENK_SUR, INPMAN) VALUES
+    ('0001', 48101, 48002, 1, '20261205', 4, '9999'),
+    ('0001', 48102, 48003, 1, '20261210', 1, '9999'),
+    ('0001', 48103, 48003, 1, '20261212', 2, '9999');
