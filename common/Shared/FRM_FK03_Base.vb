@@ -411,11 +411,11 @@ Public MustInherit Class FRM_FK03_Base
         Dim strWhere As String = " " & PI_Alias & ".KAISYA_CD = @p0 "
         If PI_Joken.DenYmdFr <> "" Then
             strWhere &= " AND " & PI_Alias & ".DEN_YMD >= @p" & PO_Values.Count & " "
-            PO_Values.Add(PI_Joken.DenYmdFr)
+            PO_Values.Add(PI_Joken.DenYmdFr.Replace("/", ""))   'DEN_YMD は yyyyMMdd
         End If
         If PI_Joken.DenYmdTo <> "" Then
             strWhere &= " AND " & PI_Alias & ".DEN_YMD <= @p" & PO_Values.Count & " "
-            PO_Values.Add(PI_Joken.DenYmdTo)
+            PO_Values.Add(PI_Joken.DenYmdTo.Replace("/", ""))
         End If
         If PI_Joken.DenNo <> "" Then
             ' Slip numbers are numbers for sales and purchases and text for orders.
