@@ -314,3 +314,20 @@ INSERT INTO C12_PROGRAM (PG_ID, PG_NM, KYOKA_KBN, HAITA_KEY) VALUES
  ('C02', N'ライセンス追加・延長', 127, ''), ('C16', N'操作ログ照会', 127, ''),
  ('C83', N'奉行i仕訳データ作成', 127, ''), ('C84', N'会計大臣仕訳データ作成', 127, ''),
  ('F23', N'奉行i連携設定', 127, ''), ('F24', N'会計大臣連携設定', 127, '');
+
+-- [part-021 LG83] 得意先貸出追跡表: one customer, a lending slip with two lines, three outgoing
+-- tracking codes (TUISEKI_SYORI_FL 0 出荷) and one of them returned (1 返却, with its D13 return)
+INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, JIGYOU_CD, SIYO_KBN, INPMAN) VALUES
+    ('0001', 'T8301', N'株式会社　追跡建設', N'追跡建設', '01', 1, '9999');
+INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, HAIT_YMD, START_YMD, END_YMD, JIGYOU_CD, TOKSK_CD, TOKSK_NM1, INPMAN) VALUES
+    ('0001', 8301, 8301, '20261205', '20261205', '20261205', '20261220', '01', 'T8301', N'株式会社　追跡建設', '9999');
+INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, SOUKO_CD, HIN_CD, HIN_NM1, SUR, TANI_NM, INPMAN) VALUES
+    ('0001', 8301, 1, 1, '0001', 'R0001', N'電動ドリル', 2, N'台', '9999'),
+    ('0001', 8301, 2, 2, '0001', 'R0002', N'高所作業台', 1, N'台', '9999');
+INSERT INTO R32_HIN_TUISEKI (KAISYA_CD, TUISEKI_DATA_NO, TUISEKI_SYORI_FL, HIN_CD, TUISEKI_CD, INOUT_YMD, SOUKO_CD, DEN_BNR_CD, DENKU_CD, URI_DATA_NO, MEI_SEQ, HENK_DATA_NO, INPMAN) VALUES
+    ('0001', 8301, 0, 'R0001', 'DR-001', '20261205', '0001', '1', '110', 8301, 1, 0, '9999'),
+    ('0001', 8302, 0, 'R0001', 'DR-002', '20261205', '0001', '1', '110', 8301, 1, 0, '9999'),
+    ('0001', 8303, 0, 'R0002', 'HS-001', '20261205', '0001', '1', '110', 8301, 2, 0, '9999'),
+    ('0001', 8304, 1, 'R0001', 'DR-001', '20261210', '0001', '8', '810', 8301, 1, 8301, '9999');
+INSERT INTO D13_URI_HENKYAK (KAISYA_CD, HENK_DATA_NO, DATA_NO, MEI_SEQ, HENK_YMD, HENK_SUR, INPMAN) VALUES
+    ('0001', 8301, 8301, 1, '20261210', 1, '9999');

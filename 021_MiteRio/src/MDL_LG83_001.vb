@@ -40,14 +40,14 @@ Module MDL_LG83_001
             ' Every join repeats the company code, so rows of another company never match.
             strSQL.AppendLine("  B.KAISYA_CD ='" & SqlEscape(gstrKaiCd) & "' ")
             strSQL.AppendLine(" LEFT JOIN R32_HIN_TUISEKI AS R32 ON ")
-            strSQL.AppendLine("  R32.TUISEKI_SYORI_FL = " & FKDef.tuisekiSyoriFl.SyutaTuiseki & " AND ")
+            strSQL.AppendLine("  R32.TUISEKI_SYORI_FL = " & FKDef.genmTuisekiSyoriFl.Syukka & " AND ")
             strSQL.AppendLine("  R32.URI_DATA_NO = B.DATA_NO AND  ")
             strSQL.AppendLine("  R32.MEI_SEQ = B.MEI_SEQ AND  ")
             strSQL.AppendLine("  R32.KAISYA_CD ='" & SqlEscape(gstrKaiCd) & "' ")
             ' A return-tracking record with the same slip, line sequence and tracking code marks
             ' that code as returned. D13 then supplies the return date.
             strSQL.AppendLine(" LEFT JOIN R32_HIN_TUISEKI AS R32_Hen ON ")
-            strSQL.AppendLine("  R32_Hen.TUISEKI_SYORI_FL = " & FKDef.tuisekiSyoriFl.HenkyaQTuiseki & " AND ")
+            strSQL.AppendLine("  R32_Hen.TUISEKI_SYORI_FL = " & FKDef.genmTuisekiSyoriFl.Henk & " AND ")
             strSQL.AppendLine("  R32_Hen.URI_DATA_NO = R32.URI_DATA_NO AND  ")
             strSQL.AppendLine("  R32_Hen.MEI_SEQ = R32.MEI_SEQ AND  ")
             strSQL.AppendLine("  R32_Hen.TUISEKI_CD = R32.TUISEKI_CD AND   ")
