@@ -377,3 +377,12 @@ INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, DEN_
     ('0001', '0001', 'R0001', '20261101', '20261101', '', 0, '101', 5, '9999'),
     ('0001', '0001', 'R0002', '20261101', '20261101', '', 0, '101', 3, '9999'),
     ('0001', '0001', 'R0003', '20261101', '20261101', '', 0, '101', 2, '9999');
+
+-- [part-034 LG82] 出荷検品リスト: a sales slip delivered 2026/12/08 from warehouse 0001 with a set
+-- (parent: no inspection, SET_OYAKO_FL 1; its part, 2) and a plain line, none inspected yet (MEI_SYUKKA_KENPIN_FL 1)
+INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, HAIT_YMD, START_YMD, END_YMD, JIGYOU_CD, TOKSK_CD, TOKSK_NM1, NOUNYU_NM1, INPMAN) VALUES
+    ('0001', 8201, 8201, '20261208', '20261208', '20261208', '20261215', '01', 'T8301', N'株式会社　追跡建設', N'第二工事現場', '9999');
+INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, SOUKO_CD, HIN_CD, HIN_NM1, KIKAKU, SET_OYAKO_FL, SUR, TANI_NM, MEI_SYUKKA_KENPIN_FL, INPMAN) VALUES
+    ('0001', 8201, 1, 1, '510', '0001', 'A0001', N'ボールペン　黒', '0.7mm', 0, 10, N'本', 1, '9999'),
+    ('0001', 8201, 2, 2, '510', '0001', 'S0001', N'工具セット', '', 1, 1, N'式', 1, '9999'),
+    ('0001', 8201, 3, 3, '510', '0001', 'R0001', N'電動ドリル', N'充電式 18V', 2, 2, N'台', 1, '9999');

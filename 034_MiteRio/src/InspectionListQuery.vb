@@ -65,7 +65,7 @@ Module InspectionListQuery
             strSQL.AppendLine(" D12.SOUKO_CD <> '' AND ")
             ' CType on an enum gives its underlying number, not its name, so this compares against
             ' a numeric literal.
-            strSQL.AppendLine(" M50.SOUKO_KBN <> " & CType(genmMsyKbn.KndKbn.Kin_Zaikoumu, String) & " AND ")
+            strSQL.AppendLine(" M50.SOUKO_KBN <> " & CType(FKDef.genmSoukoKbn.ZaikoNotNeed, String) & " AND ")
 
             ' Every optional condition ends in AND. The unconditional company test must stay last
             ' to close the chain.
@@ -111,7 +111,7 @@ Module InspectionListQuery
 
                 '未検品のみ
                 If .OnlyMiKenpin = True Then
-                    strSQL.AppendLine(" D12.MEI_SYUKKA_KENPIN_FL = " & CType(genmKnpnFlg.MiKnpn, String) & " AND ")
+                    strSQL.AppendLine(" D12.MEI_SYUKKA_KENPIN_FL = " & CType(FKDef.genmSyukkaKenpinFl.Mi, String) & " AND ")
                 End If
 
                 strSQL.AppendLine(" D11.KAISYA_CD = '" & gstrKaiCd & "' " & " ")

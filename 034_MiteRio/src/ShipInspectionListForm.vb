@@ -281,8 +281,8 @@ Public Class ShipInspectionListForm
 
                 '画面入力領域の内容をセット
                 'パラメータ汎用データ
-                m_Joken.HaiYmdFr = txtHaitYmdFr.Text.Trim
-                m_Joken.HaiYmdTo = txtHaitYmdTo.Text.Trim
+                m_Joken.HaiYmdFr = txtHaitYmdFr.Text.Replace("/", "").Trim   'HAIT_YMD は yyyyMMdd
+                m_Joken.HaiYmdTo = txtHaitYmdTo.Text.Replace("/", "").Trim
                 m_Joken.SoukoCd = txtSoukoCd.Text.Trim
                 m_Joken.UriJigyouCd = CStr(cboJigyou.SelectedItem.Tag)
                 m_Joken.DenNoFr = txtDenNoFr.Text.Trim

@@ -18,30 +18,7 @@ Namespace LG83
         <Fact>
         Public Sub Start_FromTheMenusCommandLine_ShowsTheScreen()
             LG83Screen.Init()
-            Dim exe As String = Path.Combine(FK01.gstrExeDirNm, "FkHb_LG83.exe")
-            Assert.True(File.Exists(exe), exe)
-            Dim psi As New ProcessStartInfo("mono", """" & exe & """ " & TestEnv.KaiCd & " " & TestEnv.InpMan & " TLG83 PCLG83")
-            psi.UseShellExecute = False
-            psi.WorkingDirectory = FK01.gstrExeDirNm
-            psi.EnvironmentVariables("MONO_IOMAP") = "all"
-            Using p As Process = Process.Start(psi)
-                Try
-                    Dim sw As Stopwatch = Stopwatch.StartNew()
-                    Dim shown As Boolean = False
-                    Do While sw.Elapsed.TotalSeconds < 60 AndAlso Not p.HasExited
-                        If TestEnv.Query("SELECT HWND FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TLG83' AND PG_ID = 'LG83' AND HWND <> 0", TestEnv.KaiCd).Rows.Count > 0 Then
-                            shown = True
-                            Exit Do
-                        End If
-                        Threading.Thread.Sleep(200)
-                    Loop
-                    Assert.True(shown, "FkHb_LG83.exe did not show its screen" & If(p.HasExited, " (exited " & p.ExitCode & ")", ""))
-                Finally
-                    If Not p.HasExited Then p.Kill()
-                    p.WaitForExit(10000)
-                    TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TLG83'", TestEnv.KaiCd)
-                End Try
-            End Using
+            ProgramStart.AssertShows("LG83", "TLG83")
         End Sub
 
         <Fact>
@@ -188,6 +165,9 @@ Namespace LG83
                                    ' The list opens on the last month's slips.
                                    Dim grd As DataGridView = Ui.Member(Of DataGridView)(d, "grdMain")
                                    Ui.Pump(Function() grd.Rows.Count > 0, 10000, "the slip list")
+                                   For Each r As DataGridViewRow In grd.Rows
+                                       If CStr(r.Cells("DEN_NO").Value) = "8301" Then grd.CurrentCell = r.Cells(0)
+                                   Next
                                    Ui.Member(Of Button)(d, "btnSelect").PerformClick()
                                End Sub)
                            Dim den As Control = s.Ctl(Of Control)("txtDenNo")

@@ -1,0 +1,57 @@
+Imports System.IO
+Imports MiteRio
+Imports Xunit
+
+''' <summary>
+''' Starts bin/FkHb_&lt;PG_ID&gt;.exe as the menu does ("&lt;KaiCd&gt; &lt;InpMan&gt; &lt;Tanmatu&gt; &lt;TanmatuName&gt;")
+''' and waits until its screen records its window in C14_ACTIVE_PG (shared by the part tests), or,
+''' with PI_FirstWindow, until a window of that title shows (a message that the start shows first,
+''' on this machine without printers).
+''' </summary>
+Public Module ProgramStart
+
+    Public Sub AssertShows(ByVal PI_PgID As String, ByVal PI_Tanmatu As String, Optional ByVal PI_FirstWindow As String = Nothing)
+        Dim exe As String = Path.Combine(TestEnv.BinDir, "FkHb_" & PI_PgID & ".exe")
+        Assert.True(File.Exists(exe), exe)
+        TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = @p1", TestEnv.KaiCd, PI_Tanmatu)
+        Dim psi As New ProcessStartInfo("mono", """" & exe & """ " & TestEnv.KaiCd & " " & TestEnv.InpMan & " " & PI_Tanmatu & " PC" & PI_Tanmatu)
+        psi.UseShellExecute = False
+        psi.WorkingDirectory = TestEnv.BinDir
+        psi.EnvironmentVariables("MONO_IOMAP") = "all"
+        Using p As Process = Process.Start(psi)
+            Try
+                Dim sw As Stopwatch = Stopwatch.StartNew()
+                Dim shown As Boolean = False
+                Do While sw.Elapsed.TotalSeconds < 60 AndAlso Not p.HasExited
+                    If TestEnv.Query("SELECT HWND FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = @p1 AND PG_ID = @p2 AND HWND <> 0", TestEnv.KaiCd, PI_Tanmatu, PI_PgID).Rows.Count > 0 Then
+                        shown = True
+                        Exit Do
+                    End If
+                    If PI_FirstWindow IsNot Nothing AndAlso WindowTitles().Contains("""" & PI_FirstWindow & """") Then
+                        shown = True
+                        Exit Do
+                    End If
+                    Threading.Thread.Sleep(200)
+                Loop
+                Assert.True(shown, exe & " did not show its screen" & If(p.HasExited, " (exited " & p.ExitCode & ")", ""))
+            Finally
+                If Not p.HasExited Then p.Kill()
+                p.WaitForExit(10000)
+                TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = @p1", TestEnv.KaiCd, PI_Tanmatu)
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>The X windows' titles (xwininfo -root -tree).</summary>
+    Private Function WindowTitles() As String
+        Dim psi As New ProcessStartInfo("xwininfo", "-root -tree")
+        psi.UseShellExecute = False
+        psi.RedirectStandardOutput = True
+        Using p As Process = Process.Start(psi)
+            Dim s As String = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return s
+        End Using
+    End Function
+
+End Module
