@@ -3,7 +3,8 @@ Option Explicit On
 Partial Public Class CLS_D31_Sir
 
     ''' <summary>
-    ''' 仕入伝票クラスの初期化: every statement of the class runs through PI_Com01 (m_Com01).
+    ''' 仕入伝票クラスの初期化: the database class that every read and update of the slip uses
+    ''' (its transaction included), as CLS_D11_Uri takes it.
     ''' </summary>
     Public Sub New(ByRef PI_Com01 As Com01)
 
@@ -12,6 +13,9 @@ Partial Public Class CLS_D31_Sir
         End If
 
         m_Com01 = PI_Com01
+
+        'データ検索条件のプロパティ
+        Me.m_Joken.Initialize()
 
     End Sub
 
