@@ -309,7 +309,7 @@ Module MDL_F34_003_SYUKKA
                     Dim intRecCnt As Integer = 0
                     sb.Length = 0
                     sb.AppendLine("UPDATE D12_URI_BD SET ")
-                    sb.AppendLine(" MEI_SYUKKA_KENPIN_FL = " & CInt(Com01Cst.ProcKbn.SYUKKA_KENPIN) & ", ")
+                    sb.AppendLine(" MEI_SYUKKA_KENPIN_FL = " & CInt(FKDef.genmSyukkaKenpinFl.Sumi) & ", ")
                     sb.AppendLine(" MNT_YMD = '" & PI_mntYmd & "', ")
                     sb.AppendLine(" CNTER = (CNTER + 1) ")
                     sb.AppendLine("WHERE ")
@@ -343,7 +343,7 @@ Module MDL_F34_003_SYUKKA
                     sb.AppendLine(" DATA_NO = " & intDataNo(j) & " AND ")
                     ' Looks only for lines still at NO_SYORI. Lines just set to SYUKKA_KENPIN
                     ' above are not counted, because they share this transaction.
-                    sb.AppendLine(" MEI_SYUKKA_KENPIN_FL = " & CInt(Com01Cst.ProcKbn.NO_SYORI) & " AND ")
+                    sb.AppendLine(" MEI_SYUKKA_KENPIN_FL = " & CInt(FKDef.genmSyukkaKenpinFl.Mi) & " AND ")
                     sb.AppendLine(" KAISYA_CD = '" & SqlStr(strKaisyaCd(j)) & "' ")
 
                     'SQL の実行
@@ -361,7 +361,7 @@ Module MDL_F34_003_SYUKKA
                         '同じデータNoで未検品の明細が0件なら検品ﾌﾗｸﾞを更新する（検品済に）
                         sb.Length = 0
                         sb.AppendLine("UPDATE D11_URI_HD SET ")
-                        sb.AppendLine(" SYUKKA_KENPIN_FL = " & CInt(Com01Cst.ProcKbn.SYUKKA_KENPIN) & " ")
+                        sb.AppendLine(" SYUKKA_KENPIN_FL = " & CInt(FKDef.genmSyukkaKenpinFl.Sumi) & " ")
                         sb.AppendLine("WHERE ")
                         sb.AppendLine(" DATA_NO = " & intDataNo(j) & " AND ")
                         sb.AppendLine(" KAISYA_CD = '" & SqlStr(strKaisyaCd(j)) & "' ")
@@ -480,7 +480,7 @@ Module MDL_F34_003_SYUKKA
                         ' and slip type come from the matched inspected line.
                         sb.AppendLine(" '" & SqlStr(CStr(.Item("KAISYA_CD")).Trim) & "', ")
                         sb.AppendLine(" " & typSaiban.DATA_NO & ", ")
-                        sb.AppendLine(" " & CInt(TuisekiSyori.NONE) & ", ")
+                        sb.AppendLine(" " & CInt(FKDef.genmTuisekiSyoriFl.Syukka) & ", ")
                         sb.AppendLine(" '" & SqlStr(CStr(rows(0).Item("HIN_CD")).Trim) & "', ")
                         sb.AppendLine(" '" & SqlStr(CStr(.Item("TUISEKI_CD")).Trim) & "', ")
                         sb.AppendLine(" '" & SqlStr(CStr(rows(0).Item("HAIT_YMD")).Trim) & "', ")
@@ -707,7 +707,7 @@ Module MDL_F34_003_SYUKKA
         sb.AppendLine(" D12.HIN_NM1, ")
         sb.AppendLine(" D12.KIKAKU, ")
         ' An item with no master row is treated as UMU_NASI for tracking.
-        sb.AppendLine(" IsNull(M52.TUISEKI_FL, " & CInt(CLS_M52_Hin.TuisekiKbn.UMU_NASI) & ") AS TUISEKI_FL, ")
+        sb.AppendLine(" IsNull(M52.TUISEKI_FL, " & CInt(FKDef.genmTuisekiFl.NotNeed) & ") AS TUISEKI_FL, ")
         sb.AppendLine(" D12.KOUSEIHIN_FL, ")
         sb.AppendLine(" D12.SET_OYAKO_FL, ")
         sb.AppendLine(" D12.SUR, ")

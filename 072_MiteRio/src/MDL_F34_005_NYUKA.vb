@@ -452,7 +452,7 @@ Module MDL_F34_005_NYUKA
                     If SirskInfo.SHA_SIM_YMD.Trim <> "" Then
                         ' The check applies only when the setting forbids entries before a
                         ' supplier's payment closing.
-                        If gunySIHAKYOKA_KBN = enmSihaKyoKakaKbn.kkFuka Then
+                        If gunySIHAKYOKA_KBN = FKDef.genmKyokaKbn.Nasi Then
                             ' Dates are compared as strings, so both must be in the same
                             ' fixed-width year-month-day form. An inspection date equal to the
                             ' closing date is still accepted.
@@ -1360,6 +1360,45 @@ Module MDL_F34_005_NYUKA
         End Try
     End Function
 
+
+    ''' <summary>
+    ''' 伝票単位の消費税計算: 税率ごとの集計（PI_TotalByZeirit）から伝票の消費税額を税率ごとに
+    ''' 求めて合計し（PO_IkkatuZei）、明細の消費税額の合計との差（PO_LineZei）を返す。
+    ''' 伝票内税は金額×税率/(100+税率)、伝票外税は税抜金額×税率/100、端数は TAX_HSU_FL。
+    ''' </summary>
+    ''' <returns>0=正常終了、0以外=エラー</returns>
+    Private Function AutoCalcDenpyoZei(ByVal PI_TaxProcFl As genmTaxProcFl, _
+                                       ByVal PI_TaxHsuFl As genmTaxHsuFl, _
+                                       ByRef PO_IkkatuZei As Decimal, _
+                                       ByRef PO_LineZei As Decimal, _
+                                       ByRef PI_TotalByZeirit() As typTotalByZeirit, _
+                                       ByRef PO_ErrMsg As String) As Integer
+        AutoCalcDenpyoZei = -255
+        Try
+            Dim decZeiOff As Decimal
+            Dim decZei As Decimal
+            Dim decMeisaiZei As Decimal = 0
+            PO_IkkatuZei = 0
+            For i As Integer = 0 To PI_TotalByZeirit.Length - 1
+                With PI_TotalByZeirit(i)
+                    If PI_TaxProcFl = genmTaxProcFl.DenUti Then
+                        COM07_CalcZeiOff(.KIN, .ZEIRIT, Com07.Com07_Zeikbn.Uti, CType(PI_TaxHsuFl, Com07.Com07_RoundKbn), decZeiOff, decZei)
+                    Else
+                        COM07_CalcZeiOff(.ZEIOFF, .ZEIRIT, Com07.Com07_Zeikbn.Soto, CType(PI_TaxHsuFl, Com07.Com07_RoundKbn), decZeiOff, decZei)
+                    End If
+                    PO_IkkatuZei += decZei
+                    decMeisaiZei += .ZEI
+                End With
+            Next
+            PO_LineZei = PO_IkkatuZei - decMeisaiZei
+            AutoCalcDenpyoZei = 0
+        Catch ex As Exception
+            Dim stFrame As New StackTrace(0)
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf &
+                        stFrame.GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf &
+                        stFrame.GetFrame(0).GetMethod.Name
+        End Try
+    End Function
 
     ''' <summary>
     ''' Splits the slip tax between KAIK and MIHA. Only account purchases (Kake) are split. Cash and

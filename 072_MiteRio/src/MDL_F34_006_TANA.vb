@@ -360,14 +360,14 @@ Module MDL_F34_006_TANA
                     ' The dates are compared as strings, so both sides must share the same
                     ' fixed-width format for the order to hold.
                     If FK01.gunyINP_MIN_YMD > CStr(dr("KENPIN_YMD")).Trim Then
-                        PO_ErrMsg = "検品日が入力可能年月日自(" & UtilMDL.MDL_Com06.ToYMDFormat(FK01.gunyINP_MIN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")より前のため、棚卸伝票の登録はできません"
+                        PO_ErrMsg = "検品日が入力可能年月日自(" & Com06.ToYMDFormat(FK01.gunyINP_MIN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")より前のため、棚卸伝票の登録はできません"
                         Exit Try
                     End If
                 End If
 
                 If Trim(FK01.gunyINP_MAX_YMD) <> "" Then
                     If CStr(dr("KENPIN_YMD")).Trim > FK01.gunyINP_MAX_YMD Then
-                        PO_ErrMsg = "検品日が入力可能年月日至(" & UtilMDL.MDL_Com06.ToYMDFormat(FK01.gunyINP_MAX_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")を超えているため、棚卸伝票の登録はできません"
+                        PO_ErrMsg = "検品日が入力可能年月日至(" & Com06.ToYMDFormat(FK01.gunyINP_MAX_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")を超えているため、棚卸伝票の登録はできません"
                         Exit Try
                     End If
                 End If

@@ -13,7 +13,7 @@ Module MDL_F34_Main
     Dim m_mutex As System.Threading.Mutex
 
     '一時DB用データベース接続用変数
-    Public m_cnnTempDB As UtilMDL.MDL_Com01               'データベース接続用
+    Public m_cnnTempDB As Com01              'データベース接続用
 
     Public g_clsUri As CLS_D11_Uri              '売上
     Public g_clsHtu As CLS_D21_Htu              '発注
