@@ -68,6 +68,8 @@ namespace FarPoint.Win.Spread
 
         public object Tag { get => First?.Tag; set => Each(d => d.Tag = value); }
         public string Note { get => First?.Note ?? ""; set => Each(d => d.Note = value); }
+        /// <summary>Removes the cell's note (Note empty again).</summary>
+        public void ResetNote() => Each(d => d.Note = null);
         public string Formula { get => First?.Formula ?? ""; set => Each(d => d.Formula = value); }
         public string ParseFormatString { get => First?.ParseFormatString ?? ""; set => Each(d => d.ParseFormatString = value); }
 
