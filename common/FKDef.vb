@@ -1524,6 +1524,8 @@ Public Module FKDef
     ''' The values are Insert 1, Update 3 and Delete 4. Neither 2 nor 0 is a member.
     ''' </summary>
     Enum genmLogKbn
+        ''' <summary>履歴でない現在のデータ（LOG_FL 0）</summary>
+        None = 0
         Insert = 1
         Update = 3
         Delete = 4
@@ -1627,7 +1629,14 @@ Public Module FKDef
         DenSoto
         DenUti
         DenMeisaiSoto
+        ''' <summary>明細内税（発注参照の消費税表示が扱う）</summary>
+        DenMeisaiUti
         Nasi = 9
+    End Enum
+
+    ''' <summary>伝票の取込区分（IMPORT_FL）: No 0 = 画面入力（伝票インポートで取り込んでいない）</summary>
+    Enum genmImportFl
+        No = 0
     End Enum
 
     '税額計算区分
