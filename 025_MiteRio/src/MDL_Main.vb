@@ -52,14 +52,14 @@ Module MDL_Main
             System.Windows.Forms.Application.SetCompatibleTextRenderingDefault(False)
 
             '----------初期処理開始----------
-            AppColors.gstrPgID = C_PG_ID
+            FK01.gstrPgID = C_PG_ID
 
             ' A nonzero result stops startup. Finally shows strErrMsg if it is not empty.
-            If AppColors.FK01_Initialize(True, strErrMsg) <> 0 Then
+            If FK01.FK01_Initialize(True, strErrMsg) <> 0 Then
                 Exit Try
             End If
 
-            AppColors.FK01_WriteOpeLog("起動", "")
+            FK01.FK01_WriteOpeLog("起動", "")
 
             Dim frm As New OrderReferenceForm
 
@@ -72,7 +72,7 @@ Module MDL_Main
             End If
 
             ' Reached only when no exception occurs.
-            AppColors.FK01_Finalize()
+            FK01.FK01_Finalize()
             '----------終了処理終了----------
 
             Exit Try

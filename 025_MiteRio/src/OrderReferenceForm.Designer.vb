@@ -1,5 +1,5 @@
 Partial Class OrderReferenceForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
     'メモ: 以下のプロシージャは Windows フォーム デザイナーで必要です。
     'Windows フォーム デザイナーを使用して変更できます。  
@@ -2218,4 +2218,73 @@ Partial Class OrderReferenceForm
 
     End Sub
 
+End Class
+
+Partial Class OrderReferenceForm
+    Inherits MiteRio.FRM_COM01_001
+
+    Friend WithEvents Ani_ProgressRev1 As Ani_ProgressRev
+    Friend WithEvents grpKey As System.Windows.Forms.GroupBox
+    Friend WithEvents pnlKey As System.Windows.Forms.Panel
+    Friend WithEvents lblHtuNo_Title As System.Windows.Forms.Label
+    Friend WithEvents txtHtuNo As Ctl_GcColorText
+    Friend WithEvents lblSirsk_Title As System.Windows.Forms.Label
+    Friend WithEvents lblSirskNm As System.Windows.Forms.Label
+    Friend WithEvents TaxKindLabel As System.Windows.Forms.Label
+    Friend WithEvents lblZeiKbn_Title As System.Windows.Forms.Label
+    Friend WithEvents grpHd As System.Windows.Forms.GroupBox
+    Friend WithEvents _headerPanel As System.Windows.Forms.Panel
+    Friend WithEvents pnlHdLine_1 As System.Windows.Forms.Panel
+    Friend WithEvents lblDenYmd_Title As System.Windows.Forms.Label
+    Friend WithEvents pnlHdLine_2 As System.Windows.Forms.Panel
+    Friend WithEvents lblTanRm As System.Windows.Forms.Label
+    Friend WithEvents lblTanto_Title As System.Windows.Forms.Label
+    Friend WithEvents _businessOfficeLabel As System.Windows.Forms.Label
+    Friend WithEvents lblJigyou_Title As System.Windows.Forms.Label
+    Friend WithEvents lblGotantou_Title As System.Windows.Forms.Label
+    Friend WithEvents pnlHdLine_3 As System.Windows.Forms.Panel
+    Friend WithEvents lblChokuso_Title As System.Windows.Forms.Label
+    Friend WithEvents lblGotantou_Sama As System.Windows.Forms.Label
+    Friend WithEvents pnlHdLine_4 As System.Windows.Forms.Panel
+    Friend WithEvents lblAdr_Title As System.Windows.Forms.Label
+    Friend WithEvents lblTelNo_Title As System.Windows.Forms.Label
+    Friend WithEvents pnlHdLine_5 As System.Windows.Forms.Panel
+    Friend WithEvents lblTiku_Title As System.Windows.Forms.Label
+    Friend WithEvents _areaNameLabel As System.Windows.Forms.Label
+    Friend WithEvents pnlHdLine_6 As System.Windows.Forms.Panel
+    Friend WithEvents lblTekiyou_Title As System.Windows.Forms.Label
+    Friend WithEvents btnMemo As System.Windows.Forms.Button
+    Friend WithEvents pnlSetumei As System.Windows.Forms.Panel
+    Friend WithEvents lblSetumei As System.Windows.Forms.Label
+    Friend WithEvents grpBd As System.Windows.Forms.GroupBox
+    Friend WithEvents pnlBd_Total As System.Windows.Forms.Panel
+    Friend WithEvents lblInpKinSum As System.Windows.Forms.Label
+    Friend WithEvents lblInpKinSum_Title As System.Windows.Forms.Label
+    Friend WithEvents lblZeiSum_Title As System.Windows.Forms.Label
+    Friend WithEvents _grandTotalLabel As System.Windows.Forms.Label
+    Friend WithEvents lblGokeiKin_Title As System.Windows.Forms.Label
+    Friend WithEvents lblKenmei_Title As System.Windows.Forms.Label
+    Friend WithEvents pnlBd_Spd As System.Windows.Forms.Panel
+    Friend WithEvents _spreadView As FarPoint.Win.Spread.FpSpread
+    Friend WithEvents spd1_Main As FarPoint.Win.Spread.SheetView
+    Friend WithEvents pnlRireki As System.Windows.Forms.Panel
+    Friend WithEvents btnMoveFirst As System.Windows.Forms.Button
+    Friend WithEvents btnMovePrevious As System.Windows.Forms.Button
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents lblRirekiPos As System.Windows.Forms.Label
+    Friend WithEvents _inputStaffLabel As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents lblRirekiCnt As System.Windows.Forms.Label
+    Friend WithEvents lblLogFl As System.Windows.Forms.Label
+    Friend WithEvents _maintenanceDateLabel As System.Windows.Forms.Label
+    Friend WithEvents btnMoveLast As System.Windows.Forms.Button
+    Friend WithEvents btnMoveNext As System.Windows.Forms.Button
+    Friend WithEvents lblZeiSum As System.Windows.Forms.Label
+    Friend WithEvents lblSirskCd As System.Windows.Forms.Label
+    Friend WithEvents _voucherDateLabel As System.Windows.Forms.Label
+    Friend WithEvents lblGotantou As System.Windows.Forms.Label
+    Friend WithEvents lblTanCd As System.Windows.Forms.Label
+    Friend WithEvents lblChokusoNm2 As System.Windows.Forms.Label
+    Friend WithEvents lblChokusoNm1 As System.Windows.Forms.Label
+    Friend WithEvents lblChokusoCd As System.Windows.Forms.Label
 End Class
