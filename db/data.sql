@@ -418,12 +418,7 @@ INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, DEN_
     ('0001', '0001', 'R0001', '20261101', '20261101', '', 0, '101', 5, '9999'),
     ('0001', '0001', 'R0002', '20261101', '20261101', '', 0, '101', 3, '9999'),
     ('0001', '0001', 'R0003', '20261101', '20261101', '', 0, '101', 2, '9999');
--- [part-002 F32] 一括出荷処理: 仕入の伝区（伝票分類 1）
-INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, GENKAKE_FL, KAIK_FUGO, KNG_FUGO, MHAR_FUGO, MUKE_FUGO, SIYO_KBN, SUR_FUGO, TANKA_FUGO, TANKA_UPD_FL, URIK_FUGO, ZAIK_FUGO, SIWAKE_FL, ZEIDEN_FL) VALUES
-    ('0001', '110', N'仕入', '1', 0, 1, 1, 0, 0, 1, 1, 1, 1, 0, 1, 0, 0),
-    ('0001', '120', N'返品', '1', 0, -1, -1, 0, 0, 1, -1, 1, 1, 0, -1, 0, 0),
-    ('0001', '130', N'値引', '1', 0, -1, -1, 0, 0, 1, 1, -1, 1, 0, 0, 0, 0),
-    ('0001', '190', N'消費税', '1', 0, 1, 1, 0, 0, 1, 1, 1, 1, 0, 0, 0, 1);
+-- [part-002 F32] 一括出荷処理 (仕入の伝区 110 仕入 は [part-072 F34] の行)
 -- 受注残（納品日 2026/12/20）: 320001 は通常の配達（A0001 10本）、320002 は直送（HAIT_KBN 4000、A0002 2箱、仕入先 F32S01）
 INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_KM, TOKSK_NM1, TOKSK_NM2, TOKSK_RM, SEQSK_CD, POST_NO, ADR1, ADR2, TELNO, TIKU_CD, JIGYOU_CD, EIG_TNT_CD, SIME_TYPE, SIME_YMD1, TAX_PROC_FL, GENKAKE_FL, TAX_HSU_FL, KNG_HSU_FL, NHN_PRN_FL, SIYO_KBN, OYA_FL, YSN_T_DAY, YSN_T_GAK, YSN_R_DAY, YSN_R_GAK, INPMAN) VALUES
     ('0001', 'F32001', N'ﾀﾅｶﾃﾞﾝｷ', N'田中電機株式会社', N'', N'田中電機', 'F32001', '530-0001', N'大阪府大阪市北区梅田1-1', N'', '06-0000-0001', '', '01', '9999', 0, 31, 0, 1, 0, 0, 1, 1, 1, '', 0, '', 0, '9999');
