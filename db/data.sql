@@ -315,13 +315,13 @@ INSERT INTO C12_PROGRAM (PG_ID, PG_NM, KYOKA_KBN, HAITA_KEY) VALUES
  ('C83', N'奉行i仕訳データ作成', 127, ''), ('C84', N'会計大臣仕訳データ作成', 127, ''),
  ('F23', N'奉行i連携設定', 127, ''), ('F24', N'会計大臣連携設定', 127, '');
 
--- [part-060 D11] 売上入力: 配送・返却区分、支払方法、目的、売上の伝区（伝票分類 5）、得意先 2 件
+-- [part-060 D11] 売上入力: 配送・返却区分（既定 2000）、支払方法、目的、売上の伝区（伝票分類 5）、得意先 2 件
 -- （D11001 掛売・月末締・請求時外税、D11002 現金・都度締・伝票外税）
 INSERT INTO M37_HAIHEN (KAISYA_CD, HAIHEN_CD, HAIHEN_FL, HAIHEN_NM, INPMAN) VALUES
-    ('0001', '01', 0, N'配達', '9999'),
-    ('0001', '02', 0, N'引取', '9999'),
-    ('0001', '11', 1, N'返却', '9999'),
-    ('0001', '12', 1, N'回収', '9999');
+    ('0001', '1000', 0, N'引取', '9999'),
+    ('0001', '2000', 0, N'配達', '9999'),
+    ('0001', '1000', 1, N'持込', '9999'),
+    ('0001', '2000', 1, N'回収', '9999');
 INSERT INTO M70_SIHARAI (KAISYA_CD, SIHARAI_CD, SIHARAI_NM, INPMAN) VALUES
     ('0001', '01', N'振込', '9999'),
     ('0001', '02', N'現金', '9999');
@@ -334,6 +334,9 @@ INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, GENKAKE_FL, KA
     ('0001', '520', N'返品', '5', 0, 0, -1, 0, 0, 1, -1, 1, 1, -1, 1, 0, 0),
     ('0001', '530', N'値引', '5', 0, 0, -1, 0, 0, 1, 1, -1, 1, -1, 0, 0, 0),
     ('0001', '590', N'消費税', '5', 0, 0, 1, 0, 0, 1, 1, 1, 1, 1, 0, 0, 1);
-INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_KM, TOKSK_NM1, TOKSK_NM2, TOKSK_RM, SEQSK_CD, POST_NO, ADR1, ADR2, TELNO, TIKU_CD, JIGYOU_CD, EIG_TNT_CD, SIME_TYPE, SIME_YMD1, TAX_PROC_FL, GENKAKE_FL, TAX_HSU_FL, KNG_HSU_FL, NHN_PRN_FL, SIYO_KBN, OYA_FL, YSN_T_DAY, YSN_T_GAK, YSN_R_DAY, YSN_R_GAK, INPMAN) VALUES
-    ('0001', 'D11001', N'ｻﾄｳｺｳｷﾞｮｳ', N'佐藤工業株式会社', N'', N'佐藤工業', 'D11001', '100-0001', N'東京都千代田区千代田1-1', N'', '03-0000-0001', '', '01', '9999', 0, 31, 0, 1, 0, 0, 1, 1, 1, '', 0, '', 0, '9999'),
-    ('0001', 'D11002', N'ｽｽﾞｷｼｮｳﾃﾝ', N'鈴木商店', N'', N'鈴木商店', 'D11002', '150-0001', N'東京都渋谷区神宮前1-1', N'', '03-0000-0002', '', '01', '9999', 2, 0, 1, 2, 0, 0, 1, 1, 1, '', 0, '', 0, '9999');
+-- 回収方法 01：翌月末・振込
+INSERT INTO M23_KAISYU (KAISYA_CD, KAISYU_CD, LINE_NO, HAIBUN_HOU_FL, HAIBUN_RITU, KAISYU_DAY_1, KAISYU_DAY_2, KAISYU_MON_1, KAISYU_MON_2, KAISYU_NM, KAISYU_SYU_FL_1, KAISYU_SYU_FL_2, KIJUN_KIN, KIN_FR, INPMAN) VALUES
+    ('0001', '01', 1, 0, 100, 31, 0, 1, 0, N'翌月末振込', 1, 0, 0, 0, '9999');
+INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_KM, TOKSK_NM1, TOKSK_NM2, TOKSK_RM, SEQSK_CD, POST_NO, ADR1, ADR2, TELNO, TIKU_CD, JIGYOU_CD, EIG_TNT_CD, KAISYU_CD1, KAISYU_CD_TUDO, SIME_TYPE, SIME_YMD1, TAX_PROC_FL, GENKAKE_FL, TAX_HSU_FL, KNG_HSU_FL, NHN_PRN_FL, SIYO_KBN, OYA_FL, YSN_T_DAY, YSN_T_GAK, YSN_R_DAY, YSN_R_GAK, INPMAN) VALUES
+    ('0001', 'D11001', N'ｻﾄｳｺｳｷﾞｮｳ', N'佐藤工業株式会社', N'', N'佐藤工業', 'D11001', '100-0001', N'東京都千代田区千代田1-1', N'', '03-0000-0001', '', '01', '9999', '01', '01', 0, 31, 0, 1, 0, 0, 1, 1, 1, '', 0, '', 0, '9999'),
+    ('0001', 'D11002', N'ｽｽﾞｷｼｮｳﾃﾝ', N'鈴木商店', N'', N'鈴木商店', 'D11002', '150-0001', N'東京都渋谷区神宮前1-1', N'', '03-0000-0002', '', '01', '9999', '', '01', 2, 0, 1, 2, 0, 0, 1, 1, 1, '', 0, '', 0, '9999');

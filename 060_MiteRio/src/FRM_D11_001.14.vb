@@ -509,82 +509,82 @@ Partial Public Class FRM_D11_001
                     .lblSetumei.Text = "【終了】入力/変更内容を破棄してこの画面を終了します"
 
                 Case Else
-                    ' The cell position is mapped to a D11_spd1_Main field through m_SpdInfo. The
+                    ' The cell position is mapped to a field index (as text) through m_SpdInfo. The
                     ' columns are matched by field, not by raw column number.
                     Call SpdComm2.GetSpdFldIdx(.m_SpdInfo, PI_Row, PI_Col, strColName, intIdx)
 
                     Select Case strColName
-                        Case fldId.DelChk.ToString()   '行削除
+                        Case CStr(fldId.DelChk)   '行削除
                             .lblSetumei.Text = "【行削除】この行を削除する場合はチェックをつけて下さい。セット品の場合、返却入力済は行削除できません。先に返却取消を行ってください"
 
-                        Case fldId.JYU_NO.ToString()   '受注No＆受注行No
+                        Case CStr(fldId.JYU_NO)   '受注No＆受注行No
                             .lblSetumei.Text = "【(明細)受注No＆受注行No】明細ごとに異なる受注伝票からのリレー入力を行う場合に入力します。F4(space)=受注明細検索画面"
 
-                        Case fldId.DENKU_RM.ToString()   '伝区
+                        Case CStr(fldId.DENKU_RM)   '伝区
                             .lblSetumei.Text = "【伝区】リストから選択して下さい"
 
-                        Case fldId.HIN_CD.ToString()   '商品コード
+                        Case CStr(fldId.HIN_CD)   '商品コード
                             .lblSetumei.Text = "【商品コード】摘要以外の伝区で必須入力です。入力することで他の項目を入力できるようになります。ダブルクリックまはたＦ３ボタン押下すると商品登録画面が表示されます。"
 
-                        Case fldId.HIN_NM1.ToString()   '品名
+                        Case CStr(fldId.HIN_NM1)   '品名
                             .lblSetumei.Text = "【品名】商品コード入力時にマスタの品名１が自動設定されます"
 
-                        Case fldId.KIKAKU.ToString()  '型番・規格
+                        Case CStr(fldId.KIKAKU)  '型番・規格
                             .lblSetumei.Text = "【型番・規格】商品コード入力時にマスタの品名２が自動設定されます"
 
-                        Case fldId.SOUKO_RM.ToString()  '倉庫コード
+                        Case CStr(fldId.SOUKO_RM)  '倉庫コード
                             ' The warehouse text is shown only when gunyUSE_SOUKO is Ari.
                             ' Otherwise the label stays empty.
                             If gunyUSE_SOUKO = genmKyokaKbn.Ari Then
                                 .lblSetumei.Text = "【倉庫】商品コード入力時にマスタの倉庫が自動設定されます。F2=予定在庫一覧表、F3=商品予定表、F4(space)=倉庫参照画面"
                             End If
 
-                        Case fldId.HIN_SYU_RM.ToString()  '商品種別
+                        Case CStr(fldId.HIN_SYU_RM)  '商品種別
                             .lblSetumei.Text = "【商品種別】商品コード入力時にマスタの商品種別が自動設定されます"
 
-                        Case fldId.SUR.ToString()    '数量
+                        Case CStr(fldId.SUR)    '数量
                             .lblSetumei.Text = "【売上数量】入力すると原価および金額が自動的に再計算されます。F2=予定在庫一覧表、F3=商品予定表"
 
-                        Case fldId.TANI_NM.ToString()    '単位
+                        Case CStr(fldId.TANI_NM)    '単位
                             .lblSetumei.Text = "【単位】商品コード入力時にマスタの単位が自動設定されます"
 
-                        Case fldId.MEI_END_YMD.ToString()    '明細終了日
+                        Case CStr(fldId.MEI_END_YMD)    '明細終了日
                             .lblSetumei.Text = "【明細終了日】ヘッダの終了日が自動設定されますので、明細ごとに終了日が異なる場合のみ訂正入力して下さい"
 
-                        Case fldId.KIKAN.ToString()  '期間
+                        Case CStr(fldId.KIKAN)  '期間
                             .lblSetumei.Text = "【明細期間】開始日～明細終了日までの期間が自動表示されます"
 
-                        Case fldId.GENTANKA.ToString()    '売上原単価
+                        Case CStr(fldId.GENTANKA)    '売上原単価
                             .lblSetumei.Text = "【売上原単価】商品コード入力時にマスタの原価計算法に応じて自動設定されます"
 
-                        Case fldId.GENKA.ToString()    '売上原価
+                        Case CStr(fldId.GENKA)    '売上原価
                             .lblSetumei.Text = "【売上原価】自動的に計算されますので基本的には入力不要です"
 
-                        Case fldId.TANKA.ToString()    '単価
+                        Case CStr(fldId.TANKA)    '単価
                             .lblSetumei.Text = "【売上単価】商品コード入力時に運用設定や得意先の単価種類などに応じて自動設定されます。F3=売上単価履歴画面、F4(space)=売上単価計算画面"
 
-                        Case fldId.KIN.ToString()    '金額
+                        Case CStr(fldId.KIN)    '金額
                             .lblSetumei.Text = "【売上金額】自動的に計算されますので基本的には入力不要です"
 
-                        Case fldId.BIKOU.ToString(), fldId.BIKOU2.ToString()  '注記１、２
+                        Case CStr(fldId.BIKOU), CStr(fldId.BIKOU2)  '注記１、２
                             .lblSetumei.Text = "【備考】この明細に関するコメント等を入力します"
 
-                        Case fldId.SIRSK_RM.ToString()   '仕入先
+                        Case CStr(fldId.SIRSK_RM)   '仕入先
                             .lblSetumei.Text = "【仕入先】この明細の商品の仕入先を入力します。仕入先を入力することで同時仕入処理の対象になります"
 
-                        Case fldId.SET_FL.ToString()   'セット
+                        Case CStr(fldId.SET_FL)   'セット
                             .lblSetumei.Text = "【セット】この明細の商品がセット品の場合、「セット」と表示します"
 
-                        Case fldId.KOUSEI_SUR.ToString()    'セット品数量
+                        Case CStr(fldId.KOUSEI_SUR)    'セット品数量
                             .lblSetumei.Text = "【構成数量】この明細の商品がセット品の構成品の場合、構成数量を入力します。１以上の数を指定してください"
 
-                        Case fldId.KAZEI_RM.ToString()   '課税区分
+                        Case CStr(fldId.KAZEI_RM)   '課税区分
                             .lblSetumei.Text = "【課税区分】商品コード入力時にマスタの売上用課税区分が自動設定されます"
 
-                        Case fldId.CHECK_MK.ToString()   '漢字備考フラグ
+                        Case CStr(fldId.CHECK_MK)   '漢字備考フラグ
                             .lblSetumei.Text = "【チェックマーク】付箋代わりとして利用します"
 
-                        Case fldId.MEI_SYUKKA_KENPIN_FL.ToString()     '検品済
+                        Case CStr(fldId.MEI_SYUKKA_KENPIN_FL)     '検品済
                             .lblSetumei.Text = "【検品済】検品済みの場合、ﾁｪｯｸONになります。画面上で変更もできます。検品が必要な明細がすべてONになると伝票（基本情報）の出荷検品が済になります。直送倉庫は検品対象外です。返却済みは変更できません"
 
                     End Select

@@ -606,6 +606,12 @@ Partial Public Class FRM_D11_001
 
     End Sub
 
+    ''' <summary>日付欄の値を DB の形（yyyyMMdd、空欄は ""）で返す（表示の曜日や区切りは含めない）</summary>
+    Private Shared Function YmdOf(ByVal PI_Ctl As GrapeCity.Win.Editors.GcDate) As String
+        If PI_Ctl.Value.HasValue Then Return PI_Ctl.Value.Value.ToString("yyyyMMdd")
+        Return ""
+    End Function
+
     ' -------------------------------------------------------------------------------
     '   コントロールの値をデータ更新用のセットをする  (PO_ErrMsg <> String.Empty のときエラー)
     ' -------------------------------------------------------------------------------
@@ -635,15 +641,15 @@ Partial Public Class FRM_D11_001
                 End If
 
                 ' Its result is not checked, and MON_SIMYMD keeps whatever the call left.
-                Call FK01_CalcMonSimYmd(txtDenYmd.Text, .MON_SIMYMD)
+                Call FK01_CalcMonSimYmd(YmdOf(txtDenYmd), .MON_SIMYMD)
 
-                .DEN_YMD = txtDenYmd.Text
+                .DEN_YMD = YmdOf(txtDenYmd)
 
                 .SIYO_NITTEI = txtSiyoNittei.Text
 
                 ' 催し情報
-                .START_YMD = txtStartYmd.Text
-                .HAIT_YMD = txtHaitYmd.Text
+                .START_YMD = YmdOf(txtStartYmd)
+                .HAIT_YMD = YmdOf(txtHaitYmd)
 
                 ' DisplayText is used only when a time is entered. An empty control stores an
                 ' empty string.
@@ -655,7 +661,7 @@ Partial Public Class FRM_D11_001
 
                 .HAIT_KBN = cboHaitKbn.SelectedItem.Tag
                 .HAIT_JOKEN = txtHaitJoken.Text
-                .END_YMD = txtEndYmd.Text
+                .END_YMD = YmdOf(txtEndYmd)
                 If txtHenkTime.Value.HasValue = True Then
                     .HENK_TIME = txtHenkTime.DisplayText
                 Else
@@ -667,7 +673,7 @@ Partial Public Class FRM_D11_001
 
                 ' 期間情報
                 .KIKAN = txtKikan.Text
-                .KIKAN_END_YMD = txtKikanEndYmd.Text
+                .KIKAN_END_YMD = YmdOf(txtKikanEndYmd)
 
                 ' 地区
                 .TIKU_CD = txtTikuCd.Text
@@ -713,15 +719,15 @@ Partial Public Class FRM_D11_001
                 .ADR1 = txtAdr1.Text
                 .ADR2 = txtAdr2.Text
                 .TELNO = txtTelNo.Text
-                ' The value is stored through Com06_DDto99. The closing checks convert it back
-                ' with Com06_99toDD before comparing.
-                .SIME_YMD = Com06_DDto99(txtSimeYmd.Text)
+                ' The value is stored through Com06_DDto99 as yyyyMMdd (yyyyMM99 for a month end). The
+                ' closing checks convert it back with Com06_99toDD before comparing.
+                .SIME_YMD = Com06_DDto99(YmdOf(txtSimeYmd))
 
                 ' KAISYU_YMD is written only for closing type 2. For other types it keeps whatever
                 ' m_UriNew already held.
                 Select Case CInt(cboSimeType.SelectedItem.Tag)
                     Case 2              '現掛取引(締切後売上作成)
-                        .KAISYU_YMD = Com06_DDto99(txtKaisyuYmd.Text)
+                        .KAISYU_YMD = Com06_DDto99(YmdOf(txtKaisyuYmd))
                 End Select
 
                 If chkKeijoFl.Checked = True Then
