@@ -444,15 +444,14 @@ Partial Public Class FRM_D11_001
                     nMinMax = 0
 
                     If m_Saiban.MAX_NO <> 0 Then
-                        ' In this branch the numbering range is tested against JDATA_NO. MAX_NO 0
-                        ' again means there is no upper limit.
-                        If m_Saiban.MIN_NO <= m_UriNew.JDATA_NO AndAlso
-                                               m_UriNew.JDATA_NO <= m_Saiban.MAX_NO Then
+                        ' MAX_NO 0 again means there is no upper limit.
+                        If m_Saiban.MIN_NO <= m_UriNew.DATA_NO AndAlso
+                                               m_UriNew.DATA_NO <= m_Saiban.MAX_NO Then
                         Else
                             nMinMax = 1
                         End If
                     Else
-                        If m_Saiban.MIN_NO <= m_UriNew.JDATA_NO Then
+                        If m_Saiban.MIN_NO <= m_UriNew.DATA_NO Then
                         Else
                             nMinMax = 1
                         End If
