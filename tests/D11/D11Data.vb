@@ -1,0 +1,38 @@
+Imports MiteRio
+
+Namespace D11
+
+    ''' <summary>
+    ''' The rows the D11 tests work on, put back before each test: the customers of db/data.sql
+    ''' (D11001 credit, month-end closing; D11002 cash, per-slip closing), product A0001 (100 yen,
+    ''' tax 110), no slips of these customers and no running-program row of the test terminal.
+    ''' </summary>
+    Public Module D11Data
+
+        Public Const Toksk As String = "D11001"
+        Public Const TokskTudo As String = "D11002"
+        Public Const Hin As String = "A0001"
+
+        Public Sub Seed()
+            D11Env.Init()
+            Dim kai As String = TestEnv.KaiCd
+            For Each t As String In New String() {"D12_URI_BD", "R11_URINYUKN", "R12_SEIQ", "R14_URINYUKNMAE", "DR12_URI_BD_LOG", "DR11_URI_HD_LOG", "R13_KAISYU_YOTEI"}
+                TestEnv.Exec("DELETE FROM " & t & " WHERE KAISYA_CD = @p0 AND DATA_NO IN (SELECT DATA_NO FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND TOKSK_CD IN (@p1, @p2))", kai, Toksk, TokskTudo)
+            Next
+            TestEnv.Exec("DELETE FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND TOKSK_CD IN (@p1, @p2)", kai, Toksk, TokskTudo)
+            TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = @p1", kai, FK01.gstrTanmatu)
+            TestEnv.Exec("DELETE FROM C15_UNYO WHERE KAISYA_CD = @p0 AND PG_ID = 'D11'", kai)
+        End Sub
+
+        ''' <summary>The slips of the test customers, newest first (DATA_NO, DEN_NO, TOKSK_CD, DEN_YMD, TOTAL_KIN, MEMO).</summary>
+        Public Function Slips() As DataTable
+            Return TestEnv.Query("SELECT DATA_NO, DEN_NO, TOKSK_CD, DEN_YMD, TOTAL_KIN, MEMO FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND TOKSK_CD IN (@p1, @p2) ORDER BY DATA_NO DESC", TestEnv.KaiCd, Toksk, TokskTudo)
+        End Function
+
+        Public Function Lines(ByVal PI_DataNo As Integer) As DataTable
+            Return TestEnv.Query("SELECT HIN_CD, SUR, TANKA, KIN, ZEIOFF, KAZEI_CD, ZEIRIT FROM D12_URI_BD WHERE KAISYA_CD = @p0 AND DATA_NO = @p1 ORDER BY LINE_NO", TestEnv.KaiCd, PI_DataNo)
+        End Function
+
+    End Module
+
+End Namespace

@@ -1,0 +1,272 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports MiteRio
+Imports Xunit
+
+Namespace D11
+
+    ''' <summary>
+    ''' 売上入力 (D11): one test per job of the screen, driven as a user drives it (keys, header boxes,
+    ''' the grid's editors, the questions answered) on the database stand-in.
+    ''' </summary>
+    <Collection("D11")>
+    Public Class D11JobTests
+        Implements IDisposable
+
+        Private ReadOnly m_pgId As String = FK01.gstrPgID
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            D11Env.Leave(m_pgId)
+        End Sub
+
+        <Fact>
+        Public Sub Start_FromTheMenusCommandLine_ShowsTheScreen()
+            D11Env.Init()
+            Dim exe As String = Path.Combine(FK01.gstrExeDirNm, "FkHb_D11.exe")
+            Assert.True(File.Exists(exe), exe)
+            TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'T11'", TestEnv.KaiCd)
+            ' The menu starts "FkHb_<PG_ID>.exe <KaiCd> <InpMan> <Tanmatu> <TanmatuName>".
+            Dim psi As New ProcessStartInfo("mono", """" & exe & """ " & TestEnv.KaiCd & " " & TestEnv.InpMan & " T11 PCT11")
+            psi.UseShellExecute = False
+            psi.WorkingDirectory = FK01.gstrExeDirNm
+            psi.EnvironmentVariables("MONO_IOMAP") = "all"
+            Using p As Process = Process.Start(psi)
+                Try
+                    Dim sw As Stopwatch = Stopwatch.StartNew()
+                    Dim shown As Boolean = False
+                    Do While sw.Elapsed.TotalSeconds < 60 AndAlso Not p.HasExited
+                        ' The screen records its window in the running-program table when it shows.
+                        If TestEnv.Query("SELECT HWND FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'T11' AND PG_ID = 'D11' AND HWND <> 0", TestEnv.KaiCd).Rows.Count > 0 Then
+                            shown = True
+                            Exit Do
+                        End If
+                        Threading.Thread.Sleep(200)
+                    Loop
+                    Assert.True(shown, "FkHb_D11.exe did not show its screen" & If(p.HasExited, " (exited " & p.ExitCode & ")", ""))
+                Finally
+                    If Not p.HasExited Then p.Kill()
+                    p.WaitForExit(10000)
+                    TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'T11'", TestEnv.KaiCd)
+                End Try
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub NewSlip_SavesHeaderAndLines_ThenChecksTheStock()
+            Ui.Run(Sub()
+                       D11Data.Seed()
+                       Using s As New D11Screen
+                           ' The screen starts in 新規 (F7) at the customer.
+                           Assert.Equal("Add_1", s.Mode)
+                           s.Enter("txtTokskCd", D11Data.Toksk)
+                           Assert.Equal("Add_2", s.Mode)
+                           Assert.Equal("佐藤工業株式会社", s.Txt("txtTokskNm1").Text)
+                           s.GoCell(0, "HIN_CD")
+                           s.TypeInCell(D11Data.Hin)
+                           ' The product fills its name and its sales price.
+                           Assert.Equal("ボールペン　黒", CStr(s.Cell(0, "HIN_NM1")))
+                           Assert.Equal(100D, CDec(s.Cell(0, "TANKA")))
+                           s.GoCell(0, "SUR")
+                           s.TypeInCell(3D)
+                           Assert.Equal(300D, CDec(s.Cell(0, "KIN")))
+                           s.Driver.When(Of FRM_FK23)(Sub(f) f.Close())
+                           s.Key(Keys.F5)
+                           s.Driver.Check()
+                           ' After the save the stock check of the slip's products opens.
+                           Assert.True(s.Driver.ScriptsDone, "the stock check did not open")
+                           Dim slips As DataTable = D11Data.Slips()
+                           Assert.Equal(1, slips.Rows.Count)
+                           Assert.Contains("伝票No[" & CStr(slips.Rows(0)("DEN_NO")) & "]で登録しました。", s.Driver.AllMessages())
+                           Assert.Equal(Format(Today, "yyyyMMdd"), CStr(slips.Rows(0)("DEN_YMD")))
+                           Assert.Equal(300D, CDec(slips.Rows(0)("TOTAL_KIN")))
+                           Dim bd As DataTable = D11Data.Lines(CInt(slips.Rows(0)("DATA_NO")))
+                           Assert.Equal(1, bd.Rows.Count)
+                           Assert.Equal(D11Data.Hin, CStr(bd.Rows(0)("HIN_CD")))
+                           Assert.Equal(3D, CDec(bd.Rows(0)("SUR")))
+                           Assert.Equal(300D, CDec(bd.Rows(0)("KIN")))
+                           ' Tax 110 is 10 % on the slip date.
+                           Assert.Equal(10, CInt(bd.Rows(0)("ZEIRIT")))
+                           ' The screen is ready for the next slip.
+                           Assert.Equal("Add_1", s.Mode)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub EditSlip_F8_SavesTheChangedQuantity()
+            Ui.Run(Sub()
+                       D11Data.Seed()
+                       Using s As New D11Screen
+                           s.AddSlip(D11Data.Toksk, D11Data.Hin, 3D)
+                           Dim slip As DataRow = D11Data.Slips().Rows(0)
+                           s.OpenSlip(Keys.F8, CStr(slip("DEN_NO")))
+                           Assert.Equal("Edit_2", s.Mode)
+                           Assert.Equal(3D, CDec(s.Cell(0, "SUR")))
+                           s.GoCell(0, "SUR")
+                           s.TypeInCell(5D)
+                           s.Driver.When(Of FRM_FK23)(Sub(f) f.Close())
+                           s.Key(Keys.F5)
+                           s.Driver.Check()
+                           Dim bd As DataTable = D11Data.Lines(CInt(slip("DATA_NO")))
+                           Assert.Equal(5D, CDec(bd.Rows(0)("SUR")))
+                           Assert.Equal(500D, CDec(bd.Rows(0)("KIN")))
+                           Assert.Equal(500D, CDec(D11Data.Slips().Rows(0)("TOTAL_KIN")))
+                           Assert.Equal("Edit_1", s.Mode)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub DeleteSlip_F9_RemovesItAfterTheQuestion()
+            Ui.Run(Sub()
+                       D11Data.Seed()
+                       Using s As New D11Screen
+                           s.AddSlip(D11Data.Toksk, D11Data.Hin, 2D)
+                           Dim slip As DataRow = D11Data.Slips().Rows(0)
+                           s.OpenSlip(Keys.F9, CStr(slip("DEN_NO")))
+                           Assert.Equal("Delete_2", s.Mode)
+                           s.Driver.Answer(DialogResult.Yes)
+                           s.Key(Keys.F5)
+                           s.Driver.Check()
+                           Assert.Contains("この伝票を削除してもよろしいですか？", s.Driver.AllMessages())
+                           Assert.Equal(0, D11Data.Slips().Rows.Count)
+                           Assert.Equal(0, D11Data.Lines(CInt(slip("DATA_NO"))).Rows.Count)
+                           Assert.Equal("Delete_1", s.Mode)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub Cancel_F6_GoesBackToTheCustomerWithoutSaving()
+            Ui.Run(Sub()
+                       D11Data.Seed()
+                       Using s As New D11Screen
+                           s.Enter("txtTokskCd", D11Data.Toksk)
+                           s.GoCell(0, "HIN_CD")
+                           s.TypeInCell(D11Data.Hin)
+                           s.Driver.Answer(DialogResult.Yes)
+                           s.Key(Keys.F6)
+                           s.Driver.Check()
+                           Assert.Equal("Add_1", s.Mode)
+                           Assert.Equal(0, D11Data.Slips().Rows.Count)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub CopySlip_F10_ToAnotherCustomer_SavesACopy()
+            Ui.Run(Sub()
+                       D11Data.Seed()
+                       Using s As New D11Screen
+                           s.AddSlip(D11Data.Toksk, D11Data.Hin, 4D)
+                           Dim slip As DataRow = D11Data.Slips().Rows(0)
+                           s.OpenSlip(Keys.F8, CStr(slip("DEN_NO")))
+                           s.Driver.When(Of FRM_D11_004)(Sub(f)
+                                                               Assert.Equal(D11Data.Toksk, Ui.Find(Of Control)(f, "lblTokskCd_Old").Text)
+                                                               Ui.Find(Of Button)(f, "btnOk").PerformClick()
+                                                           End Sub)
+                           s.Key(Keys.F10)
+                           s.Driver.Check()
+                           Assert.Equal("Add_2", s.Mode)
+                           Assert.Equal(4D, CDec(s.Cell(0, "SUR")))
+                           s.Driver.When(Of FRM_FK23)(Sub(f) f.Close())
+                           ' The question whether to delete the original is answered No.
+                           s.Driver.Answer(DialogResult.No)
+                           s.Key(Keys.F5)
+                           s.Driver.Check()
+                           Dim slips As DataTable = D11Data.Slips()
+                           Assert.Equal(2, slips.Rows.Count)
+                           Assert.Equal(4D, CDec(D11Data.Lines(CInt(slips.Rows(0)("DATA_NO"))).Rows(0)("SUR")))
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub QuickEdit_FromTheCallersCommandLine_OpensTheSlip()
+            Ui.Run(Sub()
+                       D11Data.Seed()
+                       Dim dataNo As Integer
+                       Using s As New D11Screen
+                           s.AddSlip(D11Data.Toksk, D11Data.Hin, 6D)
+                           dataNo = CInt(D11Data.Slips().Rows(0)("DATA_NO"))
+                       End Using
+                       ' LG84 / LU81 / LZ15 start "FkHb_D11.exe <4 arguments> 0 即時修正 <DATA_NO>".
+                       D11Env.Init()
+                       FK01.gstrAddParam = New String() {"PCD11", "0", "即時修正", CStr(dataNo)}
+                       Using s As New D11Screen(False)
+                           Assert.Equal("Edit_2", s.Mode)
+                           Assert.Equal(D11Data.Toksk, s.Txt("txtTokskCd").Text)
+                           Assert.Equal(6D, CDec(s.Cell(0, "SUR")))
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub TitleMenu_CustomerCredit_ShowsTheReceivables()
+            Ui.Run(Sub()
+                       D11Data.Seed()
+                       Using s As New D11Screen
+                           s.AddSlip(D11Data.Toksk, D11Data.Hin, 3D)
+                           s.Enter("txtTokskCd", D11Data.Toksk)
+                           Dim shown As String = Nothing
+                           s.Driver.When(Of FRM_FK20_URI)(Sub(f)
+                                                                shown = String.Join("|", Ui.Find(Of ListView)(f, "lvwSaiken").Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(0).Text & "=" & i.SubItems(1).Text))
+                                                                f.Close()
+                                                            End Sub)
+                           s.Menu("得意先債権情報を表示(&U)")
+                           s.Driver.Check()
+                           Assert.NotNull(shown)
+                           ' The saved slip (300 + tax 30) is the customer's receivable.
+                           Assert.Contains("売掛残=330", shown)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub TitleMenu_SlipSettings_HidesTheCheckedOffItems()
+            Ui.Run(Sub()
+                       D11Data.Seed()
+                       Using s As New D11Screen
+                           s.Enter("txtTokskCd", D11Data.Toksk)
+                           Assert.True(Ui.OwnVisible(s.Txt("btnMemo")))
+                           s.Driver.When(Of FRM_D11_005)(Sub(f)
+                                                               ' メモ (item 14) off.
+                                                               Ui.Find(Of CheckedListBox)(f, "clbHyoji").SetItemChecked(14, False)
+                                                               Ui.Find(Of Button)(f, "btnOk").PerformClick()
+                                                           End Sub)
+                           s.Menu("伝票設定(&D)")
+                           s.Driver.Check()
+                           Assert.False(Ui.OwnVisible(s.Txt("btnMemo")))
+                           ' The setting is kept per user for the next start.
+                           Assert.Equal("0", CStr(TestEnv.Query("SELECT UNYO_VAL FROM C15_UNYO WHERE KAISYA_CD = @p0 AND PG_ID = 'D11' AND UNYO_KEY = @p1", TestEnv.KaiCd, "メモ").Rows(0)(0)).Trim)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub Memo_IsSavedWithTheSlip()
+            Ui.Run(Sub()
+                       D11Data.Seed()
+                       Using s As New D11Screen
+                           s.Enter("txtTokskCd", D11Data.Toksk)
+                           s.Driver.When(Of FRM_D11_002)(Sub(f)
+                                                               Ui.Find(Of Control)(f, "txtMemo").Text = "午前中に納品"
+                                                               Ui.Find(Of Button)(f, "btnOk").PerformClick()
+                                                           End Sub)
+                           Ui.ClickControl(s.Txt("btnMemo"))
+                           s.Driver.Check()
+                           s.GoCell(0, "HIN_CD")
+                           s.TypeInCell(D11Data.Hin)
+                           s.GoCell(0, "SUR")
+                           s.TypeInCell(1D)
+                           s.Driver.When(Of FRM_FK23)(Sub(f) f.Close())
+                           s.Key(Keys.F5)
+                           s.Driver.Check()
+                           Assert.Equal("午前中に納品", CStr(D11Data.Slips().Rows(0)("MEMO")).Trim)
+                       End Using
+                   End Sub)
+        End Sub
+
+    End Class
+
+End Namespace
