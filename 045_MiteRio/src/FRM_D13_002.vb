@@ -155,7 +155,7 @@ Public Class FRM_D13_002
 			'**********************
 			'フォームの配置
 			'**********************
-			If IniFileAccess.Com05_IniGet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "WindowState", buf) = 0 AndAlso IsNumeric(buf) Then
+			If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", buf) = 0 AndAlso IsNumeric(buf) Then
 				Select Case CInt(buf)
 					Case FormWindowState.Minimized
 						'処理なし
@@ -165,25 +165,25 @@ Public Class FRM_D13_002
 					Case Else
 						' Each key is read on its own. A missing or non-numeric entry keeps the
 						' current value.
-						If IniFileAccess.Com05_IniGet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenLeft", buf) = 0 Then
+						If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", buf) = 0 Then
 							If IsNumeric(buf) Then
 								Me.Left = buf
 							End If
 						End If
 
-						If IniFileAccess.Com05_IniGet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenTop", buf) = 0 Then
+						If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", buf) = 0 Then
 							If IsNumeric(buf) Then
 								Me.Top = buf
 							End If
 						End If
 
-						If IniFileAccess.Com05_IniGet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenWidth", buf) = 0 Then
+						If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", buf) = 0 Then
 							If IsNumeric(buf) Then
 								Me.Width = buf
 							End If
 						End If
 
-						If IniFileAccess.Com05_IniGet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenHeight", buf) = 0 Then
+						If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", buf) = 0 Then
 							If IsNumeric(buf) Then
 								Me.Height = buf
 							End If
@@ -290,12 +290,12 @@ Public Class FRM_D13_002
 			'**********************
 			'フォームの配置
 			'**********************
-			Call IniFileAccess.Com05_IniSet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CInt(Me.WindowState)))
+			Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CInt(Me.WindowState)))
 			' Bounds are saved even when maximized. Load ignores them in that case.
-			Call IniFileAccess.Com05_IniSet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
-			Call IniFileAccess.Com05_IniSet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-			Call IniFileAccess.Com05_IniSet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-			Call IniFileAccess.Com05_IniSet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+			Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+			Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+			Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+			Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
 
 		Catch ex As Exception
 			'例外は無視。(閉じる処理中なので。)
@@ -512,21 +512,21 @@ Public Class FRM_D13_002
 
 			' Decimal places for quantities come from gKetaSUR_SYOSU_DISP. The range is
 			' ±9,999,999.
-			If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_SUR, CommonFunctions.gKetaSUR_SYOSU_DISP, _
+			If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP, _
 											  -9999999.0R, 9999999.0R, True, PO_ErrMsg, True, True, True, _
 											  FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, _
 											  FarPoint.Win.Spread.CellType.LeadingZero.UseRegional) <> 0 Then
 				Exit Try
 			End If
 
-			If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_JUR, CommonFunctions.gKetaJUR_SYOSU_DISP, _
+			If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_JUR, FK01.gKetaJUR_SYOSU_DISP, _
 											  -9999999.0R, 9999999.0R, True, PO_ErrMsg, True, True, True, _
 											  FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, _
 											  FarPoint.Win.Spread.CellType.LeadingZero.UseRegional) <> 0 Then
 				Exit Try
 			End If
 
-			If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_TANKA, CommonFunctions.gKetaTANKA_SYOSU_DISP, _
+			If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_TANKA, FK01.gKetaTANKA_SYOSU_DISP, _
 											  -999999999.0R, 999999999.0R, True, PO_ErrMsg, True, True, True, _
 											  FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, _
 											  FarPoint.Win.Spread.CellType.LeadingZero.UseRegional) <> 0 Then
@@ -1432,7 +1432,7 @@ Public Class FRM_D13_002
 
 			' Only a set parent line gets the Sub table and the relation. For any other line the
 			' grid has no child rows.
-			If UriReturnModule.g_UriBd(m_nIdx).SET_OYAKO_FL = CommonDefinitions2.genmSetOyakoFl.Oya Then
+			If UriReturnModule.g_UriBd(m_nIdx).SET_OYAKO_FL = FKDef.genmSetOyakoFl.Oya Then
 				Dim dtSub As New DataTable
 				With dtSub
 					.TableName = "Sub"
@@ -1498,8 +1498,8 @@ Public Class FRM_D13_002
 							' Applied to every bound row of the field's column. The RowCount guard
 							' is needed because an empty sheet would give the range 0 to -1.
 							SpdComm.SetCellState(spd1_Main, 0, .Fld(i).Retu, spd1_Main.RowCount - 1, .Fld(i).Retu, _
-									  (CInt(.Fld(i).CanEditAsNewRow) * SpdComm.genmCellState.EditAble) Or _
-									  (CInt(Not .Fld(i).IsSkip) * SpdComm.genmCellState.Skip))
+									  If(.Fld(i).CanEditAsNewRow, SpdComm.genmCellState.Editable_Skip, SpdComm.genmCellState.UnEditable_Skip) Or _
+									  If(.Fld(i).IsSkip, SpdComm.genmCellState.UnEditable_Skip, SpdComm.genmCellState.UnEditable_NoSkip))
 						Next
 					End With
 				End If

@@ -98,10 +98,10 @@ Public Class KouseiDetailForm
 
             '今の所実装方法がなかったため、動的変更により対応
             Dim wkFld As SpdComm2.gtypSpdFldInfo
-            ' The header text comes from CommonFunctions.gstrKIKAKU_TITLE at run time. This needs
+            ' The header text comes from FK01.gstrKIKAKU_TITLE at run time. This needs
             ' m_SpdInfo.Fld filled by SetSpdInfo, so it must stay after that call.
             wkFld = m_SpdInfo.Fld(fldId.KIKAKU)
-            spd1_Main.ColumnHeader.Cells(wkFld.Dan, wkFld.Retu).Value = CommonFunctions.gstrKIKAKU_TITLE
+            spd1_Main.ColumnHeader.Cells(wkFld.Dan, wkFld.Retu).Value = FK01.gstrKIKAKU_TITLE
 
         Catch ex As Exception
             Dim oSt As New System.Diagnostics.StackTrace()
@@ -137,7 +137,7 @@ Public Class KouseiDetailForm
             '-----------------------------------------------------------
             ' 自フォームのフォームステートを復元
             '-----------------------------------------------------------
-            If IniFileAccess.Com05_IniGet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "WindowState", wkState) = 0 _
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", wkState) = 0 _
                     AndAlso IsNumeric(wkState) Then
                 ' Values are FormWindowState numbers as saved in FormClosing. Minimized restores
                 ' nothing, not even centering, so the form opens at its default manual position.
@@ -150,19 +150,19 @@ Public Class KouseiDetailForm
                     Case Else
                         ' Each bound is read on its own; a missing or non-numeric key keeps the
                         ' designer value.
-                        If IniFileAccess.Com05_IniGet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenLeft", wkState) = 0 _
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", wkState) = 0 _
                             AndAlso IsNumeric(wkState) Then
                             Me.Left = CInt(wkState)
                         End If
-                        If IniFileAccess.Com05_IniGet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenTop", wkState) = 0 _
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", wkState) = 0 _
                             AndAlso IsNumeric(wkState) Then
                             Me.Top = CInt(wkState)
                         End If
-                        If IniFileAccess.Com05_IniGet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenWidth", wkState) = 0 _
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", wkState) = 0 _
                             AndAlso IsNumeric(wkState) Then
                             Me.Width = CInt(wkState)
                         End If
-                        If IniFileAccess.Com05_IniGet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenHeight", wkState) = 0 _
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", wkState) = 0 _
                             AndAlso IsNumeric(wkState) Then
                             Me.Height = CInt(wkState)
                         End If
@@ -275,11 +275,11 @@ Public Class KouseiDetailForm
             '-----------------------------------------------------------
             ' 自フォームのフォームステートを保存
             '-----------------------------------------------------------
-            IniFileAccess.Com05_IniSet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "WindowState", Me.WindowState)
-            IniFileAccess.Com05_IniSet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
-            IniFileAccess.Com05_IniSet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
-            IniFileAccess.Com05_IniSet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
-            IniFileAccess.Com05_IniSet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", Me.WindowState)
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
         Catch ex As Exception
         End Try
     End Sub
@@ -456,13 +456,13 @@ Public Class KouseiDetailForm
             If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_INTEGER, 0, -999999999, 999999999, False, PO_ErrMsg, True, True, True,
                                               CellHorizontalAlignment.Right, CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.UseRegional) <> 0 Then Exit Try
 
-            ' Quantity decimals come from CommonFunctions.gKetaSUR_SYOSU_DISP, and the range is
+            ' Quantity decimals come from FK01.gKetaSUR_SYOSU_DISP, and the range is
             ' ±9,999,999. In this form only the TEXT, SUR and INTEGER styles are put on columns.
-            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_SUR, CommonFunctions.gKetaSUR_SYOSU_DISP, -9999999, 9999999, True, PO_ErrMsg, True, True, True,
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP, -9999999, 9999999, True, PO_ErrMsg, True, True, True,
                                               CellHorizontalAlignment.Right, CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.UseRegional) <> 0 Then Exit Try
-            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_JUR, CommonFunctions.gKetaJUR_SYOSU_DISP, -9999999, 9999999, True, PO_ErrMsg, True, True, True,
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_JUR, FK01.gKetaJUR_SYOSU_DISP, -9999999, 9999999, True, PO_ErrMsg, True, True, True,
                                               CellHorizontalAlignment.Right, CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.UseRegional) <> 0 Then Exit Try
-            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_TANKA, CommonFunctions.gKetaTANKA_SYOSU_DISP, -999999999, 999999999, True, PO_ErrMsg, True, True, True,
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_TANKA, FK01.gKetaTANKA_SYOSU_DISP, -999999999, 999999999, True, PO_ErrMsg, True, True, True,
                                               CellHorizontalAlignment.Right, CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.UseRegional) <> 0 Then Exit Try
 
             SpdMakeNamedStyle = 0
@@ -1391,8 +1391,8 @@ Public Class KouseiDetailForm
                         lblSetumei.Text = "【品名】" &
                         "売上明細の品名を表示しています"
                     Case fldId.KIKAKU
-                        lblSetumei.Text = "【" & CommonFunctions.gstrKIKAKU_TITLE & "】" &
-                        "売上明細の" & CommonFunctions.gstrKIKAKU_TITLE & "を表示しています"
+                        lblSetumei.Text = "【" & FK01.gstrKIKAKU_TITLE & "】" &
+                        "売上明細の" & FK01.gstrKIKAKU_TITLE & "を表示しています"
                     Case fldId.URI_SUR
                         lblSetumei.Text = "【貸出数】" &
                         "売上明細の売上数量を表示しています"
@@ -1631,7 +1631,7 @@ Public Class KouseiDetailForm
         Try
             Dim i As Integer
             Dim wkFldCol As SpdComm2.gtypSpdFldInfo
-            Dim wk_TuisekiFL As CommonDefinitions2.genmTuisekiFl
+            Dim wk_TuisekiFL As FKDef.genmTuisekiFl
             Dim wk_Change_Sur As Decimal
 
 
@@ -1648,14 +1648,14 @@ Public Class KouseiDetailForm
 
                         '追跡番号の取得（追跡管理されている物なのか）
                         wkFldCol = .Fld(fldId.Hin_TUISEKI_FL)
-                        wk_TuisekiFL = CType(SpdComm.GetCellValue_Integer(spd1_Main, i + wkFldCol.Dan, wkFldCol.Retu), CommonDefinitions2.genmTuisekiFl)
+                        wk_TuisekiFL = CType(SpdComm.GetCellValue_Integer(spd1_Main, i + wkFldCol.Dan, wkFldCol.Retu), FKDef.genmTuisekiFl)
 
 
                         ' A row with nothing returned now gets a read-only tracking cell. A row
                         ' with a return gets an editable one only when its flag is Need. A nonzero
                         ' row that is not tracked keeps the state set in SetSpdFromList.
                         If wk_Change_Sur <> 0 Then
-                            If wk_TuisekiFL = CommonDefinitions2.genmTuisekiFl.Need Then
+                            If wk_TuisekiFL = FKDef.genmTuisekiFl.Need Then
                                 'セルは上手く操作できないなら個別に
                                 'ここは退避 表示はスプレッド上にされるはずなので基本線違うダイアログを呼ぶ
                                 wkFldCol = .Fld(fldId.KON_TUISEKI_CD)

@@ -1,5 +1,5 @@
 Partial Class ReturnInputForm
-    Inherits MiteRio.BaseInputForm
+    Inherits FRM_COM01_001
 
     Friend WithEvents Ani_ProgressRev1 As MiteRio.Ani_ProgressRev
     Friend WithEvents grpJoken As System.Windows.Forms.GroupBox

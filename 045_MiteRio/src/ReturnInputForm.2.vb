@@ -6,7 +6,7 @@ Imports FarPoint.Win.Spread
 Imports GrapeCity.Win.Editors.Fields
 
 Partial Public Class ReturnInputForm
-    Inherits BaseInputForm
+    Inherits FRM_COM01_001
 
 
 
@@ -49,11 +49,11 @@ Partial Public Class ReturnInputForm
             End If
 
             With m_Kengen
-                .Use = CommonFunctions.FK01_Kengen_CanUse(-1)
-                .Excute = CommonFunctions.FK01_Kengen_CanExecute(-1)
+                .Use = FK01.FK01_Kengen_CanUse(-1)
+                .Excute = FK01.FK01_Kengen_CanExecute(-1)
             End With
 
-            g_clsUri = New CLS_D11_Uri(CommonFunctions.gcnnMain)
+            g_clsUri = New CLS_D11_Uri(FK01.gcnnMain)
 
             titleMenu.Visible = True
             SetMyTitleMenu()
@@ -84,7 +84,7 @@ Partial Public Class ReturnInputForm
         Dim bOk As Boolean = False
 
         Try
-            nRet = CommonFunctions.FK01_UpdateActivePG(CommonFunctions.gstrPgID, Me.Handle, sErr)
+            nRet = FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, sErr)
             If nRet < 0 Then
                 Exit Sub
             End If
@@ -95,7 +95,7 @@ Partial Public Class ReturnInputForm
             End If
 
             'スプレッドの列幅
-            nRet = IniFileAccess.Com05_IniGet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "spdWidth", sVal)
+            nRet = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "spdWidth", sVal)
             ' Widths are read as a comma list in column order. Surplus entries and non-numeric
             ' entries are skipped. For example, "80,120,,60," on a 4-column sheet leaves column 2
             ' at its current width and ignores the empty piece after the trailing comma.
@@ -138,7 +138,7 @@ Partial Public Class ReturnInputForm
             ChangeFromSettei_FontSize(MDL_Main.g_Settei.FromFontSize)
 
             '画面の位置とサイズ
-            nRet = IniFileAccess.Com05_IniGet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "WindowState", sVal)
+            nRet = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", sVal)
             ' The value is read back as a FormWindowState number: 0 Normal, 1 Minimized, 2
             ' Maximized. Normal restores the saved bounds, Maximized ignores them, and Minimized
             ' restores nothing, so the form never reopens minimized. A missing or non-numeric
@@ -151,19 +151,19 @@ Partial Public Class ReturnInputForm
                     Case Else
                         ' Each bound is read on its own. A missing or non-numeric key leaves that
                         ' one bound at its designer value.
-                        nRet = IniFileAccess.Com05_IniGet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenLeft", sVal)
+                        nRet = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", sVal)
                         If nRet = 0 AndAlso IsNumeric(sVal) Then
                             Me.Left = CInt(sVal)
                         End If
-                        nRet = IniFileAccess.Com05_IniGet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenTop", sVal)
+                        nRet = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", sVal)
                         If nRet = 0 AndAlso IsNumeric(sVal) Then
                             Me.Top = CInt(sVal)
                         End If
-                        nRet = IniFileAccess.Com05_IniGet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenWidth", sVal)
+                        nRet = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", sVal)
                         If nRet = 0 AndAlso IsNumeric(sVal) Then
                             Me.Width = CInt(sVal)
                         End If
-                        nRet = IniFileAccess.Com05_IniGet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenHeight", sVal)
+                        nRet = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", sVal)
                         If nRet = 0 AndAlso IsNumeric(sVal) Then
                             Me.Height = CInt(sVal)
                         End If
@@ -173,11 +173,11 @@ Partial Public Class ReturnInputForm
             End If
 
             '権限
-            nRet = CommonFunctions.FK01_GetKengen(C_URIDSP_PGID, CommonFunctions.gstrInpMan, m_nKyokaKbn_UriDsp, sErr)
+            nRet = FK01.FK01_GetKengen(C_URIDSP_PGID, FK01.gstrInpMan, m_nKyokaKbn_UriDsp, sErr)
             If nRet <> 0 Then
                 Exit Sub
             End If
-            nRet = CommonFunctions.FK01_GetKengen(C_URIINP_PGID, CommonFunctions.gstrInpMan, m_nKyokaKbn_UriInp, sErr)
+            nRet = FK01.FK01_GetKengen(C_URIINP_PGID, FK01.gstrInpMan, m_nKyokaKbn_UriInp, sErr)
             If nRet <> 0 Then
                 Exit Sub
             End If
@@ -185,19 +185,19 @@ Partial Public Class ReturnInputForm
             ' gstrAddParam layout: index 1 is the caller's window handle, index 2 the literal
             ' "即時修正", index 3 a number for SubModeQuickEdit_2, and an optional index 4 a second
             ' number that defaults to 0. Length >= 4 guarantees indexes 1 to 3 exist.
-            If CommonFunctions.gstrAddParam.Length >= 4 AndAlso IsNumeric(CommonFunctions.gstrAddParam(1)) _
-                AndAlso CommonFunctions.gstrAddParam(2) = "即時修正" AndAlso IsNumeric(CommonFunctions.gstrAddParam(3)) Then
-                m_Yobidasimoto_Handle = CInt(CommonFunctions.gstrAddParam(1))
+            If FK01.gstrAddParam.Length >= 4 AndAlso IsNumeric(FK01.gstrAddParam(1)) _
+                AndAlso FK01.gstrAddParam(2) = "即時修正" AndAlso IsNumeric(FK01.gstrAddParam(3)) Then
+                m_Yobidasimoto_Handle = CInt(FK01.gstrAddParam(1))
                 Dim nParam As Integer = 0
-                If CommonFunctions.gstrAddParam.Length >= 5 AndAlso IsNumeric(CommonFunctions.gstrAddParam(4)) Then
-                    nParam = CInt(CommonFunctions.gstrAddParam(4))
+                If FK01.gstrAddParam.Length >= 5 AndAlso IsNumeric(FK01.gstrAddParam(4)) Then
+                    nParam = CInt(FK01.gstrAddParam(4))
                 End If
-                SubModeQuickEdit_2(CInt(CommonFunctions.gstrAddParam(3)), nParam)
+                SubModeQuickEdit_2(CInt(FK01.gstrAddParam(3)), nParam)
             Else
                 ' UBound >= 1 is the same test as Length >= 2. The handle is taken without the
                 ' quick-edit arguments, and the screen starts in condition-input mode.
-                If UBound(CommonFunctions.gstrAddParam) >= 1 AndAlso IsNumeric(CommonFunctions.gstrAddParam(1)) Then
-                    m_Yobidasimoto_Handle = CInt(CommonFunctions.gstrAddParam(1))
+                If UBound(FK01.gstrAddParam) >= 1 AndAlso IsNumeric(FK01.gstrAddParam(1)) Then
+                    m_Yobidasimoto_Handle = CInt(FK01.gstrAddParam(1))
                 End If
                 nRet = SubModeJokenInp(sErr)
                 If nRet <> 0 Then
@@ -297,15 +297,15 @@ Partial Public Class ReturnInputForm
         ' Any exception ends this block silently, so the close always goes ahead. Steps after the
         ' failing one are not run, so a failure in EndSansyo also skips saving settings.
         Try
-            CommonFunctions.FK01_WriteOpeLog("終了", "")
+            FK01.FK01_WriteOpeLog("終了", "")
             FK03Uri.EndSansyo()
 
             '画面の位置とサイズ
-            IniFileAccess.Com05_IniSet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
-            IniFileAccess.Com05_IniSet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
-            IniFileAccess.Com05_IniSet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-            IniFileAccess.Com05_IniSet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-            IniFileAccess.Com05_IniSet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
 
             'スプレッドの列幅
             If m_saveSpdWidth Then
@@ -315,13 +315,13 @@ Partial Public Class ReturnInputForm
                 For i As Integer = 0 To ResultSpread.ActiveSheet.ColumnCount - 1
                     sWidth = sWidth & CStr(ResultSpread.ActiveSheet.Columns(i).Width) & ","
                 Next
-                IniFileAccess.Com05_IniSet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "spdWidth", sWidth)
+                Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "spdWidth", sWidth)
             End If
 
             ' Zero means no caller handle was passed. Otherwise that window is brought to the
             ' front on close.
             If m_Yobidasimoto_Handle <> 0 Then
-                CommonFunctions.FK01_FncToTopGamenEx(CType(m_Yobidasimoto_Handle, IntPtr), "")
+                FK01.FK01_FncToTopGamenEx(CType(m_Yobidasimoto_Handle, IntPtr), "")
             End If
         Catch ex As Exception
         End Try
@@ -359,7 +359,7 @@ Partial Public Class ReturnInputForm
     Private Sub NrmCtl_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDenNo.GotFocus, txtHenkTanCd.GotFocus, chkHenkZanOnly.GotFocus _
         , btnSearch.GotFocus, btnAllHenkyak.GotFocus, btnAllClear.GotFocus _
         , txtMeiEndYmd_Fr.GotFocus, txtMeiEndYmd_To.GotFocus _
-        , txtTokskCd.GotFocus, txtHinCd.GotFocus, txtHinBnrCd1.GotFocus, spd2.GotFocus _
+        , txtTokskCd.GotFocus, txtHinCd.GotFocus, txtHinBnrCd1.GotFocus, DetailSpread.GotFocus _
         , btnF5.GotFocus, btnF6.GotFocus, btnF7.GotFocus, btnF8.GotFocus, btnF9.GotFocus, btnF10.GotFocus, btnF11.GotFocus, btnF12.GotFocus
         '機能：共通のGotFocusイベント
 
@@ -397,11 +397,11 @@ Partial Public Class ReturnInputForm
                     ' Viewing slips in the search dialog requires both the use and the inquiry
                     ' permission from the D11S level read at load.
                     Dim ret As Integer = FK03Uri.ShowSansyo(Me, lst, FK03Uri.genmFK03InitialCond_KeijoFl.Sumi_Lock, False, _
-                                                   CommonFunctions.FK01_Kengen_CanUse(m_nKyokaKbn_UriDsp) And CommonFunctions.FK01_Kengen_CanSyokai(m_nKyokaKbn_UriDsp), _
+                                                   FK01.FK01_Kengen_CanUse(m_nKyokaKbn_UriDsp) And FK01.FK01_Kengen_CanSyokai(m_nKyokaKbn_UriDsp), _
                                                    FK03Uri.genmFK03UriInitialCond_LogData.OutOfUse)
                     ' Focus is brought back to this window whether or not a slip was picked. On
                     ' success only the first returned item is used.
-                    CommonFunctions.FK01_FncToTopGamen(Me.Handle, "")
+                    FK01.FK01_FncToTopGamen(Me.Handle, "")
                     If ret = 0 Then
                         txtDenNo.Text = lst(0).DEN_NO
                         ' The number comes from the dialog, so Modified is cleared to keep

@@ -1,7 +1,7 @@
 Option Explicit On
 
 Partial Public Class ReturnInputForm
-    Inherits MiteRio.BaseInputForm
+    Inherits FRM_COM01_001
 
 #Region "定数（宣言）"
 
@@ -44,13 +44,13 @@ Partial Public Class ReturnInputForm
             If SpdComm.AddNamedStyle_Currency(ResultSpread, C_STYLENAME_INTEGER, 0, -999999999, 999999999, False, PO_ErrMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, CType(2, FarPoint.Win.Spread.CellType.LeadingZero)) <> 0 Then Exit Try
 
             '数量用セルスタイル
-            If SpdComm.AddNamedStyle_Currency(ResultSpread, C_STYLENAME_SUR, CommonFunctions.gKetaSUR_SYOSU_DISP, -9999999, 9999999, True, PO_ErrMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, CType(2, FarPoint.Win.Spread.CellType.LeadingZero)) <> 0 Then Exit Try
+            If SpdComm.AddNamedStyle_Currency(ResultSpread, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP, -9999999, 9999999, True, PO_ErrMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, CType(2, FarPoint.Win.Spread.CellType.LeadingZero)) <> 0 Then Exit Try
 
             '重量用セルスタイル
-            If SpdComm.AddNamedStyle_Currency(ResultSpread, C_STYLENAME_JUR, CommonFunctions.gKetaJUR_SYOSU_DISP, -9999999, 9999999, True, PO_ErrMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, CType(2, FarPoint.Win.Spread.CellType.LeadingZero)) <> 0 Then Exit Try
+            If SpdComm.AddNamedStyle_Currency(ResultSpread, C_STYLENAME_JUR, FK01.gKetaJUR_SYOSU_DISP, -9999999, 9999999, True, PO_ErrMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, CType(2, FarPoint.Win.Spread.CellType.LeadingZero)) <> 0 Then Exit Try
 
             '単価用セルスタイル
-            If SpdComm.AddNamedStyle_Currency(ResultSpread, C_STYLENAME_TANKA, CommonFunctions.gKetaTANKA_SYOSU_DISP, -999999999, 999999999, True, PO_ErrMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, CType(2, FarPoint.Win.Spread.CellType.LeadingZero)) <> 0 Then Exit Try
+            If SpdComm.AddNamedStyle_Currency(ResultSpread, C_STYLENAME_TANKA, FK01.gKetaTANKA_SYOSU_DISP, -999999999, 999999999, True, PO_ErrMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, CType(2, FarPoint.Win.Spread.CellType.LeadingZero)) <> 0 Then Exit Try
 
             ' DetailSpread gets only the left-aligned text style and the button style. The other
             ' styles exist on ResultSpread only.
@@ -109,15 +109,15 @@ Partial Public Class ReturnInputForm
                 .DanSuu = 1
                 .ColCnt_Dsp = 0
                 .ColCnt_All = 0
-                .FldCnt_Dsp = CInt(FieldId.Bi) + 1
+                .FldCnt_Dsp = CInt(FieldId.KON_TUISEKI_CD) + 1
                 ' Fld is sized to cover every field, visible and hidden, up to fld_Denno_Dnp.
-                .FldCnt_All = CInt(FieldId.fld_Denno_Dnp) + 1
+                .FldCnt_All = CInt(FieldId.Henk_TUISEKI_CD) + 1
                 ReDim .Fld(.FldCnt_All - 1)
                 .BlankCellStyleNm = C_STYLENAME_TEXT
                 .BlankCellValue = ""
 
                 'スプレッド項目情報初期化（表示列）
-                For WK_iloop = 0 To CInt(FieldId.Bi)
+                For WK_iloop = 0 To CInt(FieldId.KON_TUISEKI_CD)
                     ' Visible fields use their enum value as the column number. This relies on the
                     ' enum listing every visible field from 0 to Bi, followed by the hidden fields
                     ' fld_Denno to fld_Denno_Dnp.
@@ -133,52 +133,52 @@ Partial Public Class ReturnInputForm
                         .CanEditAsNewRow = False
 
                         Select Case CType(WK_iloop, FieldId)
-                            Case FieldId.Nonyuubi
-                                .Retu = CInt(FieldId.Nonyuubi)
+                            Case FieldId.MEI_END_YMD
+                                .Retu = CInt(FieldId.MEI_END_YMD)
                                 .CellStyleNm = C_STYLENAME_YMD
                                 .ValueAsNewRow = ""
-                            Case FieldId.StockNo
-                                .Retu = CInt(FieldId.StockNo)
+                            Case FieldId.DEN_NO
+                                .Retu = CInt(FieldId.DEN_NO)
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
-                            Case FieldId.TokuisakiCd
-                                .Retu = CInt(FieldId.TokuisakiCd)
+                            Case FieldId.TOKSK_RM
+                                .Retu = CInt(FieldId.TOKSK_RM)
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case FieldId.SyouhinCd
-                                .Retu = CInt(FieldId.SyouhinCd)
+                            Case FieldId.HIN_CD
+                                .Retu = CInt(FieldId.HIN_CD)
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case FieldId.Kaban
-                                .Retu = CInt(FieldId.Kaban)
+                            Case FieldId.HIN_NM1
+                                .Retu = CInt(FieldId.HIN_NM1)
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case FieldId.KakouHinmei
-                                .Retu = CInt(FieldId.KakouHinmei)
+                            Case FieldId.KIKAKU
+                                .Retu = CInt(FieldId.KIKAKU)
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case FieldId.SurTBD
-                                .Retu = CInt(FieldId.SurTBD)
+                            Case FieldId.SUR
+                                .Retu = CInt(FieldId.SUR)
                                 .CellStyleNm = C_STYLENAME_SUR
                                 .ValueAsNewRow = 0D
-                            Case FieldId.JurTBD
-                                .Retu = CInt(FieldId.JurTBD)
+                            Case FieldId.HENK_ZAN_SUR
+                                .Retu = CInt(FieldId.HENK_ZAN_SUR)
                                 .CellStyleNm = C_STYLENAME_SUR
                                 .ValueAsNewRow = 0D
-                            Case FieldId.DensyuYmd
-                                .Retu = CInt(FieldId.DensyuYmd)
+                            Case FieldId.KON_HENK_YMD
+                                .Retu = CInt(FieldId.KON_HENK_YMD)
                                 .CellStyleNm = C_STYLENAME_YMD
                                 .ValueAsNewRow = ""
                                 .IsSkip = False
                                 .CanEditAsNewRow = True
-                            Case FieldId.Henkyaku
-                                .Retu = CInt(FieldId.Henkyaku)
+                            Case FieldId.KON_HENK_SUR
+                                .Retu = CInt(FieldId.KON_HENK_SUR)
                                 .CellStyleNm = C_STYLENAME_SUR
                                 .ValueAsNewRow = 0D
                                 .IsSkip = False
                                 .CanEditAsNewRow = True
-                            Case FieldId.Bi
-                                .Retu = CInt(FieldId.Bi)
+                            Case FieldId.KON_TUISEKI_CD
+                                .Retu = CInt(FieldId.KON_TUISEKI_CD)
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .IsSkip = False
                                 .ValueAsNewRow = ""
@@ -203,7 +203,7 @@ Partial Public Class ReturnInputForm
                 ' Hidden columns start right after the visible ones. The counter starts one below
                 ' ColCnt_Dsp because it is incremented before each use.
                 WK_CurFldIdx = m_SpdInfo.ColCnt_Dsp - 1
-                For WK_iloop = CInt(FieldId.fld_Denno) To CInt(FieldId.fld_Denno_Dnp)
+                For WK_iloop = CInt(FieldId.BdLstIdx) To CInt(FieldId.Henk_TUISEKI_CD)
 
                     WK_CurFldIdx += 1
 
@@ -221,39 +221,39 @@ Partial Public Class ReturnInputForm
                     End With
 
                     Select Case CType(WK_iloop, FieldId)
-                        Case FieldId.fld_Denno
+                        Case FieldId.BdLstIdx
                             With .Fld(WK_iloop)
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
 
                             End With
 
-                        Case FieldId.fld_Grs_Sur
+                        Case FieldId.DATA_NO
                             With .Fld(WK_iloop)
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
                             End With
 
-                        Case FieldId.fld_Grs_Jur
+                        Case FieldId.MEI_SEQ
                             With .Fld(WK_iloop)
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
                             End With
 
-                        Case FieldId.fld_Dnp_Sur
+                        Case FieldId.Hin_TUISEKI_FL
                             With .Fld(WK_iloop)
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
                             End With
 
-                        Case FieldId.fld_Henkyaku_Dnp
+                        Case FieldId.Syukka_TUISEKI_CD
                             With .Fld(WK_iloop)
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
                             End With
 
 
-                        Case FieldId.fld_Denno_Dnp
+                        Case FieldId.Henk_TUISEKI_CD
                             With .Fld(WK_iloop)
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
@@ -347,10 +347,10 @@ Partial Public Class ReturnInputForm
             PO_ErrMsg = ""
 
             'Handyオプション無し
-            If CommonFunctions.gunyHANDY_OPTION <> CommonDefinitions2.genmHandyOption.Ari Then
-                ' Indexing the column by FieldId.Bi works because visible fields sit at the column
+            If FK01.gunyHANDY_OPTION <> FKDef.genmHandyOption.Ari Then
+                ' Indexing the column by FieldId.KON_TUISEKI_CD works because visible fields sit at the column
                 ' equal to their enum value.
-                spd1_Main.Columns(FieldId.Bi).Visible = False
+                spd1_Main.Columns(FieldId.KON_TUISEKI_CD).Visible = False
 
                 '【ハンディ追加】
                 spd2_Main.Rows(4).Visible = False
@@ -359,10 +359,10 @@ Partial Public Class ReturnInputForm
 
             ' This reads Dan and Retu from m_SpdInfo and writes into the header, so SetSpdInfo and
             ' SpdInitialize must already have run.
-            With m_SpdInfo.Fld(FieldId.KakouHinmei)
+            With m_SpdInfo.Fld(FieldId.KIKAKU)
 
                 '各フィールドのタイトル設定
-                spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = CommonFunctions.gstrKIKAKU_TITLE
+                spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = FK01.gstrKIKAKU_TITLE
 
             End With
 

@@ -3,7 +3,7 @@ Imports GrapeCity.Win.Editors
 Imports GrapeCity.Win.Editors.Fields
 
 Partial Public Class ReturnInputForm
-    Inherits BaseInputForm
+    Inherits FRM_COM01_001
 
 #Region "変数/定数宣言"
 
@@ -195,8 +195,8 @@ Partial Public Class ReturnInputForm
                             ' digits allowed below.
                             .orgMinValue = -9999999
                             .orgMaxValue = 9999999
-                            .SetInputFields(7, CommonFunctions.gKetaSUR_SYOSU_DISP, "")
-                            .SetDisplayFields(CommonFunctions.gKetaSUR_SYOSU_DISP, ",")
+                            .SetInputFields(7, FK01.gKetaSUR_SYOSU_DISP, "")
+                            .SetDisplayFields(FK01.gKetaSUR_SYOSU_DISP, ",")
                             .SideButtons(0).Visible = GrapeCity.Win.Editors.ButtonVisibility.NotShown
                             .ReadOnly = False
                             m_curEditor = Me.txtEditorNum

@@ -9,7 +9,7 @@ Imports MiteRio.CLS_D11_Uri
 
 
 Partial Public Class ReturnInputForm
-    Inherits BaseInputForm
+    Inherits FRM_COM01_001
 #Region "メンバー変数定義"
 
     '行ヘッダ
@@ -297,7 +297,7 @@ Partial Public Class ReturnInputForm
             End If
             With txtHenYmdSet
                 ' The default return date comes from the server clock, not the PC clock.
-                .Text = CommonFunctions.gcnnMain.GetSvrTime(True)
+                .Text = FK01.gcnnMain.GetSvrTime(True)
                 .Modified = False
             End With
 
@@ -311,14 +311,14 @@ Partial Public Class ReturnInputForm
 
             ' The log is written after validation but before the read, so searches that find
             ' nothing are logged too. Only the date range and customer code are recorded.
-            CommonFunctions.FK01_WriteOpeLog("表示",
+            FK01.FK01_WriteOpeLog("表示",
                                   "終了日: " & txtMeiEndYmd_Fr.Text.Trim & " ～ " & txtMeiEndYmd_To.Text.Trim & ", 得意先コード: " & txtTokskCd.Text.Trim)
 
             '検索条件をデータレイヤーに渡す
             With PW_Joken
                 .Initialize()
-                .MeiEndYmd_Fr = txtMeiEndYmd_Fr.Text
-                .MeiEndYmd_To = txtMeiEndYmd_To.Text
+                .MeiEndYmd_Fr = txtMeiEndYmd_Fr.Text.Replace("/", "")
+                .MeiEndYmd_To = txtMeiEndYmd_To.Text.Replace("/", "")
                 .HenkTanCd = txtHenkTanCd.Text
                 If txtDenNo.Text.Trim <> "" Then         '売上伝票№
                     ' An empty slip number field is not passed on. Non-numeric text makes CInt

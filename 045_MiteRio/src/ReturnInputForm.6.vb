@@ -1,7 +1,7 @@
 Imports FarPoint.Win.Spread
 
 Partial Public Class ReturnInputForm
-    Inherits BaseInputForm
+    Inherits FRM_COM01_001
 
     '------------------------------------------------------------------------------------------------------
     '   【 定数 】
@@ -56,8 +56,8 @@ Partial Public Class ReturnInputForm
                     ' Sets the flags column by column over every row, from row 0 to the last.
                     SpdComm.SetCellState(spd1_Main, 0, .Fld(Ci).Retu _
                                             , spd1_Main.RowCount - 1, .Fld(Ci).Retu _
-                                            , CInt(.Fld(Ci).CanEditAsNewRow) * SpdComm.genmCellState.CanEditAsNewRow _
-                                                Or CInt(Not .Fld(Ci).IsSkip) * SpdComm.genmCellState.CanEdit)
+                                            , If(.Fld(Ci).CanEditAsNewRow, SpdComm.genmCellState.Editable_Skip, SpdComm.genmCellState.UnEditable_Skip) _
+                                                Or If(.Fld(Ci).IsSkip, SpdComm.genmCellState.UnEditable_Skip, SpdComm.genmCellState.UnEditable_NoSkip))
                 Next Ci
             End With
             '--------------------------------------------------------------
@@ -222,7 +222,7 @@ Partial Public Class ReturnInputForm
     Private Sub SpdSetCellState_OneLine(ByVal PI_FirstRow As Integer)
         Dim wStr As String = ""
         Dim wKonHenkSur As Decimal
-        Dim wTuisekiFl As CommonDefinitions2.genmTuisekiFl
+        Dim wTuisekiFl As FKDef.genmTuisekiFl
 
         Try
             With m_SpdInfo
@@ -234,7 +234,7 @@ Partial Public Class ReturnInputForm
             ' only when the line needs tracking, otherwise the cell keeps its current state. The
             ' cell's value is not cleared when it is locked.
             If wKonHenkSur <> 0 Then
-                If wTuisekiFl = CommonDefinitions2.genmTuisekiFl.Need Then
+                If wTuisekiFl = FKDef.genmTuisekiFl.Need Then
 
                     With m_SpdInfo
                         '編集可
@@ -354,11 +354,11 @@ Partial Public Class ReturnInputForm
             End With
 
             '出荷追跡コード
-            If gunyHANDY_OPTION = CommonDefinitions2.genmHandyOption.Ari Then
+            If gunyHANDY_OPTION = FKDef.genmHandyOption.Ari Then
                 With g_UriBd(wMeiIndex)
                     SpdComm.SetCellValue_String(spd2_Main, 4, 1, .Syukka_TUISEKI_CD, False)
                     'セット親子フラグによりスタイル設定
-                    If .SET_OYAKO_FL = CommonDefinitions2.genmSetOyakoFl.Oya Then
+                    If .SET_OYAKO_FL = FKDef.genmSetOyakoFl.Oya Then
                         ' Only a set parent line gets the button style and an editable cell; style
                         ' and editability change together.
                         spd2_Main.Cells(4, 4).StyleName = C_STYLENAME_BTN_KOSEI

@@ -3,7 +3,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports FarPoint.Win.Spread.Model
 
 Partial Public Class ReturnInputForm
-    Inherits BaseInputForm
+    Inherits FRM_COM01_001
 
 #Region "売上入力 Kick"
 
@@ -34,10 +34,10 @@ Partial Public Class ReturnInputForm
             ' HdIdx.
             strDataNo = CStr(g_UriHd(g_UriBd(m_curRow).HdIdx).DATA_NO)
 
-            Com05_PathBuild(CommonFunctions.gstrExeDirNm, C_URIINP_EXENAME, strExePath)
+            Com05_PathBuild(FK01.gstrExeDirNm, C_URIINP_EXENAME, strExePath)
 
             '-- DataNo,プログラムID,実行権限（未使用）,即時修正版として起動
-            strExeArg = CommonFunctions.gstrKaiCd & " " & CommonFunctions.gstrInpMan & " " & CommonFunctions.gstrTanmatu & " " & CommonFunctions.gstrTanmatuName & " " & 0 & " " & "即時修正" & " " & strDataNo
+            strExeArg = FK01.gstrKaiCd & " " & FK01.gstrInpMan & " " & FK01.gstrTanmatu & " " & FK01.gstrTanmatuName & " " & 0 & " " & "即時修正" & " " & strDataNo
 
             '-- 売上入力PG等が表示されていないこと
             If CheckHyojiPG(C_URIINP_PGID, "売上入力", "伝票表示", strErrMsg) <> 0 Then Exit Try
@@ -230,7 +230,7 @@ Partial Public Class ReturnInputForm
         Const FUNCTION_NAME As String = "ReadPgHandle"
 
         Dim strSQL As String
-        Dim udtComErr As CommonDefinitions.Com01Err
+        Dim udtComErr As Com01Def.Com01Err
         Dim dsHandle As DataSet = Nothing
 
         ReadPgHandle = -255
@@ -253,16 +253,16 @@ Partial Public Class ReturnInputForm
             strSQL = strSQL & " HWND <> 0 AND "
             ' Single quotes are doubled before values are embedded in the SQL text.
             strSQL = strSQL & " PG_ID = '" & Replace(PI_PgId, "'", "''") & "' AND "
-            strSQL = strSQL & " TANID = '" & Replace(CommonFunctions.gstrTanmatu, "'", "''") & "' AND "
-            strSQL = strSQL & " KAISYA_CD = '" & Replace(CommonFunctions.gstrKaiCd, "'", "''") & "' "
+            strSQL = strSQL & " TANID = '" & Replace(FK01.gstrTanmatu, "'", "''") & "' AND "
+            strSQL = strSQL & " KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
             dsHandle = New DataSet
 
-            udtComErr = CommonFunctions.gcnnMain.ExecuteAdapter(strSQL, dsHandle, "")
+            udtComErr = FK01.gcnnMain.ExecuteAdapter(strSQL, dsHandle, "")
             ' A successful query returns 0 whether or not any row matched. Com01Err.Inv returns
             ' 15, and any other error returns -255 with a message.
             If udtComErr <> 0 Then
-                If udtComErr = CommonDefinitions.Com01Err.Inv Then
+                If udtComErr = Com01Def.Com01Err.Inv Then
                     '-- 開放異常
                     ReadPgHandle = 15
                 Else
@@ -384,7 +384,7 @@ Partial Public Class ReturnInputForm
                     udtBd = g_UriBd(iBd)
 
                     udtBd.HENK_ZAN_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, iRow, .Fld(7).Retu)
-                    udtBd.KON_HENK_YMD = SpdComm.GetCellValue_Date(spd1_Main, iRow, .Fld(8).Retu)
+                    udtBd.KON_HENK_YMD = SpdComm.GetCellValue_Date(spd1_Main, iRow, .Fld(8).Retu).Replace("/", "")
                     udtBd.KON_HENK_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, iRow, .Fld(9).Retu)
                     udtBd.KON_TUISEKI_CD = SpdComm.GetCellValue_String(spd1_Main, iRow, .Fld(10).Retu)
 
@@ -490,7 +490,7 @@ Partial Public Class ReturnInputForm
                         End If
 
                         '-- ②-1追跡情報有りのチェック
-                        If gunyHANDY_OPTION = CommonDefinitions2.genmHandyOption.Ari Then
+                        If gunyHANDY_OPTION = FKDef.genmHandyOption.Ari Then
 
                             iRtn = CheckUriBd_TuisekiCd(g_UriBd(iBd), PO_ErrMsg)
                             If iRtn < 0 Then
@@ -500,7 +500,7 @@ Partial Public Class ReturnInputForm
                             End If
 
                             ''-- 親の場合は構成品もチェック
-                            If g_UriBd(iBd).SET_OYAKO_FL = CommonDefinitions2.genmSetOyakoFl.Oya Then
+                            If g_UriBd(iBd).SET_OYAKO_FL = FKDef.genmSetOyakoFl.Oya Then
 
                                 'これ以降は親1件に対して構成品　hdno+メインSeq+子部品No
                                 i_UriDataNo = g_UriHd(g_UriBd(iBd).HdIdx).DATA_NO
@@ -509,7 +509,7 @@ Partial Public Class ReturnInputForm
                                 '-- 子部品の数だけループ
                                 For iKouseiHinBd = 0 To g_KouseiHin.Count - 1
                                     '-- 追跡情報有りの構成品を発見した場合
-                                    If g_KouseiHin(iKouseiHinBd).Hin_TUISEKI_FL = CommonDefinitions2.genmTuisekiFl.Need Then
+                                    If g_KouseiHin(iKouseiHinBd).Hin_TUISEKI_FL = FKDef.genmTuisekiFl.Need Then
                                         '-- 構成品の売上№とｾｯﾄ明細№取得
                                         i_KouseiUriDataNo = g_UriHd(g_KouseiHin(iKouseiHinBd).HdIdx).DATA_NO
                                         i_KouseiUriSetMeiSeq = g_KouseiHin(iKouseiHinBd).SET_MEI_SEQ

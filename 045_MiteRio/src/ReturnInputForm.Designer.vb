@@ -1,5 +1,5 @@
 Partial Class ReturnInputForm
-    Inherits MiteRio.BaseInputForm
+    Inherits FRM_COM01_001
 
     '              注）ここから下は削らないでください．
     'VBのフォームデザイナで変更ができなくなります．

@@ -12,7 +12,7 @@ Imports CAIhri.FarPointEx
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class ReturnInputForm
-    Inherits MiteRio.BaseInputForm
+    Inherits FRM_COM01_001
 
     'FORM はコンポーネント一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _

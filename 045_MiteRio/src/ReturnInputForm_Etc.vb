@@ -1,9 +1,8 @@
 Partial Public Class ReturnInputForm
-    Inherits BaseInputForm
+    Inherits FRM_COM01_001
 
     '---< 定数定義 >----------------------------------------------------------------------------------
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     Public Delegate Sub AfterBgwKousinEventHandler(ByRef sender As Object)
 
@@ -337,7 +336,7 @@ Partial Public Class ReturnInputForm
 #Region " spd2 イベント群 "
     Private Sub spd2_ButtonClicked(ByVal sender As System.Object, _
                                    ByVal e As FarPoint.Win.Spread.EditorNotifyEventArgs) _
-                                   Handles spd2.ButtonClicked
+                                   Handles DetailSpread.ButtonClicked
         Dim ErrMessage As String = ""
         Dim frmD13 As KouseiDetailForm = Nothing
 

@@ -4,6 +4,9 @@ Imports System.Text
 
 Module UriReturnModule
 
+    ' 内部処理の戻り値: 正常終了
+    Private Const RTN_OK As Integer = 0
+
     Public g_clsUri As CLS_D11_Uri
 
     ''' <summary>
@@ -43,7 +46,7 @@ Module UriReturnModule
         Public ADR2 As String
         Public TELNO As String
         Public SIME_YMD As String
-        Public KEIJO_FL As CommonDefinitions2.genmKeijoFl
+        Public KEIJO_FL As FKDef.genmKeijoFl
         Public TEKI_CD As String
         Public TEKI_NM1 As String
         Public TEKI_NM2 As String
@@ -51,7 +54,7 @@ Module UriReturnModule
         Public CHECK_FL As Integer
         Public DEN_FL As Integer
         Public BATCH_JYU_RELAY_FL As Integer
-        Public TENSO_FL As CommonDefinitions2.genmTensoFl
+        Public TENSO_FL As FKDef.genmTensoFl
         Public SEIQ_FL As Integer
         Public CNTER As Integer
 
@@ -90,7 +93,7 @@ Module UriReturnModule
             ADR2 = ""
             TELNO = ""
             SIME_YMD = ""
-            KEIJO_FL = CommonDefinitions2.genmKeijoFl.Mi
+            KEIJO_FL = FKDef.genmKeijoFl.Mi
             TEKI_CD = ""
             TEKI_NM1 = ""
             TEKI_NM2 = ""
@@ -98,7 +101,7 @@ Module UriReturnModule
             CHECK_FL = 0
             DEN_FL = 0
             BATCH_JYU_RELAY_FL = 0
-            TENSO_FL = CommonDefinitions2.genmTensoFl.Mi
+            TENSO_FL = FKDef.genmTensoFl.Mi
             SEIQ_FL = 0
             CNTER = -1
 
@@ -154,10 +157,10 @@ Module UriReturnModule
         Public HIN_CD As String
         Public HIN_NM1 As String
         Public KIKAKU As String
-        Public KOUSEIHIN_FL As CommonDefinitions2.genmKouseiHinFl
+        Public KOUSEIHIN_FL As FKDef.genmKouseiHinFl
         Public SET_MEI_SEQ As Integer
         Public KOUSEI_SUR As Decimal
-        Public SET_OYAKO_FL As CommonDefinitions2.genmSetOyakoFl
+        Public SET_OYAKO_FL As FKDef.genmSetOyakoFl
         Public SUR As Decimal
         Public TANI_NM As String
         Public MEI_START_YMD As String
@@ -166,7 +169,7 @@ Module UriReturnModule
         Public BIKOU As String
         Public CHECK_MK As Integer
 
-        Public Hin_TUISEKI_FL As CommonDefinitions2.genmTuisekiFl
+        Public Hin_TUISEKI_FL As FKDef.genmTuisekiFl
         Public Syukka_TUISEKI_CD As String
         Public Henk_TUISEKI_CD As String
 
@@ -197,10 +200,10 @@ Module UriReturnModule
             HIN_CD = ""
             HIN_NM1 = ""
             KIKAKU = ""
-            KOUSEIHIN_FL = CommonDefinitions2.genmKouseiHinFl.Ippan
+            KOUSEIHIN_FL = FKDef.genmKouseiHinFl.Ippan
             SET_MEI_SEQ = 0
             KOUSEI_SUR = 0D
-            SET_OYAKO_FL = CommonDefinitions2.genmSetOyakoFl.Nasi
+            SET_OYAKO_FL = FKDef.genmSetOyakoFl.Nasi
             SUR = 0D
             TANI_NM = ""
             MEI_START_YMD = ""
@@ -208,7 +211,7 @@ Module UriReturnModule
             KIKAN = ""
             BIKOU = ""
             CHECK_MK = 0
-            Hin_TUISEKI_FL = CommonDefinitions2.genmTuisekiFl.NotNeed
+            Hin_TUISEKI_FL = FKDef.genmTuisekiFl.NotNeed
             Syukka_TUISEKI_CD = ""
             Henk_TUISEKI_CD = ""
 
@@ -272,7 +275,7 @@ Module UriReturnModule
         Const THIS_PROC_TITLE As String = "Read_UriHenData"
 
         Dim iRtn As Integer = -255
-        Dim iDbRtn As CommonDefinitions.Com01Err
+        Dim iDbRtn As Com01Def.Com01Err
         Dim strSQL As String
         Dim ds As DataSet = Nothing
 
@@ -296,10 +299,10 @@ Module UriReturnModule
 
             ds = New DataSet
 
-            iDbRtn = CommonFunctions.gcnnMain.ExecuteAdapter(strSQL, ds, "")
+            iDbRtn = FK01.gcnnMain.ExecuteAdapter(strSQL, ds, "")
 
-            If iDbRtn <> CommonDefinitions.Com01Err.Ok Then
-                If iDbRtn = CommonDefinitions.Com01Err.Inv Then
+            If iDbRtn <> Com01Def.Com01Err.Ok Then
+                If iDbRtn = Com01Def.Com01Err.Inv Then
                     ' 15 comes back with PO_ErrMsg empty, so callers must check the result, not
                     ' only the message.
                     iRtn = 15
@@ -310,7 +313,7 @@ Module UriReturnModule
             End If
 
             '追跡ｵﾌﾟｼｮﾝ用
-            If CommonFunctions.gunyHANDY_OPTION = CommonDefinitions2.genmHandyOption.Ari Then
+            If FK01.gunyHANDY_OPTION = FKDef.genmHandyOption.Ari Then
                 If Read_TuisekiCd(ds.Tables(0), PO_ErrMsg) <> RTN_OK Then
                     Exit Try
                 End If
@@ -330,7 +333,7 @@ Module UriReturnModule
                     If MEI_SEQ_saki <> Short.MinValue Then
                         ' Set children go to g_KouseiHin and all other lines to g_UriBd. The save
                         ' loop walks only g_UriBd and reaches children through their parent.
-                        If bd.SET_OYAKO_FL = CommonDefinitions2.genmSetOyakoFl.Ko Then
+                        If bd.SET_OYAKO_FL = FKDef.genmSetOyakoFl.Ko Then
                             g_KouseiHin.Add(bd)
                         Else
                             g_UriBd.Add(bd)
@@ -373,7 +376,7 @@ Module UriReturnModule
 
             ' Files the line still being built when the rows run out; inside the loop a line is
             ' filed only when the next one begins.
-            If bd.SET_OYAKO_FL = CommonDefinitions2.genmSetOyakoFl.Ko Then
+            If bd.SET_OYAKO_FL = FKDef.genmSetOyakoFl.Ko Then
                 g_KouseiHin.Add(bd)
             Else
                 g_UriBd.Add(bd)
@@ -474,7 +477,7 @@ Module UriReturnModule
         sb.AppendLine(" D12.CHECK_MK, ")
 
         ' Items without an M52 row count as not tracked.
-        sb.AppendLine(" ISNULL(M52.TUISEKI_FL, " & CInt(CommonDefinitions2.genmTuisekiFl.NotNeed) & ") AS Hin_TUISEKI_FL, ")
+        sb.AppendLine(" ISNULL(M52.TUISEKI_FL, " & CInt(FKDef.genmTuisekiFl.NotNeed) & ") AS Hin_TUISEKI_FL, ")
         ' Empty placeholders that Read_TuisekiCd fills in.
         sb.AppendLine(" '' AS Syukka_TUISEKI_CD, ")
         sb.AppendLine(" '' AS Henk_TUISEKI_CD, ")
@@ -489,12 +492,12 @@ Module UriReturnModule
 
         sb.AppendLine(" LEFT JOIN M37_HAIHEN AS M37_1 ON ")
         sb.AppendLine("  (D11.KAISYA_CD = M37_1.KAISYA_CD AND ")
-        sb.AppendLine("   M37_1.HAIHEN_FL = " & CInt(CommonDefinitions2.genmHaihenFl.Hait) & " AND ")
+        sb.AppendLine("   M37_1.HAIHEN_FL = " & CInt(FKDef.genmHaihenFl.UriHaitatu) & " AND ")
         sb.AppendLine("   D11.HAIT_KBN = M37_1.HAIHEN_CD) ")
 
         sb.AppendLine(" LEFT JOIN M37_HAIHEN AS M37_2 ON ")
         sb.AppendLine("  (D11.KAISYA_CD = M37_2.KAISYA_CD AND ")
-        sb.AppendLine("   M37_2.HAIHEN_FL = " & CInt(CommonDefinitions2.genmHaihenFl.Henk) & " AND ")
+        sb.AppendLine("   M37_2.HAIHEN_FL = " & CInt(FKDef.genmHaihenFl.UriHenkyaku) & " AND ")
         sb.AppendLine("   D11.HENK_KBN = M37_2.HAIHEN_CD) ")
 
         sb.AppendLine(" LEFT JOIN M32_TOKSK AS M32 ON ")
@@ -533,7 +536,7 @@ Module UriReturnModule
 
         ' This condition on the LEFT JOINed M62 also drops lines whose item kind has no M62 row,
         ' since NULL fails the comparison.
-        sb.AppendLine(" M62.HIN_SYU_BNR = " & CInt(CommonDefinitions2.genmHinSyuBnr.BMon) & " AND ")
+        sb.AppendLine(" M62.HIN_SYU_BNR = " & CInt(FKDef.genmHinSyuBnr.Rent_Ikkatu) & " AND ")
 
         ' Lines with zero quantity are never loaded.
         sb.AppendLine(" D12.SUR <> 0 AND ")
@@ -570,7 +573,7 @@ Module UriReturnModule
 
         ' Every optional condition ends in AND, so this company condition must stay last to close
         ' the chain.
-        sb.AppendLine(" D11.KAISYA_CD = '" & CommonFunctions.gstrKaiCd & "' ")
+        sb.AppendLine(" D11.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
 
         If PI_ReadJoken.HenkZanOnly Then
@@ -646,9 +649,9 @@ Module UriReturnModule
             ' kept so they stay loaded for their parents. Example: SUR 10 with returns of 4 and 6
             ' sums to 10, so the line is dropped; with only the 4 it stays.
             sb.AppendLine(" (SUM(D13_G.HENK_SUR) IS NULL) OR ")
-            sb.AppendLine(" (D12.SET_OYAKO_FL <> " & CInt(CommonDefinitions2.genmSetOyakoFl.Ko) & _
+            sb.AppendLine(" (D12.SET_OYAKO_FL <> " & CInt(FKDef.genmSetOyakoFl.Ko) & _
                           " AND D12.SUR <> SUM(D13_G.HENK_SUR))  OR  ")
-            sb.AppendLine(" (D12.SET_OYAKO_FL = " & CInt(CommonDefinitions2.genmSetOyakoFl.Ko) & ") ")
+            sb.AppendLine(" (D12.SET_OYAKO_FL = " & CInt(FKDef.genmSetOyakoFl.Ko) & ") ")
         End If
 
         ' Rows of one line share MEI_END_YMD, DEN_NO, DATA_NO, LINE_NO and MEI_SEQ, so they come
@@ -677,7 +680,7 @@ Module UriReturnModule
         Const THIS_PROC_TITLE As String = "Read_TuisekiCd"
 
         Dim iRtn As Integer = -255
-        Dim iDbRtn As CommonDefinitions.Com01Err
+        Dim iDbRtn As Com01Def.Com01Err
         Dim strSQL As New StringBuilder()
         Dim ds As DataSet = Nothing
 
@@ -724,16 +727,16 @@ Module UriReturnModule
                 End If
             Next
             strSQL.AppendLine(") AND ")
-            strSQL.AppendLine(" KAISYA_CD = '" & CommonFunctions.gstrKaiCd & "' ")
+            strSQL.AppendLine(" KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             strSQL.AppendLine("ORDER BY URI_DATA_NO, MEI_SEQ, TUISEKI_CD ")
 
             ds = New DataSet
-            iDbRtn = CommonFunctions.gcnnMain.ExecuteAdapter(strSQL.ToString(), ds, "")
+            iDbRtn = FK01.gcnnMain.ExecuteAdapter(strSQL.ToString(), ds, "")
 
-            If iDbRtn <> CommonDefinitions.Com01Err.Ok Then
+            If iDbRtn <> Com01Def.Com01Err.Ok Then
                 ' An Inv result counts as success here and leaves the tracking columns empty; in
                 ' Read_UriHenData the same result gives 15.
-                If iDbRtn = CommonDefinitions.Com01Err.Inv Then
+                If iDbRtn = Com01Def.Com01Err.Inv Then
                     iRtn = RTN_OK
                     Exit Try
                 End If
@@ -824,7 +827,7 @@ Module UriReturnModule
         PO_Struct.ADR2 = CStr(PI_dr("ADR2")).Trim()
         PO_Struct.TELNO = CStr(PI_dr("TELNO")).Trim()
         PO_Struct.SIME_YMD = CStr(PI_dr("SIME_YMD")).Trim()
-        PO_Struct.KEIJO_FL = CType(CInt(PI_dr("KEIJO_FL")), CommonDefinitions2.genmKeijoFl)
+        PO_Struct.KEIJO_FL = CType(CInt(PI_dr("KEIJO_FL")), FKDef.genmKeijoFl)
         PO_Struct.TEKI_CD = CStr(PI_dr("TEKI_CD")).Trim()
         PO_Struct.TEKI_NM1 = CStr(PI_dr("TEKI_NM1")).Trim()
         PO_Struct.TEKI_NM2 = CStr(PI_dr("TEKI_NM2")).Trim()
@@ -832,7 +835,7 @@ Module UriReturnModule
         PO_Struct.CHECK_FL = CInt(PI_dr("CHECK_FL"))
         PO_Struct.DEN_FL = CInt(PI_dr("DEN_FL"))
         PO_Struct.BATCH_JYU_RELAY_FL = CInt(PI_dr("BATCH_JYU_RELAY_FL"))
-        PO_Struct.TENSO_FL = CType(CInt(PI_dr("TENSO_FL")), CommonDefinitions2.genmTensoFl)
+        PO_Struct.TENSO_FL = CType(CInt(PI_dr("TENSO_FL")), FKDef.genmTensoFl)
         PO_Struct.SEIQ_FL = CInt(PI_dr("SEIQ_FL"))
         PO_Struct.CNTER = CInt(PI_dr("CNTER"))
 
@@ -861,10 +864,10 @@ Module UriReturnModule
         PO_Struct.HIN_CD = CStr(PI_dr("HIN_CD")).Trim()
         PO_Struct.HIN_NM1 = CStr(PI_dr("HIN_NM1")).Trim()
         PO_Struct.KIKAKU = CStr(PI_dr("KIKAKU")).Trim()
-        PO_Struct.KOUSEIHIN_FL = CType(CInt(PI_dr("KOUSEIHIN_FL")), CommonDefinitions2.genmKouseiHinFl)
+        PO_Struct.KOUSEIHIN_FL = CType(CInt(PI_dr("KOUSEIHIN_FL")), FKDef.genmKouseiHinFl)
         PO_Struct.SET_MEI_SEQ = CInt(PI_dr("SET_MEI_SEQ"))
         PO_Struct.KOUSEI_SUR = CDec(PI_dr("KOUSEI_SUR"))
-        PO_Struct.SET_OYAKO_FL = CType(CInt(PI_dr("SET_OYAKO_FL")), CommonDefinitions2.genmSetOyakoFl)
+        PO_Struct.SET_OYAKO_FL = CType(CInt(PI_dr("SET_OYAKO_FL")), FKDef.genmSetOyakoFl)
         PO_Struct.SUR = CDec(PI_dr("SUR"))
         PO_Struct.TANI_NM = CStr(PI_dr("TANI_NM")).Trim()
         PO_Struct.MEI_START_YMD = CStr(PI_dr("MEI_START_YMD")).Trim()
@@ -875,7 +878,7 @@ Module UriReturnModule
         PO_Struct.BIKOU = CStr(PI_dr("BIKOU")).Trim()
         PO_Struct.CHECK_MK = CInt(PI_dr("CHECK_MK"))
 
-        PO_Struct.Hin_TUISEKI_FL = CType(CInt(PI_dr("Hin_TUISEKI_FL")), CommonDefinitions2.genmTuisekiFl)
+        PO_Struct.Hin_TUISEKI_FL = CType(CInt(PI_dr("Hin_TUISEKI_FL")), FKDef.genmTuisekiFl)
         PO_Struct.Syukka_TUISEKI_CD = CStr(PI_dr("Syukka_TUISEKI_CD"))
         PO_Struct.Henk_TUISEKI_CD = CStr(PI_dr("Henk_TUISEKI_CD"))
 
@@ -955,7 +958,7 @@ Module UriReturnModule
         Try
             PO_ErrMsg = ""
 
-            If CommonFunctions.gcnnMain.BeginTrans() <> CommonDefinitions.Com01Err.Ok Then
+            If FK01.gcnnMain.BeginTrans() <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -1039,7 +1042,7 @@ Module UriReturnModule
                             ' Deleting a parent return also deletes the child returns whose
                             ' OYA_HENK_DATA_NO equals that return's number, searched across all
                             ' loaded children.
-                            If g_UriBd(iBd).SET_OYAKO_FL = CommonDefinitions2.genmSetOyakoFl.Oya Then
+                            If g_UriBd(iBd).SET_OYAKO_FL = FKDef.genmSetOyakoFl.Oya Then
 
                                 With g_UriBd(iBd)
                                     Dim oyaHenkDatano As Integer = .HenkLst(iRt).HENK_DATA_NO
@@ -1096,7 +1099,7 @@ Module UriReturnModule
 
                                 one_tuis.KAISYA_CD = g_UriHd(g_UriBd(iBd).HdIdx).KAISYA_CD
                                 one_tuis.TUISEKI_DATA_NO = 0
-                                one_tuis.TUISEKI_SYORI_FL = CommonDefinitions2.genmTuisekiSyoriFl.Henk
+                                one_tuis.TUISEKI_SYORI_FL = FKDef.genmTuisekiSyoriFl.Henk
                                 one_tuis.HIN_CD = g_UriBd(iBd).HIN_CD
                                 one_tuis.TUISEKI_CD = tuisekiCd
                                 one_tuis.INOUT_YMD = d_uri_henkyak.HENK_YMD
@@ -1122,7 +1125,7 @@ Module UriReturnModule
                         End If
 
                         '子品
-                        If g_UriBd(iBd).SET_OYAKO_FL = CommonDefinitions2.genmSetOyakoFl.Oya Then
+                        If g_UriBd(iBd).SET_OYAKO_FL = FKDef.genmSetOyakoFl.Oya Then
 
                             Dim UriHdDataNo As Integer = g_UriHd(g_UriBd(iBd).HdIdx).DATA_NO
                             Dim SetMeiSeqNo As Integer = g_UriBd(iBd).SET_MEI_SEQ
@@ -1173,7 +1176,7 @@ Module UriReturnModule
 
                                             one_tuis.KAISYA_CD = g_UriHd(g_UriBd(iBd).HdIdx).KAISYA_CD
                                             one_tuis.TUISEKI_DATA_NO = 0
-                                            one_tuis.TUISEKI_SYORI_FL = CommonDefinitions2.genmTuisekiSyoriFl.Henk
+                                            one_tuis.TUISEKI_SYORI_FL = FKDef.genmTuisekiSyoriFl.Henk
                                             one_tuis.HIN_CD = g_UriBd(iBd).HIN_CD
                                             one_tuis.TUISEKI_CD = tuisekiCd
                                             one_tuis.INOUT_YMD = d_uri_henkyak.HENK_YMD
@@ -1209,7 +1212,7 @@ Module UriReturnModule
             ' Clearing the flag after Commit keeps Finally from rolling back. Every Exit Try
             ' before this point leaves the flag set, so all deletes and inserts of the run are
             ' undone together.
-            CommonFunctions.gcnnMain.Commit()
+            FK01.gcnnMain.Commit()
             blnBeginTran = False
 
             iRtn = RTN_OK
@@ -1225,7 +1228,7 @@ Module UriReturnModule
         Finally
             ' Reached on every failure path, including exceptions.
             If blnBeginTran Then
-                CommonFunctions.gcnnMain.RollBack()
+                FK01.gcnnMain.RollBack()
                 blnBeginTran = False
             End If
         End Try
