@@ -2815,3 +2815,10 @@ CREATE TABLE WR_CHOBO (
     INPMAN NVARCHAR(20) NOT NULL DEFAULT '',
     TRK_YMD DATETIME NOT NULL DEFAULT GETDATE()
 );
+
+-- [part-067 DL11] 納品書: the delivery address's honorific and note, and the company's invoice
+-- registration number (適格請求書発行事業者登録番号) that the slip prints.
+ALTER TABLE M33_NOUNYUSAKI ADD
+    KEISYO_NM NVARCHAR(4) NOT NULL DEFAULT '',
+    BIKOU NVARCHAR(40) NOT NULL DEFAULT '';
+ALTER TABLE M02_KAISYA ADD TAXINVOICE_NO NVARCHAR(14) NOT NULL DEFAULT '';

@@ -8,7 +8,7 @@ Imports GrapeCity.Win.Editors.Fields            'InputMan関連
 Imports GrapeCity.Win.Editors.ComponentModel                   'InputMan関連7/6追加分
 
 Partial Public Class DeliveryDocumentPrintForm
-    Inherits DeliveryFormBase
+    Inherits FRM_COM01_001
 
 #Region "メンバー"
 

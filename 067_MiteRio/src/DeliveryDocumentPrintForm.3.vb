@@ -1,5 +1,5 @@
 Partial Public Class DeliveryDocumentPrintForm
-    Inherits DeliveryFormBase
+    Inherits FRM_COM01_001
 
     Private Const C_STYLENAME_TEXT As String = "styText"
     Private Const C_STYLENAME_TEXT_RIGHT As String = "styTextRight"

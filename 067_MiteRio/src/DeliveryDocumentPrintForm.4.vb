@@ -6,7 +6,7 @@ Imports MiteRio.SlipPrintQuery
 Imports MiteRio.MDL_DL11_Main
 
 Partial Public Class DeliveryDocumentPrintForm
-    Inherits DeliveryFormBase
+    Inherits FRM_COM01_001
 
 #Region "モード　Property"
 

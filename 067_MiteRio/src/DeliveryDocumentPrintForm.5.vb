@@ -5,7 +5,7 @@
 ''' ※ 本リストは数量単価率法のものです。
 ''' </remarks>
 Partial Public Class DeliveryDocumentPrintForm
-    Inherits DeliveryFormBase
+    Inherits FRM_COM01_001
 
     Private Const C_XLS_SHEET_NM_JURYO As String = "受領書"
     Private Const C_DSN_MEISAI_CNT As Integer = 11 '1枚の帳票の明細行数

@@ -1,7 +1,7 @@
 Option Explicit On
 
 Partial Public Class DeliveryDocumentPrintForm
-    Inherits DeliveryFormBase
+    Inherits FRM_COM01_001
 
     Private Const C_XLS_SHEET_NM_HIKAE As String = "納品書_控"              'テンプレートXLSシート名
     Private Const C_XLS_SHEET_NM_SEIQ As String = "請求書"                  'テンプレートXLSシート名

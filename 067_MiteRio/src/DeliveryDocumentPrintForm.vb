@@ -24,7 +24,7 @@ Imports Microsoft.WindowsAzure.Storage.Auth
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class DeliveryDocumentPrintForm
-    Inherits DeliveryFormBase
+    Inherits FRM_COM01_001
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _

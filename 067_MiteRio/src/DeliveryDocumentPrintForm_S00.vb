@@ -1,7 +1,7 @@
 Imports System.IO
 
 Partial Public Class DeliveryDocumentPrintForm
-    Inherits DeliveryFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数定義"
 

@@ -622,18 +622,18 @@ Module SlipPrintQuery
             sbSql.AppendLine(" LEFT JOIN M62_HIN_SYU AS HS ON HS.HIN_SYU_CD = B.HIN_SYU_CD AND HS.KAISYA_CD = '" & gstrKaiCd & "' ")
             ' The tax table is matched by tax code and sales tax type only, without a company
             ' code.
-            sbSql.AppendLine(" LEFT JOIN M01_KAZEI_HD AS ZE ON ZE.KAZEI = B.KAZEI_CD AND ZE.ZEIBUN = " & CStr(CInt(eZeiBun.Uri)) & " ")
+            sbSql.AppendLine(" LEFT JOIN M01_KAZEI_HD AS ZE ON ZE.KAZEI = B.KAZEI_CD AND ZE.ZEIBUN = " & CStr(CInt(FKDef.genmZeibun.Uri)) & " ")
             sbSql.AppendLine(" LEFT JOIN M24_KOZA AS KZ1 ON KZ1.KOZA_CD = JG.KOZA_CD_1 AND KZ1.KAISYA_CD = '" & gstrKaiCd & "' ")
             sbSql.AppendLine(" LEFT JOIN M70_SIHARAI AS SHA ON SHA.SIHARAI_CD = H.SIHARAI_CD AND SHA.KAISYA_CD = '" & gstrKaiCd & "' ")
             sbSql.AppendLine(" LEFT JOIN M71_MOKUTEKI AS MOK ON MOK.MOKUTEKI_CD = H.MOKUTEKI_CD AND MOK.KAISYA_CD = '" & gstrKaiCd & "' ")
             ' M37_HAIHEN is joined twice, told apart by HAIHEN_FL, to get separate names for
             ' HAIT_KBN and HENK_KBN.
             sbSql.AppendLine(" LEFT JOIN M37_HAIHEN AS HAI ON ")
-            sbSql.AppendLine("  HAI.HAIHEN_FL = '" & CInt(enmDLDiv.HAI) & "' AND ")
+            sbSql.AppendLine("  HAI.HAIHEN_FL = '" & CInt(FKDef.genmHaihenFl.UriHaitatu) & "' AND ")
             sbSql.AppendLine("  HAI.HAIHEN_CD = H.HAIT_KBN AND ")
             sbSql.AppendLine("  HAI.KAISYA_CD = '" & gstrKaiCd & "' ")
             sbSql.AppendLine(" LEFT JOIN M37_HAIHEN AS HEN ON ")
-            sbSql.AppendLine("  HEN.HAIHEN_FL = '" & CInt(enmDLDiv.HEN) & "' AND ")
+            sbSql.AppendLine("  HEN.HAIHEN_FL = '" & CInt(FKDef.genmHaihenFl.UriHenkyaku) & "' AND ")
             sbSql.AppendLine("  HEN.HAIHEN_CD = H.HENK_KBN AND ")
             sbSql.AppendLine("  HEN.KAISYA_CD = '" & gstrKaiCd & "' ")
             sbSql.AppendLine("WHERE ")
@@ -923,7 +923,7 @@ Module SlipPrintQuery
             Dim strUnyoInfo As String = ""
 
             '案内コメント
-            FK01_GetUnyoInfoOne("DL11", "", "GUIDE", strUnyoInfo, strDefault, "", "", "")
+            FK01_GetUnyoInfoOne("DL11", "", "ANNAI", strUnyoInfo, strDefault, "", "", "")
             m_Joken.Annai = strUnyoInfo.Trim()
 
             '数量の小数点第二位がゼロのとき

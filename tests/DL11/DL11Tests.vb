@@ -1,0 +1,239 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports FarPoint.Win.Spread
+Imports MiteRio
+Imports OfficeOpenXml
+Imports Xunit
+
+Namespace DL11
+
+    ''' <summary>
+    ''' 納品書 (DL11): one test per job of DeliveryDocumentPrintForm on the booked, not yet issued
+    ''' slips 1101 (T1001, a WebReport user) and 1102 (T1002) of db/data.sql, then its error paths.
+    ''' </summary>
+    <Collection("DL11")>
+    Public Class DL11Tests
+        Implements IDisposable
+
+        Public Sub New()
+            SlipEnv.Init("DL11")
+            TestEnv.Exec("UPDATE D11_URI_HD SET DEN_FL = 0 WHERE KAISYA_CD = @p0 AND DATA_NO IN (1101, 1102)", TestEnv.KaiCd)
+            TestEnv.Exec("DELETE FROM WR_CHOBO")
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            FK01.gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Nasi
+        End Sub
+
+        Private Shared Function Ctl(Of T As Control)(ByVal f As Form, ByVal PI_Name As String) As T
+            Return Ui.Find(Of T)(f, PI_Name)
+        End Function
+
+        ''' <summary>Opens the screen and searches 売上No 1101-1102 of December 2026.</summary>
+        Private Shared Function OpenAndSearch(Optional ByVal PI_DenNoFr As String = "1101", Optional ByVal PI_DenNoTo As String = "1102") As DeliveryDocumentPrintForm
+            Dim f As New DeliveryDocumentPrintForm()
+            SlipEnv.Show(f)
+            Ctl(Of Ctl_GcColorDate)(f, "txtDenYmdFr").Text = "20261201"
+            Ctl(Of Ctl_GcColorDate)(f, "txtDenYmdTo").Text = "20261231"
+            Ctl(Of Control)(f, "txtDenNoFr").Text = PI_DenNoFr
+            Ctl(Of Control)(f, "txtDenNoTo").Text = PI_DenNoTo
+            Ctl(Of Button)(f, "btnSearch").PerformClick()
+            Ui.PumpFor(50)
+            Return f
+        End Function
+
+        Private Shared Function Sheet(ByVal f As Form) As SheetView
+            Return Ctl(Of FpSpread)(f, "spdBody").ActiveSheet
+        End Function
+
+        ''' <summary>A printer for the dialog's printer lists (this machine has none).</summary>
+        Private Shared Sub GivePrinters(ByVal d As Form)
+            For Each nm As String In New String() {"cboPrinter_Sei", "cboPrinter_Hikae", "cboPrinter_Juryo", "cboPrinter_Seiq", "cboPrinter_Nouhin_Kari", "cboPrinter_Juryo_Kari"}
+                Dim cbo As Ctl_GcColorCombo = Ui.Find(Of Ctl_GcColorCombo)(d, nm)
+                If cbo.Items.Count = 0 Then cbo.AddList("TestPrinter", "TestPrinter")
+                cbo.SelectedIndex = 0
+            Next
+        End Sub
+
+        Private Shared Function DenFl(ByVal PI_DataNo As Integer) As Integer
+            Return CInt(TestEnv.Query("SELECT DEN_FL FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND DATA_NO = @p1", TestEnv.KaiCd, PI_DataNo).Rows(0)(0))
+        End Function
+
+        <Fact>
+        Public Sub Start_FromTheMenusCommandLine_ShowsTheScreen()
+            SlipEnv.AssertStartsFromMenu("DL11")
+        End Sub
+
+        <Fact>
+        Public Sub Search_ListsTheUnissuedBookedSlips()
+            Ui.Run(Sub()
+                       Using drv As New ModalDriver
+                           Dim f As DeliveryDocumentPrintForm = OpenAndSearch()
+                           Assert.Equal("", drv.AllMessages())
+                           Assert.Equal(2, Sheet(f).RowCount)
+                           ' Issued slips leave the 未発行 list and show under 発行済.
+                           TestEnv.Exec("UPDATE D11_URI_HD SET DEN_FL = 1 WHERE KAISYA_CD = @p0 AND DATA_NO = 1101", TestEnv.KaiCd)
+                           Ctl(Of Button)(f, "btnSearch").PerformClick()
+                           Assert.Equal(1, Sheet(f).RowCount)
+                           Ctl(Of RadioButton)(f, "rdoHakkoAlready").Checked = True
+                           Ctl(Of Button)(f, "btnSearch").PerformClick()
+                           Assert.Equal(1, Sheet(f).RowCount)
+                           Assert.True(f.btnF10.Enabled)
+                           SlipEnv.Close(f)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub Search_ReversedRangesAndF10WithoutChecks_GiveTheCodesMessages()
+            Ui.Run(Sub()
+                       Using drv As New ModalDriver
+                           Dim f As DeliveryDocumentPrintForm = OpenAndSearch("1102", "1101")
+                           Ctl(Of Control)(f, "txtDenNoTo").Text = "1102"
+                           Ctl(Of Ctl_GcColorDate)(f, "txtDenYmdFr").Text = "20261231"
+                           Ctl(Of Ctl_GcColorDate)(f, "txtDenYmdTo").Text = "20261201"
+                           Ctl(Of Button)(f, "btnSearch").PerformClick()
+                           Dim dtTo As String = Ctl(Of Ctl_GcColorDate)(f, "txtDenYmdTo").Text
+                           Ctl(Of Ctl_GcColorDate)(f, "txtDenYmdFr").Text = "20261201"
+                           Ctl(Of Ctl_GcColorDate)(f, "txtDenYmdTo").Text = "20261231"
+                           Ctl(Of Button)(f, "btnSearch").PerformClick()
+                           For Each nm As String In New String() {"chkInsatuOn_Sei", "chkInsatuOn_Hikae", "chkInsatuOn_Juryo", "chkInsatuOn_Seiq", "chkInsatuOn_NouhiinKari", "chkInsatuOn_JuryoKari"}
+                               Ctl(Of CheckBox)(f, nm).Checked = False
+                           Next
+                           f.btnF10.PerformClick()
+                           Ctl(Of Button)(f, "btnAllCancel").PerformClick()
+                           f.btnF10.PerformClick()
+                           Ui.PumpFor(100)
+                           ' A 売上日 To before From follows From before the check (so December 31 only: no slips).
+                           Assert.Equal("20261231", dtTo)
+                           Assert.Equal("売上Noの範囲指定が不正です / 集計結果は０件でした。 / 出力チェックのいずれかをONにしてください / 出力対象データが選択されていません　一覧から出力したいデータを選択してください", drv.AllMessages())
+                           SlipEnv.Close(f)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub Detail_OkStoresTheGuidanceAndSearchesAgain()
+            Dim annai As String = "毎度ありがとうございます " & Guid.NewGuid().ToString("N").Substring(0, 6)
+            Ui.Run(Sub()
+                       Using drv As New ModalDriver
+                           Dim f As DeliveryDocumentPrintForm = OpenAndSearch()
+                           drv.When(Of FRM_DL11_002)(
+                               Sub(d)
+                                   GivePrinters(d)
+                                   Ui.Find(Of Control)(d, "txtAnnai").Text = annai
+                                   Ui.Find(Of Button)(d, "btnOk").PerformClick()
+                               End Sub)
+                           Ctl(Of Button)(f, "btnSyosai").PerformClick()
+                           Ui.PumpFor(100)
+                           drv.Check()
+                           Assert.True(drv.ScriptsDone)
+                           Assert.Equal(2, Sheet(f).RowCount)
+                           SlipEnv.Close(f)
+                       End Using
+                   End Sub)
+            Assert.Equal(annai, CStr(TestEnv.Query("SELECT UNYO_VAL FROM C15_UNYO WHERE KAISYA_CD = @p0 AND PG_ID = 'DL11' AND UNYO_KEY = 'ANNAI'", TestEnv.KaiCd).Rows(0)(0)))
+        End Sub
+
+        <Fact>
+        Public Sub Print_FillsTheDeliveryNoteAndMarksTheSlipsIssued()
+            ' F10 prints each checked document to its printer; this machine has none, so the print
+            ' run (PrintData on the chosen slips) and the issue mark are driven as F10 drives them.
+            Dim saved As String = Path.Combine(FK01.gstrMyTmpDirNm, "納品書_test.xlsx")
+            Ui.Run(Sub()
+                       Using drv As New ModalDriver
+                           Dim f As DeliveryDocumentPrintForm = OpenAndSearch()
+                           Dim asm As Assembly = GetType(DeliveryDocumentPrintForm).Assembly
+                           Dim main As Type = asm.GetType("MiteRio.MDL_DL11_Main")
+                           Dim dtDenpyo As DataTable = CType(main.GetField("m_dtDenpyo").GetValue(Nothing), DataTable)
+                           Dim dtOn As DataTable = dtDenpyo.Copy()
+                           main.GetField("m_dtPrintOn").SetValue(Nothing, dtOn)
+                           Dim ds As New DataSet
+                           Dim args() As Object = {ds, ""}
+                           Assert.Equal("0", CInt(asm.GetType("MiteRio.SlipPrintQuery").GetMethod("GetData_Meisai").Invoke(Nothing, args)) & CStr(args(1)))
+                           GetType(DeliveryDocumentPrintForm).GetField("m_nowDocNm", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(f, "納品書")
+                           Dim pargs() As Object = {""}
+                           Dim prt As Integer = CInt(GetType(DeliveryDocumentPrintForm).GetMethod("PrintData", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, pargs))
+                           Assert.Equal("0", prt & CStr(pargs(0)) & drv.AllMessages())
+                           Dim rep As AdvanceSoftware.VBReport.CellReport = Ui.Member(Of AdvanceSoftware.VBReport.CellReport)(f, "XlsxReport1")
+                           rep.GetDocument("納品書").SaveAs(saved)
+                           Dim uargs() As Object = {""}
+                           Assert.Equal(0, CInt(asm.GetType("MiteRio.SlipPrintQuery").GetMethod("UpdateFl_DEN_FL").Invoke(Nothing, uargs)))
+                           Assert.Equal("", drv.AllMessages())
+                           SlipEnv.Close(f)
+                       End Using
+                   End Sub)
+            Assert.Equal(1, DenFl(1101))
+            Assert.Equal(1, DenFl(1102))
+            Using p As New ExcelPackage(New FileInfo(saved))
+                Dim texts As New List(Of String)
+                For Each ws As ExcelWorksheet In p.Workbook.Worksheets
+                    If ws.Dimension Is Nothing Then Continue For
+                    For Each c As ExcelRangeBase In ws.Cells(ws.Dimension.Address)
+                        If c.Value IsNot Nothing Then texts.Add(c.Text)
+                    Next
+                Next
+                Dim all As String = String.Join("|", texts)
+                Assert.Contains("コピー用紙A4", all)
+                Assert.Contains("電動ドリル", all)
+                Assert.Contains("株式会社テスト商店", all)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub F9_WritesTheChosenSlipsLinesToCsv()
+            Dim csv As String = Path.Combine(FK01.gstrMyTmpDirNm, "dl11_" & Guid.NewGuid().ToString("N") & ".csv")
+            Ui.Run(Sub()
+                       Using drv As New ModalDriver
+                           Dim f As DeliveryDocumentPrintForm = OpenAndSearch("1101", "1101")
+                           drv.When(Of FRM_FK31_001)(
+                               Sub(d)
+                                   Ui.Find(Of TextBox)(d, "txtPath").Text = csv
+                                   Ui.Find(Of Button)(d, "btnOut").PerformClick()
+                               End Sub)
+                           f.btnF9.PerformClick()
+                           Ui.PumpFor(100)
+                           drv.Check()
+                           Assert.True(drv.ScriptsDone)
+                           SlipEnv.Close(f)
+                       End Using
+                   End Sub)
+            Dim lines() As String = File.ReadAllLines(csv, Text.Encoding.GetEncoding("shift_jis"))
+            Assert.Equal(3, lines.Length)
+            Assert.StartsWith("""DEN_NO"",""DEN_YMD""", lines(0))
+            Assert.StartsWith("""1101"",""20261201"",""T1001""", lines(1))
+            Assert.Contains("""コピー用紙A4""", lines(1))
+            Assert.Contains("""ボールペン黒""", lines(2))
+        End Sub
+
+        <Fact>
+        Public Sub F7_UploadsTheDeliveryNoteToTheCustomersWebReportUser()
+            Ui.Run(Sub()
+                       Using drv As New ModalDriver
+                           FK01.gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari
+                           Dim f As DeliveryDocumentPrintForm = OpenAndSearch("1101", "1101")
+                           drv.When(Of FRM_DL11_002)(
+                               Sub(d)
+                                   GivePrinters(d)
+                                   Ui.Find(Of CheckBox)(d, "chkWrOn_Sei").Checked = True
+                                   Ui.Find(Of Button)(d, "btnOk").PerformClick()
+                               End Sub)
+                           Ctl(Of Button)(f, "btnSyosai").PerformClick()
+                           f.btnF7.PerformClick()
+                           Ui.PumpFor(100)
+                           drv.Check()
+                           Assert.Equal("電子帳簿「納品書」関連をアップロードしました", String.Join(" / ", drv.Messages.Where(Function(m) Not m.StartsWith("プリンタードライバ"))))
+                           SlipEnv.Close(f)
+                       End Using
+                   End Sub)
+            Dim chobo As DataTable = TestEnv.Query("SELECT USER_NAME, PG_ID, PG_NM, DATA_NO, DEN_NO, FILE_NAME FROM WR_CHOBO WHERE PG_NM = N'納品書'")
+            Assert.Equal(1, chobo.Rows.Count)
+            Assert.Equal("wr_t1001|DL11|納品書|1101|1101", String.Join("|", chobo.Rows(0).ItemArray.Take(5)))
+            Assert.True(File.Exists(Path.Combine(FK01.gstrExeDirNm, "WebReport", "wr_t1001", "納品書", CStr(chobo.Rows(0)("FILE_NAME")))))
+            Assert.Equal(1, DenFl(1101))
+        End Sub
+
+    End Class
+
+End Namespace
