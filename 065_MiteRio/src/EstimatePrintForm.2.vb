@@ -4,7 +4,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 Imports AdvanceSoftware.VBReport
 Partial Public Class EstimatePrintForm
-    Inherits FunctionKeyBaseForm
+    Inherits FRM_COM01_001
 
 #Region "定数定義"
     Private m_chkInsatuOn(2) As Ctl_ColorCheck

@@ -1,5 +1,5 @@
 Partial Public Class EstimatePrintForm
-    Inherits MiteRio.FunctionKeyBaseForm
+    Inherits MiteRio.FRM_COM01_001
 
 #Region "定数定義"
     'スタイル名称

@@ -1,11 +1,9 @@
 Option Explicit On
 
 Partial Public Class EstimatePrintForm
-    Inherits FunctionKeyBaseForm
+    Inherits FRM_COM01_001
 
 #Region "定数"
-    Const C_XLS_SHEET_NM_COMMON As String = ("見積書")
-    Const C_XLS_SHEET_NM_FAX As String = ("FAX送信案内")
 #End Region
 
 #Region "変数"

@@ -8,7 +8,7 @@ Imports System.Collections.Generic
 Imports AdvanceSoftware.VBReport
 
 Partial Public Class EstimatePrintForm
-    Inherits FunctionKeyBaseForm
+    Inherits FRM_COM01_001
 
 #Region "定数定義"
 #End Region

@@ -6,7 +6,7 @@ Imports FarPoint.Win.Spread
 Imports System.IO
 
 Partial Public Class EstimatePrintForm
-    Inherits FunctionKeyBaseForm
+    Inherits FRM_COM01_001
 
 #Region "定数定義"
 

@@ -6,7 +6,7 @@ Imports GrapeCity.Win.Editors.Fields
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class EstimatePrintForm
-    Inherits MiteRio.FunctionKeyBaseForm
+    Inherits MiteRio.FRM_COM01_001
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _

@@ -2,7 +2,7 @@ Imports System.IO
 Imports AdvanceSoftware.VBReport
 
 Partial Public Class EstimatePrintForm
-    Inherits FunctionKeyBaseForm
+    Inherits FRM_COM01_001
 
     '共通の帳票用エクセルテンプレートシート名
 

@@ -322,10 +322,10 @@ Module QuotationReportData
             End If
 
             ' These three conditions apply even when a single quotation number is given.
-            m_JokenSql.AppendLine(" H.MIT_STATE <> " & enmMitState.Entry & " AND ")
+            m_JokenSql.AppendLine(" H.MIT_STATE <> " & CInt(FKDef.genmMitState.KariMitumori) & " AND ")
 
             m_JokenSql.AppendLine(" B.DENKU_CD <> 'C91' AND ")      '余白行印字しない
-            m_JokenSql.AppendLine(" B.LOSS_FL <> " & enmLossFl.Yes & " AND ") '廃材をログから復活
+            m_JokenSql.AppendLine(" B.LOSS_FL <> " & CInt(FKDef.genmMitLossFl.Sittyu) & " AND ") '廃材をログから復活
 
             '見積データNo入力時は他の条件を無視して印字「月次伝票処理」から呼ばれた時
             If .MDataNo <> "" Then
@@ -620,18 +620,18 @@ Module QuotationReportData
 
             ' The tax master is matched by tax code and the sales tax class only. This join has no
             ' company condition.
-            lstrSql.AppendLine(" LEFT JOIN M01_KAZEI_HD AS ZE ON ZE.KAZEI = B.KAZEI_CD AND ZE.ZEIBUN = " & enmZeiBun.Uri & " ")
+            lstrSql.AppendLine(" LEFT JOIN M01_KAZEI_HD AS ZE ON ZE.KAZEI = B.KAZEI_CD AND ZE.ZEIBUN = " & CInt(FKDef.genmZeibun.Uri) & " ")
 
             lstrSql.AppendLine(" LEFT JOIN M70_SIHARAI AS SHA ON SHA.SIHARAI_CD = H.SIHARAI_CD AND SHA.KAISYA_CD = '" & gstrKaiCd & "' ")
             lstrSql.AppendLine(" LEFT JOIN M71_MOKUTEKI AS MOK ON MOK.MOKUTEKI_CD = H.MOKUTEKI_CD AND MOK.KAISYA_CD = '" & gstrKaiCd & "' ")
             ' One master table serves both delivery and return terms. It is joined twice and told
             ' apart by HAIHEN_FL.
             lstrSql.AppendLine(" LEFT JOIN M37_HAIHEN AS HAI ON ")
-            lstrSql.AppendLine("  HAI.HAIHEN_FL = '" & enmHenpenFl.Hai & "' AND ")
+            lstrSql.AppendLine("  HAI.HAIHEN_FL = '" & CInt(FKDef.genmHaihenFl.UriHaitatu) & "' AND ")
             lstrSql.AppendLine("  HAI.HAIHEN_CD = H.HAIT_KBN AND ")
             lstrSql.AppendLine("  HAI.KAISYA_CD = '" & gstrKaiCd & "' ")
             lstrSql.AppendLine(" LEFT JOIN M37_HAIHEN AS HEN ON ")
-            lstrSql.AppendLine("  HEN.HAIHEN_FL = '" & enmHenpenFl.Hen & "' AND ")
+            lstrSql.AppendLine("  HEN.HAIHEN_FL = '" & CInt(FKDef.genmHaihenFl.UriHenkyaku) & "' AND ")
             lstrSql.AppendLine("  HEN.HAIHEN_CD = H.HENK_KBN AND ")
             lstrSql.AppendLine("  HEN.KAISYA_CD = '" & gstrKaiCd & "' ")
 
@@ -639,7 +639,7 @@ Module QuotationReportData
             ' Same line filters as the header search, so lines hidden there are not printed
             ' either.
             lstrSql.AppendLine(" B.DENKU_CD <> 'C91' AND ") '余白行印字しない
-            lstrSql.AppendLine(" B.LOSS_FL <> " & enmLossFl.Yes & " AND ") '廃材をログから復活
+            lstrSql.AppendLine(" B.LOSS_FL <> " & CInt(FKDef.genmMitLossFl.Sittyu) & " AND ") '廃材をログから復活
 
             Dim mitno As String = ""
             ' In list mode the quotation numbers come from m_dtPrintOn. In the other mode the
