@@ -427,3 +427,19 @@ INSERT INTO D13_URI_HENKYAK (KAISYA_CD, HENK_DATA_NO, DATA_NO, MEI_SEQ, HENK_YMD
     ('0001', 48101, 48002, 1, '20261205', 4, '9999'),
     ('0001', 48102, 48003, 1, '20261210', 1, '9999'),
     ('0001', 48103, 48003, 1, '20261212', 2, '9999');
+
+-- [part-007 LU81] 売上一覧表: a customer and its posted sales slips of November 2026 (DATA_NO
+-- 7001..7004): two on credit, one in cash (with the customer name on the slip), one not numbered yet
+INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SIYO_KBN, INPMAN) VALUES
+    ('0001', 'LU8101', N'川崎工務店', N'川崎工務', 1, '9999');
+INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, TOKSK_CD, TOKSK_NM1, JIGYOU_CD, TAN_CD, HAIT_YMD, HAIT_KBN, START_YMD, END_YMD, GENKAKE_FL, KEIJO_FL, INPMAN) VALUES
+    ('0001', 7001, 7001, '20261110', 'LU8101', '', '01', '9999', '20261111', '53', '20261111', '20261120', 1, 1, '9999'),
+    ('0001', 7002, 7002, '20261112', 'LU8101', N'川崎工務店　現場事務所', '01', '9999', '20261112', '53', '20261112', '20261130', 2, 1, '9999'),
+    ('0001', 7003, 7003, '20261120', 'LU8101', '', '01', '9999', '20261121', '53', '20261121', '20261225', 1, 1, '9999'),
+    ('0001', 7004, 0, '20261121', 'LU8101', '', '01', '9999', '20261121', '53', '20261121', '20261225', 1, 1, '9999');
+INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, HIN_NM1, HIN_SYU_CD, SUR, KIN, ZEIOFF, IKKATUZEI, INPMAN) VALUES
+    ('0001', 7001, 1, 1, 'A0001', N'ボールペン　黒', '001', 10, 1000, 1000, 100, '9999'),
+    ('0001', 7001, 2, 2, 'A0002', N'コピー用紙　Ａ４', '001', 2, 1000, 1000, 100, '9999'),
+    ('0001', 7002, 1, 1, 'R0001', N'電動ドリル', '101', 1, 5000, 5000, 500, '9999'),
+    ('0001', 7003, 1, 1, 'R0002', N'高所作業台', '101', 1, 30000, 30000, 3000, '9999'),
+    ('0001', 7004, 1, 1, 'A0001', N'ボールペン　黒', '001', 1, 100, 100, 10, '9999');

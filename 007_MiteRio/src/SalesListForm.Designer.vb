@@ -673,7 +673,7 @@ Partial Class SalesListForm
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 13.0!)
         Me.ClientSize = New System.Drawing.Size(792, 566)
-        Me.Name = "SalesListForm"
+        Me.Name = "FRM_LU81_001"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.pnlFoot.ResumeLayout(False)
         Me.pnlTitle.ResumeLayout(False)

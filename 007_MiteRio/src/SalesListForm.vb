@@ -576,14 +576,15 @@ Public Class SalesListForm
         GetKaisyuYoteiData = -255
         Try
             'メモリー上の印刷条件クラスに検索条件を設定
-            MDL_LU81_Main.m_Joken.DenYmdFr = Trim(Me.txtDenYmdFr.Text)
-            MDL_LU81_Main.m_Joken.DenYmdTo = Trim(Me.txtDenYmdTo.Text)
-            MDL_LU81_Main.m_Joken.HaitYmdFr = Trim(Me.txtHaitYmdFr.Text)
-            MDL_LU81_Main.m_Joken.HaitYmdTo = Trim(Me.txtHaitYmdTo.Text)
-            MDL_LU81_Main.m_Joken.StartYmdFr = Trim(Me.txtStartYmdFr.Text)
-            MDL_LU81_Main.m_Joken.StartYmdTo = Trim(Me.txtStartYmdTo.Text)
-            MDL_LU81_Main.m_Joken.EndYmdFr = Trim(Me.txtEndYmdFr.Text)
-            MDL_LU81_Main.m_Joken.EndYmdTo = Trim(Me.txtEndYmdTo.Text)
+            ' The date boxes show yyyy/MM/dd; the slips keep yyyyMMdd.
+            MDL_LU81_Main.m_Joken.DenYmdFr = Replace(Trim(Me.txtDenYmdFr.Text), "/", "")
+            MDL_LU81_Main.m_Joken.DenYmdTo = Replace(Trim(Me.txtDenYmdTo.Text), "/", "")
+            MDL_LU81_Main.m_Joken.HaitYmdFr = Replace(Trim(Me.txtHaitYmdFr.Text), "/", "")
+            MDL_LU81_Main.m_Joken.HaitYmdTo = Replace(Trim(Me.txtHaitYmdTo.Text), "/", "")
+            MDL_LU81_Main.m_Joken.StartYmdFr = Replace(Trim(Me.txtStartYmdFr.Text), "/", "")
+            MDL_LU81_Main.m_Joken.StartYmdTo = Replace(Trim(Me.txtStartYmdTo.Text), "/", "")
+            MDL_LU81_Main.m_Joken.EndYmdFr = Replace(Trim(Me.txtEndYmdFr.Text), "/", "")
+            MDL_LU81_Main.m_Joken.EndYmdTo = Replace(Trim(Me.txtEndYmdTo.Text), "/", "")
             MDL_LU81_Main.m_Joken.TokskCdFr = Trim(Me.txtTokskCdFr.Text)
             MDL_LU81_Main.m_Joken.TokskCdTo = Trim(Me.txtTokskCdTo.Text)
             ' With no item selected this throws into the Catch, and the search stops with that
