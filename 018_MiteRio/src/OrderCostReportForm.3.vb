@@ -198,7 +198,7 @@ Partial Public Class OrderCostReportForm
             ' shows.
             Try
                 If m_frmSyori Is Nothing = False Then
-                    Call FK01_FncToTopGamen(Me.Handle)
+                    Call FK01_FncToTopGamen(Me.Handle, "")
                     Call m_frmSyori.Close()
                     m_frmSyori = Nothing
                 End If

@@ -790,7 +790,7 @@ Partial Public Class OrderCostReportForm
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 13.0!)
         Me.ClientSize = New System.Drawing.Size(792, 566)
-        Me.Name = "OrderCostReportForm"
+        Me.Name = "FRM_LU51_001"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.pnlFoot.ResumeLayout(False)
         Me.pnlTitle.ResumeLayout(False)

@@ -1,0 +1,199 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports MiteRio
+Imports OfficeOpenXml
+Imports Xunit
+
+Namespace LU51
+
+    ''' <summary>
+    ''' 受注No別原価表 (LU51): one test per job of the screen, driven as a user drives it, on the rows of
+    ''' db/data.sql: order 5101 (line 1 10,000 sold and bought in for 6,000; line 2 1,000 still open)
+    ''' and order 5102 (500, sold in full on 2026/11/12).
+    ''' </summary>
+    <Collection("LU51")>
+    Public Class LU51JobTests
+
+        <Fact>
+        Public Sub Start_FromTheMenusCommandLine_ShowsTheScreen()
+            LU51Screen.Init()
+            Dim exe As String = Path.Combine(FK01.gstrExeDirNm, "FkHb_LU51.exe")
+            Assert.True(File.Exists(exe), exe)
+            TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TL51'", TestEnv.KaiCd)
+            Dim psi As New ProcessStartInfo("mono", """" & exe & """ " & TestEnv.KaiCd & " " & TestEnv.InpMan & " TL51 PCTL51")
+            psi.UseShellExecute = False
+            psi.WorkingDirectory = FK01.gstrExeDirNm
+            psi.EnvironmentVariables("MONO_IOMAP") = "all"
+            Using p As Process = Process.Start(psi)
+                Try
+                    Dim sw As Stopwatch = Stopwatch.StartNew()
+                    Dim shown As Boolean = False
+                    Do While sw.Elapsed.TotalSeconds < 60 AndAlso Not p.HasExited
+                        If TestEnv.Query("SELECT HWND FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TL51' AND PG_ID = 'LU51' AND HWND <> 0", TestEnv.KaiCd).Rows.Count > 0 Then
+                            shown = True
+                            Exit Do
+                        End If
+                        Threading.Thread.Sleep(200)
+                    Loop
+                    Assert.True(shown, "FkHb_LU51.exe did not show its screen" & If(p.HasExited, " (exited " & p.ExitCode & ")", ""))
+                Finally
+                    If Not p.HasExited Then p.Kill()
+                    p.WaitForExit(10000)
+                    TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TL51'", TestEnv.KaiCd)
+                End Try
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub Search_TheFourReportTypes()
+            Ui.Run(Sub()
+                       Using s As New LU51Screen
+                           s.Conditions("5101", "5102")
+                           Dim r As String = s.Search("radJyuNoGokei")
+                           s.Driver.Check()
+                           Assert.Equal("", s.Driver.AllMessages())
+                           Assert.StartsWith("5101/11,000/6,000/5,000 | 5102/500/0/500", r)
+                           Assert.StartsWith("5101-001/10,000/6,000/4,000 | 5101-002/1,000/0/1,000 | 5102-001/500/0/500", s.Search("radJyuLineNoGokei"))
+                           Dim mei As String = s.Search("radJyuNoMeisai")
+                           Assert.Contains("電動ドリル", mei)
+                           Assert.Contains("東京レンタル", mei)
+                           Assert.Contains("6,000", mei)
+                           Dim lineMei As String = s.Search("radJyuLineNoMeisai")
+                           Assert.Contains("5101-002", lineMei)
+                           Assert.Equal("", s.Driver.AllMessages())
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub DetailConditions_SalesInsteadOfOrders_AndDeliveryStatus()
+            Ui.Run(Sub()
+                       Using s As New LU51Screen
+                           s.Conditions("5101", "5102")
+                           s.Search()
+                           ' 売上：仕入, 売上済み and 完納 (every line sold): order 5102 only, with its sales amount.
+                           s.Driver.When(Of FRM_LU51_002)(
+                               Sub(d)
+                                   Ui.Find(Of RadioButton)(d, "radTaihiUri").Checked = True
+                                   Ui.Find(Of RadioButton)(d, "radNouhinSumi").Checked = True
+                                   Ui.Find(Of CheckBox)(d, "chkKanno").Checked = True
+                                   Dim cbo As Ctl_GcColorCombo = Ui.Find(Of Ctl_GcColorCombo)(d, "cboPrinter")
+                                   cbo.AddList("TestPrinter", "TestPrinter")
+                                   cbo.SelectedIndex = cbo.Items.Count - 1
+                                   Ui.PressKey(d, Keys.F5)
+                               End Sub)
+                           s.Ctl(Of Button)("btnSyosai").PerformClick()
+                           Ui.PumpFor(100)
+                           s.Driver.Check()
+                           Assert.True(s.Driver.ScriptsDone, s.Driver.AllMessages())
+                           Assert.True(CBool(LU51Screen.Joken("UriTiahi", Nothing)))
+                           Assert.StartsWith("5102/500/0/500", s.Rows())
+                           Assert.DoesNotContain("5101/", s.Rows())
+                           ' The printer is kept where F10 reads it.
+                           Dim prt As String = ""
+                           Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, s.Form.Name, "ZenkaiPrinterName", prt)
+                           Assert.Equal("TestPrinter", prt)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub DrillDown_StartsTheOrderProgram()
+            Dim exeDir As String = Path.Combine(Path.GetTempPath(), "MiteRio.Tests.LU51.Exe." & Process.GetCurrentProcess().Id)
+            Directory.CreateDirectory(exeDir)
+            Dim argsFile As String = Path.Combine(exeDir, "args.txt")
+            If File.Exists(argsFile) Then File.Delete(argsFile)
+            ' 見積受注入力 (SeldaFen_D06.exe, not built here) stands as a script that writes down its command line.
+            File.WriteAllText(Path.Combine(exeDir, "SeldaFen_D06.exe"), "#!/bin/sh" & vbLf & "echo ""$@"" > '" & argsFile & "'" & vbLf)
+            Process.Start("chmod", "+x """ & Path.Combine(exeDir, "SeldaFen_D06.exe") & """").WaitForExit()
+            Ui.Run(Sub()
+                       Using s As New LU51Screen
+                           s.Conditions("5101", "5102")
+                           s.Search()
+                           Dim binDir As String = FK01.gstrExeDirNm
+                           FK01.gstrExeDirNm = exeDir
+                           Try
+                               TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TLU51'", TestEnv.KaiCd)
+                               Ui.CallPrivate(s.Form, "spdMain_CellDoubleClick", s.Form, New FarPoint.Win.Spread.CellClickEventArgs(Nothing, 0, 1, 0, 0, MouseButtons.Left, False, False))
+                               Ui.Pump(Function() File.Exists(argsFile), 10000, "the order program to start")
+                               Assert.Contains("18001", File.ReadAllText(argsFile))
+                               Assert.StartsWith("0001 9999 TLU51 PCLU51", File.ReadAllText(argsFile))
+                           Finally
+                               FK01.gstrExeDirNm = binDir
+                               TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TLU51'", TestEnv.KaiCd)
+                           End Try
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub Print_FillsTheTemplateAndPreviewsIt()
+            Ui.Run(Sub()
+                       Using s As New LU51Screen
+                           s.Conditions("5101", "5102")
+                           s.Search()
+                           Dim saved As String = Path.Combine(FK01.gstrMyTmpDirNm, "受注No別原価表.xlsx")
+                           For Each f As String In Directory.GetFiles(FK01.gstrMyTmpDirNm, "*.xlsx")
+                               File.Delete(f)
+                           Next
+                           s.Driver.When(Of FRM_COM01_Preview)(Sub(pv) pv.ExcelOutDirect())
+                           s.Form.btnF10.PerformClick()
+                           Ui.PumpFor(100)
+                           s.Driver.Check()
+                           Assert.True(s.Driver.ScriptsDone, s.Driver.AllMessages())
+                           Dim files() As String = Directory.GetFiles(FK01.gstrMyTmpDirNm, "*.xlsx")
+                           Assert.Equal(1, files.Length)
+                           Using pkg As New ExcelPackage(New FileInfo(files(0)))
+                               Dim ws As ExcelWorksheet = pkg.Workbook.Worksheets(1)
+                               Assert.Equal("5101", ws.Cells("B8").Text)
+                               Assert.Equal("相模原設備", ws.Cells("C8").Text)
+                               Assert.Equal("5102", ws.Cells("B9").Text)
+                           End Using
+                           Assert.True(TestEnv.Query("SELECT 1 FROM C16_OPERATION_LOG WHERE PG_ID = 'LU51' AND TANMATU = 'TLU51' AND SYORI = @p0", "印刷").Rows.Count > 0)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub Excel_WritesTheGridAsShown()
+            Ui.Run(Sub()
+                       Using s As New LU51Screen
+                           s.Conditions("5101", "5102")
+                           s.Search("radJyuLineNoGokei")
+                           Dim outPath As String = Path.Combine(FK01.gstrMyTmpDirNm, "原価_" & Guid.NewGuid().ToString("N") & ".xlsx")
+                           Dim tm As New Timer With {.Interval = 50}
+                           AddHandler tm.Tick, Sub()
+                                                   For Each f As Form In Application.OpenForms
+                                                       If f.GetType().Name <> "DialogForm" OrElse Not f.Visible Then Continue For
+                                                       Dim owner As Object = Ui.Member(Of Object)(f, "owner")
+                                                       If Not TypeOf owner Is FileDialog Then Continue For
+                                                       tm.Stop()
+                                                       Ui.Member(Of ComboBox)(owner, "fileNameComboBox").Text = outPath
+                                                       Ui.Member(Of Button)(owner, "openSaveButton").PerformClick()
+                                                       Exit For
+                                                   Next
+                                               End Sub
+                           tm.Start()
+                           s.Form.btnF11.PerformClick()
+                           Ui.PumpFor(100)
+                           tm.Dispose()
+                           s.Driver.Check()
+                           Assert.True(File.Exists(outPath), s.Driver.AllMessages())
+                           Using pkg As New ExcelPackage(New FileInfo(outPath))
+                               Dim ws As ExcelWorksheet = pkg.Workbook.Worksheets(1)
+                               Dim all As New List(Of String)
+                               For r As Integer = 1 To ws.Dimension.End.Row
+                                   For c As Integer = 1 To ws.Dimension.End.Column
+                                       all.Add(ws.Cells(r, c).Text)
+                                   Next
+                               Next
+                               Assert.Contains("5101-002", all)
+                               Assert.Contains("相模原設備", all)
+                           End Using
+                       End Using
+                   End Sub)
+        End Sub
+
+    End Class
+
+End Namespace
