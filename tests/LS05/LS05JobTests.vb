@@ -100,19 +100,31 @@ Namespace LS05
 
         <Fact>
         Public Sub DrillDown_StartsThePurchaseSlipProgram()
+            ' The slip program (FkHb_D31.exe, not built here) stands as a script in a folder of the test's own,
+            ' the current folder that the program is started from, and writes down its command line.
+            Dim exeDir As String = Path.Combine(Path.GetTempPath(), "MiteRio.Tests.LS05.Exe." & Process.GetCurrentProcess().Id)
+            Directory.CreateDirectory(exeDir)
+            Dim argsFile As String = Path.Combine(exeDir, "args.txt")
+            If File.Exists(argsFile) Then File.Delete(argsFile)
+            File.WriteAllText(Path.Combine(exeDir, "FkHb_D31.exe"), "#!/bin/sh" & vbLf & "echo ""$@"" > '" & argsFile & "'" & vbLf)
+            Process.Start("chmod", "+x """ & Path.Combine(exeDir, "FkHb_D31.exe") & """").WaitForExit()
             Ui.Run(Sub()
                        Using s As New LS05Screen
                            s.Dates("20261201", "20261215")
                            s.Search()
-                           TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TLS05' AND PG_ID = 'D31'", TestEnv.KaiCd)
-                           Ui.CallPrivate(s.Form, "spdMain_CellDoubleClick", s.Form, New FarPoint.Win.Spread.CellClickEventArgs(Nothing, 0, 2, 0, 0, MouseButtons.Left, False, False))
-                           Ui.PumpFor(100)
-                           ' The slip program is registered for this terminal, then started with the
-                           ' slip's key; FkHb_D31.exe is not built here, so its start fails and says so.
+                           TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TLS05'", TestEnv.KaiCd)
+                           Dim cwd As String = Environment.CurrentDirectory
+                           Environment.CurrentDirectory = exeDir
+                           Try
+                               Ui.CallPrivate(s.Form, "spdMain_CellDoubleClick", s.Form, New FarPoint.Win.Spread.CellClickEventArgs(Nothing, 0, 2, 0, 0, MouseButtons.Left, False, False))
+                               Ui.Pump(Function() File.Exists(argsFile), 10000, "the slip program to start")
+                           Finally
+                               Environment.CurrentDirectory = cwd
+                           End Try
+                           ' Registered for this terminal, then started on the not-returned slip for correction.
                            Assert.Equal(1, TestEnv.Query("SELECT PG_ID FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TLS05' AND PG_ID = 'D31'", TestEnv.KaiCd).Rows.Count)
-                           Assert.Contains("Cannot find the specified file", s.Driver.AllMessages())
-                           Assert.True(s.Form.Enabled)
-                           TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TLS05' AND PG_ID = 'D31'", TestEnv.KaiCd)
+                           Assert.Equal("0001 9999 TLS05 PCLS05 0 即時修正 53001", File.ReadAllText(argsFile).Trim())
+                           TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TLS05'", TestEnv.KaiCd)
                        End Using
                    End Sub)
         End Sub

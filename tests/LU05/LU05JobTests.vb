@@ -100,19 +100,31 @@ Namespace LU05
 
         <Fact>
         Public Sub DrillDown_StartsTheSalesSlipProgram()
+            ' The slip program (SeldaFen_D11.exe, not built here) stands as a script in a folder of the test's own,
+            ' the current folder that the program is started from, and writes down its command line.
+            Dim exeDir As String = Path.Combine(Path.GetTempPath(), "MiteRio.Tests.LU05.Exe." & Process.GetCurrentProcess().Id)
+            Directory.CreateDirectory(exeDir)
+            Dim argsFile As String = Path.Combine(exeDir, "args.txt")
+            If File.Exists(argsFile) Then File.Delete(argsFile)
+            File.WriteAllText(Path.Combine(exeDir, "SeldaFen_D11.exe"), "#!/bin/sh" & vbLf & "echo ""$@"" > '" & argsFile & "'" & vbLf)
+            Process.Start("chmod", "+x """ & Path.Combine(exeDir, "SeldaFen_D11.exe") & """").WaitForExit()
             Ui.Run(Sub()
                        Using s As New LU05Screen
                            s.Dates("20261201", "20261215")
                            s.Search()
-                           TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TLU05' AND PG_ID = 'D11'", TestEnv.KaiCd)
-                           Ui.CallPrivate(s.Form, "spdMain_CellDoubleClick", s.Form, New FarPoint.Win.Spread.CellClickEventArgs(Nothing, 0, 2, 0, 0, MouseButtons.Left, False, False))
-                           Ui.PumpFor(100)
-                           ' The sales slip program (売上入力) is registered for this terminal, then started with the
-                           ' slip's key; SeldaFen_D11.exe is not built here, so its start fails and says so.
+                           TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TLU05'", TestEnv.KaiCd)
+                           Dim cwd As String = Environment.CurrentDirectory
+                           Environment.CurrentDirectory = exeDir
+                           Try
+                               Ui.CallPrivate(s.Form, "spdMain_CellDoubleClick", s.Form, New FarPoint.Win.Spread.CellClickEventArgs(Nothing, 0, 2, 0, 0, MouseButtons.Left, False, False))
+                               Ui.Pump(Function() File.Exists(argsFile), 10000, "the slip program to start")
+                           Finally
+                               Environment.CurrentDirectory = cwd
+                           End Try
+                           ' Registered for this terminal, then started on the not-returned slip for correction.
                            Assert.Equal(1, TestEnv.Query("SELECT PG_ID FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TLU05' AND PG_ID = 'D11'", TestEnv.KaiCd).Rows.Count)
-                           Assert.Contains("Cannot find the specified file", s.Driver.AllMessages())
-                           Assert.True(s.Form.Enabled)
-                           TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TLU05' AND PG_ID = 'D11'", TestEnv.KaiCd)
+                           Assert.Equal("0001 9999 TLU05 PCLU05 0 即時修正 48001", File.ReadAllText(argsFile).Trim())
+                           TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TLU05'", TestEnv.KaiCd)
                        End Using
                    End Sub)
         End Sub
