@@ -1,100 +1,31 @@
-Imports System.IO
-Imports System.Windows.Forms
-Imports FarPoint.Win.Spread
 Imports MiteRio
 
 Namespace LS05
 
-    ''' <summary>
-    ''' 仕入返却一覧表 (LS05) as FkHb_LS05.exe shows it after FK01_Initialize (company 0001, login
-    ''' 9999, a terminal of the tests TLS05; templates from the build's Xls folder, settings and output
-    ''' in a temporary folder), with its controls found by name and a ModalDriver for its messages and
-    ''' dialogs. The rows are those of db/data.sql (DATA_NO 53001..53003).
-    ''' </summary>
+    ''' <summary>仕入返却一覧表 (LS05) on the rows of db/data.sql (supplier LS0501, DATA_NO 53001..53003).</summary>
     Public NotInheritable Class LS05Screen
-        Implements IDisposable
-
-        Private Shared s_work As String
-        Private Shared s_main As Com01
-        Private ReadOnly m_pgId As String = FK01.gstrPgID
-
-        Public ReadOnly Form As SupplierReturnListForm
-        Public ReadOnly Driver As New ModalDriver
-
-        Public Shared Sub Init()
-            If s_work Is Nothing Then
-                s_work = Path.Combine(Path.GetTempPath(), "MiteRio.Tests.LS05." & Process.GetCurrentProcess().Id)
-                Directory.CreateDirectory(s_work)
-            End If
-            TestEnv.SetStartValues("TLS05", "PCLS05", "LS05", TestEnv.BinDir, s_work)
-            FK01.gstrMyPgIniFullPath = Path.Combine(FK01.gstrMyRegDirNm, "FkHb_LS05.ini")
-            If File.Exists(FK01.gstrMyPgIniFullPath) Then File.Delete(FK01.gstrMyPgIniFullPath)
-            If s_main Is Nothing Then s_main = TestEnv.Connect()
-            FK01.gcnnMain = s_main
-            TestEnv.ReadCompany()
-            FK01.gstrPgNm = "仕入返却一覧表"
-        End Sub
+        Inherits ReturnListScreen(Of SupplierReturnListForm)
 
         Public Sub New()
-            Init()
-            Form = New SupplierReturnListForm()
-            Form.Show()
-            Ui.Pump(Function() Form.Visible AndAlso Form.IsHandleCreated, 10000, "the screen to show")
-            Ui.PumpFor(100)
+            MyBase.New("LS05", "仕入返却一覧表", "txtSirskCd", "LS0501", "NotReturnedCheck")
         End Sub
 
-        Public Function Ctl(Of T As Control)(ByVal PI_Name As String) As T
-            Return Ui.Find(Of T)(Form, PI_Name)
+    End Class
+
+    ''' <summary>仕入返却一覧表 (LS05): the return list's jobs on purchases; the drill-down starts 仕入入力 (D31).</summary>
+    <Xunit.Collection("LS05")>
+    Public Class LS05Tests
+        Inherits ReturnListTests(Of SupplierReturnListForm, SupplierReturnDetailForm)
+
+        Protected Overrides Function NewScreen() As ReturnListScreen(Of SupplierReturnListForm)
+            Return New LS05Screen()
         End Function
-
-        Public ReadOnly Property Sheet As SheetView
-            Get
-                Return Ctl(Of FpSpread)("spdMain").ActiveSheet
-            End Get
-        End Property
-
-        ''' <summary>The return-date range typed as the user types it (yyyyMMdd), supplier LS0501.</summary>
-        Public Sub Dates(ByVal PI_Fr As String, ByVal PI_To As String)
-            Ctl(Of Control)("txtHenkYmdFr").Text = PI_Fr
-            Ctl(Of Control)("txtHenkYmdTo").Text = PI_To
-            ' The supplier of db/data.sql's rows (other parts' slips stay out of the list).
-            Ctl(Of Control)("txtSirskCd").Text = "LS0501"
-        End Sub
-
-        Public Sub Statuses(ByVal PI_Mi As Boolean, ByVal PI_Ichibu As Boolean, ByVal PI_All As Boolean)
-            Ctl(Of CheckBox)("NotReturnedCheck").Checked = PI_Mi
-            Ctl(Of CheckBox)("chkIchibuHen").Checked = PI_Ichibu
-            Ctl(Of CheckBox)("chkAllHen").Checked = PI_All
-        End Sub
-
-        ''' <summary>集計 (F1): the list as "status/slip/date/qty" per grid row.</summary>
-        Public Function Search() As String
-            Ctl(Of Button)("btnSearch").PerformClick()
-            Ui.PumpFor(100)
-            Return Rows()
-        End Function
-
-        Public Function Rows() As String
-            Dim parts As New List(Of String)
-            If Not Ctl(Of FpSpread)("spdMain").Visible Then Return ""
-            For r As Integer = 0 To Sheet.RowCount - 1
-                parts.Add(Sheet.Cells(r, 2).Text & "/" & Sheet.Cells(r, 3).Text & "/" & Sheet.Cells(r, 18).Text & "/" & Sheet.Cells(r, 19).Text)
-            Next
-            Return String.Join(" ", parts)
-        End Function
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Try
-                If Not Form.IsDisposed Then
-                    Form.Close()
-                    Ui.PumpFor(50)
-                    Form.Dispose()
-                End If
-            Finally
-                Driver.Dispose()
-                FK01.gstrPgID = m_pgId
-            End Try
-        End Sub
+        Protected Overrides ReadOnly Property PgID As String = "LS05"
+        Protected Overrides ReadOnly Property PgNm As String = "仕入返却一覧表"
+        Protected Overrides ReadOnly Property Slip As String = "53"
+        Protected Overrides ReadOnly Property PartnerRm As String = "東京レンタル"
+        Protected Overrides ReadOnly Property SlipPgID As String = "D31"
+        Protected Overrides ReadOnly Property SlipExe As String = "FkHb_D31.exe"
 
     End Class
 

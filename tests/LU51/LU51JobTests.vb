@@ -16,32 +16,7 @@ Namespace LU51
 
         <Fact>
         Public Sub Start_FromTheMenusCommandLine_ShowsTheScreen()
-            LU51Screen.Init()
-            Dim exe As String = Path.Combine(FK01.gstrExeDirNm, "FkHb_LU51.exe")
-            Assert.True(File.Exists(exe), exe)
-            TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TL51'", TestEnv.KaiCd)
-            Dim psi As New ProcessStartInfo("mono", """" & exe & """ " & TestEnv.KaiCd & " " & TestEnv.InpMan & " TL51 PCTL51")
-            psi.UseShellExecute = False
-            psi.WorkingDirectory = FK01.gstrExeDirNm
-            psi.EnvironmentVariables("MONO_IOMAP") = "all"
-            Using p As Process = Process.Start(psi)
-                Try
-                    Dim sw As Stopwatch = Stopwatch.StartNew()
-                    Dim shown As Boolean = False
-                    Do While sw.Elapsed.TotalSeconds < 60 AndAlso Not p.HasExited
-                        If TestEnv.Query("SELECT HWND FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TL51' AND PG_ID = 'LU51' AND HWND <> 0", TestEnv.KaiCd).Rows.Count > 0 Then
-                            shown = True
-                            Exit Do
-                        End If
-                        Threading.Thread.Sleep(200)
-                    Loop
-                    Assert.True(shown, "FkHb_LU51.exe did not show its screen" & If(p.HasExited, " (exited " & p.ExitCode & ")", ""))
-                Finally
-                    If Not p.HasExited Then p.Kill()
-                    p.WaitForExit(10000)
-                    TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TL51'", TestEnv.KaiCd)
-                End Try
-            End Using
+            ListPrograms.AssertStartsFromTheMenu("LU51", "ML51")
         End Sub
 
         <Fact>
@@ -99,13 +74,8 @@ Namespace LU51
 
         <Fact>
         Public Sub DrillDown_StartsTheOrderProgram()
-            Dim exeDir As String = Path.Combine(Path.GetTempPath(), "MiteRio.Tests.LU51.Exe." & Process.GetCurrentProcess().Id)
-            Directory.CreateDirectory(exeDir)
-            Dim argsFile As String = Path.Combine(exeDir, "args.txt")
-            If File.Exists(argsFile) Then File.Delete(argsFile)
-            ' 見積受注入力 (SeldaFen_D06.exe, not built here) stands as a script that writes down its command line.
-            File.WriteAllText(Path.Combine(exeDir, "SeldaFen_D06.exe"), "#!/bin/sh" & vbLf & "echo ""$@"" > '" & argsFile & "'" & vbLf)
-            Process.Start("chmod", "+x """ & Path.Combine(exeDir, "SeldaFen_D06.exe") & """").WaitForExit()
+            ' 見積受注入力 is started from the program folder (gstrExeDirNm), here one of the test's own.
+            Dim exeDir As String = ListPrograms.SlipProgram("SeldaFen_D06.exe")
             Ui.Run(Sub()
                        Using s As New LU51Screen
                            s.Conditions("5101", "5102")
@@ -115,9 +85,9 @@ Namespace LU51
                            Try
                                TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TLU51'", TestEnv.KaiCd)
                                Ui.CallPrivate(s.Form, "spdMain_CellDoubleClick", s.Form, New FarPoint.Win.Spread.CellClickEventArgs(Nothing, 0, 1, 0, 0, MouseButtons.Left, False, False))
-                               Ui.Pump(Function() File.Exists(argsFile), 10000, "the order program to start")
-                               Assert.Contains("18001", File.ReadAllText(argsFile))
-                               Assert.StartsWith("0001 9999 TLU51 PCLU51", File.ReadAllText(argsFile))
+                               Dim args As String = ListPrograms.SlipProgramArgs(exeDir)
+                               Assert.StartsWith("0001 9999 TLU51 PCLU51", args)
+                               Assert.Contains("18001", args)
                            Finally
                                FK01.gstrExeDirNm = binDir
                                TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TLU51'", TestEnv.KaiCd)
@@ -161,22 +131,7 @@ Namespace LU51
                            s.Conditions("5101", "5102")
                            s.Search("radJyuLineNoGokei")
                            Dim outPath As String = Path.Combine(FK01.gstrMyTmpDirNm, "原価_" & Guid.NewGuid().ToString("N") & ".xlsx")
-                           Dim tm As New Timer With {.Interval = 50}
-                           AddHandler tm.Tick, Sub()
-                                                   For Each f As Form In Application.OpenForms
-                                                       If f.GetType().Name <> "DialogForm" OrElse Not f.Visible Then Continue For
-                                                       Dim owner As Object = Ui.Member(Of Object)(f, "owner")
-                                                       If Not TypeOf owner Is FileDialog Then Continue For
-                                                       tm.Stop()
-                                                       Ui.Member(Of ComboBox)(owner, "fileNameComboBox").Text = outPath
-                                                       Ui.Member(Of Button)(owner, "openSaveButton").PerformClick()
-                                                       Exit For
-                                                   Next
-                                               End Sub
-                           tm.Start()
-                           s.Form.btnF11.PerformClick()
-                           Ui.PumpFor(100)
-                           tm.Dispose()
+                           ListPrograms.WithSaveDialog(outPath, Sub() s.Form.btnF11.PerformClick())
                            s.Driver.Check()
                            Assert.True(File.Exists(outPath), s.Driver.AllMessages())
                            Using pkg As New ExcelPackage(New FileInfo(outPath))

@@ -1,39 +1,21 @@
-Imports System.IO
 Imports System.Windows.Forms
 Imports FarPoint.Win.Spread
 Imports MiteRio
 
 Namespace LU51
 
-    ''' <summary>
-    ''' 受注No別原価表 (LU51) as FkHb_LU51.exe shows it after FK01_Initialize (company 0001, login 9999,
-    ''' a terminal of the tests TLU51; templates from the build's Xls folder, settings and output in a
-    ''' temporary folder), with its controls found by name and a ModalDriver for its messages and
-    ''' dialogs. The rows are those of db/data.sql (customer LU5101's orders 5101 and 5102).
-    ''' </summary>
+    ''' <summary>受注No別原価表 (LU51) on the rows of db/data.sql (customer LU5101's orders 5101 and 5102).</summary>
     Public NotInheritable Class LU51Screen
-        Implements IDisposable
+        Inherits ListScreen(Of OrderCostReportForm)
 
-        Private Shared s_work As String
-        Private Shared s_main As Com01
-        Private ReadOnly m_pgId As String = FK01.gstrPgID
-
-        Public ReadOnly Form As OrderCostReportForm
-        Public ReadOnly Driver As New ModalDriver
-
+        ''' <summary>SetUp of ListScreen; the search conditions start from their Initialize.</summary>
         Public Shared Sub Init()
-            If s_work Is Nothing Then
-                s_work = Path.Combine(Path.GetTempPath(), "MiteRio.Tests.LU51." & Process.GetCurrentProcess().Id)
-                Directory.CreateDirectory(s_work)
-            End If
-            TestEnv.SetStartValues("TLU51", "PCLU51", "LU51", TestEnv.BinDir, s_work)
-            FK01.gstrMyPgIniFullPath = Path.Combine(FK01.gstrMyRegDirNm, "FkHb_LU51.ini")
-            If File.Exists(FK01.gstrMyPgIniFullPath) Then File.Delete(FK01.gstrMyPgIniFullPath)
-            If s_main Is Nothing Then s_main = TestEnv.Connect()
-            FK01.gcnnMain = s_main
-            TestEnv.ReadCompany()
-            FK01.gstrPgNm = "受注No別原価表"
+            SetUp("LU51", "受注No別原価表")
             Joken("Initialize", Nothing)
+        End Sub
+
+        Public Sub New()
+            MyBase.New("LU51", "受注No別原価表", True)
         End Sub
 
         ''' <summary>
@@ -58,24 +40,6 @@ Namespace LU51
             Return f.GetValue(boxed)
         End Function
 
-        Public Sub New()
-            Init()
-            Form = New OrderCostReportForm()
-            Form.Show()
-            Ui.Pump(Function() Form.Visible AndAlso Form.IsHandleCreated, 10000, "the screen to show")
-            Ui.PumpFor(100)
-        End Sub
-
-        Public Function Ctl(Of T As Control)(ByVal PI_Name As String) As T
-            Return Ui.Find(Of T)(Form, PI_Name)
-        End Function
-
-        Public ReadOnly Property Sheet As SheetView
-            Get
-                Return Ctl(Of FpSpread)("spdMain").ActiveSheet
-            End Get
-        End Property
-
         ''' <summary>The order-No range, the order-date range (yyyyMMdd) and customer LU5101, as typed.</summary>
         Public Sub Conditions(ByVal PI_NoFr As String, ByVal PI_NoTo As String, Optional ByVal PI_YmdFr As String = "", Optional ByVal PI_YmdTo As String = "")
             Ctl(Of Control)("txtJyuNoFr").Text = PI_NoFr
@@ -96,7 +60,7 @@ Namespace LU51
         ''' <summary>A total sheet as "No/amount/purchase/profit" per row, a detail sheet as its cell texts.</summary>
         Public Function Rows() As String
             Dim parts As New List(Of String)
-            If Not Ctl(Of FpSpread)("spdMain").Visible Then Return ""
+            If Not Listed Then Return ""
             For r As Integer = 0 To Sheet.RowCount - 1
                 If Sheet Is Ctl(Of FpSpread)("spdMain").Sheets(0) Then
                     parts.Add(Sheet.Cells(r, 1).Text & "/" & Sheet.Cells(r, 6).Text & "/" & Sheet.Cells(r, 7).Text & "/" & Sheet.Cells(r, 8).Text)
@@ -110,19 +74,6 @@ Namespace LU51
             Next
             Return String.Join(" | ", parts)
         End Function
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Try
-                If Not Form.IsDisposed Then
-                    Form.Close()
-                    Ui.PumpFor(50)
-                    Form.Dispose()
-                End If
-            Finally
-                Driver.Dispose()
-                FK01.gstrPgID = m_pgId
-            End Try
-        End Sub
 
     End Class
 

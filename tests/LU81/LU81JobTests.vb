@@ -18,32 +18,7 @@ Namespace LU81
 
         <Fact>
         Public Sub Start_FromTheMenusCommandLine_ShowsTheScreen()
-            LU81Screen.Init()
-            Dim exe As String = Path.Combine(FK01.gstrExeDirNm, "FkHb_LU81.exe")
-            Assert.True(File.Exists(exe), exe)
-            TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TL1'", TestEnv.KaiCd)
-            Dim psi As New ProcessStartInfo("mono", """" & exe & """ " & TestEnv.KaiCd & " " & TestEnv.InpMan & " TL1 PCTL1")
-            psi.UseShellExecute = False
-            psi.WorkingDirectory = FK01.gstrExeDirNm
-            psi.EnvironmentVariables("MONO_IOMAP") = "all"
-            Using p As Process = Process.Start(psi)
-                Try
-                    Dim sw As Stopwatch = Stopwatch.StartNew()
-                    Dim shown As Boolean = False
-                    Do While sw.Elapsed.TotalSeconds < 60 AndAlso Not p.HasExited
-                        If TestEnv.Query("SELECT HWND FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TL1' AND PG_ID = 'LU81' AND HWND <> 0", TestEnv.KaiCd).Rows.Count > 0 Then
-                            shown = True
-                            Exit Do
-                        End If
-                        Threading.Thread.Sleep(200)
-                    Loop
-                    Assert.True(shown, "FkHb_LU81.exe did not show its screen" & If(p.HasExited, " (exited " & p.ExitCode & ")", ""))
-                Finally
-                    If Not p.HasExited Then p.Kill()
-                    p.WaitForExit(10000)
-                    TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TL1'", TestEnv.KaiCd)
-                End Try
-            End Using
+            ListPrograms.AssertStartsFromTheMenu("LU81", "ML81")
         End Sub
 
         <Fact>
@@ -66,14 +41,8 @@ Namespace LU81
 
         <Fact>
         Public Sub DrillDown_StartsTheSalesSlipProgram()
-            ' 売上入力 (FkHb_D11.exe, not built here) stands as a script in a program folder of the
-            ' test's own that writes down the command line it was started with.
-            Dim exeDir As String = Path.Combine(Path.GetTempPath(), "MiteRio.Tests.LU81.Exe." & Process.GetCurrentProcess().Id)
-            Directory.CreateDirectory(exeDir)
-            Dim argsFile As String = Path.Combine(exeDir, "args.txt")
-            If File.Exists(argsFile) Then File.Delete(argsFile)
-            File.WriteAllText(Path.Combine(exeDir, "FkHb_D11.exe"), "#!/bin/sh" & vbLf & "echo ""$@"" > '" & argsFile & "'" & vbLf)
-            Process.Start("chmod", "+x """ & Path.Combine(exeDir, "FkHb_D11.exe") & """").WaitForExit()
+            ' 売上入力 is started from the program folder (gstrExeDirNm), here one of the test's own.
+            Dim exeDir As String = ListPrograms.SlipProgram("FkHb_D11.exe")
             Ui.Run(Sub()
                        LU81Screen.Init()
                        Dim binDir As String = FK01.gstrExeDirNm
@@ -84,11 +53,9 @@ Namespace LU81
                                s.Search()
                                TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TLU81' AND PG_ID = 'D11'", TestEnv.KaiCd)
                                Ui.CallPrivate(s.Form, "spdMain_CellDoubleClick", s.Form, New FarPoint.Win.Spread.CellClickEventArgs(Nothing, 0, 2, 0, 0, MouseButtons.Left, False, False))
-                               Ui.Pump(Function() File.Exists(argsFile), 10000, "the slip program to start")
-                               Ui.PumpFor(100)
-                               ' 売上入力 is registered for this terminal and started on the slip for correction.
+                               ' Registered for this terminal and started on the slip for correction.
+                               Assert.Equal("0001 9999 TLU81 PCLU81 0 即時修正 7001", ListPrograms.SlipProgramArgs(exeDir))
                                Assert.Equal(1, TestEnv.Query("SELECT PG_ID FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TLU81' AND PG_ID = 'D11'", TestEnv.KaiCd).Rows.Count)
-                               Assert.Equal("0001 9999 TLU81 PCLU81 0 即時修正 7001", File.ReadAllText(argsFile).Trim())
                                TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TLU81' AND PG_ID = 'D11'", TestEnv.KaiCd)
                            End Using
                        Finally
@@ -128,22 +95,7 @@ Namespace LU81
                            s.Conditions("20261101", "20261130")
                            s.Search()
                            Dim outPath As String = Path.Combine(FK01.gstrMyTmpDirNm, "一覧_" & Guid.NewGuid().ToString("N") & ".xlsx")
-                           Dim tm As New Timer With {.Interval = 50}
-                           AddHandler tm.Tick, Sub()
-                                                   For Each f As Form In Application.OpenForms
-                                                       If f.GetType().Name <> "DialogForm" OrElse Not f.Visible Then Continue For
-                                                       Dim owner As Object = Ui.Member(Of Object)(f, "owner")
-                                                       If Not TypeOf owner Is FileDialog Then Continue For
-                                                       tm.Stop()
-                                                       Ui.Member(Of ComboBox)(owner, "fileNameComboBox").Text = outPath
-                                                       Ui.Member(Of Button)(owner, "openSaveButton").PerformClick()
-                                                       Exit For
-                                                   Next
-                                               End Sub
-                           tm.Start()
-                           s.Form.btnF11.PerformClick()
-                           Ui.PumpFor(100)
-                           tm.Dispose()
+                           ListPrograms.WithSaveDialog(outPath, Sub() s.Form.btnF11.PerformClick())
                            s.Driver.Check()
                            Assert.True(File.Exists(outPath), s.Driver.AllMessages())
                            Using pkg As New ExcelPackage(New FileInfo(outPath))
