@@ -50,6 +50,12 @@ Namespace LU82
                                Assert.Equal(lines.Length - 1, pkg.Workbook.Worksheets(1).Dimension.End.Row)
                            End Using
                            Assert.True(TestEnv.Query("SELECT 1 FROM C16_OPERATION_LOG WHERE PG_ID = 'LU82' AND TANMATU = 'TLU82' AND SYORI = @p0", "エクセル").Rows.Count > 0)
+                           ' Closing keeps the chosen file for the next export.
+                           s.Form.Close()
+                           Ui.PumpFor(50)
+                           Dim kept As String = ""
+                           Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, s.Form.Name, "ZenkaiFilePath", kept)
+                           Assert.Equal(outPath, kept)
                        End Using
                    End Sub)
         End Sub
