@@ -193,7 +193,7 @@ Public Class FRM_COM01_001
                 .Name = "btnF" & CStr(i + 5)
                 .Size = New System.Drawing.Size(C_BTN_WIDTH, C_BTN_HEIGHT)
                 .TabIndex = i
-                .TabStop = False
+                .TabStop = True
                 .Text = texts(i)
                 .UseVisualStyleBackColor = False
             End With
