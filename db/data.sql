@@ -314,3 +314,16 @@ INSERT INTO C12_PROGRAM (PG_ID, PG_NM, KYOKA_KBN, HAITA_KEY) VALUES
  ('C02', N'ライセンス追加・延長', 127, ''), ('C16', N'操作ログ照会', 127, ''),
  ('C83', N'奉行i仕訳データ作成', 127, ''), ('C84', N'会計大臣仕訳データ作成', 127, ''),
  ('F23', N'奉行i連携設定', 127, ''), ('F24', N'会計大臣連携設定', 127, '');
+
+-- [part-085 M59] セット品登録: set products (not stock-managed), a set with two components, an
+-- expense item that may not be a set, and a free set code to copy to.
+INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_KM, HIN_NM, HIN_NM2, HIN_RM, JIGYOU_CD, SOUKO_CD, HIN_SYU_CD, SYOKEIHI_FL, ZAIKO_YOUHI, KAZEI_URICD, KAZEI_SIRCD, TANI_NM, HURI_TNK_NUKI, HURI_TNK_KOMI, SET_OYAKO_FL, SIYO_KBN, INPMAN) VALUES
+    ('0001', 'S0001', N'ｼﾞﾑﾖｳﾋﾝｾｯﾄ', N'事務用品セット', '', N'事務用品セット', '01', '0001', '001', 0, 0, '110', '210', N'組', 900, 990, 1, 1, '9999'),
+    ('0001', 'S0002', N'ｼﾝｼﾞﾑﾖｳﾋﾝｾｯﾄ', N'新事務用品セット', '', N'新事務用品セット', '01', '0001', '001', 0, 0, '110', '210', N'組', 1000, 1100, 0, 1, '9999'),
+    ('0001', 'E0001', N'ｿｳﾘｮｳ', N'送料', '', N'送料', '01', '0001', '001', 1, 0, '110', '210', N'式', 1000, 1100, 0, 1, '9999');
+UPDATE M52_HIN SET SET_OYAKO_FL = 2 WHERE KAISYA_CD = '0001' AND HIN_CD IN ('A0001', 'A0002');
+INSERT INTO M59_KOUSEI_HIN_H (KAISYA_CD, KANSEIHIN_CD, KOUSEIHIN_FL, INPMAN, CNTER) VALUES
+    ('0001', 'S0001', 2, '9999', 0);
+INSERT INTO M60_KOUSEI_HIN_B (KAISYA_CD, KANSEIHIN_CD, LINE_NO, KOUSEIHIN_FL, HIN_CD, KOUSEI_SUR, INPMAN) VALUES
+    ('0001', 'S0001', 1, 2, 'A0001', 2, '9999'),
+    ('0001', 'S0001', 2, 2, 'A0002', 1, '9999');
