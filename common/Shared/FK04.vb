@@ -879,7 +879,7 @@ P_EXIT:
     ''' <param name="PI_SelectOn">選定するする場合はTrueを指定します。</param>
     ''' <param name="PI_DefaultIndex">デフォルトのインデックスを指定します。</param>
     ''' <returns>値がない場合は-1、エラーの場合も-1を返します。</returns>
-    Public Function FK04_GetComboSelectIndex(ByRef PO_CboBox As Object, ByVal PI_Value As String, ByVal PI_SelectOn As Boolean, Optional ByVal PI_DefaultIndex As Integer = -1, Optional ByVal PI_TagOrText As Integer = 0) As Integer
+    Public Function FK04_GetComboSelectIndex(ByRef PO_CboBox As Object, ByVal PI_Value As String, Optional ByVal PI_SelectOn As Boolean = True, Optional ByVal PI_DefaultIndex As Integer = -1, Optional ByVal PI_TagOrText As Integer = 0) As Integer
 
         ' Returns the index of the first item whose Tag (PI_TagOrText = 0) or Text (any other
         ' value) equals PI_Value, with both sides trimmed. Later duplicates are never reached, and
