@@ -6,6 +6,7 @@ set -euo pipefail
 cd "$(dirname "$0")"
 [ -f bin/MiteRio.Common.dll ] || dotnet build MiteRio.sln -nologo -v:q -clp:ErrorsOnly
 bash tools/db.sh
+source tools/printer.sh
 export MONO_IOMAP=all
 cd bin
 run=(mono FkHb_C00.exe 0001 9999 T01 PC01)
