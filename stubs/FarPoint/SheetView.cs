@@ -472,7 +472,12 @@ namespace FarPoint.Win.Spread
 
         public void AddSelection(int row, int column, int rowCount, int columnCount) => Selection.AddSelection(row, column, rowCount, columnCount);
 
-        public void RemoveSelection(int row, int column, int rowCount, int columnCount) => Selection.RemoveSelection(row, column, rowCount, columnCount);
+        /// <summary>In the row-selecting modes (MultiSelect, ExtendedSelect) the selection is made of rows, so the rows of the block go.</summary>
+        public void RemoveSelection(int row, int column, int rowCount, int columnCount)
+        {
+            if (operationMode == OperationMode.MultiSelect || operationMode == OperationMode.ExtendedSelect) Selection.RemoveSelection(row, -1, rowCount, -1);
+            else Selection.RemoveSelection(row, column, rowCount, columnCount);
+        }
 
         public void ClearSelection() => Selection.ClearSelection();
 
