@@ -1,5 +1,5 @@
 Partial Class BarcodePrintForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     'メモ: 以下のプロシージャは Windows フォーム デザイナーで必要です。
     'Windows フォーム デザイナーを使用して変更できます。  
@@ -757,7 +757,7 @@ Partial Class BarcodePrintForm
         Me.txtSirskCd.orgLabelNm1 = Nothing
         Me.txtSirskCd.orgLabelNm2 = Nothing
         Me.txtSirskCd.orgLabelRm = Me.lblSirskRm
-        Me.txtSirskCd.orgNeedHinKouseihinFl = MiteRio.FK02.FK02Kouseihinkbn.All
+        Me.txtSirskCd.orgNeedHinKouseihinFl = CtlDef.enmNeedHinKouseihinFlag.no_Need
         Me.txtSirskCd.orgNeedKeyDownSansyo = True
         Me.txtSirskCd.orgNeedValidCheck = True
         Me.txtSirskCd.orgNeedZaikoYou = False
@@ -850,7 +850,7 @@ Partial Class BarcodePrintForm
         Me.txtHinCdTo.orgLabelNm1 = Nothing
         Me.txtHinCdTo.orgLabelNm2 = Nothing
         Me.txtHinCdTo.orgLabelRm = Me.lblHinRmTo
-        Me.txtHinCdTo.orgNeedHinKouseihinFl = MiteRio.FK02.FK02Kouseihinkbn.All
+        Me.txtHinCdTo.orgNeedHinKouseihinFl = CtlDef.enmNeedHinKouseihinFlag.no_Need
         Me.txtHinCdTo.orgNeedKeyDownSansyo = True
         Me.txtHinCdTo.orgNeedValidCheck = True
         Me.txtHinCdTo.orgNeedZaikoYou = False
@@ -893,7 +893,7 @@ Partial Class BarcodePrintForm
         Me.txtHinCdFr.orgLabelNm1 = Nothing
         Me.txtHinCdFr.orgLabelNm2 = Nothing
         Me.txtHinCdFr.orgLabelRm = Me.ProductRemarkLabel
-        Me.txtHinCdFr.orgNeedHinKouseihinFl = MiteRio.FK02.FK02Kouseihinkbn.All
+        Me.txtHinCdFr.orgNeedHinKouseihinFl = CtlDef.enmNeedHinKouseihinFlag.no_Need
         Me.txtHinCdFr.orgNeedKeyDownSansyo = True
         Me.txtHinCdFr.orgNeedValidCheck = True
         Me.txtHinCdFr.orgNeedZaikoYou = False
@@ -1052,7 +1052,7 @@ Partial Class BarcodePrintForm
         Me.txtHinBnrCd1.orgLabelNm1 = Nothing
         Me.txtHinBnrCd1.orgLabelNm2 = Nothing
         Me.txtHinBnrCd1.orgLabelRm = Me.ProductBrandName1
-        Me.txtHinBnrCd1.orgNeedHinKouseihinFl = MiteRio.FK02.FK02Kouseihinkbn.All
+        Me.txtHinBnrCd1.orgNeedHinKouseihinFl = CtlDef.enmNeedHinKouseihinFlag.no_Need
         Me.txtHinBnrCd1.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd1.orgNeedValidCheck = True
         Me.txtHinBnrCd1.orgNeedZaikoYou = False
@@ -1086,7 +1086,7 @@ Partial Class BarcodePrintForm
         Me.txtHinBnrCd2.orgLabelNm1 = Nothing
         Me.txtHinBnrCd2.orgLabelNm2 = Nothing
         Me.txtHinBnrCd2.orgLabelRm = Me.ProductBrandName2
-        Me.txtHinBnrCd2.orgNeedHinKouseihinFl = MiteRio.FK02.FK02Kouseihinkbn.All
+        Me.txtHinBnrCd2.orgNeedHinKouseihinFl = CtlDef.enmNeedHinKouseihinFlag.no_Need
         Me.txtHinBnrCd2.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd2.orgNeedValidCheck = True
         Me.txtHinBnrCd2.orgNeedZaikoYou = False
@@ -1120,7 +1120,7 @@ Partial Class BarcodePrintForm
         Me.txtHinBnrCd3.orgLabelNm1 = Nothing
         Me.txtHinBnrCd3.orgLabelNm2 = Nothing
         Me.txtHinBnrCd3.orgLabelRm = Me.ProductBrandName3
-        Me.txtHinBnrCd3.orgNeedHinKouseihinFl = MiteRio.FK02.FK02Kouseihinkbn.All
+        Me.txtHinBnrCd3.orgNeedHinKouseihinFl = CtlDef.enmNeedHinKouseihinFlag.no_Need
         Me.txtHinBnrCd3.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd3.orgNeedValidCheck = True
         Me.txtHinBnrCd3.orgNeedZaikoYou = False
@@ -1470,7 +1470,7 @@ Partial Class BarcodePrintForm
         Me.txtSir_SirskCdTo.orgLabelNm1 = Nothing
         Me.txtSir_SirskCdTo.orgLabelNm2 = Nothing
         Me.txtSir_SirskCdTo.orgLabelRm = Me.lblSir_SirskRmTo
-        Me.txtSir_SirskCdTo.orgNeedHinKouseihinFl = MiteRio.FK02.FK02Kouseihinkbn.All
+        Me.txtSir_SirskCdTo.orgNeedHinKouseihinFl = CtlDef.enmNeedHinKouseihinFlag.no_Need
         Me.txtSir_SirskCdTo.orgNeedKeyDownSansyo = True
         Me.txtSir_SirskCdTo.orgNeedValidCheck = True
         Me.txtSir_SirskCdTo.orgNeedZaikoYou = False
@@ -1513,7 +1513,7 @@ Partial Class BarcodePrintForm
         Me.txtSir_SirskCdFr.orgLabelNm1 = Nothing
         Me.txtSir_SirskCdFr.orgLabelNm2 = Nothing
         Me.txtSir_SirskCdFr.orgLabelRm = Me.lblSir_SirskRmFr
-        Me.txtSir_SirskCdFr.orgNeedHinKouseihinFl = MiteRio.FK02.FK02Kouseihinkbn.All
+        Me.txtSir_SirskCdFr.orgNeedHinKouseihinFl = CtlDef.enmNeedHinKouseihinFlag.no_Need
         Me.txtSir_SirskCdFr.orgNeedKeyDownSansyo = True
         Me.txtSir_SirskCdFr.orgNeedValidCheck = True
         Me.txtSir_SirskCdFr.orgNeedZaikoYou = False
@@ -1661,7 +1661,7 @@ Partial Class BarcodePrintForm
         Me.txtSir_SirskBnrCd.orgLabelNm1 = Nothing
         Me.txtSir_SirskBnrCd.orgLabelNm2 = Nothing
         Me.txtSir_SirskBnrCd.orgLabelRm = Me.Label33
-        Me.txtSir_SirskBnrCd.orgNeedHinKouseihinFl = MiteRio.FK02.FK02Kouseihinkbn.All
+        Me.txtSir_SirskBnrCd.orgNeedHinKouseihinFl = CtlDef.enmNeedHinKouseihinFlag.no_Need
         Me.txtSir_SirskBnrCd.orgNeedKeyDownSansyo = True
         Me.txtSir_SirskBnrCd.orgNeedValidCheck = True
         Me.txtSir_SirskBnrCd.orgNeedZaikoYou = False
@@ -1947,7 +1947,7 @@ Partial Class BarcodePrintForm
         Me.txtTok_TokskCdTo.orgLabelNm1 = Nothing
         Me.txtTok_TokskCdTo.orgLabelNm2 = Nothing
         Me.txtTok_TokskCdTo.orgLabelRm = Me.lblTok_TokskRmTo
-        Me.txtTok_TokskCdTo.orgNeedHinKouseihinFl = MiteRio.FK02.FK02Kouseihinkbn.All
+        Me.txtTok_TokskCdTo.orgNeedHinKouseihinFl = CtlDef.enmNeedHinKouseihinFlag.no_Need
         Me.txtTok_TokskCdTo.orgNeedKeyDownSansyo = True
         Me.txtTok_TokskCdTo.orgNeedValidCheck = True
         Me.txtTok_TokskCdTo.orgNeedZaikoYou = False
@@ -1990,7 +1990,7 @@ Partial Class BarcodePrintForm
         Me.txtTok_TokskCdFr.orgLabelNm1 = Nothing
         Me.txtTok_TokskCdFr.orgLabelNm2 = Nothing
         Me.txtTok_TokskCdFr.orgLabelRm = Me.lblTok_TokskRmFr
-        Me.txtTok_TokskCdFr.orgNeedHinKouseihinFl = MiteRio.FK02.FK02Kouseihinkbn.All
+        Me.txtTok_TokskCdFr.orgNeedHinKouseihinFl = CtlDef.enmNeedHinKouseihinFlag.no_Need
         Me.txtTok_TokskCdFr.orgNeedKeyDownSansyo = True
         Me.txtTok_TokskCdFr.orgNeedValidCheck = True
         Me.txtTok_TokskCdFr.orgNeedZaikoYou = False
@@ -2138,7 +2138,7 @@ Partial Class BarcodePrintForm
         Me.txtTok_TokskBnrCd.orgLabelNm1 = Nothing
         Me.txtTok_TokskBnrCd.orgLabelNm2 = Nothing
         Me.txtTok_TokskBnrCd.orgLabelRm = Me.lblTok_ToskBnrRm
-        Me.txtTok_TokskBnrCd.orgNeedHinKouseihinFl = MiteRio.FK02.FK02Kouseihinkbn.All
+        Me.txtTok_TokskBnrCd.orgNeedHinKouseihinFl = CtlDef.enmNeedHinKouseihinFlag.no_Need
         Me.txtTok_TokskBnrCd.orgNeedKeyDownSansyo = True
         Me.txtTok_TokskBnrCd.orgNeedValidCheck = True
         Me.txtTok_TokskBnrCd.orgNeedZaikoYou = False
@@ -2820,4 +2820,146 @@ Partial Class BarcodePrintForm
         Me.ResumeLayout(False)
 
     End Sub
+
+
+    Friend WithEvents Panel1 As Panel
+    Friend WithEvents XlsxReport1 As AdvanceSoftware.VBReport8.CellReport
+    Friend WithEvents GcShortcut1 As GrapeCity.Win.Editors.GcShortcut
+    Friend WithEvents IssueTypePanel As Panel
+    Friend WithEvents radTaisyo_Hin As Ctl_ColorRadio
+    Friend WithEvents radTaisyo_Toksk As Ctl_ColorRadio
+    Friend WithEvents radTaisyo_Sirsk As Ctl_ColorRadio
+    Friend WithEvents IssueTypeLabel As Label
+    Friend WithEvents lblDataCnt As Label
+    Friend WithEvents Panel2 As Panel
+    Friend WithEvents btnAllChoose As Button
+    Friend WithEvents btnAllCancel As Button
+    Friend WithEvents spdBody As FarPoint.Win.Spread.FpSpread
+    Friend WithEvents spdBody_Sheet1 As FarPoint.Win.Spread.SheetView
+    Friend WithEvents lblEstDate As Label
+    Friend WithEvents Label3 As Label
+    Friend WithEvents txtTrkYmdTo As Ctl_GcColorDate
+    Friend WithEvents txtTrkYmdFr As Ctl_GcColorDate
+    Friend WithEvents pnlKensaku As Panel
+    Friend WithEvents btnSearch As Button
+    Friend WithEvents chkPreview As Ctl_ColorCheck
+    Friend WithEvents lblShohin As Label
+    Friend WithEvents ProductRemarkLabel As Label
+    Friend WithEvents txtHinCdFr As Ctl_GcCdBox
+    Friend WithEvents pnlTaisyo As Panel
+    Friend WithEvents cboPrinter As Ctl_GcColorCombo
+    Friend WithEvents cboRow As Ctl_GcColorCombo
+    Friend WithEvents cboCol As Ctl_GcColorCombo
+    Friend WithEvents Label6 As Label
+    Friend WithEvents Label4 As Label
+    Friend WithEvents Label2 As Label
+    Friend WithEvents Label5 As Label
+    Friend WithEvents Label1 As Label
+    Friend WithEvents Label34 As Label
+    Friend WithEvents txtSirskCd As Ctl_GcCdBox
+    Friend WithEvents lblSirskRm As Label
+    Friend WithEvents txHinNm_Like As Ctl_GcColorText
+    Friend WithEvents Label56 As Label
+    Friend WithEvents Label25 As Label
+    Friend WithEvents txtHinKbn1 As Ctl_GcColorText
+    Friend WithEvents txtHinKbn2 As Ctl_GcColorText
+    Friend WithEvents ProductTypeName5 As Label
+    Friend WithEvents txtHinKbn3 As Ctl_GcColorText
+    Friend WithEvents ProductTypeName4 As Label
+    Friend WithEvents txtHinKbn4 As Ctl_GcColorText
+    Friend WithEvents ProductTypeName3 As Label
+    Friend WithEvents txtHinKbn5 As Ctl_GcColorText
+    Friend WithEvents ProductTypeName2 As Label
+    Friend WithEvents ProductTypeName1 As Label
+    Friend WithEvents Label41 As Label
+    Friend WithEvents ProductBrandName3 As Label
+    Friend WithEvents txtHinBnrCd3 As Ctl_GcCdBox
+    Friend WithEvents ProductBrandName2 As Label
+    Friend WithEvents txtHinBnrCd2 As Ctl_GcCdBox
+    Friend WithEvents ProductBrandName1 As Label
+    Friend WithEvents txtHinBnrCd1 As Ctl_GcCdBox
+    Friend WithEvents Label42 As Label
+    Friend WithEvents txtTok_TokskNmLike As Ctl_GcColorText
+    Friend WithEvents Label7 As Label
+    Friend WithEvents Label8 As Label
+    Friend WithEvents txtTok_TokskKbn1 As Ctl_GcColorText
+    Friend WithEvents txtTok_TokskKbn2 As Ctl_GcColorText
+    Friend WithEvents lblTok_TokskKbnNm5 As Label
+    Friend WithEvents txtTok_TokskKbn3 As Ctl_GcColorText
+    Friend WithEvents lblTok_TokskKbnNm4 As Label
+    Friend WithEvents txtTok_TokskKbn4 As Ctl_GcColorText
+    Friend WithEvents lblTok_TokskKbnNm3 As Label
+
+
+    Friend WithEvents txtTok_TokskKbn5 As Ctl_GcColorText
+    Friend WithEvents lblTok_TokskKbnNm2 As Label
+    Friend WithEvents lblTok_TokskKbnNm1 As Label
+    Friend WithEvents Label14 As Label
+    Friend WithEvents lblTok_ToskBnrRm As Label
+    Friend WithEvents txtTok_TokskBnrCd As Ctl_GcCdBox
+    Friend WithEvents Label16 As Label
+    Friend WithEvents Label17 As Label
+    Friend WithEvents lblTok_TokskRmFr As Label
+    Friend WithEvents Label19 As Label
+    Friend WithEvents Label20 As Label
+    Friend WithEvents txtTok_TokskCdFr As Ctl_GcCdBox
+    Friend WithEvents txtTok_TrkYmdFr As Ctl_GcColorDate
+    Friend WithEvents txtTok_TrkYmdTo As Ctl_GcColorDate
+    Friend WithEvents chkZaikoYou As Ctl_ColorCheck
+    Friend WithEvents Label21 As Label
+    Friend WithEvents Label22 As Label
+    Friend WithEvents grpSirsk As GroupBox
+    Friend WithEvents txtSir_SirskNmLike As Ctl_GcColorText
+    Friend WithEvents Label23 As Label
+    Friend WithEvents Label24 As Label
+    Friend WithEvents txtSir_TrkYmdTo As Ctl_GcColorDate
+    Friend WithEvents Label26 As Label
+    Friend WithEvents txtSir_TrkYmdFr As Ctl_GcColorDate
+    Friend WithEvents txtSir_SirskKbn1 As Ctl_GcColorText
+    Friend WithEvents txtSir_SirskCdFr As Ctl_GcCdBox
+    Friend WithEvents lblSir_SirskRmFr As Label
+    Friend WithEvents txtSir_SirskKbn2 As Ctl_GcColorText
+    Friend WithEvents Label28 As Label
+    Friend WithEvents lblSir_SirskKbnNm5 As Label
+    Friend WithEvents Label30 As Label
+    Friend WithEvents txtSir_SirskKbn3 As Ctl_GcColorText
+    Friend WithEvents lblSir_SirskKbnNm4 As Label
+    Friend WithEvents Label32 As Label
+    Friend WithEvents txtSir_SirskKbn4 As Ctl_GcColorText
+    Friend WithEvents txtSir_SirskBnrCd As Ctl_GcCdBox
+    Friend WithEvents Label33 As Label
+    Friend WithEvents lblSir_SirskKbnNm3 As Label
+    Friend WithEvents txtSir_SirskKbn5 As Ctl_GcColorText
+    Friend WithEvents Label36 As Label
+    Friend WithEvents lblSir_SirskKbnNm2 As Label
+    Friend WithEvents lblSir_SirskKbnNm1 As Label
+    Friend WithEvents grpToksk As GroupBox
+    Friend WithEvents grpHin As GroupBox
+    Friend WithEvents chkPrintMeisyo As Ctl_ColorCheck
+    Friend WithEvents chkSir_SiyoOn As Ctl_ColorCheck
+    Friend WithEvents Label9 As Label
+    Friend WithEvents chkTok_SiyoOn As Ctl_ColorCheck
+    Friend WithEvents Label10 As Label
+    Friend WithEvents chkSiyoOn As Ctl_ColorCheck
+    Friend WithEvents txtHinCdTo As Ctl_GcCdBox
+    Friend WithEvents lblHinRmTo As Label
+    Friend WithEvents Label12 As Label
+    Friend WithEvents Label15 As Label
+    Friend WithEvents txtSir_SirskCdTo As Ctl_GcCdBox
+    Friend WithEvents lblSir_SirskRmTo As Label
+    Friend WithEvents Label31 As Label
+    Friend WithEvents txtTok_TokskCdTo As Ctl_GcCdBox
+    Friend WithEvents lblTok_TokskRmTo As Label
+    Friend WithEvents Label39 As Label
+    Friend WithEvents Label40 As Label
+    Friend WithEvents Label38 As Label
+    Friend WithEvents Label37 As Label
+    Friend WithEvents Label35 As Label
+    Friend WithEvents txtYohaku_Top As Ctl_GcColorNum
+    Friend WithEvents txtYohaku_Left As Ctl_GcColorNum
+    Friend WithEvents Panel3 As Panel
+    Friend WithEvents radYousi_Bar As Ctl_ColorRadio
+    Friend WithEvents radYousi_QR As Ctl_ColorRadio
+    Friend WithEvents Label43 As Label
+    Friend WithEvents grpNini As GroupBox
 End Class

@@ -13,8 +13,7 @@ Namespace LG82
         <Fact>
         Public Sub Start_FromTheMenusCommandLine_ShowsTheScreen()
             LG82Screen.Init()
-            ' This machine has no printer: the start says so first (FK04's list of printers).
-            ProgramStart.AssertShows("LG82", "TLG82", "MDL_FK04")
+            ProgramStart.AssertShows("LG82", "TLG82")
         End Sub
 
         ''' <summary>F10 with preview on; the previewed report is saved from the preview window.</summary>

@@ -7,8 +7,8 @@ Namespace LG82
     ''' <summary>
     ''' The LG82 screen as the menu starts it (ShipInspectionListForm on the test's UI thread,
     ''' terminal TLG82), on the rows of db/data.sql: slip 8201 delivered 2026/12/08 from warehouse
-    ''' 0001 (A0001 x10, set parent S0001, set part R0001 x2). This machine has no printer: the
-    ''' screen says so when it opens, and the tests put one in its list as a user's would be.
+    ''' 0001 (A0001 x10, set parent S0001, set part R0001 x2). The printer is the print server
+    ''' stand-in's (tools/printer.sh).
     ''' </summary>
     Public NotInheritable Class LG82Screen
         Implements IDisposable
@@ -37,12 +37,6 @@ Namespace LG82
             Form.Show()
             Ui.Pump(Function() Form.Visible AndAlso Form.IsHandleCreated, 10000, "the screen to show")
             Ui.PumpFor(100)
-            Driver.Messages.Clear()
-            Dim cbo As Object = Ctl(Of Control)("cboPrinter")
-            If cbo.Items.Count = 0 Then
-                cbo.AddList("TestPrinter", "TestPrinter")
-                cbo.SelectedIndex = 0
-            End If
         End Sub
 
         Public Function Ctl(Of T As Control)(ByVal PI_Name As String) As T

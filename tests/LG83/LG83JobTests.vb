@@ -75,7 +75,7 @@ Namespace LG83
         End Sub
 
         <Fact>
-        Public Sub F10_Print_PreviewShowsTheReport_NoPrinterWithoutPreview()
+        Public Sub F10_Print_PreviewShowsTheReport_OrPrintsDirect()
             Dim outFile As String = Path.Combine(Path.GetTempPath(), "LG83_" & Guid.NewGuid().ToString("N") & ".xlsx")
             Ui.Run(Sub()
                        Using s As New LG83Screen
@@ -89,10 +89,12 @@ Namespace LG83
                            Ui.Pump(Function() s.Driver.ScriptsDone, 20000, "the preview")
                            s.Driver.Check()
                            Assert.Empty(s.Driver.Messages)
-                           ' Without preview the report goes to the printer; this machine has none.
+                           ' Without preview the report goes straight to the printer (the stand-in keeps it as a file).
                            s.Ctl(Of CheckBox)("chkPreview").Checked = False
                            s.Key(Keys.F10)
-                           Assert.StartsWith("使えるプリンタがありませんでした。", s.Driver.AllMessages())
+                           s.Driver.Check()
+                           Assert.Empty(s.Driver.Messages)
+                           Assert.True(File.Exists(Ui.Member(Of AdvanceSoftware.VBReport8.CellReport)(s.Form, "XlsxReport1").GetDocument("得意先貸出追跡表").FilePath))
                        End Using
                    End Sub)
             Using p As New ExcelPackage(New FileInfo(outFile))
@@ -140,9 +142,7 @@ Namespace LG83
                            Assert.False(s.Ctl(Of Control)("spdBody").Visible)
                            s.Driver.When(Of FRM_LG83_002)(
                                Sub(d)
-                                   ' This machine has no printer: one is put in the list as a user's would be.
                                    Dim cbo As Object = Ui.Find(Of Control)(d, "cboPrinter")
-                                   cbo.AddList("TestPrinter", "TestPrinter")
                                    cbo.SelectedIndex = cbo.Items.Count - 1
                                    Ui.PressKey(d, Keys.F5)
                                End Sub)
@@ -153,7 +153,7 @@ Namespace LG83
                    End Sub)
             Dim v As String = ""
             Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, "FRM_LG83_001", "ZenkaiPrinterName", v)
-            Assert.Equal("TestPrinter", v)
+            Assert.Equal("MiteRioPrinter", v)
         End Sub
 
         <Fact>

@@ -4,13 +4,11 @@ Imports Xunit
 
 ''' <summary>
 ''' Starts bin/FkHb_&lt;PG_ID&gt;.exe as the menu does ("&lt;KaiCd&gt; &lt;InpMan&gt; &lt;Tanmatu&gt; &lt;TanmatuName&gt;")
-''' and waits until its screen records its window in C14_ACTIVE_PG (shared by the part tests), or,
-''' with PI_FirstWindow, until a window of that title shows (a message that the start shows first,
-''' on this machine without printers).
+''' and waits until its screen records its window in C14_ACTIVE_PG (shared by the part tests).
 ''' </summary>
 Public Module ProgramStart
 
-    Public Sub AssertShows(ByVal PI_PgID As String, ByVal PI_Tanmatu As String, Optional ByVal PI_FirstWindow As String = Nothing)
+    Public Sub AssertShows(ByVal PI_PgID As String, ByVal PI_Tanmatu As String)
         Dim exe As String = Path.Combine(TestEnv.BinDir, "FkHb_" & PI_PgID & ".exe")
         Assert.True(File.Exists(exe), exe)
         TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = @p1", TestEnv.KaiCd, PI_Tanmatu)
@@ -27,10 +25,6 @@ Public Module ProgramStart
                         shown = True
                         Exit Do
                     End If
-                    If PI_FirstWindow IsNot Nothing AndAlso WindowTitles().Contains("""" & PI_FirstWindow & """") Then
-                        shown = True
-                        Exit Do
-                    End If
                     Threading.Thread.Sleep(200)
                 Loop
                 Assert.True(shown, exe & " did not show its screen" & If(p.HasExited, " (exited " & p.ExitCode & ")", ""))
@@ -41,17 +35,5 @@ Public Module ProgramStart
             End Try
         End Using
     End Sub
-
-    ''' <summary>The X windows' titles (xwininfo -root -tree).</summary>
-    Private Function WindowTitles() As String
-        Dim psi As New ProcessStartInfo("xwininfo", "-root -tree")
-        psi.UseShellExecute = False
-        psi.RedirectStandardOutput = True
-        Using p As Process = Process.Start(psi)
-            Dim s As String = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return s
-        End Using
-    End Function
 
 End Module
