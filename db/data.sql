@@ -315,6 +315,47 @@ INSERT INTO C12_PROGRAM (PG_ID, PG_NM, KYOKA_KBN, HAITA_KEY) VALUES
  ('C83', N'奉行i仕訳データ作成', 127, ''), ('C84', N'会計大臣仕訳データ作成', 127, ''),
  ('F23', N'奉行i連携設定', 127, ''), ('F24', N'会計大臣連携設定', 127, '');
 
+-- [part-055 DL15] 領収書 (also read by the other slip prints DL16, DL11): the company's address,
+-- two customers and three sales slips with their lines (DENKU_CD 591 = a line that prints no
+-- receipt; DEN_NO 999999999 = a slip that no list shows).
+UPDATE M02_KAISYA SET POST_NO = '100-0001', ADR1 = N'東京都千代田区千代田1-1', ADR2 = N'サンプルビル3F',
+    TELNO = '03-1234-5678', FAXNO = '03-1234-5679' WHERE KAISYA_CD = '0001';
+
+INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_NM2, TOKSK_RM, KEISYO_NM, POST_NO, ADR1, ADR2, TELNO, FAXNO, SEQSK_CD, JIGYOU_CD, EIG_TNT_CD, SIYO_KBN, INPMAN) VALUES
+    ('0001', 'T1001', N'株式会社テスト商店', N'', N'テスト商店', N'御中', '530-0001', N'大阪府大阪市北区梅田1-1', N'', '06-1111-2222', '06-1111-2223', 'T1001', '01', '9999', 1, '9999'),
+    ('0001', 'T1002', N'山田工務店', N'資材部', N'山田工務店', N'様', '460-0001', N'愛知県名古屋市中区三の丸1-1', N'', '052-333-4444', '', 'T1002', '01', '9999', 1, '9999');
+
+INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, SETL_YMD, MON_SIMYMD, DEN_YMD, START_YMD, HAIT_YMD, END_YMD, DEN_NO, SEQSK_CD, TOKSK_CD, TOKSK_NM1, TOKSK_NM2, JIGYOU_CD, TAN_CD, NOUNYU_NM1, KENMEI, TEKI_NM, TAX_PROC_FL, TOTAL_KIN, LINE_CNT, INPMAN, CHG_YMD) VALUES
+    ('0001', 1101, '20260401', '20261231', '20261201', '', '20261202', '', 1101, 'T1001', 'T1001', N'株式会社テスト商店', N'', '01', '9999', N'テスト商店 本店', N'事務用品', N'定期納品', 0, 11000, 2, '9999', '2026-12-01 10:00:00'),
+    ('0001', 1102, '20260401', '20261231', '20261205', '20261205', '20261205', '20261220', 1102, 'T1002', 'T1002', N'山田工務店', N'資材部', '01', '9999', N'', N'足場レンタル', N'', 0, 5500, 1, '9999', '2026-12-05 10:00:00'),
+    ('0001', 1103, '20260401', '20261231', '20261210', '', '', '', 999999999, 'T1001', 'T1001', N'株式会社テスト商店', N'', '01', '9999', N'', N'', N'', 0, 0, 1, '9999', '2026-12-10 10:00:00');
+
+INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, SOUKO_CD, HIN_CD, HIN_NM1, HIN_SYU_CD, KAZEI_CD, ZEIRIT, SUR, TANI_NM, TANKA, KIN, ZEIOFF, ZEI, IKKATUZEI, BIKOU, INPMAN) VALUES
+    ('0001', 1101, 1, 1, '011', '0001', 'A0002', N'コピー用紙A4', '001', '110', 10, 10, N'箱', 600, 6000, 6000, 600, 600, N'', '9999'),
+    ('0001', 1101, 2, 2, '011', '0001', 'A0001', N'ボールペン黒', '001', '110', 10, 40, N'本', 100, 4000, 4000, 400, 400, N'至急', '9999'),
+    ('0001', 1101, 3, 3, '591', '0001', '', N'（値引）', '001', '110', 10, 0, N'', 0, 0, 0, 0, 0, N'', '9999'),
+    ('0001', 1102, 1, 1, '011', '0001', 'R0001', N'電動ドリル', '101', '110', 10, 10, N'本', 500, 5000, 5000, 500, 500, N'', '9999'),
+    ('0001', 1103, 1, 1, '011', '0001', 'A0002', N'コピー用紙A4', '001', '110', 10, 1, N'箱', 600, 600, 600, 60, 60, N'', '9999');
+-- [part-053 LS05] 仕入返却一覧表: a rental supplier, the delivery/return kinds, three rental purchase
+-- lines (DATA_NO 53001..53003): one not returned (overdue), one partly returned, one fully returned
+-- in two returns
+INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIYO_KBN, INPMAN) VALUES
+    ('0001', 'LS0501', N'東京レンタル機材株式会社', N'東京レンタル', 1, '9999');
+INSERT INTO M37_HAIHEN (KAISYA_CD, HAIHEN_FL, HAIHEN_CD, HAIHEN_NM, INPMAN) VALUES
+    ('0001', 2, '51', N'配達', '9999'),
+    ('0001', 3, '52', N'引取', '9999');
+INSERT INTO D31_SIR_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, SIRSK_CD, JIGYOU_CD, TAN_CD, CHOKUSO_NM1, HAIT_YMD, HAIT_KBN, END_YMD, HENK_KBN, KEIJO_FL, INPMAN) VALUES
+    ('0001', 53001, 5301, '20261201', 'LS0501', '01', '9999', N'新宿現場', '20261201', '51', '20261210', '52', 1, '9999'),
+    ('0001', 53002, 5302, '20261202', 'LS0501', '01', '9999', N'渋谷現場', '20261202', '51', '20271231', '52', 1, '9999'),
+    ('0001', 53003, 5303, '20261203', 'LS0501', '01', '9999', N'品川現場', '20261203', '51', '20261220', '52', 1, '9999');
+INSERT INTO D32_SIR_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, HIN_NM1, HIN_SYU_CD, SOUKO_CD, SUR, TANKA, KIN, INPMAN) VALUES
+    ('0001', 53001, 1, 1, 'R0001', N'電動ドリル', '101', '0001', 2, 15000, 30000, '9999'),
+    ('0001', 53002, 1, 1, 'R0002', N'高所作業台', '101', '0001', 10, 30000, 300000, '9999'),
+    ('0001', 53003, 1, 1, 'R0003', N'発電機　２ｋＶＡ', '101', '0001', 3, 80000, 240000, '9999');
+INSERT INTO D33_SIR_HENKYAK (KAISYA_CD, DATA_NO, MEI_SEQ, HENK_YMD, HENK_SUR, INPMAN) VALUES
+    ('0001', 53002, 1, '20261205', 4, '9999'),
+    ('0001', 53003, 1, '20261210', 1, '9999'),
+    ('0001', 53003, 1, '20261212', 2, '9999');
 -- [part-021 LG83] 得意先貸出追跡表: one customer, a lending slip with two lines, three outgoing
 -- tracking codes (TUISEKI_SYORI_FL 0 出荷) and one of them returned (1 返却, with its D13 return)
 INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, JIGYOU_CD, SIYO_KBN, INPMAN) VALUES
@@ -377,6 +418,64 @@ INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, DEN_
     ('0001', '0001', 'R0001', '20261101', '20261101', '', 0, '101', 5, '9999'),
     ('0001', '0001', 'R0002', '20261101', '20261101', '', 0, '101', 3, '9999'),
     ('0001', '0001', 'R0003', '20261101', '20261101', '', 0, '101', 2, '9999');
+-- [part-002 F32] 一括出荷処理 (仕入の伝区 110 仕入 は [part-072 F34] の行)
+-- 受注残（納品日 2026/12/20）: 320001 は通常の配達（A0001 10本）、320002 は直送（HAIT_KBN 4000、A0002 2箱、仕入先 F32S01）
+INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_KM, TOKSK_NM1, TOKSK_NM2, TOKSK_RM, SEQSK_CD, POST_NO, ADR1, ADR2, TELNO, TIKU_CD, JIGYOU_CD, EIG_TNT_CD, SIME_TYPE, SIME_YMD1, TAX_PROC_FL, GENKAKE_FL, TAX_HSU_FL, KNG_HSU_FL, NHN_PRN_FL, SIYO_KBN, OYA_FL, YSN_T_DAY, YSN_T_GAK, YSN_R_DAY, YSN_R_GAK, INPMAN) VALUES
+    ('0001', 'F32001', N'ﾀﾅｶﾃﾞﾝｷ', N'田中電機株式会社', N'', N'田中電機', 'F32001', '530-0001', N'大阪府大阪市北区梅田1-1', N'', '06-0000-0001', '', '01', '9999', 0, 31, 0, 1, 0, 0, 1, 1, 1, '', 0, '', 0, '9999');
+INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, SIME_TYPE, SIME_YMD1, GENKAKE_FL, SIYO_KBN, INPMAN) VALUES
+    ('0001', 'F32S01', N'大阪文具卸株式会社', N'大阪文具卸', 'F32S01', 0, 31, 1, 1, '9999');
+INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, SETL_YMD, DEN_YMD, START_YMD, HAIT_YMD, HAIT_KBN, END_YMD, SEQSK_CD, TOKSK_CD, TOKSK_NM1, TOKSK_NM2, TAN_CD, JIGYOU_CD, ADR1, INPMAN) VALUES
+    ('0001', 320001, '320001', '20270331', '20261218', '20261220', '20261220', '', '20261220', 'F32001', 'F32001', N'田中電機株式会社', N'', '9999', '01', N'大阪府大阪市北区梅田1-1', '9999'),
+    ('0001', 320002, '320002', '20270331', '20261218', '20261220', '20261220', '4000', '20261220', 'F32001', 'F32001', N'田中電機株式会社', N'', '9999', '01', N'大阪府大阪市北区梅田1-1', '9999');
+INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, JYU_NO, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, HIN_SYU_CD, SOUKO_CD, KAZEI_CD, ZEIRIT, SUR, TANI_NM, TANKA, KIN, ZEIOFF, ZEI, GENTANKA, GENKA, SYUKKA_FL, SET_OYAKO_FL, SET_JMEI_SEQ, MEI_START_YMD, MEI_END_YMD, SIRSK_CD) VALUES
+    ('0001', 320001, 1, '320001', 1, '410', 'A0001', N'ボールペン　黒', '001', '0001', '110', 10, 10, N'本', 100, 1000, 1000, 100, 60, 600, 0, 0, 0, '20261220', '20261220', ''),
+    ('0001', 320002, 1, '320002', 1, '410', 'A0002', N'コピー用紙　Ａ４', '001', '0001', '110', 10, 2, N'箱', 500, 1000, 1000, 100, 350, 700, 0, 0, 0, '20261220', '20261220', 'F32S01');
+
+-- [part-080 LU82] 売上日計表: a department 0080 with one person and a November budget (TUKI_YSN_8 of
+-- the year closing 2027/03/31), and its November 2026 sales slips (DATA_NO 80001..80004): a sale over
+-- the counter, a rental delivered, a rental bought in from a supplier, one not yet posted
+INSERT INTO M28_BUKA (KAISYA_CD, BUKA_CD, BUKA_NM, BUKA_RM, JIGYOU_CD) VALUES
+    ('0001', '0080', N'レンタル営業課', N'レンタル課', '01');
+INSERT INTO M29_TANTO (KAISYA_CD, TAN_CD, TAN_NM, TAN_RM, BUKA_CD, JIGYOU_CD, PASS, SIYO_KBN, INPMAN) VALUES
+    ('0001', 'T080', N'日計　太郎', N'日計', '0080', '01', '', 1, '9999');
+INSERT INTO M93_TANTO_YOSAN (KAISYA_CD, TAN_CD, SETL_YMD, URI_ARA_FL, TUKI_YSN_7, TUKI_YSN_8) VALUES
+    ('0001', 'T080', '20270331', 0, 800, 1000),
+    ('0001', 'T080', '20270331', 1, 0, 300);
+INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, KEIJO_FL, HAIT_KBN, JIGYOU_CD, BUKA_CD, TAN_CD, INPMAN) VALUES
+    ('0001', 80001, 80001, '20261102', 1, '1000', '01', '0080', 'T080', '9999'),
+    ('0001', 80002, 80002, '20261102', 1, '2000', '01', '0080', 'T080', '9999'),
+    ('0001', 80003, 80003, '20261105', 1, '1000', '01', '0080', 'T080', '9999'),
+    ('0001', 80004, 80004, '20261106', 0, '1000', '01', '0080', 'T080', '9999');
+INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, HIN_SYU_CD, SIRSK_CD, SUR, KIN, ZEIOFF, IKKATUZEI, INPMAN) VALUES
+    ('0001', 80001, 1, 1, 'A0001', '001', '', 10, 1000, 1000, 100, '9999'),
+    ('0001', 80002, 1, 1, 'R0001', '101', '', 1, 5000, 5000, 500, '9999'),
+    ('0001', 80003, 1, 1, 'R0002', '101', 'LS0501', 1, 3000, 3000, 300, '9999'),
+    ('0001', 80004, 1, 1, 'A0001', '001', '', 5, 500, 500, 50, '9999');
+-- 年末年始の休業日数（詳細設定で変える）
+INSERT INTO C15_UNYO (KAISYA_CD, PG_ID, TAN_CD, UNYO_KEY, UNYO_VAL, KEY_NM, HENKO_OK, HYOJI_OK, INPMAN) VALUES
+    ('0001', 'LU82', '', '12Holiday', '3', N'12月休日日数', 1, 1, '9999'),
+    ('0001', 'LU82', '', '1Holiday', '3', N'1月休日日数', 1, 1, '9999');
+
+-- [part-048 LU05] 返却一覧表: a rental customer, the delivery/return kinds of sales slips, three rental
+-- sales lines (DATA_NO 48001..48003): one not returned (overdue), one partly returned, one returned in
+-- full in two returns
+INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SIYO_KBN, INPMAN) VALUES
+    ('0001', 'LU0501', N'横浜建機リース株式会社', N'横浜建機', 1, '9999');
+INSERT INTO M37_HAIHEN (KAISYA_CD, HAIHEN_FL, HAIHEN_CD, HAIHEN_NM, INPMAN) VALUES
+    ('0001', 0, '53', N'配送', '9999'),
+    ('0001', 1, '54', N'回収', '9999');
+INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, TOKSK_CD, JIGYOU_CD, TAN_CD, NOUNYU_NM1, HAIT_YMD, HAIT_KBN, END_YMD, HENK_KBN, KEIJO_FL, INPMAN) VALUES
+    ('0001', 48001, 4801, '20261201', 'LU0501', '01', '9999', N'みなとみらい現場', '20261201', '53', '20261210', '54', 1, '9999'),
+    ('0001', 48002, 4802, '20261202', 'LU0501', '01', '9999', N'関内現場', '20261202', '53', '20271231', '54', 1, '9999'),
+    ('0001', 48003, 4803, '20261203', 'LU0501', '01', '9999', N'戸塚現場', '20261203', '53', '20261220', '54', 1, '9999');
+INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, HIN_NM1, HIN_SYU_CD, SOUKO_CD, SUR, KIN, ZEIOFF, INPMAN) VALUES
+    ('0001', 48001, 1, 1, 'R0001', N'電動ドリル', '101', '0001', 2, 5000, 5000, '9999'),
+    ('0001', 48002, 1, 1, 'R0002', N'高所作業台', '101', '0001', 10, 30000, 30000, '9999'),
+    ('0001', 48003, 1, 1, 'R0003', N'発電機　２ｋＶＡ', '101', '0001', 3, 24000, 24000, '9999');
+INSERT INTO D13_URI_HENKYAK (KAISYA_CD, HENK_DATA_NO, DATA_NO, MEI_SEQ, HENK_YMD, HENK_SUR, INPMAN) VALUES
+    ('0001', 48101, 48002, 1, '20261205', 4, '9999'),
+    ('0001', 48102, 48003, 1, '20261210', 1, '9999'),
+    ('0001', 48103, 48003, 1, '20261212', 2, '9999');
 
 -- [part-034 LG82] 出荷検品リスト: a sales slip delivered 2026/12/08 from warehouse 0001 with a set
 -- (parent: no inspection, SET_OYAKO_FL 1; its part, 2) and a plain line, none inspected yet (MEI_SYUKKA_KENPIN_FL 1)
@@ -386,3 +485,30 @@ INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, SOUKO_CD
     ('0001', 8201, 1, 1, '510', '0001', 'A0001', N'ボールペン　黒', '0.7mm', 0, 10, N'本', 1, '9999'),
     ('0001', 8201, 2, 2, '510', '0001', 'S0001', N'工具セット', '', 1, 1, N'式', 1, '9999'),
     ('0001', 8201, 3, 3, '510', '0001', 'R0001', N'電動ドリル', N'充電式 18V', 2, 2, N'台', 1, '9999');
+
+-- [part-072 F34] ハンディ連携処理: 伝区 of the purchase slips (入荷検品) and the stock slips
+-- (棚卸検品; CLS_D41_Nsk reads 711 入庫, 712 出庫, 713 棚卸 when it is made)
+INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, GENKAKE_FL, KAIK_FUGO, KNG_FUGO, MHAR_FUGO, MUKE_FUGO, SIYO_KBN, SUR_FUGO, TANKA_FUGO, TANKA_UPD_FL, URIK_FUGO, ZAIK_FUGO, SIWAKE_FL, ZEIDEN_FL) VALUES
+    ('0001', '110', N'仕入', '1', 0, 1, 1, 0, 0, 1, 1, 1, 1, 0, 1, 0, 0),
+    ('0001', '120', N'現金仕入', '1', 1, 0, 1, 0, 0, 1, 1, 1, 1, 0, 1, 0, 0),
+    ('0001', '130', N'前金仕入', '1', 2, 0, 1, 0, 0, 1, 1, 1, 1, 0, 1, 0, 0),
+    ('0001', '965', N'仕入消費税', '1', 0, 1, 1, 0, 0, 1, 1, 1, 1, 0, 0, 0, 1),
+    ('0001', '975', N'現金仕入消費税', '1', 1, 0, 1, 0, 0, 1, 1, 1, 1, 0, 0, 0, 1),
+    ('0001', '985', N'前金仕入消費税', '1', 2, 0, 1, 0, 0, 1, 1, 1, 1, 0, 0, 0, 1),
+    ('0001', '711', N'入庫', '7', 0, 0, 0, 0, 0, 1, 1, 1, 0, 0, 1, 0, 0),
+    ('0001', '712', N'出庫', '7', 0, 0, 0, 0, 0, 1, 1, 1, 0, 0, -1, 0, 0),
+    ('0001', '713', N'棚卸', '7', 0, 0, 0, 0, 0, 1, 1, 1, 0, 0, 1, 0, 0);
+
+-- [part-025 D21S] 発注参照: supplier D21S01, its purchase order 250001 (A0001 8本, A0002 2箱) and
+-- the order 250002, deleted on 12/03 (only its log rows, LOG_FL 4 = 削除, A0001 5本)
+INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, SIYO_KBN, INPMAN) VALUES
+    ('0001', 'D21S01', N'発注参照文具株式会社', N'参照文具', 'D21S01', 1, '9999');
+INSERT INTO D21_HTU_HD (KAISYA_CD, HDATA_NO, HTU_NO, SETL_YMD, DEN_YMD, START_YMD, END_YMD, SIHSK_CD, SIRSK_CD, GENKAKE_FL, TAX_PROC_FL, TAN_CD, JIGYOU_CD, HTU_STATE, MEMO, TOTAL_KIN, LINE_CNT, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
+    ('0001', 250001, '250001', '20270331', '20261201', '20261205', '20261205', 'D21S01', 'D21S01', 1, 1, '9999', '01', 1, N'至急', 1500, 2, '2026-12-01 10:00:00', '2026-12-02 09:00:00', '9999', 1);
+INSERT INTO D22_HTU_BD (KAISYA_CD, HDATA_NO, HMEI_SEQ, HTU_NO, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, HIN_SYU_CD, SOUKO_CD, SUR, TANI_NM, TANKA, KIN, ZEIOFF, MEI_END_YMD, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
+    ('0001', 250001, 1, '250001', 1, '010', 'A0001', N'ボールペン　黒', '001', '0001', 8, N'本', 60, 480, 480, '20261205', '2026-12-01 10:00:00', '2026-12-02 09:00:00', '9999', 1),
+    ('0001', 250001, 2, '250001', 2, '010', 'A0002', N'コピー用紙　Ａ４', '001', '0001', 2, N'箱', 350, 700, 700, '20261205', '2026-12-02 09:00:00', '2026-12-02 09:00:00', '9999', 0);
+INSERT INTO DR21_HTU_HD_LOG (KAISYA_CD, HDATA_NO, HTU_NO, SETL_YMD, DEN_YMD, START_YMD, END_YMD, SIHSK_CD, SIRSK_CD, GENKAKE_FL, TAX_PROC_FL, TAN_CD, JIGYOU_CD, HTU_STATE, MEMO, TOTAL_KIN, LINE_CNT, LOG_FL, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
+    ('0001', 250002, '250002', '20270331', '20261201', '20261205', '20261205', 'D21S01', 'D21S01', 1, 1, '9999', '01', 1, N'', 300, 1, 4, '2026-12-01 10:00:00', '2026-12-03 10:00:00', '9999', 0);
+INSERT INTO DR22_HTU_BD_LOG (KAISYA_CD, HDATA_NO, HMEI_SEQ, HTU_NO, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, HIN_SYU_CD, SOUKO_CD, SUR, TANI_NM, TANKA, KIN, ZEIOFF, MEI_END_YMD, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
+    ('0001', 250002, 1, '250002', 1, '010', 'A0001', N'ボールペン　黒', '001', '0001', 5, N'本', 60, 300, 300, '20261205', '2026-12-01 10:00:00', '2026-12-03 10:00:00', '9999', 0);
