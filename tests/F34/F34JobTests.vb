@@ -86,7 +86,8 @@ Namespace F34
             F34Screen.ClearHandy()
             SeedSale()
             NoErrors(RunOnce())
-            Assert.Equal(5, F34Screen.HQuery("SELECT HIN_CD FROM M52_HIN WHERE KAISYA_CD = @p0", TestEnv.KaiCd).Rows.Count)
+            ' The products of the company are copied (other tests may have added some).
+            Assert.Equal(TestEnv.Query("SELECT HIN_CD FROM M52_HIN WHERE KAISYA_CD = @p0", TestEnv.KaiCd).Rows.Count, F34Screen.HQuery("SELECT HIN_CD FROM M52_HIN WHERE KAISYA_CD = @p0", TestEnv.KaiCd).Rows.Count)
             Dim h01 As DataTable = F34Screen.HQuery("SELECT HIN_CD, SUR, KENPIN_SUMI_FL FROM H01_SYUKKA WHERE DATA_NO = @p0 ORDER BY MEI_SEQ", DataNo)
             Assert.Equal(2, h01.Rows.Count)
             Assert.Equal("R0001", CStr(h01.Rows(0)("HIN_CD")))
