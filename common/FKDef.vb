@@ -1637,7 +1637,19 @@ Public Module FKDef
     ''' <summary>伝票の取込区分（IMPORT_FL）: No 0 = 画面入力（伝票インポートで取り込んでいない）</summary>
     Enum genmImportFl
         No = 0
+        ''' <summary>伝票インポート（C22）で取り込んだ伝票</summary>
+        Tran = 1
     End Enum
+
+    ''' <summary>仕入の伝区コード（伝票インポートの仕入が買掛・未払を分ける）</summary>
+    Public NotInheritable Class D31Denku
+        Public Const Sir_110_Sir As String = "110"
+        Public Const Sir_111_Gen As String = "111"
+        Public Const Sir_112_Kai As String = "112"
+        Public Const Sir_113_KaiGen As String = "113"
+        ''' <summary>内税割り（消耗品）</summary>
+        Public Const Sir_114_NaiWari As String = "114"
+    End Class
 
     '税額計算区分
     Enum genmZeiKeisan
