@@ -59,6 +59,12 @@ Partial Public Module FK01
         If PI_Ymd Is Nothing Then Return False
         Dim strYmd As String = PI_Ymd.Trim
         If strYmd.Length > 10 Then strYmd = strYmd.Split(" "c)(0)
+        ' 日 99 は月末（Com06_DDto99 の形: 20261299 = 2026/12/31）
+        If strYmd.EndsWith("99") AndAlso Date.TryParseExact(strYmd.Substring(0, strYmd.Length - 2) & "01", New String() {"yyyyMMdd", "yyyy/MM/dd", "yyyy-MM-dd"},
+                                                             CultureInfo.InvariantCulture, DateTimeStyles.None, PO_Date) Then
+            PO_Date = PO_Date.AddMonths(1).AddDays(-1)
+            Return True
+        End If
         Return Date.TryParseExact(strYmd, New String() {"yyyyMMdd", "yyyy/MM/dd", "yyyy/M/d", "yyyy-MM-dd"},
                                   CultureInfo.InvariantCulture, DateTimeStyles.None, PO_Date)
     End Function
