@@ -514,3 +514,11 @@ INSERT INTO DR21_HTU_HD_LOG (KAISYA_CD, HDATA_NO, HTU_NO, SETL_YMD, DEN_YMD, STA
     ('0001', 250002, '250002', '20270331', '20261201', '20261205', '20261205', 'D21S01', 'D21S01', 1, 1, '9999', '01', 1, N'', 300, 1, 4, '2026-12-01 10:00:00', '2026-12-03 10:00:00', '9999', 0);
 INSERT INTO DR22_HTU_BD_LOG (KAISYA_CD, HDATA_NO, HMEI_SEQ, HTU_NO, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, HIN_SYU_CD, SOUKO_CD, SUR, TANI_NM, TANKA, KIN, ZEIOFF, MEI_END_YMD, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
     ('0001', 250002, 1, '250002', 1, '010', 'A0001', N'ボールペン　黒', '001', '0001', 5, N'本', 60, 300, 300, '20261205', '2026-12-01 10:00:00', '2026-12-03 10:00:00', '9999', 0);
+
+-- [part-056 C22] 伝票インポート: 伝区 of the order slips (伝票分類 4) and the purchase-order slips (0)
+-- that an import gives a line without one (410 受注 / 420 返品, 010 発注 / 020 返品)
+INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, GENKAKE_FL, KAIK_FUGO, KNG_FUGO, MHAR_FUGO, MUKE_FUGO, SIYO_KBN, SUR_FUGO, TANKA_FUGO, TANKA_UPD_FL, URIK_FUGO, ZAIK_FUGO, SIWAKE_FL, ZEIDEN_FL) VALUES
+    ('0001', '410', N'受注', '4', 0, 0, 1, 0, 0, 1, 1, 1, 1, 0, 0, 0, 0),
+    ('0001', '420', N'返品', '4', 0, 0, -1, 0, 0, 1, -1, 1, 1, 0, 0, 0, 0),
+    ('0001', '010', N'発注', '0', 0, 0, 1, 0, 0, 1, 1, 1, 1, 0, 0, 0, 0),
+    ('0001', '020', N'返品', '0', 0, 0, -1, 0, 0, 1, -1, 1, 1, 0, 0, 0, 0);

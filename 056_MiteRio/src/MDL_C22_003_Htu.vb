@@ -1650,7 +1650,7 @@ Err_Exit:
             If IsKoumokuSelected("TAN_CD") = False Then
                 ' With the Check setting, the staff code comes from the supplier's EIG_TNT_CD.
                 ' Otherwise the signed-in user's staff, department and office are forced.
-                If gunyINP_TAN_KBN = genmInpChk.Check Then
+                If gunyINP_TAN_KBN = FKDef.genmInpTanKbn.Master Then
                     ''使用者を利用する場合
                     If CInt(PO_newRow("SirskLstIdx")) >= 0 Then
                         PO_newRow("TAN_CD") = g_SirskLst(CInt(PO_newRow("SirskLstIdx"))).SirskMst.EIG_TNT_CD
@@ -3138,7 +3138,7 @@ Err_Exit:
         End With
 
         ''一括削除はインポートで作成された発注データのみが該当
-        sb.AppendLine(" JH.IMPORT_FL = " & enmSakuseiMoto.UriImp & " AND ")
+        sb.AppendLine(" JH.IMPORT_FL = " & FKDef.genmImportFl.Tran & " AND ")
 
 
         sb.AppendLine(" JH.KAISYA_CD = '" & Com06_ForSql(gstrKaiCd, False) & "' ")

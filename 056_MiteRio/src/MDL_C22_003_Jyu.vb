@@ -2377,7 +2377,7 @@ Partial Module MDL_C22_003_Jyu
             '担当者コード,部課コード,事業コード（取込データが無い場合（excelに「担当者コード」項目が無い or 取込データが空欄or半角スペース）、デフォルト設定）
             '  ※レポジトリ区分のデフォルト設定を受注マスタから部課コード,事業コードにコピー
             If IsKoumokuSelected("TAN_CD") = False Then
-                If gunyINP_TAN_KBN = FKDef.genmInpTan.Tourokugo Then
+                If gunyINP_TAN_KBN = FKDef.genmInpTanKbn.Master Then
                     If CInt(PO_newRow("TokskLstIdx")) >= 0 Then
                         If g_TokskLst(CInt(PO_newRow("TokskLstIdx"))).TokskMst.EIG_TNT_CD.Trim <> "" Then
                             'インポートデータに担当者コードをセット
@@ -2734,7 +2734,7 @@ Partial Module MDL_C22_003_Jyu
                 If CInt(PO_newRow("KazeiLstIdx")) >= 0 Then
                     ' A resolved tax code must belong to the sales class. An unresolved code
                     ' passes this part.
-                    If g_KazeiLst(CInt(PO_newRow("KazeiLstIdx"))).KazeiMst.ZEIBUN <> genmZeibun.Uriage Then
+                    If g_KazeiLst(CInt(PO_newRow("KazeiLstIdx"))).KazeiMst.ZEIBUN <> genmZeibun.Uri Then
                         AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "課税区分コードが不正です。課税区分分類が「売上」の課税区分を指定してください。")
                         PO_blnErrFlg = True
                     End If

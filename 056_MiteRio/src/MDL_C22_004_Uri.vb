@@ -733,7 +733,7 @@ NextExit4:
 
 
             'トランザクション開始
-            If FK01.gcnnMain.BeginTrans() <> enmConnect.cnSuccess Then
+            If FK01.gcnnMain.BeginTrans() <> Com01Def.Com01Err.Ok Then
                 ' No transaction was opened, so COUTN stays -50 or -255 and nothing needs rolling
                 ' back.
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
@@ -2419,7 +2419,7 @@ Partial Module MDL_C22_004_Uri
             If IsKoumokuSelected("TAN_CD") = False Then     'Ver1.10
                 ' Only this setting takes staff from the customer master. In every other setting,
                 ' staff, department and business come from the FK01 values below.
-                If gunyINP_TAN_KBN = GUN_INP_TAN_KBN_TOK Then   'Ver1.11
+                If gunyINP_TAN_KBN = FKDef.genmInpTanKbn.Master Then   'Ver1.11
                     If CInt(PO_newRow("TokskLstIdx")) >= 0 Then
                         If g_TokskLst(PO_newRow("TokskLstIdx")).TokskMst.EIG_TNT_CD.Trim() = "" Then
 
@@ -2940,10 +2940,10 @@ Partial Module MDL_C22_004_Uri
                 End If
             End If
 
-            ' "" is accepted for every code, "0" only for 590, and "1" only for 591. Other values
-            ' are not checked here.
+            ' "" and "1" are accepted for every code, "0" only for 590, and any other quantity
+            ' only for 591.
             Select Case PO_newRow("KOUSEI_SUR").ToString
-                Case ""
+                Case "", "1"
                 Case "0"
                     strAns = PO_newRow("DENKU_CD").ToString
                     If strAns <> "590" Then '手打ちの場合か摘要伝区以外で
@@ -2951,7 +2951,7 @@ Partial Module MDL_C22_004_Uri
                         PO_blnErrFlg = True
                     End If
 
-                Case "1"
+                Case Else
                     strAns = PO_newRow("DENKU_CD").ToString
                     If strAns <> "591" Then '手打ちの場合か構成品伝区以外で
                         AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "構成品以外は、構成数を指定できません")
