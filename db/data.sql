@@ -486,9 +486,12 @@ INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, SOUKO_CD
     ('0001', 8201, 2, 2, '510', '0001', 'S0001', N'工具セット', '', 1, 1, N'式', 1, '9999'),
     ('0001', 8201, 3, 3, '510', '0001', 'R0001', N'電動ドリル', N'充電式 18V', 2, 2, N'台', 1, '9999');
 
--- [part-072 F34] ハンディ連携処理: 伝区 of the purchase slips' tax lines (入荷検品; 110 仕入 is part
--- 002's) and the stock slips (棚卸検品; CLS_D41_Nsk reads 711 入庫, 712 出庫, 713 棚卸 when it is made)
+-- [part-072 F34] ハンディ連携処理: 伝区 of the purchase slips (入荷検品) and the stock slips
+-- (棚卸検品; CLS_D41_Nsk reads 711 入庫, 712 出庫, 713 棚卸 when it is made)
 INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, GENKAKE_FL, KAIK_FUGO, KNG_FUGO, MHAR_FUGO, MUKE_FUGO, SIYO_KBN, SUR_FUGO, TANKA_FUGO, TANKA_UPD_FL, URIK_FUGO, ZAIK_FUGO, SIWAKE_FL, ZEIDEN_FL) VALUES
+    ('0001', '110', N'仕入', '1', 0, 1, 1, 0, 0, 1, 1, 1, 1, 0, 1, 0, 0),
+    ('0001', '120', N'現金仕入', '1', 1, 0, 1, 0, 0, 1, 1, 1, 1, 0, 1, 0, 0),
+    ('0001', '130', N'前金仕入', '1', 2, 0, 1, 0, 0, 1, 1, 1, 1, 0, 1, 0, 0),
     ('0001', '965', N'仕入消費税', '1', 0, 1, 1, 0, 0, 1, 1, 1, 1, 0, 0, 0, 1),
     ('0001', '975', N'現金仕入消費税', '1', 1, 0, 1, 0, 0, 1, 1, 1, 1, 0, 0, 0, 1),
     ('0001', '985', N'前金仕入消費税', '1', 2, 0, 1, 0, 0, 1, 1, 1, 1, 0, 0, 0, 1),
