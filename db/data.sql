@@ -616,3 +616,11 @@ INSERT INTO DR42_NYUSYU_BD_LOG (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, 
     ('0001', 4101, 2, 2, '711', 'A0002', N'コピー用紙　Ａ４', N'500枚入', '0001', 2, N'箱', N'追加', 'D41', '2026-12-11 10:00:00', '9999'),
     ('0001', 4102, 1, 1, '712', 'A0001', N'ボールペン　黒', '0.7mm', '0001', 3, N'本', '', 'D41', '2026-12-12 09:00:00', '9999'),
     ('0001', 4102, 1, 1, '712', 'A0001', N'ボールペン　黒', '0.7mm', '0001', 3, N'本', '', 'D41', '2026-12-13 15:00:00', '9999');
+
+-- [part-056 C22] 伝票インポート: 伝区 of the order slips (伝票分類 4) and the purchase-order slips (0)
+-- that an import gives a line without one (410 受注 / 420 返品, 010 発注 / 020 返品)
+INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, GENKAKE_FL, KAIK_FUGO, KNG_FUGO, MHAR_FUGO, MUKE_FUGO, SIYO_KBN, SUR_FUGO, TANKA_FUGO, TANKA_UPD_FL, URIK_FUGO, ZAIK_FUGO, SIWAKE_FL, ZEIDEN_FL) VALUES
+    ('0001', '410', N'受注', '4', 0, 0, 1, 0, 0, 1, 1, 1, 1, 0, 0, 0, 0),
+    ('0001', '420', N'返品', '4', 0, 0, -1, 0, 0, 1, -1, 1, 1, 0, 0, 0, 0),
+    ('0001', '010', N'発注', '0', 0, 0, 1, 0, 0, 1, 1, 1, 1, 0, 0, 0, 0),
+    ('0001', '020', N'返品', '0', 0, 0, -1, 0, 0, 1, -1, 1, 1, 0, 0, 0, 0);
