@@ -6,7 +6,7 @@ cd "$(dirname "$0")"
 export MONO_IOMAP=all
 dotnet build MiteRio.sln -nologo -v:q -clp:ErrorsOnly
 bash tools/db.sh reset
-source tools/printer.sh
+bash tools/printer.sh
 runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 run=(mono "$runner" tests/bin/MiteRio.Tests.dll -parallel none)
 if [ -z "${DISPLAY:-}" ]; then run=(xvfb-run -a "${run[@]}"); fi
