@@ -31,6 +31,7 @@ Namespace LG81
                 If FK01.gcnnMain Is Nothing Then FK01.gcnnMain = TestEnv.Connect()
                 TestEnv.ReadCompany()
                 FK01.gstrPgNm = "バーコード印刷"
+                PrinterStandin.Use()
                 Form = New BarcodePrintForm()
                 Form.Show()
                 Ui.Pump(Function() Form.Visible AndAlso Form.IsHandleCreated, 10000, "the screen to show")
@@ -77,6 +78,7 @@ Namespace LG81
                     End If
                 Finally
                     Driver.Dispose()
+                    PrinterStandin.Release()
                 End Try
             End Sub
         End Class

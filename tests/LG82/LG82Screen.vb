@@ -33,6 +33,7 @@ Namespace LG82
 
         Public Sub New()
             Init()
+            PrinterStandin.Use()
             Form = New ShipInspectionListForm()
             Form.Show()
             Ui.Pump(Function() Form.Visible AndAlso Form.IsHandleCreated, 10000, "the screen to show")
@@ -61,6 +62,7 @@ Namespace LG82
                 End If
             Finally
                 Driver.Dispose()
+                PrinterStandin.Release()
             End Try
         End Sub
 

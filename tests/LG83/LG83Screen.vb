@@ -34,6 +34,7 @@ Namespace LG83
 
         Public Sub New()
             Init()
+            PrinterStandin.Use()
             Form = New FRM_LG83_001()
             Form.Show()
             Ui.Pump(Function() Form.Visible AndAlso Form.IsHandleCreated, 10000, "the screen to show")
@@ -81,6 +82,7 @@ Namespace LG83
                 End If
             Finally
                 Driver.Dispose()
+                PrinterStandin.Release()
             End Try
         End Sub
 

@@ -4,7 +4,8 @@ Imports Xunit
 
 ''' <summary>
 ''' Starts bin/FkHb_&lt;PG_ID&gt;.exe as the menu does ("&lt;KaiCd&gt; &lt;InpMan&gt; &lt;Tanmatu&gt; &lt;TanmatuName&gt;")
-''' and waits until its screen records its window in C14_ACTIVE_PG (shared by the part tests).
+''' on the stand-in printer (as start.sh runs them), and waits until its screen records its window
+''' in C14_ACTIVE_PG (shared by the part tests).
 ''' </summary>
 Public Module ProgramStart
 
@@ -16,6 +17,7 @@ Public Module ProgramStart
         psi.UseShellExecute = False
         psi.WorkingDirectory = TestEnv.BinDir
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
+        psi.EnvironmentVariables("CUPS_SERVER") = PrinterStandin.Server
         Using p As Process = Process.Start(psi)
             Try
                 Dim sw As Stopwatch = Stopwatch.StartNew()

@@ -1,0 +1,31 @@
+Imports System.Runtime.InteropServices
+
+''' <summary>
+''' The printer of the print-server stand-in (stubs/Cups, started by tools/printer.sh) for the
+''' tests that print: Use points libcups of the tests' UI thread at it (cupsSetServer, as
+''' CUPS_SERVER does for the programs that start.sh runs), Release gives the thread back its own
+''' setting (no printer here), so the other tests see the machine as it is.
+''' </summary>
+Public Module PrinterStandin
+
+    <DllImport("libcups.so.2", CharSet:=CharSet.Ansi)>
+    Private Sub cupsSetServer(ByVal server As String)
+    End Sub
+
+    ''' <summary>host:port of the stand-in (FKHB_CUPS_PORT, as tools/printer.sh reads it).</summary>
+    Public ReadOnly Property Server As String
+        Get
+            Dim port As String = Environment.GetEnvironmentVariable("FKHB_CUPS_PORT")
+            Return "127.0.0.1:" & If(String.IsNullOrEmpty(port), "6310", port)
+        End Get
+    End Property
+
+    Public Sub Use()
+        cupsSetServer(Server)
+    End Sub
+
+    Public Sub Release()
+        cupsSetServer(Nothing)
+    End Sub
+
+End Module
