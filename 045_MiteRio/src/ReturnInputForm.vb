@@ -114,6 +114,9 @@ Partial Public Class ReturnInputForm
     ''' This blocks whichever thread calls it for the given milliseconds; called on the UI thread,
     ''' the form stops repainting and handling input for that long.
     ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
+    Private Sub Sleep(ByVal dwMilliseconds As Integer)
+        ' kernel32's Sleep is not there under Mono: the framework's own wait does the same.
+        Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 
 End Class

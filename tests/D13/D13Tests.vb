@@ -33,6 +33,7 @@ Namespace D13
         ''' <summary>The rental sale 450001 of db/data.sql back to not returned.</summary>
         Private Shared Sub Undo()
             TestEnv.Exec("DELETE FROM D13_URI_HENKYAK WHERE KAISYA_CD = @p0 AND DATA_NO = 450001", TestEnv.KaiCd)
+            TestEnv.Exec("UPDATE D11_URI_HD SET CNTER = 0 WHERE KAISYA_CD = @p0 AND DATA_NO = 450001", TestEnv.KaiCd)
             TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TD13'", TestEnv.KaiCd)
         End Sub
 
@@ -77,6 +78,66 @@ Namespace D13
             Assert.Equal(1, henk.Rows.Count)
             Assert.Equal("20261220", CStr(henk.Rows(0)("HENK_YMD")))
             Assert.Equal(2D, CDec(henk.Rows(0)("HENK_SUR")))
+        End Sub
+
+        <Fact>
+        Public Sub History_ShowsThePastReturnsOfTheLine()
+            TestEnv.Exec("INSERT INTO D13_URI_HENKYAK (KAISYA_CD, HENK_DATA_NO, DATA_NO, MEI_SEQ, HENK_YMD, HENK_SUR, INPMAN) VALUES (@p0, 450901, 450001, 1, '20261210', 1, '9999')", TestEnv.KaiCd)
+            Ui.Run(Sub()
+                       Using frm As ReturnInputForm = Open(), drv As New ModalDriver
+                           Search(frm, #12/25/2026#, #12/25/2026#)
+                           Assert.Equal(1D, CDec(Sheet(frm).Cells(0, 7).Value))
+                           Dim rows As Integer = -1
+                           drv.When(Of FRM_D13_002)(Sub(f)
+                                                        rows = Ui.Find(Of FpSpread)(f, "spd1").ActiveSheet.RowCount
+                                                        f.Close()
+                                                    End Sub)
+                           Ui.PressKey(frm, Keys.F8)
+                           drv.Check()
+                           Assert.Equal(1, rows)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub Update_RefusesAReturnOverTheRemainingQuantity()
+            Ui.Run(Sub()
+                       Using frm As ReturnInputForm = Open(), drv As New ModalDriver
+                           Search(frm, #12/25/2026#, #12/25/2026#)
+                           Ui.Find(Of Ctl_GcColorDate)(frm, "txtHenYmdSet").Value = #12/20/2026#
+                           Ui.ClickControl(Ui.Find(Of Button)(frm, "btnAllHenkyak"))
+                           Sheet(frm).Cells(0, 9).Value = 3D
+                           Ui.PressKey(frm, Keys.F5)
+                           Ui.Pump(Function() frm.Enabled, 20000, "the check to end")
+                           drv.Check()
+                           Assert.Contains("返却残数を超える返却（過返却）はできません。", drv.AllMessages())
+                       End Using
+                   End Sub)
+            Assert.Equal(0, TestEnv.Query("SELECT HENK_SUR FROM D13_URI_HENKYAK WHERE KAISYA_CD = @p0 AND DATA_NO = 450001", TestEnv.KaiCd).Rows.Count)
+        End Sub
+
+        <Fact>
+        Public Sub DoubleClick_OpensTheSalesSlipInSalesEntry()
+            Dim d11 As Process = Nothing
+            Try
+                Ui.Run(Sub()
+                           Using frm As ReturnInputForm = Open(), drv As New ModalDriver
+                               Search(frm, #12/25/2026#, #12/25/2026#)
+                               Ui.CallPrivate(frm, "spd1_CellDoubleClick", Ui.Find(Of FpSpread)(frm, "spd1"), New CellClickEventArgs(Nothing, 0, 3, 0, 0, MouseButtons.Left, False, False))
+                               ' Sales entry (D11) shows slip 450001 and records its window; the screen comes back.
+                               Ui.Pump(Function() frm.Enabled, 90000, "sales entry to show")
+                               drv.Check()
+                               Assert.Equal("", drv.AllMessages())
+                           End Using
+                       End Sub)
+                Dim pg As DataTable = TestEnv.Query("SELECT PROCESS_ID FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TD13' AND PG_ID = 'D11' AND HWND <> 0", TestEnv.KaiCd)
+                Assert.Equal(1, pg.Rows.Count)
+                d11 = Process.GetProcessById(CInt(pg.Rows(0)(0)))
+                Dim cmd As String = File.ReadAllText("/proc/" & d11.Id & "/cmdline").Replace(ChrW(0), " ")
+                Assert.Contains("FkHb_D11.exe 0001 9999 TD13 PCD13 0 即時修正 450001", cmd)
+            Finally
+                If d11 IsNot Nothing AndAlso Not d11.HasExited Then d11.Kill()
+            End Try
         End Sub
 
         <Fact>
