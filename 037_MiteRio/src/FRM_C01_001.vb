@@ -28,6 +28,9 @@ Public Class FRM_C01_001
         Dim ds As New DataSet
         Dim strErrMsg As String = ""
 
+        '起動中プログラムに画面を登録する（メニューが表示を待つ）
+        FK01_UpdateActivePG(gstrPgID, Me.Handle, strErrMsg)
+
         m_clsKaisya = New CLS_M02_Kaisya(gcnnMain)
         m_clsHanbNdo = New CLS_C02_HanbNdo(gcnnMain)
         m_ListCopyMst = New List(Of typeCopyMst)

@@ -31,14 +31,31 @@ Namespace C01
                 TestEnv.Exec("DELETE FROM " & t & " WHERE KAISYA_CD = @p0", NewCd)
             Next
             TestEnv.Exec("DELETE FROM C16_OPERATION_LOG WHERE PG_ID = 'C01'")
+            TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE TANID = 'TC01'")
         End Sub
 
         <Fact>
-        Public Sub Start_WithTheMenusCompany9999_Initializes()
-            Dim msg As String = ""
-            Assert.Equal(0, FK01.FK01_Initialize(False, msg, New String() {"9999", "9999", "TC01", "PCC01"}))
-            Assert.Equal("", msg)
-            Assert.Equal("会社データ新規追加", FK01.gstrPgNm)
+        Public Sub Start_WithTheMenusCompany9999_ShowsTheScreen()
+            ' The menu starts "FkHb_C01.exe 9999 <InpMan> <Tanmatu> <TanmatuName>": no company yet.
+            Dim exe As String = IO.Path.Combine(TestEnv.BinDir, "FkHb_C01.exe")
+            Dim psi As New ProcessStartInfo("mono", """" & exe & """ 9999 " & TestEnv.InpMan & " TC01 PCC01")
+            psi.UseShellExecute = False
+            psi.WorkingDirectory = TestEnv.BinDir
+            psi.EnvironmentVariables("MONO_IOMAP") = "all"
+            Using p As Process = Process.Start(psi)
+                Try
+                    Dim sw As Stopwatch = Stopwatch.StartNew()
+                    Dim shown As Boolean = False
+                    Do While Not shown AndAlso sw.Elapsed.TotalSeconds < 60 AndAlso Not p.HasExited
+                        shown = TestEnv.Query("SELECT HWND FROM C14_ACTIVE_PG WHERE KAISYA_CD = '9999' AND TANID = 'TC01' AND PG_ID = 'C01' AND HWND <> 0").Rows.Count > 0
+                        Threading.Thread.Sleep(200)
+                    Loop
+                    Assert.True(shown, "FkHb_C01.exe did not show its screen" & If(p.HasExited, " (exited " & p.ExitCode & ")", ""))
+                Finally
+                    If Not p.HasExited Then p.Kill()
+                    p.WaitForExit(10000)
+                End Try
+            End Using
         End Sub
 
         <Fact>
