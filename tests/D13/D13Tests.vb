@@ -57,6 +57,32 @@ Namespace D13
         End Sub
 
         <Fact>
+        Public Sub Start_FromTheMenusCommandLine_ShowsTheScreen()
+            Dim exe As String = Path.Combine(TestEnv.BinDir, "FkHb_D13.exe")
+            TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'SD13'", TestEnv.KaiCd)
+            ' The menu starts "FkHb_<PG_ID>.exe <KaiCd> <InpMan> <Tanmatu> <TanmatuName>".
+            Dim psi As New ProcessStartInfo("mono", """" & exe & """ " & TestEnv.KaiCd & " " & TestEnv.InpMan & " SD13 PCSD13")
+            psi.UseShellExecute = False
+            psi.WorkingDirectory = TestEnv.BinDir
+            psi.EnvironmentVariables("MONO_IOMAP") = "all"
+            Using p As Process = Process.Start(psi)
+                Try
+                    Dim sw As Stopwatch = Stopwatch.StartNew()
+                    Dim shown As Boolean = False
+                    Do While Not shown AndAlso sw.Elapsed.TotalSeconds < 60 AndAlso Not p.HasExited
+                        shown = TestEnv.Query("SELECT HWND FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'SD13' AND PG_ID = 'D13' AND HWND <> 0", TestEnv.KaiCd).Rows.Count > 0
+                        Threading.Thread.Sleep(200)
+                    Loop
+                    Assert.True(shown, "FkHb_D13.exe did not show its screen" & If(p.HasExited, " (exited " & p.ExitCode & ")", ""))
+                Finally
+                    If Not p.HasExited Then p.Kill()
+                    p.WaitForExit(10000)
+                    TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'SD13'", TestEnv.KaiCd)
+                End Try
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub SearchAndReturnAll_SavesTheReturnOfTheLine()
             Ui.Run(Sub()
                        Using frm As ReturnInputForm = Open(), drv As New ModalDriver
