@@ -107,7 +107,7 @@ Namespace D13
         End Sub
 
         <Fact>
-        Public Sub History_ShowsThePastReturnsOfTheLine()
+        Public Sub History_ListsThePastReturnsAndADeletedOneGoesWithTheUpdate()
             TestEnv.Exec("INSERT INTO D13_URI_HENKYAK (KAISYA_CD, HENK_DATA_NO, DATA_NO, MEI_SEQ, HENK_YMD, HENK_SUR, INPMAN) VALUES (@p0, 450901, 450001, 1, '20261210', 1, '9999')", TestEnv.KaiCd)
             Ui.Run(Sub()
                        Using frm As ReturnInputForm = Open(), drv As New ModalDriver
@@ -116,13 +116,22 @@ Namespace D13
                            Dim rows As Integer = -1
                            drv.When(Of FRM_D13_002)(Sub(f)
                                                         rows = Ui.Find(Of FpSpread)(f, "spd1").ActiveSheet.RowCount
-                                                        f.Close()
+                                                        Ui.Find(Of FpSpread)(f, "spd1").ActiveSheet.Cells(0, 2).Value = True
+                                                        Ui.ClickControl(Ui.Find(Of Button)(f, "btnOk"))
                                                     End Sub)
                            Ui.PressKey(frm, Keys.F8)
                            drv.Check()
                            Assert.Equal(1, rows)
+                           ' The line has all of its quantity to return again.
+                           Assert.Equal(2D, CDec(Sheet(frm).Cells(0, 7).Value))
+                           drv.Answer(DialogResult.Yes)
+                           Ui.PressKey(frm, Keys.F5)
+                           Ui.Pump(Function() frm.Enabled, 60000, "the update to end")
+                           Ui.PumpFor(300)
+                           drv.Check()
                        End Using
                    End Sub)
+            Assert.Equal(0, TestEnv.Query("SELECT HENK_SUR FROM D13_URI_HENKYAK WHERE KAISYA_CD = @p0 AND DATA_NO = 450001", TestEnv.KaiCd).Rows.Count)
         End Sub
 
         <Fact>
