@@ -315,6 +315,18 @@ INSERT INTO C12_PROGRAM (PG_ID, PG_NM, KYOKA_KBN, HAITA_KEY) VALUES
  ('C83', N'奉行i仕訳データ作成', 127, ''), ('C84', N'会計大臣仕訳データ作成', 127, ''),
  ('F23', N'奉行i連携設定', 127, ''), ('F24', N'会計大臣連携設定', 127, '');
 
+-- [part-085 M59] セット品登録: set products (not stock-managed), a set with two components, an
+-- expense item that may not be a set, and a free set code to copy to.
+INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_KM, HIN_NM, HIN_NM2, HIN_RM, JIGYOU_CD, SOUKO_CD, HIN_SYU_CD, SYOKEIHI_FL, ZAIKO_YOUHI, KAZEI_URICD, KAZEI_SIRCD, TANI_NM, HURI_TNK_NUKI, HURI_TNK_KOMI, SET_OYAKO_FL, SIYO_KBN, INPMAN) VALUES
+    ('0001', 'S0001', N'ｼﾞﾑﾖｳﾋﾝｾｯﾄ', N'事務用品セット', '', N'事務用品セット', '01', '0001', '001', 0, 0, '110', '210', N'組', 900, 990, 1, 1, '9999'),
+    ('0001', 'S0002', N'ｼﾝｼﾞﾑﾖｳﾋﾝｾｯﾄ', N'新事務用品セット', '', N'新事務用品セット', '01', '0001', '001', 0, 0, '110', '210', N'組', 1000, 1100, 0, 1, '9999'),
+    ('0001', 'E0001', N'ｿｳﾘｮｳ', N'送料', '', N'送料', '01', '0001', '001', 1, 0, '110', '210', N'式', 1000, 1100, 0, 1, '9999');
+UPDATE M52_HIN SET SET_OYAKO_FL = 2 WHERE KAISYA_CD = '0001' AND HIN_CD IN ('A0001', 'A0002');
+INSERT INTO M59_KOUSEI_HIN_H (KAISYA_CD, KANSEIHIN_CD, KOUSEIHIN_FL, INPMAN, CNTER) VALUES
+    ('0001', 'S0001', 2, '9999', 0);
+INSERT INTO M60_KOUSEI_HIN_B (KAISYA_CD, KANSEIHIN_CD, LINE_NO, KOUSEIHIN_FL, HIN_CD, KOUSEI_SUR, INPMAN) VALUES
+    ('0001', 'S0001', 1, 2, 'A0001', 2, '9999'),
+    ('0001', 'S0001', 2, 2, 'A0002', 1, '9999');
 -- [part-055 DL15] 領収書 (also read by the other slip prints DL16, DL11): the company's address,
 -- two customers and three sales slips with their lines (DENKU_CD 591 = a line that prints no
 -- receipt; DEN_NO 999999999 = a slip that no list shows).
@@ -373,12 +385,13 @@ INSERT INTO R32_HIN_TUISEKI (KAISYA_CD, TUISEKI_DATA_NO, TUISEKI_SYORI_FL, HIN_C
 INSERT INTO D13_URI_HENKYAK (KAISYA_CD, HENK_DATA_NO, DATA_NO, MEI_SEQ, HENK_YMD, HENK_SUR, INPMAN) VALUES
     ('0001', 8301, 8301, 1, '20261210', 1, '9999');
 -- [part-060 D11] 売上入力: 配送・返却区分、支払方法、目的、売上の伝区（伝票分類 5）、得意先 2 件
+-- [part-060 D11] 売上入力: 配送・返却区分（既定 2000）、支払方法、目的、売上の伝区（伝票分類 5）、得意先 2 件
 -- （D11001 掛売・月末締・請求時外税、D11002 現金・都度締・伝票外税）
 INSERT INTO M37_HAIHEN (KAISYA_CD, HAIHEN_CD, HAIHEN_FL, HAIHEN_NM, INPMAN) VALUES
-    ('0001', '01', 0, N'配達', '9999'),
-    ('0001', '02', 0, N'引取', '9999'),
-    ('0001', '11', 1, N'返却', '9999'),
-    ('0001', '12', 1, N'回収', '9999');
+    ('0001', '1000', 0, N'引取', '9999'),
+    ('0001', '2000', 0, N'配達', '9999'),
+    ('0001', '1000', 1, N'持込', '9999'),
+    ('0001', '2000', 1, N'回収', '9999');
 INSERT INTO M70_SIHARAI (KAISYA_CD, SIHARAI_CD, SIHARAI_NM, INPMAN) VALUES
     ('0001', '01', N'振込', '9999'),
     ('0001', '02', N'現金', '9999');
@@ -418,6 +431,14 @@ INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, DEN_
     ('0001', '0001', 'R0001', '20261101', '20261101', '', 0, '101', 5, '9999'),
     ('0001', '0001', 'R0002', '20261101', '20261101', '', 0, '101', 3, '9999'),
     ('0001', '0001', 'R0003', '20261101', '20261101', '', 0, '101', 2, '9999');
+
+-- [part-067 DL11] 納品書: the two December slips are booked (計上), and T1001 has a WebReport user
+-- (the company's WebReport contract K0001 keeps its files in bin/WebReport).
+UPDATE D11_URI_HD SET KEIJO_FL = 1 WHERE KAISYA_CD = '0001' AND DATA_NO IN (1101, 1102);
+UPDATE M32_TOKSK SET WR_USER_NAME = 'wr_t1001' WHERE KAISYA_CD = '0001' AND TOKSK_CD = 'T1001';
+INSERT INTO WR_KEIYAKU (KAISYA_CD, KEIYAKU_ID) VALUES ('0001', 'K0001');
+INSERT INTO WR_AZURE (KEIYAKU_ID, STORAGE_DIR) VALUES ('K0001', 'WebReport');
+INSERT INTO WR_USER (USER_NAME, KEIYAKU_ID) VALUES ('wr_t1001', 'K0001');
 -- [part-002 F32] 一括出荷処理 (仕入の伝区 110 仕入 は [part-072 F34] の行)
 -- 受注残（納品日 2026/12/20）: 320001 は通常の配達（A0001 10本）、320002 は直送（HAIT_KBN 4000、A0002 2箱、仕入先 F32S01）
 INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_KM, TOKSK_NM1, TOKSK_NM2, TOKSK_RM, SEQSK_CD, POST_NO, ADR1, ADR2, TELNO, TIKU_CD, JIGYOU_CD, EIG_TNT_CD, SIME_TYPE, SIME_YMD1, TAX_PROC_FL, GENKAKE_FL, TAX_HSU_FL, KNG_HSU_FL, NHN_PRN_FL, SIYO_KBN, OYA_FL, YSN_T_DAY, YSN_T_GAK, YSN_R_DAY, YSN_R_GAK, INPMAN) VALUES
@@ -486,6 +507,21 @@ INSERT INTO D13_URI_HENKYAK (KAISYA_CD, HENK_DATA_NO, DATA_NO, MEI_SEQ, HENK_YMD
     ('0001', 48102, 48003, 1, '20261210', 1, '9999'),
     ('0001', 48103, 48003, 1, '20261212', 2, '9999');
 
+-- [part-007 LU81] 売上一覧表: a customer and its posted sales slips of November 2026 (DATA_NO
+-- 7001..7004): two on credit, one in cash (with the customer name on the slip), one not numbered yet
+INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SIYO_KBN, INPMAN) VALUES
+    ('0001', 'LU8101', N'川崎工務店', N'川崎工務', 1, '9999');
+INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, TOKSK_CD, TOKSK_NM1, JIGYOU_CD, TAN_CD, HAIT_YMD, HAIT_KBN, START_YMD, END_YMD, GENKAKE_FL, KEIJO_FL, INPMAN) VALUES
+    ('0001', 7001, 7001, '20261110', 'LU8101', '', '01', '9999', '20261111', '53', '20261111', '20261120', 1, 1, '9999'),
+    ('0001', 7002, 7002, '20261112', 'LU8101', N'川崎工務店　現場事務所', '01', '9999', '20261112', '53', '20261112', '20261130', 2, 1, '9999'),
+    ('0001', 7003, 7003, '20261120', 'LU8101', '', '01', '9999', '20261121', '53', '20261121', '20261225', 1, 1, '9999'),
+    ('0001', 7004, 0, '20261121', 'LU8101', '', '01', '9999', '20261121', '53', '20261121', '20261225', 1, 1, '9999');
+INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, HIN_NM1, HIN_SYU_CD, SUR, KIN, ZEIOFF, IKKATUZEI, INPMAN) VALUES
+    ('0001', 7001, 1, 1, 'A0001', N'ボールペン　黒', '001', 10, 1000, 1000, 100, '9999'),
+    ('0001', 7001, 2, 2, 'A0002', N'コピー用紙　Ａ４', '001', 2, 1000, 1000, 100, '9999'),
+    ('0001', 7002, 1, 1, 'R0001', N'電動ドリル', '101', 1, 5000, 5000, 500, '9999'),
+    ('0001', 7003, 1, 1, 'R0002', N'高所作業台', '101', 1, 30000, 30000, 3000, '9999'),
+    ('0001', 7004, 1, 1, 'A0001', N'ボールペン　黒', '001', 1, 100, 100, 10, '9999');
 -- [part-034 LG82] 出荷検品リスト: a sales slip delivered 2026/12/08 from warehouse 0001 with a set
 -- (parent: no inspection, SET_OYAKO_FL 1; its part, 2) and a plain line, none inspected yet (MEI_SYUKKA_KENPIN_FL 1)
 INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, HAIT_YMD, START_YMD, END_YMD, JIGYOU_CD, TOKSK_CD, TOKSK_NM1, NOUNYU_NM1, INPMAN) VALUES
@@ -521,3 +557,70 @@ INSERT INTO DR21_HTU_HD_LOG (KAISYA_CD, HDATA_NO, HTU_NO, SETL_YMD, DEN_YMD, STA
     ('0001', 250002, '250002', '20270331', '20261201', '20261205', '20261205', 'D21S01', 'D21S01', 1, 1, '9999', '01', 1, N'', 300, 1, 4, '2026-12-01 10:00:00', '2026-12-03 10:00:00', '9999', 0);
 INSERT INTO DR22_HTU_BD_LOG (KAISYA_CD, HDATA_NO, HMEI_SEQ, HTU_NO, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, HIN_SYU_CD, SOUKO_CD, SUR, TANI_NM, TANKA, KIN, ZEIOFF, MEI_END_YMD, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
     ('0001', 250002, 1, '250002', 1, '010', 'A0001', N'ボールペン　黒', '001', '0001', 5, N'本', 60, 300, 300, '20261205', '2026-12-01 10:00:00', '2026-12-03 10:00:00', '9999', 0);
+-- 回収方法 01：翌月末・振込
+INSERT INTO M23_KAISYU (KAISYA_CD, KAISYU_CD, LINE_NO, HAIBUN_HOU_FL, HAIBUN_RITU, KAISYU_DAY_1, KAISYU_DAY_2, KAISYU_MON_1, KAISYU_MON_2, KAISYU_NM, KAISYU_SYU_FL_1, KAISYU_SYU_FL_2, KIJUN_KIN, KIN_FR, INPMAN) VALUES
+    ('0001', '01', 1, 0, 100, 31, 0, 1, 0, N'翌月末振込', 1, 0, 0, 0, '9999');
+INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_KM, TOKSK_NM1, TOKSK_NM2, TOKSK_RM, SEQSK_CD, POST_NO, ADR1, ADR2, TELNO, TIKU_CD, JIGYOU_CD, EIG_TNT_CD, KAISYU_CD1, KAISYU_CD_TUDO, SIME_TYPE, SIME_YMD1, TAX_PROC_FL, GENKAKE_FL, TAX_HSU_FL, KNG_HSU_FL, NHN_PRN_FL, SIYO_KBN, OYA_FL, YSN_T_DAY, YSN_T_GAK, YSN_R_DAY, YSN_R_GAK, INPMAN) VALUES
+    ('0001', 'D11001', N'ｻﾄｳｺｳｷﾞｮｳ', N'佐藤工業株式会社', N'', N'佐藤工業', 'D11001', '100-0001', N'東京都千代田区千代田1-1', N'', '03-0000-0001', '', '01', '9999', '01', '01', 0, 31, 0, 1, 0, 0, 1, 1, 1, '', 0, '', 0, '9999'),
+    ('0001', 'D11002', N'ｽｽﾞｷｼｮｳﾃﾝ', N'鈴木商店', N'', N'鈴木商店', 'D11002', '150-0001', N'東京都渋谷区神宮前1-1', N'', '03-0000-0002', '', '01', '9999', '', '01', 2, 0, 1, 2, 0, 0, 1, 1, 1, '', 0, '', 0, '9999');
+
+-- [part-065 DL01] 見積書: two quotations not yet issued (6501 of T1001 with two lines, 6502 of T1002).
+INSERT INTO D01_MIT_HD (KAISYA_CD, MDATA_NO, MIT_NO, MIT_STATE, DENHA_FL, DEN_YMD, YUKO_KIGEN, TOKSK_CD, TOKSK_NM1, TOKSK_NM2, JIGYOU_CD, TAN_CD, KENMEI, START_YMD, END_YMD, TAX_PROC_FL, INPMAN, CHG_YMD) VALUES
+    ('0001', 6501, '     6501', 1, 0, '20261203', N'発行日より1か月', 'T1001', N'株式会社テスト商店', N'', '01', '9999', N'事務用品一式', '', '', 0, '9999', '2026-12-03 10:00:00'),
+    ('0001', 6502, '     6502', 1, 0, '20261207', N'発行日より1か月', 'T1002', N'山田工務店', N'資材部', '01', '9999', N'足場レンタル', '20261210', '20261220', 0, '9999', '2026-12-07 10:00:00');
+INSERT INTO D02_MIT_BD (KAISYA_CD, MDATA_NO, MMEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, HIN_SYU_CD, KAZEI_CD, ZEIRIT, SUR, TANI_NM, TANKA, KIN, ZEIOFF, ZEI, IKKATUZEI, INPMAN) VALUES
+    ('0001', 6501, 1, 1, '011', 'A0002', N'コピー用紙A4', '001', '110', 10, 20, N'箱', 600, 12000, 12000, 1200, 1200, '9999'),
+    ('0001', 6501, 2, 2, '011', 'A0001', N'ボールペン黒', '001', '110', 10, 50, N'本', 100, 5000, 5000, 500, 500, '9999'),
+    ('0001', 6502, 1, 1, '011', 'R0001', N'電動ドリル', '101', '110', 10, 2, N'台', 25000, 50000, 50000, 5000, 5000, '9999');
+
+-- [part-018 LU51] 受注No別原価表: a customer's two orders of November 2026 with the sales and purchases
+-- made from them: order 5101 (JDATA_NO 18001; line 1 sold and bought in, line 2 still open), order
+-- 5102 (18002; its one line sold on 2026/11/12, so delivered in full)
+INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SIYO_KBN, INPMAN) VALUES
+    ('0001', 'LU5101', N'相模原設備株式会社', N'相模原設備', 1, '9999');
+INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, DEN_YMD, TOKSK_CD, TAN_CD, JIGYOU_CD, TAX_PROC_FL, INPMAN) VALUES
+    ('0001', 18001, '5101', '20261105', 'LU5101', '9999', '01', 1, '9999'),
+    ('0001', 18002, '5102', '20261110', 'LU5101', '9999', '01', 1, '9999');
+INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, JYU_NO, LINE_NO, HIN_CD, HIN_NM1, HIN_SYU_CD, SUR, TANKA, KIN, ZEIOFF, INPMAN) VALUES
+    ('0001', 18001, 1, '5101', 1, 'R0001', N'電動ドリル', '101', 2, 5000, 10000, 10000, '9999'),
+    ('0001', 18001, 2, '5101', 2, 'A0001', N'ボールペン　黒', '001', 10, 100, 1000, 1000, '9999'),
+    ('0001', 18002, 1, '5102', 1, 'A0002', N'コピー用紙　Ａ４', '001', 1, 500, 500, 500, '9999');
+INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, TOKSK_CD, JIGYOU_CD, TAN_CD, TAX_PROC_FL, KEIJO_FL, INPMAN) VALUES
+    ('0001', 18101, 18101, '20261108', 'LU5101', '01', '9999', 1, 1, '9999'),
+    ('0001', 18102, 18102, '20261112', 'LU5101', '01', '9999', 1, 1, '9999');
+INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, JDATA_NO, JMEI_SEQ, HIN_CD, HIN_NM1, HIN_SYU_CD, SUR, TANKA, KIN, ZEIOFF, INPMAN) VALUES
+    ('0001', 18101, 1, 1, 18001, 1, 'R0001', N'電動ドリル', '101', 2, 5000, 10000, 10000, '9999'),
+    ('0001', 18102, 1, 1, 18002, 1, 'A0002', N'コピー用紙　Ａ４', '001', 1, 500, 500, 500, '9999');
+INSERT INTO D31_SIR_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, SIRSK_CD, JIGYOU_CD, TAN_CD, TAX_PROC_FL, KEIJO_FL, INPMAN) VALUES
+    ('0001', 18201, 18201, '20261106', 'LS0501', '01', '9999', 1, 1, '9999');
+INSERT INTO D32_SIR_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, JDATA_NO, JMEI_SEQ, HIN_CD, HIN_NM1, HIN_SYU_CD, SUR, TANKA, KIN, ZEIOFF, INPMAN) VALUES
+    ('0001', 18201, 1, 1, 18001, 1, 'R0001', N'電動ドリル', '001', 2, 3000, 6000, 6000, '9999');
+
+-- [part-008 DR41] 入出庫更新履歴照会: inbound slip 4101 (入庫 into warehouse 0001) entered on 12/10
+-- and changed on 12/11 (line 1: 5 -> 4, a line 2 added), with its history; slip 4102 entered and
+-- then deleted (only its history is left)
+INSERT INTO D41_NYUSYU_HD (KAISYA_CD, DATA_NO, SETL_YMD, MON_SIMYMD, DEN_YMD, DEN_NO, DENKU_CD, NYUSOUKO_CD, TAN_CD, BUKA_CD, JIGYOU_CD, TEKI_NM1, LINE_CNT, MNT_PG_ID, MNT_PC_NM, TRK_YMD, MNT_YMD, INPMAN) VALUES
+    ('0001', 4101, '20270331', '20261231', '20261210', 4101, '711', '0001', '9999', '0001', '01', N'追加入庫', 2, 'D41', 'PC01', '2026-12-10 09:00:00', '2026-12-11 10:00:00', '9999');
+INSERT INTO D42_NYUSYU_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, KIKAKU, SOUKO_CD, SUR, TANI_NM, BIKOU, MNT_PG_ID, MNT_YMD, INPMAN) VALUES
+    ('0001', 4101, 1, 1, '711', 'A0001', N'ボールペン　黒', '0.7mm', '0001', 4, N'本', '', 'D41', '2026-12-11 10:00:00', '9999'),
+    ('0001', 4101, 2, 2, '711', 'A0002', N'コピー用紙　Ａ４', N'500枚入', '0001', 2, N'箱', N'追加', 'D41', '2026-12-11 10:00:00', '9999');
+INSERT INTO DR41_NYUSYU_HD_LOG (KAISYA_CD, DATA_NO, SETL_YMD, MON_SIMYMD, DEN_YMD, DEN_NO, DENKU_CD, NYUSOUKO_CD, TAN_CD, BUKA_CD, JIGYOU_CD, TEKI_NM1, LOG_FL, LINE_CNT, MNT_PG_ID, MNT_PC_NM, TRK_YMD, MNT_YMD, INPMAN) VALUES
+    ('0001', 4101, '20270331', '20261231', '20261210', 4101, '711', '0001', '9999', '0001', '01', N'追加入庫', 1, 1, 'D41', 'PC01', '2026-12-10 09:00:00', '2026-12-10 09:00:00', '9999'),
+    ('0001', 4101, '20270331', '20261231', '20261210', 4101, '711', '0001', '9999', '0001', '01', N'追加入庫', 3, 2, 'D41', 'PC01', '2026-12-10 09:00:00', '2026-12-11 10:00:00', '9999'),
+    ('0001', 4102, '20270331', '20261231', '20261212', 4102, '712', '', '9999', '0001', '01', N'出庫', 1, 1, 'D41', 'PC01', '2026-12-12 09:00:00', '2026-12-12 09:00:00', '9999'),
+    ('0001', 4102, '20270331', '20261231', '20261212', 4102, '712', '', '9999', '0001', '01', N'出庫', 4, 1, 'D41', 'PC01', '2026-12-12 09:00:00', '2026-12-13 15:00:00', '9999');
+UPDATE DR41_NYUSYU_HD_LOG SET SYUSOUKO_CD = '0001' WHERE KAISYA_CD = '0001' AND DATA_NO = 4102;
+INSERT INTO DR42_NYUSYU_BD_LOG (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, KIKAKU, SOUKO_CD, SUR, TANI_NM, BIKOU, MNT_PG_ID, MNT_YMD, INPMAN) VALUES
+    ('0001', 4101, 1, 1, '711', 'A0001', N'ボールペン　黒', '0.7mm', '0001', 5, N'本', '', 'D41', '2026-12-10 09:00:00', '9999'),
+    ('0001', 4101, 1, 1, '711', 'A0001', N'ボールペン　黒', '0.7mm', '0001', 4, N'本', '', 'D41', '2026-12-11 10:00:00', '9999'),
+    ('0001', 4101, 2, 2, '711', 'A0002', N'コピー用紙　Ａ４', N'500枚入', '0001', 2, N'箱', N'追加', 'D41', '2026-12-11 10:00:00', '9999'),
+    ('0001', 4102, 1, 1, '712', 'A0001', N'ボールペン　黒', '0.7mm', '0001', 3, N'本', '', 'D41', '2026-12-12 09:00:00', '9999'),
+    ('0001', 4102, 1, 1, '712', 'A0001', N'ボールペン　黒', '0.7mm', '0001', 3, N'本', '', 'D41', '2026-12-13 15:00:00', '9999');
+
+-- [part-056 C22] 伝票インポート: 伝区 of the order slips (伝票分類 4) and the purchase-order slips (0)
+-- that an import gives a line without one (410 受注 / 420 返品, 010 発注 / 020 返品)
+INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, GENKAKE_FL, KAIK_FUGO, KNG_FUGO, MHAR_FUGO, MUKE_FUGO, SIYO_KBN, SUR_FUGO, TANKA_FUGO, TANKA_UPD_FL, URIK_FUGO, ZAIK_FUGO, SIWAKE_FL, ZEIDEN_FL) VALUES
+    ('0001', '410', N'受注', '4', 0, 0, 1, 0, 0, 1, 1, 1, 1, 0, 0, 0, 0),
+    ('0001', '420', N'返品', '4', 0, 0, -1, 0, 0, 1, -1, 1, 1, 0, 0, 0, 0),
+    ('0001', '010', N'発注', '0', 0, 0, 1, 0, 0, 1, 1, 1, 1, 0, 0, 0, 0),
+    ('0001', '020', N'返品', '0', 0, 0, -1, 0, 0, 1, -1, 1, 1, 0, 0, 0, 0);
