@@ -135,6 +135,44 @@ Namespace D13
         End Sub
 
         <Fact>
+        Public Sub Components_ShowsTheSetsComponents()
+            ' A rental set (R0002) with its two components (R0001, R0003), seeded here only.
+            TestEnv.Exec("INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, START_YMD, HAIT_YMD, END_YMD, SEQSK_CD, TOKSK_CD, TOKSK_NM1, TAN_CD, JIGYOU_CD, INPMAN) VALUES (@p0, 450002, 450002, '20261201', '20261201', '20261201', '20261225', 'D13001', 'D13001', N'林工務店', '9999', '01', '9999')", TestEnv.KaiCd)
+            For Each r As Object() In New Object()() {New Object() {1, "R0002", 1, 0D}, New Object() {2, "R0001", 2, 1D}, New Object() {3, "R0003", 2, 1D}}
+                TestEnv.Exec("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_SYU_CD, SOUKO_CD, SUR, SET_OYAKO_FL, SET_MEI_SEQ, KOUSEI_SUR, MEI_START_YMD, MEI_END_YMD) VALUES (@p0, 450002, @p1, @p1, '510', @p2, '101', '0001', 1, @p3, 1, @p4, '20261201', '20261225')", TestEnv.KaiCd, r(0), r(1), r(2), r(3))
+            Next
+            Try
+                Ui.Run(Sub()
+                           Using frm As ReturnInputForm = Open(), drv As New ModalDriver
+                               Ui.Find(Of Ctl_GcColorDate)(frm, "txtMeiEndYmd_Fr").Value = #12/25/2026#
+                               Ui.Find(Of Ctl_GcColorDate)(frm, "txtMeiEndYmd_To").Value = #12/25/2026#
+                               Ui.Find(Of Ctl_GcColorText)(frm, "txtDenNo").Text = "450002"
+                               Ui.ClickControl(Ui.Find(Of Button)(frm, "btnSearch"))
+                               Assert.Equal(1, Sheet(frm).RowCount)
+                               Assert.Equal("R0002", CStr(Sheet(frm).Cells(0, 3).Value))
+                               Dim hins As New List(Of String)
+                               drv.When(Of KouseiDetailForm)(Sub(f)
+                                                                 Dim sh As SheetView = Ui.Find(Of FpSpread)(f, "spd1").ActiveSheet
+                                                                 For r As Integer = 0 To sh.RowCount - 1
+                                                                     For c As Integer = 0 To sh.ColumnCount - 1
+                                                                         Dim v As String = Convert.ToString(sh.Cells(r, c).Value)
+                                                                         If v.StartsWith("R000") Then hins.Add(v)
+                                                                     Next
+                                                                 Next
+                                                                 f.Close()
+                                                             End Sub)
+                               Ui.CallPrivate(frm, "spd2_ButtonClicked", Ui.Find(Of FpSpread)(frm, "spd2"), New EditorNotifyEventArgs(Nothing, Nothing, 0, 0))
+                               drv.Check()
+                               Assert.Equal("R0001 R0003", String.Join(" ", hins))
+                           End Using
+                       End Sub)
+            Finally
+                TestEnv.Exec("DELETE FROM D12_URI_BD WHERE KAISYA_CD = @p0 AND DATA_NO = 450002", TestEnv.KaiCd)
+                TestEnv.Exec("DELETE FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND DATA_NO = 450002", TestEnv.KaiCd)
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub Update_RefusesAReturnOverTheRemainingQuantity()
             Ui.Run(Sub()
                        Using frm As ReturnInputForm = Open(), drv As New ModalDriver
