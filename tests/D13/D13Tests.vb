@@ -173,6 +173,24 @@ Namespace D13
         End Sub
 
         <Fact>
+        Public Sub TitleMenu_FontSizeBig_EnlargesTheScreenAndKeepsTheSize()
+            Try
+                Ui.Run(Sub()
+                           Using frm As ReturnInputForm = Open(), drv As New ModalDriver
+                               Dim size As Single = frm.Font.Size
+                               Dim other As ToolStripMenuItem = frm.titleMenu.Items.OfType(Of ToolStripMenuItem)().Single(Function(m) m.Text = "その他(&O)")
+                               Ui.ClickItem(other.DropDownItems.OfType(Of ToolStripMenuItem)().Single(Function(m) m.Text = "フォントサイズ大(&B)"))
+                               drv.Check()
+                               Assert.Equal(size + 1, frm.Font.Size)
+                               Assert.Equal(CStr(size + 1), CStr(TestEnv.Query("SELECT UNYO_VAL FROM C15_UNYO WHERE KAISYA_CD = @p0 AND PG_ID = 'D13' AND TAN_CD = @p1 AND UNYO_KEY = 'FormFontSize'", TestEnv.KaiCd, TestEnv.InpMan).Rows(0)(0)))
+                           End Using
+                       End Sub)
+            Finally
+                TestEnv.Exec("DELETE FROM C15_UNYO WHERE KAISYA_CD = @p0 AND PG_ID = 'D13' AND UNYO_KEY = 'FormFontSize'", TestEnv.KaiCd)
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub Update_RefusesAReturnOverTheRemainingQuantity()
             Ui.Run(Sub()
                        Using frm As ReturnInputForm = Open(), drv As New ModalDriver
