@@ -177,6 +177,33 @@ Namespace F32
         End Sub
 
         <Fact>
+        Public Sub FromFields_ALaterFromIsCarriedToTheTo()
+            Ui.Run(Sub()
+                       Using frm As FRM_F32_001 = Open()
+                           Dim dFr As Ctl_GcColorDate = Ui.Find(Of Ctl_GcColorDate)(frm, "txtHaitYmd_Fr")
+                           Dim dTo As Ctl_GcColorDate = Ui.Find(Of Ctl_GcColorDate)(frm, "txtHaitYmd_To")
+                           dTo.Value = #12/20/2026#
+                           dFr.Value = #12/24/2026#
+                           dFr.Modified = True
+                           Ui.CallPrivate(frm, "txtHaitYmd_Fr_LostFocus", dFr, EventArgs.Empty)
+                           Assert.Equal(#12/24/2026#, dTo.Value.Value.Date)
+                           Dim cFr As Ctl_GcCdBox = Ui.Find(Of Ctl_GcCdBox)(frm, "txtTokskCd_Fr")
+                           Dim cTo As Ctl_GcCdBox = Ui.Find(Of Ctl_GcCdBox)(frm, "txtTokskCd_To")
+                           cTo.Text = "D11001"
+                           cFr.Text = "F32001"
+                           cFr.Modified = True
+                           Ui.CallPrivate(frm, "txtTokskCd_Fr_Validated", cFr, EventArgs.Empty)
+                           Assert.Equal("F32001", cTo.Text)
+                           ' An earlier From leaves the To as it is.
+                           cFr.Text = "D11002"
+                           cFr.Modified = True
+                           Ui.CallPrivate(frm, "txtTokskCd_Fr_Validated", cFr, EventArgs.Empty)
+                           Assert.Equal("F32001", cTo.Text)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub Checks_RefuseReversedRangesAndAMissingSalesDate()
             Ui.Run(Sub()
                        Using frm As FRM_F32_001 = Open()
