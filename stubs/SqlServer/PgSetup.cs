@@ -17,9 +17,14 @@ DO $$ BEGIN CREATE DOMAIN tsql_tinyint AS smallint; EXCEPTION WHEN duplicate_obj
 -- 'a' + 'b': string concatenation (NULL when either side is NULL, as SQL Server does).
 DO $$ BEGIN CREATE OPERATOR + (LEFTARG = text, RIGHTARG = text, FUNCTION = textcat); EXCEPTION WHEN duplicate_function THEN NULL; END $$;
 
--- code_col <> 591: SQL Server compares a string column with a number as a number.
-CREATE OR REPLACE FUNCTION tsql_txt_eq_int(text, integer) RETURNS boolean LANGUAGE sql IMMUTABLE STRICT AS $$ SELECT $1::numeric = $2 $$;
-CREATE OR REPLACE FUNCTION tsql_txt_ne_int(text, integer) RETURNS boolean LANGUAGE sql IMMUTABLE STRICT AS $$ SELECT $1::numeric <> $2 $$;
+-- code_col <> 591: SQL Server compares a string column with a number as a number ('' is 0); a
+-- text that is no number is compared as text here (SQL Server would refuse the conversion).
+CREATE OR REPLACE FUNCTION tsql_txt_num(text) RETURNS numeric LANGUAGE sql IMMUTABLE STRICT AS
+$$ SELECT CASE WHEN btrim($1) = '' THEN 0 WHEN $1 ~ '^\s*[-+]?\d+(\.\d+)?\s*$' THEN $1::numeric END $$;
+CREATE OR REPLACE FUNCTION tsql_txt_eq_int(text, integer) RETURNS boolean LANGUAGE sql IMMUTABLE STRICT AS
+$$ SELECT COALESCE(tsql_txt_num($1) = $2, btrim($1) = $2::text) $$;
+CREATE OR REPLACE FUNCTION tsql_txt_ne_int(text, integer) RETURNS boolean LANGUAGE sql IMMUTABLE STRICT AS
+$$ SELECT NOT tsql_txt_eq_int($1, $2) $$;
 DO $$ BEGIN CREATE OPERATOR = (LEFTARG = text, RIGHTARG = integer, FUNCTION = tsql_txt_eq_int); EXCEPTION WHEN duplicate_function THEN NULL; END $$;
 DO $$ BEGIN CREATE OPERATOR <> (LEFTARG = text, RIGHTARG = integer, FUNCTION = tsql_txt_ne_int); EXCEPTION WHEN duplicate_function THEN NULL; END $$;
 
