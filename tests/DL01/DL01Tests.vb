@@ -16,6 +16,8 @@ Namespace DL01
     Public Class DL01Tests
         Implements IDisposable
 
+        Private ReadOnly m_pgId As String = FK01.gstrPgID
+
         Public Sub New()
             SlipEnv.Init("DL01")
             TestEnv.Exec("UPDATE D01_MIT_HD SET DENHA_FL = 0 WHERE KAISYA_CD = @p0 AND MDATA_NO IN (6501, 6502)", TestEnv.KaiCd)
@@ -24,6 +26,7 @@ Namespace DL01
 
         Public Sub Dispose() Implements IDisposable.Dispose
             FK01.gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Nasi
+            FK01.gstrPgID = m_pgId
         End Sub
 
         Private Shared Function Ctl(Of T As Control)(ByVal f As Form, ByVal PI_Name As String) As T

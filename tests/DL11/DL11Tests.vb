@@ -16,6 +16,8 @@ Namespace DL11
     Public Class DL11Tests
         Implements IDisposable
 
+        Private ReadOnly m_pgId As String = FK01.gstrPgID
+
         Public Sub New()
             SlipEnv.Init("DL11")
             TestEnv.Exec("UPDATE D11_URI_HD SET DEN_FL = 0 WHERE KAISYA_CD = @p0 AND DATA_NO IN (1101, 1102)", TestEnv.KaiCd)
@@ -24,6 +26,7 @@ Namespace DL11
 
         Public Sub Dispose() Implements IDisposable.Dispose
             FK01.gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Nasi
+            FK01.gstrPgID = m_pgId
         End Sub
 
         Private Shared Function Ctl(Of T As Control)(ByVal f As Form, ByVal PI_Name As String) As T

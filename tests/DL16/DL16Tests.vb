@@ -13,6 +13,13 @@ Namespace DL16
     ''' </summary>
     <Collection("DL16")>
     Public Class DL16Tests
+        Implements IDisposable
+
+        Private ReadOnly m_pgId As String = FK01.gstrPgID
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            FK01.gstrPgID = m_pgId
+        End Sub
 
         Private Shared Function Ctl(Of T As Control)(ByVal f As Form, ByVal PI_Name As String) As T
             Return Ui.Find(Of T)(f, PI_Name)
