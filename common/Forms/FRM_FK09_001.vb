@@ -169,7 +169,7 @@ Public Class FRM_FK09_001
             MessageBox.Show("出力する項目を選択してください", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Exit Sub
         End If
-        Dim strFile As String = Com05.ConvertFilePath(txtFileName.Text.Trim)
+        Dim strFile As String = txtFileName.Text.Trim
         If strFile = "" OrElse Path.GetFileName(strFile) = "" Then
             MessageBox.Show("出力ファイルを指定してください", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Exit Sub
