@@ -149,39 +149,67 @@ Namespace DL01
         End Sub
 
         <Fact>
-        Public Sub Print_FillsTheQuotationAndFaxCoverAndMarksTheQuotesIssued()
-            ' F10 prints to the saved printers; this machine has none, so the print run (PrintData,
-            ' PrintData_FAX on the chosen quotations) and the issue mark are driven as F10 drives them.
-            Dim saved As String = Path.Combine(FK01.gstrMyTmpDirNm, "見積書_test.xlsx")
+        Public Sub F10_PrintsTheQuotationAndItsCopyAndMarksTheQuotesIssued()
+            Dim docs As New List(Of String)
+            Ui.Run(Sub()
+                       PrinterStandin.Use()
+                       Try
+                           Using drv As New ModalDriver
+                               Dim f As EstimatePrintForm = OpenAndSearch()
+                               Ctl(Of CheckBox)(f, "chkPreview").Checked = True
+                               Ctl(Of CheckBox)(f, "chkInsatuOn_Sei").Checked = True
+                               Ctl(Of CheckBox)(f, "chkInsatuOn_Hikae").Checked = True
+                               Ctl(Of CheckBox)(f, "chkInsatuOn_FAX").Checked = False
+                               For i As Integer = 1 To 2
+                                   drv.When(Of FRM_COM01_Preview)(
+                                       Sub(pv)
+                                           Assert.Equal(0, pv.ExcelOutDirect())
+                                           docs.Add(pv.Text)
+                                           pv.Close()
+                                       End Sub)
+                               Next
+                               f.btnF10.PerformClick()
+                               Ui.PumpFor(100)
+                               drv.Check()
+                               Assert.Equal("", drv.AllMessages())
+                               Assert.True(drv.ScriptsDone)
+                               SlipEnv.Close(f)
+                           End Using
+                       Finally
+                           SlipEnv.ReleasePrinter()
+                       End Try
+                   End Sub)
+            Assert.Equal(2, docs.Count)
+            Assert.Equal(1, DenhaFl(6501))
+            Assert.Equal(1, DenhaFl(6502))
+            Dim all As String = String.Join("|", Texts(Path.Combine(FK01.gstrMyTmpDirNm, "見積書.xlsx")))
+            Assert.Contains("コピー用紙A4", all)
+            Assert.Contains("電動ドリル", all)
+        End Sub
+
+        <Fact>
+        Public Sub FaxCover_FillsTheCoverSheetOfTheChosenQuotations()
+            ' F10 saves the FAX cover where the user says and opens it with the desktop's program,
+            ' which this machine lacks; the cover itself (PrintData_FAX) is driven as F10 drives it.
             Dim fax As String = Path.Combine(FK01.gstrMyTmpDirNm, "FAX送信案内_test.xlsx")
             Ui.Run(Sub()
                        Using drv As New ModalDriver
-                           Dim f As EstimatePrintForm = OpenAndSearch()
+                           Dim f As EstimatePrintForm = OpenAndSearch("6501", "6501")
                            Dim asm As Assembly = GetType(EstimatePrintForm).Assembly
                            Dim main As Type = asm.GetType("MiteRio.MDL_DL01_Main")
                            main.GetField("m_dtPrintOn").SetValue(Nothing, CType(main.GetField("m_dtDenpyo").GetValue(Nothing), DataTable).Copy())
                            Dim args() As Object = {New DataSet, ""}
                            Assert.Equal("0", CInt(asm.GetType("MiteRio.QuotationReportData").GetMethod("GetData_Meisai").Invoke(Nothing, args)) & CStr(args(1)))
-                           Dim fld As FieldInfo = GetType(EstimatePrintForm).GetField("m_nowDocNm", BindingFlags.Instance Or BindingFlags.NonPublic)
-                           Dim rep As AdvanceSoftware.VBReport.CellReport = Ui.Member(Of AdvanceSoftware.VBReport.CellReport)(f, "XlsxReport1")
-                           For Each doc As String() In New String()() {New String() {"見積書", "PrintData", saved}, New String() {"FAX送信案内", "PrintData_FAX", fax}}
-                               fld.SetValue(f, doc(0))
-                               Dim pargs() As Object = {""}
-                               Dim rtn As Integer = CInt(GetType(EstimatePrintForm).GetMethod(doc(1), BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, pargs))
-                               Assert.Equal("0", rtn & CStr(pargs(0)) & drv.AllMessages())
-                               rep.GetDocument(doc(0)).SaveAs(doc(2))
-                           Next
-                           Dim uargs() As Object = {""}
-                           Assert.Equal(0, CInt(asm.GetType("MiteRio.QuotationReportData").GetMethod("Update_DENHA_FL").Invoke(Nothing, uargs)))
+                           GetType(EstimatePrintForm).GetField("m_nowDocNm", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(f, "FAX送信案内")
+                           Dim pargs() As Object = {""}
+                           Dim rtn As Integer = CInt(GetType(EstimatePrintForm).GetMethod("PrintData_FAX", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, pargs))
+                           Assert.Equal("0", rtn & CStr(pargs(0)) & drv.AllMessages())
+                           Ui.Member(Of AdvanceSoftware.VBReport.CellReport)(f, "XlsxReport1").GetDocument("FAX送信案内").SaveAs(fax)
                            SlipEnv.Close(f)
                        End Using
                    End Sub)
-            Assert.Equal(1, DenhaFl(6501))
-            Assert.Equal(1, DenhaFl(6502))
-            Dim all As String = String.Join("|", Texts(saved))
-            Assert.Contains("コピー用紙A4", all)
-            Assert.Contains("電動ドリル", all)
-            Assert.Contains("株式会社テスト商店", String.Join("|", Texts(fax)))
+            Dim all As String = String.Join("|", Texts(fax))
+            Assert.Contains("株式会社テスト商店", all)
         End Sub
 
         <Fact>

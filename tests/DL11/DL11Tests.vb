@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection
 Imports System.Windows.Forms
 Imports FarPoint.Win.Spread
 Imports MiteRio
@@ -140,48 +139,52 @@ Namespace DL11
         End Sub
 
         <Fact>
-        Public Sub Print_FillsTheDeliveryNoteAndMarksTheSlipsIssued()
-            ' F10 prints each checked document to its printer; this machine has none, so the print
-            ' run (PrintData on the chosen slips) and the issue mark are driven as F10 drives them.
-            Dim saved As String = Path.Combine(FK01.gstrMyTmpDirNm, "納品書_test.xlsx")
+        Public Sub F10_PrintsTheCheckedDocumentsAndMarksTheSlipsIssued()
+            Dim docs As New List(Of String)
             Ui.Run(Sub()
-                       Using drv As New ModalDriver
-                           Dim f As DeliveryDocumentPrintForm = OpenAndSearch()
-                           Dim asm As Assembly = GetType(DeliveryDocumentPrintForm).Assembly
-                           Dim main As Type = asm.GetType("MiteRio.MDL_DL11_Main")
-                           Dim dtDenpyo As DataTable = CType(main.GetField("m_dtDenpyo").GetValue(Nothing), DataTable)
-                           Dim dtOn As DataTable = dtDenpyo.Copy()
-                           main.GetField("m_dtPrintOn").SetValue(Nothing, dtOn)
-                           Dim ds As New DataSet
-                           Dim args() As Object = {ds, ""}
-                           Assert.Equal("0", CInt(asm.GetType("MiteRio.SlipPrintQuery").GetMethod("GetData_Meisai").Invoke(Nothing, args)) & CStr(args(1)))
-                           GetType(DeliveryDocumentPrintForm).GetField("m_nowDocNm", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(f, "納品書")
-                           Dim pargs() As Object = {""}
-                           Dim prt As Integer = CInt(GetType(DeliveryDocumentPrintForm).GetMethod("PrintData", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, pargs))
-                           Assert.Equal("0", prt & CStr(pargs(0)) & drv.AllMessages())
-                           Dim rep As AdvanceSoftware.VBReport.CellReport = Ui.Member(Of AdvanceSoftware.VBReport.CellReport)(f, "XlsxReport1")
-                           rep.GetDocument("納品書").SaveAs(saved)
-                           Dim uargs() As Object = {""}
-                           Assert.Equal(0, CInt(asm.GetType("MiteRio.SlipPrintQuery").GetMethod("UpdateFl_DEN_FL").Invoke(Nothing, uargs)))
-                           Assert.Equal("", drv.AllMessages())
-                           SlipEnv.Close(f)
-                       End Using
+                       PrinterStandin.Use()
+                       Try
+                           Using drv As New ModalDriver
+                               Dim f As DeliveryDocumentPrintForm = OpenAndSearch()
+                               Ctl(Of CheckBox)(f, "chkPreview").Checked = True
+                               Ctl(Of CheckBox)(f, "chkInsatuOn_Sei").Checked = True
+                               Ctl(Of CheckBox)(f, "chkInsatuOn_Hikae").Checked = True
+                               ' Each document is previewed on its printer and kept as an Excel file there.
+                               For i As Integer = 1 To 2
+                                   drv.When(Of FRM_COM01_Preview)(
+                                       Sub(pv)
+                                           Assert.Equal(0, pv.ExcelOutDirect())
+                                           docs.Add(pv.Text)
+                                           pv.Close()
+                                       End Sub)
+                               Next
+                               f.btnF10.PerformClick()
+                               Ui.PumpFor(100)
+                               drv.Check()
+                               Assert.Equal("", drv.AllMessages())
+                               Assert.True(drv.ScriptsDone)
+                               SlipEnv.Close(f)
+                           End Using
+                       Finally
+                           SlipEnv.ReleasePrinter()
+                       End Try
                    End Sub)
+            Assert.Equal(2, docs.Count)
             Assert.Equal(1, DenFl(1101))
             Assert.Equal(1, DenFl(1102))
-            Using p As New ExcelPackage(New FileInfo(saved))
-                Dim texts As New List(Of String)
+            Dim texts As New List(Of String)
+            Using p As New ExcelPackage(New FileInfo(Path.Combine(FK01.gstrMyTmpDirNm, "納品書.xlsx")))
                 For Each ws As ExcelWorksheet In p.Workbook.Worksheets
                     If ws.Dimension Is Nothing Then Continue For
                     For Each c As ExcelRangeBase In ws.Cells(ws.Dimension.Address)
                         If c.Value IsNot Nothing Then texts.Add(c.Text)
                     Next
                 Next
-                Dim all As String = String.Join("|", texts)
-                Assert.Contains("コピー用紙A4", all)
-                Assert.Contains("電動ドリル", all)
-                Assert.Contains("株式会社テスト商店", all)
             End Using
+            Dim all As String = String.Join("|", texts)
+            Assert.Contains("コピー用紙A4", all)
+            Assert.Contains("電動ドリル", all)
+            Assert.Contains("株式会社テスト商店", all)
         End Sub
 
         <Fact>
@@ -190,8 +193,10 @@ Namespace DL11
             Ui.Run(Sub()
                        Using drv As New ModalDriver
                            Dim f As DeliveryDocumentPrintForm = OpenAndSearch("1101", "1101")
+                           Dim dlg As Form = Nothing
                            drv.When(Of FRM_FK31_001)(
                                Sub(d)
+                                   dlg = d
                                    Ui.Find(Of TextBox)(d, "txtPath").Text = csv
                                    Ui.Find(Of Button)(d, "btnOut").PerformClick()
                                End Sub)
@@ -199,6 +204,8 @@ Namespace DL11
                            Ui.PumpFor(100)
                            drv.Check()
                            Assert.True(drv.ScriptsDone)
+                           ' The screen leaves its dialog to the finalizer, whose thread upsets Mono's forms.
+                           dlg.Dispose()
                            SlipEnv.Close(f)
                        End Using
                    End Sub)
@@ -213,22 +220,28 @@ Namespace DL11
         <Fact>
         Public Sub F7_UploadsTheDeliveryNoteToTheCustomersWebReportUser()
             Ui.Run(Sub()
-                       Using drv As New ModalDriver
-                           FK01.gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari
-                           Dim f As DeliveryDocumentPrintForm = OpenAndSearch("1101", "1101")
-                           drv.When(Of FRM_DL11_002)(
-                               Sub(d)
-                                   GivePrinters(d)
-                                   Ui.Find(Of CheckBox)(d, "chkWrOn_Sei").Checked = True
-                                   Ui.Find(Of Button)(d, "btnOk").PerformClick()
-                               End Sub)
-                           Ctl(Of Button)(f, "btnSyosai").PerformClick()
-                           f.btnF7.PerformClick()
-                           Ui.PumpFor(100)
-                           drv.Check()
-                           Assert.Equal("電子帳簿「納品書」関連をアップロードしました", String.Join(" / ", drv.Messages.Where(Function(m) Not m.StartsWith("プリンタードライバ"))))
-                           SlipEnv.Close(f)
-                       End Using
+                       ' The detail dialog lists the printers (the print-server stand-in's).
+                       PrinterStandin.Use()
+                       Try
+                           Using drv As New ModalDriver
+                               FK01.gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari
+                               Dim f As DeliveryDocumentPrintForm = OpenAndSearch("1101", "1101")
+                               drv.When(Of FRM_DL11_002)(
+                                   Sub(d)
+                                       GivePrinters(d)
+                                       Ui.Find(Of CheckBox)(d, "chkWrOn_Sei").Checked = True
+                                       Ui.Find(Of Button)(d, "btnOk").PerformClick()
+                                   End Sub)
+                               Ctl(Of Button)(f, "btnSyosai").PerformClick()
+                               f.btnF7.PerformClick()
+                               Ui.PumpFor(100)
+                               drv.Check()
+                               Assert.Equal("電子帳簿「納品書」関連をアップロードしました", drv.AllMessages())
+                               SlipEnv.Close(f)
+                           End Using
+                       Finally
+                           SlipEnv.ReleasePrinter()
+                       End Try
                    End Sub)
             Dim chobo As DataTable = TestEnv.Query("SELECT USER_NAME, PG_ID, PG_NM, DATA_NO, DEN_NO, FILE_NAME FROM WR_CHOBO WHERE PG_NM = N'納品書'")
             Assert.Equal(1, chobo.Rows.Count)
