@@ -1,0 +1,131 @@
+Imports System.Windows.Forms
+Imports MiteRio
+Imports Xunit
+
+Namespace D11
+
+    ''' <summary>
+    ''' The checks that the D11 jobs rest on: the harmless mistakes of the slip (its own messages,
+    ''' nothing saved), of the copy dialog and of the stock check's period.
+    ''' </summary>
+    <Collection("D11")>
+    Public Class D11RuleTests
+        Implements IDisposable
+
+        Private ReadOnly m_pgId As String = FK01.gstrPgID
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            D11Env.Leave(m_pgId)
+        End Sub
+
+        <Fact>
+        Public Sub UnknownCustomer_IsClearedAndTheSearchOpens()
+            Ui.Run(Sub()
+                       D11Data.Seed()
+                       Using s As New D11Screen
+                           Dim searched As Boolean = False
+                           s.Driver.When(Of FRM_FK02_001)(Sub(f)
+                                                               searched = True
+                                                               f.Close()
+                                                           End Sub)
+                           s.Enter("txtTokskCd", "ZZZ999")
+                           s.Driver.Check()
+                           Assert.True(searched, "the customer search did not open")
+                           Assert.Equal("", s.Txt("txtTokskCd").Text)
+                           Assert.Equal("Add_1", s.Mode)
+                       End Using
+                   End Sub)
+        End Sub
+
+        ''' <summary>F5 on the slip with the mistake PI_Make makes; its message comes and nothing is saved.</summary>
+        Private Shared Sub SaveRefused(ByVal PI_Toksk As String, ByVal PI_Make As Action(Of D11Screen), ByVal PI_Msg As String)
+            Ui.Run(Sub()
+                       D11Data.Seed()
+                       Using s As New D11Screen
+                           s.Enter("txtTokskCd", PI_Toksk)
+                           PI_Make(s)
+                           s.Key(Keys.F5)
+                           s.Driver.Check()
+                           Assert.Contains(PI_Msg, s.Driver.AllMessages())
+                           Assert.Equal("Add_2", s.Mode)
+                           Assert.Equal(0, D11Data.Slips().Rows.Count)
+                       End Using
+                   End Sub)
+        End Sub
+
+        Private Shared Sub OneLine(ByVal s As D11Screen)
+            s.GoCell(0, "HIN_CD")
+            s.TypeInCell(D11Data.Hin)
+            s.GoCell(0, "SUR")
+            s.TypeInCell(1D)
+        End Sub
+
+        <Fact>
+        Public Sub NoLines_IsRefused()
+            SaveRefused(D11Data.Toksk, Sub(s)
+                                           ' nothing entered in the grid
+                                       End Sub, "明細を1行以上入力して下さい。")
+        End Sub
+
+        <Fact>
+        Public Sub CopyDialog_RefusesAnEmptyOrUnknownCustomerAndPerSlipClosingWithTaxOnTheBill()
+            Ui.Run(Sub()
+                       D11Data.Seed()
+                       Using s As New D11Screen
+                           s.AddSlip(D11Data.Toksk, D11Data.Hin, 1D)
+                           s.OpenSlip(Keys.F8, CStr(D11Data.Slips().Rows(0)("DEN_NO")))
+                           s.Driver.When(Of FRM_D11_004)(
+                               Sub(f)
+                                   Ui.Find(Of Control)(f, "txtTokskCd_New").Text = ""
+                                   Ui.Find(Of Button)(f, "btnOk").PerformClick()
+                               End Sub,
+                               Sub(f)
+                                   Ui.Find(Of Control)(f, "txtTokskCd_New").Text = "ZZZ999"
+                                   Ui.Find(Of Button)(f, "btnOk").PerformClick()
+                               End Sub,
+                               Sub(f)
+                                   Ui.Find(Of Control)(f, "txtTokskCd_New").Text = D11Data.Toksk
+                                   FK04.FK04_GetComboSelectIndex(Ui.Find(Of Control)(f, "cboSimeType_New"), CStr(CInt(FKDef.genmSimeType.Tudo)), True, 0, 0)
+                                   FK04.FK04_GetComboSelectIndex(Ui.Find(Of Control)(f, "cboTaxProcFl_New"), CStr(CInt(FKDef.genmTaxProcFl.SeiqSoto)), True, 0, 0)
+                                   Ui.Find(Of Button)(f, "btnOk").PerformClick()
+                               End Sub,
+                               Sub(f) Ui.Find(Of Button)(f, "btnCancel").PerformClick())
+                           s.Key(Keys.F10)
+                           s.Driver.Check()
+                           Dim msgs As String = s.Driver.AllMessages()
+                           Assert.Contains("得意先を入力して下さい。", msgs)
+                           Assert.Contains("入力された得意先コードは存在しません。", msgs)
+                           Assert.Contains("締切＝都度で税処理区分＝請求時外税の伝票は作成できません。", msgs)
+                           ' Cancelled: the shown slip stays.
+                           Assert.Equal("Edit_2", s.Mode)
+                           Assert.Equal(1, D11Data.Slips().Rows.Count)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub StockCheckPeriod_NeedsAStartAndAnEndNotBeforeIt()
+            Ui.Run(Sub()
+                       D11Env.Init()
+                       Using d As New ModalDriver, f As New FRM_FK23("5", 0, "", "")
+                           f.Show()
+                           Ui.PumpFor(100)
+                           Dim search As Button = Ui.Find(Of Button)(f, "btnSearch")
+                           search.PerformClick()
+                           Ui.PumpFor(100)
+                           Ui.Find(Of RadioButton)(f, "radKikanSitei").Checked = True
+                           Ui.Find(Of Control)(f, "txtKikanFr").Text = "2026/12/20"
+                           Ui.Find(Of Control)(f, "txtKikanTo").Text = "2026/12/10"
+                           search.PerformClick()
+                           Ui.PumpFor(100)
+                           d.Check()
+                           Assert.Contains("期間の開始日を入力してください", d.AllMessages())
+                           Assert.Contains("期間の終了日は開始日以降を指定してください", d.AllMessages())
+                           f.Close()
+                       End Using
+                   End Sub)
+        End Sub
+
+    End Class
+
+End Namespace
