@@ -1524,6 +1524,8 @@ Public Module FKDef
     ''' The values are Insert 1, Update 3 and Delete 4. Neither 2 nor 0 is a member.
     ''' </summary>
     Enum genmLogKbn
+        ''' <summary>履歴でない現在のデータ（LOG_FL 0）</summary>
+        None = 0
         Insert = 1
         Update = 3
         Delete = 4
@@ -1627,8 +1629,27 @@ Public Module FKDef
         DenSoto
         DenUti
         DenMeisaiSoto
+        ''' <summary>明細内税（発注参照の消費税表示が扱う）</summary>
+        DenMeisaiUti
         Nasi = 9
     End Enum
+
+    ''' <summary>伝票の取込区分（IMPORT_FL）: No 0 = 画面入力（伝票インポートで取り込んでいない）</summary>
+    Enum genmImportFl
+        No = 0
+        ''' <summary>伝票インポート（C22）で取り込んだ伝票</summary>
+        Tran = 1
+    End Enum
+
+    ''' <summary>仕入の伝区コード（伝票インポートの仕入が買掛・未払を分ける）</summary>
+    Public NotInheritable Class D31Denku
+        Public Const Sir_110_Sir As String = "110"
+        Public Const Sir_111_Gen As String = "111"
+        Public Const Sir_112_Kai As String = "112"
+        Public Const Sir_113_KaiGen As String = "113"
+        ''' <summary>内税割り（消耗品）</summary>
+        Public Const Sir_114_NaiWari As String = "114"
+    End Class
 
     '税額計算区分
     Enum genmZeiKeisan
