@@ -15,9 +15,18 @@ Namespace D11
 
         Public Sub Seed()
             D11Env.Init()
+            Clear()
+        End Sub
+
+        ''' <summary>Takes the test customers' slips (with what their save wrote) and the terminal's running programs away.</summary>
+        Public Sub Clear()
             Dim kai As String = TestEnv.KaiCd
             For Each t As String In New String() {"D12_URI_BD", "R11_URINYUKN", "R12_SEIQ", "R14_URINYUKNMAE", "DR12_URI_BD_LOG", "DR11_URI_HD_LOG", "R13_KAISYU_YOTEI"}
                 TestEnv.Exec("DELETE FROM " & t & " WHERE KAISYA_CD = @p0 AND DATA_NO IN (SELECT DATA_NO FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND TOKSK_CD IN (@p1, @p2))", kai, Toksk, TokskTudo)
+            Next
+            TestEnv.Exec("DELETE FROM D91_HAISO WHERE KAISYA_CD = @p0 AND DEN_BNR_CD = '5' AND DATA_NO IN (SELECT DATA_NO FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND TOKSK_CD IN (@p1, @p2))", kai, Toksk, TokskTudo)
+            For Each t As String In New String() {"R11_URINYUKN", "R12_SEIQ", "R14_URINYUKNMAE", "R13_KAISYU_YOTEI"}
+                TestEnv.Exec("DELETE FROM " & t & " WHERE KAISYA_CD = @p0 AND SEQSK_CD IN (@p1, @p2)", kai, Toksk, TokskTudo)
             Next
             TestEnv.Exec("DELETE FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND TOKSK_CD IN (@p1, @p2)", kai, Toksk, TokskTudo)
             TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = @p1", kai, FK01.gstrTanmatu)

@@ -16,6 +16,7 @@ Namespace D11
         Private ReadOnly m_pgId As String = FK01.gstrPgID
 
         Public Sub Dispose() Implements IDisposable.Dispose
+            D11Data.Clear()
             D11Env.Leave(m_pgId)
         End Sub
 
