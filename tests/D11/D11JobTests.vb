@@ -268,6 +268,70 @@ Namespace D11
                    End Sub)
         End Sub
 
+        <Fact>
+        Public Sub HeaderPanel_F11_HidesAndShowsIt()
+            Ui.Run(Sub()
+                       D11Data.Seed()
+                       Using s As New D11Screen
+                           s.Enter("txtTokskCd", D11Data.Toksk)
+                           Assert.True(s.Txt("grpHd").Visible)
+                           s.Key(Keys.F11)
+                           Assert.False(s.Txt("grpHd").Visible)
+                           s.Key(Keys.F11)
+                           Assert.True(s.Txt("grpHd").Visible)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub PreviousAndNextSlip_TitleMenu_ShowTheNeighbouringSlips()
+            Ui.Run(Sub()
+                       D11Data.Seed()
+                       Using s As New D11Screen
+                           s.AddSlip(D11Data.Toksk, D11Data.Hin, 1D)
+                           s.AddSlip(D11Data.Toksk, D11Data.Hin, 2D)
+                           Dim slips As DataTable = D11Data.Slips()
+                           s.OpenSlip(Keys.F8, CStr(slips.Rows(0)("DEN_NO")))
+                           s.Menu("前伝票(&J)")
+                           Assert.Equal("Edit_2", s.Mode)
+                           Assert.Equal(CStr(slips.Rows(1)("DEN_NO")), s.Txt("txtDenNo").Text.Trim)
+                           Assert.Equal(1D, CDec(s.Cell(0, "SUR")))
+                           s.Menu("後伝票(&K)")
+                           Assert.Equal(CStr(slips.Rows(0)("DEN_NO")), s.Txt("txtDenNo").Text.Trim)
+                           Assert.Equal(2D, CDec(s.Cell(0, "SUR")))
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub TaxByRate_F4OnTheTaxTotal_SetsTheSlipsTax()
+            Ui.Run(Sub()
+                       D11Data.Seed()
+                       Using s As New D11Screen
+                           ' D11002 adds the tax per slip: 300 yen at 10 % gives 30.
+                           s.Enter("txtTokskCd", D11Data.TokskTudo)
+                           s.GoCell(0, "HIN_CD")
+                           s.TypeInCell(D11Data.Hin)
+                           s.GoCell(0, "SUR")
+                           s.TypeInCell(3D)
+                           Dim zeiSum As GrapeCity.Win.Editors.GcNumber = CType(s.Txt("txtZeiSum"), GrapeCity.Win.Editors.GcNumber)
+                           Assert.Equal(30D, zeiSum.Value.Value)
+                           s.Driver.When(Of FRM_D11_006)(Sub(f)
+                                                               Dim grd As DataGridView = Ui.Find(Of DataGridView)(f, "grdZei")
+                                                               Assert.Equal(1, grd.Rows.Count)
+                                                               grd.Rows(0).Cells("IKKATUZEI").Value = 31D
+                                                               Ui.Find(Of Button)(f, "btnOk").PerformClick()
+                                                           End Sub)
+                           zeiSum.Focus()
+                           Ui.PressKey(zeiSum, Keys.F4)
+                           Ui.PumpFor(200)
+                           s.Driver.Check()
+                           Assert.True(s.Driver.ScriptsDone, "the tax by rate did not open")
+                           Assert.Equal(31D, zeiSum.Value.Value)
+                       End Using
+                   End Sub)
+        End Sub
+
     End Class
 
 End Namespace
