@@ -69,6 +69,33 @@ Namespace D11
         End Sub
 
         <Fact>
+        Public Sub HeaderFieldsLeftEmpty_AreRefused()
+            SaveRefused(D11Data.Toksk, Sub(s)
+                                           OneLine(s)
+                                           Dim d As GrapeCity.Win.Editors.GcDate = CType(s.Txt("txtDenYmd"), GrapeCity.Win.Editors.GcDate)
+                                           d.Focus()
+                                           d.Value = Nothing
+                                       End Sub, "売上日を入力して下さい。")
+            SaveRefused(D11Data.Toksk, Sub(s)
+                                           OneLine(s)
+                                           Dim t As Control = s.Txt("txtTanCd")
+                                           t.Focus()
+                                           t.Text = ""
+                                       End Sub, "担当者を入力して下さい。")
+        End Sub
+
+        <Fact>
+        Public Sub ClosingDateBeforeTheSlipDate_IsRefused()
+            ' D11002 closes per slip: its closing date is entered on the slip.
+            SaveRefused(D11Data.TokskTudo, Sub(s)
+                                               OneLine(s)
+                                               Dim d As GrapeCity.Win.Editors.GcDate = CType(s.Txt("txtSimeYmd"), GrapeCity.Win.Editors.GcDate)
+                                               d.Focus()
+                                               d.Value = Today.AddDays(-1)
+                                           End Sub, "請求締日には売上日以降の日付を入力して下さい。")
+        End Sub
+
+        <Fact>
         Public Sub CopyDialog_RefusesAnEmptyOrUnknownCustomerAndPerSlipClosingWithTaxOnTheBill()
             Ui.Run(Sub()
                        D11Data.Seed()
