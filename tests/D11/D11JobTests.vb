@@ -332,6 +332,35 @@ Namespace D11
                    End Sub)
         End Sub
 
+        <Fact>
+        Public Sub GridMenu_MovesALineUpAndInsertsALine()
+            Ui.Run(Sub()
+                       D11Data.Seed()
+                       Using s As New D11Screen
+                           s.Enter("txtTokskCd", D11Data.Toksk)
+                           s.GoCell(0, "HIN_CD")
+                           s.TypeInCell(D11Data.Hin)
+                           s.GoCell(2, "HIN_CD")
+                           s.TypeInCell("A0002")
+                           Dim rows As Integer = s.Sheet.RowCount
+                           ' 行上移動 on the second line.
+                           s.GoCell(2, "HIN_CD")
+                           Ui.ClickItem(Ui.Member(Of ToolStripMenuItem)(s.Form, "mnuRowUp"))
+                           Ui.PumpFor(100)
+                           Assert.Equal("A0002", CStr(s.Cell(0, "HIN_CD")))
+                           Assert.Equal(D11Data.Hin, CStr(s.Cell(2, "HIN_CD")))
+                           ' 行挿入 on the first line: an empty line comes before it.
+                           s.GoCell(0, "HIN_CD")
+                           Ui.ClickItem(Ui.Member(Of ToolStripMenuItem)(s.Form, "mnuRowIns"))
+                           Ui.PumpFor(100)
+                           Assert.Equal(rows + 2, s.Sheet.RowCount)
+                           Assert.Equal("", CStr(If(s.Cell(0, "HIN_CD"), "")))
+                           Assert.Equal("A0002", CStr(s.Cell(2, "HIN_CD")))
+                           Assert.Equal(D11Data.Hin, CStr(s.Cell(4, "HIN_CD")))
+                       End Using
+                   End Sub)
+        End Sub
+
     End Class
 
 End Namespace
