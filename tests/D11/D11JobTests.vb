@@ -361,6 +361,22 @@ Namespace D11
                    End Sub)
         End Sub
 
+        <Fact>
+        Public Sub TitleMenu_FontSize_IsChangedAndKeptForTheUser()
+            Ui.Run(Sub()
+                       D11Data.Seed()
+                       Using s As New D11Screen
+                           Dim size As Single = s.Form.Font.Size
+                           s.Menu("フォントサイズ大(&B)")
+                           s.Driver.Check()
+                           Assert.Equal(size + 1, s.Form.Font.Size)
+                           Assert.Equal(CStr(size + 1), CStr(TestEnv.Query("SELECT UNYO_VAL FROM C15_UNYO WHERE KAISYA_CD = @p0 AND PG_ID = 'D11' AND TAN_CD = @p1 AND UNYO_KEY = 'FormFontSize'", TestEnv.KaiCd, TestEnv.InpMan).Rows(0)(0)).Trim)
+                           s.Menu("フォントサイズ小(&S)")
+                           Assert.Equal(size, s.Form.Font.Size)
+                       End Using
+                   End Sub)
+        End Sub
+
     End Class
 
 End Namespace
