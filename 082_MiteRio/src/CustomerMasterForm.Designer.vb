@@ -568,6 +568,9 @@ Partial Class CustomerMasterForm
         Me.txtCd.TabIndex = 3
         Me.txtCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Toksk
         Me.txtCd.MaxLength = 10
+        Me.txtCd.orgNeedValidCheck = False
+        Me.txtCd.orgInvalidCdClear = False
+        Me.txtCd.orgNeedKeyDownSansyo = False
         Me.Label8.Location = New System.Drawing.Point(290, 10)
         Me.Label8.Name = "Label8"
         Me.Label8.Size = New System.Drawing.Size(60, 16)

@@ -1,0 +1,77 @@
+Imports System.IO
+Imports MiteRio
+
+Namespace M32
+
+    ''' <summary>
+    ''' What FkHb_M32.exe has after FK01_Initialize, for tests that run its code in this process
+    ''' (company 0001, login 9999, terminal TM32, program M32; settings and output in a temporary
+    ''' folder), and the customers the tests work on, put back before each test: T32A (its own
+    ''' billing customer, monthly close on the 20th, collection 01, sales staff 9999) and no other
+    ''' T32 code.
+    ''' </summary>
+    Public Module M32Env
+
+        Public Const CdA As String = "T32A"
+        Public Const CdNew As String = "T32N"
+
+        Private m_ready As Boolean
+        Private m_work As String
+        Private m_saved As Object()
+
+        Public ReadOnly Property WorkDir As String
+            Get
+                Init()
+                Return m_work
+            End Get
+        End Property
+
+        Public Sub Init()
+            If m_work Is Nothing Then
+                m_work = Path.Combine(Path.GetTempPath(), "MiteRio.Tests.M32." & Process.GetCurrentProcess().Id)
+                Directory.CreateDirectory(m_work)
+            End If
+            TestEnv.SetStartValues("TM32", "PCM32", "M32", TestEnv.BinDir, m_work)
+            FK01.gstrMyPgIniFullPath = Path.Combine(FK01.gstrMyRegDirNm, "FkHb_" & FK01.gstrPgID & ".ini")
+            If m_ready Then
+                FK01.gcnnMain = CType(m_saved(0), Com01)
+                FK01.gstrKaiRyk = CStr(m_saved(1))
+                FK01.gstrFormCaption = CStr(m_saved(2))
+                FK01.gstrPgNm = CStr(m_saved(3))
+                Exit Sub
+            End If
+            FK01.gcnnMain = TestEnv.Connect()
+            TestEnv.ReadCompany()
+            Dim pg As DataTable = TestEnv.Query("SELECT PG_NM FROM C12_PROGRAM WHERE PG_ID = @p0", FK01.gstrPgID)
+            If pg.Rows.Count > 0 Then FK01.gstrPgNm = CStr(pg.Rows(0)("PG_NM"))
+            m_saved = New Object() {FK01.gcnnMain, FK01.gstrKaiRyk, FK01.gstrFormCaption, FK01.gstrPgNm}
+            m_ready = True
+        End Sub
+
+        Public Sub Seed()
+            Init()
+            Dim kai As String = TestEnv.KaiCd
+            TestEnv.Exec("DELETE FROM M32_TOKSK WHERE KAISYA_CD = @p0 AND TOKSK_CD LIKE 'T32%'", kai)
+            TestEnv.Exec("DELETE FROM R13_KAISYU_YOTEI WHERE KAISYA_CD = @p0 AND SEQSK_CD LIKE 'T32%'", kai)
+            TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = @p1", kai, FK01.gstrTanmatu)
+            TestEnv.Exec("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_KM, TOKSK_NM1, TOKSK_NM2, TOKSK_RM, KEISYO_NM, SEQSK_CD, POST_NO, ADR1, TELNO, JIGYOU_CD, EIG_TNT_CD," &
+                         " KAISYU_CD1, KAISYU_CD_TUDO, SIME_TYPE, SIME_YMD1, TAX_PROC_FL, GENKAKE_FL, TAX_HSU_FL, KNG_HSU_FL, NHN_PRN_FL, SEK_PRN_FL, TKA_KAKE_RATE, TKA_KAKE_RATE_RENT," &
+                         " SIYO_KBN, OYA_FL, INPMAN, CNTER)" &
+                         " VALUES (@p0, @p1, N'ﾃｽﾄﾄｸｲｻｷ', N'テスト得意先Ａ', N'', N'テストＡ', N'御中', @p1, '100-0001', N'東京都千代田区1-1', '03-3232-0001', '01', '9999'," &
+                         " '01', '01', 0, 20, 0, 1, 0, 0, 1, 1, 100, 100, 1, 1, '9999', 0)", kai, CdA)
+        End Sub
+
+        ''' <summary>One column of a saved customer, or Nothing when the customer is not there.</summary>
+        Public Function Saved(ByVal PI_Cd As String, ByVal PI_Col As String) As Object
+            Dim dt As DataTable = TestEnv.Query("SELECT " & PI_Col & " FROM M32_TOKSK WHERE KAISYA_CD = @p0 AND TOKSK_CD = @p1", TestEnv.KaiCd, PI_Cd)
+            If dt.Rows.Count = 0 Then Return Nothing
+            Return dt.Rows(0)(0)
+        End Function
+
+        Public Sub Leave(ByVal PI_PgID As String)
+            FK01.gstrPgID = PI_PgID
+        End Sub
+
+    End Module
+
+End Namespace
