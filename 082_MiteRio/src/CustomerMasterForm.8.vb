@@ -32,7 +32,7 @@ Partial Public Class CustomerMasterForm
             End If
 
             Select Case m_curTaisyo
-                Case enmTaisyo.Kobetu
+                Case enmTaisyo.Itiran
                     '対象コードを閉じる
                     HideEditor(True)
                     ' m_curRow may be out of range, and then the detail panel is cleared instead.

@@ -89,6 +89,37 @@ Namespace M32
                    End Sub)
         End Sub
 
+        <Fact>
+        Public Sub List_F8AndSearchByCode_ShowsTheCustomers()
+            Ui.Run(Sub()
+                       M32Env.Seed()
+                       Using s As New M32Screen
+                           s.Key(Keys.F8)
+                           s.Search("radSearchCd", "T32")
+                           s.Driver.Check()
+                           Assert.True(s.Driver.Messages.Count = 0, s.Driver.AllMessages())
+                           Assert.Equal("T32A", s.Sheet.Cells(0, CustomerMasterForm.enmCol.Cd).Text)
+                           Assert.Equal("テスト得意先Ａ", s.Sheet.Cells(0, CustomerMasterForm.enmCol.Nm1).Text)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub List_EditCellAndF5_UpdatesTheCustomer()
+            Ui.Run(Sub()
+                       M32Env.Seed()
+                       Using s As New M32Screen
+                           s.Key(Keys.F8)
+                           s.Search("radSearchCd", "T32")
+                           s.TypeInCell(0, CustomerMasterForm.enmCol.Rm, "一覧修正")
+                           s.Key(Keys.F5)
+                           s.Driver.Check()
+                           Assert.True(s.Driver.Messages.Count = 0, s.Driver.AllMessages())
+                           Assert.Equal("一覧修正", CStr(M32Env.Saved(M32Env.CdA, "TOKSK_RM")))
+                       End Using
+                   End Sub)
+        End Sub
+
     End Class
 
 End Namespace

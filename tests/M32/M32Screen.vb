@@ -78,6 +78,31 @@ Namespace M32
             Ui.PumpFor(20)
         End Sub
 
+        ''' <summary>The list's search: a kind of search chosen, the text typed and 表示 clicked.</summary>
+        Public Sub Search(ByVal PI_Radio As String, ByVal PI_Text As String)
+            Ctl(Of RadioButton)(PI_Radio).Checked = True
+            Ctl(Of Control)("txtJoken").Text = PI_Text
+            Ui.ClickControl(Ctl(Of Button)("btnHyoji"))
+            Ui.PumpFor(100)
+            WaitIdle("the list")
+        End Sub
+
+        ''' <summary>Types a value into a cell through the screen's editor there (Enter commits it).</summary>
+        Public Sub TypeInCell(ByVal PI_Row As Integer, ByVal PI_Col As Integer, ByVal PI_Value As Object)
+            Sheet.SetActiveCell(PI_Row, PI_Col)
+            Ui.CallPrivate(Form, "ShowEditor", PI_Row, PI_Col)
+            Dim ed As Control = Ui.Member(Of Control)(Form, "m_curEditor")
+            If TypeOf ed Is GrapeCity.Win.Editors.GcNumber Then
+                DirectCast(ed, GrapeCity.Win.Editors.GcNumber).Value = CDec(PI_Value)
+            Else
+                ed.Text = CStr(PI_Value)
+            End If
+            Dim m As Reflection.PropertyInfo = ed.GetType().GetProperty("Modified")
+            If m IsNot Nothing AndAlso m.CanWrite Then m.SetValue(ed, True, Nothing)
+            Ui.PressKey(ed, Keys.Enter)
+            Ui.PumpFor(50)
+        End Sub
+
         Public Sub Dispose() Implements IDisposable.Dispose
             Try
                 If Not Form.IsDisposed Then
