@@ -50,6 +50,8 @@ Namespace M32
 
         Public Sub Seed()
             Init()
+            ' The screen opens in the view it was closed in (SyokiGamen in the program's ini file): each test starts from the detail view.
+            If File.Exists(FK01.gstrMyPgIniFullPath) Then File.Delete(FK01.gstrMyPgIniFullPath)
             Dim kai As String = TestEnv.KaiCd
             TestEnv.Exec("DELETE FROM M32_TOKSK WHERE KAISYA_CD = @p0 AND TOKSK_CD LIKE 'T32%'", kai)
             TestEnv.Exec("DELETE FROM R13_KAISYU_YOTEI WHERE KAISYA_CD = @p0 AND SEQSK_CD LIKE 'T32%'", kai)

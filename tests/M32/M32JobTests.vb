@@ -120,6 +120,134 @@ Namespace M32
                    End Sub)
         End Sub
 
+        <Fact>
+        Public Sub F10_TextOutput_WritesTheCustomersOfTheRange()
+            Ui.Run(Sub()
+                       M32Env.Seed()
+                       Dim file As String = Path.Combine(M32Env.WorkDir, "m32_list.csv")
+                       If IO.File.Exists(file) Then IO.File.Delete(file)
+                       Using s As New M32Screen
+                           s.Driver.When(Of FRM_M32_002)(Sub(f)
+                                                             Ui.Find(Of Control)(f, "txtCd1").Text = M32Env.CdA
+                                                             Ui.Find(Of Control)(f, "txtCd2").Text = M32Env.CdA
+                                                             Ui.ClickControl(Ui.Find(Of Button)(f, "btnText"))
+                                                         End Sub,
+                                                         Sub(f) f.Close())
+                           s.Driver.When(Of FRM_FK09_001)(Sub(f)
+                                                              Ui.Find(Of TextBox)(f, "txtFileName").Text = file
+                                                              Ui.ClickControl(Ui.Find(Of Button)(f, "btnOk"))
+                                                          End Sub)
+                           s.Key(Keys.F10)
+                           s.Driver.Check()
+                           Assert.Contains("出力しました", s.Driver.AllMessages())
+                       End Using
+                       Dim lines As String() = IO.File.ReadAllLines(file, System.Text.Encoding.GetEncoding("shift_jis"))
+                       Assert.Equal(2, lines.Length)
+                       Assert.StartsWith("""得意先コード"",""名称１""", lines(0))
+                       Assert.StartsWith("""T32A"",""テスト得意先Ａ""", lines(1))
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub F11InDetail_CopiesToANewCode_AndF5AddsIt()
+            Ui.Run(Sub()
+                       M32Env.Seed()
+                       Using s As New M32Screen
+                           s.EnterCode(M32Env.CdA)
+                           s.Driver.When(Of FRM_M32_004)(Sub(f)
+                                                             Dim box As Control = Ui.Find(Of Control)(f, "txtNewTokskCd")
+                                                             box.Text = M32Env.CdNew
+                                                             Ui.PressKey(box, Keys.Enter)
+                                                             Ui.ClickControl(Ui.Find(Of Button)(f, "btnOk"))
+                                                         End Sub)
+                           s.Key(Keys.F11)
+                           Assert.Equal(M32Env.CdNew, s.Text("txtCd"))
+                           s.Key(Keys.F5)
+                           s.Driver.Check()
+                           Assert.True(s.Driver.Messages.Count = 0, s.Driver.AllMessages())
+                       End Using
+                       Assert.Equal("テスト得意先Ａ", CStr(M32Env.Saved(M32Env.CdNew, "TOKSK_NM1")))
+                       Assert.Equal("テスト得意先Ａ", CStr(M32Env.Saved(M32Env.CdA, "TOKSK_NM1")))
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub List_ClosingSubScreen_ChangesTheClosingDay()
+            Ui.Run(Sub()
+                       M32Env.Seed()
+                       Using s As New M32Screen
+                           s.Key(Keys.F8)
+                           s.Search("radSearchCd", "T32")
+                           s.Sheet.SetActiveCell(0, CustomerMasterForm.enmCol.SimeTypeNm)
+                           Ui.CallPrivate(s.Form, "ShowEditor", 0, CInt(CustomerMasterForm.enmCol.SimeTypeNm))
+                           s.Driver.When(Of FRM_M32_003)(Sub(f)
+                                                             Ui.Find(Of Control)(f, "cboSimeYmd1").Text = "25"
+                                                             Ui.ClickControl(Ui.Find(Of Button)(f, "btnOk"))
+                                                         End Sub)
+                           Ui.CallPrivate(s.Form, "ShowSimeTypeSubGamen")
+                           Assert.Equal("25", s.Sheet.Cells(0, 30).Text)
+                           s.Key(Keys.F5)
+                           s.Driver.Check()
+                           Assert.True(s.Driver.Messages.Count = 0, s.Driver.AllMessages())
+                       End Using
+                       Assert.Equal(25, CInt(M32Env.Saved(M32Env.CdA, "SIME_YMD1")))
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub YoteiKakunin_ShowsTheBillingCustomersCollections()
+            Ui.Run(Sub()
+                       M32Env.Seed()
+                       TestEnv.Exec("INSERT INTO R13_KAISYU_YOTEI (KAISYA_CD, SEQSK_CD, DATA_NO, SIME_YMD, KAISYU_YMD, KAISYU_SYU_FL, KAISYU_KIN, SEIQ_ZAN, INPMAN)" &
+                                    " VALUES (@p0, @p1, 1, '20991120', '20991231', 1, 55000, 55000, '9999')", TestEnv.KaiCd, M32Env.CdA)
+                       Dim rows As Integer = -1
+                       Dim kin As String = ""
+                       Using s As New M32Screen
+                           s.EnterCode(M32Env.CdA)
+                           s.Driver.When(Of FRM_FK17)(Sub(f)
+                                                          Dim g As DataGridView = Ui.Find(Of DataGridView)(f, "grdYotei")
+                                                          rows = g.Rows.Count
+                                                          kin = CStr(g.Rows(0).Cells(3).Value)
+                                                          f.Close()
+                                                      End Sub)
+                           Ui.ClickControl(s.Ctl(Of Button)("btnYoteiKakunin"))
+                           Ui.PumpFor(100)
+                           s.Driver.Check()
+                       End Using
+                       Assert.Equal(1, rows)
+                       Assert.Equal("55,000", kin)
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub TitleMenu_DefaultSettings_ShowsTheNewCustomersValues()
+            Ui.Run(Sub()
+                       M32Env.Seed()
+                       Dim items As New List(Of String)
+                       Using s As New M32Screen
+                           s.Driver.When(Of DefaultSettingsForm)(Sub(f)
+                                                                     For Each it As ListViewItem In Ui.Find(Of ListView)(f, "lstSyokiti").Items
+                                                                         items.Add(it.Text & "=" & it.SubItems(1).Text)
+                                                                     Next
+                                                                     f.Close()
+                                                                 End Sub)
+                           Dim menu As ToolStripMenuItem = Nothing
+                           For Each top As ToolStripItem In s.Form.titleMenu.Items
+                               If TypeOf top Is ToolStripMenuItem Then
+                                   For Each sub1 As ToolStripItem In DirectCast(top, ToolStripMenuItem).DropDownItems
+                                       If sub1.Text = "初期値設定(&D)" Then menu = DirectCast(sub1, ToolStripMenuItem)
+                                   Next
+                               End If
+                           Next
+                           Assert.NotNull(menu)
+                           Ui.ClickItem(menu)
+                           Ui.PumpFor(100)
+                           s.Driver.Check()
+                       End Using
+                       Assert.Contains("掛率=100", items)
+                   End Sub)
+        End Sub
+
     End Class
 
 End Namespace
