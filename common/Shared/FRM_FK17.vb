@@ -48,7 +48,7 @@ Public Class FRM_FK17
         Me.grdYotei.Columns("KAISYU_KIN").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
         Me.btnClose.Location = New System.Drawing.Point(404, 344)
         Me.btnClose.Name = "btnClose"
-        Me.btnClose.Size = New System.Drawing.Size(78, 26)
+        Me.btnClose.Size = New System.Drawing.Size(78, 30)
         Me.btnClose.Text = "閉じる"
         Me.btnClose.Anchor = AnchorStyles.Bottom Or AnchorStyles.Right
         Me.btnClose.DialogResult = DialogResult.Cancel
