@@ -22,7 +22,7 @@ Public Class DefaultSettingsForm
         Me.btnClose.DialogResult = DialogResult.Cancel
         Me.btnClose.Location = New System.Drawing.Point(274, 240)
         Me.btnClose.Name = "btnClose"
-        Me.btnClose.Size = New System.Drawing.Size(78, 26)
+        Me.btnClose.Size = New System.Drawing.Size(78, 30)
         Me.btnClose.Text = "閉じる"
         Me.CancelButton = Me.btnClose
         Me.ClientSize = New System.Drawing.Size(364, 276)

@@ -60,22 +60,22 @@ Public Class FRM_M32_002
         Me.txtCd2.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Toksk
         Me.btnExcel.Location = New System.Drawing.Point(12, 52)
         Me.btnExcel.Name = "btnExcel"
-        Me.btnExcel.Size = New System.Drawing.Size(110, 28)
+        Me.btnExcel.Size = New System.Drawing.Size(110, 30)
         Me.btnExcel.TabIndex = 2
         Me.btnExcel.Text = "エクセル出力"
         Me.btnText.Location = New System.Drawing.Point(128, 52)
         Me.btnText.Name = "btnText"
-        Me.btnText.Size = New System.Drawing.Size(110, 28)
+        Me.btnText.Size = New System.Drawing.Size(110, 30)
         Me.btnText.TabIndex = 3
         Me.btnText.Text = "テキスト出力"
         Me.btnClose.DialogResult = DialogResult.Cancel
         Me.btnClose.Location = New System.Drawing.Point(272, 52)
         Me.btnClose.Name = "btnClose"
-        Me.btnClose.Size = New System.Drawing.Size(78, 28)
+        Me.btnClose.Size = New System.Drawing.Size(78, 30)
         Me.btnClose.TabIndex = 4
         Me.btnClose.Text = "閉じる"
         Me.CancelButton = Me.btnClose
-        Me.ClientSize = New System.Drawing.Size(366, 92)
+        Me.ClientSize = New System.Drawing.Size(366, 94)
         Me.Controls.AddRange(New Control() {Me.lblCd, Me.txtCd1, Me.lblKara, Me.txtCd2, Me.btnExcel, Me.btnText, Me.btnClose})
         Me.FormBorderStyle = FormBorderStyle.FixedSingle
         Me.MaximizeBox = False

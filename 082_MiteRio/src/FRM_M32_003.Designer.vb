@@ -153,12 +153,12 @@ Partial Class FRM_M32_003
         Me.txtHonketKaisyuCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Kaisyu
         Me.btnOk.Location = New System.Drawing.Point(180, 256)
         Me.btnOk.Name = "btnOk"
-        Me.btnOk.Size = New System.Drawing.Size(78, 26)
+        Me.btnOk.Size = New System.Drawing.Size(78, 30)
         Me.btnOk.TabIndex = 21
         Me.btnOk.Text = "OK(F5)"
         Me.btnCancel.Location = New System.Drawing.Point(264, 256)
         Me.btnCancel.Name = "btnCancel"
-        Me.btnCancel.Size = New System.Drawing.Size(78, 26)
+        Me.btnCancel.Size = New System.Drawing.Size(78, 30)
         Me.btnCancel.TabIndex = 22
         Me.btnCancel.Text = "ｷｬﾝｾﾙ"
         Me.Controls.Add(Me.Label1)
@@ -183,7 +183,7 @@ Partial Class FRM_M32_003
         Me.Controls.Add(Me.txtHonketKaisyuCd)
         Me.Controls.Add(Me.btnOk)
         Me.Controls.Add(Me.btnCancel)
-        Me.ClientSize = New System.Drawing.Size(360, 292)
+        Me.ClientSize = New System.Drawing.Size(360, 296)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
         Me.KeyPreview = True
         Me.MaximizeBox = False

@@ -42,16 +42,16 @@ Partial Class FRM_M32_004
         Me.lblSetumei.TabIndex = 1
         Me.btnOk.Location = New System.Drawing.Point(214, 70)
         Me.btnOk.Name = "btnOk"
-        Me.btnOk.Size = New System.Drawing.Size(78, 26)
+        Me.btnOk.Size = New System.Drawing.Size(78, 30)
         Me.btnOk.TabIndex = 2
         Me.btnOk.Text = "OK(F5)"
         Me.btnCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.btnCancel.Location = New System.Drawing.Point(298, 70)
         Me.btnCancel.Name = "btnCancel"
-        Me.btnCancel.Size = New System.Drawing.Size(78, 26)
+        Me.btnCancel.Size = New System.Drawing.Size(78, 30)
         Me.btnCancel.TabIndex = 3
         Me.btnCancel.Text = "ｷｬﾝｾﾙ"
-        Me.ClientSize = New System.Drawing.Size(384, 105)
+        Me.ClientSize = New System.Drawing.Size(384, 108)
         Me.Controls.Add(Me.btnCancel)
         Me.Controls.Add(Me.btnOk)
         Me.Controls.Add(Me.lblSetumei)

@@ -20,6 +20,36 @@ Namespace M32
         End Sub
 
         <Fact>
+        Public Sub Start_FromTheMenusCommandLine_ShowsTheScreen()
+            M32Env.Init()
+            Dim exe As String = Path.Combine(FK01.gstrExeDirNm, "FkHb_M32.exe")
+            Assert.True(File.Exists(exe), exe)
+            TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'T32'", TestEnv.KaiCd)
+            Dim psi As New ProcessStartInfo("mono", """" & exe & """ " & TestEnv.KaiCd & " " & TestEnv.InpMan & " T32 PCT32")
+            psi.UseShellExecute = False
+            psi.WorkingDirectory = FK01.gstrExeDirNm
+            psi.EnvironmentVariables("MONO_IOMAP") = "all"
+            Using p As Process = Process.Start(psi)
+                Try
+                    Dim sw As Stopwatch = Stopwatch.StartNew()
+                    Dim shown As Boolean = False
+                    Do While sw.Elapsed.TotalSeconds < 60 AndAlso Not p.HasExited
+                        If TestEnv.Query("SELECT HWND FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'T32' AND PG_ID = 'M32' AND HWND <> 0", TestEnv.KaiCd).Rows.Count > 0 Then
+                            shown = True
+                            Exit Do
+                        End If
+                        Threading.Thread.Sleep(200)
+                    Loop
+                    Assert.True(shown, "FkHb_M32.exe did not show its screen" & If(p.HasExited, " (exited " & p.ExitCode & ")", ""))
+                Finally
+                    If Not p.HasExited Then p.Kill()
+                    p.WaitForExit(10000)
+                    TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'T32'", TestEnv.KaiCd)
+                End Try
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub Detail_EnterCode_ShowsTheCustomer()
             Ui.Run(Sub()
                        M32Env.Seed()
