@@ -1909,3 +1909,165 @@ Partial Class CustomerMasterForm
     Friend WithEvents displayButton As System.Windows.Forms.Button
     Friend WithEvents lblCurrentName As System.Windows.Forms.Label
 End Class
+
+Partial Class CustomerMasterForm
+    Inherits BaseForm
+
+    Friend WithEvents cboTkaSyurui As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents Label34 As System.Windows.Forms.Label
+    Friend WithEvents lblSoufu As System.Windows.Forms.Label
+    Friend WithEvents Label38 As System.Windows.Forms.Label
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents txtSoufuCd As MiteRio.Ctl_GcCdBox
+    Friend WithEvents lblSoufuRm As System.Windows.Forms.Label
+    Friend WithEvents Label40 As System.Windows.Forms.Label
+    Friend WithEvents Label41 As System.Windows.Forms.Label
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents txtTkaKakeRate As MiteRio.Ctl_GcColorNum
+    Friend WithEvents lblUnsou As System.Windows.Forms.Label
+    Friend WithEvents txtTegataSite As MiteRio.Ctl_GcColorNum
+    Friend WithEvents Label44 As System.Windows.Forms.Label
+    Friend WithEvents yayoiVoucherLabel As System.Windows.Forms.Label
+    Friend WithEvents AccountingCodeBox As MiteRio.Ctl_GcColorText
+    Friend WithEvents deliveryPrintFlagCombo As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents Label65 As System.Windows.Forms.Label
+    Friend WithEvents invoicePrintFlagCombo As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents Label66 As System.Windows.Forms.Label
+    Friend WithEvents Label73 As System.Windows.Forms.Label
+    Friend WithEvents Label71 As System.Windows.Forms.Label
+    Friend WithEvents cboTesuuryoFl As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents cboSimeYmd1 As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents Label45 As System.Windows.Forms.Label
+    Friend WithEvents pnlSime As System.Windows.Forms.Panel
+    Friend WithEvents Label53 As System.Windows.Forms.Label
+    Friend WithEvents Label52 As System.Windows.Forms.Label
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents txtUnsouCd As MiteRio.Ctl_GcCdBox
+    Friend WithEvents lblUnsouRm As System.Windows.Forms.Label
+    Friend WithEvents Ani_ProgressRev1 As MiteRio.Ani_ProgressRev
+    Friend WithEvents txtKeisyoNm As MiteRio.Ctl_GcColorText
+    Friend WithEvents cboItiranJigyou As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents businessCombo As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents accountCodeBox As MiteRio.Ctl_GcCdBox
+    Friend WithEvents accountNameLabel As System.Windows.Forms.Label
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents radSimeTuki As MiteRio.Ctl_ColorRadio
+    Friend WithEvents radSimeTudo As MiteRio.Ctl_ColorRadio
+    Friend WithEvents radSearchKm As MiteRio.Ctl_ColorRadio
+    Friend WithEvents radSearchCd As MiteRio.Ctl_ColorRadio
+    Friend WithEvents radSearchNm As MiteRio.Ctl_ColorRadio
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents bgWorkerHyoji As System.ComponentModel.BackgroundWorker
+    Friend WithEvents cboKeisyoNm As MiteRio.Ctl_GcColorCombo
+End Class
+
+Partial Class CustomerMasterForm
+    Inherits BaseForm
+
+    Friend WithEvents cboItiranKeisyoNm As Ctl_GcColorCombo
+    Friend WithEvents lblCnter As System.Windows.Forms.Label
+    Friend WithEvents cboChuketM As Ctl_GcColorCombo
+    Friend WithEvents Label35 As System.Windows.Forms.Label
+    Friend WithEvents Label37 As System.Windows.Forms.Label
+    Friend WithEvents cboChuketD As Ctl_GcColorCombo
+    Friend WithEvents cboHonketD As Ctl_GcColorCombo
+    Friend WithEvents Label77 As System.Windows.Forms.Label
+    Friend WithEvents Label78 As System.Windows.Forms.Label
+    Friend WithEvents cboHonketM As Ctl_GcColorCombo
+    Friend WithEvents Label79 As System.Windows.Forms.Label
+    Friend WithEvents txtItiranYayoiHjo As Ctl_GcColorText
+    Friend WithEvents txtBugyoTorisk As Ctl_GcColorText
+    Friend WithEvents lblBugyoTorisk As System.Windows.Forms.Label
+    Friend WithEvents txtItiranBugyoTorisk As Ctl_GcColorText
+    Friend WithEvents txtKaisyuCd1 As Ctl_GcCdBox
+    Friend WithEvents Label80 As System.Windows.Forms.Label
+    Friend WithEvents txtSousaiSirskCd As Ctl_GcCdBox
+    Friend WithEvents lblSousaiSirskRm As System.Windows.Forms.Label
+    Friend WithEvents Label46 As System.Windows.Forms.Label
+    Friend WithEvents txtHonketKaisyuCd As Ctl_GcCdBox
+    Friend WithEvents txtChuketKaisyuCd As Ctl_GcCdBox
+    Friend WithEvents btnYoteiKakunin As System.Windows.Forms.Button
+    Friend WithEvents txtYsn_t_gak As Ctl_GcColorNum
+    Friend WithEvents txtYsn_r_gak As Ctl_GcColorNum
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents Label56 As System.Windows.Forms.Label
+    Friend WithEvents Label55 As System.Windows.Forms.Label
+    Friend WithEvents txtYsn_r_day As Ctl_GcColorDate
+    Friend WithEvents txtYsn_t_day As Ctl_GcColorDate
+    Friend WithEvents txtItiranYmd As Ctl_GcColorDate
+    Friend WithEvents GcShortcut1 As GrapeCity.Win.Editors.GcShortcut
+    Friend WithEvents DropDownButton7 As GrapeCity.Win.Editors.DropDownButton
+    Friend WithEvents DropDownButton8 As GrapeCity.Win.Editors.DropDownButton
+    Friend WithEvents Label58 As System.Windows.Forms.Label
+    Friend WithEvents parentFlagCheck As Ctl_ColorCheck
+    Friend WithEvents collectionDayCodeBox As Ctl_GcCdBox
+    Friend WithEvents cboTkaSyuruiRent As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents Label51 As System.Windows.Forms.Label
+    Friend WithEvents Label50 As System.Windows.Forms.Label
+End Class
+
+Partial Class CustomerMasterForm
+    Inherits BaseForm
+
+    Friend WithEvents txtTkaKakeRateRent As Ctl_GcColorNum
+    Friend WithEvents Label49 As System.Windows.Forms.Label
+    Friend WithEvents Label59 As System.Windows.Forms.Label
+    Friend WithEvents txtGotantou1 As Ctl_GcColorText
+    Friend WithEvents txtGotantou5 As Ctl_GcColorText
+    Friend WithEvents txtGotantou4 As Ctl_GcColorText
+    Friend WithEvents txtGotantou3 As Ctl_GcColorText
+    Friend WithEvents txtGotantou2 As Ctl_GcColorText
+    Friend WithEvents lblSeiqKakutei As System.Windows.Forms.Label
+    Friend WithEvents usageKindCombo As Ctl_GcColorCombo
+    Friend WithEvents detailPanel3 As System.Windows.Forms.Panel
+    Friend WithEvents detailPanel4 As System.Windows.Forms.Panel
+    Friend WithEvents detailPanel2 As System.Windows.Forms.Panel
+    Friend WithEvents Label60 As System.Windows.Forms.Label
+    Friend WithEvents Label61 As System.Windows.Forms.Label
+    Friend WithEvents detailPanel1 As System.Windows.Forms.Panel
+    Friend WithEvents cboItiranNyukinGrpKbn As Ctl_GcColorCombo
+    Friend WithEvents cboNyukinGrpKbn As Ctl_GcColorCombo
+    Friend WithEvents Label75 As Label
+    Friend WithEvents Panel3 As Panel
+    Friend WithEvents pnlItiranJoken As Panel
+    Friend WithEvents btnJokenSyosai As Button
+    Friend WithEvents grpJokenSyosai As GroupBox
+    Friend WithEvents txtFindAdr As Ctl_GcColorText
+    Friend WithEvents txtFindSimebi As Ctl_GcColorText
+    Friend WithEvents Panel5 As Panel
+    Friend WithEvents chkFindTaxProcNasi As Ctl_ColorCheck
+    Friend WithEvents chkFindTaxProcIkkatu As Ctl_ColorCheck
+    Friend WithEvents chkFindTaxProcUti As Ctl_ColorCheck
+    Friend WithEvents chkFindTaxProcSoto As Ctl_ColorCheck
+    Friend WithEvents Panel4 As Panel
+    Friend WithEvents chkFindSimeTudo As Ctl_ColorCheck
+    Friend WithEvents chkFindSimeTuki As Ctl_ColorCheck
+    Friend WithEvents Label72 As Label
+    Friend WithEvents txtFindSeqskCd As Ctl_GcCdBox
+    Friend WithEvents txtFindEigTntCd As Ctl_GcCdBox
+    Friend WithEvents txtFindTokskBnrCd As Ctl_GcCdBox
+    Friend WithEvents Label70 As Label
+    Friend WithEvents Label69 As Label
+    Friend WithEvents Label68 As Label
+    Friend WithEvents Label67 As Label
+    Friend WithEvents Label62 As Label
+    Friend WithEvents Label26 As Label
+    Friend WithEvents lblItiranHinBnr1 As Label
+    Friend WithEvents txtItiranDaijinHjo As Ctl_GcColorText
+    Friend WithEvents representativeText As Ctl_GcColorText
+    Friend WithEvents lblDaijinHjo As Label
+    Friend WithEvents Label30 As Label
+    Friend WithEvents Label54 As Label
+    Friend WithEvents Label63 As Label
+    Friend WithEvents Label74 As Label
+    Friend WithEvents Label76 As Label
+    Friend WithEvents Label47 As Label
+    Friend WithEvents Label48 As Label
+    Friend WithEvents txtBikou3 As Ctl_GcColorText
+    Friend WithEvents txtBikou2 As Ctl_GcColorText
+    Friend WithEvents Label57 As Label
+    Friend WithEvents Label42 As Label
+End Class
