@@ -278,6 +278,95 @@ Namespace M32
                    End Sub)
         End Sub
 
+        <Fact>
+        Public Sub Detail_F6Yes_DiscardsTheChange()
+            Ui.Run(Sub()
+                       M32Env.Seed()
+                       Using s As New M32Screen
+                           s.EnterCode(M32Env.CdA)
+                           s.Type("txtNm1", "破棄する名前")
+                           s.Driver.Answer(DialogResult.Yes)
+                           s.Key(Keys.F6)
+                           s.Driver.Check()
+                           Assert.Contains("表示内容を破棄してよろしいですか？", s.Driver.AllMessages())
+                           Assert.Equal("", s.Text("txtCd"))
+                           Assert.False(s.Form.btnF5.Enabled)
+                       End Using
+                       Assert.Equal("テスト得意先Ａ", CStr(M32Env.Saved(M32Env.CdA, "TOKSK_NM1")))
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub List_F8OnARow_ShowsThatCustomerInTheDetailView()
+            Ui.Run(Sub()
+                       M32Env.Seed()
+                       Using s As New M32Screen
+                           s.Key(Keys.F8)
+                           s.Search("radSearchCd", "T32")
+                           s.Sheet.SetActiveCell(0, CustomerMasterForm.enmCol.Nm1)
+                           Ui.CallPrivate(s.Form, "ShowEditor", 0, CInt(CustomerMasterForm.enmCol.Nm1))
+                           s.Key(Keys.F8)
+                           s.Driver.Check()
+                           Assert.Equal(M32Env.CdA, s.Text("txtCd"))
+                           Assert.Equal("テスト得意先Ａ", s.Text("txtNm1"))
+                           Assert.Equal("修正", s.Mode)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub List_F11_CopiesTheRowIntoANewOne_AndF5AddsIt()
+            Ui.Run(Sub()
+                       M32Env.Seed()
+                       Using s As New M32Screen
+                           s.Key(Keys.F8)
+                           s.Search("radSearchCd", "T32")
+                           s.Sheet.SetActiveCell(0, CustomerMasterForm.enmCol.Nm1)
+                           Ui.CallPrivate(s.Form, "ShowEditor", 0, CInt(CustomerMasterForm.enmCol.Nm1))
+                           s.Key(Keys.F11)
+                           Dim row As Integer = s.Sheet.RowCount - 2
+                           Assert.Equal("テスト得意先Ａ", s.Sheet.Cells(row, CustomerMasterForm.enmCol.Nm1).Text)
+                           s.TypeInCell(row, CustomerMasterForm.enmCol.Cd, M32Env.CdNew)
+                           s.Key(Keys.F5)
+                           s.Driver.Check()
+                           Assert.True(s.Driver.Messages.Count = 0, s.Driver.AllMessages())
+                       End Using
+                       Assert.Equal("テスト得意先Ａ", CStr(M32Env.Saved(M32Env.CdNew, "TOKSK_NM1")))
+                       Assert.Equal(M32Env.CdNew, CStr(M32Env.Saved(M32Env.CdNew, "SEQSK_CD")).Trim())
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub F10_ExcelOutput_WritesTheSheet()
+            Ui.Run(Sub()
+                       M32Env.Seed()
+                       Dim file As String = Path.Combine(M32Env.WorkDir, "m32_list.xlsx")
+                       If IO.File.Exists(file) Then IO.File.Delete(file)
+                       Using s As New M32Screen
+                           s.Driver.When(Of FRM_M32_002)(Sub(f)
+                                                             Ui.Find(Of Control)(f, "txtCd1").Text = M32Env.CdA
+                                                             Ui.Find(Of Control)(f, "txtCd2").Text = M32Env.CdA
+                                                             Ui.ClickControl(Ui.Find(Of Button)(f, "btnExcel"))
+                                                         End Sub,
+                                                         Sub(f) f.Close())
+                           s.Driver.When(Of FRM_FK09_001)(Sub(f)
+                                                              Ui.Find(Of TextBox)(f, "txtFileName").Text = file
+                                                              Ui.ClickControl(Ui.Find(Of Button)(f, "btnOk"))
+                                                          End Sub)
+                           s.Key(Keys.F10)
+                           s.Driver.Check()
+                           Assert.Contains("出力しました", s.Driver.AllMessages())
+                       End Using
+                       Using pkg As New OfficeOpenXml.ExcelPackage(New FileInfo(file))
+                           Dim ws As OfficeOpenXml.ExcelWorksheet = pkg.Workbook.Worksheets(1)
+                           Assert.Equal("得意先コード", CStr(ws.Cells(1, 1).Value))
+                           Assert.Equal("T32A", CStr(ws.Cells(2, 1).Value))
+                           Assert.Equal("テスト得意先Ａ", CStr(ws.Cells(2, 2).Value))
+                           Assert.Null(ws.Cells(3, 1).Value)
+                       End Using
+                   End Sub)
+        End Sub
+
     End Class
 
 End Namespace
