@@ -17,7 +17,7 @@ Public Class FRM_M21_002
         radHnBnr3.Text = gstrHIN_BNR3
 
         Select Case m_Taisyo
-            Case AuxClassificationForm.enmTaisyo.SkBnr
+            Case AuxClassificationForm.enmTaisyo.SupplierCategory
                 radSkBnr.Checked = True
             Case AuxClassificationForm.enmTaisyo.HnBnr1
                 radHnBnr1.Checked = True
@@ -27,15 +27,15 @@ Public Class FRM_M21_002
                 radHnBnr3.Checked = True
             Case AuxClassificationForm.enmTaisyo.Haitatu
                 radHaitatu.Checked = True
-            Case AuxClassificationForm.enmTaisyo.Henkyaku
+            Case AuxClassificationForm.enmTaisyo.Return2
                 radHenkyaku.Checked = True
             Case AuxClassificationForm.enmTaisyo.HaitatuSir
                 radHaitatuSir.Checked = True
-            Case AuxClassificationForm.enmTaisyo.HenkyakuSir
+            Case AuxClassificationForm.enmTaisyo.ReturnSupplier
                 radHenkyakuSir.Checked = True
-            Case AuxClassificationForm.enmTaisyo.SoBnr
+            Case AuxClassificationForm.enmTaisyo.WarehouseCategory
                 radSoBnr.Checked = True
-            Case AuxClassificationForm.enmTaisyo.Tiku
+            Case AuxClassificationForm.enmTaisyo.Region
                 radTiku.Checked = True
             Case AuxClassificationForm.enmTaisyo.Tani
                 radTani.Checked = True
@@ -64,7 +64,7 @@ Public Class FRM_M21_002
 
         Select Case mflg
             Case radSkBnr.Checked
-                m_Taisyo = AuxClassificationForm.enmTaisyo.SkBnr
+                m_Taisyo = AuxClassificationForm.enmTaisyo.SupplierCategory
             Case radHnBnr1.Checked
                 m_Taisyo = AuxClassificationForm.enmTaisyo.HnBnr1
             Case radHnBnr2.Checked
@@ -74,15 +74,15 @@ Public Class FRM_M21_002
             Case radHaitatu.Checked
                 m_Taisyo = AuxClassificationForm.enmTaisyo.Haitatu
             Case radHenkyaku.Checked
-                m_Taisyo = AuxClassificationForm.enmTaisyo.Henkyaku
+                m_Taisyo = AuxClassificationForm.enmTaisyo.Return2
             Case radHaitatuSir.Checked
                 m_Taisyo = AuxClassificationForm.enmTaisyo.HaitatuSir
             Case radHenkyakuSir.Checked
-                m_Taisyo = AuxClassificationForm.enmTaisyo.HenkyakuSir
+                m_Taisyo = AuxClassificationForm.enmTaisyo.ReturnSupplier
             Case radSoBnr.Checked
-                m_Taisyo = AuxClassificationForm.enmTaisyo.SoBnr
+                m_Taisyo = AuxClassificationForm.enmTaisyo.WarehouseCategory
             Case radTiku.Checked
-                m_Taisyo = AuxClassificationForm.enmTaisyo.Tiku
+                m_Taisyo = AuxClassificationForm.enmTaisyo.Region
             Case radTani.Checked
                 m_Taisyo = AuxClassificationForm.enmTaisyo.Tani
             Case radKeisyo.Checked
@@ -94,7 +94,7 @@ Public Class FRM_M21_002
             ' When no other radio is checked, the choice falls through to TkBnr, so radTkBnr needs
             ' no Case of its own.
             Case Else
-                m_Taisyo = AuxClassificationForm.enmTaisyo.TkBnr
+                m_Taisyo = AuxClassificationForm.enmTaisyo.SpecialCategory
         End Select
 
     End Sub
