@@ -981,6 +981,7 @@ Partial Class AuxClassificationForm
     End Sub
 
 
+
     Friend WithEvents spdMaster_Sheet1 As FarPoint.Win.Spread.SheetView
     Friend WithEvents spdMaster As FarPoint.Win.Spread.FpSpread
     Friend WithEvents txtItiranNm As MiteRio.Ctl_GcColorText

@@ -1,4 +1,4 @@
-Option Strict On
+
 Imports GrapeCity.Win.Editors
 Imports MasterDefinitions
 Imports FarPoint.Win.Spread
@@ -14,7 +14,6 @@ Imports GrapeCity.Win.Editors.Fields
 Imports GrapeCity.Win.Editors.Fields.Events
 Imports GrapeCity.Win.Editors.Events
 Imports OfficeOpenXml
-
 
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
@@ -37,13 +36,13 @@ Partial Public Class AuxClassificationForm
     Private Const C_LST_EXP_MACRO_NM As String = "gSubMst_MakeExoprt"
 
     '--- メンバー変数 ---
-    Private m_bnrData As List(Of ClassificationRecord)   '区分データ
+    Private m_bnrData As List(Of MstDef.gtypBnr)   '区分データ
     Private _deliveryReturnManager As CLS_M31_TokskBnr
     Private _supplierCategory As CLS_M41_SirskBnr
-    Private _itemClassManager As ItemClassManager
+    Private _itemClassManager As CLS_M51_HinBnr
     Private _distribution As CLS_M37_Haihen
     Private _warehouseCategory As CLS_M49_SoukoBnr
-    Private _region As RegionData
+    Private _region As CLS_M27_Tiku
     Private m_clsTani As CLS_M21_Tani
     Private m_clsKeisyo As CLS_M22_Keisyo
     Private m_clsSiharai As CLS_M70_Siharai       '20250115
@@ -113,15 +112,15 @@ Partial Public Class AuxClassificationForm
             End If
             _deliveryReturnManager = New CLS_M31_TokskBnr(CommonFunctions.gcnnMain)
             _supplierCategory = New CLS_M41_SirskBnr(CommonFunctions.gcnnMain)
-            _itemClassManager = New ItemClassManager(CommonFunctions.gcnnMain)
+            _itemClassManager = New CLS_M51_HinBnr(CommonFunctions.gcnnMain)
             _distribution = New CLS_M37_Haihen(CommonFunctions.gcnnMain)
             _warehouseCategory = New CLS_M49_SoukoBnr(CommonFunctions.gcnnMain)
-            _region = New RegionData(CommonFunctions.gcnnMain)
+            _region = New CLS_M27_Tiku(CommonFunctions.gcnnMain)
             m_clsTani = New CLS_M21_Tani(CommonFunctions.gcnnMain)
             m_clsKeisyo = New CLS_M22_Keisyo(CommonFunctions.gcnnMain)
             m_clsSiharai = New CLS_M70_Siharai(CommonFunctions.gcnnMain)
             m_clsMokuteki = New CLS_M71_Mokuteki(CommonFunctions.gcnnMain)
-            m_bnrData = New List(Of ClassificationRecord)
+            m_bnrData = New List(Of MstDef.gtypBnr)
             ' Fills all 15 slots of m_bnrRad (upper bound 14). Another category radio would need
             ' the bound raised too.
             m_bnrRad(0) = BannerRadioTk
@@ -178,8 +177,8 @@ Partial Public Class AuxClassificationForm
             End If
             ' m_curTaisyo is set before the first list is shown, because SetSpdCellLock branches
             ' on it.
-            m_curTaisyo = enmTaisyo.SpecialCategory
-            FncShowItiran(enmTaisyo.SpecialCategory)
+            m_curTaisyo = enmTaisyo.TkBnr
+            FncShowItiran(enmTaisyo.TkBnr)
         Catch ex As Exception
             Dim sf As StackFrame = New StackTrace().GetFrame(0)
             errMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod().ReflectedType.ToString() & vbCrLf & sf.GetMethod().Name
@@ -271,7 +270,7 @@ Partial Public Class AuxClassificationForm
             PO_ErrMsg = ""
             ' The delete checkbox is always locked for these four kinds, whatever the delete
             ' right.
-            If m_curTaisyo = enmTaisyo.Haitatu Or m_curTaisyo = enmTaisyo.HaitatuSir Or m_curTaisyo = enmTaisyo.Return2 Or m_curTaisyo = enmTaisyo.ReturnSupplier Then
+            If m_curTaisyo = enmTaisyo.Haitatu Or m_curTaisyo = enmTaisyo.HaitatuSir Or m_curTaisyo = enmTaisyo.Henkyaku Or m_curTaisyo = enmTaisyo.HenkyakuSir Then
                 SpdComm.SetCellState(_sheet, PI_FirstRow, m_delCol, PI_LastRow, m_delCol, SpdComm.genmCellState.UnEditable_Skip)
                 _sheet.Cells(PI_FirstRow, m_delCol, PI_LastRow, m_delCol).Locked = True
             ElseIf MDL_M21_Main.m_kengenDel Or _sheet.Cells(PI_FirstRow, m_trkCol).Text = "" Then
@@ -293,7 +292,7 @@ Partial Public Class AuxClassificationForm
                     SpdComm.SetCellState(_sheet, PI_FirstRow, m_cdCol, PI_LastRow, m_cdCol, SpdComm.genmCellState.UnEditable_Skip)
                 End If
                 ' For Region the read-only tail starts at the fixed column 5 instead of m_trkCol.
-                If m_curTaisyo = enmTaisyo.Region Then
+                If m_curTaisyo = enmTaisyo.Tiku Then
                     lockStartCol = 5
                 Else
                     lockStartCol = m_trkCol
@@ -312,6 +311,7 @@ Partial Public Class AuxClassificationForm
         End Try
         Return ret
     End Function
+
 
 
 #Region "SubChangeModeプロシージャ"
@@ -443,11 +443,11 @@ Partial Public Class AuxClassificationForm
             ' item classification constants exactly. An unmatched caption loads nothing.
             Select Case objRad.Text
                 Case "得意先分類"
-                    FncShowItiran_State(enmTaisyo.SpecialCategory)
-                    FncShowItiran(enmTaisyo.SpecialCategory)
+                    FncShowItiran_State(enmTaisyo.TkBnr)
+                    FncShowItiran(enmTaisyo.TkBnr)
                 Case "仕入先分類"
-                    FncShowItiran_State(enmTaisyo.SupplierCategory)
-                    FncShowItiran(enmTaisyo.SupplierCategory)
+                    FncShowItiran_State(enmTaisyo.SkBnr)
+                    FncShowItiran(enmTaisyo.SkBnr)
                 Case CommonFunctions.gstrHIN_BNR1
                     FncShowItiran_State(enmTaisyo.HnBnr1)
                     FncShowItiran(enmTaisyo.HnBnr1)
@@ -461,20 +461,20 @@ Partial Public Class AuxClassificationForm
                     FncShowItiran_State(enmTaisyo.Haitatu)
                     FncShowItiran(enmTaisyo.Haitatu)
                 Case "返却区分"
-                    FncShowItiran_State(enmTaisyo.Return2)
-                    FncShowItiran(enmTaisyo.Return2)
+                    FncShowItiran_State(enmTaisyo.Henkyaku)
+                    FncShowItiran(enmTaisyo.Henkyaku)
                 Case "仕入配達区分"
                     FncShowItiran_State(enmTaisyo.HaitatuSir)
                     FncShowItiran(enmTaisyo.HaitatuSir)
                 Case "仕入返却区分"
-                    FncShowItiran_State(enmTaisyo.ReturnSupplier)
-                    FncShowItiran(enmTaisyo.ReturnSupplier)
+                    FncShowItiran_State(enmTaisyo.HenkyakuSir)
+                    FncShowItiran(enmTaisyo.HenkyakuSir)
                 Case "倉庫分類"
-                    FncShowItiran_State(enmTaisyo.WarehouseCategory)
-                    FncShowItiran(enmTaisyo.WarehouseCategory)
+                    FncShowItiran_State(enmTaisyo.SoBnr)
+                    FncShowItiran(enmTaisyo.SoBnr)
                 Case "地区"
-                    FncShowItiran_State(enmTaisyo.Region)
-                    FncShowItiran(enmTaisyo.Region)
+                    FncShowItiran_State(enmTaisyo.Tiku)
+                    FncShowItiran(enmTaisyo.Tiku)
                 Case "単位"
                     FncShowItiran_State(enmTaisyo.Tani)
                     FncShowItiran(enmTaisyo.Tani)
@@ -558,7 +558,7 @@ Partial Public Class AuxClassificationForm
 
             m_curTaisyo = PI_Taisyo
             ' Only region uses its own sheet. Every other target shares the Bnr sheet.
-            If m_curTaisyo = enmTaisyo.Region Then
+            If m_curTaisyo = enmTaisyo.Tiku Then
                 m_curSht = SheetKind.Region
             Else
                 m_curSht = SheetKind.Bnr
@@ -639,11 +639,11 @@ Partial Public Class AuxClassificationForm
             Dim iRtn As Integer
 
             Select Case m_curTaisyo
-                Case enmTaisyo.SpecialCategory
+                Case enmTaisyo.TkBnr
                     ' On a negative return, strErrMsg carries the message, which Finally shows.
                     iRtn = _deliveryReturnManager.GetTokskBnr(m_bnrData, strErrMsg)
                     If iRtn < 0 Then Exit Sub
-                Case enmTaisyo.SupplierCategory
+                Case enmTaisyo.SkBnr
                     iRtn = _supplierCategory.GetSirskBnr(m_bnrData, strErrMsg)
                     If iRtn < 0 Then Exit Sub
                 Case enmTaisyo.HnBnr1
@@ -658,21 +658,21 @@ Partial Public Class AuxClassificationForm
                     iRtn = _itemClassManager.GetHinBnr("3", m_bnrData, Trim(txtHinBnrCd1.Text), Trim(txtHinBnrCd2.Text), strErrMsg)
                     If iRtn < 0 Then Exit Sub
                 Case enmTaisyo.Haitatu
-                    iRtn = _distribution.GetHaihen(FKDef.genmHaihenFl.UriHaitatu, m_bnrData, strErrMsg)
+                    iRtn = _distribution.GetHaihen(CommonDefinitions.genmHaihenFl.UriHaitatu, m_bnrData, strErrMsg)
                     If iRtn < 0 Then Exit Sub
-                Case enmTaisyo.Return2
-                    iRtn = _distribution.GetHaihen(FKDef.genmHaihenFl.UriHenkyaku, m_bnrData, strErrMsg)
+                Case enmTaisyo.Henkyaku
+                    iRtn = _distribution.GetHaihen(CommonDefinitions.genmHaihenFl.UriHenkyaku, m_bnrData, strErrMsg)
                     If iRtn < 0 Then Exit Sub
                 Case enmTaisyo.HaitatuSir
-                    iRtn = _distribution.GetHaihen(FKDef.genmHaihenFl.SirHaitatu, m_bnrData, strErrMsg)
+                    iRtn = _distribution.GetHaihen(CommonDefinitions.genmHaihenFl.SirHaitatu, m_bnrData, strErrMsg)
                     If iRtn < 0 Then Exit Sub
-                Case enmTaisyo.ReturnSupplier
-                    iRtn = _distribution.GetHaihen(FKDef.genmHaihenFl.SirHenkyaku, m_bnrData, strErrMsg)
+                Case enmTaisyo.HenkyakuSir
+                    iRtn = _distribution.GetHaihen(CommonDefinitions.genmHaihenFl.SirHenkyaku, m_bnrData, strErrMsg)
                     If iRtn < 0 Then Exit Sub
-                Case enmTaisyo.WarehouseCategory
+                Case enmTaisyo.SoBnr
                     iRtn = _warehouseCategory.GetSoukoBnr(m_bnrData, strErrMsg)
                     If iRtn < 0 Then Exit Sub
-                Case enmTaisyo.Region
+                Case enmTaisyo.Tiku
                     iRtn = _region.GetTiku(m_bnrData, strErrMsg)
                     If iRtn < 0 Then Exit Sub
                 Case enmTaisyo.Tani
@@ -731,7 +731,7 @@ Partial Public Class AuxClassificationForm
                     ' column positions. Apart from region, the layout is: change 0, delete 1, code
                     ' 2, name 3, registration 4, counter 7.
                     Select Case m_curTaisyo
-                        Case enmTaisyo.SpecialCategory
+                        Case enmTaisyo.TkBnr
                             txtItiranCd.MaxLength = 4
                             txtItiranNm.MaxLength = 10
 
@@ -742,7 +742,7 @@ Partial Public Class AuxClassificationForm
                             m_trkCol = 4
                             m_cntCol = 7
                             _sheet.ColumnCount = 8
-                        Case enmTaisyo.SupplierCategory
+                        Case enmTaisyo.SkBnr
                             txtItiranCd.MaxLength = 4
                             txtItiranNm.MaxLength = 10
 
@@ -764,7 +764,7 @@ Partial Public Class AuxClassificationForm
                             m_trkCol = 4
                             m_cntCol = 7
                             _sheet.ColumnCount = 8
-                        Case enmTaisyo.Haitatu, enmTaisyo.Return2, enmTaisyo.HaitatuSir, enmTaisyo.ReturnSupplier
+                        Case enmTaisyo.Haitatu, enmTaisyo.Henkyaku, enmTaisyo.HaitatuSir, enmTaisyo.HenkyakuSir
                             txtItiranCd.MaxLength = 4
                             txtItiranNm.MaxLength = 4
 
@@ -775,7 +775,7 @@ Partial Public Class AuxClassificationForm
                             m_trkCol = 4
                             m_cntCol = 7
                             _sheet.ColumnCount = 8
-                        Case enmTaisyo.WarehouseCategory
+                        Case enmTaisyo.SoBnr
                             txtItiranCd.MaxLength = 4
                             txtItiranNm.MaxLength = 10
 
@@ -788,7 +788,7 @@ Partial Public Class AuxClassificationForm
                             _sheet.ColumnCount = 8
                         ' Region is the only layout with ten columns, because of the extra person
                         ' code and name.
-                        Case enmTaisyo.Region
+                        Case enmTaisyo.Tiku
                             txtItiranCd.MaxLength = 4
                             txtItiranNm.MaxLength = 10
                             txtItiranTanCd.MaxLength = 4
@@ -875,7 +875,7 @@ Partial Public Class AuxClassificationForm
                             ' m_cntCol set above. For example, in the region layout the person
                             ' code and name take columns 4 and 5, which pushes the registration
                             ' date to 6 and the counter to 9.
-                            If m_curTaisyo = enmTaisyo.Region Then
+                            If m_curTaisyo = enmTaisyo.Tiku Then
                                 _sheet.SetValue(ii, 2, m_bnrData(ii).CD)
                                 _sheet.SetValue(ii, 3, m_bnrData(ii).NM)
                                 _sheet.SetValue(ii, 4, m_bnrData(ii).TAN_CD)
@@ -987,6 +987,7 @@ Partial Public Class AuxClassificationForm
     End Sub
 
 
+
     Private Sub spdMaster_LeftChange(sender As Object, e As LeftChangeEventArgs) Handles spdMaster.LeftChange
         If m_curEditor IsNot Nothing Then
             ' Frozen columns do not scroll, so the editor only needs moving when its cell is right
@@ -1082,7 +1083,7 @@ Partial Public Class AuxClassificationForm
             Exit Sub
         End If
         Select Case m_curTaisyo
-            Case enmTaisyo.Region
+            Case enmTaisyo.Tiku
                 Select Case m_curCol
                     Case 2  'コード
                         If _sheet.Cells.Item(m_curRow, m_trkCol).Text() = "" Then
@@ -1201,7 +1202,7 @@ Partial Public Class AuxClassificationForm
                 SpdComm.SetCellState(_sheet, lintLineNo, m_delCol + 1, lintLineNo, _sheet.ColumnCount - 1, SpdComm.genmCellState.Editable_NoSkip)
                 ' On a new row, the columns from 5 (Tiku) or from the registration column (other
                 ' types) through 7 stay locked. These hold values the user does not enter.
-                If m_curTaisyo = enmTaisyo.Region Then
+                If m_curTaisyo = enmTaisyo.Tiku Then
                     SpdComm.SetCellState(_sheet, lintLineNo, 5, lintLineNo, 7, SpdComm.genmCellState.UnEditable_Skip)
                 Else
                     SpdComm.SetCellState(_sheet, lintLineNo, m_trkCol, lintLineNo, 7, SpdComm.genmCellState.UnEditable_Skip)
@@ -1212,7 +1213,7 @@ Partial Public Class AuxClassificationForm
                     ' On existing rows the code stays fixed, and the columns from 5 or the
                     ' registration column through the count column are locked.
                     SpdComm.SetCellState(_sheet, lintLineNo, m_cdCol, lintLineNo, m_cdCol, SpdComm.genmCellState.UnEditable_Skip)
-                    If m_curTaisyo = enmTaisyo.Region Then
+                    If m_curTaisyo = enmTaisyo.Tiku Then
                         SpdComm.SetCellState(_sheet, lintLineNo, 5, lintLineNo, m_cntCol, SpdComm.genmCellState.UnEditable_Skip)
                     Else
                         SpdComm.SetCellState(_sheet, lintLineNo, m_trkCol, lintLineNo, m_cntCol, SpdComm.genmCellState.UnEditable_Skip)
@@ -1245,8 +1246,8 @@ Partial Public Class AuxClassificationForm
             End If
             If m_curTaisyo = enmTaisyo.Haitatu Or
                 m_curTaisyo = enmTaisyo.HaitatuSir Or
-                m_curTaisyo = enmTaisyo.Return2 Or
-                m_curTaisyo = enmTaisyo.ReturnSupplier Then 'ここに来ることはないと思うが
+                m_curTaisyo = enmTaisyo.Henkyaku Or
+                m_curTaisyo = enmTaisyo.HenkyakuSir Then 'ここに来ることはないと思うが
                 Return 0
             End If
             _sheet.AddRows(_sheet.RowCount, 1)
@@ -1270,7 +1271,7 @@ Partial Public Class AuxClassificationForm
     Private Sub ShowSetumei(ByVal PI_Row As Integer, ByVal PI_Col As Integer)
         ' Tiku has a staff code and a staff short name at columns 4 and 5, so its audit columns
         ' move to 6 to 9. For other types they are at 4 to 7.
-        If m_curTaisyo = enmTaisyo.Region Then
+        If m_curTaisyo = enmTaisyo.Tiku Then
             Select Case PI_Col
                 Case 1
                     lblSetumei.Text = "【削除】この行を削除する場合はチェックをつけてください"
@@ -1302,8 +1303,8 @@ Partial Public Class AuxClassificationForm
                     ' adding codes are not possible.
                     If m_curTaisyo = enmTaisyo.Haitatu Or
                         m_curTaisyo = enmTaisyo.HaitatuSir Or
-                        m_curTaisyo = enmTaisyo.Return2 Or
-                        m_curTaisyo = enmTaisyo.ReturnSupplier Then
+                        m_curTaisyo = enmTaisyo.Henkyaku Or
+                        m_curTaisyo = enmTaisyo.HenkyakuSir Then
                         lblSetumei.Text = "【削除】削除はできません。名称変更のみ可能です"
                     Else
                         lblSetumei.Text = "【削除】この行を削除する場合はチェックをつけてください"
@@ -1311,8 +1312,8 @@ Partial Public Class AuxClassificationForm
                 Case 2
                     If m_curTaisyo = enmTaisyo.Haitatu Or
                         m_curTaisyo = enmTaisyo.HaitatuSir Or
-                        m_curTaisyo = enmTaisyo.Return2 Or
-                        m_curTaisyo = enmTaisyo.ReturnSupplier Then
+                        m_curTaisyo = enmTaisyo.Henkyaku Or
+                        m_curTaisyo = enmTaisyo.HenkyakuSir Then
                         lblSetumei.Text = "【ｺｰﾄﾞ】新規登録はできません。名称変更のみ可能です"
                     Else
                         lblSetumei.Text = "【ｺｰﾄﾞ】新規登録時のみ半角英数字" & txtItiranCd.MaxLength & "文字まで指定できます。登録後の変更はできません"
@@ -1388,6 +1389,7 @@ Partial Public Class AuxClassificationForm
             Return MyBase.ProcessDialogKey(keyData)
         End If
     End Function
+
 
 #Region "キー制御等"
     ''' <summary>
@@ -1572,12 +1574,12 @@ PROC_EXIT:
             Me.Cursor = Cursors.WaitCursor
             Ani_ProgressRev1.StartDsp()
             Select Case m_curTaisyo
-                Case enmTaisyo.SpecialCategory
+                Case enmTaisyo.TkBnr
                     '更新エラーチェック
                     If FncErrCheckTokskBnr() < 0 Then
                         Exit Sub
                     End If
-                Case enmTaisyo.SupplierCategory
+                Case enmTaisyo.SkBnr
                     '更新エラーチェック
                     If FncErrCheckSirskBnr() < 0 Then
                         Exit Sub
@@ -1605,7 +1607,7 @@ PROC_EXIT:
                     If FncErrCheckHaihen() < 0 Then
                         Exit Sub
                     End If
-                Case enmTaisyo.Return2
+                Case enmTaisyo.Henkyaku
                     '更新エラーチェック
                     If FncErrCheckHaihen() < 0 Then
                         Exit Sub
@@ -1615,17 +1617,17 @@ PROC_EXIT:
                     If FncErrCheckHaihen() < 0 Then
                         Exit Sub
                     End If
-                Case enmTaisyo.ReturnSupplier
+                Case enmTaisyo.HenkyakuSir
                     '更新エラーチェック
                     If FncErrCheckHaihen() < 0 Then
                         Exit Sub
                     End If
-                Case enmTaisyo.WarehouseCategory
+                Case enmTaisyo.SoBnr
                     '更新エラーチェック
                     If FncErrCheckSoukoBnr() < 0 Then
                         Exit Sub
                     End If
-                Case enmTaisyo.Region
+                Case enmTaisyo.Tiku
                     '更新エラーチェック
                     If FncErrCheckTiku() < 0 Then
                         Exit Sub
@@ -1752,9 +1754,9 @@ PROC_EXIT:
             ' the switch is made by checking the matching radio button.
             If frmM21_002.ShowDialog = DialogResult.OK And Not frmM21_002.m_Taisyo = m_curTaisyo Then
                 Select Case frmM21_002.m_Taisyo
-                    Case enmTaisyo.SpecialCategory
+                    Case enmTaisyo.TkBnr
                         Me.BannerRadioTk.Checked = True
-                    Case enmTaisyo.SupplierCategory
+                    Case enmTaisyo.SkBnr
                         Me.BannerRadioSk.Checked = True
                     Case enmTaisyo.HnBnr1
                         Me.ItemBannerRadio1.Checked = True
@@ -1764,15 +1766,15 @@ PROC_EXIT:
                         Me.ItemBannerRadio3.Checked = True
                     Case enmTaisyo.Haitatu
                         Me.radHaitatu.Checked = True
-                    Case enmTaisyo.Return2
+                    Case enmTaisyo.Henkyaku
                         Me.ReturnRadio.Checked = True
                     Case enmTaisyo.HaitatuSir
                         Me.radHaitatuSir.Checked = True
-                    Case enmTaisyo.ReturnSupplier
+                    Case enmTaisyo.HenkyakuSir
                         Me.ReturnSirRadio.Checked = True
-                    Case enmTaisyo.WarehouseCategory
+                    Case enmTaisyo.SoBnr
                         Me.BannerRadioSo.Checked = True
-                    Case enmTaisyo.Region
+                    Case enmTaisyo.Tiku
                         Me.DeliveryRadio.Checked = True
                     Case enmTaisyo.Tani
                         Me.radTani.Checked = True
@@ -1824,14 +1826,14 @@ PROC_EXIT:
             End If
             Dim objSfd As New SaveFileDialog
             Select Case m_curTaisyo
-                Case enmTaisyo.SpecialCategory
+                Case enmTaisyo.TkBnr
                     objSfd.FileName = "得意先分類リスト"
                     '対象項目リストの作成
-                    CreateKoumokuList(enmTaisyo.SpecialCategory, m_List)
-                Case enmTaisyo.SupplierCategory
+                    CreateKoumokuList(enmTaisyo.TkBnr, m_List)
+                Case enmTaisyo.SkBnr
                     objSfd.FileName = "仕入先分類リスト"
                     '対象項目リストの作成
-                    CreateKoumokuList(enmTaisyo.SupplierCategory, m_List)
+                    CreateKoumokuList(enmTaisyo.SkBnr, m_List)
                 ' All three product levels export one combined list, built with HnBnr1.
                 Case enmTaisyo.HnBnr1, enmTaisyo.HnBnr2, enmTaisyo.HnBnr3
                     objSfd.FileName = "商品分類リスト"
@@ -1841,26 +1843,26 @@ PROC_EXIT:
                     objSfd.FileName = "配達区分リスト"
                     '対象項目リストの作成
                     CreateKoumokuList(enmTaisyo.Haitatu, m_List)
-                Case enmTaisyo.Return2
+                Case enmTaisyo.Henkyaku
                     objSfd.FileName = "返却区分リスト"
                     '対象項目リストの作成
-                    CreateKoumokuList(enmTaisyo.Return2, m_List)
+                    CreateKoumokuList(enmTaisyo.Henkyaku, m_List)
                 Case enmTaisyo.HaitatuSir
                     objSfd.FileName = "仕入配達区分リスト"
                     '対象項目リストの作成
                     CreateKoumokuList(enmTaisyo.HaitatuSir, m_List)
-                Case enmTaisyo.ReturnSupplier
+                Case enmTaisyo.HenkyakuSir
                     objSfd.FileName = "仕入返却区分リスト"
                     '対象項目リストの作成
-                    CreateKoumokuList(enmTaisyo.ReturnSupplier, m_List)
-                Case enmTaisyo.WarehouseCategory
+                    CreateKoumokuList(enmTaisyo.HenkyakuSir, m_List)
+                Case enmTaisyo.SoBnr
                     objSfd.FileName = "倉庫分類リスト"
                     '対象項目リストの作成
-                    CreateKoumokuList(enmTaisyo.WarehouseCategory, m_List)
-                Case enmTaisyo.Region
+                    CreateKoumokuList(enmTaisyo.SoBnr, m_List)
+                Case enmTaisyo.Tiku
                     objSfd.FileName = "地区リスト"
                     '対象項目リストの作成
-                    CreateKoumokuList(enmTaisyo.Region, m_List)
+                    CreateKoumokuList(enmTaisyo.Tiku, m_List)
                 Case enmTaisyo.Tani
                     objSfd.FileName = "単位リスト"
                     '対象項目リストの作成
@@ -1947,7 +1949,7 @@ PROC_EXIT:
         Dim intRtn As Integer
         Dim intErrRow As Integer = -1
         Dim intErrCol As Integer = -1
-        Dim typBnr As New ClassificationRecord
+        Dim typBnr As New MstDef.gtypBnr
         Dim i As Integer
         Dim blnNew As Boolean
         Dim blnUpd As Boolean
@@ -2057,7 +2059,7 @@ PROC_EXIT:
         Dim intRtn As Integer
         Dim intErrRow As Integer = -1
         Dim intErrCol As Integer = -1
-        Dim typBnr As New ClassificationRecord
+        Dim typBnr As New MstDef.gtypBnr
         Dim i As Integer
         Dim blnNew As Boolean
         Dim blnUpd As Boolean
@@ -3236,6 +3238,7 @@ ExitErrCheck:
 #End Region
 
 
+
     '***********************************************************************************
     '機能：使用目的登録時整合処理
     '   
@@ -3251,7 +3254,7 @@ ExitErrCheck:
         Dim i As Integer
         Dim intErrRow As Integer = -1
         Dim intErrCol As Integer = -1
-        Dim row As ClassificationRecord = New ClassificationRecord
+        Dim row As MstDef.gtypBnr = New MstDef.gtypBnr
         Dim blnChg As Boolean
         Dim blnTorokuN As Boolean
         Dim arlCd As List(Of String) = New List(Of String)
@@ -3340,7 +3343,7 @@ ExitErrCheck:
 
             Next
 
-            FncErrCheckMokuteki = C_NORMAL
+            FncErrCheckMokuteki = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             ' Frame 0 of a new stack trace is this method, so the message names the form type and
@@ -3386,8 +3389,8 @@ ExitErrCheck:
         Dim i As Integer
 
         Dim strMSG As String = ""
-        Dim lstUpdData As List(Of ClassificationRecord) = New List(Of ClassificationRecord)
-        Dim TkBnr As ClassificationRecord = New ClassificationRecord
+        Dim lstUpdData As List(Of MstDef.gtypBnr) = New List(Of MstDef.gtypBnr)
+        Dim TkBnr As MstDef.gtypBnr = New MstDef.gtypBnr
 
         KousinTokskBnr = -255
 
@@ -3445,7 +3448,7 @@ ExitErrCheck:
                 Exit Function
             End If
 
-            KousinTokskBnr = C_NORMAL
+            KousinTokskBnr = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -3469,7 +3472,7 @@ ExitErrCheck:
     '      0以外：   エラー発生
     '
     '***********************************************************************************
-    Private Function WriteList_TokskBnr(ByRef PI_WriteData As List(Of ClassificationRecord), ByRef PO_ErrMsg As String) As Integer
+    Private Function WriteList_TokskBnr(ByRef PI_WriteData As List(Of MstDef.gtypBnr), ByRef PO_ErrMsg As String) As Integer
 
         Dim blnTran As Boolean
 
@@ -3481,16 +3484,16 @@ ExitErrCheck:
 
             ' A Nothing or empty list counts as success and never opens a transaction.
             If PI_WriteData Is Nothing Then
-                Return C_NORMAL
+                Return Com01Def.Com01Err.Ok
             Else
                 If PI_WriteData.Count = 0 Then
-                    Return C_NORMAL
+                    Return Com01Def.Com01Err.Ok
                 End If
             End If
 
             ' If starting the transaction fails, blnTran stays False, so Finally does not roll
             ' back a transaction that never began.
-            If _deliveryReturnManager.m_Com01.BeginTrans() <> C_NORMAL Then
+            If _deliveryReturnManager.m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Function
             Else
@@ -3498,23 +3501,23 @@ ExitErrCheck:
             End If
 
             ' Rows are written in grid order, so deletes, additions and updates interleave as they
-            ' appear. The first call that does not return C_NORMAL stops the loop, with
+            ' appear. The first call that does not return Com01Def.Com01Err.Ok stops the loop, with
             ' PO_ErrMsg filled by that call.
-            For Each row As ClassificationRecord In PI_WriteData
+            For Each row As MstDef.gtypBnr In PI_WriteData
                 Select Case row.KousinSiji
                     Case defKousin.Del
                         ' The log call comes before the write, so it runs even when the write then
                         ' fails and is rolled back.
                         CommonFunctions.FK01_WriteOpeLog("登録", "削除, " & "対象分類マスタ名: " & BannerRadioTk.Text & ", " & "コード：" & row.CD)
-                        If _deliveryReturnManager.FncDelete(row.CD, False, PO_ErrMsg) <> C_NORMAL Then Exit Function
+                        If _deliveryReturnManager.FncDelete(row.CD, False, PO_ErrMsg) <> Com01Def.Com01Err.Ok Then Exit Function
 
                     Case defKousin.Add
                         CommonFunctions.FK01_WriteOpeLog("登録", "追加, " & "対象分類マスタ名: " & BannerRadioTk.Text & ", " & "コード：" & row.CD)
-                        If _deliveryReturnManager.FncInsert(row, False, PO_ErrMsg) <> C_NORMAL Then Exit Function
+                        If _deliveryReturnManager.FncInsert(row, False, PO_ErrMsg) <> Com01Def.Com01Err.Ok Then Exit Function
 
                     Case defKousin.Upd
                         CommonFunctions.FK01_WriteOpeLog("登録", "更新, " & "対象分類マスタ名: " & BannerRadioTk.Text & ", " & "コード：" & row.CD)
-                        If _deliveryReturnManager.FncUpdate(row, False, PO_ErrMsg) <> C_NORMAL Then Exit Function
+                        If _deliveryReturnManager.FncUpdate(row, False, PO_ErrMsg) <> Com01Def.Com01Err.Ok Then Exit Function
 
                 End Select
 
@@ -3522,17 +3525,17 @@ ExitErrCheck:
 
             _deliveryReturnManager.m_Com01.Commit()
             blnTran = False
-            Return C_NORMAL
+            Return Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod().ReflectedType.ToString & vbCrLf & st.GetMethod.Name
 
         Finally
-            ' Return inside the Try has already set this function value to C_NORMAL before
+            ' Return inside the Try has already set this function value to Com01Def.Com01Err.Ok before
             ' Finally runs, so only a completed commit skips the rollback. Any Exit Function or
             ' exception after BeginTrans leaves -255 and rolls back every row written so far.
-            If WriteList_TokskBnr <> C_NORMAL And blnTran = True Then
+            If WriteList_TokskBnr <> Com01Def.Com01Err.Ok And blnTran = True Then
                 _deliveryReturnManager.m_Com01.RollBack()
                 blnTran = False
             End If
@@ -3557,8 +3560,8 @@ ExitErrCheck:
         Dim i As Integer
 
         Dim strMSG As String = ""
-        Dim lstUpdData As List(Of ClassificationRecord) = New List(Of ClassificationRecord)
-        Dim SkBnr As ClassificationRecord = New ClassificationRecord
+        Dim lstUpdData As List(Of MstDef.gtypBnr) = New List(Of MstDef.gtypBnr)
+        Dim SkBnr As MstDef.gtypBnr = New MstDef.gtypBnr
 
         KousinSirskBnr = -255
 
@@ -3607,7 +3610,7 @@ ExitErrCheck:
                 Exit Function
             End If
 
-            KousinSirskBnr = C_NORMAL
+            KousinSirskBnr = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -3631,7 +3634,7 @@ ExitErrCheck:
     '      0以外：   エラー発生
     '
     '***********************************************************************************
-    Private Function WriteList_SirskBnr(ByRef PI_WriteData As List(Of ClassificationRecord), ByRef PO_ErrMsg As String) As Integer
+    Private Function WriteList_SirskBnr(ByRef PI_WriteData As List(Of MstDef.gtypBnr), ByRef PO_ErrMsg As String) As Integer
 
         Dim blnTran As Boolean
 
@@ -3642,33 +3645,33 @@ ExitErrCheck:
         Try
 
             If PI_WriteData Is Nothing Then
-                Return C_NORMAL
+                Return Com01Def.Com01Err.Ok
             Else
                 If PI_WriteData.Count = 0 Then
-                    Return C_NORMAL
+                    Return Com01Def.Com01Err.Ok
                 End If
             End If
 
-            If _supplierCategory.m_Com01.BeginTrans() <> C_NORMAL Then
+            If _supplierCategory.m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Function
             Else
                 blnTran = True
             End If
 
-            For Each row As ClassificationRecord In PI_WriteData
+            For Each row As MstDef.gtypBnr In PI_WriteData
                 Select Case row.KousinSiji
                     Case defKousin.Del
                         CommonFunctions.FK01_WriteOpeLog("登録", "削除, " & "対象分類マスタ名: " & BannerRadioSk.Text & ", " & "コード：" & row.CD)
-                        If _supplierCategory.FncDelete(row.CD, False, PO_ErrMsg) <> C_NORMAL Then Exit Function
+                        If _supplierCategory.FncDelete(row.CD, False, PO_ErrMsg) <> Com01Def.Com01Err.Ok Then Exit Function
 
                     Case defKousin.Add
                         CommonFunctions.FK01_WriteOpeLog("登録", "追加, " & "対象分類マスタ名: " & BannerRadioSk.Text & ", " & "コード：" & row.CD)
-                        If _supplierCategory.FncInsert(row, False, PO_ErrMsg) <> C_NORMAL Then Exit Function
+                        If _supplierCategory.FncInsert(row, False, PO_ErrMsg) <> Com01Def.Com01Err.Ok Then Exit Function
 
                     Case defKousin.Upd
                         CommonFunctions.FK01_WriteOpeLog("登録", "更新, " & "対象分類マスタ名: " & BannerRadioSk.Text & ", " & "コード：" & row.CD)
-                        If _supplierCategory.FncUpdate(row, False, PO_ErrMsg) <> C_NORMAL Then Exit Function
+                        If _supplierCategory.FncUpdate(row, False, PO_ErrMsg) <> Com01Def.Com01Err.Ok Then Exit Function
 
                 End Select
 
@@ -3676,14 +3679,14 @@ ExitErrCheck:
 
             _supplierCategory.m_Com01.Commit()
             blnTran = False
-            Return C_NORMAL
+            Return Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod().ReflectedType.ToString & vbCrLf & st.GetMethod.Name
 
         Finally
-            If WriteList_SirskBnr <> C_NORMAL And blnTran = True Then
+            If WriteList_SirskBnr <> Com01Def.Com01Err.Ok And blnTran = True Then
                 _supplierCategory.m_Com01.RollBack()
                 blnTran = False
             End If
@@ -3708,8 +3711,8 @@ ExitErrCheck:
         Dim i As Integer
 
         Dim strMSG As String = ""
-        Dim lstUpdData As List(Of ClassificationRecord) = New List(Of ClassificationRecord)
-        Dim HnBnr As ClassificationRecord = New ClassificationRecord
+        Dim lstUpdData As List(Of MstDef.gtypBnr) = New List(Of MstDef.gtypBnr)
+        Dim HnBnr As MstDef.gtypBnr = New MstDef.gtypBnr
 
         KousinHinBnr = -255
 
@@ -3760,7 +3763,7 @@ ExitErrCheck:
                 Exit Function
             End If
 
-            KousinHinBnr = C_NORMAL
+            KousinHinBnr = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -3785,7 +3788,7 @@ ExitErrCheck:
     '      0以外：   エラー発生
     '
     '***********************************************************************************
-    Private Function WriteList_HinBnr(PI_Kbn As String, ByRef PI_WriteData As List(Of ClassificationRecord), ByRef PO_ErrMsg As String) As Integer
+    Private Function WriteList_HinBnr(PI_Kbn As String, ByRef PI_WriteData As List(Of MstDef.gtypBnr), ByRef PO_ErrMsg As String) As Integer
         Dim blnTran As Boolean
         Dim Msg As String = ""
 
@@ -3796,14 +3799,14 @@ ExitErrCheck:
         Try
 
             If PI_WriteData Is Nothing Then
-                Return C_NORMAL
+                Return Com01Def.Com01Err.Ok
             Else
                 If PI_WriteData.Count = 0 Then
-                    Return C_NORMAL
+                    Return Com01Def.Com01Err.Ok
                 End If
             End If
 
-            If _itemClassManager.m_Com01.BeginTrans() <> C_NORMAL Then
+            If _itemClassManager.m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Function
             Else
@@ -3821,21 +3824,21 @@ ExitErrCheck:
                     Msg = ItemBannerRadio3.Text
             End Select
 
-            For Each row As ClassificationRecord In PI_WriteData
+            For Each row As MstDef.gtypBnr In PI_WriteData
                 Select Case row.KousinSiji
                     Case defKousin.Del
                         CommonFunctions.FK01_WriteOpeLog("登録", "削除, " & "対象分類マスタ名: " & Msg & ", " & "コード：" & row.CD)
                         ' Both code text boxes are trimmed and read at write time, so every row in
                         ' this save uses the same pair of values.
-                        If _itemClassManager.FncDelete(PI_Kbn, row.CD, Trim(txtHinBnrCd1.Text), Trim(txtHinBnrCd2.Text), False, PO_ErrMsg) <> C_NORMAL Then Exit Function
+                        If _itemClassManager.FncDelete(PI_Kbn, row.CD, Trim(txtHinBnrCd1.Text), Trim(txtHinBnrCd2.Text), False, PO_ErrMsg) <> Com01Def.Com01Err.Ok Then Exit Function
 
                     Case defKousin.Add
                         CommonFunctions.FK01_WriteOpeLog("登録", "追加, " & "対象分類マスタ名: " & Msg & ", " & "コード：" & row.CD)
-                        If _itemClassManager.FncInsert(row, Trim(txtHinBnrCd1.Text), Trim(txtHinBnrCd2.Text), False, PO_ErrMsg) <> C_NORMAL Then Exit Function
+                        If _itemClassManager.FncInsert(row, Trim(txtHinBnrCd1.Text), Trim(txtHinBnrCd2.Text), False, PO_ErrMsg) <> Com01Def.Com01Err.Ok Then Exit Function
 
                     Case defKousin.Upd
                         CommonFunctions.FK01_WriteOpeLog("登録", "更新, " & "対象分類マスタ名: " & Msg & ", " & "コード：" & row.CD)
-                        If _itemClassManager.FncUpdate(row, Trim(txtHinBnrCd1.Text), Trim(txtHinBnrCd2.Text), False, PO_ErrMsg) <> C_NORMAL Then Exit Function
+                        If _itemClassManager.FncUpdate(row, Trim(txtHinBnrCd1.Text), Trim(txtHinBnrCd2.Text), False, PO_ErrMsg) <> Com01Def.Com01Err.Ok Then Exit Function
 
                 End Select
 
@@ -3843,14 +3846,14 @@ ExitErrCheck:
 
             _itemClassManager.m_Com01.Commit()
             blnTran = False
-            Return C_NORMAL
+            Return Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod().ReflectedType.ToString & vbCrLf & st.GetMethod.Name
 
         Finally
-            If WriteList_HinBnr <> C_NORMAL And blnTran = True Then
+            If WriteList_HinBnr <> Com01Def.Com01Err.Ok And blnTran = True Then
                 _itemClassManager.m_Com01.RollBack()
                 blnTran = False
             End If
@@ -3875,8 +3878,8 @@ ExitErrCheck:
         Dim i As Integer
 
         Dim strMSG As String = ""
-        Dim lstUpdData As List(Of ClassificationRecord) = New List(Of ClassificationRecord)
-        Dim HnBnr As ClassificationRecord = New ClassificationRecord
+        Dim lstUpdData As List(Of MstDef.gtypBnr) = New List(Of MstDef.gtypBnr)
+        Dim HnBnr As MstDef.gtypBnr = New MstDef.gtypBnr
 
         KousinHaihenKbn = -255
 
@@ -3918,11 +3921,11 @@ ExitErrCheck:
                         Select Case m_curTaisyo
                             Case enmTaisyo.Haitatu
                                 HnBnr.HAIHEN_FL = genmHaihenFl.UriHaitatu
-                            Case enmTaisyo.Return2
+                            Case enmTaisyo.Henkyaku
                                 HnBnr.HAIHEN_FL = genmHaihenFl.UriHenkyaku
                             Case enmTaisyo.HaitatuSir
                                 HnBnr.HAIHEN_FL = genmHaihenFl.SirHaitatu
-                            Case enmTaisyo.ReturnSupplier
+                            Case enmTaisyo.HenkyakuSir
                                 HnBnr.HAIHEN_FL = genmHaihenFl.SirHenkyaku
                         End Select
 
@@ -3940,7 +3943,7 @@ ExitErrCheck:
                 Exit Function
             End If
 
-            KousinHaihenKbn = C_NORMAL
+            KousinHaihenKbn = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -3955,6 +3958,8 @@ ExitErrCheck:
     End Function
 
 
+
+
 #Region "更新"
 
 
@@ -3962,7 +3967,7 @@ ExitErrCheck:
     ''' 倍率テーブルへの更新
     ''' </summary>
     ''' <returns>0:成功、-255:失敗</returns>
-    Private Function WriteList_HaihenKbn(ByRef PI_WriteData As List(Of ClassificationRecord), _
+    Private Function WriteList_HaihenKbn(ByRef PI_WriteData As List(Of MstDef.gtypBnr), _
                                          ByRef PO_ErrMsg As String) As Integer
 
         ' Writes all records in one transaction on _distribution's m_Com01, in list order.
@@ -3972,19 +3977,19 @@ ExitErrCheck:
         Dim IntRtn As Integer
         Dim ExecRtn As Integer
         Dim CntList As Integer
-        Dim ThisRecord As ClassificationRecord
+        Dim ThisRecord As MstDef.gtypBnr
 
         IntRtn = -255
 
         Try
             PO_ErrMsg = ""
 
-            ' These early returns give C_NORMAL without opening a transaction. The Finally still
+            ' These early returns give Com01Def.Com01Err.Ok without opening a transaction. The Finally still
             ' runs with IntRtn at -255, but the flag is False, so no rollback is tried.
-            If PI_WriteData Is Nothing Then Return C_NORMAL
-            If PI_WriteData.Count = 0 Then Return C_NORMAL
+            If PI_WriteData Is Nothing Then Return Com01Def.Com01Err.Ok
+            If PI_WriteData.Count = 0 Then Return Com01Def.Com01Err.Ok
 
-            If _distribution.m_Com01.BeginTrans <> C_NORMAL Then
+            If _distribution.m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -4002,7 +4007,7 @@ ExitErrCheck:
                                 CommonFunctions.FK01_WriteOpeLog("登録", "削除, " & _
                                                       "対象分類マスタ名: " & Me.radHaitatu.Text & ", " & _
                                                       "コード：" & ThisRecord.CD)
-                            Case enmTaisyo.Return2
+                            Case enmTaisyo.Henkyaku
                                 CommonFunctions.FK01_WriteOpeLog("登録", "削除, " & _
                                                       "対象分類マスタ名: " & Me.ReturnRadio.Text & ", " & _
                                                       "コード：" & ThisRecord.CD)
@@ -4010,7 +4015,7 @@ ExitErrCheck:
                                 CommonFunctions.FK01_WriteOpeLog("登録", "削除, " & _
                                                       "対象分類マスタ名: " & Me.radHaitatuSir.Text & ", " & _
                                                       "コード：" & ThisRecord.CD)
-                            Case enmTaisyo.ReturnSupplier
+                            Case enmTaisyo.HenkyakuSir
                                 CommonFunctions.FK01_WriteOpeLog("登録", "削除, " & _
                                                       "対象分類マスタ名: " & Me.ReturnSirRadio.Text & ", " & _
                                                       "コード：" & ThisRecord.CD)
@@ -4023,7 +4028,7 @@ ExitErrCheck:
                                                        PO_ErrMsg)
                         ' Exit Try leaves IntRtn at -255 and PO_ErrMsg as the table call set it,
                         ' so the Finally rolls back.
-                        If ExecRtn <> C_NORMAL Then Exit Try
+                        If ExecRtn <> Com01Def.Com01Err.Ok Then Exit Try
                     Case defKousin.Add
                         '----- コントロールログ出力
                         Select Case m_curTaisyo
@@ -4031,7 +4036,7 @@ ExitErrCheck:
                                 CommonFunctions.FK01_WriteOpeLog("登録", "追加, " & _
                                                       "対象分類マスタ名: " & Me.radHaitatu.Text & ", " & _
                                                       "コード：" & ThisRecord.CD)
-                            Case enmTaisyo.Return2
+                            Case enmTaisyo.Henkyaku
                                 CommonFunctions.FK01_WriteOpeLog("登録", "追加, " & _
                                                       "対象分類マスタ名: " & Me.ReturnRadio.Text & ", " & _
                                                       "コード：" & ThisRecord.CD)
@@ -4039,7 +4044,7 @@ ExitErrCheck:
                                 CommonFunctions.FK01_WriteOpeLog("登録", "追加, " & _
                                                       "対象分類マスタ名: " & Me.radHaitatuSir.Text & ", " & _
                                                       "コード：" & ThisRecord.CD)
-                            Case enmTaisyo.ReturnSupplier
+                            Case enmTaisyo.HenkyakuSir
                                 CommonFunctions.FK01_WriteOpeLog("登録", "追加, " & _
                                                       "対象分類マスタ名: " & Me.ReturnSirRadio.Text & ", " & _
                                                       "コード：" & ThisRecord.CD)
@@ -4047,7 +4052,7 @@ ExitErrCheck:
                         ExecRtn = _distribution.FncInsert(ThisRecord, _
                                                        False, _
                                                        PO_ErrMsg)
-                        If ExecRtn <> C_NORMAL Then Exit Try
+                        If ExecRtn <> Com01Def.Com01Err.Ok Then Exit Try
                     Case defKousin.Upd
                         '----- コントロールログ出力
                         Select Case m_curTaisyo
@@ -4055,7 +4060,7 @@ ExitErrCheck:
                                 CommonFunctions.FK01_WriteOpeLog("登録", "更新, " & _
                                                       "対象分類マスタ名: " & Me.radHaitatu.Text & ", " & _
                                                       "コード：" & ThisRecord.CD)
-                            Case enmTaisyo.Return2
+                            Case enmTaisyo.Henkyaku
                                 CommonFunctions.FK01_WriteOpeLog("登録", "更新, " & _
                                                       "対象分類マスタ名: " & Me.ReturnRadio.Text & ", " & _
                                                       "コード：" & ThisRecord.CD)
@@ -4063,7 +4068,7 @@ ExitErrCheck:
                                 CommonFunctions.FK01_WriteOpeLog("登録", "更新, " & _
                                                       "対象分類マスタ名: " & Me.radHaitatuSir.Text & ", " & _
                                                       "コード：" & ThisRecord.CD)
-                            Case enmTaisyo.ReturnSupplier
+                            Case enmTaisyo.HenkyakuSir
                                 CommonFunctions.FK01_WriteOpeLog("登録", "更新, " & _
                                                       "対象分類マスタ名: " & Me.ReturnSirRadio.Text & ", " & _
                                                       "コード：" & ThisRecord.CD)
@@ -4071,7 +4076,7 @@ ExitErrCheck:
                         ExecRtn = _distribution.FncUpdate(ThisRecord, _
                                                        False, _
                                                        PO_ErrMsg)
-                        If ExecRtn <> C_NORMAL Then Exit Try
+                        If ExecRtn <> Com01Def.Com01Err.Ok Then Exit Try
                 End Select
 
             Next
@@ -4081,7 +4086,7 @@ ExitErrCheck:
             ' batch. If Commit throws, the flag is still True and the rollback runs.
             FuncRetBln = False
 
-            IntRtn = C_NORMAL
+            IntRtn = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             ' Frame 0 of a new StackTrace is this method. The message therefore ends with this
@@ -4096,7 +4101,7 @@ ExitErrCheck:
         Finally
             ' Both tests are needed. IntRtn alone is -255 on the empty-list returns, where no
             ' transaction exists. The flag alone is True throughout a normal run.
-            If IntRtn <> C_NORMAL And FuncRetBln = True Then
+            If IntRtn <> Com01Def.Com01Err.Ok And FuncRetBln = True Then
                 _distribution.m_Com01.RollBack()
                 FuncRetBln = False
             End If
@@ -4107,7 +4112,7 @@ ExitErrCheck:
 
     ''' <summary>
     ''' Builds one record per changed grid row of the warehouse category sheet and writes them
-    ''' through WriteList_SoukoBnr. Returns C_NORMAL or -255. Any error is shown in a message box here
+    ''' through WriteList_SoukoBnr. Returns Com01Def.Com01Err.Ok or -255. Any error is shown in a message box here
     ''' and is not passed up.
     ''' </summary>
     Private Function KousinSoukoBnr() As Integer
@@ -4116,15 +4121,15 @@ ExitErrCheck:
         Dim IntRtn As Integer
         Dim iChgSir As Integer
         Dim CntList As Integer
-        Dim List As List(Of ClassificationRecord) = New List(Of ClassificationRecord)
-        Dim CurRecord As ClassificationRecord
+        Dim List As List(Of MstDef.gtypBnr) = New List(Of MstDef.gtypBnr)
+        Dim CurRecord As MstDef.gtypBnr
 
         IntRtn = -255
 
         Try
             ' One record object is created before the loop and reset with Initialize on every row
             ' before it is filled.
-            CurRecord = New ClassificationRecord
+            CurRecord = New MstDef.gtypBnr
 
             ' The loop stops one row short of RowCount, so the last grid row is never turned into
             ' a record. With zero or one row the list stays empty and nothing is written.
@@ -4182,10 +4187,10 @@ ExitErrCheck:
 
             IntRtn = WriteList_SoukoBnr(List, FuncErrMsg)
             ' On any failure the writer returns -255 and fills FuncErrMsg, which the Finally
-            ' shows. This test relies on every failure code being below C_NORMAL.
-            If IntRtn < C_NORMAL Then Exit Try
+            ' shows. This test relies on every failure code being below Com01Def.Com01Err.Ok.
+            If IntRtn < Com01Def.Com01Err.Ok Then Exit Try
 
-            IntRtn = C_NORMAL
+            IntRtn = Com01Def.Com01Err.Ok
         Catch ex As Exception
             Dim objStackTrace As StackFrame = New StackTrace().GetFrame(0)
 
@@ -4210,7 +4215,7 @@ ExitErrCheck:
     ''' 倉庫分類テーブルへの更新
     ''' </summary>
     ''' <returns>0:成功、-255:失敗</returns>
-    Private Function WriteList_SoukoBnr(ByRef PI_WriteData As List(Of ClassificationRecord), _
+    Private Function WriteList_SoukoBnr(ByRef PI_WriteData As List(Of MstDef.gtypBnr), _
                                         ByRef PO_ErrMsg As String) As Integer
 
         ' Same transaction rules as WriteList_HaihenKbn, on _warehouseCategory's m_Com01. Every
@@ -4219,17 +4224,17 @@ ExitErrCheck:
         Dim IntRtn As Integer
         Dim ExecRtn As Integer
         Dim CntList As Integer
-        Dim ThisRecord As ClassificationRecord
+        Dim ThisRecord As MstDef.gtypBnr
 
         IntRtn = -255
 
         Try
             PO_ErrMsg = ""
 
-            If PI_WriteData Is Nothing Then Return C_NORMAL
-            If PI_WriteData.Count = 0 Then Return C_NORMAL
+            If PI_WriteData Is Nothing Then Return Com01Def.Com01Err.Ok
+            If PI_WriteData.Count = 0 Then Return Com01Def.Com01Err.Ok
 
-            If _warehouseCategory.m_Com01.BeginTrans <> C_NORMAL Then
+            If _warehouseCategory.m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -4246,21 +4251,21 @@ ExitErrCheck:
                                               "対象分類マスタ名: " & Me.BannerRadioSo.Text & ", " & _
                                               "コード：" & ThisRecord.CD)
                         ExecRtn = _warehouseCategory.FncDelete(ThisRecord.CD, False, PO_ErrMsg)
-                        If ExecRtn <> C_NORMAL Then Exit Try
+                        If ExecRtn <> Com01Def.Com01Err.Ok Then Exit Try
                     Case defKousin.Add
                         '----- コントロールログ出力
                         CommonFunctions.FK01_WriteOpeLog("登録", "追加, " & _
                                               "対象分類マスタ名: " & Me.BannerRadioSo.Text & ", " & _
                                               "コード：" & ThisRecord.CD)
                         ExecRtn = _warehouseCategory.FncInsert(ThisRecord, False, PO_ErrMsg)
-                        If ExecRtn <> C_NORMAL Then Exit Try
+                        If ExecRtn <> Com01Def.Com01Err.Ok Then Exit Try
                     Case defKousin.Upd
                         '----- コントロールログ出力
                         CommonFunctions.FK01_WriteOpeLog("登録", "更新, " & _
                                               "対象分類マスタ名: " & Me.BannerRadioSo.Text & ", " & _
                                               "コード：" & ThisRecord.CD)
                         ExecRtn = _warehouseCategory.FncUpdate(ThisRecord, False, PO_ErrMsg)
-                        If ExecRtn <> C_NORMAL Then Exit Try
+                        If ExecRtn <> Com01Def.Com01Err.Ok Then Exit Try
                 End Select
 
             Next
@@ -4268,7 +4273,7 @@ ExitErrCheck:
             _warehouseCategory.m_Com01.Commit()
             FuncRetBln = False
 
-            IntRtn = C_NORMAL
+            IntRtn = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim objStackTrace As StackFrame = New StackTrace().GetFrame(0)
@@ -4281,7 +4286,7 @@ ExitErrCheck:
         Finally
             ' As in WriteList_HaihenKbn, the flag keeps the empty-list returns and committed
             ' batches from being rolled back.
-            If IntRtn <> C_NORMAL And FuncRetBln = True Then
+            If IntRtn <> Com01Def.Com01Err.Ok And FuncRetBln = True Then
                 _warehouseCategory.m_Com01.RollBack()
                 FuncRetBln = False
             End If
@@ -4300,13 +4305,13 @@ ExitErrCheck:
         Dim IntRtn As Integer
         Dim iChgSir As Integer
         Dim CntList As Integer
-        Dim List As List(Of ClassificationRecord) = New List(Of ClassificationRecord)
-        Dim CurRecord As ClassificationRecord
+        Dim List As List(Of MstDef.gtypBnr) = New List(Of MstDef.gtypBnr)
+        Dim CurRecord As MstDef.gtypBnr
 
         IntRtn = -255
 
         Try
-            CurRecord = New ClassificationRecord
+            CurRecord = New MstDef.gtypBnr
 
             For CntList = 0 To _sheet.RowCount - 2
                 CurRecord.Initialize()
@@ -4349,12 +4354,12 @@ ExitErrCheck:
                 List.Add(CurRecord)
             Next
 
-            ' An empty list returns C_NORMAL without opening a transaction, so saving with no
+            ' An empty list returns Com01Def.Com01Err.Ok without opening a transaction, so saving with no
             ' changes writes nothing and shows nothing.
             IntRtn = WriteList_Tiku(List, FuncErrMsg)
-            If IntRtn < C_NORMAL Then Exit Try
+            If IntRtn < Com01Def.Com01Err.Ok Then Exit Try
 
-            IntRtn = C_NORMAL
+            IntRtn = Com01Def.Com01Err.Ok
         Catch ex As Exception
             Dim objStackTrace As StackFrame = New StackTrace().GetFrame(0)
 
@@ -4377,7 +4382,7 @@ ExitErrCheck:
     ''' 地区テーブルへの更新
     ''' </summary>
     ''' <returns>0:成功、-255:失敗</returns>
-    Private Function WriteList_Tiku(ByRef PI_WriteData As List(Of ClassificationRecord), _
+    Private Function WriteList_Tiku(ByRef PI_WriteData As List(Of MstDef.gtypBnr), _
                                         ByRef PO_ErrMsg As String) As Integer
 
         ' Same transaction rules as WriteList_HaihenKbn, on _region's m_Com01. Every log line
@@ -4386,17 +4391,17 @@ ExitErrCheck:
         Dim IntRtn As Integer
         Dim ExecRtn As Integer
         Dim CntList As Integer
-        Dim ThisRecord As ClassificationRecord
+        Dim ThisRecord As MstDef.gtypBnr
 
         IntRtn = -255
 
         Try
             PO_ErrMsg = ""
 
-            If PI_WriteData Is Nothing Then Return C_NORMAL
-            If PI_WriteData.Count = 0 Then Return C_NORMAL
+            If PI_WriteData Is Nothing Then Return Com01Def.Com01Err.Ok
+            If PI_WriteData.Count = 0 Then Return Com01Def.Com01Err.Ok
 
-            If _region.m_Com01.BeginTrans <> C_NORMAL Then
+            If _region.m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -4411,21 +4416,21 @@ ExitErrCheck:
                                               "対象分類マスタ名: " & Me.DeliveryRadio.Text & ", " & _
                                               "コード：" & ThisRecord.CD)
                         ExecRtn = _region.FncDelete(ThisRecord.CD, False, PO_ErrMsg)
-                        If ExecRtn <> C_NORMAL Then Exit Try
+                        If ExecRtn <> Com01Def.Com01Err.Ok Then Exit Try
                     Case defKousin.Add
                         '----- コントロールログ出力
                         CommonFunctions.FK01_WriteOpeLog("登録", "追加, " & _
                                               "対象分類マスタ名: " & Me.DeliveryRadio.Text & ", " & _
                                               "コード：" & ThisRecord.CD)
                         ExecRtn = _region.FncInsert(ThisRecord, False, PO_ErrMsg)
-                        If ExecRtn <> C_NORMAL Then Exit Try
+                        If ExecRtn <> Com01Def.Com01Err.Ok Then Exit Try
                     Case defKousin.Upd
                         '----- コントロールログ出力
                         CommonFunctions.FK01_WriteOpeLog("登録", "更新, " & _
                                               "対象分類マスタ名: " & Me.DeliveryRadio.Text & ", " & _
                                               "コード：" & ThisRecord.CD)
                         ExecRtn = _region.FncUpdate(ThisRecord, False, PO_ErrMsg)
-                        If ExecRtn <> C_NORMAL Then Exit Try
+                        If ExecRtn <> Com01Def.Com01Err.Ok Then Exit Try
                 End Select
 
             Next
@@ -4433,7 +4438,7 @@ ExitErrCheck:
             _region.m_Com01.Commit()
             FuncRetBln = False
 
-            IntRtn = C_NORMAL
+            IntRtn = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim objStackTrace As StackFrame = New StackTrace().GetFrame(0)
@@ -4445,7 +4450,7 @@ ExitErrCheck:
 
         Finally
             ' The rollback runs only when a transaction was opened and not committed.
-            If IntRtn <> C_NORMAL And FuncRetBln = True Then
+            If IntRtn <> Com01Def.Com01Err.Ok And FuncRetBln = True Then
                 _region.m_Com01.RollBack()
                 FuncRetBln = False
             End If
@@ -4464,13 +4469,13 @@ ExitErrCheck:
         Dim IntRtn As Integer
         Dim iChgSir As Integer
         Dim CntList As Integer
-        Dim List As List(Of ClassificationRecord) = New List(Of ClassificationRecord)
-        Dim CurRecord As ClassificationRecord
+        Dim List As List(Of MstDef.gtypBnr) = New List(Of MstDef.gtypBnr)
+        Dim CurRecord As MstDef.gtypBnr
 
         IntRtn = -255
 
         Try
-            CurRecord = New ClassificationRecord
+            CurRecord = New MstDef.gtypBnr
 
             ' The last row is excluded here as well.
             For CntList = 0 To _sheet.RowCount - 2
@@ -4513,9 +4518,9 @@ ExitErrCheck:
 
             ' A failure message from WriteList_Tani is shown by the Finally below.
             IntRtn = WriteList_Tani(List, FuncErrMsg)
-            If IntRtn < C_NORMAL Then Exit Try
+            If IntRtn < Com01Def.Com01Err.Ok Then Exit Try
 
-            IntRtn = C_NORMAL
+            IntRtn = Com01Def.Com01Err.Ok
         Catch ex As Exception
             Dim objStackTrace As StackFrame = New StackTrace().GetFrame(0)
 
@@ -4538,7 +4543,7 @@ ExitErrCheck:
     ''' 単位テーブルへの更新
     ''' </summary>
     ''' <returns>0:成功、-255:失敗</returns>
-    Private Function WriteList_Tani(ByRef PI_WriteData As List(Of ClassificationRecord), _
+    Private Function WriteList_Tani(ByRef PI_WriteData As List(Of MstDef.gtypBnr), _
                                     ByRef PO_ErrMsg As String) As Integer
 
         ' Same transaction rules as WriteList_HaihenKbn, on m_clsTani's m_Com01. Every log line
@@ -4547,17 +4552,17 @@ ExitErrCheck:
         Dim IntRtn As Integer
         Dim ExecRtn As Integer
         Dim CntList As Integer
-        Dim ThisRecord As ClassificationRecord
+        Dim ThisRecord As MstDef.gtypBnr
 
         IntRtn = -255
 
         Try
             PO_ErrMsg = ""
 
-            If PI_WriteData Is Nothing Then Return C_NORMAL
-            If PI_WriteData.Count = 0 Then Return C_NORMAL
+            If PI_WriteData Is Nothing Then Return Com01Def.Com01Err.Ok
+            If PI_WriteData.Count = 0 Then Return Com01Def.Com01Err.Ok
 
-            If m_clsTani.m_Com01.BeginTrans <> C_NORMAL Then
+            If m_clsTani.m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -4572,21 +4577,21 @@ ExitErrCheck:
                                               "対象分類マスタ名: " & Me.radTani.Text & ", " & _
                                               "コード：" & ThisRecord.CD)
                         ExecRtn = m_clsTani.FncDelete(ThisRecord.CD, False, PO_ErrMsg)
-                        If ExecRtn <> C_NORMAL Then Exit Try
+                        If ExecRtn <> Com01Def.Com01Err.Ok Then Exit Try
                     Case defKousin.Add
                         '----- コントロールログ出力
                         CommonFunctions.FK01_WriteOpeLog("登録", "追加, " & _
                                               "対象分類マスタ名: " & Me.radTani.Text & ", " & _
                                               "コード：" & ThisRecord.CD)
                         ExecRtn = m_clsTani.FncInsert(ThisRecord, False, PO_ErrMsg)
-                        If ExecRtn <> C_NORMAL Then Exit Try
+                        If ExecRtn <> Com01Def.Com01Err.Ok Then Exit Try
                     Case defKousin.Upd
                         '----- コントロールログ出力
                         CommonFunctions.FK01_WriteOpeLog("登録", "更新, " & _
                                               "対象分類マスタ名: " & Me.radTani.Text & ", " & _
                                               "コード：" & ThisRecord.CD)
                         ExecRtn = m_clsTani.FncUpdate(ThisRecord, False, PO_ErrMsg)
-                        If ExecRtn <> C_NORMAL Then Exit Try
+                        If ExecRtn <> Com01Def.Com01Err.Ok Then Exit Try
                 End Select
 
             Next
@@ -4595,7 +4600,7 @@ ExitErrCheck:
             m_clsTani.m_Com01.Commit()
             FuncRetBln = False
 
-            IntRtn = C_NORMAL
+            IntRtn = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim objStackTrace As StackFrame = New StackTrace().GetFrame(0)
@@ -4606,7 +4611,7 @@ ExitErrCheck:
             Exit Try
 
         Finally
-            If IntRtn <> C_NORMAL And FuncRetBln = True Then
+            If IntRtn <> Com01Def.Com01Err.Ok And FuncRetBln = True Then
                 m_clsTani.m_Com01.RollBack()
                 FuncRetBln = False
             End If
@@ -4625,13 +4630,13 @@ ExitErrCheck:
         Dim IntRtn As Integer
         Dim iChgSir As Integer
         Dim CntList As Integer
-        Dim List As List(Of ClassificationRecord) = New List(Of ClassificationRecord)
-        Dim CurRecord As ClassificationRecord
+        Dim List As List(Of MstDef.gtypBnr) = New List(Of MstDef.gtypBnr)
+        Dim CurRecord As MstDef.gtypBnr
 
         IntRtn = -255
 
         Try
-            CurRecord = New ClassificationRecord
+            CurRecord = New MstDef.gtypBnr
 
             For CntList = 0 To _sheet.RowCount - 2
                 CurRecord.Initialize()
@@ -4673,9 +4678,9 @@ ExitErrCheck:
 
             ' A failure message from WriteList_Keisyo is shown by the Finally below.
             IntRtn = WriteList_Keisyo(List, FuncErrMsg)
-            If IntRtn < C_NORMAL Then Exit Try
+            If IntRtn < Com01Def.Com01Err.Ok Then Exit Try
 
-            IntRtn = C_NORMAL
+            IntRtn = Com01Def.Com01Err.Ok
         Catch ex As Exception
             Dim objStackTrace As StackFrame = New StackTrace().GetFrame(0)
 
@@ -4698,7 +4703,7 @@ ExitErrCheck:
     ''' 形状テーブルへの更新
     ''' </summary>
     ''' <returns>0:成功、-255:失敗</returns>
-    Private Function WriteList_Keisyo(ByRef PI_WriteData As List(Of ClassificationRecord), _
+    Private Function WriteList_Keisyo(ByRef PI_WriteData As List(Of MstDef.gtypBnr), _
                                       ByRef PO_ErrMsg As String) As Integer
 
         ' Same transaction rules as WriteList_HaihenKbn, on m_clsKeisyo's m_Com01. Every log line
@@ -4707,17 +4712,17 @@ ExitErrCheck:
         Dim IntRtn As Integer
         Dim ExecRtn As Integer
         Dim CntList As Integer
-        Dim ThisRecord As ClassificationRecord
+        Dim ThisRecord As MstDef.gtypBnr
 
         IntRtn = -255
 
         Try
             PO_ErrMsg = ""
 
-            If PI_WriteData Is Nothing Then Return C_NORMAL
-            If PI_WriteData.Count = 0 Then Return C_NORMAL
+            If PI_WriteData Is Nothing Then Return Com01Def.Com01Err.Ok
+            If PI_WriteData.Count = 0 Then Return Com01Def.Com01Err.Ok
 
-            If m_clsKeisyo.m_Com01.BeginTrans <> C_NORMAL Then
+            If m_clsKeisyo.m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -4732,21 +4737,21 @@ ExitErrCheck:
                                               "対象分類マスタ名: " & Me.radKeisyo.Text & ", " & _
                                               "コード：" & ThisRecord.CD)
                         ExecRtn = m_clsKeisyo.FncDelete(ThisRecord.CD, False, PO_ErrMsg)
-                        If ExecRtn <> C_NORMAL Then Exit Try
+                        If ExecRtn <> Com01Def.Com01Err.Ok Then Exit Try
                     Case defKousin.Add
                         '----- コントロールログ出力
                         CommonFunctions.FK01_WriteOpeLog("登録", "追加, " & _
                                               "対象分類マスタ名: " & Me.radKeisyo.Text & ", " & _
                                               "コード：" & ThisRecord.CD)
                         ExecRtn = m_clsKeisyo.FncInsert(ThisRecord, False, PO_ErrMsg)
-                        If ExecRtn <> C_NORMAL Then Exit Try
+                        If ExecRtn <> Com01Def.Com01Err.Ok Then Exit Try
                     Case defKousin.Upd
                         '----- コントロールログ出力
                         CommonFunctions.FK01_WriteOpeLog("登録", "更新, " & _
                                               "対象分類マスタ名: " & Me.radKeisyo.Text & ", " & _
                                               "コード：" & ThisRecord.CD)
                         ExecRtn = m_clsKeisyo.FncUpdate(ThisRecord, False, PO_ErrMsg)
-                        If ExecRtn <> C_NORMAL Then Exit Try
+                        If ExecRtn <> Com01Def.Com01Err.Ok Then Exit Try
                 End Select
 
             Next
@@ -4756,7 +4761,7 @@ ExitErrCheck:
             m_clsKeisyo.m_Com01.Commit()
             FuncRetBln = False
 
-            IntRtn = C_NORMAL
+            IntRtn = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim objStackTrace As StackFrame = New StackTrace().GetFrame(0)
@@ -4767,7 +4772,7 @@ ExitErrCheck:
             Exit Try
 
         Finally
-            If IntRtn <> C_NORMAL And FuncRetBln = True Then
+            If IntRtn <> Com01Def.Com01Err.Ok And FuncRetBln = True Then
                 m_clsKeisyo.m_Com01.RollBack()
                 FuncRetBln = False
             End If
@@ -4786,13 +4791,13 @@ ExitErrCheck:
         Dim IntRtn As Integer
         Dim iChgSir As Integer
         Dim CntList As Integer
-        Dim List As List(Of ClassificationRecord) = New List(Of ClassificationRecord)
-        Dim CurRecord As ClassificationRecord
+        Dim List As List(Of MstDef.gtypBnr) = New List(Of MstDef.gtypBnr)
+        Dim CurRecord As MstDef.gtypBnr
 
         IntRtn = -255
 
         Try
-            CurRecord = New ClassificationRecord
+            CurRecord = New MstDef.gtypBnr
 
             For CntList = 0 To _sheet.RowCount - 2
                 CurRecord.Initialize()
@@ -4835,9 +4840,9 @@ ExitErrCheck:
             ' A failure here leaves IntRtn at -255. The message from WriteList_Siharai is shown by
             ' the Finally below.
             IntRtn = WriteList_Siharai(List, FuncErrMsg)
-            If IntRtn < C_NORMAL Then Exit Try
+            If IntRtn < Com01Def.Com01Err.Ok Then Exit Try
 
-            IntRtn = C_NORMAL
+            IntRtn = Com01Def.Com01Err.Ok
         Catch ex As Exception
             Dim objStackTrace As StackFrame = New StackTrace().GetFrame(0)
 
@@ -4858,13 +4863,15 @@ ExitErrCheck:
 #End Region
 
 
+
+
 #Region "メンバー"
 
 #End Region
 
 #Region "支払方法更新"
     '支払方法更新
-    Private Function WriteList_Siharai(ByRef PI_WriteData As List(Of ClassificationRecord), ByRef PO_ErrMsg As String) As Integer
+    Private Function WriteList_Siharai(ByRef PI_WriteData As List(Of MstDef.gtypBnr), ByRef PO_ErrMsg As String) As Integer
 
         ' Writes every row of PI_WriteData in list order inside one transaction. Returns 0 when
         ' all rows are written or there is nothing to write, and -255 otherwise, with any message
@@ -4872,7 +4879,7 @@ ExitErrCheck:
         Dim blnTrans As Boolean
         Dim wi As Integer
         Dim intRet As Integer
-        Dim typWrite As ClassificationRecord
+        Dim typWrite As MstDef.gtypBnr
 
         ' -255 means failure until the last step. The Finally block decides on rollback from this
         ' value, so it may be set to 0 only after Commit.
@@ -4978,8 +4985,8 @@ ExitErrCheck:
         ' WriteList_Mokuteki. Returns 0 on success and -255 otherwise.
         Dim strErrMsg As String
         Dim wi As Integer
-        Dim typData As ClassificationRecord
-        Dim typWrite As New List(Of ClassificationRecord)
+        Dim typData As MstDef.gtypBnr
+        Dim typWrite As New List(Of MstDef.gtypBnr)
 
         strErrMsg = ""
         typData = Nothing
@@ -5068,14 +5075,14 @@ ExitErrCheck:
     End Function
 
     '目的更新
-    Private Function WriteList_Mokuteki(ByRef PI_WriteData As List(Of ClassificationRecord), ByRef PO_ErrMsg As String) As Integer
+    Private Function WriteList_Mokuteki(ByRef PI_WriteData As List(Of MstDef.gtypBnr), ByRef PO_ErrMsg As String) As Integer
 
         ' Same steps as WriteList_Siharai, run against m_clsMokuteki and logged with
         ' radMokuteki.Text. The same rollback rules apply.
         Dim blnTrans As Boolean
         Dim wi As Integer
         Dim intRet As Integer
-        Dim typWrite As ClassificationRecord
+        Dim typWrite As MstDef.gtypBnr
 
         WriteList_Mokuteki = -255
 
@@ -5181,9 +5188,9 @@ ExitErrCheck:
             Dim intRet As Integer = -255
 
             Select Case m_curTaisyo
-                Case enmTaisyo.SpecialCategory
+                Case enmTaisyo.TkBnr
                     intRet = KousinTokskBnr()
-                Case enmTaisyo.SupplierCategory
+                Case enmTaisyo.SkBnr
                     intRet = KousinSirskBnr()
                 Case enmTaisyo.HnBnr1
                     intRet = KousinHinBnr("1")
@@ -5193,11 +5200,11 @@ ExitErrCheck:
                     intRet = KousinHinBnr("3")
                 ' The four delivery and return types share KousinHaihenKbn, just as they share
                 ' HAIHEN_CD and HAIHEN_NM in CreateKoumokuList.
-                Case enmTaisyo.Haitatu, enmTaisyo.Return2, enmTaisyo.HaitatuSir, enmTaisyo.ReturnSupplier
+                Case enmTaisyo.Haitatu, enmTaisyo.Henkyaku, enmTaisyo.HaitatuSir, enmTaisyo.HenkyakuSir
                     intRet = KousinHaihenKbn()
-                Case enmTaisyo.WarehouseCategory
+                Case enmTaisyo.SoBnr
                     intRet = KousinSoukoBnr()
-                Case enmTaisyo.Region
+                Case enmTaisyo.Tiku
                     intRet = KousinTiku()
                 Case enmTaisyo.Tani
                     intRet = KousinTani()
@@ -5371,7 +5378,7 @@ ExitErrCheck:
     ''' <remarks></remarks>
     Private Sub txtHinBnrCd1_SansyoSelected(ByRef sender As Object, ByVal Cd As String) Handles txtHinBnrCd1.SansyoSelected
         ' After a lookup pick, focus moves on just as it does on Enter.
-        Me.SelectNextControl(CType(sender, Control), True, True, True, True)
+        Me.SelectNextControl(sender, True, True, True, True)
     End Sub
 
     ''' <summary>
@@ -5398,7 +5405,7 @@ ExitErrCheck:
     ''' <param name="Cd"></param>
     ''' <remarks></remarks>
     Private Sub txtHinBnrCd2_SansyoSelected(ByRef sender As Object, ByVal Cd As String) Handles txtHinBnrCd2.SansyoSelected
-        Me.SelectNextControl(CType(sender, Control), True, True, True, True)
+        Me.SelectNextControl(sender, True, True, True, True)
     End Sub
 
     ''' <summary>
@@ -5416,7 +5423,7 @@ ExitErrCheck:
             .Clear()
 
             Select Case PI_Taisyo
-                Case enmTaisyo.SpecialCategory
+                Case enmTaisyo.TkBnr
 
                     typKoumoku.Initialize()
                     typKoumoku.JpnColNm = "得意先分類コード"
@@ -5432,7 +5439,7 @@ ExitErrCheck:
                     typKoumoku.checked = False
                     .Add(typKoumoku)
 
-                Case enmTaisyo.SupplierCategory
+                Case enmTaisyo.SkBnr
 
                     typKoumoku.Initialize()
                     typKoumoku.JpnColNm = "仕入先分類コード"
@@ -5505,7 +5512,7 @@ ExitErrCheck:
                     typKoumoku.checked = False
                     .Add(typKoumoku)
 
-                Case enmTaisyo.Return2
+                Case enmTaisyo.Henkyaku
 
                     typKoumoku.Initialize()
                     typKoumoku.JpnColNm = "返却区分コード"
@@ -5537,7 +5544,7 @@ ExitErrCheck:
                     typKoumoku.checked = False
                     .Add(typKoumoku)
 
-                Case enmTaisyo.ReturnSupplier
+                Case enmTaisyo.HenkyakuSir
 
                     typKoumoku.Initialize()
                     typKoumoku.JpnColNm = "仕入返却区分コード"
@@ -5553,7 +5560,7 @@ ExitErrCheck:
                     typKoumoku.checked = False
                     .Add(typKoumoku)
 
-                Case enmTaisyo.WarehouseCategory
+                Case enmTaisyo.SoBnr
 
                     typKoumoku.Initialize()
                     typKoumoku.JpnColNm = "倉庫分類コード"
@@ -5569,7 +5576,7 @@ ExitErrCheck:
                     typKoumoku.checked = False
                     .Add(typKoumoku)
 
-                Case enmTaisyo.Region
+                Case enmTaisyo.Tiku
 
                     typKoumoku.Initialize()
                     typKoumoku.JpnColNm = "地区コード"
@@ -5708,6 +5715,7 @@ ExitErrCheck:
     End Sub
 
 
+
     ''' <summary>
     ''' Exports the master selected by m_curTaisyo to PI_FileNm and opens it. Returns 0 on success
     ''' and -255 on failure or no data, with the reason in PO_ErrMsg.
@@ -5730,22 +5738,22 @@ ExitErrCheck:
             dsList = New DataSet
 
             Select Case m_curTaisyo
-                Case enmTaisyo.SpecialCategory
+                Case enmTaisyo.TkBnr
                     intRtn = _deliveryReturnManager.GetTokskBnr(dsList, strSelect, PO_ErrMsg)
-                Case enmTaisyo.SupplierCategory
+                Case enmTaisyo.SkBnr
                     intRtn = _supplierCategory.GetSirskBnr(dsList, strSelect, PO_ErrMsg)
                 Case enmTaisyo.HnBnr1
                 Case enmTaisyo.Haitatu
-                    intRtn = _distribution.GetHaihen(FKDef.genmHaihenFl.UriHaitatu, dsList, strSelect, PO_ErrMsg)
-                Case enmTaisyo.Return2
-                    intRtn = _distribution.GetHaihen(FKDef.genmHaihenFl.UriHenkyaku, dsList, strSelect, PO_ErrMsg)
+                    intRtn = _distribution.GetHaihen(CommonDefinitions.genmHaihenFl.UriHaitatu, dsList, strSelect, PO_ErrMsg)
+                Case enmTaisyo.Henkyaku
+                    intRtn = _distribution.GetHaihen(CommonDefinitions.genmHaihenFl.UriHenkyaku, dsList, strSelect, PO_ErrMsg)
                 Case enmTaisyo.HaitatuSir
-                    intRtn = _distribution.GetHaihen(FKDef.genmHaihenFl.SirHaitatu, dsList, strSelect, PO_ErrMsg)
-                Case enmTaisyo.ReturnSupplier
-                    intRtn = _distribution.GetHaihen(FKDef.genmHaihenFl.SirHenkyaku, dsList, strSelect, PO_ErrMsg)
-                Case enmTaisyo.WarehouseCategory
+                    intRtn = _distribution.GetHaihen(CommonDefinitions.genmHaihenFl.SirHaitatu, dsList, strSelect, PO_ErrMsg)
+                Case enmTaisyo.HenkyakuSir
+                    intRtn = _distribution.GetHaihen(CommonDefinitions.genmHaihenFl.SirHenkyaku, dsList, strSelect, PO_ErrMsg)
+                Case enmTaisyo.SoBnr
                     intRtn = _warehouseCategory.GetSoukoBnr(dsList, strSelect, PO_ErrMsg)
-                Case enmTaisyo.Region
+                Case enmTaisyo.Tiku
                     intRtn = _region.GetTiku(dsList, strSelect, PO_ErrMsg)
                 Case enmTaisyo.Tani
                     intRtn = m_clsTani.GetTani(dsList, strSelect, PO_ErrMsg)
@@ -6122,9 +6130,9 @@ ExitErrCheck:
     ''' <summary>分類シートのカラム位置</summary>
     Public Enum enmTaisyo
         ''' <summary>部署区分コード</summary>
-        SpecialCategory = 0
+        TkBnr = 0
         ''' <summary>出納用部署区分コード</summary>
-        SupplierCategory = 1
+        SkBnr = 1
         ''' <summary>配達報告書用帳票上部固定印字１</summary>
         HnBnr1 = 2
         ''' <summary>配達報告書用帳票上部固定印字２</summary>
@@ -6134,17 +6142,17 @@ ExitErrCheck:
         ''' <summary>配達報告書用帳票合計欄（部数）</summary>
         Haitatu = 5
         ''' <summary>配達報告書用帳票内訳欄見出し</summary>
-        Return2 = 6
+        Henkyaku = 6
         ''' <summary>配達報告書用帳票一番下見出し（配達部数及び返却部数ともに城東・城西・城北）</summary>
         HaitatuSir = 7
         ''' <summary>配達報告書用帳票一番下見出し（配達部数・城東、配達部数・城西、配達部数・城北）</summary>
-        ReturnSupplier = 8
+        HenkyakuSir = 8
         ''' <summary>支払計算書用帳票印刷有無フラグ</summary>
         Siharai = 9
         ''' <summary>送金計算書用帳票印刷有無</summary>
-        WarehouseCategory = 10
+        SoBnr = 10
         ''' <summary>地区グループ有無</summary>
-        Region = 11
+        Tiku = 11
         ''' <summary>単位</summary>
         Tani = 12
         ''' <summary>敬称（担当者名称敬称）</summary>

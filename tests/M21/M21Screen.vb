@@ -91,16 +91,9 @@ Namespace M21
             Ui.CallPrivate(Form, "HideEditor", True)
         End Sub
 
-        ''' <summary>Ticks the delete box of a row (the grid's button click).</summary>
-        Public Sub TickDelete(ByVal PI_Row As Integer)
-            Sheet.SetActiveCell(PI_Row, 1)
-            Sheet.Cells(PI_Row, 1).Value = True
-            Ui.CallPrivate(Form, "spdMaster_ButtonClicked", Ctl(Of FpSpread)("spdMaster"), Nothing)
-        End Sub
-
-        ''' <summary>Presses a function key (F5 ... F10) as its button does.</summary>
+        ''' <summary>Presses a function key (F5 ... F10).</summary>
         Public Sub PressF(ByVal PI_No As Integer)
-            Ui.CallPrivate(Form, "SubF" & PI_No & "Syori")
+            Ui.PressKey(Form, CType(Keys.F1 + PI_No - 1, Keys))
             WaitIdle()
         End Sub
 
