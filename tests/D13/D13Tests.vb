@@ -33,6 +33,7 @@ Namespace D13
         ''' <summary>The rental sale 450001 of db/data.sql back to not returned.</summary>
         Private Shared Sub Undo()
             TestEnv.Exec("DELETE FROM D13_URI_HENKYAK WHERE KAISYA_CD = @p0 AND DATA_NO = 450001", TestEnv.KaiCd)
+            TestEnv.Exec("UPDATE D11_URI_HD SET CNTER = 0 WHERE KAISYA_CD = @p0 AND DATA_NO = 450001", TestEnv.KaiCd)
             TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TD13'", TestEnv.KaiCd)
         End Sub
 
@@ -53,6 +54,32 @@ Namespace D13
             Ui.Find(Of Ctl_GcColorDate)(frm, "txtMeiEndYmd_To").Value = PI_To
             Ui.Find(Of Ctl_GcColorText)(frm, "txtDenNo").Text = "450001"
             Ui.ClickControl(Ui.Find(Of Button)(frm, "btnSearch"))
+        End Sub
+
+        <Fact>
+        Public Sub Start_FromTheMenusCommandLine_ShowsTheScreen()
+            Dim exe As String = Path.Combine(TestEnv.BinDir, "FkHb_D13.exe")
+            TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'SD13'", TestEnv.KaiCd)
+            ' The menu starts "FkHb_<PG_ID>.exe <KaiCd> <InpMan> <Tanmatu> <TanmatuName>".
+            Dim psi As New ProcessStartInfo("mono", """" & exe & """ " & TestEnv.KaiCd & " " & TestEnv.InpMan & " SD13 PCSD13")
+            psi.UseShellExecute = False
+            psi.WorkingDirectory = TestEnv.BinDir
+            psi.EnvironmentVariables("MONO_IOMAP") = "all"
+            Using p As Process = Process.Start(psi)
+                Try
+                    Dim sw As Stopwatch = Stopwatch.StartNew()
+                    Dim shown As Boolean = False
+                    Do While Not shown AndAlso sw.Elapsed.TotalSeconds < 60 AndAlso Not p.HasExited
+                        shown = TestEnv.Query("SELECT HWND FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'SD13' AND PG_ID = 'D13' AND HWND <> 0", TestEnv.KaiCd).Rows.Count > 0
+                        Threading.Thread.Sleep(200)
+                    Loop
+                    Assert.True(shown, "FkHb_D13.exe did not show its screen" & If(p.HasExited, " (exited " & p.ExitCode & ")", ""))
+                Finally
+                    If Not p.HasExited Then p.Kill()
+                    p.WaitForExit(10000)
+                    TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'SD13'", TestEnv.KaiCd)
+                End Try
+            End Using
         End Sub
 
         <Fact>
@@ -77,6 +104,131 @@ Namespace D13
             Assert.Equal(1, henk.Rows.Count)
             Assert.Equal("20261220", CStr(henk.Rows(0)("HENK_YMD")))
             Assert.Equal(2D, CDec(henk.Rows(0)("HENK_SUR")))
+        End Sub
+
+        <Fact>
+        Public Sub History_ListsThePastReturnsAndADeletedOneGoesWithTheUpdate()
+            TestEnv.Exec("INSERT INTO D13_URI_HENKYAK (KAISYA_CD, HENK_DATA_NO, DATA_NO, MEI_SEQ, HENK_YMD, HENK_SUR, INPMAN) VALUES (@p0, 450901, 450001, 1, '20261210', 1, '9999')", TestEnv.KaiCd)
+            Ui.Run(Sub()
+                       Using frm As ReturnInputForm = Open(), drv As New ModalDriver
+                           Search(frm, #12/25/2026#, #12/25/2026#)
+                           Assert.Equal(1D, CDec(Sheet(frm).Cells(0, 7).Value))
+                           Dim rows As Integer = -1
+                           drv.When(Of FRM_D13_002)(Sub(f)
+                                                        rows = Ui.Find(Of FpSpread)(f, "spd1").ActiveSheet.RowCount
+                                                        Ui.Find(Of FpSpread)(f, "spd1").ActiveSheet.Cells(0, 2).Value = True
+                                                        Ui.ClickControl(Ui.Find(Of Button)(f, "btnOk"))
+                                                    End Sub)
+                           Ui.PressKey(frm, Keys.F8)
+                           drv.Check()
+                           Assert.Equal(1, rows)
+                           ' The line has all of its quantity to return again.
+                           Assert.Equal(2D, CDec(Sheet(frm).Cells(0, 7).Value))
+                           drv.Answer(DialogResult.Yes)
+                           Ui.PressKey(frm, Keys.F5)
+                           Ui.Pump(Function() frm.Enabled, 60000, "the update to end")
+                           Ui.PumpFor(300)
+                           drv.Check()
+                       End Using
+                   End Sub)
+            Assert.Equal(0, TestEnv.Query("SELECT HENK_SUR FROM D13_URI_HENKYAK WHERE KAISYA_CD = @p0 AND DATA_NO = 450001", TestEnv.KaiCd).Rows.Count)
+        End Sub
+
+        <Fact>
+        Public Sub Components_ShowsTheSetsComponents()
+            ' A rental set (R0002) with its two components (R0001, R0003), seeded here only.
+            TestEnv.Exec("INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, START_YMD, HAIT_YMD, END_YMD, SEQSK_CD, TOKSK_CD, TOKSK_NM1, TAN_CD, JIGYOU_CD, INPMAN) VALUES (@p0, 450002, 450002, '20261201', '20261201', '20261201', '20261225', 'D13001', 'D13001', N'林工務店', '9999', '01', '9999')", TestEnv.KaiCd)
+            For Each r As Object() In New Object()() {New Object() {1, "R0002", 1, 0D}, New Object() {2, "R0001", 2, 1D}, New Object() {3, "R0003", 2, 1D}}
+                TestEnv.Exec("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_SYU_CD, SOUKO_CD, SUR, SET_OYAKO_FL, SET_MEI_SEQ, KOUSEI_SUR, MEI_START_YMD, MEI_END_YMD) VALUES (@p0, 450002, @p1, @p1, '510', @p2, '101', '0001', 1, @p3, 1, @p4, '20261201', '20261225')", TestEnv.KaiCd, r(0), r(1), r(2), r(3))
+            Next
+            Try
+                Ui.Run(Sub()
+                           Using frm As ReturnInputForm = Open(), drv As New ModalDriver
+                               Ui.Find(Of Ctl_GcColorDate)(frm, "txtMeiEndYmd_Fr").Value = #12/25/2026#
+                               Ui.Find(Of Ctl_GcColorDate)(frm, "txtMeiEndYmd_To").Value = #12/25/2026#
+                               Ui.Find(Of Ctl_GcColorText)(frm, "txtDenNo").Text = "450002"
+                               Ui.ClickControl(Ui.Find(Of Button)(frm, "btnSearch"))
+                               Assert.Equal(1, Sheet(frm).RowCount)
+                               Assert.Equal("R0002", CStr(Sheet(frm).Cells(0, 3).Value))
+                               Dim hins As New List(Of String)
+                               drv.When(Of KouseiDetailForm)(Sub(f)
+                                                                 Dim sh As SheetView = Ui.Find(Of FpSpread)(f, "spd1").ActiveSheet
+                                                                 For r As Integer = 0 To sh.RowCount - 1
+                                                                     For c As Integer = 0 To sh.ColumnCount - 1
+                                                                         Dim v As String = Convert.ToString(sh.Cells(r, c).Value)
+                                                                         If v.StartsWith("R000") Then hins.Add(v)
+                                                                     Next
+                                                                 Next
+                                                                 f.Close()
+                                                             End Sub)
+                               Ui.CallPrivate(frm, "spd2_ButtonClicked", Ui.Find(Of FpSpread)(frm, "spd2"), New EditorNotifyEventArgs(Nothing, Nothing, 0, 0))
+                               drv.Check()
+                               Assert.Equal("R0001 R0003", String.Join(" ", hins))
+                           End Using
+                       End Sub)
+            Finally
+                TestEnv.Exec("DELETE FROM D12_URI_BD WHERE KAISYA_CD = @p0 AND DATA_NO = 450002", TestEnv.KaiCd)
+                TestEnv.Exec("DELETE FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND DATA_NO = 450002", TestEnv.KaiCd)
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub TitleMenu_FontSizeBig_EnlargesTheScreenAndKeepsTheSize()
+            Try
+                Ui.Run(Sub()
+                           Using frm As ReturnInputForm = Open(), drv As New ModalDriver
+                               Dim size As Single = frm.Font.Size
+                               Dim other As ToolStripMenuItem = frm.titleMenu.Items.OfType(Of ToolStripMenuItem)().Single(Function(m) m.Text = "その他(&O)")
+                               Ui.ClickItem(other.DropDownItems.OfType(Of ToolStripMenuItem)().Single(Function(m) m.Text = "フォントサイズ大(&B)"))
+                               drv.Check()
+                               Assert.Equal(size + 1, frm.Font.Size)
+                               Assert.Equal(CStr(size + 1), CStr(TestEnv.Query("SELECT UNYO_VAL FROM C15_UNYO WHERE KAISYA_CD = @p0 AND PG_ID = 'D13' AND TAN_CD = @p1 AND UNYO_KEY = 'FormFontSize'", TestEnv.KaiCd, TestEnv.InpMan).Rows(0)(0)))
+                           End Using
+                       End Sub)
+            Finally
+                TestEnv.Exec("DELETE FROM C15_UNYO WHERE KAISYA_CD = @p0 AND PG_ID = 'D13' AND UNYO_KEY = 'FormFontSize'", TestEnv.KaiCd)
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub Update_RefusesAReturnOverTheRemainingQuantity()
+            Ui.Run(Sub()
+                       Using frm As ReturnInputForm = Open(), drv As New ModalDriver
+                           Search(frm, #12/25/2026#, #12/25/2026#)
+                           Ui.Find(Of Ctl_GcColorDate)(frm, "txtHenYmdSet").Value = #12/20/2026#
+                           Ui.ClickControl(Ui.Find(Of Button)(frm, "btnAllHenkyak"))
+                           Sheet(frm).Cells(0, 9).Value = 3D
+                           Ui.PressKey(frm, Keys.F5)
+                           Ui.Pump(Function() frm.Enabled, 20000, "the check to end")
+                           drv.Check()
+                           Assert.Contains("返却残数を超える返却（過返却）はできません。", drv.AllMessages())
+                       End Using
+                   End Sub)
+            Assert.Equal(0, TestEnv.Query("SELECT HENK_SUR FROM D13_URI_HENKYAK WHERE KAISYA_CD = @p0 AND DATA_NO = 450001", TestEnv.KaiCd).Rows.Count)
+        End Sub
+
+        <Fact>
+        Public Sub DoubleClick_OpensTheSalesSlipInSalesEntry()
+            Dim d11 As Process = Nothing
+            Try
+                Ui.Run(Sub()
+                           Using frm As ReturnInputForm = Open(), drv As New ModalDriver
+                               Search(frm, #12/25/2026#, #12/25/2026#)
+                               Ui.CallPrivate(frm, "spd1_CellDoubleClick", Ui.Find(Of FpSpread)(frm, "spd1"), New CellClickEventArgs(Nothing, 0, 3, 0, 0, MouseButtons.Left, False, False))
+                               ' Sales entry (D11) shows slip 450001 and records its window; the screen comes back.
+                               Ui.Pump(Function() frm.Enabled, 90000, "sales entry to show")
+                               drv.Check()
+                               Assert.Equal("", drv.AllMessages())
+                           End Using
+                       End Sub)
+                Dim pg As DataTable = TestEnv.Query("SELECT PROCESS_ID FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TD13' AND PG_ID = 'D11' AND HWND <> 0", TestEnv.KaiCd)
+                Assert.Equal(1, pg.Rows.Count)
+                d11 = Process.GetProcessById(CInt(pg.Rows(0)(0)))
+                Dim cmd As String = File.ReadAllText("/proc/" & d11.Id & "/cmdline").Replace(ChrW(0), " ")
+                Assert.Contains("FkHb_D11.exe 0001 9999 TD13 PCD13 0 即時修正 450001", cmd)
+            Finally
+                If d11 IsNot Nothing AndAlso Not d11.HasExited Then d11.Kill()
+            End Try
         End Sub
 
         <Fact>
