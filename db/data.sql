@@ -560,31 +560,6 @@ INSERT INTO DR21_HTU_HD_LOG (KAISYA_CD, HDATA_NO, HTU_NO, SETL_YMD, DEN_YMD, STA
 INSERT INTO DR22_HTU_BD_LOG (KAISYA_CD, HDATA_NO, HMEI_SEQ, HTU_NO, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, HIN_SYU_CD, SOUKO_CD, SUR, TANI_NM, TANKA, KIN, ZEIOFF, MEI_END_YMD, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
     ('0001', 250002, 1, '250002', 1, '010', 'A0001', N'ボールペン　黒', '001', '0001', 5, N'本', 60, 300, 300, '20261205', '2026-12-01 10:00:00', '2026-12-03 10:00:00', '9999', 0);
 
--- [part-033 M21] 補助分類登録: a few rows of the classification masters that M21 keeps (the
--- others, 単位, 配達/返却区分, 支払方法, 使用目的, are above)
-INSERT INTO M31_TOKSK_BNR (KAISYA_CD, TOKSK_BNR_CD, TOKSK_BNR_NM, INPMAN) VALUES
-    ('0001', '01', N'一般', '9999'),
-    ('0001', '02', N'業者', '9999');
-INSERT INTO M41_SIRSK_BNR (KAISYA_CD, SIRSK_BNR_CD, SIRSK_BNR_NM, INPMAN) VALUES
-    ('0001', '01', N'メーカー', '9999');
-INSERT INTO M49_SOUKO_BNR (KAISYA_CD, SOUKO_BNR_CD, SOUKO_BNR_NM, INPMAN) VALUES
-    ('0001', '01', N'自社倉庫', '9999');
-INSERT INTO M27_TIKU (KAISYA_CD, TIKU_CD, TIKU_NM, TAN_CD, INPMAN) VALUES
-    ('0001', '01', N'市内', '9999', '9999');
-INSERT INTO M22_KEISYO (KAISYA_CD, KEISYO_CD, KEISYO_NM, INPMAN) VALUES
-    ('0001', '001', N'様', '9999'),
-    ('0001', '002', N'御中', '9999');
-INSERT INTO M51_HIN_BNR (KAISYA_CD, HIN_BNR_KBN, HIN_BNR_CD1, HIN_BNR_CD2, HIN_BNR_CD, HIN_BNR_NM, INPMAN) VALUES
-    ('0001', '1', '', '', '01', N'文具', '9999'),
-    ('0001', '2', '01', '', '01', N'筆記具', '9999'),
-    ('0001', '3', '01', '01', '01', N'ボールペン', '9999');
--- 回収方法 01：翌月末・振込
-INSERT INTO M23_KAISYU (KAISYA_CD, KAISYU_CD, LINE_NO, HAIBUN_HOU_FL, HAIBUN_RITU, KAISYU_DAY_1, KAISYU_DAY_2, KAISYU_MON_1, KAISYU_MON_2, KAISYU_NM, KAISYU_SYU_FL_1, KAISYU_SYU_FL_2, KIJUN_KIN, KIN_FR, INPMAN) VALUES
-    ('0001', '01', 1, 0, 100, 31, 0, 1, 0, N'翌月末振込', 1, 0, 0, 0, '9999');
-INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_KM, TOKSK_NM1, TOKSK_NM2, TOKSK_RM, SEQSK_CD, POST_NO, ADR1, ADR2, TELNO, TIKU_CD, JIGYOU_CD, EIG_TNT_CD, KAISYU_CD1, KAISYU_CD_TUDO, SIME_TYPE, SIME_YMD1, TAX_PROC_FL, GENKAKE_FL, TAX_HSU_FL, KNG_HSU_FL, NHN_PRN_FL, SIYO_KBN, OYA_FL, YSN_T_DAY, YSN_T_GAK, YSN_R_DAY, YSN_R_GAK, INPMAN) VALUES
-    ('0001', 'D11001', N'ｻﾄｳｺｳｷﾞｮｳ', N'佐藤工業株式会社', N'', N'佐藤工業', 'D11001', '100-0001', N'東京都千代田区千代田1-1', N'', '03-0000-0001', '', '01', '9999', '01', '01', 0, 31, 0, 1, 0, 0, 1, 1, 1, '', 0, '', 0, '9999'),
-    ('0001', 'D11002', N'ｽｽﾞｷｼｮｳﾃﾝ', N'鈴木商店', N'', N'鈴木商店', 'D11002', '150-0001', N'東京都渋谷区神宮前1-1', N'', '03-0000-0002', '', '01', '9999', '', '01', 2, 0, 1, 2, 0, 0, 1, 1, 1, '', 0, '', 0, '9999');
-
 -- [part-065 DL01] 見積書: two quotations not yet issued (6501 of T1001 with two lines, 6502 of T1002).
 INSERT INTO D01_MIT_HD (KAISYA_CD, MDATA_NO, MIT_NO, MIT_STATE, DENHA_FL, DEN_YMD, YUKO_KIGEN, TOKSK_CD, TOKSK_NM1, TOKSK_NM2, JIGYOU_CD, TAN_CD, KENMEI, START_YMD, END_YMD, TAX_PROC_FL, INPMAN, CHG_YMD) VALUES
     ('0001', 6501, '     6501', 1, 0, '20261203', N'発行日より1か月', 'T1001', N'株式会社テスト商店', N'', '01', '9999', N'事務用品一式', '', '', 0, '9999', '2026-12-03 10:00:00'),
@@ -645,3 +620,22 @@ INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, GENKAKE_FL, KA
     ('0001', '420', N'返品', '4', 0, 0, -1, 0, 0, 1, -1, 1, 1, 0, 0, 0, 0),
     ('0001', '010', N'発注', '0', 0, 0, 1, 0, 0, 1, 1, 1, 1, 0, 0, 0, 0),
     ('0001', '020', N'返品', '0', 0, 0, -1, 0, 0, 1, -1, 1, 1, 0, 0, 0, 0);
+
+-- [part-033 M21] 補助分類登録: a few rows of the classification masters that M21 keeps (the
+-- others, 単位, 配達/返却区分, 支払方法, 使用目的, are above)
+INSERT INTO M31_TOKSK_BNR (KAISYA_CD, TOKSK_BNR_CD, TOKSK_BNR_NM, INPMAN) VALUES
+    ('0001', '01', N'一般', '9999'),
+    ('0001', '02', N'業者', '9999');
+INSERT INTO M41_SIRSK_BNR (KAISYA_CD, SIRSK_BNR_CD, SIRSK_BNR_NM, INPMAN) VALUES
+    ('0001', '01', N'メーカー', '9999');
+INSERT INTO M49_SOUKO_BNR (KAISYA_CD, SOUKO_BNR_CD, SOUKO_BNR_NM, INPMAN) VALUES
+    ('0001', '01', N'自社倉庫', '9999');
+INSERT INTO M27_TIKU (KAISYA_CD, TIKU_CD, TIKU_NM, TAN_CD, INPMAN) VALUES
+    ('0001', '01', N'市内', '9999', '9999');
+INSERT INTO M22_KEISYO (KAISYA_CD, KEISYO_CD, KEISYO_NM, INPMAN) VALUES
+    ('0001', '001', N'様', '9999'),
+    ('0001', '002', N'御中', '9999');
+INSERT INTO M51_HIN_BNR (KAISYA_CD, HIN_BNR_KBN, HIN_BNR_CD1, HIN_BNR_CD2, HIN_BNR_CD, HIN_BNR_NM, INPMAN) VALUES
+    ('0001', '1', '', '', '01', N'文具', '9999'),
+    ('0001', '2', '01', '', '01', N'筆記具', '9999'),
+    ('0001', '3', '01', '01', '01', N'ボールペン', '9999');
