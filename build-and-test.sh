@@ -7,7 +7,12 @@ export MONO_IOMAP=all
 dotnet build MiteRio.sln -nologo -v:q -clp:ErrorsOnly
 bash tools/db.sh reset
 bash tools/printer.sh
-runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
-run=(mono "$runner" tests/bin/MiteRio.Tests.dll -parallel none)
+# The runner runs from a copy whose settings keep an exception of a finalizer from ending the run
+# (Mono's Form finalizer can throw on a font already disposed; Mono reads this setting).
+runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48"
+mkdir -p tests/bin/runner
+cp "$runner"/* tests/bin/runner/
+sed -i 's|<runtime>|<runtime><legacyUnhandledExceptionPolicy enabled="1" />|' tests/bin/runner/xunit.console.exe.config
+run=(mono tests/bin/runner/xunit.console.exe tests/bin/MiteRio.Tests.dll -parallel none)
 if [ -z "${DISPLAY:-}" ]; then run=(xvfb-run -a "${run[@]}"); fi
 "${run[@]}"

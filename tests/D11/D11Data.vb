@@ -20,6 +20,10 @@ Namespace D11
                 TestEnv.Exec("DELETE FROM " & t & " WHERE KAISYA_CD = @p0 AND DATA_NO IN (SELECT DATA_NO FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND TOKSK_CD IN (@p1, @p2))", kai, Toksk, TokskTudo)
             Next
             TestEnv.Exec("DELETE FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND TOKSK_CD IN (@p1, @p2)", kai, Toksk, TokskTudo)
+            ' Totals of these customers that other programs' tests (slip import) left behind.
+            For Each t As String In New String() {"R11_URINYUKN", "R12_SEIQ", "R13_KAISYU_YOTEI", "R14_URINYUKNMAE"}
+                TestEnv.Exec("DELETE FROM " & t & " WHERE KAISYA_CD = @p0 AND SEQSK_CD IN (@p1, @p2)", kai, Toksk, TokskTudo)
+            Next
             TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = @p1", kai, FK01.gstrTanmatu)
             TestEnv.Exec("DELETE FROM C15_UNYO WHERE KAISYA_CD = @p0 AND PG_ID = 'D11'", kai)
         End Sub

@@ -16,8 +16,9 @@ Namespace Framework
             Try
                 FK01.gstrPgID = "M61"
                 Dim msg As String = ""
-                Assert.Equal(0, FK01.FK01_Initialize(False, msg, New String() {"0001", "9999", "TFW", "PCFW", "0", "即時修正", "12"}))
+                Dim r As Integer = FK01.FK01_Initialize(False, msg, New String() {"0001", "9999", "TFW", "PCFW", "0", "即時修正", "12"})
                 Assert.Equal("", msg)
+                Assert.Equal(0, r)
                 Assert.Equal("TFW", FK01.gstrTanmatu)
                 Assert.Equal(New String() {"PCFW", "0", "即時修正", "12"}, FK01.gstrAddParam)
                 Assert.StartsWith("[0001] ", FK01.gstrFormCaption)

@@ -41,10 +41,10 @@ Namespace LG02
                            Assert.Equal("", s.Driver.AllMessages())
                            ' Per day a heading, then its slips: out on day 1 (order), day 2 (sale), in on day 5.
                            Assert.Equal(LG02Data.Day(1) & " - [配達・引取] No.1", s.Cells(0, 5, 1))
-                           Assert.Equal("900201|0||4|出||受注|900201|" & LG02Data.Day(1) & "|1|1", s.Cells(1, 3, 11))
+                           Assert.Equal("900201|0||4|出|配達|受注|900201|" & LG02Data.Day(1) & "|1|1", s.Cells(1, 3, 11))
                            Assert.Equal("LG配送現場A|東京都千代田区丸の内1-1", s.Cells(1, 22, 2))
                            Assert.Equal("売上|900201|" & LG02Data.Day(2), s.Cells(3, 9, 3))
-                           Assert.Equal("入||受注|900201|" & LG02Data.Day(5), s.Cells(5, 7, 5))
+                           Assert.Equal("入|回収|受注|900201|" & LG02Data.Day(5), s.Cells(5, 7, 5))
                            Assert.Equal(6, s.Sheet.RowCount)
 
                            ' Only the pick-ups (入・引).

@@ -26,6 +26,10 @@ Public Module PrinterStandin
 
     Public Sub Release()
         cupsSetServer(Nothing)
+        ' Mono keeps the last default printer it found (PrintingServicesUnix.default_printer) even when
+        ' no printer is left; the other tests must see the machine without one.
+        Dim t As Type = GetType(Drawing.Printing.PrinterSettings).Assembly.GetType("System.Drawing.Printing.PrintingServicesUnix")
+        If t IsNot Nothing Then t.GetField("default_printer", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic)?.SetValue(Nothing, Nothing)
     End Sub
 
 End Module
