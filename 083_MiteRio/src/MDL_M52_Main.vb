@@ -13,9 +13,9 @@ Module MDL_M52_Main
     ''--------------------------------------------------------------------------------
     '''<summary>スレッドグローバル変数</summary>
     ''--------------------------------------------------------------------------------
-    Public _productData As ProductData
-    Public _taxData As TaxClassManager
-    Public _productImageData As ProductImageData
+    Public _productData As CLS_M52_Hin
+    Public _taxData As CLS_M01_Kazei
+    Public _productImageData As CLS_M51_HinBnr
 
     ''--------------------------------------------------------------------------------
     '''<summary>スレッド内グローバル変数</summary>

@@ -18,7 +18,7 @@ Partial Public Class ProductMasterForm
         Dim i As Integer
         Dim intErrRow As Integer = -1
         Dim intErrCol As Integer = -1
-        Dim ListHin As New List(Of ProductService.ProductRecord)
+        Dim ListHin As New List(Of CLS_M52_Hin.gtypHin)
         Dim blnCheck_NewHin As Boolean
         Dim blnCheck_ChgHin As Boolean
 
@@ -201,7 +201,7 @@ Partial Public Class ProductMasterForm
 
 
                         ' 課税区分チェック
-                        Dim oneKazei As New TaxClassManager.TaxClassHeader
+                        Dim oneKazei As New CLS_M01_Kazei.gtypKazeiHd
 
                         ' Column 42 holds the sales tax class and column 44 the purchase tax
                         ' class. A class not in use prompts the user once per row. Answering No
@@ -348,7 +348,7 @@ PROC_EXIT:
         ' focus set on the control that failed.
         Dim strMsg As String = ""
         Dim intRet As Integer
-        Dim ListHin As New List(Of ProductService.ProductRecord)
+        Dim ListHin As New List(Of CLS_M52_Hin.gtypHin)
 
         Dim rtn As Integer = -255
 
@@ -440,7 +440,7 @@ PROC_EXIT:
 
 
             '05、課税区分チェック
-            Dim oneKazei As New TaxClassManager.TaxClassHeader
+            Dim oneKazei As New CLS_M01_Kazei.gtypKazeiHd
 
             intRet = _taxData.GetOneMst(CStr(cboKazeiUricd.SelectedItem.Tag), oneKazei, False, strMsg, True)
             If intRet < 0 Then

@@ -19,8 +19,8 @@ Partial Public Class ProductMasterForm
 
         Dim lngRow As Integer
 
-        Dim typWriteData As New List(Of ProductService.ProductRecord)
-        Dim typHin As ProductService.ProductRecord = Nothing
+        Dim typWriteData As New List(Of CLS_M52_Hin.gtypHin)
+        Dim typHin As CLS_M52_Hin.gtypHin = Nothing
 
         ' Failure is the default; only a completed write sets 0.
         KousinHin = -255
@@ -370,7 +370,7 @@ Partial Public Class ProductMasterForm
     ''' Writes every record in one transaction. Returns 0 when all writes succeed or when there is
     ''' nothing to write, and -255 otherwise, with the reason in PO_ErrMsg.
     ''' </summary>
-    Private Function HinWriteList(ByRef PI_WriteData As List(Of ProductService.ProductRecord), _
+    Private Function HinWriteList(ByRef PI_WriteData As List(Of CLS_M52_Hin.gtypHin), _
                                     ByRef PO_ErrMsg As String) As Integer
 
         Dim boolTran As Boolean
@@ -380,7 +380,7 @@ Partial Public Class ProductMasterForm
 
         Dim i As Integer
 
-        Dim typHin As ProductService.ProductRecord
+        Dim typHin As CLS_M52_Hin.gtypHin
 
         HinWriteList = -255
 

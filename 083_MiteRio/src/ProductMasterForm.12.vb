@@ -4,7 +4,7 @@ Partial Public Class ProductMasterForm
     Inherits CommonFormBase
 
     Private Sub KobetuInitContorl()
-        Dim hinData As New ProductService.ProductRecord
+        Dim hinData As New CLS_M52_Hin.gtypHin
 
         ''ラベルを新規に設定
         lblMode.Text = "新規"
@@ -365,7 +365,7 @@ Partial Public Class ProductMasterForm
             lblMode.BackColor = AppGlobals.gcolorModeEdt
             lblMode.Visible = True
 
-            Dim typKobetu As New ProductService.ProductRecord
+            Dim typKobetu As New CLS_M52_Hin.gtypHin
 
             ' This reads the first record; GetHin returned neither a negative value nor 15.
             typKobetu = m_hinData.Item(0)   ''個別画面を構成するクラスに取得した内容をセット

@@ -16,7 +16,7 @@ Partial Public Class ProductMasterForm
         Dim PL_ValList As MasterDefinitions.gtypValList
         Dim PL_Idx As Integer
 
-        Dim PL_listKazei As New List(Of TaxClassManager.TaxClassHeader)
+        Dim PL_listKazei As New List(Of CLS_M01_Kazei.gtypKazeiHd)
         Dim PL_strWhere As String = ""
         Dim PL_GrapeCityObj As New Ctl_GcColorCombo
 

@@ -4,16 +4,6 @@ Imports GrapeCity.Win.Editors
 Partial Public Class ProductMasterForm
     Inherits CommonFormBase
 
-    ''「１．個別（入力）」「２．一覧（表示）」選択用
-    Private Enum enmTaisyo
-        ''' <summary>
-        ''' These numbers are written to SyokiGamen on close and compared on load; renumbering
-        ''' changes how saved settings are read.
-        ''' </summary>
-        Itiran = 0
-        Detail = 1
-    End Enum
-
     ''一覧の選択行・列をおぼえておく
 
     Private m_SpdMouseDownFlg As Boolean = False
@@ -67,10 +57,10 @@ Partial Public Class ProductMasterForm
                 Exit Sub
             End If
 
-            _productData = New ProductService(gcnnMain)
-            _taxData = New TaxClassManager(gcnnMain)
-            _productImageData = New ProductImageData(gcnnMain)
-            m_hinData = New List(Of ProductService.ProductRecord)
+            _productData = New CLS_M52_Hin(gcnnMain)
+            _taxData = New CLS_M01_Kazei(gcnnMain)
+            _productImageData = New CLS_M51_HinBnr(gcnnMain)
+            m_hinData = New List(Of CLS_M52_Hin.gtypHin)
 
             '各選択リストにデータをセット
             MakeSentakuList()
@@ -166,7 +156,7 @@ Partial Public Class ProductMasterForm
 
             ' The tracking checkboxes stay checked while hidden, so this filter still lets both
             ' values through.
-            If gunyHANDY_OPTION = genmHandy.Mu Then
+            If gunyHANDY_OPTION = genmHandyOption.Nasi Then
                 '未検品はとりあえずなにもしない
                 lblFind_TuisekiFl.Visible = False
                 pnlFind_TuisekiFl.Visible = False

@@ -1,5 +1,5 @@
 Partial Public Class ProductMasterForm
-    Inherits MiteRio.CommonFormBase
+    Inherits CommonFormBase
 
     'メモ: 以下のプロシージャは Windows フォーム デザイナーで必要です。
     'Windows フォーム デザイナーを使用して変更できます。  
@@ -367,7 +367,7 @@ Partial Public Class ProductMasterForm
         Me.txtTokskCd.orgNeedKeyDownSansyo = True
         Me.txtTokskCd.orgNeedValidCheck = True
         Me.txtTokskCd.orgNeedZaikoYou = False
-        Me.txtTokskCd.orgSiyoFlg = ItemUsageCodes.UsageKind.SiyoAll
+        Me.txtTokskCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokskCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Toksk
         Me.txtTokskCd.Size = New System.Drawing.Size(129, 19)
         Me.txtTokskCd.TabIndex = 31
@@ -439,7 +439,7 @@ Partial Public Class ProductMasterForm
         Me.txtSirskCd.orgNeedKeyDownSansyo = True
         Me.txtSirskCd.orgNeedValidCheck = True
         Me.txtSirskCd.orgNeedZaikoYou = False
-        Me.txtSirskCd.orgSiyoFlg = ItemUsageCodes.UsageKind.SiyoAll
+        Me.txtSirskCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtSirskCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Sirsk
         Me.txtSirskCd.Size = New System.Drawing.Size(129, 19)
         Me.txtSirskCd.TabIndex = 32

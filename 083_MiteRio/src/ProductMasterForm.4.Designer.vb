@@ -1,5 +1,5 @@
 Partial Class ProductMasterForm
-    Inherits MiteRio.CommonFormBase
+    Inherits CommonFormBase
 
     'メモ: 以下のプロシージャは Windows フォーム デザイナーで必要です。
     'Windows フォーム デザイナーを使用して変更できます。  
@@ -280,8 +280,8 @@ Partial Class ProductMasterForm
         Me.txtHinBnrCd3.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd3.orgNeedValidCheck = True
         Me.txtHinBnrCd3.orgNeedZaikoYou = False
-        Me.txtHinBnrCd3.orgSiyoFlg = ItemUsageCodes.UsageKind.InUse2
-        Me.txtHinBnrCd3.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.ItemClass3
+        Me.txtHinBnrCd3.orgSiyoFlg = FK02.FK02Siyokbn.SiyoOn
+        Me.txtHinBnrCd3.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr3
         Me.txtHinBnrCd3.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd3.TabIndex = 9
         Me.txtHinBnrCd3.Text = "1234"
@@ -312,8 +312,8 @@ Partial Class ProductMasterForm
         Me.txtHinBnrCd1.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd1.orgNeedValidCheck = True
         Me.txtHinBnrCd1.orgNeedZaikoYou = False
-        Me.txtHinBnrCd1.orgSiyoFlg = ItemUsageCodes.UsageKind.InUse2
-        Me.txtHinBnrCd1.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.ItemClass1
+        Me.txtHinBnrCd1.orgSiyoFlg = FK02.FK02Siyokbn.SiyoOn
+        Me.txtHinBnrCd1.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr1
         Me.txtHinBnrCd1.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd1.TabIndex = 7
         Me.txtHinBnrCd1.Text = "1234"
@@ -344,8 +344,8 @@ Partial Class ProductMasterForm
         Me.txtHinBnrCd2.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd2.orgNeedValidCheck = True
         Me.txtHinBnrCd2.orgNeedZaikoYou = False
-        Me.txtHinBnrCd2.orgSiyoFlg = ItemUsageCodes.UsageKind.InUse2
-        Me.txtHinBnrCd2.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.ItemClass2
+        Me.txtHinBnrCd2.orgSiyoFlg = FK02.FK02Siyokbn.SiyoOn
+        Me.txtHinBnrCd2.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr2
         Me.txtHinBnrCd2.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd2.TabIndex = 8
         Me.txtHinBnrCd2.Text = "1234"

@@ -59,7 +59,7 @@ Partial Public Class ProductMasterForm
         Me.txtCd.orgNeedKeyDownSansyo = True
         Me.txtCd.orgNeedValidCheck = False
         Me.txtCd.orgNeedZaikoYou = False
-        Me.txtCd.orgSiyoFlg = ItemUsageCodes.UsageKind.SiyoAll
+        Me.txtCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtCd.Size = New System.Drawing.Size(129, 19)
         Me.txtCd.TabIndex = 0
@@ -323,8 +323,8 @@ Partial Public Class ProductMasterForm
         Me.txtFindHinBnrCd3.orgNeedKeyDownSansyo = True
         Me.txtFindHinBnrCd3.orgNeedValidCheck = False
         Me.txtFindHinBnrCd3.orgNeedZaikoYou = False
-        Me.txtFindHinBnrCd3.orgSiyoFlg = ItemUsageCodes.UsageKind.InUse2
-        Me.txtFindHinBnrCd3.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.ItemClass3
+        Me.txtFindHinBnrCd3.orgSiyoFlg = FK02.FK02Siyokbn.SiyoOn
+        Me.txtFindHinBnrCd3.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.HinBnr3
         Me.txtFindHinBnrCd3.Size = New System.Drawing.Size(53, 19)
         Me.txtFindHinBnrCd3.TabIndex = 2
         Me.txtFindHinBnrCd3.Text = "1234"
@@ -355,8 +355,8 @@ Partial Public Class ProductMasterForm
         Me.txtFindHinBnrCd1.orgNeedKeyDownSansyo = True
         Me.txtFindHinBnrCd1.orgNeedValidCheck = False
         Me.txtFindHinBnrCd1.orgNeedZaikoYou = False
-        Me.txtFindHinBnrCd1.orgSiyoFlg = ItemUsageCodes.UsageKind.InUse2
-        Me.txtFindHinBnrCd1.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.ItemClass1
+        Me.txtFindHinBnrCd1.orgSiyoFlg = FK02.FK02Siyokbn.SiyoOn
+        Me.txtFindHinBnrCd1.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.HinBnr1
         Me.txtFindHinBnrCd1.Size = New System.Drawing.Size(53, 19)
         Me.txtFindHinBnrCd1.TabIndex = 0
         Me.txtFindHinBnrCd1.Text = "1234"
@@ -387,8 +387,8 @@ Partial Public Class ProductMasterForm
         Me.txtFindHinBnrCd2.orgNeedKeyDownSansyo = True
         Me.txtFindHinBnrCd2.orgNeedValidCheck = False
         Me.txtFindHinBnrCd2.orgNeedZaikoYou = False
-        Me.txtFindHinBnrCd2.orgSiyoFlg = ItemUsageCodes.UsageKind.InUse2
-        Me.txtFindHinBnrCd2.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.ItemClass2
+        Me.txtFindHinBnrCd2.orgSiyoFlg = FK02.FK02Siyokbn.SiyoOn
+        Me.txtFindHinBnrCd2.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.HinBnr2
         Me.txtFindHinBnrCd2.Size = New System.Drawing.Size(53, 19)
         Me.txtFindHinBnrCd2.TabIndex = 1
         Me.txtFindHinBnrCd2.Text = "1234"

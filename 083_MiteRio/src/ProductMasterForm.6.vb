@@ -22,7 +22,7 @@ Partial Public Class ProductMasterForm
         ' Function reports failure.
         SpdAddRow = -255
         Dim msErr As String = ""
-        Dim typHin As New ProductService.ProductRecord
+        Dim typHin As New CLS_M52_Hin.gtypHin
 
         Try
             ' Without add permission the function returns 0 with no row and no message, so callers

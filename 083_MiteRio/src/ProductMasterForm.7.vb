@@ -52,7 +52,7 @@ Partial Public Class ProductMasterForm
         txtdaijinKariKmk.Enter,
         DeptDebitSubsidiary.Enter,
         YayoiDebitSubsidiary.Enter,
-        txtdaijinKariHjo.Enter,
+        ExecDebitSubsidiary.Enter,
         txtSyutokuYmd.Enter,
         txtSyutokuKin.Enter,
         txtTaiyoNensu.Enter,
@@ -141,7 +141,7 @@ Partial Public Class ProductMasterForm
             Case YayoiDebitAccount.Name : ShowSetumei(0, 51)
             Case chkKariHjoFl.Name : ShowSetumei(0, 52)
             Case DeptDebitSubsidiary.Name : ShowSetumei(0, 53)
-            Case txtdaijinKariHjo.Name : ShowSetumei(0, 54)
+            Case ExecDebitSubsidiary.Name : ShowSetumei(0, 54)
             Case YayoiDebitSubsidiary.Name : ShowSetumei(0, 55)
             Case txtTokskCd.Name : ShowSetumei(0, 56)
             Case txtSirskCd.Name : ShowSetumei(0, 58)

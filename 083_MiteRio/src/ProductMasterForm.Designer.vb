@@ -566,8 +566,8 @@ Partial Class ProductMasterForm
         Me.txtItiranHinBnr2.orgNeedKeyDownSansyo = True
         Me.txtItiranHinBnr2.orgNeedValidCheck = True
         Me.txtItiranHinBnr2.orgNeedZaikoYou = False
-        Me.txtItiranHinBnr2.orgSiyoFlg = ItemUsageCodes.UsageKind.InUse2
-        Me.txtItiranHinBnr2.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.ItemClass2
+        Me.txtItiranHinBnr2.orgSiyoFlg = FK02.FK02Siyokbn.SiyoOn
+        Me.txtItiranHinBnr2.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr2
         Me.txtItiranHinBnr2.Size = New System.Drawing.Size(55, 19)
         Me.txtItiranHinBnr2.TabIndex = 190
         Me.txtItiranHinBnr2.Text = "1234"
@@ -600,8 +600,8 @@ Partial Class ProductMasterForm
         Me.txtItiranHinBnr1.orgNeedKeyDownSansyo = True
         Me.txtItiranHinBnr1.orgNeedValidCheck = True
         Me.txtItiranHinBnr1.orgNeedZaikoYou = False
-        Me.txtItiranHinBnr1.orgSiyoFlg = ItemUsageCodes.UsageKind.InUse2
-        Me.txtItiranHinBnr1.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.ItemClass1
+        Me.txtItiranHinBnr1.orgSiyoFlg = FK02.FK02Siyokbn.SiyoOn
+        Me.txtItiranHinBnr1.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr1
         Me.txtItiranHinBnr1.Size = New System.Drawing.Size(55, 19)
         Me.txtItiranHinBnr1.TabIndex = 188
         Me.txtItiranHinBnr1.Text = "1234"
@@ -634,8 +634,8 @@ Partial Class ProductMasterForm
         Me.txtItiranHinBnr3.orgNeedKeyDownSansyo = True
         Me.txtItiranHinBnr3.orgNeedValidCheck = True
         Me.txtItiranHinBnr3.orgNeedZaikoYou = False
-        Me.txtItiranHinBnr3.orgSiyoFlg = ItemUsageCodes.UsageKind.InUse2
-        Me.txtItiranHinBnr3.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.ItemClass3
+        Me.txtItiranHinBnr3.orgSiyoFlg = FK02.FK02Siyokbn.SiyoOn
+        Me.txtItiranHinBnr3.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr3
         Me.txtItiranHinBnr3.Size = New System.Drawing.Size(55, 19)
         Me.txtItiranHinBnr3.TabIndex = 189
         Me.txtItiranHinBnr3.Text = "1234"
@@ -798,8 +798,8 @@ Partial Class ProductMasterForm
         Me.txtItiranMstCd.orgNeedKeyDownSansyo = True
         Me.txtItiranMstCd.orgNeedValidCheck = False
         Me.txtItiranMstCd.orgNeedZaikoYou = False
-        Me.txtItiranMstCd.orgSiyoFlg = ItemUsageCodes.UsageKind.SiyoAll
-        Me.txtItiranMstCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Supplier
+        Me.txtItiranMstCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
+        Me.txtItiranMstCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Sirsk
         Me.txtItiranMstCd.Size = New System.Drawing.Size(80, 20)
         Me.txtItiranMstCd.TabIndex = 5
         Me.txtItiranMstCd.Text = "1234567"

@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class ProductMasterForm
-    Inherits MiteRio.CommonFormBase
+    Inherits CommonFormBase
 
     ''' <summary>
     ''' The style names are kept as constants so every use of a name goes through one place. Any
@@ -41,7 +41,7 @@ Partial Public Class ProductMasterForm
     ''' The declaration creates no list, so this is Nothing until a list is assigned. Code that
     ''' reads it before the first load must allow for Nothing rather than an empty list.
     ''' </summary>
-    Private m_hinData As List(Of ProductService.ProductRecord)
+    Private m_hinData As List(Of CLS_M52_Hin.gtypHin)
 
     '詳細画面のサイズ
     Private m_grpSyosaiHeight As Integer

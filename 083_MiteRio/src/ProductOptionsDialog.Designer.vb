@@ -194,7 +194,7 @@ Partial Class ProductOptionsDialog
         Me.txtCd2.orgNeedKeyDownSansyo = True
         Me.txtCd2.orgNeedValidCheck = True
         Me.txtCd2.orgNeedZaikoYou = False
-        Me.txtCd2.orgSiyoFlg = ItemUsageCodes.UsageKind.SiyoAll
+        Me.txtCd2.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtCd2.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtCd2.Size = New System.Drawing.Size(111, 19)
         Me.txtCd2.TabIndex = 1
@@ -226,7 +226,7 @@ Partial Class ProductOptionsDialog
         Me.txtCd1.orgNeedKeyDownSansyo = True
         Me.txtCd1.orgNeedValidCheck = True
         Me.txtCd1.orgNeedZaikoYou = False
-        Me.txtCd1.orgSiyoFlg = ItemUsageCodes.UsageKind.SiyoAll
+        Me.txtCd1.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtCd1.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtCd1.Size = New System.Drawing.Size(111, 19)
         Me.txtCd1.TabIndex = 0

@@ -54,7 +54,12 @@ Public Class ProductOptionsDialog
 
             ' GetTypeFromProgID returns Nothing when the Excel ProgID is not registered; only that
             ' presence is tested here.
-            m_ExcelType = Type.GetTypeFromProgID("Excel.Application")
+            ' Mono has no COM: there the call throws instead of returning Nothing.
+            Try
+                m_ExcelType = Type.GetTypeFromProgID("Excel.Application")
+            Catch ex As NotImplementedException
+                m_ExcelType = Nothing
+            End Try
             If m_ExcelType Is Nothing Then
                 ' Index 1 is the print design tab, holding the button that opens the template and
                 ' the save button. Printing, preview and text output stay enabled.
@@ -183,7 +188,7 @@ Public Class ProductOptionsDialog
 
             Call SetJoken()
 
-            Dim lisHin As New List(Of ProductService.ProductRecord)
+            Dim lisHin As New List(Of CLS_M52_Hin.gtypHin)
             ' A negative result means the fetch failed, with GetHin's message already in
             ' strCaption; 15 is its no-data result. Exit Sub still runs Finally, which closes the
             ' progress form and shows the message.

@@ -204,7 +204,7 @@ Partial Class TurnoverRateForm
         Me.txtHinCd.orgNeedKeyDownSansyo = true
         Me.txtHinCd.orgNeedValidCheck = true
         Me.txtHinCd.orgNeedZaikoYou = false
-        Me.txtHinCd.orgSiyoFlg = ItemUsageCodes.UsageKind.SiyoAll
+        Me.txtHinCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCd.Size = New System.Drawing.Size(129, 19)
         Me.txtHinCd.TabIndex = 0
