@@ -305,7 +305,7 @@ Partial Public Class CustomerMasterForm
                         .JIDO_BANK_NM = txtJidoBankNm.Text
                         .JIDO_SITEN_CD = txtJidoSitenCd.Text
                         .JIDO_SITEN_NM = txtJidoSitenNm.Text
-                        .JIDO_KOZA_SYU = If(radJidoKozaSyu_Futu.Checked, AppDefinitions.genmKozaSyu.Futu, AppDefinitions.genmKozaSyu.Touza)
+                        .JIDO_KOZA_SYU = If(radJidoKozaSyu_Futu.Checked, AppDefinitions.genmKozaSyu.Futu, AppDefinitions.genmKozaSyu.Toza)
                         .JIDO_KOZA_NO = txtJidoKozaNo.Text
                         .JIDO_MEIGI = txtJidoMeigi.Text
 

@@ -267,7 +267,7 @@ Partial Public Class CustomerMasterForm
                     lblSeqskRm.Text = Trim(soToksk.SEQSK_RM)
                     cboNyukinGrpKbn.Text = Trim(soToksk.NYUKIN_GRP_KBN)
                     ' Any SIME_TYPE other than TUKI is shown as Tudo.
-                    If soToksk.SIME_TYPE = TYP_SIME_TYPE.TUKI Then
+                    If soToksk.SIME_TYPE = genmSimeType.Tuki Then
                         Me.radSimeTuki.Checked = True
                     Else
                         Me.radSimeTudo.Checked = True
@@ -279,13 +279,13 @@ Partial Public Class CustomerMasterForm
                     txtKaisyuCd1.m_Rm = soToksk.KAISYU_NM1
                     ' CHUKET_MD holds month then day in two characters each, for example "0315"
                     ' gives month "03" and day "15". HONKET_MD below is split the same way.
-                    FK04_GetComboSelectIndex(cboChuketM, Left(soToksk.CHUKET_MD, 2), True, 0, 1)
-                    FK04_GetComboSelectIndex(cboChuketD, Right(soToksk.CHUKET_MD, 2), True, 0, 1)
+                    FK04_GetComboSelectIndex(cboChuketM, Strings.Left(soToksk.CHUKET_MD, 2), True, 0, 1)
+                    FK04_GetComboSelectIndex(cboChuketD, Strings.Right(soToksk.CHUKET_MD, 2), True, 0, 1)
                     txtChuketKaisyuCd.Text = soToksk.CHUKET_KAISYU_CD
                     txtChuketKaisyuCd.m_Rm = soToksk.CHUKET_KAISYU_NM
 
-                    FK04_GetComboSelectIndex(cboHonketM, Left(soToksk.HONKET_MD, 2), True, 0, 1)
-                    FK04_GetComboSelectIndex(cboHonketD, Right(soToksk.HONKET_MD, 2), True, 0, 1)
+                    FK04_GetComboSelectIndex(cboHonketM, Strings.Left(soToksk.HONKET_MD, 2), True, 0, 1)
+                    FK04_GetComboSelectIndex(cboHonketD, Strings.Right(soToksk.HONKET_MD, 2), True, 0, 1)
                     txtHonketKaisyuCd.Text = soToksk.HONKET_KAISYU_CD
                     txtHonketKaisyuCd.m_Rm = soToksk.HONKET_KAISYU_NM
 

@@ -1,5 +1,5 @@
 Partial Public Class CustomerMasterForm
-    Inherits MiteRio.BaseForm
+    Inherits BaseForm
 
 #Region "内部変数"
 

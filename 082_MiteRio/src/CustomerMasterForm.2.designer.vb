@@ -1,5 +1,5 @@
 Partial Class CustomerMasterForm
-    Inherits MiteRio.BaseForm
+    Inherits BaseForm
 
     Friend WithEvents cboTkaSyurui As MiteRio.Ctl_GcColorCombo
     Friend WithEvents Label34 As System.Windows.Forms.Label

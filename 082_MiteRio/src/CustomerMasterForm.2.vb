@@ -59,7 +59,7 @@ Partial Public Class CustomerMasterForm
 
             MDL_M32_Main.m_clsToksk = New CLS_M32_Toksk(gcnnMain)
             MDL_M32_Main.m_clsTokskBnr = New CLS_M31_TokskBnr(gcnnMain)
-            MDL_M32_Main.m_clsKaisyu = New CollectionData(gcnnMain)
+            MDL_M32_Main.m_clsKaisyu = New CLS_M23_Kaisyu(gcnnMain)
 
             m_tokskData = New List(Of CLS_M32_Toksk.gtypToksk)
 

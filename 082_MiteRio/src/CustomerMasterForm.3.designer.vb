@@ -1,5 +1,5 @@
 Partial Class CustomerMasterForm
-    Inherits MiteRio.BaseForm
+    Inherits BaseForm
 
     Friend WithEvents cboItiranKeisyoNm As Ctl_GcColorCombo
     Friend WithEvents lblCnter As System.Windows.Forms.Label

@@ -32,7 +32,7 @@ Partial Public Class CustomerMasterForm
             End If
 
             Select Case m_curTaisyo
-                Case enmTaisyo.Kobetu
+                Case enmTaisyo.Itiran
                     '対象コードを閉じる
                     HideEditor(True)
                     ' m_curRow may be out of range, and then the detail panel is cleared instead.
@@ -684,7 +684,7 @@ Step60:
                                     End Select
 
 
-                                    Dim wkKaisyu As New List(Of CollectionData.gtypKaisyu)
+                                    Dim wkKaisyu As New List(Of CLS_M23_Kaisyu.gtypKaisyu)
 
                                     wkRet = m_clsKaisyu.GetKaisyu(wkKaisyu, wkMsg, .Cells(i, stepTarget).Text.Trim, 0D)
                                     ' Any non-zero result replaces the call's message with a

@@ -51,7 +51,7 @@ Partial Public Class CustomerMasterForm
                 userIdx = PI_HjoList.FindIndex(AddressOf FindSameHjoIdx)
                 If userIdx <> -1 Then
                     '別の得意先で使用されている
-                    userName = sheet.Cells(PI_HjoList(userIdx).rowIdx, ColMaster.得意先コード).Text & " " & sheet.Cells(PI_HjoList(userIdx).rowIdx, ColMaster.得意先名1).Text
+                    userName = sheet.Cells(PI_HjoList(userIdx).rowIdx, enmCol.Cd).Text & " " & sheet.Cells(PI_HjoList(userIdx).rowIdx, enmCol.Nm1).Text
 
                     Me.Enabled = True
                     Me.ActiveControl = spdMaster
@@ -132,7 +132,7 @@ Partial Public Class CustomerMasterForm
                 userIdx = PI_HjoList.FindIndex(AddressOf FindSameHjoIdx)
                 If userIdx <> -1 Then
                     '別の得意先で使用されている
-                    userName = sheet.Cells(PI_HjoList(userIdx).rowIdx, ColMaster.得意先コード).Text & " " & sheet.Cells(PI_HjoList(userIdx).rowIdx, ColMaster.得意先名1).Text
+                    userName = sheet.Cells(PI_HjoList(userIdx).rowIdx, enmCol.Cd).Text & " " & sheet.Cells(PI_HjoList(userIdx).rowIdx, enmCol.Nm1).Text
 
                     Me.Enabled = True
                     Me.ActiveControl = spdMaster
@@ -268,13 +268,13 @@ Partial Public Class CustomerMasterForm
 
             ' 'And' evaluates both sides, so the tax combo's Tag is read even when the
             ' per-delivery radio is off.
-            If radSimeTudo.Checked = True And CInt(cboTaxProcFl.SelectedItem.Tag) = genmTaxProcFl.SkyTaxHjoKzk Then
+            If radSimeTudo.Checked = True And CInt(cboTaxProcFl.SelectedItem.Tag) = genmTaxProcFl.SeiqSoto Then
                 errMsg = "都度請求の場合、税処理区分で請求時外税は選択できません"
                 Me.ActiveControl = cboTaxProcFl
                 Exit Try
             End If
 
-            If CInt(cboTaxProcFl.SelectedItem.Tag) = genmTaxProcFl.SkyTaxHjoKzk And CInt(cboGenkakeFl.SelectedItem.Tag) = gemnKbnGenKake.GnGenkin Then
+            If CInt(cboTaxProcFl.SelectedItem.Tag) = genmTaxProcFl.SeiqSoto And CInt(cboGenkakeFl.SelectedItem.Tag) = genmGenKakeFl.Cash Then
                 errMsg = "税処理区分が請求時一括の場合、現掛区分に現金は設定できません"
                 Me.ActiveControl = cboGenkakeFl
                 Exit Try
@@ -482,7 +482,7 @@ Partial Public Class CustomerMasterForm
                         End Select
 
                         '紐ずく回収方法が１行の自振・口振であるか
-                        Dim listKaisyu As New List(Of CollectionData.gtypKaisyu)
+                        Dim listKaisyu As New List(Of CLS_M23_Kaisyu.gtypKaisyu)
                         ' Every collection code tied to an active closing must resolve to exactly
                         ' one line, and that line must be of the Koufuri type. A failed lookup
                         ' replaces errMsg with a generic message.

@@ -4,7 +4,7 @@ Imports GrapeCity.Win.Editors
 Imports GrapeCity.Win.Editors.Fields
 
 Partial Public Class CustomerMasterForm
-    Inherits MiteRio.BaseForm
+    Inherits BaseForm
 
 #Region "メンバー変数"
 #End Region
