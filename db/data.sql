@@ -620,3 +620,22 @@ INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, GENKAKE_FL, KA
     ('0001', '420', N'返品', '4', 0, 0, -1, 0, 0, 1, -1, 1, 1, 0, 0, 0, 0),
     ('0001', '010', N'発注', '0', 0, 0, 1, 0, 0, 1, 1, 1, 1, 0, 0, 0, 0),
     ('0001', '020', N'返品', '0', 0, 0, -1, 0, 0, 1, -1, 1, 1, 0, 0, 0, 0);
+
+-- [part-033 M21] 補助分類登録: a few rows of the classification masters that M21 keeps (the
+-- others, 単位, 配達/返却区分, 支払方法, 使用目的, are above)
+INSERT INTO M31_TOKSK_BNR (KAISYA_CD, TOKSK_BNR_CD, TOKSK_BNR_NM, INPMAN) VALUES
+    ('0001', '01', N'一般', '9999'),
+    ('0001', '02', N'業者', '9999');
+INSERT INTO M41_SIRSK_BNR (KAISYA_CD, SIRSK_BNR_CD, SIRSK_BNR_NM, INPMAN) VALUES
+    ('0001', '01', N'メーカー', '9999');
+INSERT INTO M49_SOUKO_BNR (KAISYA_CD, SOUKO_BNR_CD, SOUKO_BNR_NM, INPMAN) VALUES
+    ('0001', '01', N'自社倉庫', '9999');
+INSERT INTO M27_TIKU (KAISYA_CD, TIKU_CD, TIKU_NM, TAN_CD, INPMAN) VALUES
+    ('0001', '01', N'市内', '9999', '9999');
+INSERT INTO M22_KEISYO (KAISYA_CD, KEISYO_CD, KEISYO_NM, INPMAN) VALUES
+    ('0001', '001', N'様', '9999'),
+    ('0001', '002', N'御中', '9999');
+INSERT INTO M51_HIN_BNR (KAISYA_CD, HIN_BNR_KBN, HIN_BNR_CD1, HIN_BNR_CD2, HIN_BNR_CD, HIN_BNR_NM, INPMAN) VALUES
+    ('0001', '1', '', '', '01', N'文具', '9999'),
+    ('0001', '2', '01', '', '01', N'筆記具', '9999'),
+    ('0001', '3', '01', '01', '01', N'ボールペン', '9999');
