@@ -70,7 +70,12 @@ Namespace M32
             Return dt.Rows(0)(0)
         End Function
 
+        ''' <summary>The test's own customers (T32...) and their collections removed, the program id given back.</summary>
         Public Sub Leave(ByVal PI_PgID As String)
+            If m_ready Then
+                TestEnv.Exec("DELETE FROM M32_TOKSK WHERE KAISYA_CD = @p0 AND TOKSK_CD LIKE 'T32%'", TestEnv.KaiCd)
+                TestEnv.Exec("DELETE FROM R13_KAISYU_YOTEI WHERE KAISYA_CD = @p0 AND SEQSK_CD LIKE 'T32%'", TestEnv.KaiCd)
+            End If
             FK01.gstrPgID = PI_PgID
         End Sub
 
