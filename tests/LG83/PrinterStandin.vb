@@ -22,14 +22,26 @@ Public Module PrinterStandin
 
     Public Sub Use()
         cupsSetServer(Server)
+        Forget()
     End Sub
 
     Public Sub Release()
         cupsSetServer(Nothing)
-        ' Mono keeps the last default printer it found (PrintingServicesUnix.default_printer) even when
-        ' no printer is left; the other tests must see the machine without one.
+        Forget()
+    End Sub
+
+    ''' <summary>
+    ''' Mono keeps what it found on the last server (PrintingServicesUnix: the default printer, and
+    ''' the installed printers that it reloads only when it holds none); both go back to what a fresh
+    ''' process holds ("" and none: LoadPrinters calls default_printer.Equals, so not Nothing), so
+    ''' Mono asks the server now set and no test sees the printers of another setting.
+    ''' </summary>
+    Private Sub Forget()
         Dim t As Type = GetType(Drawing.Printing.PrinterSettings).Assembly.GetType("System.Drawing.Printing.PrintingServicesUnix")
-        If t IsNot Nothing Then t.GetField("default_printer", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic)?.SetValue(Nothing, Nothing)
+        If t Is Nothing Then Return
+        Const f As Reflection.BindingFlags = Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic
+        t.GetField("default_printer", f)?.SetValue(Nothing, "")
+        TryCast(t.GetField("installed_printers", f)?.GetValue(Nothing), Collections.Hashtable)?.Clear()
     End Sub
 
 End Module
