@@ -377,6 +377,38 @@ Namespace D11
                    End Sub)
         End Sub
 
+        <Fact>
+        Public Sub ProductMaster_F3InTheProductCode_StartsTheProductRegistration()
+            Ui.Run(Sub()
+                       D11Data.Seed()
+                       TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = @p1 AND PG_ID = 'M52'", TestEnv.KaiCd, FK01.gstrTanmatu)
+                       Using s As New D11Screen
+                           s.Enter("txtTokskCd", D11Data.Toksk)
+                           s.GoCell(0, "HIN_CD")
+                           s.Editor.Text = D11Data.Hin
+                           ' F3 in the product code: 商品登録 (FkHb_M52.exe) starts with the code, without waiting.
+                           Ui.PressKey(s.Editor, Keys.F3)
+                           Dim pid As Integer = 0
+                           Try
+                               Ui.Pump(Function()
+                                           Dim dt As DataTable = TestEnv.Query("SELECT PROCESS_ID FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = @p1 AND PG_ID = 'M52' AND HWND <> 0", TestEnv.KaiCd, FK01.gstrTanmatu)
+                                           If dt.Rows.Count > 0 Then pid = CInt(dt.Rows(0)(0))
+                                           Return pid <> 0
+                                       End Function, 60000, "FkHb_M52.exe to show its screen")
+                           Finally
+                               If pid <> 0 Then
+                                   Try
+                                       Process.GetProcessById(pid).Kill()
+                                   Catch ex As ArgumentException
+                                   End Try
+                               End If
+                               TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = @p1 AND PG_ID = 'M52'", TestEnv.KaiCd, FK01.gstrTanmatu)
+                           End Try
+                           Assert.NotEqual(0, pid)
+                       End Using
+                   End Sub)
+        End Sub
+
     End Class
 
 End Namespace
