@@ -67,8 +67,10 @@ Namespace M32
             Return dt.Rows(0)(0)
         End Function
 
+        ''' <summary>Gives the program id back and removes the tests' customers (other parts' tests list all customers).</summary>
         Public Sub Leave(ByVal PI_PgID As String)
             FK01.gstrPgID = PI_PgID
+            TestEnv.Exec("DELETE FROM M32_TOKSK WHERE KAISYA_CD = @p0 AND TOKSK_CD IN ('T32A', 'T32B', 'T32N', 'T32C')", TestEnv.KaiCd)
         End Sub
 
     End Module

@@ -71,6 +71,9 @@ Namespace M32
         Public Sub Dispose() Implements IDisposable.Dispose
             Try
                 If Not Form.IsDisposed Then
+                    WaitIdle("the workers before closing")
+                    ' Closing moves the focus out of the code box; a code left there would start a load on a closing screen.
+                    Ctl(Of Control)("txtCd").Text = ""
                     Driver.Answer(DialogResult.Yes, DialogResult.Yes)
                     Form.Close()
                     Ui.PumpFor(50)

@@ -73,8 +73,12 @@ Namespace M52
             Return dt.Rows(0)(0)
         End Function
 
+        ''' <summary>Gives the program id back and removes the tests' products and slips (other parts' tests list all products).</summary>
         Public Sub Leave(ByVal PI_PgID As String)
             FK01.gstrPgID = PI_PgID
+            TestEnv.Exec("DELETE FROM M52_HIN WHERE KAISYA_CD = @p0 AND HIN_CD IN ('T52A', 'T52B', 'T52N', 'T52C', 't52a')", TestEnv.KaiCd)
+            TestEnv.Exec("DELETE FROM D12_URI_BD WHERE KAISYA_CD = @p0 AND DATA_NO BETWEEN 952001 AND 952003", TestEnv.KaiCd)
+            TestEnv.Exec("DELETE FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND DATA_NO BETWEEN 952001 AND 952003", TestEnv.KaiCd)
         End Sub
 
     End Module

@@ -221,8 +221,10 @@ Namespace M52
                            s.Confirm("T52A")
                            Dim kaisu As String = Nothing
                            Dim months As New List(Of String)
+                           Dim dlg As Form = Nothing
                            s.Driver.When(Of TurnoverRateForm)(
                                Sub(d)
+                                   dlg = d
                                    Ui.Find(Of Button)(d, "btnHyoji").PerformClick()
                                    kaisu = Ui.Find(Of Label)(d, "lblKaisu").Text
                                    For Each it As Object In Ui.Find(Of ListBox)(d, "lstKasidasi").Items
@@ -232,6 +234,8 @@ Namespace M52
                                End Sub)
                            s.Ctl(Of Button)("btnKaitenritu").PerformClick()
                            Ui.Pump(Function() s.Driver.ScriptsDone, 20000, "the turnover dialog")
+                           ' The screen never disposes the dialog; left to the finalizer, Mono's Form.Dispose fails there.
+                           dlg.Dispose()
                            s.Driver.Check()
                            Assert.Equal("3", kaisu)
                            Assert.Equal(New String() {"2026/04    2回", "2026/05    1回"}, months.ToArray())

@@ -48,10 +48,16 @@ Namespace M59
         Public Sub Seed()
             Init()
             Dim kai As String = TestEnv.KaiCd
-            TestEnv.Exec("DELETE FROM M60_KOUSEI_HIN_B WHERE KAISYA_CD = @p0", kai)
-            TestEnv.Exec("DELETE FROM M59_KOUSEI_HIN_H WHERE KAISYA_CD = @p0", kai)
             TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = @p1", kai, FK01.gstrTanmatu)
-            TestEnv.Exec("UPDATE M52_HIN SET SET_OYAKO_FL = 0 WHERE KAISYA_CD = @p0", kai)
+            Restore()
+        End Sub
+
+        ''' <summary>The sets and set flags as db/data.sql has them (also after each test: other parts read them).</summary>
+        Private Sub Restore()
+            Dim kai As String = TestEnv.KaiCd
+            TestEnv.Exec("DELETE FROM M60_KOUSEI_HIN_B WHERE KAISYA_CD = @p0 AND KANSEIHIN_CD IN ('S0001', 'S0002')", kai)
+            TestEnv.Exec("DELETE FROM M59_KOUSEI_HIN_H WHERE KAISYA_CD = @p0 AND KANSEIHIN_CD IN ('S0001', 'S0002')", kai)
+            TestEnv.Exec("UPDATE M52_HIN SET SET_OYAKO_FL = 0 WHERE KAISYA_CD = @p0 AND HIN_CD IN ('S0002', 'E0001', 'R0001')", kai)
             TestEnv.Exec("UPDATE M52_HIN SET SET_OYAKO_FL = 1 WHERE KAISYA_CD = @p0 AND HIN_CD = 'S0001'", kai)
             TestEnv.Exec("UPDATE M52_HIN SET SET_OYAKO_FL = 2 WHERE KAISYA_CD = @p0 AND HIN_CD IN ('A0001', 'A0002')", kai)
             TestEnv.Exec("INSERT INTO M59_KOUSEI_HIN_H (KAISYA_CD, KANSEIHIN_CD, KOUSEIHIN_FL, INPMAN, CNTER) VALUES (@p0, 'S0001', 2, '9999', 0)", kai)
@@ -77,6 +83,7 @@ Namespace M59
 
         Public Sub Leave(ByVal PI_PgID As String)
             FK01.gstrPgID = PI_PgID
+            Restore()
         End Sub
 
     End Module

@@ -99,6 +99,9 @@ Namespace M59
         Public Sub Dispose() Implements IDisposable.Dispose
             Try
                 If Not Form.IsDisposed Then
+                    WaitIdle("the workers before closing")
+                    ' Closing moves the focus out of the code box; a code left there would start a load on a closing screen.
+                    SetCd.Text = ""
                     Driver.Answer(DialogResult.Yes)
                     Form.Close()
                     Ui.PumpFor(50)
