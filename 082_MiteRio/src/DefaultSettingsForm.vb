@@ -1,31 +1,34 @@
 ''' <summary>
-''' 初期値設定: shows the values that a new customer starts with, which come from the company's
-''' operating settings (運用設定, C15_UNYO). The first commit holds no code of this screen; it only
-''' shows them.
+''' 初期値設定（タイトルメニュー「データ」）: 新規の得意先に入る初期値（CLS_M32_Toksk.gtypToksk の
+''' Initialize(True) の値）を見せる。このプログラムには初期値を保存・変更する所がないため、見るだけ。
 ''' </summary>
 Public Class DefaultSettingsForm
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents lblInfo As Label
-    Friend WithEvents btnOk As Button
+    Friend WithEvents lstSyokiti As ListView
+    Friend WithEvents btnClose As Button
 
     Public Sub New()
-        Me.lblInfo = New Label()
-        Me.btnOk = New Button()
+        Me.lstSyokiti = New ListView()
+        Me.btnClose = New Button()
         Me.SuspendLayout()
-        Me.lblInfo.Location = New Point(12, 12)
-        Me.lblInfo.Size = New Size(360, 110)
-        Me.lblInfo.Name = "lblInfo"
-        Me.btnOk.Location = New Point(284, 130)
-        Me.btnOk.Size = New Size(88, 28)
-        Me.btnOk.Text = "OK"
-        Me.btnOk.Name = "btnOk"
-        Me.btnOk.DialogResult = DialogResult.OK
-        Me.AcceptButton = Me.btnOk
-        Me.CancelButton = Me.btnOk
-        Me.ClientSize = New Size(384, 170)
-        Me.Controls.AddRange(New Control() {Me.lblInfo, Me.btnOk})
-        Me.FormBorderStyle = FormBorderStyle.FixedDialog
+        Me.lstSyokiti.View = View.Details
+        Me.lstSyokiti.FullRowSelect = True
+        Me.lstSyokiti.Location = New System.Drawing.Point(12, 12)
+        Me.lstSyokiti.Name = "lstSyokiti"
+        Me.lstSyokiti.Size = New System.Drawing.Size(340, 220)
+        Me.lstSyokiti.Columns.Add("項目", 160)
+        Me.lstSyokiti.Columns.Add("初期値", 160)
+        Me.btnClose.DialogResult = DialogResult.Cancel
+        Me.btnClose.Location = New System.Drawing.Point(274, 240)
+        Me.btnClose.Name = "btnClose"
+        Me.btnClose.Size = New System.Drawing.Size(78, 30)
+        Me.btnClose.Text = "閉じる"
+        Me.CancelButton = Me.btnClose
+        Me.ClientSize = New System.Drawing.Size(364, 276)
+        Me.Controls.Add(Me.lstSyokiti)
+        Me.Controls.Add(Me.btnClose)
+        Me.FormBorderStyle = FormBorderStyle.FixedSingle
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "DefaultSettingsForm"
@@ -34,9 +37,26 @@ Public Class DefaultSettingsForm
         Me.ResumeLayout(False)
     End Sub
 
-    Private Sub DefaultSettingsForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-        lblInfo.Text = "新規登録時の初期値（運用設定）" & vbCrLf & vbCrLf &
-                       "事業：" & If(gunyKNSK_INIT_JIGYOU = genmKnskInitJigyou.LoginJigyou, "操作している事業 " & gstrInpJigyou, "指定なし")
+    Private Sub DefaultSettingsForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Dim rtyp As New CLS_M32_Toksk.gtypToksk
+        rtyp.Initialize(True)
+        With rtyp
+            AddItem("使用区分", MstDef.GetValListNm(MDL_M32_Main.m_listSiyoKbn, CInt(.SIYO_KBN)))
+            AddItem("得意先種別", MstDef.GetValListNm(MDL_M32_Main.m_listTokskSyubetu, CInt(.TOKSK_SYUBETU)))
+            AddItem("締切", If(.SIME_TYPE = FKDef.genmSimeType.Tuki, "月締", "都度請求"))
+            AddItem("消費税処理区分", MstDef.GetValListNm(MDL_M32_Main.m_listTaxProcFl, CInt(.TAX_PROC_FL)))
+            AddItem("現掛区分", MstDef.GetValListNm(MDL_M32_Main.m_listGenkakeFl, CInt(.GENKAKE_FL)))
+            AddItem("税端数区分", MstDef.GetValListNm(MDL_M32_Main.m_listTaxHsuFl, CInt(.TAX_HSU_FL)))
+            AddItem("金額端数区分", MstDef.GetValListNm(MDL_M32_Main.m_listKngHsuFl, CInt(.KNG_HSU_FL)))
+            AddItem("単価種類", MstDef.GetValListNm(MDL_M32_Main.m_listTkaSyurui, CInt(.TKA_SYURUI)))
+            AddItem("掛率", CStr(.TKA_KAKE_RATE))
+            AddItem("単価種類（レンタル）", MstDef.GetValListNm(MDL_M32_Main.m_listTkaSyuruiRent, CInt(.TKA_SYURUI_RENT)))
+            AddItem("掛率（レンタル）", CStr(.TKA_KAKE_RATE_RENT))
+        End With
+    End Sub
+
+    Private Sub AddItem(ByVal PI_Nm As String, ByVal PI_Val As String)
+        lstSyokiti.Items.Add(New ListViewItem(New String() {PI_Nm, PI_Val}))
     End Sub
 
 End Class

@@ -1,376 +1,194 @@
 Imports System.IO
-Imports System.Text
-Imports AdvanceSoftware.VBReport
 
 ''' <summary>
-''' 得意先一覧印刷（F10）: the output dialog of the customer screen. It lists the customer in txtTokskCd,
-''' or every customer of the company when the code is empty, as a report through the template
-''' FkHb_ListFmt&lt;PG_ID&gt;_&lt;PG_NM&gt;.xlsx of gstrXlsDirNm: preview, print, Excel file; or as a
-''' tab-separated text file (Shift_JIS, with a heading line). Files are written into the folder
-''' txtOutDir, which is kept in the program's ini file.
+''' 印刷、出力（F10）: 得意先コードの範囲を指定し、得意先一覧をエクセルまたはテキストに出力する。
+''' 出力する項目・ファイル・区切りは FRM_FK09_001（マスタ一覧出力の項目選択）で選ぶ。
 ''' </summary>
 Public Class FRM_M32_002
+    Inherits System.Windows.Forms.Form
 
-    ''' <summary>帳票名（Report.Start / GetDocument の名前、出力ファイル名の頭）</summary>
-    Private Const C_DOC_NM As String = "得意先一覧"
-    ''' <summary>テンプレートのシート名</summary>
-    Private Const C_XLS_SHEET_NM As String = "得意先一覧"
-    ''' <summary>テンプレートの１ページの行（見出し 1～4 行、明細 5～44 行）</summary>
-    Private Const C_XLS_PAGE_FIRST_ROW As Integer = 1
-    Private Const C_XLS_PAGE_LAST_ROW As Integer = 44
-    ''' <summary>１ページの明細行数</summary>
-    Private Const C_XLS_PAGE_MEISAI As Integer = 40
+    ''' <summary>出力できる項目（日本語名, M32_TOKSK の列, 既定で選ぶ）</summary>
+    Private Shared ReadOnly m_Koumoku As String(,) = {
+        {"得意先コード", "TOKSK_CD", "1"}, {"名称１", "TOKSK_NM1", "1"}, {"名称２", "TOKSK_NM2", "1"}, {"略称", "TOKSK_RM", "1"},
+        {"カナ", "TOKSK_KM", "1"}, {"敬称", "KEISYO_NM", "0"}, {"郵便番号", "POST_NO", "1"}, {"住所１", "ADR1", "1"}, {"住所２", "ADR2", "1"},
+        {"TEL", "TELNO", "1"}, {"FAX", "FAXNO", "1"}, {"E-MAIL", "MAIL", "0"}, {"URL", "URL", "0"},
+        {"備考１", "BIKOU", "0"}, {"備考２", "BIKOU2", "0"}, {"備考３", "BIKOU3", "0"},
+        {"事業所", "JIGYOU_CD", "0"}, {"営業担当者", "EIG_TNT_CD", "0"}, {"地区", "TIKU_CD", "0"}, {"得意先分類", "TOKSK_BNR_CD", "0"},
+        {"請求先", "SEQSK_CD", "1"}, {"締日", "SIME_YMD1", "1"}, {"回収方法", "KAISYU_CD1", "0"}, {"都度回収方法", "KAISYU_CD_TUDO", "0"},
+        {"与信限度額", "YSN_T_GAK", "0"}, {"掛率", "TKA_KAKE_RATE", "0"}, {"使用区分", "SIYO_KBN", "0"}}
 
-    ''' <summary>テンプレートファイル名（Load で決まる）</summary>
-    Public m_ExcelTemplateNm As String = ""
-    ''' <summary>最後に出力したファイル</summary>
-    Public m_OutFilePath As String = ""
+    Friend WithEvents lblCd As Label
+    Friend WithEvents txtCd1 As Ctl_GcCdBox
+    Friend WithEvents lblKara As Label
+    Friend WithEvents txtCd2 As Ctl_GcCdBox
+    Friend WithEvents btnExcel As Button
+    Friend WithEvents btnText As Button
+    Friend WithEvents btnClose As Button
+    Private components As System.ComponentModel.IContainer
 
-    Private Sub FRM_M32_002_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim strErrMsg As String = ""
-        Dim strValue As String = ""
+    Public Sub New()
+        InitializeComponent()
+    End Sub
 
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Me.lblCd = New Label()
+        Me.txtCd1 = New Ctl_GcCdBox(Me.components)
+        Me.lblKara = New Label()
+        Me.txtCd2 = New Ctl_GcCdBox(Me.components)
+        Me.btnExcel = New Button()
+        Me.btnText = New Button()
+        Me.btnClose = New Button()
+        CType(Me.txtCd1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtCd2, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        Me.lblCd.AutoSize = True
+        Me.lblCd.Location = New System.Drawing.Point(12, 18)
+        Me.lblCd.Text = "得意先コード"
+        Me.txtCd1.Location = New System.Drawing.Point(100, 14)
+        Me.txtCd1.Name = "txtCd1"
+        Me.txtCd1.Size = New System.Drawing.Size(110, 20)
+        Me.txtCd1.TabIndex = 0
+        Me.txtCd1.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Toksk
+        Me.lblKara.AutoSize = True
+        Me.lblKara.Location = New System.Drawing.Point(216, 18)
+        Me.lblKara.Text = "～"
+        Me.txtCd2.Location = New System.Drawing.Point(240, 14)
+        Me.txtCd2.Name = "txtCd2"
+        Me.txtCd2.Size = New System.Drawing.Size(110, 20)
+        Me.txtCd2.TabIndex = 1
+        Me.txtCd2.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Toksk
+        Me.btnExcel.Location = New System.Drawing.Point(12, 52)
+        Me.btnExcel.Name = "btnExcel"
+        Me.btnExcel.Size = New System.Drawing.Size(110, 30)
+        Me.btnExcel.TabIndex = 2
+        Me.btnExcel.Text = "エクセル出力"
+        Me.btnText.Location = New System.Drawing.Point(128, 52)
+        Me.btnText.Name = "btnText"
+        Me.btnText.Size = New System.Drawing.Size(110, 30)
+        Me.btnText.TabIndex = 3
+        Me.btnText.Text = "テキスト出力"
+        Me.btnClose.DialogResult = DialogResult.Cancel
+        Me.btnClose.Location = New System.Drawing.Point(272, 52)
+        Me.btnClose.Name = "btnClose"
+        Me.btnClose.Size = New System.Drawing.Size(78, 30)
+        Me.btnClose.TabIndex = 4
+        Me.btnClose.Text = "閉じる"
+        Me.CancelButton = Me.btnClose
+        Me.ClientSize = New System.Drawing.Size(366, 94)
+        Me.Controls.AddRange(New Control() {Me.lblCd, Me.txtCd1, Me.lblKara, Me.txtCd2, Me.btnExcel, Me.btnText, Me.btnClose})
+        Me.FormBorderStyle = FormBorderStyle.FixedSingle
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "FRM_M32_002"
+        Me.StartPosition = FormStartPosition.CenterParent
+        Me.Text = "印刷、出力"
+        CType(Me.txtCd1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtCd2, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+    End Sub
+
+    Private Sub btnExcel_Click(sender As Object, e As EventArgs) Handles btnExcel.Click, btnText.Click
+        Dim strMsg As String = ""
+        Dim blnExcel As Boolean = (sender Is btnExcel)
+        Dim frm As FRM_FK09_001 = Nothing
         Try
-            m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
+            frm = New FRM_FK09_001(If(blnExcel, MstDef.defMstOutListType.Excel, MstDef.defMstOutListType.Text), "得意先")
+            For i As Integer = 0 To m_Koumoku.GetLength(0) - 1
+                Dim k As New MstDef.gtypMstListKoumoku
+                k.Initialize()
+                k.JpnColNm = m_Koumoku(i, 0)
+                k.SqlColNm = m_Koumoku(i, 1)
+                k.checked = (m_Koumoku(i, 2) = "1")
+                frm.m_List.Add(k)
+            Next
+            If frm.ShowDialog(Me) <> DialogResult.OK Then Exit Try
 
-            '出力先（前回の出力先、なければ帳票フォルダ）
-            If Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "OutDir", strValue) = 0 AndAlso strValue <> "" Then
-                txtOutDir.Text = strValue
-            Else
-                txtOutDir.Text = FK01.gstrRepDirNm
-            End If
-
-            Me.ActiveControl = txtTokskCd
-
-        Catch ex As Exception
-            strErrMsg = ex.Message & vbCrLf & vbCrLf & New StackTrace().GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & New StackTrace().GetFrame(0).GetMethod.Name
-        Finally
-            If strErrMsg <> "" Then
-                MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            End If
-        End Try
-    End Sub
-
-    ''' <summary>
-    ''' KeyPreview is True: Escape closes whichever control has focus.
-    ''' </summary>
-    Private Sub FRM_M32_002_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-        Select Case e.KeyCode
-            Case Keys.Escape
-                e.Handled = True
-                Me.Close()
-        End Select
-    End Sub
-
-    Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
-        Me.Close()
-    End Sub
-
-    ''' <summary>出力先フォルダを選ぶ</summary>
-    Private Sub btnSansyo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSansyo.Click
-        Using dlg As New FolderBrowserDialog()
-            dlg.Description = "出力先のフォルダを選んでください"
-            Dim strDir As String = Com05.ConvertFilePath(txtOutDir.Text.Trim)
-            If strDir <> "" AndAlso Directory.Exists(strDir) Then dlg.SelectedPath = strDir
-            If dlg.ShowDialog(Me) = DialogResult.OK Then
-                txtOutDir.Text = dlg.SelectedPath
-            End If
-        End Using
-    End Sub
-
-    Private Sub btnPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPreview.Click
-        FK01.FK01_WriteOpeLog("プレビュー", "得意先コード: " & txtTokskCd.Text)
-        ReportPrint(True)
-    End Sub
-
-    Private Sub btnPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrint.Click
-        FK01.FK01_WriteOpeLog("印刷", "得意先コード: " & txtTokskCd.Text)
-        ReportPrint(False)
-    End Sub
-
-    Private Sub btnExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExcel.Click
-        FK01.FK01_WriteOpeLog("エクセル出力", "得意先コード: " & txtTokskCd.Text)
-        FileOut(True)
-    End Sub
-
-    Private Sub btnText_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnText.Click
-        FK01.FK01_WriteOpeLog("テキスト出力", "得意先コード: " & txtTokskCd.Text)
-        FileOut(False)
-    End Sub
-
-    ''' <summary>
-    ''' プレビュー（PI_IsPreview）または印刷。No data, a missing template and errors end in one
-    ''' message.
-    ''' </summary>
-    Private Sub ReportPrint(ByVal PI_IsPreview As Boolean)
-        Dim strErrMsg As String = ""
-        Dim frmPreview As FRM_COM01_Preview = Nothing
-
-        Try
-            Me.Cursor = Cursors.WaitCursor
-            If MakeReport(strErrMsg) <> 0 Then Exit Try
-
-            frmPreview = New FRM_COM01_Preview(C_DOC_NM, Path.Combine(FK01.gstrRepDirNm, OutFileNm(".xlsx")), "", True)
-            frmPreview.SetDocument(XlsxReport1.GetDocument(C_DOC_NM))
-            Me.Cursor = Cursors.Default
-            If PI_IsPreview Then
-                frmPreview.ShowDialog(Me)
-            Else
-                frmPreview.PrintDirect()
-            End If
-
-        Catch ex As Exception
-            strErrMsg = ex.Message & vbCrLf & vbCrLf & New StackTrace().GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & New StackTrace().GetFrame(0).GetMethod.Name
-        Finally
-            Me.Cursor = Cursors.Default
-            If frmPreview IsNot Nothing Then frmPreview.Dispose()
-            If strErrMsg <> "" Then
-                MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            End If
-        End Try
-    End Sub
-
-    ''' <summary>
-    ''' エクセル出力（PI_IsExcel）またはテキスト出力: writes the file into the folder of txtOutDir
-    ''' (made when missing), keeps the folder in the ini file and names the file in a message.
-    ''' </summary>
-    Private Sub FileOut(ByVal PI_IsExcel As Boolean)
-        Dim strErrMsg As String = ""
-        Dim strFilePath As String = ""
-        Dim intRtn As Integer
-
-        Try
-            Me.Cursor = Cursors.WaitCursor
-            If PI_IsExcel Then
-                intRtn = ExcelOut(strFilePath, strErrMsg)
-            Else
-                intRtn = TextOut(strFilePath, strErrMsg)
-            End If
-            Me.Cursor = Cursors.Default
-            If intRtn <> 0 Then Exit Try
-
-            Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "OutDir", txtOutDir.Text.Trim)
-            MessageBox.Show("出力しました。" & vbCrLf & strFilePath, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Information)
-
-        Catch ex As Exception
-            strErrMsg = ex.Message & vbCrLf & vbCrLf & New StackTrace().GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & New StackTrace().GetFrame(0).GetMethod.Name
-        Finally
-            Me.Cursor = Cursors.Default
-            If strErrMsg <> "" Then
-                MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            End If
-        End Try
-    End Sub
-
-    ''' <summary>
-    ''' 出力する得意先: the customer in txtTokskCd, or every customer of the company, in code order.
-    ''' </summary>
-    ''' <returns>0: あり, 15: なし（PO_ErrMsg にその旨）, -255: エラー</returns>
-    Private Function GetData(ByRef PO_List As List(Of CLS_M32_Toksk.gtypToksk), ByRef PO_ErrMsg As String) As Integer
-        Dim intRtn As Integer
-
-        PO_ErrMsg = ""
-        PO_List = New List(Of CLS_M32_Toksk.gtypToksk)
-        If txtTokskCd.Text.Trim = "" Then
-            m_clsToksk.m_Joken.Initialize()
-            intRtn = m_clsToksk.GetToksk(PO_List, PO_ErrMsg)
-        Else
-            intRtn = m_clsToksk.GetOneToksk(txtTokskCd.Text.Trim, PO_ErrMsg)
-            If intRtn = C_NORMAL Then PO_List.Add(m_clsToksk.myData)
-        End If
-        If intRtn = C_ERROR_NOTFOUND OrElse (intRtn = C_NORMAL AndAlso PO_List.Count = 0) Then
-            PO_ErrMsg = "出力するデータがありません"
-            Return C_ERROR_NOTFOUND
-        ElseIf intRtn <> C_NORMAL Then
-            If PO_ErrMsg = "" Then PO_ErrMsg = "得意先マスタの読み込みに失敗しました。"
-            Return C_ERROR
-        End If
-        Return C_NORMAL
-    End Function
-
-    ''' <summary>
-    ''' 帳票を作る: fills the template's sheet page by page (C_XLS_PAGE_MEISAI lines a page) and
-    ''' ends the report, so that XlsxReport1.GetDocument(C_DOC_NM) holds it.
-    ''' </summary>
-    ''' <returns>0: 作成, 15: データなし, -255: エラー（PO_ErrMsg）</returns>
-    Private Function MakeReport(ByRef PO_ErrMsg As String) As Integer
-        Dim intRtn As Integer = -255
-        Dim lstData As List(Of CLS_M32_Toksk.gtypToksk) = Nothing
-        Dim strTemplate As String
-
-        Try
-            PO_ErrMsg = ""
-
-            'テンプレート存在確認
-            strTemplate = FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm
-            If Com05_CheckFileExist(strTemplate, False) <> 0 Then
-                PO_ErrMsg = "テンプレートファイルがありません" & vbCrLf & "(" & strTemplate & ")"
+            Dim dt As DataTable = Nothing
+            If GetData(frm.m_SelCol, dt, strMsg) < 0 Then Exit Try
+            If dt.Rows.Count = 0 Then
+                strMsg = "出力するデータがありません"
                 Exit Try
             End If
 
-            intRtn = GetData(lstData, PO_ErrMsg)
-            If intRtn <> 0 Then Exit Try
-            intRtn = -255
-
-            With XlsxReport1
-                .FileName = strTemplate
-                .TemporaryPath = FK01.gstrMyTmpDirNm
-                .Report.Start(ReportMode.Speed, C_DOC_NM)
-                .Report.File()
-
-                Dim intPage As Integer = 1
-                Dim intLine As Integer = 0
-                StartPage(intPage, lstData.Count)
-
-                For intIdx As Integer = 0 To lstData.Count - 1
-                    If intLine = C_XLS_PAGE_MEISAI Then
-                        intPage += 1
-                        intLine = 0
-                        .Page.Next(True)
-                        .Page.Repeat(C_XLS_PAGE_FIRST_ROW, C_XLS_PAGE_LAST_ROW)
-                        SetPageHeader(intPage, lstData.Count)
-                    End If
-
-                    With lstData(intIdx)
-                        XlsxReport1.Cell("**得意先コード", 0, intLine).Value = .CD
-                        XlsxReport1.Cell("**得意先名", 0, intLine).Value = Trim(.NM1 & " " & .NM2)
-                        XlsxReport1.Cell("**略称", 0, intLine).Value = .RM
-                        XlsxReport1.Cell("**郵便番号", 0, intLine).Value = .POST_NO
-                        XlsxReport1.Cell("**住所", 0, intLine).Value = Trim(.ADR1 & " " & .ADR2)
-                        XlsxReport1.Cell("**電話番号", 0, intLine).Value = .TELNO
-                        XlsxReport1.Cell("**FAX番号", 0, intLine).Value = .FAXNO
-                    End With
-                    intLine += 1
-                Next
-
-                .Page.End()
-                .Report.End()
-            End With
-
-            intRtn = 0
+            If blnExcel Then
+                FK01_WriteOpeLog("エクセル", "得意先コード: " & txtCd1.Text & " ～ " & txtCd2.Text)
+                If WriteExcel(frm.m_SelCol, dt, frm.m_FileName, strMsg) < 0 Then Exit Try
+            Else
+                FK01_WriteOpeLog("テキスト", "得意先コード: " & txtCd1.Text & " ～ " & txtCd2.Text)
+                If WriteText(frm.m_SelCol, dt, frm.m_FileName, frm.m_ColTitle, frm.m_Kugiri, frm.m_Kakomi, strMsg) < 0 Then Exit Try
+            End If
+            MessageBox.Show("出力しました", MDL_M32_Main.C_MSGBOX_TITLE, MessageBoxButtons.OK)
 
         Catch ex As Exception
-            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & New StackTrace().GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & New StackTrace().GetFrame(0).GetMethod.Name
+            strMsg = ex.Message & vbCrLf & vbCrLf & "FRM_M32_002" & vbCrLf & "btnExcel_Click"
         Finally
-            If intRtn = -255 Then
-                Try
-                    XlsxReport1.Report.End()
-                Catch ex As Exception
-                End Try
+            If frm IsNot Nothing Then frm.Dispose()
+            If strMsg <> "" Then
+                MessageBox.Show(strMsg, MDL_M32_Main.C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
-        Return intRtn
-    End Function
-
-    ''' <summary>最初のページを始めて見出しを書く</summary>
-    Private Sub StartPage(ByVal PI_Page As Integer, ByVal PI_Count As Integer)
-        XlsxReport1.Page.Start(C_XLS_SHEET_NM, CStr(PI_Page))
-        XlsxReport1.Page.Repeat(C_XLS_PAGE_FIRST_ROW, C_XLS_PAGE_LAST_ROW)
-        SetPageHeader(PI_Page, PI_Count)
     End Sub
 
-    ''' <summary>ページの見出し（会社、出力日時、条件、ページ）</summary>
-    Private Sub SetPageHeader(ByVal PI_Page As Integer, ByVal PI_Count As Integer)
-        Dim intPages As Integer = Math.Max(1, (PI_Count + C_XLS_PAGE_MEISAI - 1) \ C_XLS_PAGE_MEISAI)
-        XlsxReport1.Cell("**会社", 0, 0).Value = FK01.gstrKaiCd & " " & FK01.gstrKaiRyk
-        XlsxReport1.Cell("**出力日時", 0, 0).Value = Now.ToString("yyyy/MM/dd HH:mm", Globalization.DateTimeFormatInfo.InvariantInfo)
-        XlsxReport1.Cell("**条件", 0, 0).Value = JokenText()
-        XlsxReport1.Cell("**ページ", 0, 0).Value = CStr(PI_Page) & " / " & CStr(intPages)
-    End Sub
-
-    ''' <summary>出力条件の表示</summary>
-    Private Function JokenText() As String
-        If txtTokskCd.Text.Trim = "" Then Return "得意先：全得意先"
-        Return "得意先：" & txtTokskCd.Text.Trim & " " & Trim(txtTokskCd.m_Nm1 & " " & txtTokskCd.m_Nm2)
-    End Function
-
-    ''' <summary>出力ファイル名（帳票名_商品コード_日時.拡張子）</summary>
-    Private Function OutFileNm(ByVal PI_Ext As String) As String
-        Dim strHin As String = If(txtTokskCd.Text.Trim = "", "全得意先", txtTokskCd.Text.Trim)
-        Return C_DOC_NM & "_" & strHin & "_" & Now.ToString("yyyyMMddHHmmss", Globalization.DateTimeFormatInfo.InvariantInfo) & PI_Ext
-    End Function
-
-    ''' <summary>出力先フォルダ（なければ作る）。作れなければ "" と PO_ErrMsg。</summary>
-    Private Function OutDir(ByRef PO_ErrMsg As String) As String
-        Dim strDir As String = Com05.ConvertFilePath(txtOutDir.Text.Trim)
-        PO_ErrMsg = ""
-        If strDir = "" Then
-            PO_ErrMsg = "出力先を指定してください"
-            Return ""
+    ''' <summary>得意先を選んだ列だけ、コード順に読む（0:正常 -255:エラー）</summary>
+    Public Function GetData(ByVal PI_Cols As List(Of MstDef.gtypMstListKoumoku), ByRef PO_Dt As DataTable, ByRef PO_ErrMsg As String) As Integer
+        Dim ds As New DataSet
+        Dim cols As New List(Of String)
+        For Each k As MstDef.gtypMstListKoumoku In PI_Cols
+            cols.Add(k.SqlColNm)
+        Next
+        Dim strSql As String = "SELECT " & String.Join(", ", cols) & " FROM M32_TOKSK WHERE KAISYA_CD = @p0"
+        If Trim(txtCd1.Text) <> "" Then strSql &= " AND TOKSK_CD >= @p1"
+        If Trim(txtCd2.Text) <> "" Then strSql &= " AND TOKSK_CD <= @p2"
+        strSql &= " ORDER BY TOKSK_CD"
+        If gcnnMain.ExecuteAdapter(strSql, ds, "TOKSK", gstrKaiCd, Trim(txtCd1.Text), Trim(txtCd2.Text)) <> Com01Def.Com01Err.Ok Then
+            PO_ErrMsg = gcnnMain.ErrorMessage
+            Return -255
         End If
-        Try
-            Directory.CreateDirectory(strDir)
-        Catch ex As Exception
-            PO_ErrMsg = "出力先のフォルダを作成できません。" & vbCrLf & "(" & txtOutDir.Text.Trim & ")" & vbCrLf & ex.Message
-            Return ""
-        End Try
-        Return strDir
-    End Function
-
-    ''' <summary>
-    ''' エクセル出力: the report saved as an .xlsx file in the output folder (PO_FilePath).
-    ''' </summary>
-    ''' <returns>0: 出力, 15: データなし, -255: エラー（PO_ErrMsg）</returns>
-    Private Function ExcelOut(ByRef PO_FilePath As String, ByRef PO_ErrMsg As String) As Integer
-        Dim intRtn As Integer
-        Dim strDir As String
-
-        PO_FilePath = ""
-        strDir = OutDir(PO_ErrMsg)
-        If strDir = "" Then Return -255
-
-        intRtn = MakeReport(PO_ErrMsg)
-        If intRtn <> 0 Then Return intRtn
-
-        Dim strPath As String = Path.Combine(strDir, OutFileNm(".xlsx"))
-        XlsxReport1.GetDocument(C_DOC_NM).SaveAs(strPath)
-        PO_FilePath = strPath
-        m_OutFilePath = strPath
+        PO_Dt = ds.Tables(0)
         Return 0
     End Function
 
-    ''' <summary>
-    ''' テキスト出力: one tab-separated line per customer (Shift_JIS, a heading line first) in a .txt
-    ''' file of the output folder (PO_FilePath).
-    ''' </summary>
-    ''' <returns>0: 出力, 15: データなし, -255: エラー（PO_ErrMsg）</returns>
-    Private Function TextOut(ByRef PO_FilePath As String, ByRef PO_ErrMsg As String) As Integer
-        Dim intRtn As Integer = -255
-        Dim lstData As List(Of CLS_M32_Toksk.gtypToksk) = Nothing
-        Dim strDir As String
-
+    Private Function WriteText(ByVal PI_Cols As List(Of MstDef.gtypMstListKoumoku), ByVal PI_Dt As DataTable, ByVal PI_File As String,
+                               ByVal PI_ColTitle As Boolean, ByVal PI_Kugiri As String, ByVal PI_Kakomi As String, ByRef PO_ErrMsg As String) As Integer
         Try
-            PO_FilePath = ""
-            strDir = OutDir(PO_ErrMsg)
-            If strDir = "" Then Exit Try
-
-            intRtn = GetData(lstData, PO_ErrMsg)
-            If intRtn <> 0 Then Exit Try
-            intRtn = -255
-
-            Dim strPath As String = Path.Combine(strDir, OutFileNm(".txt"))
-            Using objWrite As New StreamWriter(strPath, False, Encoding.GetEncoding("shift_jis"))
-                objWrite.WriteLine(String.Join(vbTab, New String() {"得意先コード", "得意先名１", "得意先名２", "略称", "郵便番号", "住所１", "住所２", "電話番号", "FAX番号"}))
-                For Each typ As CLS_M32_Toksk.gtypToksk In lstData
-                    objWrite.WriteLine(String.Join(vbTab, New String() {
-                        typ.CD, TxtField(typ.NM1), TxtField(typ.NM2), TxtField(typ.RM), TxtField(typ.POST_NO),
-                        TxtField(typ.ADR1), TxtField(typ.ADR2), TxtField(typ.TELNO), TxtField(typ.FAXNO)}))
+            Using w As New StreamWriter(PI_File, False, System.Text.Encoding.GetEncoding("shift_jis"))
+                If PI_ColTitle Then
+                    w.WriteLine(String.Join(PI_Kugiri, PI_Cols.Select(Function(k) PI_Kakomi & k.JpnColNm & PI_Kakomi)))
+                End If
+                For Each row As DataRow In PI_Dt.Rows
+                    w.WriteLine(String.Join(PI_Kugiri, PI_Cols.Select(Function(k) PI_Kakomi & Trim(CStr(row(k.SqlColNm))) & PI_Kakomi)))
                 Next
             End Using
-
-            PO_FilePath = strPath
-            m_OutFilePath = strPath
-            intRtn = 0
-
+            Return 0
         Catch ex As Exception
-            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & New StackTrace().GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & New StackTrace().GetFrame(0).GetMethod.Name
+            PO_ErrMsg = "ファイルの出力に失敗しました" & vbCrLf & ex.Message
+            Return -255
         End Try
-        Return intRtn
     End Function
 
-    ''' <summary>テキストの１項目（タブと改行は空白に）</summary>
-    Private Shared Function TxtField(ByVal PI_Value As String) As String
-        Return If(PI_Value, "").Replace(vbTab, " ").Replace(vbCr, " ").Replace(vbLf, " ")
+    Private Function WriteExcel(ByVal PI_Cols As List(Of MstDef.gtypMstListKoumoku), ByVal PI_Dt As DataTable, ByVal PI_File As String, ByRef PO_ErrMsg As String) As Integer
+        Try
+            If File.Exists(PI_File) Then File.Delete(PI_File)
+            Using pkg As New OfficeOpenXml.ExcelPackage(New FileInfo(PI_File))
+                Dim ws As OfficeOpenXml.ExcelWorksheet = pkg.Workbook.Worksheets.Add("得意先")
+                For c As Integer = 0 To PI_Cols.Count - 1
+                    ws.Cells(1, c + 1).Value = PI_Cols(c).JpnColNm
+                Next
+                For r As Integer = 0 To PI_Dt.Rows.Count - 1
+                    For c As Integer = 0 To PI_Cols.Count - 1
+                        Dim v As Object = PI_Dt.Rows(r)(PI_Cols(c).SqlColNm)
+                        ws.Cells(r + 2, c + 1).Value = If(TypeOf v Is String, Trim(CStr(v)), v)
+                    Next
+                Next
+                pkg.Save()
+            End Using
+            Return 0
+        Catch ex As Exception
+            PO_ErrMsg = "ファイルの出力に失敗しました" & vbCrLf & ex.Message
+            Return -255
+        End Try
     End Function
 
 End Class
