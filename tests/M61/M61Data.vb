@@ -13,11 +13,14 @@ Namespace M61
         Public Const HinRit As String = "T61B"
         Public Const HinNone As String = "T61C"
 
+        ''' <summary>The set without a product code as the tests found it (db/data.sql's), put back by PutBack.</summary>
+        Private m_found As DataTable
+
         Public Sub Seed()
             M61Env.Init()
             Dim kai As String = TestEnv.KaiCd
-            Exec("DELETE FROM M61_KIKAN_TNK WHERE KAISYA_CD = @p0 AND HIN_CD IN (@p1, @p2, @p3, '')", kai, HinTnk, HinRit, HinNone)
-            Exec("DELETE FROM M52_HIN WHERE KAISYA_CD = @p0 AND HIN_CD IN (@p1, @p2, @p3)", kai, HinTnk, HinRit, HinNone)
+            If m_found Is Nothing Then m_found = Query("SELECT * FROM M61_KIKAN_TNK WHERE KAISYA_CD = @p0 AND HIN_CD = ''", kai)
+            Clear()
             Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = @p1", kai, FK01.gstrTanmatu)
 
             Exec("INSERT INTO M01_KAZEI_HD (KAZEI, KAZEI_NM, KAZEI_RM, ZEIBUN, SIYO_KBN) SELECT '110', N'課税売上（標準10%）', N'標準10%', 1, 1" &
@@ -51,6 +54,20 @@ Namespace M61
             Exec("INSERT INTO M61_KIKAN_TNK (KAISYA_CD, HIN_CD, KIKAN_TNK_FL, LINE_NO, KIKAN_NM, TO_MON, TO_DAY, KAKERIT, TNK_NUKI, TNK_KOMI, INPMAN, CNTER)" &
                  " VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9, @p10, 0)",
                  TestEnv.KaiCd, PI_Hin, PI_Fl, PI_LineNo, PI_Nm, PI_Mon, PI_Day, PI_Rit, PI_Nuki, PI_Komi, TestEnv.InpMan)
+        End Sub
+
+        Private Sub Clear()
+            Exec("DELETE FROM M61_KIKAN_TNK WHERE KAISYA_CD = @p0 AND HIN_CD IN (@p1, @p2, @p3, '')", TestEnv.KaiCd, HinTnk, HinRit, HinNone)
+            Exec("DELETE FROM M52_HIN WHERE KAISYA_CD = @p0 AND HIN_CD IN (@p1, @p2, @p3)", TestEnv.KaiCd, HinTnk, HinRit, HinNone)
+        End Sub
+
+        ''' <summary>After a test that seeded: its products out, the set without a product code as found.</summary>
+        Public Sub PutBack()
+            If m_found Is Nothing Then Return
+            Clear()
+            For Each dr As DataRow In m_found.Rows
+                AddRow("", CInt(dr("KIKAN_TNK_FL")), CInt(dr("LINE_NO")), CStr(dr("KIKAN_NM")), CInt(dr("TO_MON")), CInt(dr("TO_DAY")), CDec(dr("KAKERIT")), CDec(dr("TNK_NUKI")), CDec(dr("TNK_KOMI")))
+            Next
         End Sub
 
         ''' <summary>The saved periods of a product as "line:name:mon/day" joined by spaces, in line order.</summary>

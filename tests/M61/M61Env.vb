@@ -59,9 +59,10 @@ Namespace M61
             m_ready = True
         End Sub
 
-        ''' <summary>Gives the program id back as the test found it (other tests read the globals).</summary>
+        ''' <summary>Gives the program id and the rows back as the test found them (other tests read both).</summary>
         Public Sub Leave(ByVal PI_PgID As String)
             FK01.gstrPgID = PI_PgID
+            M61Data.PutBack()
         End Sub
 
     End Module
