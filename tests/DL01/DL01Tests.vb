@@ -176,7 +176,7 @@ Namespace DL01
                                SlipEnv.Close(f)
                            End Using
                        Finally
-                           SlipEnv.ReleasePrinter()
+                           PrinterStandin.Release()
                        End Try
                    End Sub)
             Assert.Equal(2, docs.Count)

@@ -166,7 +166,7 @@ Namespace DL11
                                SlipEnv.Close(f)
                            End Using
                        Finally
-                           SlipEnv.ReleasePrinter()
+                           PrinterStandin.Release()
                        End Try
                    End Sub)
             Assert.Equal(2, docs.Count)
@@ -240,7 +240,7 @@ Namespace DL11
                                SlipEnv.Close(f)
                            End Using
                        Finally
-                           SlipEnv.ReleasePrinter()
+                           PrinterStandin.Release()
                        End Try
                    End Sub)
             Dim chobo As DataTable = TestEnv.Query("SELECT USER_NAME, PG_ID, PG_NM, DATA_NO, DEN_NO, FILE_NAME FROM WR_CHOBO WHERE PG_NM = N'納品書'")

@@ -62,20 +62,6 @@ Public Module SlipEnv
         End Using
     End Sub
 
-    ''' <summary>
-    ''' Gives back the print-server stand-in's printer (PrinterStandin.Release) and the printer that
-    ''' Mono's printing keeps from it (its default and installed list), so that the tests after
-    ''' see this machine as it is (no printer) and not a printer that is gone.
-    ''' </summary>
-    Public Sub ReleasePrinter()
-        PrinterStandin.Release()
-        Dim tp As Type = GetType(System.Drawing.Printing.PrinterSettings).Assembly.GetType("System.Drawing.Printing.PrintingServicesUnix")
-        If tp Is Nothing Then Exit Sub
-        Const bf As Reflection.BindingFlags = Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic
-        tp.GetField("default_printer", bf)?.SetValue(Nothing, "")
-        TryCast(tp.GetField("installed_printers", bf)?.GetValue(Nothing), Hashtable)?.Clear()
-    End Sub
-
     ''' <summary>Shows PI_Form on the tests' UI thread and waits until it is up.</summary>
     Public Sub Show(ByVal PI_Form As Form)
         PI_Form.Show()
