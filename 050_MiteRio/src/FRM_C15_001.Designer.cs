@@ -536,7 +536,7 @@ namespace MiteRio
             this.txtDummy.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft;
             this.txtDummy.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.Character;
             this.txtDummy.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtDummy.HighlightText = true;
+            this.txtDummy.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
             this.txtDummy.Location = new System.Drawing.Point(414, 4);
             this.txtDummy.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
             this.txtDummy.Name = "txtDummy";
@@ -780,7 +780,7 @@ namespace MiteRio
             this.txtItiranStr.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft;
             this.txtItiranStr.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.Character;
             this.txtItiranStr.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtItiranStr.HighlightText = true;
+            this.txtItiranStr.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
             this.txtItiranStr.Location = new System.Drawing.Point(270, 4);
             this.txtItiranStr.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
             this.txtItiranStr.Name = "txtItiranStr";
@@ -793,7 +793,7 @@ namespace MiteRio
             this.txtItiranNum.BorderStyle = System.Windows.Forms.BorderStyle.None;
             this.txtItiranNum.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft;
             this.txtItiranNum.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtItiranNum.HighlightText = true;
+            this.txtItiranNum.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
             this.txtItiranNum.ImeMode = System.Windows.Forms.ImeMode.Disable;
             this.txtItiranNum.Location = new System.Drawing.Point(25, 30);
             this.txtItiranNum.Name = "txtItiranNum";
@@ -830,7 +830,7 @@ namespace MiteRio
             this.txtItiranMstCd.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.Character;
             this.txtItiranMstCd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtItiranMstCd.Format = "Aa9#";
-            this.txtItiranMstCd.HighlightText = true;
+            this.txtItiranMstCd.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
             this.txtItiranMstCd.ImeMode = System.Windows.Forms.ImeMode.Disable;
             this.txtItiranMstCd.Location = new System.Drawing.Point(34, 61);
             this.txtItiranMstCd.MaxLength = 14;
@@ -910,7 +910,7 @@ namespace MiteRio
             this.txtBUGYO_21_WAREKI_HOSEI.Fields.IntegerPart.GroupSeparator = '\0';
             this.txtBUGYO_21_WAREKI_HOSEI.Fields.IntegerPart.MinDigits = 1;
             this.txtBUGYO_21_WAREKI_HOSEI.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtBUGYO_21_WAREKI_HOSEI.HighlightText = true;
+            this.txtBUGYO_21_WAREKI_HOSEI.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
             this.txtBUGYO_21_WAREKI_HOSEI.Location = new System.Drawing.Point(141, 15);
             this.txtBUGYO_21_WAREKI_HOSEI.Name = "txtBUGYO_21_WAREKI_HOSEI";
             this.txtBUGYO_21_WAREKI_HOSEI.orgDisableArrowKeys = false;
@@ -966,7 +966,7 @@ namespace MiteRio
             this.txtBUGYO_I_KETA_DENNO.Fields.IntegerPart.GroupSeparator = '\0';
             this.txtBUGYO_I_KETA_DENNO.Fields.IntegerPart.MinDigits = 1;
             this.txtBUGYO_I_KETA_DENNO.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtBUGYO_I_KETA_DENNO.HighlightText = true;
+            this.txtBUGYO_I_KETA_DENNO.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
             this.txtBUGYO_I_KETA_DENNO.Location = new System.Drawing.Point(167, 95);
             this.txtBUGYO_I_KETA_DENNO.Name = "txtBUGYO_I_KETA_DENNO";
             this.txtBUGYO_I_KETA_DENNO.orgDisableArrowKeys = false;
@@ -1018,7 +1018,7 @@ namespace MiteRio
             this.txtBUGYO_I_KETA_KMK_CD.Fields.IntegerPart.GroupSeparator = '\0';
             this.txtBUGYO_I_KETA_KMK_CD.Fields.IntegerPart.MinDigits = 1;
             this.txtBUGYO_I_KETA_KMK_CD.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtBUGYO_I_KETA_KMK_CD.HighlightText = true;
+            this.txtBUGYO_I_KETA_KMK_CD.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
             this.txtBUGYO_I_KETA_KMK_CD.Location = new System.Drawing.Point(167, 4);
             this.txtBUGYO_I_KETA_KMK_CD.Name = "txtBUGYO_I_KETA_KMK_CD";
             this.txtBUGYO_I_KETA_KMK_CD.orgDisableArrowKeys = false;
@@ -1042,7 +1042,7 @@ namespace MiteRio
             this.txtBUGYO_I_KETA_TORSK_CD.Fields.IntegerPart.GroupSeparator = '\0';
             this.txtBUGYO_I_KETA_TORSK_CD.Fields.IntegerPart.MinDigits = 1;
             this.txtBUGYO_I_KETA_TORSK_CD.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtBUGYO_I_KETA_TORSK_CD.HighlightText = true;
+            this.txtBUGYO_I_KETA_TORSK_CD.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
             this.txtBUGYO_I_KETA_TORSK_CD.Location = new System.Drawing.Point(167, 72);
             this.txtBUGYO_I_KETA_TORSK_CD.Name = "txtBUGYO_I_KETA_TORSK_CD";
             this.txtBUGYO_I_KETA_TORSK_CD.orgDisableArrowKeys = false;
@@ -1104,7 +1104,7 @@ namespace MiteRio
             this.txtBUGYO_I_KETA_HJO_CD.Fields.IntegerPart.GroupSeparator = '\0';
             this.txtBUGYO_I_KETA_HJO_CD.Fields.IntegerPart.MinDigits = 1;
             this.txtBUGYO_I_KETA_HJO_CD.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtBUGYO_I_KETA_HJO_CD.HighlightText = true;
+            this.txtBUGYO_I_KETA_HJO_CD.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
             this.txtBUGYO_I_KETA_HJO_CD.Location = new System.Drawing.Point(167, 26);
             this.txtBUGYO_I_KETA_HJO_CD.Name = "txtBUGYO_I_KETA_HJO_CD";
             this.txtBUGYO_I_KETA_HJO_CD.orgDisableArrowKeys = false;
@@ -1128,7 +1128,7 @@ namespace MiteRio
             this.txtBUGYO_I_KETA_BMN_CD.Fields.IntegerPart.GroupSeparator = '\0';
             this.txtBUGYO_I_KETA_BMN_CD.Fields.IntegerPart.MinDigits = 1;
             this.txtBUGYO_I_KETA_BMN_CD.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtBUGYO_I_KETA_BMN_CD.HighlightText = true;
+            this.txtBUGYO_I_KETA_BMN_CD.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
             this.txtBUGYO_I_KETA_BMN_CD.Location = new System.Drawing.Point(167, 49);
             this.txtBUGYO_I_KETA_BMN_CD.Name = "txtBUGYO_I_KETA_BMN_CD";
             this.txtBUGYO_I_KETA_BMN_CD.orgDisableArrowKeys = false;
@@ -1413,7 +1413,7 @@ namespace MiteRio
             this.txtOpelogSaveMo.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.Character;
             this.txtOpelogSaveMo.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtOpelogSaveMo.Format = "9";
-            this.txtOpelogSaveMo.HighlightText = true;
+            this.txtOpelogSaveMo.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
             this.txtOpelogSaveMo.Location = new System.Drawing.Point(212, 113);
             this.txtOpelogSaveMo.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
             this.txtOpelogSaveMo.Name = "txtOpelogSaveMo";
@@ -1451,7 +1451,7 @@ namespace MiteRio
             this.txtFAQ_UserId.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.Character;
             this.txtFAQ_UserId.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtFAQ_UserId.Format = "H";
-            this.txtFAQ_UserId.HighlightText = true;
+            this.txtFAQ_UserId.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
             this.txtFAQ_UserId.Location = new System.Drawing.Point(212, 184);
             this.txtFAQ_UserId.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
             this.txtFAQ_UserId.Name = "txtFAQ_UserId";
@@ -1468,7 +1468,7 @@ namespace MiteRio
             this.txtFAQ_VerNo.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.Character;
             this.txtFAQ_VerNo.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtFAQ_VerNo.Format = "9";
-            this.txtFAQ_VerNo.HighlightText = true;
+            this.txtFAQ_VerNo.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
             this.txtFAQ_VerNo.Location = new System.Drawing.Point(212, 162);
             this.txtFAQ_VerNo.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
             this.txtFAQ_VerNo.Name = "txtFAQ_VerNo";
@@ -1856,7 +1856,7 @@ namespace MiteRio
             this.txtNykNebiDenku_Rm_2.DropDown.AllowDrop = false;
             this.txtNykNebiDenku_Rm_2.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.Character;
             this.txtNykNebiDenku_Rm_2.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtNykNebiDenku_Rm_2.HighlightText = true;
+            this.txtNykNebiDenku_Rm_2.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
             this.txtNykNebiDenku_Rm_2.ImeMode = System.Windows.Forms.ImeMode.Hiragana;
             this.txtNykNebiDenku_Rm_2.Location = new System.Drawing.Point(256, 44);
             this.txtNykNebiDenku_Rm_2.MaxLength = 6;
@@ -1884,7 +1884,7 @@ namespace MiteRio
             this.txtNykNebiDenku_Rm_1.DropDown.AllowDrop = false;
             this.txtNykNebiDenku_Rm_1.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.Character;
             this.txtNykNebiDenku_Rm_1.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtNykNebiDenku_Rm_1.HighlightText = true;
+            this.txtNykNebiDenku_Rm_1.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
             this.txtNykNebiDenku_Rm_1.ImeMode = System.Windows.Forms.ImeMode.Hiragana;
             this.txtNykNebiDenku_Rm_1.Location = new System.Drawing.Point(256, 22);
             this.txtNykNebiDenku_Rm_1.MaxLength = 6;
@@ -1957,7 +1957,7 @@ namespace MiteRio
             this.txtNykFuriDenku_Rm_2.DropDown.AllowDrop = false;
             this.txtNykFuriDenku_Rm_2.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.Character;
             this.txtNykFuriDenku_Rm_2.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtNykFuriDenku_Rm_2.HighlightText = true;
+            this.txtNykFuriDenku_Rm_2.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
             this.txtNykFuriDenku_Rm_2.ImeMode = System.Windows.Forms.ImeMode.Hiragana;
             this.txtNykFuriDenku_Rm_2.Location = new System.Drawing.Point(256, 44);
             this.txtNykFuriDenku_Rm_2.MaxLength = 6;
@@ -1995,7 +1995,7 @@ namespace MiteRio
             this.txtNykFuriDenku_Rm_1.DropDown.AllowDrop = false;
             this.txtNykFuriDenku_Rm_1.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.Character;
             this.txtNykFuriDenku_Rm_1.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtNykFuriDenku_Rm_1.HighlightText = true;
+            this.txtNykFuriDenku_Rm_1.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
             this.txtNykFuriDenku_Rm_1.ImeMode = System.Windows.Forms.ImeMode.Hiragana;
             this.txtNykFuriDenku_Rm_1.Location = new System.Drawing.Point(256, 22);
             this.txtNykFuriDenku_Rm_1.MaxLength = 6;
@@ -2041,7 +2041,7 @@ namespace MiteRio
             this.txtWEB_REPORT_OP_DBUserNm.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.Character;
             this.txtWEB_REPORT_OP_DBUserNm.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtWEB_REPORT_OP_DBUserNm.Format = "Aa9#";
-            this.txtWEB_REPORT_OP_DBUserNm.HighlightText = true;
+            this.txtWEB_REPORT_OP_DBUserNm.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
             this.txtWEB_REPORT_OP_DBUserNm.Location = new System.Drawing.Point(212, 344);
             this.txtWEB_REPORT_OP_DBUserNm.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
             this.txtWEB_REPORT_OP_DBUserNm.Name = "txtWEB_REPORT_OP_DBUserNm";
@@ -2078,7 +2078,7 @@ namespace MiteRio
             this.txtWEB_REPORT_OP_DBNm.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.Character;
             this.txtWEB_REPORT_OP_DBNm.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtWEB_REPORT_OP_DBNm.Format = "Aa9#";
-            this.txtWEB_REPORT_OP_DBNm.HighlightText = true;
+            this.txtWEB_REPORT_OP_DBNm.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
             this.txtWEB_REPORT_OP_DBNm.Location = new System.Drawing.Point(212, 321);
             this.txtWEB_REPORT_OP_DBNm.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
             this.txtWEB_REPORT_OP_DBNm.Name = "txtWEB_REPORT_OP_DBNm";
@@ -2115,7 +2115,7 @@ namespace MiteRio
             this.txtWEB_REPORT_OP_ServerNm.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.Character;
             this.txtWEB_REPORT_OP_ServerNm.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtWEB_REPORT_OP_ServerNm.Format = "Aa9#";
-            this.txtWEB_REPORT_OP_ServerNm.HighlightText = true;
+            this.txtWEB_REPORT_OP_ServerNm.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
             this.txtWEB_REPORT_OP_ServerNm.Location = new System.Drawing.Point(212, 298);
             this.txtWEB_REPORT_OP_ServerNm.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
             this.txtWEB_REPORT_OP_ServerNm.Name = "txtWEB_REPORT_OP_ServerNm";
@@ -2152,7 +2152,7 @@ namespace MiteRio
             this.txtWEB_REPORT_OP_KeiyakuId.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.Character;
             this.txtWEB_REPORT_OP_KeiyakuId.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtWEB_REPORT_OP_KeiyakuId.Format = "Aa9";
-            this.txtWEB_REPORT_OP_KeiyakuId.HighlightText = true;
+            this.txtWEB_REPORT_OP_KeiyakuId.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
             this.txtWEB_REPORT_OP_KeiyakuId.Location = new System.Drawing.Point(212, 275);
             this.txtWEB_REPORT_OP_KeiyakuId.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
             this.txtWEB_REPORT_OP_KeiyakuId.Name = "txtWEB_REPORT_OP_KeiyakuId";
