@@ -129,8 +129,6 @@ namespace MiteRio
         internal System.Windows.Forms.Label lblWEB_REPORT_OPTION;
         internal MiteRio.Ctl_GcColorCombo cboWEB_REPORT_OPTION;
         internal System.Windows.Forms.Label lblTitleWEB_REPORT_OPTION;
-        internal System.Drawing.SizeF AutoScaleDimensions;
-        internal System.Drawing.Size ClientSize;
 
         public FRM_C15_001()
         {
