@@ -1,0 +1,42 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports MiteRio
+Imports Xunit
+
+Namespace LU10
+
+    ''' <summary>
+    ''' 請求締切 (LU10): only the designer piece of its screen is in the first commit; the screen opens
+    ''' as its start opens it, with its controls, and F12 closes it (back to the menu).
+    ''' </summary>
+    Public Class LU10Tests
+
+        <Fact>
+        Public Sub Screen_OpensWithItsControlsAndF12ClosesIt()
+            Dim saved = TestEnv.SaveGlobals()
+            Try
+                TestEnv.SetStartValues("TLU10", "PCTLU10", "LU10", TestEnv.BinDir, Path.Combine(Path.GetTempPath(), "MiteRio.Tests.LU10." & Process.GetCurrentProcess().Id))
+                FK01.gcnnMain = TestEnv.Db
+                TestEnv.ReadCompany()
+                Ui.Run(Sub()
+                           Using drv As New ModalDriver
+                               Dim frm As New FRM_LU10_001
+                               frm.Show()
+                               Ui.Pump(Function() frm.Visible AndAlso frm.IsHandleCreated, 10000, "the screen to show")
+                               Assert.Equal("請求締切", frm.lblFrmTitle.Text)
+                               Assert.Equal("実行", frm.btnF5.Text)
+                               Assert.NotNull(Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spd1"))
+                               Ui.PressKey(frm, Keys.F12)
+                               Ui.Pump(Function() frm.IsDisposed OrElse Not frm.Visible, 10000, "F12 to close the screen")
+                               drv.Check()
+                               Assert.Equal("", drv.AllMessages())
+                           End Using
+                       End Sub)
+            Finally
+                TestEnv.RestoreGlobals(saved)
+            End Try
+        End Sub
+
+    End Class
+
+End Namespace
