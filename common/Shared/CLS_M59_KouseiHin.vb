@@ -247,6 +247,7 @@ Public Class CLS_M59_KouseiHin
             ' row from the component alone.
             KouseiStructBd.KANSEIHIN_CD = CStr(.Item("KANSEIHIN_CD"))
             KouseiStructBd.KOUSEIHIN_FL = CInt(.Item("KOUSEIHIN_FL"))
+            KouseiStructBd.LINE_NO = CInt(.Item("LINE_NO"))
             KouseiStructBd.HIN_CD = CStr(.Item("HIN_CD"))
             KouseiStructBd.HIN_NM = CStr(.Item("HIN_NM"))
             KouseiStructBd.HIN_NM2 = CStr(.Item("HIN_NM2"))
