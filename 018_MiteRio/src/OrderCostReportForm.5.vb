@@ -14,9 +14,9 @@ Partial Public Class OrderCostReportForm
     ''' </summary>
     Private Const C_JYU_EXENAME As String = "SeldaFen_D06.exe"
 
-    Private Const C_URI_EXENAME As String = "SeldaFen_D11.exe"
+    Private Const C_URI_EXENAME As String = "FkHb_D11.exe"
 
-    Private Const C_SIR_EXENAME As String = "SeldaFen_D31.exe"
+    Private Const C_SIR_EXENAME As String = "FkHb_D31.exe"
 
 
     '出力シート名

@@ -108,9 +108,9 @@ Public Class FRM_LU05_001
     ''' for launching.
     ''' </summary>
     Private Const C_URI_PGID As String = "D11"
-    Private Const C_URI_EXENAME As String = "SeldaFen_D11.exe"
+    Private Const C_URI_EXENAME As String = "FkHb_D11.exe"
     Private Const C_HEN_PGID As String = "D13"
-    Private Const C_HEN_EXENAME As String = "SeldaFen_D13.exe"
+    Private Const C_HEN_EXENAME As String = "FkHb_D13.exe"
 
     Private Const C_XLS_SHEET_NM_HEN As String = "返却一覧表"
     Public Const C_XLS_CONVERT_FILENM As String = "\SeldaFen_HenkanMacro.xlsm"

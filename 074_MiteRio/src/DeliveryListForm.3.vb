@@ -401,15 +401,15 @@ Partial Public Class DeliveryListForm
             ElseIf wkDENBNR = "5" Then   'from ｶｰｿﾙ.伝票分類 "5" 売上入力 
                 wkKokyaku = C_URI_PGID
                 wkSyouhin = "売上"
-                wkEXEName = "SeldaFen_D11.exe"
+                wkEXEName = "FkHb_D11.exe"
             ElseIf wkDENBNR = "0" Then    'from ｶｰｿﾙ.伝票分類 "0" 発注入力
                 wkKokyaku = C_HTU_PGID
                 wkSyouhin = "発注"
-                wkEXEName = "SeldaFen_D21.exe"
+                wkEXEName = "FkHb_D21.exe"
             ElseIf wkDENBNR = "1" Then   'from ｶｰｿﾙ.伝票分類 "1" 仕入入力
                 wkKokyaku = C_URI_PGID
                 wkSyouhin = "仕入"
-                wkEXEName = "SeldaFen_D31.exe"
+                wkEXEName = "FkHb_D31.exe"
             End If
             wkRtn = FK01_GetKengen(wkKokyaku, gstrInpMan, wkKengen, wkMsgTxt)
             If wkRtn <> 0 Then

@@ -203,6 +203,26 @@ Namespace LG02
         End Sub
 
         <Fact>
+        Public Sub SlipDoubleClick_StartsSalesEntryOnTheSlip()
+            ' 売上入力 is started by the name that the build gives it, from the program folder (here the test's own).
+            Dim exeDir As String = ListPrograms.SlipProgram("FkHb_D11.exe")
+            Ui.Run(Sub()
+                       LG02Data.Seed()
+                       Using s As New LG02Screen
+                           s.Search(LG02Data.Day(1), LG02Data.Day(10))
+                           Dim binDir As String = FK01.gstrExeDirNm
+                           FK01.gstrExeDirNm = exeDir
+                           Try
+                               Ui.CallPrivate(s.Form, "spdSub_CellDoubleClick", s.Grid, New FarPoint.Win.Spread.CellClickEventArgs(Nothing, 3, 9, 0, 0, MouseButtons.Left, False, False))
+                               Assert.Equal("0001 9999 " & FK01.gstrTanmatu & " " & FK01.gstrTanmatuName & " 0 即時修正 " & LG02Data.UriNo, ListPrograms.SlipProgramArgs(exeDir))
+                           Finally
+                               FK01.gstrExeDirNm = binDir
+                           End Try
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub Map_ShowsTheRowsAddress()
             Ui.Run(Sub()
                        LG02Data.Seed()

@@ -1,4 +1,5 @@
 Imports MiteRio
+Imports Xunit
 
 Namespace LU05
 
@@ -25,7 +26,30 @@ Namespace LU05
         Protected Overrides ReadOnly Property Slip As String = "48"
         Protected Overrides ReadOnly Property PartnerRm As String = "横浜建機"
         Protected Overrides ReadOnly Property SlipPgID As String = "D11"
-        Protected Overrides ReadOnly Property SlipExe As String = "SeldaFen_D11.exe"
+        Protected Overrides ReadOnly Property SlipExe As String = "FkHb_D11.exe"
+
+        <Xunit.Fact>
+        Public Sub DrillDown_OnAReturnedLine_StartsReturnEntry()
+            Dim exeDir As String = ListPrograms.SlipProgram("FkHb_D13.exe")
+            Ui.Run(Sub()
+                       Using s As New LU05Screen
+                           s.Dates("20261201", "20271231")
+                           s.Search()
+                           Dim tan As String = FK01.gstrTanmatu
+                           TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = @p1", TestEnv.KaiCd, tan)
+                           Dim cwd As String = Environment.CurrentDirectory
+                           Environment.CurrentDirectory = exeDir
+                           Try
+                               ' Row 1 is slip 4802, partly returned: 返却入力 on its sales line (DATA_NO 48002, SEQ 1).
+                               Ui.CallPrivate(s.Form, "spdMain_CellDoubleClick", s.Form, New FarPoint.Win.Spread.CellClickEventArgs(Nothing, 1, 2, 0, 0, MouseButtons.Left, False, False))
+                               Assert.Equal("0001 9999 " & tan & " " & FK01.gstrTanmatuName & " 0 即時修正 48002 1", ListPrograms.SlipProgramArgs(exeDir))
+                           Finally
+                               Environment.CurrentDirectory = cwd
+                               TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = @p1", TestEnv.KaiCd, tan)
+                           End Try
+                       End Using
+                   End Sub)
+        End Sub
 
     End Class
 

@@ -97,6 +97,36 @@ Namespace LU51
         End Sub
 
         <Fact>
+        Public Sub DrillDown_InTheSalesDetail_StartsSalesOrPurchaseEntryByTheColumn()
+            ' 売上入力 and 仕入入力 are started by the names that the build gives them, from the program folder.
+            Dim exeDir As String = ListPrograms.SlipProgram("FkHb_D11.exe")
+            ListPrograms.SlipProgram("FkHb_D31.exe")
+            Ui.Run(Sub()
+                       Using s As New LU51Screen
+                           s.Conditions("5101", "5102")
+                           LU51Screen.Joken("UriTiahi", True)
+                           s.Search("radJyuLineNoMeisai")
+                           Dim binDir As String = FK01.gstrExeDirNm
+                           FK01.gstrExeDirNm = exeDir
+                           Try
+                               ' Row 1 is line 5101-001: its sale 18101 (columns 0..7) and its purchase 18201 (8 on).
+                               For Each c As Integer In New Integer() {0, 8}
+                                   TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TLU51'", TestEnv.KaiCd)
+                                   File.Delete(Path.Combine(exeDir, "args.txt"))
+                                   Ui.CallPrivate(s.Form, "spdMain_CellDoubleClick", s.Form, New FarPoint.Win.Spread.CellClickEventArgs(Nothing, 1, c, 0, 0, MouseButtons.Left, False, False))
+                                   Assert.Equal("0001 9999 TLU51 PCLU51 0 即時修正 " & If(c = 0, "18101", "18201"), ListPrograms.SlipProgramArgs(exeDir))
+                                   Assert.Equal(If(c = 0, "D11", "D31"), CStr(TestEnv.Query("SELECT PG_ID FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TLU51'", TestEnv.KaiCd).Rows(0)(0)))
+                               Next
+                           Finally
+                               FK01.gstrExeDirNm = binDir
+                               TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TLU51'", TestEnv.KaiCd)
+                               LU51Screen.Joken("UriTiahi", False)
+                           End Try
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub Print_FillsTheTemplateAndPreviewsIt()
             Ui.Run(Sub()
                        Using s As New LU51Screen
