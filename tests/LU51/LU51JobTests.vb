@@ -155,6 +155,39 @@ Namespace LU51
         End Sub
 
         <Fact>
+        Public Sub Print_TheTwoDetailKinds_WriteEachLineInItsCells()
+            Ui.Run(Sub()
+                       Using s As New LU51Screen
+                           s.Conditions("5101", "5102")
+                           For Each kind As String In New String() {"radJyuLineNoMeisai", "radJyuNoMeisai"}
+                               s.Search(kind)
+                               For Each f As String In Directory.GetFiles(FK01.gstrMyTmpDirNm, "*.xlsx")
+                                   File.Delete(f)
+                               Next
+                               s.Driver.When(Of FRM_COM01_Preview)(Sub(pv) pv.ExcelOutDirect())
+                               s.Form.btnF10.PerformClick()
+                               Ui.PumpFor(100)
+                               s.Driver.Check()
+                               Assert.True(s.Driver.ScriptsDone, s.Driver.AllMessages())
+                               Dim files() As String = Directory.GetFiles(FK01.gstrMyTmpDirNm, "*.xlsx")
+                               Assert.Equal(1, files.Length)
+                               Using pkg As New ExcelPackage(New FileInfo(files(0)))
+                                   Dim ws As ExcelWorksheet = pkg.Workbook.Worksheets(1)
+                                   ' 5101 (its first line sold and bought in, a second line open), then 5102 below it.
+                                   Dim lineNo As Boolean = (kind = "radJyuLineNoMeisai")
+                                   Assert.Equal(If(lineNo, "5101-001", "5101"), ws.Cells("B9").Text)
+                                   Assert.Equal("10,000|2026/11/06|東京レンタル|6,000", ws.Cells("I9").Text & "|" & ws.Cells("J9").Text & "|" & ws.Cells("K9").Text & "|" & ws.Cells("O9").Text)
+                                   Assert.Equal(If(lineNo, "5101-002", "　ボールペン　黒"), ws.Cells(If(lineNo, "B12", "F10")).Text)
+                                   Assert.Equal(If(lineNo, "5102-001", "5102"), ws.Cells(If(lineNo, "B15", "B13")).Text)
+                                   ' The purchase side is set off by the medium rule at 伝票No's column.
+                                   Assert.Equal(Style.ExcelBorderStyle.Medium, ws.Cells("J9").Style.Border.Left.Style)
+                               End Using
+                           Next
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub Excel_WritesTheGridAsShown()
             Ui.Run(Sub()
                        Using s As New LU51Screen
