@@ -258,7 +258,10 @@ Partial Public Class FRM_D11_001
     Public Event AfterBgwKick As AfterBgwKickEventHandler
 
     'sleep導入
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
+    Private Sub Sleep(ByVal dwMilliseconds As Integer)
+        ' kernel32's Sleep is not there under Mono: the framework's own wait does the same.
+        Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 
 
 End Class

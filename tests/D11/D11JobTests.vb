@@ -395,6 +395,9 @@ Namespace D11
                                            If dt.Rows.Count > 0 Then pid = CInt(dt.Rows(0)(0))
                                            Return pid <> 0
                                        End Function, 60000, "FkHb_M52.exe to show its screen")
+                               ' D11 watched for M52's window on its worker and is usable again, with nothing to report.
+                               Ui.Pump(Function() s.Form.Enabled, 20000, "D11 to be enabled again")
+                               Assert.Equal("", s.Driver.AllMessages())
                            Finally
                                If pid <> 0 Then
                                    Try
@@ -405,6 +408,35 @@ Namespace D11
                                TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = @p1 AND PG_ID = 'M52'", TestEnv.KaiCd, FK01.gstrTanmatu)
                            End Try
                            Assert.NotEqual(0, pid)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub ProductSchedule_F3InTheQuantity_StartsLG01AndWaitsForItsWindow()
+            ' 商品予定表 (FkHb_LG01.exe) from the program folder, here one of the test's own.
+            Dim exeDir As String = ListPrograms.SlipProgram("FkHb_LG01.exe")
+            Ui.Run(Sub()
+                       D11Data.Seed()
+                       Dim binDir As String = FK01.gstrExeDirNm
+                       Using s As New D11Screen
+                           Try
+                               s.Enter("txtTokskCd", D11Data.Toksk)
+                               s.GoCell(0, "HIN_CD")
+                               s.TypeInCell(D11Data.Hin)
+                               s.GoCell(0, "SUR")
+                               FK01.gstrExeDirNm = exeDir
+                               Ui.PressKey(s.Editor, Keys.F3)
+                               Assert.StartsWith("0001 9999 TD11 PCD11 0 " & D11Data.Hin & " ", ListPrograms.SlipProgramArgs(exeDir))
+                               ' The screen stays disabled until LG01 records its window for this terminal.
+                               Ui.PumpFor(500)
+                               Assert.False(s.Form.Enabled)
+                               TestEnv.Exec("UPDATE C14_ACTIVE_PG SET HWND = 1 WHERE KAISYA_CD = @p0 AND TANID = @p1 AND PG_ID = 'LG01'", TestEnv.KaiCd, FK01.gstrTanmatu)
+                               Ui.Pump(Function() s.Form.Enabled, 20000, "D11 to be enabled again")
+                               Assert.Equal("", s.Driver.AllMessages())
+                           Finally
+                               FK01.gstrExeDirNm = binDir
+                           End Try
                        End Using
                    End Sub)
         End Sub
