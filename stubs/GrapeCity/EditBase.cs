@@ -4,6 +4,7 @@
 using System;
 using System.ComponentModel;
 using System.Drawing;
+using System.Reflection;
 using System.Text;
 using System.Windows.Forms;
 
@@ -217,17 +218,36 @@ namespace GrapeCity.Win.Editors
                 _dropButton.Parent?.Controls.Remove(_dropButton);
                 if (Parent != null && _showDropButton) Parent.Controls.Add(_dropButton);
             }
-            if (_dropButton.Parent == null) return;
             int w = Math.Min(17, Width / 2);
+            ApplyTextMargin(_showDropButton ? w + 2 : 0);
+            if (_dropButton.Parent == null) return;
             _dropButton.Bounds = new Rectangle(Right - w - 2, Top + 2, w, Math.Max(1, Height - 4));
             _dropButton.Visible = _showDropButton && Visible;
             _dropButton.BringToFront();
+        }
+
+        /// <summary>
+        /// Mono's TextBox lays its text out over its whole width and takes no margin setting: the
+        /// right margin of its text layout is widened by the button's width, so that the text (a
+        /// right-aligned number above all) is not drawn under the button.
+        /// </summary>
+        private void ApplyTextMargin(int extra)
+        {
+            const BindingFlags any = BindingFlags.NonPublic | BindingFlags.Public | BindingFlags.Instance;
+            object doc = typeof(TextBoxBase).GetField("document", any)?.GetValue(this);
+            FieldInfo margin = doc?.GetType().GetField("right_margin", any);
+            if (margin == null) return;
+            doc.GetType().GetMethod("UpdateMargins", any, null, Type.EmptyTypes, null)?.Invoke(doc, null);
+            margin.SetValue(doc, (int)margin.GetValue(doc) + extra);
+            doc.GetType().GetMethod("RecalculateAlignments", any, null, Type.EmptyTypes, null)?.Invoke(doc, null);
+            Invalidate();
         }
 
         protected override void OnParentChanged(EventArgs e) { base.OnParentChanged(e); PlaceDropButton(); }
         protected override void OnLocationChanged(EventArgs e) { base.OnLocationChanged(e); PlaceDropButton(); }
         protected override void OnSizeChanged(EventArgs e) { base.OnSizeChanged(e); PlaceDropButton(); }
         protected override void OnVisibleChanged(EventArgs e) { base.OnVisibleChanged(e); PlaceDropButton(); }
+        protected override void OnBorderStyleChanged(EventArgs e) { base.OnBorderStyleChanged(e); PlaceDropButton(); }
 
         protected override void Dispose(bool disposing)
         {

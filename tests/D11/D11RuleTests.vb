@@ -96,6 +96,26 @@ Namespace D11
         End Sub
 
         <Fact>
+        Public Sub FirstInputDate_RefusesAnEarlierSlipDate()
+            ' The check reads the operating setting again (C15_UNYO) before it runs.
+            Dim today As String = Date.Today.ToString("yyyyMMdd", Globalization.CultureInfo.InvariantCulture)
+            Dim was As String = CStr(TestEnv.Query("SELECT UNYO_VAL FROM C15_UNYO WHERE KAISYA_CD = @p0 AND PG_ID = '' AND TAN_CD = '' AND UNYO_KEY = 'INP_MIN_YMD'", TestEnv.KaiCd).Rows(0)(0))
+            TestEnv.Exec("UPDATE C15_UNYO SET UNYO_VAL = @p1 WHERE KAISYA_CD = @p0 AND PG_ID = '' AND TAN_CD = '' AND UNYO_KEY = 'INP_MIN_YMD'", TestEnv.KaiCd, today)
+            Try
+                SaveRefused(D11Data.Toksk, Sub(s)
+                                               OneLine(s)
+                                               Dim d As GrapeCity.Win.Editors.GcDate = CType(s.Txt("txtDenYmd"), GrapeCity.Win.Editors.GcDate)
+                                               d.Focus()
+                                               d.Value = Date.Today.AddDays(-1)
+                                           End Sub, "売上日には、入力可能年月日自(" & Date.Today.ToString("yyyy/MM/dd", Globalization.CultureInfo.InvariantCulture) & ")以降の日付のみ入力可能です。")
+            Finally
+                TestEnv.Exec("UPDATE C15_UNYO SET UNYO_VAL = @p1 WHERE KAISYA_CD = @p0 AND PG_ID = '' AND TAN_CD = '' AND UNYO_KEY = 'INP_MIN_YMD'", TestEnv.KaiCd, was)
+                Dim err As String = ""
+                FK01.FK01_GetUnyoInfoComm(err)
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub CopyDialog_RefusesAnEmptyOrUnknownCustomerAndPerSlipClosingWithTaxOnTheBill()
             Ui.Run(Sub()
                        D11Data.Seed()
