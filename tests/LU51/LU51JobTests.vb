@@ -97,6 +97,36 @@ Namespace LU51
         End Sub
 
         <Fact>
+        Public Sub DrillDown_InTheSalesDetail_StartsSalesOrPurchaseEntryByTheColumn()
+            ' 売上入力 and 仕入入力 are started by the names that the build gives them, from the program folder.
+            Dim exeDir As String = ListPrograms.SlipProgram("FkHb_D11.exe")
+            ListPrograms.SlipProgram("FkHb_D31.exe")
+            Ui.Run(Sub()
+                       Using s As New LU51Screen
+                           s.Conditions("5101", "5102")
+                           LU51Screen.Joken("UriTiahi", True)
+                           s.Search("radJyuLineNoMeisai")
+                           Dim binDir As String = FK01.gstrExeDirNm
+                           FK01.gstrExeDirNm = exeDir
+                           Try
+                               ' Row 1 is line 5101-001: its sale 18101 (columns 0..7) and its purchase 18201 (8 on).
+                               For Each c As Integer In New Integer() {0, 8}
+                                   TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TLU51'", TestEnv.KaiCd)
+                                   File.Delete(Path.Combine(exeDir, "args.txt"))
+                                   Ui.CallPrivate(s.Form, "spdMain_CellDoubleClick", s.Form, New FarPoint.Win.Spread.CellClickEventArgs(Nothing, 1, c, 0, 0, MouseButtons.Left, False, False))
+                                   Assert.Equal("0001 9999 TLU51 PCLU51 0 即時修正 " & If(c = 0, "18101", "18201"), ListPrograms.SlipProgramArgs(exeDir))
+                                   Assert.Equal(If(c = 0, "D11", "D31"), CStr(TestEnv.Query("SELECT PG_ID FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TLU51'", TestEnv.KaiCd).Rows(0)(0)))
+                               Next
+                           Finally
+                               FK01.gstrExeDirNm = binDir
+                               TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TLU51'", TestEnv.KaiCd)
+                               LU51Screen.Joken("UriTiahi", False)
+                           End Try
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub Print_FillsTheTemplateAndPreviewsIt()
             Ui.Run(Sub()
                        Using s As New LU51Screen
@@ -120,6 +150,39 @@ Namespace LU51
                                Assert.Equal("5102", ws.Cells("B9").Text)
                            End Using
                            Assert.True(TestEnv.Query("SELECT 1 FROM C16_OPERATION_LOG WHERE PG_ID = 'LU51' AND TANMATU = 'TLU51' AND SYORI = @p0", "印刷").Rows.Count > 0)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub Print_TheTwoDetailKinds_WriteEachLineInItsCells()
+            Ui.Run(Sub()
+                       Using s As New LU51Screen
+                           s.Conditions("5101", "5102")
+                           For Each kind As String In New String() {"radJyuLineNoMeisai", "radJyuNoMeisai"}
+                               s.Search(kind)
+                               For Each f As String In Directory.GetFiles(FK01.gstrMyTmpDirNm, "*.xlsx")
+                                   File.Delete(f)
+                               Next
+                               s.Driver.When(Of FRM_COM01_Preview)(Sub(pv) pv.ExcelOutDirect())
+                               s.Form.btnF10.PerformClick()
+                               Ui.PumpFor(100)
+                               s.Driver.Check()
+                               Assert.True(s.Driver.ScriptsDone, s.Driver.AllMessages())
+                               Dim files() As String = Directory.GetFiles(FK01.gstrMyTmpDirNm, "*.xlsx")
+                               Assert.Equal(1, files.Length)
+                               Using pkg As New ExcelPackage(New FileInfo(files(0)))
+                                   Dim ws As ExcelWorksheet = pkg.Workbook.Worksheets(1)
+                                   ' 5101 (its first line sold and bought in, a second line open), then 5102 below it.
+                                   Dim lineNo As Boolean = (kind = "radJyuLineNoMeisai")
+                                   Assert.Equal(If(lineNo, "5101-001", "5101"), ws.Cells("B9").Text)
+                                   Assert.Equal("10,000|2026/11/06|東京レンタル|6,000", ws.Cells("I9").Text & "|" & ws.Cells("J9").Text & "|" & ws.Cells("K9").Text & "|" & ws.Cells("O9").Text)
+                                   Assert.Equal(If(lineNo, "5101-002", "　ボールペン　黒"), ws.Cells(If(lineNo, "B12", "F10")).Text)
+                                   Assert.Equal(If(lineNo, "5102-001", "5102"), ws.Cells(If(lineNo, "B15", "B13")).Text)
+                                   ' The purchase side is set off by the medium rule at 伝票No's column.
+                                   Assert.Equal(Style.ExcelBorderStyle.Medium, ws.Cells("J9").Style.Border.Left.Style)
+                               End Using
+                           Next
                        End Using
                    End Sub)
         End Sub
