@@ -1529,6 +1529,8 @@ Public Module FKDef
         Insert = 1
         Update = 3
         Delete = 4
+        ''' <summary>履歴照会で現在のデータ（LOG_FL 0）を示す印</summary>
+        MAX_FKDef_genmLogKbn = 0
     End Enum
 
     Enum genmHaibunHouFl
