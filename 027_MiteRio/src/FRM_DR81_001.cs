@@ -1,4 +1,3 @@
-using MiteRio.My.Resources;
 using System.Data;
 using System.Diagnostics;
 using System.Drawing;
@@ -863,6 +862,349 @@ namespace MiteRio
                 }
             }
             return functionReturnValue;
+        }
+
+        // ---- the rest of the screen (fields, start, keys, display), written for the pieces above ----
+
+        private const string C_MSG_TITLE = "支払更新履歴照会";
+
+        /// <summary>画面のモード</summary>
+        private enum MyMode { InitErr, KeyInp, RirekiDsp, QuickDsp }
+
+        /// <summary>支払ヘッダ（1 版）と、その明細・合計</summary>
+        public struct typHd
+        {
+            public string KAISYA_CD; public int DATA_NO; public string SETL_YMD; public string MON_SIMYMD; public string DEN_YMD; public int DEN_NO;
+            public string SIHSK_CD; public string SIRSK_CD; public string TAN_CD; public string TAN_RM; public string BUKA_CD;
+            public string JIGYOU_CD; public string JIGYOU_RM; public string SIME_YMD; public FKDef.genmNyuShaDenSyuFl SHADEN_SYU_FL;
+            public string TEKI_CD; public string TEKI_NM1; public string TEKI_NM2; public int FB_FL; public string FILE_PATH;
+            public FKDef.genmLogKbn LOG_FL; public string MNT_PG_ID; public string MNT_PC_NM; public string MNT_YMD;
+            public string INPMAN; public string INPMAN_RM; public int CNTER;
+            public decimal GokeiKin;
+            public System.Collections.Generic.List<typBd> Bd;
+        }
+
+        /// <summary>支払明細 1 行</summary>
+        public struct typBd
+        {
+            public int LINE_NO; public string DENKU_CD; public string DENKU_RM; public string KOZA_CD; public string KOZA_NM; public int KOZA_SYU;
+            public string TEG_NO; public string FUR_YMD; public string TEG_YMD; public decimal KIN; public string BIKOU;
+            public string TOKSK_CD; public string TOKSK_RM; public int CHECK_MK;
+        }
+
+        private MyMode m_Mode;
+        private bool m_bAutoDenpyoBox = false;
+        private int m_nDataNo = 0;
+        private int m_Yobidasimoto_Handle = 0;
+        private System.Collections.Generic.List<typHd> m_Rireki = new System.Collections.Generic.List<typHd>();
+        private int m_nRirekiPos;
+        private CLS_M42_Sirsk m_clsSirsk = new CLS_M42_Sirsk(ref FK01.gcnnMain);
+        private CLS_M42_Sirsk.gtypSirsk m_Sirsk;
+        private Font m_fntBold;
+        private Font m_fntUnBold;
+
+        public FRM_DR81_001()
+        {
+            InitializeComponent();
+            Load += FRM_DR81_001_Load;
+            KeyDown += FRM_DR81_001_KeyDown;
+            FormClosing += (s, e) => {
+                try {
+                    FK01.FK01_WriteOpeLog("終了", "");
+                    string msg = "";
+                    IntPtr hw = (IntPtr)m_Yobidasimoto_Handle;
+                    if (m_Yobidasimoto_Handle != 0) FK01.FK01_FncToTopGamenEx(ref hw, ref msg);
+                } catch (Exception) { }
+            };
+            txtDenNo.KeyDown += txtDenNo_KeyDown;
+            txtDenNo.Validating += txtDenNo_Validating;
+            txtDenNo.DropDownOpening += (s, e) => e.Cancel = true;
+            foreach (Button b in new[] { btnMoveFirst, btnMovePrevious, btnMoveNext, btnMoveLast })
+                b.Click += (s, e) => SubMoveBtnSyori((Button)s);
+            lblFilePath.LinkClicked += lblFilePath_LinkClicked;
+        }
+
+        private void FRM_DR81_001_Load(object sender, EventArgs e)
+        {
+            string strErrMsg = "";
+            bool bInitComplete = false;
+            try {
+                if (FK01.FK01_UpdateActivePG(FK01.gstrPgID, Handle, ref strErrMsg) < 0) return;
+                m_fntBold = new Font(btnMoveFirst.Font, btnMoveFirst.Font.Style | FontStyle.Bold);
+                m_fntUnBold = new Font(btnMoveFirst.Font, btnMoveFirst.Font.Style & ~FontStyle.Bold);
+                // 起動引数: 呼出元ハンドル、データNo（あればクイック表示）
+                if (FK01.gstrAddParam.Length >= 2 && Information.IsNumeric(FK01.gstrAddParam[1]))
+                    m_Yobidasimoto_Handle = Convert.ToInt32(FK01.gstrAddParam[1]);
+                if (FK01.gstrAddParam.Length >= 3 && Information.IsNumeric(FK01.gstrAddParam[2])) {
+                    SubModeQuickDsp(Convert.ToInt32(FK01.gstrAddParam[2]));
+                    FK01.FK01_WriteOpeLog("表示", "伝票No: " + txtDenNo.Text + ",  仕入先コード: " + lblSirskCd.Text);
+                } else {
+                    SubModeKeyInp();
+                }
+                bInitComplete = true;
+            } catch (Exception ex) {
+                strErrMsg = ex.Message;
+            } finally {
+                if (!bInitComplete) SubChangeMode(MyMode.InitErr);
+                if (strErrMsg != "") {
+                    Show();
+                    MessageBox.Show(strErrMsg, C_MSG_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning);
+                }
+            }
+        }
+
+        private void FRM_DR81_001_KeyDown(object sender, KeyEventArgs e)
+        {
+            // Ctrl+↑←→↓ は |< < > >| と同じ
+            Button b = null;
+            switch (e.KeyCode) {
+                case Keys.Up: b = btnMoveFirst; break;
+                case Keys.Left: b = btnMovePrevious; break;
+                case Keys.Right: b = btnMoveNext; break;
+                case Keys.Down: b = btnMoveLast; break;
+            }
+            if (b != null && e.Control && b.Enabled) {
+                e.Handled = true;
+                b.Focus();
+                SubMoveBtnSyori(b);
+            }
+        }
+
+        // 伝票No: Enter で表示（支払伝票の参照画面はないので F4 は何もしない）
+        private void txtDenNo_KeyDown(object sender, KeyEventArgs e)
+        {
+            if (e.KeyCode != Keys.Return) return;
+            e.Handled = true;
+            txtDenNo_Validating(sender, null);
+            if (txtDenNo.Text.Trim() != "") SubModeRirekiDsp();
+        }
+
+        /// <summary>伝票No から、その伝票（現在または履歴）のデータNoを引く</summary>
+        private void txtDenNo_Validating(object sender, System.ComponentModel.CancelEventArgs e)
+        {
+            if (!txtDenNo.Modified) return;
+            m_nDataNo = 0;
+            if (Information.IsNumeric(txtDenNo.Text)) {
+                var ds = new DataSet();
+                string sql = "SELECT DATA_NO FROM D81_SHA_HD WHERE KAISYA_CD = @p0 AND DEN_NO = @p1 " +
+                             "UNION SELECT DATA_NO FROM DR81_SHA_HD_LOG WHERE KAISYA_CD = @p0 AND DEN_NO = @p1 ORDER BY DATA_NO DESC";
+                Com01Def.Com01Err ret = FK01.gcnnMain.ExecuteAdapter(sql, ref ds, "", FK01.gstrKaiCd, Convert.ToInt32(txtDenNo.Text));
+                if (ret == Com01Def.Com01Err.Ok) m_nDataNo = Convert.ToInt32(ds.Tables[0].Rows[0]["DATA_NO"]);
+                else if (ret != Com01Def.Com01Err.Inv) MessageBox.Show("支払データの読み込みに失敗しました。", C_MSG_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning);
+                ds.Dispose();
+            }
+            txtDenNo.Modified = false;
+        }
+
+        // F6: 伝票指定に戻る
+        protected override void SubF6Syori() { SubModeInit(); }
+
+        private void SubModeKeyInp()
+        {
+            txtDenNo.Text = "";
+            txtDenNo.Modified = false;
+            m_nDataNo = 0;
+            SubChangeMode(MyMode.KeyInp);
+            Show();
+            txtDenNo.Focus();
+        }
+
+        /// <summary>伝票の全版を読んで、最新の版を表示する</summary>
+        private void SubModeRirekiDsp()
+        {
+            string strMsg = "";
+            Control ctlFocus = null;
+            try {
+                Enabled = false;
+                HensuuClear_On_DataInput();
+                if (ErrCheck_1(ref ctlFocus, ref strMsg) != 0) return;
+                lblRirekiCnt.Text = m_Rireki.Count.ToString();
+                FK01.FK01_WriteOpeLog("表示", "伝票No: " + txtDenNo.Text + ",  仕入先コード: " + m_Rireki[m_nRirekiPos].SIRSK_CD);
+                if (RefreshRireki(ref strMsg) != 0) return;
+                SubChangeMode(MyMode.RirekiDsp);
+                ctlFocus = btnMovePrevious;
+            } catch (Exception ex) {
+                strMsg = ex.Message;
+            } finally {
+                Enabled = true;
+                if (ctlFocus != null && ctlFocus.Enabled) ctlFocus.Focus();
+                if (strMsg != "") MessageBox.Show(strMsg, C_MSG_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning);
+            }
+        }
+
+        /// <summary>表示中の版をラベルと明細に出す</summary>
+        private int RefreshRireki(ref string PO_ErrMsg)
+        {
+            PO_ErrMsg = "";
+            try {
+                typHd Hd = m_Rireki[m_nRirekiPos];
+                txtDenNo.Text = Hd.DEN_NO.ToString();
+                lblSirskCd.Text = Hd.SIRSK_CD;
+                if (Strings.Trim(m_Sirsk.CD) == "") {
+                    lblSirskNm.ForeColor = Color.Red;
+                    lblSirskNm.Text = "（仕入先マスタが削除されています）";
+                } else {
+                    lblSirskNm.ForeColor = Color.Black;
+                    lblSirskNm.Text = Strings.Trim(m_Sirsk.NM1) + " " + Strings.Trim(m_Sirsk.NM2);
+                }
+                Set_radShaDenSyuFl(Hd.SHADEN_SYU_FL);
+                lblDenYmd.Text = Com06.ToYMDFormat(Hd.DEN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD);
+                lblSimeYmd.Text = Com06.ToYMDFormat(Com06.Com06_99toDD(Hd.SIME_YMD), Com06.FORMAT_DATE_TYPE.SLASH_YMD);
+                lblTanCd.Text = Hd.TAN_CD;
+                lblTanRm.Text = Hd.TAN_RM;
+                lblJigyouRm.Text = Hd.JIGYOU_RM;
+                lblTegataSite.Text = Conversions.ToString(m_Sirsk.TEGATA_SITE) + "日";
+                lblTesuuryoFl.Text = m_Sirsk.TESUURYO_FL == FKDef.genmTesuuryoFl.Senpou ? "先方負担" : "当方負担";
+                lblTekiCd.Text = Hd.TEKI_CD;
+                lblTekiNm1.Text = Hd.TEKI_NM1;
+                lblTekiNm2.Text = Hd.TEKI_NM2;
+                chkFbFl.Checked = Hd.FB_FL != 0;
+                lblFilePath.Text = Hd.FILE_PATH;
+                lblFilePath.LinkArea = new LinkArea(0, Hd.FILE_PATH.Contains(@"\") ? Hd.FILE_PATH.Length : 0);
+                if (SetSpdFromList(Hd.Bd, ref PO_ErrMsg) != 0) return -255;
+                SetNumericLabelText(lblGokeiKin, Hd.GokeiKin);
+                lblRirekiPos.Text = (m_nRirekiPos + 1).ToString();
+                lblInpManRm.Text = Hd.INPMAN_RM;
+                lblMntYmd.Text = Hd.MNT_YMD;
+                switch (Hd.LOG_FL) {
+                    case FKDef.genmLogKbn.Insert: lblLogFl.Text = "新規"; lblLogFl.ForeColor = Color.Green; break;
+                    case FKDef.genmLogKbn.Update: lblLogFl.Text = "修正後"; lblLogFl.ForeColor = Color.Blue; break;
+                    case FKDef.genmLogKbn.Delete: lblLogFl.Text = "削除前"; lblLogFl.ForeColor = Color.Red; break;
+                    case FKDef.genmLogKbn.None: lblLogFl.Text = "現在"; lblLogFl.ForeColor = Color.Black; break;
+                    default: lblLogFl.Text = "(不明)"; lblLogFl.ForeColor = Color.Black; break;
+                }
+                // 削除された伝票の最終版
+                lblNotice.Visible = m_Rireki[m_Rireki.Count - 1].LOG_FL == FKDef.genmLogKbn.Delete;
+                btnMoveFirst.Font = btnMovePrevious.Font = m_nRirekiPos > 0 ? m_fntBold : m_fntUnBold;
+                btnMoveLast.Font = btnMoveNext.Font = m_nRirekiPos < m_Rireki.Count - 1 ? m_fntBold : m_fntUnBold;
+                lblMntPgId.Text = Hd.MNT_PG_ID;
+                lblMntPcNm.Text = Hd.MNT_PC_NM;
+                return 0;
+            } catch (Exception ex) {
+                PO_ErrMsg = ex.Message + "\r\n\r\n" + new StackTrace().GetFrame(0).GetMethod().Name;
+                return -255;
+            }
+        }
+
+        /// <summary>|&lt; &lt; &gt; &gt;| 押下（端ではビープ）</summary>
+        private void SubMoveBtnSyori(Button PI_Button)
+        {
+            string wkErrMsg = "";
+            if (PI_Button == btnMoveFirst || PI_Button == btnMovePrevious) {
+                if (m_nRirekiPos <= 0) { Interaction.Beep(); return; }
+                m_nRirekiPos = PI_Button == btnMoveFirst ? 0 : m_nRirekiPos - 1;
+            } else if (PI_Button == btnMoveNext || PI_Button == btnMoveLast) {
+                if (m_nRirekiPos >= m_Rireki.Count - 1) { Interaction.Beep(); return; }
+                m_nRirekiPos = PI_Button == btnMoveLast ? m_Rireki.Count - 1 : m_nRirekiPos + 1;
+            } else return;
+            RefreshRireki(ref wkErrMsg);
+            if (wkErrMsg != "") MessageBox.Show(wkErrMsg, C_MSG_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning);
+        }
+
+        private void SubChangeMode(MyMode PI_Mode)
+        {
+            m_Mode = PI_Mode;
+            bool err = PI_Mode == MyMode.InitErr;
+            bool key = PI_Mode == MyMode.KeyInp;
+            bool dsp = PI_Mode == MyMode.RirekiDsp || PI_Mode == MyMode.QuickDsp;
+            grpKey.Enabled = grpKey.Visible = !err;
+            txtDenNo.Enabled = key;
+            grpHd.Enabled = grpHd.Visible = dsp;
+            grpBd.Enabled = grpBd.Visible = dsp;
+            pnlRireki.Enabled = pnlRireki.Visible = PI_Mode == MyMode.RirekiDsp;
+            lblMntPgId.Visible = lblMntPcNm.Visible = dsp;
+            SyoriBtnChg(SyoriBtnIdxCom.F6, PI_Mode == MyMode.RirekiDsp ? SyoriBtnState.CanUse : SyoriBtnState.OutOfUse);
+            if (key) {
+                lblNotice.Visible = false;
+                foreach (Label l in new[] { lblSirskCd, lblSirskNm }) l.Text = "";
+            }
+        }
+
+        private void Set_radShaDenSyuFl(FKDef.genmNyuShaDenSyuFl PI_Fl)
+        {
+            radShaDenSyuFl_Normal.Checked = PI_Fl == FKDef.genmNyuShaDenSyuFl.Normal;
+            radShaDenSyuFl_Maeuke.Checked = PI_Fl == FKDef.genmNyuShaDenSyuFl.Maeuke;
+            radShaDenSyuFl_MaeFuri.Checked = PI_Fl == FKDef.genmNyuShaDenSyuFl.MaeFuri;
+        }
+
+        private int SetSpdFromList(System.Collections.Generic.List<typBd> PI_Bd, ref string PO_ErrMsg)
+        {
+            PO_ErrMsg = "";
+            try {
+                spd1_Main.RowCount = PI_Bd.Count;
+                for (int i = 0; i < PI_Bd.Count; i++) {
+                    typBd b = PI_Bd[i];
+                    spd1_Main.RowHeader.Cells[i, 0].Value = b.LINE_NO;
+                    object[] v = { b.DENKU_RM, b.KOZA_NM, b.TEG_NO, Com06.ToYMDFormat(b.FUR_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD),
+                        Com06.ToYMDFormat(b.TEG_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD), b.KIN.ToString("#,##0"), b.BIKOU, b.TOKSK_RM, b.CHECK_MK != 0 };
+                    for (int c = 0; c < v.Length; c++) spd1_Main.Cells[i, c].Value = v[c];
+                }
+                return 0;
+            } catch (Exception ex) {
+                PO_ErrMsg = ex.Message + "\r\n\r\n" + new StackTrace().GetFrame(0).GetMethod().Name;
+                return -255;
+            }
+        }
+
+        private void SetNumericLabelText(Label PI_Label, object PI_Value)
+        {
+            if (PI_Label == null) return;
+            bool num = Information.IsNumeric(PI_Value);
+            PI_Label.ForeColor = num && Convert.ToDecimal(PI_Value) < 0 ? Color.Red : Color.Black;
+            PI_Label.Text = num ? Convert.ToDecimal(PI_Value).ToString("#,##0") : "";
+        }
+
+        /// <summary>2 つの版が同じなら 0、違えば 50（履歴の印と更新情報は比べない）</summary>
+        private int CompareDataList(ref typHd PI_OneHd1, ref typHd PI_OneHd2, ref string PO_ErrMsg)
+        {
+            PO_ErrMsg = "";
+            typHd a = PI_OneHd1, b = PI_OneHd2;
+            a.Bd = b.Bd = null;
+            a.LOG_FL = b.LOG_FL = 0; a.MNT_YMD = b.MNT_YMD = ""; a.MNT_PG_ID = b.MNT_PG_ID = ""; a.MNT_PC_NM = b.MNT_PC_NM = "";
+            a.INPMAN = b.INPMAN = ""; a.INPMAN_RM = b.INPMAN_RM = ""; a.CNTER = b.CNTER = 0;
+            if (!a.Equals(b) || PI_OneHd1.Bd.Count != PI_OneHd2.Bd.Count) return 50;
+            for (int i = 0; i < PI_OneHd1.Bd.Count; i++)
+                if (!PI_OneHd1.Bd[i].Equals(PI_OneHd2.Bd[i])) return 50;
+            return 0;
+        }
+
+        private void lblFilePath_LinkClicked(object sender, LinkLabelLinkClickedEventArgs e)
+        {
+            try {
+                if (lblFilePath.Text.Trim() != "") Process.Start(lblFilePath.Text.Trim());
+            } catch (Exception ex) {
+                MessageBox.Show(ex.Message, C_MSG_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning);
+            }
+        }
+
+        private void SetToStructHd(ref DataRow PI_dr, ref typHd PO_Struct)
+        {
+            DataRow r = PI_dr;
+            Func<string, string> s = c => Convert.ToString(r[c]).Trim();
+            Func<string, int> n = c => Convert.ToInt32(r[c]);
+            PO_Struct = new typHd {
+                KAISYA_CD = s("KAISYA_CD"), DATA_NO = n("DATA_NO"), SETL_YMD = s("SETL_YMD"), MON_SIMYMD = s("MON_SIMYMD"), DEN_YMD = s("DEN_YMD"), DEN_NO = n("DEN_NO"),
+                SIHSK_CD = s("SIHSK_CD"), SIRSK_CD = s("SIRSK_CD"), TAN_CD = s("TAN_CD"), TAN_RM = s("TAN_RM"), BUKA_CD = s("BUKA_CD"),
+                JIGYOU_CD = s("JIGYOU_CD"), JIGYOU_RM = s("JIGYOU_RM"), SIME_YMD = s("SIME_YMD"), SHADEN_SYU_FL = (FKDef.genmNyuShaDenSyuFl)n("SHADEN_SYU_FL"),
+                TEKI_CD = s("TEKI_CD"), TEKI_NM1 = s("TEKI_NM1"), TEKI_NM2 = s("TEKI_NM2"), FB_FL = n("FB_FL"), FILE_PATH = s("FILE_PATH"),
+                LOG_FL = (FKDef.genmLogKbn)n("LOG_FL"), MNT_PG_ID = s("MNT_PG_ID"), MNT_PC_NM = s("MNT_PC_NM"),
+                // 明細ログを引く鍵にもなる
+                MNT_YMD = Convert.ToDateTime(r["MNT_YMD"]).ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo),
+                INPMAN = s("INPMAN"), INPMAN_RM = s("INPMAN_RM"), CNTER = n("CNTER"),
+                Bd = new System.Collections.Generic.List<typBd>()
+            };
+        }
+
+        private void SetToStructBd(ref DataRow PI_dr, ref typBd PO_Struct)
+        {
+            DataRow r = PI_dr;
+            Func<string, string> s = c => Convert.ToString(r[c]).Trim();
+            Func<string, int> n = c => Convert.ToInt32(r[c]);
+            PO_Struct = new typBd {
+                LINE_NO = n("LINE_NO"), DENKU_CD = s("DENKU_CD"), DENKU_RM = s("DENKU_RM"), KOZA_CD = s("KOZA_CD"), KOZA_NM = s("KOZA_NM"), KOZA_SYU = n("KOZA_SYU"),
+                TEG_NO = s("TEG_NO"), FUR_YMD = s("FUR_YMD"), TEG_YMD = s("TEG_YMD"), KIN = Convert.ToDecimal(r["KIN"]), BIKOU = s("BIKOU"),
+                TOKSK_CD = s("TOKSK_CD"), TOKSK_RM = s("TOKSK_RM"), CHECK_MK = n("CHECK_MK")
+            };
         }
     }
 }
