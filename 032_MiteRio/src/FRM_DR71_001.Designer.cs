@@ -1,577 +1,221 @@
-using System;
-using System.Collections.Generic;
-using System.Data;
-using System.Diagnostics;
-using System.Globalization;
-using System.Windows.Forms;
-using Microsoft.VisualBasic.CompilerServices;
-
-namespace MiteRio;
-
-public partial class FRM_DR71_001 : FRM_COM01_001
+// The screen's layout, written in its plainest working form with the controls that FRM_DR71_001.cs uses (the part has no designer).
+namespace MiteRio
 {
-	private void SubModeInit()
-	{
-		string errorMessage = "";
-		try
-		{
-			switch (m_Mode)
-			{
-			case MyMode.RirekiDsp:
-				SubChangeMode(MyMode.KeyInp);
-				((Control)txtDenNo).Focus();
-				if (m_bAutoDenpyoBox)
-				{
-					txtDenNo_KeyDown(txtDenNo, new KeyEventArgs(Keys.F4));
-				}
-				break;
-			}
-		}
-		catch (Exception ex)
-		{
-			ProjectData.SetProjectError(ex);
-			errorMessage = ex.Message + "\r\n\r\n" + new StackTrace().GetFrame(0).GetMethod().ReflectedType?.ToString() + "\r\n" + new StackTrace().GetFrame(0).GetMethod().Name;
-			ProjectData.ClearProjectError();
-		}
-		finally
-		{
-			if (Operators.CompareString(errorMessage, "", TextCompare: false) != 0)
-			{
-				MessageBox.Show(errorMessage, "入金更新履歴照会", MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
-			}
-		}
-	}
+    public partial class FRM_DR71_001
+    {
+        private System.Windows.Forms.GroupBox grpKey;
+        private System.Windows.Forms.Panel pnlKey;
+        private System.Windows.Forms.Label lblDenNo_Title;
+        private MiteRio.Ctl_GcColorText txtDenNo;
+        private GrapeCity.Win.Editors.DropDownButton DropDownButton1;
+        private System.Windows.Forms.Label lblToksk_Title;
+        private System.Windows.Forms.Label lblTokskCd;
+        private System.Windows.Forms.Label lblTokskNm;
+        private System.Windows.Forms.Label lblNotice;
+        private System.Windows.Forms.GroupBox grpHd;
+        private System.Windows.Forms.Panel pnlHd;
+        private System.Windows.Forms.Label lblDenYmd_Title;
+        private System.Windows.Forms.Label lblDenYmd;
+        private System.Windows.Forms.Label lblSimeYmd_Title;
+        private System.Windows.Forms.Label lblSimeYmd;
+        private System.Windows.Forms.Label lblSimeType_Title;
+        private System.Windows.Forms.Label lblSimeType;
+        private System.Windows.Forms.Label lblDenpyoSyu_Title;
+        private System.Windows.Forms.Label lblDenpyoSyu;
+        private System.Windows.Forms.Label lblTanto_Title;
+        private System.Windows.Forms.Label lblTanCd;
+        private System.Windows.Forms.Label lblTanRm;
+        private System.Windows.Forms.Label lblJigyou_Title;
+        private System.Windows.Forms.Label lblJigyouRm;
+        private System.Windows.Forms.Label lblTekiyou_Title;
+        private System.Windows.Forms.Label lblTekiCd;
+        private System.Windows.Forms.Label lblTekiNm1;
+        private System.Windows.Forms.Label lblTekiNm2;
+        private System.Windows.Forms.GroupBox grpBd;
+        private System.Windows.Forms.Panel pnlBd_Total;
+        private System.Windows.Forms.Label lblGokeiKin_Title;
+        private System.Windows.Forms.Label lblGokeiKin;
+        private FarPoint.Win.Spread.FpSpread spd1;
+        private FarPoint.Win.Spread.SheetView spd1_Main;
+        private System.Windows.Forms.Panel pnlRireki;
+        private System.Windows.Forms.Button btnMoveFirst;
+        private System.Windows.Forms.Button btnMovePrevious;
+        private System.Windows.Forms.Label lblRirekiPos;
+        private System.Windows.Forms.Label lblRirekiPos_Title;
+        private System.Windows.Forms.Label lblRirekiCnt;
+        private System.Windows.Forms.Label lblRirekiCnt_Title;
+        private System.Windows.Forms.Label lblInpManRm;
+        private System.Windows.Forms.Label lblMntYmd;
+        private System.Windows.Forms.Label lblLogFl;
+        private System.Windows.Forms.Button btnMoveNext;
+        private System.Windows.Forms.Button btnMoveLast;
+        private System.Windows.Forms.Label lblMntPgId;
+        private System.Windows.Forms.Label lblMntPcNm;
+        private System.ComponentModel.IContainer components;
 
-	private void HensuuClear_On_DataInput()
-	{
-		string errorMessage = "";
-		try
-		{
-			spd1_Main.RowCount = 0;
-			m_Rireki.Clear();
-			m_nRirekiPos = 0;
-			lblRirekiPos.Text = "";
-			lblRirekiCnt.Text = "";
-			lblInpManRm.Text = "";
-			lblMntYmd.Text = "";
-			lblLogFl.Text = "";
-			lblMntPgId.Text = "";
-			lblMntPcNm.Text = "";
-			lblDenpyoSyu.Text = "";
-		}
-		catch (Exception ex)
-		{
-			ProjectData.SetProjectError(ex);
-			errorMessage = ex.Message + "\r\n\r\n" + new StackTrace().GetFrame(0).GetMethod().ReflectedType?.ToString() + "\r\n" + new StackTrace().GetFrame(0).GetMethod().Name;
-			ProjectData.ClearProjectError();
-		}
-		finally
-		{
-			if (Operators.CompareString(errorMessage, "", TextCompare: false) != 0)
-			{
-				MessageBox.Show(errorMessage, "入金更新履歴照会", MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
-			}
-		}
-	}
-
-	private int ErrCheck_1(ref Control PO_FocusCtl, ref string PO_ErrMsg)
-	{
-		int result = -255;
-		try
-		{
-			PO_FocusCtl = null;
-			PO_ErrMsg = "";
-			if (Operators.CompareString(((Control)txtDenNo).Text, "", TextCompare: false) == 0)
-			{
-				PO_FocusCtl = txtDenNo;
-				PO_ErrMsg = "伝票Noを入力して下さい。";
-				return result;
-			}
-			int ret = Read_DR71_NYUKN_HD_LOG(m_nDataNo, ref PO_ErrMsg);
-			if (ret < 0)
-			{
-				PO_FocusCtl = txtDenNo;
-				return result;
-			}
-			ret = Read_D71_NYUKN_HD(m_nDataNo, ref PO_ErrMsg);
-			if (ret < 0)
-			{
-				PO_FocusCtl = txtDenNo;
-				return result;
-			}
-			if (m_Rireki.Count == 0)
-			{
-				PO_FocusCtl = txtDenNo;
-				PO_ErrMsg = "入力された伝票Noは存在しません。";
-				return result;
-			}
-			if (m_Rireki.Count > 1 && m_Rireki[checked(m_Rireki.Count - 1)].LOG_FL == 0)
-			{
-				int latestIdx = checked(m_Rireki.Count - 1);
-				int previousIdx = checked(m_Rireki.Count - 2);
-				typHd latest = m_Rireki[latestIdx];
-				typHd previous = m_Rireki[previousIdx];
-				ret = CompareDataList(ref latest, ref previous, ref PO_ErrMsg);
-				m_Rireki[previousIdx] = previous;
-				m_Rireki[latestIdx] = latest;
-				switch (ret)
-				{
-				case 0:
-					m_Rireki.RemoveAt(checked(m_Rireki.Count - 1));
-					break;
-				default:
-					PO_FocusCtl = txtDenNo;
-					return result;
-				case 50:
-					break;
-				}
-			}
-			m_nRirekiPos = checked(m_Rireki.Count - 1);
-			MstDef.defFindSiyoKbn findSiyoKbn = MstDef.defFindSiyoKbn.All;
-			ret = m_clsToksk.GetOneToksk(m_Rireki[m_nRirekiPos].TOKSK_CD, ref PO_ErrMsg, ref findSiyoKbn);
-			switch (ret)
-			{
-			default:
-				PO_FocusCtl = txtDenNo;
-				return result;
-			case 0:
-				m_Toksk = m_clsToksk.myData;
-				break;
-			case 15:
-				m_Toksk.Initialize(false);
-				break;
-			}
-			return 0;
-		}
-		catch (Exception ex)
-		{
-			ProjectData.SetProjectError(ex);
-			PO_ErrMsg = ex.Message + "\r\n\r\n" + new StackTrace().GetFrame(0).GetMethod().ReflectedType?.ToString() + "\r\n" + new StackTrace().GetFrame(0).GetMethod().Name;
-			ProjectData.ClearProjectError();
-			return result;
-		}
-	}
-
-	private int ErrCheck_QuickDsp(ref string PO_ErrMsg)
-	{
-		int result = -255;
-		try
-		{
-			PO_ErrMsg = "";
-			int ret = Read_D71_NYUKN_HD(m_nDataNo, ref PO_ErrMsg);
-			if (ret == 0 || ret == 15)
-			{
-				if (ret == 15)
-				{
-					ret = Read_DR71_NYUKN_HD_LOG(m_nDataNo, ref PO_ErrMsg, PI_DelOnly: true);
-					if (ret != 0)
-					{
-						if (ret == 15)
-						{
-							PO_ErrMsg = "指定された入金伝票は存在しません。\r\n（入金データヘッダ　データNo[" + Conversions.ToString(m_nDataNo) + "]）";
-						}
-						return result;
-					}
-				}
-				m_nRirekiPos = 0;
-				MstDef.defFindSiyoKbn findSiyoKbn = MstDef.defFindSiyoKbn.All;
-				ret = m_clsToksk.GetOneToksk(m_Rireki[m_nRirekiPos].TOKSK_CD, ref PO_ErrMsg, ref findSiyoKbn);
-				switch (ret)
-				{
-				default:
-					return result;
-				case 0:
-					m_Toksk = m_clsToksk.myData;
-					break;
-				case 15:
-					m_Toksk.Initialize(false);
-					break;
-				}
-				return 0;
-			}
-			return result;
-		}
-		catch (Exception ex)
-		{
-			ProjectData.SetProjectError(ex);
-			PO_ErrMsg = ex.Message + "\r\n\r\n" + new StackTrace().GetFrame(0).GetMethod().ReflectedType?.ToString() + "\r\n" + new StackTrace().GetFrame(0).GetMethod().Name;
-			ProjectData.ClearProjectError();
-			return result;
-		}
-	}
-
-	private static string EscapeSqlLiteral(string value)
-	{
-		return value?.Replace("'", "''");
-	}
-
-	private int Read_DR71_NYUKN_HD_LOG(int PI_DataNo, ref string PO_ErrMsg, bool PI_DelOnly = false)
-	{
-		int result = -255;
-		System.Data.DataSet dataSet = null;
-		typHd onestruct = default(typHd);
-		try
-		{
-			PO_ErrMsg = "";
-			string sqlCmd = "";
-			sqlCmd += "SELECT ";
-			sqlCmd += " NHL.*, ";
-			sqlCmd += " ISNULL(TN.TAN_RM, '') AS TAN_RM, ";
-			sqlCmd += " ISNULL(JG.JIGYOU_RM, '') AS JIGYOU_RM, ";
-			sqlCmd += " ISNULL(TN2.TAN_RM, '') AS INPMAN_RM ";
-			sqlCmd += "FROM ";
-			sqlCmd += " DR71_NYUKN_HD_LOG AS NHL ";
-			sqlCmd += " LEFT JOIN M29_TANTO AS TN ON ";
-			sqlCmd += "   TN.TAN_CD = NHL.TAN_CD AND ";
-			sqlCmd = sqlCmd + "   TN.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ";
-			sqlCmd += " LEFT JOIN M20_JIGYOUSYO AS JG ON ";
-			sqlCmd += "   JG.JIGYOU_CD = NHL.JIGYOU_CD AND ";
-			sqlCmd = sqlCmd + "   JG.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ";
-			sqlCmd += " LEFT JOIN M29_TANTO AS TN2 ON ";
-			sqlCmd += "   TN2.TAN_CD = NHL.INPMAN AND ";
-			sqlCmd = sqlCmd + "   TN2.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ";
-			sqlCmd += "WHERE ";
-			sqlCmd = sqlCmd + " NHL.DATA_NO = " + Conversions.ToString(PI_DataNo) + " AND ";
-			if (PI_DelOnly)
-			{
-				sqlCmd = sqlCmd + " NHL.LOG_FL = " + Conversions.ToString(FKDef.genmLogKbn.LOG4) + " AND ";
-			}
-			sqlCmd = sqlCmd + " NHL.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ";
-			sqlCmd += "ORDER BY ";
-			sqlCmd += " NHL.MNT_YMD ";
-			dataSet = new System.Data.DataSet();
-			Com01Def.Com01Err err = FK01.gcnnMain.ExecuteAdapter(sqlCmd, ref dataSet, "");
-			if (err != 0)
-			{
-				if (err == Com01Def.Com01Err.Inv)
-				{
-					result = 15;
-					return result;
-				}
-				PO_ErrMsg = "入金履歴データヘッダの読み込みに失敗しました。";
-				return result;
-			}
-			int lastRow = checked(dataSet.Tables[0].Rows.Count - 1);
-			for (int rowIdx = 0; rowIdx <= lastRow; rowIdx++)
-			{
-				DataRow dataRow = dataSet.Tables[0].Rows[rowIdx];
-				SetToStructHd(ref dataRow, ref onestruct);
-				if (Read_DR72_NYUKN_BD_LOG(ref onestruct, ref PO_ErrMsg) < 0)
-				{
-					return result;
-				}
-				m_Rireki.Add(onestruct);
-			}
-			result = 0;
-		}
-		catch (Exception ex)
-		{
-			ProjectData.SetProjectError(ex);
-			PO_ErrMsg = ex.Message + "\r\n\r\n" + new StackTrace().GetFrame(0).GetMethod().ReflectedType?.ToString() + "\r\n" + new StackTrace().GetFrame(0).GetMethod().Name;
-			ProjectData.ClearProjectError();
-		}
-		finally
-		{
-			try
-			{
-				if (dataSet != null)
-				{
-					dataSet.Dispose();
-					dataSet = null;
-				}
-			}
-			catch (Exception ex2)
-			{
-				ProjectData.SetProjectError(ex2);
-				ProjectData.ClearProjectError();
-			}
-		}
-		return result;
-	}
-
-	private int Read_DR72_NYUKN_BD_LOG(ref typHd P_OneHd, ref string PO_ErrMsg)
-	{
-		int result = -255;
-		System.Data.DataSet dataSet = null;
-		typBd onestruct = default(typBd);
-		try
-		{
-			PO_ErrMsg = "";
-			string sqlCmd = "";
-			sqlCmd += "SELECT ";
-			sqlCmd += " NBL.*, ";
-			sqlCmd += " ISNULL(DK.DENKU_RM, '') AS DENKU_RM, ";
-			sqlCmd += " ISNULL(KZ.KOZA_NM, '') AS KOZA_NM, ";
-			sqlCmd += " ISNULL(KZ.KOZA_SYU, 0) AS KOZA_SYU, ";
-			sqlCmd += " ISNULL(SR.SIRSK_RM, '') AS SIRSK_RM ";
-			sqlCmd += "FROM ";
-			sqlCmd += " DR72_NYUKN_BD_LOG AS NBL ";
-			sqlCmd += " LEFT JOIN C06_DENKU AS DK ON ";
-			sqlCmd += "   DK.DENKU_CD = NBL.DENKU_CD AND ";
-			sqlCmd = sqlCmd + "   DK.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ";
-			sqlCmd += " LEFT JOIN M24_KOZA AS KZ ON ";
-			sqlCmd += "   KZ.KOZA_CD =  NBL.KOZA_CD AND ";
-			sqlCmd = sqlCmd + "   KZ.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ";
-			sqlCmd += " LEFT JOIN M42_SIRSK AS SR ON ";
-			sqlCmd += "   SR.SIRSK_CD = NBL.SIRSK_CD AND ";
-			sqlCmd = sqlCmd + "   SR.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ";
-			sqlCmd += "WHERE ";
-			sqlCmd = sqlCmd + " NBL.DATA_NO = " + Conversions.ToString(P_OneHd.DATA_NO) + " AND ";
-			sqlCmd = sqlCmd + " NBL.MNT_YMD = '" + EscapeSqlLiteral(P_OneHd.MNT_YMD) + "' AND ";
-			sqlCmd = sqlCmd + " NBL.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ";
-			sqlCmd += "ORDER BY ";
-			sqlCmd += " NBL.LINE_NO ";
-			dataSet = new System.Data.DataSet();
-			Com01Def.Com01Err err = FK01.gcnnMain.ExecuteAdapter(sqlCmd, ref dataSet, "");
-			if (err != 0)
-			{
-				if (err == Com01Def.Com01Err.Inv)
-				{
-					result = 15;
-					return result;
-				}
-				PO_ErrMsg = "入金履歴データボディの読み込みに失敗しました。";
-				return result;
-			}
-			int lastRow = checked(dataSet.Tables[0].Rows.Count - 1);
-			for (int rowIdx = 0; rowIdx <= lastRow; rowIdx++)
-			{
-				DataRow dataRow = dataSet.Tables[0].Rows[rowIdx];
-				SetToStructBd(ref dataRow, ref onestruct);
-				P_OneHd.GokeiKin = decimal.Add(P_OneHd.GokeiKin, onestruct.KIN);
-				P_OneHd.Bd.Add(onestruct);
-			}
-			result = 0;
-		}
-		catch (Exception ex)
-		{
-			ProjectData.SetProjectError(ex);
-			PO_ErrMsg = ex.Message + "\r\n\r\n" + new StackTrace().GetFrame(0).GetMethod().ReflectedType?.ToString() + "\r\n" + new StackTrace().GetFrame(0).GetMethod().Name;
-			ProjectData.ClearProjectError();
-		}
-		finally
-		{
-			try
-			{
-				if (dataSet != null)
-				{
-					dataSet.Dispose();
-					dataSet = null;
-				}
-			}
-			catch (Exception ex2)
-			{
-				ProjectData.SetProjectError(ex2);
-				ProjectData.ClearProjectError();
-			}
-		}
-		return result;
-	}
-
-	private int Read_D71_NYUKN_HD(int PI_DataNo, ref string PO_ErrMsg)
-	{
-		int result = -255;
-		System.Data.DataSet dataSet = null;
-		typHd onestruct = default(typHd);
-		try
-		{
-			PO_ErrMsg = "";
-			string sqlCmd = "";
-			sqlCmd += "SELECT ";
-			sqlCmd += " NH.*, ";
-			sqlCmd += " 0 AS LOG_FL, ";
-			sqlCmd += " ISNULL(TN.TAN_RM, '') AS TAN_RM, ";
-			sqlCmd += " ISNULL(JG.JIGYOU_RM, '') AS JIGYOU_RM, ";
-			sqlCmd += " ISNULL(TN2.TAN_RM, '') AS INPMAN_RM ";
-			sqlCmd += "FROM ";
-			sqlCmd += " D71_NYUKN_HD AS NH ";
-			sqlCmd += " LEFT JOIN M29_TANTO AS TN ON ";
-			sqlCmd += "   TN.TAN_CD = NH.TAN_CD AND ";
-			sqlCmd = sqlCmd + "   TN.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ";
-			sqlCmd += " LEFT JOIN M20_JIGYOUSYO AS JG ON ";
-			sqlCmd += "   JG.JIGYOU_CD = NH.JIGYOU_CD AND";
-			sqlCmd = sqlCmd + "   JG.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ";
-			sqlCmd += " LEFT JOIN M29_TANTO AS TN2 ON ";
-			sqlCmd += "   TN2.TAN_CD = NH.INPMAN AND ";
-			sqlCmd = sqlCmd + "   TN2.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ";
-			sqlCmd += "WHERE ";
-			sqlCmd = sqlCmd + " NH.DATA_NO = " + Conversions.ToString(PI_DataNo) + " AND ";
-			sqlCmd = sqlCmd + " NH.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ";
-			dataSet = new System.Data.DataSet();
-			Com01Def.Com01Err err = FK01.gcnnMain.ExecuteAdapter(sqlCmd, ref dataSet, "");
-			if (err != 0)
-			{
-				if (err == Com01Def.Com01Err.Inv)
-				{
-					result = 15;
-					return result;
-				}
-				PO_ErrMsg = "入金データヘッダの読み込みに失敗しました。";
-				return result;
-			}
-			DataRow dataRow = dataSet.Tables[0].Rows[0];
-			SetToStructHd(ref dataRow, ref onestruct);
-			if (Read_D72_NYUKN_BD(ref onestruct, ref PO_ErrMsg) < 0)
-			{
-				return result;
-			}
-			m_Rireki.Add(onestruct);
-			result = 0;
-		}
-		catch (Exception ex)
-		{
-			ProjectData.SetProjectError(ex);
-			PO_ErrMsg = ex.Message + "\r\n\r\n" + new StackTrace().GetFrame(0).GetMethod().ReflectedType?.ToString() + "\r\n" + new StackTrace().GetFrame(0).GetMethod().Name;
-			ProjectData.ClearProjectError();
-		}
-		finally
-		{
-			try
-			{
-				if (dataSet != null)
-				{
-					dataSet.Dispose();
-					dataSet = null;
-				}
-			}
-			catch (Exception ex2)
-			{
-				ProjectData.SetProjectError(ex2);
-				ProjectData.ClearProjectError();
-			}
-		}
-		return result;
-	}
-
-	private int Read_D72_NYUKN_BD(ref typHd P_OneHd, ref string PO_ErrMsg)
-	{
-		int result = -255;
-		System.Data.DataSet dataSet = null;
-		typBd onestruct = default(typBd);
-		try
-		{
-			PO_ErrMsg = "";
-			string sqlCmd = "";
-			sqlCmd += "SELECT ";
-			sqlCmd += " NB.*, ";
-			sqlCmd += " ISNULL(DK.DENKU_RM, '') AS DENKU_RM, ";
-			sqlCmd += " ISNULL(KZ.KOZA_NM, '') AS KOZA_NM, ";
-			sqlCmd += " ISNULL(KZ.KOZA_SYU, 0) AS KOZA_SYU, ";
-			sqlCmd += " ISNULL(SR.SIRSK_RM, '') AS SIRSK_RM ";
-			sqlCmd += "FROM ";
-			sqlCmd += " D72_NYUKN_BD AS NB ";
-			sqlCmd += " LEFT JOIN C06_DENKU AS DK ON ";
-			sqlCmd += "   DK.DENKU_CD = NB.DENKU_CD AND ";
-			sqlCmd = sqlCmd + "   DK.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ";
-			sqlCmd += " LEFT JOIN M24_KOZA AS KZ ON ";
-			sqlCmd += "   KZ.KOZA_CD = NB.KOZA_CD AND ";
-			sqlCmd = sqlCmd + "   KZ.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ";
-			sqlCmd += " LEFT JOIN M42_SIRSK AS SR ON ";
-			sqlCmd += "   SR.SIRSK_CD = NB.SIRSK_CD AND ";
-			sqlCmd = sqlCmd + "   SR.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ";
-			sqlCmd += "WHERE ";
-			sqlCmd = sqlCmd + " NB.DATA_NO = " + Conversions.ToString(P_OneHd.DATA_NO) + " AND ";
-			sqlCmd = sqlCmd + " NB.KAISYA_CD = '" + EscapeSqlLiteral(P_OneHd.KAISYA_CD) + "' ";
-			sqlCmd += "ORDER BY ";
-			sqlCmd += " NB.LINE_NO ";
-			dataSet = new System.Data.DataSet();
-			Com01Def.Com01Err err = FK01.gcnnMain.ExecuteAdapter(sqlCmd, ref dataSet, "");
-			if (err != 0)
-			{
-				if (err == Com01Def.Com01Err.Inv)
-				{
-					result = 15;
-					return result;
-				}
-				PO_ErrMsg = "入金データボディの読み込みに失敗しました。";
-				return result;
-			}
-			int lastRow = checked(dataSet.Tables[0].Rows.Count - 1);
-			for (int rowIdx = 0; rowIdx <= lastRow; rowIdx++)
-			{
-				DataRow dataRow = dataSet.Tables[0].Rows[rowIdx];
-				SetToStructBd(ref dataRow, ref onestruct);
-				P_OneHd.GokeiKin = decimal.Add(P_OneHd.GokeiKin, onestruct.KIN);
-				P_OneHd.Bd.Add(onestruct);
-			}
-			result = 0;
-		}
-		catch (Exception ex)
-		{
-			ProjectData.SetProjectError(ex);
-			PO_ErrMsg = ex.Message + "\r\n\r\n" + new StackTrace().GetFrame(0).GetMethod().ReflectedType?.ToString() + "\r\n" + new StackTrace().GetFrame(0).GetMethod().Name;
-			ProjectData.ClearProjectError();
-		}
-		finally
-		{
-			try
-			{
-				if (dataSet != null)
-				{
-					dataSet.Dispose();
-					dataSet = null;
-				}
-			}
-			catch (Exception ex2)
-			{
-				ProjectData.SetProjectError(ex2);
-				ProjectData.ClearProjectError();
-			}
-		}
-		return result;
-	}
-
-	private void SetToStructHd(ref DataRow PI_dr, ref typHd PO_Struct)
-	{
-		PO_Struct.KAISYA_CD = Conversions.ToString(PI_dr["KAISYA_CD"]).Trim();
-		PO_Struct.DATA_NO = Conversions.ToInteger(PI_dr["DATA_NO"]);
-		PO_Struct.DEN_NO = Conversions.ToInteger(PI_dr["DEN_NO"]);
-		PO_Struct.SETL_YMD = Conversions.ToString(PI_dr["SETL_YMD"]).Trim();
-		PO_Struct.MON_SIMYMD = Conversions.ToString(PI_dr["MON_SIMYMD"]).Trim();
-		PO_Struct.DEN_YMD = Conversions.ToString(PI_dr["DEN_YMD"]).Trim();
-		PO_Struct.TOKSK_CD = Conversions.ToString(PI_dr["TOKSK_CD"]).Trim();
-		PO_Struct.TAN_CD = Conversions.ToString(PI_dr["TAN_CD"]).Trim();
-		PO_Struct.TAN_RM = Conversions.ToString(PI_dr["TAN_RM"]).Trim();
-		PO_Struct.BUKA_CD = Conversions.ToString(PI_dr["BUKA_CD"]).Trim();
-		PO_Struct.JIGYOU_CD = Conversions.ToString(PI_dr["JIGYOU_CD"]).Trim();
-		PO_Struct.JIGYOU_RM = Conversions.ToString(PI_dr["JIGYOU_RM"]).Trim();
-		PO_Struct.SIME_YMD = Conversions.ToString(PI_dr["SIME_YMD"]).Trim();
-		PO_Struct.NYUDEN_SYU_FL = (FKDef.genmNyuShaDenSyuFl)Conversions.ToInteger(PI_dr["NYUDEN_SYU_FL"]);
-		PO_Struct.SIME_TYPE = (FKDef.genmSimeType)Conversions.ToInteger(PI_dr["SIME_TYPE"]);
-		PO_Struct.TEKI_CD = Conversions.ToString(PI_dr["TEKI_CD"]).Trim();
-		PO_Struct.TEKI_NM1 = Conversions.ToString(PI_dr["TEKI_NM1"]).Trim();
-		PO_Struct.TEKI_NM2 = Conversions.ToString(PI_dr["TEKI_NM2"]).Trim();
-		PO_Struct.DENH_FL = Conversions.ToInteger(PI_dr["DENH_FL"]);
-		PO_Struct.TENSO_FL = (FKDef.genmTensoFl)Conversions.ToInteger(PI_dr["TENSO_FL"]);
-		PO_Struct.SEIQ_FL = Conversions.ToInteger(PI_dr["SEIQ_FL"]);
-		PO_Struct.IMPORT_FL = Conversions.ToInteger(PI_dr["IMPORT_FL"]);
-		PO_Struct.LOG_FL = (FKDef.genmLogKbn)Conversions.ToInteger(PI_dr["LOG_FL"]);
-		PO_Struct.MNT_PG_ID = Conversions.ToString(PI_dr["MNT_PG_ID"]).Trim();
-		PO_Struct.MNT_PC_NM = Conversions.ToString(PI_dr["MNT_PC_NM"]).Trim();
-		PO_Struct.MNT_YMD = Conversions.ToDate(PI_dr["MNT_YMD"]).ToString("yyyy/MM/dd HH:mm:ss", DateTimeFormatInfo.InvariantInfo);
-		PO_Struct.INPMAN = Conversions.ToString(PI_dr["INPMAN"]).Trim();
-		PO_Struct.INPMAN_RM = Conversions.ToString(PI_dr["INPMAN_RM"]).Trim();
-		PO_Struct.CNTER = Conversions.ToInteger(PI_dr["CNTER"]);
-		PO_Struct.GokeiKin = 0m;
-		PO_Struct.Bd = new List<typBd>();
-		PO_Struct.Bd.Clear();
-	}
-
-	private void SetToStructBd(ref DataRow PI_dr, ref typBd PO_Struct)
-	{
-		PO_Struct.LINE_NO = Conversions.ToInteger(PI_dr["LINE_NO"]);
-		PO_Struct.DENKU_CD = Conversions.ToString(PI_dr["DENKU_CD"]).Trim();
-		PO_Struct.DENKU_RM = Conversions.ToString(PI_dr["DENKU_RM"]).Trim();
-		PO_Struct.KOZA_CD = Conversions.ToString(PI_dr["KOZA_CD"]).Trim();
-		PO_Struct.KOZA_NM = Conversions.ToString(PI_dr["KOZA_NM"]).Trim();
-		PO_Struct.KOZA_SYU = (FKDef.genmKozaSyu)Conversions.ToInteger(PI_dr["KOZA_SYU"]);
-		PO_Struct.TEG_NO = Conversions.ToString(PI_dr["TEG_NO"]).Trim();
-		PO_Struct.FUR_YMD = Conversions.ToString(PI_dr["FUR_YMD"]).Trim();
-		PO_Struct.TEG_YMD = Conversions.ToString(PI_dr["TEG_YMD"]).Trim();
-		PO_Struct.KIN = Conversions.ToDecimal(PI_dr["KIN"]);
-		PO_Struct.BIKOU = Conversions.ToString(PI_dr["BIKOU"]).Trim();
-		PO_Struct.SIRSK_CD = Conversions.ToString(PI_dr["SIRSK_CD"]).Trim();
-		PO_Struct.SIRSK_RM = Conversions.ToString(PI_dr["SIRSK_RM"]).Trim();
-		PO_Struct.CHECK_MK = Conversions.ToInteger(PI_dr["CHECK_MK"]);
-	}
+        private void InitializeComponent()
+        {
+            components = new System.ComponentModel.Container();
+            SuspendLayout();
+            grpKey = new System.Windows.Forms.GroupBox { Name = "grpKey", Text = "伝票指定", Dock = System.Windows.Forms.DockStyle.Top, Height = 64 };
+            pnlKey = new System.Windows.Forms.Panel { Name = "pnlKey", Dock = System.Windows.Forms.DockStyle.Fill };
+            grpKey.Controls.Add(pnlKey);
+            lblDenNo_Title = new System.Windows.Forms.Label { Name = "lblDenNo_Title", Text = "伝票No", Location = new System.Drawing.Point(4, 4), Size = new System.Drawing.Size(90, 20), BackColor = System.Drawing.Color.FromArgb(153, 221, 187), TextAlign = System.Drawing.ContentAlignment.MiddleCenter };
+            pnlKey.Controls.Add(lblDenNo_Title);
+            txtDenNo = new MiteRio.Ctl_GcColorText(components);
+            DropDownButton1 = new GrapeCity.Win.Editors.DropDownButton { Name = "DropDownButton1" };
+            ((System.ComponentModel.ISupportInitialize)txtDenNo).BeginInit();
+            txtDenNo.Name = "txtDenNo";
+            txtDenNo.Format = "9";
+            txtDenNo.MaxLength = 9;
+            txtDenNo.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            txtDenNo.ImeMode = System.Windows.Forms.ImeMode.Disable;
+            txtDenNo.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight;
+            txtDenNo.SideButtons.AddRange(new GrapeCity.Win.Editors.SideButtonBase[] { DropDownButton1 });
+            txtDenNo.Location = new System.Drawing.Point(96, 4);
+            txtDenNo.Size = new System.Drawing.Size(120, 20);
+            txtDenNo.TabIndex = 1;
+            ((System.ComponentModel.ISupportInitialize)txtDenNo).EndInit();
+            pnlKey.Controls.Add(txtDenNo);
+            lblToksk_Title = new System.Windows.Forms.Label { Name = "lblToksk_Title", Text = "得意先", Location = new System.Drawing.Point(230, 4), Size = new System.Drawing.Size(90, 20), BackColor = System.Drawing.Color.FromArgb(153, 221, 187), TextAlign = System.Drawing.ContentAlignment.MiddleCenter };
+            pnlKey.Controls.Add(lblToksk_Title);
+            lblTokskCd = new System.Windows.Forms.Label { Name = "lblTokskCd", Location = new System.Drawing.Point(322, 4), Size = new System.Drawing.Size(110, 20), BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle, BackColor = System.Drawing.Color.White, TextAlign = System.Drawing.ContentAlignment.MiddleLeft };
+            pnlKey.Controls.Add(lblTokskCd);
+            lblTokskNm = new System.Windows.Forms.Label { Name = "lblTokskNm", Location = new System.Drawing.Point(434, 4), Size = new System.Drawing.Size(360, 20), BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle, BackColor = System.Drawing.Color.White, TextAlign = System.Drawing.ContentAlignment.MiddleLeft };
+            pnlKey.Controls.Add(lblTokskNm);
+            lblNotice = new System.Windows.Forms.Label { Name = "lblNotice", Text = "※この伝票は既に削除されています。\r\n　最終履歴データの内容を表示しています。", ForeColor = System.Drawing.Color.Red, Location = new System.Drawing.Point(810, 0), Size = new System.Drawing.Size(300, 34), Visible = false };
+            pnlKey.Controls.Add(lblNotice);
+            grpHd = new System.Windows.Forms.GroupBox { Name = "grpHd", Text = "基本情報", Dock = System.Windows.Forms.DockStyle.Top, Height = 112 };
+            pnlHd = new System.Windows.Forms.Panel { Name = "pnlHd", Dock = System.Windows.Forms.DockStyle.Fill };
+            grpHd.Controls.Add(pnlHd);
+            lblDenYmd_Title = new System.Windows.Forms.Label { Name = "lblDenYmd_Title", Text = "入金日", Location = new System.Drawing.Point(4, 4), Size = new System.Drawing.Size(90, 20), BackColor = System.Drawing.Color.FromArgb(153, 221, 187), TextAlign = System.Drawing.ContentAlignment.MiddleCenter };
+            pnlHd.Controls.Add(lblDenYmd_Title);
+            lblDenYmd = new System.Windows.Forms.Label { Name = "lblDenYmd", Location = new System.Drawing.Point(96, 4), Size = new System.Drawing.Size(100, 20), BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle, BackColor = System.Drawing.Color.White, TextAlign = System.Drawing.ContentAlignment.MiddleLeft };
+            pnlHd.Controls.Add(lblDenYmd);
+            lblSimeYmd_Title = new System.Windows.Forms.Label { Name = "lblSimeYmd_Title", Text = "締日", Location = new System.Drawing.Point(198, 4), Size = new System.Drawing.Size(90, 20), BackColor = System.Drawing.Color.FromArgb(153, 221, 187), TextAlign = System.Drawing.ContentAlignment.MiddleCenter };
+            pnlHd.Controls.Add(lblSimeYmd_Title);
+            lblSimeYmd = new System.Windows.Forms.Label { Name = "lblSimeYmd", Location = new System.Drawing.Point(290, 4), Size = new System.Drawing.Size(100, 20), BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle, BackColor = System.Drawing.Color.White, TextAlign = System.Drawing.ContentAlignment.MiddleLeft };
+            pnlHd.Controls.Add(lblSimeYmd);
+            lblSimeType_Title = new System.Windows.Forms.Label { Name = "lblSimeType_Title", Text = "締区分", Location = new System.Drawing.Point(392, 4), Size = new System.Drawing.Size(90, 20), BackColor = System.Drawing.Color.FromArgb(153, 221, 187), TextAlign = System.Drawing.ContentAlignment.MiddleCenter };
+            pnlHd.Controls.Add(lblSimeType_Title);
+            lblSimeType = new System.Windows.Forms.Label { Name = "lblSimeType", Location = new System.Drawing.Point(484, 4), Size = new System.Drawing.Size(60, 20), BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle, BackColor = System.Drawing.Color.White, TextAlign = System.Drawing.ContentAlignment.MiddleLeft };
+            pnlHd.Controls.Add(lblSimeType);
+            lblDenpyoSyu_Title = new System.Windows.Forms.Label { Name = "lblDenpyoSyu_Title", Text = "入金伝票種別", Location = new System.Drawing.Point(546, 4), Size = new System.Drawing.Size(90, 20), BackColor = System.Drawing.Color.FromArgb(153, 221, 187), TextAlign = System.Drawing.ContentAlignment.MiddleCenter };
+            pnlHd.Controls.Add(lblDenpyoSyu_Title);
+            lblDenpyoSyu = new System.Windows.Forms.Label { Name = "lblDenpyoSyu", Location = new System.Drawing.Point(638, 4), Size = new System.Drawing.Size(100, 20), BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle, BackColor = System.Drawing.Color.White, TextAlign = System.Drawing.ContentAlignment.MiddleLeft };
+            pnlHd.Controls.Add(lblDenpyoSyu);
+            lblTanto_Title = new System.Windows.Forms.Label { Name = "lblTanto_Title", Text = "担当者", Location = new System.Drawing.Point(4, 28), Size = new System.Drawing.Size(90, 20), BackColor = System.Drawing.Color.FromArgb(153, 221, 187), TextAlign = System.Drawing.ContentAlignment.MiddleCenter };
+            pnlHd.Controls.Add(lblTanto_Title);
+            lblTanCd = new System.Windows.Forms.Label { Name = "lblTanCd", Location = new System.Drawing.Point(96, 28), Size = new System.Drawing.Size(50, 20), BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle, BackColor = System.Drawing.Color.White, TextAlign = System.Drawing.ContentAlignment.MiddleLeft };
+            pnlHd.Controls.Add(lblTanCd);
+            lblTanRm = new System.Windows.Forms.Label { Name = "lblTanRm", Location = new System.Drawing.Point(148, 28), Size = new System.Drawing.Size(120, 20), BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle, BackColor = System.Drawing.Color.White, TextAlign = System.Drawing.ContentAlignment.MiddleLeft };
+            pnlHd.Controls.Add(lblTanRm);
+            lblJigyou_Title = new System.Windows.Forms.Label { Name = "lblJigyou_Title", Text = "事業所", Location = new System.Drawing.Point(270, 28), Size = new System.Drawing.Size(90, 20), BackColor = System.Drawing.Color.FromArgb(153, 221, 187), TextAlign = System.Drawing.ContentAlignment.MiddleCenter };
+            pnlHd.Controls.Add(lblJigyou_Title);
+            lblJigyouRm = new System.Windows.Forms.Label { Name = "lblJigyouRm", Location = new System.Drawing.Point(362, 28), Size = new System.Drawing.Size(120, 20), BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle, BackColor = System.Drawing.Color.White, TextAlign = System.Drawing.ContentAlignment.MiddleLeft };
+            pnlHd.Controls.Add(lblJigyouRm);
+            lblTekiyou_Title = new System.Windows.Forms.Label { Name = "lblTekiyou_Title", Text = "摘要", Location = new System.Drawing.Point(4, 52), Size = new System.Drawing.Size(90, 20), BackColor = System.Drawing.Color.FromArgb(153, 221, 187), TextAlign = System.Drawing.ContentAlignment.MiddleCenter };
+            pnlHd.Controls.Add(lblTekiyou_Title);
+            lblTekiCd = new System.Windows.Forms.Label { Name = "lblTekiCd", Location = new System.Drawing.Point(96, 52), Size = new System.Drawing.Size(70, 20), BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle, BackColor = System.Drawing.Color.White, TextAlign = System.Drawing.ContentAlignment.MiddleLeft };
+            pnlHd.Controls.Add(lblTekiCd);
+            lblTekiNm1 = new System.Windows.Forms.Label { Name = "lblTekiNm1", Location = new System.Drawing.Point(168, 52), Size = new System.Drawing.Size(200, 20), BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle, BackColor = System.Drawing.Color.White, TextAlign = System.Drawing.ContentAlignment.MiddleLeft };
+            pnlHd.Controls.Add(lblTekiNm1);
+            lblTekiNm2 = new System.Windows.Forms.Label { Name = "lblTekiNm2", Location = new System.Drawing.Point(370, 52), Size = new System.Drawing.Size(200, 20), BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle, BackColor = System.Drawing.Color.White, TextAlign = System.Drawing.ContentAlignment.MiddleLeft };
+            pnlHd.Controls.Add(lblTekiNm2);
+            grpBd = new System.Windows.Forms.GroupBox { Name = "grpBd", Text = "明細情報", Dock = System.Windows.Forms.DockStyle.Fill };
+            pnlBd_Total = new System.Windows.Forms.Panel { Name = "pnlBd_Total", Dock = System.Windows.Forms.DockStyle.Bottom, Height = 28 };
+            lblGokeiKin_Title = new System.Windows.Forms.Label { Name = "lblGokeiKin_Title", Text = "合計金額", Location = new System.Drawing.Point(700, 4), Size = new System.Drawing.Size(90, 20), BackColor = System.Drawing.Color.FromArgb(153, 221, 187), TextAlign = System.Drawing.ContentAlignment.MiddleCenter };
+            pnlBd_Total.Controls.Add(lblGokeiKin_Title);
+            lblGokeiKin = new System.Windows.Forms.Label { Name = "lblGokeiKin", Location = new System.Drawing.Point(792, 4), Size = new System.Drawing.Size(120, 20), BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle, BackColor = System.Drawing.Color.White, TextAlign = System.Drawing.ContentAlignment.MiddleRight };
+            pnlBd_Total.Controls.Add(lblGokeiKin);
+            spd1 = new FarPoint.Win.Spread.FpSpread();
+            spd1_Main = new FarPoint.Win.Spread.SheetView();
+            ((System.ComponentModel.ISupportInitialize)spd1).BeginInit();
+            ((System.ComponentModel.ISupportInitialize)spd1_Main).BeginInit();
+            spd1.Name = "spd1";
+            spd1.Dock = System.Windows.Forms.DockStyle.Fill;
+            spd1.Sheets.AddRange(new FarPoint.Win.Spread.SheetView[] { spd1_Main });
+            spd1_Main.SheetName = "Main";
+            spd1_Main.ColumnCount = 9;
+            spd1_Main.RowCount = 0;
+            spd1_Main.ColumnHeader.Cells.Get(0, 0).Value = "伝区";
+            spd1_Main.Columns.Get(0).Width = 80f;
+            spd1_Main.Columns.Get(0).Locked = true;
+            spd1_Main.ColumnHeader.Cells.Get(0, 1).Value = "口座";
+            spd1_Main.Columns.Get(1).Width = 180f;
+            spd1_Main.Columns.Get(1).Locked = true;
+            spd1_Main.ColumnHeader.Cells.Get(0, 2).Value = "手形No";
+            spd1_Main.Columns.Get(2).Width = 90f;
+            spd1_Main.Columns.Get(2).Locked = true;
+            spd1_Main.ColumnHeader.Cells.Get(0, 3).Value = "振出日";
+            spd1_Main.Columns.Get(3).Width = 90f;
+            spd1_Main.Columns.Get(3).Locked = true;
+            spd1_Main.ColumnHeader.Cells.Get(0, 4).Value = "期日";
+            spd1_Main.Columns.Get(4).Width = 90f;
+            spd1_Main.Columns.Get(4).Locked = true;
+            spd1_Main.ColumnHeader.Cells.Get(0, 5).Value = "金額";
+            spd1_Main.Columns.Get(5).Width = 110f;
+            spd1_Main.Columns.Get(5).Locked = true;
+            spd1_Main.ColumnHeader.Cells.Get(0, 6).Value = "備考";
+            spd1_Main.Columns.Get(6).Width = 250f;
+            spd1_Main.Columns.Get(6).Locked = true;
+            spd1_Main.ColumnHeader.Cells.Get(0, 7).Value = "相殺仕入先";
+            spd1_Main.Columns.Get(7).Width = 150f;
+            spd1_Main.Columns.Get(7).Locked = true;
+            spd1_Main.ColumnHeader.Cells.Get(0, 8).Value = "ﾁｪｯｸ";
+            spd1_Main.Columns.Get(8).Width = 45f;
+            spd1_Main.Columns.Get(8).Locked = true;
+            spd1_Main.Columns.Get(8).CellType = new FarPoint.Win.Spread.CellType.CheckBoxCellType();
+            ((System.ComponentModel.ISupportInitialize)spd1_Main).EndInit();
+            ((System.ComponentModel.ISupportInitialize)spd1).EndInit();
+            grpBd.Controls.Add(spd1);
+            grpBd.Controls.Add(pnlBd_Total);
+            pnlRireki = new System.Windows.Forms.Panel { Name = "pnlRireki", Location = new System.Drawing.Point(244, 0), Size = new System.Drawing.Size(520, 42) };
+            btnMoveFirst = new System.Windows.Forms.Button { Name = "btnMoveFirst", Text = "|<", Location = new System.Drawing.Point(0, 2), Size = new System.Drawing.Size(40, 38) };
+            pnlRireki.Controls.Add(btnMoveFirst);
+            btnMovePrevious = new System.Windows.Forms.Button { Name = "btnMovePrevious", Text = "<", Location = new System.Drawing.Point(42, 2), Size = new System.Drawing.Size(40, 38) };
+            pnlRireki.Controls.Add(btnMovePrevious);
+            lblRirekiPos = new System.Windows.Forms.Label { Name = "lblRirekiPos", Location = new System.Drawing.Point(84, 2), Size = new System.Drawing.Size(40, 18), TextAlign = System.Drawing.ContentAlignment.MiddleRight };
+            pnlRireki.Controls.Add(lblRirekiPos);
+            lblRirekiPos_Title = new System.Windows.Forms.Label { Name = "lblRirekiPos_Title", Text = "件目", Location = new System.Drawing.Point(124, 2), Size = new System.Drawing.Size(34, 18) };
+            pnlRireki.Controls.Add(lblRirekiPos_Title);
+            lblRirekiCnt = new System.Windows.Forms.Label { Name = "lblRirekiCnt", Location = new System.Drawing.Point(160, 2), Size = new System.Drawing.Size(40, 18), TextAlign = System.Drawing.ContentAlignment.MiddleRight };
+            pnlRireki.Controls.Add(lblRirekiCnt);
+            lblRirekiCnt_Title = new System.Windows.Forms.Label { Name = "lblRirekiCnt_Title", Text = "件中", Location = new System.Drawing.Point(200, 2), Size = new System.Drawing.Size(34, 18) };
+            pnlRireki.Controls.Add(lblRirekiCnt_Title);
+            lblInpManRm = new System.Windows.Forms.Label { Name = "lblInpManRm", Location = new System.Drawing.Point(236, 2), Size = new System.Drawing.Size(110, 18), BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle, TextAlign = System.Drawing.ContentAlignment.MiddleCenter };
+            pnlRireki.Controls.Add(lblInpManRm);
+            lblMntYmd = new System.Windows.Forms.Label { Name = "lblMntYmd", Location = new System.Drawing.Point(84, 22), Size = new System.Drawing.Size(180, 18), BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle, TextAlign = System.Drawing.ContentAlignment.MiddleCenter };
+            pnlRireki.Controls.Add(lblMntYmd);
+            lblLogFl = new System.Windows.Forms.Label { Name = "lblLogFl", Location = new System.Drawing.Point(266, 22), Size = new System.Drawing.Size(64, 18), BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle, TextAlign = System.Drawing.ContentAlignment.MiddleCenter };
+            pnlRireki.Controls.Add(lblLogFl);
+            btnMoveNext = new System.Windows.Forms.Button { Name = "btnMoveNext", Text = ">", Location = new System.Drawing.Point(334, 2), Size = new System.Drawing.Size(40, 38) };
+            pnlRireki.Controls.Add(btnMoveNext);
+            btnMoveLast = new System.Windows.Forms.Button { Name = "btnMoveLast", Text = ">|", Location = new System.Drawing.Point(376, 2), Size = new System.Drawing.Size(40, 38) };
+            pnlRireki.Controls.Add(btnMoveLast);
+            lblMntPgId = new System.Windows.Forms.Label { Name = "lblMntPgId", Location = new System.Drawing.Point(780, 2), Size = new System.Drawing.Size(120, 18) };
+            pnlFoot.Controls.Add(lblMntPgId);
+            lblMntPcNm = new System.Windows.Forms.Label { Name = "lblMntPcNm", Location = new System.Drawing.Point(780, 22), Size = new System.Drawing.Size(120, 18) };
+            pnlFoot.Controls.Add(lblMntPcNm);
+            pnlFoot.Controls.Add(pnlRireki);
+            btnF5.Text = ""; btnF5.Visible = false; lblF5.Visible = false;
+            btnF7.Text = ""; btnF7.Visible = false; lblF7.Visible = false;
+            btnF8.Text = ""; btnF8.Visible = false; lblF8.Visible = false;
+            btnF9.Text = ""; btnF9.Visible = false; lblF9.Visible = false;
+            btnF10.Text = ""; btnF10.Visible = false; lblF10.Visible = false;
+            btnF11.Text = ""; btnF11.Visible = false; lblF11.Visible = false;
+            pnl1.Controls.Add(grpBd);
+            pnl1.Controls.Add(grpHd);
+            pnl1.Controls.Add(grpKey);
+            pnl1.Dock = System.Windows.Forms.DockStyle.Fill;
+            pnlFoot.Size = new System.Drawing.Size(1134, 42);
+            ClientSize = new System.Drawing.Size(1134, 563);
+            Controls.SetChildIndex(pnl1, 0);
+            pnlRireki.BringToFront();
+            lblFrmTitle.Text = "入金更新履歴照会";
+            Name = "FRM_DR71_001";
+            Text = "入金更新履歴照会";
+            ResumeLayout(false);
+        }
+    }
 }
