@@ -176,7 +176,7 @@ namespace MiteRio
                     {
                         case FKDef.genmTaxProcFl.DenUti:
                         case FKDef.genmTaxProcFl.DenMeisaiUti:
-                        case FKDef.genmTaxProcFl.Nothing:
+                        case FKDef.genmTaxProcFl.Nasi:
                             {
                                 P_OneHd.ZEI_Denpyo = P_OneHd.ZEI_Sum;
                                 break;
@@ -263,12 +263,12 @@ namespace MiteRio
                 strSql.AppendLine(" D31_SIR_HD AS SH ");
                 //配達区分
                 strSql.AppendLine(" LEFT JOIN M37_HAIHEN AS HAIHEN_1 ON ");
-                strSql.AppendLine("   HAIHEN_1.HAIHEN_FL = " + Conversions.ToString((int) Com01Def.Com01pMasBun.Com01_HAIHEN_HAIKBN) + " AND ");
+                strSql.AppendLine("   HAIHEN_1.HAIHEN_FL = " + Conversions.ToString((int) FKDef.genmHaihenFl.SirHaitatu) + " AND ");
                 strSql.AppendLine("   HAIHEN_1.HAIHEN_CD = SH.HAIT_KBN AND ");
                 strSql.AppendLine("   HAIHEN_1.KAISYA_CD = '" + SqlStr(FK01.gstrKaiCd) + "' ");
                 //返却区分
                 strSql.AppendLine(" LEFT JOIN M37_HAIHEN AS HAIHEN_2 ON ");
-                strSql.AppendLine("   HAIHEN_2.HAIHEN_FL = " + Conversions.ToString((int) Com01Def.Com01pMasBun.Com01_HAIHEN_HENKKBN) + " AND ");
+                strSql.AppendLine("   HAIHEN_2.HAIHEN_FL = " + Conversions.ToString((int) FKDef.genmHaihenFl.SirHenkyaku) + " AND ");
                 strSql.AppendLine("   HAIHEN_2.HAIHEN_CD = SH.HENK_KBN AND ");
                 strSql.AppendLine("   HAIHEN_2.KAISYA_CD = '" + SqlStr(FK01.gstrKaiCd) + "' ");
 
@@ -520,7 +520,7 @@ namespace MiteRio
                     {
                         case FKDef.genmTaxProcFl.DenUti:
                         case FKDef.genmTaxProcFl.DenMeisaiUti:
-                        case FKDef.genmTaxProcFl.Nothing:
+                        case FKDef.genmTaxProcFl.Nasi:
                             {
                                 P_OneHd.ZEI_Denpyo = P_OneHd.ZEI_Sum;
                                 break;
@@ -575,6 +575,60 @@ namespace MiteRio
                 }
             }
             return bolRtn;
+        }
+
+        // ---- what the pieces above need to build (the screen's own code is not in the first commit) ----
+
+        /// <summary>仕入ヘッダ（1 版）と、その明細・集計</summary>
+        public struct typHd
+        {
+            public string KAISYA_CD; public int DATA_NO; public int DEN_NO; public FKDef.genmTaxProcFl TAX_PROC_FL;
+            public FKDef.genmLogKbn LOG_FL; public string MNT_YMD;
+            public decimal ZEIOFF_Sum; public decimal ZEI_Sum; public decimal KIN_Sum; public decimal IKKATUZEI_Sum; public decimal Jur_Sum;
+            public decimal Rental_Sum; public decimal Hanbai_Sum; public decimal Other_Sum; public decimal ZEI_Denpyo; public decimal GokeiKin;
+            public System.Collections.Generic.List<typBd> Bd;
+        }
+
+        /// <summary>仕入明細 1 行</summary>
+        public struct typBd
+        {
+            public string DENKU_CD; public FKDef.genmHinSyuBnr HIN_SYU_BNR; public decimal Hin_TANI_JUR;
+            public decimal SUR; public decimal KIN; public decimal ZEIOFF; public decimal ZEI; public decimal IKKATUZEI;
+        }
+
+        private System.Collections.Generic.List<typHd> m_Rireki = new System.Collections.Generic.List<typHd>();
+
+        public FRM_DR31_001()
+        {
+            InitializeComponent();
+            Load += (s, e) => {
+                string msg = "";
+                if (FK01.FK01_UpdateActivePG(FK01.gstrPgID, Handle, ref msg) < 0 && msg != "")
+                    MessageBox.Show(msg, "仕入更新履歴照会", MessageBoxButtons.OK, MessageBoxIcon.Warning);
+            };
+            FormClosing += (s, e) => FK01.FK01_WriteOpeLog("終了", "");
+        }
+
+        private void SetToStructHd(ref DataRow PI_dr, ref typHd PO_Struct)
+        {
+            DataRow r = PI_dr;
+            PO_Struct = new typHd {
+                KAISYA_CD = Convert.ToString(r["KAISYA_CD"]).Trim(), DATA_NO = Convert.ToInt32(r["DATA_NO"]), DEN_NO = Convert.ToInt32(r["DEN_NO"]),
+                TAX_PROC_FL = (FKDef.genmTaxProcFl)Convert.ToInt32(r["TAX_PROC_FL"]), LOG_FL = (FKDef.genmLogKbn)Convert.ToInt32(r["LOG_FL"]),
+                // 明細ログを引く鍵にもなる
+                MNT_YMD = Convert.ToDateTime(r["MNT_YMD"]).ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo),
+                Bd = new System.Collections.Generic.List<typBd>()
+            };
+        }
+
+        private void SetToStructBd(ref DataRow PI_dr, ref typBd PO_Struct)
+        {
+            DataRow r = PI_dr;
+            PO_Struct = new typBd {
+                DENKU_CD = Convert.ToString(r["DENKU_CD"]).Trim(), HIN_SYU_BNR = (FKDef.genmHinSyuBnr)Convert.ToInt32(r["HIN_SYU_BNR"]),
+                Hin_TANI_JUR = Convert.ToDecimal(r["Hin_TANI_JUR"]), SUR = Convert.ToDecimal(r["SUR"]), KIN = Convert.ToDecimal(r["KIN"]),
+                ZEIOFF = Convert.ToDecimal(r["ZEIOFF"]), ZEI = Convert.ToDecimal(r["ZEI"]), IKKATUZEI = Convert.ToDecimal(r["IKKATUZEI"])
+            };
         }
     }
 }
