@@ -1,428 +1,208 @@
-using System;
-using System.Diagnostics;
-using System.Linq;
-using System.Windows.Forms;
-using Microsoft.VisualBasic;
-using Microsoft.VisualBasic.CompilerServices;
-
+// The screen's layout, written in its plainest working form for the data readers of FRM_DR01_001.cs (the part holds only those).
 namespace MiteRio
 {
-	public partial class FRM_DR01_001 : MiteRio.FRM_COM01_001
-	{
-		private static string EscapeSqlLiteral(string value)
-		{
-			return value == null ? "" : value.Replace("'", "''");
-		}
-		
-		private int Read_DR02_MIT_BD_LOG(ref typHd P_OneHd, ref string PO_ErrMsg)
-		{
-			int functionReturnValue = -255;
-			Com01Def.Com01Err dbReadRet = default(Com01Def.Com01Err);
-			System.Text.StringBuilder sb = new System.Text.StringBuilder();
-			System.Data.DataSet ds = null;
-			typBd stDetails = new typBd();
-			
-			try
-			{
-				
-				PO_ErrMsg = "";
-				sb.Length = 0;
-				sb.AppendLine("SELECT ");
-				sb.AppendLine(" MBL.*, ");
-				sb.AppendLine(" ISNULL(DK.DENKU_RM, '') AS DENKU_RM, ");
-				sb.AppendLine(" ISNULL(SK.SOUKO_RM, '') AS SOUKO_RM, ");
-				sb.AppendLine(" ISNULL(HS.HIN_SYU_RM, '') AS HIN_SYU_RM, ");
-				sb.AppendLine(" ISNULL(HS.HIN_SYU_BNR, " + Conversions.ToString(FKDef.genmHinSyuBnr.Non) + ") AS HIN_SYU_BNR, ");
-				sb.AppendLine(" ISNULL(SR.SIRSK_RM, '') AS SIRSK_RM, ");
-				sb.AppendLine(" ISNULL(KH.KAZEI_RM, '') AS KAZEI_RM, ");
-				sb.AppendLine(" ISNULL(HN.TANI_JUR, 0) AS Hin_TANI_JUR ");
-				sb.AppendLine("FROM ");
-				sb.AppendLine(" DR02_MIT_BD_LOG AS MBL ");
-				sb.AppendLine(" LEFT JOIN C06_DENKU AS DK ON ");
-				sb.AppendLine("   DK.DENKU_CD = MBL.DENKU_CD AND ");
-				sb.AppendLine("   DK.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ");
-				sb.AppendLine(" LEFT JOIN M50_SOUKO AS SK ON ");
-				sb.AppendLine("   SK.SOUKO_CD = MBL.SOUKO_CD AND ");
-				sb.AppendLine("   SK.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ");
-				sb.AppendLine(" LEFT JOIN M62_HIN_SYU AS HS ON ");
-				sb.AppendLine("   HS.HIN_SYU_CD = MBL.HIN_SYU_CD AND ");
-				sb.AppendLine("   HS.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ");
-				sb.AppendLine(" LEFT JOIN M42_SIRSK AS SR ON ");
-				sb.AppendLine("   SR.SIRSK_CD = MBL.SIRSK_CD AND ");
-				sb.AppendLine("   SR.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ");
-				sb.AppendLine(" LEFT JOIN M01_KAZEI_HD AS KH ON ");
-				sb.AppendLine("  (MBL.KAZEI_CD = KH.KAZEI) ");
-				sb.AppendLine(" LEFT JOIN M52_HIN AS HN ON ");
-				sb.AppendLine("   HN.HIN_CD = MBL.HIN_CD AND ");
-				sb.AppendLine("   HN.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ");
-				sb.AppendLine("WHERE ");
-				sb.AppendLine(" MBL.MDATA_NO = " + Conversions.ToString(P_OneHd.MDATA_NO) + " AND ");
-				sb.AppendLine(" MBL.MNT_YMD = '" + EscapeSqlLiteral(P_OneHd.MNT_YMD) + "' AND ");
-				sb.AppendLine(" MBL.KAISYA_CD = '" + EscapeSqlLiteral(P_OneHd.KAISYA_CD) + "' ");
-				sb.AppendLine("ORDER BY ");
-				sb.AppendLine(" MBL.LINE_NO ");
-				
-				ds = new System.Data.DataSet();
-				
-				dbReadRet = FK01.gcnnMain.ExecuteAdapter(sb.ToString(), ref ds, "");
-				
-				if (dbReadRet != Com01Def.Com01Err.Ok) {
-					
-					if (dbReadRet == Com01Def.Com01Err.Inv) {
-						//見積履歴データボディが読み込めません。
-						functionReturnValue = 15;
-					}
-					else {
-						//見積履歴データボディの読み込みに失敗しました。
-						PO_ErrMsg = "見積履歴データボディの読み込みに失敗しました。";
-					}
-					
-					return functionReturnValue;
-				}
-				foreach (int tgtIdx in Enumerable.Range(0, ds.Tables[0].Rows.Count)) {
-					if (Conversions.ToInteger(ds.Tables[0].Rows[tgtIdx]["LINE_NO"]) >= FK01.gunyTAX_LAST_LINE_NO) {
-						P_OneHd.IKKATUZEI_Sum = decimal.Add(P_OneHd.IKKATUZEI_Sum, Conversions.ToDecimal(ds.Tables[0].Rows[tgtIdx]["IKKATUZEI"]));
-						continue;
-					}
-					
-					System.Data.DataRow row = ds.Tables[0].Rows[tgtIdx];
-					SetToStructBd(ref row, ref stDetails);
-					P_OneHd.ZEIOFF_Sum = decimal.Add(P_OneHd.ZEIOFF_Sum, stDetails.ZEIOFF);
-					P_OneHd.ZEI_Sum = decimal.Add(P_OneHd.ZEI_Sum, stDetails.ZEI);
-					P_OneHd.KIN_Sum = decimal.Add(P_OneHd.KIN_Sum, stDetails.KIN);
-					P_OneHd.GENKA_Sum = decimal.Add(P_OneHd.GENKA_Sum, stDetails.GENKA);
-					
-					if (Operators.CompareString(stDetails.DENKU_CD, "C12", false) != 0 & Operators.CompareString(stDetails.DENKU_CD, "C13", false) != 0) {
-						P_OneHd.Jur_Sum = decimal.Add(P_OneHd.Jur_Sum, decimal.Multiply(stDetails.Hin_TANI_JUR, stDetails.SUR));
-					}
-					
-					switch (stDetails.HIN_SYU_BNR) {
-						case FKDef.genmHinSyuBnr.Hanbay:
-							P_OneHd.Hanbai_Sum = decimal.Add(P_OneHd.Hanbai_Sum, stDetails.KIN);
-							break;
-						case FKDef.genmHinSyuBnr.Rent_Ikkatu:
-							P_OneHd.Rental_Sum = decimal.Add(P_OneHd.Rental_Sum, stDetails.KIN);
-							break;
-						default:
-							P_OneHd.Other_Sum = decimal.Add(P_OneHd.Other_Sum, stDetails.KIN);
-							break;
-					}
-					P_OneHd.Bd.Add(stDetails);
-				}
-				switch (P_OneHd.TAX_PROC_FL) {
-					case FKDef.genmTaxProcFl.Density:
-					case FKDef.genmTaxProcFl.DenSoto:
-					case FKDef.genmTaxProcFl.DenMeisaiSoto:
-						P_OneHd.ZEI_Denpyo = P_OneHd.ZEI_Sum;
-						break;
-					default:
-						P_OneHd.ZEI_Denpyo = 0;
-						break;
-				}
-				
-				P_OneHd.ArariGak = decimal.Subtract(P_OneHd.KIN_Sum, P_OneHd.GENKA_Sum);
-				if (decimal.Compare(P_OneHd.KIN_Sum, 0) == 0) {
-					P_OneHd.ArariRit = 0;
-				}
-				else {
-					P_OneHd.ArariRit = Conversions.ToInteger(Com07.COM07_RoundDecimal(decimal.Divide(decimal.Multiply(P_OneHd.ArariGak, 100), P_OneHd.KIN_Sum), 0, Com07.Com07_RoundKbn.UpDown, false));
-				}
-				switch (P_OneHd.TAX_PROC_FL) {
-					case FKDef.genmTaxProcFl.DenSoto:
-					case FKDef.genmTaxProcFl.DenMeisaiSoto:
-						P_OneHd.GokeiKin = decimal.Add(P_OneHd.KIN_Sum, P_OneHd.ZEI_Denpyo);
-						break;
-					default:
-						P_OneHd.GokeiKin = P_OneHd.KIN_Sum;
-						break;
-				}
-				
-				functionReturnValue = 0;
-				
-			}
-			catch (Exception ex)
-			{
-				
-				StackFrame sf = new StackTrace().GetFrame(0);
-				PO_ErrMsg = ex.Message + "\r\n\r\n" + sf.GetMethod().ReflectedType.ToString() + "\r\n" + sf.GetMethod().Name;
-				
-			}
-			finally
-			{
-				try
-				{
-					if (ds != null)
-					{
-						ds.Dispose();
-						ds = null;
-					}
-				}
-				catch (Exception)
-				{
-				}
-			}
-			
-			return functionReturnValue;
-		}
-		
-		private int Read_D01_MIT_HD(int PI_MDataNo, ref string PO_ErrMsg)
-		{
-			int functionReturnValue = -255;
-			Com01Def.Com01Err dbReadRet = default(Com01Def.Com01Err);
-			System.Text.StringBuilder sb = new System.Text.StringBuilder();
-			System.Data.DataSet ds = null;
-			typHd stOneHd = new typHd();
-			
-			try
-			{
-				
-				PO_ErrMsg = "";
-				sb.Length = 0;
-				sb.AppendLine("SELECT ");
-				sb.AppendLine(" MH.*, ");
-				sb.AppendLine(" 0 AS LOG_FL, ");
-				sb.AppendLine(" ISNULL(HAIHEN_1.HAIHEN_NM, '') AS HAIT_KBN_NM, ");
-				sb.AppendLine(" ISNULL(HAIHEN_2.HAIHEN_NM, '') AS HENK_KBN_NM, ");
-				sb.AppendLine(" ISNULL(M70.SIHARAI_NM, '') AS SIHARAI_NM, ");
-				sb.AppendLine(" ISNULL(M71.MOKUTEKI_NM, '') AS MOKUTEKI_NM, ");
-				sb.AppendLine(" ISNULL(TI.TIKU_NM, '') AS TIKU_NM, ");
-				sb.AppendLine(" ISNULL(TN.TAN_RM, '') AS TAN_RM, ");
-				sb.AppendLine(" ISNULL(JG.JIGYOU_RM, '') AS JIGYOU_RM, ");
-				sb.AppendLine(" ISNULL(TN2.TAN_RM, '') AS INPMAN_RM ");
-				sb.AppendLine("FROM ");
-				sb.AppendLine(" D01_MIT_HD AS MH ");
-				sb.AppendLine(" LEFT JOIN M37_HAIHEN AS HAIHEN_1 ON ");
-				sb.AppendLine("   HAIHEN_1.HAIHEN_FL = " + Conversions.ToString(FKDef.genmHaihenFl.Hait_kbn) + " AND ");
-				sb.AppendLine("   HAIHEN_1.HAIHEN_CD = MH.HAIT_KBN AND ");
-				sb.AppendLine("   HAIHEN_1.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ");
-				sb.AppendLine(" LEFT JOIN M37_HAIHEN AS HAIHEN_2 ON ");
-				sb.AppendLine("   HAIHEN_2.HAIHEN_FL = " + Conversions.ToString(FKDef.genmHaihenFl.Henk_kbn) + " AND ");
-				sb.AppendLine("   HAIHEN_2.HAIHEN_CD = MH.HENK_KBN AND ");
-				sb.AppendLine("   HAIHEN_2.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ");
-				sb.AppendLine(" LEFT JOIN M70_SIHARAI AS M70 ON ");
-				sb.AppendLine("   M70.SIHARAI_CD = MH.SIHARAI_CD AND ");
-				sb.AppendLine("   M70.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ");
-				sb.AppendLine(" LEFT JOIN M71_MOKUTEKI AS M71 ON ");
-				sb.AppendLine("   M71.MOKUTEKI_CD = MH.MOKUTEKI_CD AND ");
-				sb.AppendLine("   M71.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ");
-				sb.AppendLine(" LEFT JOIN M27_TIKU AS TI ON ");
-				sb.AppendLine("   TI.TIKU_CD = MH.TIKU_CD AND ");
-				sb.AppendLine("   TI.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ");
-				sb.AppendLine(" LEFT JOIN M29_TANTO AS TN ON ");
-				sb.AppendLine("   TN.TAN_CD = MH.TAN_CD AND ");
-				sb.AppendLine("   TN.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ");
-				sb.AppendLine(" LEFT JOIN M20_JIGYOUSYO AS JG ON ");
-				sb.AppendLine("   JG.JIGYOU_CD = MH.JIGYOU_CD AND ");
-				sb.AppendLine("   JG.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ");
-				sb.AppendLine(" LEFT JOIN M29_TANTO AS TN2 ON ");
-				sb.AppendLine("   TN2.TAN_CD = MH.INPMAN AND ");
-				sb.AppendLine("   TN2.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ");
-				sb.AppendLine("WHERE ");
-				sb.AppendLine(" MH.MDATA_NO = " + Conversions.ToString(PI_MDataNo) + " AND ");
-				sb.AppendLine(" MH.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ");
-				
-				ds = new System.Data.DataSet();
-				
-				dbReadRet = FK01.gcnnMain.ExecuteAdapter(sb.ToString(), ref ds, "");
-				
-				if (dbReadRet != Com01Def.Com01Err.Ok) {
-					
-					if (dbReadRet == Com01Def.Com01Err.Inv) {
-						//見積データヘッダが読み込めません。
-						functionReturnValue = 15;
-					}
-					else {
-						//見積データヘッダの読み込みに失敗しました。
-						PO_ErrMsg = "見積データヘッダの読み込みに失敗しました。";
-					}
-					
-					return functionReturnValue;
-				}
-				System.Data.DataRow row = ds.Tables[0].Rows[0];
-				SetToStructHd(ref row, ref stOneHd);
-				if (Read_D02_MIT_BD(ref stOneHd, ref PO_ErrMsg) < 0) {
-					
-					return functionReturnValue;
-				}
-				
-				m_Rireki.Add(stOneHd);
-				
-				functionReturnValue = 0;
-				
-			}
-			catch (Exception ex)
-			{
-				
-				StackFrame sf = new StackTrace().GetFrame(0);
-				PO_ErrMsg = ex.Message + "\r\n\r\n" + sf.GetMethod().ReflectedType.ToString() + "\r\n" + sf.GetMethod().Name;
-				
-			}
-			finally
-			{
-				try
-				{
-					if (ds != null)
-					{
-						ds.Dispose();
-						ds = null;
-					}
-				}
-				catch (Exception)
-				{
-				}
-			}
-			
-			return functionReturnValue;
-		}
-		
-		private int Read_D02_MIT_BD(ref typHd P_OneHd, ref string PO_ErrMsg)
-		{
-			int functionReturnValue = -255;
-			Com01Def.Com01Err dbReadRet = default(Com01Def.Com01Err);
-			System.Text.StringBuilder sb = new System.Text.StringBuilder();
-			System.Data.DataSet ds = null;
-			typBd stDetails = new typBd();
-			
-			try
-			{
-				
-				PO_ErrMsg = "";
-				sb.Length = 0;
-				sb.AppendLine("SELECT ");
-				sb.AppendLine(" MB.*, ");
-				sb.AppendLine(" ISNULL(DK.DENKU_RM, '') AS DENKU_RM, ");
-				sb.AppendLine(" ISNULL(SK.SOUKO_RM, '') AS SOUKO_RM, ");
-				sb.AppendLine(" ISNULL(HS.HIN_SYU_RM, '') AS HIN_SYU_RM, ");
-				sb.AppendLine(" ISNULL(HS.HIN_SYU_BNR, " + Conversions.ToString(FKDef.genmHinSyuBnr.Non) + ") AS HIN_SYU_BNR, ");
-				sb.AppendLine(" ISNULL(SR.SIRSK_RM, '') AS SIRSK_RM, ");
-				sb.AppendLine(" ISNULL(KH.KAZEI_RM, '') AS KAZEI_RM, ");
-				sb.AppendLine(" ISNULL(HN.TANI_JUR, 0) AS Hin_TANI_JUR ");
-				sb.AppendLine("FROM ");
-				sb.AppendLine(" D02_MIT_BD AS MB ");
-				sb.AppendLine(" LEFT JOIN C06_DENKU AS DK ON ");
-				sb.AppendLine("   DK.DENKU_CD = MB.DENKU_CD AND ");
-				sb.AppendLine("   DK.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ");
-				sb.AppendLine(" LEFT JOIN M50_SOUKO AS SK ON ");
-				sb.AppendLine("   SK.SOUKO_CD = MB.SOUKO_CD AND ");
-				sb.AppendLine("   SK.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ");
-				sb.AppendLine(" LEFT JOIN M62_HIN_SYU AS HS ON ");
-				sb.AppendLine("   HS.HIN_SYU_CD = MB.HIN_SYU_CD AND ");
-				sb.AppendLine("   HS.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ");
-				sb.AppendLine(" LEFT JOIN M42_SIRSK AS SR ON ");
-				sb.AppendLine("   SR.SIRSK_CD = MB.SIRSK_CD AND ");
-				sb.AppendLine("   SR.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ");
-				sb.AppendLine(" LEFT JOIN M01_KAZEI_HD AS KH ON ");
-				sb.AppendLine("  (MB.KAZEI_CD = KH.KAZEI) ");
-				sb.AppendLine(" LEFT JOIN M52_HIN AS HN ON ");
-				sb.AppendLine("   HN.HIN_CD = MB.HIN_CD AND ");
-				sb.AppendLine("   HN.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ");
-				sb.AppendLine("WHERE ");
-				sb.AppendLine(" MB.MDATA_NO = " + Conversions.ToString(P_OneHd.MDATA_NO) + " AND ");
-				sb.AppendLine(" MB.KAISYA_CD = '" + EscapeSqlLiteral(P_OneHd.KAISYA_CD) + "' ");
-				sb.AppendLine("ORDER BY ");
-				sb.AppendLine(" MB.LINE_NO ");
-				
-				ds = new System.Data.DataSet();
-				
-				dbReadRet = FK01.gcnnMain.ExecuteAdapter(sb.ToString(), ref ds, "");
-				
-				if (dbReadRet != Com01Def.Com01Err.Ok) {
-					
-					if (dbReadRet == Com01Def.Com01Err.Inv) {
-						//見積データボディが読み込めません。
-						functionReturnValue = 15;
-					}
-					else {
-						//見積データボディの読み込みに失敗しました。
-						PO_ErrMsg = "見積データボディの読み込みに失敗しました。";
-					}
-					
-					return functionReturnValue;
-				}
-				foreach (int tgtIdx in Enumerable.Range(0, ds.Tables[0].Rows.Count)) {
-					if (Conversions.ToInteger(ds.Tables[0].Rows[tgtIdx]["LINE_NO"]) >= FK01.gunyTAX_LAST_LINE_NO) {
-						P_OneHd.IKKATUZEI_Sum = decimal.Add(P_OneHd.IKKATUZEI_Sum, Conversions.ToDecimal(ds.Tables[0].Rows[tgtIdx]["IKKATUZEI"]));
-						continue;
-					}
-					
-					System.Data.DataRow row = ds.Tables[0].Rows[tgtIdx];
-					SetToStructBd(ref row, ref stDetails);
-					P_OneHd.ZEIOFF_Sum = decimal.Add(P_OneHd.ZEIOFF_Sum, stDetails.ZEIOFF);
-					P_OneHd.ZEI_Sum = decimal.Add(P_OneHd.ZEI_Sum, stDetails.ZEI);
-					P_OneHd.KIN_Sum = decimal.Add(P_OneHd.KIN_Sum, stDetails.KIN);
-					P_OneHd.GENKA_Sum = decimal.Add(P_OneHd.GENKA_Sum, stDetails.GENKA);
-					
-					if (Operators.CompareString(stDetails.DENKU_CD, "C12", false) != 0 & Operators.CompareString(stDetails.DENKU_CD, "C13", false) != 0) {
-						P_OneHd.Jur_Sum = decimal.Add(P_OneHd.Jur_Sum, decimal.Multiply(stDetails.Hin_TANI_JUR, stDetails.SUR));
-					}
-					
-					switch (stDetails.HIN_SYU_BNR) {
-						case FKDef.genmHinSyuBnr.Hanbay:
-							P_OneHd.Hanbai_Sum = decimal.Add(P_OneHd.Hanbai_Sum, stDetails.KIN);
-							break;
-						case FKDef.genmHinSyuBnr.Rent_Ikkatu:
-							P_OneHd.Rental_Sum = decimal.Add(P_OneHd.Rental_Sum, stDetails.KIN);
-							break;
-						default:
-							P_OneHd.Other_Sum = decimal.Add(P_OneHd.Other_Sum, stDetails.KIN);
-							break;
-					}
-					P_OneHd.Bd.Add(stDetails);
-				}
-				switch (P_OneHd.TAX_PROC_FL) {
-					case FKDef.genmTaxProcFl.Density:
-					case FKDef.genmTaxProcFl.DenSoto:
-					case FKDef.genmTaxProcFl.DenMeisaiSoto:
-						P_OneHd.ZEI_Denpyo = P_OneHd.ZEI_Sum;
-						break;
-					default:
-						P_OneHd.ZEI_Denpyo = 0;
-						break;
-				}
-				
-				P_OneHd.ArariGak = decimal.Subtract(P_OneHd.KIN_Sum, P_OneHd.GENKA_Sum);
-				if (decimal.Compare(P_OneHd.KIN_Sum, 0) == 0) {
-					P_OneHd.ArariRit = 0;
-				}
-				else {
-					P_OneHd.ArariRit = Conversions.ToInteger(Com07.COM07_RoundDecimal(decimal.Divide(decimal.Multiply(P_OneHd.ArariGak, 100), P_OneHd.KIN_Sum), 0, Com07.Com07_RoundKbn.UpDown, false));
-				}
-				switch (P_OneHd.TAX_PROC_FL) {
-					case FKDef.genmTaxProcFl.DenSoto:
-					case FKDef.genmTaxProcFl.DenMeisaiSoto:
-						P_OneHd.GokeiKin = decimal.Add(P_OneHd.KIN_Sum, P_OneHd.ZEI_Denpyo);
-						break;
-					default:
-						P_OneHd.GokeiKin = P_OneHd.KIN_Sum;
-						break;
-				}
-				
-				functionReturnValue = 0;
-				
-			}
-			catch (Exception ex)
-			{
-				
-				StackFrame sf = new StackTrace().GetFrame(0);
-				PO_ErrMsg = ex.Message + "\r\n\r\n" + sf.GetMethod().ReflectedType.ToString() + "\r\n" + sf.GetMethod().Name;
-				
-			}
-			finally
-			{
-				try
-				{
-					if (ds != null)
-					{
-						ds.Dispose();
-						ds = null;
-					}
-				}
-				catch (Exception)
-				{
-				}
-			}
-			
-			return functionReturnValue;
-		}
-	}
+    public partial class FRM_DR01_001
+    {
+        private System.Windows.Forms.GroupBox grpKey;
+        private System.Windows.Forms.Panel pnlKey;
+        private System.Windows.Forms.Label lblDenNo_Title;
+        private MiteRio.Ctl_GcColorText txtDenNo;
+        private GrapeCity.Win.Editors.DropDownButton DropDownButton1;
+        private System.Windows.Forms.Label lblToksk_Title;
+        private System.Windows.Forms.Label lblTokskCd;
+        private System.Windows.Forms.Label lblTokskNm;
+        private System.Windows.Forms.Label lblNotice;
+        private System.Windows.Forms.GroupBox grpHd;
+        private System.Windows.Forms.Panel pnlHd;
+        private System.Windows.Forms.Label lblDenYmd_Title;
+        private System.Windows.Forms.Label lblDenYmd;
+        private System.Windows.Forms.Label lblYukoKigen_Title;
+        private System.Windows.Forms.Label lblYukoKigen;
+        private System.Windows.Forms.Label lblZeiKbn_Title;
+        private System.Windows.Forms.Label lblZeiKbn;
+        private System.Windows.Forms.Label lblTanto_Title;
+        private System.Windows.Forms.Label lblTanCd;
+        private System.Windows.Forms.Label lblTanRm;
+        private System.Windows.Forms.Label lblJigyou_Title;
+        private System.Windows.Forms.Label lblJigyouRm;
+        private System.Windows.Forms.Label lblKenmei_Title;
+        private System.Windows.Forms.Label lblKenmei;
+        private System.Windows.Forms.GroupBox grpBd;
+        private System.Windows.Forms.Panel pnlBd_Total;
+        private System.Windows.Forms.Label lblGokeiKin_Title;
+        private System.Windows.Forms.Label lblGokeiKin;
+        private FarPoint.Win.Spread.FpSpread spd1;
+        private FarPoint.Win.Spread.SheetView spd1_Main;
+        private System.Windows.Forms.Panel pnlRireki;
+        private System.Windows.Forms.Button btnMoveFirst;
+        private System.Windows.Forms.Button btnMovePrevious;
+        private System.Windows.Forms.Label lblRirekiPos;
+        private System.Windows.Forms.Label lblRirekiPos_Title;
+        private System.Windows.Forms.Label lblRirekiCnt;
+        private System.Windows.Forms.Label lblRirekiCnt_Title;
+        private System.Windows.Forms.Label lblInpManRm;
+        private System.Windows.Forms.Label lblMntYmd;
+        private System.Windows.Forms.Label lblLogFl;
+        private System.Windows.Forms.Button btnMoveNext;
+        private System.Windows.Forms.Button btnMoveLast;
+        private System.Windows.Forms.Label lblMntPgId;
+        private System.Windows.Forms.Label lblMntPcNm;
+        private System.ComponentModel.IContainer components;
+
+        private void InitializeComponent()
+        {
+            components = new System.ComponentModel.Container();
+            SuspendLayout();
+            grpKey = new System.Windows.Forms.GroupBox { Name = "grpKey", Text = "伝票指定", Dock = System.Windows.Forms.DockStyle.Top, Height = 64 };
+            pnlKey = new System.Windows.Forms.Panel { Name = "pnlKey", Dock = System.Windows.Forms.DockStyle.Fill };
+            grpKey.Controls.Add(pnlKey);
+            lblDenNo_Title = new System.Windows.Forms.Label { Name = "lblDenNo_Title", Text = "見積No", Location = new System.Drawing.Point(4, 4), Size = new System.Drawing.Size(90, 20), BackColor = System.Drawing.Color.FromArgb(153, 221, 187), TextAlign = System.Drawing.ContentAlignment.MiddleCenter };
+            pnlKey.Controls.Add(lblDenNo_Title);
+            txtDenNo = new MiteRio.Ctl_GcColorText(components);
+            DropDownButton1 = new GrapeCity.Win.Editors.DropDownButton { Name = "DropDownButton1" };
+            ((System.ComponentModel.ISupportInitialize)txtDenNo).BeginInit();
+            txtDenNo.Name = "txtDenNo";
+            txtDenNo.Format = "9";
+            txtDenNo.MaxLength = 9;
+            txtDenNo.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            txtDenNo.ImeMode = System.Windows.Forms.ImeMode.Disable;
+            txtDenNo.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight;
+            txtDenNo.SideButtons.AddRange(new GrapeCity.Win.Editors.SideButtonBase[] { DropDownButton1 });
+            txtDenNo.Location = new System.Drawing.Point(96, 4);
+            txtDenNo.Size = new System.Drawing.Size(120, 20);
+            txtDenNo.TabIndex = 1;
+            ((System.ComponentModel.ISupportInitialize)txtDenNo).EndInit();
+            pnlKey.Controls.Add(txtDenNo);
+            lblToksk_Title = new System.Windows.Forms.Label { Name = "lblToksk_Title", Text = "得意先", Location = new System.Drawing.Point(230, 4), Size = new System.Drawing.Size(90, 20), BackColor = System.Drawing.Color.FromArgb(153, 221, 187), TextAlign = System.Drawing.ContentAlignment.MiddleCenter };
+            pnlKey.Controls.Add(lblToksk_Title);
+            lblTokskCd = new System.Windows.Forms.Label { Name = "lblTokskCd", Location = new System.Drawing.Point(322, 4), Size = new System.Drawing.Size(110, 20), BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle, BackColor = System.Drawing.Color.White, TextAlign = System.Drawing.ContentAlignment.MiddleLeft };
+            pnlKey.Controls.Add(lblTokskCd);
+            lblTokskNm = new System.Windows.Forms.Label { Name = "lblTokskNm", Location = new System.Drawing.Point(434, 4), Size = new System.Drawing.Size(360, 20), BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle, BackColor = System.Drawing.Color.White, TextAlign = System.Drawing.ContentAlignment.MiddleLeft };
+            pnlKey.Controls.Add(lblTokskNm);
+            lblNotice = new System.Windows.Forms.Label { Name = "lblNotice", Text = "※この伝票は既に削除されています。\r\n　最終履歴データの内容を表示しています。", ForeColor = System.Drawing.Color.Red, Location = new System.Drawing.Point(810, 0), Size = new System.Drawing.Size(300, 34), Visible = false };
+            pnlKey.Controls.Add(lblNotice);
+            grpHd = new System.Windows.Forms.GroupBox { Name = "grpHd", Text = "基本情報", Dock = System.Windows.Forms.DockStyle.Top, Height = 88 };
+            pnlHd = new System.Windows.Forms.Panel { Name = "pnlHd", Dock = System.Windows.Forms.DockStyle.Fill };
+            grpHd.Controls.Add(pnlHd);
+            lblDenYmd_Title = new System.Windows.Forms.Label { Name = "lblDenYmd_Title", Text = "見積日", Location = new System.Drawing.Point(4, 4), Size = new System.Drawing.Size(90, 20), BackColor = System.Drawing.Color.FromArgb(153, 221, 187), TextAlign = System.Drawing.ContentAlignment.MiddleCenter };
+            pnlHd.Controls.Add(lblDenYmd_Title);
+            lblDenYmd = new System.Windows.Forms.Label { Name = "lblDenYmd", Location = new System.Drawing.Point(96, 4), Size = new System.Drawing.Size(100, 20), BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle, BackColor = System.Drawing.Color.White, TextAlign = System.Drawing.ContentAlignment.MiddleLeft };
+            pnlHd.Controls.Add(lblDenYmd);
+            lblYukoKigen_Title = new System.Windows.Forms.Label { Name = "lblYukoKigen_Title", Text = "有効期限", Location = new System.Drawing.Point(198, 4), Size = new System.Drawing.Size(90, 20), BackColor = System.Drawing.Color.FromArgb(153, 221, 187), TextAlign = System.Drawing.ContentAlignment.MiddleCenter };
+            pnlHd.Controls.Add(lblYukoKigen_Title);
+            lblYukoKigen = new System.Windows.Forms.Label { Name = "lblYukoKigen", Location = new System.Drawing.Point(290, 4), Size = new System.Drawing.Size(200, 20), BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle, BackColor = System.Drawing.Color.White, TextAlign = System.Drawing.ContentAlignment.MiddleLeft };
+            pnlHd.Controls.Add(lblYukoKigen);
+            lblZeiKbn_Title = new System.Windows.Forms.Label { Name = "lblZeiKbn_Title", Text = "税区分", Location = new System.Drawing.Point(492, 4), Size = new System.Drawing.Size(90, 20), BackColor = System.Drawing.Color.FromArgb(153, 221, 187), TextAlign = System.Drawing.ContentAlignment.MiddleCenter };
+            pnlHd.Controls.Add(lblZeiKbn_Title);
+            lblZeiKbn = new System.Windows.Forms.Label { Name = "lblZeiKbn", Location = new System.Drawing.Point(584, 4), Size = new System.Drawing.Size(160, 20), BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle, BackColor = System.Drawing.Color.White, TextAlign = System.Drawing.ContentAlignment.MiddleLeft };
+            pnlHd.Controls.Add(lblZeiKbn);
+            lblTanto_Title = new System.Windows.Forms.Label { Name = "lblTanto_Title", Text = "担当者", Location = new System.Drawing.Point(4, 28), Size = new System.Drawing.Size(90, 20), BackColor = System.Drawing.Color.FromArgb(153, 221, 187), TextAlign = System.Drawing.ContentAlignment.MiddleCenter };
+            pnlHd.Controls.Add(lblTanto_Title);
+            lblTanCd = new System.Windows.Forms.Label { Name = "lblTanCd", Location = new System.Drawing.Point(96, 28), Size = new System.Drawing.Size(50, 20), BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle, BackColor = System.Drawing.Color.White, TextAlign = System.Drawing.ContentAlignment.MiddleLeft };
+            pnlHd.Controls.Add(lblTanCd);
+            lblTanRm = new System.Windows.Forms.Label { Name = "lblTanRm", Location = new System.Drawing.Point(148, 28), Size = new System.Drawing.Size(120, 20), BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle, BackColor = System.Drawing.Color.White, TextAlign = System.Drawing.ContentAlignment.MiddleLeft };
+            pnlHd.Controls.Add(lblTanRm);
+            lblJigyou_Title = new System.Windows.Forms.Label { Name = "lblJigyou_Title", Text = "事業所", Location = new System.Drawing.Point(270, 28), Size = new System.Drawing.Size(90, 20), BackColor = System.Drawing.Color.FromArgb(153, 221, 187), TextAlign = System.Drawing.ContentAlignment.MiddleCenter };
+            pnlHd.Controls.Add(lblJigyou_Title);
+            lblJigyouRm = new System.Windows.Forms.Label { Name = "lblJigyouRm", Location = new System.Drawing.Point(362, 28), Size = new System.Drawing.Size(120, 20), BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle, BackColor = System.Drawing.Color.White, TextAlign = System.Drawing.ContentAlignment.MiddleLeft };
+            pnlHd.Controls.Add(lblJigyouRm);
+            lblKenmei_Title = new System.Windows.Forms.Label { Name = "lblKenmei_Title", Text = "件名", Location = new System.Drawing.Point(484, 28), Size = new System.Drawing.Size(90, 20), BackColor = System.Drawing.Color.FromArgb(153, 221, 187), TextAlign = System.Drawing.ContentAlignment.MiddleCenter };
+            pnlHd.Controls.Add(lblKenmei_Title);
+            lblKenmei = new System.Windows.Forms.Label { Name = "lblKenmei", Location = new System.Drawing.Point(576, 28), Size = new System.Drawing.Size(300, 20), BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle, BackColor = System.Drawing.Color.White, TextAlign = System.Drawing.ContentAlignment.MiddleLeft };
+            pnlHd.Controls.Add(lblKenmei);
+            grpBd = new System.Windows.Forms.GroupBox { Name = "grpBd", Text = "明細情報", Dock = System.Windows.Forms.DockStyle.Fill };
+            pnlBd_Total = new System.Windows.Forms.Panel { Name = "pnlBd_Total", Dock = System.Windows.Forms.DockStyle.Bottom, Height = 28 };
+            lblGokeiKin_Title = new System.Windows.Forms.Label { Name = "lblGokeiKin_Title", Text = "合計金額", Location = new System.Drawing.Point(700, 4), Size = new System.Drawing.Size(90, 20), BackColor = System.Drawing.Color.FromArgb(153, 221, 187), TextAlign = System.Drawing.ContentAlignment.MiddleCenter };
+            pnlBd_Total.Controls.Add(lblGokeiKin_Title);
+            lblGokeiKin = new System.Windows.Forms.Label { Name = "lblGokeiKin", Location = new System.Drawing.Point(792, 4), Size = new System.Drawing.Size(120, 20), BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle, BackColor = System.Drawing.Color.White, TextAlign = System.Drawing.ContentAlignment.MiddleRight };
+            pnlBd_Total.Controls.Add(lblGokeiKin);
+            spd1 = new FarPoint.Win.Spread.FpSpread();
+            spd1_Main = new FarPoint.Win.Spread.SheetView();
+            ((System.ComponentModel.ISupportInitialize)spd1).BeginInit();
+            ((System.ComponentModel.ISupportInitialize)spd1_Main).BeginInit();
+            spd1.Name = "spd1";
+            spd1.Dock = System.Windows.Forms.DockStyle.Fill;
+            spd1.Sheets.AddRange(new FarPoint.Win.Spread.SheetView[] { spd1_Main });
+            spd1_Main.SheetName = "Main";
+            spd1_Main.ColumnCount = 9;
+            spd1_Main.RowCount = 0;
+            spd1_Main.ColumnHeader.Cells.Get(0, 0).Value = "伝区";
+            spd1_Main.Columns.Get(0).Width = 80f;
+            spd1_Main.Columns.Get(0).Locked = true;
+            spd1_Main.ColumnHeader.Cells.Get(0, 1).Value = "商品コード";
+            spd1_Main.Columns.Get(1).Width = 120f;
+            spd1_Main.Columns.Get(1).Locked = true;
+            spd1_Main.ColumnHeader.Cells.Get(0, 2).Value = "品名";
+            spd1_Main.Columns.Get(2).Width = 250f;
+            spd1_Main.Columns.Get(2).Locked = true;
+            spd1_Main.ColumnHeader.Cells.Get(0, 3).Value = "型番・規格";
+            spd1_Main.Columns.Get(3).Width = 150f;
+            spd1_Main.Columns.Get(3).Locked = true;
+            spd1_Main.ColumnHeader.Cells.Get(0, 4).Value = "数量";
+            spd1_Main.Columns.Get(4).Width = 90f;
+            spd1_Main.Columns.Get(4).Locked = true;
+            spd1_Main.ColumnHeader.Cells.Get(0, 5).Value = "単位";
+            spd1_Main.Columns.Get(5).Width = 50f;
+            spd1_Main.Columns.Get(5).Locked = true;
+            spd1_Main.ColumnHeader.Cells.Get(0, 6).Value = "単価";
+            spd1_Main.Columns.Get(6).Width = 100f;
+            spd1_Main.Columns.Get(6).Locked = true;
+            spd1_Main.ColumnHeader.Cells.Get(0, 7).Value = "金額";
+            spd1_Main.Columns.Get(7).Width = 110f;
+            spd1_Main.Columns.Get(7).Locked = true;
+            spd1_Main.ColumnHeader.Cells.Get(0, 8).Value = "備考";
+            spd1_Main.Columns.Get(8).Width = 250f;
+            spd1_Main.Columns.Get(8).Locked = true;
+            ((System.ComponentModel.ISupportInitialize)spd1_Main).EndInit();
+            ((System.ComponentModel.ISupportInitialize)spd1).EndInit();
+            grpBd.Controls.Add(spd1);
+            grpBd.Controls.Add(pnlBd_Total);
+            pnlRireki = new System.Windows.Forms.Panel { Name = "pnlRireki", Location = new System.Drawing.Point(244, 0), Size = new System.Drawing.Size(520, 42) };
+            btnMoveFirst = new System.Windows.Forms.Button { Name = "btnMoveFirst", Text = "|<", Location = new System.Drawing.Point(0, 2), Size = new System.Drawing.Size(40, 38) };
+            pnlRireki.Controls.Add(btnMoveFirst);
+            btnMovePrevious = new System.Windows.Forms.Button { Name = "btnMovePrevious", Text = "<", Location = new System.Drawing.Point(42, 2), Size = new System.Drawing.Size(40, 38) };
+            pnlRireki.Controls.Add(btnMovePrevious);
+            lblRirekiPos = new System.Windows.Forms.Label { Name = "lblRirekiPos", Location = new System.Drawing.Point(84, 2), Size = new System.Drawing.Size(40, 18), TextAlign = System.Drawing.ContentAlignment.MiddleRight };
+            pnlRireki.Controls.Add(lblRirekiPos);
+            lblRirekiPos_Title = new System.Windows.Forms.Label { Name = "lblRirekiPos_Title", Text = "件目", Location = new System.Drawing.Point(124, 2), Size = new System.Drawing.Size(34, 18) };
+            pnlRireki.Controls.Add(lblRirekiPos_Title);
+            lblRirekiCnt = new System.Windows.Forms.Label { Name = "lblRirekiCnt", Location = new System.Drawing.Point(160, 2), Size = new System.Drawing.Size(40, 18), TextAlign = System.Drawing.ContentAlignment.MiddleRight };
+            pnlRireki.Controls.Add(lblRirekiCnt);
+            lblRirekiCnt_Title = new System.Windows.Forms.Label { Name = "lblRirekiCnt_Title", Text = "件中", Location = new System.Drawing.Point(200, 2), Size = new System.Drawing.Size(34, 18) };
+            pnlRireki.Controls.Add(lblRirekiCnt_Title);
+            lblInpManRm = new System.Windows.Forms.Label { Name = "lblInpManRm", Location = new System.Drawing.Point(236, 2), Size = new System.Drawing.Size(110, 19), BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle, TextAlign = System.Drawing.ContentAlignment.MiddleCenter, Font = new System.Drawing.Font("ＭＳ ゴシック", 9.75f) };
+            pnlRireki.Controls.Add(lblInpManRm);
+            lblMntYmd = new System.Windows.Forms.Label { Name = "lblMntYmd", Location = new System.Drawing.Point(84, 22), Size = new System.Drawing.Size(214, 19), BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle, TextAlign = System.Drawing.ContentAlignment.MiddleCenter, Font = new System.Drawing.Font("ＭＳ ゴシック", 9.75f) };
+            pnlRireki.Controls.Add(lblMntYmd);
+            lblLogFl = new System.Windows.Forms.Label { Name = "lblLogFl", Location = new System.Drawing.Point(300, 22), Size = new System.Drawing.Size(64, 19), BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle, TextAlign = System.Drawing.ContentAlignment.MiddleCenter, Font = new System.Drawing.Font("ＭＳ ゴシック", 9.75f) };
+            pnlRireki.Controls.Add(lblLogFl);
+            btnMoveNext = new System.Windows.Forms.Button { Name = "btnMoveNext", Text = ">", Location = new System.Drawing.Point(368, 2), Size = new System.Drawing.Size(40, 38) };
+            pnlRireki.Controls.Add(btnMoveNext);
+            btnMoveLast = new System.Windows.Forms.Button { Name = "btnMoveLast", Text = ">|", Location = new System.Drawing.Point(410, 2), Size = new System.Drawing.Size(40, 38) };
+            pnlRireki.Controls.Add(btnMoveLast);
+            lblMntPgId = new System.Windows.Forms.Label { Name = "lblMntPgId", Location = new System.Drawing.Point(780, 2), Size = new System.Drawing.Size(120, 18) };
+            pnlFoot.Controls.Add(lblMntPgId);
+            lblMntPcNm = new System.Windows.Forms.Label { Name = "lblMntPcNm", Location = new System.Drawing.Point(780, 22), Size = new System.Drawing.Size(120, 18) };
+            pnlFoot.Controls.Add(lblMntPcNm);
+            pnlFoot.Controls.Add(pnlRireki);
+            btnF5.Text = ""; btnF5.Visible = false; lblF5.Visible = false;
+            btnF7.Text = ""; btnF7.Visible = false; lblF7.Visible = false;
+            btnF8.Text = ""; btnF8.Visible = false; lblF8.Visible = false;
+            btnF9.Text = ""; btnF9.Visible = false; lblF9.Visible = false;
+            btnF10.Text = ""; btnF10.Visible = false; lblF10.Visible = false;
+            btnF11.Text = ""; btnF11.Visible = false; lblF11.Visible = false;
+            pnl1.Controls.Add(grpBd);
+            pnl1.Controls.Add(grpHd);
+            pnl1.Controls.Add(grpKey);
+            pnl1.Dock = System.Windows.Forms.DockStyle.Fill;
+            pnlFoot.Size = new System.Drawing.Size(1134, 42);
+            ClientSize = new System.Drawing.Size(1134, 563);
+            Controls.SetChildIndex(pnl1, 0);
+            pnlRireki.BringToFront();
+            lblFrmTitle.Text = "見積更新履歴照会";
+            Name = "FRM_DR01_001";
+            Text = "見積更新履歴照会";
+            ResumeLayout(false);
+        }
+    }
 }
