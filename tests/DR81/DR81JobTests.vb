@@ -1,4 +1,3 @@
-Imports System.IO
 Imports System.Windows.Forms
 Imports MiteRio
 Imports Xunit
@@ -6,79 +5,21 @@ Imports Xunit
 Namespace DR81
 
     ''' <summary>
-    ''' 支払更新履歴照会 (DR81): its jobs as a user runs them (FRM_DR81_001 on the test's UI thread,
-    ''' terminal TDR81) on the rows of db/data.sql: payment 8101 to LS0501 entered on 11/30 (30,000)
-    ''' and changed on 12/01 (a second line of 10,000); payment 8102 entered and deleted.
+    ''' 支払更新履歴照会 (DR81): its jobs as a user runs them on the rows of db/data.sql: payment 8101
+    ''' to LS0501 entered on 11/30 (30,000) and changed on 12/01 (a second line of 10,000); payment
+    ''' 8102 entered and deleted.
     ''' </summary>
     <Collection("DR81")>
     Public Class DR81JobTests
 
-        Private Shared s_work As String
+        Private Shared Function Open(ParamArray PI_AddParam() As String) As HistoryScreen(Of FRM_DR81_001)
+            Return New HistoryScreen(Of FRM_DR81_001)("DR81", "支払更新履歴照会", "txtDenNo", PI_AddParam)
+        End Function
 
-        Private NotInheritable Class Screen
-            Implements IDisposable
-            Public ReadOnly Driver As New ModalDriver
-            Public ReadOnly Form As FRM_DR81_001
-
-            ''' <summary>The screen as the menu starts it, or with the caller's handle and data No.</summary>
-            Public Sub New(ParamArray PI_AddParam() As String)
-                If s_work Is Nothing Then
-                    s_work = Path.Combine(Path.GetTempPath(), "MiteRio.Tests.DR81." & Process.GetCurrentProcess().Id)
-                    Directory.CreateDirectory(s_work)
-                End If
-                TestEnv.SetStartValues("TDR81", "PCDR81", "DR81", TestEnv.BinDir, s_work)
-                FK01.gstrMyPgIniFullPath = Path.Combine(FK01.gstrMyRegDirNm, "FkHb_DR81.ini")
-                If FK01.gcnnMain Is Nothing Then FK01.gcnnMain = TestEnv.Connect()
-                TestEnv.ReadCompany()
-                FK01.gstrPgNm = "支払更新履歴照会"
-                FK01.gstrAddParam = If(PI_AddParam.Length = 0, New String() {""}, PI_AddParam)
-                Form = New FRM_DR81_001()
-                Form.Show()
-                Ui.Pump(Function() Form.Visible AndAlso Form.IsHandleCreated, 10000, "the screen to show")
-                Ui.PumpFor(100)
-            End Sub
-
-            Public Function Ctl(Of T As Control)(ByVal PI_Name As String) As T
-                Return Ui.Find(Of T)(Form, PI_Name)
-            End Function
-
-            ''' <summary>A slip No typed into its box and Enter pressed there.</summary>
-            Public Sub EnterDenNo(ByVal PI_DenNo As String)
-                Dim box As TextBoxBase = Ctl(Of TextBoxBase)("txtDenNo")
-                box.Focus()
-                box.Text = PI_DenNo
-                box.Modified = True
-                Ui.PressKey(box, Keys.Enter)
-                Ui.PumpFor(100)
-            End Sub
-
-            ''' <summary>The grid's lines as "amount:remark".</summary>
-            Public Function Lines() As String
-                Dim sh As FarPoint.Win.Spread.SheetView = Ui.Member(Of FarPoint.Win.Spread.SheetView)(Form, "spd1_Main")
-                Dim lst As New List(Of String)
-                For r As Integer = 0 To sh.RowCount - 1
-                    lst.Add(sh.Cells(r, 5).Text & ":" & sh.Cells(r, 6).Text)
-                Next
-                Return String.Join(" ", lst)
-            End Function
-
-            Public Function Label(ByVal PI_Name As String) As String
-                Return Ctl(Of Control)(PI_Name).Text
-            End Function
-
-            Public Sub Dispose() Implements IDisposable.Dispose
-                Try
-                    FK01.gstrAddParam = New String() {""}
-                    If Not Form.IsDisposed Then
-                        Form.Close()
-                        Ui.PumpFor(50)
-                        Form.Dispose()
-                    End If
-                Finally
-                    Driver.Dispose()
-                End Try
-            End Sub
-        End Class
+        ''' <summary>The lines as "amount:remark".</summary>
+        Private Shared Function Lines(ByVal s As HistoryScreen(Of FRM_DR81_001)) As String
+            Return s.Lines(1, 5, 0, 6)
+        End Function
 
         <Fact>
         Public Sub Start_FromTheMenusCommandLine_ShowsTheScreen()
@@ -88,8 +29,8 @@ Namespace DR81
         <Fact>
         Public Sub SlipNo_ShowsItsVersions_AndTheButtonsMoveBetweenThem()
             Ui.Run(Sub()
-                       Using s As New Screen
-                           s.EnterDenNo("8101")
+                       Using s = Open()
+                           s.EnterNo("8101")
                            s.Driver.Check()
                            Assert.Empty(s.Driver.Messages)
                            Assert.Equal("LS0501", s.Label("lblSirskCd"))
@@ -99,28 +40,17 @@ Namespace DR81
                            Assert.Equal("3", s.Label("lblRirekiCnt"))
                            Assert.Equal("現在", s.Label("lblLogFl"))
                            Assert.Equal("2026/12/01 10:00:00", s.Label("lblMntYmd"))
-                           Assert.Equal("30,000:11月分支払 10,000:追加", s.Lines())
+                           Assert.Equal("30,000:11月分支払 10,000:追加", Lines(s))
                            Assert.Equal("40,000", s.Label("lblGokeiKin"))
                            Assert.True(s.Ctl(Of RadioButton)("radShaDenSyuFl_Normal").Checked)
                            Assert.True(s.Ctl(Of CheckBox)("chkFbFl").Checked)
-                           s.Ctl(Of Button)("btnMoveFirst").PerformClick()
-                           Assert.Equal("1", s.Label("lblRirekiPos"))
-                           Assert.Equal("新規", s.Label("lblLogFl"))
-                           Assert.Equal("30,000:11月分支払", s.Lines())
+                           Assert.Equal("1:新規", s.Move("btnMoveFirst"))
+                           Assert.Equal("30,000:11月分支払", Lines(s))
                            Assert.Equal("30,000", s.Label("lblGokeiKin"))
-                           s.Ctl(Of Button)("btnMovePrevious").PerformClick()
-                           Assert.Equal("1", s.Label("lblRirekiPos"))
-                           s.Ctl(Of Button)("btnMoveNext").PerformClick()
-                           Assert.Equal("修正後", s.Label("lblLogFl"))
-                           s.Ctl(Of Button)("btnMoveLast").PerformClick()
-                           Assert.Equal("3", s.Label("lblRirekiPos"))
-                           ' F6 goes back to the slip No for the next slip.
-                           Dim hd As Control = Ui.Member(Of Control)(s.Form, "grpHd")
-                           Assert.True(Ui.OwnVisible(hd))
-                           Ui.PressKey(s.Form, Keys.F6)
-                           Ui.PumpFor(100)
-                           Assert.False(Ui.OwnVisible(hd))
-                           Assert.True(s.Ctl(Of Control)("txtDenNo").Enabled)
+                           Assert.Equal("1:新規", s.Move("btnMovePrevious"))
+                           Assert.Equal("2:修正後", s.Move("btnMoveNext"))
+                           Assert.Equal("3:現在", s.Move("btnMoveLast"))
+                           Assert.True(s.BackToKey())
                        End Using
                    End Sub)
         End Sub
@@ -128,12 +58,12 @@ Namespace DR81
         <Fact>
         Public Sub DeletedSlip_ShowsItsVersionsUpToTheDeletion_WithTheNotice()
             Ui.Run(Sub()
-                       Using s As New Screen
-                           s.EnterDenNo("8102")
+                       Using s = Open()
+                           s.EnterNo("8102")
                            s.Driver.Check()
                            Assert.Equal("2", s.Label("lblRirekiCnt"))
                            Assert.Equal("削除前", s.Label("lblLogFl"))
-                           Assert.Equal("5,000:", s.Lines())
+                           Assert.Equal("5,000:", Lines(s))
                            Assert.True(s.Ctl(Of Control)("lblNotice").Visible)
                        End Using
                    End Sub)
@@ -143,7 +73,7 @@ Namespace DR81
         Public Sub QuickDisplay_FromTheCallersDataNo()
             Ui.Run(Sub()
                        ' The current slip: its one version, no history buttons.
-                       Using s As New Screen("", "0", "8101")
+                       Using s = Open("", "0", "8101")
                            s.Driver.Check()
                            Assert.Empty(s.Driver.Messages)
                            Assert.Equal("8101", s.Label("txtDenNo"))
@@ -153,9 +83,9 @@ Namespace DR81
                            Assert.False(s.Ctl(Of Control)("lblNotice").Visible)
                        End Using
                        ' A deleted slip: its deletion, with the notice.
-                       Using s As New Screen("", "0", "8102")
+                       Using s = Open("", "0", "8102")
                            s.Driver.Check()
-                           Assert.Equal("5,000:", s.Lines())
+                           Assert.Equal("5,000:", Lines(s))
                            Assert.True(s.Ctl(Of Control)("lblNotice").Visible)
                        End Using
                    End Sub)
@@ -164,13 +94,13 @@ Namespace DR81
         <Fact>
         Public Sub Mistakes_UnknownSlipNo_AndUnknownDataNo()
             Ui.Run(Sub()
-                       Using s As New Screen
-                           s.EnterDenNo("9999")
+                       Using s = Open()
+                           s.EnterNo("9999")
                            s.Driver.Check()
                            Assert.Contains("入力された伝票Noは存在しません。", s.Driver.AllMessages())
                            Assert.False(Ui.OwnVisible(Ui.Member(Of Control)(s.Form, "grpHd")))
                        End Using
-                       Using s As New Screen("", "0", "99999")
+                       Using s = Open("", "0", "99999")
                            s.Driver.Check()
                            Assert.Contains("指定された支払伝票は存在しません。", s.Driver.AllMessages())
                            Assert.Contains("データNo[99999]", s.Driver.AllMessages())
