@@ -2919,20 +2919,20 @@ Public Class FRM_M62_001
         mst.value = CStr(FKDef.genmHinSyuBnr.Hanbai)
         mst.nm = "販売"
         listSyubetu.Add(mst)
-        mst.value = CStr(FKDef.genmHinSyuBnr.Metsumori)
+        mst.value = CStr(FKDef.genmHinSyuBnr.Messon)
         mst.nm = "滅損"
         listSyubetu.Add(mst)
-        mst.value = CStr(FKDef.genmHinSyuBnr.Rental)
+        mst.value = CStr(FKDef.genmHinSyuBnr.Rent_Ikkatu)
         mst.nm = "レンタル"
         listSyubetu.Add(mst)
 
         '使用区分
         Dim listSiyou As List(Of MstDef.gtypValList) = m_listHinSyuSiyo
         listSiyou.Clear()
-        mst.value = CStr(FKDef.genmHinSyuSiyo.Syoyou)
+        mst.value = CStr(FKDef.genmHinSyuSiyo.SiyoOn)
         mst.nm = "使用する"
         listSiyou.Add(mst)
-        mst.value = CStr(FKDef.genmHinSyuSiyo.Sasi)
+        mst.value = CStr(FKDef.genmHinSyuSiyo.SiyoOff)
         mst.nm = "使用しない"
         listSiyou.Add(mst)
 

@@ -75,6 +75,9 @@ Public Class CLS_M62_HinSyu
 
 #Region "読み込み"
     Private Const C_SQL_READ As String = "SELECT * FROM M62_HIN_SYU WHERE KAISYA_CD = @p0 ORDER BY JUNJO, HIN_SYU_CD"
+    ''' <summary>The same, with the names of the kind and the use that M62's sheet lists (HIN_SYU_BNR_NM, SIYO_KBN_NM).</summary>
+    Private Const C_SQL_READ_NM As String = "SELECT *, CASE HIN_SYU_BNR WHEN 0 THEN N'販売' WHEN 51 THEN N'滅損' WHEN 101 THEN N'レンタル' ELSE N'' END AS HIN_SYU_BNR_NM, " &
+                                            "CASE SIYO_KBN WHEN 1 THEN N'使用する' ELSE N'使用しない' END AS SIYO_KBN_NM FROM M62_HIN_SYU WHERE KAISYA_CD = @p0 ORDER BY JUNJO, HIN_SYU_CD"
 
     ''' <summary>
     ''' 全品種（表示順）
@@ -89,7 +92,7 @@ Public Class CLS_M62_HinSyu
     ''' </summary>
     ''' <returns>0:正常 15:該当なし -255:エラー</returns>
     Public Function GetHinSyu(ByRef PO_Ds As DataSet, ByVal PI_TableNm As String, ByRef PO_ErrMsg As String) As Integer
-        Return FncReadDs(NameOf(GetHinSyu), "品種", C_SQL_READ, {FK01.gstrKaiCd}, PO_Ds, PI_TableNm, PO_ErrMsg)
+        Return FncReadDs(NameOf(GetHinSyu), "品種", C_SQL_READ_NM, {FK01.gstrKaiCd}, PO_Ds, PI_TableNm, PO_ErrMsg)
     End Function
 
     ''' <summary>読み込んだ1行を1件にする</summary>
