@@ -244,6 +244,7 @@ namespace GrapeCity.Win.Editors
         public string Text
         {
             get { return SubItems.Count > 0 ? Convert.ToString(SubItems[0].Value) : ""; }
+            set { if (SubItems.Count > 0) SubItems[0].Value = value; else SubItems.AddRange(new[] { new SubItem(value) }); }
         }
 
         public override string ToString() { return Text; }

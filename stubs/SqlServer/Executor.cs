@@ -205,6 +205,15 @@ namespace SqlServerStandin
                 Done(counted ? TdsConst.DoneCount : (ushort)0, cmdCode, counted ? count : 0);
                 return true;
             }
+            catch (PostgresException e) when (!ConnectionLost(e) && EmptyDateAt(a.Sql, e) >= 0)
+            {
+                // SQL Server reads '' as a datetime as 1900-01-01 (a '' column of a UNION beside a
+                // datetime column): that literal, where PostgreSQL points, and the statement again.
+                if (sp) await ExecAsync("ROLLBACK TO SAVEPOINT tsql_stmt; RELEASE SAVEPOINT tsql_stmt", CancellationToken.None);
+                int at = EmptyDateAt(a.Sql, e);
+                a.Sql = a.Sql.Substring(0, at) + "'1900-01-01'" + a.Sql.Substring(at + 2);
+                return await RunSqlAsync(a, rw, ps, ct);
+            }
             catch (PostgresException e) when (!ConnectionLost(e))
             {
                 var m = Map(e);
@@ -224,6 +233,14 @@ namespace SqlServerStandin
                     await ExecAsync("ROLLBACK TO SAVEPOINT tsql_stmt; RELEASE SAVEPOINT tsql_stmt", CancellationToken.None);
                 throw;
             }
+        }
+
+        /// <summary>Where the literal '' stands that PostgreSQL could not read as a timestamp, -1 for another error.</summary>
+        static int EmptyDateAt(string sql, PostgresException e)
+        {
+            int at = e.Position - 1;
+            return e.SqlState == "22007" && e.MessageText.EndsWith("timestamp: \"\"") && at >= 0 && at + 2 <= sql.Length
+                && string.CompareOrdinal(sql, at, "''", 0, 2) == 0 ? at : -1;
         }
 
         sealed class Result
