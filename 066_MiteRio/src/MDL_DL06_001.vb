@@ -789,14 +789,14 @@ Module MDL_DL06_001
             FK01_WriteUnyoInfo("DL06", "", "TANKA_INJI_DEC_ZERO", CInt(m_Joken.TankaInjiDecZero).ToString, strMsg, True, True, "", "", "", "")
 
             '品名を印字する（コード）
-            If m_Joken.InjiHinCd = 1 Then      '印字する
+            If m_Joken.InjiHinCd Then      '印字する
                 FK01_WriteUnyoInfo("DL06", "", "INJI_HIN_CD", "1", strMsg, True, True, "", "", "", "")     '印字する（デフォルト）
             Else
                 FK01_WriteUnyoInfo("DL06", "", "INJI_HIN_CD", "0", strMsg, True, True, "", "", "", "")
             End If
 
             '品名を印字する（名称2）
-            If m_Joken.InjiHinNm2 = 1 Then       '印字する
+            If m_Joken.InjiHinNm2 Then       '印字する
                 FK01_WriteUnyoInfo("DL06", "", "INJI_HIN_NM2", "1", strMsg, True, True, "", "", "", "")    '印字する（デフォルト）
             Else
                 FK01_WriteUnyoInfo("DL06", "", "INJI_HIN_NM2", "0", strMsg, True, True, "", "", "", "")

@@ -35,6 +35,9 @@ $$ SELECT statement_timestamp()::timestamp $$;
 CREATE OR REPLACE FUNCTION tsql_getutcdate() RETURNS timestamp LANGUAGE sql STABLE AS
 $$ SELECT date_trunc('milliseconds', statement_timestamp() AT TIME ZONE 'UTC') $$;
 
+-- LIKE patterns: SQL Server's one-character classes [_] [%] [[] as PostgreSQL's escapes (\_ \% \[).
+CREATE OR REPLACE FUNCTION tsql_like_pat(text) RETURNS text LANGUAGE sql IMMUTABLE STRICT AS
+$$ SELECT regexp_replace(replace($1, '\', '\\'), '\[([^\]])\]', '\\\1', 'g') $$;
 -- ISNULL(x, ''): '' as x's type would take it (0 for numbers, 1900-01-01 for dates), as SQL Server converts it.
 CREATE OR REPLACE FUNCTION tsql_isnull_e(text) RETURNS text LANGUAGE sql IMMUTABLE AS $$ SELECT COALESCE($1, '') $$;
 CREATE OR REPLACE FUNCTION tsql_isnull_e(character) RETURNS character LANGUAGE sql IMMUTABLE AS $$ SELECT COALESCE($1, '') $$;

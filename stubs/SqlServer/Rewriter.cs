@@ -920,9 +920,33 @@ namespace SqlServerStandin
             "WEEKDAY", "DW", "HOUR", "HH", "MINUTE", "MI", "N", "SECOND", "SS", "S", "MILLISECOND", "MS", "MICROSECOND", "MCS", "NANOSECOND", "NS",
         };
 
+        static readonly HashSet<string> LikeEnds = new HashSet<string>(StringComparer.OrdinalIgnoreCase)
+        {
+            "AND", "OR", "ESCAPE", "THEN", "WHEN", "ELSE", "END", "ORDER", "GROUP", "HAVING", "UNION", "EXCEPT", "INTERSECT", "WHERE", "FROM",
+        };
+
+        /// <summary>
+        /// x LIKE pattern: the pattern goes through tsql_like_pat, which turns SQL Server's one-character
+        /// classes ([_], [%], [[]) into PostgreSQL's escapes.
+        /// </summary>
+        static void Likes(List<Node> s)
+        {
+            for (int i = 0; i + 1 < s.Count; i++)
+            {
+                if (!(s[i].Kind == TK.Word && s[i].Is("LIKE"))) continue;
+                int end = i + 1;
+                while (end < s.Count && s[end].Kind != TK.Comma && s[end].Kind != TK.Semi && !(s[end].Kind == TK.Word && LikeEnds.Contains(s[end].Text))) end++;
+                var operand = s.GetRange(i + 1, end - i - 1);
+                s.RemoveRange(i + 1, end - i - 1);
+                s.Insert(i + 1, Node.Word("tsql_like_pat"));
+                s.Insert(i + 2, Node.Group(operand));
+            }
+        }
+
         /// <summary>Function calls: ISNULL, CONVERT, CAST, COUNT, CHAR, DATEADD, IIF, ...</summary>
         void Functions(List<Node> s)
         {
+            Likes(s);
             for (int i = 0; i < s.Count; i++)
             {
                 var t = s[i];
