@@ -9,8 +9,8 @@ Option Explicit On
 ''' ShowSansyo and show it again on every call, then read their m_SansyoInfo. The form lists the
 ''' slips of the company by slip date, number, partner and state (and, when the caller allows it,
 ''' the deleted slips kept in the log table); "選択" hands the picked slips to m_SansyoInfo
-''' through the module's GetOneDenpyoWithLog and closes. Closing only hides the form until the
-''' module's EndSansyo sets LetFormClose.
+''' through the module's GetOneDenpyoWithLog and closes. A closed dialog is only hidden (ShowDialog
+''' leaves it undisposed), so the module shows it again until its EndSansyo sets LetFormClose.
 ''' The list, its SQL (slip table and log table, common conditions, partner's short name) and
 ''' the "no such slip" message are here; a derived form gives its captions, tables and columns in
 ''' typSansyoDef and adds only its own columns (ListColsSql), its state condition (ListWhereSql)
@@ -223,7 +223,8 @@ Public MustInherit Class FRM_FK03_Base
         grdMain.StandardTab = True
 
         pnlFoot.Dock = DockStyle.Bottom
-        pnlFoot.Height = 40
+        ' Its width is the form's from the start, so the buttons anchored to its right edge stay in view.
+        pnlFoot.Size = New Size(820, 40)
         lblCount.AutoSize = True : lblCount.Location = New Point(8, 14)
         btnAll.Text = "全選択" : btnAll.Size = New Size(80, 28) : btnAll.Location = New Point(160, 6)
         btnNone.Text = "全解除" : btnNone.Size = New Size(80, 28) : btnNone.Location = New Point(244, 6)
@@ -236,8 +237,8 @@ Public MustInherit Class FRM_FK03_Base
         Me.Controls.Add(pnlFoot)
 
         Me.ClientSize = New Size(820, 480)
-        btnSelect.Location = New Point(Me.ClientSize.Width - 196, 6)
-        btnCancel.Location = New Point(Me.ClientSize.Width - 100, 6)
+        btnSelect.Location = New Point(pnlFoot.Width - 196, 6)
+        btnCancel.Location = New Point(pnlFoot.Width - 100, 6)
         Me.MinimizeBox = False
         Me.ShowInTaskbar = False
         Me.StartPosition = FormStartPosition.CenterParent
@@ -463,6 +464,10 @@ Public MustInherit Class FRM_FK03_Base
 
 #Region "イベントプロシージャ"
     Private Sub FRM_FK03_Base_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+        ' Centred on a caller lower than itself, the form keeps its search conditions on the screen.
+        Dim rcArea As Rectangle = Screen.FromControl(Me).WorkingArea
+        If Me.Top < rcArea.Top Then Me.Top = rcArea.Top
+        If Me.Left < rcArea.Left Then Me.Left = rcArea.Left
         If m_ds Is Nothing Then SearchData()
     End Sub
 
@@ -519,17 +524,33 @@ Public MustInherit Class FRM_FK03_Base
     End Function
 
     ''' <summary>
-    ''' 閉じる操作では隠すだけ（モジュールの EndSansyo 後に本当に閉じる）
+    ''' 閉じる操作では隠すだけ（モジュールの EndSansyo 後に本当に閉じる）。ShowDialog 中は閉じさせる：
+    ''' モーダル画面は閉じても隠れるだけで破棄されず、閉じて初めて呼出元が使えるようになる。
     ''' </summary>
     Private Sub FRM_FK03_Base_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Select Case e.CloseReason
             Case CloseReason.WindowsShutDown, CloseReason.MdiFormClosing, CloseReason.TaskManagerClosing, CloseReason.FormOwnerClosing
                 Exit Sub
         End Select
+        If Me.Modal Then Exit Sub
         If Not LetFormClose() Then
             e.Cancel = True
             Me.Hide()
         End If
+    End Sub
+
+    ''' <summary>
+    ''' 隠れたら呼出元の入力中の項目にフォーカスを戻す（呼出元のメッセージループで、使えるようになってから）
+    ''' </summary>
+    Private Sub FRM_FK03_Base_VisibleChanged(sender As Object, e As EventArgs) Handles Me.VisibleChanged
+        Dim frmOwner As Form = Me.Owner
+        If Me.Visible OrElse frmOwner Is Nothing OrElse Not frmOwner.IsHandleCreated Then Exit Sub
+        ' Under Mono with no window manager nothing activates the caller again, and its keys stay
+        ' with the closed dialog until a field is clicked.
+        frmOwner.BeginInvoke(New MethodInvoker(Sub()
+                                                   Dim ctl As Control = frmOwner.ActiveControl
+                                                   If ctl IsNot Nothing AndAlso ctl.CanFocus AndAlso Not frmOwner.IsDisposed Then ctl.Focus()
+                                               End Sub))
     End Sub
 
     Private Sub FRM_FK03_Base_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed

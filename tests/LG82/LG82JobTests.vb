@@ -104,13 +104,45 @@ Namespace LG82
                                    Ui.Member(Of Button)(d, "btnSelect").PerformClick()
                                End Sub)
                            Dim fr As Control = s.Ctl(Of Control)("txtDenNoFr")
+                           fr.Focus()
                            Ui.PressKey(fr, Keys.F4)
                            s.Driver.Check()
                            Assert.Equal("8201", fr.Text)
+                           AssertCallerBack(s, fr)
                            Ui.CallPrivate(s.Form, "txtDenNoFr_Validated", fr, EventArgs.Empty)
                            Assert.Equal("8201", s.Ctl(Of Control)("txtDenNoTo").Text)
                        End Using
                    End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub DenNo_F4_Esc_LeavesTheFieldAndGivesTheScreenBack()
+            Ui.Run(Sub()
+                       Using s As New LG82Screen
+                           s.Driver.When(Of FRM_FK03_URI)(
+                               Sub(d)
+                                   Ui.Pump(Function() Ui.Member(Of DataGridView)(d, "grdMain").Rows.Count > 0, 10000, "the slip list")
+                                   Ui.CallPrivate(d, "ProcessCmdKey", New Message(), Keys.Escape)
+                               End Sub)
+                           Dim fr As Control = s.Ctl(Of Control)("txtDenNoFr")
+                           fr.Focus()
+                           Ui.PressKey(fr, Keys.F4)
+                           s.Driver.Check()
+                           Assert.Equal("", fr.Text)
+                           AssertCallerBack(s, fr)
+                       End Using
+                   End Sub)
+        End Sub
+
+        ''' <summary>
+        ''' After the slip look-up the screen takes input again: it is enabled (Mono disables it
+        ''' while the look-up is shown) and the field that opened the look-up has the keys back.
+        ''' </summary>
+        Private Shared Sub AssertCallerBack(ByVal s As LG82Screen, ByVal fr As Control)
+            Ui.PumpFor(200)
+            Assert.False(FK03Uri.m_SansyoForm.Visible)
+            Assert.True(s.Form.Enabled, "the screen stays disabled after the look-up")
+            Assert.True(fr.ContainsFocus, "the field did not get the keys back")
         End Sub
 
         <Fact>
