@@ -468,7 +468,6 @@ Public MustInherit Class FRM_FK03_Base
         Dim rcArea As Rectangle = Screen.FromControl(Me).WorkingArea
         If Me.Top < rcArea.Top Then Me.Top = rcArea.Top
         If Me.Left < rcArea.Left Then Me.Left = rcArea.Left
-        If m_ds Is Nothing Then SearchData()
     End Sub
 
     Private Sub btnSearch_Click(sender As Object, e As EventArgs) Handles btnSearch.Click
@@ -540,11 +539,16 @@ Public MustInherit Class FRM_FK03_Base
     End Sub
 
     ''' <summary>
+    ''' 表示の度に前回の条件で検索し直す（前回から削除・追加された伝票を出す）。
     ''' 隠れたら呼出元の入力中の項目にフォーカスを戻す（呼出元のメッセージループで、使えるようになってから）
     ''' </summary>
     Private Sub FRM_FK03_Base_VisibleChanged(sender As Object, e As EventArgs) Handles Me.VisibleChanged
+        If Me.Visible Then
+            SearchData()
+            Exit Sub
+        End If
         Dim frmOwner As Form = Me.Owner
-        If Me.Visible OrElse frmOwner Is Nothing OrElse Not frmOwner.IsHandleCreated Then Exit Sub
+        If frmOwner Is Nothing OrElse Not frmOwner.IsHandleCreated Then Exit Sub
         ' Under Mono with no window manager nothing activates the caller again, and its keys stay
         ' with the closed dialog until a field is clicked.
         frmOwner.BeginInvoke(New MethodInvoker(Sub()
