@@ -639,3 +639,7 @@ INSERT INTO M51_HIN_BNR (KAISYA_CD, HIN_BNR_KBN, HIN_BNR_CD1, HIN_BNR_CD2, HIN_B
     ('0001', '1', '', '', '01', N'文具', '9999'),
     ('0001', '2', '01', '', '01', N'筆記具', '9999'),
     ('0001', '3', '01', '01', '01', N'ボールペン', '9999');
+
+-- part 059 FK03Mit: quotation 5901 of T1001, deleted on 2026/12/04 (only its log row is left)
+INSERT INTO DR01_MIT_HD_LOG (KAISYA_CD, MDATA_NO, MIT_NO, MIT_STATE, DEN_YMD, TOKSK_CD, TOKSK_NM1, JIGYOU_CD, TAN_CD, KENMEI, LOG_FL, TRK_YMD, MNT_YMD, CHG_YMD, INPMAN) VALUES
+    ('0001', 5901, '     5901', 1, '20261202', 'T1001', N'株式会社テスト商店', '01', '9999', N'文具一式', 4, '2026-12-02 10:00:00', '2026-12-04 10:00:00', '2026-12-04 10:00:00', '9999');

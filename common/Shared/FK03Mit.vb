@@ -4,7 +4,7 @@ Imports Microsoft.VisualBasic
 Imports System.Text
 Imports System.Data
 
-Module FK03Mit
+Public Module FK03Mit
 
     ' ============================================ 
     '  クラス定数宣言 
