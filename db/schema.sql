@@ -2933,3 +2933,8 @@ ALTER TABLE D02_MIT_BD ADD
 
 -- [part-082 M32] 得意先登録: the customer row as the code reader FK02_Search_Toksk (SetTokskRec) reads it
 ALTER TABLE M32_TOKSK ADD BUGYO_HJO NVARCHAR(4) NOT NULL DEFAULT '';
+
+-- part 010 LZ15 商品履歴: the repair's amount and content that its repair rows show
+ALTER TABLE D61_SYURI ADD
+    KIN DECIMAL(19,4) NOT NULL DEFAULT 0,
+    NAIYOU NVARCHAR(60) NOT NULL DEFAULT '';
