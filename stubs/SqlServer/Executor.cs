@@ -205,6 +205,15 @@ namespace SqlServerStandin
                 Done(counted ? TdsConst.DoneCount : (ushort)0, cmdCode, counted ? count : 0);
                 return true;
             }
+            catch (PostgresException e) when (!ConnectionLost(e) && UntypedUnionNull(e, a.Sql) != null)
+            {
+                // SQL Server types a NULL column of a UNION by the other SELECTs; PostgreSQL pairs
+                // the SELECTs left to right and makes a column that two leading SELECTs leave NULL
+                // text. The statement runs again with those NULLs as numbers (the quantities and
+                // amounts that the lists leave empty); if that fails too, its error is reported.
+                if (sp) await ExecAsync("ROLLBACK TO SAVEPOINT tsql_stmt; RELEASE SAVEPOINT tsql_stmt", CancellationToken.None);
+                return await RunSqlAsync(new SqlAct { Sql = UntypedUnionNull(e, a.Sql), Verb = a.Verb, IdentityTable = a.IdentityTable }, rw, ps, ct);
+            }
             catch (PostgresException e) when (!ConnectionLost(e))
             {
                 var m = Map(e);
@@ -224,6 +233,15 @@ namespace SqlServerStandin
                     await ExecAsync("ROLLBACK TO SAVEPOINT tsql_stmt; RELEASE SAVEPOINT tsql_stmt", CancellationToken.None);
                 throw;
             }
+        }
+
+        static readonly Regex BareNull = new Regex(@"(?<=[,\s(])NULL(?=\s+AS\s)", RegexOptions.IgnoreCase);
+
+        /// <summary>The statement with its NULL select items as numeric NULLs, where a UNION of text and numeric failed on them; else null.</summary>
+        static string UntypedUnionNull(PostgresException e, string sql)
+        {
+            if (e.SqlState != "42804" || !e.MessageText.StartsWith("UNION types text and numeric", StringComparison.Ordinal)) return null;
+            return BareNull.IsMatch(sql) ? BareNull.Replace(sql, "CAST(NULL AS numeric)") : null;
         }
 
         sealed class Result
