@@ -338,7 +338,7 @@ PROC_EXIT:
                     .ColumnHeader.Cells(0, enmCol.HinCd).Text = "倉庫コード"
                     .ColumnHeader.Cells(0, enmCol.HinNm).Text = "倉庫略名"
                 Else
-                    If MDL_LZ11_Main.m_Joken.HinJun = HinNarabi.HinCd Then
+                    If MDL_LZ11_Main.m_Joken.HinJun = HinNarabi.Cd Then
                         .ColumnHeader.Cells(0, enmCol.HinCd).Text = "商品コード"
                     Else
                         .ColumnHeader.Cells(0, enmCol.HinCd).Text = "商品カナ"
@@ -1075,7 +1075,7 @@ PROC_EXIT:
                                 .Cell("**商品コードタイトル", 0, 0).Value = "倉庫コード"
                                 .Cell("**商品名タイトル", 0, 0).Value = "倉庫略名"
                             Else
-                                If MDL_LZ11_Main.m_Joken.HinJun = HinNarabi.HinCd Then
+                                If MDL_LZ11_Main.m_Joken.HinJun = HinNarabi.Cd Then
                                     .Cell("**商品コードタイトル", 0, 0).Value = "商品コード"
                                 Else
                                     .Cell("**商品コードタイトル", 0, 0).Value = "商品カナ"

@@ -240,10 +240,11 @@ namespace GrapeCity.Win.Editors
         /// <summary>False: the item is shown in ListDisabledItemStyle and cannot be chosen.</summary>
         public bool Enabled { get; set; } = true;
 
-        /// <summary>The text of the first sub-item, which the combo shows.</summary>
+        /// <summary>The text of the first sub-item, which the combo shows (set: that sub-item's value).</summary>
         public string Text
         {
             get { return SubItems.Count > 0 ? Convert.ToString(SubItems[0].Value) : ""; }
+            set { if (SubItems.Count > 0) SubItems[0].Value = value; else SubItems.AddRange(new[] { new SubItem(value) }); }
         }
 
         public override string ToString() { return Text; }
