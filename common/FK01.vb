@@ -191,7 +191,9 @@ Partial Public Module FK01
         FK01_Initialize = -1
         PO_ErrMsg = ""
         Try
-            Dim strArgs() As String = PI_Args.SelectMany(Function(s) s.Split(" "c)).Where(Function(s) s <> "").ToArray()
+            ' An argument given empty ("" on the command line) keeps its place: the callers pass
+            ' positional values, an empty warehouse among them (LZ11 to LZ12).
+            Dim strArgs() As String = PI_Args.SelectMany(Function(s) If(s = "", {""}, s.Split(" "c).Where(Function(t) t <> ""))).ToArray()
             If strArgs.Length < 4 Then
                 PO_ErrMsg = "起動引数が不足しています。メインメニューから起動して下さい。"
                 Exit Try

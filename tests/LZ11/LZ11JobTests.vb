@@ -135,7 +135,8 @@ Namespace LZ11
         Public Sub DoubleClick_StartsTheItemLedgerOfThatProduct()
             Dim cwd As String = Environment.CurrentDirectory
             Dim pid As Integer = 0
-            Const LogSql As String = "SELECT 1 FROM C16_OPERATION_LOG WHERE KAISYA_CD = @p0 AND TANMATU = 'TLZ11' AND PG_ID = 'LZ12' AND SYORI = N'集計'"
+            ' Its search is the product's, over the list's period, in every warehouse.
+            Const LogSql As String = "SELECT 1 FROM C16_OPERATION_LOG WHERE KAISYA_CD = @p0 AND TANMATU = 'TLZ11' AND PG_ID = 'LZ12' AND SYORI = N'集計' AND NAIYOU = N'期間: 20261201 ～ 20261231, 商品コード: R0001 ～ R0001'"
             Dim logged As Integer = TestEnv.Query(LogSql, TestEnv.KaiCd).Rows.Count
             Try
                 Environment.CurrentDirectory = TestEnv.BinDir
