@@ -240,7 +240,7 @@ namespace GrapeCity.Win.Editors
         /// <summary>False: the item is shown in ListDisabledItemStyle and cannot be chosen.</summary>
         public bool Enabled { get; set; } = true;
 
-        /// <summary>The text of the first sub-item, which the combo shows.</summary>
+        /// <summary>The text of the first sub-item, which the combo shows (set: that sub-item's value).</summary>
         public string Text
         {
             get { return SubItems.Count > 0 ? Convert.ToString(SubItems[0].Value) : ""; }
