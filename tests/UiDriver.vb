@@ -160,6 +160,15 @@ Public Module Ui
         Return e
     End Function
 
+    ''' <summary>
+    ''' Types a code into a code box and leaves it: the box's own check runs as on leaving (a code
+    ''' that the box does not take, for example a customer without a billing customer, is cleared).
+    ''' </summary>
+    Public Sub TypeCode(ByVal PI_Box As Control, ByVal PI_Cd As String)
+        PI_Box.Text = PI_Cd
+        DirectCast(PI_Box, MiteRio.Ctl_GcCdBox).CdCheck()
+    End Sub
+
     ''' <summary>Raises the Click of a control (through its OnClick, as a mouse click does).</summary>
     Public Sub ClickControl(ByVal PI_Control As Control)
         GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(PI_Control, New Object() {EventArgs.Empty})

@@ -139,7 +139,7 @@ Namespace D13
             ' A rental set (R0002) with its two components (R0001, R0003), seeded here only.
             TestEnv.Exec("INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, START_YMD, HAIT_YMD, END_YMD, SEQSK_CD, TOKSK_CD, TOKSK_NM1, TAN_CD, JIGYOU_CD, INPMAN) VALUES (@p0, 450002, 450002, '20261201', '20261201', '20261201', '20261225', 'D13001', 'D13001', N'林工務店', '9999', '01', '9999')", TestEnv.KaiCd)
             For Each r As Object() In New Object()() {New Object() {1, "R0002", 1, 0D}, New Object() {2, "R0001", 2, 1D}, New Object() {3, "R0003", 2, 1D}}
-                TestEnv.Exec("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_SYU_CD, SOUKO_CD, SUR, SET_OYAKO_FL, SET_MEI_SEQ, KOUSEI_SUR, MEI_START_YMD, MEI_END_YMD) VALUES (@p0, 450002, @p1, @p1, '510', @p2, '101', '0001', 1, @p3, 1, @p4, '20261201', '20261225')", TestEnv.KaiCd, r(0), r(1), r(2), r(3))
+                TestEnv.Exec("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_SYU_CD, SOUKO_CD, SUR, SET_OYAKO_FL, SET_MEI_SEQ, KOUSEI_SUR, MEI_START_YMD, MEI_END_YMD) VALUES (@p0, 450002, @p1, @p1, '510', @p2, '001', '0001', 1, @p3, 1, @p4, '20261201', '20261225')", TestEnv.KaiCd, r(0), r(1), r(2), r(3))
             Next
             Try
                 Ui.Run(Sub()

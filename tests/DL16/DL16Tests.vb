@@ -32,8 +32,8 @@ Namespace DL16
             Ctl(Of Ctl_GcColorDate)(f, "txtDenYmdFr").Text = PI_Fr
             Ctl(Of Ctl_GcColorDate)(f, "txtDenYmdTo").Text = PI_To
             ' The customers of these tests' slips only (other programs' tests add slips of their own).
-            Ctl(Of Ctl_GcCdBox)(f, "txtTokskCdFr").Text = "T1001"
-            Ctl(Of Ctl_GcCdBox)(f, "txtTokskCdTo").Text = "T1002"
+            Ui.TypeCode(Ctl(Of Ctl_GcCdBox)(f, "txtTokskCdFr"), "T1001")
+            Ui.TypeCode(Ctl(Of Ctl_GcCdBox)(f, "txtTokskCdTo"), "T1002")
             Ctl(Of Button)(f, "btnSearch").PerformClick()
             Ui.PumpFor(50)
             Return f

@@ -16,22 +16,27 @@ Namespace F34
 
         Private ReadOnly m_saved As Dictionary(Of Reflection.FieldInfo, Object) = TestEnv.SaveGlobals()
 
-        ''' <summary>The tests' sale (two lines, R0001 and A0001) and their inventory slips.</summary>
+        ''' <summary>The tests' sale (two rental lines, R0001 and the untracked LentHin) and their inventory slips.</summary>
         Friend Const DataNo As Integer = 934001
+        ''' <summary>The tests' rental product without tracking numbers (taken away again on Dispose).</summary>
+        Friend Const LentHin As String = "F34R"
 
         Public Sub Dispose() Implements IDisposable.Dispose
             F34Screen.ClearHandy()
             For Each t As String In New String() {"D11_URI_HD", "D12_URI_BD", "R32_HIN_TUISEKI"}
                 TestEnv.Exec("DELETE FROM " & t & " WHERE KAISYA_CD = @p0 AND " & If(t = "R32_HIN_TUISEKI", "URI_DATA_NO", "DATA_NO") & " = @p1", TestEnv.KaiCd, DataNo)
             Next
+            TestEnv.Exec("DELETE FROM M52_HIN WHERE KAISYA_CD = @p0 AND HIN_CD = @p1", TestEnv.KaiCd, F34JobTests.LentHin)
             TestEnv.RestoreGlobals(m_saved)
         End Sub
 
         ''' <summary>A sale whose lines wait for the shipping inspection (MEI_SYUKKA_KENPIN_FL 1 未).</summary>
         Friend Shared Sub SeedSale()
             F34Screen.Init()
+            TestEnv.Exec("DELETE FROM M52_HIN WHERE KAISYA_CD = @p0 AND HIN_CD = @p1", TestEnv.KaiCd, LentHin)
+            TestEnv.Exec("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_KM, HIN_NM, HIN_RM, JIGYOU_CD, SOUKO_CD, HIN_SYU_CD, HAN_BNR_FL, ZAIKO_YOUHI, TUISEKI_FL, KAZEI_URICD, KAZEI_SIRCD, TANI_NM, SIYO_KBN, INPMAN) VALUES (@p0, @p1, N'ﾃｽﾄｺｰﾝ', N'テストコーン', N'テストコーン', '01', '0001', '001', 4, 1, 0, '110', '210', N'本', 1, '9999')", TestEnv.KaiCd, LentHin)
             TestEnv.Exec("INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, START_YMD, HAIT_YMD, END_YMD, TOKSK_CD, TOKSK_NM1, TAN_CD, JIGYOU_CD, SYUKKA_KENPIN_FL, INPMAN) VALUES (@p0, @p1, @p1, '20261210', '20261210', '20261210', '20261220', '000001', N'山田建設株式会社', '9999', '01', 1, '9999')", TestEnv.KaiCd, DataNo)
-            TestEnv.Exec("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, HIN_SYU_CD, SOUKO_CD, SUR, MEI_SYUKKA_KENPIN_FL) VALUES (@p0, @p1, 1, 1, '510', 'R0001', N'電動ドリル', '101', '0001', 1, 1), (@p0, @p1, 2, 2, '510', 'A0001', N'ボールペン　黒', '001', '0001', 3, 1)", TestEnv.KaiCd, DataNo)
+            TestEnv.Exec("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, HIN_SYU_CD, SOUKO_CD, SUR, MEI_SYUKKA_KENPIN_FL) VALUES (@p0, @p1, 1, 1, '510', 'R0001', N'電動ドリル', '001', '0001', 1, 1), (@p0, @p1, 2, 2, '510', @p2, N'テストコーン', '001', '0001', 3, 1)", TestEnv.KaiCd, DataNo, LentHin)
         End Sub
 
         Friend Shared Function RunOnce() As String
@@ -128,15 +133,15 @@ Namespace F34
             F34Screen.ClearHandy()
             SeedSale()
             RunOnce()
-            ' The untracked product A0001 (3 lent): 2 came back on 12/15.
-            F34Screen.HExec("UPDATE H02_HENKYAK SET KENPIN_SUR = 2, KENPIN_YMD = '20261215' WHERE DATA_NO = @p0 AND HIN_CD = 'A0001'", DataNo)
+            ' The untracked product (3 lent): 2 came back on 12/15.
+            F34Screen.HExec("UPDATE H02_HENKYAK SET KENPIN_SUR = 2, KENPIN_YMD = '20261215' WHERE DATA_NO = @p0 AND HIN_CD = @p1", DataNo, LentHin)
             NoErrors(RunOnce())
             Dim d13 As DataTable = TestEnv.Query("SELECT HENK_SUR, HENK_YMD FROM D13_URI_HENKYAK WHERE KAISYA_CD = @p0 AND DATA_NO = @p1 AND MEI_SEQ = 2", TestEnv.KaiCd, DataNo)
             Assert.Equal(1, d13.Rows.Count)
             Assert.Equal(2D, CDec(d13.Rows(0)("HENK_SUR")))
             Assert.Equal("20261215", CStr(d13.Rows(0)("HENK_YMD")))
             ' The line stays on the list with what is still out.
-            Assert.Equal(1D, CDec(F34Screen.HQuery("SELECT ZAN_SUR FROM H02_HENKYAK WHERE DATA_NO = @p0 AND HIN_CD = 'A0001'", DataNo).Rows(0)(0)))
+            Assert.Equal(1D, CDec(F34Screen.HQuery("SELECT ZAN_SUR FROM H02_HENKYAK WHERE DATA_NO = @p0 AND HIN_CD = @p1", DataNo, LentHin).Rows(0)(0)))
         End Sub
 
         <Fact>
@@ -158,7 +163,7 @@ Namespace F34
             TestEnv.Exec("DELETE FROM D32_SIR_BD WHERE KAISYA_CD = @p0 AND DATA_NO IN (SELECT DATA_NO FROM D31_SIR_HD WHERE KAISYA_CD = @p0 AND SIRSK_CD = 'F34S01')", TestEnv.KaiCd)
             TestEnv.Exec("DELETE FROM D31_SIR_HD WHERE KAISYA_CD = @p0 AND SIRSK_CD = 'F34S01'", TestEnv.KaiCd)
             TestEnv.Exec("DELETE FROM M42_SIRSK WHERE KAISYA_CD = @p0 AND SIRSK_CD = 'F34S01'", TestEnv.KaiCd)
-            TestEnv.Exec("INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, SIME_TYPE, SIME_YMD1, GENKAKE_FL, TAX_PROC_FL, EIG_TNT_CD, JIGYOU_CD, SIYO_KBN, INPMAN) VALUES (@p0, 'F34S01', N'ハンディ商事株式会社', N'ハンディ商事', 'F34S01', 0, 31, 1, 1, '9999', '01', 1, '9999')", TestEnv.KaiCd)
+            TestEnv.Exec("INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, OYA_FL, SIME_TYPE, SIME_YMD1, GENKAKE_FL, TAX_PROC_FL, EIG_TNT_CD, JIGYOU_CD, SIYO_KBN, INPMAN) VALUES (@p0, 'F34S01', N'ハンディ商事株式会社', N'ハンディ商事', 'F34S01', 1, 0, 31, 1, 1, '9999', '01', 1, '9999')", TestEnv.KaiCd)
         End Sub
 
     End Class

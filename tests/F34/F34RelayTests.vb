@@ -22,6 +22,7 @@ Namespace F34
             For Each t As String In New String() {"D11_URI_HD", "D12_URI_BD", "D13_URI_HENKYAK", "R32_HIN_TUISEKI"}
                 TestEnv.Exec("DELETE FROM " & t & " WHERE KAISYA_CD = @p0 AND " & If(t = "R32_HIN_TUISEKI", "URI_DATA_NO", "DATA_NO") & " = @p1", TestEnv.KaiCd, F34JobTests.DataNo)
             Next
+            TestEnv.Exec("DELETE FROM M52_HIN WHERE KAISYA_CD = @p0 AND HIN_CD = @p1", TestEnv.KaiCd, F34JobTests.LentHin)
             TestEnv.RestoreGlobals(m_saved)
         End Sub
 
@@ -48,7 +49,7 @@ Namespace F34
                                Dim sh As SheetView = Ui.Find(Of FpSpread)(f, "spd_Syukka").ActiveSheet
                                Dim r As Integer = SyukkaRow(sh, 2)
                                Assert.True(r >= 0, "line 2 of the sale is not listed")
-                               ' 選択行を検品済に更新 on the untracked line A0001.
+                               ' 選択行を検品済に更新 on the untracked line 2.
                                sh.ClearSelection()
                                sh.AddSelection(r, 0, 1, 1)
                                s.Driver.Answer(DialogResult.Yes)
@@ -111,7 +112,6 @@ Namespace F34
             F34Screen.Init()
             F34Screen.ClearHandy()
             F34JobTests.SeedSale()
-            TestEnv.Exec("UPDATE D12_URI_BD SET HIN_SYU_CD = '001' WHERE KAISYA_CD = @p0 AND DATA_NO = @p1", TestEnv.KaiCd, F34JobTests.DataNo)
             F34JobTests.RunOnce()
             ' The tracked R0001 comes back under a number that was never shipped.
             F34Screen.HExec("UPDATE H02_HENKYAK SET KENPIN_SUR = 1, KENPIN_YMD = '20261215' WHERE DATA_NO = @p0 AND HIN_CD = 'R0001'", F34JobTests.DataNo)
@@ -123,7 +123,7 @@ Namespace F34
             ' The sale is deleted before the run.
             F34Screen.HExec("DELETE FROM H03_TUISEKI")
             F34Screen.HExec("UPDATE H02_HENKYAK SET KENPIN_SUR = 0, KENPIN_YMD = '' WHERE DATA_NO = @p0 AND HIN_CD = 'R0001'", F34JobTests.DataNo)
-            F34Screen.HExec("UPDATE H02_HENKYAK SET KENPIN_SUR = 1, KENPIN_YMD = '20261215' WHERE DATA_NO = @p0 AND HIN_CD = 'A0001'", F34JobTests.DataNo)
+            F34Screen.HExec("UPDATE H02_HENKYAK SET KENPIN_SUR = 1, KENPIN_YMD = '20261215' WHERE DATA_NO = @p0 AND HIN_CD = @p1", F34JobTests.DataNo, F34JobTests.LentHin)
             TestEnv.Exec("DELETE FROM D12_URI_BD WHERE KAISYA_CD = @p0 AND DATA_NO = @p1", TestEnv.KaiCd, F34JobTests.DataNo)
             TestEnv.Exec("DELETE FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND DATA_NO = @p1", TestEnv.KaiCd, F34JobTests.DataNo)
             text = F34JobTests.RunOnce()

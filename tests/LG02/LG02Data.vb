@@ -31,11 +31,11 @@ Namespace LG02
             TestEnv.Exec("INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, DEN_YMD, START_YMD, HAIT_YMD, HAIT_KBN, HAIT_TIME, END_YMD, HENK_KBN, TOKSK_CD, TOKSK_NM1, TAN_CD, JIGYOU_CD, NOUNYU_NM1, ADR1, TELNO, INPMAN)" &
                          " VALUES (@p0, @p1, @p1, @p2, @p3, @p3, '2000', '09:00', @p4, '2000', '000001', N'LG配送建設', '9999', '01', N'LG配送現場A', N'東京都千代田区丸の内1-1', '03-0000-0000', '9999')",
                          kai, JyuNo, Ymd(0), Ymd(1), Ymd(5))
-            TestEnv.Exec("INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, HIN_SYU_CD, SOUKO_CD, SUR, SYUKKA_FL) VALUES (@p0, @p1, 1, 1, '410', 'R0002', N'高所作業台', '101', '0001', 1, 0)", kai, JyuNo)
+            TestEnv.Exec("INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, HIN_SYU_CD, SOUKO_CD, SUR, SYUKKA_FL) VALUES (@p0, @p1, 1, 1, '410', 'R0002', N'高所作業台', '001', '0001', 1, 0)", kai, JyuNo)
             TestEnv.Exec("INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, START_YMD, HAIT_YMD, HAIT_KBN, END_YMD, TOKSK_CD, TOKSK_NM1, TAN_CD, JIGYOU_CD, INPMAN)" &
                          " VALUES (@p0, @p1, @p1, @p2, @p3, @p3, '2000', @p4, '000001', N'LG配送建設', '9999', '01', '9999')",
                          kai, UriNo, Ymd(0), Ymd(2), Ymd(20))
-            TestEnv.Exec("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, HIN_SYU_CD, SOUKO_CD, SUR) VALUES (@p0, @p1, 1, 1, '510', 'R0003', N'発電機', '101', '0001', 1)", kai, UriNo)
+            TestEnv.Exec("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, HIN_SYU_CD, SOUKO_CD, SUR) VALUES (@p0, @p1, 1, 1, '510', 'R0003', N'発電機', '001', '0001', 1)", kai, UriNo)
         End Sub
 
         ''' <summary>Takes the test's slips, their plans and the terminal's running programs away.</summary>

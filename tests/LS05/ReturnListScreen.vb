@@ -24,7 +24,7 @@ Public MustInherit Class ReturnListScreen(Of TForm As {Form, New})
     Public Sub Dates(ByVal PI_Fr As String, ByVal PI_To As String)
         Ctl(Of Control)("txtHenkYmdFr").Text = PI_Fr
         Ctl(Of Control)("txtHenkYmdTo").Text = PI_To
-        Ctl(Of Control)(m_partnerBox).Text = m_partnerCd
+        Ui.TypeCode(Ctl(Of Control)(m_partnerBox), m_partnerCd)
     End Sub
 
     ''' <summary>The boxes 未返却, 一部返却済, 全数返却済.</summary>

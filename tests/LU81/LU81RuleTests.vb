@@ -14,7 +14,7 @@ Namespace LU81
                        Using s As New LU81Screen
                            s.Conditions("20261130", "20261101")
                            Assert.Equal("", s.Search())
-                           s.Conditions("20261101", "20261130", "LU8199", "LU8101")
+                           s.Conditions("20261101", "20261130", "LU8101", "LU5101")
                            Assert.Equal("", s.Search())
                            Assert.Equal("売上日の範囲指定が不正です / 得意先の範囲指定が不正です", s.Driver.AllMessages())
                            Assert.True(s.Form.Enabled)

@@ -19,8 +19,8 @@ Namespace LU81
         Public Sub Conditions(ByVal PI_Fr As String, ByVal PI_To As String, Optional ByVal PI_TokFr As String = "LU8101", Optional ByVal PI_TokTo As String = "LU8101")
             Ctl(Of Control)("txtDenYmdFr").Text = PI_Fr
             Ctl(Of Control)("txtDenYmdTo").Text = PI_To
-            Ctl(Of Control)("txtTokskCdFr").Text = PI_TokFr
-            Ctl(Of Control)("txtTokskCdTo").Text = PI_TokTo
+            Ui.TypeCode(Ctl(Of Control)("txtTokskCdFr"), PI_TokFr)
+            Ui.TypeCode(Ctl(Of Control)("txtTokskCdTo"), PI_TokTo)
         End Sub
 
         ''' <summary>集計 (F1): the list as "slip/customer/credit/cash" per grid row.</summary>

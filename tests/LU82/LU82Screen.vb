@@ -19,8 +19,7 @@ Namespace LU82
         Public Sub Conditions(ByVal PI_Fr As String, ByVal PI_To As String, ByVal PI_Buka As String)
             Ctl(Of Control)("txtDenYmFr").Text = PI_Fr
             Ctl(Of Control)("txtDenYmTo").Text = PI_To
-            Ctl(Of Ctl_GcCdBox)("txtBukaCd").Text = PI_Buka
-            Ctl(Of Ctl_GcCdBox)("txtBukaCd").CdCheck()
+            Ui.TypeCode(Ctl(Of Ctl_GcCdBox)("txtBukaCd"), PI_Buka)
         End Sub
 
         ''' <summary>エクセル (F10), the save dialog answered with PI_Path (Nothing: キャンセル).</summary>
