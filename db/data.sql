@@ -639,3 +639,28 @@ INSERT INTO M51_HIN_BNR (KAISYA_CD, HIN_BNR_KBN, HIN_BNR_CD1, HIN_BNR_CD2, HIN_B
     ('0001', '1', '', '', '01', N'文具', '9999'),
     ('0001', '2', '01', '', '01', N'筆記具', '9999'),
     ('0001', '3', '01', '01', '01', N'ボールペン', '9999');
+
+-- part 022 MR32 得意先履歴照会: T1001 registered on 2026/11/01 and its telephone number changed on
+-- 2026/12/01 (新規, 変更前 and 変更後 as a master write leaves them); MR3201 registered and deleted
+INSERT INTO MR32_TOKSK_LOG (KAISYA_CD, LOG_FL, NEW_CNTER, TOKSK_CD, TOKSK_NM1, TOKSK_RM, KEISYO_NM, POST_NO, ADR1, TELNO, FAXNO, SEQSK_CD, OYA_FL, JIGYOU_CD, EIG_TNT_CD, SIYO_KBN, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
+    ('0001', 0, 0, 'T1001', N'株式会社テスト商店', N'テスト商店', N'御中', '530-0001', N'大阪府大阪市北区梅田1-1', '06-1111-0000', '06-1111-2223', 'T1001', 1, '01', '9999', 1, '2026-11-01 09:00:00', '2026-11-01 09:00:00', '9999', 0),
+    ('0001', 1, 1, 'T1001', N'株式会社テスト商店', N'テスト商店', N'御中', '530-0001', N'大阪府大阪市北区梅田1-1', '06-1111-0000', '06-1111-2223', 'T1001', 1, '01', '9999', 1, '2026-11-01 09:00:00', '2026-11-01 09:00:00', '9999', 0),
+    ('0001', 2, 1, 'T1001', N'株式会社テスト商店', N'テスト商店', N'御中', '530-0001', N'大阪府大阪市北区梅田1-1', '06-1111-2222', '06-1111-2223', 'T1001', 1, '01', '9999', 1, '2026-11-01 09:00:00', '2026-12-01 10:00:00', '9999', 1),
+    ('0001', 0, 0, 'MR3201', N'削除済商会', N'削除済', N'様', '', N'', '', '', 'MR3201', 1, '01', '9999', 1, '2026-10-01 09:00:00', '2026-10-01 09:00:00', '9999', 0),
+    ('0001', 3, 0, 'MR3201', N'削除済商会', N'削除済', N'様', '', N'', '', '', 'MR3201', 1, '01', '9999', 1, '2026-10-01 09:00:00', '2026-10-01 09:00:00', '9999', 0);
+UPDATE M32_TOKSK SET CNTER = 1, TRK_YMD = '2026-11-01 09:00:00', MNT_YMD = '2026-12-01 10:00:00' WHERE KAISYA_CD = '0001' AND TOKSK_CD = 'T1001';
+
+-- part 051 MR42 仕入先履歴照会: LS0501 registered on 2026/11/01 and its short name changed on 2026/11/20
+INSERT INTO MR42_SIRSK_LOG (KAISYA_CD, LOG_FL, NEW_CNTER, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, OYA_FL, JIGYOU_CD, EIG_TNT_CD, SIYO_KBN, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
+    ('0001', 0, 0, 'LS0501', N'東京レンタル機材株式会社', N'東京レンタル機材', 'LS0501', 1, '01', '9999', 1, '2026-11-01 09:00:00', '2026-11-01 09:00:00', '9999', 0),
+    ('0001', 1, 1, 'LS0501', N'東京レンタル機材株式会社', N'東京レンタル機材', 'LS0501', 1, '01', '9999', 1, '2026-11-01 09:00:00', '2026-11-01 09:00:00', '9999', 0),
+    ('0001', 2, 1, 'LS0501', N'東京レンタル機材株式会社', N'東京レンタル', 'LS0501', 1, '01', '9999', 1, '2026-11-01 09:00:00', '2026-11-20 15:00:00', '9999', 1);
+UPDATE M42_SIRSK SET CNTER = 1, TRK_YMD = '2026-11-01 09:00:00', MNT_YMD = '2026-11-20 15:00:00' WHERE KAISYA_CD = '0001' AND SIRSK_CD = 'LS0501';
+
+-- part 040 MR52 商品履歴照会: R0001 registered on 2026/04/01 and its sales price changed on 2026/10/01
+-- (商品登録 M52 writes these rows itself on each change)
+INSERT INTO MR52_HIN_LOG (KAISYA_CD, LOG_FL, NEW_CNTER, HIN_CD, HIN_KM, HIN_NM, HIN_NM2, HIN_RM, JIGYOU_CD, HIN_SYU_CD, HAN_BNR_FL, ZAIKO_YOUHI, TUISEKI_FL, KAZEI_URICD, KAZEI_SIRCD, TANI_NM, HURI_TNK_NUKI, HURI_TNK_KOMI, SIYO_KBN, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
+    ('0001', 0, 0, 'R0001', N'ﾃﾞﾝﾄﾞｳﾄﾞﾘﾙ', N'電動ドリル', N'充電式 18V', N'電動ドリル', '01', '001', 4, 1, 1, '110', '210', N'台', 20000, 22000, 1, '2026-04-01 09:00:00', '2026-04-01 09:00:00', '9999', 0),
+    ('0001', 1, 1, 'R0001', N'ﾃﾞﾝﾄﾞｳﾄﾞﾘﾙ', N'電動ドリル', N'充電式 18V', N'電動ドリル', '01', '001', 4, 1, 1, '110', '210', N'台', 20000, 22000, 1, '2026-04-01 09:00:00', '2026-04-01 09:00:00', '9999', 0),
+    ('0001', 2, 1, 'R0001', N'ﾃﾞﾝﾄﾞｳﾄﾞﾘﾙ', N'電動ドリル', N'充電式 18V', N'電動ドリル', '01', '001', 4, 1, 1, '110', '210', N'台', 25000, 27500, 1, '2026-04-01 09:00:00', '2026-10-01 10:00:00', '9999', 1);
+UPDATE M52_HIN SET CNTER = 1, TRK_YMD = '2026-04-01 09:00:00', MNT_YMD = '2026-10-01 10:00:00' WHERE KAISYA_CD = '0001' AND HIN_CD = 'R0001';

@@ -308,7 +308,7 @@ Public Class CLS_M32_Toksk
         ' Deleting a record deletes its 請求先残高 row first.
         MyBase.New(PI_Com01,
                    New typRecDef With {.TableNm = C_TABLE, .KeyCol = New MstDataUtil.typCol("TOKSK_CD", "CD"),
-                   .MstNm = C_MST_NM, .CdNm = "得意先コード", .Cols = m_Cols, .LockFailMsg = "ロックに失敗しました。",
+                   .MstNm = C_MST_NM, .CdNm = "得意先コード", .Cols = m_Cols, .LogTableNm = "MR32_TOKSK_LOG", .LockFailMsg = "ロックに失敗しました。",
                    .DelChildTables = {New typChildTable("M63_SEQSK_ZAN", "SEQSK_CD")}})
         m_Joken.Initialize()
         myData.Initialize(False)

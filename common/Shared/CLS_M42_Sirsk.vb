@@ -261,7 +261,7 @@ Public Class CLS_M42_Sirsk
         ' Deleting a record deletes its 支払先残高 row first.
         MyBase.New(PI_Com01,
                    New typRecDef With {.TableNm = C_TABLE, .KeyCol = New MstDataUtil.typCol("SIRSK_CD", "CD"),
-                   .MstNm = C_MST_NM, .CdNm = "仕入先コード", .Cols = m_Cols, .LockFailMsg = "ロックに失敗しました。",
+                   .MstNm = C_MST_NM, .CdNm = "仕入先コード", .Cols = m_Cols, .LogTableNm = "MR42_SIRSK_LOG", .LockFailMsg = "ロックに失敗しました。",
                    .DelChildTables = {New typChildTable("M64_SIHSK_ZAN", "SIHSK_CD")}})
         m_Joken.Initialize()
         myData.Initialize(False)

@@ -38,6 +38,7 @@ Public MustInherit Class CLS_MstRecBase(Of T As Structure)
         Public Cols() As MstDataUtil.typCol         '書き込む列（KAISYA_CD・TRK_YMD・MNT_YMD・INPMAN・CNTER 以外）
         Public LockFailMsg As String                'ロックの読み込みが失敗した時（処理中・削除済み以外）のメッセージ
         Public DelChildTables() As typChildTable    '削除の前に同じコードの行を消すテーブル（Nothing=なし）
+        Public LogTableNm As String                 '変更履歴のテーブル（"MR32_TOKSK_LOG"、Nothing=残さない）
     End Structure
 
     Private ReadOnly m_Def As typRecDef
@@ -195,7 +196,8 @@ Public MustInherit Class CLS_MstRecBase(Of T As Structure)
         Dim strSql As String = MstDataUtil.MakeInsert(m_Def.TableNm, PI_AddStruct, m_Def.Cols,
                                                       FncStrField(PI_AddStruct, "TRK_YMD"), FncStrField(PI_AddStruct, "MNT_YMD"),
                                                       FncStrField(PI_AddStruct, "INPMAN"), lstValues)
-        Return FncRunWrite(NameOf(FncInsert), {strSql}, lstValues.ToArray(), FncStrField(PI_AddStruct, m_Def.KeyCol.FieldNm),
+        Dim strLog As String = FncLogSql(MstDef.defLogFl.Add, FncStrField(PI_AddStruct, m_Def.KeyCol.FieldNm), lstValues)
+        Return FncRunWrite(NameOf(FncInsert), {strSql, strLog}, lstValues.ToArray(), FncStrField(PI_AddStruct, m_Def.KeyCol.FieldNm),
                            PI_CanCommit, "追加", False, -1, PO_ErrMsg)
     End Function
 
@@ -207,7 +209,10 @@ Public MustInherit Class CLS_MstRecBase(Of T As Structure)
         Dim lstValues As New List(Of Object)
         Dim strSql As String = MstDataUtil.MakeUpdate(m_Def.TableNm, PI_UpdStruct, m_Def.Cols, {m_Def.KeyCol},
                                                       FncStrField(PI_UpdStruct, "MNT_YMD"), FncStrField(PI_UpdStruct, "INPMAN"), lstValues)
-        Return FncRunWrite(NameOf(FncUpdate), {strSql}, lstValues.ToArray(), FncStrField(PI_UpdStruct, m_Def.KeyCol.FieldNm),
+        ' The row as it was (NEW_CNTER: the counter the update gives it) and as the update left it.
+        Dim strBefore As String = FncLogSql(MstDef.defLogFl.UpdBefore, FncStrField(PI_UpdStruct, m_Def.KeyCol.FieldNm), lstValues)
+        Dim strAfter As String = FncLogSql(MstDef.defLogFl.UpdAfter, FncStrField(PI_UpdStruct, m_Def.KeyCol.FieldNm), lstValues)
+        Return FncRunWrite(NameOf(FncUpdate), {strBefore, strSql, strAfter}, lstValues.ToArray(), FncStrField(PI_UpdStruct, m_Def.KeyCol.FieldNm),
                            PI_CanCommit, "更新", True, CInt(MstDataUtil.FieldValue(PI_UpdStruct, "CNTER")), PO_ErrMsg)
     End Function
 
@@ -222,8 +227,10 @@ Public MustInherit Class CLS_MstRecBase(Of T As Structure)
                 lstSql.Add("DELETE FROM " & typChild.TableNm & " WHERE KAISYA_CD = @p0 AND " & typChild.CdCol & " = @p1")
             Next
         End If
+        Dim lstValues As New List(Of Object)
+        lstSql.Add(FncLogSql(MstDef.defLogFl.Del, PI_Cd, lstValues))
         lstSql.Add("DELETE FROM " & m_Def.TableNm & " WHERE KAISYA_CD = @p0 AND " & m_Def.KeyCol.ColNm & " = @p1")
-        Return FncRunWrite(NameOf(FncDelete), lstSql.ToArray(), {FK01.gstrKaiCd, Trim(PI_Cd)}, PI_Cd,
+        Return FncRunWrite(NameOf(FncDelete), lstSql.ToArray(), lstValues.ToArray(), PI_Cd,
                            PI_CanCommit, "削除", True, -1, PO_ErrMsg)
     End Function
 
@@ -252,6 +259,7 @@ Public MustInherit Class CLS_MstRecBase(Of T As Structure)
 
                     Dim ret As Com01Def.Com01Err = Com01Def.Com01Err.Ok
                     For Each strSql As String In PI_Sqls
+                        If strSql Is Nothing Then Continue For
                         ret = m_Com01.RunSql(strSql, 0, PI_Values)
                         If ret <> Com01Def.Com01Err.Ok Then Exit For
                     Next
@@ -275,6 +283,27 @@ Public MustInherit Class CLS_MstRecBase(Of T As Structure)
         End Try
     End Function
 #End Region
+
+    ''' <summary>
+    ''' 変更履歴に今の行を写す文（typRecDef.LogTableNm が無ければ Nothing、実行しない）。会社とコードの値は
+    ''' PO_Values の最後に足す（どの文も同じ値の並びで実行するので、その位置の @p を使う）。
+    ''' </summary>
+    ''' <param name="PI_LogFl">履歴の区分（新規・変更前・変更後・削除）</param>
+    ''' <param name="PI_Cd">コード</param>
+    ''' <param name="PO_Values">文の値（会社・コードを足す）</param>
+    Private Function FncLogSql(ByVal PI_LogFl As MstDef.defLogFl, ByVal PI_Cd As String, ByVal PO_Values As List(Of Object)) As String
+        Dim intKai As Integer = PO_Values.Count
+        PO_Values.Add(FK01.gstrKaiCd)
+        PO_Values.Add(Trim(PI_Cd))
+        If m_Def.LogTableNm Is Nothing Then Return Nothing
+        Dim strCols As String = String.Join(", ", m_Def.Cols.Select(Function(c) c.ColNm)) & ", TRK_YMD, MNT_YMD, INPMAN, CNTER"
+        ' NEW_CNTER is the counter that the change gives the row: 0 for a new row, the next one
+        ' before an update, the row's own after an update and at a delete.
+        Dim strNewCnter As String = If(PI_LogFl = MstDef.defLogFl.Add, "0", If(PI_LogFl = MstDef.defLogFl.UpdBefore, "CNTER + 1", "CNTER"))
+        Return "INSERT INTO " & m_Def.LogTableNm & " (KAISYA_CD, LOG_FL, NEW_CNTER, " & strCols & ")" &
+               " SELECT KAISYA_CD, " & CInt(PI_LogFl) & ", " & strNewCnter & ", " & strCols & " FROM " & m_Def.TableNm &
+               " WHERE KAISYA_CD = @p" & intKai & " AND " & m_Def.KeyCol.ColNm & " = @p" & (intKai + 1)
+    End Function
 
 #Region "項目・メッセージ"
     ''' <summary>構造体の文字列項目の値（Nothing は ""）</summary>
