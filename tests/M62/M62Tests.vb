@@ -93,7 +93,7 @@ Namespace M62
         Public Sub Open_ListsTheProductTypes()
             Ui.Run(Sub()
                        Using s As New Screen
-                           Dim r As Integer = s.RowOf("101")
+                           Dim r As Integer = s.RowOf("001")
                            Assert.True(r >= 0)
                            Assert.Equal("レンタル商品", s.Sheet.Cells(r, FRM_M62_001.enmCol.Nm).Text)
                            Assert.Equal("使用する", s.Sheet.Cells(r, FRM_M62_001.enmCol.SiyoKbnNm).Text)
@@ -132,15 +132,15 @@ Namespace M62
         Public Sub F6_AsksThenReadsTheListAgain()
             Ui.Run(Sub()
                        Using s As New Screen
-                           Dim r As Integer = s.RowOf("101")
+                           Dim r As Integer = s.RowOf("001")
                            s.Type(r, FRM_M62_001.enmCol.Nm, "貸出品")
                            s.Driver.Answer(DialogResult.No)
                            s.Key(Keys.F6)
-                           Assert.Equal("貸出品", s.Sheet.Cells(s.RowOf("101"), FRM_M62_001.enmCol.Nm).Text)
+                           Assert.Equal("貸出品", s.Sheet.Cells(s.RowOf("001"), FRM_M62_001.enmCol.Nm).Text)
                            s.Driver.Answer(DialogResult.Yes)
                            s.Key(Keys.F6)
                            Assert.Contains("入力内容を破棄し、再読み込みを行います。よろしいですか？", s.Driver.AllMessages())
-                           Assert.Equal("レンタル商品", s.Sheet.Cells(s.RowOf("101"), FRM_M62_001.enmCol.Nm).Text)
+                           Assert.Equal("レンタル商品", s.Sheet.Cells(s.RowOf("001"), FRM_M62_001.enmCol.Nm).Text)
                        End Using
                    End Sub)
         End Sub
