@@ -639,3 +639,28 @@ INSERT INTO M51_HIN_BNR (KAISYA_CD, HIN_BNR_KBN, HIN_BNR_CD1, HIN_BNR_CD2, HIN_B
     ('0001', '1', '', '', '01', N'文具', '9999'),
     ('0001', '2', '01', '', '01', N'筆記具', '9999'),
     ('0001', '3', '01', '01', '01', N'ボールペン', '9999');
+
+-- part 023 LU83 未収売上確認表: two credit customers, their posted credit sales of 2025/03 (締日 2025/03/31)
+-- with the deposits cleared against them (23001 part paid, 23002 paid in full in two deposits,
+-- 23003 都度 not paid) and one cash sale (23004) that the list leaves out
+INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_KM, TOKSK_NM1, TOKSK_NM2, TOKSK_RM, SEQSK_CD, JIGYOU_CD, KAISYU_CD1, KAISYU_CD_TUDO, SIME_TYPE, SIME_YMD1, GENKAKE_FL, SIYO_KBN, INPMAN) VALUES
+    ('0001', 'LU8301', N'ﾐｼｭｳｼｮｳｼﾞ', N'未収商事', N'本店', N'未収商事', 'LU8301', '01', '01', '01', 0, 31, 1, 1, '9999'),
+    ('0001', 'LU8302', N'ｱｻﾋﾌﾞｯｻﾝ', N'朝日物産', N'', N'朝日物産', 'LU8302', '01', '01', '01', 2, 0, 1, 1, '9999');
+INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, SIME_YMD, SIME_TYPE, KAISYU_YMD, TOKSK_CD, TOKSK_NM1, JIGYOU_CD, TAN_CD, GENKAKE_FL, KEIJO_FL, INPMAN) VALUES
+    ('0001', 23001, 2301, '20250310', '20250331', 0, '', 'LU8301', N'未収商事', '01', '9999', 1, 1, '9999'),
+    ('0001', 23002, 2302, '20250320', '20250331', 0, '', 'LU8301', N'未収商事', '01', '9999', 1, 1, '9999'),
+    ('0001', 23003, 2303, '20250315', '20250331', 2, '20250430', 'LU8302', N'朝日物産', '01', '9999', 1, 1, '9999'),
+    ('0001', 23004, 2304, '20250318', '20250331', 0, '', 'LU8302', N'朝日物産', '01', '9999', 0, 1, '9999');
+INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, HIN_NM1, SUR, KIN, ZEIOFF, IKKATUZEI, INPMAN) VALUES
+    ('0001', 23001, 1, 1, 'A0001', N'ボールペン　黒', 100, 10000, 10000, 1000, '9999'),
+    ('0001', 23002, 1, 1, 'A0001', N'ボールペン　黒', 50, 5000, 5000, 500, '9999'),
+    ('0001', 23003, 1, 1, 'A0001', N'ボールペン　黒', 20, 2000, 2000, 200, '9999'),
+    ('0001', 23004, 1, 1, 'A0001', N'ボールペン　黒', 10, 1000, 1000, 100, '9999');
+INSERT INTO D71_NYUKN_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, SEQSK_CD, INPMAN) VALUES
+    ('0001', 23001, 2301, '20250415', 'LU8301', '9999'),
+    ('0001', 23002, 2302, '20250410', 'LU8301', '9999'),
+    ('0001', 23003, 2303, '20250420', 'LU8301', '9999');
+INSERT INTO D16_URI_KESI (KAISYA_CD, DATA_NO, MEI_SEQ, NYUKN_DATA_NO, KESI_KIN, INPMAN) VALUES
+    ('0001', 23001, 1, 23001, 3000, '9999'),
+    ('0001', 23002, 1, 23002, 2000, '9999'),
+    ('0001', 23002, 1, 23003, 3500, '9999');

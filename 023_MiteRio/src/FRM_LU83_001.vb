@@ -6,7 +6,7 @@ Public Class FRM_LU83_001
     Private Const C_STYLENAME_TEXT_RIGHT As String = "styTextRight"
     Private Const C_STYLENAME_CURRENCY As String = "styCurrency"
     Private Const C_URIINP_PGID As String = "D11"             '売上入力プログラムID
-    Private Const C_URIINP_EXENAME As String = "SeldaFen_D11.exe" '売上入力実行ファイル名
+    Private Const C_URIINP_EXENAME As String = "FkHb_D11.exe" '売上入力実行ファイル名
     Const C_XLS_SHEET_NM As String = "未収売上確認表"
     ''' <summary>
     ''' Layout of the print template: data starts at row 5, each record takes 1 row and 13 columns,
