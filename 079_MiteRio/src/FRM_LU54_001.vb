@@ -94,11 +94,11 @@ Partial Public Class FRM_LU54_001
     Private Const C_JYU_PGID As String = "D06"
     Private Const C_JYU_EXENAME As String = "SeldaFen_D06.exe"
     Private Const C_URI_PGID As String = "D11"
-    Private Const C_URI_EXENAME As String = "SeldaFen_D11.exe"
+    Private Const C_URI_EXENAME As String = "FkHb_D11.exe"
     Private Const C_HTU_PGID As String = "D21"
-    Private Const C_HTU_EXENAME As String = "SeldaFen_D21.exe"
+    Private Const C_HTU_EXENAME As String = "FkHb_D21.exe"
     Private Const C_SIR_PGID As String = "D31"
-    Private Const C_SIR_EXENAME As String = "SeldaFen_D31.exe"
+    Private Const C_SIR_EXENAME As String = "FkHb_D31.exe"
 
     ''' <summary>
     ''' エクセルの出力時のシート名称（帳票設定・明細情報用）
