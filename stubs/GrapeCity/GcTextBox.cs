@@ -20,6 +20,16 @@ namespace GrapeCity.Win.Editors
             set { _format = value ?? ""; }
         }
 
+        /// <summary>
+        /// The text editor takes True / False here (the date and number editors take the kinds of
+        /// HighlightText): True selects the whole text when the editor gets the focus.
+        /// </summary>
+        public new bool HighlightText
+        {
+            get { return base.HighlightText != GrapeCity.Win.Editors.HighlightText.None; }
+            set { base.HighlightText = value ? GrapeCity.Win.Editors.HighlightText.All : GrapeCity.Win.Editors.HighlightText.None; }
+        }
+
         public AllowSpace AllowSpace { get; set; } = AllowSpace.NotSet;
         public EllipsisMode Ellipsis { get; set; } = EllipsisMode.None;
         public int MaxLineCount { get; set; }
