@@ -85,7 +85,7 @@ Partial Public Class FRM_LU41_001
                     ' When the end month is more than 24 months away, the loop ends without
                     ' setting siteiTukisu.
                     If dtmWork.ToString("yyyyMMdd", DateTimeFormatInfo.InvariantInfo) >= .KikanTo Then
-                        Me.m_Joken.SubJokenSuii.siteiTukisu = intSiteiTukisu - 1
+                        m_Joken.SubJokenSuii.siteiTukisu = intSiteiTukisu - 1
                         Exit For
                     End If
                     dtmWork = dtmWork.AddMonths(+1)

@@ -204,6 +204,53 @@ Partial Public Class FRM_LU41_001
         End Try
 
     End Function
+
+    ''' <summary>
+    ''' 推移表のグラフ: the amounts of the first list (全社) by month, one line per amount row
+    ''' (前年実績, 売上実績, 目標, of 売上 and 粗利; the ratio rows are not drawn). Returns 0, or -255
+    ''' with PO_ErrMsg.
+    ''' </summary>
+    Private Function SetChartSuii(ByRef PO_ErrMsg As String) As Integer
+
+        SetChartSuii = -255
+
+        Try
+            PO_ErrMsg = ""
+
+            With chartSuii
+                .Series.Clear()
+                If m_ds Is Nothing OrElse m_ds.Tables.Count = 0 Then Return 0
+
+                Dim dt As DataTable = m_ds.Tables(0)
+                For Each dr As DataRow In dt.Rows
+                    Dim koumoku As Suii_KoumokuType = CType(CInt(dr("KOUMOKU_CD")), Suii_KoumokuType)
+                    If koumoku = Suii_KoumokuType.ZennenHi OrElse koumoku = Suii_KoumokuType.TasseiRitu Then Continue For
+
+                    Dim wSeriesNm As String = CStr(dr("RM")).Trim & " " & CStr(dr("URI_ARA_NM")) & CStr(dr("KOUMOKU_NM"))
+                    If .Series.IndexOf(wSeriesNm) >= 0 Then Continue For
+                    .Series.Add(wSeriesNm)
+                    .Series(wSeriesNm).ChartType = DataVisualization.Charting.SeriesChartType.Line
+                    .Series(wSeriesNm).BorderWidth = 2
+                    .Series(wSeriesNm).MarkerStyle = DataVisualization.Charting.MarkerStyle.Circle
+
+                    For ii As Integer = 0 To m_Joken.SubJokenSuii.monSimYmd.Count - 1
+                        Dim ym As String = m_Joken.SubJokenSuii.monSimYmd.Item(ii)
+                        Dim kin As Decimal = 0D
+                        Decimal.TryParse(dr("TUKI_" & CStr(ii + 1)).ToString, Globalization.NumberStyles.Any, Globalization.CultureInfo.InvariantCulture, kin)
+                        .Series(wSeriesNm).Points.AddXY(Strings.Left(ym, 4) & "/" & Mid(ym, 5, 2), kin)
+                    Next
+                Next
+            End With
+
+            SetChartSuii = 0
+
+        Catch ex As Exception
+            Dim st As New StackTrace()
+            Dim sf As StackFrame = st.GetFrame(0)
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
+        End Try
+
+    End Function
 #End Region
 
     ''' <summary>

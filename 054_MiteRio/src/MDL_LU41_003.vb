@@ -145,7 +145,7 @@ Module MDL_LU41_003
             '************************
             'ソート(集計対象とセットなら表取得時にする) 
             '************************
-            If m_Joken.SubJokenSuii.SortType = Suii_SortType.Nasi Then
+            If m_Joken.SubJokenSuii.SortType = SuiiSortType.Nasi Then
                 'なしの場合、何もしない
             Else
                 'マスタの種類
@@ -583,7 +583,7 @@ Exit_Function:
                     PO_ds.Tables(idx1).ImportRow(tblKgk.Rows(idx))
 
                     '会社分の計に追加
-                    If m_Joken.SubJokenSuii.SortType <> Suii_SortType.Nasi Then
+                    If m_Joken.SubJokenSuii.SortType <> SuiiSortType.Nasi Then
                         ' Runs only when grouping. Without groups, the single table's totals
                         ' already are the company totals.
                         tblKGOUKEI.ImportRow(tblKgk.Rows(idx))
@@ -595,7 +595,7 @@ Exit_Function:
             '**************************
             '全体計が必要ならば作成 
             '**************************
-            If m_Joken.SubJokenSuii.SortType <> Suii_SortType.Nasi Then
+            If m_Joken.SubJokenSuii.SortType <> SuiiSortType.Nasi Then
 
                 '会社計の行のコードを置き換え
                 For idx As Integer = 0 To tblKGOUKEI.Rows.Count - 1
@@ -814,7 +814,7 @@ Exit_Function:
                 '自社
                 If m_Joken.SubJokenSuii.Jisya = JisyaSyuturyoku.Nasi Then
                     'しない
-                    pv_SQL_Jisseki.AppendLine(" M.TOKSK_SYUBETU <> '" & Com01Def.TokskSyuBetukbn.Jisya & "' AND ")
+                    pv_SQL_Jisseki.AppendLine(" M.TOKSK_SYUBETU <> '" & FKDef.genmTokskSyubetu.Jisya & "' AND ")
                 End If
 
                 ' This is the closing condition, with no trailing AND.
@@ -956,7 +956,7 @@ Exit_Function:
                 '自社
                 If m_Joken.SubJokenSuii.Jisya = JisyaSyuturyoku.Nasi Then
                     'しない
-                    pv_SQL_Jisseki.AppendLine(" M.TOKSK_SYUBETU <> '" & Com01Def.TokskSyuBetukbn.Jisya & "' AND ")
+                    pv_SQL_Jisseki.AppendLine(" M.TOKSK_SYUBETU <> '" & FKDef.genmTokskSyubetu.Jisya & "' AND ")
                 End If
 
                 pv_SQL_Jisseki.AppendLine(" M.KAISYA_CD = '" & SqlStr(FK01.gstrKaiCd) & "' ")
@@ -2075,7 +2075,7 @@ Exit_Function:
         pv_SQL.AppendLine(" UB.DATA_NO = UH.DATA_NO AND UB.KAISYA_CD = UH.KAISYA_CD ")
         pv_SQL.AppendLine(" INNER JOIN C06_DENKU AS DN ON ")
         ' Slips whose ZEIDEN_FL equals ZengakuKiriage are excluded by this join condition.
-        pv_SQL.AppendLine(" DN.ZEIDEN_FL <> " & Com01Def.Denpyokubun.ZengakuKiriage & " AND ")
+        pv_SQL.AppendLine(" DN.ZEIDEN_FL <> " & FKDef.genmZeidenFl.ZeiLine & " AND ")
         pv_SQL.AppendLine(" DN.DENKU_CD = UB.DENKU_CD AND DN.KAISYA_CD = UB.KAISYA_CD ")
         pv_SQL.AppendLine(" INNER JOIN M32_TOKSK AS TK ON ")
         pv_SQL.AppendLine(" TK.TOKSK_CD = UH.TOKSK_CD AND TK.KAISYA_CD = UH.KAISYA_CD ")
@@ -2087,7 +2087,7 @@ Exit_Function:
         pv_SQL.AppendLine("WHERE")
         ' Append rather than AppendLine, so the next condition continues on the same text line;
         ' SQL accepts this.
-        pv_SQL.Append(" UH.KEIJO_FL = " & Com01Def.KeijyoType.Kon & " AND ")    ''計上FL
+        pv_SQL.Append(" UH.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")    ''計上FL
         pv_SQL.AppendLine(" (UH.MON_SIMYMD BETWEEN '" & SqlStr(PI_MonSimYmdFr) & "' AND '" & SqlStr(PI_MonSimYmdTo) & "') AND ")    '月日
 
         '事業は伝票事業を見る
@@ -2104,7 +2104,7 @@ Exit_Function:
         End If
         If m_Joken.SubJokenSuii.Jisya = JisyaSyuturyoku.Nasi Then
             'しない
-            pv_SQL.AppendLine(" TK.TOKSK_SYUBETU <> '" & Com01Def.TokskSyuBetukbn.Jisya & "' AND ")    '自社
+            pv_SQL.AppendLine(" TK.TOKSK_SYUBETU <> '" & FKDef.genmTokskSyubetu.Jisya & "' AND ")    '自社
         End If
         'レンタルS/Aの絞込チェック
         If m_Joken.Syukei = SyukeiTaisyo.Hinsyu Then
@@ -2114,16 +2114,16 @@ Exit_Function:
             If m_Joken.chkRental = False Then
                 ' With the rental option off, rental product types are excluded. Lines without a
                 ' type count as normal and stay.
-                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & Com01Def.HIN_SYU_BNR.HIN_SYU_KBN_NORMAL & ") <> " & Com01Def.HIN_SYU_BNR.RENTAL & " AND ")       'レンタルのチェック
+                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & FKDef.genmHinSyuBnr.Hanbai & ") <> " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " AND ")       'レンタルのチェック
             End If
             If m_Joken.chkSaleOther = False Then
                 ' With the other-sales option off, only lines whose type resolves to RENTAL are
                 ' kept.
-                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & Com01Def.HIN_SYU_BNR.HIN_SYU_KBN_NORMAL & ") = " & Com01Def.HIN_SYU_BNR.RENTAL & " AND ")    '売上以外不要のチェック
+                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & FKDef.genmHinSyuBnr.Hanbai & ") = " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " AND ")    '売上以外不要のチェック
             End If
         End If
 
-        pv_SQL.AppendLine(" UH.KEIJO_FL = " & Com01Def.KeijyoType.Kon & " AND ")    '計上FL
+        pv_SQL.AppendLine(" UH.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")    '計上FL
         pv_SQL.AppendLine(" UH.KAISYA_CD = '" & SqlStr(FK01.gstrKaiCd) & "' ")
 
         ' Produces one row per customer and month; GetJisseki relies on this.
@@ -2162,7 +2162,7 @@ Exit_Function:
         pv_SQL.AppendLine(" INNER JOIN D12_URI_BD AS UB ON ")
         pv_SQL.AppendLine(" UB.DATA_NO = UH.DATA_NO AND UB.KAISYA_CD = UH.KAISYA_CD ")
         pv_SQL.AppendLine(" INNER JOIN C06_DENKU AS DN ON ")
-        pv_SQL.AppendLine(" DN.ZEIDEN_FL <> " & Com01Def.Denpyokubun.ZengakuKiriage & " AND ")
+        pv_SQL.AppendLine(" DN.ZEIDEN_FL <> " & FKDef.genmZeidenFl.ZeiLine & " AND ")
         pv_SQL.AppendLine(" DN.DENKU_CD = UB.DENKU_CD AND DN.KAISYA_CD = UB.KAISYA_CD ")
         pv_SQL.AppendLine(" INNER JOIN M32_TOKSK AS KO ON ")
         pv_SQL.AppendLine(" KO.TOKSK_CD = UH.TOKSK_CD AND KO.KAISYA_CD = UH.KAISYA_CD ")
@@ -2172,7 +2172,7 @@ Exit_Function:
         pv_SQL.AppendLine(" UB.HIN_SYU_CD = HNS.HIN_SYU_CD AND HNS.KAISYA_CD = '" & SqlStr(FK01.gstrKaiCd) & "' ")     '品種のチェック
 
         pv_SQL.AppendLine("WHERE")
-        pv_SQL.Append(" UH.KEIJO_FL = " & Com01Def.KeijyoType.Kon & " AND ")    ''計上FL
+        pv_SQL.Append(" UH.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")    ''計上FL
         pv_SQL.AppendLine(" (UH.MON_SIMYMD BETWEEN '" & SqlStr(PI_MonSimYmdFr) & "' AND '" & SqlStr(PI_MonSimYmdTo) & "') AND ")    '月日
 
         '事業は伝票事業を見る
@@ -2188,21 +2188,21 @@ Exit_Function:
         End If
         If m_Joken.SubJokenSuii.Jisya = JisyaSyuturyoku.Nasi Then
             'しない
-            pv_SQL.AppendLine(" TK.TOKSK_SYUBETU <> '" & Com01Def.TokskSyuBetukbn.Jisya & "' AND ")    '自社
+            pv_SQL.AppendLine(" TK.TOKSK_SYUBETU <> '" & FKDef.genmTokskSyubetu.Jisya & "' AND ")    '自社
         End If
         If m_Joken.Syukei = SyukeiTaisyo.Hinsyu Then
             'Do Nothing
             '品種集計の場合は絞込み無し
         Else
             If m_Joken.chkRental = False Then
-                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & Com01Def.HIN_SYU_BNR.HIN_SYU_KBN_NORMAL & ") <> " & Com01Def.HIN_SYU_BNR.RENTAL & " AND ")       'レンタルのチェック
+                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & FKDef.genmHinSyuBnr.Hanbai & ") <> " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " AND ")       'レンタルのチェック
             End If
             If m_Joken.chkSaleOther = False Then
-                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & Com01Def.HIN_SYU_BNR.HIN_SYU_KBN_NORMAL & ") = " & Com01Def.HIN_SYU_BNR.RENTAL & " AND ")    '売上以外不要のチェック
+                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & FKDef.genmHinSyuBnr.Hanbai & ") = " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " AND ")    '売上以外不要のチェック
             End If
         End If
 
-        pv_SQL.AppendLine(" UH.KEIJO_FL = " & Com01Def.KeijyoType.Kon & " AND ")    '計上FL
+        pv_SQL.AppendLine(" UH.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")    '計上FL
         pv_SQL.AppendLine(" UH.KAISYA_CD = '" & SqlStr(FK01.gstrKaiCd) & "' ")
 
         ' Grouping by the parent code sums all children of one parent into a single row per month.
@@ -2241,7 +2241,7 @@ Exit_Function:
         pv_SQL.AppendLine(" INNER JOIN D12_URI_BD AS UB ON ")
         pv_SQL.AppendLine(" UB.DATA_NO = UH.DATA_NO AND UB.KAISYA_CD = UH.KAISYA_CD ")
         pv_SQL.AppendLine(" INNER JOIN C06_DENKU AS DN ON ")
-        pv_SQL.AppendLine(" DN.ZEIDEN_FL <> " & Com01Def.Denpyokubun.ZengakuKiriage & " AND ")
+        pv_SQL.AppendLine(" DN.ZEIDEN_FL <> " & FKDef.genmZeidenFl.ZeiLine & " AND ")
         pv_SQL.AppendLine(" DN.DENKU_CD = UB.DENKU_CD AND DN.KAISYA_CD = UB.KAISYA_CD ")
         pv_SQL.AppendLine(" INNER JOIN M52_HIN AS HN ON ")
         pv_SQL.AppendLine(" HN.HIN_CD = UB.HIN_CD AND HN.KAISYA_CD = UB.KAISYA_CD ")
@@ -2251,7 +2251,7 @@ Exit_Function:
         pv_SQL.AppendLine(" UB.HIN_SYU_CD = HNS.HIN_SYU_CD AND HNS.KAISYA_CD = '" & SqlStr(FK01.gstrKaiCd) & "' ")     '品種のチェック
 
         pv_SQL.AppendLine("WHERE")
-        pv_SQL.Append(" UH.KEIJO_FL = " & Com01Def.KeijyoType.Kon & " AND ")    ''計上FL
+        pv_SQL.Append(" UH.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")    ''計上FL
         pv_SQL.AppendLine(" (UH.MON_SIMYMD BETWEEN '" & SqlStr(PI_MonSimYmdFr) & "' AND '" & SqlStr(PI_MonSimYmdTo) & "') AND ")    '月日
 
         If m_Joken.SubJokenSuii.DenJigyouCd <> "" Then      '条件コード入力がある場合
@@ -2265,21 +2265,21 @@ Exit_Function:
         End If
         If m_Joken.SubJokenSuii.Jisya = JisyaSyuturyoku.Nasi Then
             'しない
-            pv_SQL.AppendLine(" TK.TOKSK_SYUBETU <> '" & Com01Def.TokskSyuBetukbn.Jisya & "' AND ")    '自社
+            pv_SQL.AppendLine(" TK.TOKSK_SYUBETU <> '" & FKDef.genmTokskSyubetu.Jisya & "' AND ")    '自社
         End If
         If m_Joken.Syukei = SyukeiTaisyo.Hinsyu Then
             'Do Nothing
             '品種集計の場合は絞込み無し
         Else
             If m_Joken.chkRental = False Then
-                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & Com01Def.HIN_SYU_BNR.HIN_SYU_KBN_NORMAL & ") <> " & Com01Def.HIN_SYU_BNR.RENTAL & " AND ")       'レンタルのチェック
+                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & FKDef.genmHinSyuBnr.Hanbai & ") <> " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " AND ")       'レンタルのチェック
             End If
             If m_Joken.chkSaleOther = False Then
-                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & Com01Def.HIN_SYU_BNR.HIN_SYU_KBN_NORMAL & ") = " & Com01Def.HIN_SYU_BNR.RENTAL & " AND ")    '売上以外不要のチェック
+                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & FKDef.genmHinSyuBnr.Hanbai & ") = " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " AND ")    '売上以外不要のチェック
             End If
         End If
 
-        pv_SQL.AppendLine(" UH.KEIJO_FL = " & Com01Def.KeijyoType.Kon & " AND ")    '計上FL
+        pv_SQL.AppendLine(" UH.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")    '計上FL
         pv_SQL.AppendLine(" UH.KAISYA_CD = '" & SqlStr(FK01.gstrKaiCd) & "' ")
 
         pv_SQL.AppendLine(" GROUP BY UB.HIN_CD, UH.MON_SIMYMD ")
@@ -2316,7 +2316,7 @@ Exit_Function:
         pv_SQL.AppendLine(" INNER JOIN D12_URI_BD AS UB ON ")
         pv_SQL.AppendLine(" UB.DATA_NO = UH.DATA_NO AND UB.KAISYA_CD = UH.KAISYA_CD ")
         pv_SQL.AppendLine(" INNER JOIN C06_DENKU AS DN ON ")
-        pv_SQL.AppendLine(" DN.ZEIDEN_FL <> " & Com01Def.Denpyokubun.ZengakuKiriage & " AND ")
+        pv_SQL.AppendLine(" DN.ZEIDEN_FL <> " & FKDef.genmZeidenFl.ZeiLine & " AND ")
         pv_SQL.AppendLine(" DN.DENKU_CD = UB.DENKU_CD AND DN.KAISYA_CD = UB.KAISYA_CD ")
         pv_SQL.AppendLine(" INNER JOIN M52_HIN AS HN ON ")
         pv_SQL.AppendLine(" HN.HIN_CD = UB.HIN_CD AND HN.KAISYA_CD = UB.KAISYA_CD ")
@@ -2327,7 +2327,7 @@ Exit_Function:
         pv_SQL.AppendLine(" UB.HIN_SYU_CD = HNS.HIN_SYU_CD AND HNS.KAISYA_CD = '" & SqlStr(FK01.gstrKaiCd) & "' ")
 
         pv_SQL.AppendLine("WHERE")
-        pv_SQL.Append(" UH.KEIJO_FL = " & Com01Def.KeijyoType.Kon & " AND ")    ''計上FL
+        pv_SQL.Append(" UH.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")    ''計上FL
         pv_SQL.AppendLine(" (UH.MON_SIMYMD BETWEEN '" & SqlStr(PI_MonSimYmdFr) & "' AND '" & SqlStr(PI_MonSimYmdTo) & "') AND ")    '月日
 
         If m_Joken.SubJokenSuii.DenJigyouCd <> "" Then      '条件コード入力がある場合
@@ -2338,21 +2338,21 @@ Exit_Function:
         End If
         If m_Joken.SubJokenSuii.Jisya = JisyaSyuturyoku.Nasi Then
             'しない
-            pv_SQL.AppendLine(" TK.TOKSK_SYUBETU <> '" & Com01Def.TokskSyuBetukbn.Jisya & "' AND ")    '自社
+            pv_SQL.AppendLine(" TK.TOKSK_SYUBETU <> '" & FKDef.genmTokskSyubetu.Jisya & "' AND ")    '自社
         End If
         If m_Joken.Syukei = SyukeiTaisyo.Hinsyu Then
             'Do Nothing
             '品種集計の場合は絞込み無し
         Else
             If m_Joken.chkRental = False Then
-                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & Com01Def.HIN_SYU_BNR.HIN_SYU_KBN_NORMAL & ") <> " & Com01Def.HIN_SYU_BNR.RENTAL & " AND ")       'レンタルのチェック
+                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & FKDef.genmHinSyuBnr.Hanbai & ") <> " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " AND ")       'レンタルのチェック
             End If
             If m_Joken.chkSaleOther = False Then
-                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & Com01Def.HIN_SYU_BNR.HIN_SYU_KBN_NORMAL & ") = " & Com01Def.HIN_SYU_BNR.RENTAL & " AND ")    '売上以外不要のチェック
+                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & FKDef.genmHinSyuBnr.Hanbai & ") = " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " AND ")    '売上以外不要のチェック
             End If
         End If
 
-        pv_SQL.AppendLine(" UH.KEIJO_FL = " & Com01Def.KeijyoType.Kon & " AND ")    '計上FL
+        pv_SQL.AppendLine(" UH.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")    '計上FL
         pv_SQL.AppendLine(" UH.KAISYA_CD = '" & SqlStr(FK01.gstrKaiCd) & "' ")
 
         pv_SQL.AppendLine(" GROUP BY HN.HIN_BNR_CD1, UH.MON_SIMYMD ")
@@ -2389,7 +2389,7 @@ Exit_Function:
         pv_SQL.AppendLine(" INNER JOIN D12_URI_BD AS UB ON ")
         pv_SQL.AppendLine(" UB.DATA_NO = UH.DATA_NO AND UB.KAISYA_CD = UH.KAISYA_CD ")
         pv_SQL.AppendLine(" INNER JOIN C06_DENKU AS DN ON ")
-        pv_SQL.AppendLine(" DN.ZEIDEN_FL <> " & Com01Def.Denpyokubun.ZengakuKiriage & " AND ")
+        pv_SQL.AppendLine(" DN.ZEIDEN_FL <> " & FKDef.genmZeidenFl.ZeiLine & " AND ")
         pv_SQL.AppendLine(" DN.DENKU_CD = UB.DENKU_CD AND DN.KAISYA_CD = UB.KAISYA_CD ")
         pv_SQL.AppendLine(" INNER JOIN M32_TOKSK AS TK ON ")
         pv_SQL.AppendLine(" TK.TOKSK_CD = UH.TOKSK_CD AND TK.KAISYA_CD = UH.KAISYA_CD ")
@@ -2398,7 +2398,7 @@ Exit_Function:
         pv_SQL.AppendLine(" UB.HIN_SYU_CD = HNS.HIN_SYU_CD AND HNS.KAISYA_CD = '" & SqlStr(FK01.gstrKaiCd) & "' ")
 
         pv_SQL.AppendLine("WHERE")
-        pv_SQL.Append(" UH.KEIJO_FL = " & Com01Def.KeijyoType.Kon & " AND ")    ''計上FL
+        pv_SQL.Append(" UH.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")    ''計上FL
         pv_SQL.AppendLine(" (UH.MON_SIMYMD BETWEEN '" & SqlStr(PI_MonSimYmdFr) & "' AND '" & SqlStr(PI_MonSimYmdTo) & "') AND ")    '月日
 
         If m_Joken.SubJokenSuii.DenJigyouCd <> "" Then      '条件コード入力がある場合
@@ -2413,21 +2413,21 @@ Exit_Function:
         End If
         If m_Joken.SubJokenSuii.Jisya = JisyaSyuturyoku.Nasi Then
             'しない
-            pv_SQL.AppendLine(" TK.TOKSK_SYUBETU <> '" & Com01Def.TokskSyuBetukbn.Jisya & "' AND ")    '自社
+            pv_SQL.AppendLine(" TK.TOKSK_SYUBETU <> '" & FKDef.genmTokskSyubetu.Jisya & "' AND ")    '自社
         End If
         If m_Joken.Syukei = SyukeiTaisyo.Hinsyu Then
             'Do Nothing
             '品種集計の場合は絞込み無し
         Else
             If m_Joken.chkRental = False Then
-                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & Com01Def.HIN_SYU_BNR.HIN_SYU_KBN_NORMAL & ") <> " & Com01Def.HIN_SYU_BNR.RENTAL & " AND ")       'レンタルのチェック
+                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & FKDef.genmHinSyuBnr.Hanbai & ") <> " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " AND ")       'レンタルのチェック
             End If
             If m_Joken.chkSaleOther = False Then
-                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & Com01Def.HIN_SYU_BNR.HIN_SYU_KBN_NORMAL & ") = " & Com01Def.HIN_SYU_BNR.RENTAL & " AND ")    '売上以外不要のチェック
+                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & FKDef.genmHinSyuBnr.Hanbai & ") = " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " AND ")    '売上以外不要のチェック
             End If
         End If
 
-        pv_SQL.AppendLine(" UH.KEIJO_FL = " & Com01Def.KeijyoType.Kon & " AND ")    '計上FL
+        pv_SQL.AppendLine(" UH.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")    '計上FL
         pv_SQL.AppendLine(" UH.KAISYA_CD = '" & SqlStr(FK01.gstrKaiCd) & "' ")
 
         pv_SQL.AppendLine(" GROUP BY UH.TAN_CD, UH.MON_SIMYMD ")
@@ -2464,7 +2464,7 @@ Exit_Function:
         pv_SQL.AppendLine(" INNER JOIN D12_URI_BD AS UB ON ")
         pv_SQL.AppendLine(" UB.DATA_NO = UH.DATA_NO AND UB.KAISYA_CD = UH.KAISYA_CD ")
         pv_SQL.AppendLine(" INNER JOIN C06_DENKU AS DN ON ")
-        pv_SQL.AppendLine(" DN.ZEIDEN_FL <> " & Com01Def.Denpyokubun.ZengakuKiriage & " AND ")
+        pv_SQL.AppendLine(" DN.ZEIDEN_FL <> " & FKDef.genmZeidenFl.ZeiLine & " AND ")
         pv_SQL.AppendLine(" DN.DENKU_CD = UB.DENKU_CD AND DN.KAISYA_CD = UB.KAISYA_CD ")
         pv_SQL.AppendLine(" INNER JOIN M32_TOKSK AS TK ON ")
         pv_SQL.AppendLine(" TK.TOKSK_CD = UH.TOKSK_CD AND TK.KAISYA_CD = UH.KAISYA_CD ")
@@ -2473,7 +2473,7 @@ Exit_Function:
         pv_SQL.AppendLine(" UB.HIN_SYU_CD = HNS.HIN_SYU_CD AND HNS.KAISYA_CD = '" & SqlStr(FK01.gstrKaiCd) & "' ")
 
         pv_SQL.AppendLine("WHERE")
-        pv_SQL.Append(" UH.KEIJO_FL = " & Com01Def.KeijyoType.Kon & " AND ")    ''計上FL
+        pv_SQL.Append(" UH.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")    ''計上FL
         pv_SQL.AppendLine(" (UH.MON_SIMYMD BETWEEN '" & SqlStr(PI_MonSimYmdFr) & "' AND '" & SqlStr(PI_MonSimYmdTo) & "') AND ")    '月日
 
         If m_Joken.SubJokenSuii.DenJigyouCd <> "" Then      '条件コード入力がある場合
@@ -2489,21 +2489,21 @@ Exit_Function:
         End If
         If m_Joken.SubJokenSuii.Jisya = JisyaSyuturyoku.Nasi Then
             'しない
-            pv_SQL.AppendLine(" TK.TOKSK_SYUBETU <> '" & Com01Def.TokskSyuBetukbn.Jisya & "' AND ")    '自社
+            pv_SQL.AppendLine(" TK.TOKSK_SYUBETU <> '" & FKDef.genmTokskSyubetu.Jisya & "' AND ")    '自社
         End If
         If m_Joken.Syukei = SyukeiTaisyo.Hinsyu Then
             'Do Nothing
             '品種集計の場合は絞込み無し
         Else
             If m_Joken.chkRental = False Then
-                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & Com01Def.HIN_SYU_BNR.HIN_SYU_KBN_NORMAL & ") <> " & Com01Def.HIN_SYU_BNR.RENTAL & " AND ")       'レンタルのチェック
+                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & FKDef.genmHinSyuBnr.Hanbai & ") <> " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " AND ")       'レンタルのチェック
             End If
             If m_Joken.chkSaleOther = False Then
-                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & Com01Def.HIN_SYU_BNR.HIN_SYU_KBN_NORMAL & ") = " & Com01Def.HIN_SYU_BNR.RENTAL & " AND ")    '売上以外不要のチェック
+                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & FKDef.genmHinSyuBnr.Hanbai & ") = " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " AND ")    '売上以外不要のチェック
             End If
         End If
 
-        pv_SQL.AppendLine(" UH.KEIJO_FL = " & Com01Def.KeijyoType.Kon & " AND ")    '計上FL
+        pv_SQL.AppendLine(" UH.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")    '計上FL
         pv_SQL.AppendLine(" UH.KAISYA_CD = '" & SqlStr(FK01.gstrKaiCd) & "' ")
 
         pv_SQL.AppendLine(" GROUP BY UH.BUKA_CD, UH.MON_SIMYMD ")
@@ -2541,7 +2541,7 @@ Exit_Function:
         pv_SQL.AppendLine(" INNER JOIN D12_URI_BD AS UB ON ")
         pv_SQL.AppendLine(" UB.DATA_NO = UH.DATA_NO AND UB.KAISYA_CD = UH.KAISYA_CD ")
         pv_SQL.AppendLine(" INNER JOIN C06_DENKU AS DN ON ")
-        pv_SQL.AppendLine(" DN.ZEIDEN_FL <> " & Com01Def.Denpyokubun.ZengakuKiriage & " AND ")
+        pv_SQL.AppendLine(" DN.ZEIDEN_FL <> " & FKDef.genmZeidenFl.ZeiLine & " AND ")
         pv_SQL.AppendLine(" DN.DENKU_CD = UB.DENKU_CD AND DN.KAISYA_CD = UB.KAISYA_CD ")
         pv_SQL.AppendLine(" INNER JOIN M32_TOKSK AS TK ON ")
         pv_SQL.AppendLine(" TK.TOKSK_CD = UH.TOKSK_CD AND TK.KAISYA_CD = UH.KAISYA_CD ")
@@ -2550,7 +2550,7 @@ Exit_Function:
         pv_SQL.AppendLine(" UB.HIN_SYU_CD = HNS.HIN_SYU_CD AND HNS.KAISYA_CD = '" & SqlStr(FK01.gstrKaiCd) & "' ")
 
         pv_SQL.AppendLine("WHERE")
-        pv_SQL.Append(" UH.KEIJO_FL = " & Com01Def.KeijyoType.Kon & " AND ")    ''計上FL
+        pv_SQL.Append(" UH.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")    ''計上FL
         pv_SQL.AppendLine(" (UH.MON_SIMYMD BETWEEN '" & SqlStr(PI_MonSimYmdFr) & "' AND '" & SqlStr(PI_MonSimYmdTo) & "') AND ")    '月日
 
         If m_Joken.SubJokenSuii.DenJigyouCd <> "" Then      '条件コード入力がある場合
@@ -2561,21 +2561,21 @@ Exit_Function:
         End If
         If m_Joken.SubJokenSuii.Jisya = JisyaSyuturyoku.Nasi Then
             'しない
-            pv_SQL.AppendLine(" TK.TOKSK_SYUBETU <> '" & Com01Def.TokskSyuBetukbn.Jisya & "' AND ")    '自社
+            pv_SQL.AppendLine(" TK.TOKSK_SYUBETU <> '" & FKDef.genmTokskSyubetu.Jisya & "' AND ")    '自社
         End If
         If m_Joken.Syukei = SyukeiTaisyo.Hinsyu Then
             'Do Nothing
             '品種集計の場合は絞込み無し
         Else
             If m_Joken.chkRental = False Then
-                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & Com01Def.HIN_SYU_BNR.HIN_SYU_KBN_NORMAL & ") <> " & Com01Def.HIN_SYU_BNR.RENTAL & " AND ")       'レンタルのチェック
+                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & FKDef.genmHinSyuBnr.Hanbai & ") <> " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " AND ")       'レンタルのチェック
             End If
             If m_Joken.chkSaleOther = False Then
-                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & Com01Def.HIN_SYU_BNR.HIN_SYU_KBN_NORMAL & ") = " & Com01Def.HIN_SYU_BNR.RENTAL & " AND ")    '売上以外不要のチェック
+                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & FKDef.genmHinSyuBnr.Hanbai & ") = " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " AND ")    '売上以外不要のチェック
             End If
         End If
 
-        pv_SQL.AppendLine(" UH.KEIJO_FL = " & Com01Def.KeijyoType.Kon & " AND ")    '計上FL
+        pv_SQL.AppendLine(" UH.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")    '計上FL
         pv_SQL.AppendLine(" UH.KAISYA_CD = '" & SqlStr(FK01.gstrKaiCd) & "' ")
 
         pv_SQL.AppendLine(" GROUP BY UH.JIGYOU_CD, UH.MON_SIMYMD ")
@@ -2612,13 +2612,13 @@ Exit_Function:
         pv_SQL.AppendLine(" INNER JOIN D12_URI_BD AS UB ON ")
         pv_SQL.AppendLine(" UB.DATA_NO = UH.DATA_NO AND UB.KAISYA_CD = UH.KAISYA_CD ")
         pv_SQL.AppendLine(" INNER JOIN C06_DENKU AS DN ON ")
-        pv_SQL.AppendLine(" DN.ZEIDEN_FL <> " & Com01Def.Denpyokubun.ZengakuKiriage & " AND ")
+        pv_SQL.AppendLine(" DN.ZEIDEN_FL <> " & FKDef.genmZeidenFl.ZeiLine & " AND ")
         pv_SQL.AppendLine(" DN.DENKU_CD = UB.DENKU_CD AND DN.KAISYA_CD = UB.KAISYA_CD ")
         pv_SQL.AppendLine(" INNER JOIN M32_TOKSK AS TK ON ")
         pv_SQL.AppendLine(" TK.TOKSK_CD = UH.TOKSK_CD AND TK.KAISYA_CD = UH.KAISYA_CD ")
 
         pv_SQL.AppendLine("WHERE")
-        pv_SQL.Append(" UH.KEIJO_FL = " & Com01Def.KeijyoType.Kon & " AND ")    ''計上FL
+        pv_SQL.Append(" UH.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")    ''計上FL
         pv_SQL.AppendLine(" (UH.MON_SIMYMD BETWEEN '" & SqlStr(PI_MonSimYmdFr) & "' AND '" & SqlStr(PI_MonSimYmdTo) & "') AND ")    '月日
 
         If m_Joken.SubJokenSuii.DenJigyouCd <> "" Then      '条件コード入力がある場合
@@ -2629,7 +2629,7 @@ Exit_Function:
         End If
         If m_Joken.SubJokenSuii.Jisya = JisyaSyuturyoku.Nasi Then
             'しない
-            pv_SQL.AppendLine(" TK.TOKSK_SYUBETU <> '" & Com01Def.TokskSyuBetukbn.Jisya & "' AND ")    '自社
+            pv_SQL.AppendLine(" TK.TOKSK_SYUBETU <> '" & FKDef.genmTokskSyubetu.Jisya & "' AND ")    '自社
         End If
 
         '品種はレンタル、売上以外不要も計上する
@@ -2671,7 +2671,7 @@ Exit_Function:
         pv_SQL.AppendLine(" INNER JOIN D12_URI_BD AS UB ON ")
         pv_SQL.AppendLine(" UB.DATA_NO = UH.DATA_NO AND UB.KAISYA_CD = UH.KAISYA_CD ")
         pv_SQL.AppendLine(" INNER JOIN C06_DENKU AS DN ON ")
-        pv_SQL.AppendLine(" DN.ZEIDEN_FL <> " & Com01Def.Denpyokubun.ZengakuKiriage & " AND ")
+        pv_SQL.AppendLine(" DN.ZEIDEN_FL <> " & FKDef.genmZeidenFl.ZeiLine & " AND ")
         pv_SQL.AppendLine(" DN.DENKU_CD = UB.DENKU_CD AND DN.KAISYA_CD = UB.KAISYA_CD ")
         pv_SQL.AppendLine(" INNER JOIN M32_TOKSK AS TK ON ")
         pv_SQL.AppendLine(" TK.TOKSK_CD = UH.TOKSK_CD AND TK.KAISYA_CD = UH.KAISYA_CD ")
@@ -2680,7 +2680,7 @@ Exit_Function:
         pv_SQL.AppendLine(" UB.HIN_SYU_CD = HNS.HIN_SYU_CD AND HNS.KAISYA_CD = '" & SqlStr(FK01.gstrKaiCd) & "' ")
 
         pv_SQL.AppendLine("WHERE")
-        pv_SQL.Append(" UH.KEIJO_FL = " & Com01Def.KeijyoType.Kon & " AND ")    ''計上FL
+        pv_SQL.Append(" UH.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")    ''計上FL
         pv_SQL.AppendLine(" (UH.MON_SIMYMD BETWEEN '" & SqlStr(PI_MonSimYmdFr) & "' AND '" & SqlStr(PI_MonSimYmdTo) & "') AND ")    '月日
 
         If m_Joken.SubJokenSuii.DenJigyouCd <> "" Then      '条件コード入力がある場合
@@ -2691,21 +2691,21 @@ Exit_Function:
         End If
         If m_Joken.SubJokenSuii.Jisya = JisyaSyuturyoku.Nasi Then
             'しない
-            pv_SQL.AppendLine(" TK.TOKSK_SYUBETU <> '" & Com01Def.TokskSyuBetukbn.Jisya & "' AND ")    '自社
+            pv_SQL.AppendLine(" TK.TOKSK_SYUBETU <> '" & FKDef.genmTokskSyubetu.Jisya & "' AND ")    '自社
         End If
         If m_Joken.Syukei = SyukeiTaisyo.Hinsyu Then
             'Do Nothing
             '品種集計の場合は絞込み無し
         Else
             If m_Joken.chkRental = False Then
-                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & Com01Def.HIN_SYU_BNR.HIN_SYU_KBN_NORMAL & ") <> " & Com01Def.HIN_SYU_BNR.RENTAL & " AND ")       'レンタルのチェック
+                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & FKDef.genmHinSyuBnr.Hanbai & ") <> " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " AND ")       'レンタルのチェック
             End If
             If m_Joken.chkSaleOther = False Then
-                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & Com01Def.HIN_SYU_BNR.HIN_SYU_KBN_NORMAL & ") = " & Com01Def.HIN_SYU_BNR.RENTAL & " AND ")    '売上以外不要のチェック
+                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & FKDef.genmHinSyuBnr.Hanbai & ") = " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " AND ")    '売上以外不要のチェック
             End If
         End If
 
-        pv_SQL.AppendLine(" UH.KEIJO_FL = " & Com01Def.KeijyoType.Kon & " AND ")    '計上FL
+        pv_SQL.AppendLine(" UH.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")    '計上FL
         pv_SQL.AppendLine(" UH.KAISYA_CD = '" & SqlStr(FK01.gstrKaiCd) & "' ")
 
         pv_SQL.AppendLine(" GROUP BY UH.TIKU_CD, UH.MON_SIMYMD ")
@@ -2742,7 +2742,7 @@ Exit_Function:
         pv_SQL.AppendLine(" INNER JOIN D12_URI_BD AS UB ON ")
         pv_SQL.AppendLine(" UB.DATA_NO = UH.DATA_NO AND UB.KAISYA_CD = UH.KAISYA_CD ")
         pv_SQL.AppendLine(" INNER JOIN C06_DENKU AS DN ON ")
-        pv_SQL.AppendLine(" DN.ZEIDEN_FL <> " & Com01Def.Denpyokubun.ZengakuKiriage & " AND ")
+        pv_SQL.AppendLine(" DN.ZEIDEN_FL <> " & FKDef.genmZeidenFl.ZeiLine & " AND ")
         pv_SQL.AppendLine(" DN.DENKU_CD = UB.DENKU_CD AND DN.KAISYA_CD = UB.KAISYA_CD ")
         pv_SQL.AppendLine(" INNER JOIN M32_TOKSK AS TK ON ")
         pv_SQL.AppendLine(" TK.TOKSK_CD = UH.TOKSK_CD AND TK.KAISYA_CD = UH.KAISYA_CD ")
@@ -2751,7 +2751,7 @@ Exit_Function:
         pv_SQL.AppendLine(" UB.HIN_SYU_CD = HNS.HIN_SYU_CD AND HNS.KAISYA_CD = '" & SqlStr(FK01.gstrKaiCd) & "' ")
 
         pv_SQL.AppendLine("WHERE")
-        pv_SQL.Append(" UH.KEIJO_FL = " & Com01Def.KeijyoType.Kon & " AND ")    ''計上FL
+        pv_SQL.Append(" UH.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")    ''計上FL
         pv_SQL.AppendLine(" (UH.MON_SIMYMD BETWEEN '" & SqlStr(PI_MonSimYmdFr) & "' AND '" & SqlStr(PI_MonSimYmdTo) & "') AND ")    '月日
 
         If m_Joken.SubJokenSuii.DenJigyouCd <> "" Then      '条件コード入力がある場合
@@ -2762,21 +2762,21 @@ Exit_Function:
         End If
         If m_Joken.SubJokenSuii.Jisya = JisyaSyuturyoku.Nasi Then
             'しない
-            pv_SQL.AppendLine(" TK.TOKSK_SYUBETU <> '" & Com01Def.TokskSyuBetukbn.Jisya & "' AND ")    '自社
+            pv_SQL.AppendLine(" TK.TOKSK_SYUBETU <> '" & FKDef.genmTokskSyubetu.Jisya & "' AND ")    '自社
         End If
         If m_Joken.Syukei = SyukeiTaisyo.Hinsyu Then
             'Do Nothing
             '品種集計の場合は絞込み無し
         Else
             If m_Joken.chkRental = False Then
-                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & Com01Def.HIN_SYU_BNR.HIN_SYU_KBN_NORMAL & ") <> " & Com01Def.HIN_SYU_BNR.RENTAL & " AND ")       'レンタルのチェック
+                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & FKDef.genmHinSyuBnr.Hanbai & ") <> " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " AND ")       'レンタルのチェック
             End If
             If m_Joken.chkSaleOther = False Then
-                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & Com01Def.HIN_SYU_BNR.HIN_SYU_KBN_NORMAL & ") = " & Com01Def.HIN_SYU_BNR.RENTAL & " AND ")    '売上以外不要のチェック
+                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & FKDef.genmHinSyuBnr.Hanbai & ") = " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " AND ")    '売上以外不要のチェック
             End If
         End If
 
-        pv_SQL.AppendLine(" UH.KEIJO_FL = " & Com01Def.KeijyoType.Kon & " AND ")    '計上FL
+        pv_SQL.AppendLine(" UH.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")    '計上FL
         pv_SQL.AppendLine(" UH.KAISYA_CD = '" & SqlStr(FK01.gstrKaiCd) & "' ")
 
         pv_SQL.AppendLine(" GROUP BY UH.MOKUTEKI_CD, UH.MON_SIMYMD ")
@@ -2814,7 +2814,7 @@ Exit_Function:
         pv_SQL.AppendLine(" INNER JOIN D12_URI_BD AS UB ON ")
         pv_SQL.AppendLine(" UB.DATA_NO = UH.DATA_NO AND UB.KAISYA_CD = UH.KAISYA_CD ")
         pv_SQL.AppendLine(" INNER JOIN C06_DENKU AS DN ON ")
-        pv_SQL.AppendLine(" DN.ZEIDEN_FL <> " & Com01Def.Denpyokubun.ZengakuKiriage & " AND ")
+        pv_SQL.AppendLine(" DN.ZEIDEN_FL <> " & FKDef.genmZeidenFl.ZeiLine & " AND ")
         pv_SQL.AppendLine(" DN.DENKU_CD = UB.DENKU_CD AND DN.KAISYA_CD = UB.KAISYA_CD ")
         pv_SQL.AppendLine(" INNER JOIN M32_TOKSK AS TK ON ")
         pv_SQL.AppendLine(" TK.TOKSK_CD = UH.TOKSK_CD AND TK.KAISYA_CD = UH.KAISYA_CD ")
@@ -2823,7 +2823,7 @@ Exit_Function:
         pv_SQL.AppendLine(" UB.HIN_SYU_CD = HNS.HIN_SYU_CD AND HNS.KAISYA_CD = '" & SqlStr(FK01.gstrKaiCd) & "' ")
 
         pv_SQL.AppendLine("WHERE")
-        pv_SQL.Append(" UH.KEIJO_FL = " & Com01Def.KeijyoType.Kon & " AND ")    ''計上FL
+        pv_SQL.Append(" UH.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")    ''計上FL
         pv_SQL.AppendLine(" (UH.MON_SIMYMD BETWEEN '" & SqlStr(PI_MonSimYmdFr) & "' AND '" & SqlStr(PI_MonSimYmdTo) & "') AND ")    '月日
 
         If m_Joken.SubJokenSuii.DenJigyouCd <> "" Then      '条件コード入力がある場合
@@ -2834,21 +2834,21 @@ Exit_Function:
         End If
         If m_Joken.SubJokenSuii.Jisya = JisyaSyuturyoku.Nasi Then
             'しない
-            pv_SQL.AppendLine(" TK.TOKSK_SYUBETU <> '" & Com01Def.TokskSyuBetukbn.Jisya & "' AND ")    '自社
+            pv_SQL.AppendLine(" TK.TOKSK_SYUBETU <> '" & FKDef.genmTokskSyubetu.Jisya & "' AND ")    '自社
         End If
         If m_Joken.Syukei = SyukeiTaisyo.Hinsyu Then
             'Do Nothing
             '品種集計の場合は絞込み無し
         Else
             If m_Joken.chkRental = False Then
-                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & Com01Def.HIN_SYU_BNR.HIN_SYU_KBN_NORMAL & ") <> " & Com01Def.HIN_SYU_BNR.RENTAL & " AND ")       'レンタルのチェック
+                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & FKDef.genmHinSyuBnr.Hanbai & ") <> " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " AND ")       'レンタルのチェック
             End If
             If m_Joken.chkSaleOther = False Then
-                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & Com01Def.HIN_SYU_BNR.HIN_SYU_KBN_NORMAL & ") = " & Com01Def.HIN_SYU_BNR.RENTAL & " AND ")    '売上以外不要のチェック
+                pv_SQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & FKDef.genmHinSyuBnr.Hanbai & ") = " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " AND ")    '売上以外不要のチェック
             End If
         End If
 
-        pv_SQL.AppendLine(" UH.KEIJO_FL = " & Com01Def.KeijyoType.Kon & " AND ")    '計上FL
+        pv_SQL.AppendLine(" UH.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")    '計上FL
         pv_SQL.AppendLine(" UH.KAISYA_CD = '" & SqlStr(FK01.gstrKaiCd) & "' ")
 
         pv_SQL.AppendLine(" GROUP BY TK.TOKSK_BNR_CD, UH.MON_SIMYMD ")
