@@ -472,7 +472,7 @@ Partial Public Class FRM_LU41_001
             Dim PO_WsC As ExcelWorksheet = wEx.Workbook.Worksheets.Add("グラフ")
             ' The chart images must already exist in the temp folder; if one is missing, FromFile
             ' throws and the catch below reports it.
-            Dim wImage As System.Drawing.Image = System.Drawing.Image.FromFile(gstrMyTmpDirNm & "\chartMain.JPG")
+            Dim wImage As System.Drawing.Image = System.Drawing.Image.FromFile(IO.Path.Combine(gstrMyTmpDirNm, "chartMain.JPG"))
             Dim wPicMain As ExcelPicture = PO_WsC.Drawings.AddPicture("chartMain", wImage)
             wPicMain.SetPosition(0, 0, 0, 0)
             ' FromFile keeps the file locked until disposed, so the image is released once it is
@@ -482,7 +482,7 @@ Partial Public Class FRM_LU41_001
 
             'シェアシート
             Dim PO_WsP As ExcelWorksheet = wEx.Workbook.Worksheets.Add("シェア")
-            wImage = System.Drawing.Image.FromFile(gstrMyTmpDirNm & "\chrtShare.JPG")
+            wImage = System.Drawing.Image.FromFile(IO.Path.Combine(gstrMyTmpDirNm, "chrtShare.JPG"))
             Dim wPicShare As ExcelPicture = PO_WsP.Drawings.AddPicture("chrtShare", wImage)
             wPicMain.SetPosition(0, 0, 0, 0)
             wPicMain.SetSize(780, 331)

@@ -10,15 +10,15 @@ Option Explicit On
 Public Class FRM_LU41_002
     Inherits Form
 
-    Friend WithEvents radBest As New RadioButton With {.Text = "上位から", .Location = New Point(120, 16), .AutoSize = True}
-    Friend WithEvents radWorst As New RadioButton With {.Text = "下位から", .Location = New Point(210, 16), .AutoSize = True}
-    Friend WithEvents radCd As New RadioButton With {.Text = "コード順", .Location = New Point(300, 16), .AutoSize = True}
-    Friend WithEvents txtTopKensu As New TextBox With {.Location = New Point(120, 46), .Width = 60, .MaxLength = 4}
-    Friend WithEvents chkJogai0 As New CheckBox With {.Text = "０の行を除外する（順位表）", .Location = New Point(120, 76), .AutoSize = True}
-    Friend WithEvents chkJogaiAll0 As New CheckBox With {.Text = "全て０の行を除外する（推移表）", .Location = New Point(120, 104), .AutoSize = True}
-    Friend WithEvents chkJisya As New CheckBox With {.Text = "自社を出力する", .Location = New Point(120, 132), .AutoSize = True}
-    Friend WithEvents btnOk As New Button With {.Text = "OK(F5)", .Location = New Point(200, 170), .Size = New Size(90, 30)}
-    Friend WithEvents btnCancel As New Button With {.Text = "キャンセル", .Location = New Point(300, 170), .Size = New Size(90, 30)}
+    Friend WithEvents radBest As New RadioButton With {.Name = "radBest", .Text = "上位から", .Location = New Point(120, 16), .AutoSize = True}
+    Friend WithEvents radWorst As New RadioButton With {.Name = "radWorst", .Text = "下位から", .Location = New Point(210, 16), .AutoSize = True}
+    Friend WithEvents radCd As New RadioButton With {.Name = "radCd", .Text = "コード順", .Location = New Point(300, 16), .AutoSize = True}
+    Friend WithEvents txtTopKensu As New TextBox With {.Name = "txtTopKensu", .Location = New Point(120, 46), .Width = 60, .MaxLength = 4}
+    Friend WithEvents chkJogai0 As New CheckBox With {.Name = "chkJogai0", .Text = "０の行を除外する（順位表）", .Location = New Point(120, 76), .AutoSize = True}
+    Friend WithEvents chkJogaiAll0 As New CheckBox With {.Name = "chkJogaiAll0", .Text = "全て０の行を除外する（推移表）", .Location = New Point(120, 104), .AutoSize = True}
+    Friend WithEvents chkJisya As New CheckBox With {.Name = "chkJisya", .Text = "自社を出力する", .Location = New Point(120, 132), .AutoSize = True}
+    Friend WithEvents btnOk As New Button With {.Name = "btnOk", .Text = "OK(F5)", .Location = New Point(200, 170), .Size = New Size(90, 30)}
+    Friend WithEvents btnCancel As New Button With {.Name = "btnCancel", .Text = "キャンセル", .Location = New Point(300, 170), .Size = New Size(90, 30)}
 
     Public Sub New()
         Me.Text = "詳細設定"

@@ -68,14 +68,16 @@ Public Class Ctl_GcColorDate
     End Property
 
     ''' <summary>
-    ''' 入力の値を "yyyyMMdd" で（画面は yyyy/MM/dd のまま）: the callers put this text into their
+    ''' 入力の値を "yyyyMMdd"（年月の欄は "yyyyMM"）で（画面は yyyy/MM/dd のまま）: the callers put this text into their
     ''' conditions and compare it with the yyyyMMdd columns. Text that holds no date is given as it is.
     ''' </summary>
     Public Overrides Property Text() As String
         Get
             Dim v As DateTime? = MyBase.Value
-            If v.HasValue Then Return v.Value.ToString("yyyyMMdd", CultureInfo.InvariantCulture)
-            Return MyBase.Text
+            If Not v.HasValue Then Return MyBase.Text
+            ' A box whose fields hold no day (年月, Fields "yyyMM") gives yyyyMM, as its callers add the day.
+            If MyBase.Text.Count(AddressOf Char.IsDigit) = 6 Then Return v.Value.ToString("yyyyMM", CultureInfo.InvariantCulture)
+            Return v.Value.ToString("yyyyMMdd", CultureInfo.InvariantCulture)
         End Get
         Set(ByVal value As String)
             MyBase.Text = value
