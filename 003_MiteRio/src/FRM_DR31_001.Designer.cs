@@ -455,7 +455,7 @@ namespace MiteRio
 			this.txtDenNo.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
 			this.txtDenNo.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
 			this.txtDenNo.Format = "9";
-			this.txtDenNo.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+			this.txtDenNo.HighlightText = true;
 			this.txtDenNo.ImeMode = System.Windows.Forms.ImeMode.Disable;
 			this.txtDenNo.Location = new System.Drawing.Point(91, 1);
 			this.txtDenNo.Margin = new System.Windows.Forms.Padding(0, 1, 0, 1);

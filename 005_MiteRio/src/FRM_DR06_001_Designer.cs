@@ -472,7 +472,7 @@ namespace MiteRio
             this.txtJyuNo.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtJyuNo.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtJyuNo.Format = "Aa9";
-            this.txtJyuNo.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtJyuNo.HighlightText = true;
             this.txtJyuNo.ImeMode = System.Windows.Forms.ImeMode.Disable;
             this.txtJyuNo.Location = new System.Drawing.Point(91, 1);
             this.txtJyuNo.Margin = new System.Windows.Forms.Padding(0, 1, 0, 1);

@@ -498,7 +498,7 @@ namespace MiteRio
             txtDenNo.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             txtDenNo.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup;
             txtDenNo.Format = "9";
-            txtDenNo.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            txtDenNo.HighlightText = true;
             txtDenNo.ImeMode = System.Windows.Forms.ImeMode.Disable;
             txtDenNo.Location = new System.Drawing.Point(91, 1);
             txtDenNo.Margin = new System.Windows.Forms.Padding(0, 1, 0, 1);

@@ -75,7 +75,7 @@ namespace MiteRio
             txtDenNo.Name = "txtDenNo";
             txtDenNo.Format = "9";
             txtDenNo.MaxLength = 9;
-            txtDenNo.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            txtDenNo.HighlightText = true;
             txtDenNo.ImeMode = System.Windows.Forms.ImeMode.Disable;
             txtDenNo.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight;
             txtDenNo.SideButtons.AddRange(new GrapeCity.Win.Editors.SideButtonBase[] { DropDownButton1 });

@@ -308,7 +308,7 @@ namespace MiteRio
             this.txtSeqskCd_Fr.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtSeqskCd_Fr.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.WindowsXP;
             this.txtSeqskCd_Fr.Format = "Aa9#";
-            this.txtSeqskCd_Fr.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtSeqskCd_Fr.HighlightText = true;
             this.txtSeqskCd_Fr.ImeMode = ImeMode.Disable;
             this.txtSeqskCd_Fr.Location = new System.Drawing.Point(103, 24);
             this.txtSeqskCd_Fr.MaxLength = 14;
@@ -354,7 +354,7 @@ namespace MiteRio
             this.txtSeqskCd_To.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtSeqskCd_To.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.WindowsXP;
             this.txtSeqskCd_To.Format = "Aa9#";
-            this.txtSeqskCd_To.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtSeqskCd_To.HighlightText = true;
             this.txtSeqskCd_To.ImeMode = ImeMode.Disable;
             this.txtSeqskCd_To.Location = new System.Drawing.Point(410, 24);
             this.txtSeqskCd_To.MaxLength = 14;
@@ -523,7 +523,7 @@ namespace MiteRio
             this.txtTokskKbn5.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtTokskKbn5.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.WindowsXP;
             this.txtTokskKbn5.Format = "Aa9";
-            this.txtTokskKbn5.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtTokskKbn5.HighlightText = true;
             this.txtTokskKbn5.ImeMode = ImeMode.Disable;
             this.txtTokskKbn5.Location = new System.Drawing.Point(640, 29);
             this.txtTokskKbn5.MaxLength = 1;
@@ -556,7 +556,7 @@ namespace MiteRio
             this.txtTokskKbn4.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtTokskKbn4.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.WindowsXP;
             this.txtTokskKbn4.Format = "Aa9";
-            this.txtTokskKbn4.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtTokskKbn4.HighlightText = true;
             this.txtTokskKbn4.ImeMode = ImeMode.Disable;
             this.txtTokskKbn4.Location = new System.Drawing.Point(530, 29);
             this.txtTokskKbn4.MaxLength = 1;
@@ -589,7 +589,7 @@ namespace MiteRio
             this.txtTokskKbn3.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtTokskKbn3.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.WindowsXP;
             this.txtTokskKbn3.Format = "Aa9";
-            this.txtTokskKbn3.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtTokskKbn3.HighlightText = true;
             this.txtTokskKbn3.ImeMode = ImeMode.Disable;
             this.txtTokskKbn3.Location = new System.Drawing.Point(420, 29);
             this.txtTokskKbn3.MaxLength = 1;
@@ -610,7 +610,7 @@ namespace MiteRio
             this.txtTokskKbn2.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtTokskKbn2.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.WindowsXP;
             this.txtTokskKbn2.Format = "Aa9";
-            this.txtTokskKbn2.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtTokskKbn2.HighlightText = true;
             this.txtTokskKbn2.ImeMode = ImeMode.Disable;
             this.txtTokskKbn2.Location = new System.Drawing.Point(310, 29);
             this.txtTokskKbn2.MaxLength = 1;
@@ -643,7 +643,7 @@ namespace MiteRio
             this.txtTokskKbn1.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtTokskKbn1.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.WindowsXP;
             this.txtTokskKbn1.Format = "Aa9";
-            this.txtTokskKbn1.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtTokskKbn1.HighlightText = true;
             this.txtTokskKbn1.ImeMode = ImeMode.Disable;
             this.txtTokskKbn1.Location = new System.Drawing.Point(200, 29);
             this.txtTokskKbn1.MaxLength = 1;
@@ -701,7 +701,7 @@ namespace MiteRio
             this.txtTanCd.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtTanCd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.WindowsXP;
             this.txtTanCd.Format = "Aa9#";
-            this.txtTanCd.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtTanCd.HighlightText = true;
             this.txtTanCd.ImeMode = ImeMode.Disable;
             this.txtTanCd.Location = new System.Drawing.Point(350, 6);
             this.txtTanCd.MaxLength = 4;
@@ -794,7 +794,7 @@ namespace MiteRio
             this.txtTokskBnr.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtTokskBnr.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.WindowsXP;
             this.txtTokskBnr.Format = "Aa9#";
-            this.txtTokskBnr.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtTokskBnr.HighlightText = true;
             this.txtTokskBnr.ImeMode = ImeMode.Disable;
             this.txtTokskBnr.Location = new System.Drawing.Point(613, 5);
             this.txtTokskBnr.MaxLength = 4;

@@ -621,7 +621,7 @@ namespace MiteRio
             this.txtItiranNm.DropDown.AllowDrop = false;
             this.txtItiranNm.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtItiranNm.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtItiranNm.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtItiranNm.HighlightText = true;
             this.txtItiranNm.ImeMode = System.Windows.Forms.ImeMode.Hiragana;
             this.txtItiranNm.Location = new System.Drawing.Point(407, 63);
             this.txtItiranNm.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
@@ -641,7 +641,7 @@ namespace MiteRio
             this.txtItiranRm.DropDown.AllowDrop = false;
             this.txtItiranRm.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtItiranRm.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtItiranRm.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtItiranRm.HighlightText = true;
             this.txtItiranRm.ImeMode = System.Windows.Forms.ImeMode.Hiragana;
             this.txtItiranRm.Location = new System.Drawing.Point(489, 62);
             this.txtItiranRm.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
@@ -661,7 +661,7 @@ namespace MiteRio
             this.txtItiranYayoiBmn.DropDown.AllowDrop = false;
             this.txtItiranYayoiBmn.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtItiranYayoiBmn.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtItiranYayoiBmn.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtItiranYayoiBmn.HighlightText = true;
             this.txtItiranYayoiBmn.ImeMode = System.Windows.Forms.ImeMode.Hiragana;
             this.txtItiranYayoiBmn.Location = new System.Drawing.Point(310, 49);
             this.txtItiranYayoiBmn.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
@@ -681,7 +681,7 @@ namespace MiteRio
             this.txtItiranBugyoBmn.DropDown.AllowDrop = false;
             this.txtItiranBugyoBmn.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtItiranBugyoBmn.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtItiranBugyoBmn.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtItiranBugyoBmn.HighlightText = true;
             this.txtItiranBugyoBmn.ImeMode = System.Windows.Forms.ImeMode.Off;
             this.txtItiranBugyoBmn.Location = new System.Drawing.Point(391, 49);
             this.txtItiranBugyoBmn.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
@@ -769,7 +769,7 @@ namespace MiteRio
             this.txtItiranCd.DropDown.AllowDrop = false;
             this.txtItiranCd.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtItiranCd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtItiranCd.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtItiranCd.HighlightText = true;
             this.txtItiranCd.ImeMode = System.Windows.Forms.ImeMode.Off;
             this.txtItiranCd.Location = new System.Drawing.Point(352, 61);
             this.txtItiranCd.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
@@ -790,7 +790,7 @@ namespace MiteRio
             this.txtItiranMstCd.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtItiranMstCd.Format = "Aa9#";
             this.txtItiranMstCd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtItiranMstCd.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtItiranMstCd.HighlightText = true;
             this.txtItiranMstCd.ImeMode = System.Windows.Forms.ImeMode.Disable;
             this.txtItiranMstCd.Location = new System.Drawing.Point(245, 49);
             this.txtItiranMstCd.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
@@ -880,7 +880,7 @@ namespace MiteRio
             this.txtDummy.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft;
             this.txtDummy.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtDummy.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtDummy.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtDummy.HighlightText = true;
             this.txtDummy.Location = new System.Drawing.Point(598, 49);
             this.txtDummy.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
             this.txtDummy.Name = "txtDummy";
@@ -900,7 +900,7 @@ namespace MiteRio
             this.txtItiranTanPass.DropDown.AllowDrop = false;
             this.txtItiranTanPass.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtItiranTanPass.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtItiranTanPass.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtItiranTanPass.HighlightText = true;
             this.txtItiranTanPass.ImeMode = System.Windows.Forms.ImeMode.Disable;
             this.txtItiranTanPass.Location = new System.Drawing.Point(517, 40);
             this.txtItiranTanPass.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
@@ -920,7 +920,7 @@ namespace MiteRio
             this.txtItiranBugyoBmn_i.DropDown.AllowDrop = false;
             this.txtItiranBugyoBmn_i.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtItiranBugyoBmn_i.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtItiranBugyoBmn_i.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtItiranBugyoBmn_i.HighlightText = true;
             this.txtItiranBugyoBmn_i.ImeMode = System.Windows.Forms.ImeMode.Off;
             this.txtItiranBugyoBmn_i.Location = new System.Drawing.Point(407, 36);
             this.txtItiranBugyoBmn_i.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
@@ -940,7 +940,7 @@ namespace MiteRio
             this.txtItiranDaijinBmn.DropDown.AllowDrop = false;
             this.txtItiranDaijinBmn.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtItiranDaijinBmn.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtItiranDaijinBmn.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtItiranDaijinBmn.HighlightText = true;
             this.txtItiranDaijinBmn.ImeMode = System.Windows.Forms.ImeMode.Off;
             this.txtItiranDaijinBmn.Location = new System.Drawing.Point(679, 49);
             this.txtItiranDaijinBmn.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
@@ -959,7 +959,7 @@ namespace MiteRio
             this.txtItiranStr.DropDown.AllowDrop = false;
             this.txtItiranStr.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtItiranStr.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtItiranStr.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtItiranStr.HighlightText = true;
             this.txtItiranStr.ImeMode = System.Windows.Forms.ImeMode.Hiragana;
             this.txtItiranStr.Location = new System.Drawing.Point(672, 74);
             this.txtItiranStr.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;

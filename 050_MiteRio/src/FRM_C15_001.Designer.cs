@@ -536,7 +536,7 @@ namespace MiteRio
             this.txtDummy.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft;
             this.txtDummy.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.Character;
             this.txtDummy.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtDummy.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtDummy.HighlightText = true;
             this.txtDummy.Location = new System.Drawing.Point(414, 4);
             this.txtDummy.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
             this.txtDummy.Name = "txtDummy";
@@ -780,7 +780,7 @@ namespace MiteRio
             this.txtItiranStr.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft;
             this.txtItiranStr.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.Character;
             this.txtItiranStr.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtItiranStr.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtItiranStr.HighlightText = true;
             this.txtItiranStr.Location = new System.Drawing.Point(270, 4);
             this.txtItiranStr.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
             this.txtItiranStr.Name = "txtItiranStr";
@@ -830,7 +830,7 @@ namespace MiteRio
             this.txtItiranMstCd.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.Character;
             this.txtItiranMstCd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtItiranMstCd.Format = "Aa9#";
-            this.txtItiranMstCd.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtItiranMstCd.HighlightText = true;
             this.txtItiranMstCd.ImeMode = System.Windows.Forms.ImeMode.Disable;
             this.txtItiranMstCd.Location = new System.Drawing.Point(34, 61);
             this.txtItiranMstCd.MaxLength = 14;
@@ -1413,7 +1413,7 @@ namespace MiteRio
             this.txtOpelogSaveMo.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.Character;
             this.txtOpelogSaveMo.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtOpelogSaveMo.Format = "9";
-            this.txtOpelogSaveMo.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtOpelogSaveMo.HighlightText = true;
             this.txtOpelogSaveMo.Location = new System.Drawing.Point(212, 113);
             this.txtOpelogSaveMo.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
             this.txtOpelogSaveMo.Name = "txtOpelogSaveMo";
@@ -1451,7 +1451,7 @@ namespace MiteRio
             this.txtFAQ_UserId.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.Character;
             this.txtFAQ_UserId.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtFAQ_UserId.Format = "H";
-            this.txtFAQ_UserId.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtFAQ_UserId.HighlightText = true;
             this.txtFAQ_UserId.Location = new System.Drawing.Point(212, 184);
             this.txtFAQ_UserId.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
             this.txtFAQ_UserId.Name = "txtFAQ_UserId";
@@ -1468,7 +1468,7 @@ namespace MiteRio
             this.txtFAQ_VerNo.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.Character;
             this.txtFAQ_VerNo.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtFAQ_VerNo.Format = "9";
-            this.txtFAQ_VerNo.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtFAQ_VerNo.HighlightText = true;
             this.txtFAQ_VerNo.Location = new System.Drawing.Point(212, 162);
             this.txtFAQ_VerNo.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
             this.txtFAQ_VerNo.Name = "txtFAQ_VerNo";
@@ -1856,7 +1856,7 @@ namespace MiteRio
             this.txtNykNebiDenku_Rm_2.DropDown.AllowDrop = false;
             this.txtNykNebiDenku_Rm_2.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.Character;
             this.txtNykNebiDenku_Rm_2.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtNykNebiDenku_Rm_2.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtNykNebiDenku_Rm_2.HighlightText = true;
             this.txtNykNebiDenku_Rm_2.ImeMode = System.Windows.Forms.ImeMode.Hiragana;
             this.txtNykNebiDenku_Rm_2.Location = new System.Drawing.Point(256, 44);
             this.txtNykNebiDenku_Rm_2.MaxLength = 6;
@@ -1884,7 +1884,7 @@ namespace MiteRio
             this.txtNykNebiDenku_Rm_1.DropDown.AllowDrop = false;
             this.txtNykNebiDenku_Rm_1.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.Character;
             this.txtNykNebiDenku_Rm_1.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtNykNebiDenku_Rm_1.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtNykNebiDenku_Rm_1.HighlightText = true;
             this.txtNykNebiDenku_Rm_1.ImeMode = System.Windows.Forms.ImeMode.Hiragana;
             this.txtNykNebiDenku_Rm_1.Location = new System.Drawing.Point(256, 22);
             this.txtNykNebiDenku_Rm_1.MaxLength = 6;
@@ -1957,7 +1957,7 @@ namespace MiteRio
             this.txtNykFuriDenku_Rm_2.DropDown.AllowDrop = false;
             this.txtNykFuriDenku_Rm_2.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.Character;
             this.txtNykFuriDenku_Rm_2.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtNykFuriDenku_Rm_2.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtNykFuriDenku_Rm_2.HighlightText = true;
             this.txtNykFuriDenku_Rm_2.ImeMode = System.Windows.Forms.ImeMode.Hiragana;
             this.txtNykFuriDenku_Rm_2.Location = new System.Drawing.Point(256, 44);
             this.txtNykFuriDenku_Rm_2.MaxLength = 6;
@@ -1995,7 +1995,7 @@ namespace MiteRio
             this.txtNykFuriDenku_Rm_1.DropDown.AllowDrop = false;
             this.txtNykFuriDenku_Rm_1.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.Character;
             this.txtNykFuriDenku_Rm_1.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtNykFuriDenku_Rm_1.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtNykFuriDenku_Rm_1.HighlightText = true;
             this.txtNykFuriDenku_Rm_1.ImeMode = System.Windows.Forms.ImeMode.Hiragana;
             this.txtNykFuriDenku_Rm_1.Location = new System.Drawing.Point(256, 22);
             this.txtNykFuriDenku_Rm_1.MaxLength = 6;
@@ -2041,7 +2041,7 @@ namespace MiteRio
             this.txtWEB_REPORT_OP_DBUserNm.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.Character;
             this.txtWEB_REPORT_OP_DBUserNm.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtWEB_REPORT_OP_DBUserNm.Format = "Aa9#";
-            this.txtWEB_REPORT_OP_DBUserNm.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtWEB_REPORT_OP_DBUserNm.HighlightText = true;
             this.txtWEB_REPORT_OP_DBUserNm.Location = new System.Drawing.Point(212, 344);
             this.txtWEB_REPORT_OP_DBUserNm.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
             this.txtWEB_REPORT_OP_DBUserNm.Name = "txtWEB_REPORT_OP_DBUserNm";
@@ -2078,7 +2078,7 @@ namespace MiteRio
             this.txtWEB_REPORT_OP_DBNm.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.Character;
             this.txtWEB_REPORT_OP_DBNm.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtWEB_REPORT_OP_DBNm.Format = "Aa9#";
-            this.txtWEB_REPORT_OP_DBNm.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtWEB_REPORT_OP_DBNm.HighlightText = true;
             this.txtWEB_REPORT_OP_DBNm.Location = new System.Drawing.Point(212, 321);
             this.txtWEB_REPORT_OP_DBNm.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
             this.txtWEB_REPORT_OP_DBNm.Name = "txtWEB_REPORT_OP_DBNm";
@@ -2115,7 +2115,7 @@ namespace MiteRio
             this.txtWEB_REPORT_OP_ServerNm.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.Character;
             this.txtWEB_REPORT_OP_ServerNm.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtWEB_REPORT_OP_ServerNm.Format = "Aa9#";
-            this.txtWEB_REPORT_OP_ServerNm.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtWEB_REPORT_OP_ServerNm.HighlightText = true;
             this.txtWEB_REPORT_OP_ServerNm.Location = new System.Drawing.Point(212, 298);
             this.txtWEB_REPORT_OP_ServerNm.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
             this.txtWEB_REPORT_OP_ServerNm.Name = "txtWEB_REPORT_OP_ServerNm";
@@ -2152,7 +2152,7 @@ namespace MiteRio
             this.txtWEB_REPORT_OP_KeiyakuId.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.Character;
             this.txtWEB_REPORT_OP_KeiyakuId.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtWEB_REPORT_OP_KeiyakuId.Format = "Aa9";
-            this.txtWEB_REPORT_OP_KeiyakuId.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtWEB_REPORT_OP_KeiyakuId.HighlightText = true;
             this.txtWEB_REPORT_OP_KeiyakuId.Location = new System.Drawing.Point(212, 275);
             this.txtWEB_REPORT_OP_KeiyakuId.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
             this.txtWEB_REPORT_OP_KeiyakuId.Name = "txtWEB_REPORT_OP_KeiyakuId";

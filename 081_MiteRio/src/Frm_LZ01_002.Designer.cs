@@ -919,7 +919,7 @@ namespace MiteRio
             this.txtNyuSoukoCd.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtNyuSoukoCd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtNyuSoukoCd.Format = "Aa9#";
-            this.txtNyuSoukoCd.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtNyuSoukoCd.HighlightText = true;
             this.txtNyuSoukoCd.ImeMode = System.Windows.Forms.ImeMode.Disable;
             this.txtNyuSoukoCd.Location = new System.Drawing.Point(439, 40);
             this.txtNyuSoukoCd.MaxLength = 4;
@@ -960,7 +960,7 @@ namespace MiteRio
             this.txtSyuSoukoCd.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtSyuSoukoCd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtSyuSoukoCd.Format = "Aa9#";
-            this.txtSyuSoukoCd.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtSyuSoukoCd.HighlightText = true;
             this.txtSyuSoukoCd.ImeMode = System.Windows.Forms.ImeMode.Disable;
             this.txtSyuSoukoCd.Location = new System.Drawing.Point(84, 40);
             this.txtSyuSoukoCd.MaxLength = 4;
@@ -1031,7 +1031,7 @@ namespace MiteRio
             this.txtJyuNoFr.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtJyuNoFr.ForeColor = System.Drawing.Color.Black;
             this.txtJyuNoFr.Format = "9";
-            this.txtJyuNoFr.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtJyuNoFr.HighlightText = true;
             this.txtJyuNoFr.ImeMode = System.Windows.Forms.ImeMode.Disable;
             this.txtJyuNoFr.Location = new System.Drawing.Point(84, 84);
             this.txtJyuNoFr.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
@@ -1057,7 +1057,7 @@ namespace MiteRio
             this.txtJyuNoTo.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtJyuNoTo.ForeColor = System.Drawing.Color.Black;
             this.txtJyuNoTo.Format = "9";
-            this.txtJyuNoTo.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtJyuNoTo.HighlightText = true;
             this.txtJyuNoTo.ImeMode = System.Windows.Forms.ImeMode.Disable;
             this.txtJyuNoTo.Location = new System.Drawing.Point(211, 84);
             this.txtJyuNoTo.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
@@ -1083,7 +1083,7 @@ namespace MiteRio
             this.txtDenNoFr.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtDenNoFr.ForeColor = System.Drawing.Color.Black;
             this.txtDenNoFr.Format = "9";
-            this.txtDenNoFr.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtDenNoFr.HighlightText = true;
             this.txtDenNoFr.ImeMode = System.Windows.Forms.ImeMode.Disable;
             this.txtDenNoFr.Location = new System.Drawing.Point(84, 18);
             this.txtDenNoFr.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
@@ -1109,7 +1109,7 @@ namespace MiteRio
             this.txtDenNoTo.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtDenNoTo.ForeColor = System.Drawing.Color.Black;
             this.txtDenNoTo.Format = "9";
-            this.txtDenNoTo.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtDenNoTo.HighlightText = true;
             this.txtDenNoTo.ImeMode = System.Windows.Forms.ImeMode.Disable;
             this.txtDenNoTo.Location = new System.Drawing.Point(211, 18);
             this.txtDenNoTo.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
@@ -1192,7 +1192,7 @@ namespace MiteRio
             this.txtInpman.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtInpman.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtInpman.Format = "Aa9#";
-            this.txtInpman.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtInpman.HighlightText = true;
             this.txtInpman.ImeMode = System.Windows.Forms.ImeMode.Disable;
             this.txtInpman.Location = new System.Drawing.Point(84, 216);
             this.txtInpman.MaxLength = 4;
@@ -1242,7 +1242,7 @@ namespace MiteRio
             this.txtTekiyou.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft;
             this.txtTekiyou.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtTekiyou.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtTekiyou.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtTekiyou.HighlightText = true;
             this.txtTekiyou.ImeMode = System.Windows.Forms.ImeMode.Hiragana;
             this.txtTekiyou.Location = new System.Drawing.Point(84, 194);
             this.txtTekiyou.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
@@ -1344,7 +1344,7 @@ namespace MiteRio
             this.txtBukaCd.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtBukaCd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtBukaCd.Format = "Aa9#";
-            this.txtBukaCd.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtBukaCd.HighlightText = true;
             this.txtBukaCd.ImeMode = System.Windows.Forms.ImeMode.Disable;
             this.txtBukaCd.Location = new System.Drawing.Point(297, 62);
             this.txtBukaCd.MaxLength = 4;
@@ -1376,7 +1376,7 @@ namespace MiteRio
             this.txtTanCd.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtTanCd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtTanCd.Format = "Aa9#";
-            this.txtTanCd.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtTanCd.HighlightText = true;
             this.txtTanCd.ImeMode = System.Windows.Forms.ImeMode.Disable;
             this.txtTanCd.Location = new System.Drawing.Point(522, 62);
             this.txtTanCd.MaxLength = 4;
@@ -1558,7 +1558,7 @@ namespace MiteRio
             this.txtHinCdFr.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtHinCdFr.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtHinCdFr.Format = "Aa9#";
-            this.txtHinCdFr.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtHinCdFr.HighlightText = true;
             this.txtHinCdFr.ImeMode = System.Windows.Forms.ImeMode.Disable;
             this.txtHinCdFr.Location = new System.Drawing.Point(84, 36);
             this.txtHinCdFr.MaxLength = 14;
@@ -1629,7 +1629,7 @@ namespace MiteRio
             this.txtHinCdTo.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtHinCdTo.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtHinCdTo.Format = "Aa9#";
-            this.txtHinCdTo.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtHinCdTo.HighlightText = true;
             this.txtHinCdTo.ImeMode = System.Windows.Forms.ImeMode.Disable;
             this.txtHinCdTo.Location = new System.Drawing.Point(412, 36);
             this.txtHinCdTo.MaxLength = 14;
@@ -1711,7 +1711,7 @@ namespace MiteRio
             this.txtHinmei.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft;
             this.txtHinmei.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtHinmei.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtHinmei.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtHinmei.HighlightText = true;
             this.txtHinmei.ImeMode = System.Windows.Forms.ImeMode.Hiragana;
             this.txtHinmei.Location = new System.Drawing.Point(84, 58);
             this.txtHinmei.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
@@ -1735,7 +1735,7 @@ namespace MiteRio
             this.txtKikaku.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft;
             this.txtKikaku.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtKikaku.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtKikaku.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtKikaku.HighlightText = true;
             this.txtKikaku.ImeMode = System.Windows.Forms.ImeMode.Hiragana;
             this.txtKikaku.Location = new System.Drawing.Point(439, 58);
             this.txtKikaku.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
@@ -1889,7 +1889,7 @@ namespace MiteRio
             this.txtBikou.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft;
             this.txtBikou.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtBikou.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtBikou.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtBikou.HighlightText = true;
             this.txtBikou.ImeMode = System.Windows.Forms.ImeMode.Hiragana;
             this.txtBikou.Location = new System.Drawing.Point(84, 146);
             this.txtBikou.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
@@ -2044,7 +2044,7 @@ namespace MiteRio
             this.txtHinBnrCd3.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtHinBnrCd3.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtHinBnrCd3.Format = "Aa9#";
-            this.txtHinBnrCd3.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtHinBnrCd3.HighlightText = true;
             this.txtHinBnrCd3.ImeMode = System.Windows.Forms.ImeMode.Disable;
             this.txtHinBnrCd3.Location = new System.Drawing.Point(492, 55);
             this.txtHinBnrCd3.MaxLength = 4;
@@ -2076,7 +2076,7 @@ namespace MiteRio
             this.txtHinBnrCd1.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtHinBnrCd1.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtHinBnrCd1.Format = "Aa9#";
-            this.txtHinBnrCd1.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtHinBnrCd1.HighlightText = true;
             this.txtHinBnrCd1.ImeMode = System.Windows.Forms.ImeMode.Disable;
             this.txtHinBnrCd1.Location = new System.Drawing.Point(94, 55);
             this.txtHinBnrCd1.MaxLength = 4;
@@ -2108,7 +2108,7 @@ namespace MiteRio
             this.txtHinBnrCd2.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtHinBnrCd2.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtHinBnrCd2.Format = "Aa9#";
-            this.txtHinBnrCd2.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtHinBnrCd2.HighlightText = true;
             this.txtHinBnrCd2.ImeMode = System.Windows.Forms.ImeMode.Disable;
             this.txtHinBnrCd2.Location = new System.Drawing.Point(293, 55);
             this.txtHinBnrCd2.MaxLength = 4;
@@ -2169,7 +2169,7 @@ namespace MiteRio
             this.txtHinKbn1.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtHinKbn1.ForeColor = System.Drawing.Color.Black;
             this.txtHinKbn1.Format = "H";
-            this.txtHinKbn1.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtHinKbn1.HighlightText = true;
             this.txtHinKbn1.ImeMode = System.Windows.Forms.ImeMode.Off;
             this.txtHinKbn1.Location = new System.Drawing.Point(178, 31);
             this.txtHinKbn1.MaxLength = 1;
@@ -2186,7 +2186,7 @@ namespace MiteRio
             this.txtHinKbn2.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtHinKbn2.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtHinKbn2.Format = "H";
-            this.txtHinKbn2.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtHinKbn2.HighlightText = true;
             this.txtHinKbn2.ImeMode = System.Windows.Forms.ImeMode.Off;
             this.txtHinKbn2.Location = new System.Drawing.Point(288, 31);
             this.txtHinKbn2.MaxLength = 1;
@@ -2212,7 +2212,7 @@ namespace MiteRio
             this.txtHinKbn3.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtHinKbn3.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtHinKbn3.Format = "H";
-            this.txtHinKbn3.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtHinKbn3.HighlightText = true;
             this.txtHinKbn3.ImeMode = System.Windows.Forms.ImeMode.Off;
             this.txtHinKbn3.Location = new System.Drawing.Point(402, 31);
             this.txtHinKbn3.MaxLength = 1;
@@ -2238,7 +2238,7 @@ namespace MiteRio
             this.txtHinKbn4.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtHinKbn4.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtHinKbn4.Format = "H";
-            this.txtHinKbn4.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtHinKbn4.HighlightText = true;
             this.txtHinKbn4.ImeMode = System.Windows.Forms.ImeMode.Off;
             this.txtHinKbn4.Location = new System.Drawing.Point(521, 31);
             this.txtHinKbn4.MaxLength = 1;
@@ -2264,7 +2264,7 @@ namespace MiteRio
             this.txtHinKbn5.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtHinKbn5.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
             this.txtHinKbn5.Format = "H";
-            this.txtHinKbn5.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtHinKbn5.HighlightText = true;
             this.txtHinKbn5.ImeMode = System.Windows.Forms.ImeMode.Off;
             this.txtHinKbn5.Location = new System.Drawing.Point(643, 31);
             this.txtHinKbn5.MaxLength = 1;
@@ -2342,7 +2342,7 @@ namespace MiteRio
             this.txtDesignSheetNm.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft;
             this.txtDesignSheetNm.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             this.txtDesignSheetNm.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat;
-            this.txtDesignSheetNm.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
+            this.txtDesignSheetNm.HighlightText = true;
             this.txtDesignSheetNm.ImeMode = System.Windows.Forms.ImeMode.Hiragana;
             this.txtDesignSheetNm.Location = new System.Drawing.Point(151, 33);
             this.txtDesignSheetNm.MaxLength = 30;
