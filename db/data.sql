@@ -639,3 +639,36 @@ INSERT INTO M51_HIN_BNR (KAISYA_CD, HIN_BNR_KBN, HIN_BNR_CD1, HIN_BNR_CD2, HIN_B
     ('0001', '1', '', '', '01', N'文具', '9999'),
     ('0001', '2', '01', '', '01', N'筆記具', '9999'),
     ('0001', '3', '01', '01', '01', N'ボールペン', '9999');
+
+-- part 029 F24 会計大臣連携: the sales slip kinds are journalled (SIWAKE_FL), the 大臣 codes of the
+-- customer T1001 and department 0080, and the 大臣 journal settings of 売上 510 / 消費税 590 for each
+-- posting method (借方 135 売掛金 with the customer's sub-account, 貸方 511 売上高 / 311 仮受消費税).
+-- Slips of October 2026 (DATA_NO 24001..24003): 24001 booked, not yet sent (sale 10,000 + tax 1,000);
+-- 24002 sent, then changed (TENSO_FL 2, its sent version in the history, 8,000 + 800);
+-- 24003 sent, then deleted (only the history: its sent version and the deletion, 3,000 + 300).
+UPDATE C06_DENKU SET SIWAKE_FL = 1 WHERE KAISYA_CD = '0001' AND DENKU_CD IN ('510', '520', '530', '590');
+UPDATE M01_KAZEI_HD SET DAIJIN_ZEIKBN = '10' WHERE KAZEI = '110';
+UPDATE M32_TOKSK SET DAIJIN_HJO = '1001' WHERE KAISYA_CD = '0001' AND TOKSK_CD = 'T1001';
+UPDATE M28_BUKA SET DAIJIN_BMN = '80' WHERE KAISYA_CD = '0001' AND BUKA_CD = '0080';
+INSERT INTO C84_DAIJIN (KAISYA_CD, DENKU_CD, TENKI_KBN, KARI_KMK, KARI_HJO_FL, KARI_BMN_FL, KASI_KMK, KASI_HJO_FL, KASI_BMN_FL, TEKIYOU) VALUES
+    ('0001', '510', 1, '135', 1, 1, '511', 0, 1, N''),
+    ('0001', '510', 2, '135', 0, 1, '511', 0, 1, N''),
+    ('0001', '510', 3, '135', 1, 1, '511', 0, 1, N''),
+    ('0001', '510', 4, '135', 0, 1, '511', 0, 1, N'売上合計'),
+    ('0001', '590', 1, '135', 1, 1, '311', 0, 0, N''),
+    ('0001', '590', 2, '135', 0, 1, '311', 0, 0, N''),
+    ('0001', '590', 3, '135', 1, 1, '311', 0, 0, N''),
+    ('0001', '590', 4, '135', 0, 1, '311', 0, 0, N'消費税合計');
+INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, SIME_YMD, TOKSK_CD, TOKSK_NM1, SEQSK_CD, JIGYOU_CD, BUKA_CD, TAN_CD, TEKI_NM1, TAX_PROC_FL, KEIJO_FL, TENSO_FL, INPMAN, MNT_YMD) VALUES
+    ('0001', 24001, 24001, '20261010', '20261031', 'T1001', N'株式会社テスト商店', 'T1001', '01', '0080', '9999', N'テスト商店', 1, 1, 0, '9999', '2026-10-10 09:00:00'),
+    ('0001', 24002, 24002, '20261015', '20261031', 'T1001', N'株式会社テスト商店', 'T1001', '01', '0080', '9999', N'テスト商店', 1, 0, 2, '9999', '2026-10-20 09:00:00');
+INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, HIN_SYU_CD, KAZEI_CD, ZEIRIT, SUR, TANKA, KIN, ZEIOFF, ZEI, INPMAN) VALUES
+    ('0001', 24001, 1, 1, '510', 'A0002', N'コピー用紙A4', '001', '110', 10, 10, 1000, 10000, 10000, 1000, '9999'),
+    ('0001', 24002, 1, 1, '510', 'A0002', N'コピー用紙A4', '001', '110', 10, 9, 1000, 9000, 9000, 900, '9999');
+INSERT INTO DR11_URI_HD_LOG (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, SIME_YMD, TOKSK_CD, BUKA_CD, TEKI_NM1, TAX_PROC_FL, KEIJO_FL, TENSO_FL, LOG_FL, MNT_YMD) VALUES
+    ('0001', 24002, 24002, '20261015', '20261031', 'T1001', '0080', N'テスト商店', 1, 1, 1, 1, '2026-10-15 09:00:00'),
+    ('0001', 24003, 24003, '20261016', '20261031', 'T1001', '0080', N'テスト商店', 1, 1, 1, 1, '2026-10-16 09:00:00'),
+    ('0001', 24003, 24003, '20261016', '20261031', 'T1001', '0080', N'テスト商店', 1, 1, 1, 4, '2026-10-21 09:00:00');
+INSERT INTO DR12_URI_BD_LOG (KAISYA_CD, DATA_NO, MEI_SEQ, DENKU_CD, HIN_SYU_CD, KAZEI_CD, KIN, ZEIOFF, ZEI, MNT_YMD) VALUES
+    ('0001', 24002, 1, '510', '001', '110', 8000, 8000, 800, '2026-10-15 09:00:00'),
+    ('0001', 24003, 1, '510', '001', '110', 3000, 3000, 300, '2026-10-16 09:00:00');

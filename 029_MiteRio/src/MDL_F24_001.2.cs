@@ -18,7 +18,7 @@ namespace MiteRio
             System.Data.DataSet ds = null;
             Com01Def.Com01Err rc = default(Com01Def.Com01Err);
 
-            var typGrpKey = new typGrpKey();
+            var typGrpKey = new MDL_F24_001.typGrpKey();
 
             try
             {
@@ -94,19 +94,19 @@ namespace MiteRio
                 sb.AppendLine("  (SW.DENKU_CD = DSM.DENKU_CD AND ");
                 // Single quotes in the company code are doubled so the literal stays closed.
                 sb.AppendLine("   DSM.KAISYA_CD = '" + (FK01.gstrKaiCd ?? "").Replace("'", "''") + "' AND ");
-                sb.AppendLine("   DSM.TENKI_KBN = " + ((int)genmTenkiKbn.Urikake) + ") ");
+                sb.AppendLine("   DSM.TENKI_KBN = " + ((int)genmTenkiKbn.Denpyo) + ") ");
                 sb.AppendLine("WHERE ");
                 //---- 消税以外 ----
-                sb.AppendLine(" SW.KEIJO_FL = " + ((int)genmSwkKeijoFl.Uri) + " AND ");
+                sb.AppendLine(" SW.KEIJO_FL = " + ((int)FKDef.genmKeijoFl.Sumi) + " AND ");
                 //---- 合計税額の場合 ----
-                sb.AppendLine(" NOT (SW.TAX_PROC_FL IN ( " + ((int)FKDef.genmTaxProcFl.Zeikomi) + ", " + ((int)FKDef.genmTaxProcFl.GokeiZei) + ") AND SW.ZEIDEN_FL = " + ((int)FKDef.genmZeidenFl.Syohizei) + ") AND ");
+                sb.AppendLine(" NOT (SW.TAX_PROC_FL IN ( " + ((int)FKDef.genmTaxProcFl.DenSoto) + ", " + ((int)FKDef.genmTaxProcFl.DenMeisaiSoto) + ") AND SW.ZEIDEN_FL = " + ((int)FKDef.genmZeidenFl.ZeiLine) + ") AND ");
                 // A red/black run reads only rows that are not new registrations, while a
                 // black-only run reads only new registrations. The two passes never read the same
                 // row.
                 if (PI_IsAkaTenki == true)
-                    sb.AppendLine(" SW.DATA_KBN <> " + ((int)FKDef.genmSyori.Touroku) + " ");
+                    sb.AppendLine(" SW.DATA_KBN <> " + ((int)enmDataKbn.Tenki) + " ");
                 else
-                    sb.AppendLine(" SW.DATA_KBN = " + ((int)FKDef.genmSyori.Touroku) + " ");
+                    sb.AppendLine(" SW.DATA_KBN = " + ((int)enmDataKbn.Tenki) + " ");
                 sb.AppendLine("GROUP BY ");
                 sb.AppendLine(" SW.DATA_NO, ");
                 sb.AppendLine(" SW.DEN_YMD, ");

@@ -4,7 +4,7 @@ using System.Text;
 
 namespace MiteRio
 {
-    sealed partial class MDL_F24_001
+    static partial class MDL_F24_001
     {
         /// <summary>
         /// Appends one accounting entry per grouped sales work row to g_UriSiwake and returns 0 on
@@ -108,16 +108,16 @@ namespace MiteRio
                 // Single quotes in the company code are doubled so the value stays inside its SQL
                 // string literal.
                 in_SQL.AppendLine("   DSM.KAISYA_CD = '" + (FK01.gstrKaiCd ?? "").Replace("'", "''") + "' AND ");
-                in_SQL.AppendLine("   DSM.TENKI_KBN = " + ((int)FKDef.genmTenkiKbn.Uri).ToString() + ") ");
+                in_SQL.AppendLine("   DSM.TENKI_KBN = " + ((int)FKDef.genmTenkiKbn.DayGrp).ToString() + ") ");
                 in_SQL.AppendLine("WHERE ");
-                in_SQL.AppendLine(" SW.KEIJO_FL = " + ((int)FKDef.genmKeijoFl.SiwakeTegata).ToString() + " AND ");
+                in_SQL.AppendLine(" SW.KEIJO_FL = " + ((int)FKDef.genmKeijoFl.Sumi).ToString() + " AND ");
                 // Tax-only rows whose TAX_PROC_FL is Kai or Tyuu are left out of the totals.
-                in_SQL.AppendLine(" NOT (SW.TAX_PROC_FL IN ( " + ((int)FKDef.genmTaxProcFl.Kai).ToString() + ", " + ((int)FKDef.genmTaxProcFl.Tyuu).ToString() + ") AND SW.ZEIDEN_FL = " + ((int)FKDef.genmZeidenFl.Zei).ToString() + ") AND ");
+                in_SQL.AppendLine(" NOT (SW.TAX_PROC_FL IN ( " + ((int)FKDef.genmTaxProcFl.DenSoto).ToString() + ", " + ((int)FKDef.genmTaxProcFl.DenMeisaiSoto).ToString() + ") AND SW.ZEIDEN_FL = " + ((int)FKDef.genmZeidenFl.ZeiLine).ToString() + ") AND ");
 
                 if (PI_IsAkaTenki)
-                    in_SQL.AppendLine(" SW.DATA_KBN <> " + ((int)FKDef.genmDataKbn.TEJITU_データ区分_定常).ToString() + " ");
+                    in_SQL.AppendLine(" SW.DATA_KBN <> " + ((int)enmDataKbn.Tenki).ToString() + " ");
                 else
-                    in_SQL.AppendLine(" SW.DATA_KBN = " + ((int)FKDef.genmDataKbn.TEJITU_データ区分_定常).ToString() + " ");
+                    in_SQL.AppendLine(" SW.DATA_KBN = " + ((int)enmDataKbn.Tenki).ToString() + " ");
 
                 in_SQL.AppendLine("GROUP BY ");
                 in_SQL.AppendLine(" SW.DEN_YMD, ");
@@ -206,7 +206,7 @@ namespace MiteRio
                         udtBefKey.DEN_NO = m_nDjnDenNo;
                         udtBefKey.DEN_YMD = objDr["DEN_YMD"].ToString().Trim();
                         udtBefKey.TORISK_CD = "";
-                        udtBefKey.TAX_PROC_FL = FKDef.genmTaxProcFl.TUJO_通常仕訳;
+                        udtBefKey.TAX_PROC_FL = (FKDef.genmTaxProcFl)(-1);
                         udtBefKey.TORISK_DAIJIN_HJO = "";
                         udtBefKey.BUKA_DAIJIN_BMN = objDr["M28_DAIJIN_BMN"].ToString().Trim();
                         j = 0;

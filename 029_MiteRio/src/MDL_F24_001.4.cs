@@ -9,7 +9,7 @@ using System.Windows.Forms;
 
 namespace MiteRio
 {
-    internal sealed partial class MDL_F24_001
+    internal static partial class MDL_F24_001
     {
         /// <summary>
         /// Appends one voucher line per grouped sales row to g_UriSiwake, numbering vouchers from

@@ -114,21 +114,21 @@ namespace MiteRio {
                 // The company code is put straight into the SQL text, so single quotes are doubled
                 // to keep the literal closed.
                 sbSQL.AppendLine("   DSM.KAISYA_CD = '" + (FK01.gstrKaiCd ?? "").Replace("'", "''") + "' AND ");
-                sbSQL.AppendLine("   DSM.TENKI_KBN = " + ((int)genmTenkiKbn.Uriage).ToString() + ") ");
+                sbSQL.AppendLine("   DSM.TENKI_KBN = " + ((int)genmTenkiKbn.Gokei).ToString() + ") ");
                 sbSQL.AppendLine("WHERE ");
-                sbSQL.AppendLine(" SW.KEIJO_FL = " + ((int)genmKeijoFl.Syouhyou).ToString() + " AND ");
+                sbSQL.AppendLine(" SW.KEIJO_FL = " + ((int)genmKeijoFl.Sumi).ToString() + " AND ");
                 // Leaves out tax slips whose tax handling flag is Timing_Kazi or Timing_Timewari.
-                sbSQL.AppendLine(" NOT (SW.TAX_PROC_FL IN ( " + ((int)FKDef.genmTaxProcFl.Timing_Kazi).ToString() + ", " + ((int)FKDef.genmTaxProcFl.Timing_Timewari).ToString() + ") AND SW.ZEIDEN_FL = " + ((int)FKDef.genmZeidenFl.GenzeiYou).ToString() + ") AND ");
+                sbSQL.AppendLine(" NOT (SW.TAX_PROC_FL IN ( " + ((int)FKDef.genmTaxProcFl.DenSoto).ToString() + ", " + ((int)FKDef.genmTaxProcFl.DenMeisaiSoto).ToString() + ") AND SW.ZEIDEN_FL = " + ((int)FKDef.genmZeidenFl.ZeiLine).ToString() + ") AND ");
 
                 // A reversal slip takes every row whose data class is not Normal, and an ordinary
                 // run takes only Normal rows, so each row is read in exactly one of the two runs.
                 if (PI_IsAkaTenki)
                 {
-                    sbSQL.AppendLine(" SW.DATA_KBN <> " + ((int)genmDataKbn.Normal).ToString() + " ");
+                    sbSQL.AppendLine(" SW.DATA_KBN <> " + ((int)enmDataKbn.Tenki).ToString() + " ");
                 }
                 else
                 {
-                    sbSQL.AppendLine(" SW.DATA_KBN = " + ((int)genmDataKbn.Normal).ToString() + " ");
+                    sbSQL.AppendLine(" SW.DATA_KBN = " + ((int)enmDataKbn.Tenki).ToString() + " ");
                 }
 
                 sbSQL.AppendLine("GROUP BY ");
@@ -222,7 +222,7 @@ namespace MiteRio {
 
                         // With output by closing, the slip date is the end of the period.
                         // Otherwise it comes from the start date run through Com06_99toDD.
-                        if (g_nSyutuKjn == genmSyutuKjn.Ari)
+                        if (g_nSyutuKjn == genmSyutuKjn.DenYmd)
                         {
                             //締めで出力
                             wNowGrpKey.DEN_YMD = g_sDenYmdTo.Trim();
@@ -233,10 +233,10 @@ namespace MiteRio {
                         }
 
                         // A totals row has no customer, so the customer fields are blank, and the
-                        // tax handling flag is Err9 for every row in the group; this flag is
+                        // tax handling flag is -1 for every row in the group; this flag is
                         // passed on to GetKasiZeiFl.
                         wNowGrpKey.TORISK_CD = "";
-                        wNowGrpKey.TAX_PROC_FL = FKDef.genmTaxProcFl.Err9;
+                        wNowGrpKey.TAX_PROC_FL = (FKDef.genmTaxProcFl)(-1);
                         wNowGrpKey.TORISK_DAIJIN_HJO = "";
                         wNowGrpKey.BUKA_DAIJIN_BMN = Conversions.ToString(row["M28_DAIJIN_BMN"]).Trim();
                         nRow = 0;
@@ -274,7 +274,7 @@ namespace MiteRio {
                     mysory.KARI_HJO = Strings.Space(4);
                     mysory.KARI_ZEI_KMK = Conversions.ToString(row["KARI_ZEI_KMK"]);
 
-                    if (Conversions.ToInteger(row["KARI_ZEI_HJO_FL"]) == (int)genmDjnZeiFl.Nuzei)
+                    if (Conversions.ToInteger(row["KARI_ZEI_HJO_FL"]) == 1)
                     {
                         // 本体の補助科目をセットする
                         mysory.KARI_ZEI_HJO = mysory.KARI_HJO;
@@ -289,7 +289,7 @@ namespace MiteRio {
                         // When the print flag is One, the row's own department is used,
                         // right-aligned in four characters. Otherwise the fixed department from
                         // the mapping master is used.
-                        if (Conversions.ToInteger(row["C84_KARI_BMN_FL"]) == (int)genmPrintFl.One)
+                        if (Conversions.ToInteger(row["C84_KARI_BMN_FL"]) == 1)
                         {
                             mysory.KARI_BMN = wNowGrpKey.BUKA_DAIJIN_BMN.Trim().PadLeft(4);
                         }
@@ -314,7 +314,7 @@ namespace MiteRio {
                     mysory.KASI_HJO = Conversions.ToString(row["KASI_HJO"]);
                     mysory.KASI_ZEI_KMK = Conversions.ToString(row["KASI_ZEI_KMK"]);
 
-                    if (Conversions.ToInteger(row["KASI_ZEI_HJO_FL"]) == (int)genmDjnZeiFl.Nuzei)
+                    if (Conversions.ToInteger(row["KASI_ZEI_HJO_FL"]) == 1)
                     {
                         // 本体の補助科目をセットする
                         mysory.KASI_ZEI_HJO = mysory.KASI_HJO;
@@ -326,7 +326,7 @@ namespace MiteRio {
 
                     if (FK01.gunySIWAKE_BMN == FKDef.genmSiwakeBmn.Ari)
                     {
-                        if (Conversions.ToInteger(row["C84_KASI_BMN_FL"]) == (int)genmPrintFl.One)
+                        if (Conversions.ToInteger(row["C84_KASI_BMN_FL"]) == 1)
                         {
                             mysory.KASI_BMN = wNowGrpKey.BUKA_DAIJIN_BMN.Trim().PadLeft(4);
                         }
@@ -351,7 +351,7 @@ namespace MiteRio {
                     // "20240131" with "売上" gives "0101～0131 売上".
                     if (Operators.CompareString(mysory.TEKIYOU, "", false) == 0)
                     {
-                        if (g_nSyutuKjn == genmSyutuKjn.Ari)
+                        if (g_nSyutuKjn == genmSyutuKjn.DenYmd)
                         {
                             mysory.TEKIYOU = Strings.Right(g_sDenYmdFr, 4) + "～" + Strings.Right(g_sDenYmdTo, 4) + " " + Conversions.ToString(row["DENKU_RM"]).Trim();
                         }

@@ -6,7 +6,7 @@ using Microsoft.VisualBasic.CompilerServices;
 
 namespace MiteRio
 {
-	internal sealed partial class MDL_F24_001
+	internal static partial class MDL_F24_001
 	{
 		/// <summary>
 		/// 大臣仕訳ワークに売上情報を追加する（黒）
@@ -196,7 +196,7 @@ namespace MiteRio
 				// date. Any other criterion matches a single closing date, converted from the
 				// from-date by Com06_DDto99. The to-date is then ignored, and an empty from-date
 				// applies no date filter at all.
-				if (g_nSyutuKjn == genmSyutuKjn.Den)
+				if (g_nSyutuKjn == genmSyutuKjn.DenYmd)
 				{
 					if (Operators.CompareString(g_sDenYmdFr.Trim(), "", false) != 0)
 					{
