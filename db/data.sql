@@ -645,7 +645,7 @@ INSERT INTO M51_HIN_BNR (KAISYA_CD, HIN_BNR_KBN, HIN_BNR_CD1, HIN_BNR_CD2, HIN_B
 -- posting method (借方 135 売掛金 with the customer's sub-account, 貸方 511 売上高 / 311 仮受消費税).
 -- Slips of October 2026 (DATA_NO 24001..24003): 24001 booked, not yet sent (sale 10,000 + tax 1,000);
 -- 24002 sent, then changed (TENSO_FL 2, its sent version in the history, 8,000 + 800);
--- 24003 sent, then deleted (only the history: its sent version and the deletion with its lines, 3,000 + 300).
+-- 24003 sent, then deleted (only the history: its sent version, 3,000 + 300, and the deletion, TENSO_FL 2 LOG_FL 4).
 UPDATE C06_DENKU SET SIWAKE_FL = 1 WHERE KAISYA_CD = '0001' AND DENKU_CD IN ('510', '520', '530', '590');
 UPDATE M01_KAZEI_HD SET DAIJIN_ZEIKBN = '10' WHERE KAZEI = '110';
 UPDATE M32_TOKSK SET DAIJIN_HJO = '1001' WHERE KAISYA_CD = '0001' AND TOKSK_CD = 'T1001';
@@ -668,8 +668,7 @@ INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, 
 INSERT INTO DR11_URI_HD_LOG (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, SIME_YMD, TOKSK_CD, BUKA_CD, TEKI_NM1, TAX_PROC_FL, KEIJO_FL, TENSO_FL, LOG_FL, MNT_YMD) VALUES
     ('0001', 24002, 24002, '20261015', '20261099', 'T1001', '0080', N'テスト商店', 1, 1, 1, 1, '2026-10-15 09:00:00'),
     ('0001', 24003, 24003, '20261016', '20261099', 'T1001', '0080', N'テスト商店', 1, 1, 1, 1, '2026-10-16 09:00:00'),
-    ('0001', 24003, 24003, '20261016', '20261099', 'T1001', '0080', N'テスト商店', 1, 1, 1, 4, '2026-10-21 09:00:00');
+    ('0001', 24003, 24003, '20261016', '20261099', 'T1001', '0080', N'テスト商店', 1, 1, 2, 4, '2026-10-21 09:00:00');
 INSERT INTO DR12_URI_BD_LOG (KAISYA_CD, DATA_NO, MEI_SEQ, DENKU_CD, HIN_SYU_CD, KAZEI_CD, KIN, ZEIOFF, ZEI, MNT_YMD) VALUES
     ('0001', 24002, 1, '510', '001', '110', 8000, 8000, 800, '2026-10-15 09:00:00'),
-    ('0001', 24003, 1, '510', '001', '110', 3000, 3000, 300, '2026-10-16 09:00:00'),
-    ('0001', 24003, 1, '510', '001', '110', 3000, 3000, 300, '2026-10-21 09:00:00');
+    ('0001', 24003, 1, '510', '001', '110', 3000, 3000, 300, '2026-10-16 09:00:00');

@@ -277,11 +277,11 @@ namespace MiteRio
             m_Step_MakeWk.PbrVal += 100;
             PI_frmSyori.ShowProgress(m_Step_MakeWk.StepNo, m_Step_MakeWk.PbrVal, m_Step_MakeWk.PbrMax);
 
-            //削除されたデータ：売上履歴の削除行
+            //削除されたデータ：売上履歴の削除行のうち、転記済みの後に削除されたもの（TENSO_FL 変更）
             ds = new DataSet();
             lErr = FK01.gcnnMain.ExecuteAdapter(
                 "SELECT UHL.DATA_NO, UHL.MNT_YMD FROM DR11_URI_HD_LOG AS UHL WHERE UHL.LOG_FL = @p0 AND UHL.TENSO_FL = @p1 AND UHL.KAISYA_CD = @p2",
-                ref ds, "", (int)FKDef.genmLogKbn.Delete, (int)FKDef.genmTensoFl.Sumi, FK01.gstrKaiCd);
+                ref ds, "", (int)FKDef.genmLogKbn.Delete, (int)FKDef.genmTensoFl.Henko, FK01.gstrKaiCd);
             if (lErr != Com01Def.Com01Err.Ok && lErr != Com01Def.Com01Err.Inv)
             {
                 PO_ErrMsg = "売上履歴データヘッダの読み込みに失敗しました。";
