@@ -23,6 +23,18 @@ Partial Module MDL_F23_001
     Public g_nSyutuKjn As genmSyutuKjn
     Public g_nUriTenkiKbn As genmTenkiKbn
 
+    ''' <summary>
+    ''' 仕訳をまとめる単位のキー（伝票・日・取引先・合計）。
+    ''' </summary>
+    Private Structure typGrpKey
+    End Structure
+
+    ''' <summary>
+    ''' 会計仕訳帳の一行（借方・貸方）。
+    ''' </summary>
+    Public Structure gtypSiwakeRec
+    End Structure
+
     '**********************************************************
     '*  処理名    ：ワークテーブル作成
     '*  関数名    ：MakeWkData / MakeWkData_Sha

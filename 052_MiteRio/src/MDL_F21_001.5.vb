@@ -135,20 +135,20 @@ Partial Module MDL_F21_001
             SQL.AppendLine("  (SW.DENKU_CD = YSM.DENKU_CD AND ")
             ' Single quotes in the company code are doubled so the literal stays intact.
             SQL.AppendLine("   YSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND ")
-            SQL.AppendLine("   YSM.TENKI_KBN = " & FKDef.genmTenkiKbn.Uriage & ") ")
+            SQL.AppendLine("   YSM.TENKI_KBN = " & FKDef.genmTenkiKbn.Denpyo & ") ")
             SQL.AppendLine(" LEFT JOIN M01_KAZEI_HD AS M01H ON ")
             SQL.AppendLine("  (SW.KAZEI_CD = M01H.KAZEI ) ")
             SQL.AppendLine("WHERE ")
-            SQL.AppendLine(" SW.KEIJO_FL = " & FKDef.genmKeijoFl.Keijozumi & " AND ")
+            SQL.AppendLine(" SW.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")
             ' Rows are excluded only when both conditions hold: a tax processing flag of
             ' ShouhiRyou or Hikakuka, and ZEIDEN_FL equal to Hu.
-            SQL.AppendLine(" NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.ShouhiRyou & ", " & FKDef.genmTaxProcFl.Hikakuka & ") AND SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.Hu & ") AND ")
+            SQL.AppendLine(" NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.DenSoto & ", " & FKDef.genmTaxProcFl.DenMeisaiSoto & ") AND SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.ZeiLine & ") AND ")
             ' With reversal display only non-PcData rows are read; otherwise only PcData rows
             ' are read.
             If PI_IsAkaTenki Then
-                SQL.AppendLine(" SW.DATA_KBN <> " & FKDef.genmDataKbn.PcData & " ")
+                SQL.AppendLine(" SW.DATA_KBN <> " & enmDataKbn.Tenki & " ")
             Else
-                SQL.AppendLine(" SW.DATA_KBN = " & FKDef.genmDataKbn.PcData & " ")
+                SQL.AppendLine(" SW.DATA_KBN = " & enmDataKbn.Tenki & " ")
             End If
             SQL.AppendLine("GROUP BY ")
             SQL.AppendLine(" SW.DATA_NO, ")
@@ -209,7 +209,7 @@ Partial Module MDL_F21_001
             ' at -255 with a message.
             If clsErrInfo <> 0 Then
                 If clsErrInfo = Com01Def.Com01Err.Inv Then
-                    rtn = CInt(Com01Def.Com01Status.NoDATA)
+                    rtn = 15
                     GoTo Exit_Function
                 End If
                 PO_ErrMsg = "弥生仕訳ワーク(売上)の読み込みに失敗しました。"
@@ -370,7 +370,7 @@ Partial Module MDL_F21_001
                 ' and the last slip's marker is not corrected.
                 Application.DoEvents()
                 If PI_frmSyori.CancelClicked = True Then
-                    rtn = CInt(Com01Def.FK01Status.UsrCancelError)
+                    rtn = -100
                     PO_ErrMsg = "処理を中止しました。"
                     GoTo Exit_Function
                 End If

@@ -129,7 +129,7 @@ Partial Module MDL_F21_001
             ' Single quotes in the company code are doubled so the value stays inside the SQL
             ' string literal.
             cmb.AppendLine("   YSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND ")
-            cmb.AppendLine("   YSM.TENKI_KBN = " & genmTenkiKbn.Uri & ") ")
+            cmb.AppendLine("   YSM.TENKI_KBN = " & genmTenkiKbn.DayGrp & ") ")
             cmb.AppendLine(" LEFT JOIN M01_KAZEI_HD AS M01H ON ")
             cmb.AppendLine("  (SW.KAZEI_CD = M01H.KAZEI ) ")
 
@@ -137,17 +137,17 @@ Partial Module MDL_F21_001
             cmb.AppendLine("WHERE ")
             ' The next condition drops tax slip rows whose tax processing flag is Syuukei or
             ' Koteinomi.
-            cmb.AppendLine(" SW.KEIJO_FL = " & genmKeijyoFl.Keijyo & " AND ")
+            cmb.AppendLine(" SW.KEIJO_FL = " & genmKeijoFl.Sumi & " AND ")
             '消費税集計区分による絞込み
-            cmb.AppendLine(" NOT (SW.TAX_PROC_FL IN ( " & genmTaxProcFl.Syuukei & ", " & genmTaxProcFl.Koteinomi & ") AND SW.ZEIDEN_FL = " & genmZeidenFl.Zei & ") AND ")
+            cmb.AppendLine(" NOT (SW.TAX_PROC_FL IN ( " & genmTaxProcFl.DenSoto & ", " & genmTaxProcFl.DenMeisaiSoto & ") AND SW.ZEIDEN_FL = " & genmZeidenFl.ZeiLine & ") AND ")
 
             'データ区分による絞込み
             If PI_IsAkaTenki = True Then
                 '赤伝
-                cmb.AppendLine(" SW.DATA_KBN <> " & genmDataKbn.Sousin & " ")
+                cmb.AppendLine(" SW.DATA_KBN <> " & enmDataKbn.Tenki & " ")
             Else
                 '黒伝
-                cmb.AppendLine(" SW.DATA_KBN = " & genmDataKbn.Sousin & " ")
+                cmb.AppendLine(" SW.DATA_KBN = " & enmDataKbn.Tenki & " ")
             End If
 
             '仕訳情報をグループ化

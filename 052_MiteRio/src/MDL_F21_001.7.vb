@@ -12,7 +12,6 @@ Partial Module MDL_F21_001
     ''' <summary>
     ''' Every generated row carries this fixed slip number instead of a per-row number.
     ''' </summary>
-    Private Const C_DEN_NO_TOTAL As Int32 = 9999
 
 #Region "データ構造宣言"
 
@@ -134,21 +133,21 @@ Partial Module MDL_F21_001
             stbSql.AppendLine(" INNER JOIN C81_YAYOI AS YSM ON ")
             stbSql.AppendLine("  (SW.DENKU_CD = YSM.DENKU_CD AND ")
             stbSql.AppendLine("   YSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND ")
-            stbSql.AppendLine("   YSM.TENKI_KBN = " & CInt(genmTenkiKbn.Uri) & ") ")
+            stbSql.AppendLine("   YSM.TENKI_KBN = " & CInt(genmTenkiKbn.ToriskGrp) & ") ")
             stbSql.AppendLine(" LEFT JOIN M01_KAZEI_HD AS M01H ON ")
             stbSql.AppendLine("  (SW.KAZEI_CD = M01H.KAZEI ) ")
             stbSql.AppendLine("WHERE ")
-            stbSql.AppendLine(" SW.KEIJO_FL = " & CInt(genKEIJO_FL.Keijyo) & " AND ")
+            stbSql.AppendLine(" SW.KEIJO_FL = " & CInt(genmKeijoFl.Sumi) & " AND ")
 
             ' Excludes rows whose tax flag is Ryouritu or Kari when ZEIDEN_FL is Sotosei.
-            stbSql.AppendLine(" NOT (SW.TAX_PROC_FL IN ( " & CInt(genmTaxProcFl.Ryouritu) & ", " & CInt(genmTaxProcFl.Kari) & ") AND SW.ZEIDEN_FL = " & CInt(genmZeidenFl.Sotosei) & ") AND ")
+            stbSql.AppendLine(" NOT (SW.TAX_PROC_FL IN ( " & CInt(genmTaxProcFl.DenSoto) & ", " & CInt(genmTaxProcFl.DenMeisaiSoto) & ") AND SW.ZEIDEN_FL = " & CInt(genmZeidenFl.ZeiLine) & ") AND ")
 
             ' A reversing run reads only rows that are not plain sales. A normal run reads only
             ' plain sales rows.
             If PI_IsAkaTenki = True Then
-                stbSql.AppendLine(" SW.DATA_KBN <> " & genmDataKbn.Uriage & " ")
+                stbSql.AppendLine(" SW.DATA_KBN <> " & enmDataKbn.Tenki & " ")
             Else
-                stbSql.AppendLine(" SW.DATA_KBN = " & genmDataKbn.Uriage & " ")
+                stbSql.AppendLine(" SW.DATA_KBN = " & enmDataKbn.Tenki & " ")
             End If
 
             stbSql.AppendLine("GROUP BY ")
@@ -258,7 +257,7 @@ Partial Module MDL_F21_001
                     udtTorisk.DEN_NO = C_DEN_NO_TOTAL
 
                     '伝票年月
-                    If (g_nSyutuKjn = genmSyutuKjn.Nyuryoku) Then
+                    If (g_nSyutuKjn = genmSyutuKjn.DenYmd) Then
                         ' In Nyuryoku mode the slip date is the end value. Otherwise it is
                         ' Com06_99toDD of the start value.
                         udtTorisk.DEN_YMD = g_sDenYmdTo.Trim
@@ -386,7 +385,7 @@ Partial Module MDL_F21_001
                     .TEKIYOU = CStr(drRow.Item("C81_TEKIYOU")).Trim
                     '' 2013/07/02 追加 項目仕訳摘要が未設定の場合
                     If .TEKIYOU = "" Then
-                        If (g_nSyutuKjn = genmSyutuKjn.Nyuryoku) Then
+                        If (g_nSyutuKjn = genmSyutuKjn.DenYmd) Then
                             .TEKIYOU = Right(g_sDenYmdFr, 4) & "～" & Right(g_sDenYmdTo, 4) & " " & Trim(udtTorisk.TORISK_CD) & " " & Trim(udtTorisk.TORISK_YAYOI_HJO)
                         Else
                             .TEKIYOU = Right(Com06_99toDD(g_sDenYmdFr), 4) & " " & Trim(udtTorisk.TORISK_CD) & " " & Trim(udtTorisk.TORISK_YAYOI_HJO)

@@ -136,21 +136,21 @@ Partial Module MDL_F21_001
             strSqlMsg.AppendLine("  (SW.DENKU_CD = YSM.DENKU_CD AND ")
             ' Single quotes are doubled so the company code stays inside its SQL literal.
             strSqlMsg.AppendLine("   YSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND ")
-            strSqlMsg.AppendLine("   YSM.TENKI_KBN = " & genmTenkiKbn.Uri & ") ")
+            strSqlMsg.AppendLine("   YSM.TENKI_KBN = " & genmTenkiKbn.Gokei & ") ")
 
             strSqlMsg.AppendLine(" LEFT JOIN M01_KAZEI_HD AS M01H ON ")
             strSqlMsg.AppendLine("  (SW.KAZEI_CD = M01H.KAZEI ) ")
 
             strSqlMsg.AppendLine("WHERE ")
-            strSqlMsg.AppendLine(" SW.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.KeijoKamoku) & " AND ")
+            strSqlMsg.AppendLine(" SW.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Sumi) & " AND ")
             ' 消費税伝票修正・新規登録・売上伝票発生行を除外する
-            strSqlMsg.AppendLine(" NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.SyouhiInput & ", " & FKDef.genmTaxProcFl.KojinjigyouushaInput & ") AND SW.ZEIDEN_FL = " & CInt(FKDef.genmZeidenFl.UriZeiDenku) & ") AND ")
-            ' The red-transfer run takes every data class except Bikou, and the other run takes
+            strSqlMsg.AppendLine(" NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.DenSoto & ", " & FKDef.genmTaxProcFl.DenMeisaiSoto & ") AND SW.ZEIDEN_FL = " & CInt(FKDef.genmZeidenFl.ZeiLine) & ") AND ")
+            ' The red-transfer run takes every data class except Tenki, and the other run takes
             ' only Bikou. Each row is therefore read by exactly one of the two runs.
             If PI_IsAkaTenki Then
-                strSqlMsg.AppendLine(" SW.DATA_KBN <> " & CInt(genmDataKbn.Bikou) & " ")
+                strSqlMsg.AppendLine(" SW.DATA_KBN <> " & CInt(enmDataKbn.Tenki) & " ")
             Else
-                strSqlMsg.AppendLine(" SW.DATA_KBN = " & CInt(genmDataKbn.Bikou) & " ")
+                strSqlMsg.AppendLine(" SW.DATA_KBN = " & CInt(enmDataKbn.Tenki) & " ")
             End If
             strSqlMsg.AppendLine("GROUP BY ")
             If gunySIWAKE_BMN = genmSiwakeBmn.Ari Then
@@ -245,7 +245,7 @@ Partial Module MDL_F21_001
                     LastTorisCd.DEN_NO = C_DEN_NO_TOTAL
                     ' The month basis uses the end date. Otherwise the date is Com06_99toDD
                     ' applied to the start date.
-                    If g_nSyutuKjn = genmSyutuKjn.Tuki Then
+                    If g_nSyutuKjn = genmSyutuKjn.DenYmd Then
                         LastTorisCd.DEN_YMD = g_sDenYmdTo.Trim
                     Else
                         LastTorisCd.DEN_YMD = Com06.Com06_99toDD(g_sDenYmdFr.Trim)
@@ -310,7 +310,7 @@ Partial Module MDL_F21_001
                     If FK01.gunySIWAKE_BMN = genmSiwakeBmn.Ari Then
                         ' With the department-number setting, the entry takes the group's
                         ' department instead of the fixed department from C81_YAYOI.
-                        If CInt(drWk.Item("C81_KARI_BMN_FL")) = CInt(genmKariBmnFl.BumonBangou) Then
+                        If CInt(drWk.Item("C81_KARI_BMN_FL")) = 1 Then
                             .KARI_BMN = Trim(LastTorisCd.BUKA_YAYOI_BMN)          '借方部門
                         Else
                             .KARI_BMN = CStr(drWk.Item("C81_KARI_BMN")).Trim      '借方部門
@@ -328,7 +328,7 @@ Partial Module MDL_F21_001
                     .KASI_HJO = CStr(drWk.Item("KASI_HJO")).Trim         '貸方補助
                     '貸方部門
                     If FK01.gunySIWAKE_BMN = genmSiwakeBmn.Ari Then
-                        If CInt(drWk.Item("C81_KASI_BMN_FL")) = CInt(genmKasiBmnFl.BumonBangou) Then
+                        If CInt(drWk.Item("C81_KASI_BMN_FL")) = 1 Then
                             .KASI_BMN = Trim(LastTorisCd.BUKA_YAYOI_BMN)
                         Else
                             .KASI_BMN = CStr(drWk.Item("C81_KASI_BMN")).Trim
@@ -347,7 +347,7 @@ Partial Module MDL_F21_001
 
 
                     '基本情報[貸方消費税０は送信しない]＝する場合は消費税額クリア
-                    If CInt(drWk.Item("C81_KASI_ZEI_ZERO_FL")) <> CInt(mhenKariZeiZeroFl.Sosin) Then
+                    If CInt(drWk.Item("C81_KASI_ZEI_ZERO_FL")) <> 0 Then
                         .KASI_ZEI = 0
                     Else
                         .KASI_ZEI = CDec(drWk.Item("KASI_ZEI"))
@@ -359,7 +359,7 @@ Partial Module MDL_F21_001
 
                     '摘要がない場合は、弥生伝票摘要
                     If .TEKIYOU = "" Then
-                        If g_nSyutuKjn = genmSyutuKjn.Tuki Then
+                        If g_nSyutuKjn = genmSyutuKjn.DenYmd Then
                             .TEKIYOU = Right(g_sDenYmdFr, 4) & "～" & Right(g_sDenYmdTo, 4) & " " & CStr(drWk.Item("DENKU_RM")).Trim
                         Else
                             .TEKIYOU = Right(Com06.Com06_99toDD(g_sDenYmdFr), 4) & " " & CStr(drWk.Item("DENKU_RM")).Trim

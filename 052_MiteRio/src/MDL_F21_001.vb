@@ -22,6 +22,54 @@ Partial Module MDL_F21_001
     Public g_nSyutuKjn As genmSyutuKjn                '出力基準
     Public g_nUriTenkiKbn As genmTenkiKbn               '売上転記区分
 
+    ''' <summary>
+    ''' 仕訳をまとめる単位のキー（伝票・日・取引先・合計）。
+    ''' </summary>
+    Private Structure typGrpKey
+        Dim DATA_NO As Integer
+        Dim DEN_NO As Integer
+        Dim DEN_YMD As String
+        Dim TEKI_NM1 As String
+        Dim TEKI_NM2 As String
+        Dim TORISK_CD As String
+        Dim TAX_PROC_FL As FKDef.genmTaxProcFl
+        Dim TORISK_YAYOI_HJO As String
+        Dim BUKA_YAYOI_BMN As String
+    End Structure
+
+    ''' <summary>
+    ''' 弥生会計の仕訳一行（識別フラグ、借方・貸方、摘要ほか）。
+    ''' </summary>
+    Public Structure gtypSiwakeRec
+        Dim SIKIBETU_FL As String
+        Dim DATA_NO As Integer
+        Dim DENPYO_NO As String
+        Dim KESSAN As String
+        Dim DENPYO_YMD As String
+        Dim KARI_KMK As String
+        Dim KARI_HJO As String
+        Dim KARI_BMN As String
+        Dim KARI_ZEIKBN As String
+        Dim KARI_GAK As Decimal
+        Dim KARI_ZEI As Decimal
+        Dim KASI_KMK As String
+        Dim KASI_HJO As String
+        Dim KASI_BMN As String
+        Dim KASI_ZEIKBN As String
+        Dim KASI_GAK As Decimal
+        Dim KASI_ZEI As Decimal
+        Dim TEKIYOU As String
+        Dim BANGOU As String
+        Dim KIJITU As String
+        Dim TORI_TYPE As Integer
+        Dim SEISEIMOTO As String
+        Dim MEMO As String
+        Dim FUSEN1 As Integer
+        Dim FUSEN2 As Integer
+        Dim TYOUSEI As String
+        Dim GyakuSiwakeFlg As Boolean
+    End Structure
+
     '=========================================================================
     '　	処 理 名 : 支払からの出力データを作成する
     '   関 数 名 : MakeWkData_Sha
@@ -80,8 +128,8 @@ Partial Module MDL_F21_001
                 stSQL = stSQL & " WF21_SIWAKE_SHA AS SW "
 
                 stSQL = stSQL & "WHERE "
-                stSQL = stSQL & " SW.LOG_FL = " & CInt(FKDef.genmLogFl.HENKOU) & " AND "
-                stSQL = stSQL & " SW.TENSO_FL = " & CInt(FKDef.genmTensoFl.Seisei_Zumi) & " AND "
+                stSQL = stSQL & " SW.LOG_FL = " & CInt(FKDef.genmLogKbn.None) & " AND "
+                stSQL = stSQL & " SW.TENSO_FL = " & CInt(FKDef.genmTensoFl.Henko) & " AND "
                 ' Aka rows are written with DATA_KBN Rireki_NotDel or Rireki_Del. This filter
                 ' keeps them out of the source set, so reversals are made only from the Kuro rows.
                 stSQL = stSQL & " SW.DATA_KBN = " & CInt(enmDataKbn.Tenki) & " "  '転記済みのデータのみ
@@ -149,8 +197,8 @@ Partial Module MDL_F21_001
                 stSQL = stSQL & " DR81_SHA_HD_LOG AS SHL "
 
                 stSQL = stSQL & "WHERE "
-                stSQL = stSQL & " SHL.LOG_FL = " & CInt(FKDef.genmLogFl.SAKUJ) & " AND "
-                stSQL = stSQL & " SHL.TENSO_FL = " & CInt(FKDef.genmTensoFl.Seisei_Zumi) & " AND "
+                stSQL = stSQL & " SHL.LOG_FL = " & CInt(FKDef.genmLogKbn.Delete) & " AND "
+                stSQL = stSQL & " SHL.TENSO_FL = " & CInt(FKDef.genmTensoFl.Henko) & " AND "
                 stSQL = stSQL & " SHL.KAISYA_CD = '" & gstrKaiCd & "' "
 
                 dstTmp = New DataSet
@@ -272,8 +320,8 @@ Partial Module MDL_F21_001
 
             stSQL = stSQL & "WHERE "
             stSQL = stSQL & " UHL.DATA_NO = " & PI_DataNo & " AND "
-            stSQL = stSQL & " UHL.TENSO_FL = " & CInt(FKDef.genmTensoFl.Tenki) & " AND "
-            stSQL = stSQL & " UHL.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Keijou) & " AND "
+            stSQL = stSQL & " UHL.TENSO_FL = " & CInt(FKDef.genmTensoFl.Sumi) & " AND "
+            stSQL = stSQL & " UHL.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Sumi) & " AND "
             stSQL = stSQL & " UHL.KAISYA_CD = '" & gstrKaiCd & "' "  '会社コード
 
             stSQL = stSQL & "ORDER BY "
@@ -371,7 +419,7 @@ Partial Module MDL_F21_001
 
             stSQL = stSQL & "WHERE "
             stSQL = stSQL & " NHL.DATA_NO = " & PI_DataNo & " AND "
-            stSQL = stSQL & " NHL.TENSO_FL = " & CInt(FKDef.genmTensoFl.Tenki) & " AND "
+            stSQL = stSQL & " NHL.TENSO_FL = " & CInt(FKDef.genmTensoFl.Sumi) & " AND "
             stSQL = stSQL & " NHL.KAISYA_CD = '" & gstrKaiCd & "' "  '会社コード
 
             stSQL = stSQL & "ORDER BY "
@@ -465,8 +513,8 @@ Partial Module MDL_F21_001
 
             stSQL = stSQL & "WHERE "
             stSQL = stSQL & " SHL.DATA_NO = " & PI_DataNo & " AND "
-            stSQL = stSQL & " SHL.TENSO_FL = " & CInt(FKDef.genmTensoFl.Tenki) & " AND "
-            stSQL = stSQL & " SHL.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Keijou) & " AND "
+            stSQL = stSQL & " SHL.TENSO_FL = " & CInt(FKDef.genmTensoFl.Sumi) & " AND "
+            stSQL = stSQL & " SHL.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Sumi) & " AND "
             stSQL = stSQL & " SHL.KAISYA_CD = '" & gstrKaiCd & "' "  '会社コード
 
             stSQL = stSQL & "ORDER BY "
@@ -560,7 +608,7 @@ Partial Module MDL_F21_001
 
             stSQL = stSQL & "WHERE "
             stSQL = stSQL & " SHL.DATA_NO = " & PI_DataNo & " AND "
-            stSQL = stSQL & " SHL.TENSO_FL = " & CInt(FKDef.genmTensoFl.Tenki) & " AND "
+            stSQL = stSQL & " SHL.TENSO_FL = " & CInt(FKDef.genmTensoFl.Sumi) & " AND "
             stSQL = stSQL & " SHL.KAISYA_CD = '" & gstrKaiCd & "' "
 
             stSQL = stSQL & "ORDER BY "
@@ -691,7 +739,7 @@ Partial Module MDL_F21_001
             sb.AppendLine(" UH.TEKI_NM2, ")
             sb.AppendLine(" UH.KEIJO_FL, ")
             sb.AppendLine(" UH.TENSO_FL, ")
-            sb.AppendLine(" " & CInt(FKDef.genmLogFl.HENKOU) & " AS LOG_FL, ")
+            sb.AppendLine(" " & CInt(FKDef.genmLogKbn.None) & " AS LOG_FL, ")
             sb.AppendLine(" UH.MNT_YMD, ")
             sb.AppendLine(" UB.DENKU_CD, ")
             sb.AppendLine(" DK.DENKU_RM, ")
@@ -762,7 +810,7 @@ Partial Module MDL_F21_001
             sb.AppendLine("  (HNS.HIN_SYU_CD = UB.HIN_SYU_CD AND ")
             sb.AppendLine("   HNS.KAISYA_CD = '" & gstrKaiCd & "') ")
             sb.AppendLine("WHERE ")
-            sb.AppendLine(" DK.SIWAKE_FL = " & CInt(FKDef.genmSiwakeFl.Mi_out) & " AND ")
+            sb.AppendLine(" DK.SIWAKE_FL = " & CInt(FKDef.genmSiwakeFl.Ari) & " AND ")
             ' This drops customers whose sub-account equals this dash string, and also customers
             ' with no match in M32_TOKSK.
             sb.AppendLine(" TK.YAYOI_HJO <> '------------------------' AND ")
@@ -771,25 +819,25 @@ Partial Module MDL_F21_001
             ' recorded records not yet exported.
             If g_nOutKbn = genmOutKbn.Sumi Then
                 '既出力済データを対象にする場合
-                sb.AppendLine(" UH.TENSO_FL = " & CInt(FKDef.genmTensoFl.Tenki) & " AND ")
-                sb.AppendLine(" UH.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Keijou) & " AND ")
+                sb.AppendLine(" UH.TENSO_FL = " & CInt(FKDef.genmTensoFl.Sumi) & " AND ")
+                sb.AppendLine(" UH.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Sumi) & " AND ")
             ElseIf gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                 '赤黒転記の場合
                 sb.AppendLine(" (")
                 sb.AppendLine(" (")
-                sb.AppendLine(" UH.TENSO_FL <> " & CInt(FKDef.genmTensoFl.Tenki) & " AND ")
-                sb.AppendLine(" UH.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Keijou) & " ")
+                sb.AppendLine(" UH.TENSO_FL <> " & CInt(FKDef.genmTensoFl.Sumi) & " AND ")
+                sb.AppendLine(" UH.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Sumi) & " ")
                 sb.AppendLine(" ) OR ( ")
-                sb.AppendLine(" UH.TENSO_FL = " & CInt(FKDef.genmTensoFl.Seisei_Zumi) & " AND ")
-                sb.AppendLine(" UH.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Mikeijou) & " ")
+                sb.AppendLine(" UH.TENSO_FL = " & CInt(FKDef.genmTensoFl.Henko) & " AND ")
+                sb.AppendLine(" UH.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Mi) & " ")
                 sb.AppendLine(" )")
                 sb.AppendLine(" ) AND ")
             Else
                 '新規仕訳のみ
-                sb.AppendLine(" UH.TENSO_FL <> " & CInt(FKDef.genmTensoFl.Tenki) & " AND ")
-                sb.AppendLine(" UH.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Keijou) & " AND ")
+                sb.AppendLine(" UH.TENSO_FL <> " & CInt(FKDef.genmTensoFl.Sumi) & " AND ")
+                sb.AppendLine(" UH.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Sumi) & " AND ")
             End If
-            If g_nSyutuKjn = genmSyutuKjn.EIGYOU Then
+            If g_nSyutuKjn = genmSyutuKjn.DenYmd Then
                 '営業日付を出力基準日にする場合
                 If g_sDenYmdFr.Trim() <> "" Then
                     '開始伝票処理日付
