@@ -672,3 +672,18 @@ INSERT INTO DR11_URI_HD_LOG (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, SIME_YMD, TOKS
 INSERT INTO DR12_URI_BD_LOG (KAISYA_CD, DATA_NO, MEI_SEQ, DENKU_CD, HIN_SYU_CD, KAZEI_CD, KIN, ZEIOFF, ZEI, MNT_YMD) VALUES
     ('0001', 24002, 1, '510', '001', '110', 8000, 8000, 800, '2026-10-15 09:00:00'),
     ('0001', 24003, 1, '510', '001', '110', 3000, 3000, 300, '2026-10-16 09:00:00');
+
+-- part 052 F21 弥生会計連携: the 弥生 codes of the customer T1001 and department 0080, and the 弥生 journal
+-- settings of 売上 510 / 消費税 590 for each posting method (借方 売掛金 with the customer's sub-account,
+-- 貸方 売上高 / 仮受消費税); the October slips of part 029 (DATA_NO 24001..24003) are its sales
+UPDATE M32_TOKSK SET YAYOI_HJO = N'テスト商店' WHERE KAISYA_CD = '0001' AND TOKSK_CD = 'T1001';
+UPDATE M28_BUKA SET YAYOI_BMN = N'レンタル課' WHERE KAISYA_CD = '0001' AND BUKA_CD = '0080';
+INSERT INTO C81_YAYOI (KAISYA_CD, DENKU_CD, TENKI_KBN, KARI_KMK, KARI_HJO_FL, KARI_BMN_FL, KARI_ZEIKBN, KASI_KMK, KASI_BMN_FL, KASI_ZEIKBN, TORI_TYPE, TEKIYOU) VALUES
+    ('0001', '510', 1, N'売掛金', 1, 1, N'対象外', N'売上高', 1, N'', 0, N''),
+    ('0001', '510', 2, N'売掛金', 0, 1, N'対象外', N'売上高', 1, N'', 0, N''),
+    ('0001', '510', 3, N'売掛金', 1, 1, N'対象外', N'売上高', 1, N'', 0, N''),
+    ('0001', '510', 4, N'売掛金', 0, 1, N'対象外', N'売上高', 1, N'', 0, N'売上合計'),
+    ('0001', '590', 1, N'売掛金', 1, 1, N'対象外', N'仮受消費税', 0, N'', 0, N''),
+    ('0001', '590', 2, N'売掛金', 0, 1, N'対象外', N'仮受消費税', 0, N'', 0, N''),
+    ('0001', '590', 3, N'売掛金', 1, 1, N'対象外', N'仮受消費税', 0, N'', 0, N''),
+    ('0001', '590', 4, N'売掛金', 0, 1, N'対象外', N'仮受消費税', 0, N'', 0, N'消費税合計');
