@@ -669,9 +669,9 @@ INSERT INTO DR11_URI_HD_LOG (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, SIME_YMD, TOKS
     ('0001', 24002, 24002, '20261015', '20261099', 'T1001', '0080', N'テスト商店', 1, 1, 1, 1, '2026-10-15 09:00:00'),
     ('0001', 24003, 24003, '20261016', '20261099', 'T1001', '0080', N'テスト商店', 1, 1, 1, 1, '2026-10-16 09:00:00'),
     ('0001', 24003, 24003, '20261016', '20261099', 'T1001', '0080', N'テスト商店', 1, 1, 2, 4, '2026-10-21 09:00:00');
-INSERT INTO DR12_URI_BD_LOG (KAISYA_CD, DATA_NO, MEI_SEQ, DENKU_CD, HIN_SYU_CD, KAZEI_CD, KIN, ZEIOFF, ZEI, MNT_YMD) VALUES
-    ('0001', 24002, 1, '510', '001', '110', 8000, 8000, 800, '2026-10-15 09:00:00'),
-    ('0001', 24003, 1, '510', '001', '110', 3000, 3000, 300, '2026-10-16 09:00:00');
+INSERT INTO DR12_URI_BD_LOG (KAISYA_CD, DATA_NO, MEI_SEQ, DENKU_CD, HIN_SYU_CD, KAZEI_CD, ZEIRIT, KIN, ZEIOFF, ZEI, MNT_YMD) VALUES
+    ('0001', 24002, 1, '510', '001', '110', 10, 8000, 8000, 800, '2026-10-15 09:00:00'),
+    ('0001', 24003, 1, '510', '001', '110', 10, 3000, 3000, 300, '2026-10-16 09:00:00');
 
 -- part 052 F21 弥生会計連携: the 弥生 codes of the customer T1001 and department 0080, and the 弥生 journal
 -- settings of 売上 510 / 消費税 590 for each posting method (借方 売掛金 with the customer's sub-account,
