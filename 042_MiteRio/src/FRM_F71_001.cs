@@ -8,7 +8,6 @@ using FarPoint.Win.Spread.CellType;
 using FarPoint.Win.Spread.Model;
 using GrapeCity.Win.Editors;
 using Microsoft.VisualBasic.CompilerServices;
-using FK11.TKE_BUSINESSLOGIC;
 
 namespace MiteRio
 {

@@ -9,6 +9,15 @@ namespace GrapeCity.Win.Editors
         private string _format = "";
 
         /// <summary>
+        /// The text box takes a flag where the other editors take a kind: true selects the whole text on entry.
+        /// </summary>
+        public new bool HighlightText
+        {
+            get { return base.HighlightText != GrapeCity.Win.Editors.HighlightText.None; }
+            set { base.HighlightText = value ? GrapeCity.Win.Editors.HighlightText.All : GrapeCity.Win.Editors.HighlightText.None; }
+        }
+
+        /// <summary>
         /// The character kinds that may be typed, as keywords: half-width A (A-Z), a (a-z), 9 (digits),
         /// # (digits and + - $ % \ , .), @ (symbols), K/N (katakana), B (0/1), X (hex), S (space),
         /// H (any half-width); full-width Ａ ａ ９ ＃ ＠ Ｋ Ｎ Ｓ, Ｊ (hiragana), Ｚ/Ｍ (any full-width).
