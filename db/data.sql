@@ -687,3 +687,19 @@ INSERT INTO C81_YAYOI (KAISYA_CD, DENKU_CD, TENKI_KBN, KARI_KMK, KARI_HJO_FL, KA
     ('0001', '590', 2, N'売掛金', 0, 1, N'対象外', N'仮受消費税', 0, N'', 0, N''),
     ('0001', '590', 3, N'売掛金', 1, 1, N'対象外', N'仮受消費税', 0, N'', 0, N''),
     ('0001', '590', 4, N'売掛金', 0, 1, N'対象外', N'仮受消費税', 0, N'', 0, N'消費税合計');
+
+-- part 030 F23 奉行i連携: the 奉行 codes of the customer T1001, department 0080 and tax class 110, and the
+-- 奉行 journal settings of 売上 510 / 消費税 590 for each posting method (借方 売掛金 with the customer as
+-- 取引先, 貸方 売上高 / 仮受消費税); the October slips of part 029 (DATA_NO 24001..24003) are its sales
+UPDATE M32_TOKSK SET BUGYO_TORISK = 'T1001' WHERE KAISYA_CD = '0001' AND TOKSK_CD = 'T1001';
+UPDATE M28_BUKA SET BUGYO_BMN = '0080' WHERE KAISYA_CD = '0001' AND BUKA_CD = '0080';
+UPDATE M01_KAZEI_HD SET BUGYO_I_ZEIKBN = '10' WHERE KAZEI = '110';
+INSERT INTO C83_BUGYO (KAISYA_CD, DENKU_CD, TENKI_KBN, KARI_KMK, KARI_HJO_FL, KARI_BMN_FL, KARI_TORISK_KBN, KASI_KMK, KASI_BMN_FL, TEKIYOU) VALUES
+    ('0001', '510', 1, '135', 1, 1, 1, '511', 1, N''),
+    ('0001', '510', 2, '135', 0, 1, 0, '511', 1, N''),
+    ('0001', '510', 3, '135', 1, 1, 1, '511', 1, N''),
+    ('0001', '510', 4, '135', 0, 1, 0, '511', 1, N'売上合計'),
+    ('0001', '590', 1, '135', 1, 1, 1, '311', 0, N''),
+    ('0001', '590', 2, '135', 0, 1, 0, '311', 0, N''),
+    ('0001', '590', 3, '135', 1, 1, 1, '311', 0, N''),
+    ('0001', '590', 4, '135', 0, 1, 0, '311', 0, N'消費税合計');

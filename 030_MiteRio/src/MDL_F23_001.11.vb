@@ -97,12 +97,12 @@ Partial Module MDL_F23_001
             strSql = strSql & "  (SW.DENKU_CD = BSM.DENKU_CD AND "
             ' Quotes are doubled so a company code containing ' cannot break the literal.
             strSql = strSql & "   BSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
-            strSql = strSql & "   BSM.TENKI_KBN = " & genmTenkiKbn.Sha_3_BubyoTorisk & ") "
+            strSql = strSql & "   BSM.TENKI_KBN = " & genmTenkiKbn.ToriskGrp & ") "
             strSql = strSql & "WHERE "
             If PI_IsAkaTenki Then
-                strSql = strSql & " SW.DATA_KBN <> " & DATA_KBN.Sha & " "     '赤伝票の集計の場合
+                strSql = strSql & " SW.DATA_KBN <> " & enmDataKbn.Tenki & " "     '赤伝票の集計の場合
             Else
-                strSql = strSql & " SW.DATA_KBN = " & DATA_KBN.Sha & " "
+                strSql = strSql & " SW.DATA_KBN = " & enmDataKbn.Tenki & " "
             End If
             strSql = strSql & "GROUP BY "
             strSql = strSql & " SW.SIRSK_CD, "
@@ -213,7 +213,7 @@ Partial Module MDL_F23_001
 
                     ' Period mode dates every slip with the end date. Month mode derives it from
                     ' the start date.
-                    If g_nSyutuKjn = genmSyutuKjn.Ari Then
+                    If g_nSyutuKjn = genmSyutuKjn.DenYmd Then
                         gkey_key.DEN_YMD = g_sDenYmdTo.Trim
                     Else
                         gkey_key.DEN_YMD = Com06_99toDD(g_sDenYmdFr.Trim)
@@ -268,7 +268,7 @@ Partial Module MDL_F23_001
                     .KARI_KMK = CStr(R("KARI_KMK")).Trim
 
                     ' 借方補助科目コード
-                    If CInt(R("C83_KARI_HJO_FL")) = CInt(tagSHIWAKE_FL.Ari) Then
+                    If CInt(R("C83_KARI_HJO_FL")) = 1 Then
 
                         Dim S_DK As String = CStr(R("DENKU_CD")).Trim
                         ' Slip type 311 takes the sub-account from the row. All others use the
@@ -285,7 +285,7 @@ Partial Module MDL_F23_001
                     ' 借方部門
                     ''-----------------------------
                     If gunySIWAKE_BMN = genmSiwakeBmn.Ari Then
-                        If CInt(R("C83_KARI_BMN_FL")) = CInt(tagSHIWAKE_FL.Ari) Then
+                        If CInt(R("C83_KARI_BMN_FL")) = 1 Then
                             .KARI_BMN = gkey_key.BUKA_BUGYO_BMN
                         Else
                             .KARI_BMN = CStr(R("C83_KARI_BMN")).Trim
@@ -317,7 +317,7 @@ Partial Module MDL_F23_001
 
                     ' 貸方補助科目コード
                     ''-----------------------------
-                    If CInt(R("C83_KASI_HJO_FL")) = CInt(tagSHIWAKE_FL.Ari) Then
+                    If CInt(R("C83_KASI_HJO_FL")) = 1 Then
                         .KASI_HJO = CStr(R("M24_BUGYO_HJO")).Trim
                     Else
                         .KASI_HJO = ""
@@ -326,7 +326,7 @@ Partial Module MDL_F23_001
                     ' 貸方部門
                     ''-----------------------------
                     If gunySIWAKE_BMN = genmSiwakeBmn.Ari Then
-                        If CInt(R("C83_KASI_BMN_FL")) = CInt(tagSHIWAKE_FL.Ari) Then
+                        If CInt(R("C83_KASI_BMN_FL")) = 1 Then
                             .KASI_BMN = gkey_key.BUKA_BUGYO_BMN
                         Else
                             .KASI_BMN = CStr(R("C83_KASI_BMN")).Trim
@@ -368,7 +368,7 @@ Partial Module MDL_F23_001
                         ' The fallback summary uses the last four characters of each date string,
                         ' then the supplier code and the supplier's code in the accounting
                         ' package.
-                        If g_nSyutuKjn = genmSyutuKjn.Ari Then
+                        If g_nSyutuKjn = genmSyutuKjn.DenYmd Then
                             '期間指定の場合
                             .TEKIYOU = Right(g_sDenYmdFr, 4) & "～" & Right(g_sDenYmdTo, 4) & " " & Trim(gkey_key.TORISK_CD) & " " & Trim(gkey_key.SIRSK_BUGYO_TORISK)
                         Else

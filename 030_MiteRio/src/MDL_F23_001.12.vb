@@ -196,7 +196,7 @@ Partial Module MDL_F23_001
                         GrpKey.DEN_NO = C_DEN_NO_TOTAL
 
                         '伝票日付
-                        If g_nSyutuKjn = FKDef.genmSyutuKjn.Syuturyokujyun Then
+                        If g_nSyutuKjn = FKDef.genmSyutuKjn.DenYmd Then
                             GrpKey.DEN_YMD = g_sDenYmdTo.Trim
                         Else
                             GrpKey.DEN_YMD = Com06.Com06_99toDD(g_sDenYmdFr.Trim)
@@ -315,7 +315,7 @@ Partial Module MDL_F23_001
                         ' the From and To dates joined by "～", or of the converted From date
                         ' alone, followed by the transaction name.
                         If .TEKIYOU = "" Then
-                            If g_nSyutuKjn = FKDef.genmSyutuKjn.Syuturyokujyun Then
+                            If g_nSyutuKjn = FKDef.genmSyutuKjn.DenYmd Then
                                 .TEKIYOU = Microsoft.VisualBasic.Right(g_sDenYmdFr, 4) & "～" & Microsoft.VisualBasic.Right(g_sDenYmdTo, 4) & " " & _
                                          CStr(r("DENKU_RM")).Trim
                             Else

@@ -361,7 +361,7 @@ Partial Module MDL_F23_001
             ' In slip-date mode each bound is optional and inclusive, and blank bounds add no
             ' condition. The dates are compared as strings, so both sides must share one format.
             Select Case g_nSyutuKjn
-                Case genmSyutuKjn.Rsv_Denpyou
+                Case genmSyutuKjn.DenYmd
                     ' g_sDenYmdFr and g_sDenYmdTo must not be Nothing. Calling Trim on Nothing
                     ' throws, and the Catch then returns -255.
                     If g_sDenYmdFr.Trim <> "" Then

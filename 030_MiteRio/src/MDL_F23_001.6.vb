@@ -7,7 +7,7 @@ Partial Module MDL_F23_001
     ''' <summary>
     ''' Appends one journal line per summed group of the sales work table to g_UriSiwake.
     ''' PI_IsAkaTenki picks the reversal rows (DATA_KBN &lt;&gt; 0) and negates their sums. The
-    ''' return is Success, UserCancel or ShortWrkData; any other database failure or exception
+    ''' return is 0, -100 (cancel) or 15 (no work rows); any other database failure or exception
     ''' returns -255 with PO_ErrMsg set.
     ''' </summary>
     Private Function ReadWkData_Uri_3_ToriskGrp(ByRef PI_frmSyori As FRM_COM09_001, ByVal PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
@@ -100,13 +100,13 @@ Partial Module MDL_F23_001
             sbSQL.AppendLine("  (SW.DENKU_CD = BSM.DENKU_CD AND ")
             ' Quotes in the company code are doubled to keep the SQL literal intact.
             sbSQL.AppendLine("   BSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND ")
-            sbSQL.AppendLine("   BSM.TENKI_KBN = " & FKDef.genmTenkiKbn.Uri & ") ")
+            sbSQL.AppendLine("   BSM.TENKI_KBN = " & FKDef.genmTenkiKbn.ToriskGrp & ") ")
             sbSQL.AppendLine(" LEFT JOIN M01_KAZEI_HD AS M01H ON ")
             sbSQL.AppendLine("  (SW.KAZEI_CD = M01H.KAZEI ) ")
             sbSQL.AppendLine("WHERE ")
-            sbSQL.AppendLine(" SW.KEIJO_FL = " & FKDef.genmKeijoFl.Keijo & " AND ")
+            sbSQL.AppendLine(" SW.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")
             ' Leaves out tax-only rows whose tax handling is NonTax or EkimenNon.
-            sbSQL.AppendLine(" NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.NonTax & ", " & FKDef.genmTaxProcFl.EkimenNon & ") AND SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.Zeiron & ") AND ")
+            sbSQL.AppendLine(" NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.DenSoto & ", " & FKDef.genmTaxProcFl.DenMeisaiSoto & ") AND SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.ZeiLine & ") AND ")
             If PI_IsAkaTenki = True Then
                 sbSQL.AppendLine(" SW.DATA_KBN <> " & 0 & " ")
             Else
@@ -163,11 +163,11 @@ Partial Module MDL_F23_001
             ds = New DataSet
             uErr = gcnnMain.ExecuteAdapter(sbSQL.ToString, ds, "")
 
-            ' Inv is reported as ShortWrkData with no message. Other failures set a message and
+            ' Inv is reported as 15 with no message. Other failures set a message and
             ' keep rtn at -255.
             If uErr <> Com01Def.Com01Err.Ok Then
                 If uErr = Com01Def.Com01Err.Inv Then
-                    rtn = FKDef.enmFormErr.ShortWrkData
+                    rtn = 15
                 Else
                     PO_ErrMsg = "奉行仕訳ワーク(売上)の読み込みに失敗しました。"
                 End If
@@ -182,7 +182,7 @@ Partial Module MDL_F23_001
             ' Placeholder keys that no real row is expected to match, so the first row always
             ' opens a new group.
             keyStt.TORISK_CD = "*---Dummy---*"
-            keyStt.TAX_PROC_FL = FKDef.genmTaxProcFl.Non_Set
+            keyStt.TAX_PROC_FL = CType(-1, FKDef.genmTaxProcFl)
             keyStt.BUKA_BUGYO_BMN = "*---Dummy---*"
 
             cntSiwake = 0
@@ -345,7 +345,7 @@ Partial Module MDL_F23_001
                 ' and the enlarged array stay in g_UriSiwake.
                 System.Windows.Forms.Application.DoEvents()
                 If PI_frmSyori.CancelClicked = True Then
-                    rtn = FKDef.enmFormErr.UserCancel
+                    rtn = -100
                     PO_ErrMsg = "処理を中止しました。"
                     Exit Try
                 End If
@@ -359,7 +359,7 @@ Partial Module MDL_F23_001
                 End If
             End If
 
-            rtn = FKDef.enmFormErr.Success
+            rtn = 0
 
         Catch ex As Exception
             ' Frame 0 is this method, so its type and name are appended to the message.

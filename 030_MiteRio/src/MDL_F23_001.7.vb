@@ -108,20 +108,20 @@ Partial Module MDL_F23_001
             strSQL.AppendLine("  (SW.DENKU_CD = BSM.DENKU_CD AND ")
             ' Single quotes in the company code are doubled so that the literal stays intact.
             strSQL.AppendLine("   BSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND ")
-            strSQL.AppendLine("   BSM.TENKI_KBN = " & genmTenkiKbn.Uri & ") ")
+            strSQL.AppendLine("   BSM.TENKI_KBN = " & genmTenkiKbn.Gokei & ") ")
             strSQL.AppendLine(" LEFT JOIN M01_KAZEI_HD AS M01H ON ")
             strSQL.AppendLine("  (SW.KAZEI_CD = M01H.KAZEI ) ")
             strSQL.AppendLine("WHERE ")
-            strSQL.AppendLine(" SW.KEIJO_FL = " & genmKeijoFlg.Sumi & " AND ")
+            strSQL.AppendLine(" SW.KEIJO_FL = " & genmKeijoFl.Sumi & " AND ")
             ' This excludes tax-voucher rows whose tax processing is InvoiceAri or InvoiceHikazei.
-            strSQL.AppendLine(" NOT (SW.TAX_PROC_FL IN ( " & genmTaxProcFl.InvoiceAri & ", " & genmTaxProcFl.InvoiceHikazei & ") AND " & _
-                                    "SW.ZEIDEN_FL = " & genmZeidenFl.Ari & ") AND ")
+            strSQL.AppendLine(" NOT (SW.TAX_PROC_FL IN ( " & genmTaxProcFl.DenSoto & ", " & genmTaxProcFl.DenMeisaiSoto & ") AND " & _
+                                    "SW.ZEIDEN_FL = " & genmZeidenFl.ZeiLine & ") AND ")
             ' Red posting takes every row except UriKrk and negates the sums. Black posting takes
             ' only UriKrk rows with their sums as they are.
             If PI_IsAkaTenki Then
-                strSQL.AppendLine(" SW.DATA_KBN <> " & genmWFDataKbn.UriKrk & " ")
+                strSQL.AppendLine(" SW.DATA_KBN <> " & enmDataKbn.Tenki & " ")
             Else
-                strSQL.AppendLine(" SW.DATA_KBN = " & genmWFDataKbn.UriKrk & " ")
+                strSQL.AppendLine(" SW.DATA_KBN = " & enmDataKbn.Tenki & " ")
             End If
             strSQL.AppendLine("GROUP BY ")
             '部門が有の場合
@@ -204,7 +204,7 @@ Partial Module MDL_F23_001
                     typKeyTemp.DEN_NO = C_DEN_NO_TOTAL
                     ' The total line's date is the TO date for the output-basis-date mode, and the
                     ' converted FROM date otherwise.
-                    If g_nSyutuKjn = genmSyutuKjn.SyuturyokuKijyungappi Then
+                    If g_nSyutuKjn = genmSyutuKjn.DenYmd Then
                         '出力基準・伝票日付(帳票出力基準日付)
                         typKeyTemp.DEN_YMD = g_sDenYmdTo.Trim()
                     Else
@@ -230,11 +230,11 @@ Partial Module MDL_F23_001
                     iCnt = 0
                 End If
                 '逆仕訳判定
-                If (CType(drTemp("SUR_FUGO"), Integer) * CType(drTemp("TANKA_FUGO"), Integer)) = genmFugo.Minus Then
+                If (CType(drTemp("SUR_FUGO"), Integer) * CType(drTemp("TANKA_FUGO"), Integer)) = -1 Then
                     GyakuSiwaFlg = True
-                ElseIf CType(drTemp("SUR_FUGO"), Integer) = genmFugo.Zero _
-                    AndAlso CType(drTemp("TANKA_FUGO"), Integer) = genmFugo.Zero _
-                            AndAlso CType(drTemp("KNG_FUGO"), Integer) = genmFugo.Minus Then
+                ElseIf CType(drTemp("SUR_FUGO"), Integer) = 0 _
+                    AndAlso CType(drTemp("TANKA_FUGO"), Integer) = 0 _
+                            AndAlso CType(drTemp("KNG_FUGO"), Integer) = -1 Then
                     GyakuSiwaFlg = True
                 Else
                     '符号判定が、金額のみの場合は対応なし
@@ -259,7 +259,7 @@ Partial Module MDL_F23_001
                     If gunySIWAKE_BMN = genmSiwakeBmn.Ari Then
                         ' With the default flag the group's department is used; otherwise the
                         ' fixed department from C83_BUGYO is used.
-                        If CType(drTemp("C83_KARI_BMN_FL"), Integer) = genmBumonDefFl.Def Then
+                        If CType(drTemp("C83_KARI_BMN_FL"), Integer) = 1 Then
                             .KARI_BMN = typKeyTemp.BUKA_BUGYO_BMN
                         Else
                             .KARI_BMN = CType(drTemp("C83_KARI_BMN"), String).Trim()
@@ -278,7 +278,7 @@ Partial Module MDL_F23_001
                     .KASI_HJO = CType(drTemp("KASI_HJO"), String).Trim()
                     '部門が有の場合
                     If gunySIWAKE_BMN = genmSiwakeBmn.Ari Then
-                        If CType(drTemp("C83_KASI_BMN_FL"), Integer) = genmBumonDefFl.Def Then
+                        If CType(drTemp("C83_KASI_BMN_FL"), Integer) = 1 Then
                             .KASI_BMN = typKeyTemp.BUKA_BUGYO_BMN
                         Else
                             .KASI_BMN = CType(drTemp("C83_KASI_BMN"), String).Trim()
@@ -305,7 +305,7 @@ Partial Module MDL_F23_001
                     ' When no description is registered, it is built from the last four characters
                     ' of the date or dates, followed by the voucher-type name.
                     If .TEKIYOU = "" Then
-                        If g_nSyutuKjn = genmSyutuKjn.SyuturyokuKijyungappi Then
+                        If g_nSyutuKjn = genmSyutuKjn.DenYmd Then
                             .TEKIYOU = Right(g_sDenYmdFr, 4) & _
                                        "～" & Right(g_sDenYmdTo, 4) & _
                                        " " & CType(drTemp("DENKU_RM"), String).Trim()

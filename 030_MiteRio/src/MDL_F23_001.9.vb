@@ -172,7 +172,7 @@ Partial Module MDL_F23_001
                     defGroup.DEN_NO = C_DEN_NO_TOTAL
                     ' Period-mid output dates the lines with the To date; otherwise the From date
                     ' goes through Com06_99toDD.
-                    If g_nSyutuKjn = genmSyutuKjn.Kityu Then
+                    If g_nSyutuKjn = genmSyutuKjn.DenYmd Then
                         defGroup.DEN_YMD = g_sDenYmdTo.Trim()
                     Else
                         defGroup.DEN_YMD = Com06.Com06_99toDD(g_sDenYmdFr.Trim())
@@ -281,7 +281,7 @@ Partial Module MDL_F23_001
                     ' When C83 has no description, one is built from the last four characters of
                     ' each date plus the slip type name.
                     If .TEKIYOU = "" Then
-                        If g_nSyutuKjn = genmSyutuKjn.Kityu Then
+                        If g_nSyutuKjn = genmSyutuKjn.DenYmd Then
                             .TEKIYOU = Right(g_sDenYmdFr, 4) & "～" & Right(g_sDenYmdTo, 4) & " " & CType(row.Item("DENKU_RM"), String).Trim()
                         Else
                             .TEKIYOU = Right(Com06.Com06_99toDD(g_sDenYmdFr), 4) & " " & CType(row.Item("DENKU_RM"), String).Trim()

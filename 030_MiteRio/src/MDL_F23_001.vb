@@ -27,12 +27,51 @@ Partial Module MDL_F23_001
     ''' 仕訳をまとめる単位のキー（伝票・日・取引先・合計）。
     ''' </summary>
     Private Structure typGrpKey
+        Dim DATA_NO As Integer
+        Dim DEN_NO As String
+        Dim DEN_YMD As String
+        Dim TEKI_NM1 As String
+        Dim TEKI_NM2 As String
+        Dim TORISK_CD As String
+        Dim TORISK_RM As String
+        Dim TAX_PROC_FL As FKDef.genmTaxProcFl
+        Dim TOKSK_BUGYO_TORISK As String
+        Dim SIRSK_BUGYO_TORISK As String
+        Dim BUKA_BUGYO_BMN As String
     End Structure
 
     ''' <summary>
-    ''' 会計仕訳帳の一行（借方・貸方）。
+    ''' 奉行の仕訳一行（伝票区切、借方・貸方、摘要、付箋）。
     ''' </summary>
     Public Structure gtypSiwakeRec
+        Dim DENPYO_FL As String
+        Dim DATA_NO As Integer
+        Dim DENPYO_YMD As String
+        Dim DENPYO_NO As String
+        Dim KARI_KMK As String
+        Dim KARI_HJO As String
+        Dim KARI_BMN As String
+        Dim KARI_TORISK As String
+        Dim KARI_ZEIKBN As String
+        Dim KARI_ZEIKEISAN As String
+        Dim KARI_ZEISYUBETSU As String
+        Dim KARI_ZEIRIT As String
+        Dim KARI_GAK As Decimal
+        Dim KARI_ZEI As Decimal
+        Dim KASI_KMK As String
+        Dim KASI_HJO As String
+        Dim KASI_BMN As String
+        Dim KASI_TORISK As String
+        Dim KASI_ZEIKBN As String
+        Dim KASI_ZEIKEISAN As String
+        Dim KASI_ZEISYUBETSU As String
+        Dim KASI_ZEIRIT As String
+        Dim KASI_GAK As Decimal
+        Dim KASI_ZEI As Decimal
+        Dim TEKIYOU As String
+        Dim FUSEN_MOJI As String
+        Dim FUSEN_COLOR As Integer
+        Dim GyakuSiwakeFlg As Boolean
     End Structure
 
     '**********************************************************
@@ -63,7 +102,7 @@ Partial Module MDL_F23_001
             '奉行仕訳ワーク(支払)に登録する
             If Insert_WF23_SIWAKE_SHA_Kuro(PO_ErrMsg) <> 0 Then
                 ' The payment work rows must be inserted first, because the red/black pass below
-                ' reads back exactly those rows (LOG_FL Mi, TENSO_FL Aka, DATA_KBN Gen) to find
+                ' reads back exactly those rows (LOG_FL None, TENSO_FL Henko, DATA_KBN Tenki) to find
                 ' which records need history entries.
                 Exit Try
             End If
@@ -96,9 +135,9 @@ Partial Module MDL_F23_001
                 strSQL = strSQL & "FROM "
                 strSQL = strSQL & " WF23_SIWAKE_SHA AS SW "
                 strSQL = strSQL & "WHERE "
-                strSQL = strSQL & " SW.LOG_FL = " & FKDef.genmLogFL.Mi & " AND "
-                strSQL = strSQL & " SW.TENSO_FL = " & FKDef.genmTensoFL.Aka & " AND "
-                strSQL = strSQL & " SW.DATA_KBN = " & FKDef.genmDataKbn.Gen & " "
+                strSQL = strSQL & " SW.LOG_FL = " & FKDef.genmLogKbn.None & " AND "
+                strSQL = strSQL & " SW.TENSO_FL = " & FKDef.genmTensoFl.Henko & " AND "
+                strSQL = strSQL & " SW.DATA_KBN = " & enmDataKbn.Tenki & " "
 
                 'レコードセットオブジェクトのインスタンス生成
                 objSHA_DS = New DataSet
@@ -167,8 +206,8 @@ Partial Module MDL_F23_001
                 strSQL = strSQL & "WHERE "
                 ' This pass takes history headers marked as deletions (LOG_FL Aka) that still
                 ' await red transfer, for the current company only.
-                strSQL = strSQL & " SHL.LOG_FL = " & FKDef.genmLogFL.Aka & " AND "
-                strSQL = strSQL & " SHL.TENSO_FL = " & FKDef.genmTensoFL.Aka & " AND "
+                strSQL = strSQL & " SHL.LOG_FL = " & FKDef.genmLogKbn.Delete & " AND "
+                strSQL = strSQL & " SHL.TENSO_FL = " & FKDef.genmTensoFl.Henko & " AND "
                 strSQL = strSQL & " SHL.KAISYA_CD = '" & gstrKaiCd & "' "
 
                 'レコードセットオブジェクトのインスタンス生成
@@ -274,8 +313,8 @@ Partial Module MDL_F23_001
             strSQL = strSQL & " DR11_URI_HD_LOG AS UHL "
             strSQL = strSQL & "WHERE "
             strSQL = strSQL & " UHL.DATA_NO = " & PI_DataNo & " AND "
-            strSQL = strSQL & " UHL.TENSO_FL = " & FKDef.genmTensoFL.Kuro & " AND "
-            strSQL = strSQL & " UHL.KEIJO_FL = " & FKDef.genmKeijyoFL.Kuro & " AND "
+            strSQL = strSQL & " UHL.TENSO_FL = " & FKDef.genmTensoFl.Sumi & " AND "
+            strSQL = strSQL & " UHL.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND "
             strSQL = strSQL & " UHL.KAISYA_CD = '" & gstrKaiCd & "' "
             strSQL = strSQL & "ORDER BY "
             strSQL = strSQL & " UHL.MNT_YMD DESC "
@@ -335,7 +374,7 @@ Partial Module MDL_F23_001
 
     ''' <summary>
     ''' Same contract as the sales lookup, but for payments received; this query has no KEIJO_FL
-    ''' condition, only TENSO_FL Kuro.
+    ''' condition, only TENSO_FL Sumi.
     ''' </summary>
     Private Function Seek_DR71_NYUKN_HD_LOG(ByVal PI_DataNo As Integer, ByRef PO_MntYmd As String, ByRef PO_ErrMsg As String) As Integer
 
@@ -358,7 +397,7 @@ Partial Module MDL_F23_001
             strSQL = strSQL & " DR71_NYUKN_HD_LOG AS NHL "
             strSQL = strSQL & "WHERE "
             strSQL = strSQL & " NHL.DATA_NO = " & PI_DataNo & " AND "
-            strSQL = strSQL & " NHL.TENSO_FL = " & FKDef.genmTensoFL.Kuro & " AND "
+            strSQL = strSQL & " NHL.TENSO_FL = " & FKDef.genmTensoFl.Sumi & " AND "
             strSQL = strSQL & " NHL.KAISYA_CD = '" & gstrKaiCd & "' "
             strSQL = strSQL & "ORDER BY "
             strSQL = strSQL & " NHL.MNT_YMD DESC "
@@ -437,8 +476,8 @@ Partial Module MDL_F23_001
             strSQL = strSQL & " DR31_SIR_HD_LOG AS SHL "
             strSQL = strSQL & "WHERE "
             strSQL = strSQL & " SHL.DATA_NO = " & PI_DataNo & " AND "
-            strSQL = strSQL & " SHL.TENSO_FL = " & FKDef.genmTensoFL.Kuro & " AND "
-            strSQL = strSQL & " SHL.KEIJO_FL = " & FKDef.genmKeijyoFL.Kuro & " AND "
+            strSQL = strSQL & " SHL.TENSO_FL = " & FKDef.genmTensoFl.Sumi & " AND "
+            strSQL = strSQL & " SHL.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND "
             strSQL = strSQL & " SHL.KAISYA_CD = '" & gstrKaiCd & "' "
             strSQL = strSQL & "ORDER BY "
             strSQL = strSQL & " SHL.MNT_YMD DESC "
@@ -517,7 +556,7 @@ Partial Module MDL_F23_001
             strSQL = strSQL & " DR81_SHA_HD_LOG AS SHL "
             strSQL = strSQL & "WHERE "
             strSQL = strSQL & " SHL.DATA_NO = " & PI_DataNo & " AND "
-            strSQL = strSQL & " SHL.TENSO_FL = " & FKDef.genmTensoFL.Kuro & " AND "
+            strSQL = strSQL & " SHL.TENSO_FL = " & FKDef.genmTensoFl.Sumi & " AND "
             strSQL = strSQL & " SHL.KAISYA_CD = '" & gstrKaiCd & "' "
             strSQL = strSQL & "ORDER BY "
             strSQL = strSQL & " SHL.MNT_YMD DESC "
@@ -592,7 +631,7 @@ Partial Module MDL_F23_001
             strSQL.AppendLine("INSERT INTO WF23_SIWAKE_URI (")
             ' INSERT ... SELECT maps columns by position, not by alias, so this list and the
             ' SELECT list below must stay in the same order and length.
-            strSQL.AppendLine(" DATA_KBN, ")                                            'データ区分 (FkHB - FKDef.genmDataKbn)
+            strSQL.AppendLine(" DATA_KBN, ")                                            'データ区分 (FkHB - FKDef.enmDataKbn)
             strSQL.AppendLine(" DATA_NO, ")                                             'データNo
             strSQL.AppendLine(" MEI_SEQ, ")                                             '明細連番
             strSQL.AppendLine(" LINE_NO, ")                                             '行番号
@@ -605,9 +644,9 @@ Partial Module MDL_F23_001
             strSQL.AppendLine(" M28_BUGYO_BMN, ")                                       '部門名(M28)
             strSQL.AppendLine(" TEKI_NM1, ")                                            '摘要コード1
             strSQL.AppendLine(" TEKI_NM2, ")                                            '摘要内容2
-            strSQL.AppendLine(" KEIJO_FL, ")                                            '経理状況区分 (FkHB - FKDef.genmKeijyoFL)
+            strSQL.AppendLine(" KEIJO_FL, ")                                            '経理状況区分 (FkHB - FKDef.genmKeijoFl)
             strSQL.AppendLine(" TENSO_FL, ")                                            '転送済区分
-            strSQL.AppendLine(" LOG_FL, ")                                              '履歴区分 (FkHB - FKDef.genmLogFL)
+            strSQL.AppendLine(" LOG_FL, ")                                              '履歴区分 (FkHB - FKDef.genmLogKbn)
             strSQL.AppendLine(" MNT_YMD, ")                                             '更新年月日
             strSQL.AppendLine(" DENKU_CD, ")                                            '伝区 
             strSQL.AppendLine(" DENKU_RM, ")                                            '伝区略名
@@ -629,7 +668,7 @@ Partial Module MDL_F23_001
             strSQL.AppendLine(") ")
 
             strSQL.AppendLine("SELECT ")
-            strSQL.AppendLine(" " & FKDef.genmDataKbn.Gen & " AS DATA_KBN, ")           'データ区分
+            strSQL.AppendLine(" " & enmDataKbn.Tenki & " AS DATA_KBN, ")           'データ区分
             strSQL.AppendLine(" UH.DATA_NO, ")                                          'データNo
             strSQL.AppendLine(" UB.MEI_SEQ, ")                                          '明細連番
             strSQL.AppendLine(" UB.LINE_NO, ")                                          '行番号
@@ -644,7 +683,7 @@ Partial Module MDL_F23_001
             strSQL.AppendLine(" UH.TEKI_NM2, ")                                         '摘要内容2
             strSQL.AppendLine(" UH.KEIJO_FL, ")                                         '経理状況区分
             strSQL.AppendLine(" UH.TENSO_FL, ")                                         '転送済区分
-            strSQL.AppendLine(" " & FKDef.genmLogFL.Mi & " AS LOG_FL, ")                '履歴区分
+            strSQL.AppendLine(" " & FKDef.genmLogKbn.None & " AS LOG_FL, ")                '履歴区分
             strSQL.AppendLine(" UH.MNT_YMD, ")                                          '更新年月日
             strSQL.AppendLine(" UB.DENKU_CD, ")                                         '伝区 
             strSQL.AppendLine(" DK.DENKU_RM, ")                                         '伝区略名
@@ -710,29 +749,29 @@ Partial Module MDL_F23_001
             ' not yet transferred as black plus rows with TENSO_FL Aka and KEIJO_FL Mi. Mi with
             ' red/black off takes only the first of those two groups.
             If g_nOutKbn = genmOutKbn.Sumi Then
-                strSQL.AppendLine(" UH.TENSO_FL = " & FKDef.genmTensoFL.Kuro & " AND ")
-                strSQL.AppendLine(" UH.KEIJO_FL = " & FKDef.genmKeijyoFL.Kuro & " AND ")
+                strSQL.AppendLine(" UH.TENSO_FL = " & FKDef.genmTensoFl.Sumi & " AND ")
+                strSQL.AppendLine(" UH.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")
             Else
                 If FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                     ' The outer parentheses keep the OR inside one condition; without them the OR
                     ' would split the whole AND chain in two.
                     strSQL.AppendLine(" (")
                     strSQL.AppendLine(" (")
-                    strSQL.AppendLine(" UH.TENSO_FL <> " & FKDef.genmTensoFL.Kuro & " AND ")
-                    strSQL.AppendLine(" UH.KEIJO_FL = " & FKDef.genmKeijyoFL.Kuro & " ")
+                    strSQL.AppendLine(" UH.TENSO_FL <> " & FKDef.genmTensoFl.Sumi & " AND ")
+                    strSQL.AppendLine(" UH.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " ")
                     strSQL.AppendLine(" ) OR ( ")
-                    strSQL.AppendLine(" UH.TENSO_FL = " & FKDef.genmTensoFL.Aka & " AND ")
-                    strSQL.AppendLine(" UH.KEIJO_FL = " & FKDef.genmKeijyoFL.Mi & " ")
+                    strSQL.AppendLine(" UH.TENSO_FL = " & FKDef.genmTensoFl.Henko & " AND ")
+                    strSQL.AppendLine(" UH.KEIJO_FL = " & FKDef.genmKeijoFl.Mi & " ")
                     strSQL.AppendLine(" )")
                     strSQL.AppendLine(" ) AND ")
                 Else
-                    strSQL.AppendLine(" UH.TENSO_FL <> " & FKDef.genmTensoFL.Kuro & " AND ")
-                    strSQL.AppendLine(" UH.KEIJO_FL = " & FKDef.genmKeijyoFL.Kuro & " AND ")
+                    strSQL.AppendLine(" UH.TENSO_FL <> " & FKDef.genmTensoFl.Sumi & " AND ")
+                    strSQL.AppendLine(" UH.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")
                 End If
             End If
 
             '処理範囲区分
-            If g_nSyutuKjn = genmSyutuKjn.Ymd Then
+            If g_nSyutuKjn = genmSyutuKjn.DenYmd Then
                 '年月日の場合
                 If g_sDenYmdFr.Trim <> "" Then
                     strSQL.AppendLine(" UH.DEN_YMD >= '" & g_sDenYmdFr & "' AND ")
