@@ -947,7 +947,6 @@ Public Class FRM_ML61_001
         Dim ii As Integer
         Dim intRepIdx As Integer = 0
         Dim intDenCnt As Integer = 0
-        Dim intPageCnt As Integer = 0
         Dim idoNum As Integer
 
         Dim haba_x As Integer
