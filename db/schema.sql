@@ -3736,3 +3736,9 @@ CREATE TABLE WF23_SIWAKE_URI (
     ZEIRIT INT NULL,
     PRIMARY KEY (DATA_KBN, DATA_NO, MEI_SEQ)
 );
+-- part 070 DL21 注文書／見積依頼書: the direct-delivery place's honorific and note, and the supplier's
+-- own product code, that the order sheet prints.
+ALTER TABLE M34_CHOKUSOSAKI ADD
+    KEISYO_NM NVARCHAR(20) NOT NULL DEFAULT '',
+    BIKOU NVARCHAR(100) NOT NULL DEFAULT '';
+ALTER TABLE M10_SIRSK_HIN_INSATU ADD OUTHIN_CD NVARCHAR(14) NOT NULL DEFAULT '';
