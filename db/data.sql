@@ -750,3 +750,7 @@ INSERT INTO DR02_MIT_BD_LOG (KAISYA_CD, MDATA_NO, MMEI_SEQ, LINE_NO, DENKU_CD, H
 -- part 084 M54: a customer price of T1001 (as M54 registers it: without and with tax, 10 %).
 INSERT INTO M54_TOKSK_HIN_TNK (KAISYA_CD, TOKSK_CD, HIN_CD, URI_TNK_NUKI, URI_TNK_KOMI, URI_TNK_NUKI_RENT, URI_TNK_KOMI_RENT, INPMAN) VALUES
     ('0001', 'T1001', 'A0002', 550, 605, 0, 0, '9999');
+
+-- part 058 D01 見積入力: the quotation numbering (伝票分類 C, 永久連番), as the screen draws it for a new slip
+INSERT INTO C03_SAIBAN (KAISYA_CD, DEN_BNR, KIKAN, SAIBANHOU, MIN_NO, MAX_NO, DATA_NO, DEN_NO, INPMAN, CNTER) VALUES
+    ('0001', 'C', '', 4, 1, 0, 0, 0, '9999', 0);
