@@ -754,3 +754,8 @@ INSERT INTO M54_TOKSK_HIN_TNK (KAISYA_CD, TOKSK_CD, HIN_CD, URI_TNK_NUKI, URI_TN
 -- part 058 D01 見積入力: the quotation numbering (伝票分類 C, 永久連番), as the screen draws it for a new slip
 INSERT INTO C03_SAIBAN (KAISYA_CD, DEN_BNR, KIKAN, SAIBANHOU, MIN_NO, MAX_NO, DATA_NO, DEN_NO, INPMAN, CNTER) VALUES
     ('0001', 'C', '', 4, 1, 0, 0, 0, '9999', 0);
+
+-- part 063 D41 入出庫入力: the line kinds of a move between warehouses (710) and of a comment line (790)
+INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, GENKAKE_FL, KAIK_FUGO, KNG_FUGO, MHAR_FUGO, MUKE_FUGO, SIYO_KBN, SUR_FUGO, TANKA_FUGO, TANKA_UPD_FL, URIK_FUGO, ZAIK_FUGO, SIWAKE_FL, ZEIDEN_FL) VALUES
+    ('0001', '710', N'移動', '7', 0, 0, 0, 0, 0, 1, 1, 1, 0, 0, 0, 0, 0),
+    ('0001', '790', N'摘要', '7', 0, 0, 0, 0, 0, 1, 0, 0, 0, 0, 0, 0, 0);

@@ -7,10 +7,7 @@ using FarPoint.Win.Spread;
 using FarPoint.Win.Spread.CellType;
 using FarPoint.Win.Spread.Model;
 using GrapeCity.Win.Editors.Fields;
-using static MiteRio.FunctionPop;
-using static MiteRio.FunctionChk;
 using static MiteRio.FKDef;
-using static MiteRio.D41_DbKanrenForm;
 using MiteRio;
 
 namespace MiteRio

@@ -256,7 +256,7 @@ namespace MiteRio
                                 goto LABEL_ERR_CHECK_2;
                             }
                             // 在庫チェックを行う場合はDBからの読み込み
-                            else if (!FK01.gunyCHECK_ZAIKO.Equals(FKDef.genmCheck3Type.Invalid))
+                            else if (!FK01.gunyCHECK_ZAIKO.Equals(FKDef.genmCheck3Type.Nasi))
                             {
                                 // 入倉庫が指定されているか、倉庫移動の入庫行の場合
                                 if (!Strings.Trim(m_NyuSouko.SOUKO_CD).Equals("") | (this.cboSyoriKbn.SelectedIndex == 4 && m_NskNew.Bd[i].DENKU_CD == "711"))
