@@ -31,6 +31,13 @@ Public Module SpdComm
         UnEditable_NoSkip = 2
         ''' <summary>入力可・Enter で止まる</summary>
         Editable_NoSkip = 3
+        ''' <summary>
+        ''' The two bits by their other names, as the return-history dialog of D33 combines them
+        ''' (CInt(canEdit) * Locked Or CInt(Not skip) * Editable): Locked is the input bit and
+        ''' Editable the Enter-stop bit.
+        ''' </summary>
+        Locked = 1
+        Editable = 2
     End Enum
 
     Private Const C_STATE_EDITABLE As Integer = 1

@@ -759,3 +759,8 @@ INSERT INTO C03_SAIBAN (KAISYA_CD, DEN_BNR, KIKAN, SAIBANHOU, MIN_NO, MAX_NO, DA
 INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, GENKAKE_FL, KAIK_FUGO, KNG_FUGO, MHAR_FUGO, MUKE_FUGO, SIYO_KBN, SUR_FUGO, TANKA_FUGO, TANKA_UPD_FL, URIK_FUGO, ZAIK_FUGO, SIWAKE_FL, ZEIDEN_FL) VALUES
     ('0001', '710', N'移動', '7', 0, 0, 0, 0, 0, 1, 1, 1, 0, 0, 0, 0, 0),
     ('0001', '790', N'摘要', '7', 0, 0, 0, 0, 0, 1, 0, 0, 0, 0, 0, 0, 0);
+
+-- part 014 D33 仕入返却入力: the line kind of a return to the supplier, as the stock history of a
+-- purchase return writes it (R31, class 8, 830: the stock goes down)
+INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, GENKAKE_FL, KAIK_FUGO, KNG_FUGO, MHAR_FUGO, MUKE_FUGO, SIYO_KBN, SUR_FUGO, TANKA_FUGO, TANKA_UPD_FL, URIK_FUGO, ZAIK_FUGO, SIWAKE_FL, ZEIDEN_FL) VALUES
+    ('0001', '830', N'仕入返却', '8', 0, 0, 0, 0, 0, 1, 1, 0, 0, 0, -1, 0, 0);
