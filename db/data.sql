@@ -764,3 +764,23 @@ INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, GENKAKE_FL, KA
 -- purchase return writes it (R31, class 8, 830: the stock goes down)
 INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, GENKAKE_FL, KAIK_FUGO, KNG_FUGO, MHAR_FUGO, MUKE_FUGO, SIYO_KBN, SUR_FUGO, TANKA_FUGO, TANKA_UPD_FL, URIK_FUGO, ZAIK_FUGO, SIWAKE_FL, ZEIDEN_FL) VALUES
     ('0001', '830', N'仕入返却', '8', 0, 0, 0, 0, 0, 1, 1, 0, 0, 0, -1, 0, 0);
+
+-- part 064 D81 支払入力: the payment line kinds (class 3: 振込, 手数料, 現金, 小切手, 手形, 値引, 相殺),
+-- the company's bank account, and suppliers to pay: D81S01 (its own payee, fee borne by it, 90-day
+-- bills, offset against customer T1001), D81S02 (paid through D81S01), D81S03 (not in use),
+-- D81S04 (a cash supplier)
+INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, GENKAKE_FL, KAIK_FUGO, KNG_FUGO, MHAR_FUGO, MUKE_FUGO, SIYO_KBN, SUR_FUGO, TANKA_FUGO, TANKA_UPD_FL, URIK_FUGO, ZAIK_FUGO, SIWAKE_FL, ZEIDEN_FL) VALUES
+    ('0001', '310', N'振込', '3', 0, 1, 1, 0, 0, 1, 0, 0, 0, 0, 0, 0, 0),
+    ('0001', '311', N'振込手数料', '3', 0, 1, 1, 0, 0, 1, 0, 0, 0, 0, 0, 0, 0),
+    ('0001', '312', N'現金', '3', 0, 1, 1, 0, 0, 1, 0, 0, 0, 0, 0, 0, 0),
+    ('0001', '313', N'小切手', '3', 0, 1, 1, 0, 0, 1, 0, 0, 0, 0, 0, 0, 0),
+    ('0001', '314', N'手形', '3', 0, 1, 1, 0, 0, 1, 0, 0, 0, 0, 0, 0, 0),
+    ('0001', '317', N'値引', '3', 0, 1, 1, 0, 0, 1, 0, 0, 0, 0, 0, 0, 0),
+    ('0001', '318', N'相殺', '3', 0, 1, 1, 0, 0, 1, 0, 0, 0, 0, 0, 0, 0);
+INSERT INTO M24_KOZA (KAISYA_CD, KOZA_CD, BANK_CD, BANK_KM, KOZA_NM, KOZA_NO, KOZA_SYU, SITEN_CD, SITEN_KM, SIYO_KBN) VALUES
+    ('0001', '0000001', '0001', N'ﾐｽﾞﾎ', N'みずほ銀行本店', '1234567', 2, '100', N'ﾎﾝﾃﾝ', 1);
+INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, SIME_TYPE, SIME_YMD1, GENKAKE_FL, TESUURYO_FL, TEGATA_SITE, KOZA_CD, SOUSAI_TOKSK_CD, SIYO_KBN, INPMAN) VALUES
+    ('0001', 'D81S01', N'支払テスト工業株式会社', N'支払テスト工業', 'D81S01', 0, 31, 1, 1, 90, '0000001', 'T1001', 1, '9999'),
+    ('0001', 'D81S02', N'支払テスト支店', N'支払テスト支店', 'D81S01', 0, 31, 1, 0, 0, '', '', 1, '9999'),
+    ('0001', 'D81S03', N'取引停止商会', N'取引停止商会', 'D81S03', 0, 31, 1, 0, 0, '', '', 0, '9999'),
+    ('0001', 'D81S04', N'現金仕入商店', N'現金仕入商店', 'D81S04', 0, 31, 2, 0, 0, '', '', 1, '9999');

@@ -857,7 +857,7 @@ namespace MiteRio
             }
             m_curEditor.Tag = PI_Col;
             Rectangle r = SpdComm.GetCellRectangle(ref spd1, ref sheet, PI_Row, PI_Col);
-            m_curEditor.SetBounds(spd1.Left + r.Left + 1, spd1.Top + r.Top + 1, Math.Max(20, r.Width - 2), Math.Max(16, r.Height - 2));
+            m_curEditor.SetBounds(r.Left + 1, r.Top + 1, Math.Max(20, r.Width - 2), Math.Max(16, r.Height - 2));
             if (m_curEditor is TextBox) ((TextBox)m_curEditor).Modified = false;
             m_curEditor.Show();
             m_curEditor.BringToFront();

@@ -430,7 +430,7 @@ namespace MiteRio
 					txtSirskCd.Modified = false;
 					lblSirskNm.Text = Strings.Trim(m_Sirsk.NM1) + " " + Strings.Trim(m_Sirsk.NM2);
 
-					if ((m_Sirsk.SIYO_KBN == FKDef.genmSiyoKbn.NoUse)) {
+					if ((m_Sirsk.SIYO_KBN == FKDef.genmSiyoKbn.SiyoOff)) {
 						MessageBox.Show("入力された支払先は使用区分が「使用しない」に設定されているため、新規伝票を作成できません。" + "\r\n新規伝票を作成するには、仕入先登録で使用区分を変更して下さい。", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
 						return result;
 					}
