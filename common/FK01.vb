@@ -146,7 +146,7 @@ Partial Public Module FK01
     Public gcolorLightBlue As Color = Color.FromArgb(204, 236, 255)
     Public gcolorLabelBack As Color = Color.FromArgb(40, 74, 102)
     Public gcolorLabelFore As Color = Color.White
-    Public gcolorButtonBack As Color = SystemColors.Control
+    Public gcolorButtonBack As Color = Color.FromArgb(51, 153, 153)
 
     ''' <summary>コード入力欄の書式（InputMan の Format 文字列と IME）</summary>
     Public Structure gtypEditerCharSet

@@ -429,6 +429,34 @@ Public Class FRM_COM01_001
         End If
         PlaceTitleMenu()
         MyBase.OnLoad(e)
+        If m_inCreateHandle AndAlso Not Me.Enabled Then
+            m_disabledInLoad = True
+            Me.Enabled = True
+        End If
+    End Sub
+
+    ''' <summary>True while CreateHandle runs: Mono raises Load inside it (the window is shown as it is made).</summary>
+    Private m_inCreateHandle As Boolean
+    ''' <summary>Load disabled the form while CreateHandle ran (a screen that waits for its first read).</summary>
+    Private m_disabledInLoad As Boolean
+
+    ''' <summary>
+    ''' Mono gives the window the form's Enabled state at the end of CreateHandle, after Load, and never
+    ''' passes a later change of Enabled on to the window of a main form (Application.Run): a screen that
+    ''' disables itself in Load until a background read ends would take no input ever after. So the
+    ''' window is made enabled, and the form is disabled again as Load left it.
+    ''' </summary>
+    Protected Overrides Sub CreateHandle()
+        m_inCreateHandle = True
+        Try
+            MyBase.CreateHandle()
+        Finally
+            m_inCreateHandle = False
+        End Try
+        If m_disabledInLoad Then
+            m_disabledInLoad = False
+            Me.Enabled = False
+        End If
     End Sub
 
     ''' <summary>タイトルメニューはタイトルの右に置く</summary>

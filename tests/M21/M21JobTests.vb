@@ -22,6 +22,15 @@ Namespace M21
             Public ReadOnly Form As AuxClassificationForm
 
             Public Sub New()
+                Prepare()
+                Form = New AuxClassificationForm()
+                Form.Show()
+                Ui.Pump(Function() Form.Visible AndAlso Form.IsHandleCreated, 10000, "the screen to show")
+                WaitIdle()
+            End Sub
+
+            ''' <summary>FK01 as the start leaves it; the tests' own codes (9x) removed.</summary>
+            Public Shared Sub Prepare()
                 If s_work Is Nothing Then
                     s_work = Path.Combine(Path.GetTempPath(), "MiteRio.Tests.M21." & Process.GetCurrentProcess().Id)
                     Directory.CreateDirectory(s_work)
@@ -33,10 +42,6 @@ Namespace M21
                 FK01.gstrPgNm = "補助分類登録"
                 TestEnv.Exec("DELETE FROM M21_TANI WHERE KAISYA_CD = @p0 AND TANI_CD LIKE '9%'", TestEnv.KaiCd)
                 TestEnv.Exec("DELETE FROM M31_TOKSK_BNR WHERE KAISYA_CD = @p0 AND TOKSK_BNR_CD LIKE '9%'", TestEnv.KaiCd)
-                Form = New AuxClassificationForm()
-                Form.Show()
-                Ui.Pump(Function() Form.Visible AndAlso Form.IsHandleCreated, 10000, "the screen to show")
-                WaitIdle()
             End Sub
 
             Public Sub WaitIdle()
@@ -113,6 +118,37 @@ Namespace M21
         <Fact>
         Public Sub Start_FromTheMenusCommandLine_ShowsTheScreen()
             ProgramStart.AssertShows("M21", "TM21")
+        End Sub
+
+        ''' <summary>
+        ''' Started as MDL_M21_Main starts it, the main form of Application.Run (Mono marks that with
+        ''' the form's context before it shows it; a second message loop would end the tests' own),
+        ''' the screen disables itself in Load until its first list is read; once read, its window
+        ''' must take clicks and keys again (Mono's window state, which its X11 driver checks before
+        ''' it delivers them).
+        ''' </summary>
+        <Fact>
+        Public Sub Start_AsTheMainForm_TakesInputOnceTheFirstListIsRead()
+            Ui.Run(Sub()
+                       Using d As New ModalDriver
+                           Screen.Prepare()
+                           Dim f As New AuxClassificationForm()
+                           Dim ctx As Reflection.FieldInfo = GetType(Form).GetField("context", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                           ctx.SetValue(f, New ApplicationContext())
+                           Try
+                               f.Show()
+                               Ui.Pump(Function() f.Visible AndAlso f.Enabled AndAlso Not Ui.Member(Of System.ComponentModel.BackgroundWorker)(f, "bgWorkerHyoji").IsBusy, 20000, "the first list")
+                               Dim xplat As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUI")
+                               Dim takesInput As Boolean = CBool(xplat.GetMethod("IsEnabled", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).Invoke(Nothing, New Object() {f.Handle}))
+                               Assert.True(takesInput, "the screen's window takes no input after its first list is read")
+                           Finally
+                               ctx.SetValue(f, Nothing)
+                               f.Close()
+                               f.Dispose()
+                               TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TM21'", TestEnv.KaiCd)
+                           End Try
+                       End Using
+                   End Sub)
         End Sub
 
         <Fact>
