@@ -4,6 +4,8 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
+# The screens' fonts (tools/fonts.conf), as start.sh runs the programs.
+export FONTCONFIG_FILE="$PWD/tools/fonts.conf"
 dotnet build MiteRio.sln -nologo -v:q -clp:ErrorsOnly
 bash tools/db.sh reset
 bash tools/printer.sh

@@ -8,6 +8,8 @@ cd "$(dirname "$0")"
 bash tools/db.sh
 source tools/printer.sh
 export MONO_IOMAP=all
+# The screens' fonts (tools/fonts.conf): without them every screen is scaled past its window.
+export FONTCONFIG_FILE="$PWD/tools/fonts.conf"
 cd bin
 run=(mono FkHb_C00.exe 0001 9999 T01 PC01)
 if [ -z "${DISPLAY:-}" ]; then run=(xvfb-run -a -s "-screen 0 1280x1024x24" "${run[@]}"); fi

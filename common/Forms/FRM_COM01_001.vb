@@ -351,7 +351,9 @@ Public Class FRM_COM01_001
 
     ''' <summary>
     ''' The function-key band spreads its eight buttons (and their key labels) evenly over its
-    ''' width, so they fit whatever the form's width and font scaling are; tops and heights stay.
+    ''' width, so they fit whatever the form's width and font scaling are. A button or key label
+    ''' lower than its caption's line grows to it (Mono draws no caption that does not fit whole),
+    ''' and the key labels sit under the buttons inside the band.
     ''' </summary>
     Private Sub pnlFoot_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles pnlFoot.Resize
         LayoutFuncButtons()
@@ -368,8 +370,12 @@ Public Class FRM_COM01_001
         For i As Integer = 0 To btns.Length - 1
             Dim x As Integer = C_BTN_LEFT + CInt(Math.Round(i * pitch))
             Dim w As Integer = CInt(Math.Round((i + 1) * pitch)) - CInt(Math.Round(i * pitch)) - GAP
-            If btns(i) IsNot Nothing Then btns(i).SetBounds(x, 0, w, 0, BoundsSpecified.X Or BoundsSpecified.Width)
-            If lbls(i) IsNot Nothing Then lbls(i).SetBounds(x, 0, w, 0, BoundsSpecified.X Or BoundsSpecified.Width)
+            If btns(i) Is Nothing OrElse lbls(i) Is Nothing Then Continue For
+            Dim bh As Integer = Math.Max(btns(i).Height, TextRenderer.MeasureText("更新", btns(i).Font).Height + 8)
+            Dim lh As Integer = Math.Max(lbls(i).Height, TextRenderer.MeasureText("F12", lbls(i).Font).Height)
+            Dim ly As Integer = Math.Min(btns(i).Top + bh + 1, pnlFoot.ClientSize.Height - lh)
+            btns(i).SetBounds(x, btns(i).Top, w, Math.Min(bh, ly - 1 - btns(i).Top))
+            lbls(i).SetBounds(x, ly, w, lh)
         Next
     End Sub
 
@@ -428,6 +434,8 @@ Public Class FRM_COM01_001
             Me.Text = Trim(lblFrmTitle.Text & "    " & FK01.gstrFormCaption)
         End If
         PlaceTitleMenu()
+        ' The derived designer's scaling has run by now (it may not resize the band).
+        LayoutFuncButtons()
         MyBase.OnLoad(e)
         If m_inCreateHandle AndAlso Not Me.Enabled Then
             m_disabledInLoad = True
