@@ -2349,6 +2349,10 @@ Partial Public Class BarcodePrintForm
     End Sub
 
     Private Sub radTaisyo_Hin_CheckedChanged(sender As Object, e As EventArgs) Handles radTaisyo_Hin.CheckedChanged, radTaisyo_Toksk.CheckedChanged, radTaisyo_Sirsk.CheckedChanged
+        ' The designer checks 得意先 inside InitializeComponent, before Load keeps the groups'
+        ' heights that this layout needs: laid out then (Mono lays out while it scales the form),
+        ' 得意先's group kept a height of 0. Load checks 商品 once the heights are kept.
+        If m_pnlHin_Height = 0 Then Exit Sub
         Select Case True
             Case radTaisyo_Hin.Checked
                 grpSirsk.Visible = False
