@@ -365,7 +365,13 @@ Public Class FRM_COM01_001
         Dim btns() As Button = FuncButtons()
         Dim lbls() As Label = FuncLabels()
         Const GAP As Integer = 3
-        Dim pitch As Double = (pnlFoot.ClientSize.Width - 2 * C_BTN_LEFT + GAP) / btns.Length
+        ' A derived screen's own control in the right half of the band (the slip's registration
+        ' info ...) keeps its place: the buttons end before it.
+        Dim right As Integer = pnlFoot.ClientSize.Width - C_BTN_LEFT
+        For Each c As Control In pnlFoot.Controls
+            If c.Visible AndAlso Array.IndexOf(btns, c) < 0 AndAlso Array.IndexOf(lbls, c) < 0 AndAlso c.Left > pnlFoot.ClientSize.Width \ 2 Then right = Math.Min(right, c.Left - GAP)
+        Next
+        Dim pitch As Double = (right - C_BTN_LEFT + GAP) / btns.Length
         If pitch < 20 Then Exit Sub
         For i As Integer = 0 To btns.Length - 1
             Dim x As Integer = C_BTN_LEFT + CInt(Math.Round(i * pitch))
