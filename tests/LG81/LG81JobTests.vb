@@ -113,6 +113,22 @@ Namespace LG81
         End Sub
 
         <Fact>
+        Public Sub Customers_TheirGroupShows_AndARangeNarrowsTheList()
+            Ui.Run(Sub()
+                       Using s As New Screen
+                           s.Check("radTaisyo_Toksk")
+                           Dim grp As Control = s.Ctl(Of Control)("grpToksk")
+                           Assert.True(grp.Visible AndAlso grp.Height >= s.Ctl(Of Control)("txtTok_TokskCdFr").Bottom, "the customers' condition group does not show")
+                           s.Ctl(Of Control)("txtTok_TokskCdFr").Text = "D11001"
+                           s.Ctl(Of Control)("txtTok_TokskCdTo").Text = "D13001"
+                           s.Search()
+                           s.Driver.Check()
+                           Assert.Equal("D11001 D11002 D13001", s.Codes())
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub FreeCodes_SerialNumbers_QrLabels()
             Ui.Run(Sub()
                        Using s As New Screen
