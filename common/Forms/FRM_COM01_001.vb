@@ -351,7 +351,9 @@ Public Class FRM_COM01_001
 
     ''' <summary>
     ''' The function-key band spreads its eight buttons (and their key labels) evenly over its
-    ''' width, so they fit whatever the form's width and font scaling are; tops and heights stay.
+    ''' width, so they fit whatever the form's width and font scaling are. A button or key label
+    ''' lower than its caption's line grows to it (Mono draws no caption that does not fit whole),
+    ''' and the key labels sit under the buttons inside the band.
     ''' </summary>
     Private Sub pnlFoot_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles pnlFoot.Resize
         LayoutFuncButtons()
@@ -363,13 +365,23 @@ Public Class FRM_COM01_001
         Dim btns() As Button = FuncButtons()
         Dim lbls() As Label = FuncLabels()
         Const GAP As Integer = 3
-        Dim pitch As Double = (pnlFoot.ClientSize.Width - 2 * C_BTN_LEFT + GAP) / btns.Length
+        ' A derived screen's own control in the right half of the band (the slip's registration
+        ' info ...) keeps its place: the buttons end before it.
+        Dim right As Integer = pnlFoot.ClientSize.Width - C_BTN_LEFT
+        For Each c As Control In pnlFoot.Controls
+            If c.Visible AndAlso Array.IndexOf(btns, c) < 0 AndAlso Array.IndexOf(lbls, c) < 0 AndAlso c.Left > pnlFoot.ClientSize.Width \ 2 Then right = Math.Min(right, c.Left - GAP)
+        Next
+        Dim pitch As Double = (right - C_BTN_LEFT + GAP) / btns.Length
         If pitch < 20 Then Exit Sub
         For i As Integer = 0 To btns.Length - 1
             Dim x As Integer = C_BTN_LEFT + CInt(Math.Round(i * pitch))
             Dim w As Integer = CInt(Math.Round((i + 1) * pitch)) - CInt(Math.Round(i * pitch)) - GAP
-            If btns(i) IsNot Nothing Then btns(i).SetBounds(x, 0, w, 0, BoundsSpecified.X Or BoundsSpecified.Width)
-            If lbls(i) IsNot Nothing Then lbls(i).SetBounds(x, 0, w, 0, BoundsSpecified.X Or BoundsSpecified.Width)
+            If btns(i) Is Nothing OrElse lbls(i) Is Nothing Then Continue For
+            Dim bh As Integer = Math.Max(btns(i).Height, TextRenderer.MeasureText("更新", btns(i).Font).Height + 8)
+            Dim lh As Integer = Math.Max(lbls(i).Height, TextRenderer.MeasureText("F12", lbls(i).Font).Height)
+            Dim ly As Integer = Math.Min(btns(i).Top + bh + 1, pnlFoot.ClientSize.Height - lh)
+            btns(i).SetBounds(x, btns(i).Top, w, Math.Min(bh, ly - 1 - btns(i).Top))
+            lbls(i).SetBounds(x, ly, w, lh)
         Next
     End Sub
 
@@ -428,7 +440,37 @@ Public Class FRM_COM01_001
             Me.Text = Trim(lblFrmTitle.Text & "    " & FK01.gstrFormCaption)
         End If
         PlaceTitleMenu()
+        ' The derived designer's scaling has run by now (it may not resize the band).
+        LayoutFuncButtons()
         MyBase.OnLoad(e)
+        If m_inCreateHandle AndAlso Not Me.Enabled Then
+            m_disabledInLoad = True
+            Me.Enabled = True
+        End If
+    End Sub
+
+    ''' <summary>True while CreateHandle runs: Mono raises Load inside it (the window is shown as it is made).</summary>
+    Private m_inCreateHandle As Boolean
+    ''' <summary>Load disabled the form while CreateHandle ran (a screen that waits for its first read).</summary>
+    Private m_disabledInLoad As Boolean
+
+    ''' <summary>
+    ''' Mono gives the window the form's Enabled state at the end of CreateHandle, after Load, and never
+    ''' passes a later change of Enabled on to the window of a main form (Application.Run): a screen that
+    ''' disables itself in Load until a background read ends would take no input ever after. So the
+    ''' window is made enabled, and the form is disabled again as Load left it.
+    ''' </summary>
+    Protected Overrides Sub CreateHandle()
+        m_inCreateHandle = True
+        Try
+            MyBase.CreateHandle()
+        Finally
+            m_inCreateHandle = False
+        End Try
+        If m_disabledInLoad Then
+            m_disabledInLoad = False
+            Me.Enabled = False
+        End If
     End Sub
 
     ''' <summary>タイトルメニューはタイトルの右に置く</summary>
