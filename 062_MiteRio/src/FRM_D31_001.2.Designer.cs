@@ -67,9 +67,9 @@ namespace MiteRio
                 m_Target.TAX_PROC_FL = m_Sirsk.TAX_PROC_FL;
                 m_FK08SirTnkArg.SIRSK_CD = m_Sirsk.CD;
                 m_FK08SirTnkArg.TKA_SYURUI = m_Sirsk.TKA_SYURUI;
-                m_FK08SirTnkArg.TKA_KAKE_RATE = m_Sirsk.TKA_KAKE_RATE;
+                m_FK08SirTnkArg.TKA_KAKE_RATE = (int)m_Sirsk.TKA_KAKE_RATE;
                 m_FK08SirTnkArg.TKA_SYURUI_RENT = m_Sirsk.TKA_SYURUI_RENT;
-                m_FK08SirTnkArg.TKA_KAKE_RATE_RENT = m_Sirsk.TKA_KAKE_RATE_RENT;
+                m_FK08SirTnkArg.TKA_KAKE_RATE_RENT = (int)m_Sirsk.TKA_KAKE_RATE_RENT;
                 if (m_Target.TAX_PROC_FL == FKDef.genmTaxProcFl.DenUti)
                 {
                     m_FK08SirTnkArg.ZeiType = FK08.FK08ZeiType.Komi;

@@ -140,9 +140,9 @@ namespace MiteRio
                     // DenUti and tax-exclusive for every other tax mode.
                     m_FK08SirTnkArg.SIRSK_CD = m_Sirsk.CD;
                     m_FK08SirTnkArg.TKA_SYURUI = m_Sirsk.TKA_SYURUI;
-                    m_FK08SirTnkArg.TKA_KAKE_RATE = m_Sirsk.TKA_KAKE_RATE;
+                    m_FK08SirTnkArg.TKA_KAKE_RATE = (int)m_Sirsk.TKA_KAKE_RATE;
                     m_FK08SirTnkArg.TKA_SYURUI_RENT = m_Sirsk.TKA_SYURUI_RENT;
-                    m_FK08SirTnkArg.TKA_KAKE_RATE_RENT = m_Sirsk.TKA_KAKE_RATE_RENT;
+                    m_FK08SirTnkArg.TKA_KAKE_RATE_RENT = (int)m_Sirsk.TKA_KAKE_RATE_RENT;
                     m_FK08SirTnkArg.ZeiType = ((m_Target.TAX_PROC_FL != FKDef.genmTaxProcFl.DenUti) ? FK08.FK08ZeiType.Nuki : FK08.FK08ZeiType.Komi);
                     m_FK08SirTnkArg.TAX_HSU_FL = m_Sirsk.TAX_HSU_FL;
                     m_FK08SirTnkArg.KNG_HSU_FL = m_Sirsk.KNG_HSU_FL;
@@ -276,9 +276,9 @@ namespace MiteRio
                     }
                     m_FK08SirTnkArg.SIRSK_CD = m_Sirsk.CD;
                     m_FK08SirTnkArg.TKA_SYURUI = m_Sirsk.TKA_SYURUI;
-                    m_FK08SirTnkArg.TKA_KAKE_RATE = m_Sirsk.TKA_KAKE_RATE;
+                    m_FK08SirTnkArg.TKA_KAKE_RATE = (int)m_Sirsk.TKA_KAKE_RATE;
                     m_FK08SirTnkArg.TKA_SYURUI_RENT = m_Sirsk.TKA_SYURUI_RENT;
-                    m_FK08SirTnkArg.TKA_KAKE_RATE_RENT = m_Sirsk.TKA_KAKE_RATE_RENT;
+                    m_FK08SirTnkArg.TKA_KAKE_RATE_RENT = (int)m_Sirsk.TKA_KAKE_RATE_RENT;
                     m_FK08SirTnkArg.ZeiType = ((m_Target.TAX_PROC_FL != FKDef.genmTaxProcFl.DenUti) ? FK08.FK08ZeiType.Nuki : FK08.FK08ZeiType.Komi);
                     m_FK08SirTnkArg.TAX_HSU_FL = m_Sirsk.TAX_HSU_FL;
                     m_FK08SirTnkArg.KNG_HSU_FL = m_Sirsk.KNG_HSU_FL;

@@ -4,7 +4,7 @@ using System;
 using System.Diagnostics;
 using System.Reflection;
 using System.Windows.Forms;
-using FK14 = MDL_FK14;
+using FK14 = MiteRio.MDL_FK14;
 
 namespace MiteRio
 {

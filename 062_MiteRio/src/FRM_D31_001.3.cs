@@ -95,7 +95,7 @@ namespace MiteRio
                 // ----------
                 // 参照データ
                 // ----------
-                PO_SirData.UDATA_NO = PI_UriData.DATA_NO; // 売上データNo
+                PO_SirData.URI_DATA_NO = PI_UriData.DATA_NO; // 売上データNo
                 PO_SirData.URI_CNTER = PI_UriData.CNTER; // 計算機No（売上時）
 
 
@@ -290,8 +290,8 @@ namespace MiteRio
 
 
                         // （仕入データ明細）.売上データNo＝売上データヘッダ.データNo
-                        udeSirData_Bd.UDATA_NO = PI_UriData.DATA_NO;
-                        udeSirData_Bd.UMEI_SEQ = PI_UriData.Bd[i].MEI_SEQ;      // （仕入データ明細）.売上明細SEQ
+                        udeSirData_Bd.URI_DATA_NO = PI_UriData.DATA_NO;
+                        udeSirData_Bd.URI_MEI_SEQ = PI_UriData.Bd[i].MEI_SEQ;      // （仕入データ明細）.売上明細SEQ
 
                         udeSirData_Bd.JDATA_NO = PI_UriData.Bd[i].JDATA_NO;     // （仕入データ明細）.受注データNo
                         udeSirData_Bd.JYU_NO = PI_UriData.Bd[i].JYU_NO;     // （仕入データ明細）.受注番号

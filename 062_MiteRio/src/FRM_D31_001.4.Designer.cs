@@ -280,19 +280,19 @@ namespace MiteRio
 
 
                         oSheet = spd1_Main;
-                        bSUR_G_0_ok = SpdComm.GetCellState_Editable(ref oSheet, w + m_SpdInfo.Fld[(int)CLS_D31_Sir.spdCol.Col_SURYO].Dan, m_SpdInfo.Fld[(int)CLS_D31_Sir.spdCol.Col_SURYO].Retu);
+                        bSUR_G_0_ok = SpdComm.GetCellState_Editable(ref oSheet, w + m_SpdInfo.Fld[(int)spdCol.Col_SURYO].Dan, m_SpdInfo.Fld[(int)spdCol.Col_SURYO].Retu);
                         spd1_Main = oSheet;
                         oSheet = spd1_Main;
-                        bTANKA_G_0_ok = SpdComm.GetCellState_Editable(ref oSheet, w + m_SpdInfo.Fld[(int)CLS_D31_Sir.spdCol.Col_TANKA].Dan, m_SpdInfo.Fld[(int)CLS_D31_Sir.spdCol.Col_TANKA].Retu);
+                        bTANKA_G_0_ok = SpdComm.GetCellState_Editable(ref oSheet, w + m_SpdInfo.Fld[(int)spdCol.Col_TANKA].Dan, m_SpdInfo.Fld[(int)spdCol.Col_TANKA].Retu);
                         spd1_Main = oSheet;
                         oSheet = spd1_Main;
-                        bKIN_G_0_ok = SpdComm.GetCellState_Editable(ref oSheet, w + m_SpdInfo.Fld[(int)CLS_D31_Sir.spdCol.Col_KIN].Dan, m_SpdInfo.Fld[(int)CLS_D31_Sir.spdCol.Col_KIN].Retu);
+                        bKIN_G_0_ok = SpdComm.GetCellState_Editable(ref oSheet, w + m_SpdInfo.Fld[(int)spdCol.Col_KIN].Dan, m_SpdInfo.Fld[(int)spdCol.Col_KIN].Retu);
                         spd1_Main = oSheet;
 
                         if (m_DenkuSir[x].GENKAKE_FL != 0 && m_DenkuSir[x].GENKAKE_FL != m_Target.GENKAKE_FL)
                         {
-                            PO_ErrRow = w + m_SpdInfo.Fld[(int)CLS_D31_Sir.spdCol.Col_DENKU].Dan;
-                            PO_ErrCol = m_SpdInfo.Fld[(int)CLS_D31_Sir.spdCol.Col_DENKU].Retu;
+                            PO_ErrRow = w + m_SpdInfo.Fld[(int)spdCol.Col_DENKU].Dan;
+                            PO_ErrCol = m_SpdInfo.Fld[(int)spdCol.Col_DENKU].Retu;
                             PO_ErrMsg = "この伝票の現掛区分では、伝区に「" + m_DenkuSir[x].DENKU_RM + "」を指定することはできません。";
                             return functionReturnValue;
                         }
@@ -378,8 +378,8 @@ namespace MiteRio
 
                                 if (decimal.Compare(m_SirNew.Bd[intLine].SUR, m_SirNew.Bd[intLine].HENK_SUR_Total) < 0)
                                 {
-                                    PO_ErrRow = w + m_SpdInfo.Fld[(int)CLS_D31_Sir.spdCol.Col_SURYO].Dan;
-                                    PO_ErrCol = m_SpdInfo.Fld[(int)CLS_D31_Sir.spdCol.Col_SURYO].Retu;
+                                    PO_ErrRow = w + m_SpdInfo.Fld[(int)spdCol.Col_SURYO].Dan;
+                                    PO_ErrCol = m_SpdInfo.Fld[(int)spdCol.Col_SURYO].Retu;
                                     PO_ErrMsg = "仕入数量が返却済数量より少なくなっています。";
                                     return functionReturnValue;
                                 }
@@ -389,8 +389,8 @@ namespace MiteRio
                                 {
                                     if (string.CompareOrdinal(m_SirNew.Bd[intLine].MEI_END_YMD, txtStartYmd.Text) < 0)
                                     {
-                                        PO_ErrRow = w + m_SpdInfo.Fld[(int)CLS_D31_Sir.spdCol.Col_MEI_END_YMD].Dan;
-                                        PO_ErrCol = m_SpdInfo.Fld[(int)CLS_D31_Sir.spdCol.Col_MEI_END_YMD].Retu;
+                                        PO_ErrRow = w + m_SpdInfo.Fld[(int)spdCol.Col_MEI_END_YMD].Dan;
+                                        PO_ErrCol = m_SpdInfo.Fld[(int)spdCol.Col_MEI_END_YMD].Retu;
                                         PO_ErrMsg = "明細終了日には開始日以降の日付を入力して下さい。";
                                         return functionReturnValue;
                                     }
@@ -443,8 +443,8 @@ namespace MiteRio
 
                             if (string.CompareOrdinal(txtDenYmd.Text, sENG_YMD) < 0)
                             {
-                                PO_ErrRow = w + m_SpdInfo.Fld[(int)CLS_D31_Sir.spdCol.Col_KAZEI].Dan;
-                                PO_ErrCol = m_SpdInfo.Fld[(int)CLS_D31_Sir.spdCol.Col_KAZEI].Retu;
+                                PO_ErrRow = w + m_SpdInfo.Fld[(int)spdCol.Col_KAZEI].Dan;
+                                PO_ErrCol = m_SpdInfo.Fld[(int)spdCol.Col_KAZEI].Retu;
                                 PO_ErrMsg = "指定した税区分の" + "施工日(" + Com06.Com06_DayFmt(sENG_YMD) + ")より仕入日が古い日付になっているため、登録できません。";
                                 return functionReturnValue;
                             }
@@ -453,8 +453,8 @@ namespace MiteRio
                             {
                                 if (m_SirNew.Bd[intLine].ZEIRIT != 0)
                                 {
-                                    PO_ErrRow = w + m_SpdInfo.Fld[(int)CLS_D31_Sir.spdCol.Col_KAZEI].Dan;
-                                    PO_ErrCol = m_SpdInfo.Fld[(int)CLS_D31_Sir.spdCol.Col_KAZEI].Retu;
+                                    PO_ErrRow = w + m_SpdInfo.Fld[(int)spdCol.Col_KAZEI].Dan;
+                                    PO_ErrCol = m_SpdInfo.Fld[(int)spdCol.Col_KAZEI].Retu;
                                     PO_ErrMsg = "税処理区分が「税計算なし」の場合は課税対象の税区分を登録できません。";
                                     return functionReturnValue;
                                 }
@@ -474,8 +474,8 @@ namespace MiteRio
                                 case "121":
                                 case "131":
                                     {
-                                        PO_ErrRow = w + m_SpdInfo.Fld[(int)CLS_D31_Sir.spdCol.Col_SOUKO].Dan;
-                                        PO_ErrCol = m_SpdInfo.Fld[(int)CLS_D31_Sir.spdCol.Col_SOUKO].Retu;
+                                        PO_ErrRow = w + m_SpdInfo.Fld[(int)spdCol.Col_SOUKO].Dan;
+                                        PO_ErrCol = m_SpdInfo.Fld[(int)spdCol.Col_SOUKO].Retu;
                                         PO_ErrMsg = "倉庫を入力して下さい。（在庫管理しない商品でも指定してください）";
                                         return functionReturnValue;
                                     }
@@ -670,8 +670,8 @@ namespace MiteRio
 
                             if ((bMsgChk))
                             {
-                                PO_ErrRow = w + m_SpdInfo.Fld[(int)CLS_D31_Sir.spdCol.Col_DENKU].Dan;
-                                PO_ErrCol = m_SpdInfo.Fld[(int)CLS_D31_Sir.spdCol.Col_DENKU].Retu;
+                                PO_ErrRow = w + m_SpdInfo.Fld[(int)spdCol.Col_DENKU].Dan;
+                                PO_ErrCol = m_SpdInfo.Fld[(int)spdCol.Col_DENKU].Retu;
 
                                 this.Enabled = true;
                                 HideEditor(false);
@@ -714,13 +714,13 @@ namespace MiteRio
                                         // エディットモードでのスクロールを避けるためにSurフィールドにカーソルを合わせる
                                         if ((decimal.Compare(m_SirNew.Bd[intLine].SUR, 0) == 0))
                                         {
-                                            PO_ErrRow = w + m_SpdInfo.Fld[(int)CLS_D31_Sir.spdCol.Col_SURYO].Dan;
-                                            PO_ErrCol = m_SpdInfo.Fld[(int)CLS_D31_Sir.spdCol.Col_SURYO].Retu;
+                                            PO_ErrRow = w + m_SpdInfo.Fld[(int)spdCol.Col_SURYO].Dan;
+                                            PO_ErrCol = m_SpdInfo.Fld[(int)spdCol.Col_SURYO].Retu;
                                         }
                                         else
                                         {
-                                            PO_ErrRow = w + m_SpdInfo.Fld[(int)CLS_D31_Sir.spdCol.Col_TANKA].Dan;
-                                            PO_ErrCol = m_SpdInfo.Fld[(int)CLS_D31_Sir.spdCol.Col_TANKA].Retu;
+                                            PO_ErrRow = w + m_SpdInfo.Fld[(int)spdCol.Col_TANKA].Dan;
+                                            PO_ErrCol = m_SpdInfo.Fld[(int)spdCol.Col_TANKA].Retu;
                                         }
 
                                         this.Enabled = true;
@@ -807,8 +807,8 @@ namespace MiteRio
                 // 最低限必要な明細が入力されているか
                 if (m_BdTotal.LineCnt == 0)
                 {
-                    PO_ErrRow = 0 + m_SpdInfo.Fld[(int)CLS_D31_Sir.spdCol.Col_SYOHIN].Dan;
-                    PO_ErrCol = m_SpdInfo.Fld[(int)CLS_D31_Sir.spdCol.Col_SYOHIN].Retu;
+                    PO_ErrRow = 0 + m_SpdInfo.Fld[(int)spdCol.Col_SYOHIN].Dan;
+                    PO_ErrCol = m_SpdInfo.Fld[(int)spdCol.Col_SYOHIN].Retu;
                     PO_ErrMsg = "明細を1行以上入力して下さい。";
                     if (m_Mode != MyMode.Add_2)
                     {
@@ -820,8 +820,8 @@ namespace MiteRio
                 // 上限値を超えていないか
                 if (m_BdTotal.LineCnt > 255)
                 {
-                    PO_ErrRow = (m_SirNew.Bd.Count - 1) * m_SpdInfo.DanSuu + m_SpdInfo.Fld[(int)CLS_D31_Sir.spdCol.Col_DENKU].Dan;
-                    PO_ErrCol = m_SpdInfo.Fld[(int)CLS_D31_Sir.spdCol.Col_DENKU].Retu;
+                    PO_ErrRow = (m_SirNew.Bd.Count - 1) * m_SpdInfo.DanSuu + m_SpdInfo.Fld[(int)spdCol.Col_DENKU].Dan;
+                    PO_ErrCol = m_SpdInfo.Fld[(int)spdCol.Col_DENKU].Retu;
                     PO_ErrMsg = "明細が" + Conversions.ToString(255) + "行を超えています。";
                     return functionReturnValue;
                 }

@@ -2,7 +2,6 @@ using System;
 using System.Data.OleDb;
 using System.Diagnostics;
 using System.Windows.Forms;
-using Lornefen;
 using Microsoft.VisualBasic;
 using Microsoft.VisualBasic.CompilerServices;
 

@@ -23,7 +23,7 @@ public partial class FRM_D31_001 : FRM_COM01_001
 		switch (taskType)
 		{
 		case bgKousinType.DataInsert:
-			ret = m_clsSir.InsertOneDenpyo(ref m_SirNew, m_BgKousin.MntYmd, bTransaction: true, ref m_BgKousin.ErrMsg, ref m_BgKousin.SaiWrnMsg);
+			ret = m_clsSir.InsertOneDenpyo(ref m_SirNew, m_BgKousin.MntYmd, true, ref m_BgKousin.ErrMsg, ref m_BgKousin.SaiWrnMsg);
 			// InsertOneDenpyo returns 0 for success, -150 or -100 for a Warikomi result, and any
 			// other value counts as an error.
 			if (ret == -150 || ret == -100)
@@ -51,7 +51,7 @@ public partial class FRM_D31_001 : FRM_COM01_001
 			}
 			break;
 		case bgKousinType.DataInsert_DoujiSir:
-			ret = m_clsSir.InsertOneDenpyo(ref m_SirNew, m_BgKousin.MntYmd, bTransaction: true, ref m_BgKousin.ErrMsg, ref m_BgKousin.SaiWrnMsg);
+			ret = m_clsSir.InsertOneDenpyo(ref m_SirNew, m_BgKousin.MntYmd, true, ref m_BgKousin.ErrMsg, ref m_BgKousin.SaiWrnMsg);
 			if (ret == -150 || ret == -100)
 			{
 				m_BgKousin.Result = bgKousinResult.Warikomi;
@@ -73,7 +73,7 @@ public partial class FRM_D31_001 : FRM_COM01_001
 			}
 			break;
 		case bgKousinType.DataInsert_DoujiHtuSir:
-			ret = m_clsSir.InsertOneDenpyo(ref m_SirNew, m_BgKousin.MntYmd, bTransaction: true, ref m_BgKousin.ErrMsg, ref m_BgKousin.SaiWrnMsg);
+			ret = m_clsSir.InsertOneDenpyo(ref m_SirNew, m_BgKousin.MntYmd, true, ref m_BgKousin.ErrMsg, ref m_BgKousin.SaiWrnMsg);
 			if (ret == -150 || ret == -100)
 			{
 				m_BgKousin.Result = bgKousinResult.Warikomi;
@@ -93,7 +93,7 @@ public partial class FRM_D31_001 : FRM_COM01_001
 			}
 			break;
 		case bgKousinType.DataUpdate:
-			ret = m_clsSir.UpdateOneDenpyo(ref m_SirNew, m_BgKousin.MntYmd, bTransaction: true, ref m_BgKousin.ErrMsg);
+			ret = m_clsSir.UpdateOneDenpyo(ref m_SirNew, m_BgKousin.MntYmd, true, ref m_BgKousin.ErrMsg);
 			if (ret == -150 || ret == -100)
 			{
 				m_BgKousin.Result = bgKousinResult.Warikomi;
@@ -117,7 +117,7 @@ public partial class FRM_D31_001 : FRM_COM01_001
 			}
 			break;
 		case bgKousinType.DataUpdate_IkkatuZei:
-			ret = m_clsSir.UpdateOneDenpyo_IkkatuZei(ref m_SirNew, m_BgKousin.MntYmd, bTransaction: true, ref m_BgKousin.ErrMsg);
+			ret = m_clsSir.UpdateOneDenpyo_IkkatuZei(ref m_SirNew, m_BgKousin.MntYmd, true, ref m_BgKousin.ErrMsg);
 			if (ret == -150 || ret == -100)
 			{
 				m_BgKousin.Result = bgKousinResult.Warikomi;
@@ -140,7 +140,7 @@ public partial class FRM_D31_001 : FRM_COM01_001
 			}
 			break;
 		case bgKousinType.DataDelete:
-			ret = m_clsSir.DeleteOneDenpyo(ref m_SirOld, m_BgKousin.MntYmd, bTransaction: true, ref m_BgKousin.ErrMsg);
+			ret = m_clsSir.DeleteOneDenpyo(ref m_SirOld, m_BgKousin.MntYmd, true, ref m_BgKousin.ErrMsg);
 			if (ret == -150 || ret == -100)
 			{
 				m_BgKousin.Result = bgKousinResult.Warikomi;
@@ -163,7 +163,7 @@ public partial class FRM_D31_001 : FRM_COM01_001
 			}
 			break;
 		case bgKousinType.DataDelete_IkkatuZei:
-			ret = m_clsSir.DeleteOneDenpyo_IkkatuZei(ref m_SirOld, m_BgKousin.MntYmd, bTransaction: true, ref m_BgKousin.ErrMsg);
+			ret = m_clsSir.DeleteOneDenpyo_IkkatuZei(ref m_SirOld, m_BgKousin.MntYmd, true, ref m_BgKousin.ErrMsg);
 			if (ret == -150 || ret == -100)
 			{
 				m_BgKousin.Result = bgKousinResult.Warikomi;
@@ -297,7 +297,7 @@ public partial class FRM_D31_001 : FRM_COM01_001
 				// message and the immediate receipt slip are all skipped.
 				return;
 			}
-			if (m_DataNo != 0 && FK01.gunyCHECK_ZAIKO != FKDef.genmCHECK_ZAIKO.Non)
+			if (m_DataNo != 0 && FK01.gunyCHECK_ZAIKO != FKDef.genmCheck3Type.Nasi)
 			{
 				FRM_FK23 frmZaiko = new FRM_FK23("1", m_DataNo, txtHaitYmd.Text.Trim(), txtEndYmd.Text.Trim());
 				// The dialog's constructor can already set its DialogResult to Cancel. In that

@@ -316,6 +316,7 @@ Partial Public Class CLS_D31_Sir
         Public KousinSiji As enmKouSiji
 
         Public URI_MEI_SEQ As Integer     '紐付き売上明細行番号
+        Public URI_DATA_NO As Integer     '紐付き売上番号
 
         Public DENKU_RM As String
         Public SOUKO_RM As String
@@ -389,6 +390,7 @@ Partial Public Class CLS_D31_Sir
             Me.KousinSiji = enmKouSiji.Skip
 
             Me.URI_MEI_SEQ = 0
+            Me.URI_DATA_NO = 0
 
             Me.DENKU_RM = ""
             Me.SOUKO_RM = ""

@@ -669,6 +669,14 @@ namespace FarPoint.Win.Spread
             if (expand) GetChildView(row, 0);
         }
 
+        /// <summary>The child sheets made so far (those of the rows that were opened).</summary>
+        public System.Collections.ArrayList GetChildSheets()
+        {
+            var list = new System.Collections.ArrayList();
+            foreach (var v in ChildViews.Values) list.Add(v);
+            return list;
+        }
+
         /// <summary>The sheet of a row's child rows, made when first asked for.</summary>
         internal SheetView GetChildView(int row, int relationIndex)
         {
