@@ -350,7 +350,7 @@ namespace MiteRio
             txtDenNo = Put(pnlKey, new Ctl_GcColorText(), "txtDenNo", "", ref x, ref y, 90);
             txtHtuNo = Put(pnlKey, new Ctl_GcColorText(), "txtHtuNo", "発注No", ref x, ref y, 90);
             txtJyuNo = Put(pnlKey, new Ctl_GcColorText(), "txtJyuNo", "受注No", ref x, ref y, 90);
-            txtSirskCd = Put(pnlKey, new Ctl_GcCdBox { orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Sirsk }, "txtSirskCd", "仕入先", ref x, ref y, 80);
+            txtSirskCd = Put(pnlKey, new Ctl_GcCdBox { orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Sirsk, orgNeedValidCheck = false }, "txtSirskCd", "仕入先", ref x, ref y, 80);
             lblSirskNm = Put(pnlKey, new Label(), "lblSirskNm", "", ref x, ref y, 170);
             cboTaxProcFl = Put(pnlKey, new Ctl_GcColorCombo(), "cboTaxProcFl", "税処理区分", ref x, ref y, 100);
             foreach (string t in new[] { "支払時外税", "伝票外税", "伝票内税", "非課税" })
@@ -473,11 +473,14 @@ namespace MiteRio
                 if (SpdMakeNamedStyle(ref strErrMsg) != 0) return;
                 spd1_Main.ColumnCount = m_SpdInfo.ColCnt_All;
                 spd1_Main.RowCount = 0;
+                var heads = new string[m_SpdInfo.ColCnt_All];
                 for (int i = 0; i < m_SpdInfo.FldCnt_Dsp; i++)
                 {
-                    ref var f = ref m_SpdInfo.Fld[i];
-                    spd1_Main.ColumnHeader.Cells[0, f.Retu].Value = HeadText(i);
+                    string h = HeadText(i);
+                    int c = m_SpdInfo.Fld[i].Retu;
+                    if (h != "") heads[c] = heads[c] == null ? h : (m_SpdInfo.Fld[i].Dan == 0 ? h + "/" + heads[c] : heads[c] + "/" + h);
                 }
+                for (int c = 0; c < heads.Length; c++) spd1_Main.ColumnHeader.Cells[0, c].Value = heads[c] ?? "";
                 for (int c = m_SpdInfo.ColCnt_Dsp; c < m_SpdInfo.ColCnt_All; c++) spd1_Main.Columns[c].Visible = false;
                 if (SetShortcutsAll(ref strErrMsg) != 0) return;
                 if (DispSetting_By_DenpyoKinou(ref strErrMsg) != 0) return;
@@ -825,13 +828,27 @@ namespace MiteRio
             sir.TAN_CD = Strings.Trim(sir.TAN_CD) == "" ? FK01.gstrInpMan : sir.TAN_CD;
             sir.KEIJO_FL = FKDef.genmKeijoFl.Sumi;
             m_SirNew = sir;
-            m_SimeYmdChkArgs.Initialize();
-            m_SimeYmdChkArgs.SIME_TYPE = m_Sihsk.SIME_TYPE;
-            m_SimeYmdChkArgs.SIME_YMD[1] = Conversions.ToString(m_Sihsk.SIME_YMD1).PadLeft(2, '0');
+            SetSimeYmdChkArgs();
             DispDenpyo(m_SirNew);
             txtSimeYmd.Text = CalcSimeYmd(m_SirNew.DEN_YMD);
             SubChangeMode(PI_Mode);
             txtDenYmd.Focus();
+        }
+
+        // The payee's closing settings that the closing-date check reads.
+        private void SetSimeYmdChkArgs()
+        {
+            m_SimeYmdChkArgs.Initialize();
+            m_SimeYmdChkArgs.SIME_TYPE = m_Sihsk.SIME_TYPE;
+            m_SimeYmdChkArgs.KAISYU_CD[0] = Strings.Trim(m_Sihsk.KAISYU_CD_TUDO);
+            m_SimeYmdChkArgs.KAISYU_NM[0] = Strings.Trim(m_Sihsk.KAISYU_NM_TUDO);
+            m_SimeYmdChkArgs.SIME_YMD[1] = Conversions.ToString(m_Sihsk.SIME_YMD1).PadLeft(2, '0');
+            m_SimeYmdChkArgs.KAISYU_CD[1] = Strings.Trim(m_Sihsk.KAISYU_CD1);
+            m_SimeYmdChkArgs.KAISYU_NM[1] = Strings.Trim(m_Sihsk.KAISYU_NM1);
+            m_SimeYmdChkArgs.KET_MD[0] = Strings.Trim(m_Sihsk.CHUKET_MD);
+            m_SimeYmdChkArgs.KET_KAISYU_CD[0] = Strings.Trim(m_Sihsk.CHUKET_KAISYU_CD);
+            m_SimeYmdChkArgs.KET_MD[1] = Strings.Trim(m_Sihsk.HONKET_MD);
+            m_SimeYmdChkArgs.KET_KAISYU_CD[1] = Strings.Trim(m_Sihsk.HONKET_KAISYU_CD);
         }
 
         // The closing day of the payee for a slip date (month end when the master has 0 or 31).
@@ -869,9 +886,7 @@ namespace MiteRio
                 return -255;
             }
             SetSirTnkArg();
-            m_SimeYmdChkArgs.Initialize();
-            m_SimeYmdChkArgs.SIME_TYPE = m_Sihsk.SIME_TYPE;
-            m_SimeYmdChkArgs.SIME_YMD[1] = Conversions.ToString(m_Sihsk.SIME_YMD1).PadLeft(2, '0');
+            SetSimeYmdChkArgs();
             ResetKjnDate(m_SirOld.DEN_YMD, m_SirOld.START_YMD, m_SirOld.HAIT_YMD, false);
             txtDenNo.Text = Conversions.ToString(m_SirOld.DEN_NO);
             txtHtuNo.Text = Strings.Trim(m_SirOld.HTU_NO);
@@ -949,12 +964,12 @@ namespace MiteRio
             SpdComm.SetCellValue_String(ref sh, Row(PI_Top, F_HINSYU), Col(F_HINSYU), Strings.Trim(PI_Bd.HIN_SYU_CD), ref f);
             SpdComm.SetCellValue_String(ref sh, Row(PI_Top, F_HINSYU_RM), Col(F_HINSYU_RM), PI_Bd.HIN_SYU_RM ?? "", ref f);
             SpdComm.SetCellValue_Integer(ref sh, Row(PI_Top, F_HINSYU_BNR), Col(F_HINSYU_BNR), (int)PI_Bd.HIN_SYU_BNR, ref f);
-            SpdComm.SetCellValue_Decimal(ref sh, Row(PI_Top, F_SUR), Col(F_SUR), PI_Bd.SUR, ref f);
+            SpdComm.SetCellValue_Decimal(ref sh, Row(PI_Top, F_SUR), Col(F_SUR), PI_Bd.SUR / 1.000000000000000000000000000000000m, ref f);
             SpdComm.SetCellValue_String(ref sh, Row(PI_Top, F_TANI), Col(F_TANI), PI_Bd.TANI_NM ?? "", ref f);
             SpdComm.SetCellValue_String(ref sh, Row(PI_Top, F_MEI_END), Col(F_MEI_END), Strings.Trim(PI_Bd.MEI_END_YMD), ref f);
             SpdComm.SetCellValue_String(ref sh, Row(PI_Top, F_KIKAN), Col(F_KIKAN), PI_Bd.KIKAN ?? "", ref f);
-            SpdComm.SetCellValue_Decimal(ref sh, Row(PI_Top, F_TANKA), Col(F_TANKA), PI_Bd.TANKA, ref f);
-            SpdComm.SetCellValue_Decimal(ref sh, Row(PI_Top, F_KIN), Col(F_KIN), PI_Bd.KIN, ref f);
+            SpdComm.SetCellValue_Decimal(ref sh, Row(PI_Top, F_TANKA), Col(F_TANKA), PI_Bd.TANKA / 1.000000000000000000000000000000000m, ref f);
+            SpdComm.SetCellValue_Decimal(ref sh, Row(PI_Top, F_KIN), Col(F_KIN), PI_Bd.KIN / 1.000000000000000000000000000000000m, ref f);
             SpdComm.SetCellValue_String(ref sh, Row(PI_Top, F_BIKOU), Col(F_BIKOU), PI_Bd.BIKOU ?? "", ref f);
             SpdComm.SetCellValue_String(ref sh, Row(PI_Top, F_BIKOU2), Col(F_BIKOU2), PI_Bd.BIKOU2 ?? "", ref f);
             SpdComm.SetCellValue_String(ref sh, Row(PI_Top, F_JYU), Col(F_JYU), PI_Bd.JDATA_NO != 0 ? Strings.Trim(PI_Bd.JYU_NO) + "-" + PI_Bd.JLINE_NO : "", ref f);
@@ -1036,15 +1051,6 @@ namespace MiteRio
                 {
                     if (ReadScreenToStruct(ref strErrMsg) != 0) return;
                     if (ErrCheck_2(ref ctl, ref errRow, ref errCol, ref strErrMsg) != 0) return;
-                    if (!chkKeijoFl.Checked && MessageBox.Show("計上チェックOFFです。そのまま登録しますか？", C_GAMEN_NAME, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) != DialogResult.Yes)
-                    {
-                        ctl = chkKeijoFl;
-                        return;
-                    }
-                }
-                else if (MessageBox.Show("この伝票を削除します。よろしいですか？", C_GAMEN_NAME, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) != DialogResult.Yes)
-                {
-                    return;
                 }
                 m_bLetSokudenNyu = !del && chkSokuden_Nyu.Checked;
                 FK01.FK01_WriteOpeLog(del ? "削除" : (PI_Type == bgKousinType.DataUpdate || PI_Type == bgKousinType.DataUpdate_IkkatuZei ? "修正" : "追加"),
@@ -1132,7 +1138,7 @@ namespace MiteRio
                 object tag = Fld(top, F_DEL).Tag;
                 bool exists = tag is CLS_D31_Sir.gtypSirBd;
                 string hinCd = Str(top, F_HIN);
-                if (!exists && hinCd == "") continue;
+                if (!exists && hinCd == "" && Str(top, F_HINNM) == "" && Dec(top, F_SUR) == 0 && Dec(top, F_KIN) == 0) continue;
                 var bd = exists ? (CLS_D31_Sir.gtypSirBd)tag : NewBd();
                 var sh = spd1_Main;
                 bd.DelChk = SpdComm.GetCellValue_Boolean(ref sh, Row(top, F_DEL), Col(F_DEL));
@@ -1488,10 +1494,6 @@ namespace MiteRio
                         SetStr(top, F_HIN, Strings.Trim(FK02.gusrFK02_Hin.HIN_CD));
                         Fld(top, F_HIN).Tag = Strings.Trim(FK02.gusrFK02_Hin.HIN_CD);
                         SpdInput_On_HinCd_Input(top, FK02.gusrFK02_Hin, true);
-                    }
-                    else
-                    {
-                        MessageBox.Show("入力された商品コードは存在しません。", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
                     }
                     break;
                 case F_SUR:

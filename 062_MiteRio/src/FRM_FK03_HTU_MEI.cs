@@ -94,7 +94,7 @@ namespace MiteRio
             pnlJoken1 = new Panel { Name = "pnlJoken1", Location = new Point(4, 4), Size = new Size(900, 104) };
             pnlJoken2 = new Panel { Name = "pnlJoken2", Location = new Point(4, 110), Size = new Size(900, 80), Visible = false };
             int x = 4, y = 4;
-            txtSirskCd = Put(pnlJoken1, new Ctl_GcCdBox { orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Sirsk }, "txtSirskCd", "仕入先", ref x, ref y, 80);
+            txtSirskCd = Put(pnlJoken1, new Ctl_GcCdBox { orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Sirsk, orgNeedValidCheck = false }, "txtSirskCd", "仕入先", ref x, ref y, 80);
             txtHtuNo_Fr = Put(pnlJoken1, new Ctl_GcColorText(), "txtHtuNo_Fr", "発注No", ref x, ref y, 80);
             txtHtuNo_To = Put(pnlJoken1, new Ctl_GcColorText(), "txtHtuNo_To", "～", ref x, ref y, 80);
             txtJyuNo = Put(pnlJoken1, new Ctl_GcColorText(), "txtJyuNo", "受注No", ref x, ref y, 80);
