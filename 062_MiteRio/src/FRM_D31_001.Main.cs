@@ -353,6 +353,7 @@ namespace MiteRio
             txtSirskCd = Put(pnlKey, new Ctl_GcCdBox { orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Sirsk, orgNeedValidCheck = false }, "txtSirskCd", "仕入先", ref x, ref y, 80);
             lblSirskNm = Put(pnlKey, new Label(), "lblSirskNm", "", ref x, ref y, 170);
             cboTaxProcFl = Put(pnlKey, new Ctl_GcColorCombo(), "cboTaxProcFl", "税処理区分", ref x, ref y, 100);
+            foreach (Control c in new Control[] { txtDenNo, txtHtuNo, txtJyuNo, txtSirskCd, cboTaxProcFl }) c.KeyDown += KeyCtl_KeyDown;
             foreach (string t in new[] { "支払時外税", "伝票外税", "伝票内税", "非課税" })
             {
                 cboTaxProcFl.Items.AddRange(new[] { new GrapeCity.Win.Editors.ListItem(new GrapeCity.Win.Editors.SubItem(t)) });
@@ -579,8 +580,7 @@ namespace MiteRio
                 SubModeEdit_1(mode == MyMode.QuickDeleteWithAutoUnload ? MyMode.Delete_1 : MyMode.Edit_1);
                 if (ReadDenpyo(mode, ref strErrMsg) != 0)
                 {
-                    if (strErrMsg == "") strErrMsg = "指定された仕入伝票は存在しません。";
-                    MessageBox.Show(strErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+                    if (strErrMsg != "") MessageBox.Show(strErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
                     if (mode != MyMode.Edit_2) { m_bAutoUnload = true; BeginInvoke(new Action(Close)); }
                 }
                 return;
@@ -617,7 +617,7 @@ namespace MiteRio
             {
                 txtDenNo.Text = Conversions.ToString(m_Saiban.DEN_NO);
             }
-            int ret = m_clsUri.GetOneDenpyo(PI_UriDataNo, ref uriHd, ref PO_ErrMsg, true);
+            int ret = m_clsUri.GetOneDenpyo(PI_UriDataNo, ref uriHd, ref PO_ErrMsg, false);
             if (ret != 0)
             {
                 if (ret == 15) PO_ErrMsg = "売上データ登録後に同時仕入処理をするまでの間に、他端末もしくは自端末で\r\n当該の売上データが削除されました。";
@@ -721,17 +721,13 @@ namespace MiteRio
             SyoriBtnChg(SyoriBtnIdxCom.F12, SyoriBtnState.CanUse);
         }
 
-        // The key fields: Enter on the last one (or F5 on them) goes on to the slip.
-        protected override void OnKeyDown(KeyEventArgs e)
+        // The key fields: Enter in one of them goes on to the slip.
+        private void KeyCtl_KeyDown(object sender, KeyEventArgs e)
         {
-            if (e.KeyCode == Keys.Enter && e.Modifiers == Keys.None && pnlKey.Enabled && pnlKey.ContainsFocus)
-            {
-                e.Handled = true;
-                e.SuppressKeyPress = true;
-                SubKeyEnter();
-                return;
-            }
-            base.OnKeyDown(e);
+            if (e.KeyCode != Keys.Enter || e.Modifiers != Keys.None || !pnlKey.Enabled) return;
+            e.Handled = true;
+            e.SuppressKeyPress = true;
+            SubKeyEnter();
         }
 
         private void SubKeyEnter()
@@ -1176,8 +1172,10 @@ namespace MiteRio
                 AutoCalc_LineZei(bd.KIN, m_Target.TAX_PROC_FL, sir.TAX_HSU_FL, bd.ZEIRIT, ref zeioff, ref zei);
                 bd.ZEIOFF = zeioff;
                 bd.ZEI = zei;
-                bd.KousinSiji = !exists ? CLS_D31_Sir.enmKouSiji.Add : (bd.DelChk ? CLS_D31_Sir.enmKouSiji.Del : CLS_D31_Sir.enmKouSiji.Upd);
-                if (!exists && bd.DelChk) continue;
+                // lines of a new slip (also those made from an order or a sale) are added
+                bool saved = exists && m_Mode != MyMode.Add_2 && m_Mode != MyMode.DoujiSir && m_Mode != MyMode.DoujiHtuSir;
+                bd.KousinSiji = !saved ? CLS_D31_Sir.enmKouSiji.Add : (bd.DelChk ? CLS_D31_Sir.enmKouSiji.Del : CLS_D31_Sir.enmKouSiji.Upd);
+                if (!saved && bd.DelChk) continue;
                 if (!bd.DelChk)
                 {
                     AddToTotalByZeirit(bd.DENKU_CD, bd.KAZEI_CD, bd.KAZEI_RM, bd.ZEIRIT, bd.KIN, bd.ZEIOFF, bd.ZEI);
@@ -1349,7 +1347,10 @@ namespace MiteRio
 
         private int MakeSirData_From_HtuData_DoujiHtuSir(ref CLS_D11_Uri.gtypUriHd PI_UriData, ref CLS_D21_Htu.gtypHtuHd PI_HtuData, ref List<typMeiHLineNoInput> PI_Lst, int PI_HtuMaiSum, ref CLS_D31_Sir.gtypSirHd PO_SirData, ref string PO_ErrMsg)
         {
-            int ret = MakeSirDataFromHtu(ref PI_HtuData, PI_Lst, ref PO_SirData, ref PO_ErrMsg);
+            // the order's lines (the check read its header only)
+            var htu = default(CLS_D21_Htu.gtypHtuHd);
+            int ret = m_clsHtu.GetOneDenpyo(PI_HtuData.HDATA_NO, ref htu, ref PO_ErrMsg, false);
+            if (ret == 0) ret = MakeSirDataFromHtu(ref htu, PI_Lst, ref PO_SirData, ref PO_ErrMsg);
             if (ret == 0)
             {
                 PO_SirData.DEN_YMD = PI_UriData.DEN_YMD;
@@ -1418,6 +1419,7 @@ namespace MiteRio
                 bd.ZEIRIT = MDL_FK14.FK14_GetZeirit(ref m_KazeiAll, bd.KAZEI_CD, m_KjnDate.TaxKjnYmd);
                 AutoCalc_LineZei(bd.KIN, m_Target.TAX_PROC_FL, PO_SirData.TAX_HSU_FL, bd.ZEIRIT, ref bd.ZEIOFF, ref bd.ZEI);
                 AddToTotalByZeirit(bd.DENKU_CD, bd.KAZEI_CD, bd.KAZEI_RM, bd.ZEIRIT, bd.KIN, bd.ZEIOFF, bd.ZEI);
+                bd.NYUUKA_FL = FKDef.genmNyuukaFl.All;
                 bd.KousinSiji = CLS_D31_Sir.enmKouSiji.Add;
                 PO_SirData.Bd.Add(bd);
             }

@@ -20,7 +20,7 @@ namespace MiteRio
 
         public class typSettei
         {
-            public bool[] Kinou_ItemValue = new bool[2];
+            public bool[] Kinou_ItemValue = { false, true };
 
             public void Initialize()
             {
