@@ -721,6 +721,53 @@ namespace MiteRio
             SyoriBtnChg(SyoriBtnIdxCom.F12, SyoriBtnState.CanUse);
         }
 
+        // F4 on a line's 発注No: the purchase-order line look-up (FRM_FK03_HTU_MEI); the chosen
+        // order line fills the line.
+        protected override void OnKeyDown(KeyEventArgs e)
+        {
+            int fld = -1, top = 0;
+            if (e.KeyCode == Keys.F4 && e.Modifiers == Keys.None && spd1.ContainsFocus && spd1_Main.RowCount > 0)
+            {
+                SpdComm2.GetSpdFldIdx(ref m_SpdInfo, spd1_Main.ActiveRowIndex, spd1_Main.ActiveColumnIndex, ref fld, ref top);
+                if (fld == F_HTU && (m_Mode == MyMode.Add_2 || m_Mode == MyMode.Edit_2))
+                {
+                    e.Handled = true;
+                    SelectHtuMei(top);
+                    return;
+                }
+            }
+            base.OnKeyDown(e);
+        }
+
+        private void SelectHtuMei(int PI_Top)
+        {
+            string strErrMsg = "";
+            using (var frm = new FRM_FK03_HTU_MEI(m_Sirsk.CD))
+            {
+                if (frm.ShowDialog(this) != DialogResult.OK) return;
+                var htu = default(CLS_D21_Htu.gtypHtuHd);
+                var sir = default(CLS_D31_Sir.gtypSirHd);
+                var lst = new List<typMeiHLineNoInput> { new typMeiHLineNoInput { Hd_HDATA_NO = frm.SelHDataNo, Bd_HMEI_SEQ = frm.SelHMeiSeq } };
+                if (m_clsHtu.GetOneDenpyo(frm.SelHDataNo, ref htu, ref strErrMsg, false) == 0 && MakeSirDataFromHtu(ref htu, lst, ref sir, ref strErrMsg) == 0)
+                {
+                    var bd = sir.Bd[0];
+                    SetLine(PI_Top, bd);
+                    Fld(PI_Top, F_DEL).Tag = null;
+                    Fld(PI_Top, F_HIN).Tag = Strings.Trim(bd.HIN_CD);
+                    m_HtuLine[PI_Top] = bd;
+                    if (PI_Top == spd1_Main.RowCount - m_SpdInfo.DanSuu) { SpdAddNewRow(spd1_Main.RowCount, ""); SpdReNumber(); }
+                    RefreshTotal(PI_Top);
+                }
+                else if (strErrMsg != "")
+                {
+                    MessageBox.Show(strErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+                }
+            }
+        }
+
+        // The order lines chosen with F4 (by the line's first row): what the line was made from.
+        private readonly Dictionary<int, CLS_D31_Sir.gtypSirBd> m_HtuLine = new Dictionary<int, CLS_D31_Sir.gtypSirBd>();
+
         // The key fields: Enter in one of them goes on to the slip.
         private void KeyCtl_KeyDown(object sender, KeyEventArgs e)
         {
@@ -928,6 +975,7 @@ namespace MiteRio
             SetRadGenkakeFl(PI_Sir.GENKAKE_FL);
             m_WRFileChangeFl = false;
             m_WRFileClearFl = false;
+            m_HtuLine.Clear();
             spd1_Main.RowCount = 0;
             if (PI_Sir.Bd != null)
             {
@@ -1135,7 +1183,8 @@ namespace MiteRio
                 bool exists = tag is CLS_D31_Sir.gtypSirBd;
                 string hinCd = Str(top, F_HIN);
                 if (!exists && hinCd == "" && Str(top, F_HINNM) == "" && Dec(top, F_SUR) == 0 && Dec(top, F_KIN) == 0) continue;
-                var bd = exists ? (CLS_D31_Sir.gtypSirBd)tag : NewBd();
+                if (!exists && m_HtuLine.ContainsKey(top)) { tag = m_HtuLine[top]; }
+                var bd = exists ? (CLS_D31_Sir.gtypSirBd)tag : (tag is CLS_D31_Sir.gtypSirBd ? (CLS_D31_Sir.gtypSirBd)tag : NewBd());
                 var sh = spd1_Main;
                 bd.DelChk = SpdComm.GetCellValue_Boolean(ref sh, Row(top, F_DEL), Col(F_DEL));
                 lineNo++;
