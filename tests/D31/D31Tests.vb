@@ -148,6 +148,28 @@ Namespace D31
         End Sub
 
         <Fact>
+        Public Sub OrderLineLookup_F4OnALinesOrderNo_FillsTheLineFromTheChosenOrderLine()
+            Ui.Run(Sub()
+                       Using s As New D31Screen
+                           s.Enter("txtSirskCd", D31Screen.Sirsk)
+                           Dim f As SpdComm2.gtypSpdFldInfo = Ui.Member(Of SpdComm2.gtypSpdInfo)(s.Form, "m_SpdInfo").Fld(1)
+                           s.Sheet.SetActiveCell(f.Dan, f.Retu)
+                           s.Ctl(Of Control)("spd1").Focus()
+                           s.Driver.When(Of FRM_FK03_HTU_MEI)(Sub(l) Ui.ClickControl(Ui.Find(Of Control)(l, "btnSearch")),
+                                                              Sub(l) Ui.Pump(Function() Ui.Find(Of Control)(l, "btnSelect").Enabled, 10000, "the search"),
+                                                              Sub(l) Ui.ClickControl(Ui.Find(Of Control)(l, "btnSelect")))
+                           Ui.PressKey(s.Form, Keys.F4)
+                           Ui.Pump(Function() s.Driver.ScriptsDone, 20000, "the look-up")
+                           Ui.PumpFor(300)
+                           s.Driver.Check()
+                           Assert.Equal(D31Screen.Hin, CStr(s.Cell(0, D31Screen.F_HIN)))
+                           Assert.Equal(5D, CDec(s.Cell(0, D31Screen.F_SUR)))
+                           Assert.Equal(60D, CDec(s.Cell(0, D31Screen.F_TANKA)))
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub SimultaneousPurchase_FromTheSalesEntrysCommandLine_SavesAndCloses()
             Ui.Run(Sub()
                        ' D11 starts "FkHb_D31.exe <kai> <inpman> <tanmatu> <name> <hwnd> 売上同時仕入 <売上データNo> <仕入先>".
