@@ -1,3 +1,4 @@
+
 Partial Class FRM_M42_001
     Inherits MiteRio.FRM_COM01_001
 
@@ -51,4 +52,152 @@ Partial Class FRM_M42_001
     Friend WithEvents SpinButton1 As GrapeCity.Win.Editors.SpinButton
     Friend WithEvents txtTegataSite As Ctl_GcColorNum
     Friend WithEvents lblYayoiHjo As System.Windows.Forms.Label
+
+
+#Region "Windows フォーム デザイナーで必要です。"
+
+    Friend WithEvents txtYayoiHjo As Ctl_GcColorText
+    Friend WithEvents Label73 As System.Windows.Forms.Label
+    Friend WithEvents Label71 As System.Windows.Forms.Label
+    Friend WithEvents cboTesuuryoFl As Ctl_GcColorCombo
+    Friend WithEvents cboSimeYmd1 As Ctl_GcColorCombo
+    Friend WithEvents Label45 As System.Windows.Forms.Label
+    Friend WithEvents pnlSime As System.Windows.Forms.Panel
+    Friend WithEvents cboTaxProcFl As Ctl_GcColorCombo
+    Friend WithEvents cboGenkakeFl As Ctl_GcColorCombo
+    Friend WithEvents cboTaxHsuFl As Ctl_GcColorCombo
+    Friend WithEvents cboTkaSyurui As Ctl_GcColorCombo
+    Friend WithEvents Label34 As System.Windows.Forms.Label
+    Friend WithEvents Label38 As System.Windows.Forms.Label
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents Label40 As System.Windows.Forms.Label
+    Friend WithEvents Label41 As System.Windows.Forms.Label
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents SpinButton2 As GrapeCity.Win.Editors.SpinButton
+    Friend WithEvents txtTkaKakeRate As Ctl_GcColorNum
+    Friend WithEvents Label49 As System.Windows.Forms.Label
+    Friend WithEvents Label44 As System.Windows.Forms.Label
+    Friend WithEvents cboChuPrnFl As Ctl_GcColorCombo
+    Friend WithEvents Label65 As System.Windows.Forms.Label
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents cboKngHsuFl As Ctl_GcColorCombo
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents cboJigyou As Ctl_GcColorCombo
+    Friend WithEvents cboItiranJigyou As Ctl_GcColorCombo
+    Friend WithEvents Ani_ProgressRev1 As Ani_ProgressRev
+    Friend WithEvents radSimeTuki As Ctl_ColorRadio
+    Friend WithEvents radSimeTudo As Ctl_ColorRadio
+    Friend WithEvents txtKozaCd As Ctl_GcCdBox
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents lblKozaNm As System.Windows.Forms.Label
+    Friend WithEvents radSearchCd As Ctl_ColorRadio
+    Friend WithEvents radSearchNm As Ctl_ColorRadio
+    Friend WithEvents radSearchKm As Ctl_ColorRadio
+    Friend WithEvents bgWorkerHyoji As System.ComponentModel.BackgroundWorker
+    Friend WithEvents cboItiranKeisyoNm As Ctl_GcColorCombo
+    Friend WithEvents cboKeisyoNm As Ctl_GcColorCombo
+    Friend WithEvents Label77 As System.Windows.Forms.Label
+    Friend WithEvents txtItiranBugyoHjo As Ctl_GcColorText
+
+#End Region
+
+
+
+    Friend WithEvents txtItiranYayoiHjo As Ctl_GcColorText
+    Friend WithEvents lblBugyoTorisk As System.Windows.Forms.Label
+    Friend WithEvents txtBugyoTorisk As Ctl_GcColorText
+    Friend WithEvents txtItiranBugyoTorisk As Ctl_GcColorText
+    Friend WithEvents txtKaisyuCd1 As Ctl_GcCdBox
+    Friend WithEvents Label47 As System.Windows.Forms.Label
+    Friend WithEvents btnYoteiKakunin As System.Windows.Forms.Button
+    Friend WithEvents Label80 As System.Windows.Forms.Label
+    Friend WithEvents txtSousaiTokskCd As Ctl_GcCdBox
+    Friend WithEvents lblSousaiTokskRm As System.Windows.Forms.Label
+    Friend WithEvents GcShortcut1 As GrapeCity.Win.Editors.GcShortcut
+    Friend WithEvents chkOyaFl As Ctl_ColorCheck
+    Friend WithEvents txtKaisyuCdTudo As Ctl_GcCdBox
+    Friend WithEvents lblKaisyuTudo As System.Windows.Forms.Label
+    Friend WithEvents cboTkaSyuruiRent As Ctl_GcColorCombo
+    Friend WithEvents Label50 As System.Windows.Forms.Label
+    Friend WithEvents Label46 As System.Windows.Forms.Label
+    Friend WithEvents txtTkaKakeRateRent As Ctl_GcColorNum
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents cboSiyoKbn As Ctl_GcColorCombo
+    Friend WithEvents lblDaijinHjo As System.Windows.Forms.Label
+    Friend WithEvents txtDaijinHjo As Ctl_GcColorText
+    Friend WithEvents txtItiranDaijinHjo As Ctl_GcColorText
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents pnlKaikei As System.Windows.Forms.Panel
+    Friend WithEvents Panel5 As System.Windows.Forms.Panel
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents btnJokenSyosai As System.Windows.Forms.Button
+    Friend WithEvents grpJokenSyosai As System.Windows.Forms.GroupBox
+    Friend WithEvents txtFindAdr As Ctl_GcColorText
+    Friend WithEvents txtFindSimebi As Ctl_GcColorText
+    Friend WithEvents Panel9 As System.Windows.Forms.Panel
+    Friend WithEvents chkFindTaxProcNasi As Ctl_ColorCheck
+    Friend WithEvents chkFindTaxProcSoto As Ctl_ColorCheck
+    Friend WithEvents chkFindTaxProcIkkatu As Ctl_ColorCheck
+    Friend WithEvents chkFindTaxProcUti As Ctl_ColorCheck
+    Friend WithEvents Panel10 As System.Windows.Forms.Panel
+    Friend WithEvents chkFindSimeTudo As Ctl_ColorCheck
+    Friend WithEvents chkFindSimeTuki As Ctl_ColorCheck
+    Friend WithEvents Label72 As System.Windows.Forms.Label
+    Friend WithEvents txtFindSihskCd As Ctl_GcCdBox
+    Friend WithEvents txtFindEigTntCd As Ctl_GcCdBox
+    Friend WithEvents txtFindSirskBnrCd As Ctl_GcCdBox
+    Friend WithEvents Label70 As System.Windows.Forms.Label
+    Friend WithEvents Label69 As System.Windows.Forms.Label
+    Friend WithEvents Label68 As System.Windows.Forms.Label
+    Friend WithEvents Label67 As System.Windows.Forms.Label
+    Friend WithEvents Label62 As System.Windows.Forms.Label
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents lblItiranHinBnr1 As System.Windows.Forms.Label
+    Friend WithEvents Panel7 As System.Windows.Forms.Panel
+    Friend WithEvents pnlItiranJoken As System.Windows.Forms.Panel
+
+
+    Friend WithEvents Panel8 As System.Windows.Forms.Panel
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents chkFindTaxProcGyoSoto As MiteRio.Ctl_ColorCheck
+    Friend WithEvents pnlFB As System.Windows.Forms.Panel
+    Friend WithEvents Label35 As System.Windows.Forms.Label
+    Friend WithEvents txtFbKozaNo As MiteRio.Ctl_GcColorText
+    Friend WithEvents cboFbTakoFl As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents cboFbFuriHouFl As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents lblFbTesuryo As System.Windows.Forms.Label
+    Friend WithEvents txtFbTesuryo As MiteRio.Ctl_GcColorNum
+    Friend WithEvents DropDownButton1 As GrapeCity.Win.Editors.DropDownButton
+    Friend WithEvents cboFbTesuryoFl As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents txtFbKozaKn As MiteRio.Ctl_GcColorText
+    Friend WithEvents cboFbKozaSyu As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents txtFbSitenKn As MiteRio.Ctl_GcColorText
+    Friend WithEvents txtFbSitenNm As MiteRio.Ctl_GcColorText
+    Friend WithEvents txtFbSitenCd As MiteRio.Ctl_GcColorText
+    Friend WithEvents txtFbBankkn As MiteRio.Ctl_GcColorText
+    Friend WithEvents txtFbBankNm As MiteRio.Ctl_GcColorText
+    Friend WithEvents txtFbBankCd As MiteRio.Ctl_GcColorText
+    Friend WithEvents Label37 As System.Windows.Forms.Label
+    Friend WithEvents lblFbFuriHouFl As System.Windows.Forms.Label
+    Friend WithEvents lblFbKozaSyu As System.Windows.Forms.Label
+    Friend WithEvents lblFbSitenKn As System.Windows.Forms.Label
+    Friend WithEvents lblFbBankkn As System.Windows.Forms.Label
+    Friend WithEvents chkFbFl As MiteRio.Ctl_ColorCheck
+    Friend WithEvents lblFbTesuryoFl As System.Windows.Forms.Label
+    Friend WithEvents lblFbKozaKn As System.Windows.Forms.Label
+    Friend WithEvents lblFbKozaNo As System.Windows.Forms.Label
+    Friend WithEvents lblFbSitenNm As System.Windows.Forms.Label
+    Friend WithEvents lblFbSitenCd As System.Windows.Forms.Label
+    Friend WithEvents lblFbBankNm As System.Windows.Forms.Label
+    Friend WithEvents lblFbBankCd As System.Windows.Forms.Label
+    Friend WithEvents lblFbfl As System.Windows.Forms.Label
+    Friend WithEvents Label48 As System.Windows.Forms.Label
+    Friend WithEvents txtBikou3 As MiteRio.Ctl_GcColorText
+    Friend WithEvents txtBikou2 As MiteRio.Ctl_GcColorText
+    Friend WithEvents Label52 As System.Windows.Forms.Label
+    Friend WithEvents Label51 As System.Windows.Forms.Label
 End Class
