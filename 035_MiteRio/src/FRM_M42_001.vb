@@ -43,6 +43,83 @@ Partial Public Class FRM_M42_001
     Private Const C_STYLENAME_INTEGER As String = "styNum"
 #End Region
 
+#Region "Grid列番号"
+    '一覧の列番号（enmCol の並び）
+    Private Const COL_DEL As Integer = enmCol.DelBtn
+    Private Const COL_CD As Integer = enmCol.Cd
+    Private Const COL_NM1 As Integer = enmCol.Nm1
+    Private Const COL_NM2 As Integer = enmCol.Nm2
+    Private Const COL_KEISYO_NM As Integer = enmCol.KeisyoNm
+    Private Const COL_RM As Integer = enmCol.Rm
+    Private Const COL_KM As Integer = enmCol.Km
+    Private Const COL_POST_NO As Integer = enmCol.PostNo
+    Private Const COL_ADR1 As Integer = enmCol.Adr1
+    Private Const COL_ADR2 As Integer = enmCol.Adr2
+    Private Const COL_TELNO As Integer = enmCol.Telno
+    Private Const COL_FAXNO As Integer = enmCol.Faxno
+    Private Const COL_MAIL As Integer = enmCol.Mail
+    Private Const COL_URL As Integer = enmCol.Url
+    Private Const COL_BIKOU As Integer = enmCol.Bikou
+    Private Const COL_BIKOU2 As Integer = enmCol.Bikou2
+    Private Const COL_BIKOU3 As Integer = enmCol.Bikou3
+    Private Const COL_SIRSK_KBN1 As Integer = enmCol.SirskKbn1
+    Private Const COL_SIRSK_KBN2 As Integer = enmCol.SirskKbn2
+    Private Const COL_SIRSK_KBN3 As Integer = enmCol.SirskKbn3
+    Private Const COL_SIRSK_KBN4 As Integer = enmCol.SirskKbn4
+    Private Const COL_SIRSK_KBN5 As Integer = enmCol.SirskKbn5
+    Private Const COL_JIGYOU_NM As Integer = enmCol.JigyouRm
+    Private Const COL_SIRSK_BNR_CD As Integer = enmCol.SirskBnrCd
+    Private Const COL_SIRSK_BNR_NM As Integer = enmCol.SirskBnrNm
+    Private Const COL_EIG_TNT_CD As Integer = enmCol.EigTntCd
+    Private Const COL_EIG_TNT_NM As Integer = enmCol.EigTntRm
+    Private Const COL_SIRSK_SYUBETU_NM As Integer = enmCol.SirskSyubetuNm
+    Private Const COL_TIKU_CD As Integer = enmCol.TikuCd
+    Private Const COL_TIKU_NM As Integer = enmCol.TikuNm
+    Private Const COL_SIH_SK_CD As Integer = enmCol.SihskCd
+    Private Const COL_SIMETYPE_SELECT As Integer = enmCol.SimeTypeNm
+    Private Const COL_TAX_PROC_FL_NM As Integer = enmCol.TaxProcFlNm
+    Private Const COL_GENKAKE_FL_NM As Integer = enmCol.GenkakeFlNm
+    Private Const COL_TAX_HSU_FL_NM As Integer = enmCol.TaxHsuFlNm
+    Private Const COL_KNG_HSU_FL_NM As Integer = enmCol.KngHsuFlNm
+    Private Const COL_TEXT_TKA_SYURUI_NM As Integer = enmCol.TkaSyuruiNm
+    Private Const COL_NUM_TKA_KAKE_RATE As Integer = enmCol.TkaKakeRate
+    Private Const COL_TEXT_TKA_SYURUI_RENT_NM As Integer = enmCol.TkaSyuruiRentNm
+    Private Const COL_NUM_TKA_KAKE_RATE_RENT As Integer = enmCol.TkaKakeRateRent
+    Private Const COL_CMB_CHU_PRN_FL_NM As Integer = enmCol.ChuPrnFlNm
+    Private Const COL_CMB_TESUURYO_FL_NM As Integer = enmCol.TesuuryoFlNm
+    Private Const COL_NUM_TEGATA_SITE As Integer = enmCol.TegataSite
+    Private Const COL_YAYOI_HJO As Integer = enmCol.YayoiHjo
+    Private Const COL_DAIJIN_HJO As Integer = enmCol.DaijinHjo
+    Private Const COL_BUGYO_TORISK As Integer = enmCol.BugyoTorisk
+    Private Const COL_SIYOU_KBN As Integer = enmCol.SiyoKbn
+    Private Const COL_SIYOU_KBN_NM As Integer = enmCol.SiyoKbnNm
+    Private Const COL_FB_FL As Integer = enmCol.FbFl
+    Private Const COL_FB_FL_NM As Integer = enmCol.FbFlNm
+    Private Const COL_FB_BANK_CD As Integer = enmCol.FbBankCd
+    Private Const COL_FB_BANK_NM As Integer = enmCol.FbBankNm
+    Private Const COL_FB_BANK_KN As Integer = enmCol.FbBankKn
+    Private Const COL_FB_SITEN_CD As Integer = enmCol.FbSitenCd
+    Private Const COL_FB_SITEN_NM As Integer = enmCol.FbSitenNm
+    Private Const COL_FB_SITEN_KN As Integer = enmCol.FbSitenKn
+    Private Const COL_FB_KOZA_NO As Integer = enmCol.FbKozaNo
+    Private Const COL_FB_KOZA_SYU As Integer = enmCol.FbKozaSyu
+    Private Const COL_FB_KOZA_SYU_NM As Integer = enmCol.FbKozaSyuNm
+    Private Const COL_FB_KOZA_KN As Integer = enmCol.FbKozaKn
+    Private Const COL_FB_TAKO_FL As Integer = enmCol.FbTakoFl
+    Private Const COL_FB_TAKO_FL_NM As Integer = enmCol.FbTakoFlNm
+    Private Const COL_FB_TESURYO_FL As Integer = enmCol.FbTesuryoFl
+    Private Const COL_FB_TESURYO_FL_NM As Integer = enmCol.FbTesuryoFlNm
+    Private Const COL_FB_TESURYO As Integer = enmCol.FbTesuryo
+    Private Const COL_FB_FURIHOU_FL As Integer = enmCol.FbFuriHouFl
+    Private Const COL_FB_FURIHOU_FL_NM As Integer = enmCol.FbFuriHouFlNm
+    Private Const COL_SIME_YMD As Integer = enmCol.ShaSimYmd
+    Private Const COL_CNT_RIYOU As Integer = enmCol.Hindo
+    Private Const COL_TOUROKU_PG As Integer = enmCol.TrkYmd
+    Private Const COL_UPD_PG As Integer = enmCol.MntYmd
+    Private Const COL_TOUROKU_USR As Integer = enmCol.Inpman
+    Private Const COL_UPD_CNT As Integer = enmCol.Cnter
+#End Region
+
 #Region "変数定義"
     '取得データ
     Private m_sirskData As List(Of CLS_M42_Sirsk.gtypSirsk)
@@ -5192,7 +5269,7 @@ Exit_Sub:
                                 WkWritedata.KousinSiji = MstDef.defKousin.Upd
                             End If
 
-                            If WkWritedata.KousinSiji <> MstDef.defKousin.None Then   'KousinSijiなし以外
+                            If WkWritedata.KousinSiji <> MstDef.defKousin.Skip Then   'KousinSijiなし以外
 
                                 ''設定
                                 WkWritedata.CD = .Cells(i, 2).Text
@@ -5606,8 +5683,8 @@ PROC_EXIT:
         lblKozaNm.Text = ""
 
         lblSousaiTokskRm.Text = ""
-        ' The accounting panel is shown for every setting except Funy.
-        If FK01.gunyKAIKEI_SOFT <> FKDef.genmKaikeiSoft.Funy Then
+        ' The accounting panel is shown for every setting except Nasi.
+        If FK01.gunyKAIKEI_SOFT <> FKDef.genmKaikeiSoft.Nasi Then
             pnlKaikei.Visible = True
         Else
             pnlKaikei.Visible = False
@@ -6241,7 +6318,7 @@ PROC_EXIT:
                 Case Else
                     ' After saving, return to the list if that was the current view; otherwise
                     ' open an empty individual panel for a new entry.
-                    If m_curTaisyo = MyMode.List Then
+                    If m_curTaisyo = enmTaisyo.Itiran Then
                         '一覧画面にする
                         ShowItiranPanel()
                     Else

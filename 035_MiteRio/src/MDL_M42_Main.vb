@@ -1,0 +1,115 @@
+Module MDL_M42_Main
+
+    Public Const C_MSGBOX_TITLE As String = "仕入先登録"
+    Public Const C_PG_ID As String = "M42"
+    Private m_mutex As System.Threading.Mutex
+
+    Public m_clsSirsk As CLS_M42_Sirsk
+    Public m_clsSirskBnr As CLS_M41_SirskBnr
+
+    '権限
+    Public m_kengenHyj As Boolean       '一覧表示
+    Public m_kengenAdd As Boolean       '追加
+    Public m_kengenEdt As Boolean       '編集
+    Public m_kengenDel As Boolean       '削除
+
+    '連携できる会計ソフト
+    Public m_canUseYayoi As Boolean
+    Public m_canUseBugyo As Boolean
+    Public m_canUseBugyo_i As Boolean
+    Public m_canUseDaijin As Boolean
+
+    '区分リスト
+    Public m_listSirskSyubetu As New List(Of MstDef.gtypValList)
+    Public m_listTaxProcFl As New List(Of MstDef.gtypValList)
+    Public m_listGenkakeFl As New List(Of MstDef.gtypValList)
+    Public m_listTaxHsuFl As New List(Of MstDef.gtypValList)
+    Public m_listKngHsuFL As New List(Of MstDef.gtypValList)
+    Public m_listTkaSyurui As New List(Of MstDef.gtypValList)
+    Public m_listTkaSyuruiRent As New List(Of MstDef.gtypValList)
+    Public m_listChuPrnFl As New List(Of MstDef.gtypValList)
+    Public m_listTesuuryoFl As New List(Of MstDef.gtypValList)
+    Public m_listSiyoKbn As New List(Of MstDef.gtypValList)
+    Public m_listSihSiyoKbn As New List(Of MstDef.gtypValList)
+    Public m_listFbFl As New List(Of MstDef.gtypValList)
+    Public m_listFbTakoFl As New List(Of MstDef.gtypValList)
+    Public m_listFbKozaSyu As New List(Of MstDef.gtypValList)
+    Public m_listFbTesuryoFl As New List(Of MstDef.gtypValList)
+    Public m_listFbFuriHouFl As New List(Of MstDef.gtypValList)
+
+    ''' <summary>
+    ''' プロジェクトのメイン処理
+    ''' </summary>
+    <STAThread()>
+    Public Sub Main()
+        Dim strDB_CON_STR As String = ""
+        Dim strKeyName As String
+        Dim fTargetReleaseMutex As Boolean = False
+        Try
+
+            'アプリケーション名（フルパス）をキー名にする
+            fTargetReleaseMutex = False
+            ' The key is the install folder plus the exe name with backslashes removed, because a
+            ' backslash in a mutex name is read as a kernel namespace prefix. Copies run from
+            ' different folders do not block each other.
+            strKeyName = Replace(My.Application.Info.DirectoryPath & My.Application.Info.AssemblyName & ".exe", "\", "")
+            m_mutex = New System.Threading.Mutex(False, strKeyName)
+
+            '二重起動チェック
+            If m_mutex.WaitOne(0, False) = False Then
+                fTargetReleaseMutex = False
+                '既に起動されていると判断する
+                MessageBox.Show("このアプリケーションを複数起動することはできません", C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+
+                'アプリケーションを終了する
+                Application.Exit()
+                Return
+            End If
+            ' This is set only after WaitOne succeeds, because ReleaseMutex throws when the
+            ' calling thread does not own the mutex.
+            fTargetReleaseMutex = True
+
+
+            'ビジュアルスタイルを有効にする
+            Application.EnableVisualStyles()
+            Application.SetCompatibleTextRenderingDefault(False)
+
+            'システム共通処理変数に値を設定
+            gstrPgID = C_PG_ID
+
+            'システム共通の初期処理
+            If FK01_Initialize(True, strDB_CON_STR) <> 0 Then Exit Sub
+            FK01_WriteOpeLog("起動", "")
+
+
+            Using objFrm As New FRM_M42_001
+                If objFrm.DialogResult <> DialogResult.Abort Then
+                    Application.Run(objFrm)
+                End If
+            End Using
+
+            'アプリケーションの終了処理
+            FK01.FK01_Finalize()
+
+        Catch ex As Exception
+            Dim objStackFrame As StackFrame = New StackTrace().GetFrame(0)
+            ' The error text reuses strDB_CON_STR, and Finally shows it only when it is non-empty.
+            ' Frame 0 is Main itself.
+            strDB_CON_STR = ex.Message & vbCrLf & vbCrLf & objStackFrame.GetMethod.ToString
+
+        Finally
+            If strDB_CON_STR <> "" Then
+                MessageBox.Show(strDB_CON_STR, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End If
+
+            ' Finally also runs after the early Exit Sub on a failed initialize, so the mutex is
+            ' released on every path that acquired it.
+            If fTargetReleaseMutex = True Then
+                m_mutex.ReleaseMutex()
+            End If
+
+        End Try
+    End Sub
+
+
+End Module
