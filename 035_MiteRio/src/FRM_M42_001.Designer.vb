@@ -273,6 +273,7 @@ Partial Class FRM_M42_001
         Me.txtFbTesuryo = New MiteRio.Ctl_GcColorNum(Me.components)
         Me.lblFbFuriHouFl = New System.Windows.Forms.Label()
         Me.cboFbFuriHouFl = New MiteRio.Ctl_GcColorCombo(Me.components)
+        Me.Label38 = New System.Windows.Forms.Label()
         Me.SuspendLayout()
         Me.pnlItiran.Name = "pnlItiran"
         Me.pnlItiran.Dock = System.Windows.Forms.DockStyle.Fill
@@ -1104,7 +1105,7 @@ Partial Class FRM_M42_001
         Me.txtBugyoTorisk.Name = "txtBugyoTorisk"
         Me.txtBugyoTorisk.Size = New System.Drawing.Size(250, 20)
         Me.txtBugyoTorisk.TabIndex = 142
-        Me.cboTesuuryoFl.Location = New System.Drawing.Point(180, 4)
+        Me.cboTesuuryoFl.Location = New System.Drawing.Point(128, 518)
         Me.cboTesuuryoFl.Name = "cboTesuuryoFl"
         Me.cboTesuuryoFl.Size = New System.Drawing.Size(150, 20)
         Me.cboTesuuryoFl.TabIndex = 3
@@ -1257,6 +1258,11 @@ Partial Class FRM_M42_001
         Me.cboFbFuriHouFl.Name = "cboFbFuriHouFl"
         Me.cboFbFuriHouFl.Size = New System.Drawing.Size(120, 20)
         Me.cboFbFuriHouFl.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.Label38.Location = New System.Drawing.Point(8, 521)
+        Me.Label38.Name = "Label38"
+        Me.Label38.Size = New System.Drawing.Size(110, 16)
+        Me.Label38.Text = "振込手数料"
+        Me.Label38.AutoSize = True
         Me.pnl1.Controls.Add(Me.pnlItiran)
         Me.pnlItiran.Controls.Add(Me.txtItiranCd)
         Me.pnlItiran.Controls.Add(Me.txtItiranStr)
@@ -1448,6 +1454,8 @@ Partial Class FRM_M42_001
         Me.pnlFB.Controls.Add(Me.txtFbTesuryo)
         Me.pnlFB.Controls.Add(Me.lblFbFuriHouFl)
         Me.pnlFB.Controls.Add(Me.cboFbFuriHouFl)
+        Me.pnlKobetuBody.Controls.Add(Me.Label38)
+        Me.pnlKobetuBody.Controls.Add(Me.cboTesuuryoFl)
         Me.Controls.Add(Me.pnlSetumei)
         Me.pnlSetumei.Controls.Add(Me.lblSetumei)
         Me.pnlSetumei.Controls.Add(Me.Ani_ProgressRev1)
