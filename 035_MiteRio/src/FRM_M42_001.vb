@@ -1680,7 +1680,7 @@ Exit_Sub:
 
     End Sub
     '一覧表示画面テキストボックスでのダブルクリック
-    Private Sub txtItiranCd_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtItiranCd_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtItiranCd.DoubleClick
 
         SubF8Syori()
 
@@ -1688,7 +1688,7 @@ Exit_Sub:
 
     End Sub
     '一覧表示画面スプレッドでのダブルクリック
-    Private Sub spdMaster_CellDoubleClick(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.CellClickEventArgs)
+    Private Sub spdMaster_CellDoubleClick(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.CellClickEventArgs) Handles spdMaster.CellDoubleClick
 
         ' Only a double-click on column 2 opens the detail view.
         If e.Column <> 2 Then
@@ -1705,7 +1705,7 @@ Exit_Sub:
 
 #Region "スプレッド"
 
-    Private Sub spdMaster_ButtonClicked(sender As Object, e As EditorNotifyEventArgs)
+    Private Sub spdMaster_ButtonClicked(sender As Object, e As EditorNotifyEventArgs) Handles spdMaster.ButtonClicked
 
         ' A button cell click counts as a list change, so the row is highlighted and F5 may become
         ' enabled.
@@ -1716,19 +1716,19 @@ Exit_Sub:
     End Sub
 
 
-    Private Sub spdMaster_ColumnWidthChanged(sender As Object, e As FarPoint.Win.Spread.ColumnWidthChangedEventArgs)
+    Private Sub spdMaster_ColumnWidthChanged(sender As Object, e As FarPoint.Win.Spread.ColumnWidthChangedEventArgs) Handles spdMaster.ColumnWidthChanged
 
         ResizeEditor()
 
     End Sub
 
-    Private Sub spdMaster_RowHeightChanged(sender As Object, e As RowHeightChangedEventArgs)
+    Private Sub spdMaster_RowHeightChanged(sender As Object, e As RowHeightChangedEventArgs) Handles spdMaster.RowHeightChanged
 
         ResizeEditor()
 
     End Sub
 
-    Private Sub spdMaster_Enter(sender As Object, e As EventArgs)
+    Private Sub spdMaster_Enter(sender As Object, e As EventArgs) Handles spdMaster.Enter
 
         ' When focus arrives by keyboard, it is forwarded to the visible editor. After a mouse
         ' click, the grid keeps focus so the click reaches the cell. The flag is reset either way.
@@ -1746,7 +1746,7 @@ Exit_Sub:
 
     End Sub
 
-    Private Sub spdMaster_EnterCell(sender As Object, e As EnterCellEventArgs)
+    Private Sub spdMaster_EnterCell(sender As Object, e As EnterCellEventArgs) Handles spdMaster.EnterCell
         m_SpdMouseDownFlg = False
         ShowEditor(e.Row, e.Column)
         ' ShowEditor normally updates m_curRow already. This check only fires when ShowEditor left
@@ -1756,15 +1756,15 @@ Exit_Sub:
         End If
     End Sub
 
-    Private Sub spdMaster_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub spdMaster_KeyDown(sender As Object, e As KeyEventArgs) Handles spdMaster.KeyDown
         FncItiranKeyDown(sender, e)
     End Sub
 
-    Private Sub spdMaster_LeaveCell(sender As Object, e As LeaveCellEventArgs)
+    Private Sub spdMaster_LeaveCell(sender As Object, e As LeaveCellEventArgs) Handles spdMaster.LeaveCell
         HideEditor(True)
     End Sub
 
-    Private Sub spdMaster_LeftChange(sender As Object, e As LeftChangeEventArgs)
+    Private Sub spdMaster_LeftChange(sender As Object, e As LeftChangeEventArgs) Handles spdMaster.LeftChange
         ' Frozen columns do not move on a horizontal scroll, so only an editor in a scrollable
         ' column needs repositioning.
         If m_curEditor IsNot Nothing AndAlso m_curCol >= spdMaster.ActiveSheet.FrozenColumnCount Then
@@ -1775,11 +1775,11 @@ Exit_Sub:
     ''' <summary>
     ''' Read and cleared by spdMaster_Enter and spdMaster_EnterCell.
     ''' </summary>
-    Private Sub spdMaster_MouseDown(sender As Object, e As MouseEventArgs)
+    Private Sub spdMaster_MouseDown(sender As Object, e As MouseEventArgs) Handles spdMaster.MouseDown
         m_SpdMouseDownFlg = True
     End Sub
 
-    Private Sub spdMaster_TopChange(sender As Object, e As TopChangeEventArgs)
+    Private Sub spdMaster_TopChange(sender As Object, e As TopChangeEventArgs) Handles spdMaster.TopChange
         ' Frozen rows do not move on a vertical scroll, so only an editor in a scrollable row
         ' needs repositioning.
         If m_curEditor IsNot Nothing AndAlso m_curRow >= spdMaster.ActiveSheet.FrozenRowCount Then
@@ -3644,7 +3644,7 @@ Exit_Sub:
 
 
     '参照ボタンがクリックされたときの処理
-    Private Sub txtItiranMstCd_SansyoSelected(ByRef sender As Object, ByVal Cd As String)
+    Private Sub txtItiranMstCd_SansyoSelected(ByRef sender As Object, ByVal Cd As String) Handles txtItiranMstCd.SansyoSelected
         '選択された行の名称を一覧に表示する
 
         With spdMaster.ActiveSheet
@@ -5831,7 +5831,7 @@ PROC_EXIT:
 
     End Sub
 
-    Private Sub txtCd_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub txtCd_KeyDown(sender As Object, e As KeyEventArgs) Handles txtCd.KeyDown
 
         If (e.KeyCode = Keys.Enter) Then
             If txtCd.Text <> "" Then
@@ -5843,7 +5843,7 @@ PROC_EXIT:
 
     End Sub
 
-    Private Sub txtCd_Validated(sender As Object, e As EventArgs)
+    Private Sub txtCd_Validated(sender As Object, e As EventArgs) Handles txtCd.Validated
 
         Dim sMsg As String = ""
 
@@ -6096,14 +6096,14 @@ PROC_EXIT:
 
     End Sub
 
-    Private Sub txtKobetuNm1_Validated(sender As Object, e As EventArgs)
+    Private Sub txtKobetuNm1_Validated(sender As Object, e As EventArgs) Handles txtNm1.Validated
         ' The short name follows the full name only while it is empty. The Yayoi sub-code follows
         ' the name only in add mode, so editing an existing name leaves its stored code alone.
         If Trim(txtRm.Text) = "" Then txtRm.Text = txtNm1.Text
         If (m_mode = MyMode.KobetuAdd) Then txtYayoiHjo.Text = txtNm1.Text
     End Sub
 
-    Private Sub txtCd_SansyoSelected(ByRef sender As Object, Cd As String)
+    Private Sub txtCd_SansyoSelected(ByRef sender As Object, Cd As String) Handles txtCd.SansyoSelected
         '参照関数で選ばれたのを受け取る
         Me.SelectNextControl(CType(sender, Control), True, True, True, True)
     End Sub
@@ -6195,6 +6195,20 @@ PROC_EXIT:
 
     Private Sub txtCd_ModifiedChanged(sender As Object, e As EventArgs) _
         Handles txtBikou.ModifiedChanged,
+            txtNm1.ModifiedChanged,
+            txtNm2.ModifiedChanged,
+            txtRm.ModifiedChanged,
+            txtKm.ModifiedChanged,
+            txtPostNo.ModifiedChanged,
+            txtAdr1.ModifiedChanged,
+            txtAdr2.ModifiedChanged,
+            txtTelno.ModifiedChanged,
+            txtFaxno.ModifiedChanged,
+            txtMail.ModifiedChanged,
+            txtUrl.ModifiedChanged,
+            cboSirskSyubetu.ModifiedChanged,
+            txtEigTntCd.ModifiedChanged,
+            txtTikuCd.ModifiedChanged,
             txtSirskBnrCd.ModifiedChanged,
             txtSirskKbn5.ModifiedChanged,
             txtSirskKbn4.ModifiedChanged,
