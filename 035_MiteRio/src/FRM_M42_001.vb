@@ -3376,7 +3376,7 @@ Exit_Sub:
     End Sub
 
     '一覧のセルのキーダウン
-    Private Sub txtJigyouCd_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtItiranDate.KeyDown, txtItiranNum.KeyDown, txtItiranNum.KeyDownArrow, _
+    Private Sub txtJigyouCd_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtItiranCd.KeyDown, txtItiranStr.KeyDown, txtItiranMstCd.KeyDown, txtItiranKm.KeyDown, txtItiranDate.KeyDown, txtItiranNum.KeyDown, txtItiranNum.KeyDownArrow, _
                                                                                                                   txtItiranBugyoTorisk.KeyDown, txtItiranBugyoHjo.KeyDown, txtItiranYayoiHjo.KeyDown, _
                                                                                                                   txtItiranDaijinHjo.KeyDown, cboItiranCombo.KeyDown, cboItiranKeisyoNm.KeyDown
         'キーダウンイベント
