@@ -151,6 +151,124 @@ Namespace M42
                    End Sub)
         End Sub
 
+        <Fact>
+        Public Sub Detail_F6Yes_DiscardsTheChange()
+            Ui.Run(Sub()
+                       M42Env.Seed()
+                       Using s As New M42Screen
+                           s.EnterCode(M42Env.CdA)
+                           s.Type("txtNm1", "破棄する名前")
+                           s.Driver.Answer(DialogResult.Yes)
+                           s.Key(Keys.F6)
+                           s.Driver.Check()
+                           Assert.Contains("表示内容を破棄してよろしいですか？", s.Driver.AllMessages())
+                           Assert.Equal("", s.Text("txtCd"))
+                       End Using
+                       Assert.Equal("テスト仕入先Ａ", CStr(M42Env.Saved(M42Env.CdA, "SIRSK_NM1")))
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub F10_TextOutput_WritesTheSuppliersOfTheRange()
+            Ui.Run(Sub()
+                       M42Env.Seed()
+                       Dim file As String = Path.Combine(M42Env.WorkDir, "m42_list.csv")
+                       If IO.File.Exists(file) Then IO.File.Delete(file)
+                       Using s As New M42Screen
+                           s.Driver.When(Of FRM_M42_002)(Sub(f)
+                                                             Ui.Find(Of Control)(f, "txtCd1").Text = M42Env.CdA
+                                                             Ui.Find(Of Control)(f, "txtCd2").Text = M42Env.CdA
+                                                             Ui.ClickControl(Ui.Find(Of Button)(f, "btnText"))
+                                                         End Sub,
+                                                         Sub(f) f.Close())
+                           s.Driver.When(Of FRM_FK09_001)(Sub(f)
+                                                              Ui.Find(Of TextBox)(f, "txtFileName").Text = file
+                                                              Ui.ClickControl(Ui.Find(Of Button)(f, "btnOk"))
+                                                          End Sub)
+                           s.Key(Keys.F10)
+                           s.Driver.Check()
+                           Assert.Contains("出力しました", s.Driver.AllMessages())
+                       End Using
+                       Dim lines As String() = IO.File.ReadAllLines(file, System.Text.Encoding.GetEncoding("shift_jis"))
+                       Assert.Equal(2, lines.Length)
+                       Assert.StartsWith("""仕入先コード"",""名称１""", lines(0))
+                       Assert.StartsWith("""T42A"",""テスト仕入先Ａ""", lines(1))
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub F11InDetail_CopiesToANewCode_AndF5AddsIt()
+            Ui.Run(Sub()
+                       M42Env.Seed()
+                       Using s As New M42Screen
+                           s.EnterCode(M42Env.CdA)
+                           s.Driver.When(Of FRM_M42_004)(Sub(f)
+                                                             Dim box As Control = Ui.Find(Of Control)(f, "txtNewSirskCd")
+                                                             box.Text = M42Env.CdNew
+                                                             Ui.PressKey(box, Keys.Enter)
+                                                             Ui.ClickControl(Ui.Find(Of Button)(f, "btnOk"))
+                                                         End Sub)
+                           s.Key(Keys.F11)
+                           Assert.Equal(M42Env.CdNew, s.Text("txtCd"))
+                           s.Key(Keys.F5)
+                           s.Driver.Check()
+                           Assert.True(s.Driver.Messages.Count = 0, s.Driver.AllMessages())
+                       End Using
+                       Assert.Equal("テスト仕入先Ａ", CStr(M42Env.Saved(M42Env.CdNew, "SIRSK_NM1")))
+                       Assert.Equal("テスト仕入先Ａ", CStr(M42Env.Saved(M42Env.CdA, "SIRSK_NM1")))
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub List_F11_CopiesTheRowIntoANewOne_AndF5AddsIt()
+            Ui.Run(Sub()
+                       M42Env.Seed()
+                       Using s As New M42Screen
+                           s.Key(Keys.F8)
+                           s.Search("radSearchCd", "T42")
+                           s.Sheet.SetActiveCell(0, FRM_M42_001.enmCol.Nm1)
+                           Ui.CallPrivate(s.Form, "ShowEditor", 0, CInt(FRM_M42_001.enmCol.Nm1))
+                           s.Key(Keys.F11)
+                           Dim row As Integer = s.Sheet.RowCount - 2
+                           Assert.Equal("テスト仕入先Ａ", s.Sheet.Cells(row, FRM_M42_001.enmCol.Nm1).Text)
+                           s.TypeInCell(row, FRM_M42_001.enmCol.Cd, M42Env.CdNew)
+                           s.Key(Keys.F5)
+                           s.Driver.Check()
+                           Assert.True(s.Driver.Messages.Count = 0, s.Driver.AllMessages())
+                       End Using
+                       Assert.Equal("テスト仕入先Ａ", CStr(M42Env.Saved(M42Env.CdNew, "SIRSK_NM1")))
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub TitleMenu_DefaultSettings_ShowsTheNewSuppliersValues()
+            Ui.Run(Sub()
+                       M42Env.Seed()
+                       Dim items As New List(Of String)
+                       Using s As New M42Screen
+                           s.Driver.When(Of FRM_M42_005)(Sub(f)
+                                                             For Each it As ListViewItem In Ui.Find(Of ListView)(f, "lstSyokiti").Items
+                                                                 items.Add(it.Text & "=" & it.SubItems(1).Text)
+                                                             Next
+                                                             f.Close()
+                                                         End Sub)
+                           Dim menu As ToolStripMenuItem = Nothing
+                           For Each top As ToolStripItem In s.Form.titleMenu.Items
+                               If TypeOf top Is ToolStripMenuItem Then
+                                   For Each sub1 As ToolStripItem In DirectCast(top, ToolStripMenuItem).DropDownItems
+                                       If sub1.Text = "初期値設定(&D)" Then menu = DirectCast(sub1, ToolStripMenuItem)
+                                   Next
+                               End If
+                           Next
+                           Assert.NotNull(menu)
+                           Ui.ClickItem(menu)
+                           Ui.PumpFor(100)
+                           s.Driver.Check()
+                       End Using
+                       Assert.Contains("掛率=100", items)
+                   End Sub)
+        End Sub
+
     End Class
 
 End Namespace
