@@ -777,3 +777,7 @@ INSERT INTO MR52_HIN_LOG (KAISYA_CD, LOG_FL, NEW_CNTER, HIN_CD, HIN_KM, HIN_NM, 
     ('0001', 1, 1, 'R0001', N'ﾃﾞﾝﾄﾞｳﾄﾞﾘﾙ', N'電動ドリル', N'充電式 18V', N'電動ドリル', '01', '001', 4, 1, 1, '110', '210', N'台', 20000, 22000, 1, '2026-04-01 09:00:00', '2026-04-01 09:00:00', '9999', 0),
     ('0001', 2, 1, 'R0001', N'ﾃﾞﾝﾄﾞｳﾄﾞﾘﾙ', N'電動ドリル', N'充電式 18V', N'電動ドリル', '01', '001', 4, 1, 1, '110', '210', N'台', 25000, 27500, 1, '2026-04-01 09:00:00', '2026-10-01 10:00:00', '9999', 1);
 UPDATE M52_HIN SET CNTER = 1, TRK_YMD = '2026-04-01 09:00:00', MNT_YMD = '2026-10-01 10:00:00' WHERE KAISYA_CD = '0001' AND HIN_CD = 'R0001';
+
+-- part 057 C30: a closed past fiscal year, the one that データ削除処理 offers to purge up to
+INSERT INTO C02_HANB_NDO (KAISYA_CD, SETL_YMD, FROM_YMD, TO_YMD) VALUES
+    ('0001', '20230331', '20220401', '20230331');
