@@ -973,3 +973,6 @@ INSERT INTO M01_KAZEI_BD (KAZEI, SEKOU, END_YMD, ZEIRIT) VALUES
     ('Q2', '20191001', '99991231', 10),
     ('Q3', '20191001', '99991231', 8),
     ('Q9', '19890401', '99991231', 0);
+-- part 057 C30: a closed past fiscal year, the one that データ削除処理 offers to purge up to
+INSERT INTO C02_HANB_NDO (KAISYA_CD, SETL_YMD, FROM_YMD, TO_YMD) VALUES
+    ('0001', '20230331', '20220401', '20230331');
