@@ -468,7 +468,7 @@ Module MDL_LU01_001
     ''' 正常0
     ''' </remarks>
     Public Function GetData(ByRef PO_ds As DataSet, ByRef PO_ErrMsg As String) As Integer
-        Dim psb As New Text.StringBuilder()
+        Dim psb As New System.Text.StringBuilder()
         Dim sortDefList As New List(Of MeisaiSortDef)
         Dim selectList As New List(Of String)
 
@@ -846,7 +846,7 @@ Module MDL_LU01_001
     ''' GetExportData. An empty string field means that filter is not applied.
     ''' </summary>
     Public Function MakeJokenSQL() As String
-        Dim psb As New Text.StringBuilder()
+        Dim psb As New System.Text.StringBuilder()
 
         With m_Joken
             ' Every fragment, this first one included, ends with "AND ", so the result is never a
@@ -1147,7 +1147,7 @@ Module MDL_LU01_001
     ''' '売上データを読む為のジョインステートメント
     ''' </summary>
     Public Function MakeJoinTblSQL() As String
-        Dim psbWhere As New Text.StringBuilder()
+        Dim psbWhere As New System.Text.StringBuilder()
 
         psbWhere.AppendLine("D11_URI_HD AS H ")
         psbWhere.AppendLine("INNER JOIN D12_URI_BD AS B ON ")
@@ -1207,7 +1207,7 @@ Module MDL_LU01_001
     ''' Ok→0
     ''' </remarks>
     Public Function MakeWkTbl_HenkSum(ByRef PO_ErrMsg As String) As Integer
-        Dim psb As New Text.StringBuilder()
+        Dim psb As New System.Text.StringBuilder()
 
         MakeWkTbl_HenkSum = -255
 
@@ -1333,7 +1333,7 @@ Module MDL_LU01_001
     ''' 集計用スクリプト作成
     ''' </summary>
     Public Function MakeGokeiSQL() As String
-        Dim psb As New Text.StringBuilder()
+        Dim psb As New System.Text.StringBuilder()
 
         psb.AppendLine("SELECT 0 AS KEY_KEI_FL, ")
         psb.AppendLine(" A.KEY1_CD, A.KEY1_NM, A.KEY2_CD, A.KEY2_NM, A.KEY3_CD, A.KEY3_NM, ")
@@ -3057,7 +3057,7 @@ Module MDL_LU01_001
     ''' success.
     ''' </summary>
     Public Function GetExportData(ByRef PO_ds As DataSet, ByRef PO_ErrMsg As String) As Integer
-        Dim psb As New Text.StringBuilder()
+        Dim psb As New System.Text.StringBuilder()
         Dim SelectColumns As String
 
         GetExportData = -255
