@@ -16,6 +16,7 @@ Public Class FRM_LU01_001
     Friend ReadOnly cboKey2 As New Ctl_GcColorCombo
     Friend ReadOnly cboKey3 As New Ctl_GcColorCombo
     Friend ReadOnly grdList As New DataGridView
+    Private ReadOnly lblKey1 As Label = NewLabel("キー1")
 
     Private Shared ReadOnly m_Presets As String() = {
         "得意先別売上明細表(２行形式)", "商品別売上明細表　(２行形式)", "担当者別売上明細表(２行形式)",
@@ -36,7 +37,7 @@ Public Class FRM_LU01_001
             GetSyoriBtn(idx).Text = ""
         Next
 
-        Dim top As New FlowLayoutPanel With {.Dock = DockStyle.Top, .Height = 64, .WrapContents = True}
+        Dim top As New Panel With {.Dock = DockStyle.Top, .Height = 64}
         cboPreset.Name = "cboPreset"
         cboPreset.DropDownStyle = ComboBoxStyle.DropDownList
         cboPreset.Width = 260
@@ -52,7 +53,14 @@ Public Class FRM_LU01_001
         top.Controls.AddRange(New Control() {
             NewLabel("帳票"), cboPreset, NewLabel("条件名"), txtJokenNm,
             NewLabel("売上日"), txtDenYmdFr, NewLabel("～"), txtDenYmdTo,
-            NewLabel("キー1"), cboKey1, NewLabel("キー2"), cboKey2, NewLabel("キー3"), cboKey3})
+            lblKey1, cboKey1, NewLabel("キー2"), cboKey2, NewLabel("キー3"), cboKey3})
+        ' Left to right in two lines (a FlowLayoutPanel would move the combos' own drop-down buttons).
+        Dim x As Integer = 4, y As Integer = 6
+        For Each ctl As Control In top.Controls
+            If ctl Is lblKey1 Then x = 4 : y = 34
+            ctl.Location = New Point(x, y)
+            x += If(TypeOf ctl Is Label, ctl.PreferredSize.Width, ctl.Width) + 8
+        Next
         grdList.Name = "grdList"
         grdList.Dock = DockStyle.Fill
         grdList.ReadOnly = True
@@ -65,7 +73,7 @@ Public Class FRM_LU01_001
     End Sub
 
     Private Shared Function NewLabel(ByVal PI_Text As String) As Label
-        Return New Label With {.Text = PI_Text, .AutoSize = True, .Padding = New Padding(0, 6, 0, 0)}
+        Return New Label With {.Text = PI_Text, .AutoSize = True, .Padding = New Padding(0, 3, 0, 0)}
     End Function
 
     Private Sub FRM_LU01_001_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
