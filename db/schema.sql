@@ -3742,7 +3742,6 @@ ALTER TABLE M34_CHOKUSOSAKI ADD
     KEISYO_NM NVARCHAR(20) NOT NULL DEFAULT '',
     BIKOU NVARCHAR(100) NOT NULL DEFAULT '';
 ALTER TABLE M10_SIRSK_HIN_INSATU ADD OUTHIN_CD NVARCHAR(14) NOT NULL DEFAULT '';
-<<<<<<< /tmp/tmpi0j4h8hl/o
 -- part 057 C30 データ削除処理: the work tables of the purge (slips to delete, the stock balance rebuilt
 -- at the closing date) and the payee's carried payment balance that the purge reads (ST_SHZN_YMD)
 CREATE TABLE WC30_DEL_DENPYO (
@@ -3781,7 +3780,7 @@ ALTER TABLE M64_SIHSK_ZAN ADD
 ALTER TABLE D61_SYURI ADD
     DEN_YMD NVARCHAR(8) NOT NULL DEFAULT '',
     URI_DATA_NO INT NOT NULL DEFAULT 0;
-=======
+
 -- part 077 LU01 売上明細表/合計表: the returned quantity per sales line, rebuilt per terminal before each report.
 CREATE TABLE WLU01_URI_HENK (
     TANID NVARCHAR(64) NOT NULL,
@@ -3791,4 +3790,3 @@ CREATE TABLE WLU01_URI_HENK (
     HENK_SUR DECIMAL(19,4) NOT NULL DEFAULT 0,
     PRIMARY KEY (TANID, KAISYA_CD, DATA_NO, MEI_SEQ)
 );
->>>>>>> /tmp/tmpi0j4h8hl/t
