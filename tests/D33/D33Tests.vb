@@ -26,6 +26,11 @@ Namespace D33
             TestEnv.ReadCompany()
             FK01.gstrAddParam = New String() {"PCD33"}
             Undo()
+            ' the rental purchase lines of other parts (e.g. LU51's 18201) count as returned while these tests run
+            Dim zan As String = "D32.SUR - ISNULL((SELECT SUM(D33.HENK_SUR) FROM D33_SIR_HENKYAK AS D33 WHERE D33.KAISYA_CD = D32.KAISYA_CD AND D33.DATA_NO = D32.DATA_NO AND D33.MEI_SEQ = D32.MEI_SEQ), 0)"
+            TestEnv.Exec("INSERT INTO D33_SIR_HENKYAK (KAISYA_CD, DATA_NO, MEI_SEQ, HENK_YMD, HENK_SUR, MNT_PG_ID, INPMAN) SELECT D32.KAISYA_CD, D32.DATA_NO, D32.MEI_SEQ, '20000101', " & zan & ", 'TD33', '9999'" &
+                         " FROM D32_SIR_BD AS D32 INNER JOIN M62_HIN_SYU AS M62 ON M62.KAISYA_CD = D32.KAISYA_CD AND M62.HIN_SYU_CD = D32.HIN_SYU_CD" &
+                         " WHERE D32.KAISYA_CD = @p0 AND M62.HIN_SYU_BNR = 101 AND D32.DATA_NO NOT IN (53001, 53002, 53003) AND " & zan & " <> 0", TestEnv.KaiCd)
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
@@ -35,6 +40,7 @@ Namespace D33
 
         ''' <summary>The returns of db/data.sql back as they were.</summary>
         Private Shared Sub Undo()
+            TestEnv.Exec("DELETE FROM D33_SIR_HENKYAK WHERE KAISYA_CD = @p0 AND MNT_PG_ID = 'TD33'", TestEnv.KaiCd)
             TestEnv.Exec("DELETE FROM D33_SIR_HENKYAK WHERE KAISYA_CD = @p0 AND DATA_NO IN (53001, 53002, 53003)", TestEnv.KaiCd)
             TestEnv.Exec("INSERT INTO D33_SIR_HENKYAK (KAISYA_CD, DATA_NO, MEI_SEQ, HENK_YMD, HENK_SUR, INPMAN) VALUES (@p0, 53002, 1, '20261205', 4, '9999'), (@p0, 53003, 1, '20261210', 1, '9999'), (@p0, 53003, 1, '20261212', 2, '9999')", TestEnv.KaiCd)
             TestEnv.Exec("DELETE FROM R31_SOUKO_HIN WHERE KAISYA_CD = @p0 AND DEN_BNR_CD = '8' AND DATA_NO IN (53001, 53002, 53003)", TestEnv.KaiCd)
