@@ -32,6 +32,8 @@ Namespace F32
 
         ''' <summary>The open orders 320001/320002 of db/data.sql back as they were: no slips made from them.</summary>
         Private Shared Sub Undo()
+            TestEnv.Exec("DELETE FROM R31_SOUKO_HIN WHERE KAISYA_CD = @p0 AND DEN_BNR_CD = '5' AND DATA_NO IN (SELECT DATA_NO FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND TOKSK_CD = 'F32001')", TestEnv.KaiCd)
+            TestEnv.Exec("DELETE FROM R31_SOUKO_HIN WHERE KAISYA_CD = @p0 AND DEN_BNR_CD = '1' AND DATA_NO IN (SELECT DATA_NO FROM D31_SIR_HD WHERE KAISYA_CD = @p0 AND SIRSK_CD = 'F32S01' AND DEN_YMD = '20261221')", TestEnv.KaiCd)
             For Each t As String In New String() {"D12_URI_BD", "D11_URI_HD"}
                 TestEnv.Exec("DELETE FROM " & t & " WHERE KAISYA_CD = @p0 AND DATA_NO IN (SELECT DATA_NO FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND TOKSK_CD = 'F32001')", TestEnv.KaiCd)
             Next
