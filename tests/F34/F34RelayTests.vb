@@ -19,7 +19,8 @@ Namespace F34
 
         Public Sub Dispose() Implements IDisposable.Dispose
             F34Screen.ClearHandy()
-            For Each t As String In New String() {"D11_URI_HD", "D12_URI_BD", "D13_URI_HENKYAK", "R32_HIN_TUISEKI"}
+            F34Screen.ClearWritten()
+            For Each t As String In New String() {"D11_URI_HD", "D12_URI_BD", "D13_URI_HENKYAK", "DR12_URI_BD_LOG", "R32_HIN_TUISEKI"}
                 TestEnv.Exec("DELETE FROM " & t & " WHERE KAISYA_CD = @p0 AND " & If(t = "R32_HIN_TUISEKI", "URI_DATA_NO", "DATA_NO") & " = @p1", TestEnv.KaiCd, F34JobTests.DataNo)
             Next
             TestEnv.Exec("DELETE FROM M52_HIN WHERE KAISYA_CD = @p0 AND HIN_CD = @p1", TestEnv.KaiCd, F34JobTests.LentHin)

@@ -64,6 +64,14 @@ Namespace F34
             Next
         End Sub
 
+        ''' <summary>What the runs wrote under the test terminal's PC name taken away: the slips, their logs, totals and stock.</summary>
+        Public Shared Sub ClearWritten()
+            For Each t As String In New String() {"D31_SIR_HD", "D32_SIR_BD", "DR31_SIR_HD_LOG", "DR32_SIR_BD_LOG", "D41_NYUSYU_HD", "D42_NYUSYU_BD", "DR41_NYUSYU_HD_LOG", "DR42_NYUSYU_BD_LOG",
+                                                  "D13_URI_HENKYAK", "DR11_URI_HD_LOG", "R11_URINYUKN", "R12_SEIQ", "R21_SIRSHA", "R22_SIHA", "R31_SOUKO_HIN"}
+                TestEnv.Exec("DELETE FROM " & t & " WHERE KAISYA_CD = @p0 AND MNT_PC_NM = 'PCF34'", TestEnv.KaiCd)
+            Next
+        End Sub
+
         Public Sub New()
             Init()
             Form = New FRM_F34_001()
