@@ -7,8 +7,9 @@ Imports Xunit
 Namespace LZ12
 
     ''' <summary>
-    ''' 商品台帳 (LZ12): one test per job of the screen, on the rows of db/data.sql (R0001 in
-    ''' warehouse 0001 本社倉庫: opening 5, sold 2 on slip 8201 of 12/08).
+    ''' 商品台帳 (LZ12): one test per job of the screen, on the rows of db/data.sql (A0001 in
+    ''' warehouse 0001 本社倉庫: sold 10 on slip 8201 of 12/08; the book stock leaves the rental
+    ''' products R0001..R0003 out) and an opening stock of A0001 that the tests put in (20 on 11/01).
     ''' </summary>
     <Collection("LG")>
     Public Class LZ12JobTests
@@ -16,8 +17,18 @@ Namespace LZ12
 
         Private ReadOnly m_pgId As String = FK01.gstrPgID
 
+        Public Sub New()
+            Undo()
+            TestEnv.Exec("INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, DEN_BNR_CD, DATA_NO, HIN_SYU_CD, SUR, INPMAN) VALUES (@p0, '0001', 'A0001', '20261101', '20261101', '', 0, '002', 20, '9999')", TestEnv.KaiCd)
+        End Sub
+
         Public Sub Dispose() Implements IDisposable.Dispose
+            Undo()
             FK01.gstrPgID = m_pgId
+        End Sub
+
+        Private Shared Sub Undo()
+            TestEnv.Exec("DELETE FROM R31_SOUKO_HIN WHERE KAISYA_CD = @p0 AND SOUKO_CD = '0001' AND HIN_CD = 'A0001' AND DEN_BNR_CD = '' AND DATA_NO = 0 AND DEN_YMD = '20261101'", TestEnv.KaiCd)
         End Sub
 
         ''' <summary>The row whose slip number (column 3) is PI_DenNo, or -1.</summary>
@@ -37,18 +48,20 @@ Namespace LZ12
         Public Sub Search_ListsTheCarryOverMovementsAndTotal()
             Ui.Run(Sub()
                        Using s As New LZ12Screen
-                           s.Search("R0001", "R0001")
+                           s.Search("A0001", "A0001")
                            s.Driver.Check()
                            Assert.Equal("", s.Driver.AllMessages())
-                           Assert.Equal("本社倉庫_電動ドリル", s.Sheet.SheetName)
+                           Assert.Equal("本社倉庫_ボールペン黒", s.Sheet.SheetName)
                            Assert.Equal("【繰越】", s.Cells(0, 1, 1))
                            Dim r As Integer = RowOf(s, "8201")
                            Assert.True(r > 0)
                            Assert.Equal("2026/12/08|追跡建設|8201", s.Cells(r, 0, 3))
                            Dim last As Integer = s.Sheet.RowCount - 1
-                           Assert.Equal("＊　電動ドリル計　＊", s.Cells(last, 1, 1))
-                           ' The balance: opening less the period's sales.
-                           Assert.Equal(CDec(s.Sheet.Cells(0, 12).Value) - CDec(s.Sheet.Cells(last, 7).Value), CDec(s.Sheet.Cells(last, 12).Value))
+                           Assert.Equal("＊　ボールペン黒計　＊", s.Cells(last, 1, 1))
+                           ' The balance: opening less the period's sales, plus its purchases and receipts (the
+                           ' stock slip 4101 of 12/10), less its issues.
+                           Dim total As Func(Of Integer, Decimal) = Function(c) CDec(s.Sheet.Cells(last, c).Value)
+                           Assert.Equal(CDec(s.Sheet.Cells(0, 12).Value) - total(7) + total(9) + total(10) - total(11), total(12))
                        End Using
                    End Sub)
         End Sub
@@ -57,7 +70,7 @@ Namespace LZ12
         Public Sub Print_FillsTheTemplateAndPreviewsIt()
             Ui.Run(Sub()
                        Using s As New LZ12Screen
-                           s.Search("R0001", "R0001")
+                           s.Search("A0001", "A0001")
                            Dim saved As String = Path.Combine(FK01.gstrMyTmpDirNm, "商品台帳.xlsx")
                            If File.Exists(saved) Then File.Delete(saved)
                            s.Driver.When(Of FRM_COM01_Preview)(Sub(pv) pv.ExcelOutDirect())
@@ -67,7 +80,7 @@ Namespace LZ12
                            Assert.True(s.Driver.ScriptsDone, s.Driver.AllMessages())
                            Using pkg As New ExcelPackage(New FileInfo(saved))
                                Dim ws As ExcelWorksheet = pkg.Workbook.Worksheets(1)
-                               Assert.Equal("R0001", ws.Cells("B3").Text)
+                               Assert.Equal("A0001", ws.Cells("B3").Text)
                                Dim all As New List(Of String)
                                For Each c As ExcelRangeBase In ws.Cells(ws.Dimension.Address)
                                    all.Add(c.Text)
@@ -83,7 +96,7 @@ Namespace LZ12
         Public Sub Excel_WritesTheListAsShown()
             Ui.Run(Sub()
                        Using s As New LZ12Screen
-                           s.Search("R0001", "R0001")
+                           s.Search("A0001", "A0001")
                            Dim outPath As String = Path.Combine(FK01.gstrMyTmpDirNm, "LZ12_" & Guid.NewGuid().ToString("N") & ".xlsx")
                            ListPrograms.WithSaveDialog(outPath, Sub() s.Form.btnF11.PerformClick())
                            s.Driver.Check()
@@ -131,7 +144,7 @@ Namespace LZ12
         Public Sub DoubleClick_OpensTheSlip_OnlyWhenItsProgramIsNotShown()
             Ui.Run(Sub()
                        Using s As New LZ12Screen
-                           s.Search("R0001", "R0001")
+                           s.Search("A0001", "A0001")
                            TestEnv.Exec("INSERT INTO C14_ACTIVE_PG (KAISYA_CD, TANID, PG_ID, HWND, PROCESS_ID) VALUES (@p0, @p1, 'D11', 1, @p2)",
                                         TestEnv.KaiCd, FK01.gstrTanmatu, Process.GetCurrentProcess().Id)
                            Try
