@@ -87,7 +87,13 @@ Namespace LZ13
                                Assert.Equal("A0001", s.Cells(0, 2, 1))
                                s.Ctl(Of CheckBox)("chkJogai_EndZan0").Checked = True
                                s.Search("A0001", "R0001")
-                               Assert.Equal("R0001", s.Cells(0, 2, 1))
+                               ' A0001 is left out; R0001 (and the sales goods with stock between them) stay.
+                               Dim listed As New List(Of String)
+                               For r As Integer = 0 To s.Sheet.RowCount - 1
+                                   listed.Add(s.Cells(r, 2, 1))
+                               Next
+                               Assert.DoesNotContain("A0001", listed)
+                               Assert.Contains("R0001", listed)
                            Finally
                                TestEnv.Exec("DELETE FROM R31_SOUKO_HIN WHERE KAISYA_CD = @p0 AND HIN_CD = 'A0001' AND DATA_NO = 0 AND DEN_YMD = '20261101'", TestEnv.KaiCd)
                            End Try
