@@ -39,6 +39,8 @@ Namespace DL21
         Private Shared Function OpenAndSearch() As FRM_DL21_001
             Dim f As New FRM_DL21_001()
             SlipEnv.Show(f)
+            ' The orders of D21S01 only (other parts' seed holds orders of other suppliers).
+            Ui.TypeCode(Ctl(Of Ctl_GcCdBox)(f, "txtSirskCd"), "D21S01")
             Ctl(Of Button)(f, "btnSearch").PerformClick()
             Ui.PumpFor(50)
             Return f
