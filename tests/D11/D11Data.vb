@@ -24,6 +24,8 @@ Namespace D11
             For Each t As String In New String() {"D12_URI_BD", "R11_URINYUKN", "R12_SEIQ", "R14_URINYUKNMAE", "DR12_URI_BD_LOG", "DR11_URI_HD_LOG", "R13_KAISYU_YOTEI"}
                 TestEnv.Exec("DELETE FROM " & t & " WHERE KAISYA_CD = @p0 AND DATA_NO IN (SELECT DATA_NO FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND TOKSK_CD IN (@p1, @p2))", kai, Toksk, TokskTudo)
             Next
+            ' The stock that their saves moved (written under the test terminal's PC name).
+            TestEnv.Exec("DELETE FROM R31_SOUKO_HIN WHERE KAISYA_CD = @p0 AND MNT_PC_NM = 'PCD11'", kai)
             TestEnv.Exec("DELETE FROM D91_HAISO WHERE KAISYA_CD = @p0 AND DEN_BNR_CD = '5' AND DATA_NO IN (SELECT DATA_NO FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND TOKSK_CD IN (@p1, @p2))", kai, Toksk, TokskTudo)
             For Each t As String In New String() {"R11_URINYUKN", "R12_SEIQ", "R14_URINYUKNMAE", "R13_KAISYU_YOTEI"}
                 TestEnv.Exec("DELETE FROM " & t & " WHERE KAISYA_CD = @p0 AND SEQSK_CD IN (@p1, @p2)", kai, Toksk, TokskTudo)
