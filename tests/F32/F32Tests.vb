@@ -38,6 +38,8 @@ Namespace F32
             For Each t As String In New String() {"D32_SIR_BD", "D31_SIR_HD"}
                 TestEnv.Exec("DELETE FROM " & t & " WHERE KAISYA_CD = @p0 AND DATA_NO IN (SELECT DATA_NO FROM D31_SIR_HD WHERE KAISYA_CD = @p0 AND SIRSK_CD = 'F32S01' AND DEN_YMD = '20261221')", TestEnv.KaiCd)
             Next
+            ' The stock that the slips moved (written under the test terminal's PC name).
+            TestEnv.Exec("DELETE FROM R31_SOUKO_HIN WHERE KAISYA_CD = @p0 AND MNT_PC_NM = 'PCF32'", TestEnv.KaiCd)
             TestEnv.Exec("DELETE FROM C16_OPERATION_LOG WHERE KAISYA_CD = @p0 AND PG_ID = 'F32' AND TANMATU = 'TF32'", TestEnv.KaiCd)
             TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TF32'", TestEnv.KaiCd)
             TestEnv.Exec("DELETE FROM D08_JYU_SYUKKA WHERE KAISYA_CD = @p0 AND JDATA_NO IN (320001, 320002)", TestEnv.KaiCd)
