@@ -15,6 +15,7 @@ Namespace D31
         Private ReadOnly m_saved As Dictionary(Of Reflection.FieldInfo, Object) = TestEnv.SaveGlobals()
 
         Public Sub Dispose() Implements IDisposable.Dispose
+            D31Screen.Clear()
             TestEnv.RestoreGlobals(m_saved)
         End Sub
 
