@@ -740,7 +740,7 @@ txtSoukoCd_KeyDown_Exit:
             wT.Clear()
 
             'フォーム表示部の変数初期化
-            m_SansyoInfo.Initialize()
+            FK03Syu.m_SansyoInfo.Initialize()
 
             'フォームを開く
             wFrm = New FRM_D61_002(wJoken)
@@ -761,8 +761,8 @@ txtSoukoCd_KeyDown_Exit:
 
             ' Only the first selected row is used, and SelLst must hold at least one row when
             ' IsSelected is true.
-            If m_SansyoInfo.IsSelected Then '選択された場合
-                wT = m_SansyoInfo.SelLst
+            If FK03Syu.m_SansyoInfo.IsSelected Then '選択された場合
+                wT = FK03Syu.m_SansyoInfo.SelLst
                 txtRepNm1.Text = wT(0).SYRSK_NM1
                 txtRepNm2.Text = wT(0).SYRSK_NM2
                 txtPostNo_Rep.Text = wT(0).SYRSK_POST_NO

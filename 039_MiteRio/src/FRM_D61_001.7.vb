@@ -526,9 +526,9 @@ Partial Public Class FRM_D61_001
                     ' Any state other than the three listed shows as finished.
                     If PI_DataLst(i).SYURI_STATE = FKDef.genmSyuriState.Yoyaku Then
                         uData.Fld_3 = "予約"
-                    ElseIf PI_DataLst(i).SYURI_STATE = FKDef.genmSyuriState.Syuritu Then
+                    ElseIf PI_DataLst(i).SYURI_STATE = FKDef.genmSyuriState.Syuri Then
                         uData.Fld_3 = "修理中"
-                    ElseIf PI_DataLst(i).SYURI_STATE = FKDef.genmSyuriState.Maintyu Then
+                    ElseIf PI_DataLst(i).SYURI_STATE = FKDef.genmSyuriState.Maintenance Then
                         uData.Fld_3 = "ﾒﾝﾃ中"
                     Else
                         uData.Fld_3 = "修理・ﾒﾝﾃ済"

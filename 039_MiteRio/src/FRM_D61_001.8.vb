@@ -343,15 +343,15 @@ Partial Public Class FRM_D61_001
 
                 '修理期間状況
                 If radReserve.Checked Then
-                    .SYURI_STATE = genmSyuriState.Reserve
+                    .SYURI_STATE = genmSyuriState.Yoyaku
                 ElseIf radRepair.Checked Then
-                    .SYURI_STATE = genmSyuriState.Repair
+                    .SYURI_STATE = genmSyuriState.Syuri
                 ElseIf radMaint.Checked Then
-                    .SYURI_STATE = genmSyuriState.Maint
+                    .SYURI_STATE = genmSyuriState.Maintenance
                 Else
-                    ' When none of the first three options is checked, the state falls to Other.
+                    ' When none of the first three options is checked, the state falls to Sumi.
                     ' This includes the end option.
-                    .SYURI_STATE = genmSyuriState.Other
+                    .SYURI_STATE = genmSyuriState.Sumi
                 End If
 
                 '修理商品コード

@@ -254,11 +254,11 @@ Partial Public Class FRM_D61_001
 
         Try
 
-            ' Only Complete_Norma and Complete_Batch change the mode. Any other result falls
+            ' Only Ok changes the mode. Any other result falls
             ' through to the Finally block, which still re-enables the form.
             Select Case m_BgKousin.Result
 
-                Case bgKousinResult.Complete_Norma, bgKousinResult.Complete_Batch
+                Case bgKousinResult.Ok
 
                     Select Case m_BgKousin.TaskType
                         Case bgKousinType.DataInsert
@@ -267,7 +267,7 @@ Partial Public Class FRM_D61_001
                             SubChangeMode(MyMode.Add_1)
 
                             ' 新規追加された伝票番号を呼び出し日付デフォルト項目として保存
-                            If m_BgKousin.Result = bgKousinResult.Complete_Norma Then
+                            If m_BgKousin.Result = bgKousinResult.Ok Then
                                 ' Only a normal completion keeps the slip date as the next default
                                 ' and clears the target numbers. A batch completion leaves them as
                                 ' they are.
@@ -281,7 +281,7 @@ Partial Public Class FRM_D61_001
                             ' is reset so it is not treated as typed input.
                             If m_Saiban.SAIBANHOU <> FKDef.genmSaibanHou.Nyuryoku Then
 
-                                If m_BgKousin.Result = bgKousinResult.Complete_Norma Then
+                                If m_BgKousin.Result = bgKousinResult.Ok Then
                                     Me.txtDenNo.Text = m_SyuriNew.DEN_NO + 1
                                     Me.txtDenNo.Modified = False
 
@@ -360,7 +360,7 @@ Partial Public Class FRM_D61_001
 
             ' 自動呼出ボックス表示でかつ処理が「登録」または「更新」のとき、伝票呼出ボックスを表示する
             If m_bAutoDenpyoBox = True AndAlso _
-                m_BgKousin.Result = bgKousinResult.Complete_Norma Then
+                m_BgKousin.Result = bgKousinResult.Ok Then
                 ' The call box opens only after a normal update or delete. An insert has switched
                 ' to Add_1, so it is excluded. The F4 key press on txtDenNo is simulated to open
                 ' it.

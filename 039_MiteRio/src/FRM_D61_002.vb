@@ -86,7 +86,10 @@ Public Class FRM_D61_002
 #Region "**** Windows Private API ****"
     'Windows API
     'スリープ
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
+    Private Sub Sleep(ByVal dwMilliseconds As Integer)
+        ' kernel32's Sleep is not there under Mono: the framework's own wait does the same.
+        Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 #End Region
 
 

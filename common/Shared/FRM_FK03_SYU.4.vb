@@ -131,10 +131,10 @@ Partial Public Class FRM_FK03_SYU
             ' The labels come from the same FK03Syu constants as the status filter, so both stay
             ' in step. Any other state value gets an empty label.
             strSql = strSql & " (CASE SR.SYURI_STATE " & vbCrLf
-            strSql = strSql & "   WHEN " & FK03Syu.YoyakuJyotai & " " & "THEN '予約' " & vbCrLf
-            strSql = strSql & "   WHEN " & FK03Syu.SyuriTyuJyotai & " " & "THEN '修理中' " & vbCrLf
-            strSql = strSql & "   WHEN " & FK03Syu.MentenTyuJyotai & " " & "THEN 'ﾒﾝﾃ中' " & vbCrLf
-            strSql = strSql & "   WHEN " & FK03Syu.RepMainteZumiJyotai & " " & "THEN '修理・ﾒﾝﾃ済' " & vbCrLf
+            strSql = strSql & "   WHEN " & FKDef.genmSyuriState.Yoyaku & " " & "THEN '予約' " & vbCrLf
+            strSql = strSql & "   WHEN " & FKDef.genmSyuriState.Syuri & " " & "THEN '修理中' " & vbCrLf
+            strSql = strSql & "   WHEN " & FKDef.genmSyuriState.Maintenance & " " & "THEN 'ﾒﾝﾃ中' " & vbCrLf
+            strSql = strSql & "   WHEN " & FKDef.genmSyuriState.Sumi & " " & "THEN '修理・ﾒﾝﾃ済' " & vbCrLf
             strSql = strSql & "   ELSE '' " & vbCrLf
             strSql = strSql & "  END) AS SYURI_STATE_NM, " & vbCrLf
             strSql = strSql & " SR.HIN_CD, " & vbCrLf
@@ -265,25 +265,25 @@ Partial Public Class FRM_FK03_SYU
                     If sSyuState <> "" Then
                         sSyuState = sSyuState & ", "
                     End If
-                    sSyuState = sSyuState & CStr(FK03Syu.YoyakuJyotai)
+                    sSyuState = sSyuState & CStr(FKDef.genmSyuriState.Yoyaku)
                 End If
                 If Me.chkSyuState_Rep.Checked = True Then
                     If sSyuState <> "" Then
                         sSyuState = sSyuState & ", "
                     End If
-                    sSyuState = sSyuState & CStr(FK03Syu.SyuriTyuJyotai)
+                    sSyuState = sSyuState & CStr(FKDef.genmSyuriState.Syuri)
                 End If
                 If Me.chkSyuState_Maint.Checked = True Then
                     If sSyuState <> "" Then
                         sSyuState = sSyuState & ", "
                     End If
-                    sSyuState = sSyuState & CStr(FK03Syu.MentenTyuJyotai)
+                    sSyuState = sSyuState & CStr(FKDef.genmSyuriState.Maintenance)
                 End If
                 If Me.chkSyuState_RepMaint.Checked = True Then
                     If sSyuState <> "" Then
                         sSyuState = sSyuState & ", "
                     End If
-                    sSyuState = sSyuState & CStr(FK03Syu.RepMainteZumiJyotai)
+                    sSyuState = sSyuState & CStr(FKDef.genmSyuriState.Sumi)
                 End If
                 ' This runs only when at least one status box is unchecked. With all four checked
                 ' no status test is added, so rows with any state are returned, including states

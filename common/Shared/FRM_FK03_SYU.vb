@@ -32,7 +32,10 @@ Partial Public Class FRM_FK03_SYU
     ''' Sleep blocks the calling thread for the given number of milliseconds. Called on the UI
     ''' thread, the form stops repainting and responding to input for that time.
     ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
+    Private Sub Sleep(ByVal dwMilliseconds As Integer)
+        ' kernel32's Sleep is not there under Mono: the framework's own wait does the same.
+        Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 #End Region
 
 #Region "【独自】バックグラウンド処理関連"
