@@ -223,7 +223,7 @@ Partial Public Class FRM_FK03_SYU
                 Exit Sub
         End Select
 
-        ' The form is actually closed and disposed only when LetFormClose is True.
+        ' Outside ShowDialog the form is actually closed and disposed only when LetFormClose is True.
         If FK03Syu.m_SansyoInfo.LetFormClose = False Then
             Dim Spread As SheetView = spd1_Main
             With Spread
@@ -250,6 +250,9 @@ Partial Public Class FRM_FK03_SYU
                     End If
                 End If
             End With
+            ' ShowDialog hides a closed dialog without disposing it, and Mono gives the caller back
+            ' only on a real close: a modal close goes through (FRM_FK03_Base does the same).
+            If Me.Modal Then Exit Sub
             e.Cancel = True
             Me.Hide()
         Else
@@ -257,6 +260,20 @@ Partial Public Class FRM_FK03_SYU
         End If
 
 
+    End Sub
+
+    ''' <summary>
+    ''' 隠れたら呼出元の入力中の項目にフォーカスを戻す（呼出元のメッセージループで、使えるようになってから）
+    ''' </summary>
+    Private Sub FRM_FK03_SYU_VisibleChanged(sender As Object, e As EventArgs) Handles Me.VisibleChanged
+        Dim frmOwner As Form = Me.Owner
+        If Me.Visible OrElse frmOwner Is Nothing OrElse Not frmOwner.IsHandleCreated Then Exit Sub
+        ' Under Mono with no window manager nothing activates the caller again, and its keys stay
+        ' with the closed dialog until a field is clicked.
+        frmOwner.BeginInvoke(New MethodInvoker(Sub()
+                                                   Dim ctl As Control = frmOwner.ActiveControl
+                                                   If ctl IsNot Nothing AndAlso ctl.CanFocus AndAlso Not frmOwner.IsDisposed Then ctl.Focus()
+                                               End Sub))
     End Sub
 
     Private Sub FRM_FK03_SYU_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
