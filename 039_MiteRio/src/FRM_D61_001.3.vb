@@ -211,7 +211,7 @@ Partial Public Class FRM_D61_001
         ' blocks the form from closing.
         Try
             FK01.FK01_WriteOpeLog("終了", "")
-            FK03Jyu.EndSansyo()
+            FK03Syu.EndSansyo()
             FK03Uri.EndSansyo()
 
             ' The bounds are written in every state. Load reads them back only when the saved

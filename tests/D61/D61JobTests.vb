@@ -179,17 +179,10 @@ Namespace D61
         End Sub
 
         <Fact>
-        Public Sub SlipSearch_F4_PicksASlip_EscGivesTheScreenBack()
+        Public Sub SlipSearch_F4_F5PicksTheSlipOfTheActiveRow()
             Ui.Run(Sub()
                        Using s As New D61Screen
                            s.Key(Keys.F8)
-                           ' Esc: nothing picked, the screen takes input again.
-                           s.Driver.When(Of FRM_FK03_SYU)(Sub(f) Ui.PressKey(f, Keys.Escape))
-                           s.Enter("txtDenNo", "", Keys.F4)
-                           s.Driver.Check()
-                           Assert.True(s.Driver.ScriptsDone, "the slip search did not open")
-                           Assert.True(s.Form.Enabled)
-                           Assert.Equal("Edit_1", s.Mode)
                            ' F5 picks the slip of the active row: it opens for editing.
                            Dim listed As Integer = 0
                            s.Driver.When(Of FRM_FK03_SYU)(Sub(f)

@@ -1,0 +1,114 @@
+Imports System.Windows.Forms
+Imports MiteRio
+Imports Xunit
+
+Namespace D61
+
+    ''' <summary>
+    ''' The checks that the D61 jobs rest on: the harmless mistakes of a new repair slip (its own
+    ''' messages, nothing saved), the slip number and the sales slip number that are not there, the
+    ''' lending information that a sales slip brings, and a finished repair without an end date.
+    ''' </summary>
+    <Collection("D61")>
+    Public Class D61RuleTests
+        Implements IDisposable
+
+        Private ReadOnly m_pgId As String = FK01.gstrPgID
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            D61Env.Clear()
+            D61Env.Leave(m_pgId)
+        End Sub
+
+        Private Shared Sub F5_Refuses(ByVal s As D61Screen, ByVal PI_Msg As String)
+            Dim before As Integer = D61Env.Slips().Rows.Count
+            s.Driver.Messages.Clear()
+            s.Key(Keys.F5)
+            s.Driver.Check()
+            Assert.Contains(PI_Msg, s.Driver.AllMessages())
+            Assert.Equal(before, D61Env.Slips().Rows.Count)
+            Assert.Equal("Add_2", s.Mode)
+        End Sub
+
+        <Fact>
+        Public Sub NewSlip_Mistakes_AreRefusedWithTheirMessages()
+            Ui.Run(Sub()
+                       Using s As New D61Screen
+                           s.Enter("txtUriDenNo", "")
+                           Assert.Equal("Add_2", s.Mode)
+                           F5_Refuses(s, "商品コードを入力して下さい。")
+                           s.Type("txtHinCd", D61Env.Hin)
+                           F5_Refuses(s, "倉庫コードを入力して下さい。")
+                           s.Type("txtSoukoCd", D61Env.Souko)
+                           Dim fr As Ctl_GcColorDate = Ui.Find(Of Ctl_GcColorDate)(s.Form, "txtRepYmdFr")
+                           Dim toYmd As Ctl_GcColorDate = Ui.Find(Of Ctl_GcColorDate)(s.Form, "txtRepYmdTo")
+                           fr.Value = New Date(2026, 12, 20)
+                           toYmd.Value = New Date(2026, 12, 10)
+                           F5_Refuses(s, "修理期間の範囲指定が不正です。")
+                           toYmd.Value = Nothing
+                           Ui.Find(Of Ctl_GcColorNum)(s.Form, "txtSur").Value = 0D
+                           F5_Refuses(s, "数量が0では登録できません。数量を再入力して下さい。")
+                           Ui.Find(Of Ctl_GcColorNum)(s.Form, "txtSur").Value = 1D
+                           Ui.Find(Of Ctl_GcColorDate)(s.Form, "txtDenYmd").Value = Nothing
+                           F5_Refuses(s, "伝票日付を入力して下さい。")
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub FinishedRepair_WithoutAnEndDate_IsRefused()
+            Ui.Run(Sub()
+                       Using s As New D61Screen
+                           s.Enter("txtUriDenNo", "")
+                           s.Type("txtHinCd", D61Env.Hin)
+                           s.Type("txtSoukoCd", D61Env.Souko)
+                           s.State("radRepMaint_End")
+                           F5_Refuses(s, "修理期間の終了日を入力して下さい。")
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub UnknownSlipNo_IsClearedAndTheSlipSearchOpens()
+            Ui.Run(Sub()
+                       Using s As New D61Screen
+                           s.Key(Keys.F8)
+                           Dim searched As Boolean = False
+                           s.Driver.When(Of FRM_FK03_SYU)(Sub(f)
+                                                               searched = True
+                                                               f.Close()
+                                                           End Sub)
+                           s.Enter("txtDenNo", "12345")
+                           s.Driver.Check()
+                           Assert.True(searched, "the slip search did not open")
+                           Assert.Equal("", s.Txt("txtDenNo").Text)
+                           Assert.Equal("Edit_1", s.Mode)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub SalesSlipNo_BringsTheLendingInformation_AnUnknownOneIsCleared()
+            Ui.Run(Sub()
+                       Using s As New D61Screen
+                           ' Sales slip 1102 of db/data.sql: T1002, lent 12/05 - 12/20.
+                           s.Enter("txtUriDenNo", "1102")
+                           Assert.Equal("Add_2", s.Mode)
+                           Assert.Equal("T1002", s.Txt("txtTokskCd").Text)
+                           Assert.Equal("2026/12/05", Ui.Find(Of Ctl_GcColorDate)(s.Form, "txtRenYmdFr").Value.Value.ToString("yyyy/MM/dd"))
+                           Assert.Equal("2026/12/20", Ui.Find(Of Ctl_GcColorDate)(s.Form, "txtRenYmdTo").Value.Value.ToString("yyyy/MM/dd"))
+                           s.Driver.Answer(DialogResult.Yes)
+                           s.Key(Keys.F6)
+                           Assert.Equal("Add_1", s.Mode)
+                           s.Enter("txtUriDenNo", "99999")
+                           s.Driver.Check()
+                           Assert.Contains("入力した売上伝票Noは存在しません。", s.Driver.AllMessages())
+                           Assert.Equal("", s.Txt("txtUriDenNo").Text)
+                           Assert.Equal("", s.Txt("txtTokskCd").Text)
+                       End Using
+                   End Sub)
+        End Sub
+
+    End Class
+
+End Namespace
