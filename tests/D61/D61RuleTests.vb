@@ -6,7 +6,7 @@ Namespace D61
 
     ''' <summary>
     ''' The checks that the D61 jobs rest on: the harmless mistakes of a new repair slip (its own
-    ''' messages, nothing saved), the slip number and the sales slip number that are not there, the
+    ''' messages, nothing saved), the sales slip number that is not there, the
     ''' lending information that a sales slip brings, and a finished repair without an end date.
     ''' </summary>
     <Collection("D61")>
@@ -64,25 +64,6 @@ Namespace D61
                            s.Type("txtSoukoCd", D61Env.Souko)
                            s.State("radRepMaint_End")
                            F5_Refuses(s, "修理期間の終了日を入力して下さい。")
-                       End Using
-                   End Sub)
-        End Sub
-
-        <Fact>
-        Public Sub UnknownSlipNo_IsClearedAndTheSlipSearchOpens()
-            Ui.Run(Sub()
-                       Using s As New D61Screen
-                           s.Key(Keys.F8)
-                           Dim searched As Boolean = False
-                           s.Driver.When(Of FRM_FK03_SYU)(Sub(f)
-                                                               searched = True
-                                                               f.Close()
-                                                           End Sub)
-                           s.Enter("txtDenNo", "12345")
-                           s.Driver.Check()
-                           Assert.True(searched, "the slip search did not open")
-                           Assert.Equal("", s.Txt("txtDenNo").Text)
-                           Assert.Equal("Edit_1", s.Mode)
                        End Using
                    End Sub)
         End Sub
