@@ -1467,8 +1467,8 @@ Public Class FRM_LG84_001
             Select Case e.KeyCode
                 Case Keys.Space, Keys.F4
                     e.Handled = True
-                    EndSansyo()
-                    myRet = ShowSansyo(Me, dtSansyo, FK03Uri.genmFK03InitialCond_KeijoFl.Any, False, False, FK03Uri.genmFK03UriInitialCond_LogData.OutOfUse)
+                    FK03Uri.EndSansyo()
+                    myRet = FK03Uri.ShowSansyo(Me, dtSansyo, FK03Uri.genmFK03InitialCond_KeijoFl.Any, False, False, FK03Uri.genmFK03UriInitialCond_LogData.OutOfUse)
                     ' Only the first selected slip is used, and only when the lookup returns 0.
                     If myRet = 0 Then
                         ctl.Text = dtSansyo(0).DEN_NO
