@@ -1,0 +1,101 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports MiteRio
+Imports Xunit
+
+Namespace F70
+
+    ''' <summary>
+    ''' コード変更 (F70): a customer code changed by hand input (F5, the question answered) in the
+    ''' master and the slips, its history (F10), and the mistakes the screen checks. Its own rows:
+    ''' customer T70A with slip 970001; T70B / T70C are the new codes.
+    ''' </summary>
+    <Collection("F70")>
+    Public Class F70Tests
+        Implements IDisposable
+
+        Private ReadOnly m_saved As Dictionary(Of Reflection.FieldInfo, Object) = TestEnv.SaveGlobals()
+
+        Public Sub New()
+            TestEnv.SetStartValues("TF70", "PCF70", "F70", TestEnv.BinDir, Path.Combine(Path.GetTempPath(), "MiteRio.Tests.F70." & Process.GetCurrentProcess().Id))
+            FK01.gstrMyPgIniFullPath = Path.Combine(FK01.gstrMyRegDirNm, "FkHb_F70.ini")
+            FK01.gcnnMain = TestEnv.Db
+            TestEnv.ReadCompany()
+            Undo()
+            Dim kai As String = TestEnv.KaiCd
+            TestEnv.Exec("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SEQSK_CD, OYA_FL, INPMAN) VALUES (@p0, 'T70A', N'変更得意先', N'変更', 'T70A', 1, '9999')", kai)
+            TestEnv.Exec("INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_YMD, SEQSK_CD, TOKSK_CD) VALUES (@p0, 970001, '20261201', 'T70A', 'T70A')", kai)
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Undo()
+            TestEnv.RestoreGlobals(m_saved)
+        End Sub
+
+        Private Shared Sub Undo()
+            Dim kai As String = TestEnv.KaiCd
+            TestEnv.Exec("DELETE FROM M32_TOKSK WHERE KAISYA_CD = @p0 AND TOKSK_CD IN ('T70A', 'T70B', 'T70C')", kai)
+            TestEnv.Exec("DELETE FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND DATA_NO = 970001", kai)
+            TestEnv.Exec("DELETE FROM C15_UNYO WHERE KAISYA_CD = @p0 AND PG_ID = 'F70'", kai)
+            TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TF70'", kai)
+        End Sub
+
+        Private Shared Function Count(ByVal PI_Sql As String) As Integer
+            Return CInt(TestEnv.Query(PI_Sql, TestEnv.KaiCd).Rows(0)(0))
+        End Function
+
+        ''' <summary>Opens the screen on 得意先コード, types the codes, presses F5 and answers the question; then runs PI_After on the screen; returns the messages.</summary>
+        Private Shared Function ChangeCustomer(ByVal PI_Old As String, ByVal PI_New As String, Optional ByVal PI_After As Action(Of FRM_F70_001, ModalDriver) = Nothing) As String
+            Dim msgs As String = ""
+            Ui.Run(Sub()
+                       Using drv As New ModalDriver, frm As New FRM_F70_001
+                           frm.Show()
+                           Ui.Pump(Function() frm.Visible, 10000, "the screen")
+                           Ui.Find(Of Control)(frm, "txtOldCd").Text = PI_Old
+                           Ui.Find(Of Control)(frm, "txtNewCd").Text = PI_New
+                           drv.Answer(DialogResult.Yes, DialogResult.OK)
+                           Ui.PressKey(frm, Keys.F5)
+                           Ui.Pump(Function() frm.Enabled, 60000, "the change")
+                           If PI_After IsNot Nothing Then PI_After(frm, drv)
+                           drv.Check()
+                           msgs = drv.AllMessages()
+                           frm.Close()
+                       End Using
+                   End Sub)
+            Return msgs
+        End Function
+
+        <Fact>
+        Public Sub F5_HandInput_ChangesTheCustomerCodeInTheMasterAndTheSlips_F10ShowsIt()
+            Dim hist As New List(Of String)
+            Dim msgs As String = ChangeCustomer("T70A", "T70B",
+                Sub(frm, drv)
+                    drv.When(Of FRM_F70_002)(Sub(d)
+                                                 Dim cbo As ComboBox = Ui.Find(Of ComboBox)(d, "cboTaisyo")
+                                                 cbo.SelectedIndex = 1
+                                                 For Each r As DataGridViewRow In Ui.Find(Of DataGridView)(d, "grdRireki").Rows
+                                                     hist.Add(CStr(r.Cells(1).Value))
+                                                 Next
+                                                 d.Close()
+                                             End Sub)
+                    Ui.PressKey(frm, Keys.F10)
+                    Ui.PumpFor(100)
+                End Sub)
+            Assert.Contains("変更しました", msgs)
+            Assert.Equal(0, Count("SELECT COUNT(*) FROM M32_TOKSK WHERE KAISYA_CD = @p0 AND TOKSK_CD = 'T70A'"))
+            Assert.Equal(1, Count("SELECT COUNT(*) FROM M32_TOKSK WHERE KAISYA_CD = @p0 AND TOKSK_CD = 'T70B'"))
+            Assert.Equal(1, Count("SELECT COUNT(*) FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND DATA_NO = 970001 AND TOKSK_CD = 'T70B'"))
+            Assert.True(hist.Exists(Function(h) h.Contains("T70A") AndAlso h.Contains("T70B")), String.Join(" / ", hist))
+        End Sub
+
+        <Fact>
+        Public Sub F5_Mistakes_GiveTheirMessagesAndChangeNothing()
+            TestEnv.Exec("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SEQSK_CD, OYA_FL, INPMAN) VALUES (@p0, 'T70C', N'既存', N'既存', 'T70C', 1, '9999')", TestEnv.KaiCd)
+            Assert.Contains("旧コードと新コードが同じです", ChangeCustomer("T70A", "T70A"))
+            Assert.Contains("指定された新コードは既に使用されています。別のコードを指定してください", ChangeCustomer("T70A", "T70C"))
+            Assert.Equal(1, Count("SELECT COUNT(*) FROM M32_TOKSK WHERE KAISYA_CD = @p0 AND TOKSK_CD = 'T70A'"))
+        End Sub
+
+    End Class
+
+End Namespace
