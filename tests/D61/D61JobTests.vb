@@ -187,6 +187,8 @@ Namespace D61
                            Dim listed As Integer = 0
                            s.Driver.When(Of FRM_FK03_SYU)(Sub(f)
                                                                Dim sheet As FarPoint.Win.Spread.SheetView = Ui.Member(Of FarPoint.Win.Spread.FpSpread)(f, "spd1").ActiveSheet
+                                                               ' The list is read by a worker: F5 waits until the form takes keys again.
+                                                               Ui.Pump(Function() f.Enabled AndAlso sheet.RowCount > 0, 20000, "the repair slip list")
                                                                listed = sheet.RowCount
                                                                For r As Integer = 0 To sheet.RowCount - 1
                                                                    For c As Integer = 0 To sheet.ColumnCount - 1
