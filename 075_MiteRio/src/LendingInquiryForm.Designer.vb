@@ -1393,7 +1393,7 @@ Partial Class LendingInquiryForm
         Me.chkSyuSyuYoyaku.CheckState = System.Windows.Forms.CheckState.Checked
         Me.chkSyuSyuYoyaku.Location = New System.Drawing.Point(551, 203)
         Me.chkSyuSyuYoyaku.Name = "chkSyuSyuYoyaku"
-        Me.chkSyuSyuYoyaku.Size = New System.Drawing.Size(79, 19)
+        Me.chkSyuSyuYoyaku.Size = New System.Drawing.Size(70, 19)
         Me.chkSyuSyuYoyaku.TabIndex = 22
         Me.chkSyuSyuYoyaku.Text = "修予 /"
         Me.chkSyuSyuYoyaku.UseVisualStyleBackColor = True

@@ -163,6 +163,7 @@ Public Class FRM_COM01_001
         '
         Me.titleMenu.AutoSize = True
         Me.titleMenu.BackColor = System.Drawing.Color.Transparent
+        Me.titleMenu.Font = New System.Drawing.Font("MS UI Gothic", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.titleMenu.Dock = System.Windows.Forms.DockStyle.None
         Me.titleMenu.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
         Me.titleMenu.Location = New System.Drawing.Point(200, 6)
@@ -473,13 +474,17 @@ Public Class FRM_COM01_001
         End If
     End Sub
 
-    ''' <summary>タイトルメニューはタイトルの右に置く</summary>
+    ''' <summary>タイトルメニューはタイトルの右、派生画面がタイトル帯に置いた項目（D11 のモード表示等）の後に置く</summary>
     Private Sub PlaceTitleMenu()
         If titleMenu Is Nothing OrElse lblFrmTitle Is Nothing Then Exit Sub
-        titleMenu.Location = New Point(lblFrmTitle.Right + 16, Math.Max(0, (pnlTitle.Height - titleMenu.Height) \ 2))
+        Dim x As Integer = lblFrmTitle.Right + 16
+        For Each ctl As Control In pnlTitle.Controls
+            If ctl IsNot titleMenu AndAlso ctl IsNot lblFrmTitle AndAlso ctl.Visible AndAlso ctl.Left < x + titleMenu.Width AndAlso ctl.Right > x Then x = ctl.Right + 8
+        Next
+        titleMenu.Location = New Point(x, Math.Max(0, (pnlTitle.Height - titleMenu.Height) \ 2))
     End Sub
 
-    Private Sub lblFrmTitle_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblFrmTitle.SizeChanged, lblFrmTitle.LocationChanged, titleMenu.VisibleChanged
+    Private Sub lblFrmTitle_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblFrmTitle.SizeChanged, lblFrmTitle.LocationChanged, titleMenu.VisibleChanged, titleMenu.SizeChanged
         PlaceTitleMenu()
     End Sub
 #End Region

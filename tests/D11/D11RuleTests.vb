@@ -174,6 +174,19 @@ Namespace D11
                    End Sub)
         End Sub
 
+        <Fact>
+        Public Sub TitleMenu_StandsAfterTheModeLabelInsideTheTitleBand()
+            Ui.Run(Sub()
+                       Using s As New D11Screen
+                           Dim menu As MenuStrip = s.Form.titleMenu
+                           Dim mode As Control = s.Txt("lblMode")
+                           Assert.True(menu.Visible AndAlso menu.Items.Count > 0, "no title menu")
+                           Assert.False(menu.Bounds.IntersectsWith(mode.Bounds), "the title menu covers " & mode.Text)
+                           Assert.True(menu.Right <= s.Form.pnlTitle.ClientSize.Width, "the title menu runs past the band")
+                       End Using
+                   End Sub)
+        End Sub
+
     End Class
 
 End Namespace
