@@ -230,6 +230,7 @@ Namespace D61
                            s.Type("txtHinCd", D61Env.Hin)
                            ' 参照: F1 searches the earlier repair slips of the product, F5 takes the first.
                            s.Driver.When(Of FRM_D61_002)(Sub(f) Ui.PressKey(f, Keys.F1),
+                                                         Sub(f) Ui.Pump(Function() f.Enabled, 20000, "the search"),
                                                          Sub(f) Ui.PressKey(f, Keys.F5))
                            Ui.ClickControl(s.Txt("btnSansyo"))
                            Ui.PumpFor(200)
