@@ -139,7 +139,7 @@ Namespace DR41
                            s.Driver.When(Of FRM_FK03_NSK)(
                                Sub(d)
                                    Dim grd As DataGridView = Ui.Member(Of DataGridView)(d, "grdMain")
-                                   Ui.Member(Of TextBox)(d, "txtDenYmdFr").Text = "2026/12/01"
+                                   Ui.Member(Of Ctl_GcColorDate)(d, "txtNshYmd_Fr").Value = New Date(2026, 12, 1)
                                    Ui.Member(Of Button)(d, "btnSearch").PerformClick()
                                    Ui.Pump(Function() grd.Rows.Count > 0, 10000, "the slip list")
                                    For Each r As DataGridViewRow In grd.Rows
@@ -152,6 +152,59 @@ Namespace DR41
                            s.Driver.Check()
                            Assert.Equal("4101", s.Ctl(Of Control)("txtDenNo").Text)
                            Assert.Equal("A0001:4.00 A0002:2.00", s.Lines())
+                       End Using
+                   End Sub)
+        End Sub
+
+        ''' <summary>The slips that the look-up lists (DEN_NO:削除 mark), in its order.</summary>
+        Private Shared Function Listed(ByVal d As Form) As String
+            Ui.Member(Of Button)(d, "btnSearch").PerformClick()
+            Dim lst As New List(Of String)
+            For Each r As DataGridViewRow In Ui.Member(Of DataGridView)(d, "grdMain").Rows
+                lst.Add(CStr(r.Cells("DEN_NO").Value) & ":" & CStr(r.Cells("LOG_FL_Dsp").Value))
+            Next
+            Return String.Join(" ", lst)
+        End Function
+
+        <Fact>
+        Public Sub F4_LookUp_TheConditionsNarrowTheList_AndADeletedSlipComesFromTheLog()
+            Ui.Run(Sub()
+                       Using s As New Screen
+                           Dim found As New List(Of String)
+                           s.Driver.When(Of FRM_FK03_NSK)(
+                               Sub(d)
+                                   Ui.Member(Of Ctl_GcColorDate)(d, "txtNshYmd_Fr").Value = New Date(2026, 12, 1)
+                                   Ui.Member(Of Ctl_GcColorDate)(d, "txtNshYmd_To").Value = New Date(2026, 12, 31)
+                                   ' DR41 includes the deleted slips: 4102 is only in the log.
+                                   found.Add(Listed(d))
+                                   Ui.Member(Of RadioButton)(d, "radLogData_Declude").Checked = True
+                                   found.Add(Listed(d))
+                                   Ui.Member(Of RadioButton)(d, "radLogData_Include").Checked = True
+                                   ' 出庫 only, then a product name that only slip 4101's lines have.
+                                   Dim cbo As Ctl_GcColorCombo = Ui.Member(Of Ctl_GcColorCombo)(d, "cboNskKbn")
+                                   For i As Integer = 0 To cbo.Items.Count - 1
+                                       If CStr(cbo.Items(i).Tag) = "712" Then cbo.SelectedIndex = i
+                                   Next
+                                   found.Add(Listed(d))
+                                   cbo.SelectedIndex = 0
+                                   Ui.Member(Of Ctl_GcColorText)(d, "txtHinNm_Like").Text = "コピー"
+                                   found.Add(Listed(d))
+                                   Ui.Member(Of Ctl_GcColorText)(d, "txtHinNm_Like").Text = ""
+                                   Ui.Member(Of RadioButton)(d, "radSortOrder_Asc").Checked = True
+                                   found.Add(Listed(d))
+                                   ' The deleted slip is picked with F5.
+                                   Dim grd As DataGridView = Ui.Member(Of DataGridView)(d, "grdMain")
+                                   grd.CurrentCell = grd.Rows(1).Cells(0)
+                                   Ui.CallPrivate(d, "ProcessCmdKey", New Message(), Keys.F5)
+                               End Sub)
+                           Ui.PressKey(s.Ctl(Of Control)("txtDenNo"), Keys.F4)
+                           Ui.PumpFor(100)
+                           s.Driver.Check()
+                           Assert.Equal({"4102:■ 4101:□", "4101:□", "4102:■", "4101:□", "4101:□ 4102:■"}, found.ToArray())
+                           Assert.Equal("4102", s.Ctl(Of Control)("txtDenNo").Text)
+                           Assert.Equal("出庫処理", s.Label("lblSyoriKbn"))
+                           Assert.Equal("削除前", s.Label("lblLogFl"))
+                           Assert.Equal("A0001:3.00", s.Lines())
                        End Using
                    End Sub)
         End Sub

@@ -2,8 +2,9 @@ Option Explicit On
 
 ''' <summary>
 ''' 入出庫参照: the look-up of inbound/outbound slips (D41_NYUSYU_HD, with their deleted versions in
-''' DR41_NYUSYU_HD_LOG) that the update-history inquiry DR41 opens, on the slip look-up of
-''' FRM_FK03_Base (FRM_FK03_NSK), in the pattern of FK03Uri.
+''' DR41_NYUSYU_HD_LOG) that the update-history inquiry DR41 and the slip entry D41 open, in the
+''' pattern of FK03Uri. Its screen FRM_FK03_NSK (C#) hands back the DATA_NOs of the picked slips,
+''' which ShowSansyo reads here.
 ''' </summary>
 Public Module FK03Nsk
 
@@ -28,11 +29,9 @@ Public Module FK03Nsk
     Public Structure gtypFK03NskInfo
         Dim SelLst As List(Of gtypFK03Nsk)  '選択リスト
         Dim IsSelected As Boolean           '選択処理実行
-        Dim LetFormClose As Boolean         '本フォームを閉じる
         Public Sub Initialize()
             Me.SelLst = New List(Of gtypFK03Nsk)
             Me.IsSelected = False
-            Me.LetFormClose = False
         End Sub
     End Structure
 
@@ -65,10 +64,23 @@ Public Module FK03Nsk
             PO_SelLst.Clear()
             m_SansyoInfo.Initialize()
             If m_SansyoForm Is Nothing Then
-                m_SansyoForm = New FRM_FK03_NSK(PI_CanMultiSelect, PI_InitialCond_LogData)
+                m_SansyoForm = New FRM_FK03_NSK(PI_CanMultiSelect, PI_InitialCond_LogData <> genmFK03NskInitialCond_LogData.OutOfUse,
+                                                PI_InitialCond_LogData = genmFK03NskInitialCond_LogData.Include)
                 If m_SansyoForm.DialogResult = DialogResult.Abort Then Return lw_rtn
             End If
-            m_SansyoForm.ShowDialog(PI_OwnerForm)
+            If m_SansyoForm.ShowDialog(PI_OwnerForm) = DialogResult.OK Then
+                For Each intDataNo As Integer In m_SansyoForm.SelDataNoLst
+                    Dim typData As gtypFK03Nsk = Nothing
+                    Select Case GetOneDenpyoWithLog(intDataNo, typData, lw_ErrMsg)
+                        Case 0
+                            m_SansyoInfo.SelLst.Add(typData)
+                        Case 15
+                            lw_ErrMsg = "入出庫データがありません。（データNO=" & intDataNo & "）"
+                    End Select
+                    If lw_ErrMsg <> "" Then Return lw_rtn
+                Next
+                m_SansyoInfo.IsSelected = m_SansyoInfo.SelLst.Count > 0
+            End If
             If m_SansyoInfo.IsSelected Then
                 PO_SelLst = m_SansyoInfo.SelLst
                 lw_rtn = 0
@@ -91,7 +103,6 @@ Public Module FK03Nsk
     ''' <summary>入出庫参照を閉じる</summary>
     Public Sub EndSansyo()
         If m_SansyoForm Is Nothing Then Exit Sub
-        m_SansyoInfo.LetFormClose = True
         m_SansyoForm.Close()
         m_SansyoForm.Dispose()
         m_SansyoForm = Nothing
