@@ -71,7 +71,7 @@ namespace MiteRio
         private void InitializeComponent()
         {
             SuspendLayout();
-            pnlJoken = new FlowLayoutPanel { Name = "pnlJoken", Dock = DockStyle.Top, Height = 136, Padding = new Padding(4) };
+            pnlJoken = new FlowLayoutPanel { Name = "pnlJoken", Dock = DockStyle.Top, Height = 152, Padding = new Padding(4) };
             txtNshYmd_Fr = Add(new Ctl_GcColorDate(), "txtNshYmd_Fr", "入出庫日", 100);
             txtNshYmd_To = Add(new Ctl_GcColorDate(), "txtNshYmd_To", "～", 100);
             txtDenNo_Fr = Add(new Ctl_GcColorText { Format = "9", MaxLength = 9 }, "txtDenNo_Fr", "伝票No", 80);
