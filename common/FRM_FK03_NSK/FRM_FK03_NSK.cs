@@ -22,7 +22,7 @@ namespace MiteRio
 
         internal FlowLayoutPanel pnlJoken;
         internal Ctl_GcColorDate txtNshYmd_Fr, txtNshYmd_To, txtLastChgYmd_Fr;
-        internal Ctl_GcColorText txtDenNo_Fr, txtDenNo_To, txtJyuNo, txtTekiNm_Like, txtHinNm_Like, txtBikou_Like;
+        internal Ctl_GcColorText txtDenNo_Fr, txtDenNo_To, txtTotalKin_Fr, txtTotalKin_To, txtJyuNo, txtTekiNm_Like, txtHinNm_Like, txtBikou_Like;
         internal Ctl_GcColorCombo cboNskKbn, cboJigyou;
         internal Ctl_GcCdBox txtNyuSoukoCd, txtSyuSoukoCd, txtBukaCd, txtTanCd, txtHinCd, txtInpmanCd;
         internal Ctl_ColorRadio radCheckMk_On, radCheckMk_Off, radCheckMk_All;
@@ -89,6 +89,8 @@ namespace MiteRio
             txtHinNm_Like = Add(new Ctl_GcColorText(), "txtHinNm_Like", "品名・規格", 120);
             txtBikou_Like = Add(new Ctl_GcColorText(), "txtBikou_Like", "備考", 120);
             txtInpmanCd = Add(new Ctl_GcCdBox { orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tanto }, "txtInpmanCd", "入力者", 60);
+            txtTotalKin_Fr = Add(new Ctl_GcColorText { MaxLength = 13 }, "txtTotalKin_Fr", "合計金額", 100);
+            txtTotalKin_To = Add(new Ctl_GcColorText { MaxLength = 13 }, "txtTotalKin_To", "～", 100);
             Panel pnlCheckMk = Add(new Panel(), "pnlCheckMk", "ﾁｪｯｸ", 150);
             radCheckMk_On = Radio(pnlCheckMk, "radCheckMk_On", "有", 0, 44);
             radCheckMk_Off = Radio(pnlCheckMk, "radCheckMk_Off", "無", 44, 44);

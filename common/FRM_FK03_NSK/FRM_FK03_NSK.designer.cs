@@ -113,13 +113,13 @@ private int MakeSqlRead(ref string PO_Sql, ref string PO_ErrMsg)
         {
             w_sb.AppendLine(" NSH.INPMAN = '" + EscapeSqlText(Strings.Trim(txtInpmanCd.Text)) + "' AND ");
         }
-        if (!string.IsNullOrEmpty(txtDenNo_Fr.Text))
+        if (!string.IsNullOrEmpty(txtTotalKin_Fr.Text))
         {
-            w_sb.AppendLine(" NSH.TOTAL_KIN >= " + Conversions.ToDecimal(txtDenNo_Fr.Text).ToString(System.Globalization.CultureInfo.InvariantCulture) + " AND ");
+            w_sb.AppendLine(" NSH.TOTAL_KIN >= " + Conversions.ToDecimal(txtTotalKin_Fr.Text).ToString(System.Globalization.CultureInfo.InvariantCulture) + " AND ");
         }
-        if (!string.IsNullOrEmpty(txtDenNo_To.Text))
+        if (!string.IsNullOrEmpty(txtTotalKin_To.Text))
         {
-            w_sb.AppendLine(" NSH.TOTAL_KIN <= " + Conversions.ToDecimal(txtDenNo_To.Text).ToString(System.Globalization.CultureInfo.InvariantCulture) + " AND ");
+            w_sb.AppendLine(" NSH.TOTAL_KIN <= " + Conversions.ToDecimal(txtTotalKin_To.Text).ToString(System.Globalization.CultureInfo.InvariantCulture) + " AND ");
         }
         w_sb.AppendLine(" NSH.KAISYA_CD = '" + FK01.gstrKaiCd + "' ");
         w_Mae_Sql = w_sb.ToString();
@@ -363,13 +363,13 @@ private int MakeSqlRead(ref string PO_Sql, ref string PO_ErrMsg)
             {
                 w_sb.AppendLine(" NSHL.INPMAN = '" + EscapeSqlText(Strings.Trim(txtInpmanCd.Text)) + "' AND ");
             }
-            if (!string.IsNullOrEmpty(txtDenNo_Fr.Text))
+            if (!string.IsNullOrEmpty(txtTotalKin_Fr.Text))
             {
-                w_sb.AppendLine(" NSHL.TOTAL_KIN >= " + Conversions.ToDecimal(txtDenNo_Fr.Text).ToString(System.Globalization.CultureInfo.InvariantCulture) + " AND ");
+                w_sb.AppendLine(" NSHL.TOTAL_KIN >= " + Conversions.ToDecimal(txtTotalKin_Fr.Text).ToString(System.Globalization.CultureInfo.InvariantCulture) + " AND ");
             }
-            if (!string.IsNullOrEmpty(txtDenNo_To.Text))
+            if (!string.IsNullOrEmpty(txtTotalKin_To.Text))
             {
-                w_sb.AppendLine(" NSHL.TOTAL_KIN <= " + Conversions.ToDecimal(txtDenNo_To.Text).ToString(System.Globalization.CultureInfo.InvariantCulture) + " AND ");
+                w_sb.AppendLine(" NSHL.TOTAL_KIN <= " + Conversions.ToDecimal(txtTotalKin_To.Text).ToString(System.Globalization.CultureInfo.InvariantCulture) + " AND ");
             }
             w_sb.AppendLine(" NSHL.KAISYA_CD = '" + FK01.gstrKaiCd + "' ");
             w_Log_Where_Sql = w_sb.ToString();

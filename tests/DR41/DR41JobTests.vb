@@ -190,6 +190,10 @@ Namespace DR41
                                    Ui.Member(Of Ctl_GcColorText)(d, "txtHinNm_Like").Text = "コピー"
                                    found.Add(Listed(d))
                                    Ui.Member(Of Ctl_GcColorText)(d, "txtHinNm_Like").Text = ""
+                                   ' A slip number finds its slip (the slip total has boxes of its own).
+                                   Ui.Member(Of Ctl_GcColorText)(d, "txtDenNo_Fr").Text = "4102"
+                                   found.Add(Listed(d))
+                                   Ui.Member(Of Ctl_GcColorText)(d, "txtDenNo_Fr").Text = ""
                                    Ui.Member(Of RadioButton)(d, "radSortOrder_Asc").Checked = True
                                    found.Add(Listed(d))
                                    ' The deleted slip is picked with F5.
@@ -200,7 +204,7 @@ Namespace DR41
                            Ui.PressKey(s.Ctl(Of Control)("txtDenNo"), Keys.F4)
                            Ui.PumpFor(100)
                            s.Driver.Check()
-                           Assert.Equal({"4102:■ 4101:□", "4101:□", "4102:■", "4101:□", "4101:□ 4102:■"}, found.ToArray())
+                           Assert.Equal({"4102:■ 4101:□", "4101:□", "4102:■", "4101:□", "4102:■", "4101:□ 4102:■"}, found.ToArray())
                            Assert.Equal("4102", s.Ctl(Of Control)("txtDenNo").Text)
                            Assert.Equal("出庫処理", s.Label("lblSyoriKbn"))
                            Assert.Equal("削除前", s.Label("lblLogFl"))
