@@ -17,4 +17,18 @@ cp "$runner"/* tests/bin/runner/
 sed -i 's|<runtime>|<runtime><legacyUnhandledExceptionPolicy enabled="1" />|' tests/bin/runner/xunit.console.exe.config
 run=(mono tests/bin/runner/xunit.console.exe tests/bin/MiteRio.Tests.dll -parallel none)
 if [ -z "${DISPLAY:-}" ]; then run=(xvfb-run -a "${run[@]}"); fi
-"${run[@]}"
+# Mono's libgdiplus now and then aborts the whole process natively (a font freed twice while the
+# finalizer thread disposes fonts). Such an abort, before the runner's summary, runs the tests once
+# more on a fresh database; a test that fails is never run again.
+set +e
+"${run[@]}" 2>&1 | tee tests/bin/run.log
+rc=${PIPESTATUS[0]}
+set -e
+if [ "$rc" -ge 128 ] && ! grep -q '=== TEST EXECUTION SUMMARY ===' tests/bin/run.log; then
+  echo "The test run ended on signal $((rc - 128)) inside Mono; running it once more."
+  bash tools/db.sh reset
+  bash tools/printer.sh
+  "${run[@]}"
+  exit $?
+fi
+exit "$rc"
