@@ -27,7 +27,7 @@ Module MDL_F01_KikanTnk
   Private m_existIdNuki As Boolean
   Private m_existIdKomi As Boolean
 
-  Private m_lstHin As New List(Of ProductRepository.ProductRecord)
+  Private m_lstHin As New List(Of ProductRepository.gtypHin)
   Private m_hinCdList As New List(Of String)                               '商品コードリスト
 
 #Region "単価インポート"
@@ -414,8 +414,8 @@ Module MDL_F01_KikanTnk
 
             nowName = "登録区分" & " (" & CStr(nowIndex + 1) & "列目) "
 
-            If val <> CInt(Definitions.genmKikanTnkFl.Kaku).ToString And val <> CInt(Definitions.genmKikanTnkFl.Tnk).ToString Then        '　0:掛率  1:単価 以外
-              PO_ErrMsg = nowName & "に " & CInt(Definitions.genmKikanTnkFl.Kaku).ToString & "," & CInt(Definitions.genmKikanTnkFl.Tnk).ToString & " 以外の値が指定されています" & "     値 = " & val
+            If val <> CInt(Definitions.genmKikanTnkFl.Rit).ToString And val <> CInt(Definitions.genmKikanTnkFl.Tnk).ToString Then        '　0:掛率  1:単価 以外
+              PO_ErrMsg = nowName & "に " & CInt(Definitions.genmKikanTnkFl.Rit).ToString & "," & CInt(Definitions.genmKikanTnkFl.Tnk).ToString & " 以外の値が指定されています" & "     値 = " & val
               Exit Try
             End If
 
@@ -485,7 +485,7 @@ Module MDL_F01_KikanTnk
 
           Case ImportColumn.KAKERIT                   '掛率
 
-            If udtKikanTnk.KIKAN_TNK_FL = Definitions.genmKikanTnkFl.Kaku Then
+            If udtKikanTnk.KIKAN_TNK_FL = Definitions.genmKikanTnkFl.Rit Then
 
               nowName = "期間掛率" & " (" & CStr(nowIndex + 1) & "列目) "
 

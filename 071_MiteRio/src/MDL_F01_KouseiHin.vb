@@ -2,7 +2,7 @@ Module MDL_F01_KouseiHin
     Private m_clsKousei As CLS_M59_KouseiHin
     Private m_clsHin As ProductRepository
 
-    Private m_lstHin As New List(Of ProductRepository.ProductRecord)
+    Private m_lstHin As New List(Of ProductRepository.gtypHin)
 
     Private m_existMyRec As Boolean
 
@@ -413,7 +413,7 @@ PROC_EXIT:
                 GoTo PROC_EXIT
             End If
 
-            rtn = BillingCustomerSearch.FK02_Search_Hin(PO_Struct.KANSEIHIN_CD.Trim, False, BillingCustomerSearch.UsageSelector.SiyoAll, "", "", "", 0, -1, 0, 0)
+            rtn = BillingCustomerSearch.FK02_Search_Hin(PO_Struct.KANSEIHIN_CD.Trim, False, BillingCustomerSearch.FK02Siyokbn.SiyoAll, "", "", "", 0, -1, 0, 0)
             ' Both checks apply only when the search returns 0. A stock-managed or overhead
             ' product cannot be a set.
             If rtn = 0 Then
@@ -426,16 +426,16 @@ PROC_EXIT:
                 End If
             End If
 
-            ' An update sets only ModifiedAt; a new set also gets RegisteredAt. Each GetSvrTime
+            ' An update sets only MNT_YMD; a new set also gets TRK_YMD. Each GetSvrTime
             ' call is separate, so the two times can differ slightly.
             If m_existMyRec Then
                 '更新時
-                PO_Struct.ModifiedAt = AppCore.gcnnMain.GetSvrTime(False)
+                PO_Struct.MNT_YMD = AppCore.gcnnMain.GetSvrTime(False)
                 PO_Struct.INPMAN = AppCore.gstrInpMan
             Else
                 '新規時
-                PO_Struct.ModifiedAt = AppCore.gcnnMain.GetSvrTime(False)
-                PO_Struct.RegisteredAt = AppCore.gcnnMain.GetSvrTime(False)
+                PO_Struct.MNT_YMD = AppCore.gcnnMain.GetSvrTime(False)
+                PO_Struct.TRK_YMD = AppCore.gcnnMain.GetSvrTime(False)
                 PO_Struct.INPMAN = AppCore.gstrInpMan
             End If
 
@@ -452,7 +452,7 @@ PROC_EXIT:
     End Function
 
     ''' <summary>
-    ''' Validates one component line and appends it to PO_Struct.Details. Returns 0, or -255 with
+    ''' Validates one component line and appends it to PO_Struct.bd. Returns 0, or -255 with
     ''' PO_ErrMsg set.
     ''' </summary>
     Private Function CheckDataLine_Bd(ByVal PI_Line As String,
@@ -549,7 +549,7 @@ PROC_EXIT:
                             GoTo PROC_EXIT
                         End If
 
-                        usrKouseiBd.ProductCode = strCheckItem
+                        usrKouseiBd.HIN_CD = strCheckItem
 
                     Case ColumnId.KOUSEI_SUR
                         strAns = "構成数量 (" & CStr(i + 1) & "列目) "
@@ -574,13 +574,13 @@ PROC_EXIT:
                 End Select
             Next i
 
-            If usrKouseiBd.ProductCode.Trim = PO_Struct.KANSEIHIN_CD.Trim Then
+            If usrKouseiBd.HIN_CD.Trim = PO_Struct.KANSEIHIN_CD.Trim Then
                 PO_ErrMsg = "セット品と同じ商品を構成商品に指定できません"
                 GoTo PROC_EXIT
             End If
 
             usrCalKousei = New CLS_M59_KouseiHin.gtypKouseiHin
-            rtn = m_clsKousei.GetOneKouseiHin(usrKouseiBd.ProductCode, usrCalKousei, PO_ErrMsg)
+            rtn = m_clsKousei.GetOneKouseiHin(usrKouseiBd.HIN_CD, usrCalKousei, PO_ErrMsg)
 
             If rtn < 0 Then
                 PO_ErrMsg = "構成商品のチェックに失敗しました"
@@ -592,16 +592,16 @@ PROC_EXIT:
             ' deep.
             If Not rtn = 15 Then
                 If usrCalKousei.KOUSEIHIN_FL = Definitions.genmKouseiHinFl.SetHin Then
-                    PO_ErrMsg = "既にセット品として登録しているため構成商品に指定できません。" & "商品コード [ " & usrKouseiBd.ProductCode & " ] "
+                    PO_ErrMsg = "既にセット品として登録しているため構成商品に指定できません。" & "商品コード [ " & usrKouseiBd.HIN_CD & " ] "
                     GoTo PROC_EXIT
                 End If
             End If
 
             ' Duplicates are checked only against components already collected for this set from
             ' the file.
-            For j = 0 To PO_Struct.Details.Count - 1
-                If usrKouseiBd.ProductCode.Trim = PO_Struct.Details(j).ProductCode.Trim Then
-                    PO_ErrMsg = "構成商品が重複しています。" & "商品コード [ " & usrKouseiBd.ProductCode & " ] "
+            For j = 0 To PO_Struct.bd.Count - 1
+                If usrKouseiBd.HIN_CD.Trim = PO_Struct.bd(j).HIN_CD.Trim Then
+                    PO_ErrMsg = "構成商品が重複しています。" & "商品コード [ " & usrKouseiBd.HIN_CD & " ] "
                     GoTo PROC_EXIT
                 End If
             Next
@@ -609,10 +609,10 @@ PROC_EXIT:
             usrKouseiBd.KANSEIHIN_CD = PO_Struct.KANSEIHIN_CD
             ' LINE_NO numbers the components from 1 in file order. For example, the third
             ' component line of a set gets 3.
-            usrKouseiBd.LINE_NO = PO_Struct.Details.Count + 1
+            usrKouseiBd.LINE_NO = PO_Struct.bd.Count + 1
             usrKouseiBd.KOUSEIHIN_FL = PO_Struct.KOUSEIHIN_FL
 
-            PO_Struct.Details.Add(usrKouseiBd)
+            PO_Struct.bd.Add(usrKouseiBd)
 
             CheckDataLine_Bd = 0
 

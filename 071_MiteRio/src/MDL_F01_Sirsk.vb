@@ -38,12 +38,12 @@ Module MDL_F01_Sirsk
 
 #Region "PrivateDec"
     'マスタ内容保持用
-    Dim m_lstJigyou As List(Of BusinessOfficeRepository.BusinessOfficeRecord) = New List(Of BusinessOfficeRepository.BusinessOfficeRecord)
-    Dim m_lstKaisyu As List(Of CollectionMethodRepository.CollectionMethodRecord) = New List(Of CollectionMethodRepository.CollectionMethodRecord)
-    Dim m_lstKoza As List(Of AccountRepository.AccountRecord) = New List(Of AccountRepository.AccountRecord)
-    Dim m_lstTiku As List(Of MasterDefinitions.ClassRecord) = New List(Of MasterDefinitions.ClassRecord)
+    Dim m_lstJigyou As List(Of BusinessOfficeRepository.gtypJigyou) = New List(Of BusinessOfficeRepository.gtypJigyou)
+    Dim m_lstKaisyu As List(Of CollectionMethodRepository.gtypKaisyu) = New List(Of CollectionMethodRepository.gtypKaisyu)
+    Dim m_lstKoza As List(Of AccountRepository.gtypKoza) = New List(Of AccountRepository.gtypKoza)
+    Dim m_lstTiku As List(Of MasterDefinitions.gtypBnr) = New List(Of MasterDefinitions.gtypBnr)
     Dim m_lstTanto As List(Of CLS_M29_Tanto.gtypTanto) = New List(Of CLS_M29_Tanto.gtypTanto)
-    Dim m_lstSirskBnr As List(Of MasterDefinitions.ClassRecord) = New List(Of MasterDefinitions.ClassRecord)
+    Dim m_lstSirskBnr As List(Of MasterDefinitions.gtypBnr) = New List(Of MasterDefinitions.gtypBnr)
     Dim m_lstToksk As List(Of CLS_M32_Toksk.gtypToksk) = New List(Of CLS_M32_Toksk.gtypToksk)
 
     Dim m_defaultKaisyuCd As String = ""        '回収・決済方法が１つしかない場合、そのコードいれる
@@ -870,16 +870,16 @@ Module MDL_F01_Sirsk
 
                     Case MyId.GENKAKE_FL
                         errFieldName = "現掛区分 (" & CType(i + 1, String) & "列目) "
-                        If strData <> CType(genmGenKakeFl.kake, String) And strData <> CType(genmGenKakeFl.genka, String) Then
-                            PO_ErrMsg = errFieldName & "に " & CType(genmGenKakeFl.kake, String) & "," & CType(genmGenKakeFl.genka, String) & ", 以外の値が指定されています" &
+                        If strData <> CType(genmGenKakeFl.Kake, String) And strData <> CType(genmGenKakeFl.Cash, String) Then
+                            PO_ErrMsg = errFieldName & "に " & CType(genmGenKakeFl.Kake, String) & "," & CType(genmGenKakeFl.Cash, String) & ", 以外の値が指定されています" &
                                         "     値 = " & strData
                             Exit Try
                         End If
                         PO_Struct.GENKAKE_FL = CType(strData, genmGenKakeFl)
 
                     Case MyId.TESUURYO_FL
-                        If strData <> CType(genmTesuuryoFl.toho, String) And strData <> CType(genmTesuuryoFl.senpo, String) Then
-                            PO_ErrMsg = "手数料負担区分 (" & CType(i + 1, String) & "列目) に " & CType(genmTesuuryoFl.toho, String) & "," & CType(genmTesuuryoFl.senpo, String) & " 以外の値が指定されています     値 = " & strData
+                        If strData <> CType(genmTesuuryoFl.Touhou, String) And strData <> CType(genmTesuuryoFl.Senpou, String) Then
+                            PO_ErrMsg = "手数料負担区分 (" & CType(i + 1, String) & "列目) に " & CType(genmTesuuryoFl.Touhou, String) & "," & CType(genmTesuuryoFl.Senpou, String) & " 以外の値が指定されています     値 = " & strData
                             Exit Try
                         End If
                         PO_Struct.TESUURYO_FL = CType(strData, genmTesuuryoFl)
@@ -898,15 +898,15 @@ Module MDL_F01_Sirsk
                         PO_Struct.TEGATA_SITE = CType(strData, Integer)
 
                     Case MyId.CHU_PRN_FL
-                        If strData <> CType(genmChuPrnFL.huyou, String) And strData <> CType(genmChuPrnFL.hyoujyun, String) Then
-                            PO_ErrMsg = "注文書種類 (" & CType(i + 1, String) & "列目) に " & CType(genmChuPrnFL.huyou, String) & "," & CType(genmChuPrnFL.hyoujyun, String) & " 以外の値が指定されています     値 = " & strData
+                        If strData <> CType(genmChuPrnFL.Nasi, String) And strData <> CType(genmChuPrnFL.Common, String) Then
+                            PO_ErrMsg = "注文書種類 (" & CType(i + 1, String) & "列目) に " & CType(genmChuPrnFL.Nasi, String) & "," & CType(genmChuPrnFL.Common, String) & " 以外の値が指定されています     値 = " & strData
                             Exit Try
                         End If
                         PO_Struct.CHU_PRN_FL = CType(strData, genmChuPrnFL)
 
                     Case MyId.SIRSK_SYUBETU
-                        If strData <> CType(genmSirskSyubetu.Tuujou, String) And strData <> CType(genmSirskSyubetu.Jisya, String) Then
-                            PO_ErrMsg = "仕入先種別 (" & CType(i + 1, String) & "列目) に " & CType(genmSirskSyubetu.Tuujou, String) & "," & CType(genmSirskSyubetu.Jisya, String) & " 以外の値が指定されています     値 = " & strData
+                        If strData <> CType(genmSirskSyubetu.Common, String) And strData <> CType(genmSirskSyubetu.Jisya, String) Then
+                            PO_ErrMsg = "仕入先種別 (" & CType(i + 1, String) & "列目) に " & CType(genmSirskSyubetu.Common, String) & "," & CType(genmSirskSyubetu.Jisya, String) & " 以外の値が指定されています     値 = " & strData
                             Exit Try
                         End If
                         PO_Struct.SIRSK_SYUBETU = CType(strData, genmSirskSyubetu)
@@ -980,13 +980,13 @@ Module MDL_F01_Sirsk
                         PO_Struct.SIRSK_KBN5 = strData
 
                     Case MyId.KNG_HSU_FL
-                        If strData <> CType(genmKngHsuFl.kiriku, String) And
-                      strData <> CType(genmKngHsuFl.kiriage, String) And
-                      strData <> CType(genmKngHsuFl.si_go_nyu, String) And
-                      strData <> CType(genmKngHsuFl.dec_i, String) And
-                      strData <> CType(genmKngHsuFl.dec_ni, String) Then
-                            PO_ErrMsg = "金額端数区分 (" & CType(i + 1, String) & "列目) に " & CType(genmKngHsuFl.kiriku, String) & "," & CType(genmKngHsuFl.kiriage, String) & "," & CType(genmKngHsuFl.si_go_nyu, String) _
-                                & "," & CType(genmKngHsuFl.dec_i, String) & "," & CType(genmKngHsuFl.dec_ni, String) & " 以外の値が指定されています     値 = " & strData
+                        If strData <> CType(genmKngHsuFl.Down, String) And
+                      strData <> CType(genmKngHsuFl.Up, String) And
+                      strData <> CType(genmKngHsuFl.UpDown, String) And
+                      strData <> CType(genmKngHsuFl.Up_2dan, String) And
+                      strData <> CType(genmKngHsuFl.UpDown_2dan, String) Then
+                            PO_ErrMsg = "金額端数区分 (" & CType(i + 1, String) & "列目) に " & CType(genmKngHsuFl.Down, String) & "," & CType(genmKngHsuFl.Up, String) & "," & CType(genmKngHsuFl.UpDown, String) _
+                                & "," & CType(genmKngHsuFl.Up_2dan, String) & "," & CType(genmKngHsuFl.UpDown_2dan, String) & " 以外の値が指定されています     値 = " & strData
                             Exit Try
                         End If
                         PO_Struct.KNG_HSU_FL = CType(strData, genmKngHsuFl)
@@ -1062,7 +1062,7 @@ Module MDL_F01_Sirsk
                         '自分と一緒の場合、他の仕入先を探し自分が見つかった場合は自分
                         If strData <> PO_Struct.CD.Trim Then
                             ' Any result other than 0 is reported as an unregistered code.
-                            Rtn_Func = BillingCustomerSearch.FK02_Search_Sihsk(strData, False, BillingCustomerSearch.UsageSelector.SiyoAll, "")
+                            Rtn_Func = BillingCustomerSearch.FK02_Search_Sihsk(strData, False, BillingCustomerSearch.FK02Siyokbn.SiyoAll, "")
                             If Rtn_Func <> 0 Then
                                 PO_ErrMsg = errFieldName & "に未登録のコードが指定されています     値 = " & strData
                                 Exit Try
@@ -1071,9 +1071,9 @@ Module MDL_F01_Sirsk
                         PO_Struct.SIHSK_CD = strData
 
                     Case MyId.TKA_SYURUI
-                        If strData <> CType(genmSirskTkaSyurui.Uri, String) And
-                            strData <> CType(genmSirskTkaSyurui.Sir, String) Then
-                            PO_ErrMsg = "販売単価種類 (" & CType(i + 1, String) & "列目) に " & CType(genmSirskTkaSyurui.Uri, String) & "," & CType(genmSirskTkaSyurui.Sir, String) & " 以外の値が指定されています     値 = " & strData
+                        If strData <> CType(genmSirskTkaSyurui.HyojunUri, String) And
+                            strData <> CType(genmSirskTkaSyurui.HyojunSir, String) Then
+                            PO_ErrMsg = "販売単価種類 (" & CType(i + 1, String) & "列目) に " & CType(genmSirskTkaSyurui.HyojunUri, String) & "," & CType(genmSirskTkaSyurui.HyojunSir, String) & " 以外の値が指定されています     値 = " & strData
                             Exit Try
                         End If
                         PO_Struct.TKA_SYURUI = CType(strData, genmSirskTkaSyurui)
@@ -1093,9 +1093,9 @@ Module MDL_F01_Sirsk
                         PO_Struct.TKA_KAKE_RATE = CType(strData, Integer)
 
                     Case MyId.TKA_SYURUI_RENT
-                        If strData <> CType(genmSirskTkaSyurui.Uri, String) And
-                        strData <> CType(genmSirskTkaSyurui.Sir, String) Then
-                            PO_ErrMsg = "ﾚﾝﾀﾙ単価種類 (" & CType(i + 1, String) & "列目) に " & CType(genmSirskTkaSyurui.Uri, String) & "," & CType(genmSirskTkaSyurui.Sir, String) & " 以外の値が指定されています     値 = " & strData
+                        If strData <> CType(genmSirskTkaSyurui.HyojunUri, String) And
+                        strData <> CType(genmSirskTkaSyurui.HyojunSir, String) Then
+                            PO_ErrMsg = "ﾚﾝﾀﾙ単価種類 (" & CType(i + 1, String) & "列目) に " & CType(genmSirskTkaSyurui.HyojunUri, String) & "," & CType(genmSirskTkaSyurui.HyojunSir, String) & " 以外の値が指定されています     値 = " & strData
                             Exit Try
                         End If
                         PO_Struct.TKA_SYURUI_RENT = CType(strData, genmSirskTkaSyurui)
@@ -1113,20 +1113,20 @@ Module MDL_F01_Sirsk
                         PO_Struct.TKA_KAKE_RATE_RENT = CType(strData, Integer)
 
                     Case MyId.TAX_PROC_FL
-                        If strData <> CType(genmTaxProcFl.siharai_zeinuki, String) And
-                           strData <> CType(genmTaxProcFl.Denpyo_Zeinuki, String) And
-                           strData <> CType(genmTaxProcFl.Denpyo_Zeiuti, String) And
-                           strData <> CType(genmTaxProcFl.zeikei_sanpo, String) Then
-                            PO_ErrMsg = "税処理区分 (" & CType(i + 1, String) & "列目) に " & CType(genmTaxProcFl.siharai_zeinuki, String) & "," & CType(genmTaxProcFl.Denpyo_Zeinuki, String) & "," & CType(genmTaxProcFl.Denpyo_Zeiuti, String) & "," & CType(genmTaxProcFl.zeikei_sanpo, String) & " 以外の値が指定されています     値 = " & strData
+                        If strData <> CType(genmTaxProcFl.SeiqSoto, String) And
+                           strData <> CType(genmTaxProcFl.DenSoto, String) And
+                           strData <> CType(genmTaxProcFl.DenUti, String) And
+                           strData <> CType(genmTaxProcFl.Nasi, String) Then
+                            PO_ErrMsg = "税処理区分 (" & CType(i + 1, String) & "列目) に " & CType(genmTaxProcFl.SeiqSoto, String) & "," & CType(genmTaxProcFl.DenSoto, String) & "," & CType(genmTaxProcFl.DenUti, String) & "," & CType(genmTaxProcFl.Nasi, String) & " 以外の値が指定されています     値 = " & strData
                             Exit Try
                         End If
                         PO_Struct.TAX_PROC_FL = CType(strData, genmTaxProcFl)
 
                     Case MyId.TAX_HSU_FL
-                        If strData <> CType(genmTaxHsuFl.kiriku, String) And
-                           strData <> CType(genmTaxHsuFl.kiriage, String) And
-                           strData <> CType(genmTaxHsuFl.si_go_nyu, String) Then
-                            PO_ErrMsg = "税端数区分 (" & CType(i + 1, String) & "列目) に " & CType(genmTaxHsuFl.kiriku, String) & "," & CType(genmTaxHsuFl.kiriage, String) & "," & CType(genmTaxHsuFl.si_go_nyu, String) & " 以外の値が指定されています     値 = " & strData
+                        If strData <> CType(genmTaxHsuFl.Down, String) And
+                           strData <> CType(genmTaxHsuFl.Up, String) And
+                           strData <> CType(genmTaxHsuFl.UpDown, String) Then
+                            PO_ErrMsg = "税端数区分 (" & CType(i + 1, String) & "列目) に " & CType(genmTaxHsuFl.Down, String) & "," & CType(genmTaxHsuFl.Up, String) & "," & CType(genmTaxHsuFl.UpDown, String) & " 以外の値が指定されています     値 = " & strData
                             Exit Try
                         End If
                         PO_Struct.TAX_HSU_FL = CType(strData, genmTaxHsuFl)
@@ -1194,15 +1194,15 @@ Module MDL_F01_Sirsk
                         PO_Struct.BIKOU3 = strData
 
                     Case MyId.SIYO_KBN
-                        If strData <> CType(genmSiyoKbn.no, String) And strData <> CType(genmSiyoKbn.yes, String) And strData <> CType(genmSiyoKbn.zumi, String) Then
-                            PO_ErrMsg = "使用区分 (" & CType(i + 1, String) & "列目) に " & CType(genmSiyoKbn.no, String) & "," & CType(genmSiyoKbn.yes, String) & "," & CType(genmSiyoKbn.zumi, String) & " 以外の値が指定されています"
+                        If strData <> CType(genmSiyoKbn.SiyoOff, String) And strData <> CType(genmSiyoKbn.SiyoOn, String) And strData <> CType(genmSiyoKbn.SiyoTeisi, String) Then
+                            PO_ErrMsg = "使用区分 (" & CType(i + 1, String) & "列目) に " & CType(genmSiyoKbn.SiyoOff, String) & "," & CType(genmSiyoKbn.SiyoOn, String) & "," & CType(genmSiyoKbn.SiyoTeisi, String) & " 以外の値が指定されています"
                             Exit Try
                         End If
                         PO_Struct.SIYO_KBN = CType(strData, genmSiyoKbn)
 
                     Case MyId.FB_FL
-                        If strData <> CType(genmFbFl.no, String) And strData <> CType(genmFbFl.yes, String) Then
-                            PO_ErrMsg = "FB作成区分 (" & CType(i + 1, String) & "列目) に " & CType(genmFbFl.no, String) & "," & CType(genmFbFl.yes, String) & " 以外の値が指定されています     値 = " & strData
+                        If strData <> CType(genmFbFl.Sinai, String) And strData <> CType(genmFbFl.Suru, String) Then
+                            PO_ErrMsg = "FB作成区分 (" & CType(i + 1, String) & "列目) に " & CType(genmFbFl.Sinai, String) & "," & CType(genmFbFl.Suru, String) & " 以外の値が指定されています     値 = " & strData
                             Exit Try
                         End If
                         PO_Struct.FB_FL = CType(strData, genmFbFl)
@@ -1272,11 +1272,11 @@ Module MDL_F01_Sirsk
                         PO_Struct.FB_KOZA_NO = strData
 
                     Case MyId.FB_KOZA_SYU
-                        If strData <> CType(FbAccountType.tozaq, String) And strData <> CType(FbAccountType.hutu, String) Then
-                            PO_ErrMsg = "FB口座種別 (" & CType(i + 1, String) & "列目) に " & CType(FbAccountType.tozaq, String) & "," & CType(FbAccountType.hutu, String) & " 以外の値が指定されています     値 = " & strData
+                        If strData <> CType(genmKozaSyu.Toza, String) And strData <> CType(genmKozaSyu.Futu, String) Then
+                            PO_ErrMsg = "FB口座種別 (" & CType(i + 1, String) & "列目) に " & CType(genmKozaSyu.Toza, String) & "," & CType(genmKozaSyu.Futu, String) & " 以外の値が指定されています     値 = " & strData
                             Exit Try
                         End If
-                        PO_Struct.FB_KOZA_SYU = CType(strData, FbAccountType)
+                        PO_Struct.FB_KOZA_SYU = CType(strData, genmKozaSyu)
 
                     Case MyId.FB_KOZA_KN
                         If Not CommonStringUtils.Com06_IsZenginString(strData) Then
@@ -1289,10 +1289,10 @@ Module MDL_F01_Sirsk
                     Case MyId.FB_TAKO_FL
                         '空なら標準値(Tako)に上書きしてからチェック
                         If strData = "" Then strData = CType(genmFbTakoFl.Tako, String)
-                        If strData <> CType(genmFbTakoFl.Dou_Ten, String) And strData <> CType(genmFbTakoFl.Ittemployer_Ten, String) And strData <> CType(genmFbTakoFl.Tako, String) Then
+                        If strData <> CType(genmFbTakoFl.DokoDoten, String) And strData <> CType(genmFbTakoFl.DokoTaten, String) And strData <> CType(genmFbTakoFl.Tako, String) Then
                             PO_ErrMsg = "自社口座との関係 (" & CType(i + 1, String) & "列目) に " &
-                                CType(genmFbTakoFl.Dou_Ten, String) & "," &
-                                CType(genmFbTakoFl.Ittemployer_Ten, String) & "," &
+                                CType(genmFbTakoFl.DokoDoten, String) & "," &
+                                CType(genmFbTakoFl.DokoTaten, String) & "," &
                                 CType(genmFbTakoFl.Tako, String) & " 以外の値が指定されています     値 = " &
                                 strData
                             Exit Try
@@ -1300,8 +1300,8 @@ Module MDL_F01_Sirsk
                         PO_Struct.FB_TAKO_FL = CType(strData, genmFbTakoFl)
 
                     Case MyId.FB_TESURYO_FL
-                        If strData <> CType(genmFbTesuryoFl.Auto, String) And strData <> CType(genmFbTesuryoFl.Kotei, String) Then
-                            PO_ErrMsg = "FB手数料計算区分 (" & CType(i + 1, String) & "列目) に " & CType(genmFbTesuryoFl.Auto, String) & "," & CType(genmFbTesuryoFl.Kotei, String) & " 以外の値が指定されています     値 = " & strData
+                        If strData <> CType(genmFbTesuryoFl.Jido, String) And strData <> CType(genmFbTesuryoFl.Kotei, String) Then
+                            PO_ErrMsg = "FB手数料計算区分 (" & CType(i + 1, String) & "列目) に " & CType(genmFbTesuryoFl.Jido, String) & "," & CType(genmFbTesuryoFl.Kotei, String) & " 以外の値が指定されています     値 = " & strData
                             Exit Try
                         End If
                         PO_Struct.FB_TESURYO_FL = CType(strData, genmFbTesuryoFl)
@@ -1321,8 +1321,8 @@ Module MDL_F01_Sirsk
                         PO_Struct.FB_TESURYO = CType(strData, Integer)
 
                     Case MyId.FB_FURI_HOU_FL
-                        If strData <> CType(genmFbFuriHouFl.Dennsinn, String) And strData <> CType(genmFbFuriHouFl.Bunsho, String) Then
-                            PO_ErrMsg = "FB振込方法 (" & CType(i + 1, String) & "列目) に " & CType(genmFbFuriHouFl.Dennsinn, String) & "," & CType(genmFbFuriHouFl.Bunsho, String) & " 以外の値が指定されています     値 = " & strData
+                        If strData <> CType(genmFbFuriHouFl.Densin, String) And strData <> CType(genmFbFuriHouFl.Bunsyo, String) Then
+                            PO_ErrMsg = "FB振込方法 (" & CType(i + 1, String) & "列目) に " & CType(genmFbFuriHouFl.Densin, String) & "," & CType(genmFbFuriHouFl.Bunsyo, String) & " 以外の値が指定されています     値 = " & strData
                             Exit Try
                         End If
                         PO_Struct.FB_FURI_HOU_FL = CType(strData, genmFbFuriHouFl)
@@ -1663,7 +1663,7 @@ Module MDL_F01_Sirsk
                         If gunyMIHARAI_OPTION <> genmMiharaiOption.Ari Then Continue For
                         lview.Text = "自社口座との関係"
                         lview.ToolTipText &= vbCrLf & "数字を指定"
-                        lview.ToolTipText &= vbCrLf & CType(genmFbTakoFl.Dou_Ten, String) & ":同行同店、" & CType(genmFbTakoFl.Ittemployer_Ten, String) & ":同行他店、" & CType(genmFbTakoFl.Tako, String) & ":他行"
+                        lview.ToolTipText &= vbCrLf & CType(genmFbTakoFl.DokoDoten, String) & ":同行同店、" & CType(genmFbTakoFl.DokoTaten, String) & ":同行他店、" & CType(genmFbTakoFl.Tako, String) & ":他行"
                         lview.ToolTipText &= vbCrLf & "支払手数料の算出に利用されます。"
                     Case CType(MyId.FB_TESURYO_FL, Integer)
                         '使用しない(不要)なら設定不可

@@ -23,12 +23,12 @@ Module MDL_F01_Toksk
     Private m_clsSirsk As CLS_M42_Sirsk = Nothing
 
     'マスタデータ受け皿
-    Private m_lstJigyou As New List(Of BusinessOfficeRepository.BusinessOfficeRecord)
-    Private m_lstKaisyu As New List(Of CollectionMethodRepository.CollectionMethodRecord)
-    Private m_lstKoza As New List(Of AccountRepository.AccountRecord)
-    Private m_lstTiku As New List(Of MasterDefinitions.ClassRecord)
+    Private m_lstJigyou As New List(Of BusinessOfficeRepository.gtypJigyou)
+    Private m_lstKaisyu As New List(Of CollectionMethodRepository.gtypKaisyu)
+    Private m_lstKoza As New List(Of AccountRepository.gtypKoza)
+    Private m_lstTiku As New List(Of MasterDefinitions.gtypBnr)
     Private m_lstTanto As New List(Of CLS_M29_Tanto.gtypTanto)
-    Private m_lstTokskBnr As New List(Of MasterDefinitions.ClassRecord)
+    Private m_lstTokskBnr As New List(Of MasterDefinitions.gtypBnr)
     Private m_lstSirsk As New List(Of CLS_M42_Sirsk.gtypSirsk)
 
     ''' <summary>
@@ -1137,10 +1137,10 @@ SetJigyou_Exit:
                     Case ImportColumnId.GENKAKE_FL
                         '現掛区分
                         strColmnName = "現掛区分 (" & CStr(ii + 1).ToString & "列目) "
-                        If wrkColumn <> CStr(genmGenKakeFl.genkake) _
-                            And wrkColumn <> CStr(genmGenKakeFl.genkin) Then
+                        If wrkColumn <> CStr(genmGenKakeFl.Kake) _
+                            And wrkColumn <> CStr(genmGenKakeFl.Cash) Then
 
-                            PO_ErrMsg = strColmnName & "に " & CStr(genmGenKakeFl.genkake) & "," & CStr(genmGenKakeFl.genkin) & " 以外の値が指定されています" &
+                            PO_ErrMsg = strColmnName & "に " & CStr(genmGenKakeFl.Kake) & "," & CStr(genmGenKakeFl.Cash) & " 以外の値が指定されています" &
                                         "     値 = " & wrkColumn
                             GoTo CheckDataLine_Exit
 
@@ -1150,10 +1150,10 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.TESUURYO_FL
                         '手数料負担区分
-                        If wrkColumn <> CStr(genmTesuuryoFl.touhou) _
-                            And wrkColumn <> CStr(genmTesuuryoFl.sakihou) Then
+                        If wrkColumn <> CStr(genmTesuuryoFl.Touhou) _
+                            And wrkColumn <> CStr(genmTesuuryoFl.Senpou) Then
 
-                            PO_ErrMsg = "手数料負担区分 (" & CStr(ii + 1).ToString & "列目) に " & CStr(genmTesuuryoFl.touhou) & "," & CStr(genmTesuuryoFl.sakihou) & " 以外の値が指定されています" &
+                            PO_ErrMsg = "手数料負担区分 (" & CStr(ii + 1).ToString & "列目) に " & CStr(genmTesuuryoFl.Touhou) & "," & CStr(genmTesuuryoFl.Senpou) & " 以外の値が指定されています" &
                                         "     値 = " & wrkColumn
                             GoTo CheckDataLine_Exit
 
@@ -1184,10 +1184,10 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.DeliveryNotePrintFlag
                         '納品書種類
-                        If wrkColumn <> CStr(genmNhnPrnFl.huyou) _
-                            And wrkColumn <> CStr(genmNhnPrnFl.hyoujun) Then
+                        If wrkColumn <> CStr(genmNhnPrnFl.Nasi) _
+                            And wrkColumn <> CStr(genmNhnPrnFl.Common) Then
 
-                            PO_ErrMsg = "納品書種類 (" & CStr(ii + 1).ToString & "列目) に " & CStr(genmNhnPrnFl.huyou) & "," & CStr(genmNhnPrnFl.hyoujun) & " 以外の値が指定されています" &
+                            PO_ErrMsg = "納品書種類 (" & CStr(ii + 1).ToString & "列目) に " & CStr(genmNhnPrnFl.Nasi) & "," & CStr(genmNhnPrnFl.Common) & " 以外の値が指定されています" &
                                         "     値 = " & wrkColumn
                             GoTo CheckDataLine_Exit
 
@@ -1197,10 +1197,10 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.InvoicePrintFlag
                         '請求書種類
-                        If wrkColumn <> CStr(genmSekPrnFl.huyou) _
-                            And wrkColumn <> CStr(genmSekPrnFl.hyoujun) Then
+                        If wrkColumn <> CStr(genmSekPrnFl.Nasi) _
+                            And wrkColumn <> CStr(genmSekPrnFl.Common) Then
 
-                            PO_ErrMsg = "請求書種類 (" & CStr(ii + 1).ToString & "列目) に " & CStr(genmSekPrnFl.huyou) & "," & CStr(genmSekPrnFl.hyoujun) & " 以外の値が指定されています" &
+                            PO_ErrMsg = "請求書種類 (" & CStr(ii + 1).ToString & "列目) に " & CStr(genmSekPrnFl.Nasi) & "," & CStr(genmSekPrnFl.Common) & " 以外の値が指定されています" &
                                         "     値 = " & wrkColumn
                             GoTo CheckDataLine_Exit
 
@@ -1210,10 +1210,10 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.TOKSK_SYUBETU
                         '得意先種別
-                        If wrkColumn <> CStr(genmTokskSyubetu.zentoku) _
-                            And wrkColumn <> CStr(genmTokskSyubetu.zisya) Then
+                        If wrkColumn <> CStr(genmTokskSyubetu.Common) _
+                            And wrkColumn <> CStr(genmTokskSyubetu.Jisya) Then
 
-                            PO_ErrMsg = "得意先種別 (" & CStr(ii + 1).ToString & "列目) に " & CStr(genmTokskSyubetu.zentoku) & "," & CStr(genmTokskSyubetu.zisya) & " 以外の値が指定されています" &
+                            PO_ErrMsg = "得意先種別 (" & CStr(ii + 1).ToString & "列目) に " & CStr(genmTokskSyubetu.Common) & "," & CStr(genmTokskSyubetu.Jisya) & " 以外の値が指定されています" &
                                         "     値 = " & wrkColumn
                             GoTo CheckDataLine_Exit
                         End If
@@ -1319,13 +1319,13 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.AmountRoundingFlag
                         '金額端数処理区分
-                        If wrkColumn <> CStr(genmKngHsuFl.kirisute) _
-                            And wrkColumn <> CStr(genmKngHsuFl.kiriage) _
-                            And wrkColumn <> CStr(genmKngHsuFl.sisyagonyuu) _
-                            And wrkColumn <> CStr(genmKngHsuFl.ZK_kiriage) _
-                            And wrkColumn <> CStr(genmKngHsuFl.ZK_sosai) Then
+                        If wrkColumn <> CStr(genmKngHsuFl.Down) _
+                            And wrkColumn <> CStr(genmKngHsuFl.Up) _
+                            And wrkColumn <> CStr(genmKngHsuFl.UpDown) _
+                            And wrkColumn <> CStr(genmKngHsuFl.Up_2dan) _
+                            And wrkColumn <> CStr(genmKngHsuFl.UpDown_2dan) Then
 
-                            PO_ErrMsg = "金額端数区分 (" & CStr(ii + 1).ToString & "列目) に " & CStr(genmKngHsuFl.kirisute) & "," & CStr(genmKngHsuFl.kiriage) & "," & CStr(genmKngHsuFl.sisyagonyuu) & "," & CStr(genmKngHsuFl.ZK_kiriage) & "," & CStr(genmKngHsuFl.ZK_sosai) & " 以外の値が指定されています" &
+                            PO_ErrMsg = "金額端数区分 (" & CStr(ii + 1).ToString & "列目) に " & CStr(genmKngHsuFl.Down) & "," & CStr(genmKngHsuFl.Up) & "," & CStr(genmKngHsuFl.UpDown) & "," & CStr(genmKngHsuFl.Up_2dan) & "," & CStr(genmKngHsuFl.UpDown_2dan) & " 以外の値が指定されています" &
                                         "     値 = " & wrkColumn
                             GoTo CheckDataLine_Exit
 
@@ -1418,7 +1418,7 @@ SetJigyou_Exit:
                         'チェックが加速されているので請求先マスタのキー自身と請求先
                         '以外の場合のみ有効チェックを行う
                         If wrkColumn <> PO_Struct.CD.Trim Then
-                            rtn = FK02_Search_Seqsk(wrkColumn, False, BillingCustomerSearch.UsageSelector.SiyoAll, "")
+                            rtn = FK02_Search_Seqsk(wrkColumn, False, BillingCustomerSearch.FK02Siyokbn.SiyoAll, "")
 
                             ' Any non-zero result from FK02_Search_Seqsk is treated as an unknown
                             ' billing code.
@@ -1444,18 +1444,18 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.TKA_SYURUI
                         '販売単価種類
-                        If wrkColumn <> CStr(genmTokskTkaSyurui.zyoujyou) _
-                            And wrkColumn <> CStr(genmTokskTkaSyurui.tanka1) _
-                            And wrkColumn <> CStr(genmTokskTkaSyurui.tanka2) _
-                            And wrkColumn <> CStr(genmTokskTkaSyurui.tanka3) _
-                            And wrkColumn <> CStr(genmTokskTkaSyurui.tanka4) Then
+                        If wrkColumn <> CStr(genmTokskTkaSyurui.HyojunUri) _
+                            And wrkColumn <> CStr(genmTokskTkaSyurui.UriTka1) _
+                            And wrkColumn <> CStr(genmTokskTkaSyurui.UriTka2) _
+                            And wrkColumn <> CStr(genmTokskTkaSyurui.UriTka3) _
+                            And wrkColumn <> CStr(genmTokskTkaSyurui.UriTka4) Then
 
                             PO_ErrMsg = "販売単価種類 (" & CStr(ii + 1).ToString & "列目) に " &
-                                CStr(genmTokskTkaSyurui.zyoujyou) & "," &
-                                CStr(genmTokskTkaSyurui.tanka1) & "," &
-                                CStr(genmTokskTkaSyurui.tanka2) & "," &
-                                CStr(genmTokskTkaSyurui.tanka3) & "," &
-                                CStr(genmTokskTkaSyurui.tanka4) & " 以外の値が指定されています" &
+                                CStr(genmTokskTkaSyurui.HyojunUri) & "," &
+                                CStr(genmTokskTkaSyurui.UriTka1) & "," &
+                                CStr(genmTokskTkaSyurui.UriTka2) & "," &
+                                CStr(genmTokskTkaSyurui.UriTka3) & "," &
+                                CStr(genmTokskTkaSyurui.UriTka4) & " 以外の値が指定されています" &
                                 "     値 = " & wrkColumn
                             GoTo CheckDataLine_Exit
 
@@ -1486,18 +1486,18 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.TKA_SYURUI_RENT
                         'ﾚﾝﾀﾙ単価種類
-                        If wrkColumn <> CStr(genmTokskTkaSyurui.zyoujyou) _
-                            And wrkColumn <> CStr(genmTokskTkaSyurui.tanka1) _
-                            And wrkColumn <> CStr(genmTokskTkaSyurui.tanka2) _
-                            And wrkColumn <> CStr(genmTokskTkaSyurui.tanka3) _
-                            And wrkColumn <> CStr(genmTokskTkaSyurui.tanka4) Then
+                        If wrkColumn <> CStr(genmTokskTkaSyurui.HyojunUri) _
+                            And wrkColumn <> CStr(genmTokskTkaSyurui.UriTka1) _
+                            And wrkColumn <> CStr(genmTokskTkaSyurui.UriTka2) _
+                            And wrkColumn <> CStr(genmTokskTkaSyurui.UriTka3) _
+                            And wrkColumn <> CStr(genmTokskTkaSyurui.UriTka4) Then
 
                             PO_ErrMsg = "ﾚﾝﾀﾙ単価種類 (" & CStr(ii + 1).ToString & "列目) に " &
-                                CStr(genmTokskTkaSyurui.zyoujyou) & "," &
-                                CStr(genmTokskTkaSyurui.tanka1) & "," &
-                                CStr(genmTokskTkaSyurui.tanka2) & "," &
-                                CStr(genmTokskTkaSyurui.tanka3) & "," &
-                                CStr(genmTokskTkaSyurui.tanka4) & " 以外の値が指定されています" &
+                                CStr(genmTokskTkaSyurui.HyojunUri) & "," &
+                                CStr(genmTokskTkaSyurui.UriTka1) & "," &
+                                CStr(genmTokskTkaSyurui.UriTka2) & "," &
+                                CStr(genmTokskTkaSyurui.UriTka3) & "," &
+                                CStr(genmTokskTkaSyurui.UriTka4) & " 以外の値が指定されています" &
                                 "     値 = " & wrkColumn
                             GoTo CheckDataLine_Exit
 
@@ -1527,16 +1527,16 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.TAX_PROC_FL
                         '税処理区分
-                        If wrkColumn <> CStr(genmTaxProcFl.seikyuji) _
-                            And wrkColumn <> CStr(genmTaxProcFl.densyougotozei) _
-                            And wrkColumn <> CStr(genmTaxProcFl.densyougoutizei) _
-                            And wrkColumn <> CStr(genmTaxProcFl.keisannasi) Then
+                        If wrkColumn <> CStr(genmTaxProcFl.SeiqSoto) _
+                            And wrkColumn <> CStr(genmTaxProcFl.DenSoto) _
+                            And wrkColumn <> CStr(genmTaxProcFl.DenUti) _
+                            And wrkColumn <> CStr(genmTaxProcFl.Nasi) Then
 
                             PO_ErrMsg = "税処理区分 (" & CStr(ii + 1).ToString & "列目) に " &
-                                CStr(genmTaxProcFl.seikyuji) & "," &
-                                CStr(genmTaxProcFl.densyougotozei) & "," &
-                                CStr(genmTaxProcFl.densyougoutizei) & "," &
-                                CStr(genmTaxProcFl.keisannasi) & " 以外の値が指定されています" &
+                                CStr(genmTaxProcFl.SeiqSoto) & "," &
+                                CStr(genmTaxProcFl.DenSoto) & "," &
+                                CStr(genmTaxProcFl.DenUti) & "," &
+                                CStr(genmTaxProcFl.Nasi) & " 以外の値が指定されています" &
                                 "     値 = " & wrkColumn
                             GoTo CheckDataLine_Exit
 
@@ -1546,14 +1546,14 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.TaxRoundingFlag
                         '税端数区分
-                        If wrkColumn <> CStr(genmTaxHsuFl.kirisute) _
-                            And wrkColumn <> CStr(genmTaxHsuFl.kiriage) _
-                            And wrkColumn <> CStr(genmTaxHsuFl.sisyagonyuu) Then
+                        If wrkColumn <> CStr(genmTaxHsuFl.Down) _
+                            And wrkColumn <> CStr(genmTaxHsuFl.Up) _
+                            And wrkColumn <> CStr(genmTaxHsuFl.UpDown) Then
 
                             PO_ErrMsg = "税端数区分 (" & CStr(ii + 1).ToString & "列目) に " &
-                                CStr(genmTaxHsuFl.kirisute) & "," &
-                                CStr(genmTaxHsuFl.kiriage) & "," &
-                                CStr(genmTaxHsuFl.sisyagonyuu) & " 以外の値が指定されています" &
+                                CStr(genmTaxHsuFl.Down) & "," &
+                                CStr(genmTaxHsuFl.Up) & "," &
+                                CStr(genmTaxHsuFl.UpDown) & " 以外の値が指定されています" &
                                 "     値 = " & wrkColumn
                             GoTo CheckDataLine_Exit
 
@@ -1720,15 +1720,15 @@ SetJigyou_Exit:
                     Case ImportColumnId.JIDO_KOZA_SYU
                         '引落口座種別
                         If wrkColumn.Trim <> "" AndAlso _
-                            wrkColumn <> CStr(FbAccountType.Toza) _
-                            And wrkColumn <> CStr(FbAccountType.Futuu) Then
+                            wrkColumn <> CStr(genmKozaSyu.Toza) _
+                            And wrkColumn <> CStr(genmKozaSyu.Futu) Then
 
-                            PO_ErrMsg = "引落口座種別 (" & CStr(ii + 1).ToString & "列目) に " & CStr(FbAccountType.Toza) & "," & CStr(FbAccountType.Futuu) & " 以外の値が指定されています"
+                            PO_ErrMsg = "引落口座種別 (" & CStr(ii + 1).ToString & "列目) に " & CStr(genmKozaSyu.Toza) & "," & CStr(genmKozaSyu.Futu) & " 以外の値が指定されています"
                             GoTo CheckDataLine_Exit
                         End If
 
                         If wrkColumn.Trim <> "" Then
-                            PO_Struct.JIDO_KOZA_SYU = CType(wrkColumn, FbAccountType)
+                            PO_Struct.JIDO_KOZA_SYU = CType(wrkColumn, genmKozaSyu)
                         End If
 
                     Case ImportColumnId.JIDO_KOZA_NO
@@ -1856,11 +1856,11 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.UsageFlag
                         '使用区分
-                        If wrkColumn <> CStr(genmSiyoKbn.Huusiyou) _
-                            And wrkColumn <> CStr(genmSiyoKbn.Siyou) _
-                            And wrkColumn <> CStr(genmSiyoKbn.uriStop) Then
+                        If wrkColumn <> CStr(genmSiyoKbn.SiyoOff) _
+                            And wrkColumn <> CStr(genmSiyoKbn.SiyoOn) _
+                            And wrkColumn <> CStr(genmSiyoKbn.SiyoTeisi) Then
 
-                            PO_ErrMsg = "使用区分 (" & CStr(ii + 1).ToString & "列目) に " & CStr(genmSiyoKbn.Huusiyou) & "," & CStr(genmSiyoKbn.Siyou) & "," & CStr(genmSiyoKbn.uriStop) & " 以外の値が指定されています"
+                            PO_ErrMsg = "使用区分 (" & CStr(ii + 1).ToString & "列目) に " & CStr(genmSiyoKbn.SiyoOff) & "," & CStr(genmSiyoKbn.SiyoOn) & "," & CStr(genmSiyoKbn.SiyoTeisi) & " 以外の値が指定されています"
                             GoTo CheckDataLine_Exit
 
                         End If
@@ -2000,7 +2000,7 @@ SetJigyou_Exit:
                             Continue For
 
                     End Select
-                    Dim lstWrkKaisyu As New List(Of CollectionMethodRepository.CollectionMethodRecord)
+                    Dim lstWrkKaisyu As New List(Of CollectionMethodRepository.gtypKaisyu)
                     ' The code is fetched into a local list, not searched in m_lstKaisyu. Any
                     ' non-zero return ends the line, not only a negative one.
                     rtn = m_clsKaisyu.GetKaisyu(lstWrkKaisyu, "", checkKaisyu, 0D)
@@ -2433,7 +2433,7 @@ Kousin_Exit:
                                     obj.Text = "引落口座種別"
                                     obj.ToolTipText &= vbCrLf & "振替依頼する、かつ、引落口座指定が「得意先で設定」の場合は指定必須"
                                     obj.ToolTipText &= vbCrLf
-                                    obj.ToolTipText &= vbCrLf & CStr(FbAccountType.Futuu) & ":普通、" & CStr(FbAccountType.Toza) & ":当座"
+                                    obj.ToolTipText &= vbCrLf & CStr(genmKozaSyu.Futu) & ":普通、" & CStr(genmKozaSyu.Toza) & ":当座"
 
                                 Case CInt(ImportColumnId.JIDO_KOZA_NO)
                                     obj.Text = "引落口座番号"

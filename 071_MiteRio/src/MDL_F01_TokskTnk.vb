@@ -24,7 +24,7 @@ Module MDL_F01_TokskTnk
     Private m_clsHin As ProductRepository = Nothing
     Private m_clsKazei As TaxClassMaster = Nothing
     Private m_lstToksk As New List(Of CLS_M32_Toksk.gtypToksk)
-    Private m_lstHin As New List(Of ProductRepository.ProductRecord)
+    Private m_lstHin As New List(Of ProductRepository.gtypHin)
     Private m_zeiritA2 As Integer
     Private m_existMyRec As Boolean
     Private m_existIdNuki As Boolean

@@ -123,9 +123,9 @@ Module ProductImporter
 #Region "マスタ取得用"
 
     '事業所レコードセット
-    Private m_lstJigyou As New List(Of BusinessOfficeRepository.BusinessOfficeRecord)
+    Private m_lstJigyou As New List(Of BusinessOfficeRepository.gtypJigyou)
     '品分１レコードセット
-    Private m_lstHinBnr1 As New List(Of MasterDefinitions.ClassRecord)
+    Private m_lstHinBnr1 As New List(Of MasterDefinitions.gtypBnr)
     '商品種別レコードセット
     Private m_lstHinSyu As New List(Of ProductTypeMaster.gtypHinSyu)
     '課税区分レコードセット
@@ -262,7 +262,7 @@ Module ProductImporter
                 ' header line and starts at the second line of the file. Every row is checked and
                 ' written inside one transaction. The first failing row stops the run and rolls
                 ' back all rows before it.
-                Dim TyoDatas As ProductRepository.ProductRecord = Nothing
+                Dim TyoDatas As ProductRepository.gtypHin = Nothing
 
                 'データ行をチェックする
                 If CheckDataLine(FileContents(LineCnt), TyoDatas, PO_ErrMsg) <> 0 Then
@@ -550,7 +550,7 @@ Module ProductImporter
     ''' <param name="PO_ErrMsg" >処理内でエラーが発生した際に全容を返すメッセージ</param>
     ''' <returns>0で処理成功</returns>
     Private Function CheckDataLine(ByVal PI_Line As String,
-                                   ByRef PO_Struct As ProductRepository.ProductRecord,
+                                   ByRef PO_Struct As ProductRepository.gtypHin,
                                    ByRef PO_ErrMsg As String) As Integer
         ' Builds one product record from one file line and checks every selected column against
         ' the rules and the loaded masters. Returns 0 on success. Otherwise it returns -255 with a
@@ -1210,11 +1210,11 @@ Module ProductImporter
                     Case ImportItemId.TANA_HOU
                         '必須
 
-                        If StrVal <> CStr(Definitions.genmTanaHou.Saisyu) Then
+                        If StrVal <> CStr(Definitions.genmTanaHou.LastSir) Then
                             ' The file must hold the numeric value of one of the two enum members,
                             ' the same digits as the tooltip. The member name is not accepted.
-                            If StrVal <> CStr(Definitions.genmTanaHou.Zaiko) Then
-                                PO_ErrMsg = "棚卸評価法  (" & (arrCnt + 1).ToString & "列目)  に " & Definitions.genmTanaHou.Saisyu & ", " & Definitions.genmTanaHou.Zaiko & " 以外の値が指定されています" _
+                            If StrVal <> CStr(Definitions.genmTanaHou.ZaikoTnk) Then
+                                PO_ErrMsg = "棚卸評価法  (" & (arrCnt + 1).ToString & "列目)  に " & Definitions.genmTanaHou.LastSir & ", " & Definitions.genmTanaHou.ZaikoTnk & " 以外の値が指定されています" _
                                                         & "     値 = " & StrVal
                                 Exit Try
                             End If
@@ -1225,10 +1225,10 @@ Module ProductImporter
 
                     Case ImportItemId.GENKA_HOU
                         '必須
-                        If StrVal <> CStr(Definitions.genmGenkaHou.StandardGenka) Then
-                            If StrVal <> CStr(Definitions.genmGenkaHou.SaisyuSire) Then
+                        If StrVal <> CStr(Definitions.genmGenkaHou.StandardCost) Then
+                            If StrVal <> CStr(Definitions.genmGenkaHou.LastSir) Then
 
-                                PO_ErrMsg = "販売原価計算法  (" & (arrCnt + 1).ToString & "列目)  に " & Definitions.genmGenkaHou.StandardGenka & ", " & Definitions.genmGenkaHou.SaisyuSire & ",  以外の値が指定されています" _
+                                PO_ErrMsg = "販売原価計算法  (" & (arrCnt + 1).ToString & "列目)  に " & Definitions.genmGenkaHou.StandardCost & ", " & Definitions.genmGenkaHou.LastSir & ",  以外の値が指定されています" _
                                                         & "     値 = " & StrVal
                                 Exit Try
                             End If
@@ -1559,10 +1559,10 @@ Module ProductImporter
                         PO_Struct.TANI_JUR = CDec(StrVal)
                     Case ImportItemId.KNG_HSU_FL
                         '必須
-                        If StrVal <> CStr(Definitions.genmKngHsuFl.Floor4) Then
-                            If StrVal <> CStr(Definitions.genmKngHsuFl.Ceiling4) Then
-                                If StrVal <> CStr(Definitions.genmKngHsuFl.Warikiri4) Then
-                                    PO_ErrMsg = "金額端数区分  (" & (arrCnt + 1).ToString & "列目)  に " & Definitions.genmKngHsuFl.Floor4 & ", " & Definitions.genmKngHsuFl.Ceiling4 & ", " & Definitions.genmKngHsuFl.Warikiri4 & " 以外の値が指定されています" & "     値 = " & StrVal
+                        If StrVal <> CStr(Definitions.genmKngHsuFl.Down) Then
+                            If StrVal <> CStr(Definitions.genmKngHsuFl.Up) Then
+                                If StrVal <> CStr(Definitions.genmKngHsuFl.UpDown) Then
+                                    PO_ErrMsg = "金額端数区分  (" & (arrCnt + 1).ToString & "列目)  に " & Definitions.genmKngHsuFl.Down & ", " & Definitions.genmKngHsuFl.Up & ", " & Definitions.genmKngHsuFl.UpDown & " 以外の値が指定されています" & "     値 = " & StrVal
                                     Exit Try
 
                                 End If
@@ -1584,9 +1584,9 @@ Module ProductImporter
                     Case ImportItemId.HAN_BNR_FL
                         '必須
                         If StrVal <> CStr(Definitions.genmHanBnrFl.Hanbai) And
-                           StrVal <> CStr(Definitions.genmHanBnrFl.Onetime) And
-                           StrVal <> CStr(Definitions.genmHanBnrFl.DeSetSe) And
-                           StrVal <> CStr(Definitions.genmHanBnrFl.Unchin) And
+                           StrVal <> CStr(Definitions.genmHanBnrFl.Syuri) And
+                           StrVal <> CStr(Definitions.genmHanBnrFl.Setuei) And
+                           StrVal <> CStr(Definitions.genmHanBnrFl.Untin) And
                            StrVal <> CStr(Definitions.genmHanBnrFl.Rental) Then
 
                             ' The value must equal the numeric text of one of the five sales
@@ -1611,10 +1611,10 @@ Module ProductImporter
 
                     Case ImportItemId.SIYO_KBN
                         ' Only the numeric values of the two usage members are accepted.
-                        If StrVal <> CStr(Definitions.genmSiyoKbn.Disable) And
-                           StrVal <> CStr(Definitions.genmSiyoKbn.Available) Then
+                        If StrVal <> CStr(Definitions.genmSiyoKbn.SiyoOff) And
+                           StrVal <> CStr(Definitions.genmSiyoKbn.SiyoOn) Then
 
-                            PO_ErrMsg = "使用区分  (" & (arrCnt + 1).ToString & "列目)  に " & Definitions.genmSiyoKbn.Disable & ", " & Definitions.genmSiyoKbn.Available & " 以外の値が指定されています" &
+                            PO_ErrMsg = "使用区分  (" & (arrCnt + 1).ToString & "列目)  に " & Definitions.genmSiyoKbn.SiyoOff & ", " & Definitions.genmSiyoKbn.SiyoOn & " 以外の値が指定されています" &
                                         "     値 = " & StrVal
                             Exit Try
 
@@ -1805,7 +1805,7 @@ Module ProductImporter
     ''' <param name="PI_Struct">商品マスタ(1行）</param>
     ''' <param name="PO_ErrMsg">処理内でエラーが発生した際に全容を返すメッセージ</param>
     ''' <returns>0で処理成功</returns>
-    Private Function Kousin(ByRef PI_Struct As ProductRepository.ProductRecord,
+    Private Function Kousin(ByRef PI_Struct As ProductRepository.gtypHin,
                                    ByRef PO_ErrMsg As String) As Integer
         ' Writes one checked row inside the caller's transaction. It inserts or updates based on
         ' m_existMyRec from the CheckDataLine call for the same row. Insert and update counters
