@@ -24,7 +24,12 @@ Public Class FRM_F01_001
     Friend WithEvents cboCharactorCode As New ComboBox With {.Name = "cboCharactorCode", .DropDownStyle = ComboBoxStyle.DropDownList}
     Friend WithEvents cboSeparator As New ComboBox With {.Name = "cboSeparator", .DropDownStyle = ComboBoxStyle.DropDownList}
     Friend WithEvents nudIdLine As New NumericUpDown With {.Name = "nudIdLine", .Minimum = 1, .Maximum = 99999, .Value = 1}
+    Friend WithEvents lblKey As New Label With {.Name = "lblKey", .AutoSize = True}
     Friend WithEvents lvwItem As New ListView With {.Name = "lvwItem", .View = View.Details, .FullRowSelect = True, .ShowItemToolTips = True}
+
+    ''' <summary>各マスタのコード項目（一覧に出ない、ファイルに必ず置く項目）の項目ID</summary>
+    Private Shared ReadOnly C_KEY_ID() As String = {"0:得意先コード", "0:仕入先コード", "0:商品コード", "0:得意先コード　1:商品コード",
+                                                    "0:商品コード　1:行No　2:期間単価区分（0:掛率 1:単価）", "0:セット品コード　1:構成商品コード　2:構成数量"}
 
     Public Sub New()
         MyBase.New()
@@ -35,7 +40,7 @@ Public Class FRM_F01_001
         cboMaster.Items.AddRange(New Object() {"得意先", "仕入先", "商品", "得意先別単価", "期間単価", "構成品"})
         cboCharactorCode.Items.AddRange(New Object() {"Shift-JIS", "UTF-8"})
         cboSeparator.Items.AddRange(New Object() {"タブ", "カンマ"})
-        Dim pnl As New Panel With {.Dock = DockStyle.Top, .Height = 100}
+        Dim pnl As New Panel With {.Dock = DockStyle.Top, .Height = 124}
         Dim y As Integer = 8
         For Each row As Control() In {New Control() {New Label With {.Text = "マスタ"}, cboMaster, New Label With {.Text = "文字コード"}, cboCharactorCode, New Label With {.Text = "区切り文字"}, cboSeparator},
                                       New Control() {New Label With {.Text = "ファイル"}, txtFilePath, btnSansyo},
@@ -52,6 +57,8 @@ Public Class FRM_F01_001
             Next
             y += 30
         Next
+        lblKey.Location = New Point(8, y)
+        pnl.Controls.Add(lblKey)
         lvwItem.Columns.Add("項目", 320)
         lvwItem.Columns.Add("ID", 60)
         lvwItem.Dock = DockStyle.Fill
@@ -75,6 +82,7 @@ Public Class FRM_F01_001
         Dim strMsg As String = ""
         Dim rtn As Integer = 0
         lvwItem.Items.Clear()
+        lblKey.Text = "コード項目の項目ID　" & C_KEY_ID(cboMaster.SelectedIndex)
         Select Case CType(cboMaster.SelectedIndex, MasterKind)
             Case MasterKind.Toksk : rtn = SetListTokskItem(lvwItem, strMsg)
             Case MasterKind.Sirsk : rtn = SetListSirskItem(lvwItem, strMsg)
