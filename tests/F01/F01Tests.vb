@@ -8,7 +8,7 @@ Namespace F01
     ''' <summary>
     ''' マスタインポート (F01): a small file made by the test, imported through the screen as a user
     ''' fills it (master, file, character code, separator, ID line; 実行 = F5), the rows checked in the
-    ''' database and removed again; the column list of each master; the import's checks.
+    ''' database and removed again; the column list of each master; the import's checks and its cancel.
     ''' </summary>
     <Collection("F01")>
     Public Class F01Tests
@@ -47,7 +47,8 @@ Namespace F01
         ''' user does and presses 実行 (F5); returns the messages.
         ''' </summary>
         Private Function Import(ByVal PI_Master As Integer, ByVal PI_Lines() As String, Optional ByVal PI_Comma As Boolean = False,
-                                Optional ByVal PI_Utf8 As Boolean = False, Optional ByVal PI_IdLine As Integer = 1, Optional ByVal PI_Path As String = Nothing) As String
+                                Optional ByVal PI_Utf8 As Boolean = False, Optional ByVal PI_IdLine As Integer = 1, Optional ByVal PI_Path As String = Nothing,
+                                Optional ByVal PI_Drive As Action(Of ModalDriver) = Nothing) As String
             File.WriteAllLines(m_file, PI_Lines, If(PI_Utf8, New Text.UTF8Encoding(False), Text.Encoding.GetEncoding("Shift_JIS")))
             Dim msgs As String = ""
             Ui.Run(Sub()
@@ -59,6 +60,7 @@ Namespace F01
                            Ui.Find(Of ComboBox)(frm, "cboSeparator").SelectedIndex = If(PI_Comma, 1, 0)
                            Ui.Find(Of NumericUpDown)(frm, "nudIdLine").Value = PI_IdLine
                            Ui.Find(Of TextBox)(frm, "txtFilePath").Text = If(PI_Path, m_file)
+                           If PI_Drive IsNot Nothing Then PI_Drive(drv)
                            Ui.PressKey(frm, Keys.F5)
                            drv.Check()
                            msgs = drv.AllMessages()
@@ -217,6 +219,20 @@ Namespace F01
             Assert.Contains("項目ID行（5行目）がファイルにありません", Import(0, {T("0", "2"), T("F01T2", "取込得意先二")}, PI_IdLine:=5))
             Assert.Contains("項目ID行に数値でない項目IDがあります", Import(0, {T("得意先コード", "得意先名"), T("F01T2", "取込得意先二")}))
             Assert.Equal("F01T1", Row("SELECT TOKSK_CD FROM M32_TOKSK WHERE KAISYA_CD = @p0 AND TOKSK_CD LIKE 'F01%'", TestEnv.KaiCd))
+        End Sub
+
+        <Fact>
+        Public Sub Cancel_StopsTheImportAndRollsItBack()
+            Dim lines As New List(Of String) From {T("0", "2")}
+            For n As Integer = 1 To 400
+                lines.Add(T("F01C" & n.ToString("000"), "中止得意先" & n))
+            Next
+            Dim msgs As String = Import(0, lines.ToArray(), PI_Drive:=Sub(drv)
+                                                                         drv.Answer(DialogResult.Yes)
+                                                                         drv.When(Of FRM_COM09_001)(Sub(f) Ui.ClickControl(Ui.Find(Of Button)(f, "btnCancel")))
+                                                                     End Sub)
+            Assert.Contains("処理を中止しました。", msgs)
+            Assert.Equal("", Row("SELECT TOKSK_CD FROM M32_TOKSK WHERE KAISYA_CD = @p0 AND TOKSK_CD LIKE 'F01%'", TestEnv.KaiCd))
         End Sub
 
     End Class
