@@ -2,8 +2,9 @@
 ''' マスタインポート: the screen of F01 (not in the first commit, written in its plainest form around the
 ''' import modules). The user chooses the master, the file, its character code and separator and the
 ''' line that holds the column IDs; the list shows the columns of the chosen master (SetList*Item) with
-''' their IDs. 実行 (F5) reads the ID line into m_arrID and runs Import_* with the progress window;
-''' the data lines follow the ID line. F12 closes it.
+''' their IDs (the code columns, which no list offers, are named above it). 実行 (F5) reads the ID
+''' line into m_arrID and runs Import_* with the progress window; the data lines follow the ID line.
+''' F12 closes it.
 ''' </summary>
 Public Class FRM_F01_001
     Inherits FRM_COM01_001
