@@ -72,9 +72,9 @@ Partial Public Class FRM_DL18_001
                         Dim drSeqsk = m_dsSeq.Tables("SeqInfo").Select("SEQSK_CD ='" & CStr(m_drSeqsk("SEQSK_CD")) & "'", "")
                         .Report.End()
                         ' The file name is document name, closing date, customer code plus
-                        ' SEQSK_RM, then URI_KIN. It needs at least one SeqInfo row for the code;
+                        ' SEQSK_NM1, then URI_KIN. It needs at least one SeqInfo row for the code;
                         ' otherwise drSeqsk(0) throws and the run returns -255.
-                        .Report.SavePdf(PI_PDFSavePath & "\" & m_nowDocNm & "_" & m_Joken.SimeYmd & "_" & CStr(m_drSeqsk("SEQSK_CD")).Trim & CStr(drSeqsk(0)("SEQSK_RM")).Trim & "_" & CStr(m_drSeqsk("URI_KIN")).Trim & ".pdf")
+                        .Report.SavePdf(PI_PDFSavePath & "\" & m_nowDocNm & "_" & m_Joken.SimeYmd & "_" & CStr(m_drSeqsk("SEQSK_CD")).Trim & CStr(drSeqsk(0)("SEQSK_NM1")).Trim & "_" & CStr(m_drSeqsk("URI_KIN")).Trim & ".pdf")
                     End If
                 Next
                 .Report.End()
@@ -123,7 +123,7 @@ Partial Public Class FRM_DL18_001
                 m_SeiqNow.Initialize()
 
                 m_SeiqNow.SeqskCd = CStr(m_drSeqsk("SEQSK_CD"))
-                If m_Joken.koSort = enmKoSort.TokskCd Then
+                If m_Joken.koSort = enmKoSort.TokskYmd Then
                     m_SeiqNow.drDen = m_dtSeqskDen.Select("SEQSK_CD = '" & CStr(m_drSeqsk("SEQSK_CD")) & "'", "TOKSK_CD ASC, DEN_YMD ASC, DATA_KBN ASC, DEN_NO ASC")
                 Else
                     m_SeiqNow.drDen = m_dtSeqskDen.Select("SEQSK_CD = '" & CStr(m_drSeqsk("SEQSK_CD")) & "'", "DEN_YMD ASC, TOKSK_CD ASC, DATA_KBN ASC, DEN_NO ASC")
@@ -159,7 +159,7 @@ Partial Public Class FRM_DL18_001
                         ' subtotal is printed here. When sorted by date, codes can return later,
                         ' so the subtotal is printed once after the loop instead.
                         If CStr(m_SeiqNow.drDen(i - 1)("TOKSK_CD")) <> CStr(m_SeiqNow.drDen(i)("TOKSK_CD")) Then
-                            If m_Joken.koSort = enmKoSort.TokskCd Then
+                            If m_Joken.koSort = enmKoSort.TokskYmd Then
                                 If Print_MeisaiTokskGokei() < 0 Then Exit Function
                             End If
                             If m_Joken.tokuisakiBetu Then
@@ -169,7 +169,7 @@ Partial Public Class FRM_DL18_001
                         End If
                     End If
 
-                    If CInt(m_SeiqNow.drDen(i)("DATA_KBN")) = enmDataKbn.ecUriDen Then
+                    If CInt(m_SeiqNow.drDen(i)("DATA_KBN")) = enmDataKbn.Uriage Then
                         If Print_OneDenpyo_Uri() < 0 Then Exit Function
                     Else
                         If Print_OneDenpyo_Nyk() < 0 Then Exit Function

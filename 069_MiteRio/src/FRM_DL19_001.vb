@@ -1,6 +1,6 @@
 ''' <summary>
 ''' 受注別請求書: the screen of DL19 (not in the first commit, written in its plainest form around
-''' the data module MDL_DL19_001). 発行 (F10) takes the billing customers typed in 請求先コード
+''' the data module MDL_DL18_001). 発行 (F10) takes the billing customers typed in 請求先コード
 ''' (m_dtPrintOn), reads their invoice heads (GetData_Seiqsyo: customer, company, bank account) into
 ''' the list, marks them issued (UpdateFl_SEIQ_FL) and keeps the print options (WriteUnyo_Kyoyu),
 ''' which the start reads back (ReadUnyo_Kyoyu). The printing itself is not in the first commit.
@@ -116,9 +116,9 @@ Public Class FRM_DL19_001
                 .tokuisakiBetu = m_chk("chkTokuisakiBetu").Checked
                 .gokeiUriOnly = m_chk("chkGokeiUriOnly").Checked
                 .FuyoFukumu = m_chk("chkFuyoFukumu").Checked
-                .koSort = CType(cboKoSort.SelectedIndex, MDL_DL19_001.enmKoSort)
-                .SurInjiDecZero = CType(cboSurInjiDecZero.SelectedIndex, MDL_DL19_001.enmInjiDecimalZero)
-                .TankaInjiDecZero = CType(cboTankaInjiDecZero.SelectedIndex, MDL_DL19_001.enmInjiDecimalZero)
+                .koSort = CType(cboKoSort.SelectedIndex, MDL_DL18_001.enmKoSort)
+                .SurInjiDecZero = CType(cboSurInjiDecZero.SelectedIndex, MDL_DL18_001.enmInjiDecimalZero)
+                .TankaInjiDecZero = CType(cboTankaInjiDecZero.SelectedIndex, MDL_DL18_001.enmInjiDecimalZero)
             End With
             FK01_WriteOpeLog("発行", "請求先: " & txtSeqskCd.Text.Trim)
             m_frmSyori = New FRM_COM09_001(Me, True, {"請求先情報取得中"})

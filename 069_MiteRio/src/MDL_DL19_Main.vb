@@ -1,7 +1,7 @@
 Imports System.Threading
 ''' <summary>
 ''' The start of DL19 (受注別請求書), as the menu starts it: FkHb_DL19.exe "KaiCd InpMan Tanmatu TanmatuName";
-''' with what MDL_DL19_001 reads: the conditions and print options, and the progress form.
+''' with what MDL_DL18_001 reads: the conditions and print options, and the progress form.
 ''' </summary>
 Module MDL_DL19_Main
 
@@ -10,7 +10,7 @@ Module MDL_DL19_Main
     Public Const RTN_OK As Integer = 0
     Public Const RTN_ERR As Integer = -255
 
-    Public m_Joken As New MDL_DL19_001.Joken     '条件・印字オプション
+    Public m_Joken As New MDL_DL18_001.Joken     '条件・印字オプション
     Public m_frmSyori As FRM_COM09_001 = Nothing  '進捗
 
     Private m_mutex As Mutex

@@ -99,10 +99,10 @@ Namespace DL19
             Assert.Equal("0,0", Issued())
         End Sub
 
-        ''' <summary>MDL_DL19_001.UpdateFl_SEIQ_FL_WRUpload (DL18's upload marks its customers through it).</summary>
+        ''' <summary>MDL_DL18_001.UpdateFl_SEIQ_FL_WRUpload (DL18's upload marks its customers through it).</summary>
         Private Shared Function MarkIssued(ByVal PI_Codes As String, ByRef PO_Msg As String) As Integer
             Dim args As Object() = {PI_Codes, ""}
-            Dim ret As Integer = CInt(GetType(FRM_DL19_001).Assembly.GetType("MiteRio.MDL_DL19_001").GetMethod("UpdateFl_SEIQ_FL_WRUpload").Invoke(Nothing, args))
+            Dim ret As Integer = CInt(GetType(FRM_DL19_001).Assembly.GetType("MiteRio.MDL_DL18_001").GetMethod("UpdateFl_SEIQ_FL_WRUpload").Invoke(Nothing, args))
             PO_Msg = CStr(args(1))
             Return ret
         End Function

@@ -6,7 +6,7 @@ Imports GrapeCity.Win.Editors.Fields
 Imports System.Windows.Forms
 Imports System.Text
 Imports System.Data.SqlClient
-Module MDL_DL19_001
+Module MDL_DL18_001
 
     Public m_dsSeq As New DataSet
     Public m_dtPrintOn As DataTable
@@ -63,6 +63,9 @@ Module MDL_DL19_001
         Public TokskBnrCd1 As String
         Public TanCd As String
         Public JigyouCd As String
+        Public TikuCd As String
+        Public chkGoukei As Boolean
+        Public injiKubunKisai As Boolean
         Public Sub Initialize()
             Me.SimeYmd = ""
             Me.HakkoKbn = enmFk26HakkoKbn.All
@@ -92,6 +95,7 @@ Module MDL_DL19_001
             Me.SeqskCd = ""
             Me.TokskBnrCd1 = ""
             Me.TanCd = ""
+            Me.TikuCd = ""
             ' JigyouCd defaults to the login office only when that initial-office setting is
             ' chosen. Otherwise it is left empty.
             If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then Me.JigyouCd = gstrInpJigyou Else Me.JigyouCd = ""
@@ -99,8 +103,8 @@ Module MDL_DL19_001
     End Structure
 
     ''' <summary>
-    ''' Only the customer information is loaded here. The sales and payment loaders are separate
-    ''' functions.
+    ''' The customer information, then the sales and payment lines of the closing date and the
+    ''' slips that they make up (m_dtSeqskDen), one step of the progress bar each.
     ''' </summary>
     Public Function GetData_Seiqsyo(ByRef PO_ErrMsg As String) As Integer
         GetData_Seiqsyo = RTN_ERR
@@ -121,6 +125,24 @@ Module MDL_DL19_001
                 Exit Function
             End If
 
+            '売上・入金明細、伝票一覧
+            For intStep As Integer = 1 To 3
+                Select Case intStep
+                    Case 1
+                        If GetData_Seiqsyo_Uriage(PO_ErrMsg) < 0 Then Exit Function
+                    Case 2
+                        If GetData_Seiqsyo_Nyukin(PO_ErrMsg) < 0 Then Exit Function
+                    Case 3
+                        GetData_Seiqsyo_SeqskDen()
+                End Select
+                m_frmSyori.CountUp(0)
+                System.Windows.Forms.Application.DoEvents()
+                If m_frmSyori.CancelClicked = True Then
+                    PO_ErrMsg = "処理を中止しました。"
+                    Exit Function
+                End If
+            Next
+
             '正常終了
             GetData_Seiqsyo = RTN_OK
         Catch ex As Exception
@@ -130,6 +152,28 @@ Module MDL_DL19_001
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & stFrame.GetMethod.ReflectedType.ToString & vbCrLf & stFrame.GetMethod.Name
         End Try
     End Function
+    ''' <summary>
+    ''' m_dtSeqskDen: one row per sales or payment slip of SeqUriage / SeqNyukin (billing customer,
+    ''' customer and its names, slip date, data kind, slip No, data No), the slips that the
+    ''' invoice prints in turn.
+    ''' </summary>
+    Private Sub GetData_Seiqsyo_SeqskDen()
+        m_dtSeqskDen = New DataTable
+        For Each strCol As String In {"SEQSK_CD", "TOKSK_CD", "TOKSK_NM1", "TOKSK_NM2", "DEN_YMD"}
+            m_dtSeqskDen.Columns.Add(strCol, GetType(String))
+        Next
+        For Each strCol As String In {"DATA_KBN", "DEN_NO", "DATA_NO"}
+            m_dtSeqskDen.Columns.Add(strCol, GetType(Integer))
+        Next
+        Dim hsDen As New HashSet(Of String)
+        For Each strTbl As String In {"SeqUriage", "SeqNyukin"}
+            For Each dr As DataRow In m_dsSeq.Tables(strTbl).Rows
+                If hsDen.Add(CStr(dr("DATA_KBN")) & ":" & CStr(dr("DATA_NO"))) Then
+                    m_dtSeqskDen.Rows.Add(dr("SEQSK_CD"), dr("TOKSK_CD"), dr("TOKSK_NM1"), dr("TOKSK_NM2"), dr("DEN_YMD"), dr("DATA_KBN"), dr("DEN_NO"), dr("DATA_NO"))
+                End If
+            Next
+        Next
+    End Sub
     ''' <summary>
     ''' Builds the table SeqInfo in m_dsSeq, with one row per customer in m_dtPrintOn, ordered by
     ''' customer code.
@@ -279,6 +323,8 @@ Module MDL_DL19_001
             strSQL.AppendLine(" B.ZEIOFF, ")
             strSQL.AppendLine(" B.IKKATUZEI, ")
             strSQL.AppendLine(" B.BIKOU, ")
+            ' 請求書（DL18）の明細・税率別合計が読む列
+            strSQL.AppendLine(" B.BIKOU2, B.KAZEI_CD, B.ZEIRIT, H.KIKAN, IsNull(HS.HIN_SYU_RM, '') AS HIN_SYU_RM, ")
             strSQL.AppendLine(" IsNull(DN.DENKU_RM, '') AS DENKU_RM, ")
             strSQL.AppendLine(" IsNull(ZE.KAZEI_RM, '') AS KAZEI_RM, ")
             ' If JB.LINE_NO is numeric, SQL Server converts the '' fallback to 0, so a line with
@@ -296,6 +342,7 @@ Module MDL_DL19_001
             ' whose billing customer row is missing, as TK does for the selling customer.
             strSQL.AppendLine(" INNER JOIN M32_TOKSK AS SQ ON SQ.TOKSK_CD = H.SEQSK_CD AND SQ.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine(" LEFT JOIN C06_DENKU AS DN ON DN.DENKU_CD = B.DENKU_CD AND DN.KAISYA_CD = '" & gstrKaiCd & "' ")
+            strSQL.AppendLine(" LEFT JOIN M62_HIN_SYU AS HS ON HS.HIN_SYU_CD = B.HIN_SYU_CD AND HS.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine(" LEFT JOIN M01_KAZEI_HD AS ZE ON ZE.KAZEI = B.KAZEI_CD AND ZE.ZEIBUN = " & CStr(1) & " ")
             strSQL.AppendLine(" LEFT JOIN M33_NOUNYUSAKI AS NN ON NN.NOUNYU_CD = H.NOUNYU_CD AND NN.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine(" LEFT JOIN M09_TOKSK_HIN_INSATU AS INS ON INS.TOKSK_CD = H.TOKSK_CD AND INS.HIN_CD = B.HIN_CD AND INS.KAISYA_CD = '" & gstrKaiCd & "' ")
