@@ -10,7 +10,7 @@ Public Class FRM_FK26_SEIQ
     Private ReadOnly m_dr As DataRow
     Friend WithEvents lblHead As New Label With {.Name = "lblHead", .Dock = DockStyle.Top, .Height = 48}
     Friend WithEvents grdMeisai As New DataGridView With {.Name = "grdMeisai", .Dock = DockStyle.Fill, .ReadOnly = True,
-        .AllowUserToAddRows = False, .RowHeadersVisible = False, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells}
+        .AllowUserToAddRows = False, .RowHeadersVisible = False, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill}
     Friend WithEvents btnClose As New Button With {.Name = "btnClose", .Text = "閉じる", .Dock = DockStyle.Bottom, .Height = 30}
 
     Public Sub New(ByVal PI_dr As DataRow)
@@ -21,6 +21,7 @@ Public Class FRM_FK26_SEIQ
         Me.ClientSize = New Size(900, 500)
         Me.KeyPreview = True
         Me.CancelButton = btnClose
+        grdMeisai.DefaultCellStyle.Format = "#,##0.##"
         Controls.AddRange(New Control() {grdMeisai, lblHead, btnClose})
         lblHead.Text = CStr(m_dr("SEQSK_CD")) & "  " & CStr(m_dr("SEQSK_NM1")) & " " & CStr(m_dr("SEQSK_NM2")) & vbCrLf &
             "締切日 " & Com06.ToYMDFormat(gusrFK26_Joken.SimeYmd, Com06.FORMAT_DATE_TYPE.SLASH_YMD) &
