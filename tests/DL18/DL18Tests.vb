@@ -298,6 +298,30 @@ Namespace DL18
         End Sub
 
         <Fact>
+        Public Sub F8_RunsTheTotalsByPaymentGroupAndWaitsForIt()
+            ' 入金G合計 (FkHb_DL19.exe) from the program folder, here one of the test's own.
+            Dim exeDir As String = ListPrograms.SlipProgram("FkHb_DL19.exe")
+            Dim args As String = ""
+            Ui.Run(Sub()
+                       Dim binDir As String = FK01.gstrExeDirNm
+                       Using drv As New ModalDriver
+                           Dim f As FRM_DL18_001 = OpenAndSearch()
+                           Try
+                               FK01.gstrExeDirNm = exeDir
+                               f.btnF8.PerformClick()
+                               args = ListPrograms.SlipProgramArgs(exeDir)
+                               Assert.True(f.Enabled)
+                               Assert.Equal("", drv.AllMessages())
+                           Finally
+                               FK01.gstrExeDirNm = binDir
+                           End Try
+                           SlipEnv.Close(f)
+                       End Using
+                   End Sub)
+            Assert.Matches("^0001 9999 TDL18 PCDL18 -?\d+$", args)
+        End Sub
+
+        <Fact>
         Public Sub Mistakes_GiveTheCodesMessagesAndIssueNothing()
             Ui.Run(Sub()
                        Using drv As New ModalDriver
