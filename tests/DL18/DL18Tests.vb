@@ -31,6 +31,9 @@ Namespace DL18
 
         Private Shared Sub Undo()
             TestEnv.Exec("UPDATE M32_TOKSK SET SEIQ_FL = 0 WHERE KAISYA_CD = @p0 AND TOKSK_CD IN ('DL1801', 'DL1802')", TestEnv.KaiCd)
+            ' The balances as db/data.sql has them (other parts' tests rewrite the billing balances).
+            TestEnv.Exec("DELETE FROM M63_SEQSK_ZAN WHERE KAISYA_CD = @p0 AND SEQSK_CD IN ('DL1801', 'DL1802')", TestEnv.KaiCd)
+            TestEnv.Exec("INSERT INTO M63_SEQSK_ZAN (KAISYA_CD, SEQSK_CD, ST_SEZN_KIN, ST_SEZN_YMD) VALUES (@p0, 'DL1801', 3000, '20261031'), (@p0, 'DL1802', 5000, '20261031')", TestEnv.KaiCd)
             ' The print options that the data module keeps (under DL19's keys) and the screen's INI.
             TestEnv.Exec("DELETE FROM C15_UNYO WHERE KAISYA_CD = @p0 AND PG_ID = 'DL19'", TestEnv.KaiCd)
             TestEnv.Exec("DELETE FROM WR_CHOBO WHERE USER_NAME = 'wr_dl1801'")
