@@ -155,7 +155,7 @@ Namespace DL18
             Assert.Equal(1, SeiqFl())
             Assert.StartsWith("合計請求書|", text)
             Assert.Contains("請求商事株式会社", text)
-            Assert.Contains("3,420", text)
+            Assert.Contains("|3,000|2,000|1,000|2,200|220|3,420|", text)
             Assert.Contains("請求商事 本社", text)
         End Sub
 
