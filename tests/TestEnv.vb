@@ -126,4 +126,18 @@ Public Module TestEnv
         Return ds.Tables("T")
     End Function
 
+    ''' <summary>The texts of every filled cell of a saved workbook (all its sheets, in order).</summary>
+    Public Function BookTexts(ByVal PI_Path As String) As List(Of String)
+        Dim lst As New List(Of String)
+        Using p As New OfficeOpenXml.ExcelPackage(New FileInfo(PI_Path))
+            For Each ws As OfficeOpenXml.ExcelWorksheet In p.Workbook.Worksheets
+                If ws.Dimension Is Nothing Then Continue For
+                For Each c As OfficeOpenXml.ExcelRangeBase In ws.Cells(ws.Dimension.Address)
+                    If c.Value IsNot Nothing Then lst.Add(c.Text)
+                Next
+            Next
+        End Using
+        Return lst
+    End Function
+
 End Module

@@ -141,7 +141,6 @@ Namespace D61
 
         <Fact>
         Public Sub Print_F10_FillsTheRepairSlipSheet()
-            Dim texts As New List(Of String)
             Ui.Run(Sub()
                        PrinterStandin.Use()
                        Try
@@ -161,14 +160,7 @@ Namespace D61
                        End Try
                    End Sub)
             ' Without a sales slip the sheet 修理伝票_貸出情報無し is the one filled.
-            Using p As New ExcelPackage(New FileInfo(Path.Combine(FK01.gstrMyTmpDirNm, "修理入力.xlsx")))
-                For Each ws As ExcelWorksheet In p.Workbook.Worksheets
-                    If ws.Dimension Is Nothing Then Continue For
-                    For Each c As ExcelRangeBase In ws.Cells(ws.Dimension.Address)
-                        If c.Value IsNot Nothing Then texts.Add(c.Text)
-                    Next
-                Next
-            End Using
+            Dim texts As List(Of String) = TestEnv.BookTexts(Path.Combine(FK01.gstrMyTmpDirNm, "修理入力.xlsx"))
             Dim all As String = String.Join("|", texts)
             Assert.Contains("|" & CStr(D61Env.SeedDataNo) & "|", all)
             Assert.Contains("修理中", all)

@@ -53,20 +53,6 @@ Namespace DL01
             Return CInt(TestEnv.Query("SELECT DENHA_FL FROM D01_MIT_HD WHERE KAISYA_CD = @p0 AND MDATA_NO = @p1", TestEnv.KaiCd, PI_MDataNo).Rows(0)(0))
         End Function
 
-        ''' <summary>The texts of every filled cell of a saved report.</summary>
-        Private Shared Function Texts(ByVal PI_Path As String) As List(Of String)
-            Dim lst As New List(Of String)
-            Using p As New ExcelPackage(New FileInfo(PI_Path))
-                For Each ws As ExcelWorksheet In p.Workbook.Worksheets
-                    If ws.Dimension Is Nothing Then Continue For
-                    For Each c As ExcelRangeBase In ws.Cells(ws.Dimension.Address)
-                        If c.Value IsNot Nothing Then lst.Add(c.Text)
-                    Next
-                Next
-            End Using
-            Return lst
-        End Function
-
         <Fact>
         Public Sub Start_FromTheMenusCommandLine_ShowsTheScreen()
             SlipEnv.AssertStartsFromMenu("DL01")
@@ -182,7 +168,7 @@ Namespace DL01
             Assert.Equal(2, docs.Count)
             Assert.Equal(1, DenhaFl(6501))
             Assert.Equal(1, DenhaFl(6502))
-            Dim all As String = String.Join("|", Texts(Path.Combine(FK01.gstrMyTmpDirNm, "見積書.xlsx")))
+            Dim all As String = String.Join("|", TestEnv.BookTexts(Path.Combine(FK01.gstrMyTmpDirNm, "見積書.xlsx")))
             Assert.Contains("コピー用紙A4", all)
             Assert.Contains("電動ドリル", all)
         End Sub
@@ -208,7 +194,7 @@ Namespace DL01
                            SlipEnv.Close(f)
                        End Using
                    End Sub)
-            Dim all As String = String.Join("|", Texts(fax))
+            Dim all As String = String.Join("|", TestEnv.BookTexts(fax))
             Assert.Contains("株式会社テスト商店", all)
         End Sub
 

@@ -172,15 +172,7 @@ Namespace DL11
             Assert.Equal(2, docs.Count)
             Assert.Equal(1, DenFl(1101))
             Assert.Equal(1, DenFl(1102))
-            Dim texts As New List(Of String)
-            Using p As New ExcelPackage(New FileInfo(Path.Combine(FK01.gstrMyTmpDirNm, "納品書.xlsx")))
-                For Each ws As ExcelWorksheet In p.Workbook.Worksheets
-                    If ws.Dimension Is Nothing Then Continue For
-                    For Each c As ExcelRangeBase In ws.Cells(ws.Dimension.Address)
-                        If c.Value IsNot Nothing Then texts.Add(c.Text)
-                    Next
-                Next
-            End Using
+            Dim texts As List(Of String) = TestEnv.BookTexts(Path.Combine(FK01.gstrMyTmpDirNm, "納品書.xlsx"))
             Dim all As String = String.Join("|", texts)
             Assert.Contains("コピー用紙A4", all)
             Assert.Contains("電動ドリル", all)

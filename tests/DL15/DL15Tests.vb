@@ -146,22 +146,14 @@ Namespace DL15
                            SlipEnv.Close(f)
                        End Using
                    End Sub)
-            Using p As New ExcelPackage(New FileInfo(saved))
-                Dim texts As New List(Of String)
-                For Each ws As ExcelWorksheet In p.Workbook.Worksheets
-                    If ws.Dimension Is Nothing Then Continue For
-                    For Each c As ExcelRangeBase In ws.Cells(ws.Dimension.Address)
-                        If c.Value IsNot Nothing Then texts.Add(c.Text)
-                    Next
-                Next
-                ' 1102 first (newest), then 1101: 10,000 + tax 1,000; 1101's 591 line adds nothing.
-                Assert.True(texts.IndexOf("伝票番号：1102") >= 0 AndAlso texts.IndexOf("伝票番号：1102") < texts.IndexOf("伝票番号：1101"), String.Join("|", texts))
-                Assert.Contains("\11,000 －", texts)
-                Assert.Contains("\5,500 －", texts)
-                Assert.Contains("株式会社テスト商店 御中", texts)
-                Assert.Contains("サンプル商事株式会社", texts)
-                Assert.Contains("( T1001 )", texts)
-            End Using
+            Dim texts As List(Of String) = TestEnv.BookTexts(saved)
+            ' 1102 first (newest), then 1101: 10,000 + tax 1,000; 1101's 591 line adds nothing.
+            Assert.True(texts.IndexOf("伝票番号：1102") >= 0 AndAlso texts.IndexOf("伝票番号：1102") < texts.IndexOf("伝票番号：1101"), String.Join("|", texts))
+            Assert.Contains("\11,000 －", texts)
+            Assert.Contains("\5,500 －", texts)
+            Assert.Contains("株式会社テスト商店 御中", texts)
+            Assert.Contains("サンプル商事株式会社", texts)
+            Assert.Contains("( T1001 )", texts)
         End Sub
 
         <Fact>

@@ -134,24 +134,16 @@ Namespace DL16
                            SlipEnv.Close(f)
                        End Using
                    End Sub)
-            Using p As New ExcelPackage(New FileInfo(saved))
-                Dim texts As New List(Of String)
-                For Each ws As ExcelWorksheet In p.Workbook.Worksheets
-                    If ws.Dimension Is Nothing Then Continue For
-                    For Each c As ExcelRangeBase In ws.Cells(ws.Dimension.Address)
-                        If c.Value IsNot Nothing Then texts.Add(c.Text)
-                    Next
-                Next
-                Dim all As String = String.Join("|", texts)
-                ' T1001's page first (its two lines, the 591 line left out), then T1002's.
-                Assert.True(texts.IndexOf("( T1001 )") >= 0 AndAlso texts.IndexOf("( T1001 )") < texts.IndexOf("( T1002 )"), all)
-                Assert.Contains("コピー用紙A4", texts)
-                Assert.Contains("ボールペン黒", texts)
-                Assert.DoesNotContain("（値引）", texts)
-                Assert.Contains("電動ドリル", texts)
-                Assert.Contains("いつもご利用ありがとうございます", texts)
-                Assert.Contains("下記は、2026年12月01日～2026年12月31日までのご利用実績です", texts)
-            End Using
+            Dim texts As List(Of String) = TestEnv.BookTexts(saved)
+            Dim all As String = String.Join("|", texts)
+            ' T1001's page first (its two lines, the 591 line left out), then T1002's.
+            Assert.True(texts.IndexOf("( T1001 )") >= 0 AndAlso texts.IndexOf("( T1001 )") < texts.IndexOf("( T1002 )"), all)
+            Assert.Contains("コピー用紙A4", texts)
+            Assert.Contains("ボールペン黒", texts)
+            Assert.DoesNotContain("（値引）", texts)
+            Assert.Contains("電動ドリル", texts)
+            Assert.Contains("いつもご利用ありがとうございます", texts)
+            Assert.Contains("下記は、2026年12月01日～2026年12月31日までのご利用実績です", texts)
         End Sub
 
         <Fact>

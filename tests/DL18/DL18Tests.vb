@@ -64,20 +64,6 @@ Namespace DL18
             Return CInt(TestEnv.Query("SELECT SEIQ_FL FROM M32_TOKSK WHERE KAISYA_CD = @p0 AND TOKSK_CD = 'DL1801'", TestEnv.KaiCd).Rows(0)(0))
         End Function
 
-        ''' <summary>The texts of every cell of the workbook PI_Path.</summary>
-        Private Shared Function BookText(ByVal PI_Path As String) As String
-            Dim texts As New List(Of String)
-            Using p As New ExcelPackage(New FileInfo(PI_Path))
-                For Each ws As ExcelWorksheet In p.Workbook.Worksheets
-                    If ws.Dimension Is Nothing Then Continue For
-                    For Each c As ExcelRangeBase In ws.Cells(ws.Dimension.Address)
-                        If c.Value IsNot Nothing Then texts.Add(c.Text)
-                    Next
-                Next
-            End Using
-            Return String.Join("|", texts)
-        End Function
-
         ''' <summary>F10 with preview: each document's preview is kept as an Excel file; the texts of 正.</summary>
         Private Shared Function PrintBothAndRead(ByVal f As FRM_DL18_001, ByVal drv As ModalDriver, ByVal PO_Flags As List(Of Integer)) As String
             Ctl(Of CheckBox)(f, "chkPreview").Checked = True
@@ -93,7 +79,7 @@ Namespace DL18
             Ui.PumpFor(100)
             drv.Check()
             Assert.True(drv.ScriptsDone)
-            Return BookText(Path.Combine(FK01.gstrMyTmpDirNm, "請求書.xlsx"))
+            Return String.Join("|", TestEnv.BookTexts(Path.Combine(FK01.gstrMyTmpDirNm, "請求書.xlsx")))
         End Function
 
         <Fact>

@@ -143,15 +143,7 @@ Namespace DL21
             Assert.Equal("0", docs(1))
             Assert.Equal("0", docs(3))
             Assert.Equal(1, DenhaFl())
-            Dim texts As New List(Of String)
-            Using p As New ExcelPackage(New FileInfo(Path.Combine(FK01.gstrMyTmpDirNm, "注文書.xlsx")))
-                For Each ws As ExcelWorksheet In p.Workbook.Worksheets
-                    If ws.Dimension Is Nothing Then Continue For
-                    For Each c As ExcelRangeBase In ws.Cells(ws.Dimension.Address)
-                        If c.Value IsNot Nothing Then texts.Add(c.Text)
-                    Next
-                Next
-            End Using
+            Dim texts As List(Of String) = TestEnv.BookTexts(Path.Combine(FK01.gstrMyTmpDirNm, "注文書.xlsx"))
             Dim all As String = String.Join("|", texts)
             Assert.Contains("注文No. 250001", all)
             Assert.Contains("ボールペン　黒", all)
