@@ -61,4 +61,19 @@ Public Module Com09
         PI_Form.Location = New Point(Math.Max(rctArea.Left, intLeft), Math.Max(rctArea.Top, intTop))
     End Sub
 
+    ''' <summary>
+    ''' 呼出元へフォーカスを戻す: once a dialog is hidden, gives its owner's active field the focus again,
+    ''' from the owner's message loop (when it takes input again). Under Mono with no window manager
+    ''' nothing activates the caller again, and its keys stay with the closed dialog until a field is
+    ''' clicked.
+    ''' </summary>
+    Public Sub COM09_FocusOwnerLater(ByVal PI_Dialog As Form)
+        Dim frmOwner As Form = PI_Dialog.Owner
+        If frmOwner Is Nothing OrElse Not frmOwner.IsHandleCreated Then Exit Sub
+        frmOwner.BeginInvoke(New MethodInvoker(Sub()
+                                                   Dim ctl As Control = frmOwner.ActiveControl
+                                                   If ctl IsNot Nothing AndAlso ctl.CanFocus AndAlso Not frmOwner.IsDisposed Then ctl.Focus()
+                                               End Sub))
+    End Sub
+
 End Module

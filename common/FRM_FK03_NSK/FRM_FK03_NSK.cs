@@ -242,15 +242,7 @@ namespace MiteRio
                 SearchData();
                 return;
             }
-            Form owner = Owner;
-            if (owner == null || !owner.IsHandleCreated) return;
-            // Under Mono with no window manager nothing activates the caller again, and its keys stay
-            // with the closed dialog until a field is clicked.
-            owner.BeginInvoke(new MethodInvoker(() =>
-            {
-                Control ctl = owner.ActiveControl;
-                if (ctl != null && ctl.CanFocus && !owner.IsDisposed) ctl.Focus();
-            }));
+            Com09.COM09_FocusOwnerLater(this);
         }
     }
 }

@@ -547,14 +547,7 @@ Public MustInherit Class FRM_FK03_Base
             SearchData()
             Exit Sub
         End If
-        Dim frmOwner As Form = Me.Owner
-        If frmOwner Is Nothing OrElse Not frmOwner.IsHandleCreated Then Exit Sub
-        ' Under Mono with no window manager nothing activates the caller again, and its keys stay
-        ' with the closed dialog until a field is clicked.
-        frmOwner.BeginInvoke(New MethodInvoker(Sub()
-                                                   Dim ctl As Control = frmOwner.ActiveControl
-                                                   If ctl IsNot Nothing AndAlso ctl.CanFocus AndAlso Not frmOwner.IsDisposed Then ctl.Focus()
-                                               End Sub))
+        Com09.COM09_FocusOwnerLater(Me)
     End Sub
 
     Private Sub FRM_FK03_Base_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed

@@ -266,14 +266,7 @@ Partial Public Class FRM_FK03_SYU
     ''' 隠れたら呼出元の入力中の項目にフォーカスを戻す（呼出元のメッセージループで、使えるようになってから）
     ''' </summary>
     Private Sub FRM_FK03_SYU_VisibleChanged(sender As Object, e As EventArgs) Handles Me.VisibleChanged
-        Dim frmOwner As Form = Me.Owner
-        If Me.Visible OrElse frmOwner Is Nothing OrElse Not frmOwner.IsHandleCreated Then Exit Sub
-        ' Under Mono with no window manager nothing activates the caller again, and its keys stay
-        ' with the closed dialog until a field is clicked.
-        frmOwner.BeginInvoke(New MethodInvoker(Sub()
-                                                   Dim ctl As Control = frmOwner.ActiveControl
-                                                   If ctl IsNot Nothing AndAlso ctl.CanFocus AndAlso Not frmOwner.IsDisposed Then ctl.Focus()
-                                               End Sub))
+        If Not Me.Visible Then Com09.COM09_FocusOwnerLater(Me)
     End Sub
 
     Private Sub FRM_FK03_SYU_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
