@@ -26,15 +26,6 @@ Public Module FK03Nsk
         Dim LOG_FL As FKDef.genmLogKbn      '履歴区分
     End Structure
 
-    Public Structure gtypFK03NskInfo
-        Dim SelLst As List(Of gtypFK03Nsk)  '選択リスト
-        Dim IsSelected As Boolean           '選択処理実行
-        Public Sub Initialize()
-            Me.SelLst = New List(Of gtypFK03Nsk)
-            Me.IsSelected = False
-        End Sub
-    End Structure
-
     ''' <summary>入出庫参照の削除伝票（履歴）の扱い</summary>
     Public Enum genmFK03NskInitialCond_LogData As Integer
         ''' <summary>入出庫データのみ</summary>
@@ -48,7 +39,6 @@ Public Module FK03Nsk
     Private Const C_MODULE_NAME As String = "FK03Nsk"
     ''' <summary>開いている参照画面（EndSansyo まで次の ShowSansyo で使い回す）</summary>
     Public m_SansyoForm As FRM_FK03_NSK
-    Public m_SansyoInfo As gtypFK03NskInfo
 
     ''' <summary>
     ''' 入出庫参照を PI_OwnerForm の上に開く。0 = 選択された（PO_SelLst）、100 = 選択なし、-255 = エラー
@@ -60,9 +50,9 @@ Public Module FK03Nsk
                                Optional PI_InitialCond_LogData As genmFK03NskInitialCond_LogData = genmFK03NskInitialCond_LogData.OutOfUse) As Integer
         Dim lw_ErrMsg As String = ""
         Dim lw_rtn As Integer = -255
+        Dim lstSel As New List(Of gtypFK03Nsk)  '選択リスト
         Try
             PO_SelLst.Clear()
-            m_SansyoInfo.Initialize()
             If m_SansyoForm Is Nothing Then
                 m_SansyoForm = New FRM_FK03_NSK(PI_CanMultiSelect, PI_InitialCond_LogData <> genmFK03NskInitialCond_LogData.OutOfUse,
                                                 PI_InitialCond_LogData = genmFK03NskInitialCond_LogData.Include)
@@ -73,16 +63,15 @@ Public Module FK03Nsk
                     Dim typData As gtypFK03Nsk = Nothing
                     Select Case GetOneDenpyoWithLog(intDataNo, typData, lw_ErrMsg)
                         Case 0
-                            m_SansyoInfo.SelLst.Add(typData)
+                            lstSel.Add(typData)
                         Case 15
                             lw_ErrMsg = "入出庫データがありません。（データNO=" & intDataNo & "）"
                     End Select
                     If lw_ErrMsg <> "" Then Return lw_rtn
                 Next
-                m_SansyoInfo.IsSelected = m_SansyoInfo.SelLst.Count > 0
             End If
-            If m_SansyoInfo.IsSelected Then
-                PO_SelLst = m_SansyoInfo.SelLst
+            If lstSel.Count > 0 Then
+                PO_SelLst = lstSel
                 lw_rtn = 0
             Else
                 lw_rtn = 100
