@@ -1166,9 +1166,9 @@ namespace MiteRio
                 // 税区分
                 SetZeiKbnText(pHd.GENKAKE_FL, pHd.TAX_PROC_FL);
                 if (pHd.SIME_TYPE == FKDef.genmSimeType.Tudo)
-                    Ani_ProgressRev1.Text = "都度";
+                    lblSimeType.Text = "都度";
                 else
-                    Ani_ProgressRev1.Text = "月締";
+                    lblSimeType.Text = "月締";
                 pHd = default;
 
                 FRM_DR11_001.typHd p1 = m_Rireki[0];

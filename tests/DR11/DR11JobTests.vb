@@ -120,6 +120,7 @@ Namespace DR11
                            Assert.Empty(s.Driver.Messages)
                            Assert.Equal("1102", s.Label("txtDenNo"))
                            Assert.Equal("山田工務店", s.Label("lblTokskNm1"))
+                           Assert.Equal("月締", s.Label("lblSimeType"))
                            Assert.Equal("R0001:10", Lines(s))
                            Assert.False(Ui.OwnVisible(Ui.Member(Of Control)(s.Form, "pnlRireki")))
                        End Using
