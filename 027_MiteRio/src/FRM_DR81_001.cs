@@ -976,7 +976,7 @@ namespace MiteRio
             if (e.KeyCode != Keys.Return) return;
             e.Handled = true;
             txtDenNo_Validating(sender, null);
-            if (txtDenNo.Text.Trim() != "") SubModeRirekiDsp();
+            SubModeRirekiDsp();
         }
 
         /// <summary>伝票No から、その伝票（現在または履歴）のデータNoを引く</summary>

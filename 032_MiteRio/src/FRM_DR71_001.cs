@@ -687,7 +687,7 @@ public partial class FRM_DR71_001 : FRM_COM01_001
 		if (e.KeyCode != Keys.Return) return;
 		e.Handled = true;
 		txtDenNo_Validating(sender, null);
-		if (txtDenNo.Text.Trim() != "") SubModeRirekiDsp();
+		SubModeRirekiDsp();
 	}
 
 	/// <summary>伝票No から、その伝票（現在または履歴）のデータNoを引く</summary>

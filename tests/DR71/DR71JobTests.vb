@@ -87,12 +87,13 @@ Namespace DR71
         End Sub
 
         <Fact>
-        Public Sub Mistakes_UnknownSlipNo_AndUnknownDataNo()
+        Public Sub Mistakes_NoSlipNo_UnknownSlipNo_AndUnknownDataNo()
             Ui.Run(Sub()
                        Using s = Open()
+                           s.EnterNo("")
                            s.EnterNo("9999")
                            s.Driver.Check()
-                           Assert.Contains("入力された伝票Noは存在しません。", s.Driver.AllMessages())
+                           Assert.Equal("伝票Noを入力して下さい。 / 入力された伝票Noは存在しません。", s.Driver.AllMessages())
                            Assert.False(Ui.OwnVisible(Ui.Member(Of Control)(s.Form, "grpHd")))
                        End Using
                        Using s = Open("", "0", "99999")
