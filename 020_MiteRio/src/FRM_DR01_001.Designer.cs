@@ -157,7 +157,7 @@ namespace MiteRio
             ((System.ComponentModel.ISupportInitialize)spd1).EndInit();
             grpBd.Controls.Add(spd1);
             grpBd.Controls.Add(pnlBd_Total);
-            pnlRireki = new System.Windows.Forms.Panel { Name = "pnlRireki", Location = new System.Drawing.Point(244, 0), Size = new System.Drawing.Size(520, 42) };
+            pnlRireki = new System.Windows.Forms.Panel { Name = "pnlRireki", Location = new System.Drawing.Point(230, 0), Size = new System.Drawing.Size(452, 42) };
             btnMoveFirst = new System.Windows.Forms.Button { Name = "btnMoveFirst", Text = "|<", Location = new System.Drawing.Point(0, 2), Size = new System.Drawing.Size(40, 38) };
             pnlRireki.Controls.Add(btnMoveFirst);
             btnMovePrevious = new System.Windows.Forms.Button { Name = "btnMovePrevious", Text = "<", Location = new System.Drawing.Point(42, 2), Size = new System.Drawing.Size(40, 38) };
