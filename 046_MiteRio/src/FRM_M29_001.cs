@@ -81,6 +81,7 @@ namespace MiteRio
                 m_kengenEdt = FK01.FK01_Kengen_CanEdit(-1);
                 m_kengenDel = FK01.FK01_Kengen_CanDelete(-1);
                 spdMaster.Dock = DockStyle.Fill;
+                spdMaster.TabStripPolicy = TabStripPolicy.Never;    // the buttons pick the sheet
                 SpdComm.SetFocusIndicator(spdMaster);
                 SpdComm.ChangeInputmap(spdMaster);
                 foreach (SheetView sht in spdMaster.Sheets)
@@ -199,6 +200,9 @@ namespace MiteRio
             e.Result = -255;
             try
             {
+                // all rows: the classes' GetOne* (F5's check) leave their search on one code
+                m_clsJigyou.m_Joken.Initialize();
+                m_clsTanto.m_Joken.Initialize();
                 int iRtn = m_curTaisyo == enmTaisyo.Jigyou ? m_clsJigyou.GetJigyou(ref m_lstJigyou, ref strErrMsg) : m_clsTanto.GetTanto(ref m_lstTanto, ref strErrMsg);
                 if (iRtn >= 0) e.Result = 0;
             }
