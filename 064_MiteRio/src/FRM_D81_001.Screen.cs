@@ -1,9 +1,10 @@
 // 支払入力 (D81): the screen of the fragments' code, in its plainest working form: the controls,
 // members and helpers that the fragments read (supplier key, header, payment lines with their
 // floating editors, totals), the new slip's steps (F7 新規, Enter on the supplier: ErrCheck_Add_1
-// then the input), F6 back (SubModeInit), F12 終了, and the payment offset that receipt entry
-// starts ("<handle> 入金同時支払相殺 <receipt data no> <supplier>", SubModeDoujiSousai).
-// Reading a slip for 修正/削除 and registering (更新) are not in the first commit.
+// then the input), F8 修正 / F9 削除 (Enter on the 伝票No reads the slip with CLS_D81_Sha's
+// GetOneDenpyo), F5 更新 (InsertOneDenpyo / UpdateOneDenpyo / DeleteOneDenpyo), F6 back
+// (SubModeInit), F12 終了, and the payment offset that receipt entry starts
+// ("<handle> 入金同時支払相殺 <receipt data no> <supplier>", SubModeDoujiSousai).
 using System;
 using System.Collections.Generic;
 using System.Data;
@@ -170,7 +171,11 @@ namespace MiteRio
             txtSirskCd.KeyDown += Key_KeyDown;
             txtDenNo.KeyDown += txtDenNo_KeyDown;
             foreach (Control c in new Control[] { txtDenYmd, txtSimeYmd, txtTanCd, txtTekiCd, txtTekiNm1, txtTekiNm2 })
+            {
                 c.KeyDown += Key_KeyDown;
+                c.TextChanged += Hd_Changed;
+            }
+            chkFbFl.CheckedChanged += Hd_Changed;
             spd1.EnterCell += (s, e) => ShowEditor(e.Row, e.Column);
             spd1.LeaveCell += (s, e) => HideEditor(false);
             foreach (Control ed in new Control[] { txtEditorNum, txtEditorStr_Cd, txtEditorStr_Nm, txtEditorYmd, cboEditor_Denku, cboEditor_Koza })
@@ -191,6 +196,53 @@ namespace MiteRio
         #region ファンクションキー
         protected override void SubF6Syori() { HideEditor(false); SubModeInit(); }
         protected override void SubF7Syori() { if (m_Mode != MyMode.DoujiSousai) SubModeAdd_1(); }
+        protected override void SubF8Syori() { SubModeEdit_1(MyMode.Edit_1); }
+        protected override void SubF9Syori() { SubModeEdit_1(MyMode.Delete_1); }
+
+        /// <summary>
+        /// 更新: 新規・相殺は InsertOneDenpyo、修正は UpdateOneDenpyo、削除は DeleteOneDenpyo（読んだ伝票）。
+        /// 失敗はクラスのメッセージ（ロック、他端末の更新、削除済み）で、画面はそのまま。
+        /// </summary>
+        protected override void SubF5Syori()
+        {
+            string msg = "", wrn = "";
+            if (m_Mode != MyMode.Add_2 && m_Mode != MyMode.Edit_2 && m_Mode != MyMode.Delete_2 && m_Mode != MyMode.DoujiSousai) return;
+            try
+            {
+                HideEditor(false);
+                Enabled = false;
+                string mnt = FK01.gcnnMain.GetSvrTime(false);
+                int r;
+                if (m_Mode == MyMode.Delete_2)
+                    r = m_clsSha.DeleteOneDenpyo(ref m_ShaOld, mnt, true, ref msg);
+                else
+                {
+                    SetShaFromScreen();
+                    if (m_Mode == MyMode.Edit_2)
+                        r = m_clsSha.UpdateOneDenpyo(ref m_ShaNew, mnt, true, ref msg);
+                    else
+                        r = m_clsSha.InsertOneDenpyo(ref m_ShaNew, mnt, true, ref msg, ref wrn);
+                }
+                if (r != 0) return;
+                Enabled = true;
+                if (wrn != "") MessageBox.Show(wrn, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+                switch (m_Mode)
+                {
+                    case MyMode.Add_2: SubModeAdd_1(); break;
+                    case MyMode.DoujiSousai: Close(); break;
+                    default: SubModeEdit_1(m_Mode == MyMode.Edit_2 ? MyMode.Edit_1 : MyMode.Delete_1); break;
+                }
+            }
+            catch (Exception ex)
+            {
+                msg = ex.Message;
+            }
+            finally
+            {
+                Enabled = true;
+                if (msg != "") MessageBox.Show(msg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+            }
+        }
         #endregion
 
         #region 仕入先指定
@@ -231,13 +283,104 @@ namespace MiteRio
             Com09.SetFocusToNextControl(this, (Control)sender, !e.Shift, true, true);
         }
 
-        /// <summary>伝票No: Enter は次の項目へ（伝票の参照はこの版にない）</summary>
+        /// <summary>伝票No: 修正・削除では Enter で伝票を読む、新規では次の項目へ</summary>
         private void txtDenNo_KeyDown(object sender, KeyEventArgs e)
         {
             if (e.KeyCode != Keys.Return || e.Control || e.Alt) return;
             e.Handled = true;
             e.SuppressKeyPress = true;
-            Com09.SetFocusToNextControl(this, txtDenNo, !e.Shift, true, true);
+            if (m_Mode == MyMode.Edit_1 || m_Mode == MyMode.Delete_1)
+            {
+                if (Strings.Trim(txtDenNo.Text) != "") SubModeEdit_2(m_Mode == MyMode.Edit_1 ? MyMode.Edit_2 : MyMode.Delete_2);
+            }
+            else
+                Com09.SetFocusToNextControl(this, txtDenNo, !e.Shift, true, true);
+        }
+
+        /// <summary>修正・削除の伝票指定: 伝票Noから</summary>
+        private void SubModeEdit_1(MyMode PI_Mode)
+        {
+            HideEditor(false);
+            m_Target.Initialize();
+            txtDenNo.Text = "";
+            txtDenNo.Modified = false;
+            txtSirskCd.Text = "";
+            lblSirskNm.Text = "";
+            m_Sirsk.Initialize();
+            SubChangeMode(PI_Mode);
+            txtDenNo.Focus();
+        }
+
+        /// <summary>
+        /// 伝票Noの伝票を読み（GetDenpyoLst でデータNo、GetOneDenpyo でヘッダと明細）、画面に出す。
+        /// 修正は最後に新しい行を足して入力へ、削除は確認（F5）へ。
+        /// </summary>
+        private void SubModeEdit_2(MyMode PI_Mode)
+        {
+            string msg = "";
+            bool done = false;
+            try
+            {
+                Enabled = false;
+                HensuuClear_On_DataInput();
+                m_ShaOld.Initialize();
+                var lst = new List<CLS_D81_Sha.gtypShaHd>();
+                m_clsSha.m_Joken.Initialize();
+                m_clsSha.m_Joken.DenNo_Fr = Strings.Trim(txtDenNo.Text);
+                m_clsSha.m_Joken.DenNo_To = Strings.Trim(txtDenNo.Text);
+                int r = m_clsSha.GetDenpyoLst(ref lst, ref msg, true);
+                if (r == 0) r = m_clsSha.GetOneDenpyo(lst[0].DATA_NO, ref m_ShaOld, ref msg);
+                if (r == 15) msg = "入力された伝票Noは存在しません。";
+                if (r != 0) return;
+                m_ShaNew = m_ShaOld.Clone();
+                m_Target.DATA_NO = m_ShaOld.DATA_NO;
+                m_Target.SHADEN_SYU_FL = m_ShaOld.SHADEN_SYU_FL;
+                if (GetSirskStruct(m_ShaOld.SIRSK_CD, MstDef.defFindSiyoKbn.All) != 0) m_Sirsk.Initialize();
+                txtDenNo.Text = Conversions.ToString(m_ShaOld.DEN_NO);
+                txtSirskCd.Text = m_ShaOld.SIRSK_CD;
+                lblSirskNm.Text = m_ShaOld.SIRSK_NM1 + " " + m_ShaOld.SIRSK_NM2;
+                txtDenYmd.Text = m_ShaOld.DEN_YMD;
+                txtSimeYmd.Text = m_ShaOld.SIME_YMD;
+                m_Tanto.TAN_CD = m_ShaOld.TAN_CD;
+                m_Tanto.TAN_RM = m_ShaOld.TAN_RM;
+                m_Tanto.BUKA_CD = m_ShaOld.BUKA_CD;
+                m_Tanto.JIGYOU_CD = m_ShaOld.JIGYOU_CD;
+                m_Tanto.JIGYOU_RM = m_ShaOld.JIGYOU_RM;
+                txtTanCd.Text = m_ShaOld.TAN_CD;
+                lblTanRm.Text = m_ShaOld.TAN_RM;
+                lblJigyouRm.Text = m_ShaOld.JIGYOU_RM;
+                lblTegataSite.Text = Conversions.ToString(m_Sirsk.TEGATA_SITE) + "日";
+                lblTesuuryoFl.Text = m_Sirsk.TESUURYO_FL == FKDef.genmTesuuryoFl.Senpou ? "先方負担" : "当方負担";
+                txtTekiCd.Text = m_ShaOld.TEKI_CD;
+                txtTekiNm1.Text = m_ShaOld.TEKI_NM1;
+                txtTekiNm2.Text = m_ShaOld.TEKI_NM2;
+                chkFbFl.Checked = m_ShaOld.FB_FL != 0;
+                chkDenchoUpload.Visible = FK01.gunyWEB_REPORT_OPTION == FKDef.genmWebReportOption.Ari;
+                chkDenchoUpload.Checked = false;
+                lblFilePath.Text = m_ShaOld.FILE_PATH;
+                lblFilePath.Tag = m_ShaOld.FILE_PATH;
+                if (SetDenkuCboLst_and_InitDenkuIdx(ref msg) != 0) return;
+                if (SetSpdFromList(m_ShaOld.Bd, ref msg, PI_Mode == MyMode.Edit_2) != 0) return;
+                if (GetTougetuSiharaiGak(m_Sirsk.CD, txtDenYmd.Text, ref m_nTougetuSiharai, ref msg, m_ShaOld.DATA_NO) != 0) return;
+                if (GetSiharaiYoteiGak(m_ShaOld.SIHSK_CD, txtDenYmd.Text, ref m_nSiharaiYotei, ref msg) != 0) return;
+                SetNumericLabelText(lblSiharaiYotei, m_nSiharaiYotei);
+                SetNumericLabelText(lblTougetuSiharai, m_nTougetuSiharai);
+                RefreshTotal(-1);
+                SubChangeMode(PI_Mode);
+                done = true;
+            }
+            catch (Exception ex)
+            {
+                msg = ex.Message;
+            }
+            finally
+            {
+                Enabled = true;
+                if (done && PI_Mode == MyMode.Edit_2) { spd1.Focus(); ShowEditor(0, (int)SPD_D81_Meisai.ShiharaiKingaku); }
+                else if (done) btnF5.Focus();
+                else txtDenNo.Focus();
+                if (msg != "") MessageBox.Show(msg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+            }
         }
 
         /// <summary>新規の入力へ: 仕入先の確認の後、ヘッダを初期値で、明細を新しい 1 行で</summary>
@@ -474,13 +617,20 @@ namespace MiteRio
                 case MyMode.DoujiSousai: lblMode.Text = "相殺"; break;
                 default: lblMode.Text = ""; break;
             }
-            SyoriBtnChg(SyoriBtnIdxCom.F5, SyoriBtnState.OutOfUse);
+            // 更新: 削除の確認と相殺はすぐ、新規・修正は入力が変わってから（ChangeKosinBtnStateToCanUse）
+            SyoriBtnChg(SyoriBtnIdxCom.F5, PI_Mode == MyMode.Delete_2 || PI_Mode == MyMode.DoujiSousai ? SyoriBtnState.CanUse : SyoriBtnState.OutOfUse);
             SyoriBtnChg(SyoriBtnIdxCom.F6, key || PI_Mode == MyMode.DoujiSousai || PI_Mode == MyMode.InitErr ? SyoriBtnState.OutOfUse : SyoriBtnState.CanUse);
             SyoriBtnChg(SyoriBtnIdxCom.F7, PI_Mode == MyMode.Add_1 ? SyoriBtnState.InUse : key ? SyoriBtnState.CanUse : SyoriBtnState.OutOfUse);
-            SyoriBtnChg(SyoriBtnIdxCom.F8, SyoriBtnState.OutOfUse);
-            SyoriBtnChg(SyoriBtnIdxCom.F9, SyoriBtnState.OutOfUse);
+            SyoriBtnChg(SyoriBtnIdxCom.F8, PI_Mode == MyMode.Edit_1 ? SyoriBtnState.InUse : key ? SyoriBtnState.CanUse : SyoriBtnState.OutOfUse);
+            SyoriBtnChg(SyoriBtnIdxCom.F9, PI_Mode == MyMode.Delete_1 ? SyoriBtnState.InUse : key ? SyoriBtnState.CanUse : SyoriBtnState.OutOfUse);
             SyoriBtnChg(SyoriBtnIdxCom.F10, SyoriBtnState.OutOfUse);
             SyoriBtnChg(SyoriBtnIdxCom.F11, SyoriBtnState.OutOfUse);
+        }
+
+        /// <summary>ヘッダの入力が変わった（入力のときだけ）</summary>
+        private void Hd_Changed(object sender, EventArgs e)
+        {
+            if (pnlHd.Enabled) ChangeKosinBtnStateToCanUse();
         }
 
         /// <summary>入力が変わった: 更新ボタンを押せる状態に</summary>
@@ -549,6 +699,17 @@ namespace MiteRio
                     SpdComm.SetCellValue_Date(ref s, row, 5, bd.TEG_YMD ?? "", ref f);
                     SpdComm.SetCellValue_Date(ref s, row, 6, bd.FUR_YMD ?? "", ref f);
                     SpdComm.SetCellValue_String(ref s, row, 10, bd.BIKOU ?? "", ref f);
+                    if (!string.IsNullOrEmpty(bd.KOZA_CD))
+                    {
+                        SpdComm.SetCellValue_String(ref s, row, 16, bd.KOZA_CD, ref f);
+                        SpdComm.SetCellValue_String(ref s, row, 3, bd.KOZA_NM ?? "", ref f);
+                        SpdComm.SetCellValue_String(ref s, row, 7, GetKozaSyuNm(bd.KOZA_SYU), ref f);
+                    }
+                    if (!string.IsNullOrEmpty(bd.KAZEI_CD))
+                    {
+                        SpdComm.SetCellValue_String(ref s, row, 15, bd.KAZEI_CD, ref f);
+                        SpdComm.SetCellValue_String(ref s, row, 1, bd.KAZEI_RM ?? "", ref f);
+                    }
                     if (!string.IsNullOrEmpty(bd.TOKSK_CD))
                     {
                         SpdComm.SetCellValue_String(ref s, row, 17, bd.TOKSK_CD, ref f);
@@ -566,6 +727,74 @@ namespace MiteRio
                 PO_ErrMsg = ex.Message;
                 return -255;
             }
+        }
+
+        /// <summary>
+        /// 画面の入力を m_ShaNew に置く。明細: 読んだ行（明細Seq）は更新、金額のある新しい行は追加
+        /// （明細Seq は読んだ最大の次から）、画面にない読んだ行は削除。
+        /// </summary>
+        private void SetShaFromScreen()
+        {
+            var hd = m_ShaNew;
+            hd.KAISYA_CD = FK01.gstrKaiCd;
+            hd.DEN_YMD = Strings.Trim(txtDenYmd.Text);
+            FK01.FK01_CalcKessanYmd(hd.DEN_YMD, ref hd.SETL_YMD);
+            FK01.FK01_CalcMonSimYmd(hd.DEN_YMD, ref hd.MON_SIMYMD);
+            if (m_Mode != MyMode.Edit_2 && m_Saiban.SAIBANHOU == FKDef.genmSaibanHou.Nyuryoku) hd.DEN_NO = Conversions.ToInteger(Conversion.Val(txtDenNo.Text));
+            hd.TAN_CD = Strings.Trim(txtTanCd.Text);
+            hd.BUKA_CD = m_Tanto.BUKA_CD ?? "";
+            hd.JIGYOU_CD = m_Tanto.JIGYOU_CD ?? "";
+            hd.SIME_YMD = Strings.Trim(txtSimeYmd.Text);
+            hd.TEKI_CD = Strings.Trim(txtTekiCd.Text);
+            hd.TEKI_NM1 = txtTekiNm1.Text;
+            hd.TEKI_NM2 = txtTekiNm2.Text;
+            hd.FB_FL = chkFbFl.Checked ? 1 : 0;
+            hd.FILE_PATH = lblFilePath.Text;
+            hd.INPMAN = FK01.gstrInpMan;
+            var old = m_Mode == MyMode.Edit_2 ? new List<CLS_D81_Sha.gtypShaBd>(m_ShaOld.Bd) : new List<CLS_D81_Sha.gtypShaBd>();
+            int seq = m_Mode == MyMode.Edit_2 ? m_ShaOld.Max_MEI_SEQ : 0;
+            hd.Bd = new List<CLS_D81_Sha.gtypShaBd>();
+            SheetView s = spd1_Main;
+            for (int r = 0; r < spd1_Main.RowCount; r++)
+            {
+                int meiSeq = SpdComm.GetCellValue_Integer(ref s, r, 12);
+                int k = meiSeq > 0 ? old.FindIndex(o => o.MEI_SEQ == meiSeq) : -1;
+                CLS_D81_Sha.gtypShaBd bd;
+                if (k >= 0)
+                {
+                    bd = old[k];
+                    old.RemoveAt(k);
+                    bd.KousinSiji = CLS_D81_Sha.enmKouSiji.Upd;
+                }
+                else
+                {
+                    if (SpdComm.GetCellValue_Decimal(ref s, r, 8) == 0 && SpdComm.GetCellValue_Decimal(ref s, r, 9) == 0) continue;
+                    bd = new CLS_D81_Sha.gtypShaBd();
+                    bd.Initialize();
+                    bd.MEI_SEQ = ++seq;
+                    bd.KousinSiji = CLS_D81_Sha.enmKouSiji.Add;
+                }
+                bd.LINE_NO = hd.Bd.Count + 1;
+                bd.DENKU_CD = SpdComm.GetCellValue_String(ref s, r, 14);
+                bd.DENKU_RM = SpdComm.GetCellValue_String(ref s, r, 2);
+                bd.KIN = SpdComm.GetCellValue_Decimal(ref s, r, 8);
+                bd.KAZEI_CD = SpdComm.GetCellValue_String(ref s, r, 15);
+                bd.TEG_NO = SpdComm.GetCellValue_String(ref s, r, 4);
+                bd.TEG_YMD = Strings.Replace(SpdComm.GetCellValue_Date(ref s, r, 5), "/", "");
+                bd.FUR_YMD = Strings.Replace(SpdComm.GetCellValue_Date(ref s, r, 6), "/", "");
+                bd.KOZA_CD = SpdComm.GetCellValue_String(ref s, r, 16);
+                bd.BIKOU = SpdComm.GetCellValue_String(ref s, r, 10);
+                bd.TOKSK_CD = SpdComm.GetCellValue_String(ref s, r, 17);
+                bd.INPMAN = FK01.gstrInpMan;
+                hd.Bd.Add(bd);
+            }
+            foreach (var o in old)
+            {
+                var d = o;
+                d.KousinSiji = CLS_D81_Sha.enmKouSiji.Del;
+                hd.Bd.Add(d);
+            }
+            m_ShaNew = hd;
         }
 
         /// <summary>行 PI_Row に伝区 PI_DenkuCd の新しい行を入れる</summary>

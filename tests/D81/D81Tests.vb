@@ -1,3 +1,4 @@
+Imports System.Data
 Imports System.IO
 Imports System.Windows.Forms
 Imports FarPoint.Win.Spread
@@ -10,7 +11,8 @@ Namespace D81
     ''' 支払入力 (D81): the new slip's supplier step (ErrCheck_Add_1) into the input, the payment
     ''' lines through their floating editors (SpdInput_On_Denku: bill dates, offset customer, the fee
     ''' line), the way back to the supplier (SubModeInit), the payment offset that receipt entry starts
-    ''' (SubModeDoujiSousai), the line kinds' list, then the checks and error paths that they rest on.
+    ''' (SubModeDoujiSousai), the line kinds' list, F5 更新 of a new slip, F8 修正 / F9 削除 of a slip
+    ''' read by its No (CLS_D81_Sha), then the checks and error paths that they rest on.
     ''' Suppliers D81S01..D81S04 of db/data.sql.
     ''' </summary>
     <Collection("D81")>
@@ -41,6 +43,43 @@ Namespace D81
             TestEnv.Exec("DELETE FROM D71_NYUKN_HD WHERE KAISYA_CD = @p0 AND DATA_NO = @p1", TestEnv.KaiCd, C_NYK)
             TestEnv.Exec("UPDATE C03_SAIBAN SET SAIBANHOU = 4 WHERE KAISYA_CD = @p0 AND DEN_BNR = '3' AND KIKAN = ''", TestEnv.KaiCd)
             TestEnv.Exec("UPDATE C06_DENKU SET DEN_BNR_CD = '3' WHERE KAISYA_CD = @p0 AND DENKU_CD = '310'", TestEnv.KaiCd)
+            ' the payments that the tests saved, with their history and totals
+            For Each t As String In New String() {"D82_SHA_BD", "DR82_SHA_BD_LOG", "R21_SIRSHA", "R22_SIHA", "R24_SIRSHAMAE", "D81_SHA_HD", "DR81_SHA_HD_LOG"}
+                TestEnv.Exec("DELETE FROM " & t & " WHERE KAISYA_CD = @p0 AND DATA_NO IN (SELECT DATA_NO FROM DR81_SHA_HD_LOG WHERE KAISYA_CD = @p0 AND SIRSK_CD LIKE 'D81S%')", TestEnv.KaiCd)
+            Next
+        End Sub
+
+        Private Shared Function Slips() As DataTable
+            Return TestEnv.Query("SELECT DATA_NO, DEN_NO, TOTAL_KIN, LINE_CNT, CNTER FROM D81_SHA_HD WHERE KAISYA_CD = @p0 AND SIRSK_CD = 'D81S01'", TestEnv.KaiCd)
+        End Function
+
+        Private Shared Function Lines(ByVal PI_DataNo As Integer) As DataTable
+            Return TestEnv.Query("SELECT MEI_SEQ, LINE_NO, DENKU_CD, KIN, KOZA_CD, TEG_YMD, FUR_YMD FROM D82_SHA_BD WHERE KAISYA_CD = @p0 AND DATA_NO = @p1 ORDER BY LINE_NO", TestEnv.KaiCd, PI_DataNo)
+        End Function
+
+        ''' <summary>The history headers' LOG_FL in order, and the count of the lines' history rows ("1 3 / 4").</summary>
+        Private Shared Function History(ByVal PI_DataNo As Integer) As String
+            Dim hd As DataTable = TestEnv.Query("SELECT LOG_FL FROM DR81_SHA_HD_LOG WHERE KAISYA_CD = @p0 AND DATA_NO = @p1 ORDER BY MNT_YMD, LOG_FL", TestEnv.KaiCd, PI_DataNo)
+            Dim bd As DataTable = TestEnv.Query("SELECT COUNT(*) FROM DR82_SHA_BD_LOG WHERE KAISYA_CD = @p0 AND DATA_NO = @p1", TestEnv.KaiCd, PI_DataNo)
+            Return String.Join(" ", hd.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0)).Trim())) & " / " & CStr(bd.Rows(0)(0))
+        End Function
+
+        ''' <summary>新規 as a user enters it: D81S01, 振込 10,000 and 手形 5,000, F5.</summary>
+        Private Shared Sub AddSlip(ByVal frm As FRM_D81_001)
+            Supplier(frm, "D81S01")
+            SetCell(frm, 0, 8, 10000D)
+            SetCell(frm, 1, 2, "314")
+            SetCell(frm, 1, 8, 5000D)
+            Ui.PressKey(frm, Keys.F5)
+        End Sub
+
+        ''' <summary>F8 / F9 and the slip's No with Enter.</summary>
+        Private Shared Sub OpenSlip(ByVal frm As FRM_D81_001, ByVal PI_Key As Keys, ByVal PI_DenNo As String)
+            Ui.PressKey(frm, PI_Key)
+            Dim c As Control = Ctl(frm, "txtDenNo")
+            c.Text = PI_DenNo
+            Ui.PressKey(c, Keys.Return)
+            Ui.PumpFor(100)
         End Sub
 
         Private Shared Sub WithScreen(ByVal PI_Body As Action(Of FRM_D81_001, ModalDriver))
@@ -185,6 +224,90 @@ Namespace D81
         End Sub
 
         <Fact>
+        Public Sub NewSlip_F5_SavesThePaymentOfTwoLinesWithItsHistory()
+            WithScreen(Sub(frm, drv)
+                           Dim denNo As String = Ctl(frm, "txtDenNo").Text
+                           AddSlip(frm)
+                           Assert.Equal("", drv.AllMessages())
+                           Assert.Equal("Add_1", Mode(frm))
+                           Dim hd As DataRow = Slips().Rows(0)
+                           Assert.Equal(denNo, CStr(hd("DEN_NO")))
+                           Assert.Equal(15000D, CDec(hd("TOTAL_KIN")))
+                           Assert.Equal(2, CInt(hd("LINE_CNT")))
+                           Dim bd As DataTable = Lines(CInt(hd("DATA_NO")))
+                           Assert.Equal(2, bd.Rows.Count)
+                           Assert.Equal("310:10000.0000:0000001", bd.Rows(0)("DENKU_CD").ToString() & ":" & bd.Rows(0)("KIN").ToString() & ":" & bd.Rows(0)("KOZA_CD").ToString())
+                           Assert.Equal("314", CStr(bd.Rows(1)("DENKU_CD")))
+                           Assert.Equal(Date.Today.ToString("yyyyMMdd"), CStr(bd.Rows(1)("TEG_YMD")))
+                           Assert.Equal(Date.Today.AddDays(90).ToString("yyyyMMdd"), CStr(bd.Rows(1)("FUR_YMD")))
+                           Assert.Equal("1 / 2", History(CInt(hd("DATA_NO"))))
+                       End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub EditSlip_F8_ReadsTheSlipByItsNo_AndSavesTheChangeAsASecondVersion()
+            WithScreen(Sub(frm, drv)
+                           AddSlip(frm)
+                           Dim hd As DataRow = Slips().Rows(0)
+                           OpenSlip(frm, Keys.F8, CStr(hd("DEN_NO")))
+                           Assert.Equal("Edit_2", Mode(frm))
+                           Assert.Equal("D81S01", Ctl(frm, "txtSirskCd").Text)
+                           Assert.Equal(3, Sheet(frm).RowCount)
+                           Assert.Equal("手形", Sheet(frm).Cells(1, 2).Text)
+                           Assert.Equal(Date.Today.AddDays(90).ToString("yyyy/MM/dd"), SpdComm.GetCellValue_Date(Sheet(frm), 1, 6))
+                           Assert.Equal("15,000", Ctl(frm, "lblTotalKin").Text)
+                           SetCell(frm, 0, 8, 12000D)
+                           Ui.PressKey(frm, Keys.F5)
+                           Assert.Equal("", drv.AllMessages())
+                           Assert.Equal("Edit_1", Mode(frm))
+                           Dim after As DataRow = Slips().Rows(0)
+                           Assert.Equal(17000D, CDec(after("TOTAL_KIN")))
+                           Assert.Equal(1, CInt(after("CNTER")))
+                           Dim bd As DataTable = Lines(CInt(hd("DATA_NO")))
+                           Assert.Equal("1:12000.0000 2:5000.0000", String.Join(" ", bd.Rows.Cast(Of DataRow)().Select(Function(r) r("MEI_SEQ").ToString() & ":" & r("KIN").ToString())))
+                           Assert.Equal("1 3 / 4", History(CInt(hd("DATA_NO"))))
+                       End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub DeleteSlip_F9_RemovesTheSlipAndKeepsItAsDeletedInTheHistory()
+            WithScreen(Sub(frm, drv)
+                           AddSlip(frm)
+                           Dim hd As DataRow = Slips().Rows(0)
+                           OpenSlip(frm, Keys.F9, CStr(hd("DEN_NO")))
+                           Assert.Equal("Delete_2", Mode(frm))
+                           Assert.Equal(2, Sheet(frm).RowCount)
+                           Ui.PressKey(frm, Keys.F5)
+                           Assert.Equal("", drv.AllMessages())
+                           Assert.Equal("Delete_1", Mode(frm))
+                           Assert.Equal(0, Slips().Rows.Count)
+                           Assert.Equal(0, Lines(CInt(hd("DATA_NO"))).Rows.Count)
+                           Assert.Equal("1 4 / 4", History(CInt(hd("DATA_NO"))))
+                       End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub Slip_AnUnknownNoIsRefused_AndASlipChangedElsewhereIsNotSaved()
+            WithScreen(Sub(frm, drv)
+                           OpenSlip(frm, Keys.F8, "99999999")
+                           Assert.Equal("Edit_1", Mode(frm))
+                           Assert.Equal("入力された伝票Noは存在しません。", drv.AllMessages())
+                           drv.Messages.Clear()
+                           Ui.PressKey(frm, Keys.F7)
+                           AddSlip(frm)
+                           Dim hd As DataRow = Slips().Rows(0)
+                           OpenSlip(frm, Keys.F8, CStr(hd("DEN_NO")))
+                           SetCell(frm, 0, 8, 9000D)
+                           ' another terminal saves the slip in between
+                           TestEnv.Exec("UPDATE D81_SHA_HD SET CNTER = CNTER + 1 WHERE KAISYA_CD = @p0 AND DATA_NO = @p1", TestEnv.KaiCd, CInt(hd("DATA_NO")))
+                           Ui.PressKey(frm, Keys.F5)
+                           Assert.StartsWith("対象の支払データに対して、他処理から更新処理が行われています。", drv.AllMessages())
+                           Assert.Equal("Edit_2", Mode(frm))
+                           Assert.Equal(10000D, CDec(Lines(CInt(hd("DATA_NO"))).Rows(0)("KIN")))
+                       End Sub)
+        End Sub
+
+        <Fact>
         Public Sub BackToTheSupplier_AsksWhenSomethingWasEntered()
             WithScreen(Sub(frm, drv)
                            Supplier(frm, "D81S01")
@@ -217,7 +340,12 @@ Namespace D81
                            Assert.Equal("相殺", Sheet(frm).Cells(0, 2).Text)
                            Assert.Equal(3000D, SpdComm.GetCellValue_Decimal(Sheet(frm), 0, 8))
                            Assert.Equal("T1001", Sheet(frm).Cells(0, 17).Text)
+                           ' F5 registers the offset at once and closes the screen
+                           Ui.PressKey(frm, Keys.F5)
                            Assert.Equal("", drv.AllMessages())
+                           Assert.False(frm.Visible)
+                           Dim bd As DataTable = Lines(CInt(Slips().Rows(0)("DATA_NO")))
+                           Assert.Equal("318:3000.0000", bd.Rows(0)("DENKU_CD").ToString() & ":" & bd.Rows(0)("KIN").ToString())
                        End Sub)
             FK01.gstrAddParam = New String() {"PCD81", "0", "入金同時支払相殺", CStr(C_NYK), "ZZZZ"}
             WithScreen(Sub(frm, drv)
