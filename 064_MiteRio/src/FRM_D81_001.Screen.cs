@@ -696,8 +696,9 @@ namespace MiteRio
                     bool f = false;
                     SpdComm.SetCellValue_Decimal(ref s, row, 8, bd.KIN, ref f);
                     SpdComm.SetCellValue_String(ref s, row, 4, bd.TEG_NO ?? "", ref f);
-                    SpdComm.SetCellValue_Date(ref s, row, 5, bd.TEG_YMD ?? "", ref f);
-                    SpdComm.SetCellValue_Date(ref s, row, 6, bd.FUR_YMD ?? "", ref f);
+                    // 振出日 FUR_YMD, 期日 TEG_YMD (手形期日, as the journal link F23 reads it)
+                    SpdComm.SetCellValue_Date(ref s, row, 5, bd.FUR_YMD ?? "", ref f);
+                    SpdComm.SetCellValue_Date(ref s, row, 6, bd.TEG_YMD ?? "", ref f);
                     SpdComm.SetCellValue_String(ref s, row, 10, bd.BIKOU ?? "", ref f);
                     if (!string.IsNullOrEmpty(bd.KOZA_CD))
                     {
@@ -780,8 +781,8 @@ namespace MiteRio
                 bd.KIN = SpdComm.GetCellValue_Decimal(ref s, r, 8);
                 bd.KAZEI_CD = SpdComm.GetCellValue_String(ref s, r, 15);
                 bd.TEG_NO = SpdComm.GetCellValue_String(ref s, r, 4);
-                bd.TEG_YMD = Strings.Replace(SpdComm.GetCellValue_Date(ref s, r, 5), "/", "");
-                bd.FUR_YMD = Strings.Replace(SpdComm.GetCellValue_Date(ref s, r, 6), "/", "");
+                bd.FUR_YMD = Strings.Replace(SpdComm.GetCellValue_Date(ref s, r, 5), "/", "");
+                bd.TEG_YMD = Strings.Replace(SpdComm.GetCellValue_Date(ref s, r, 6), "/", "");
                 bd.KOZA_CD = SpdComm.GetCellValue_String(ref s, r, 16);
                 bd.BIKOU = SpdComm.GetCellValue_String(ref s, r, 10);
                 bd.TOKSK_CD = SpdComm.GetCellValue_String(ref s, r, 17);
