@@ -58,6 +58,7 @@ Public Module FK03Nsk
                                                 PI_InitialCond_LogData = genmFK03NskInitialCond_LogData.Include)
                 If m_SansyoForm.DialogResult = DialogResult.Abort Then Return lw_rtn
             End If
+            m_SansyoForm.DialogResult = DialogResult.None   '前回の選択（OK）を閉じただけで返さない
             If m_SansyoForm.ShowDialog(PI_OwnerForm) = DialogResult.OK Then
                 For Each intDataNo As Integer In m_SansyoForm.SelDataNoLst
                     Dim typData As gtypFK03Nsk = Nothing

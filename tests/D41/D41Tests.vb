@@ -81,6 +81,8 @@ Namespace D41
                            Finally
                                frm.Close()
                                frm.Dispose()
+                               ' the look-up that the screen keeps ends with the program
+                               FK03Nsk.EndSansyo()
                            End Try
                        End Using
                    End Sub)
@@ -201,6 +203,33 @@ Namespace D41
                            Save(frm)
                            Assert.Equal("Delete_1", Mode(frm))
                            Assert.Equal(0, TestEnv.Query("SELECT DATA_NO FROM D41_NYUSYU_HD WHERE KAISYA_CD = @p0 AND DATA_NO = @p1", TestEnv.KaiCd, C_SLIP).Rows.Count)
+                       End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub Delete_F4PicksTheSlip_AndF6ReopensTheLookUp_WhoseCancelLoadsNothing()
+            WithScreen(Sub(frm, drv)
+                           Ui.PressKey(frm, Keys.F9)
+                           drv.When(Of FRM_FK03_NSK)(Sub(d)
+                                                         Ui.Member(Of Ctl_GcColorDate)(d, "txtNshYmd_Fr").Value = New Date(2026, 12, 1)
+                                                         Ui.Member(Of Button)(d, "btnSearch").PerformClick()
+                                                         Dim grd As DataGridView = Ui.Member(Of DataGridView)(d, "grdMain")
+                                                         For Each r As DataGridViewRow In grd.Rows
+                                                             If CStr(r.Cells("DEN_NO").Value) = CStr(C_SLIP) Then grd.CurrentCell = r.Cells(0)
+                                                         Next
+                                                         Ui.CallPrivate(d, "ProcessCmdKey", New Message(), Keys.F5)
+                                                     End Sub)
+                           Ui.PressKey(Ctl(frm, "txtDenNo"), Keys.F4)
+                           Ui.PumpFor(100)
+                           Assert.Equal("Delete_2", Mode(frm))
+                           Assert.Equal(2, Sheet(frm).RowCount)
+                           drv.When(Of FRM_FK03_NSK)(Sub(d) Ui.CallPrivate(d, "ProcessCmdKey", New Message(), Keys.Escape))
+                           Ui.PressKey(frm, Keys.F6)
+                           Ui.PumpFor(100)
+                           drv.Check()
+                           Assert.True(drv.ScriptsDone)
+                           Assert.Equal("Delete_1", Mode(frm))
+                           Assert.Equal(0, Sheet(frm).RowCount)
                        End Sub)
         End Sub
 

@@ -133,7 +133,7 @@ Namespace DR41
         End Sub
 
         <Fact>
-        Public Sub F4_LooksUpASlip()
+        Public Sub F4_LooksUpASlip_AndF6ReopensTheLookUp_WhoseCancelLoadsNothing()
             Ui.Run(Sub()
                        Using s As New Screen
                            s.Driver.When(Of FRM_FK03_NSK)(
@@ -152,6 +152,12 @@ Namespace DR41
                            s.Driver.Check()
                            Assert.Equal("4101", s.Ctl(Of Control)("txtDenNo").Text)
                            Assert.Equal("A0001:4.00 A0002:2.00", s.Lines())
+                           s.Driver.When(Of FRM_FK03_NSK)(Sub(d) Ui.CallPrivate(d, "ProcessCmdKey", New Message(), Keys.Escape))
+                           Ui.PressKey(s.Form, Keys.F6)
+                           Ui.PumpFor(100)
+                           s.Driver.Check()
+                           Assert.True(s.Driver.ScriptsDone)
+                           Assert.False(Ui.OwnVisible(Ui.Member(Of Control)(s.Form, "grpHd")))
                        End Using
                    End Sub)
         End Sub
