@@ -549,6 +549,7 @@ namespace MiteRio
             m_NskNew.TEKI_CD = Strings.Trim(txtTekiCd.Text);
             m_NskNew.TEKI_NM1 = txtTekiNm1.Text;
             m_NskNew.TEKI_NM2 = txtTekiNm2.Text;
+            m_NskNew.INPMAN = FK01.gstrInpMan;
             // 明細: 新しい行は追加、読んだ行は更新、削除の印の行は削除
             for (int i = 0; i < m_NskNew.Bd.Count; i++)
             {
@@ -557,6 +558,7 @@ namespace MiteRio
                 if (bd.DelChk) bd.KousinSiji = stored ? CLS_D41_Nsk.enmKouSiji.Del : CLS_D41_Nsk.enmKouSiji.Skip;
                 else bd.KousinSiji = stored ? CLS_D41_Nsk.enmKouSiji.Upd : CLS_D41_Nsk.enmKouSiji.Add;
                 if (bd.KousinSiji == CLS_D41_Nsk.enmKouSiji.Add) bd.CNTER = 0;
+                bd.INPMAN = FK01.gstrInpMan;
                 m_NskNew.Bd[i] = bd;
             }
             int line = 0;

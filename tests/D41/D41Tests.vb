@@ -139,11 +139,11 @@ Namespace D41
         End Sub
 
         Private Shared Function Lines(ByVal PI_DataNo As Integer) As DataTable
-            Return TestEnv.Query("SELECT HIN_CD, SUR, SOUKO_CD, DENKU_CD FROM D42_NYUSYU_BD WHERE KAISYA_CD = @p0 AND DATA_NO = @p1 ORDER BY LINE_NO", TestEnv.KaiCd, PI_DataNo)
+            Return TestEnv.Query("SELECT HIN_CD, SUR, SOUKO_CD, DENKU_CD, INPMAN FROM D42_NYUSYU_BD WHERE KAISYA_CD = @p0 AND DATA_NO = @p1 ORDER BY LINE_NO", TestEnv.KaiCd, PI_DataNo)
         End Function
 
         Private Shared Function NewSlips() As DataTable
-            Return TestEnv.Query("SELECT DATA_NO, DEN_NO, DENKU_CD, NYUSOUKO_CD, SYUSOUKO_CD, TAN_CD FROM D41_NYUSYU_HD WHERE KAISYA_CD = @p0 AND MNT_PC_NM = @p1 AND DATA_NO <> @p2 ORDER BY DATA_NO", TestEnv.KaiCd, C_PC, C_SLIP)
+            Return TestEnv.Query("SELECT DATA_NO, DEN_NO, DENKU_CD, NYUSOUKO_CD, SYUSOUKO_CD, TAN_CD, INPMAN FROM D41_NYUSYU_HD WHERE KAISYA_CD = @p0 AND MNT_PC_NM = @p1 AND DATA_NO <> @p2 ORDER BY DATA_NO", TestEnv.KaiCd, C_PC, C_SLIP)
         End Function
 
         <Fact>
@@ -169,9 +169,11 @@ Namespace D41
                            Assert.Equal("711", CStr(hd.Rows(0)("DENKU_CD")))
                            Assert.Equal("0001", CStr(hd.Rows(0)("NYUSOUKO_CD")))
                            Assert.Equal("9999", CStr(hd.Rows(0)("TAN_CD")).Trim())
+                           Assert.Equal(TestEnv.InpMan, CStr(hd.Rows(0)("INPMAN")).Trim())
                            Dim bd As DataTable = Lines(CInt(hd.Rows(0)("DATA_NO")))
                            Assert.Equal(1, bd.Rows.Count)
                            Assert.Equal(5D, CDec(bd.Rows(0)("SUR")))
+                           Assert.Equal(TestEnv.InpMan, CStr(bd.Rows(0)("INPMAN")).Trim())
                            Assert.Equal(5D, CDec(TestEnv.Query("SELECT SUM(SUR) FROM R31_SOUKO_HIN WHERE KAISYA_CD = @p0 AND DEN_BNR_CD = '7' AND DATA_NO = @p1", TestEnv.KaiCd, hd.Rows(0)("DATA_NO")).Rows(0)(0)))
                            ' the next new slip is drawn
                            Assert.Equal(CStr(CInt(denNo) + 1), Ctl(frm, "txtDenNo").Text)
