@@ -323,7 +323,14 @@ Partial Public Class InboundHistoryForm
             lblNyuSoukoRm.Text = ""
             lblSyuSoukoCd.Text = ""
             lblSyuSoukoRm.Text = ""
-            SubModeKeyInp()
+            ' 起動引数: 呼出元ハンドル、データNo（あればクイック表示）
+            If AppGlobals.gstrAddParam.Length >= 2 AndAlso IsNumeric(AppGlobals.gstrAddParam(1)) Then m_Yobidasimoto_Handle = CInt(AppGlobals.gstrAddParam(1))
+            If AppGlobals.gstrAddParam.Length >= 3 AndAlso IsNumeric(AppGlobals.gstrAddParam(2)) Then
+                SubModeQuickDsp(CInt(AppGlobals.gstrAddParam(2)))
+                AppGlobals.FK01_WriteOpeLog("表示", "入出庫No: " & txtDenNo.Text & ", 処理区分: " & lblSyoriKbn.Text)
+            Else
+                SubModeKeyInp()
+            End If
 
             ' Set only after every step succeeds. Any early Exit Sub or exception leaves it False,
             ' so the Finally block switches to InitErr mode.

@@ -220,6 +220,27 @@ Namespace DR41
         End Sub
 
         <Fact>
+        Public Sub QuickDisplay_FromTheCallersDataNo()
+            Ui.Run(Sub()
+                       ' The current slip: its last version, no history buttons.
+                       Using s As New HistoryScreen(Of InboundHistoryForm)("DR41", "入出庫更新履歴照会", "txtDenNo", "", "0", "4101")
+                           s.Driver.Check()
+                           Assert.Empty(s.Driver.Messages)
+                           Assert.Equal("4101", s.Label("txtDenNo"))
+                           Assert.Equal("A0001:4 A0002:2", s.Lines(2, 1, 1, 4))
+                           Assert.False(Ui.OwnVisible(Ui.Member(Of Control)(s.Form, "pnlRireki")))
+                           Assert.False(s.Ctl(Of Control)("lblNotice").Visible)
+                       End Using
+                       ' A deleted slip: its deletion, with the notice.
+                       Using s As New HistoryScreen(Of InboundHistoryForm)("DR41", "入出庫更新履歴照会", "txtDenNo", "", "0", "4102")
+                           s.Driver.Check()
+                           Assert.Equal("A0001:3", s.Lines(2, 1, 1, 4))
+                           Assert.True(s.Ctl(Of Control)("lblNotice").Visible)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub Mistakes_UnknownSlipNo()
             Ui.Run(Sub()
                        Using s As New Screen
