@@ -133,7 +133,7 @@ Namespace DR41
         End Sub
 
         <Fact>
-        Public Sub F4_LooksUpASlip()
+        Public Sub F4_LooksUpASlip_AndF6ReopensTheLookUp_WhoseCancelLoadsNothing()
             Ui.Run(Sub()
                        Using s As New Screen
                            s.Driver.When(Of FRM_FK03_NSK)(
@@ -152,6 +152,12 @@ Namespace DR41
                            s.Driver.Check()
                            Assert.Equal("4101", s.Ctl(Of Control)("txtDenNo").Text)
                            Assert.Equal("A0001:4.00 A0002:2.00", s.Lines())
+                           s.Driver.When(Of FRM_FK03_NSK)(Sub(d) Ui.CallPrivate(d, "ProcessCmdKey", New Message(), Keys.Escape))
+                           Ui.PressKey(s.Form, Keys.F6)
+                           Ui.PumpFor(100)
+                           s.Driver.Check()
+                           Assert.True(s.Driver.ScriptsDone)
+                           Assert.False(Ui.OwnVisible(Ui.Member(Of Control)(s.Form, "grpHd")))
                        End Using
                    End Sub)
         End Sub
@@ -209,6 +215,27 @@ Namespace DR41
                            Assert.Equal("出庫処理", s.Label("lblSyoriKbn"))
                            Assert.Equal("削除前", s.Label("lblLogFl"))
                            Assert.Equal("A0001:3.00", s.Lines())
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub QuickDisplay_FromTheCallersDataNo()
+            Ui.Run(Sub()
+                       ' The current slip: its last version, no history buttons.
+                       Using s As New HistoryScreen(Of InboundHistoryForm)("DR41", "入出庫更新履歴照会", "txtDenNo", "", "0", "4101")
+                           s.Driver.Check()
+                           Assert.Empty(s.Driver.Messages)
+                           Assert.Equal("4101", s.Label("txtDenNo"))
+                           Assert.Equal("A0001:4 A0002:2", s.Lines(2, 1, 1, 4))
+                           Assert.False(Ui.OwnVisible(Ui.Member(Of Control)(s.Form, "pnlRireki")))
+                           Assert.False(s.Ctl(Of Control)("lblNotice").Visible)
+                       End Using
+                       ' A deleted slip: its deletion, with the notice.
+                       Using s As New HistoryScreen(Of InboundHistoryForm)("DR41", "入出庫更新履歴照会", "txtDenNo", "", "0", "4102")
+                           s.Driver.Check()
+                           Assert.Equal("A0001:3", s.Lines(2, 1, 1, 4))
+                           Assert.True(s.Ctl(Of Control)("lblNotice").Visible)
                        End Using
                    End Sub)
         End Sub
