@@ -151,9 +151,9 @@ Module MDL_LU43_002
             L_Sql.AppendLine(", '0' AS NEBIKI_2")
             L_Sql.AppendLine(", '0' AS KEIHI_2 ")
             L_Sql.AppendLine(", '0' AS JUNURI_2 ")
-            L_Sql.AppendLine(", '0' AS JUNURISU_2 ")
-            L_Sql.AppendLine(", '0' AS HENHINSU_2 ")
             L_Sql.AppendLine(", '0' AS URIAGESU_2 ")
+            L_Sql.AppendLine(", '0' AS HENHINSU_2 ")
+            L_Sql.AppendLine(", '0' AS JUNURISU_2 ")
             L_Sql.AppendLine(", '0' AS GENKA_2")
 
             L_Sql.AppendLine("FROM ")
