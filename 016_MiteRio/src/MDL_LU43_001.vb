@@ -29,10 +29,10 @@ Module MDL_LU43_001
     Public Enum E_SheetFlg As Integer
         SE_Seq_Tok = 0      '請求先・得意先
         SH_Hin              '商品
-        SH_KaiAri           '２段（改ページあり）
         SH_KaiNasi          '２段（改ページなし）
-        SH_KaiAri_S         '２段商品（改ページあり）
         SH_KaiNasi_S        '２段商品（改ページなし）
+        SH_KaiAri           '２段（改ページあり）
+        SH_KaiAri_S         '２段商品（改ページあり）
     End Enum
 
     ''' <summary>実行条件</summary>
