@@ -112,6 +112,60 @@ Namespace LU43
         End Sub
 
         <Fact>
+        Public Sub Print_Hin_Period2QuantitiesLandInTheirOwnColumns()
+            ' A slip of period 2: A0001 sells 7 (510) and takes 3 back (511), A0002 sells 4.
+            TestEnv.Exec("INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, TOKSK_CD, TAN_CD, JIGYOU_CD, KEIJO_FL) VALUES (@p0, 43001, 43001, '20300415', 'LU8301', '9999', '01', 1)", TestEnv.KaiCd)
+            TestEnv.Exec("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_SYU_CD, SUR) VALUES (@p0, 43001, 1, 1, '510', 'A0001', '001', 7), (@p0, 43001, 2, 2, '511', 'A0001', '001', 3), (@p0, 43001, 3, 3, '510', 'A0002', '001', 4)", TestEnv.KaiCd)
+            Try
+                Dim c As List(Of String) = PrintToBook("radHin", "A0001", "A0002", False, "20300401")
+                ' 総売上数量2 (M), 返品数量2 (N), 純売上数量2 (Q) on each product's second line.
+                Assert.Contains("B11=A0001", c)
+                Assert.Contains("M12=7", c)
+                Assert.Contains("N12=3", c)
+                Assert.Contains("Q12=10", c)
+                Assert.Contains("B13=A0002", c)
+                Assert.Contains("M14=4", c)
+                Assert.Contains("Q14=4", c)
+            Finally
+                TestEnv.Exec("DELETE FROM D12_URI_BD WHERE KAISYA_CD = @p0 AND DATA_NO = 43001", TestEnv.KaiCd)
+                TestEnv.Exec("DELETE FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND DATA_NO = 43001", TestEnv.KaiCd)
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub Print_TokHin_TitledAsItselfWithAPagePerCustomerOnlyWithKaiPage()
+            For Each kai As Boolean In {True, False}
+                Dim c As List(Of String) = PrintToBook("radTokHin", "LU8301", "LU8302", kai, "")
+                Assert.Contains("B1=得意先別商品別売上実績表", c)
+                ' 改ページ: one page (and title) per customer; without it, one page with a subtotal each.
+                Assert.Equal(If(kai, 2, 1), c.Where(Function(x) x.EndsWith("=得意先別商品別売上実績表")).Count())
+            Next
+        End Sub
+
+        ''' <summary>F10 with preview, the preview's Excel output read back; PI_Fr2 turns period 2 on (to the next March).</summary>
+        Private Shared Function PrintToBook(ByVal PI_Radio As String, ByVal PI_CdFr As String, ByVal PI_CdTo As String, ByVal PI_Kai As Boolean, ByVal PI_Fr2 As String) As List(Of String)
+            Dim c As List(Of String) = Nothing
+            Ui.Run(Sub()
+                       Using s As New LU43Screen
+                           s.Conditions(PI_Radio, "20250301", "20250331", PI_CdFr, PI_CdTo)
+                           s.Ctl(Of CheckBox)("chkKaiSheet").Checked = PI_Kai
+                           If PI_Fr2 <> "" Then
+                               s.Ctl(Of CheckBox)("chkKikanSiyo").Checked = True
+                               s.Ctl(Of Control)("txtKikanFr2").Text = PI_Fr2
+                               s.Ctl(Of Control)("txtKikanTo2").Text = CStr(CInt(PI_Fr2.Substring(0, 4)) + 1) & "0331"
+                           End If
+                           Dim saved As String = Path.Combine(FK01.gstrMyTmpDirNm, "売上実績表.xlsx")
+                           If File.Exists(saved) Then File.Delete(saved)
+                           s.Driver.When(Of FRM_COM01_Preview)(Sub(pv) pv.ExcelOutDirect())
+                           Ui.PressKey(s.Form, Keys.F10)
+                           Ui.PumpFor(100)
+                           c = LU43Screen.Cells(saved)
+                       End Using
+                   End Sub)
+            Return c
+        End Function
+
+        <Fact>
         Public Sub Report_RefusesReversedRangesAndNoKind()
             Ui.Run(Sub()
                        Using s As New LU43Screen
