@@ -16,7 +16,7 @@ Public Class FRM_LU01_001
     Friend ReadOnly cboKey2 As New Ctl_GcColorCombo
     Friend ReadOnly cboKey3 As New Ctl_GcColorCombo
     Friend ReadOnly grdList As New DataGridView
-    Private ReadOnly lblKey1 As Label = NewLabel("キー1")
+    Private ReadOnly lblDenYmd As Label = NewLabel("売上日")
 
     Private Shared ReadOnly m_Presets As String() = {
         "得意先別売上明細表(２行形式)", "商品別売上明細表　(２行形式)", "担当者別売上明細表(２行形式)",
@@ -52,12 +52,12 @@ Public Class FRM_LU01_001
         cboKey1.Name = "cboKey1" : cboKey2.Name = "cboKey2" : cboKey3.Name = "cboKey3"
         top.Controls.AddRange(New Control() {
             NewLabel("帳票"), cboPreset, NewLabel("条件名"), txtJokenNm,
-            NewLabel("売上日"), txtDenYmdFr, NewLabel("～"), txtDenYmdTo,
-            lblKey1, cboKey1, NewLabel("キー2"), cboKey2, NewLabel("キー3"), cboKey3})
+            lblDenYmd, txtDenYmdFr, NewLabel("～"), txtDenYmdTo,
+            NewLabel("キー1"), cboKey1, NewLabel("キー2"), cboKey2, NewLabel("キー3"), cboKey3})
         ' Left to right in two lines (a FlowLayoutPanel would move the combos' own drop-down buttons).
         Dim x As Integer = 4, y As Integer = 6
         For Each ctl As Control In top.Controls
-            If ctl Is lblKey1 Then x = 4 : y = 34
+            If ctl Is lblDenYmd Then x = 4 : y = 34
             ctl.Location = New Point(x, y)
             x += If(TypeOf ctl Is Label, ctl.PreferredSize.Width, ctl.Width) + 8
         Next
