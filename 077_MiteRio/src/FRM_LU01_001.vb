@@ -163,13 +163,27 @@ Public Class FRM_LU01_001
         ShowJoken()
     End Sub
 
-    ''' <summary>出力: 表示項目の列（fieldSQL AS fieldNm）を GetExportData で読み、一覧に出す</summary>
+    ''' <summary>出力: 表示項目の列（fieldSQL AS fieldNm、合計表はキーと数量・金額・粗利）を GetExportData で読み、一覧に出す</summary>
     Protected Overrides Sub SubF9Syori()
         Dim strMsg As String = ""
         Dim ds As New DataSet
         Dim cols As New List(Of gtypFK12ColSelect)
         ReadJoken()
-        For Each cell As CellDef In m_Joken.Hyoji_1.Concat(m_Joken.Hyoji_2)
+        Dim cells As New List(Of CellDef)(m_Joken.Hyoji_1.Concat(m_Joken.Hyoji_2))
+        If m_Joken.SyukeiGokei <> enmSyukei.meisai Then
+            ' A summary has no display items: it shows its keys (their columns as SetSortDef gives
+            ' them) and each line's quantity, amount and margin.
+            Dim keys As New List(Of MeisaiSortDef)
+            SetSortDef(keys)
+            For Each k As MeisaiSortDef In keys
+                cells.Add(New CellDef With {.fieldSQL = k.KeyCd_SQL, .fieldNm = k.KeyCd_FieldNm})
+                cells.Add(New CellDef With {.fieldSQL = k.KeyNm_SQL, .fieldNm = k.KeyNm_FieldNm})
+            Next
+            cells.Add(New CellDef With {.fieldSQL = "B.SUR", .fieldNm = "SUR"})
+            cells.Add(New CellDef With {.fieldSQL = "B.ZEIOFF", .fieldNm = "ZEIOFF"})
+            cells.Add(New CellDef With {.fieldSQL = "(B.ZEIOFF - B.GEN_ZEIOFF)", .fieldNm = "ARARI"})
+        End If
+        For Each cell As CellDef In cells
             Dim col As String = cell.fieldSQL.Trim
             If col <> "" AndAlso Not cols.Exists(Function(c) c.SqlColNm.EndsWith(" " & cell.fieldNm)) Then
                 If col.IndexOf(" AS ", StringComparison.OrdinalIgnoreCase) < 0 Then col &= " AS " & cell.fieldNm
