@@ -75,16 +75,25 @@ Namespace LU01
 
         <Fact>
         Public Sub Detail_DateRangeLimitsTheRows()
-            Dim all As Integer, none As Integer = -1
+            Dim all As Integer, none As Integer = -1, noneTo As Integer = -1, inside As Boolean
             OnScreen(Sub(f)
                          Ui.PressKey(f, Keys.F5)
                          all = Grid(f).Rows.Count
                          Ui.Find(Of TextBox)(f, "txtDenYmdFr").Text = "29991231"
                          Ui.PressKey(f, Keys.F5)
                          none = Grid(f).Rows.Count
+                         ' The "to" box stands inside the window, where the user can reach it.
+                         Dim txtTo As TextBox = Ui.Find(Of TextBox)(f, "txtDenYmdTo")
+                         inside = f.RectangleToClient(txtTo.RectangleToScreen(txtTo.ClientRectangle)).Right <= f.ClientSize.Width
+                         Ui.Find(Of TextBox)(f, "txtDenYmdFr").Text = ""
+                         txtTo.Text = "19000101"
+                         Ui.PressKey(f, Keys.F5)
+                         noneTo = Grid(f).Rows.Count
                      End Sub)
             Assert.True(all > 0)
             Assert.Equal(0, none)
+            Assert.True(inside)
+            Assert.Equal(0, noneTo)
         End Sub
 
         <Fact>
@@ -152,6 +161,22 @@ Namespace LU01
             Assert.True(dt.Columns.Contains("TOKSK_CD"))
             Assert.True(dt.Columns.Contains("DEN_NO"))
             Assert.True(dt.Rows.Count > 0)
+        End Sub
+
+        <Fact>
+        Public Sub Export_OnTheSummaryReadsItsKeysAndAmounts()
+            Dim total As Decimal, dt As DataTable = Nothing
+            Dim msgs As String = OnScreen(Sub(f)
+                                              Preset(f, "売上合計表")
+                                              Ui.PressKey(f, Keys.F5)
+                                              total = CDec(Grid(f).Rows.Cast(Of DataRow).Last()("TARGET_KIN"))
+                                              Ui.PressKey(f, Keys.F9)
+                                              dt = Grid(f)
+                                          End Sub)
+            Assert.Equal("", msgs)
+            Assert.True(dt.Columns.Contains("TOKSK_CD") AndAlso dt.Columns.Contains("HIN_RM") AndAlso dt.Columns.Contains("SUR"))
+            ' Its lines add up to the summary's grand total.
+            Assert.Equal(total, dt.Rows.Cast(Of DataRow).Sum(Function(r) CDec(r("ZEIOFF"))))
         End Sub
 
         <Fact>
