@@ -163,18 +163,20 @@ Namespace LU01
             Assert.True(dt.Rows.Count > 0)
         End Sub
 
-        <Fact>
-        Public Sub Export_OnTheSummaryReadsItsKeysAndAmounts()
+        <Theory>
+        <InlineData("売上合計表", "TOKSK_CD", "HIN_RM")>
+        <InlineData("売上合計表(消費税集計)", "KAZEI_RM", "ZEIRIT")>
+        Public Sub Export_OnASummaryReadsItsKeysAndAmounts(ByVal PI_Preset As String, ByVal PI_Key1Col As String, ByVal PI_Key2Col As String)
             Dim total As Decimal, dt As DataTable = Nothing
             Dim msgs As String = OnScreen(Sub(f)
-                                              Preset(f, "売上合計表")
+                                              Preset(f, PI_Preset)
                                               Ui.PressKey(f, Keys.F5)
                                               total = CDec(Grid(f).Rows.Cast(Of DataRow).Last()("TARGET_KIN"))
                                               Ui.PressKey(f, Keys.F9)
                                               dt = Grid(f)
                                           End Sub)
             Assert.Equal("", msgs)
-            Assert.True(dt.Columns.Contains("TOKSK_CD") AndAlso dt.Columns.Contains("HIN_RM") AndAlso dt.Columns.Contains("SUR"))
+            Assert.True(dt.Columns.Contains(PI_Key1Col) AndAlso dt.Columns.Contains(PI_Key2Col) AndAlso dt.Columns.Contains("SUR"))
             ' Its lines add up to the summary's grand total.
             Assert.Equal(total, dt.Rows.Cast(Of DataRow).Sum(Function(r) CDec(r("ZEIOFF"))))
         End Sub
