@@ -16,7 +16,7 @@ Public Class FRM_LU01_001
     Friend ReadOnly cboKey2 As New Ctl_GcColorCombo
     Friend ReadOnly cboKey3 As New Ctl_GcColorCombo
     Friend ReadOnly grdList As New DataGridView
-    Private ReadOnly lblKey1 As Label = NewLabel("キー1")
+    Private ReadOnly lblDenYmd As Label = NewLabel("売上日")
 
     Private Shared ReadOnly m_Presets As String() = {
         "得意先別売上明細表(２行形式)", "商品別売上明細表　(２行形式)", "担当者別売上明細表(２行形式)",
@@ -52,12 +52,12 @@ Public Class FRM_LU01_001
         cboKey1.Name = "cboKey1" : cboKey2.Name = "cboKey2" : cboKey3.Name = "cboKey3"
         top.Controls.AddRange(New Control() {
             NewLabel("帳票"), cboPreset, NewLabel("条件名"), txtJokenNm,
-            NewLabel("売上日"), txtDenYmdFr, NewLabel("～"), txtDenYmdTo,
-            lblKey1, cboKey1, NewLabel("キー2"), cboKey2, NewLabel("キー3"), cboKey3})
+            lblDenYmd, txtDenYmdFr, NewLabel("～"), txtDenYmdTo,
+            NewLabel("キー1"), cboKey1, NewLabel("キー2"), cboKey2, NewLabel("キー3"), cboKey3})
         ' Left to right in two lines (a FlowLayoutPanel would move the combos' own drop-down buttons).
         Dim x As Integer = 4, y As Integer = 6
         For Each ctl As Control In top.Controls
-            If ctl Is lblKey1 Then x = 4 : y = 34
+            If ctl Is lblDenYmd Then x = 4 : y = 34
             ctl.Location = New Point(x, y)
             x += If(TypeOf ctl Is Label, ctl.PreferredSize.Width, ctl.Width) + 8
         Next
@@ -163,13 +163,27 @@ Public Class FRM_LU01_001
         ShowJoken()
     End Sub
 
-    ''' <summary>出力: 表示項目の列（fieldSQL AS fieldNm）を GetExportData で読み、一覧に出す</summary>
+    ''' <summary>出力: 表示項目の列（fieldSQL AS fieldNm、合計表はキーと数量・金額・粗利）を GetExportData で読み、一覧に出す</summary>
     Protected Overrides Sub SubF9Syori()
         Dim strMsg As String = ""
         Dim ds As New DataSet
         Dim cols As New List(Of gtypFK12ColSelect)
         ReadJoken()
-        For Each cell As CellDef In m_Joken.Hyoji_1.Concat(m_Joken.Hyoji_2)
+        Dim cells As New List(Of CellDef)(m_Joken.Hyoji_1.Concat(m_Joken.Hyoji_2))
+        If m_Joken.SyukeiGokei <> enmSyukei.meisai Then
+            ' A summary has no display items: it shows its keys (their columns as SetSortDef gives
+            ' them) and each line's quantity, amount and margin.
+            Dim keys As New List(Of MeisaiSortDef)
+            SetSortDef(keys)
+            For Each k As MeisaiSortDef In keys
+                cells.Add(New CellDef With {.fieldSQL = k.KeyCd_SQL, .fieldNm = k.KeyCd_FieldNm})
+                cells.Add(New CellDef With {.fieldSQL = k.KeyNm_SQL, .fieldNm = k.KeyNm_FieldNm})
+            Next
+            cells.Add(New CellDef With {.fieldSQL = "B.SUR", .fieldNm = "SUR"})
+            cells.Add(New CellDef With {.fieldSQL = "B.ZEIOFF", .fieldNm = "ZEIOFF"})
+            cells.Add(New CellDef With {.fieldSQL = "(B.ZEIOFF - B.GEN_ZEIOFF)", .fieldNm = "ARARI"})
+        End If
+        For Each cell As CellDef In cells
             Dim col As String = cell.fieldSQL.Trim
             If col <> "" AndAlso Not cols.Exists(Function(c) c.SqlColNm.EndsWith(" " & cell.fieldNm)) Then
                 If col.IndexOf(" AS ", StringComparison.OrdinalIgnoreCase) < 0 Then col &= " AS " & cell.fieldNm
