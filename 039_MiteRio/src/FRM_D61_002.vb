@@ -321,7 +321,7 @@ Public Class FRM_D61_002
     ''' <summary>
     ''' Only closes started by the system, the MDI parent, Task Manager or the owner really close
     ''' the form. Any other close hides the instance instead, keeping its results and row for the
-    ''' next show, unless LetFormClose is set.
+    ''' next show, unless LetFormClose is set or the form is shown modally.
     ''' </summary>
     Private Sub FRM_D61_002_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Select Case e.CloseReason
@@ -340,6 +340,9 @@ Public Class FRM_D61_002
                         End If
                     End With
 
+                    ' ShowDialog keeps a closed dialog without disposing it, and Mono gives the caller
+                    ' back only on a real close: a modal close goes through (as FRM_FK03_SYU).
+                    If Me.Modal Then Exit Sub
                     '一瞬Formが見えるのを避けるため
                     'Hideしてからキャンセル
                     e.Cancel = True

@@ -228,9 +228,15 @@ Namespace D61
                            Ui.PumpFor(200)
                            s.Driver.Check()
                            Assert.True(s.Driver.ScriptsDone, "the repair place search did not open")
+                           ' The screen takes input again (ShowDialog disabled it) and saves the picked place.
+                           Assert.True(s.Form.Enabled, "D61 stays disabled after the 参照")
                            Assert.Equal("東京修理工房", s.Txt("txtRepNm1").Text)
                            Assert.Equal("東京都品川区1-2-3", s.Txt("txtAdr1_Rep").Text)
                            Assert.Equal("03-0000-0002", s.Txt("txtTelNo_Rep").Text)
+                           s.Type("txtSoukoCd", D61Env.Souko)
+                           s.Key(Keys.F5)
+                           s.Driver.Check()
+                           Assert.Equal("東京修理工房", CStr(D61Env.Slips().Rows(0)("SYRSK_NM1")))
                        End Using
                    End Sub)
         End Sub
