@@ -352,6 +352,13 @@ Public Class FRM_D61_002
     End Sub
 
     ''' <summary>
+    ''' 隠れたら呼出元の入力中の項目にフォーカスを戻す（呼出元のメッセージループで、使えるようになってから）
+    ''' </summary>
+    Private Sub FRM_D61_002_VisibleChanged(sender As Object, e As EventArgs) Handles Me.VisibleChanged
+        If Not Me.Visible Then Com09.COM09_FocusOwnerLater(Me)
+    End Sub
+
+    ''' <summary>
     ''' Exceptions are swallowed so that a failed ini write cannot disrupt disposal.
     ''' </summary>
     Private Sub FRM_D61_002_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed

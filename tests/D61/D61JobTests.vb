@@ -228,8 +228,9 @@ Namespace D61
                            Ui.PumpFor(200)
                            s.Driver.Check()
                            Assert.True(s.Driver.ScriptsDone, "the repair place search did not open")
-                           ' The screen takes input again (ShowDialog disabled it) and saves the picked place.
+                           ' The screen takes input again (ShowDialog disabled it), its next field has the keys, and it saves the picked place.
                            Assert.True(s.Form.Enabled, "D61 stays disabled after the 参照")
+                           Assert.True(s.Txt("txtRepNm1").ContainsFocus, "the field after 参照 did not get the keys back")
                            Assert.Equal("東京修理工房", s.Txt("txtRepNm1").Text)
                            Assert.Equal("東京都品川区1-2-3", s.Txt("txtAdr1_Rep").Text)
                            Assert.Equal("03-0000-0002", s.Txt("txtTelNo_Rep").Text)
