@@ -444,6 +444,8 @@ Public Class FRM_COM01_001
         ' The derived designer's scaling has run by now (it may not resize the band).
         LayoutFuncButtons()
         MyBase.OnLoad(e)
+        ' After the derived screen's Load (its font and saved size).
+        FitTitleMenu()
         If m_inCreateHandle AndAlso Not Me.Enabled Then
             m_disabledInLoad = True
             Me.Enabled = True
@@ -482,6 +484,17 @@ Public Class FRM_COM01_001
             If ctl IsNot titleMenu AndAlso ctl IsNot lblFrmTitle AndAlso ctl.Visible AndAlso ctl.Left < x + titleMenu.Width AndAlso ctl.Right > x Then x = ctl.Right + 8
         Next
         titleMenu.Location = New Point(x, Math.Max(0, (pnlTitle.Height - titleMenu.Height) \ 2))
+    End Sub
+
+    ''' <summary>
+    ''' The window widens (as far as the screen allows) where the title menu would run past the band's
+    ''' right edge: a narrow screen (D61) cut its last items.
+    ''' </summary>
+    Private Sub FitTitleMenu()
+        If Not titleMenu.Visible OrElse Me.WindowState <> FormWindowState.Normal OrElse titleMenu.Right <= pnlTitle.ClientSize.Width Then Exit Sub
+        Dim rctArea As Rectangle = Screen.FromControl(Me).WorkingArea
+        Me.Width = Math.Min(Me.Width + titleMenu.Right - pnlTitle.ClientSize.Width, rctArea.Width)
+        If Me.Right > rctArea.Right Then Me.Left = Math.Max(rctArea.Left, rctArea.Right - Me.Width)
     End Sub
 
     Private Sub lblFrmTitle_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblFrmTitle.SizeChanged, lblFrmTitle.LocationChanged, titleMenu.VisibleChanged, titleMenu.SizeChanged

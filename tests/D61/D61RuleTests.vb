@@ -90,6 +90,18 @@ Namespace D61
                    End Sub)
         End Sub
 
+        <Fact>
+        Public Sub TitleMenu_FitsInTheWindowAfterTheModeLabel()
+            Ui.Run(Sub()
+                       Using s As New D61Screen
+                           Dim menu As MenuStrip = s.Form.titleMenu
+                           Assert.Equal("後伝票(&K)", menu.Items(menu.Items.Count - 2).Text)
+                           Assert.False(menu.Bounds.IntersectsWith(s.Txt("lblMode").Bounds), "the title menu covers the mode label")
+                           Assert.True(menu.Right <= s.Form.pnlTitle.ClientSize.Width, "the title menu runs past the window")
+                       End Using
+                   End Sub)
+        End Sub
+
     End Class
 
 End Namespace
