@@ -352,7 +352,8 @@ Public Class FRM_COM01_001
 
     ''' <summary>
     ''' The function-key band spreads its eight buttons (and their key labels) evenly over its
-    ''' width, so they fit whatever the form's width and font scaling are. A button or key label
+    ''' width, up to F12 where the designers put it (C_BTN_LEFT_LAST), so they fit a narrower form and
+    ''' stand where a wider screen's own controls in the band expect them. A button or key label
     ''' lower than its caption's line grows to it (Mono draws no caption that does not fit whole),
     ''' and the key labels sit under the buttons inside the band.
     ''' </summary>
@@ -368,7 +369,7 @@ Public Class FRM_COM01_001
         Const GAP As Integer = 3
         ' A derived screen's own control in the right half of the band (the slip's registration
         ' info ...) keeps its place: the buttons end before it.
-        Dim right As Integer = pnlFoot.ClientSize.Width - C_BTN_LEFT
+        Dim right As Integer = Math.Min(pnlFoot.ClientSize.Width - C_BTN_LEFT, C_BTN_LEFT_LAST + C_BTN_WIDTH)
         For Each c As Control In pnlFoot.Controls
             If c.Visible AndAlso Array.IndexOf(btns, c) < 0 AndAlso Array.IndexOf(lbls, c) < 0 AndAlso c.Left > pnlFoot.ClientSize.Width \ 2 Then right = Math.Min(right, c.Left - GAP)
         Next
