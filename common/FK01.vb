@@ -440,8 +440,8 @@ Partial Public Module FK01
     ''' </summary>
     Public Function FK01_WriteUnyoInfo(ByVal PI_PgID As String, ByVal PI_TanCd As String, ByVal PI_Key As String, ByVal PI_Val As String,
                                        ByRef PO_ErrMsg As String, Optional ByVal PI_HenkoOk As Boolean = True, Optional ByVal PI_HyojiOk As Boolean = True,
-                                       Optional ByVal PI_KeyNm As String = "", Optional ByVal PI_Caption As String = "",
-                                       Optional ByVal PI_Bikou1 As String = "", Optional ByVal PI_Bikou2 As String = "") As Integer
+                                       Optional ByVal PI_Bikou1 As String = "", Optional ByVal PI_Bikou2 As String = "",
+                                       Optional ByVal PI_KeyNm As String = "", Optional ByVal PI_Caption As String = "") As Integer
         PO_ErrMsg = ""
         Dim intRows As Integer = 0
         Dim udtErr As Com01Def.Com01Err = gcnnMain.RunSql("UPDATE C15_UNYO SET UNYO_VAL = @p4, MNT_YMD = GETDATE(), INPMAN = @p5, CNTER = CNTER + 1" &

@@ -68,14 +68,18 @@ Namespace F70
         <Fact>
         Public Sub F5_HandInput_ChangesTheCustomerCodeInTheMasterAndTheSlips_F10ShowsIt()
             Dim hist As New List(Of String)
+            Dim otherRows As Integer = -1
             Dim msgs As String = ChangeCustomer("T70A", "T70B",
                 Sub(frm, drv)
                     drv.When(Of FRM_F70_002)(Sub(d)
                                                  Dim cbo As ComboBox = Ui.Find(Of ComboBox)(d, "cboTaisyo")
+                                                 Dim grd As DataGridView = Ui.Find(Of DataGridView)(d, "grdRireki")
                                                  cbo.SelectedIndex = 1
-                                                 For Each r As DataGridViewRow In Ui.Find(Of DataGridView)(d, "grdRireki").Rows
-                                                     hist.Add(CStr(r.Cells(1).Value))
+                                                 For Each r As DataGridViewRow In grd.Rows
+                                                     hist.Add(CStr(r.Cells(0).Value) & " | " & CStr(r.Cells(1).Value) & " | " & CStr(r.Cells(2).Value))
                                                  Next
+                                                 cbo.SelectedIndex = 2
+                                                 otherRows = grd.Rows.Count
                                                  d.Close()
                                              End Sub)
                     Ui.PressKey(frm, Keys.F10)
@@ -85,7 +89,9 @@ Namespace F70
             Assert.Equal(0, Count("SELECT COUNT(*) FROM M32_TOKSK WHERE KAISYA_CD = @p0 AND TOKSK_CD = 'T70A'"))
             Assert.Equal(1, Count("SELECT COUNT(*) FROM M32_TOKSK WHERE KAISYA_CD = @p0 AND TOKSK_CD = 'T70B'"))
             Assert.Equal(1, Count("SELECT COUNT(*) FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND DATA_NO = 970001 AND TOKSK_CD = 'T70B'"))
-            Assert.True(hist.Exists(Function(h) h.Contains("T70A") AndAlso h.Contains("T70B")), String.Join(" / ", hist))
+            Dim tanNm As String = CStr(TestEnv.Query("SELECT TAN_NM FROM M29_TANTO WHERE KAISYA_CD = @p0 AND TAN_CD = @p1", TestEnv.KaiCd, TestEnv.InpMan).Rows(0)(0)).Trim
+            Assert.True(hist.Exists(Function(h) h Like "####/##/## ##:##:## " & tanNm & " | *T70A*T70B* | 変更得意先*"), String.Join(" / ", hist))
+            Assert.Equal(0, otherRows)
         End Sub
 
         <Fact>
