@@ -143,7 +143,8 @@ Public Class FRM_M42_002
         If Trim(txtCd1.Text) <> "" Then strSql &= " AND SIRSK_CD >= @p1"
         If Trim(txtCd2.Text) <> "" Then strSql &= " AND SIRSK_CD <= @p2"
         strSql &= " ORDER BY SIRSK_CD"
-        If gcnnMain.ExecuteAdapter(strSql, ds, "SIRSK", gstrKaiCd, Trim(txtCd1.Text), Trim(txtCd2.Text)) <> Com01Def.Com01Err.Ok Then
+        Dim udtErr As Com01Def.Com01Err = gcnnMain.ExecuteAdapter(strSql, ds, "SIRSK", gstrKaiCd, Trim(txtCd1.Text), Trim(txtCd2.Text))
+        If udtErr <> Com01Def.Com01Err.Ok AndAlso udtErr <> Com01Def.Com01Err.Inv Then
             PO_ErrMsg = gcnnMain.ErrorMessage
             Return -255
         End If

@@ -80,6 +80,31 @@ Namespace M42
         End Sub
 
         <Fact>
+        Public Sub F10_ReversedRange_SaysThereIsNothingToOutput()
+            Ui.Run(Sub()
+                       M42Env.Seed()
+                       Dim file As String = IO.Path.Combine(M42Env.WorkDir, "m42_none.csv")
+                       If IO.File.Exists(file) Then IO.File.Delete(file)
+                       Using s As New M42Screen
+                           s.Driver.When(Of FRM_M42_002)(Sub(f)
+                                                             Ui.Find(Of Control)(f, "txtCd1").Text = "T42Z"
+                                                             Ui.Find(Of Control)(f, "txtCd2").Text = M42Env.CdA
+                                                             Ui.ClickControl(Ui.Find(Of Button)(f, "btnText"))
+                                                         End Sub,
+                                                         Sub(f) f.Close())
+                           s.Driver.When(Of FRM_FK09_001)(Sub(f)
+                                                              Ui.Find(Of TextBox)(f, "txtFileName").Text = file
+                                                              Ui.ClickControl(Ui.Find(Of Button)(f, "btnOk"))
+                                                          End Sub)
+                           s.Key(Keys.F10)
+                           s.Driver.Check()
+                           Assert.Contains("出力するデータがありません", s.Driver.AllMessages())
+                       End Using
+                       Assert.False(IO.File.Exists(file))
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub YoteiKakunin_WithoutPayeeCode_AsksForIt()
             Ui.Run(Sub()
                        M42Env.Seed()
