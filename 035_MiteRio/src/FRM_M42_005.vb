@@ -1,6 +1,7 @@
 ''' <summary>
 ''' 初期値設定（タイトルメニュー「データ」）: 新規の仕入先に入る初期値（CLS_M42_Sirsk.gtypSirsk の
-''' Initialize(True) の値）を見せる。このプログラムには初期値を保存・変更する所がないため、見るだけ。
+''' Initialize(True) の値と、画面が新規に置く単価種類 標準仕入単価（KobetuInitContorl、一覧の新規行））を
+''' 見せる。このプログラムには初期値を保存・変更する所がないため、見るだけ。
 ''' </summary>
 Public Class FRM_M42_005
     Inherits System.Windows.Forms.Form
@@ -40,6 +41,8 @@ Public Class FRM_M42_005
     Private Sub FRM_M42_005_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim rtyp As New CLS_M42_Sirsk.gtypSirsk
         rtyp.Initialize(True)
+        rtyp.TKA_SYURUI = FKDef.genmSirskTkaSyurui.HyojunSir
+        rtyp.TKA_SYURUI_RENT = FKDef.genmSirskTkaSyurui.HyojunSir
         With rtyp
             AddItem("使用区分", MstDef.GetValListNm(MDL_M42_Main.m_listSiyoKbn, CInt(.SIYO_KBN)))
             AddItem("仕入先種別", MstDef.GetValListNm(MDL_M42_Main.m_listSirskSyubetu, CInt(.SIRSK_SYUBETU)))

@@ -266,6 +266,8 @@ Namespace M42
                            s.Driver.Check()
                        End Using
                        Assert.Contains("掛率=100", items)
+                       Assert.Contains("単価種類=標準仕入単価", items)
+                       Assert.Contains("単価種類（レンタル）=標準仕入単価", items)
                    End Sub)
         End Sub
 
