@@ -32,9 +32,9 @@ Public Class FRM_F70_002
         Me.grdRireki.Columns.Add("DATE_INPMAN", "日時・担当者")
         Me.grdRireki.Columns.Add("INFO", "内容")
         Me.grdRireki.Columns.Add("NM", "名称")
-        Me.grdRireki.Columns(0).Width = 200
+        Me.grdRireki.Columns(0).Width = 230
         Me.grdRireki.Columns(1).Width = 260
-        Me.grdRireki.Columns(2).Width = 180
+        Me.grdRireki.Columns(2).Width = 150
         Me.btnClose.DialogResult = DialogResult.Cancel
         Me.btnClose.Location = New System.Drawing.Point(582, 382)
         Me.btnClose.Name = "btnClose"
