@@ -1176,6 +1176,9 @@ namespace MiteRio
             sir.Bd = new List<CLS_D31_Sir.gtypSirBd>();
             m_TotalByZeirit.Clear();
             int lineNo = 0;
+            // new lines are numbered above the largest MEI_SEQ read (from 1 on a new slip)
+            bool addMode = m_Mode == MyMode.Add_2 || m_Mode == MyMode.DoujiSir || m_Mode == MyMode.DoujiHtuSir;
+            int maxMeiSeq = addMode ? 0 : m_SirOld.Max_MEI_SEQ;
             m_BdTotal = default(typBdTotal);
             for (int top = 0; top < spd1_Main.RowCount; top += m_SpdInfo.DanSuu)
             {
@@ -1222,9 +1225,10 @@ namespace MiteRio
                 bd.ZEIOFF = zeioff;
                 bd.ZEI = zei;
                 // lines of a new slip (also those made from an order or a sale) are added
-                bool saved = exists && m_Mode != MyMode.Add_2 && m_Mode != MyMode.DoujiSir && m_Mode != MyMode.DoujiHtuSir;
+                bool saved = exists && !addMode;
                 bd.KousinSiji = !saved ? CLS_D31_Sir.enmKouSiji.Add : (bd.DelChk ? CLS_D31_Sir.enmKouSiji.Del : CLS_D31_Sir.enmKouSiji.Upd);
                 if (!saved && bd.DelChk) continue;
+                if (!saved) bd.MEI_SEQ = ++maxMeiSeq;
                 if (!bd.DelChk)
                 {
                     AddToTotalByZeirit(bd.DENKU_CD, bd.KAZEI_CD, bd.KAZEI_RM, bd.ZEIRIT, bd.KIN, bd.ZEIOFF, bd.ZEI);

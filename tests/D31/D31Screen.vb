@@ -17,7 +17,7 @@ Namespace D31
         Public Const Sirsk As String = "D31S01"
         Public Const Hin As String = "A0001"
         ' The grid's fields (their places in the line, as the screen's code names them).
-        Public Const F_DEL As Integer = 0, F_HIN As Integer = 4, F_HINNM As Integer = 5, F_SUR As Integer = 9, F_TANKA As Integer = 13, F_KIN As Integer = 14
+        Public Const F_DEL As Integer = 0, F_HTU As Integer = 1, F_HIN As Integer = 4, F_HINNM As Integer = 5, F_SUR As Integer = 9, F_TANKA As Integer = 13, F_KIN As Integer = 14
 
         Private Shared m_work As String
         Public ReadOnly Form As FRM_D31_001
@@ -118,6 +118,24 @@ Namespace D31
             Dim f As SpdComm2.gtypSpdFldInfo = Pos(PI_Fld)
             Return Sheet.Cells(PI_Top + f.Dan, f.Retu).Value
         End Function
+
+        ''' <summary>The first row of the PI_Line-th grid line (0-based).</summary>
+        Public Function LineTop(ByVal PI_Line As Integer) As Integer
+            Return PI_Line * Ui.Member(Of SpdComm2.gtypSpdInfo)(Form, "m_SpdInfo").DanSuu
+        End Function
+
+        ''' <summary>F4 on the 発注No of the line at PI_Top, the look-up searched and its first order line chosen.</summary>
+        Public Sub PickOrderLine(ByVal PI_Top As Integer)
+            Dim f As SpdComm2.gtypSpdFldInfo = Pos(F_HTU)
+            Sheet.SetActiveCell(PI_Top + f.Dan, f.Retu)
+            Ctl(Of Control)("spd1").Focus()
+            Driver.When(Of FRM_FK03_HTU_MEI)(Sub(l) Ui.ClickControl(Ui.Find(Of Control)(l, "btnSearch")),
+                                             Sub(l) Ui.Pump(Function() Ui.Find(Of Control)(l, "btnSelect").Enabled, 10000, "the search"),
+                                             Sub(l) Ui.ClickControl(Ui.Find(Of Control)(l, "btnSelect")))
+            Ui.PressKey(Form, Keys.F4)
+            Ui.Pump(Function() Driver.ScriptsDone, 20000, "the look-up")
+            Ui.PumpFor(300)
+        End Sub
 
         ''' <summary>新規 as a user enters it: the supplier and Enter, one product and quantity, F5 (the stock check closed).</summary>
         Public Sub AddSlip(ByVal PI_Sur As Decimal)

@@ -107,6 +107,47 @@ Namespace D31
         End Sub
 
         <Fact>
+        Public Sub NewSlip_TwoLines_OneTypedOneFromAnOrderLine_SavesBoth()
+            Ui.Run(Sub()
+                       Using s As New D31Screen
+                           s.Enter("txtSirskCd", D31Screen.Sirsk)
+                           s.TypeInCell(0, D31Screen.F_HIN, D31Screen.Hin)
+                           s.TypeInCell(0, D31Screen.F_SUR, 2D)
+                           s.PickOrderLine(s.LineTop(1))
+                           s.Driver.When(Of FRM_FK23)(Sub(f) f.Close())
+                           s.Key(Keys.F5)
+                           s.Driver.Check()
+                           Assert.True(D31Screen.Slips().Rows.Count = 1, s.Driver.AllMessages())
+                           Dim bd As DataTable = D31Screen.Lines(CInt(D31Screen.Slips().Rows(0)("DATA_NO")))
+                           Assert.Equal(2, bd.Rows.Count)
+                           Assert.Equal(2D, CDec(bd.Rows(0)("SUR")))
+                           Assert.Equal(310001, CInt(bd.Rows(1)("HDATA_NO")))
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub EditSlip_F8_ALineAdded_SavesIt()
+            Ui.Run(Sub()
+                       Using s As New D31Screen
+                           s.AddSlip(3D)
+                           Dim slip As DataRow = D31Screen.Slips().Rows(0)
+                           s.Key(Keys.F8)
+                           s.Enter("txtDenNo", CStr(slip("DEN_NO")))
+                           s.TypeInCell(s.LineTop(1), D31Screen.F_HIN, D31Screen.Hin)
+                           s.TypeInCell(s.LineTop(1), D31Screen.F_SUR, 5D)
+                           s.Driver.When(Of FRM_FK23)(Sub(f) f.Close())
+                           s.Key(Keys.F5)
+                           s.Driver.Check()
+                           Dim bd As DataTable = D31Screen.Lines(CInt(slip("DATA_NO")))
+                           Assert.True(bd.Rows.Count = 2, s.Driver.AllMessages())
+                           Assert.Equal(5D, CDec(bd.Rows(1)("SUR")))
+                           Assert.Equal("Edit_1", s.Mode)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub DeleteSlip_F9_RemovesIt()
             Ui.Run(Sub()
                        Using s As New D31Screen
@@ -153,15 +194,7 @@ Namespace D31
             Ui.Run(Sub()
                        Using s As New D31Screen
                            s.Enter("txtSirskCd", D31Screen.Sirsk)
-                           Dim f As SpdComm2.gtypSpdFldInfo = Ui.Member(Of SpdComm2.gtypSpdInfo)(s.Form, "m_SpdInfo").Fld(1)
-                           s.Sheet.SetActiveCell(f.Dan, f.Retu)
-                           s.Ctl(Of Control)("spd1").Focus()
-                           s.Driver.When(Of FRM_FK03_HTU_MEI)(Sub(l) Ui.ClickControl(Ui.Find(Of Control)(l, "btnSearch")),
-                                                              Sub(l) Ui.Pump(Function() Ui.Find(Of Control)(l, "btnSelect").Enabled, 10000, "the search"),
-                                                              Sub(l) Ui.ClickControl(Ui.Find(Of Control)(l, "btnSelect")))
-                           Ui.PressKey(s.Form, Keys.F4)
-                           Ui.Pump(Function() s.Driver.ScriptsDone, 20000, "the look-up")
-                           Ui.PumpFor(300)
+                           s.PickOrderLine(0)
                            s.Driver.Check()
                            Assert.Equal(D31Screen.Hin, CStr(s.Cell(0, D31Screen.F_HIN)))
                            Assert.Equal(5D, CDec(s.Cell(0, D31Screen.F_SUR)))
