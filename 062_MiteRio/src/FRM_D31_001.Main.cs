@@ -1163,6 +1163,7 @@ namespace MiteRio
             sir.TEKI_NM1 = txtTekiNm1.Text;
             sir.TEKI_NM2 = txtTekiNm2.Text;
             sir.TORIHIKI_HOU = txtTorihikiHou.Text;
+            sir.INPMAN = FK01.gstrInpMan;
             sir.FILE_PATH = lblFilePath.Text.Trim();
             sir.GENKAKE_FL = m_Target.GENKAKE_FL;
             sir.TAX_PROC_FL = m_Target.TAX_PROC_FL;
@@ -1209,12 +1210,13 @@ namespace MiteRio
                 bd.HIN_SYU_BNR = (FKDef.genmHinSyuBnr)(int)Dec(top, F_HINSYU_BNR);
                 bd.SUR = Dec(top, F_SUR);
                 bd.TANI_NM = Str(top, F_TANI);
-                bd.MEI_END_YMD = Str(top, F_MEI_END);
+                bd.MEI_END_YMD = Str(top, F_MEI_END).Replace("/", "");
                 bd.KIKAN = Str(top, F_KIKAN);
                 bd.TANKA = Dec(top, F_TANKA);
                 bd.KIN = Dec(top, F_KIN);
                 bd.BIKOU = Str(top, F_BIKOU);
                 bd.BIKOU2 = Str(top, F_BIKOU2);
+                bd.INPMAN = FK01.gstrInpMan;
                 bd.CHECK_MK = SpdComm.GetCellValue_Boolean(ref sh, Row(top, F_CHECK), Col(F_CHECK)) ? 1 : 0;
                 bd.KAZEI_CD = Str(top, F_KAZEI);
                 int kIdx = FK07.FK07_GetKazeiIdx(ref m_KazeiSir, bd.KAZEI_CD);

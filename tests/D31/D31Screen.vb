@@ -17,7 +17,7 @@ Namespace D31
         Public Const Sirsk As String = "D31S01"
         Public Const Hin As String = "A0001"
         ' The grid's fields (their places in the line, as the screen's code names them).
-        Public Const F_DEL As Integer = 0, F_HTU As Integer = 1, F_HIN As Integer = 4, F_HINNM As Integer = 5, F_SUR As Integer = 9, F_TANKA As Integer = 13, F_KIN As Integer = 14
+        Public Const F_DEL As Integer = 0, F_HTU As Integer = 1, F_HIN As Integer = 4, F_HINNM As Integer = 5, F_SUR As Integer = 9, F_MEI_END As Integer = 11, F_TANKA As Integer = 13, F_KIN As Integer = 14
 
         Private Shared m_work As String
         Public ReadOnly Form As FRM_D31_001
@@ -147,11 +147,11 @@ Namespace D31
         End Sub
 
         Public Shared Function Slips() As DataTable
-            Return TestEnv.Query("SELECT DATA_NO, DEN_NO, DEN_YMD, SIME_YMD, HDATA_NO, CNTER FROM D31_SIR_HD WHERE KAISYA_CD = @p0 AND SIRSK_CD = @p1 ORDER BY DATA_NO DESC", TestEnv.KaiCd, Sirsk)
+            Return TestEnv.Query("SELECT DATA_NO, DEN_NO, DEN_YMD, SIME_YMD, HDATA_NO, CNTER, INPMAN FROM D31_SIR_HD WHERE KAISYA_CD = @p0 AND SIRSK_CD = @p1 ORDER BY DATA_NO DESC", TestEnv.KaiCd, Sirsk)
         End Function
 
         Public Shared Function Lines(ByVal PI_DataNo As Integer) As DataTable
-            Return TestEnv.Query("SELECT HIN_CD, SUR, TANKA, KIN, ZEI, DENKU_CD, HDATA_NO, HMEI_SEQ FROM D32_SIR_BD WHERE KAISYA_CD = @p0 AND DATA_NO = @p1 ORDER BY LINE_NO", TestEnv.KaiCd, PI_DataNo)
+            Return TestEnv.Query("SELECT HIN_CD, SUR, TANKA, KIN, ZEI, DENKU_CD, HDATA_NO, HMEI_SEQ, MEI_END_YMD, INPMAN FROM D32_SIR_BD WHERE KAISYA_CD = @p0 AND DATA_NO = @p1 ORDER BY LINE_NO", TestEnv.KaiCd, PI_DataNo)
         End Function
 
         Public Sub Dispose() Implements IDisposable.Dispose

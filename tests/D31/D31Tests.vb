@@ -63,6 +63,7 @@ Namespace D31
                            s.TypeInCell(0, D31Screen.F_SUR, 3D)
                            Dim tanka As Decimal = CDec(s.Cell(0, D31Screen.F_TANKA))
                            Assert.Equal(tanka * 3, CDec(s.Cell(0, D31Screen.F_KIN)))
+                           s.TypeInCell(0, D31Screen.F_MEI_END, New Date(2099, 12, 31))
                            s.Driver.When(Of FRM_FK23)(Sub(f) f.Close())
                            s.Key(Keys.F5)
                            s.Driver.Check()
@@ -79,6 +80,10 @@ Namespace D31
                            Assert.Equal(D31Screen.Hin, CStr(bd.Rows(0)("HIN_CD")))
                            Assert.Equal(3D, CDec(bd.Rows(0)("SUR")))
                            Assert.Equal("110", CStr(bd.Rows(0)("DENKU_CD")))
+                           ' the line's end date as the slip's dates (yyyyMMdd), and the login as 入力者
+                           Assert.Equal("20991231", CStr(bd.Rows(0)("MEI_END_YMD")))
+                           Assert.Equal(TestEnv.InpMan, CStr(slips.Rows(0)("INPMAN")))
+                           Assert.Equal(TestEnv.InpMan, CStr(bd.Rows(0)("INPMAN")))
                            Assert.Equal("Add_1", s.Mode)
                        End Using
                    End Sub)
