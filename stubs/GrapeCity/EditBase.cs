@@ -40,7 +40,7 @@ namespace GrapeCity.Win.Editors
             _dropButton.MouseDown += (s, e) =>
             {
                 // a click on the button that closed the drop-down does not open it again
-                if (e.Button != MouseButtons.Left || ReadOnly || !Enabled || Environment.TickCount - _closedAt < 300) return;
+                if (e.Button != MouseButtons.Left || !Enabled || Environment.TickCount - _closedAt < 300) return;
                 Focus();
                 SwitchDropDown();
             };
@@ -125,14 +125,17 @@ namespace GrapeCity.Win.Editors
             if (!ReadOnly) Text = "";
         }
 
-        /// <summary>Opens or closes the drop-down (the "SwitchDropDown" action).</summary>
+        /// <summary>
+        /// Opens or closes the drop-down (the "SwitchDropDown" action). A read-only editor raises
+        /// DropDownOpening (its side button stays the program's way in) but opens no content of its own.
+        /// </summary>
         public void SwitchDropDown()
         {
             if (_popup != null && _popup.Visible) { CloseDropDown(); return; }
-            if (!DropDown.AllowDrop || ReadOnly || !Enabled) return;
+            if (!DropDown.AllowDrop || !Enabled) return;
             var e = new DropDownOpeningEventArgs();
             OnDropDownOpening(e);
-            if (e.Cancel) return;
+            if (e.Cancel || ReadOnly) return;
             Control content = CreateDropDownContent();
             if (content == null) return;
             if (_closedPopup != null) { _closedPopup.Dispose(); _closedPopup = null; }
