@@ -90,6 +90,11 @@ namespace FarPoint.Win.Spread
                 layoutPending = false;
                 var s = ActiveSheet;
                 if (s != shownSheet) { EndEdit(true); shownSheet = s; }
+                int visibleSheets = 0;
+                foreach (SheetView sv in Sheets) if (sv.Visible) visibleSheets++;
+                TabsShown = tabStripPolicy == TabStripPolicy.Always || (tabStripPolicy == TabStripPolicy.AsNeeded && visibleSheets > 1);
+                tabBar.Visible = TabsShown;
+                tabBar.Invalidate();
                 grid.SyncFrom(s, rootView);
                 if (leftColumnRequest >= 0 || topRowRequest >= 0)
                 {
@@ -98,10 +103,6 @@ namespace FarPoint.Win.Spread
                     if (leftColumnRequest >= 0) grid.SetLeft(leftColumnRequest, false);
                     leftColumnRequest = topRowRequest = -1;
                 }
-                int visibleSheets = 0;
-                foreach (SheetView sv in Sheets) if (sv.Visible) visibleSheets++;
-                tabBar.Visible = tabStripPolicy == TabStripPolicy.Always || (tabStripPolicy == TabStripPolicy.AsNeeded && visibleSheets > 1);
-                tabBar.Invalidate();
                 UpdateChildGrid();
                 editor.Grid?.PlaceEditor();
             }
@@ -128,7 +129,6 @@ namespace FarPoint.Win.Spread
                 Controls.Add(childGrid);
                 childSplitter.BringToFront();
                 grid.BringToFront();
-                tabBar.SendToBack();
             }
             child.Owner = null;
             childGrid.SyncFrom(child, rootView.ChildFor(child));

@@ -95,9 +95,10 @@ namespace FarPoint.Win.Spread
             NamedStyles.Changed += (s, e) => RepaintGrid();
             rootView = new SpreadView(this, null);
             grid = new SpreadGrid(this) { Dock = DockStyle.Fill };
-            tabBar = new TabStripBar(this) { Dock = DockStyle.Bottom, Height = 22, Visible = false };
+            // the sheet tabs share the line of the grid's horizontal scroll bar (TabStripRatio of it)
+            tabBar = new TabStripBar(this) { Visible = false };
             Controls.Add(grid);
-            Controls.Add(tabBar);
+            grid.Controls.Add(tabBar);
             BackColor = SystemColors.Control;
             Size = new Size(200, 100);
         }
@@ -145,6 +146,9 @@ namespace FarPoint.Win.Spread
         public ScrollBarSettings VerticalScrollBar { get; } = new ScrollBarSettings();
         public ScrollBarSettings HorizontalScrollBar { get; } = new ScrollBarSettings();
         public TabStrip TabStrip { get; } = new TabStrip();
+
+        internal TabStripBar TabBar => tabBar;
+        internal bool TabsShown { get; private set; }
 
         private TabStripPolicy tabStripPolicy = TabStripPolicy.AsNeeded;
         public TabStripPolicy TabStripPolicy { get => tabStripPolicy; set { tabStripPolicy = value; RequestLayout(true); } }
