@@ -2906,7 +2906,7 @@ Partial Class FRM_D11_001
         'FRM_D11_001
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 13.0!)
-        Me.ClientSize = New System.Drawing.Size(1166, 579)
+        Me.ClientSize = New System.Drawing.Size(1166, 680)
         Me.Controls.Add(Me.pnlSetumei)
         Me.Controls.Add(Me.pnlSokuden)
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
