@@ -12,6 +12,8 @@ Namespace D11
         Public Const Toksk As String = "D11001"
         Public Const TokskTudo As String = "D11002"
         Public Const Hin As String = "A0001"
+        ''' <summary>The data and slip No of a copy of a slip of db/data.sql that a test changes (the seed stays as other tests read it).</summary>
+        Public Const SeedCopy As Integer = 911101
 
         Public Sub Seed()
             D11Env.Init()
@@ -21,6 +23,9 @@ Namespace D11
         ''' <summary>Takes the test customers' slips (with what their save wrote) and the terminal's running programs away.</summary>
         Public Sub Clear()
             Dim kai As String = TestEnv.KaiCd
+            For Each t As String In New String() {"D12_URI_BD", "R11_URINYUKN", "R12_SEIQ", "R14_URINYUKNMAE", "DR12_URI_BD_LOG", "DR11_URI_HD_LOG", "R13_KAISYU_YOTEI", "D91_HAISO", "D11_URI_HD"}
+                TestEnv.Exec("DELETE FROM " & t & " WHERE KAISYA_CD = @p0 AND DATA_NO = @p1", kai, SeedCopy)
+            Next
             For Each t As String In New String() {"D12_URI_BD", "R11_URINYUKN", "R12_SEIQ", "R14_URINYUKNMAE", "DR12_URI_BD_LOG", "DR11_URI_HD_LOG", "R13_KAISYU_YOTEI"}
                 TestEnv.Exec("DELETE FROM " & t & " WHERE KAISYA_CD = @p0 AND DATA_NO IN (SELECT DATA_NO FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND TOKSK_CD IN (@p1, @p2))", kai, Toksk, TokskTudo)
             Next
@@ -38,6 +43,22 @@ Namespace D11
             Next
             TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = @p1", kai, FK01.gstrTanmatu)
             TestEnv.Exec("DELETE FROM C15_UNYO WHERE KAISYA_CD = @p0 AND PG_ID = 'D11'", kai)
+        End Sub
+
+        ''' <summary>Copies the head and lines of a slip of db/data.sql, as they stand there, under the data and slip No SeedCopy.</summary>
+        Public Sub CopySeedSlip(ByVal PI_DataNo As Integer)
+            For Each t As String In New String() {"D11_URI_HD", "D12_URI_BD"}
+                For Each r As DataRow In TestEnv.Query("SELECT * FROM " & t & " WHERE KAISYA_CD = @p0 AND DATA_NO = @p1", TestEnv.KaiCd, PI_DataNo).Rows
+                    Dim cols As New List(Of String)
+                    Dim vals As New List(Of Object)
+                    For Each c As DataColumn In r.Table.Columns
+                        If r.IsNull(c) Then Continue For
+                        vals.Add(If(c.ColumnName.ToUpper() = "DATA_NO" OrElse c.ColumnName.ToUpper() = "DEN_NO", CObj(SeedCopy), r(c)))
+                        cols.Add(c.ColumnName)
+                    Next
+                    TestEnv.Exec("INSERT INTO " & t & " (" & String.Join(", ", cols) & ") VALUES (" & String.Join(", ", Enumerable.Range(0, cols.Count).Select(Function(i) "@p" & i)) & ")", vals.ToArray())
+                Next
+            Next
         End Sub
 
         ''' <summary>The slips of the test customers, newest first (DATA_NO, DEN_NO, TOKSK_CD, DEN_YMD, TOTAL_KIN, MEMO).</summary>

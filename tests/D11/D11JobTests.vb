@@ -1,4 +1,5 @@
 Imports System.IO
+Imports FarPoint.Win.Spread
 Imports System.Windows.Forms
 Imports MiteRio
 Imports Xunit
@@ -113,6 +114,31 @@ Namespace D11
                            Assert.Equal(500D, CDec(bd.Rows(0)("KIN")))
                            Assert.Equal(500D, CDec(D11Data.Slips().Rows(0)("TOTAL_KIN")))
                            Assert.Equal("Edit_1", s.Mode)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub EditSlip_F8_OfTheSeedsSlip_SavesTheChangedQuantity()
+            Ui.Run(Sub()
+                       D11Data.Seed()
+                       ' Slip 1101 of db/data.sql (paper, pens and a set part 591 of customer T1001), copied.
+                       D11Data.CopySeedSlip(1101)
+                       Using s As New D11Screen
+                           s.OpenSlip(Keys.F8, CStr(D11Data.SeedCopy))
+                           Assert.Equal("Edit_2", s.Mode)
+                           s.GoCell(2, "SUR")
+                           s.TypeInCell(45D)
+                           s.Driver.When(Of FRM_FK23)(Sub(f) f.Close())
+                           s.Key(Keys.F5)
+                           s.Driver.Check()
+                           Assert.Equal("", s.Driver.AllMessages())
+                           Assert.Equal("Edit_1", s.Mode)
+                           Dim bd As DataTable = D11Data.Lines(D11Data.SeedCopy)
+                           Assert.Equal(3, bd.Rows.Count)
+                           Assert.Equal(45D, CDec(bd.Rows(1)("SUR")))
+                           Assert.Equal(4500D, CDec(bd.Rows(1)("KIN")))
+                           Assert.Equal(10500D, CDec(TestEnv.Query("SELECT TOTAL_KIN FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND DATA_NO = @p1", TestEnv.KaiCd, D11Data.SeedCopy).Rows(0)(0)))
                        End Using
                    End Sub)
         End Sub
@@ -275,6 +301,10 @@ Namespace D11
                        Using s As New D11Screen
                            s.Enter("txtTokskCd", D11Data.Toksk)
                            Assert.True(s.Txt("grpHd").Visible)
+                           ' With the header shown, three slip lines (two rows each) fit whole above the scroll bar.
+                           Dim spd As FpSpread = s.Ctl(Of FpSpread)("spd1")
+                           Dim r As Rectangle = spd.GetCellRectangle(0, 0, 0, s.Fld("SUR").Retu)
+                           Assert.True(spd.ClientSize.Height - SystemInformation.HorizontalScrollBarHeight - r.Top >= 6 * r.Height, r.ToString() & " in " & spd.ClientSize.ToString())
                            s.Key(Keys.F11)
                            Assert.False(s.Txt("grpHd").Visible)
                            s.Key(Keys.F11)
@@ -328,6 +358,26 @@ Namespace D11
                            s.Driver.Check()
                            Assert.True(s.Driver.ScriptsDone, "the tax by rate did not open")
                            Assert.Equal(31D, zeiSum.Value.Value)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub TaxByRate_TheTaxTotalsButton_OpensItAsF4Does()
+            Ui.Run(Sub()
+                       D11Data.Seed()
+                       Using s As New D11Screen
+                           s.Enter("txtTokskCd", D11Data.TokskTudo)
+                           s.GoCell(0, "HIN_CD")
+                           s.TypeInCell(D11Data.Hin)
+                           Dim zeiSum As Control = s.Txt("txtZeiSum")
+                           ' The box's side button, beside it in its panel.
+                           Dim btn As Control = zeiSum.Parent.Controls.Cast(Of Control).First(Function(c) c.GetType().Name = "DropDownArrow" AndAlso c.Bounds.IntersectsWith(zeiSum.Bounds))
+                           s.Driver.When(Of FRM_D11_006)(Sub(f) f.Close())
+                           GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(btn, New Object() {New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0)})
+                           Ui.PumpFor(200)
+                           s.Driver.Check()
+                           Assert.True(s.Driver.ScriptsDone, "the tax by rate did not open")
                        End Using
                    End Sub)
         End Sub
