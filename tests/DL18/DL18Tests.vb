@@ -142,7 +142,11 @@ Namespace DL18
             Assert.StartsWith("合計請求書|", text)
             Assert.Contains("請求商事株式会社", text)
             Assert.Contains("|3,000|2,000|1,000|2,200|220|3,420|", text)
-            Assert.Contains("請求商事 本社", text)
+            ' The slip, the receipt and the per-rate lines print whole yen as the totals do.
+            Assert.Contains("|請求商事 本社||2,200|", text)
+            Assert.Contains("|1801|2,000|", text)
+            Assert.Contains("税抜金額 (標準10% 10%)|＊|2,200|", text)
+            Assert.Contains("消費税   (標準10% 10%)|＊|220|", text)
         End Sub
 
         <Fact>
@@ -175,9 +179,11 @@ Namespace DL18
                        End Try
                    End Sub)
             Assert.StartsWith("請求書|", text)
-            Assert.Contains("ボールペン黒", text)
+            Assert.Contains("|ボールペン黒|10   |本|100   |販売||1,000|", text)
+            Assert.Contains("|コピー用紙A4|2   |箱|600   |販売|1,200|", text)
+            Assert.Contains("|2,200|＊|税抜金額 (標準10% 10%)|＊|", text)
+            Assert.Contains("|220|＊|消費税   (標準10% 10%)|＊|", text)
             Assert.Contains("10月分", text)
-            Assert.Contains("税抜金額 (標準10% 10%)", text)
             Dim unyo As DataTable = TestEnv.Query("SELECT UNYO_KEY, UNYO_VAL FROM C15_UNYO WHERE KAISYA_CD = @p0 AND PG_ID = 'DL19'", TestEnv.KaiCd)
             Assert.Equal("0", CStr(unyo.Select("UNYO_KEY = 'INJI_HIN_NM2'")(0)("UNYO_VAL")))
         End Sub
