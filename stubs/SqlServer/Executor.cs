@@ -254,10 +254,11 @@ namespace SqlServerStandin
 
         static readonly Regex BareNull = new Regex(@"(?<=[,\s(])NULL(?=\s+AS\s)", RegexOptions.IgnoreCase);
 
-        /// <summary>The statement with its NULL select items as numeric NULLs, where a UNION of text and numeric failed on them; else null.</summary>
+        /// <summary>The statement with its NULL select items as numeric NULLs, where a UNION of text and numeric (or float) failed on them; else null.</summary>
         static string UntypedUnionNull(PostgresException e, string sql)
         {
-            if (e.SqlState != "42804" || !e.MessageText.StartsWith("UNION types text and numeric", StringComparison.Ordinal)) return null;
+            if (e.SqlState != "42804" || !(e.MessageText.StartsWith("UNION types text and numeric", StringComparison.Ordinal) ||
+                                           e.MessageText.StartsWith("UNION types text and double precision", StringComparison.Ordinal))) return null;
             return BareNull.IsMatch(sql) ? BareNull.Replace(sql, "CAST(NULL AS numeric)") : null;
         }
 
