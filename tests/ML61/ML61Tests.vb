@@ -56,7 +56,7 @@ Namespace ML61
             Ctl(Of Control)(f, names(1)).Text = PI_To
         End Sub
 
-        ''' <summary>F10 with preview: the label sheet kept as Excel, its texts.</summary>
+        ''' <summary>F10 with preview: the label sheet kept as Excel, the texts that show (hidden columns left out).</summary>
         Private Shared Function IssueLabels(ByVal PI_Set As Action(Of FRM_ML61_001)) As String
             Dim texts As New List(Of String)
             Dim xlsx As String = Path.Combine(FK01.gstrMyTmpDirNm, "ラベル.xlsx")
@@ -88,7 +88,7 @@ Namespace ML61
                 For Each ws As ExcelWorksheet In p.Workbook.Worksheets
                     If ws.Dimension Is Nothing Then Continue For
                     For Each c As ExcelRangeBase In ws.Cells(ws.Dimension.Address)
-                        If c.Value IsNot Nothing Then texts.Add(c.Address & "=" & c.Text)
+                        If c.Text <> "" AndAlso Not ws.Column(c.Start.Column).Hidden Then texts.Add(c.Address & "=" & c.Text)
                     Next
                 Next
             End Using
@@ -108,12 +108,10 @@ Namespace ML61
                                                 Ctl(Of Control)(f, "cboRow").Text = "2"
                                             End Sub)
             ' 6×2 sheet (4 columns, 8 rows a label), start at the second label of the first line: T1001
-            ' there, T1002 on the next line; the name with the customer's own honorific beside the plain one.
-            Assert.Contains("F4=株式会社テスト商店 御中", all)
-            Assert.Contains("E1=530-0001", all)
-            Assert.Contains("A12=山田工務店", all)
-            Assert.Contains("B13=資材部 様", all)
-            Assert.DoesNotContain("A1=", all)
+            ' there, T1002 on the next line; each label once: postcode, address, the name lines with the
+            ' customer's own honorific, the code.
+            Assert.Equal("E1=530-0001|E2=大阪府大阪市北区梅田1-1|E5=株式会社テスト商店 御中|E7=( T1001 )|" &
+                         "A9=460-0001|A10=愛知県名古屋市中区三の丸1-1|A13=山田工務店|A14=資材部 様|A15=( T1002 )", all)
         End Sub
 
         <Fact>
@@ -125,11 +123,10 @@ Namespace ML61
                                                 Ctl(Of Control)(f, "cboRow").Text = "1"
                                                 Ctl(Of Control)(f, "txtMaisuu").Text = "4"
                                             End Sub)
-            ' Four copies: three on the first line, the fourth on the second (7 rows down).
-            Assert.Contains("A4=発注参照文具株式会社", all)
-            Assert.Contains("I4=発注参照文具株式会社", all)
-            Assert.Contains("A11=発注参照文具株式会社", all)
-            Assert.DoesNotContain("E11=", all)
+            ' Four copies, each once (the supplier has no address or honorific): three on the first line,
+            ' the fourth on the second (7 rows down).
+            Assert.Equal("A4=発注参照文具株式会社 |E4=発注参照文具株式会社 |I4=発注参照文具株式会社 |A6=( D21S01 )|E6=( D21S01 )|I6=( D21S01 )|" &
+                         "A11=発注参照文具株式会社 |A13=( D21S01 )", all)
         End Sub
 
         <Fact>
