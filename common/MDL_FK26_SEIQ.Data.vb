@@ -87,7 +87,7 @@ Partial Public Module MDL_FK26_SEIQ
                     Dim blnKonkai As Boolean = CInt(dr("URI_CNT")) + CInt(dr("NYU_CNT")) > 0
                     If Not blnKonkai AndAlso (.onlyPreSime OrElse decKuri = 0) Then Continue For
                     gdtFK26_Seqsk.Rows.Add(dr("SEQSK_CD"), dr("SEQSK_NM1"), dr("SEQSK_NM2"), dr("JIGYOU_RM"), dr("WR_USER_NAME"),
-                                           Kin(decZen), Kin(CDec(dr("NYU_KIN"))), Kin(decKuri), Kin(decUri), Kin(CDec(dr("IKKATUZEI"))), Kin(decKuri + decUri),
+                                           decZen, CDec(dr("NYU_KIN")), decKuri, decUri, CDec(dr("IKKATUZEI")), decKuri + decUri,
                                            dr("SEIQ_FL"), dr("TAX_PROC_FL"))
                 Next
             End With
@@ -96,11 +96,6 @@ Partial Public Module MDL_FK26_SEIQ
             Dim stFrame As StackFrame = New StackTrace().GetFrame(0)
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & stFrame.GetMethod.ReflectedType.ToString & vbCrLf & stFrame.GetMethod.Name
         End Try
-    End Function
-
-    ''' <summary>金額の小数部の末尾の 0 を落とす（DECIMAL(19,4) の合計 3000.0000 は 3000: 請求書は Com06.ToCurrency で桁をそのまま印字する）</summary>
-    Private Function Kin(ByVal PI_Kin As Decimal) As Decimal
-        Return PI_Kin / 1.0000000000000000000000000000D
     End Function
 
 End Module

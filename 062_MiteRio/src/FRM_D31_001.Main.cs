@@ -1008,12 +1008,12 @@ namespace MiteRio
             SpdComm.SetCellValue_String(ref sh, Row(PI_Top, F_HINSYU), Col(F_HINSYU), Strings.Trim(PI_Bd.HIN_SYU_CD), ref f);
             SpdComm.SetCellValue_String(ref sh, Row(PI_Top, F_HINSYU_RM), Col(F_HINSYU_RM), PI_Bd.HIN_SYU_RM ?? "", ref f);
             SpdComm.SetCellValue_Integer(ref sh, Row(PI_Top, F_HINSYU_BNR), Col(F_HINSYU_BNR), (int)PI_Bd.HIN_SYU_BNR, ref f);
-            SpdComm.SetCellValue_Decimal(ref sh, Row(PI_Top, F_SUR), Col(F_SUR), PI_Bd.SUR / 1.000000000000000000000000000000000m, ref f);
+            SpdComm.SetCellValue_Decimal(ref sh, Row(PI_Top, F_SUR), Col(F_SUR), PI_Bd.SUR, ref f);
             SpdComm.SetCellValue_String(ref sh, Row(PI_Top, F_TANI), Col(F_TANI), PI_Bd.TANI_NM ?? "", ref f);
             SpdComm.SetCellValue_String(ref sh, Row(PI_Top, F_MEI_END), Col(F_MEI_END), Strings.Trim(PI_Bd.MEI_END_YMD), ref f);
             SpdComm.SetCellValue_String(ref sh, Row(PI_Top, F_KIKAN), Col(F_KIKAN), PI_Bd.KIKAN ?? "", ref f);
-            SpdComm.SetCellValue_Decimal(ref sh, Row(PI_Top, F_TANKA), Col(F_TANKA), PI_Bd.TANKA / 1.000000000000000000000000000000000m, ref f);
-            SpdComm.SetCellValue_Decimal(ref sh, Row(PI_Top, F_KIN), Col(F_KIN), PI_Bd.KIN / 1.000000000000000000000000000000000m, ref f);
+            SpdComm.SetCellValue_Decimal(ref sh, Row(PI_Top, F_TANKA), Col(F_TANKA), PI_Bd.TANKA, ref f);
+            SpdComm.SetCellValue_Decimal(ref sh, Row(PI_Top, F_KIN), Col(F_KIN), PI_Bd.KIN, ref f);
             SpdComm.SetCellValue_String(ref sh, Row(PI_Top, F_BIKOU), Col(F_BIKOU), PI_Bd.BIKOU ?? "", ref f);
             SpdComm.SetCellValue_String(ref sh, Row(PI_Top, F_BIKOU2), Col(F_BIKOU2), PI_Bd.BIKOU2 ?? "", ref f);
             SpdComm.SetCellValue_String(ref sh, Row(PI_Top, F_JYU), Col(F_JYU), PI_Bd.JDATA_NO != 0 ? Strings.Trim(PI_Bd.JYU_NO) + "-" + PI_Bd.JLINE_NO : "", ref f);
