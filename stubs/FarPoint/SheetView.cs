@@ -580,8 +580,10 @@ namespace FarPoint.Win.Spread
                     ColumnCount = table.Columns.Count;
                     for (int c = 0; c < table.Columns.Count; c++)
                     {
+                        // A heading of the sheet's own (a column's Label) stays over the field name, as Spread shows it.
+                        var heading = HeaderArea.GetOrCreate(HeaderRows.Count - 1, c);
+                        if (heading.Value == null || Equals(heading.Value, DataColumns[c].DataField)) heading.Value = table.Columns[c].ColumnName;
                         DataColumns[c].DataField = table.Columns[c].ColumnName;
-                        HeaderArea.GetOrCreate(HeaderRows.Count - 1, c).Value = table.Columns[c].ColumnName;
                     }
                 }
                 Data.Clear();

@@ -113,15 +113,18 @@ Namespace D13
                        Using frm As ReturnInputForm = Open(), drv As New ModalDriver
                            Search(frm, #12/25/2026#, #12/25/2026#)
                            Assert.Equal(1D, CDec(Sheet(frm).Cells(0, 7).Value))
-                           Dim rows As Integer = -1
+                           Dim rows As Integer = -1, heads As String = ""
                            drv.When(Of FRM_D13_002)(Sub(f)
-                                                        rows = Ui.Find(Of FpSpread)(f, "spd1").ActiveSheet.RowCount
-                                                        Ui.Find(Of FpSpread)(f, "spd1").ActiveSheet.Cells(0, 2).Value = True
+                                                        Dim sht As SheetView = Ui.Find(Of FpSpread)(f, "spd1").ActiveSheet
+                                                        rows = sht.RowCount
+                                                        heads = sht.Columns(0).Label & "/" & sht.Columns(1).Label & "/" & sht.Columns(2).Label
+                                                        sht.Cells(0, 2).Value = True
                                                         Ui.ClickControl(Ui.Find(Of Button)(f, "btnOk"))
                                                     End Sub)
                            Ui.PressKey(frm, Keys.F8)
                            drv.Check()
                            Assert.Equal(1, rows)
+                           Assert.Equal("返却日/返却数/削除", heads)
                            ' The line has all of its quantity to return again.
                            Assert.Equal(2D, CDec(Sheet(frm).Cells(0, 7).Value))
                            drv.Answer(DialogResult.Yes)
