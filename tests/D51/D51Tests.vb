@@ -88,6 +88,9 @@ Namespace D51
                            ' Only the counted quantity takes input (the screen allows editing).
                            Assert.False(s.Sheet.Cells(r, 6).Locked)
                            Assert.True(s.Sheet.Cells(r, 4).Locked)
+                           ' The grid, with its scroll bars, lies inside the work area.
+                           Dim grd As FpSpread = Ui.Find(Of FpSpread)(s.Form, "spd1")
+                           Assert.True(grd.Parent.ClientRectangle.Contains(grd.Bounds), grd.Bounds.ToString())
 
                            ' One product of the range.
                            s.Load("0001", "", "R0002", "R0002")
