@@ -354,7 +354,7 @@ Public Class FRM_COM01_001
     ''' The function-key band spreads its eight buttons (and their key labels) evenly over its
     ''' width, up to F12 where the designers put it (C_BTN_LEFT_LAST), so they fit a narrower form and
     ''' stand where a wider screen's own controls in the band expect them. A button or key label
-    ''' lower than its caption's line grows to it (Mono draws no caption that does not fit whole),
+    ''' lower than its caption's lines grows to them (Mono draws no caption that does not fit whole),
     ''' and the key labels sit under the buttons inside the band.
     ''' </summary>
     Private Sub pnlFoot_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles pnlFoot.Resize
@@ -375,16 +375,43 @@ Public Class FRM_COM01_001
         Next
         Dim pitch As Double = (right - C_BTN_LEFT + GAP) / btns.Length
         If pitch < 20 Then Exit Sub
+        ' The buttons are as high as the caption of most lines.
+        Dim intCaption As Integer = 0
+        For Each btn As Button In btns
+            If btn IsNot Nothing Then intCaption = Math.Max(intCaption, CaptionHeight(btn))
+        Next
         For i As Integer = 0 To btns.Length - 1
             Dim x As Integer = C_BTN_LEFT + CInt(Math.Round(i * pitch))
             Dim w As Integer = CInt(Math.Round((i + 1) * pitch)) - CInt(Math.Round(i * pitch)) - GAP
             If btns(i) Is Nothing OrElse lbls(i) Is Nothing Then Continue For
-            Dim bh As Integer = Math.Max(btns(i).Height, TextRenderer.MeasureText("更新", btns(i).Font).Height + 8)
+            Dim bh As Integer = Math.Max(btns(i).Height, intCaption)
             Dim lh As Integer = Math.Max(lbls(i).Height, TextRenderer.MeasureText("F12", lbls(i).Font).Height)
             Dim ly As Integer = Math.Min(btns(i).Top + bh + 1, pnlFoot.ClientSize.Height - lh)
             btns(i).SetBounds(x, btns(i).Top, w, Math.Min(bh, ly - 1 - btns(i).Top))
             lbls(i).SetBounds(x, ly, w, lh)
         Next
+    End Sub
+
+    ''' <summary>The height a button needs for its caption's lines (one line when it has none).</summary>
+    Private Shared Function CaptionHeight(ByVal PI_Btn As Button) As Integer
+        Return TextRenderer.MeasureText(If(PI_Btn.Text = "", "更新", PI_Btn.Text), PI_Btn.Font).Height + 8
+    End Function
+
+    ''' <summary>
+    ''' The band grows to a caption of several lines (LU42's "F5", "", "ﾄｯﾌﾟ"), and the window with it,
+    ''' so that the work area keeps its height.
+    ''' </summary>
+    Private Sub FitFuncBand()
+        Dim btns() As Button = FuncButtons()
+        Dim lbls() As Label = FuncLabels()
+        Dim intNeed As Integer = 0
+        For i As Integer = 0 To btns.Length - 1
+            intNeed = Math.Max(intNeed, btns(i).Top + CaptionHeight(btns(i)) + 1 + Math.Max(lbls(i).Height, TextRenderer.MeasureText("F12", lbls(i).Font).Height))
+        Next
+        Dim intGrow As Integer = intNeed - pnlFoot.ClientSize.Height
+        If intGrow <= 0 OrElse Me.WindowState <> FormWindowState.Normal Then Exit Sub
+        Me.ClientSize = New Size(Me.ClientSize.Width, Me.ClientSize.Height + intGrow)
+        pnlFoot.Height += intGrow
     End Sub
 
     ''' <summary>A click on a key label presses the button above it.</summary>
@@ -443,6 +470,7 @@ Public Class FRM_COM01_001
         End If
         PlaceTitleMenu()
         ' The derived designer's scaling has run by now (it may not resize the band).
+        FitFuncBand()
         LayoutFuncButtons()
         MyBase.OnLoad(e)
         ' After the derived screen's Load (its font and saved size).

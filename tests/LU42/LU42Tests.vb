@@ -35,6 +35,9 @@ Namespace LU42
                            Assert.True(s.Ctl(Of Control)("lstSelectItem").Visible)
                            Assert.True(s.Ctl(Of Control)("txtJokenNm").Visible)
                            Assert.True(s.Ctl(Of Control)("txtDirNm").Visible)
+                           ' The function keys' captions of three lines (F11: "F11", "", "実行") fit their buttons.
+                           Dim btn As Button = s.Ctl(Of Button)("btnF11")
+                           Assert.True(btn.Height >= TextRenderer.MeasureText(btn.Text, btn.Font).Height AndAlso btn.Parent.ClientRectangle.Contains(btn.Bounds), btn.Bounds.ToString())
                            Ui.PressKey(s.Form, Keys.F12)
                            Ui.PumpFor(100)
                            Assert.False(s.Form.Visible)
