@@ -99,6 +99,8 @@ namespace MiteRio
         public FRM_LU42_001()
         {
             InitializeComponent();
+            // The designer places the window by hand (StartPosition Manual): the screen's centre, as the other screens put theirs.
+            Load += (sender, e) => Com09.COM09_LocateForm(this, Com09.Com09_PosH.Center, Com09.Com09_PosV.Center);
         }
     }
 }
