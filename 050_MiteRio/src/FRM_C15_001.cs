@@ -133,6 +133,24 @@ namespace MiteRio
         public FRM_C15_001()
         {
             InitializeComponent();
+            // The designer leaves its pages where they were drawn, over one another and past the window:
+            // each fills the work area, and the button above it shows it (導入設定・規定値設定: the
+            // settings grid, 会計連動, その他; オプション's button is hidden).
+            foreach (var pnl in new System.Windows.Forms.Panel[] { pnlDefault, pnlKaikei, pnlHyoji, pnlSonota }) pnl.Dock = System.Windows.Forms.DockStyle.Fill;
+            spdMain.Dock = System.Windows.Forms.DockStyle.Fill;
+            spdMain.BringToFront();
+            foreach (var rad in new[] { RadioButton1, RadioButton2, RadioButton3, RadioButton4 }) rad.CheckedChanged += Sentaku_CheckedChanged;
+            RadioButton1.Checked = true;
+            // The designer places the window by hand (StartPosition Manual): the screen's centre, as the other screens put theirs.
+            Load += (sender, e) => Com09.COM09_LocateForm(this, Com09.Com09_PosH.Center, Com09.Com09_PosV.Center);
+        }
+
+        private void Sentaku_CheckedChanged(object sender, System.EventArgs e)
+        {
+            pnlDefault.Visible = RadioButton1.Checked;
+            pnlKaikei.Visible = RadioButton2.Checked;
+            pnlHyoji.Visible = RadioButton3.Checked;
+            pnlSonota.Visible = RadioButton4.Checked;
         }
     }
 }

@@ -25,7 +25,10 @@ Namespace C15
                                Ui.Pump(Function() frm.Visible AndAlso frm.IsHandleCreated, 10000, "the screen to show")
                                Assert.Equal("運用設定", frm.lblFrmTitle.Text)
                                Assert.Equal("更新", frm.btnF5.Text)
-                               Assert.NotNull(Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spdMain"))
+                               ' The settings grid is the page shown, whole, inside the work area (the options page lay over it).
+                               Dim grd As Control = Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spdMain")
+                               Dim pt As Drawing.Point = frm.pnl1.PointToClient(grd.PointToScreen(Drawing.Point.Empty))
+                               Assert.True(frm.pnl1.ClientRectangle.Contains(New Drawing.Rectangle(pt, grd.Size)) AndAlso frm.pnl1.GetChildAtPoint(pt + New Drawing.Size(1, 1), GetChildAtPointSkip.Invisible) Is grd.Parent, New Drawing.Rectangle(pt, grd.Size).ToString())
                                Ui.PressKey(frm, Keys.F12)
                                Ui.Pump(Function() frm.IsDisposed OrElse Not frm.Visible, 10000, "F12 to close the screen")
                                drv.Check()
