@@ -28,11 +28,11 @@ Namespace D41
             TestEnv.ReadCompany()
             FK01.gstrAddParam = New String() {C_PC}
             m_saiban = TestEnv.Query("SELECT KIKAN, SAIBANHOU, MIN_NO, MAX_NO, DATA_NO, DEN_NO FROM C03_SAIBAN WHERE KAISYA_CD = @p0 AND DEN_BNR = '7'", TestEnv.KaiCd)
-            m_stock = TestEnv.Query("SELECT SAITEI_ZAI, TEKISEI_ZAI, SAIDAI_ZAI, ST_KAZN_YMD, ST_KAZN_SUR FROM M53_SOUKO_HIN WHERE KAISYA_CD = @p0 AND SOUKO_CD = '0001' AND HIN_CD = 'A0001'", TestEnv.KaiCd)
+            m_stock = TestEnv.Query("SELECT HIN_CD, SAITEI_ZAI, TEKISEI_ZAI, SAIDAI_ZAI, ST_KAZN_YMD, ST_KAZN_SUR FROM M53_SOUKO_HIN WHERE KAISYA_CD = @p0 AND SOUKO_CD = '0001' AND HIN_CD IN ('A0001', 'A0002')", TestEnv.KaiCd)
             Clear()
-            ' A0001 in 0001: 10 counted today, no minimum (other parts' slips move A0001 before today)
-            TestEnv.Exec("DELETE FROM M53_SOUKO_HIN WHERE KAISYA_CD = @p0 AND SOUKO_CD = '0001' AND HIN_CD = 'A0001'", TestEnv.KaiCd)
-            TestEnv.Exec("INSERT INTO M53_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, SAITEI_ZAI, ST_KAZN_YMD, ST_KAZN_SUR, INPMAN) VALUES (@p0, '0001', 'A0001', 0, @p1, 10, '9999')", TestEnv.KaiCd, Today.ToString("yyyyMMdd"))
+            ' A0001 and A0002 in 0001: 10 counted today, no minimum (other parts' slips move them before today)
+            TestEnv.Exec("DELETE FROM M53_SOUKO_HIN WHERE KAISYA_CD = @p0 AND SOUKO_CD = '0001' AND HIN_CD IN ('A0001', 'A0002')", TestEnv.KaiCd)
+            TestEnv.Exec("INSERT INTO M53_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, SAITEI_ZAI, ST_KAZN_YMD, ST_KAZN_SUR, INPMAN) VALUES (@p0, '0001', 'A0001', 0, @p1, 10, '9999'), (@p0, '0001', 'A0002', 0, @p1, 10, '9999')", TestEnv.KaiCd, Today.ToString("yyyyMMdd"))
             ' a slip of this test: 入庫 into 0001, A0001 x 3 and A0002 x 1
             TestEnv.Exec("INSERT INTO D41_NYUSYU_HD (KAISYA_CD, DATA_NO, SETL_YMD, MON_SIMYMD, DEN_YMD, DEN_NO, DENKU_CD, NYUSOUKO_CD, TAN_CD, BUKA_CD, JIGYOU_CD, TEKI_NM1, LINE_CNT, MNT_PG_ID, MNT_PC_NM, INPMAN) VALUES (@p0, @p1, '20270331', '20261231', '20261214', @p1, '711', '0001', '9999', '0001', '01', N'テスト入庫', 2, 'D41', @p2, '9999')", TestEnv.KaiCd, C_SLIP, C_PC)
             TestEnv.Exec("INSERT INTO D42_NYUSYU_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, KIKAKU, SOUKO_CD, SUR, TANI_NM, MNT_PG_ID, MNT_PC_NM, INPMAN) VALUES (@p0, @p1, 1, 1, '711', 'A0001', N'ボールペン　黒', '0.7mm', '0001', 3, N'本', 'D41', @p2, '9999'), (@p0, @p1, 2, 2, '711', 'A0002', N'コピー用紙　Ａ４', N'500枚入', '0001', 1, N'箱', 'D41', @p2, '9999')", TestEnv.KaiCd, C_SLIP, C_PC)
@@ -46,10 +46,10 @@ Namespace D41
                              TestEnv.KaiCd, r("KIKAN"), r("SAIBANHOU"), r("MIN_NO"), r("MAX_NO"), r("DATA_NO"), r("DEN_NO"))
             Next
             TestEnv.Exec("UPDATE C15_UNYO SET UNYO_VAL = '20000101' WHERE KAISYA_CD = @p0 AND PG_ID = '' AND UNYO_KEY = 'INP_MIN_YMD'", TestEnv.KaiCd)
-            TestEnv.Exec("DELETE FROM M53_SOUKO_HIN WHERE KAISYA_CD = @p0 AND SOUKO_CD = '0001' AND HIN_CD = 'A0001'", TestEnv.KaiCd)
+            TestEnv.Exec("DELETE FROM M53_SOUKO_HIN WHERE KAISYA_CD = @p0 AND SOUKO_CD = '0001' AND HIN_CD IN ('A0001', 'A0002')", TestEnv.KaiCd)
             For Each r As DataRow In m_stock.Rows
-                TestEnv.Exec("INSERT INTO M53_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, SAITEI_ZAI, TEKISEI_ZAI, SAIDAI_ZAI, ST_KAZN_YMD, ST_KAZN_SUR, INPMAN) VALUES (@p0, '0001', 'A0001', @p1, @p2, @p3, @p4, @p5, '9999')",
-                             TestEnv.KaiCd, r("SAITEI_ZAI"), r("TEKISEI_ZAI"), r("SAIDAI_ZAI"), r("ST_KAZN_YMD"), r("ST_KAZN_SUR"))
+                TestEnv.Exec("INSERT INTO M53_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, SAITEI_ZAI, TEKISEI_ZAI, SAIDAI_ZAI, ST_KAZN_YMD, ST_KAZN_SUR, INPMAN) VALUES (@p0, '0001', @p1, @p2, @p3, @p4, @p5, @p6, '9999')",
+                             TestEnv.KaiCd, r("HIN_CD"), r("SAITEI_ZAI"), r("TEKISEI_ZAI"), r("SAIDAI_ZAI"), r("ST_KAZN_YMD"), r("ST_KAZN_SUR"))
             Next
             TestEnv.RestoreGlobals(m_saved)
         End Sub

@@ -8,7 +8,7 @@ Namespace D51
 
     ''' <summary>
     ''' 棚卸 (D51): its start, the stock-take detail of a warehouse as its screen loads it (the rows
-    ''' of db/data.sql: R0001..R0003 with opening stock 5, 3 and 2 in warehouse 0001), the line's
+    ''' of db/data.sql: R0001..R0003 with opening stock 5, 3 and 2 in warehouse 0001 and the slips that move them), the line's
     ''' recalculation, and the price rules and error paths that the form's code holds.
     ''' </summary>
     <Collection("LG")>
@@ -84,7 +84,11 @@ Namespace D51
                            Assert.Equal("", s.Driver.AllMessages())
                            Dim r As Integer = s.Row("R0002")
                            Assert.True(r >= 0)
-                           Assert.Equal("R0002|高所作業台|天板高さ 1.5m|台|3.00|0.00|3.00|0.00|最終仕入", s.Cells(r))
+                           ' book 3 (the opening), what the slips moved since as rented, counted as book less rented
+                           Dim c() As String = s.Cells(r).Split("|"c)
+                           Assert.Equal("R0002|高所作業台|天板高さ 1.5m|台|3.00", String.Join("|", c, 0, 5))
+                           Assert.Equal(3D - CDec(c(5)), CDec(c(6)))
+                           Assert.Equal("0.00|最終仕入", c(7) & "|" & c(8))
                            ' Only the counted quantity takes input (the screen allows editing).
                            Assert.False(s.Sheet.Cells(r, 6).Locked)
                            Assert.True(s.Sheet.Cells(r, 4).Locked)
@@ -103,14 +107,15 @@ Namespace D51
                        Using s As New Screen
                            s.Load("0001", "", "R0001", "R0001")
                            Dim spd As FpSpread = Ui.Find(Of FpSpread)(s.Form, "spd1")
-                           s.Sheet.Cells(0, 6).Value = 3D
+                           Dim booked As Decimal = CDec(s.Sheet.Cells(0, 6).Value)
+                           s.Sheet.Cells(0, 6).Value = booked - 2D
                            Ui.CallPrivate(s.Form, "spd1_LeaveCell", spd, New LeaveCellEventArgs(Nothing, 0, 6, 0, 7))
                            Assert.Equal(2D, CDec(s.Sheet.Cells(0, 7).Value))
                            Assert.False(s.Sheet.Cells(0, 9).Locked)
                            s.Sheet.Cells(0, 9).Value = "破損"
                            s.Sheet.Cells(0, 10).Value = True
                            ' Counted as booked again: no gap, the note and the check are cleared and closed.
-                           s.Sheet.Cells(0, 6).Value = 5D
+                           s.Sheet.Cells(0, 6).Value = booked
                            Ui.CallPrivate(s.Form, "spd1_LeaveCell", spd, New LeaveCellEventArgs(Nothing, 0, 6, 0, 7))
                            Assert.Equal(0D, CDec(s.Sheet.Cells(0, 7).Value))
                            Assert.Equal("", s.Sheet.Cells(0, 9).Text)

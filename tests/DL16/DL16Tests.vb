@@ -69,8 +69,8 @@ Namespace DL16
             Ui.Run(Sub()
                        Using drv As New ModalDriver
                            Dim f As CustomerNoticeForm = OpenAndSearch("20261231", "20261201")
-                           Ctl(Of Ctl_GcColorDate)(f, "txtDenYmdFr").Text = "20261101"
-                           Ctl(Of Ctl_GcColorDate)(f, "txtDenYmdTo").Text = "20261130"
+                           Ctl(Of Ctl_GcColorDate)(f, "txtDenYmdFr").Text = "20260101"
+                           Ctl(Of Ctl_GcColorDate)(f, "txtDenYmdTo").Text = "20260131"
                            Ctl(Of Button)(f, "btnSearch").PerformClick()
                            Ctl(Of Ctl_GcColorDate)(f, "txtDenYmdTo").Text = "20261231"
                            Ctl(Of Ctl_GcColorDate)(f, "txtHaitYmdFr").Text = "20261210"

@@ -145,7 +145,7 @@ Namespace DL21
             Assert.Equal(1, DenhaFl())
             Dim texts As List(Of String) = TestEnv.BookTexts(Path.Combine(FK01.gstrMyTmpDirNm, "注文書.xlsx"))
             Dim all As String = String.Join("|", texts)
-            Assert.Contains("注文No. 250001", all)
+            Assert.Contains("注文No. " & "250001".PadLeft(9), all)
             Assert.Contains("ボールペン　黒", all)
             Assert.Contains("発注参照文具株式会社", all)
         End Sub

@@ -113,7 +113,7 @@ Namespace F24
             Dim msg As String = ""
             ' 摘要 データNo: customer, its sub-account, slip number and (data no)
             Assert.Equal("20261010/1/24001/135/1001/80/11000/511/11000/Nuki/T1001 1001 1(24001)", Make("20261031", "", msg, PI_SyutuKjn:=1, PI_Tekiyou:=1))
-            Assert.Equal("", Make("20261130", "", msg, PI_SyutuKjn:=1))
+            Assert.Equal("", Make("20260930", "", msg, PI_SyutuKjn:=1))
         End Sub
 
         <Fact>

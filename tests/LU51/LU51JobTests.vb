@@ -145,9 +145,9 @@ Namespace LU51
                            Assert.Equal(1, files.Length)
                            Using pkg As New ExcelPackage(New FileInfo(files(0)))
                                Dim ws As ExcelWorksheet = pkg.Workbook.Worksheets(1)
-                               Assert.Equal("5101", ws.Cells("B8").Text)
+                               Assert.Equal("5101", ws.Cells("B8").Text.Trim())
                                Assert.Equal("相模原設備", ws.Cells("C8").Text)
-                               Assert.Equal("5102", ws.Cells("B9").Text)
+                               Assert.Equal("5102", ws.Cells("B9").Text.Trim())
                            End Using
                            Assert.True(TestEnv.Query("SELECT 1 FROM C16_OPERATION_LOG WHERE PG_ID = 'LU51' AND TANMATU = 'TLU51' AND SYORI = @p0", "印刷").Rows.Count > 0)
                        End Using
@@ -175,10 +175,10 @@ Namespace LU51
                                    Dim ws As ExcelWorksheet = pkg.Workbook.Worksheets(1)
                                    ' 5101 (its first line sold and bought in, a second line open), then 5102 below it.
                                    Dim lineNo As Boolean = (kind = "radJyuLineNoMeisai")
-                                   Assert.Equal(If(lineNo, "5101-001", "5101"), ws.Cells("B9").Text)
+                                   Assert.Equal(If(lineNo, "5101-001", "5101"), ws.Cells("B9").Text.Trim())
                                    Assert.Equal("10,000|2026/11/06|東京レンタル|6,000", ws.Cells("I9").Text & "|" & ws.Cells("J9").Text & "|" & ws.Cells("K9").Text & "|" & ws.Cells("O9").Text)
-                                   Assert.Equal(If(lineNo, "5101-002", "　ボールペン　黒"), ws.Cells(If(lineNo, "B12", "F10")).Text)
-                                   Assert.Equal(If(lineNo, "5102-001", "5102"), ws.Cells(If(lineNo, "B15", "B13")).Text)
+                                   Assert.Equal(If(lineNo, "5101-002", "　ボールペン　黒"), ws.Cells(If(lineNo, "B12", "F10")).Text.TrimStart(" "c))
+                                   Assert.Equal(If(lineNo, "5102-001", "5102"), ws.Cells(If(lineNo, "B15", "B13")).Text.Trim())
                                    ' The purchase side is set off by the medium rule at 伝票No's column.
                                    Assert.Equal(Style.ExcelBorderStyle.Medium, ws.Cells("J9").Style.Border.Left.Style)
                                End Using
@@ -202,7 +202,7 @@ Namespace LU51
                                Dim all As New List(Of String)
                                For r As Integer = 1 To ws.Dimension.End.Row
                                    For c As Integer = 1 To ws.Dimension.End.Column
-                                       all.Add(ws.Cells(r, c).Text)
+                                       all.Add(ws.Cells(r, c).Text.Trim())
                                    Next
                                Next
                                Assert.Contains("5101-002", all)

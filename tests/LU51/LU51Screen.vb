@@ -57,13 +57,13 @@ Namespace LU51
             Return Rows()
         End Function
 
-        ''' <summary>A total sheet as "No/amount/purchase/profit" per row, a detail sheet as its cell texts.</summary>
+        ''' <summary>A total sheet as "No/amount/purchase/profit" per row (the order No without the padding that right-aligns it in 9), a detail sheet as its cell texts.</summary>
         Public Function Rows() As String
             Dim parts As New List(Of String)
             If Not Listed Then Return ""
             For r As Integer = 0 To Sheet.RowCount - 1
                 If Sheet Is Ctl(Of FpSpread)("spdMain").Sheets(0) Then
-                    parts.Add(Sheet.Cells(r, 1).Text & "/" & Sheet.Cells(r, 6).Text & "/" & Sheet.Cells(r, 7).Text & "/" & Sheet.Cells(r, 8).Text)
+                    parts.Add(Sheet.Cells(r, 1).Text.Trim() & "/" & Sheet.Cells(r, 6).Text & "/" & Sheet.Cells(r, 7).Text & "/" & Sheet.Cells(r, 8).Text)
                 Else
                     Dim cells As New List(Of String)
                     For c As Integer = 1 To Sheet.ColumnCount - 1

@@ -81,22 +81,20 @@ Namespace LZ13
         Public Sub Search_ExcludingZeroEndBalances_LeavesThoseOut()
             Ui.Run(Sub()
                        Using s As New LZ13Screen
-                           TestEnv.Exec("INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, DEN_BNR_CD, DATA_NO, HIN_SYU_CD, SUR, INPMAN) VALUES (@p0, '0001', 'A0001', '20261101', '20261101', '', 0, '001', 0, '9999')", TestEnv.KaiCd)
-                           Try
-                               s.Search("A0001", "R0001")
-                               Assert.Equal("A0001", s.Cells(0, 2, 1))
-                               s.Ctl(Of CheckBox)("chkJogai_EndZan0").Checked = True
-                               s.Search("A0001", "R0001")
-                               ' A0001 is left out; R0001 (and the sales goods with stock between them) stay.
-                               Dim listed As New List(Of String)
-                               For r As Integer = 0 To s.Sheet.RowCount - 1
-                                   listed.Add(s.Cells(r, 2, 1))
-                               Next
-                               Assert.DoesNotContain("A0001", listed)
-                               Assert.Contains("R0001", listed)
-                           Finally
-                               TestEnv.Exec("DELETE FROM R31_SOUKO_HIN WHERE KAISYA_CD = @p0 AND HIN_CD = 'A0001' AND DATA_NO = 0 AND DEN_YMD = '20261101'", TestEnv.KaiCd)
-                           End Try
+                           ' R0003 ends at 0 (its opening 2, rented out and back, bought and returned); R0001 does not.
+                           Dim listed = Function()
+                                            Dim l As New List(Of String)
+                                            For r As Integer = 0 To s.Sheet.RowCount - 1
+                                                l.Add(s.Cells(r, 2, 1))
+                                            Next
+                                            Return l
+                                        End Function
+                           s.Search("A0001", "R0003")
+                           Assert.Contains("R0003", listed())
+                           s.Ctl(Of CheckBox)("chkJogai_EndZan0").Checked = True
+                           s.Search("A0001", "R0003")
+                           Assert.DoesNotContain("R0003", listed())
+                           Assert.Contains("R0001", listed())
                        End Using
                    End Sub)
         End Sub
