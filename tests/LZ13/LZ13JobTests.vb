@@ -81,20 +81,27 @@ Namespace LZ13
         Public Sub Search_ExcludingZeroEndBalances_LeavesThoseOut()
             Ui.Run(Sub()
                        Using s As New LZ13Screen
-                           ' R0003 ends at 0 (its opening 2, rented out and back, bought and returned); R0001 does not.
-                           Dim listed = Function()
-                                            Dim l As New List(Of String)
-                                            For r As Integer = 0 To s.Sheet.RowCount - 1
-                                                l.Add(s.Cells(r, 2, 1))
-                                            Next
-                                            Return l
-                                        End Function
-                           s.Search("A0001", "R0003")
-                           Assert.Contains("R0003", listed())
-                           s.Ctl(Of CheckBox)("chkJogai_EndZan0").Checked = True
-                           s.Search("A0001", "R0003")
-                           Assert.DoesNotContain("R0003", listed())
-                           Assert.Contains("R0001", listed())
+                           ' A product of this test with only a zero opening stock ends at 0; R0001 does not.
+                           TestEnv.Exec("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, JIGYOU_CD, SOUKO_CD, HIN_SYU_CD, ZAIKO_YOUHI, TANA_HOU, GENKA_HOU, SIYO_KBN, INPMAN) VALUES (@p0, 'T13Z', N'在庫ゼロ', N'在庫ゼロ', '01', '0001', '002', 1, 1, 1, 1, '9999')", TestEnv.KaiCd)
+                           TestEnv.Exec("INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, DEN_BNR_CD, DATA_NO, HIN_SYU_CD, SUR, INPMAN) VALUES (@p0, '0001', 'T13Z', '20260401', '20260401', '', 0, '', 0, '9999')", TestEnv.KaiCd)
+                           Try
+                               Dim listed = Function()
+                                                Dim l As New List(Of String)
+                                                For r As Integer = 0 To s.Sheet.RowCount - 1
+                                                    l.Add(s.Cells(r, 2, 1))
+                                                Next
+                                                Return l
+                                            End Function
+                               s.Search("R0001", "T13Z")
+                               Assert.Contains("T13Z", listed())
+                               s.Ctl(Of CheckBox)("chkJogai_EndZan0").Checked = True
+                               s.Search("R0001", "T13Z")
+                               Assert.DoesNotContain("T13Z", listed())
+                               Assert.Contains("R0001", listed())
+                           Finally
+                               TestEnv.Exec("DELETE FROM R31_SOUKO_HIN WHERE KAISYA_CD = @p0 AND HIN_CD = 'T13Z'", TestEnv.KaiCd)
+                               TestEnv.Exec("DELETE FROM M52_HIN WHERE KAISYA_CD = @p0 AND HIN_CD = 'T13Z'", TestEnv.KaiCd)
+                           End Try
                        End Using
                    End Sub)
         End Sub
