@@ -81,21 +81,26 @@ Namespace LZ13
         Public Sub Search_ExcludingZeroEndBalances_LeavesThoseOut()
             Ui.Run(Sub()
                        Using s As New LZ13Screen
-                           TestEnv.Exec("INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, DEN_BNR_CD, DATA_NO, HIN_SYU_CD, SUR, INPMAN) VALUES (@p0, '0001', 'A0001', '20261101', '20261101', '', 0, '001', 0, '9999')", TestEnv.KaiCd)
+                           ' A product of this test with only a zero opening stock ends at 0; R0001 does not.
+                           TestEnv.Exec("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, JIGYOU_CD, SOUKO_CD, HIN_SYU_CD, ZAIKO_YOUHI, TANA_HOU, GENKA_HOU, SIYO_KBN, INPMAN) VALUES (@p0, 'T13Z', N'在庫ゼロ', N'在庫ゼロ', '01', '0001', '002', 1, 1, 1, 1, '9999')", TestEnv.KaiCd)
+                           TestEnv.Exec("INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, DEN_BNR_CD, DATA_NO, HIN_SYU_CD, SUR, INPMAN) VALUES (@p0, '0001', 'T13Z', '20260401', '20260401', '', 0, '', 0, '9999')", TestEnv.KaiCd)
                            Try
-                               s.Search("A0001", "R0001")
-                               Assert.Equal("A0001", s.Cells(0, 2, 1))
+                               Dim listed = Function()
+                                                Dim l As New List(Of String)
+                                                For r As Integer = 0 To s.Sheet.RowCount - 1
+                                                    l.Add(s.Cells(r, 2, 1))
+                                                Next
+                                                Return l
+                                            End Function
+                               s.Search("R0001", "T13Z")
+                               Assert.Contains("T13Z", listed())
                                s.Ctl(Of CheckBox)("chkJogai_EndZan0").Checked = True
-                               s.Search("A0001", "R0001")
-                               ' A0001 is left out; R0001 (and the sales goods with stock between them) stay.
-                               Dim listed As New List(Of String)
-                               For r As Integer = 0 To s.Sheet.RowCount - 1
-                                   listed.Add(s.Cells(r, 2, 1))
-                               Next
-                               Assert.DoesNotContain("A0001", listed)
-                               Assert.Contains("R0001", listed)
+                               s.Search("R0001", "T13Z")
+                               Assert.DoesNotContain("T13Z", listed())
+                               Assert.Contains("R0001", listed())
                            Finally
-                               TestEnv.Exec("DELETE FROM R31_SOUKO_HIN WHERE KAISYA_CD = @p0 AND HIN_CD = 'A0001' AND DATA_NO = 0 AND DEN_YMD = '20261101'", TestEnv.KaiCd)
+                               TestEnv.Exec("DELETE FROM R31_SOUKO_HIN WHERE KAISYA_CD = @p0 AND HIN_CD = 'T13Z'", TestEnv.KaiCd)
+                               TestEnv.Exec("DELETE FROM M52_HIN WHERE KAISYA_CD = @p0 AND HIN_CD = 'T13Z'", TestEnv.KaiCd)
                            End Try
                        End Using
                    End Sub)
