@@ -37,7 +37,7 @@ Namespace DR11
                            ' Entered, then changed (the current slip is the last change).
                            Assert.Equal("2", s.Label("lblRirekiCnt"))
                            Assert.Equal("修正後", s.Label("lblLogFl"))
-                           Assert.Equal("A0002:10 A0001:40 :0", Lines(s))
+                           Assert.Equal("A0002:10 A0001:40 A0001:0", Lines(s))
                            Assert.Equal("10,000", s.Label("lblGokeiKin"))
                            Assert.Equal("1:新規", s.Move("btnMoveFirst"))
                            Assert.Equal("A0002:10 A0001:30", Lines(s))
@@ -87,7 +87,7 @@ Namespace DR11
                            Ui.PumpFor(100)
                            s.Driver.Check()
                            Assert.Equal("1101", s.Label("txtDenNo"))
-                           Assert.Equal("A0002:10 A0001:40 :0", Lines(s))
+                           Assert.Equal("A0002:10 A0001:40 A0001:0", Lines(s))
                        End Using
                    End Sub)
         End Sub
