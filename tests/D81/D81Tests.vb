@@ -236,7 +236,7 @@ Namespace D81
                            Assert.Equal(2, CInt(hd("LINE_CNT")))
                            Dim bd As DataTable = Lines(CInt(hd("DATA_NO")))
                            Assert.Equal(2, bd.Rows.Count)
-                           Assert.Equal("310:10000.0000:0000001", bd.Rows(0)("DENKU_CD").ToString() & ":" & bd.Rows(0)("KIN").ToString() & ":" & bd.Rows(0)("KOZA_CD").ToString())
+                           Assert.Equal("310:10000:0000001", bd.Rows(0)("DENKU_CD").ToString() & ":" & bd.Rows(0)("KIN").ToString() & ":" & bd.Rows(0)("KOZA_CD").ToString())
                            Assert.Equal("314", CStr(bd.Rows(1)("DENKU_CD")))
                            ' issued on the slip's day (FUR_YMD), due 90 days later (TEG_YMD)
                            Assert.Equal(Date.Today.ToString("yyyyMMdd"), CStr(bd.Rows(1)("FUR_YMD")))
@@ -266,7 +266,7 @@ Namespace D81
                            Assert.Equal(17000D, CDec(after("TOTAL_KIN")))
                            Assert.Equal(1, CInt(after("CNTER")))
                            Dim bd As DataTable = Lines(CInt(hd("DATA_NO")))
-                           Assert.Equal("1:12000.0000 2:5000.0000", String.Join(" ", bd.Rows.Cast(Of DataRow)().Select(Function(r) r("MEI_SEQ").ToString() & ":" & r("KIN").ToString())))
+                           Assert.Equal("1:12000 2:5000", String.Join(" ", bd.Rows.Cast(Of DataRow)().Select(Function(r) r("MEI_SEQ").ToString() & ":" & r("KIN").ToString())))
                            Assert.Equal("1 3 / 4", History(CInt(hd("DATA_NO"))))
                        End Sub)
         End Sub
@@ -347,7 +347,7 @@ Namespace D81
                            Assert.Equal("", drv.AllMessages())
                            Assert.False(frm.Visible)
                            Dim bd As DataTable = Lines(CInt(Slips().Rows(0)("DATA_NO")))
-                           Assert.Equal("318:3000.0000", bd.Rows(0)("DENKU_CD").ToString() & ":" & bd.Rows(0)("KIN").ToString())
+                           Assert.Equal("318:3000", bd.Rows(0)("DENKU_CD").ToString() & ":" & bd.Rows(0)("KIN").ToString())
                        End Sub)
             FK01.gstrAddParam = New String() {"PCD81", "0", "入金同時支払相殺", CStr(C_NYK), "ZZZZ"}
             WithScreen(Sub(frm, drv)
