@@ -945,7 +945,7 @@ namespace MiteRio
         private void DispDenpyo(CLS_D31_Sir.gtypSirHd PI_Sir)
         {
             txtDenYmd.Text = Strings.Trim(PI_Sir.DEN_YMD);
-            txtSimeYmd.Text = Strings.Trim(PI_Sir.SIME_YMD);
+            txtSimeYmd.Text = Com06.Com06_99toDD(PI_Sir.SIME_YMD);
             chkKeijoFl.Checked = PI_Sir.KEIJO_FL != FKDef.genmKeijoFl.Mi;
             txtSiyoNittei.Text = PI_Sir.SIYO_NITTEI ?? "";
             txtStartYmd.Text = Strings.Trim(PI_Sir.START_YMD);
@@ -1137,7 +1137,7 @@ namespace MiteRio
             sir.DEN_NO = m_Saiban.SAIBANHOU == FKDef.genmSaibanHou.Nyuryoku || m_Mode == MyMode.Edit_2 || m_Mode == MyMode.QuickEditWithAutoUnload
                 ? (int)Conversion.Val(txtDenNo.Text) : sir.DEN_NO;
             sir.DEN_YMD = txtDenYmd.Text.Trim();
-            sir.SIME_YMD = txtSimeYmd.Text.Trim();
+            sir.SIME_YMD = Com06.Com06_DDto99(txtSimeYmd.Text);
             sir.KEIJO_FL = chkKeijoFl.Checked ? FKDef.genmKeijoFl.Sumi : FKDef.genmKeijoFl.Mi;
             sir.SIYO_NITTEI = txtSiyoNittei.Text;
             sir.START_YMD = txtStartYmd.Text.Trim();

@@ -340,7 +340,7 @@ namespace MiteRio
                 txtSirskCd.Text = m_ShaOld.SIRSK_CD;
                 lblSirskNm.Text = m_ShaOld.SIRSK_NM1 + " " + m_ShaOld.SIRSK_NM2;
                 txtDenYmd.Text = m_ShaOld.DEN_YMD;
-                txtSimeYmd.Text = m_ShaOld.SIME_YMD;
+                txtSimeYmd.Text = Com06.Com06_99toDD(m_ShaOld.SIME_YMD);
                 m_Tanto.TAN_CD = m_ShaOld.TAN_CD;
                 m_Tanto.TAN_RM = m_ShaOld.TAN_RM;
                 m_Tanto.BUKA_CD = m_ShaOld.BUKA_CD;
@@ -745,7 +745,7 @@ namespace MiteRio
             hd.TAN_CD = Strings.Trim(txtTanCd.Text);
             hd.BUKA_CD = m_Tanto.BUKA_CD ?? "";
             hd.JIGYOU_CD = m_Tanto.JIGYOU_CD ?? "";
-            hd.SIME_YMD = Strings.Trim(txtSimeYmd.Text);
+            hd.SIME_YMD = Com06.Com06_DDto99(txtSimeYmd.Text);
             hd.TEKI_CD = Strings.Trim(txtTekiCd.Text);
             hd.TEKI_NM1 = txtTekiNm1.Text;
             hd.TEKI_NM2 = txtTekiNm2.Text;

@@ -71,10 +71,10 @@ Namespace D31
                            Dim slips As DataTable = D31Screen.Slips()
                            Assert.Equal(1, slips.Rows.Count)
                            Assert.Contains("伝票No[" & CStr(slips.Rows(0)("DEN_NO")) & "]で登録しました。", s.Driver.AllMessages())
-                           ' the closing date of the month-end supplier
+                           ' the closing date of the month-end supplier, its last day stored as 99 (Com06_DDto99)
                            Dim denYmd As String = CStr(slips.Rows(0)("DEN_YMD"))
                            Dim d As Date = Date.ParseExact(denYmd, "yyyyMMdd", Nothing)
-                           Assert.Equal(New Date(d.Year, d.Month, Date.DaysInMonth(d.Year, d.Month)).ToString("yyyyMMdd"), CStr(slips.Rows(0)("SIME_YMD")))
+                           Assert.Equal(d.ToString("yyyyMM") & "99", CStr(slips.Rows(0)("SIME_YMD")))
                            Dim bd As DataTable = D31Screen.Lines(CInt(slips.Rows(0)("DATA_NO")))
                            Assert.Equal(1, bd.Rows.Count)
                            Assert.Equal(D31Screen.Hin, CStr(bd.Rows(0)("HIN_CD")))
