@@ -385,7 +385,7 @@ Public Class FRM_COM01_001
             Dim w As Integer = CInt(Math.Round((i + 1) * pitch)) - CInt(Math.Round(i * pitch)) - GAP
             If btns(i) Is Nothing OrElse lbls(i) Is Nothing Then Continue For
             Dim bh As Integer = Math.Max(btns(i).Height, intCaption)
-            Dim lh As Integer = Math.Max(lbls(i).Height, TextRenderer.MeasureText("F12", lbls(i).Font).Height)
+            Dim lh As Integer = KeyLabelHeight(lbls(i))
             Dim ly As Integer = Math.Min(btns(i).Top + bh + 1, pnlFoot.ClientSize.Height - lh)
             btns(i).SetBounds(x, btns(i).Top, w, Math.Min(bh, ly - 1 - btns(i).Top))
             lbls(i).SetBounds(x, ly, w, lh)
@@ -397,6 +397,11 @@ Public Class FRM_COM01_001
         Return TextRenderer.MeasureText(If(PI_Btn.Text = "", "更新", PI_Btn.Text), PI_Btn.Font).Height + 8
     End Function
 
+    ''' <summary>The height a key label needs for its line ("F12").</summary>
+    Private Shared Function KeyLabelHeight(ByVal PI_Lbl As Label) As Integer
+        Return Math.Max(PI_Lbl.Height, TextRenderer.MeasureText("F12", PI_Lbl.Font).Height)
+    End Function
+
     ''' <summary>
     ''' The band grows to a caption of several lines (LU42's "F5", "", "ﾄｯﾌﾟ"), and the window with it,
     ''' so that the work area keeps its height.
@@ -406,7 +411,7 @@ Public Class FRM_COM01_001
         Dim lbls() As Label = FuncLabels()
         Dim intNeed As Integer = 0
         For i As Integer = 0 To btns.Length - 1
-            intNeed = Math.Max(intNeed, btns(i).Top + CaptionHeight(btns(i)) + 1 + Math.Max(lbls(i).Height, TextRenderer.MeasureText("F12", lbls(i).Font).Height))
+            intNeed = Math.Max(intNeed, btns(i).Top + CaptionHeight(btns(i)) + 1 + KeyLabelHeight(lbls(i)))
         Next
         Dim intGrow As Integer = intNeed - pnlFoot.ClientSize.Height
         If intGrow <= 0 OrElse Me.WindowState <> FormWindowState.Normal Then Exit Sub
