@@ -874,24 +874,25 @@ namespace MiteRio
             DataSet ds = null;
             try {
                 PO_ErrMsg = "";
-                string kaiCd = SqlStr(FK01.gstrKaiCd);
+                // @p0 会社, @p1 データNo, @p2 / @p3 配達・返却の配返区分, @p4 削除のログ区分
                 var sb = new StringBuilder();
                 sb.AppendLine("SELECT SHL.* ");
                 sb.AppendLine(" ,ISNULL(HAIHEN_1.HAIHEN_NM, '') AS HAIT_KBN_NM, ISNULL(HAIHEN_2.HAIHEN_NM, '') AS HENK_KBN_NM ");
                 sb.AppendLine(" ,ISNULL(TI.TIKU_NM, '') AS TIKU_NM, ISNULL(TN.TAN_RM, '') AS TAN_RM, ISNULL(JG.JIGYOU_RM, '') AS JIGYOU_RM, ISNULL(TN2.TAN_RM, '') AS INPMAN_RM ");
                 sb.AppendLine("FROM DR31_SIR_HD_LOG AS SHL ");
-                sb.AppendLine(" LEFT JOIN M37_HAIHEN AS HAIHEN_1 ON HAIHEN_1.HAIHEN_FL = " + (int)FKDef.genmHaihenFl.SirHaitatu + " AND HAIHEN_1.HAIHEN_CD = SHL.HAIT_KBN AND HAIHEN_1.KAISYA_CD = '" + kaiCd + "' ");
-                sb.AppendLine(" LEFT JOIN M37_HAIHEN AS HAIHEN_2 ON HAIHEN_2.HAIHEN_FL = " + (int)FKDef.genmHaihenFl.SirHenkyaku + " AND HAIHEN_2.HAIHEN_CD = SHL.HENK_KBN AND HAIHEN_2.KAISYA_CD = '" + kaiCd + "' ");
-                sb.AppendLine(" LEFT JOIN M27_TIKU AS TI ON TI.TIKU_CD = SHL.TIKU_CD AND TI.KAISYA_CD = '" + kaiCd + "' ");
-                sb.AppendLine(" LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = SHL.TAN_CD AND TN.KAISYA_CD = '" + kaiCd + "' ");
-                sb.AppendLine(" LEFT JOIN M20_JIGYOUSYO AS JG ON JG.JIGYOU_CD = SHL.JIGYOU_CD AND JG.KAISYA_CD = '" + kaiCd + "' ");
-                sb.AppendLine(" LEFT JOIN M29_TANTO AS TN2 ON TN2.TAN_CD = SHL.INPMAN AND TN2.KAISYA_CD = '" + kaiCd + "' ");
-                sb.AppendLine("WHERE SHL.DATA_NO = " + PI_DataNo + " AND ");
-                if (PI_DelOnly) sb.AppendLine(" SHL.LOG_FL = " + (int)FKDef.genmLogKbn.Delete + " AND ");
-                sb.AppendLine(" SHL.KAISYA_CD = '" + kaiCd + "' ");
+                sb.AppendLine(" LEFT JOIN M37_HAIHEN AS HAIHEN_1 ON HAIHEN_1.HAIHEN_FL = @p2 AND HAIHEN_1.HAIHEN_CD = SHL.HAIT_KBN AND HAIHEN_1.KAISYA_CD = @p0 ");
+                sb.AppendLine(" LEFT JOIN M37_HAIHEN AS HAIHEN_2 ON HAIHEN_2.HAIHEN_FL = @p3 AND HAIHEN_2.HAIHEN_CD = SHL.HENK_KBN AND HAIHEN_2.KAISYA_CD = @p0 ");
+                sb.AppendLine(" LEFT JOIN M27_TIKU AS TI ON TI.TIKU_CD = SHL.TIKU_CD AND TI.KAISYA_CD = @p0 ");
+                sb.AppendLine(" LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = SHL.TAN_CD AND TN.KAISYA_CD = @p0 ");
+                sb.AppendLine(" LEFT JOIN M20_JIGYOUSYO AS JG ON JG.JIGYOU_CD = SHL.JIGYOU_CD AND JG.KAISYA_CD = @p0 ");
+                sb.AppendLine(" LEFT JOIN M29_TANTO AS TN2 ON TN2.TAN_CD = SHL.INPMAN AND TN2.KAISYA_CD = @p0 ");
+                sb.AppendLine("WHERE SHL.DATA_NO = @p1 AND ");
+                if (PI_DelOnly) sb.AppendLine(" SHL.LOG_FL = @p4 AND ");
+                sb.AppendLine(" SHL.KAISYA_CD = @p0 ");
                 sb.AppendLine("ORDER BY SHL.MNT_YMD ");
                 ds = new DataSet();
-                Com01Def.Com01Err ret = FK01.gcnnMain.ExecuteAdapter(sb.ToString(), ref ds, "");
+                Com01Def.Com01Err ret = FK01.gcnnMain.ExecuteAdapter(sb.ToString(), ref ds, "", FK01.gstrKaiCd, PI_DataNo,
+                    (int)FKDef.genmHaihenFl.SirHaitatu, (int)FKDef.genmHaihenFl.SirHenkyaku, (int)FKDef.genmLogKbn.Delete);
                 if (ret == Com01Def.Com01Err.Inv) return 15;
                 if (ret != Com01Def.Com01Err.Ok) { PO_ErrMsg = "仕入履歴データヘッダの読み込みに失敗しました。"; return -255; }
                 typHd wkHd = default(typHd);
