@@ -223,12 +223,12 @@ Public Module SpdComm
         Return ToDecimal(PI_Sheet.Cells(PI_Row, PI_Col).Value)
     End Function
 
-    ''' <summary>セルの日付を "yyyy/MM/dd" で（空・日付でないものは ""）</summary>
+    ''' <summary>セルの日付を "yyyyMMdd" で（空・日付でないものは ""）: the form that its callers store and compare with Ctl_GcColorDate.Text</summary>
     Public Function GetCellValue_Date(ByRef PI_Sheet As SheetView, ByVal PI_Row As Integer, ByVal PI_Col As Integer) As String
         Dim v As Object = PI_Sheet.Cells(PI_Row, PI_Col).Value
         Dim d As DateTime
-        If TypeOf v Is DateTime Then Return DirectCast(v, DateTime).ToString("yyyy/MM/dd", Globalization.CultureInfo.InvariantCulture)
-        If v IsNot Nothing AndAlso TryReadDate(Convert.ToString(v), d) Then Return d.ToString("yyyy/MM/dd", Globalization.CultureInfo.InvariantCulture)
+        If TypeOf v Is DateTime Then Return DirectCast(v, DateTime).ToString("yyyyMMdd", Globalization.CultureInfo.InvariantCulture)
+        If v IsNot Nothing AndAlso TryReadDate(Convert.ToString(v), d) Then Return d.ToString("yyyyMMdd", Globalization.CultureInfo.InvariantCulture)
         Return ""
     End Function
 

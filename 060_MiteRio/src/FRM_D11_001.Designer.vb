@@ -2464,7 +2464,7 @@ Partial Class FRM_D11_001
         Me.spd1_Main.Columns.Get(6).Label = "単位"
         Me.spd1_Main.Columns.Get(6).Width = 55.0!
         Me.spd1_Main.Columns.Get(7).Label = " "
-        Me.spd1_Main.Columns.Get(7).Width = 10.0!
+        Me.spd1_Main.Columns.Get(7).Width = 100.0!
         Me.spd1_Main.Columns.Get(8).Label = "売上単価"
         Me.spd1_Main.Columns.Get(8).Width = 100.0!
         Me.spd1_Main.Columns.Get(9).Label = "売上金額"

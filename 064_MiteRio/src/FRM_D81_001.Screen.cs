@@ -781,8 +781,8 @@ namespace MiteRio
                 bd.KIN = SpdComm.GetCellValue_Decimal(ref s, r, 8);
                 bd.KAZEI_CD = SpdComm.GetCellValue_String(ref s, r, 15);
                 bd.TEG_NO = SpdComm.GetCellValue_String(ref s, r, 4);
-                bd.FUR_YMD = Strings.Replace(SpdComm.GetCellValue_Date(ref s, r, 5), "/", "");
-                bd.TEG_YMD = Strings.Replace(SpdComm.GetCellValue_Date(ref s, r, 6), "/", "");
+                bd.FUR_YMD = SpdComm.GetCellValue_Date(ref s, r, 5);
+                bd.TEG_YMD = SpdComm.GetCellValue_Date(ref s, r, 6);
                 bd.KOZA_CD = SpdComm.GetCellValue_String(ref s, r, 16);
                 bd.BIKOU = SpdComm.GetCellValue_String(ref s, r, 10);
                 bd.TOKSK_CD = SpdComm.GetCellValue_String(ref s, r, 17);

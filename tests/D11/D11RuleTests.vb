@@ -61,6 +61,32 @@ Namespace D11
             s.TypeInCell(1D)
         End Sub
 
+        ''' <summary>A rental line (R0002) whose 明細終了日 is PI_End.</summary>
+        Private Shared Sub RentalLine(ByVal s As D11Screen, ByVal PI_End As Date)
+            s.GoCell(0, "HIN_CD")
+            s.TypeInCell("R0002")
+            s.GoCell(0, "SUR")
+            s.TypeInCell(1D)
+            s.GoCell(0, "MEI_END_YMD")
+            s.TypeInCell(PI_End.ToString("yyyyMMdd"))
+        End Sub
+
+        <Fact>
+        Public Sub LineEndDate_BeforeTheDeliveryDate_IsRefused_AfterItSaves()
+            SaveRefused(D11Data.Toksk, Sub(s) RentalLine(s, Today.AddDays(-1)), "明細返却日には納品日以降の日付を入力して下さい。")
+            Ui.Run(Sub()
+                       D11Data.Seed()
+                       Using s As New D11Screen
+                           s.Enter("txtTokskCd", D11Data.Toksk)
+                           RentalLine(s, Today.AddDays(5))
+                           s.Driver.When(Of FRM_FK23)(Sub(f) f.Close())
+                           s.Key(Keys.F5)
+                           s.Driver.Check()
+                           Assert.Equal(1, D11Data.Slips().Rows.Count)
+                       End Using
+                   End Sub)
+        End Sub
+
         <Fact>
         Public Sub NoLines_IsRefused()
             SaveRefused(D11Data.Toksk, Sub(s)

@@ -202,8 +202,8 @@ Namespace D81
                            ' 手形: the account stays, the bill is dated the slip's day, due 90 days later
                            SetCell(frm, 0, 2, "314")
                            Assert.Equal("手形", Sheet(frm).Cells(0, 2).Text)
-                           Assert.Equal(denYmd.ToString("yyyy/MM/dd"), SpdComm.GetCellValue_Date(Sheet(frm), 0, 5))
-                           Assert.Equal(denYmd.AddDays(90).ToString("yyyy/MM/dd"), SpdComm.GetCellValue_Date(Sheet(frm), 0, 6))
+                           Assert.Equal(denYmd.ToString("yyyyMMdd"), SpdComm.GetCellValue_Date(Sheet(frm), 0, 5))
+                           Assert.Equal(denYmd.AddDays(90).ToString("yyyyMMdd"), SpdComm.GetCellValue_Date(Sheet(frm), 0, 6))
                            SetCell(frm, 0, 8, 30000D)
                            Assert.Equal(2, Sheet(frm).RowCount)
                            ' 相殺: no account, the supplier's offset customer
@@ -255,8 +255,8 @@ Namespace D81
                            Assert.Equal("D81S01", Ctl(frm, "txtSirskCd").Text)
                            Assert.Equal(3, Sheet(frm).RowCount)
                            Assert.Equal("手形", Sheet(frm).Cells(1, 2).Text)
-                           Assert.Equal(Date.Today.ToString("yyyy/MM/dd"), SpdComm.GetCellValue_Date(Sheet(frm), 1, 5))
-                           Assert.Equal(Date.Today.AddDays(90).ToString("yyyy/MM/dd"), SpdComm.GetCellValue_Date(Sheet(frm), 1, 6))
+                           Assert.Equal(Date.Today.ToString("yyyyMMdd"), SpdComm.GetCellValue_Date(Sheet(frm), 1, 5))
+                           Assert.Equal(Date.Today.AddDays(90).ToString("yyyyMMdd"), SpdComm.GetCellValue_Date(Sheet(frm), 1, 6))
                            Assert.Equal("15,000", Ctl(frm, "lblTotalKin").Text)
                            SetCell(frm, 0, 8, 12000D)
                            Ui.PressKey(frm, Keys.F5)
