@@ -551,7 +551,7 @@ namespace MiteRio
         // The start's request: a sale's simultaneous purchase ("売上同時仕入 <売上データNo> <仕入先>"),
         // its relay of purchase orders ("売上同時発注リレー仕入 <売上データNo> <仕入先> <発注データNo>..."),
         // one slip to change or delete and close ("即時限定修正/即時限定削除 <データNo>", the lists'
-        // "即時修正 <伝票No>"); else new-slip key entry.
+        // "即時修正 <データNo>"); else new-slip key entry.
         private void StartByArgs()
         {
             string strErrMsg = "";
@@ -567,16 +567,8 @@ namespace MiteRio
             {
                 MyMode mode = req == "即時限定削除" ? MyMode.QuickDeleteWithAutoUnload : (req == "即時修正" ? MyMode.Edit_2 : MyMode.QuickEditWithAutoUnload);
                 m_clsSir.m_Joken.Initialize();
-                if (req == "即時修正")
-                {
-                    m_clsSir.m_Joken.DenNo_Fr = Arg(1);
-                    m_clsSir.m_Joken.DenNo_To = Arg(1);
-                }
-                else
-                {
-                    m_clsSir.m_Joken.DataNo_Fr = (int)Conversion.Val(Arg(1));
-                    m_clsSir.m_Joken.DataNo_To = m_clsSir.m_Joken.DataNo_Fr;
-                }
+                m_clsSir.m_Joken.DataNo_Fr = (int)Conversion.Val(Arg(1));
+                m_clsSir.m_Joken.DataNo_To = m_clsSir.m_Joken.DataNo_Fr;
                 SubModeEdit_1(mode == MyMode.QuickDeleteWithAutoUnload ? MyMode.Delete_1 : MyMode.Edit_1);
                 if (ReadDenpyo(mode, ref strErrMsg) != 0)
                 {

@@ -1,7 +1,7 @@
 // The start of D31 (仕入入力), as the menu starts it (FkHb_D31.exe "KaiCd InpMan Tanmatu TanmatuName")
 // and as the other programs start it with a request after the caller's window handle: D11's
 // simultaneous purchase ("... <hwnd> 売上同時仕入 <売上データNo> <仕入先>", "... 売上同時発注リレー仕入 ..."),
-// "即時限定修正 / 即時限定削除 <データNo>", the lists' "... 0 即時修正 <伝票No>". The pattern of the
+// "即時限定修正 / 即時限定削除 <データNo>", the lists' "... 0 即時修正 <データNo>". The pattern of the
 // other programs' Main (one copy per folder, FK01_Initialize, operation log); g_Settei is the slip
 // setting that the save reads (the slip number is announced).
 using System;

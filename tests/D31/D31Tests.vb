@@ -248,6 +248,18 @@ Namespace D31
                    End Sub)
         End Sub
 
+        ''' <summary>The lists (LS05, LZ12, LG02, LU51, LU54) send the slip's data No: the seed's 5301 has data No 53001.</summary>
+        <Fact>
+        Public Sub QuickEdit_FromAListsCommandLine_OpensTheSlipOfTheDataNo()
+            Ui.Run(Sub()
+                       Using s As New D31Screen("0", "即時修正", "53001")
+                           Assert.True(s.Mode = "Edit_2", s.Mode & " " & s.Driver.AllMessages())
+                           Assert.Equal("5301", s.Ctl(Of Control)("txtDenNo").Text)
+                           Assert.Equal("R0001", CStr(s.Cell(0, D31Screen.F_HIN)))
+                       End Using
+                   End Sub)
+        End Sub
+
         <Fact>
         Public Sub ImmediateArrivalSlip_AskedAfterTheSave_NoStartsNothing()
             Ui.Run(Sub()
