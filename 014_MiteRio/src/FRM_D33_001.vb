@@ -200,8 +200,7 @@ Public Class FRM_D33_001
         Dim sheet As SheetView = spd1_Main
         For i As Integer = 0 To Math.Min(g_SirBd.Count, spd1_Main.RowCount) - 1
             Dim bd As gtypBd = g_SirBd(i)
-            Dim ymd As String = SpdComm.GetCellValue_Date(sheet, i, colId.KON_HENK_YMD)
-            bd.KON_HENK_YMD = ymd.Replace("/", "")
+            bd.KON_HENK_YMD = SpdComm.GetCellValue_Date(sheet, i, colId.KON_HENK_YMD)
             bd.KON_HENK_SUR = SpdComm.GetCellValue_Decimal(sheet, i, colId.KON_HENK_SUR)
             g_SirBd(i) = bd
         Next

@@ -384,7 +384,7 @@ Partial Public Class ReturnInputForm
                     udtBd = g_UriBd(iBd)
 
                     udtBd.HENK_ZAN_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, iRow, .Fld(7).Retu)
-                    udtBd.KON_HENK_YMD = SpdComm.GetCellValue_Date(spd1_Main, iRow, .Fld(8).Retu).Replace("/", "")
+                    udtBd.KON_HENK_YMD = SpdComm.GetCellValue_Date(spd1_Main, iRow, .Fld(8).Retu)
                     udtBd.KON_HENK_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, iRow, .Fld(9).Retu)
                     udtBd.KON_TUISEKI_CD = SpdComm.GetCellValue_String(spd1_Main, iRow, .Fld(10).Retu)
 
