@@ -36,7 +36,7 @@ namespace MiteRio
             txtDenYmdTo.SetBounds(txtDenYmdFr.Right + 20, txtDenYmdFr.Top, 120, 24);
             Controls.Add(txtDenYmdTo);
             AddRow("転記方法", cboTenkiKbn, ref y, "伝票単位", "日単位", "得意先単位", "合計");
-            AddRow("摘要", cboTekiyou, ref y, "摘要名", "データNo", "得意先コード", "得意先名");
+            AddRow("摘要", cboTekiyou, ref y, "摘要名", "データNo");
             btnF5.Text = "実行(F5)";
             btnF5.SetBounds(460, 12, 120, 30);
             btnF5.Click += btnF5_Click;

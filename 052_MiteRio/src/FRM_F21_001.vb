@@ -28,7 +28,7 @@ Public Class FRM_F21_001
         txtDenYmdTo.SetBounds(txtDenYmdFr.Right + 20, txtDenYmdFr.Top, 120, 24)
         Me.Controls.Add(txtDenYmdTo)
         AddRow("転記方法", cboTenkiKbn, y, "伝票単位", "日単位", "得意先単位", "合計")
-        AddRow("摘要", cboTekiyou, y, "摘要名", "データNo", "得意先コード", "得意先名")
+        AddRow("摘要", cboTekiyou, y, "摘要名", "データNo")
         btnF5.SetBounds(460, 12, 120, 30)
         btnF12.SetBounds(460, 48, 120, 30)
         lblMsg.SetBounds(12, y, 960, 24)
