@@ -113,6 +113,42 @@ Namespace F21
         End Sub
 
         <Fact>
+        Public Sub Make_NovemberToDecember_JournalsThePurchasesAndPayments()
+            Dim msg As String = ""
+            Make("20261101", "20261231", msg)
+            ' the booked purchases 18201 (6,000) and 53001..53003 (30,000 + 300,000 + 240,000, their tax on the lines),
+            ' on 仕入高 against 買掛金; the payment 8101 (振込 30,000, 現金 10,000) against 普通預金 / 現金
+            Dim parts As New List(Of String)
+            For Each r As DataRow In TestEnv.Query("SELECT DATA_NO, DENKU_CD, KARI_KMK, KASI_KMK, KIN, ZEI FROM WF21_SIWAKE_SIR ORDER BY DATA_NO").Rows
+                parts.Add(String.Join("/", r("DATA_NO"), r("DENKU_CD"), r("KARI_KMK"), r("KASI_KMK"), CDec(r("KIN")).ToString("0"), CDec(r("ZEI")).ToString("0")))
+            Next
+            For Each r As DataRow In TestEnv.Query("SELECT DATA_NO, DENKU_CD, KARI_KMK, KASI_KMK, KIN FROM WF21_SIWAKE_SHA ORDER BY MEI_SEQ").Rows
+                parts.Add(String.Join("/", r("DATA_NO"), r("DENKU_CD"), r("KARI_KMK"), r("KASI_KMK"), CDec(r("KIN")).ToString("0")))
+            Next
+            Assert.Equal("18201/110/仕入高/買掛金/6000/0 53001/110/仕入高/買掛金/30000/3000 53002/110/仕入高/買掛金/300000/30000 " &
+                         "53003/110/仕入高/買掛金/240000/24000 8101/310/買掛金/普通預金/30000 8101/312/買掛金/現金/10000", String.Join(" ", parts))
+            Assert.Contains("仕入 4 件、支払 2 件", msg)
+        End Sub
+
+        <Fact>
+        Public Sub Make_EachTekiyouChoiceOffered_FillsTheText()
+            Dim n As Integer
+            Ui.Run(Sub()
+                       Using frm As New FRM_F21_001()
+                           n = Ui.Find(Of ComboBox)(frm, "cboTekiyou").Items.Count
+                       End Using
+                   End Sub)
+            Dim msg As String = ""
+            Dim texts As New List(Of String)
+            For i As Integer = 0 To n - 1
+                Dim r As String = Make("20261001", "20261031", msg, PI_Tekiyou:=i)
+                texts.Add(r.Substring(r.LastIndexOf("/") + 1))
+            Next
+            ' 摘要名, データNo: the only choices that the journal fills
+            Assert.Equal("テスト商店 | T1001 テスト商店 24001(24001)", String.Join(" | ", texts))
+        End Sub
+
+        <Fact>
         Public Sub Make_NothingToExport_SaysSo()
             Dim msg As String = ""
             Assert.Equal("", Make("20250101", "20250131", msg))
