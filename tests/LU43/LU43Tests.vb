@@ -114,8 +114,6 @@ Namespace LU43
         <Fact>
         Public Sub Print_Hin_Period2QuantitiesLandInTheirOwnColumns()
             ' A slip of period 2: A0001 sells 7 (510) and takes 3 back (511), A0002 sells 4.
-            ' 511 is a kind of the code's second bucket that the seed does not hold: it moves stock as 510 does.
-            TestEnv.Exec("INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, SIYO_KBN, ZAIK_FUGO) VALUES (@p0, '511', N'返品', '5', 1, -1)", TestEnv.KaiCd)
             TestEnv.Exec("INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, TOKSK_CD, TAN_CD, JIGYOU_CD, KEIJO_FL) VALUES (@p0, 43001, 43001, '20300415', 'LU8301', '9999', '01', 1)", TestEnv.KaiCd)
             TestEnv.Exec("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_SYU_CD, SUR) VALUES (@p0, 43001, 1, 1, '510', 'A0001', '001', 7), (@p0, 43001, 2, 2, '511', 'A0001', '001', 3), (@p0, 43001, 3, 3, '510', 'A0002', '001', 4)", TestEnv.KaiCd)
             Try
@@ -131,7 +129,6 @@ Namespace LU43
             Finally
                 TestEnv.Exec("DELETE FROM D12_URI_BD WHERE KAISYA_CD = @p0 AND DATA_NO = 43001", TestEnv.KaiCd)
                 TestEnv.Exec("DELETE FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND DATA_NO = 43001", TestEnv.KaiCd)
-                TestEnv.Exec("DELETE FROM C06_DENKU WHERE KAISYA_CD = @p0 AND DENKU_CD = '511'", TestEnv.KaiCd)
             End Try
         End Sub
 
