@@ -1537,8 +1537,8 @@ Public Class FRM_M62_001
 
                             ' The abbreviation is filled from the name only when the name is
                             ' non-blank and the abbreviation cell is empty. An abbreviation the
-                            ' user already typed is never overwritten. The cell receives the whole
-                            ' name text.
+                            ' user already typed is never overwritten. The cell receives the name
+                            ' as the 略名 box holds it (cut to its MaxLength).
                             Me.txtItiranRm.Text = Trim$(m_curEditor.Text)
                             .Cells(m_curRow, m_rmCol).Text = txtItiranRm.Text
                         End If

@@ -30,6 +30,22 @@ namespace GrapeCity.Win.Editors
             set { base.HighlightText = value ? GrapeCity.Win.Editors.HighlightText.All : GrapeCity.Win.Editors.HighlightText.None; }
         }
 
+        /// <summary>
+        /// The control holds at most MaxLength characters or bytes (MaxLengthUnit): text set by code is
+        /// cut to fit, as what the user types is.
+        /// </summary>
+        public override string Text
+        {
+            get { return base.Text; }
+            set
+            {
+                string s = value ?? "";
+                while (MaxLength > 0 && s.Length > 0 && (MaxLengthUnit == LengthUnit.Byte ? ByteCount(s) : s.Length) > MaxLength)
+                    s = s.Substring(0, s.Length - 1);
+                base.Text = s;
+            }
+        }
+
         public AllowSpace AllowSpace { get; set; } = AllowSpace.NotSet;
         public EllipsisMode Ellipsis { get; set; } = EllipsisMode.None;
         public int MaxLineCount { get; set; }

@@ -129,6 +129,21 @@ Namespace M62
         End Sub
 
         <Fact>
+        Public Sub F5_AnEmptyAbbreviationTakesTheNameAsItsBoxHoldsIt()
+            Ui.Run(Sub()
+                       Using s As New Screen
+                           Dim r As Integer = s.Sheet.RowCount - 1
+                           s.Type(r, FRM_M62_001.enmCol.Cd, "901")
+                           s.Type(r, FRM_M62_001.enmCol.Nm, "SHOMO")
+                           s.Key(Keys.F5)
+                           Assert.Equal("", s.Driver.AllMessages())
+                           ' 略名 holds 4 characters: the name comes in cut to them.
+                           Assert.Equal("SHOM", CStr(Saved().Rows(0)("HIN_SYU_RM")))
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub F6_AsksThenReadsTheListAgain()
             Ui.Run(Sub()
                        Using s As New Screen
