@@ -66,6 +66,8 @@ Public Class FRM_LU01_001
         grdList.ReadOnly = True
         grdList.AllowUserToAddRows = False
         grdList.RowHeadersVisible = False
+        ' Values show as .NET Framework's ToString gives them (Mono's grid writes a Double round-trip: 0.30000000000000004).
+        grdList.DefaultCellStyle.Format = "G"
         pnl1.Controls.Add(grdList)
         pnl1.Controls.Add(top)
         SetSortCombo(cboKey1, cboKey2, cboKey3)

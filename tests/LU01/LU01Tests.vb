@@ -32,6 +32,8 @@ Namespace LU01
             TestEnv.Exec("DELETE FROM C15_UNYO WHERE KAISYA_CD = @p0 AND PG_ID = 'LU01'", TestEnv.KaiCd)
             TestEnv.Exec("DELETE FROM WLU01_URI_HENK WHERE KAISYA_CD = @p0", TestEnv.KaiCd)
             TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TLU01'", TestEnv.KaiCd)
+            TestEnv.Exec("DELETE FROM D12_URI_BD WHERE KAISYA_CD = @p0 AND DATA_NO = 1199", TestEnv.KaiCd)
+            TestEnv.Exec("DELETE FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND DATA_NO = 1199", TestEnv.KaiCd)
         End Sub
 
         ''' <summary>Opens the screen, runs PI_Body on it with the modal driver, returns the messages.</summary>
@@ -117,6 +119,26 @@ Namespace LU01
             Assert.Equal(CDec(grand("TARGET_KIN")), kei.Sum(Function(r) CDec(r("TARGET_KIN"))))
             Assert.True(dt.Columns.Contains("ARARI_RITU"))
             Assert.False(dt.Columns.Contains("TARGET_ZEI"))
+        End Sub
+
+        <Fact>
+        Public Sub Gokei_AFractionalQuantityShowsAsSummed()
+            ' Slip 1103 copied as 1199 with R0003 sold as 0.1 and 0.2 (FLOAT: their sum is 0.30000000000000004).
+            TestEnv.Exec("INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, SETL_YMD, MON_SIMYMD, DEN_YMD, START_YMD, HAIT_YMD, END_YMD, DEN_NO, SEQSK_CD, TOKSK_CD, TOKSK_NM1, TOKSK_NM2, JIGYOU_CD, TAN_CD, INPMAN, SIME_YMD, GENKAKE_FL, BUKA_CD, HAIT_KBN, HENK_KBN) " &
+                         "SELECT KAISYA_CD, 1199, SETL_YMD, MON_SIMYMD, DEN_YMD, START_YMD, HAIT_YMD, END_YMD, 1199, SEQSK_CD, TOKSK_CD, TOKSK_NM1, TOKSK_NM2, JIGYOU_CD, TAN_CD, INPMAN, SIME_YMD, GENKAKE_FL, BUKA_CD, HAIT_KBN, HENK_KBN FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND DATA_NO = 1103", TestEnv.KaiCd)
+            For Each q As Double In {0.1, 0.2}
+                TestEnv.Exec("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, SOUKO_CD, HIN_CD, HIN_NM1, HIN_SYU_CD, KAZEI_CD, ZEIRIT, SUR, TANI_NM, TANKA, KIN, ZEIOFF, ZEI, IKKATUZEI, BIKOU, INPMAN) " &
+                             "SELECT KAISYA_CD, 1199, @p1, @p1, DENKU_CD, SOUKO_CD, 'R0003', HIN_NM1, HIN_SYU_CD, KAZEI_CD, ZEIRIT, @p2, TANI_NM, TANKA, KIN, ZEIOFF, ZEI, IKKATUZEI, BIKOU, INPMAN FROM D12_URI_BD WHERE KAISYA_CD = @p0 AND DATA_NO = 1103",
+                             TestEnv.KaiCd, If(q < 0.15, 1, 2), q)
+            Next
+            Dim shown As String = ""
+            OnScreen(Sub(f)
+                         Preset(f, "売上合計表")
+                         Ui.PressKey(f, Keys.F5)
+                         Dim grd As DataGridView = Ui.Find(Of DataGridView)(f, "grdList")
+                         shown = grd.Rows.Cast(Of DataGridViewRow)().Where(Function(r) CStr(r.Cells("KEY1_CD").Value) = "T1001" AndAlso CStr(r.Cells("KEY2_CD").Value) = "R0003").Single().Cells("SUR").FormattedValue.ToString()
+                     End Sub)
+            Assert.Equal("0.3", shown)
         End Sub
 
         <Fact>
