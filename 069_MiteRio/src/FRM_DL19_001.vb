@@ -37,8 +37,8 @@ Public Class FRM_DL19_001
             pnl.Controls.Add(c)
         Next
         For i As Integer = 0 To m_options.Length - 1
-            Dim chk As New CheckBox With {.Name = m_options(i)(0), .Text = m_options(i)(1), .Width = 180}
-            chk.Location = New Point(8 + (i Mod 5) * 184, 36 + (i \ 5) * 26)
+            Dim chk As New CheckBox With {.Name = m_options(i)(0), .Text = m_options(i)(1), .Width = 150}
+            chk.Location = New Point(8 + (i Mod 5) * 154, 36 + (i \ 5) * 26)
             m_chk.Add(chk.Name, chk)
             pnl.Controls.Add(chk)
         Next

@@ -87,6 +87,17 @@ Namespace DL19
         End Sub
 
         <Fact>
+        Public Sub Options_AllLieInsideTheWindow()
+            Dim outside As New List(Of String)
+            OnScreen(Sub(frm)
+                         For Each chk As CheckBox In Ui.Find(Of TextBox)(frm, "txtSeqskCd").Parent.Controls.OfType(Of CheckBox)()
+                             If frm.RectangleToClient(chk.RectangleToScreen(chk.ClientRectangle)).Right > frm.ClientSize.Width Then outside.Add(chk.Text)
+                         Next
+                     End Sub)
+            Assert.Empty(outside)
+        End Sub
+
+        <Fact>
         Public Sub Issue_WithoutACustomer_OrOnlyWebReportCustomers_IssuesNothing()
             Dim msgs As String = OnScreen(Sub(frm)
                                               Issue(frm, " ")
