@@ -46,18 +46,39 @@ Namespace LG01
                            Assert.Equal("返済|売No.910002|LG0001|LG試験建設|2026/12/02|2026/12/05|本社倉庫", s.Cells(0, 1, 7))
                            Assert.Equal("受残|受No.910001|LG0001|LG試験建設|2026/12/03|2026/12/10|本社倉庫", s.Cells(1, 1, 7))
                            ' Days 12/01..12/07 from column 8: lent, returned on 12/05, ordered from 12/03.
-                           Assert.Equal("|1.00|1.00|1.00|1.00||", s.Cells(0, 8, 7))
-                           Assert.Equal("||2.00|2.00|2.00|2.00|2.00", s.Cells(1, 8, 7))
+                           Assert.Equal("|1|1|1|1||", s.Cells(0, 8, 7))
+                           Assert.Equal("||2|2|2|2|2", s.Cells(1, 8, 7))
                            Assert.Equal("貸出", s.Cells(2, 4, 1))
-                           Assert.Equal("|1.00|3.00|3.00|3.00|2.00|2.00", s.Cells(2, 8, 7))
-                           Assert.Equal("(開始数 5.00)|予定在庫", s.Cells(6, 3, 2))
-                           Assert.Equal("5.00|4.00|2.00|2.00|2.00|3.00|3.00", s.Cells(6, 8, 7))
+                           Assert.Equal("|1|3|3|3|2|2", s.Cells(2, 8, 7))
+                           Assert.Equal("(開始数 5)|予定在庫", s.Cells(6, 3, 2))
+                           Assert.Equal("5|4|2|2|2|3|3", s.Cells(6, 8, 7))
 
                            ' Without the return dates ahead, the order line stays lent to the period's end.
                            s.Ctl(Of CheckBox)("chkHenYmd").Checked = False
                            s.Search("2026/12/01", "radKikan1Month")
                            Assert.Equal(8 + 31, s.Sheet.ColumnCount)
-                           Assert.Equal("2.00", s.Sheet.Cells(1, 8 + 30).Text.Trim())
+                           Assert.Equal("2", s.Sheet.Cells(1, 8 + 30).Text.Trim())
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub Search_DayCellsShowTheirQuantitiesWhole()
+            ' R0002 of db/data.sql over December (13 lent on some days): every day cell's text fits its column.
+            Ui.Run(Sub()
+                       Using s As New LG01Screen
+                           s.Search("2026/12/01", "radKikan1Month", PI_HinCd:="R0002")
+                           Dim spd As FarPoint.Win.Spread.FpSpread = s.Ctl(Of FarPoint.Win.Spread.FpSpread)("spdMain")
+                           Dim texts As New List(Of String), cut As New List(Of String)
+                           For r As Integer = 0 To s.Sheet.RowCount - 1
+                               For c As Integer = 8 To s.Sheet.ColumnCount - 1
+                                   Dim t As String = s.Sheet.Cells(r, c).Text
+                                   texts.Add(t)
+                                   If TextRenderer.MeasureText(t, If(s.Sheet.Cells(r, c).Font, spd.Font), System.Drawing.Size.Empty, TextFormatFlags.NoPadding).Width >= s.Sheet.Columns(c).Width Then cut.Add(t)
+                               Next
+                           Next
+                           Assert.Contains("13", texts)
+                           Assert.Empty(cut)
                        End Using
                    End Sub)
         End Sub

@@ -41,10 +41,10 @@ Namespace LG04
                            ' and (second row) the expected stock of each day 12/01..12/07.
                            Assert.Equal(6, s.Sheet.RowCount)
                            Assert.Equal("LG001|LG試験ドリル|充電式", s.Cells(RowLG001, 2, 3))
-                           Assert.Equal("5.00|0.00|1.00|3.00|3.00|3.00|2.00|2.00", s.Cells(RowLG001, 6, 8))
-                           Assert.Equal("5.00|4.00|2.00|2.00|2.00|3.00|3.00", s.Cells(RowLG001 + 1, 7, 7))
+                           Assert.Equal("5|0|1|3|3|3|2|2", s.Cells(RowLG001, 6, 8))
+                           Assert.Equal("5|4|2|2|2|3|3", s.Cells(RowLG001 + 1, 7, 7))
                            ' On loan 12/01..12/15: the stock of LG002 is 3 - 1 every day.
-                           Assert.Equal("2.00|2.00|2.00|2.00|2.00|2.00|2.00", s.Cells(RowLG001 + 3, 7, 7))
+                           Assert.Equal("2|2|2|2|2|2|2", s.Cells(RowLG001 + 3, 7, 7))
 
                            ' Without the order balance and the return dates ahead, and for one product.
                            s.Ctl(Of CheckBox)("chkHtuData").Checked = False
@@ -52,6 +52,31 @@ Namespace LG04
                            s.Search("2026/12/01")
                            Assert.Equal(2, s.Sheet.RowCount)
                            Assert.Equal("LG001", s.Cells(0, 2, 1))
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub Search_DayCellsShowTheirQuantitiesWhole()
+            ' R0001 of db/data.sql from 12/01 (-12 expected on some days): every day cell's text fits its column.
+            Ui.Run(Sub()
+                       Using s As New LG04Screen
+                           s.Ctl(Of Control)("txtHinCd").Text = "R0001"
+                           s.Ctl(Of RadioButton)("radKikan1Week").Checked = True
+                           s.Ctl(Of Control)("txtKikanFr").Text = "2026/12/01"
+                           s.Ctl(Of Button)("btnSearch").PerformClick()
+                           Ui.PumpFor(100)
+                           Dim spd As FarPoint.Win.Spread.FpSpread = s.Ctl(Of FarPoint.Win.Spread.FpSpread)("spdMain")
+                           Dim texts As New List(Of String), cut As New List(Of String)
+                           For r As Integer = 0 To s.Sheet.RowCount - 1
+                               For c As Integer = 7 To s.Sheet.ColumnCount - 1
+                                   Dim t As String = s.Sheet.Cells(r, c).Text
+                                   texts.Add(t)
+                                   If TextRenderer.MeasureText(t, If(s.Sheet.Cells(r, c).Font, spd.Font), System.Drawing.Size.Empty, TextFormatFlags.NoPadding).Width >= s.Sheet.Columns(c).Width Then cut.Add(t)
+                               Next
+                           Next
+                           Assert.Contains("-12", texts)
+                           Assert.Empty(cut)
                        End Using
                    End Sub)
         End Sub
@@ -136,10 +161,10 @@ Namespace LG04
                                Assert.Equal("期間：2026/12/01～2026/12/08", CStr(ws.Cells("B2").Value))
                                Assert.Equal("LG001", CStr(ws.Cells("B9").Value))
                                Assert.Equal("LG試験ドリル", CStr(ws.Cells("C9").Value))
-                               Assert.Equal("5.00", CStr(ws.Cells("F9").Value))
+                               Assert.Equal("5", CStr(ws.Cells("F9").Value))
                                ' 12/02: 1 lent, 4 expected in stock.
-                               Assert.Equal("1.00", CStr(ws.Cells("H9").Value))
-                               Assert.Equal("4.00", CStr(ws.Cells("H10").Value))
+                               Assert.Equal("1", CStr(ws.Cells("H9").Value))
+                               Assert.Equal("4", CStr(ws.Cells("H10").Value))
                            End Using
                            Dim v As String = ""
                            Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, s.Form.Name, "XlsPath", v)
