@@ -223,7 +223,7 @@ INSERT INTO C15_UNYO (KAISYA_CD, PG_ID, TAN_CD, UNYO_KEY, UNYO_VAL, KEY_NM, CAPT
     ('0001', '', '', 'USE_SOUKO', '1', N'倉庫を使う', '', 1, 1, '', '', '', '9999'),
     ('0001', '', '', 'USE_ZEIDENPYU', '0', N'税伝票を使う', '', 1, 1, '', '', '', '9999'),
     ('0001', '', '', 'WEB_REPORT_OPTION', '0', N'Web帳票オプション', '', 1, 1, '', '', '', '9999'),
-    ('0001', '', '', 'ZAIKO_KAISI_YMD', '20260401', N'在庫開始年月日', '', 1, 1, '', '', '', '9999'),
+    ('0001', '', '', 'ZAIKO_KAISI_YMD', '20250301', N'在庫開始年月日', '', 1, 1, '', '', '', '9999'),
     ('0001', '', '', 'ZAIKO_KJN', '0', N'在庫基準日', '', 1, 1, '', '', '', '9999'),
     ('0001', '', '', 'ZEI_CD', 'ZEI', N'消費税の商品コード', '', 1, 1, '', '', '', '9999'),
     ('0001', '', '', 'ZEI_SANSYUTU', '0', N'消費税算出', '', 1, 1, '', '', '', '9999'),
@@ -317,12 +317,12 @@ INSERT INTO C12_PROGRAM (PG_ID, PG_NM, KYOKA_KBN, HAITA_KEY) VALUES
  ('C83', N'奉行i仕訳データ作成', 127, ''), ('C84', N'会計大臣仕訳データ作成', 127, ''),
  ('F23', N'奉行i連携設定', 127, ''), ('F24', N'会計大臣連携設定', 127, '');
 
--- [part-085 M59] セット品登録: set products (not stock-managed), a set with two components, an
--- expense item that may not be a set, and a free set code to copy to.
+-- [part-085 M59] セット品登録: set products (not stock-managed), a set with two components, a
+-- shipping charge (not an expense item: M52 shows that flag only with 未払オプション), and a free set code to copy to.
 INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_KM, HIN_NM, HIN_NM2, HIN_RM, JIGYOU_CD, SOUKO_CD, HIN_SYU_CD, SYOKEIHI_FL, ZAIKO_YOUHI, KAZEI_URICD, KAZEI_SIRCD, TANI_NM, HURI_TNK_NUKI, HURI_TNK_KOMI, SET_OYAKO_FL, SIYO_KBN, INPMAN) VALUES
     ('0001', 'S0001', N'ｼﾞﾑﾖｳﾋﾝｾｯﾄ', N'事務用品セット', '', N'事務用品セット', '01', '0001', '002', 0, 0, '110', '210', N'組', 900, 990, 1, 1, '9999'),
     ('0001', 'S0002', N'ｼﾝｼﾞﾑﾖｳﾋﾝｾｯﾄ', N'新事務用品セット', '', N'新事務用品セット', '01', '0001', '002', 0, 0, '110', '210', N'組', 1000, 1100, 0, 1, '9999'),
-    ('0001', 'E0001', N'ｿｳﾘｮｳ', N'送料', '', N'送料', '01', '0001', '002', 1, 0, '110', '210', N'式', 1000, 1100, 0, 1, '9999');
+    ('0001', 'E0001', N'ｿｳﾘｮｳ', N'送料', '', N'送料', '01', '0001', '002', 0, 0, '110', '210', N'式', 1000, 1100, 0, 1, '9999');
 UPDATE M52_HIN SET SET_OYAKO_FL = 2 WHERE KAISYA_CD = '0001' AND HIN_CD IN ('A0001', 'A0002');
 INSERT INTO M59_KOUSEI_HIN_H (KAISYA_CD, KANSEIHIN_CD, KOUSEIHIN_FL, INPMAN, CNTER) VALUES
     ('0001', 'S0001', 2, '9999', 0);
@@ -432,12 +432,12 @@ INSERT INTO D13_URI_HENKYAK (KAISYA_CD, HENK_DATA_NO, DATA_NO, MEI_SEQ, HENK_YMD
     ('0001', 900001, 900002, 1, '20261205', 1, '9999');
 INSERT INTO D61_SYURI (KAISYA_CD, DATA_NO, DEN_NO, HIN_CD, SOUKO_CD, SUR, START_YMD, HAIT_YMD, END_YMD, SYURI_STATE, SYRSK_NM1, JIGYOU_CD, TAN_CD) VALUES
     ('0001', 900001, 900001, 'R0003', '0001', 1, '20261204', '20261204', '20261208', 1, N'修理センター', '01', '9999');
--- [part-076 LG04] 在庫（倉庫 0001 の開始残: R0001 5台、R0002 3台、R0003 2台、開始在庫登録 F02 が書くとおり在庫開始年月日に
--- 伝票分類・伝区・品種なし）
+-- [part-076 LG04] 在庫（倉庫 0001 の開始残: R0001 5台、R0002 3台、R0003 2台、開始在庫登録 F02 が書くとおり在庫開始年月日
+-- 2025/03/01（最初の伝票 2025/03 より前: 営業在庫はそれ以前の入出庫も数える）に伝票分類・伝区・品種なし）
 INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, DEN_BNR_CD, DATA_NO, HIN_SYU_CD, SUR, INPMAN) VALUES
-    ('0001', '0001', 'R0001', '20260401', '20260401', '', 0, '', 5, '9999'),
-    ('0001', '0001', 'R0002', '20260401', '20260401', '', 0, '', 3, '9999'),
-    ('0001', '0001', 'R0003', '20260401', '20260401', '', 0, '', 2, '9999');
+    ('0001', '0001', 'R0001', '20250301', '20250301', '', 0, '', 5, '9999'),
+    ('0001', '0001', 'R0002', '20250301', '20250301', '', 0, '', 3, '9999'),
+    ('0001', '0001', 'R0003', '20250301', '20250301', '', 0, '', 2, '9999');
 
 -- [part-067 DL11] 納品書: the two December slips are booked (計上), and T1001 has a WebReport user
 -- (the company's WebReport contract K0001 keeps its files in bin/WebReport).
@@ -515,7 +515,7 @@ INSERT INTO D13_URI_HENKYAK (KAISYA_CD, HENK_DATA_NO, DATA_NO, MEI_SEQ, HENK_YMD
     ('0001', 48103, 48003, 1, '20261212', 2, '9999');
 
 -- [part-007 LU81] 売上一覧表: a customer and its posted sales slips of November 2026 (DATA_NO
--- 7001..7004): two on credit, one in cash (with the customer name on the slip), one not numbered yet
+-- 7001..7004): three on credit, one in cash (with the customer name on the slip)
 INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SIYO_KBN, INPMAN, SEQSK_CD, OYA_FL, JIGYOU_CD, EIG_TNT_CD, KAISYU_CD1, KAISYU_CD_TUDO, SIME_YMD1, GENKAKE_FL) VALUES
     ('0001', 'LU8101', N'川崎工務店', N'川崎工務', 1, '9999', 'LU8101', 1, '01', '9999', '01', '01', 99, 1);
 INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, TOKSK_CD, TOKSK_NM1, JIGYOU_CD, TAN_CD, HAIT_YMD, HAIT_KBN, START_YMD, END_YMD, GENKAKE_FL, KEIJO_FL, INPMAN, SEQSK_CD, SETL_YMD, MON_SIMYMD, SIME_YMD, BUKA_CD) VALUES
@@ -1071,3 +1071,78 @@ INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, DEN_
     ('0001', '0001', 'R0003', '20261210', '20261210', '8', 53003, '830', '001', -1, 0, 0, '', '9999'),
     ('0001', '0001', 'R0003', '20261212', '20261212', '8', 53003, '830', '001', -2, 0, 0, '', '9999'),
     ('0001', '0001', 'R0001', '20261205', '20261205', '8', 900001, '810', '001', 1, 0, 900002, 'C22', '9999');
+
+-- The rows above as their programs write them:
+-- 得意先 (M32 gives a new customer 自動引落口座種別 1 普通); 仕入先 (M42 gives a new supplier 単価種類
+-- 標準仕入単価 (1) at 掛率 100, rental too, FB 口座種別 2 当座 and 大臣補助 four spaces)
+UPDATE M32_TOKSK SET JIDO_KOZA_SYU = 1 WHERE KAISYA_CD = '0001';
+UPDATE M42_SIRSK SET TKA_SYURUI = 1, TKA_KAKE_RATE = 100, TKA_SYURUI_RENT = 1, TKA_KAKE_RATE_RENT = 100, FB_KOZA_SYU = 2, DAIJIN_HJO = '    ' WHERE KAISYA_CD = '0001';
+-- 商品 (M52 needs a 大分類; it writes the weight unit Kg, and the sets and the expense take the company's 棚卸・原価法 1): 文具 > 筆記具 > ボールペン, レンタル機材, 諸経費
+INSERT INTO M51_HIN_BNR (KAISYA_CD, HIN_BNR_KBN, HIN_BNR_CD1, HIN_BNR_CD2, HIN_BNR_CD, HIN_BNR_NM, INPMAN) VALUES
+    ('0001', '1', '', '', '02', N'レンタル機材', '9999'),
+    ('0001', '1', '', '', '09', N'諸経費', '9999');
+UPDATE M52_HIN SET HIN_BNR_CD1 = '01', JUR_TANI_NM = 'Kg' WHERE KAISYA_CD = '0001';
+UPDATE M52_HIN SET HIN_BNR_CD2 = '01', HIN_BNR_CD3 = '01' WHERE KAISYA_CD = '0001' AND HIN_CD = 'A0001';
+UPDATE M52_HIN SET HIN_BNR_CD1 = '02' WHERE KAISYA_CD = '0001' AND HIN_CD IN ('R0001', 'R0002', 'R0003');
+UPDATE M52_HIN SET HIN_BNR_CD1 = '09' WHERE KAISYA_CD = '0001' AND HIN_CD = 'E0001';
+UPDATE M52_HIN SET TANA_HOU = 1, GENKA_HOU = 1 WHERE KAISYA_CD = '0001' AND TANA_HOU = 0;
+-- 売上 (D11): every line of a sale from a warehouse (USE_SOUKO 1) with its product's type, name and the unit
+-- price of its amount; the customer's name, the delivery date of the rentals, a slip No; the history of 24002 /
+-- 24003 with the customer's name
+UPDATE D12_URI_BD SET SOUKO_CD = '0001' WHERE KAISYA_CD = '0001' AND RTRIM(SOUKO_CD) = '';
+UPDATE D12_URI_BD SET HIN_SYU_CD = (SELECT M52.HIN_SYU_CD FROM M52_HIN AS M52 WHERE M52.KAISYA_CD = D12_URI_BD.KAISYA_CD AND M52.HIN_CD = D12_URI_BD.HIN_CD) WHERE KAISYA_CD = '0001' AND RTRIM(HIN_SYU_CD) = '';
+UPDATE D12_URI_BD SET HIN_NM1 = (SELECT M52.HIN_NM FROM M52_HIN AS M52 WHERE M52.KAISYA_CD = D12_URI_BD.KAISYA_CD AND M52.HIN_CD = D12_URI_BD.HIN_CD) WHERE KAISYA_CD = '0001' AND RTRIM(HIN_NM1) = '';
+UPDATE D12_URI_BD SET TANKA = KIN / SUR WHERE KAISYA_CD = '0001' AND TANKA = 0 AND KIN <> 0 AND SUR <> 0;
+UPDATE D11_URI_HD SET TOKSK_NM1 = (SELECT M32.TOKSK_NM1 FROM M32_TOKSK AS M32 WHERE M32.KAISYA_CD = D11_URI_HD.KAISYA_CD AND M32.TOKSK_CD = D11_URI_HD.TOKSK_CD) WHERE KAISYA_CD = '0001' AND RTRIM(TOKSK_NM1) = '';
+UPDATE D11_URI_HD SET HAIT_YMD = DEN_YMD, START_YMD = DEN_YMD WHERE KAISYA_CD = '0001' AND DATA_NO IN (18101, 80002);
+UPDATE D11_URI_HD SET DEN_NO = 7004 WHERE KAISYA_CD = '0001' AND DATA_NO = 7004;
+UPDATE DR11_URI_HD_LOG SET TOKSK_NM1 = N'株式会社テスト商店' WHERE KAISYA_CD = '0001' AND DATA_NO IN (24002, 24003);
+-- 仕入 (D31): its lines into the warehouse with their product's type
+UPDATE D32_SIR_BD SET SOUKO_CD = '0001' WHERE KAISYA_CD = '0001' AND RTRIM(SOUKO_CD) = '';
+UPDATE D32_SIR_BD SET HIN_SYU_CD = '002' WHERE KAISYA_CD = '0001' AND DATA_NO = 79001;
+UPDATE D07_JYU_BD SET HIN_SYU_CD = '002' WHERE KAISYA_CD = '0001' AND JDATA_NO = 79001;
+UPDATE D22_HTU_BD SET HIN_SYU_CD = '002' WHERE KAISYA_CD = '0001' AND HDATA_NO = 79001;
+-- the slip totals as the slip classes count them from the lines (TOTAL_KIN the sum of ZEIOFF + IKKATUZEI,
+-- LINE_CNT the lines)
+UPDATE D11_URI_HD SET TOTAL_KIN = (SELECT SUM(B.ZEIOFF + B.IKKATUZEI) FROM D12_URI_BD AS B WHERE B.KAISYA_CD = D11_URI_HD.KAISYA_CD AND B.DATA_NO = D11_URI_HD.DATA_NO),
+    LINE_CNT = (SELECT COUNT(*) FROM D12_URI_BD AS B WHERE B.KAISYA_CD = D11_URI_HD.KAISYA_CD AND B.DATA_NO = D11_URI_HD.DATA_NO) WHERE KAISYA_CD = '0001' AND LINE_CNT = 0;
+UPDATE D31_SIR_HD SET TOTAL_KIN = (SELECT SUM(B.ZEIOFF + B.IKKATUZEI) FROM D32_SIR_BD AS B WHERE B.KAISYA_CD = D31_SIR_HD.KAISYA_CD AND B.DATA_NO = D31_SIR_HD.DATA_NO),
+    LINE_CNT = (SELECT COUNT(*) FROM D32_SIR_BD AS B WHERE B.KAISYA_CD = D31_SIR_HD.KAISYA_CD AND B.DATA_NO = D31_SIR_HD.DATA_NO) WHERE KAISYA_CD = '0001' AND LINE_CNT = 0;
+UPDATE D06_JYU_HD SET TOTAL_KIN = (SELECT SUM(B.ZEIOFF + B.IKKATUZEI) FROM D07_JYU_BD AS B WHERE B.KAISYA_CD = D06_JYU_HD.KAISYA_CD AND B.JDATA_NO = D06_JYU_HD.JDATA_NO),
+    LINE_CNT = (SELECT COUNT(*) FROM D07_JYU_BD AS B WHERE B.KAISYA_CD = D06_JYU_HD.KAISYA_CD AND B.JDATA_NO = D06_JYU_HD.JDATA_NO) WHERE KAISYA_CD = '0001' AND LINE_CNT = 0;
+UPDATE D21_HTU_HD SET TOTAL_KIN = (SELECT SUM(B.ZEIOFF + B.IKKATUZEI) FROM D22_HTU_BD AS B WHERE B.KAISYA_CD = D21_HTU_HD.KAISYA_CD AND B.HDATA_NO = D21_HTU_HD.HDATA_NO),
+    LINE_CNT = (SELECT COUNT(*) FROM D22_HTU_BD AS B WHERE B.KAISYA_CD = D21_HTU_HD.KAISYA_CD AND B.HDATA_NO = D21_HTU_HD.HDATA_NO) WHERE KAISYA_CD = '0001' AND LINE_CNT = 0;
+-- 修理 (D61): repair 900001 as D61 writes a slip (its kind A10, date, year and month, product name)
+UPDATE D61_SYURI SET DENKU_CD = 'A10', DEN_YMD = '20261204', SETL_YMD = '20270331', MON_SIMYMD = '20261231', HIN_NM1 = N'発電機　２ｋＶＡ', INPMAN = '9999' WHERE KAISYA_CD = '0001' AND DATA_NO = 900001;
+-- the stock rows that D11 writes for the sales above (the set line of 1101 too), D31 for the purchases 18201 and
+-- 79001, and D61 for the repairs (A12: out of the warehouse on the repair's start)
+INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, DEN_BNR_CD, DATA_NO, DENKU_CD, HIN_SYU_CD, SUR, ZEIOFF, URI_DATA_NO, MNT_PG_ID, INPMAN) VALUES
+    ('0001', '0001', 'A0001', '20261201', '20261202', '5', 1101, '591', '002', 0, 0, 0, 'C22', '9999'),
+    ('0001', '0001', 'A0001', '20261110', '20261111', '5', 7001, '510', '002', -10, 0, 0, 'C22', '9999'),
+    ('0001', '0001', 'A0002', '20261110', '20261111', '5', 7001, '510', '002', -2, 0, 0, 'C22', '9999'),
+    ('0001', '0001', 'R0001', '20261112', '20261112', '5', 7002, '520', '001', -1, 0, 0, 'C22', '9999'),
+    ('0001', '0001', 'R0002', '20261120', '20261121', '5', 7003, '510', '001', -1, 0, 0, 'C22', '9999'),
+    ('0001', '0001', 'A0001', '20261121', '20261121', '5', 7004, '510', '002', -1, 0, 0, 'C22', '9999'),
+    ('0001', '0001', 'R0001', '20261108', '20261108', '5', 18101, '510', '001', -2, 0, 0, 'C22', '9999'),
+    ('0001', '0001', 'A0002', '20261112', '20261112', '5', 18102, '510', '002', -1, 0, 0, 'C22', '9999'),
+    ('0001', '0001', 'A0001', '20250310', '20250310', '5', 23001, '510', '002', -100, 0, 0, 'C22', '9999'),
+    ('0001', '0001', 'A0001', '20250320', '20250320', '5', 23002, '510', '002', -50, 0, 0, 'C22', '9999'),
+    ('0001', '0001', 'A0001', '20250315', '20250315', '5', 23003, '510', '002', -20, 0, 0, 'C22', '9999'),
+    ('0001', '0001', 'A0001', '20250318', '20250318', '5', 23004, '520', '002', -10, 0, 0, 'C22', '9999'),
+    ('0001', '0001', 'A0002', '20261010', '20261010', '5', 24001, '510', '002', -10, 0, 0, 'C22', '9999'),
+    ('0001', '0001', 'A0002', '20261015', '20261015', '5', 24002, '510', '002', -9, 0, 0, 'C22', '9999'),
+    ('0001', '0001', 'A0001', '20260605', '20260605', '5', 54001, '510', '002', -100, -12000, 0, 'C22', '9999'),
+    ('0001', '0001', 'A0001', '20260620', '20260620', '5', 54002, '510', '002', -50, -8000, 0, 'C22', '9999'),
+    ('0001', '0001', 'A0001', '20260610', '20260610', '5', 54003, '510', '002', -50, -4000, 0, 'C22', '9999'),
+    ('0001', '0001', 'A0001', '20250610', '20250610', '5', 54004, '510', '002', -100, -15000, 0, 'C22', '9999'),
+    ('0001', '0001', 'A0001', '20250520', '20250520', '5', 79001, '510', '002', -6, 0, 0, 'C22', '9999'),
+    ('0001', '0001', 'A0001', '20250525', '20250525', '5', 79002, '510', '002', -4, 0, 0, 'C22', '9999'),
+    ('0001', '0001', 'A0002', '20250525', '20250525', '5', 79002, '510', '002', -5, 0, 0, 'C22', '9999'),
+    ('0001', '0001', 'A0001', '20261102', '20261102', '5', 80001, '510', '002', -10, 0, 0, 'C22', '9999'),
+    ('0001', '0001', 'R0001', '20261102', '20261102', '5', 80002, '510', '001', -1, 0, 0, 'C22', '9999'),
+    ('0001', '0001', 'R0002', '20261105', '20261105', '5', 80003, '510', '001', -1, 0, 0, 'C22', '9999'),
+    ('0001', '0001', 'A0001', '20261106', '20261106', '5', 80004, '510', '002', -5, 0, 0, 'C22', '9999'),
+    ('0001', '0001', 'R0001', '20261106', '20261106', '1', 18201, '110', '001', 2, 0, 0, '', '9999'),
+    ('0001', '0001', 'A0002', '20250515', '20250515', '1', 79001, '110', '002', 5, 1000, 0, '', '9999'),
+    ('0001', '0001', 'R0003', '20261204', '20261204', 'A', 900001, 'A12', '', -1, 0, 0, '', '9999'),
+    ('0001', '0001', 'R0002', '20261210', '20261210', 'A', 900002, 'A12', '', -1, 0, 0, '', '9999');

@@ -142,7 +142,7 @@ Namespace C30
                 Assert.Equal(5D, CDec(r.Rows(0)(1)))
                 Assert.Equal("20230331", CStr(TestEnv.Query("SELECT UNYO_VAL FROM C15_UNYO WHERE KAISYA_CD = @p0 AND UNYO_KEY = 'ZAIKO_KAISI_YMD'", kai).Rows(0)(0)).Trim())
             Finally
-                TestEnv.Exec("UPDATE C15_UNYO SET UNYO_VAL = '20260401' WHERE KAISYA_CD = @p0 AND UNYO_KEY = 'ZAIKO_KAISI_YMD'", kai)
+                TestEnv.Exec("UPDATE C15_UNYO SET UNYO_VAL = '20250301' WHERE KAISYA_CD = @p0 AND UNYO_KEY = 'ZAIKO_KAISI_YMD'", kai)
                 TestEnv.Exec("DELETE FROM R31_SOUKO_HIN WHERE KAISYA_CD = @p0 AND DATA_NO IN (0, 930021)", kai)
                 For Each o As DataRow In opening.Rows
                     TestEnv.Exec("INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, DEN_BNR_CD, DATA_NO, DENKU_CD, HIN_SYU_CD, SUR, ZEIOFF)" &

@@ -88,6 +88,7 @@ Namespace D61
                            Assert.True(Ui.Find(Of RadioButton)(s.Form, "radRepair").Checked)
                            s.State("radRepMaint_End")
                            s.Txt("txtRepairResult").Text = "交換済"
+                           s.Driver.Answer(DialogResult.Yes)
                            s.Key(Keys.F5)
                            s.Driver.Check()
                            Dim row As DataRow = D61Env.Slip(D61Env.SeedDataNo)

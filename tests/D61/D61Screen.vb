@@ -164,6 +164,8 @@ Namespace D61
             Type("txtSoukoCd", D61Env.Souko)
             Txt("txtRepNm1").Text = PI_RepNm
             State(PI_State)
+            ' R0002 stands below its minimum stock in db/data.sql: the question is answered Yes.
+            Driver.Answer(DialogResult.Yes)
             Key(Keys.F5)
         End Sub
 

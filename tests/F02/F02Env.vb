@@ -35,7 +35,7 @@ Namespace F02
         End Sub
 
         Public Shared Sub AddOpening(ByVal PI_Souko As String, ByVal PI_Hin As String, ByVal PI_Sur As Decimal)
-            TestEnv.Exec("INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, SUR) VALUES (@p0, @p1, @p2, '20260401', '20260401', @p3)", TestEnv.KaiCd, PI_Souko, PI_Hin, PI_Sur)
+            TestEnv.Exec("INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, SUR) VALUES (@p0, @p1, @p2, '20250301', '20250301', @p3)", TestEnv.KaiCd, PI_Souko, PI_Hin, PI_Sur)
         End Sub
 
         ''' <summary>The opening stock as "souko/hin=sur" rows in order (empty when none).</summary>

@@ -87,7 +87,7 @@ Namespace F02
                    End Sub)
             Assert.Equal("0001/A0001=12.5", F02Screen.Opening())
             Dim r As DataRow = TestEnv.Query("SELECT DEN_YMD, INOUT_YMD, INPMAN FROM R31_SOUKO_HIN WHERE KAISYA_CD = @p0 AND HIN_CD = 'A0001' AND DEN_BNR_CD = '' AND DATA_NO = 0", TestEnv.KaiCd).Rows(0)
-            Assert.Equal("20260401 20260401 9999", CStr(r("DEN_YMD")) & " " & CStr(r("INOUT_YMD")) & " " & CStr(r("INPMAN")))
+            Assert.Equal("20250301 20250301 9999", CStr(r("DEN_YMD")) & " " & CStr(r("INOUT_YMD")) & " " & CStr(r("INPMAN")))
         End Sub
 
         <Fact>

@@ -9,12 +9,12 @@ Namespace LU81
     ''' <summary>
     ''' 売上一覧表 (LU81): one test per job of the screen, driven as a user drives it, on the rows of
     ''' db/data.sql: customer LU8101's posted November 2026 slips 7001 (credit 2,200), 7002 (cash 5,500,
-    ''' the customer's name on the slip), 7003 (credit 33,000) and 7004 (not numbered yet).
+    ''' the customer's name on the slip), 7003 (credit 33,000) and 7004 (credit 110).
     ''' </summary>
     <Collection("LU81")>
     Public Class LU81JobTests
 
-        Private Const List3 As String = "7001/川崎工務店/2,200/0 | 7002/川崎工務店　現場事務所/0/5,500 | 7003/川崎工務店/33,000/0"
+        Private Const List3 As String = "7001/川崎工務店/2,200/0 | 7002/川崎工務店　現場事務所/0/5,500 | 7003/川崎工務店/33,000/0 | 7004/川崎工務店/110/0"
 
         <Fact>
         Public Sub Start_FromTheMenusCommandLine_ShowsTheScreen()
@@ -31,7 +31,7 @@ Namespace LU81
                            Assert.Equal("", s.Driver.AllMessages())
                            ' The slips by date, then the total rows that AddSpread_Gokei adds.
                            Assert.StartsWith(List3, rows)
-                           Assert.EndsWith("35,200/5,500", rows)
+                           Assert.EndsWith("35,310/5,500", rows)
                            ' The date range narrows the list.
                            s.Conditions("20261111", "20261115")
                            Assert.StartsWith("7002/", s.Search())

@@ -26,9 +26,9 @@ Namespace LU81
         Public Sub NothingFound_LeavesNothingToPrintOrExport()
             Ui.Run(Sub()
                        Using s As New LU81Screen
-                           ' Slip 7004 has no number yet: a day with only it lists nothing, with no
-                           ' message, and 印刷 / エクセル stay unusable.
-                           s.Conditions("20261121", "20261121")
+                           ' A day without slips lists nothing, with no message, and 印刷 / エクセル
+                           ' stay unusable.
+                           s.Conditions("20261122", "20261122")
                            Assert.Equal("", s.Search())
                            Assert.Equal(0, s.Sheet.RowCount)
                            Assert.False(s.Form.btnF10.Enabled)

@@ -47,10 +47,11 @@ Namespace LZ11
                                Assert.Equal("", s.Driver.AllMessages())
                                Assert.True(s.Sheet.RowCount >= 2, "report kind " & k)
                            Next
-                           ' By category 1: the products have none, so nothing is listed.
+                           ' By category 1: the products are listed under theirs (02 レンタル機材).
                            s.Ctl(Of Ctl_GcColorCombo)("cboTyohyo").SelectedIndex = 3
                            s.Search("R0001", "R0003")
-                           Assert.Equal("集計結果は０件でした。", s.Driver.AllMessages())
+                           Assert.Equal("", s.Driver.AllMessages())
+                           Assert.True(s.Sheet.RowCount >= 2, "report kind 3")
                        End Using
                    End Sub)
         End Sub

@@ -69,10 +69,10 @@ Namespace LZ13
                            ' A product's sheet lists its warehouses, then the product total.
                            Assert.Equal("R0002|高所作業台|0001", Spread(s).Sheets(1).Cells(0, 0).Text & "|" & Spread(s).Sheets(1).Cells(0, 1).Text & "|" & Spread(s).Sheets(1).Cells(0, 2).Text)
 
-                           ' By category 1: the products have none, so nothing is listed.
+                           ' By category 1: the products are listed under theirs (02 レンタル機材).
                            s.Ctl(Of ComboBox)("cboTyohyo").SelectedIndex = 3
                            s.Search("R0001", "R0003")
-                           Assert.Equal("集計結果は０件でした。", s.Driver.AllMessages())
+                           Assert.Equal("", s.Driver.AllMessages())
                        End Using
                    End Sub)
         End Sub
@@ -83,7 +83,7 @@ Namespace LZ13
                        Using s As New LZ13Screen
                            ' A product of this test with only a zero opening stock ends at 0; R0001 does not.
                            TestEnv.Exec("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, JIGYOU_CD, SOUKO_CD, HIN_SYU_CD, ZAIKO_YOUHI, TANA_HOU, GENKA_HOU, SIYO_KBN, INPMAN) VALUES (@p0, 'T13Z', N'在庫ゼロ', N'在庫ゼロ', '01', '0001', '002', 1, 1, 1, 1, '9999')", TestEnv.KaiCd)
-                           TestEnv.Exec("INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, DEN_BNR_CD, DATA_NO, HIN_SYU_CD, SUR, INPMAN) VALUES (@p0, '0001', 'T13Z', '20260401', '20260401', '', 0, '', 0, '9999')", TestEnv.KaiCd)
+                           TestEnv.Exec("INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, DEN_BNR_CD, DATA_NO, HIN_SYU_CD, SUR, INPMAN) VALUES (@p0, '0001', 'T13Z', '20250301', '20250301', '', 0, '', 0, '9999')", TestEnv.KaiCd)
                            Try
                                Dim listed = Function()
                                                 Dim l As New List(Of String)

@@ -21,6 +21,7 @@ Namespace M32
         Public Sub Dispose() Implements IDisposable.Dispose
             M32Env.Leave(m_pgId)
             M42.M42Env.Leave(m_pgId)
+            M52.M52Env.Leave(m_pgId)
         End Sub
 
         ''' <summary>The codes of the rows that db/data.sql inserts into PI_Table.</summary>
@@ -72,6 +73,39 @@ Namespace M32
                    End Sub)
             Assert.True(bad.Count > 20, "the seed rows of db/data.sql were not found")
             bad.RemoveAll(Function(b) b Is Nothing)
+            Assert.True(bad.Count = 0, String.Join(vbLf, bad))
+        End Sub
+
+        ''' <summary>
+        ''' Every product that db/data.sql seeds, opened in 商品登録 (M52) and run through the screen's save check
+        ''' (FncErrCheckKobetu): each passes, and the 棚卸方法 / 原価方法 and the expense flag that a save would write
+        ''' are the stored ones.
+        ''' </summary>
+        <Fact>
+        Public Sub EverySeedProduct_PassesM52sSaveCheckUnchanged()
+            Dim bad As New List(Of String)
+            Ui.Run(Sub()
+                       M52.M52Env.Seed()
+                       For Each cd As String In SeedCodes("M52_HIN")
+                           Using s As New M52.M52Screen
+                               s.Confirm(cd)
+                               Dim ret As Integer = CInt(Ui.CallPrivate(s.Form, "FncErrCheckKobetu"))
+                               Ui.PumpFor(100)
+                               Dim row As DataRow = TestEnv.Query("SELECT TANA_HOU, GENKA_HOU, SYOKEIHI_FL FROM M52_HIN WHERE KAISYA_CD = @p0 AND HIN_CD = @p1", TestEnv.KaiCd, cd).Rows(0)
+                               Dim tana As Object = s.Ctl(Of Ctl_GcColorCombo)("cboTanaHou").SelectedItem
+                               Dim genka As Object = s.Ctl(Of Ctl_GcColorCombo)("cboGenkaHou").SelectedItem
+                               If ret <> 0 Then
+                                   bad.Add(cd & ": " & s.Driver.AllMessages())
+                               ElseIf tana Is Nothing OrElse CInt(tana.Tag) <> CInt(row(0)) Then
+                                   bad.Add(cd & ": TANA_HOU " & CStr(row(0)))
+                               ElseIf genka Is Nothing OrElse CInt(genka.Tag) <> CInt(row(1)) Then
+                                   bad.Add(cd & ": GENKA_HOU " & CStr(row(1)))
+                               ElseIf CInt(If(s.Ctl(Of CheckBox)("ExpenseFlagCheck").Checked, 1, 0)) <> CInt(row(2)) Then
+                                   bad.Add(cd & ": SYOKEIHI_FL " & CStr(row(2)))
+                               End If
+                           End Using
+                       Next
+                   End Sub)
             Assert.True(bad.Count = 0, String.Join(vbLf, bad))
         End Sub
 

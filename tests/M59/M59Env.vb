@@ -7,7 +7,7 @@ Namespace M59
     ''' What FkHb_M59.exe has after FK01_Initialize, for tests that run its code in this process
     ''' (company 0001, login 9999, terminal TM59, program M59; settings and output in a temporary
     ''' folder), and the rows the tests work on, put back before each test: the sets of db/data.sql
-    ''' (S0001 of A0001 x2 and A0002 x1; S0002 free; E0001 an expense item; R0001 stock-managed).
+    ''' (S0001 of A0001 x2 and A0002 x1; S0002 free; E0001 made an expense item; R0001 stock-managed).
     ''' </summary>
     Public Module M59Env
 
@@ -50,6 +50,8 @@ Namespace M59
             Dim kai As String = TestEnv.KaiCd
             TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = @p1", kai, FK01.gstrTanmatu)
             Restore()
+            ' E0001 as an expense item (諸経費), as M52 marks one under 未払オプション (db/data.sql has it off).
+            TestEnv.Exec("UPDATE M52_HIN SET SYOKEIHI_FL = 1 WHERE KAISYA_CD = @p0 AND HIN_CD = 'E0001'", kai)
         End Sub
 
         ''' <summary>The sets and set flags as db/data.sql has them (also after each test: other parts read them).</summary>
@@ -58,6 +60,7 @@ Namespace M59
             TestEnv.Exec("DELETE FROM M60_KOUSEI_HIN_B WHERE KAISYA_CD = @p0 AND KANSEIHIN_CD IN ('S0001', 'S0002')", kai)
             TestEnv.Exec("DELETE FROM M59_KOUSEI_HIN_H WHERE KAISYA_CD = @p0 AND KANSEIHIN_CD IN ('S0001', 'S0002')", kai)
             TestEnv.Exec("UPDATE M52_HIN SET SET_OYAKO_FL = 0 WHERE KAISYA_CD = @p0 AND HIN_CD IN ('S0002', 'E0001', 'R0001')", kai)
+            TestEnv.Exec("UPDATE M52_HIN SET SYOKEIHI_FL = 0 WHERE KAISYA_CD = @p0 AND HIN_CD = 'E0001'", kai)
             TestEnv.Exec("UPDATE M52_HIN SET SET_OYAKO_FL = 1 WHERE KAISYA_CD = @p0 AND HIN_CD = 'S0001'", kai)
             TestEnv.Exec("UPDATE M52_HIN SET SET_OYAKO_FL = 2 WHERE KAISYA_CD = @p0 AND HIN_CD IN ('A0001', 'A0002')", kai)
             TestEnv.Exec("INSERT INTO M59_KOUSEI_HIN_H (KAISYA_CD, KANSEIHIN_CD, KOUSEIHIN_FL, INPMAN, CNTER) VALUES (@p0, 'S0001', 2, '9999', 0)", kai)
