@@ -109,10 +109,12 @@ Namespace F32
             Assert.Equal("A0001", CStr(uri.Rows(0)("HIN_CD")))
             Assert.Equal(10D, CDec(uri.Rows(0)("SUR")))
             Assert.Equal(1000D, CDec(uri.Rows(0)("KIN")))
-            Dim sir As DataTable = TestEnv.Query("SELECT B.HIN_CD, B.SUR FROM D31_SIR_HD AS H INNER JOIN D32_SIR_BD AS B ON B.KAISYA_CD = H.KAISYA_CD AND B.DATA_NO = H.DATA_NO WHERE H.KAISYA_CD = @p0 AND H.SIRSK_CD = 'F32S01' AND H.DEN_YMD = '20261221' AND B.HIN_CD <> ''", TestEnv.KaiCd)
+            Dim sir As DataTable = TestEnv.Query("SELECT B.HIN_CD, B.SUR, B.TANKA FROM D31_SIR_HD AS H INNER JOIN D32_SIR_BD AS B ON B.KAISYA_CD = H.KAISYA_CD AND B.DATA_NO = H.DATA_NO WHERE H.KAISYA_CD = @p0 AND H.SIRSK_CD = 'F32S01' AND H.DEN_YMD = '20261221' AND B.HIN_CD <> ''", TestEnv.KaiCd)
             Assert.Equal(1, sir.Rows.Count)
             Assert.Equal("A0002", CStr(sir.Rows(0)("HIN_CD")))
             Assert.Equal(2D, CDec(sir.Rows(0)("SUR")))
+            ' priced at the supplier's 単価種類, 標準仕入単価
+            Assert.Equal(350D, CDec(sir.Rows(0)("TANKA")))
             Assert.Equal(0, TestEnv.Query("SELECT JMEI_SEQ FROM D07_JYU_BD WHERE KAISYA_CD = @p0 AND JDATA_NO IN (320001, 320002) AND SYUKKA_FL = 0", TestEnv.KaiCd).Rows.Count)
             Dim list As String = File.ReadAllText(Path.Combine(FK01.gstrMyTmpDirNm, "一括出荷処理_作成リスト.txt"), Text.Encoding.Default)
             Assert.Contains("F32001", list)
