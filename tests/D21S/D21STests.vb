@@ -92,7 +92,7 @@ Namespace D21S
                            Assert.Equal("250001", Lbl(f, "txtHtuNo"))
                            Assert.Equal("D21S01", Lbl(f, "lblSirskCd"))
                            Assert.Equal("発注参照文具株式会社", Lbl(f, "lblSirskNm").Trim())
-                           Assert.Contains("8.00", GridText(f))
+                           Assert.Contains("|8|本|", GridText(f))
                            Assert.Contains("A0002", GridText(f))
                            Assert.False(Ui.OwnVisible(Ui.Find(Of Control)(f, "lblNotice")))
                            f.Close()
@@ -110,7 +110,7 @@ Namespace D21S
                            d.Check()
                            Assert.Equal("", d.AllMessages())
                            Assert.Equal("250002", Lbl(f, "txtHtuNo"))
-                           Assert.Contains("5.00", GridText(f))
+                           Assert.Contains("|5|本|", GridText(f))
                            Assert.True(Ui.OwnVisible(Ui.Find(Of Control)(f, "lblNotice")))
                            f.Close()
                        End Using

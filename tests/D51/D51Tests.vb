@@ -84,11 +84,11 @@ Namespace D51
                            Assert.Equal("", s.Driver.AllMessages())
                            Dim r As Integer = s.Row("R0002")
                            Assert.True(r >= 0)
-                           ' book 3 (the opening), what the slips moved since as rented, counted as book less rented
+                           ' book 2 (the opening 3 less 1 out to repair 900002), what the slips moved since as rented, counted as book less rented
                            Dim c() As String = s.Cells(r).Split("|"c)
-                           Assert.Equal("R0002|高所作業台|天板高さ 1.5m|台|3.00", String.Join("|", c, 0, 5))
-                           Assert.Equal(3D - CDec(c(5)), CDec(c(6)))
-                           Assert.Equal("0.00|最終仕入", c(7) & "|" & c(8))
+                           Assert.Equal("R0002|高所作業台|天板高さ 1.5m|台|2", String.Join("|", c, 0, 5))
+                           Assert.Equal(2D - CDec(c(5)), CDec(c(6)))
+                           Assert.Equal("0|最終仕入", c(7) & "|" & c(8))
                            ' Only the counted quantity takes input (the screen allows editing).
                            Assert.False(s.Sheet.Cells(r, 6).Locked)
                            Assert.True(s.Sheet.Cells(r, 4).Locked)
@@ -149,7 +149,7 @@ Namespace D51
                        Using s As New Screen
                            ' A warehouse without stock lists the products at zero.
                            s.Load("9999", "", "R0001", "R0001")
-                           Assert.Equal("R0001|電動ドリル|充電式 18V|台|0.00|0.00|0.00|0.00|最終仕入", s.Cells(0))
+                           Assert.Equal("R0001|電動ドリル|充電式 18V|台|0|0|0|0|最終仕入", s.Cells(0))
                            s.Load("0001", "ZZ")
                            Assert.Equal(1, s.Driver.Messages.Count)
                            Assert.StartsWith("指定された倉庫・" & FK01.gstrHIN_BNR1 & "のﾃﾞｰﾀが存在しません。", s.Driver.Messages(0))

@@ -179,8 +179,8 @@ Namespace DL18
                        End Try
                    End Sub)
             Assert.StartsWith("請求書|", text)
-            Assert.Contains("|ボールペン黒|10   |本|100   |販売||1,000|", text)
-            Assert.Contains("|コピー用紙A4|2   |箱|600   |販売|1,200|", text)
+            Assert.Contains("|ボールペン黒|10|本|100   |販売||1,000|", text)
+            Assert.Contains("|コピー用紙A4|2|箱|600   |販売|1,200|", text)
             Assert.Contains("|2,200|＊|税抜金額 (標準10% 10%)|＊|", text)
             Assert.Contains("|220|＊|消費税   (標準10% 10%)|＊|", text)
             Assert.Contains("10月分", text)

@@ -94,13 +94,13 @@ Namespace DR41
                            ' Entered, then changed (the current slip is the last change).
                            Assert.Equal("2", s.Label("lblRirekiCnt"))
                            Assert.Equal("修正後", s.Label("lblLogFl"))
-                           Assert.Equal("A0001:4.00 A0002:2.00", s.Lines())
+                           Assert.Equal("A0001:4 A0002:2", s.Lines())
                            s.Ctl(Of Button)("btnMoveFirst").PerformClick()
                            Assert.Equal("1", s.Label("lblRirekiPos"))
-                           Assert.Equal("A0001:5.00", s.Lines())
+                           Assert.Equal("A0001:5", s.Lines())
                            s.Ctl(Of Button)("btnMoveNext").PerformClick()
                            Assert.Equal("2", s.Label("lblRirekiPos"))
-                           Assert.Equal("A0001:4.00 A0002:2.00", s.Lines())
+                           Assert.Equal("A0001:4 A0002:2", s.Lines())
                            s.Ctl(Of Button)("btnMovePrevious").PerformClick()
                            Assert.Equal("新規", s.Label("lblLogFl"))
                            s.Ctl(Of Button)("btnMoveLast").PerformClick()
@@ -122,7 +122,7 @@ Namespace DR41
                            s.EnterDenNo("4102")
                            s.Driver.Check()
                            Assert.Equal("出庫処理", s.Label("lblSyoriKbn"))
-                           Assert.Equal("A0001:3.00", s.Lines())
+                           Assert.Equal("A0001:3", s.Lines())
                            ' The last version is the slip as it was deleted.
                            Assert.Equal("2", s.Label("lblRirekiCnt"))
                            Assert.Equal("削除前", s.Label("lblLogFl"))
@@ -151,7 +151,7 @@ Namespace DR41
                            Ui.PumpFor(100)
                            s.Driver.Check()
                            Assert.Equal("4101", s.Ctl(Of Control)("txtDenNo").Text)
-                           Assert.Equal("A0001:4.00 A0002:2.00", s.Lines())
+                           Assert.Equal("A0001:4 A0002:2", s.Lines())
                            s.Driver.When(Of FRM_FK03_NSK)(Sub(d) Ui.CallPrivate(d, "ProcessCmdKey", New Message(), Keys.Escape))
                            Ui.PressKey(s.Form, Keys.F6)
                            Ui.PumpFor(100)
@@ -214,7 +214,7 @@ Namespace DR41
                            Assert.Equal("4102", s.Ctl(Of Control)("txtDenNo").Text)
                            Assert.Equal("出庫処理", s.Label("lblSyoriKbn"))
                            Assert.Equal("削除前", s.Label("lblLogFl"))
-                           Assert.Equal("A0001:3.00", s.Lines())
+                           Assert.Equal("A0001:3", s.Lines())
                        End Using
                    End Sub)
         End Sub

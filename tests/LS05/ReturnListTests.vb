@@ -25,7 +25,7 @@ Public MustInherit Class ReturnListTests(Of TForm As {Form, New}, TDetail As For
 
     Private ReadOnly Property All3 As String
         Get
-            Return "未返却/" & Slip & "01// 一部返却済/" & Slip & "02/2026/12/05/4.00 全数返却済/" & Slip & "03/2026/12/10/1.00 //2026/12/12/2.00"
+            Return "未返却/" & Slip & "01// 一部返却済/" & Slip & "02/2026/12/05/4 全数返却済/" & Slip & "03/2026/12/10/1 //2026/12/12/2"
         End Get
     End Property
 
@@ -46,9 +46,9 @@ Public MustInherit Class ReturnListTests(Of TForm As {Form, New}, TDetail As For
                        Assert.Equal(System.Drawing.Color.Green.ToArgb(), s.Sheet.Cells(1, 2).ForeColor.ToArgb())
                        ' Only the lines still out; the due dates narrow the list.
                        s.Statuses(True, True, False)
-                       Assert.Equal("未返却/" & Slip & "01// 一部返却済/" & Slip & "02/2026/12/05/4.00", s.Search())
+                       Assert.Equal("未返却/" & Slip & "01// 一部返却済/" & Slip & "02/2026/12/05/4", s.Search())
                        s.Dates("20261215", "20271231")
-                       Assert.Equal("一部返却済/" & Slip & "02/2026/12/05/4.00", s.Search())
+                       Assert.Equal("一部返却済/" & Slip & "02/2026/12/05/4", s.Search())
                        s.Driver.Check()
                        Assert.Equal("", s.Driver.AllMessages())
                    End Using
@@ -167,7 +167,7 @@ Public MustInherit Class ReturnListTests(Of TForm As {Form, New}, TDetail As For
                        tm.Dispose()
                        Assert.Equal(System.Drawing.Color.Purple.ToArgb(), s.Ctl(Of Label)("lblColorIchibuhen").BackColor.ToArgb())
                        s.Dates("20261221", "20271231")
-                       Assert.Equal("一部返却済/" & Slip & "02/2026/12/05/4.00", s.Search())
+                       Assert.Equal("一部返却済/" & Slip & "02/2026/12/05/4", s.Search())
                        Assert.Equal(System.Drawing.Color.Purple.ToArgb(), s.Sheet.Cells(0, 2).ForeColor.ToArgb())
                        s.Form.Close()
                        Ui.PumpFor(50)
@@ -205,11 +205,11 @@ Public MustInherit Class ReturnListTests(Of TForm As {Form, New}, TDetail As For
                    Using s As ReturnListScreen(Of TForm) = NewScreen()
                        s.Dates("20261201", "20271231")
                        s.Statuses(False, False, True)
-                       Assert.Equal("全数返却済/" & Slip & "03/2026/12/10/1.00 //2026/12/12/2.00", s.Search())
+                       Assert.Equal("全数返却済/" & Slip & "03/2026/12/10/1 //2026/12/12/2", s.Search())
                        s.Statuses(True, False, True)
-                       Assert.Equal("未返却/" & Slip & "01// 全数返却済/" & Slip & "03/2026/12/10/1.00 //2026/12/12/2.00", s.Search())
+                       Assert.Equal("未返却/" & Slip & "01// 全数返却済/" & Slip & "03/2026/12/10/1 //2026/12/12/2", s.Search())
                        s.Statuses(False, True, False)
-                       Assert.Equal("一部返却済/" & Slip & "02/2026/12/05/4.00", s.Search())
+                       Assert.Equal("一部返却済/" & Slip & "02/2026/12/05/4", s.Search())
                    End Using
                End Sub)
     End Sub

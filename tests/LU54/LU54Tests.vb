@@ -77,7 +77,7 @@ Namespace LU54
                            s.Relays(False, True, True, False)
                            Assert.Equal("7901-1>>7901-1>> | >>7902-1>> | 7901-2>>7902-2>7901-1>", s.Search())
                            ' What is left to sell of each order line.
-                           Assert.Equal("0.00", s.Sheet.Cells(0, 8).Text)
+                           Assert.Equal("0", s.Sheet.Cells(0, 8).Text)
                            ' Purchases: the order, sale and purchase order that the line stands on.
                            s.Conditions("radSir", "20250501", "20250531")
                            s.Relays(True, True, True, False)

@@ -32,10 +32,10 @@ Namespace LZ11
                            s.Search("R0001", "R0003")
                            s.Driver.Check()
                            Assert.Equal("", s.Driver.AllMessages())
-                           Assert.Equal("R0001|電動ドリル|最終仕入|15,000.00|5.00", s.Cells(0, 5, 5))
+                           Assert.Equal("R0001|電動ドリル|最終仕入|15,000.00|5", s.Cells(0, 5, 5))
                            Assert.Equal("R0003", s.Cells(2, 5, 1))
                            ' The company total adds the opening stock of the three.
-                           Assert.Equal("10.00", s.Cells(3, 9, 1))
+                           Assert.Equal("10", s.Cells(3, 9, 1))
                            Assert.Equal(4, s.Sheet.RowCount)
                            Assert.True(TestEnv.Query("SELECT 1 FROM WLZ11_ZAIKO_1 WHERE TANID = @p0 AND HIN_CD = 'R0002'", FK01.gstrTanmatu).Rows.Count > 0)
 

@@ -44,7 +44,7 @@ Namespace LZ15
                            ' The rental of 1 lent 12/02 and returned 12/05: 4 working days.
                            Dim r As Integer = RowOf(s, "0R", "900002")
                            Assert.True(r >= 0)
-                           Assert.Equal("2026/12/02|貸出|山田建設|2026/12/05|済|900002|1.00|1.00|4", s.Cells(r, 0, 9))
+                           Assert.Equal("2026/12/02|貸出|山田建設|2026/12/05|済|900002|1|1|4", s.Cells(r, 0, 9))
                            Assert.Equal("＊　計　＊", s.Cells(s.Sheet.RowCount - 1, 2, 1))
                            ' Working days / stock days × 100 (stock 5 from 11/01), both shown.
                            Assert.EndsWith("%", s.Ctl(Of Label)("lblKadoRitu").Text)

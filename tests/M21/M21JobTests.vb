@@ -157,14 +157,14 @@ Namespace M21
                        Using s As New Screen
                            s.Pick("radTani")
                            Assert.StartsWith("001:個 002:本 003:台 004:式 005:箱", s.Rows())
-                           s.AddRow("901", "ダース")
+                           s.AddRow("901", "ペア")
                            s.Driver.Answer(DialogResult.Yes)
                            s.Key(Keys.F5)
                            s.Driver.Check()
-                           Assert.Equal("ダース", Tani("901"))
-                           Assert.Contains("901:ダース", s.Rows())
+                           Assert.Equal("ペア", Tani("901"))
+                           Assert.Contains("901:ペア", s.Rows())
                            ' The delete tick of the row, then F5.
-                           Dim r As Integer = Array.IndexOf(s.Rows().Split(" "c), "901:ダース")
+                           Dim r As Integer = Array.IndexOf(s.Rows().Split(" "c), "901:ペア")
                            Dim del As Integer = Ui.Member(Of Integer)(s.Form, "m_delCol")
                            s.Sheet.Cells(r, del).Value = True
                            Ui.CallPrivate(s.Form, "spdMaster_ButtonClicked", Ui.Member(Of Control)(s.Form, "spdMaster"),
