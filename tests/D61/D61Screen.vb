@@ -39,10 +39,13 @@ Namespace D61
             Clear()
         End Sub
 
-        ''' <summary>Slips saved by the tests (DATA_NO below the seed rows) and their stock movements go; 900002 is put back.</summary>
+        ''' <summary>Slips saved by the tests (DATA_NO below the seed rows) and their stock movements go; 900002 and the seed's A12 movements of 900001 / 900002 are put back.</summary>
         Public Sub Clear()
             Dim kai As String = TestEnv.KaiCd
             TestEnv.Exec("DELETE FROM R31_SOUKO_HIN WHERE KAISYA_CD = @p0 AND DEN_BNR_CD = 'A'", kai)
+            TestEnv.Exec("INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, DEN_BNR_CD, DATA_NO, DENKU_CD, HIN_SYU_CD, SUR, ZEIOFF, URI_DATA_NO, MNT_PG_ID, INPMAN)" &
+                         " VALUES (@p0, @p1, 'R0003', '20261204', '20261204', 'A', 900001, 'A12', '', -1, 0, 0, '', '9999'), (@p0, @p1, @p2, '20261210', '20261210', 'A', @p3, 'A12', '', -1, 0, 0, '', '9999')",
+                         kai, Souko, Hin, SeedDataNo)
             TestEnv.Exec("DELETE FROM D61_SYURI WHERE KAISYA_CD = @p0 AND DATA_NO < 900000", kai)
             TestEnv.Exec("DELETE FROM D61_SYURI WHERE KAISYA_CD = @p0 AND DATA_NO = @p1", kai, SeedDataNo)
             TestEnv.Exec("INSERT INTO D61_SYURI (KAISYA_CD, DATA_NO, SETL_YMD, MON_SIMYMD, DEN_YMD, DEN_NO, TOKSK_CD, DENKU_CD, SYURI_STATE, HIN_CD, HIN_NM1, TAN_CD, JIGYOU_CD, SUR, KIN, SOUKO_CD, START_YMD, END_YMD, SYRSK_NM1, SYRSK_ADR1, SYRSK_TELNO, NAIYOU, INPMAN)" &
