@@ -407,7 +407,7 @@ Partial Public Class DeliveryListForm
                 wkSyouhin = "発注"
                 wkEXEName = "FkHb_D21.exe"
             ElseIf wkDENBNR = "1" Then   'from ｶｰｿﾙ.伝票分類 "1" 仕入入力
-                wkKokyaku = C_URI_PGID
+                wkKokyaku = C_SIR_PGID
                 wkSyouhin = "仕入"
                 wkEXEName = "FkHb_D31.exe"
             End If

@@ -223,6 +223,34 @@ Namespace LG02
         End Sub
 
         <Fact>
+        Public Sub SlipDoubleClick_OnAPurchase_StartsPurchaseEntryThoughSalesEntryIsShown()
+            ' 仕入入力 is checked as itself: 売上入力 being shown does not stop it.
+            Dim exeDir As String = ListPrograms.SlipProgram("FkHb_D31.exe")
+            Ui.Run(Sub()
+                       LG02Data.Seed()
+                       TestEnv.Exec("INSERT INTO C14_ACTIVE_PG (KAISYA_CD, TANID, PG_ID, HWND, PROCESS_ID) VALUES (@p0, @p1, 'D11', 1, @p2)",
+                                    TestEnv.KaiCd, FK01.gstrTanmatu, Process.GetCurrentProcess().Id)
+                       Using s As New LG02Screen
+                           ' The seed's purchase 2601 (伝票分類 1, no delivery date: listed with 配送日なしも表示).
+                           s.Ctl(Of Control)("txtKikanFr").Text = "2026/12/14"
+                           s.Ctl(Of Control)("txtKikanTo").Text = "2026/12/14"
+                           s.Ctl(Of Button)("btnSearch").PerformClick()
+                           Ui.PumpFor(100)
+                           Dim row As Integer = Enumerable.Range(0, s.Sheet.RowCount).First(Function(r) s.Cells(r, 3, 1) = "2601" AndAlso s.Cells(r, 6, 1) = "1")
+                           Dim binDir As String = FK01.gstrExeDirNm
+                           FK01.gstrExeDirNm = exeDir
+                           Try
+                               Ui.CallPrivate(s.Form, "spdSub_CellDoubleClick", s.Grid, New FarPoint.Win.Spread.CellClickEventArgs(Nothing, row, 3, 0, 0, MouseButtons.Left, False, False))
+                               Assert.Equal("", s.Driver.AllMessages())
+                               Assert.EndsWith(" 0 即時修正 2601", ListPrograms.SlipProgramArgs(exeDir))
+                           Finally
+                               FK01.gstrExeDirNm = binDir
+                           End Try
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub Map_ShowsTheRowsAddress()
             Ui.Run(Sub()
                        LG02Data.Seed()
