@@ -102,7 +102,7 @@ namespace GrapeCity.Win.Editors
             set { _maxLengthUnit = value; ApplyMaxLength(); }
         }
 
-        /// <summary>Text set by code is taken as it is; only what the user types or pastes is checked.</summary>
+        /// <summary>Text set by code is taken as it is (GcTextBox still cuts it to MaxLength); only what the user types or pastes is checked.</summary>
         public override string Text
         {
             get { return base.Text; }
