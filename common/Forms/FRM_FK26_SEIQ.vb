@@ -21,7 +21,6 @@ Public Class FRM_FK26_SEIQ
         Me.ClientSize = New Size(900, 500)
         Me.KeyPreview = True
         Me.CancelButton = btnClose
-        grdMeisai.DefaultCellStyle.Format = "#,##0.##"
         Controls.AddRange(New Control() {grdMeisai, lblHead, btnClose})
         lblHead.Text = CStr(m_dr("SEQSK_CD")) & "  " & CStr(m_dr("SEQSK_NM1")) & " " & CStr(m_dr("SEQSK_NM2")) & vbCrLf &
             "締切日 " & Com06.ToYMDFormat(gusrFK26_Joken.SimeYmd, Com06.FORMAT_DATE_TYPE.SLASH_YMD) &
@@ -46,6 +45,11 @@ Public Class FRM_FK26_SEIQ
             Case Else
                 MessageBox.Show("請求明細の読み込みに失敗しました", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Select
+    End Sub
+
+    ''' <summary>数量・単価・金額・消費税の列だけを桁区切りで表示する（伝票No はそのまま）</summary>
+    Private Sub grdMeisai_ColumnAdded(ByVal sender As Object, ByVal e As DataGridViewColumnEventArgs) Handles grdMeisai.ColumnAdded
+        If Array.IndexOf(New String() {"数量", "単価", "金額", "消費税"}, e.Column.Name) >= 0 Then e.Column.DefaultCellStyle.Format = "#,##0.##"
     End Sub
 
     Private Sub btnClose_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnClose.Click

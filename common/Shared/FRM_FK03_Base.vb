@@ -497,6 +497,13 @@ Public MustInherit Class FRM_FK03_Base
         SelectData()
     End Sub
 
+    ''' <summary>伝票日付は他の一覧と同じく yyyy/MM/dd で表示する（データは yyyyMMdd のまま）</summary>
+    Private Sub grdMain_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles grdMain.CellFormatting
+        If grdMain.Columns(e.ColumnIndex).Name <> "DEN_YMD" OrElse TypeOf e.Value IsNot String Then Exit Sub
+        e.Value = Com06.ToYMDFormat(CStr(e.Value), Com06.FORMAT_DATE_TYPE.SLASH_YMD)
+        e.FormattingApplied = True
+    End Sub
+
     ''' <summary>
     ''' F1=検索、F5=選択、Enter=（一覧で）選択・（条件で）次へ、Esc=キャンセル
     ''' </summary>

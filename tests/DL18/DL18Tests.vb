@@ -263,6 +263,7 @@ Namespace DL18
                            Dim w As FRM_FK26_SEIQ = Application.OpenForms.OfType(Of FRM_FK26_SEIQ)().Single()
                            Dim grd As DataGridView = Ui.Find(Of DataGridView)(w, "grdMeisai")
                            Assert.Equal("売上|売上|入金", String.Join("|", grd.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(1).Value))))
+                           Assert.Equal("1801|1,000", CStr(grd.Rows(0).Cells(2).FormattedValue) & "|" & CStr(grd.Rows(0).Cells(8).FormattedValue))
                            Assert.Contains("今回請求額 3,420", Ui.Find(Of Label)(w, "lblHead").Text)
                            w.Close()
                            w.Dispose()

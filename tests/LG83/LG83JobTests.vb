@@ -160,6 +160,7 @@ Namespace LG83
         Public Sub DenNo_F4_PicksASalesSlip()
             Ui.Run(Sub()
                        Using s As New LG83Screen
+                           Dim ymd As String = ""
                            s.Driver.When(Of FRM_FK03_URI)(
                                Sub(d)
                                    ' The list opens on the last month's slips.
@@ -168,6 +169,7 @@ Namespace LG83
                                    For Each r As DataGridViewRow In grd.Rows
                                        If CStr(r.Cells("DEN_NO").Value) = "8301" Then grd.CurrentCell = r.Cells(0)
                                    Next
+                                   ymd = CStr(grd.CurrentRow.Cells("DEN_YMD").FormattedValue)
                                    Ui.Member(Of Button)(d, "btnSelect").PerformClick()
                                End Sub)
                            Dim den As Control = s.Ctl(Of Control)("txtDenNo")
@@ -175,6 +177,7 @@ Namespace LG83
                            Ui.PressKey(den, Keys.F4)
                            s.Driver.Check()
                            Assert.Equal("8301", den.Text)
+                           Assert.Equal("2026/12/05", ymd)    ' the slip date as the other lists show dates
                        End Using
                    End Sub)
         End Sub
