@@ -141,7 +141,7 @@ namespace MiteRio
             pnlHd.Controls.Add(lblTekiNm2);
             lblFilePath_Title = new System.Windows.Forms.Label { Name = "lblFilePath_Title", Text = "ファイル", Location = new System.Drawing.Point(4, 76), Size = new System.Drawing.Size(90, 20), BackColor = System.Drawing.Color.FromArgb(153, 221, 187), TextAlign = System.Drawing.ContentAlignment.MiddleCenter };
             pnlHd.Controls.Add(lblFilePath_Title);
-            lblFilePath = new System.Windows.Forms.LinkLabel { Name = "lblFilePath", Location = new System.Drawing.Point(96, 76), Size = new System.Drawing.Size(700, 20), TextAlign = System.Drawing.ContentAlignment.MiddleLeft };
+            lblFilePath = new System.Windows.Forms.LinkLabel { Name = "lblFilePath", Location = new System.Drawing.Point(96, 76), Size = new System.Drawing.Size(700, 20), AutoSize = true, TextAlign = System.Drawing.ContentAlignment.MiddleLeft };
             pnlHd.Controls.Add(lblFilePath);
             grpBd = new System.Windows.Forms.GroupBox { Name = "grpBd", Text = "明細情報", Dock = System.Windows.Forms.DockStyle.Fill };
             pnlBd_Total = new System.Windows.Forms.Panel { Name = "pnlBd_Total", Dock = System.Windows.Forms.DockStyle.Bottom, Height = 28 };

@@ -100,22 +100,7 @@ namespace MiteRio
                 lblTekiNm2.Text = typOneHd.TEKI_NM2;
                 // Any nonzero FB_FL counts as checked.
                 chkFbFl.Checked = typOneHd.FB_FL != 0;
-                lblFilePath.Text = typOneHd.FILE_PATH;
-                // The label becomes a clickable link only when the path contains a backslash.
-                // Otherwise the link area has zero length, so a plain file name or an empty value
-                // cannot be clicked.
-                if (typOneHd.FILE_PATH.Contains(@"\"))
-                {
-                    lblFilePath.LinkArea = new LinkArea(0, typOneHd.FILE_PATH.Length);
-                    lblFilePath.ForeColor = Control.DefaultForeColor;
-                    lblFilePath.LinkBehavior = LinkBehavior.HoverUnderline;
-                }
-                else
-                {
-                    lblFilePath.LinkArea = new LinkArea(0, 0);
-                    lblFilePath.ForeColor = Color.Black;
-                    lblFilePath.LinkBehavior = LinkBehavior.NeverUnderline;
-                }
+                Set_lblFilePath(typOneHd);
                 typOneHd = new typHd();
 
 
@@ -1059,8 +1044,7 @@ namespace MiteRio
                 lblTekiNm1.Text = Hd.TEKI_NM1;
                 lblTekiNm2.Text = Hd.TEKI_NM2;
                 chkFbFl.Checked = Hd.FB_FL != 0;
-                lblFilePath.Text = Hd.FILE_PATH;
-                lblFilePath.LinkArea = new LinkArea(0, Hd.FILE_PATH.Contains(@"\") ? Hd.FILE_PATH.Length : 0);
+                Set_lblFilePath(Hd);
                 if (SetSpdFromList(Hd.Bd, ref PO_ErrMsg) != 0) return -255;
                 SetNumericLabelText(lblGokeiKin, Hd.GokeiKin);
                 lblRirekiPos.Text = (m_nRirekiPos + 1).ToString();
@@ -1125,6 +1109,26 @@ namespace MiteRio
             radShaDenSyuFl_Normal.Checked = PI_Fl == FKDef.genmNyuShaDenSyuFl.Normal;
             radShaDenSyuFl_Maeuke.Checked = PI_Fl == FKDef.genmNyuShaDenSyuFl.Maeuke;
             radShaDenSyuFl_MaeFuri.Checked = PI_Fl == FKDef.genmNyuShaDenSyuFl.MaeFuri;
+        }
+
+        private void Set_lblFilePath(typHd typOneHd)
+        {
+            lblFilePath.Text = typOneHd.FILE_PATH;
+            // The label becomes a clickable link only when the path contains a backslash.
+            // Otherwise the link area has zero length, so a plain file name or an empty value
+            // cannot be clicked.
+            if (typOneHd.FILE_PATH.Contains(@"\"))
+            {
+                lblFilePath.LinkArea = new LinkArea(0, typOneHd.FILE_PATH.Length);
+                lblFilePath.ForeColor = Control.DefaultForeColor;
+                lblFilePath.LinkBehavior = LinkBehavior.HoverUnderline;
+            }
+            else
+            {
+                lblFilePath.LinkArea = new LinkArea(0, 0);
+                lblFilePath.ForeColor = Color.Black;
+                lblFilePath.LinkBehavior = LinkBehavior.NeverUnderline;
+            }
         }
 
         private int SetSpdFromList(System.Collections.Generic.List<typBd> PI_Bd, ref string PO_ErrMsg)

@@ -56,6 +56,19 @@ Namespace DR81
         End Sub
 
         <Fact>
+        Public Sub EmptyFileRow_ThePointerMovedOverIt_LeavesTheScreenOpen()
+            Ui.Run(Sub()
+                       Using s = Open()
+                           s.EnterNo("8101")
+                           Cursor.Position = s.Ctl(Of Control)("lblFilePath_Title").PointToScreen(New Drawing.Point(120, 10))
+                           Ui.PumpFor(300)
+                           s.Driver.Check()
+                           Assert.True(s.Form.Visible)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub DeletedSlip_ShowsItsVersionsUpToTheDeletion_WithTheNotice()
             Ui.Run(Sub()
                        Using s = Open()
