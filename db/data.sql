@@ -297,19 +297,19 @@ INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_KM, HIN_NM, HIN_NM2, HIN_RM, JIGYOU_
     ('0001', 'R0002', N'ｺｳｼｮｻｷﾞｮｳﾀﾞｲ', N'高所作業台', N'天板高さ 1.5m', N'高所作業台', '01', '0001', '001', 4, 1, 1, 1, '110', '210', 1, 1, N'台', 30000, 30000, 33000, 45000, 49500, 45000, 49500, 2000, 2200, 2000, 2200, 30000, 0, 1, '9999'),
     ('0001', 'R0003', N'ﾊﾂﾃﾞﾝｷ 2KVA', N'発電機　２ｋＶＡ', N'インバーター式', N'発電機2kVA', '01', '0001', '001', 4, 1, 1, 1, '110', '210', 1, 1, N'台', 80000, 80000, 88000, 120000, 132000, 120000, 132000, 5000, 5500, 5000, 5500, 80000, 0, 1, '9999');
 
--- 商品別期間単価（R0001 単価、R0002 掛率、HIN_CD 空 = 商品コードなしの雛形）
+-- 商品別期間単価（R0001 単価、R0002 掛率（商品の単価に掛ける倍率、1日 = 1.00）、HIN_CD 空 = 商品コードなしの雛形）
 INSERT INTO M61_KIKAN_TNK (KAISYA_CD, HIN_CD, KIKAN_TNK_FL, LINE_NO, KIKAN_NM, TO_MON, TO_DAY, KAKERIT, TNK_NUKI, TNK_KOMI, INPMAN, CNTER) VALUES
     ('0001', 'R0001', 1, 1, N'3日', 0, 3, 0, 1000, 1100, '9999', 0),
     ('0001', 'R0001', 1, 2, N'1週間', 0, 7, 0, 2000, 2200, '9999', 0),
     ('0001', 'R0001', 1, 3, N'1か月', 1, 0, 0, 5000, 5500, '9999', 0),
     ('0001', 'R0001', 1, 4, N'上限', 999, 999, 0, 8000, 8800, '9999', 0),
-    ('0001', 'R0002', 0, 1, N'1日', 0, 1, 100, 0, 0, '9999', 0),
-    ('0001', 'R0002', 0, 2, N'1週間', 0, 7, 300, 0, 0, '9999', 0),
-    ('0001', 'R0002', 0, 3, N'1か月', 1, 0, 600, 0, 0, '9999', 0),
-    ('0001', 'R0002', 0, 4, N'上限', 999, 999, 1000, 0, 0, '9999', 0),
-    ('0001', '', 0, 1, N'1日', 0, 1, 100, 0, 0, '9999', 0),
-    ('0001', '', 0, 2, N'1週間', 0, 7, 250, 0, 0, '9999', 0),
-    ('0001', '', 0, 3, N'上限', 999, 999, 500, 0, 0, '9999', 0);
+    ('0001', 'R0002', 0, 1, N'1日', 0, 1, 1, 0, 0, '9999', 0),
+    ('0001', 'R0002', 0, 2, N'1週間', 0, 7, 3, 0, 0, '9999', 0),
+    ('0001', 'R0002', 0, 3, N'1か月', 1, 0, 6, 0, 0, '9999', 0),
+    ('0001', 'R0002', 0, 4, N'上限', 999, 999, 10, 0, 0, '9999', 0),
+    ('0001', '', 0, 1, N'1日', 0, 1, 1, 0, 0, '9999', 0),
+    ('0001', '', 0, 2, N'1週間', 0, 7, 2.5, 0, 0, '9999', 0),
+    ('0001', '', 0, 3, N'上限', 999, 999, 5, 0, 0, '9999', 0);
 
 -- Programs that the menu names and no part builds yet: its items show, and a start says the exe is missing.
 INSERT INTO C12_PROGRAM (PG_ID, PG_NM, KYOKA_KBN, HAITA_KEY) VALUES
@@ -1495,9 +1495,12 @@ UPDATE D12_URI_BD SET HIN_NM1 = (SELECT M52.HIN_NM FROM M52_HIN AS M52 WHERE M52
 UPDATE D12_URI_BD SET TANKA = KIN / SUR WHERE KAISYA_CD = '0001' AND TANKA = 0 AND KIN <> 0 AND SUR <> 0;
 UPDATE D11_URI_HD SET TOKSK_NM1 = (SELECT M32.TOKSK_NM1 FROM M32_TOKSK AS M32 WHERE M32.KAISYA_CD = D11_URI_HD.KAISYA_CD AND M32.TOKSK_CD = D11_URI_HD.TOKSK_CD) WHERE KAISYA_CD = '0001' AND RTRIM(TOKSK_NM1) = '';
 UPDATE D11_URI_HD SET HAIT_YMD = DEN_YMD, START_YMD = DEN_YMD WHERE KAISYA_CD = '0001' AND DATA_NO IN (18101, 80002);
+-- 受注: the customer's name, as order entry writes it with the customer
+UPDATE D06_JYU_HD SET TOKSK_NM1 = (SELECT M32.TOKSK_NM1 FROM M32_TOKSK AS M32 WHERE M32.KAISYA_CD = D06_JYU_HD.KAISYA_CD AND M32.TOKSK_CD = D06_JYU_HD.TOKSK_CD) WHERE KAISYA_CD = '0001' AND RTRIM(TOKSK_NM1) = '';
 UPDATE D11_URI_HD SET DEN_NO = 7004 WHERE KAISYA_CD = '0001' AND DATA_NO = 7004;
 UPDATE DR11_URI_HD_LOG SET TOKSK_NM1 = N'株式会社テスト商店' WHERE KAISYA_CD = '0001' AND DATA_NO IN (24002, 24003);
--- 仕入 (D31): its lines into the warehouse with their product's type
+-- 仕入 (D31): a new slip's 開始日 and 納品日 are its date; its lines into the warehouse with their product's type
+UPDATE D31_SIR_HD SET START_YMD = DEN_YMD, HAIT_YMD = DEN_YMD WHERE KAISYA_CD = '0001' AND RTRIM(START_YMD) = '';
 UPDATE D32_SIR_BD SET SOUKO_CD = '0001' WHERE KAISYA_CD = '0001' AND RTRIM(SOUKO_CD) = '';
 UPDATE D32_SIR_BD SET HIN_SYU_CD = '002' WHERE KAISYA_CD = '0001' AND DATA_NO = 79001;
 UPDATE D07_JYU_BD SET HIN_SYU_CD = '002' WHERE KAISYA_CD = '0001' AND JDATA_NO = 79001;
