@@ -306,6 +306,7 @@ namespace MiteRio
         internal Label lblJurSum;
         internal FpSpread spd1;
         internal SheetView spd1_Main;
+        internal Ctl_GcColorCombo cboEditor_Denku;
         internal GrapeCity.Win.Editors.GcShortcut GcShortcut1;
         internal BackgroundWorker bgwKousin;
         internal BackgroundWorker bgwKick;
@@ -408,8 +409,12 @@ namespace MiteRio
             spd1 = new FpSpread { Name = "spd1", Location = new Point(4, 266), Size = new Size(1000, 330) };
             spd1_Main = new SheetView { SheetName = "Main" };
             spd1.Sheets.AddRange(new SheetView[] { spd1_Main });
-            spd1.EnterCell += (s, e) => ShowSetumei(spd1.Name, e.Row, e.Column);
+            spd1.EnterCell += spd1_EnterCell;
             spd1.LeaveCell += spd1_LeaveCell;
+            // 伝区: a list over the cell (as D11's cboEditor_Denku) that SetDenkuLst fills
+            cboEditor_Denku = new Ctl_GcColorCombo { Name = "cboEditor_Denku", Visible = false, DropDownStyle = ComboBoxStyle.DropDownList };
+            cboEditor_Denku.SelectedIndexChanged += cboEditor_Denku_SelectedIndexChanged;
+            spd1.Controls.Add(cboEditor_Denku);
 
             pnl1.Dock = DockStyle.Fill;
             pnl1.Controls.Add(spd1);
@@ -492,7 +497,7 @@ namespace MiteRio
                     return;
                 }
                 Ctl_GcColorCombo noCombo = null;
-                ret = FK07.FK07_SetDenkuLst("1", ref m_DenkuSir, ref noCombo, ref strErrMsg, 1, "", false);
+                ret = FK07.FK07_SetDenkuLst("1", ref m_DenkuSir, ref cboEditor_Denku, ref strErrMsg, 1, "", false);
                 if (ret != 0)
                 {
                     if (ret == 15) strErrMsg = "システムエラーです。\r\n（伝区マスタのデータが不足しています。）";
@@ -686,6 +691,7 @@ namespace MiteRio
         private void SubChangeMode(MyMode PI_Mode)
         {
             m_Mode = PI_Mode;
+            cboEditor_Denku.Visible = false;
             bool key = PI_Mode == MyMode.Add_1 || PI_Mode == MyMode.Edit_1 || PI_Mode == MyMode.Delete_1;
             bool add = PI_Mode == MyMode.Add_1;
             bool del = PI_Mode == MyMode.Delete_2 || PI_Mode == MyMode.QuickDeleteWithAutoUnload;
@@ -1160,6 +1166,7 @@ namespace MiteRio
             sir.GENKAKE_FL = m_Target.GENKAKE_FL;
             sir.TAX_PROC_FL = m_Target.TAX_PROC_FL;
             if (Strings.Trim(sir.JIGYOU_CD) == "") sir.JIGYOU_CD = Strings.Trim(m_Tanto.JIGYOU_CD) != "" ? m_Tanto.JIGYOU_CD : FK01.gstrInpJigyou;
+            if (Strings.Trim(sir.BUKA_CD) == "" && FK02.FK02_Search_Tanto(sir.TAN_CD, false) == 0) sir.BUKA_CD = FK02.gusrFK02_Tanto.BUKA_CD;
             var oldLines = new List<CLS_D31_Sir.gtypSirBd>();
             if (sir.Bd != null)
             {
@@ -1525,9 +1532,58 @@ namespace MiteRio
             spd1_Main = sh;
         }
 
+        // On the 伝区 of a line that can be changed: the list of the kinds of the slip's 現掛 (not the
+        // tax-line kinds 9xx) over the cell, on the line's kind.
+        private void spd1_EnterCell(object sender, EnterCellEventArgs e)
+        {
+            int fld = -1, top = 0;
+            ShowSetumei(spd1.Name, e.Row, e.Column);
+            SpdComm2.GetSpdFldIdx(ref m_SpdInfo, e.Row, e.Column, ref fld, ref top);
+            if (fld != F_DENKU_RM || spd1_Main.OperationMode == OperationMode.ReadOnly) return;
+            for (int i = 0; i < m_DenkuSir.Length; i++)
+            {
+                cboEditor_Denku.Items[i].Visible = (m_DenkuSir[i].GENKAKE_FL == FKDef.genmGenKakeFl.None || m_DenkuSir[i].GENKAKE_FL == m_Target.GENKAKE_FL) && !m_DenkuSir[i].DENKU_CD.StartsWith("9");
+            }
+            m_DenkuTop = -1;
+            cboEditor_Denku.SelectedIndex = FK07.FK07_GetDenkuIdx(ref m_DenkuSir, Str(top, F_DENKU));
+            m_DenkuTop = top;
+            cboEditor_Denku.Bounds = spd1.GetCellRectangle(0, 0, e.Row, e.Column);
+            cboEditor_Denku.Show();
+            cboEditor_Denku.BringToFront();
+            cboEditor_Denku.Focus();
+        }
+
+        // The line whose 伝区 the list shows (-1: none).
+        private int m_DenkuTop = -1;
+
+        // A kind chosen: the line's 伝区, its 数量 and 単価 signed as the kind has them (as a product's
+        // input does), and the amount.
+        private void cboEditor_Denku_SelectedIndexChanged(object sender, EventArgs e)
+        {
+            int i = cboEditor_Denku.SelectedIndex;
+            if (m_DenkuTop < 0 || i < 0) return;
+            SetStr(m_DenkuTop, F_DENKU, m_DenkuSir[i].DENKU_CD);
+            ShowDenkuRm(m_DenkuTop);
+            SignByDenku(m_DenkuTop, true);
+            if (Str(m_DenkuTop, F_HIN) != "") SpdInput_On_Sur(m_DenkuTop, true);
+        }
+
+        // The line's 数量 and 単価 minus where its 伝区 has them minus (返品, 値引), and with PI_Plus
+        // plus where it has them plus.
+        private void SignByDenku(int PI_Top, bool PI_Plus)
+        {
+            int d = FK07.FK07_GetDenkuIdx(ref m_DenkuSir, Str(PI_Top, F_DENKU));
+            if (d < 0) return;
+            foreach (var f in new[] { new[] { F_SUR, m_DenkuSir[d].SUR_FUGO }, new[] { F_TANKA, m_DenkuSir[d].TANKA_FUGO } })
+            {
+                if (f[1] < 0 || (PI_Plus && f[1] > 0)) SetDec(PI_Top, f[0], Math.Abs(Dec(PI_Top, f[0])) * f[1]);
+            }
+        }
+
         private void spd1_LeaveCell(object sender, LeaveCellEventArgs e)
         {
             int fld = -1, top = 0;
+            cboEditor_Denku.Visible = false;
             SpdComm2.GetSpdFldIdx(ref m_SpdInfo, e.Row, e.Column, ref fld, ref top);
             if (m_Mode != MyMode.Add_2 && m_Mode != MyMode.Edit_2 && m_Mode != MyMode.DoujiSir && m_Mode != MyMode.DoujiHtuSir && m_Mode != MyMode.QuickEditWithAutoUnload) return;
             switch (fld)
@@ -1547,6 +1603,7 @@ namespace MiteRio
                     break;
                 case F_SUR:
                 case F_TANKA:
+                    SignByDenku(top, false);
                     SpdInput_On_Sur(top, true);
                     break;
                 case F_KIN:

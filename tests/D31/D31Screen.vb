@@ -2,6 +2,7 @@ Imports System.IO
 Imports System.Windows.Forms
 Imports FarPoint.Win.Spread
 Imports MiteRio
+Imports Xunit
 
 Namespace D31
 
@@ -17,7 +18,7 @@ Namespace D31
         Public Const Sirsk As String = "D31S01"
         Public Const Hin As String = "A0001"
         ' The grid's fields (their places in the line, as the screen's code names them).
-        Public Const F_DEL As Integer = 0, F_HTU As Integer = 1, F_HIN As Integer = 4, F_HINNM As Integer = 5, F_SUR As Integer = 9, F_MEI_END As Integer = 11, F_TANKA As Integer = 13, F_KIN As Integer = 14
+        Public Const F_DEL As Integer = 0, F_HTU As Integer = 1, F_DENKU_RM As Integer = 3, F_HIN As Integer = 4, F_HINNM As Integer = 5, F_SUR As Integer = 9, F_MEI_END As Integer = 11, F_TANKA As Integer = 13, F_KIN As Integer = 14
 
         Private Shared m_work As String
         Public ReadOnly Form As FRM_D31_001
@@ -111,6 +112,17 @@ Namespace D31
             Sheet.Cells(PI_Top + f.Dan, f.Retu).Value = PI_Value
             Dim spd As FpSpread = Ctl(Of FpSpread)("spd1")
             Ui.CallPrivate(Form, "spd1_LeaveCell", spd, New LeaveCellEventArgs(Nothing, PI_Top + f.Dan, f.Retu, PI_Top + f.Dan, f.Retu + 1))
+            Ui.PumpFor(50)
+        End Sub
+
+        ''' <summary>Enters the 伝区 of the line at PI_Top and picks the kind PI_Name from the list shown over it.</summary>
+        Public Sub PickKind(ByVal PI_Top As Integer, ByVal PI_Name As String)
+            Dim f As SpdComm2.gtypSpdFldInfo = Pos(F_DENKU_RM)
+            Sheet.SetActiveCell(PI_Top + f.Dan, f.Retu)
+            Ui.CallPrivate(Form, "spd1_EnterCell", Ctl(Of FpSpread)("spd1"), New EnterCellEventArgs(Nothing, PI_Top + f.Dan, f.Retu))
+            Dim cbo As Ctl_GcColorCombo = Ctl(Of Ctl_GcColorCombo)("cboEditor_Denku")
+            Assert.True(cbo.Visible, "the 伝区 list is not shown")
+            cbo.Text = PI_Name
             Ui.PumpFor(50)
         End Sub
 

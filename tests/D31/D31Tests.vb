@@ -90,6 +90,27 @@ Namespace D31
         End Sub
 
         <Fact>
+        Public Sub NewSlip_AReturnLine_SavesItMinus_AndTheSlipCarriesItsStaffsSection()
+            Ui.Run(Sub()
+                       Using s As New D31Screen
+                           s.Enter("txtSirskCd", D31Screen.Sirsk)
+                           s.PickKind(0, "返品")
+                           s.TypeInCell(0, D31Screen.F_HIN, D31Screen.Hin)
+                           s.TypeInCell(0, D31Screen.F_SUR, 3D)
+                           s.Driver.When(Of FRM_FK23)(Sub(f) f.Close())
+                           s.Key(Keys.F5)
+                           Dim slip As DataRow = D31Screen.Slips().Rows(0)
+                           Dim bd As DataRow = D31Screen.Lines(CInt(slip("DATA_NO"))).Rows(0)
+                           Assert.Equal("111", CStr(bd("DENKU_CD")))
+                           Assert.Equal(-3D, CDec(bd("SUR")))
+                           Assert.Equal(-3D * CDec(bd("TANKA")), CDec(bd("KIN")))
+                           ' 部課 of the slip's staff (the login 9999), as F21's purchase journal joins it
+                           Assert.Equal("0001", CStr(TestEnv.Query("SELECT BUKA_CD FROM D31_SIR_HD WHERE KAISYA_CD = @p0 AND DATA_NO = @p1", TestEnv.KaiCd, slip("DATA_NO")).Rows(0)(0)).Trim())
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub EditSlip_F8_SavesTheChangedQuantity()
             Ui.Run(Sub()
                        Using s As New D31Screen
