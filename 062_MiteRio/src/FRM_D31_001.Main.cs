@@ -937,6 +937,7 @@ namespace MiteRio
             SetSelectedIndex_CboTaxProcFl(m_SirOld.TAX_PROC_FL);
             DispDenpyo(m_SirOld);
             SubChangeMode(PI_Mode);
+            if (pnlHd.Enabled) txtDenYmd.Focus();
             return 0;
         }
 
