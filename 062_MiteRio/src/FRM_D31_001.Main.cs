@@ -1549,8 +1549,8 @@ namespace MiteRio
             cboEditor_Denku.SelectedIndex = FK07.FK07_GetDenkuIdx(ref m_DenkuSir, Str(top, F_DENKU));
             m_DenkuTop = top;
             cboEditor_Denku.Bounds = spd1.GetCellRectangle(0, 0, e.Row, e.Column);
-            cboEditor_Denku.Show();
             cboEditor_Denku.BringToFront();
+            cboEditor_Denku.Show();
             cboEditor_Denku.Focus();
         }
 
