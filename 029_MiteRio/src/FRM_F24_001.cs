@@ -11,8 +11,8 @@ namespace MiteRio
     {
         internal ComboBox cboOutKbn = new ComboBox();
         internal ComboBox cboSyutuKjn = new ComboBox();
-        internal TextBox txtDenYmdFr = new TextBox();
-        internal TextBox txtDenYmdTo = new TextBox();
+        internal Ctl_GcColorDate txtDenYmdFr = new Ctl_GcColorDate();
+        internal Ctl_GcColorDate txtDenYmdTo = new Ctl_GcColorDate();
         internal ComboBox cboTenkiKbn = new ComboBox();
         internal ComboBox cboTekiyou = new ComboBox();
         internal Button btnF5 = new Button();

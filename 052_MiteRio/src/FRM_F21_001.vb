@@ -7,8 +7,8 @@ Public Class FRM_F21_001
 
     Friend cboOutKbn As New ComboBox With {.Name = "cboOutKbn"}
     Friend cboSyutuKjn As New ComboBox With {.Name = "cboSyutuKjn"}
-    Friend txtDenYmdFr As New TextBox With {.Name = "txtDenYmdFr"}
-    Friend txtDenYmdTo As New TextBox With {.Name = "txtDenYmdTo"}
+    Friend txtDenYmdFr As New Ctl_GcColorDate With {.Name = "txtDenYmdFr"}
+    Friend txtDenYmdTo As New Ctl_GcColorDate With {.Name = "txtDenYmdTo"}
     Friend cboTenkiKbn As New ComboBox With {.Name = "cboTenkiKbn"}
     Friend cboTekiyou As New ComboBox With {.Name = "cboTekiyou"}
     Friend WithEvents btnF5 As New Button With {.Name = "btnF5", .Text = "実行(F5)"}

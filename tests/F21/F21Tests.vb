@@ -131,6 +131,14 @@ Namespace F21
         End Sub
 
         <Fact>
+        Public Sub Make_DatesTypedWithSlashes_JournalAsWithout()
+            Dim msg As String = ""
+            Dim r As String = Make("20261101", "20261231", msg)
+            Assert.Equal(r, Make("2026/11/01", "2026/12/31", msg))
+            Assert.Contains("15 件の売上仕訳", msg)
+        End Sub
+
+        <Fact>
         Public Sub Make_EachTekiyouChoiceOffered_FillsTheText()
             Dim n As Integer
             Ui.Run(Sub()
