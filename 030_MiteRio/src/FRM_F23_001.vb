@@ -28,7 +28,7 @@ Public Class FRM_F23_001
         txtDenYmdTo.SetBounds(txtDenYmdFr.Right + 20, txtDenYmdFr.Top, 120, 24)
         Me.Controls.Add(txtDenYmdTo)
         AddRow("転記方法", cboTenkiKbn, y, "伝票単位", "日単位", "得意先単位", "合計")
-        AddRow("摘要", cboTekiyou, y, "摘要名", "データNo", "得意先コード", "得意先名")
+        AddRow("摘要", cboTekiyou, y, "摘要名", "得意先コード", "得意先名")
         btnF5.SetBounds(460, 12, 120, 30)
         btnF12.SetBounds(460, 48, 120, 30)
         lblMsg.SetBounds(12, y, 960, 24)
@@ -92,7 +92,7 @@ Public Class FRM_F23_001
         g_nNykTenkiKbn = g_nUriTenkiKbn
         g_nSirTenkiKbn = g_nUriTenkiKbn
         g_nShaTenkiKbn = g_nUriTenkiKbn
-        g_nUriTekiyou = CType(cboTekiyou.SelectedIndex, genmTekiyou)
+        g_nUriTekiyou = {genmTekiyou.TekiNm, genmTekiyou.ToriskCd, genmTekiyou.ToriskRm}(cboTekiyou.SelectedIndex)
         dgvSiwake.Rows.Clear()
         lblMsg.Text = ""
         Me.Enabled = False

@@ -112,6 +112,24 @@ Namespace F23
         End Sub
 
         <Fact>
+        Public Sub Make_EachTekiyouChoiceOffered_FillsTheText()
+            Dim n As Integer
+            Ui.Run(Sub()
+                       Using frm As New FRM_F23_001()
+                           n = Ui.Find(Of ComboBox)(frm, "cboTekiyou").Items.Count
+                       End Using
+                   End Sub)
+            Dim msg As String = ""
+            Dim texts As New List(Of String)
+            For i As Integer = 0 To n - 1
+                Dim r As String = Make("20261001", "20261031", msg, PI_Tekiyou:=i)
+                texts.Add(r.Substring(r.LastIndexOf("/") + 1))
+            Next
+            ' 摘要名, 得意先コード, 得意先名: the only choices that the journal fills
+            Assert.Equal("テスト商店 | T1001    24001(24001) | テスト商店    24001(24001)", String.Join(" | ", texts))
+        End Sub
+
+        <Fact>
         Public Sub Make_NothingToExport_SaysSo()
             Dim msg As String = ""
             Assert.Equal("", Make("20250101", "20250131", msg))
