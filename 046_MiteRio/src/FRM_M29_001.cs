@@ -702,7 +702,7 @@ namespace MiteRio
                         d.CD = cd;
                         if (kousin != MstDef.defKousin.Del)
                         {
-                            d.BUKA_CD = Cell(row, 2); d.NM = Cell(row, 5); d.RM = Cell(row, 6); d.PASS = Cell(row, 7);
+                            d.BUKA_CD = Cell(row, 2); d.NM = Cell(row, 5); d.RM = Cell(row, 6); d.PASS = Convert.ToString(_sheet.Cells[row, 7].Value);
                             d.SIYO_KBN = Convert.ToInt32(_sheet.Cells[row, 8].Value);
                             d.INPMAN = FK01.gstrInpMan;
                             d.CNTER = Convert.ToInt32(_sheet.Cells[row, m_cntCol].Value);

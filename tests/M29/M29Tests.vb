@@ -208,6 +208,23 @@ Namespace M29
         End Sub
 
         <Fact>
+        Public Sub Staff_F5_KeepsATypedPasswordAndAnUnchangedOne()
+            Ui.Run(Sub()
+                       Screen.Clean()
+                       TestEnv.Exec("INSERT INTO M29_TANTO (KAISYA_CD, TAN_CD, TAN_NM, TAN_RM, BUKA_CD, PASS, SIYO_KBN) VALUES (@p0, 'T905', N'試験　五郎', N'五郎', '0001', 'abc1', 1)", TestEnv.KaiCd)
+                       Using s As New Screen
+                           s.Type(s.NewRow, 4, "T904", "試験　四郎", "四郎", "PASS1234")
+                           s.Type(s.RowOf("T905"), 6, "五")
+                           s.Key(Keys.F5)
+                           s.Driver.Check()
+                           Assert.Equal("PASS1234", Value("SELECT PASS FROM M29_TANTO WHERE KAISYA_CD = @p0 AND TAN_CD = @p1", "T904"))
+                           Assert.Equal("abc1", Value("SELECT PASS FROM M29_TANTO WHERE KAISYA_CD = @p0 AND TAN_CD = @p1", "T905"))
+                       End Using
+                       Screen.Clean()
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub Staff_NewWithoutName_IsRefusedAndNothingIsWritten()
             Ui.Run(Sub()
                        Screen.Clean()
