@@ -1533,8 +1533,8 @@ namespace MiteRio
             spd1_Main = sh;
         }
 
-        // On the 伝区 of a line that can be changed: the list of the kinds of the slip's 現掛 (not the
-        // tax-line kinds 9xx) over the cell, on the line's kind.
+        // On the 伝区 of a line that can be changed: the list of the kinds of the slip's 現掛 (as D11's
+        // ChangeVisible_cboDenkuList shows them) over the cell, on the line's kind.
         private void spd1_EnterCell(object sender, EnterCellEventArgs e)
         {
             int fld = -1, top = 0;
@@ -1543,7 +1543,7 @@ namespace MiteRio
             if (fld != F_DENKU_RM || spd1_Main.OperationMode == OperationMode.ReadOnly) return;
             for (int i = 0; i < m_DenkuSir.Length; i++)
             {
-                cboEditor_Denku.Items[i].Visible = (m_DenkuSir[i].GENKAKE_FL == FKDef.genmGenKakeFl.None || m_DenkuSir[i].GENKAKE_FL == m_Target.GENKAKE_FL) && !m_DenkuSir[i].DENKU_CD.StartsWith("9");
+                cboEditor_Denku.Items[i].Visible = (m_DenkuSir[i].GENKAKE_FL == FKDef.genmGenKakeFl.None || m_DenkuSir[i].GENKAKE_FL == m_Target.GENKAKE_FL);
             }
             m_DenkuTop = -1;
             cboEditor_Denku.SelectedIndex = FK07.FK07_GetDenkuIdx(ref m_DenkuSir, Str(top, F_DENKU));
