@@ -337,10 +337,10 @@ Module SlipPrintQuery
             Select Case True
                 ' When DataNo is set, only the two fixed exclusions and the data number apply.
                 ' Issue status, dates and every other filter are ignored, so a slip already
-                ' printed is still found. DataNo must be a single integer here; a comma list
-                ' throws, and the exception reaches the Catch of GetData_Denpyo.
+                ' printed is still found. DataNo may be a comma list of integers, as in the lines
+                ' query (F32's 即時納品書 passes one per slip).
                 Case .DataNo <> ""
-                    m_JokenSql.AppendLine(" H.DATA_NO = " & ToSqlNumber(.DataNo) & " AND ")
+                    m_JokenSql.AppendLine(" H.DATA_NO IN (" & ToSqlNumberList(.DataNo) & ") AND ")
                     SubMakeJokenSql = 0
                 Case Else
                     '発行区分

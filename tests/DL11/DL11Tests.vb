@@ -180,6 +180,36 @@ Namespace DL11
         End Sub
 
         <Fact>
+        Public Sub Sokuden_ReadsAndPrintsTheCommaListOfDataNosThatF32Passes()
+            ' The start mode and its data Nos live in the program's module; put them back for the other tests.
+            Dim main As Type = GetType(DeliveryDocumentPrintForm).Assembly.GetType("MiteRio.MDL_DL11_Main")
+            Dim joken As Object = main.GetField("m_Joken").GetValue(Nothing)
+            Ui.Run(Sub()
+                       PrinterStandin.Use()
+                       Try
+                           Using drv As New ModalDriver
+                               Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, "DeliveryDocumentPrintForm", "ZenkaiInsatuOn_Sei", "1")
+                               Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, "DeliveryDocumentPrintForm", "SokudenPreviewOn", "0")
+                               ' F32's 即時納品書 of two slips; the screen stays hidden, prints and closes itself.
+                               FK01.gstrAddParam = New String() {"PCF32", "0", "売上即伝", "1101,1102"}
+                               Dim f As New DeliveryDocumentPrintForm()
+                               f.Show()
+                               Ui.PumpFor(200)
+                               Assert.Equal("", drv.AllMessages())
+                               f.Dispose()
+                           End Using
+                       Finally
+                           FK01.gstrAddParam = New String() {""}
+                           main.GetField("m_Joken").SetValue(Nothing, joken)
+                           main.GetField("m_sokuden").SetValue(Nothing, False)
+                           PrinterStandin.Release()
+                       End Try
+                   End Sub)
+            Assert.Equal(1, DenFl(1101))
+            Assert.Equal(1, DenFl(1102))
+        End Sub
+
+        <Fact>
         Public Sub F9_WritesTheChosenSlipsLinesToCsv()
             Dim csv As String = Path.Combine(FK01.gstrMyTmpDirNm, "dl11_" & Guid.NewGuid().ToString("N") & ".csv")
             Ui.Run(Sub()
