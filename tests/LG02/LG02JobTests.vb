@@ -231,18 +231,18 @@ Namespace LG02
                        TestEnv.Exec("INSERT INTO C14_ACTIVE_PG (KAISYA_CD, TANID, PG_ID, HWND, PROCESS_ID) VALUES (@p0, @p1, 'D11', 1, @p2)",
                                     TestEnv.KaiCd, FK01.gstrTanmatu, Process.GetCurrentProcess().Id)
                        Using s As New LG02Screen
-                           ' The seed's purchase 2601 (伝票分類 1, no delivery date: listed with 配送日なしも表示).
+                           ' The seed's purchase 18201 (伝票分類 1): its rental line's return has no date, so it is listed with 配送日なしも表示.
                            s.Ctl(Of Control)("txtKikanFr").Text = "2026/12/14"
                            s.Ctl(Of Control)("txtKikanTo").Text = "2026/12/14"
                            s.Ctl(Of Button)("btnSearch").PerformClick()
                            Ui.PumpFor(100)
-                           Dim row As Integer = Enumerable.Range(0, s.Sheet.RowCount).First(Function(r) s.Cells(r, 3, 1) = "2601" AndAlso s.Cells(r, 6, 1) = "1")
+                           Dim row As Integer = Enumerable.Range(0, s.Sheet.RowCount).First(Function(r) s.Cells(r, 3, 1) = "18201" AndAlso s.Cells(r, 6, 1) = "1")
                            Dim binDir As String = FK01.gstrExeDirNm
                            FK01.gstrExeDirNm = exeDir
                            Try
                                Ui.CallPrivate(s.Form, "spdSub_CellDoubleClick", s.Grid, New FarPoint.Win.Spread.CellClickEventArgs(Nothing, row, 3, 0, 0, MouseButtons.Left, False, False))
                                Assert.Equal("", s.Driver.AllMessages())
-                               Assert.EndsWith(" 0 即時修正 2601", ListPrograms.SlipProgramArgs(exeDir))
+                               Assert.EndsWith(" 0 即時修正 18201", ListPrograms.SlipProgramArgs(exeDir))
                            Finally
                                FK01.gstrExeDirNm = binDir
                            End Try
