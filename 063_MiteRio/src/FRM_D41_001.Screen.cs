@@ -559,6 +559,7 @@ namespace MiteRio
                 else bd.KousinSiji = stored ? CLS_D41_Nsk.enmKouSiji.Upd : CLS_D41_Nsk.enmKouSiji.Add;
                 if (bd.KousinSiji == CLS_D41_Nsk.enmKouSiji.Add) bd.CNTER = 0;
                 bd.INPMAN = FK01.gstrInpMan;
+                bd.JDATA_NO = m_NskNew.JDATA_NO; bd.JYU_NO = m_NskNew.JYU_NO;
                 m_NskNew.Bd[i] = bd;
             }
             int line = 0;

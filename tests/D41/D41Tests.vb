@@ -329,6 +329,46 @@ Namespace D41
         End Sub
 
         <Fact>
+        Public Sub OrderNo_IsSavedOnTheLines_TheLookUpFindsTheSlipByIt_AndRemovingItClearsThem()
+            WithScreen(Sub(frm, drv)
+                           NewSlip(frm, 2, "txtSyuSoukoCd", "0001")
+                           Dim jyu As TextBox = CType(Ctl(frm, "txtJyuNo"), TextBox)
+                           jyu.Focus()
+                           jyu.Text = "900001"
+                           jyu.Modified = True
+                           Ctl(frm, "txtTanCd").Focus()
+                           SetCell(frm, 0, 2, "A0002")
+                           SetCell(frm, 0, 7, 1D)
+                           Save(frm)
+                           Dim no As Object = NewSlips().Rows(0)("DATA_NO")
+                           Dim sql As String = "SELECT JDATA_NO, JYU_NO FROM D42_NYUSYU_BD WHERE KAISYA_CD = @p0 AND DATA_NO = @p1"
+                           Assert.Equal(900001, CInt(TestEnv.Query(sql, TestEnv.KaiCd, no).Rows(0)("JDATA_NO")))
+                           ' 修正: F4 with the look-up's 受注No condition picks the slip, then the order No is removed
+                           Ui.PressKey(frm, Keys.F8)
+                           drv.When(Of FRM_FK03_NSK)(Sub(d)
+                                                         Ui.Member(Of Control)(d, "txtJyuNo").Text = "900001"
+                                                         Ui.Member(Of Button)(d, "btnSearch").PerformClick()
+                                                         Dim grd As DataGridView = Ui.Member(Of DataGridView)(d, "grdMain")
+                                                         grd.CurrentCell = grd.Rows(0).Cells(0)
+                                                         Ui.CallPrivate(d, "ProcessCmdKey", New Message(), Keys.F5)
+                                                     End Sub)
+                           Ui.PressKey(Ctl(frm, "txtDenNo"), Keys.F4)
+                           Ui.PumpFor(100)
+                           drv.Check()
+                           Assert.Equal("Edit_2", Mode(frm))
+                           jyu.Focus()
+                           jyu.Text = ""
+                           jyu.Modified = True
+                           Ctl(frm, "txtTanCd").Focus()
+                           Save(frm)
+                           Assert.Equal("Edit_1", Mode(frm))
+                           Dim bd As DataRow = TestEnv.Query(sql, TestEnv.KaiCd, no).Rows(0)
+                           Assert.Equal(0, CInt(bd("JDATA_NO")))
+                           Assert.Equal("", CStr(bd("JYU_NO")).Trim())
+                       End Sub)
+        End Sub
+
+        <Fact>
         Public Sub StockWarning_AnIssueBelowTheMinimumAsksAndNoKeepsTheInput()
             WithScreen(Sub(frm, drv)
                            NewSlip(frm, 2, "txtSyuSoukoCd", "0001")
