@@ -393,6 +393,7 @@ namespace MiteRio
             radGenkakeFl_Kake = new Ctl_ColorRadio { Name = "radGenkakeFl_Kake", Text = "掛", Location = new Point(0, 0), Size = new Size(60, 20), Checked = true };
             radGenkakeFl_Cash = new Ctl_ColorRadio { Name = "radGenkakeFl_Cash", Text = "現金", Location = new Point(62, 0), Size = new Size(60, 20) };
             pnlGenkakeFl.Controls.AddRange(new Control[] { radGenkakeFl_Kake, radGenkakeFl_Cash });
+            foreach (Control c in new Control[] { radGenkakeFl_Kake, radGenkakeFl_Cash }) c.Click += radGenkakeFl_Click;
             btnMemo = Put(pnlHd, new Button { Text = "メモ" }, "btnMemo", "", ref x, ref y, 60);
             lblFilePath = Put(pnlHd, new Label(), "lblFilePath", "ファイル", ref x, ref y, 200);
             btnFileSansyo = Put(pnlHd, new Button { Text = "参照" }, "btnFileSansyo", "", ref x, ref y, 60);
@@ -1042,6 +1043,22 @@ namespace MiteRio
         }
 
         private void SetRadGenkakeFl_Value(FKDef.genmGenKakeFl PI_Fl) { SetRadGenkakeFl(PI_Fl); }
+
+        // 現掛区分の現金／掛のクリック (D11's radGenkakeFl_Click): the slip's 現掛, each line's 伝区 turned
+        // into the kind of the new 現掛 (11x / 12x, as the lines made from an order map them), and the
+        // 伝区 list hidden (entering a 伝区 shows it with the new 現掛's kinds).
+        private void radGenkakeFl_Click(object sender, EventArgs e)
+        {
+            m_Target.GENKAKE_FL = sender == radGenkakeFl_Cash ? FKDef.genmGenKakeFl.Cash : FKDef.genmGenKakeFl.Kake;
+            cboEditor_Denku.Visible = false;
+            for (int top = 0; top < spd1_Main.RowCount; top += m_SpdInfo.DanSuu)
+            {
+                string d = Str(top, F_DENKU);
+                if (!System.Text.RegularExpressions.Regex.IsMatch(d, "^1[123][0-3]$")) continue;
+                SetStr(top, F_DENKU, (m_Target.GENKAKE_FL == FKDef.genmGenKakeFl.Cash ? "12" : "11") + d.Substring(2));
+                ShowDenkuRm(top);
+            }
+        }
 
         protected override void SubF5Syori()
         {

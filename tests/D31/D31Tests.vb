@@ -111,6 +111,29 @@ Namespace D31
         End Sub
 
         <Fact>
+        Public Sub GenkakeFl_ClickingCash_TurnsTheLinesKindsToCash_AndF5SavesTheSlipAsCash()
+            Ui.Run(Sub()
+                       Using s As New D31Screen
+                           s.Enter("txtSirskCd", D31Screen.Sirsk)
+                           s.TypeInCell(0, D31Screen.F_HIN, D31Screen.Hin)
+                           s.TypeInCell(0, D31Screen.F_SUR, 2D)
+                           s.PickKind(s.LineTop(1), "返品")
+                           s.TypeInCell(s.LineTop(1), D31Screen.F_HIN, D31Screen.Hin)
+                           s.TypeInCell(s.LineTop(1), D31Screen.F_SUR, 1D)
+                           Ui.ClickControl(s.Ctl(Of Control)("radGenkakeFl_Cash"))
+                           Assert.Equal("121 現金返品", CStr(s.Cell(s.LineTop(1), D31Screen.F_DENKU_RM)))
+                           s.Driver.When(Of FRM_FK23)(Sub(f) f.Close())
+                           s.Key(Keys.F5)
+                           Dim slip As DataRow = D31Screen.Slips().Rows(0)
+                           Assert.Equal(2, CInt(TestEnv.Query("SELECT GENKAKE_FL FROM D31_SIR_HD WHERE KAISYA_CD = @p0 AND DATA_NO = @p1", TestEnv.KaiCd, slip("DATA_NO")).Rows(0)(0)))
+                           Dim bd As DataTable = D31Screen.Lines(CInt(slip("DATA_NO")))
+                           Assert.Equal("120", CStr(bd.Rows(0)("DENKU_CD")))
+                           Assert.Equal("121", CStr(bd.Rows(1)("DENKU_CD")))
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub EditSlip_F8_SavesTheChangedQuantity()
             Ui.Run(Sub()
                        Using s As New D31Screen
