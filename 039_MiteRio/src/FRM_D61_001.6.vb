@@ -637,6 +637,7 @@ Err_Exit:
                 'Targetに設定
                 With m_Target
                     .DATA_NO = m_SyuriNew.DATA_NO                           'データNo
+                    .URI_DATA_NO = m_SyuriNew.URI_DATA_NO                   '売上データNo
                     .ZAIKO_YOUHI = m_SyuriNew.HIN_ZAIKO_YOUHI               '在庫要否
                     .SYURI_STATE = m_SyuriNew.SYURI_STATE                   '修理状況
                 End With

@@ -215,6 +215,27 @@ Namespace D61
         End Sub
 
         <Fact>
+        Public Sub QuickEdit_OfARepairFromASalesSlip_ShowsTheSalesSlip()
+            Ui.Run(Sub()
+                       ' A new repair of R0001 made from sales slip 1102 (T1002, lent 2026/12/05 ~ 2026/12/20).
+                       Using s As New D61Screen
+                           s.Key(Keys.F7)
+                           s.Enter("txtUriDenNo", "1102")
+                           s.Type("txtHinCd", "R0001")
+                           s.Txt("txtRepNm1").Text = "東京修理工房"
+                           s.Key(Keys.F5)
+                       End Using
+                       ' LG01 starts "FkHb_D61.exe <4 arguments> 0 即時修正 <DATA_NO>".
+                       FK01.gstrAddParam = New String() {"PCD61", "0", "即時修正", CStr(D61Env.Slips().Rows(0)("DATA_NO"))}
+                       Using s As New D61Screen(False)
+                           Assert.Equal("1102", s.Txt("txtUriDenNo").Text)
+                           Assert.Equal("T1002", s.Txt("txtTokskCd").Text)
+                           Assert.Equal("20261205~20261220", s.Txt("txtRenYmdFr").Text & "~" & s.Txt("txtRenYmdTo").Text)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub RepairPlace_Reference_FillsThePlaceOfAnEarlierSlip()
             Ui.Run(Sub()
                        Using s As New D61Screen
