@@ -178,8 +178,8 @@ Partial Public Class FRM_D11_001
             With m_KjnDate
                 .Initialize()
                 ' Server time, not the local clock, becomes both the start-up date and the default
-                ' slip date.
-                .StartUpSysYmd = FK01.gcnnMain.GetSvrTime(True)
+                ' slip date, as yyyyMMdd like the slip's other dates.
+                .StartUpSysYmd = FK01.gcnnMain.GetSvrTime(True).Replace("/", "")
                 .DefaultDenYmd = .StartUpSysYmd
             End With
 

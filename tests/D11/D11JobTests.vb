@@ -491,6 +491,43 @@ Namespace D11
                    End Sub)
         End Sub
 
+        ''' <summary>
+        ''' A new slip of D11001 from 開始日 (left at its default, today) to 終了日 PI_End, 返却日 set
+        ''' the same, with one R0002 and one R0001, saved; its data No.
+        ''' </summary>
+        Private Shared Function RentalSlip(ByVal s As D11Screen, ByVal PI_End As Date) As Integer
+            s.Enter("txtTokskCd", D11Data.Toksk)
+            s.Driver.Answer(DialogResult.Yes)
+            s.Enter("txtKikanEndYmd", PI_End.ToString("yyyyMMdd"))
+            For Each l As Object() In {New Object() {0, "R0002"}, New Object() {2, "R0001"}}
+                s.GoCell(CInt(l(0)), "HIN_CD")
+                s.TypeInCell(l(1))
+                s.GoCell(CInt(l(0)), "SUR")
+                s.TypeInCell(1D)
+            Next
+            s.Driver.When(Of FRM_FK23)(Sub(f) f.Close())
+            s.Key(Keys.F5)
+            s.Driver.Check()
+            Return CInt(D11Data.Slips().Rows(0)("DATA_NO"))
+        End Function
+
+        ''' <summary>The saved lines as "HIN_CD:TANKA:KIKAN:MEI_END_YMD", in line order.</summary>
+        Private Shared Function RentalLines(ByVal PI_DataNo As Integer) As String
+            Return String.Join(" ", TestEnv.Query("SELECT HIN_CD, TANKA, KIKAN, MEI_END_YMD FROM D12_URI_BD WHERE KAISYA_CD = @p0 AND DATA_NO = @p1 ORDER BY LINE_NO", TestEnv.KaiCd, PI_DataNo).Rows.Cast(Of DataRow).Select(Function(r) String.Format("{0}:{1:0}:{2}:{3}", r(0), CDec(r(1)), CStr(r(2)).Trim, r(3))))
+        End Function
+
+        <Fact>
+        Public Sub FirstSlipAfterStart_RentalForAWeekFromTheDefaultStart_IsPricedForTheWeek()
+            Ui.Run(Sub()
+                       D11Data.Seed()
+                       Using s As New D11Screen
+                           Dim endYmd As String = Today.AddDays(6).ToString("yyyyMMdd")
+                           ' R0002 is 2,000 a day, times 3 for 1週間; R0001 has its own 1週間 price, 2,000.
+                           Assert.Equal("R0002:6000:1週間:" & endYmd & " R0001:2000:1週間:" & endYmd, RentalLines(RentalSlip(s, Today.AddDays(6))))
+                       End Using
+                   End Sub)
+        End Sub
+
     End Class
 
 End Namespace
