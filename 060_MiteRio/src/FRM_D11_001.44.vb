@@ -111,15 +111,15 @@ Partial Public Class FRM_D11_001
                     With .Fld(fldId.HIN_NM1)
                         WW_hinKigo = SpdComm.GetCellValue_String(spd1_Main, lngRow + .Dan, .Retu)
                     End With
-                    '貸出区分
+                    '品種分類
                     Dim WW_taisyounissuuStartKbn As Integer
-                    With .Fld(fldId.KIKAN)
+                    With .Fld(fldId.HIN_SYU_BNR)
                         WW_taisyounissuuStartKbn = SpdComm.GetCellValue_Integer(spd1_Main, lngRow + .Dan, .Retu)
                     End With
-                    If WW_taisyounissuuStartKbn = FKDef.genmTaisyouNissuuStartKbn.Start Then
+                    If WW_taisyounissuuStartKbn = FKDef.genmHinSyuBnr.Rent_Ikkatu Then
                         With .Fld(fldId.MEI_END_YMD)
-                            '貸出区分がスタートの場合のみ
-                            'レンタル終了日が編集可能
+                            'レンタル行のみ
+                            'レンタル終了日が見出しの返却日に従う
                             SpdComm.SetCellValue_Date(spd1_Main, lngRow + .Dan, .Retu,
                                 txtEndYmd.Text.Trim, WW_ErrorFlg)
 

@@ -528,6 +528,31 @@ Namespace D11
                    End Sub)
         End Sub
 
+        <Fact>
+        Public Sub EditSlip_PeriodEndSetToTheStartDay_RedatesTheRentalLinesAndRepricesThemOnYes()
+            Ui.Run(Sub()
+                       D11Data.Seed()
+                       Using s As New D11Screen
+                           Dim dataNo As Integer = RentalSlip(s, Today.AddDays(6))
+                           Dim startYmd As String = Today.ToString("yyyyMMdd")
+                           s.OpenSlip(Keys.F8, CStr(D11Data.Slips().Rows(0)("DEN_NO")))
+                           ' 返却日 follows (Yes), the rental prices are kept (No): the lines take the new 返却日 only.
+                           s.Driver.Answer(DialogResult.Yes, DialogResult.No)
+                           s.Enter("txtKikanEndYmd", startYmd)
+                           Assert.Equal(Today, CDate(s.Cell(0, "MEI_END_YMD")))
+                           Assert.Equal(6000D, CDec(s.Cell(0, "TANKA")))
+                           ' The same end again, the prices set again (Yes): their 1日 prices.
+                           s.Driver.Answer(DialogResult.Yes)
+                           s.Enter("txtKikanEndYmd", startYmd)
+                           s.Driver.When(Of FRM_FK23)(Sub(f) f.Close())
+                           s.Key(Keys.F5)
+                           s.Driver.Check()
+                           Assert.Equal("1日", s.Txt("txtKikan").Text)
+                           Assert.Equal("R0002:2000:1日:" & startYmd & " R0001:1000:3日:" & startYmd, RentalLines(dataNo))
+                       End Using
+                   End Sub)
+        End Sub
+
     End Class
 
 End Namespace
