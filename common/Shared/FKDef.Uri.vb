@@ -11,12 +11,4 @@ Partial Public Module FKDef
         IkktuSehg = 1
     End Enum
 
-    ''' <summary>
-    ''' レンタル明細の対象日数の数え始め（売上明細の期間欄）：Start は開始日から数え、終了日を設定する。
-    ''' </summary>
-    Enum genmTaisyouNissuuStartKbn
-        Nasi = 0
-        Start = 1
-    End Enum
-
 End Module
