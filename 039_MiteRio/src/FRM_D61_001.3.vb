@@ -560,9 +560,7 @@ Partial Public Class FRM_D61_001
                             m_Toksk = FK02.gusrFK02_Toksk
                         End If
 
-                        ' The sales slip number itself is stored as URI_DATA_NO, the same as in
-                        ' the repair-slip paths.
-                        m_Target.URI_DATA_NO = lstUri(0).DEN_NO
+                        m_Target.URI_DATA_NO = lstUri(0).DATA_NO
                         SubModeAdd_2()
                     End If
                 End If

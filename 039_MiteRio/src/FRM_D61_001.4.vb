@@ -70,7 +70,7 @@ Partial Public Class FRM_D61_001
 
                 End With
 
-                m_Target.URI_DATA_NO = wList(w売上No参照).DEN_NO
+                m_Target.URI_DATA_NO = wList(w売上No参照).DATA_NO
             Else
 
                 ' SyoriNG is treated as "no such slip number" and gets a fixed message. Any other

@@ -181,6 +181,33 @@ Namespace D41
         End Sub
 
         <Fact>
+        Public Sub Move_BetweenWarehouses_TakesTheStockOutOfOneIntoTheOther_AndItsEditRewritesIt()
+            WithScreen(Sub(frm, drv)
+                           CType(Ctl(frm, "cboSyoriKbn"), GrapeCity.Win.Editors.GcComboBox).SelectedIndex = 3
+                           TypeEnter(frm, "txtNyuSoukoCd", "0002")
+                           TypeEnter(frm, "txtSyuSoukoCd", "0001")
+                           Assert.Equal("Add_2", Mode(frm))
+                           SetCell(frm, 0, 2, "A0001")
+                           SetCell(frm, 0, 7, 4D)
+                           SetCell(frm, 1, 2, "A0002")
+                           SetCell(frm, 1, 7, 6D)
+                           Save(frm)
+                           Dim hd As DataRow = NewSlips().Rows(0)
+                           Assert.Equal("710", CStr(hd("DENKU_CD")))
+                           Dim moves As String = "SELECT SOUKO_CD, DENKU_CD, HIN_CD, SUR FROM R31_SOUKO_HIN WHERE KAISYA_CD = @p0 AND DEN_BNR_CD = '7' AND DATA_NO = @p1 ORDER BY SOUKO_CD, HIN_CD"
+                           Dim Rows As Func(Of String) = Function() String.Join("|", TestEnv.Query(moves, TestEnv.KaiCd, hd("DATA_NO")).Rows.Cast(Of DataRow)().Select(Function(r) String.Join(" ", CStr(r(0)), CStr(r(1)), CStr(r(2)).Trim(), CDec(r(3)).ToString("0"))))
+                           Assert.Equal("0001 712 A0001 -4|0001 712 A0002 -6|0002 711 A0001 4|0002 711 A0002 6", Rows())
+                           ' 修正: the rows follow the changed line
+                           Ui.PressKey(frm, Keys.F8)
+                           TypeEnter(frm, "txtDenNo", CStr(hd("DEN_NO")))
+                           Assert.Equal("Edit_2", Mode(frm))
+                           SetCell(frm, 1, 0, True)
+                           Save(frm)
+                           Assert.Equal("0001 712 A0001 -4|0002 711 A0001 4", Rows())
+                       End Sub)
+        End Sub
+
+        <Fact>
         Public Sub EditAndDelete_ChangeTheLinesThenRemoveTheSlip()
             WithScreen(Sub(frm, drv)
                            Ui.PressKey(frm, Keys.F8)

@@ -217,20 +217,22 @@ Namespace D61
         <Fact>
         Public Sub QuickEdit_OfARepairFromASalesSlip_ShowsTheSalesSlip()
             Ui.Run(Sub()
-                       ' A new repair of R0001 made from sales slip 1102 (T1002, lent 2026/12/05 ~ 2026/12/20).
+                       ' A new repair of R0001 made from sales slip 4801 (data No 48001, LU0501, lent until 2026/12/10).
                        Using s As New D61Screen
                            s.Key(Keys.F7)
-                           s.Enter("txtUriDenNo", "1102")
+                           s.Enter("txtUriDenNo", "4801")
                            s.Type("txtHinCd", "R0001")
                            s.Txt("txtRepNm1").Text = "東京修理工房"
                            s.Key(Keys.F5)
                        End Using
+                       Dim added As DataRow = TestEnv.Query("SELECT DATA_NO, URI_DATA_NO, URI_DEN_NO FROM D61_SYURI WHERE KAISYA_CD = @p0 AND DATA_NO < 900000", TestEnv.KaiCd).Rows(0)
+                       Assert.Equal("48001/4801", CStr(added("URI_DATA_NO")) & "/" & CStr(added("URI_DEN_NO")))
                        ' LG01 starts "FkHb_D61.exe <4 arguments> 0 即時修正 <DATA_NO>".
-                       FK01.gstrAddParam = New String() {"PCD61", "0", "即時修正", CStr(D61Env.Slips().Rows(0)("DATA_NO"))}
+                       FK01.gstrAddParam = New String() {"PCD61", "0", "即時修正", CStr(added("DATA_NO"))}
                        Using s As New D61Screen(False)
-                           Assert.Equal("1102", s.Txt("txtUriDenNo").Text)
-                           Assert.Equal("T1002", s.Txt("txtTokskCd").Text)
-                           Assert.Equal("20261205~20261220", s.Txt("txtRenYmdFr").Text & "~" & s.Txt("txtRenYmdTo").Text)
+                           Assert.Equal("4801", s.Txt("txtUriDenNo").Text)
+                           Assert.Equal("LU0501", s.Txt("txtTokskCd").Text)
+                           Assert.Equal("~20261210", s.Txt("txtRenYmdFr").Text & "~" & s.Txt("txtRenYmdTo").Text)
                        End Using
                    End Sub)
         End Sub

@@ -87,10 +87,11 @@ Namespace F01
 
         <Fact>
         Public Sub Toksk_AddsNewCustomersAndUpdatesAStoredOne()
-            Dim msgs As String = Import(0, {T("0", "1", "2", "5"), T("F01T1", "ﾄﾘｺﾐｲﾁ", "取込得意先一", "取込一"), T("F01T2", "ﾄﾘｺﾐﾆ", "取込得意先二", "取込二")})
+            ' 60 / 62: 与信常備終了日 / 与信臨時終了日 (yyyyMMdd)
+            Dim msgs As String = Import(0, {T("0", "1", "2", "5", "60", "62"), T("F01T1", "ﾄﾘｺﾐｲﾁ", "取込得意先一", "取込一", "20271231", "20270630"), T("F01T2", "ﾄﾘｺﾐﾆ", "取込得意先二", "取込二", "", "")})
             Assert.Contains("追加 2 件、更新 0 件", msgs)
-            Assert.Equal("F01T1,ﾄﾘｺﾐｲﾁ,取込得意先一,取込一 / F01T2,ﾄﾘｺﾐﾆ,取込得意先二,取込二",
-                         Row("SELECT TOKSK_CD, TOKSK_KM, TOKSK_NM1, TOKSK_RM FROM M32_TOKSK WHERE KAISYA_CD = @p0 AND TOKSK_CD LIKE 'F01%' ORDER BY TOKSK_CD", TestEnv.KaiCd))
+            Assert.Equal("F01T1,ﾄﾘｺﾐｲﾁ,取込得意先一,取込一,20271231,20270630 / F01T2,ﾄﾘｺﾐﾆ,取込得意先二,取込二,,",
+                         Row("SELECT TOKSK_CD, TOKSK_KM, TOKSK_NM1, TOKSK_RM, YSN_T_DAY, YSN_R_DAY FROM M32_TOKSK WHERE KAISYA_CD = @p0 AND TOKSK_CD LIKE 'F01%' ORDER BY TOKSK_CD", TestEnv.KaiCd))
             msgs = Import(0, {T("0", "2"), T("F01T1", "取込得意先改")})
             Assert.Contains("追加 0 件、更新 1 件", msgs)
             Assert.Equal("取込得意先改,取込一", Row("SELECT TOKSK_NM1, TOKSK_RM FROM M32_TOKSK WHERE KAISYA_CD = @p0 AND TOKSK_CD = 'F01T1'", TestEnv.KaiCd))
