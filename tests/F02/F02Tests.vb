@@ -135,7 +135,8 @@ Namespace F02
                            s.Search("0001", "", True)
                            Assert.Equal("0001/R0002=7", s.Rows())
                            s.Search("", "", True)
-                           Assert.Equal(5, s.Grid.Rows.Count)
+                           ' every stocked product in each of the two warehouses of db/data.sql
+                           Assert.Equal(10, s.Grid.Rows.Count)
                            s.Driver.Check()
                        End Using
                    End Sub)
