@@ -75,10 +75,10 @@ Public Class CLS_M32_Toksk
         Public HONKET_MD As String              '本決算月日（MMDD）
         Public HONKET_KAISYU_CD As String       '本決算の回収方法
         Public HONKET_KAISYU_NM As String       '（参照）
-        Public YSN_T_DAY As String              '与信：取引開始日（yyyyMMdd）
-        Public YSN_T_GAK As Decimal             '与信：取引金額
-        Public YSN_R_DAY As String              '与信：限度額登録日（yyyyMMdd）
-        Public YSN_R_GAK As Decimal             '与信：限度額
+        Public YSN_T_DAY As String              '与信常備終了日（yyyyMMdd）
+        Public YSN_T_GAK As Decimal             '与信常備限度額
+        Public YSN_R_DAY As String              '与信臨時終了日（yyyyMMdd）
+        Public YSN_R_GAK As Decimal             '与信臨時限度額
         Public TAX_PROC_FL As FKDef.genmTaxProcFl '消費税処理区分
         Public GENKAKE_FL As FKDef.genmGenKakeFl '現金掛区分
         Public TAX_HSU_FL As FKDef.genmTaxHsuFl '消費税端数区分

@@ -15,10 +15,10 @@ Public Module FK20
         Public JogaiJDataNo As Integer          '除外する受注データNo
         Public JogaiUriDataNo As Integer        '除外する売上データNo（画面で入力中の伝票）
         Public JogaiNykDataNo As Integer        '除外する入金データNo
-        Public YSN_T_DAY As String = ""         '与信：一時限度の期限（yyyyMMdd）
-        Public YSN_T_GAK As Decimal             '与信：一時限度額
-        Public YSN_R_DAY As String = ""         '与信：通常限度の開始日（yyyyMMdd）
-        Public YSN_R_GAK As Decimal             '与信：通常限度額
+        Public YSN_T_DAY As String = ""         '与信常備終了日（yyyyMMdd）
+        Public YSN_T_GAK As Decimal             '与信常備限度額
+        Public YSN_R_DAY As String = ""         '与信臨時終了日（yyyyMMdd）
+        Public YSN_R_GAK As Decimal             '与信臨時限度額
         Public TAX_HSU_FL As Integer            '消費税端数処理
         '--- 結果
         Public UrikkZan_Other As Decimal        '売掛残（この伝票以外）
@@ -83,13 +83,16 @@ Public Module FK20
                 .JunUrikkSaiken = .UrikkSaiken - .KaikkSaimu - .MukeZan
                 .EigyoSaiken = .JunUrikkSaiken + .JyuZan
 
-                '与信限度額：一時限度の期限内なら一時限度、それ以外は通常限度
-                If .YSN_T_DAY.Trim <> "" AndAlso KjnYmd <= .YSN_T_DAY.Trim Then
+                '与信限度額：臨時終了日までは臨時限度、常備終了日までは常備限度、それ以降は期日なしの常備限度
+                If .YSN_R_DAY.Trim <> "" AndAlso KjnYmd <= .YSN_R_DAY.Trim Then
+                    .YsnLimDay = .YSN_R_DAY.Trim
+                    .YsnLimGak = .YSN_R_GAK
+                ElseIf .YSN_T_DAY.Trim <> "" AndAlso KjnYmd <= .YSN_T_DAY.Trim Then
                     .YsnLimDay = .YSN_T_DAY.Trim
                     .YsnLimGak = .YSN_T_GAK
                 Else
                     .YsnLimDay = ""
-                    .YsnLimGak = .YSN_R_GAK
+                    .YsnLimGak = .YSN_T_GAK
                 End If
             End With
             Return 0

@@ -62,7 +62,7 @@ Public Class FRM_FK20_URI
             AddRow("受注残", .JyuZan)
             AddRow("営業債権", .EigyoSaiken)
             AddRow("与信限度額", .YsnLimGak)
-            lvwSaiken.Items.Add(New ListViewItem(New String() {"与信限度期日", If(.YsnLimDay.Trim = "", "", Com06.Com06_99toDD(.YsnLimDay))}))
+            lvwSaiken.Items.Add(New ListViewItem(New String() {"与信限度期日", Com06.ToYMDFormat(Com06.Com06_99toDD(.YsnLimDay), Com06.FORMAT_DATE_TYPE.SLASH_YMD)}))
         End With
     End Sub
 

@@ -213,6 +213,37 @@ Namespace D11
                    End Sub)
         End Sub
 
+        <Fact>
+        Public Sub CreditCheck_UsesTheTemporaryLimitInItsPeriod_ThenTheRegularOne()
+            ' D11001: 常備 800 until a year on, 臨時 400 until PI_RDay; a slip of 5 x 100 (550 with tax).
+            Dim tDay As String = Today.AddYears(1).ToString("yyyyMMdd")
+            Dim slip = Function(PI_RDay As Date) As String
+                           Dim msg As String = Nothing
+                           Ui.Run(Sub()
+                                      D11Data.Seed()
+                                      TestEnv.Exec("UPDATE M32_TOKSK SET YSN_T_DAY = @p2, YSN_T_GAK = 800, YSN_R_DAY = @p3, YSN_R_GAK = 400 WHERE KAISYA_CD = @p0 AND TOKSK_CD = @p1", TestEnv.KaiCd, D11Data.Toksk, tDay, PI_RDay.ToString("yyyyMMdd"))
+                                      Using s As New D11Screen
+                                          s.Driver.Answer(DialogResult.No)
+                                          s.AddSlip(D11Data.Toksk, D11Data.Hin, 5D)
+                                          s.Driver.Check()
+                                          msg = s.Driver.AllMessages()
+                                      End Using
+                                  End Sub)
+                           Return msg
+                       End Function
+            Try
+                ' Within the 臨時 period the 400 limit asks (the answer No keeps the slip unsaved).
+                Dim rDay As Date = Today.AddDays(10)
+                Assert.Contains(rDay.ToString("yyyy/MM/dd") & " までの登録済み伝票の純売掛債権額は", slip(rDay))
+                Assert.Equal(0, D11Data.Slips().Rows.Count)
+                ' Once it has passed, the 常備 800 lets the slip save.
+                Assert.DoesNotContain("純売掛債権", slip(Today.AddDays(-5)))
+                Assert.Equal(1, D11Data.Slips().Rows.Count)
+            Finally
+                TestEnv.Exec("UPDATE M32_TOKSK SET YSN_T_DAY = '', YSN_T_GAK = 0, YSN_R_DAY = '', YSN_R_GAK = 0 WHERE KAISYA_CD = @p0 AND TOKSK_CD = @p1", TestEnv.KaiCd, D11Data.Toksk)
+            End Try
+        End Sub
+
     End Class
 
 End Namespace
