@@ -95,6 +95,40 @@ Namespace D11
         End Sub
 
         <Fact>
+        Public Sub NewSlip_FromTheSeedsOrder900001_SavesItsLineWithTaxAndTheOrdersGenKake()
+            Dim dataNo As Integer = 0
+            Try
+                Ui.Run(Sub()
+                           D11Data.Seed()
+                           Using s As New D11Screen
+                               s.Enter("txtJyuNo", "900001")
+                               Assert.Equal("Add_2", s.Mode)
+                               Assert.Equal("R0001", CStr(s.Cell(0, "HIN_CD")))
+                               ' The line has no price: the question about it is answered Yes.
+                               s.Driver.Answer(DialogResult.Yes)
+                               s.Driver.When(Of FRM_FK23)(Sub(f) f.Close())
+                               s.Key(Keys.F5)
+                               s.Driver.Check()
+                           End Using
+                       End Sub)
+                Dim r As DataTable = TestEnv.Query("SELECT H.DATA_NO, H.GENKAKE_FL, B.KAZEI_CD, B.ZEIRIT, B.SOUKO_CD FROM D11_URI_HD H INNER JOIN D12_URI_BD B ON B.KAISYA_CD = H.KAISYA_CD AND B.DATA_NO = H.DATA_NO WHERE H.KAISYA_CD = @p0 AND B.JDATA_NO = 900001 AND H.DATA_NO <> 900001", TestEnv.KaiCd)
+                Assert.Equal(1, r.Rows.Count)
+                dataNo = CInt(r.Rows(0)("DATA_NO"))
+                Assert.Equal(1, CInt(r.Rows(0)("GENKAKE_FL")))
+                Assert.Equal("110", CStr(r.Rows(0)("KAZEI_CD")).Trim())
+                Assert.Equal(10D, CDec(r.Rows(0)("ZEIRIT")))
+                Assert.Equal("0001", CStr(r.Rows(0)("SOUKO_CD")).Trim())
+            Finally
+                ' The seed order stays open for the other tests.
+                For Each t As String In New String() {"D12_URI_BD", "R11_URINYUKN", "R12_SEIQ", "R14_URINYUKNMAE", "DR12_URI_BD_LOG", "DR11_URI_HD_LOG", "R13_KAISYU_YOTEI", "D91_HAISO", "D11_URI_HD"}
+                    If dataNo <> 0 Then TestEnv.Exec("DELETE FROM " & t & " WHERE KAISYA_CD = @p0 AND DATA_NO = @p1", TestEnv.KaiCd, dataNo)
+                Next
+                TestEnv.Exec("DELETE FROM R31_SOUKO_HIN WHERE KAISYA_CD = @p0 AND MNT_PC_NM = 'PCD11'", TestEnv.KaiCd)
+                TestEnv.Exec("UPDATE D07_JYU_BD SET SYUKKA_FL = 0 WHERE KAISYA_CD = @p0 AND JDATA_NO = 900001", TestEnv.KaiCd)
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub EditSlip_F8_SavesTheChangedQuantity()
             Ui.Run(Sub()
                        D11Data.Seed()
