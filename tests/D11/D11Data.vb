@@ -23,9 +23,7 @@ Namespace D11
         ''' <summary>Takes the test customers' slips (with what their save wrote) and the terminal's running programs away.</summary>
         Public Sub Clear()
             Dim kai As String = TestEnv.KaiCd
-            For Each t As String In New String() {"D12_URI_BD", "R11_URINYUKN", "R12_SEIQ", "R14_URINYUKNMAE", "DR12_URI_BD_LOG", "DR11_URI_HD_LOG", "R13_KAISYU_YOTEI", "D91_HAISO", "D11_URI_HD"}
-                TestEnv.Exec("DELETE FROM " & t & " WHERE KAISYA_CD = @p0 AND DATA_NO = @p1", kai, SeedCopy)
-            Next
+            DeleteSlip(SeedCopy)
             For Each t As String In New String() {"D12_URI_BD", "R11_URINYUKN", "R12_SEIQ", "R14_URINYUKNMAE", "DR12_URI_BD_LOG", "DR11_URI_HD_LOG", "R13_KAISYU_YOTEI"}
                 TestEnv.Exec("DELETE FROM " & t & " WHERE KAISYA_CD = @p0 AND DATA_NO IN (SELECT DATA_NO FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND TOKSK_CD IN (@p1, @p2))", kai, Toksk, TokskTudo)
             Next
@@ -43,6 +41,13 @@ Namespace D11
             Next
             TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = @p1", kai, FK01.gstrTanmatu)
             TestEnv.Exec("DELETE FROM C15_UNYO WHERE KAISYA_CD = @p0 AND PG_ID = 'D11'", kai)
+        End Sub
+
+        ''' <summary>Takes one slip away, with what its save wrote under its data No.</summary>
+        Public Sub DeleteSlip(ByVal PI_DataNo As Integer)
+            For Each t As String In New String() {"D12_URI_BD", "R11_URINYUKN", "R12_SEIQ", "R14_URINYUKNMAE", "DR12_URI_BD_LOG", "DR11_URI_HD_LOG", "R13_KAISYU_YOTEI", "D91_HAISO", "D11_URI_HD"}
+                TestEnv.Exec("DELETE FROM " & t & " WHERE KAISYA_CD = @p0 AND DATA_NO = @p1", TestEnv.KaiCd, PI_DataNo)
+            Next
         End Sub
 
         ''' <summary>Copies the head and lines of a slip of db/data.sql, as they stand there, under the data and slip No SeedCopy.</summary>

@@ -119,11 +119,8 @@ Namespace D11
                 Assert.Equal(10D, CDec(r.Rows(0)("ZEIRIT")))
                 Assert.Equal("0001", CStr(r.Rows(0)("SOUKO_CD")).Trim())
             Finally
-                ' The seed order stays open for the other tests.
-                For Each t As String In New String() {"D12_URI_BD", "R11_URINYUKN", "R12_SEIQ", "R14_URINYUKNMAE", "DR12_URI_BD_LOG", "DR11_URI_HD_LOG", "R13_KAISYU_YOTEI", "D91_HAISO", "D11_URI_HD"}
-                    If dataNo <> 0 Then TestEnv.Exec("DELETE FROM " & t & " WHERE KAISYA_CD = @p0 AND DATA_NO = @p1", TestEnv.KaiCd, dataNo)
-                Next
-                TestEnv.Exec("DELETE FROM R31_SOUKO_HIN WHERE KAISYA_CD = @p0 AND MNT_PC_NM = 'PCD11'", TestEnv.KaiCd)
+                ' The seed order stays open for the other tests (Dispose takes the slip's stock rows away).
+                If dataNo <> 0 Then D11Data.DeleteSlip(dataNo)
                 TestEnv.Exec("UPDATE D07_JYU_BD SET SYUKKA_FL = 0 WHERE KAISYA_CD = @p0 AND JDATA_NO = 900001", TestEnv.KaiCd)
             End Try
         End Sub
