@@ -121,6 +121,7 @@ Namespace D11
             Finally
                 ' The seed order stays open for the other tests (Dispose takes the slip's stock rows away).
                 If dataNo <> 0 Then D11Data.DeleteSlip(dataNo)
+                TestEnv.Exec("DELETE FROM D08_JYU_SYUKKA WHERE KAISYA_CD = @p0 AND JDATA_NO = 900001", TestEnv.KaiCd)
                 TestEnv.Exec("UPDATE D07_JYU_BD SET SYUKKA_FL = 0 WHERE KAISYA_CD = @p0 AND JDATA_NO = 900001", TestEnv.KaiCd)
             End Try
         End Sub
