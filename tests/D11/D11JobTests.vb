@@ -95,7 +95,7 @@ Namespace D11
         End Sub
 
         <Fact>
-        Public Sub NewSlip_FromTheSeedsOrder900001_SavesItsLineWithTaxAndTheOrdersGenKake()
+        Public Sub NewSlip_FromTheSeedsOrder900001_SavesItsLineWithNamePriceTaxAndTheOrdersGenKake()
             Dim dataNo As Integer = 0
             Try
                 Ui.Run(Sub()
@@ -104,17 +104,16 @@ Namespace D11
                                s.Enter("txtJyuNo", "900001")
                                Assert.Equal("Add_2", s.Mode)
                                Assert.Equal("R0001", CStr(s.Cell(0, "HIN_CD")))
-                               ' The line has no price: the question about it is answered Yes.
-                               s.Driver.Answer(DialogResult.Yes)
                                s.Driver.When(Of FRM_FK23)(Sub(f) f.Close())
                                s.Key(Keys.F5)
                                s.Driver.Check()
                            End Using
                        End Sub)
-                Dim r As DataTable = TestEnv.Query("SELECT H.DATA_NO, H.GENKAKE_FL, B.KAZEI_CD, B.ZEIRIT, B.SOUKO_CD FROM D11_URI_HD H INNER JOIN D12_URI_BD B ON B.KAISYA_CD = H.KAISYA_CD AND B.DATA_NO = H.DATA_NO WHERE H.KAISYA_CD = @p0 AND B.JDATA_NO = 900001 AND H.DATA_NO <> 900001", TestEnv.KaiCd)
+                Dim r As DataTable = TestEnv.Query("SELECT H.DATA_NO, H.GENKAKE_FL, B.HIN_NM1, B.TANI_NM, B.SUR, B.TANKA, B.KIN, B.KAZEI_CD, B.ZEIRIT, B.SOUKO_CD FROM D11_URI_HD H INNER JOIN D12_URI_BD B ON B.KAISYA_CD = H.KAISYA_CD AND B.DATA_NO = H.DATA_NO WHERE H.KAISYA_CD = @p0 AND B.JDATA_NO = 900001 AND H.DATA_NO <> 900001", TestEnv.KaiCd)
                 Assert.Equal(1, r.Rows.Count)
                 dataNo = CInt(r.Rows(0)("DATA_NO"))
                 Assert.Equal(1, CInt(r.Rows(0)("GENKAKE_FL")))
+                Assert.Equal("電動ドリル|台|2|5000|10000", String.Join("|", CStr(r.Rows(0)("HIN_NM1")).Trim(), CStr(r.Rows(0)("TANI_NM")).Trim(), CDec(r.Rows(0)("SUR")), CDec(r.Rows(0)("TANKA")), CDec(r.Rows(0)("KIN"))))
                 Assert.Equal("110", CStr(r.Rows(0)("KAZEI_CD")).Trim())
                 Assert.Equal(10D, CDec(r.Rows(0)("ZEIRIT")))
                 Assert.Equal("0001", CStr(r.Rows(0)("SOUKO_CD")).Trim())

@@ -244,6 +244,64 @@ Namespace D11
             End Try
         End Sub
 
+        <Fact>
+        Public Sub CustomerCredit_OfAPerSlipTaxCustomer_CountsEachSlipsTaxAndEachOpenOrderLineOnce()
+            ' LU5101's seed slips 18101 / 18102 (伝票毎外税, 10,000 + 500) sold order 5101's line 1 and order
+            ' 5102; order 5101's line 2 (A0001 10 x 100, tax 100) is open.
+            Dim dataNo As Integer = 0
+            Try
+                Ui.Run(Sub()
+                           D11Data.Seed()
+                           Using s As New D11Screen
+                               Dim credit = Function() As String
+                                                Dim shown As String = Nothing
+                                                s.Enter("txtTokskCd", "LU5101")
+                                                s.Driver.When(Of FRM_FK20_URI)(Sub(f)
+                                                                                     shown = String.Join("|", Ui.Find(Of ListView)(f, "lvwSaiken").Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(0).Text & "=" & i.SubItems(1).Text))
+                                                                                     f.Close()
+                                                                                 End Sub)
+                                                s.Menu("得意先債権情報を表示(&U)")
+                                                s.Driver.Check()
+                                                ' Back to the customer (F6 and Yes) for the next slip.
+                                                s.Driver.Answer(DialogResult.Yes)
+                                                s.Key(Keys.F6)
+                                                s.Driver.Check()
+                                                Return shown
+                                            End Function
+                               Dim before As String = credit()
+                               Assert.Contains("売掛残=10,500", before)
+                               Assert.Contains("受注残=1,100", before)
+                               ' Order 5101 offers its open line alone; the slip from it is 1,000 + tax 100.
+                               s.Enter("txtJyuNo", "5101")
+                               Assert.Equal("A0001", CStr(s.Cell(0, "HIN_CD")))
+                               Assert.Equal("本", CStr(s.Cell(0, "TANI_NM")))
+                               ' The order has no start day: the user types it and takes it as the delivery day too.
+                               s.Driver.Answer(DialogResult.Yes)
+                               s.Enter("txtStartYmd", Today.ToString("yyyy/MM/dd"))
+                               s.Driver.When(Of FRM_FK23)(Sub(f) f.Close())
+                               s.Key(Keys.F5)
+                               s.WaitIdle()
+                               s.Driver.Check()
+                               Dim sold As DataTable = TestEnv.Query("SELECT DATA_NO, JMEI_SEQ FROM D12_URI_BD WHERE KAISYA_CD = @p0 AND JDATA_NO = 18001 AND DATA_NO <> 18101", TestEnv.KaiCd)
+                               dataNo = CInt(sold.Rows(0)("DATA_NO"))
+                               Assert.Equal(1, sold.Rows.Count)
+                               Assert.Equal(2, CInt(sold.Rows(0)("JMEI_SEQ")))
+                               ' The next slip keeps the order's No: the user clears it for a slip by customer.
+                               s.Enter("txtJyuNo", "")
+                               Dim after As String = credit()
+                               Assert.Contains("売掛残=11,600", after)
+                               Assert.Contains("受注残=0", after)
+                           End Using
+                       End Sub)
+            Finally
+                If dataNo <> 0 Then
+                    D11Data.DeleteSlip(dataNo)
+                    TestEnv.Exec("DELETE FROM D08_JYU_SYUKKA WHERE KAISYA_CD = @p0 AND URI_DATA_NO = @p1", TestEnv.KaiCd, dataNo)
+                End If
+                TestEnv.Exec("UPDATE D07_JYU_BD SET SYUKKA_FL = 0 WHERE KAISYA_CD = @p0 AND JDATA_NO = 18001 AND JMEI_SEQ = 2", TestEnv.KaiCd)
+            End Try
+        End Sub
+
     End Class
 
 End Namespace

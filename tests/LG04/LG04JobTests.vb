@@ -58,7 +58,7 @@ Namespace LG04
 
         <Fact>
         Public Sub Search_DayCellsShowTheirQuantitiesWhole()
-            ' R0001 of db/data.sql from 12/01 (-14 expected on some days): every day cell's text fits its column.
+            ' R0001 of db/data.sql from 12/01 (-12 expected on some days): every day cell's text fits its column.
             Ui.Run(Sub()
                        Using s As New LG04Screen
                            s.Ctl(Of Control)("txtHinCd").Text = "R0001"
@@ -75,7 +75,7 @@ Namespace LG04
                                    If TextRenderer.MeasureText(t, If(s.Sheet.Cells(r, c).Font, spd.Font), System.Drawing.Size.Empty, TextFormatFlags.NoPadding).Width >= s.Sheet.Columns(c).Width Then cut.Add(t)
                                Next
                            Next
-                           Assert.Contains("-14", texts)
+                           Assert.Contains("-12", texts)
                            Assert.Empty(cut)
                        End Using
                    End Sub)
