@@ -25,7 +25,7 @@ namespace GrapeCity.Win.Editors
         public decimal MaxValue { get; set; } = 999999999999999999m;
         public decimal MinValue { get; set; } = -999999999999999999m;
         public ValueSignControl ValueSign { get; set; } = ValueSignControl.Both;
-        public bool AllowDeleteToNull { get; set; } = true;
+        public bool AllowDeleteToNull { get; set; }
         public EditMode EditMode { get; set; } = EditMode.Insert;
 
         public decimal? Value

@@ -88,6 +88,28 @@ Namespace D11
         End Sub
 
         <Fact>
+        Public Sub EmptiedAmountCell_LeavesTheLineAtZero()
+            Ui.Run(Sub()
+                       D11Data.Seed()
+                       Using s As New D11Screen
+                           s.Enter("txtTokskCd", D11Data.Toksk)
+                           OneLine(s)
+                           s.GoCell(0, "KIN")
+                           Assert.NotEqual(0D, CDec(s.Cell(0, "KIN")))
+                           ' The amount's digits taken away with BackSpace, then Enter.
+                           Dim ed As TextBox = DirectCast(s.Editor, TextBox)
+                           ed.Text = ""
+                           ed.Modified = True
+                           Ui.PressKey(ed, Keys.Enter)
+                           Ui.PumpFor(100)
+                           s.Driver.Check()
+                           Assert.Equal("", s.Driver.AllMessages())
+                           Assert.Equal(0D, CDec(s.Cell(0, "KIN")))
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub NoLines_IsRefused()
             SaveRefused(D11Data.Toksk, Sub(s)
                                            ' nothing entered in the grid
