@@ -5,7 +5,8 @@ Option Explicit On
 ''' 受注参照（FK03Jyu.ShowSansyo の画面）
 ''' </summary>
 ''' <remarks>
-''' An order counts as shipped once a sales slip refers to it (D11_URI_HD.JDATA_NO).
+''' An order counts as shipped once none of its lines is still open: every line below the tax line
+''' has D07_JYU_BD.SYUKKA_FL 全出荷, the flag that D11 reads when it makes a slip from the order.
 ''' </remarks>
 Public Class FRM_FK03_JYU
     Inherits FRM_FK03_Base
@@ -34,9 +35,10 @@ Public Class FRM_FK03_JYU
                    PI_InitialCond.Default_LogData = FK03Jyu.genmFK03JyuInitialCond_LogData.Include)
     End Sub
 
-    ''' <summary>売上伝票が受注を参照しているか</summary>
+    ''' <summary>受注の明細がすべて出荷済みか（未出荷・一部出荷の明細がない）</summary>
     Private Shared Function SyukkaSql(ByVal PI_Alias As String) As String
-        Return "EXISTS (SELECT 1 FROM D11_URI_HD AS U WHERE U.KAISYA_CD = " & PI_Alias & ".KAISYA_CD AND U.JDATA_NO = " & PI_Alias & ".JDATA_NO)"
+        Return "NOT EXISTS (SELECT 1 FROM D07_JYU_BD AS B WHERE B.KAISYA_CD = " & PI_Alias & ".KAISYA_CD AND B.JDATA_NO = " & PI_Alias & ".JDATA_NO" &
+            " AND B.LINE_NO < " & FK01.gunyTAX_LAST_LINE_NO & " AND B.SYUKKA_FL <> " & CInt(FKDef.genmSyukkaFl.All) & ")"
     End Function
 
     Protected Overrides Function ListColsSql(ByVal PI_Alias As String) As String

@@ -126,6 +126,35 @@ Namespace D11
         End Sub
 
         <Fact>
+        Public Sub OrderLookUp_F4_ListsAsUnshippedTheOrdersWithAnOpenLine()
+            Ui.Run(Sub()
+                       D11Data.Seed()
+                       Using s As New D11Screen
+                           Dim listed As New List(Of String)
+                           s.Driver.When(Of FRM_FK03_JYU)(
+                               Sub(d)
+                                   Dim grd As DataGridView = Ui.Member(Of DataGridView)(d, "grdMain")
+                                   Ui.Member(Of TextBox)(d, "txtDenYmdFr").Text = "2025/01/01"
+                                   Ui.Member(Of TextBox)(d, "txtDenYmdTo").Text = "2026/12/31"
+                                   Ui.Member(Of Button)(d, "btnSearch").PerformClick()
+                                   Ui.Pump(Function() grd.Rows.Count > 0, 10000, "the order list")
+                                   For Each r As DataGridViewRow In grd.Rows
+                                       listed.Add(CStr(r.Cells("JYU_NO").Value).Trim() & ":" & CStr(r.Cells("SYUKKA_NM").Value))
+                                   Next
+                                   d.Close()
+                               End Sub)
+                           Ui.PressKey(s.Txt("txtJyuNo"), Keys.F4)
+                           Ui.PumpFor(100)
+                           s.Driver.Check()
+                           ' 5101's line 2 is still open; 5102 and 7901 were sold in full by the seed's slips.
+                           Assert.Contains("5101:未出荷", listed)
+                           Assert.DoesNotContain("5102:未出荷", listed)
+                           Assert.DoesNotContain("7901:未出荷", listed)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub EditSlip_F8_SavesTheChangedQuantity()
             Ui.Run(Sub()
                        D11Data.Seed()
