@@ -91,16 +91,16 @@ Module MDL_C30_001
     End Sub
 
     ''' <summary>
-    ''' 得意先繰越残高：請求先ごとに、決算年月日までの売上入金（R11_URINYUKN）を売掛残高に、決算年月日
-    ''' と最終請求締日までに締めた請求（R12_SEIQ）を請求残高に積み、それぞれの残高日を進める。
+    ''' 得意先繰越残高：請求先ごとに、決算年月日までの売上入金（R11_URINYUKN）の計上行を債権照会（FK20）と
+    ''' 同じ額で売掛残高に、決算年月日と最終請求締日までに締めた請求（R12_SEIQ）を請求残高に積み、それぞれの残高日を進める。
     ''' </summary>
     ''' <returns>0:正常 -255:エラー</returns>
     Public Function SetSeqskZan(ByRef PO_ErrMsg As String) As Integer
         Dim sqls As String() = {
             "INSERT INTO M63_SEQSK_ZAN (KAISYA_CD, SEQSK_CD) SELECT DISTINCT R.KAISYA_CD, R.SEQSK_CD FROM R11_URINYUKN AS R" &
             " WHERE R.KAISYA_CD = @p0 AND R.DEN_YMD <= @p1 AND NOT EXISTS (SELECT 1 FROM M63_SEQSK_ZAN AS Z WHERE Z.KAISYA_CD = R.KAISYA_CD AND Z.SEQSK_CD = R.SEQSK_CD)",
-            "UPDATE M63_SEQSK_ZAN SET ST_URZN_KIN = ST_URZN_KIN + ISNULL((SELECT SUM(R.ZEIOFF + R.ZEI + R.IKKATUZEI) FROM R11_URINYUKN AS R" &
-            " WHERE R.KAISYA_CD = M63_SEQSK_ZAN.KAISYA_CD AND R.SEQSK_CD = M63_SEQSK_ZAN.SEQSK_CD AND R.DEN_YMD > M63_SEQSK_ZAN.ST_URZN_YMD AND R.DEN_YMD <= @p1), 0)," &
+            "UPDATE M63_SEQSK_ZAN SET ST_URZN_KIN = ST_URZN_KIN + ISNULL((SELECT SUM(R.ZEIOFF + " & FK20.ZeiSql & ") FROM R11_URINYUKN AS R " & FK20.UriHdJoin &
+            " WHERE R.KAISYA_CD = M63_SEQSK_ZAN.KAISYA_CD AND R.SEQSK_CD = M63_SEQSK_ZAN.SEQSK_CD AND R.DEN_YMD > M63_SEQSK_ZAN.ST_URZN_YMD AND R.DEN_YMD <= @p1 AND " & FK20.KeijoSql & "), 0)," &
             " ST_URZN_YMD = @p1, CNTER = CNTER + 1 WHERE KAISYA_CD = @p0 AND ST_URZN_YMD < @p1",
             "UPDATE M63_SEQSK_ZAN SET ST_SEZN_KIN = ST_SEZN_KIN + ISNULL((SELECT SUM(R.ZEIOFF + R.ZEI + R.IKKATUZEI) FROM R12_SEIQ AS R INNER JOIN M32_TOKSK AS TK" &
             " ON TK.KAISYA_CD = R.KAISYA_CD AND TK.TOKSK_CD = R.SEQSK_CD WHERE R.KAISYA_CD = M63_SEQSK_ZAN.KAISYA_CD AND R.SEQSK_CD = M63_SEQSK_ZAN.SEQSK_CD" &

@@ -62,12 +62,14 @@ Public Module FK20
         PO_ErrMsg = ""
         Try
             With PIO_Saiken
-                '売掛残：期首残＋売上入金の計上額（入力中の伝票を除く）。売上入力の画面と同じく、請求時外税の伝票は
-                '税抜額＋明細の消費税、それ以外は税抜額＋伝票の消費税（入金は両方が同じ額）
+                '売掛残：繰越残高（M63 の残高日まで）＋残高日より後の売上入金の計上行（入力中の伝票を除く）。
+                '売上入力の画面と同じく、請求時外税の伝票は税抜額＋明細の消費税、それ以外は税抜額＋伝票の消費税
+                '（入金は両方が同じ額）
                 .UrikkZan_Other = GetSum("SELECT ISNULL(SUM(ST_URZN_KIN), 0) FROM M63_SEQSK_ZAN WHERE KAISYA_CD = @p0 AND SEQSK_CD = @p1", .SeqskCd, KjnYmd, 0) _
-                                + GetSum("SELECT ISNULL(SUM(R.ZEIOFF + " & ZeiSql & "), 0) FROM R11_URINYUKN AS R " & UriHdJoin & " WHERE R.KAISYA_CD = @p0 AND R.SEQSK_CD = @p1 AND R.DEN_YMD <= @p2 AND R.DATA_NO <> @p3", .SeqskCd, KjnYmd, .JogaiUriDataNo)
-                '前受残（数え方は売掛残と同じ）
-                .MukeZan_Other = GetSum("SELECT ISNULL(SUM(R.ZEIOFF + " & ZeiSql & "), 0) FROM R14_URINYUKNMAE AS R " & UriHdJoin & " WHERE R.KAISYA_CD = @p0 AND R.SEQSK_CD = @p1 AND R.DEN_YMD <= @p2 AND R.DATA_NO <> @p3", .SeqskCd, KjnYmd, .JogaiUriDataNo)
+                                + GetSum("SELECT ISNULL(SUM(R.ZEIOFF + " & ZeiSql & "), 0) FROM R11_URINYUKN AS R " & UriHdJoin & " WHERE R.KAISYA_CD = @p0 AND R.SEQSK_CD = @p1 AND R.DEN_YMD <= @p2 AND R.DATA_NO <> @p3 AND " & KeijoSql &
+                                         " AND R.DEN_YMD > ISNULL((SELECT Z.ST_URZN_YMD FROM M63_SEQSK_ZAN AS Z WHERE Z.KAISYA_CD = R.KAISYA_CD AND Z.SEQSK_CD = R.SEQSK_CD), '')", .SeqskCd, KjnYmd, .JogaiUriDataNo)
+                '前受残：計上行（数え方は売掛残と同じ）
+                .MukeZan_Other = GetSum("SELECT ISNULL(SUM(R.ZEIOFF + " & ZeiSql & "), 0) FROM R14_URINYUKNMAE AS R " & UriHdJoin & " WHERE R.KAISYA_CD = @p0 AND R.SEQSK_CD = @p1 AND R.DEN_YMD <= @p2 AND R.DATA_NO <> @p3 AND " & KeijoSql, .SeqskCd, KjnYmd, .JogaiUriDataNo)
                 '買掛債務：相殺仕入先の買掛計上額
                 If .SousaiSirskCd.Trim <> "" Then
                     .KaikkSaimu = GetSum("SELECT ISNULL(SUM(KAIK_ZEIOFF + KAIK_ZEI + KAIK_IKKATUZEI), 0) FROM R21_SIRSHA WHERE KAISYA_CD = @p0 AND SIRSK_CD = @p1 AND DEN_YMD <= @p2 AND DATA_NO <> @p3", .SousaiSirskCd, KjnYmd, 0)
@@ -103,9 +105,14 @@ Public Module FK20
         End Try
     End Function
 
-    ''' <summary>累計の行の消費税：請求時外税の売上は明細の消費税（ZEI）、それ以外は伝票の消費税（IKKATUZEI）</summary>
-    Private ReadOnly ZeiSql As String = "CASE WHEN H.TAX_PROC_FL = " & CInt(FKDef.genmTaxProcFl.SeiqSoto) & " THEN R.ZEI ELSE R.IKKATUZEI END"
-    Private Const UriHdJoin As String = "LEFT JOIN D11_URI_HD AS H ON H.KAISYA_CD = R.KAISYA_CD AND H.DATA_NO = R.DATA_NO"
+    ''' <summary>
+    ''' 累計の行（R）の消費税：請求時外税の売上は明細の消費税（ZEI）、それ以外は伝票の消費税（IKKATUZEI）。
+    ''' 売上伝票（H）は UriHdJoin でつなぐ。データ削除処理（C30）の繰越残高も同じ数え方で積む。
+    ''' </summary>
+    Public ReadOnly ZeiSql As String = "CASE WHEN H.TAX_PROC_FL = " & CInt(FKDef.genmTaxProcFl.SeiqSoto) & " THEN R.ZEI ELSE R.IKKATUZEI END"
+    Public Const UriHdJoin As String = "LEFT JOIN D11_URI_HD AS H ON H.KAISYA_CD = R.KAISYA_CD AND H.DATA_NO = R.DATA_NO"
+    ''' <summary>累計の行（R）のうち計上するもの（計上区分が計上済）</summary>
+    Public ReadOnly KeijoSql As String = "R.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Sumi)
 
     Private Function GetSum(ByVal PI_Sql As String, ByVal PI_Cd As String, ByVal PI_Ymd As String, ByVal PI_Jogai As Integer) As Decimal
         Dim ds As New DataSet

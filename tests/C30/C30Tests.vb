@@ -11,7 +11,7 @@ Namespace C30
     ''' carried into M63_SEQSK_ZAN / M64_SIHSK_ZAN before the slips go, and the cancels and the
     ''' missing year that leave everything as it was. On the past fiscal year 2023/03/31 of db/data.sql; its own rows: customer
     ''' T30A billed up to 2023/03/31, payee T30S paid up to 2023/03/31, their slips 930001 (old),
-    ''' 930002 (kept), 930011 (old payment).
+    ''' 930002 (kept), 930003 (old, not billed: kept), 930004 (計上 off), 930011 (old payment).
     ''' </summary>
     <Collection("C30")>
     Public Class C30Tests
@@ -29,11 +29,13 @@ Namespace C30
             Dim kai As String = TestEnv.KaiCd
             TestEnv.Exec("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SEQSK_CD, OYA_FL, SEIQ_SIM_YMD, INPMAN) VALUES (@p0, 'T30A', N'削除得意先', N'削除', 'T30A', 1, '20230331', '9999')", kai)
             TestEnv.Exec("INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, OYA_FL, SHA_SIM_YMD, INPMAN) VALUES (@p0, 'T30S', N'削除仕入先', N'削除', 'T30S', 1, '20230331', '9999')", kai)
-            For Each s As String() In {New String() {"930001", "20230310", "20230331", "11000"}, New String() {"930002", "20260410", "20260430", "5500"}}
-                TestEnv.Exec("INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_YMD, HAIT_YMD, SIME_YMD, SEQSK_CD, TOKSK_CD) VALUES (@p0, @p1, @p2, @p2, @p3, 'T30A', 'T30A')", kai, CInt(s(0)), s(1), s(2))
+            ' data No, date, closing date, amount, tax (請求時外税: its R11 row carries it in ZEI and IKKATUZEI), 計上
+            For Each s As String() In {New String() {"930001", "20230310", "20230331", "10000", "1000", "1"}, New String() {"930002", "20260410", "20260430", "5000", "500", "1"},
+                                       New String() {"930003", "20230320", "20230430", "3000", "300", "1"}, New String() {"930004", "20260420", "20260430", "2000", "200", "0"}}
+                TestEnv.Exec("INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_YMD, HAIT_YMD, SIME_YMD, SEQSK_CD, TOKSK_CD, KEIJO_FL) VALUES (@p0, @p1, @p2, @p2, @p3, 'T30A', 'T30A', @p4)", kai, CInt(s(0)), s(1), s(2), CInt(s(5)))
                 TestEnv.Exec("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, HIN_SYU_CD, SUR) VALUES (@p0, @p1, 1, '002', 1)", kai, CInt(s(0)))
-                TestEnv.Exec("INSERT INTO R11_URINYUKN (KAISYA_CD, SEQSK_CD, TOKSK_CD, DEN_YMD, DEN_BNR_CD, DATA_NO, ZEIOFF) VALUES (@p0, 'T30A', 'T30A', @p1, '5', @p2, @p3)", kai, s(1), CInt(s(0)), CDec(s(3)))
-                TestEnv.Exec("INSERT INTO R12_SEIQ (KAISYA_CD, SEQSK_CD, TOKSK_CD, SEIQ_YMD, DEN_BNR_CD, DATA_NO, ZEIOFF) VALUES (@p0, 'T30A', 'T30A', @p1, '5', @p2, @p3)", kai, s(2), CInt(s(0)), CDec(s(3)))
+                TestEnv.Exec("INSERT INTO R11_URINYUKN (KAISYA_CD, SEQSK_CD, TOKSK_CD, DEN_YMD, DEN_BNR_CD, DATA_NO, ZEIOFF, ZEI, IKKATUZEI, KEIJO_FL) VALUES (@p0, 'T30A', 'T30A', @p1, '5', @p2, @p3, @p4, @p4, @p5)", kai, s(1), CInt(s(0)), CDec(s(3)), CDec(s(4)), CInt(s(5)))
+                If s(2) = "20230331" Then TestEnv.Exec("INSERT INTO R12_SEIQ (KAISYA_CD, SEQSK_CD, TOKSK_CD, SEIQ_YMD, DEN_BNR_CD, DATA_NO, ZEIOFF) VALUES (@p0, 'T30A', 'T30A', @p1, '5', @p2, @p3)", kai, s(2), CInt(s(0)), CDec(s(3)) + CDec(s(4)))
             Next
             TestEnv.Exec("INSERT INTO R22_SIHA (KAISYA_CD, SIHSK_CD, SIRSK_CD, SIH_SIMYMD, DEN_BNR_CD, DATA_NO, ZEIOFF) VALUES (@p0, 'T30S', 'T30S', '20230331', '1', 930011, 3300)", kai)
         End Sub
@@ -46,7 +48,7 @@ Namespace C30
         Private Shared Sub Undo()
             Dim kai As String = TestEnv.KaiCd
             For Each t As String In {"D11_URI_HD", "D12_URI_BD", "R11_URINYUKN", "R12_SEIQ", "R22_SIHA"}
-                TestEnv.Exec("DELETE FROM " & t & " WHERE KAISYA_CD = @p0 AND DATA_NO IN (930001, 930002, 930011)", kai)
+                TestEnv.Exec("DELETE FROM " & t & " WHERE KAISYA_CD = @p0 AND DATA_NO IN (930001, 930002, 930003, 930004, 930011)", kai)
             Next
             TestEnv.Exec("DELETE FROM M32_TOKSK WHERE KAISYA_CD = @p0 AND TOKSK_CD = 'T30A'", kai)
             TestEnv.Exec("DELETE FROM M42_SIRSK WHERE KAISYA_CD = @p0 AND SIRSK_CD = 'T30S'", kai)
@@ -106,15 +108,27 @@ Namespace C30
             End Using
         End Sub
 
+        ''' <summary>T30A's 売掛残 as D11's 債権情報 counts it (FK20) at the end of 2026.</summary>
+        Private Shared Function UrikkZan() As Decimal
+            Dim saiken As New FK20.typFK20Saiken With {.SeqskCd = "T30A"}
+            Dim msg As String = ""
+            Assert.Equal(0, FK20.CalcTokskSaiken("20261231", saiken, msg))
+            Return saiken.UrikkZan
+        End Function
+
         <Fact>
         Public Sub F5_PastYear_CarriesTheBalancesAndDeletesTheOldSlips()
+            ' The 計上 rows, each slip with its tax once: 11,000 + 5,500 + 3,300 (930004 is not 計上).
+            Assert.Equal(19800D, UrikkZan())
             Dim msgs As String = RunF5("2023/03/31", True, DialogResult.Yes)
             Assert.Contains("データを削除しました。", msgs)
             Assert.Equal(0, Count("SELECT COUNT(*) FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND DATA_NO = 930001"))
             Assert.Equal(0, Count("SELECT COUNT(*) FROM R12_SEIQ WHERE KAISYA_CD = @p0 AND DATA_NO = 930001"))
-            Assert.Equal(1, Count("SELECT COUNT(*) FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND DATA_NO = 930002"))
+            Assert.Equal(2, Count("SELECT COUNT(*) FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND DATA_NO IN (930002, 930003)"))
+            ' The carry holds 930001 and the kept 930003, which then count only in it.
+            Assert.Equal(19800D, UrikkZan())
             Dim zan As DataTable = TestEnv.Query("SELECT ST_URZN_YMD, ST_URZN_KIN, ST_SEZN_YMD, ST_SEZN_KIN FROM M63_SEQSK_ZAN WHERE KAISYA_CD = @p0 AND SEQSK_CD = 'T30A'", TestEnv.KaiCd)
-            Assert.Equal("20230331 11000 20230331 11000", CStr(zan.Rows(0)(0)) & " " & CDec(zan.Rows(0)(1)).ToString("0") & " " & CStr(zan.Rows(0)(2)) & " " & CDec(zan.Rows(0)(3)).ToString("0"))
+            Assert.Equal("20230331 14300 20230331 11000", CStr(zan.Rows(0)(0)) & " " & CDec(zan.Rows(0)(1)).ToString("0") & " " & CStr(zan.Rows(0)(2)) & " " & CDec(zan.Rows(0)(3)).ToString("0"))
             Dim sih As DataTable = TestEnv.Query("SELECT ST_SHZN_YMD, ST_SHZN_KIN FROM M64_SIHSK_ZAN WHERE KAISYA_CD = @p0 AND SIHSK_CD = 'T30S'", TestEnv.KaiCd)
             Assert.Equal("20230331 3300", CStr(sih.Rows(0)(0)) & " " & CDec(sih.Rows(0)(1)).ToString("0"))
         End Sub
