@@ -267,9 +267,10 @@ Namespace D11
         End Sub
 
         <Fact>
-        Public Sub CustomerCredit_OfAPerSlipTaxCustomer_CountsEachSlipsTaxAndEachOpenOrderLineOnce()
-            ' LU5101's seed slips 18101 / 18102 (伝票毎外税, 10,000 + 500) sold order 5101's line 1 and order
-            ' 5102; order 5101's line 2 (A0001 10 x 100, tax 100) is open.
+        Public Sub CustomerCredit_CountsEachSlipsTaxAndEachOpenOrderLineOnce()
+            ' LU5101's seed slips 18101 / 18102 (10,000 + 500, no tax on their lines) sold order 5101's line 1
+            ' and order 5102; order 5101's line 2 (A0001 10 x 100, tax 100) is open. A slip from order 5101
+            ' takes its 伝票毎外税, so it counts its tax once, from the slip's tax line.
             Dim dataNo As Integer = 0
             Try
                 Ui.Run(Sub()
