@@ -640,10 +640,9 @@ public partial class FRM_D31_001 : FRM_COM01_001
 		bool flag = false;
 		try
 		{
-			// This branch runs only when the entry was made and IsKickOk is false. That covers a
-			// DL31 process that has exited, since DoWork clears IsKickOk, and a Process.Start that
-			// threw before IsKickOk was set. Both flags are reset here so that the PG entry is
-			// released only once.
+			// This branch runs only when the entry was made and DL31 never started: Process.Start
+			// threw before IsKickOk was set. After a normal run DoWork has cleared both flags, and
+			// DL31 released its own entry when it ended (FK01_Finalize), as with D11, D61 and F32.
 			if (m_BgKick.IsEntryOk && !m_BgKick.IsKickOk)
 			{
 				m_BgKick.IsKickOk = false;
