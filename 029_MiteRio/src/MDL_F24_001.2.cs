@@ -148,9 +148,9 @@ namespace MiteRio
                 sb.AppendLine(" NOT (WK.KARI_GAK = 0 AND WK.KARI_ZEI = 0 AND WK.KASI_GAK = 0 AND WK.KASI_ZEI = 0) ");
                 sb.AppendLine("ORDER BY ");
                 // A new voucher number is taken whenever DATA_NO differs from the previous row.
-                // Rows sharing a DATA_NO must therefore come out next to each other. Sorting by
-                // date before DATA_NO splits one DATA_NO into several vouchers if its rows carry
-                // different dates.
+                // Rows sharing a DATA_NO must therefore come out next to each other. Each pass
+                // reads one date per DATA_NO (the slip's, or that of one history version), so
+                // sorting by date and then DATA_NO keeps them together, vouchers in date order.
                 sb.AppendLine(" WK.DEN_YMD, WK.DATA_NO, WK.KARI_KMK, WK.DENKU_CD ");
 
                 ds = new System.Data.DataSet();
