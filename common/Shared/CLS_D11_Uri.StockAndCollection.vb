@@ -373,12 +373,12 @@ Partial Public Class CLS_D11_Uri
     ''' 倉庫商品累計に売上返却データを削除する
     ''' </summary>
     ''' <param name="PI_KaisyaCd">会社コード</param>
-    ''' <param name="PI_DataNo">データNO</param>
+    ''' <param name="PI_HenkDataNo">返却データNo</param>
     ''' <param name="PI_UriDataNo">売上データNo</param>
     ''' <param name="PO_ErrMsg">エラーメッセージ</param>
     ''' <returns>0=成功、0以外=失敗</returns>
     ''' <remarks></remarks>
-    Public Function Delete_R31_SOUKO_HIN_Henkyak(ByVal PI_KaisyaCd As String, ByVal PI_DataNo As Integer, ByVal PI_UriDataNo As Integer, ByRef PO_ErrMsg As String) As Integer
+    Public Function Delete_R31_SOUKO_HIN_Henkyak(ByVal PI_KaisyaCd As String, ByVal PI_HenkDataNo As Integer, ByVal PI_UriDataNo As Integer, ByRef PO_ErrMsg As String) As Integer
         Dim Ret As Integer = -255            'リターン値
         Dim wSQL As New System.Text.StringBuilder(4096)     'SQL文編集
         Dim ErrCode As Com01Def.Com01Err 'SQL文実行結果
@@ -391,11 +391,11 @@ Partial Public Class CLS_D11_Uri
             wSQL.AppendLine("WHERE ")
             wSQL.AppendLine(" DENKU_CD = '810' AND ")
             '↓↓↓返却明細で売上データNo単位に更新 @@@20210802@@@
-            If PI_DataNo <> 0 Then
-                ' Here PI_DataNo is the return number, matched against DATA_NO, where the return
+            If PI_HenkDataNo <> 0 Then
+                ' Here PI_HenkDataNo is the return number, matched against DATA_NO, where the return
                 ' insert stores HENK_DATA_NO. With 0, every return row for sales record
                 ' PI_UriDataNo is removed through URI_DATA_NO instead.
-                wSQL.AppendLine(" DATA_NO = " & PI_DataNo & "  AND ")
+                wSQL.AppendLine(" DATA_NO = " & PI_HenkDataNo & "  AND ")
             Else
                 wSQL.AppendLine(" URI_DATA_NO = " & PI_UriDataNo & "  AND ")
             End If
@@ -407,10 +407,10 @@ Partial Public Class CLS_D11_Uri
 
                 Case Com01Def.Com01Err.LockErr      'ロックエラー
                     PO_ErrMsg = "他で処理中のため、更新処理ができませんでした。"
-                    PO_ErrMsg = PO_ErrMsg & vbCrLf & "(倉庫商品累計(返却データ分)" & "　" & "売上データNo[" & PI_DataNo & "])"
+                    PO_ErrMsg = PO_ErrMsg & vbCrLf & "(倉庫商品累計(返却データ分)" & "　" & "売上データNo[" & PI_HenkDataNo & "])"
                 Case Is <> 0     'それ以外のエラー
                     PO_ErrMsg = "倉庫商品累計の更新に失敗しました。"
-                    PO_ErrMsg = PO_ErrMsg & vbCrLf & "(倉庫商品累計(返却データ分)" & "　" & "売上データNo[" & PI_DataNo & "])"
+                    PO_ErrMsg = PO_ErrMsg & vbCrLf & "(倉庫商品累計(返却データ分)" & "　" & "売上データNo[" & PI_HenkDataNo & "])"
                 Case Else
                     Ret = 0
             End Select

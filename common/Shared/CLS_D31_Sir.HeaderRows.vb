@@ -69,8 +69,8 @@ Partial Public Class CLS_D31_Sir
             strSQL.AppendLine(" KIKAN, ")                                   'U.配達期間
             strSQL.AppendLine(" TIKU_CD, ")                                 'U.担当部署コード
             strSQL.AppendLine(" DEN_NO, ")                                  'U.伝票No
-            strSQL.AppendLine(" SIHSK_CD, ")                                'U.仕入先コード
-            strSQL.AppendLine(" SIRSK_CD, ")                                'U.支払先コード
+            strSQL.AppendLine(" SIHSK_CD, ")                                'U.支払先コード
+            strSQL.AppendLine(" SIRSK_CD, ")                                'U.仕入先コード
             strSQL.AppendLine(" GOTANTOU, ")                                'U.午電担当
             strSQL.AppendLine(" GENKAKE_FL, ")                              'U.現掛先区分
             strSQL.AppendLine(" TAX_PROC_FL, ")                             'U.消費税処理区分
@@ -133,8 +133,8 @@ Partial Public Class CLS_D31_Sir
             strSQL.AppendLine(" N'" & ToSqlText(PI_HdStruct.KIKAN) & "', ")            'U.配達期間
             strSQL.AppendLine(" '" & ToSqlText(PI_HdStruct.TIKU_CD) & "', ")           'U.担当部署コード
             strSQL.AppendLine(" " & PI_HdStruct.DEN_NO & ", ")              'U.伝票No
-            strSQL.AppendLine(" '" & ToSqlText(PI_HdStruct.SIHSK_CD) & "', ")          'U.仕入先コード
-            strSQL.AppendLine(" '" & ToSqlText(PI_HdStruct.SIRSK_CD) & "', ")          'U.支払先コード
+            strSQL.AppendLine(" '" & ToSqlText(PI_HdStruct.SIHSK_CD) & "', ")          'U.支払先コード
+            strSQL.AppendLine(" '" & ToSqlText(PI_HdStruct.SIRSK_CD) & "', ")          'U.仕入先コード
             strSQL.AppendLine(" N'" & ToSqlText(PI_HdStruct.GOTANTOU) & "', ")         'U.午電担当
             strSQL.AppendLine(" " & CInt(PI_HdStruct.GENKAKE_FL) & ", ")    'U.現掛先区分
             strSQL.AppendLine(" " & CInt(PI_HdStruct.TAX_PROC_FL) & ", ")   'U.消費税処理区分
@@ -319,8 +319,8 @@ Partial Public Class CLS_D31_Sir
             strSQL.AppendLine(" KIKAN = N'" & ToSqlText(PI_HdStruct.KIKAN) & "', ")                    'U.配達期間
             strSQL.AppendLine(" TIKU_CD = '" & ToSqlText(PI_HdStruct.TIKU_CD) & "', ")                'U.担当部署コード
             strSQL.AppendLine(" DEN_NO = " & PI_HdStruct.DEN_NO & ", ")                       'U.伝票No
-            strSQL.AppendLine(" SIHSK_CD = '" & ToSqlText(PI_HdStruct.SIHSK_CD) & "', ")               'U.仕入先コード
-            strSQL.AppendLine(" SIRSK_CD = '" & ToSqlText(PI_HdStruct.SIRSK_CD) & "', ")                 'U.支払先コード
+            strSQL.AppendLine(" SIHSK_CD = '" & ToSqlText(PI_HdStruct.SIHSK_CD) & "', ")               'U.支払先コード
+            strSQL.AppendLine(" SIRSK_CD = '" & ToSqlText(PI_HdStruct.SIRSK_CD) & "', ")                 'U.仕入先コード
             strSQL.AppendLine(" GOTANTOU = N'" & ToSqlText(PI_HdStruct.GOTANTOU) & "', ")             'U.午電担当
             strSQL.AppendLine(" GENKAKE_FL = " & CInt(PI_HdStruct.GENKAKE_FL) & ", ")       'U.現掛先区分
             strSQL.AppendLine(" TAX_PROC_FL = " & CInt(PI_HdStruct.TAX_PROC_FL) & ", ")        'U.消費税処理区分

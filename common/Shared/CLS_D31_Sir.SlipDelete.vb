@@ -11,7 +11,7 @@ Partial Public Class CLS_D31_Sir
     ''' </summary>
     ''' <param name="PI_CanCommit">この関数の中でコミットを実施するか否か</param>
     ''' <param name="PI_MntYmd">(I)メンテナンス年月日</param>
-    ''' <returns>0:OK、-255:NG、-100:他処理から更新、-150:他処理からロック中</returns>
+    ''' <returns>0:OK、-255:NG、-100:他処理から更新、-150:対象データが削除済み</returns>
     Public Function DeleteOneDenpyo(ByRef PI_HdStruct As gtypSirHd, _
                                     ByVal PI_MntYmd As String, _
                                     ByVal PI_CanCommit As Boolean, _
@@ -95,8 +95,8 @@ Partial Public Class CLS_D31_Sir
             '発注書データヘッダ
             For i As Integer = 0 To HtuUpdList.Count - 1
                 ' The counter taken when the order was read goes with the lock. Per the return
-                ' codes, -100 means another process has updated the record and -150 means another
-                ' process holds its lock.
+                ' codes, -100 means another process has updated the record and -150 means the record
+                ' has been deleted.
                 iRet = Lock_D21_HTU_HD(PI_HdStruct.KAISYA_CD, _
                                        HtuUpdList(i).HDATA_NO, _
                                        PO_ErrMsg, _
@@ -129,7 +129,7 @@ Partial Public Class CLS_D31_Sir
                                   PI_HdStruct.SIRSK_CD, _
                                   PO_ErrMsg, _
                                   PI_HdStruct.CNTER_Sir)
-            ' Both -150 and -100 abort and are returned as is, so the caller can tell a busy
+            ' Both -150 and -100 abort and are returned as is, so the caller can tell a deleted
             ' record from a changed one. Any other failure returns -255.
             Select Case iRet
                 Case -150, -100
@@ -355,7 +355,7 @@ Partial Public Class CLS_D31_Sir
     ''' <param name="PI_CanCommit">この関数の中でコミットを実施するか否か</param>
     ''' <param name="PI_MntYmd">(I)メンテナンス年月日</param>
     ''' <param name="PI_NeedSirskLock">[IN]仕入先マスタ更新時ロックの必要可否(初期設定:必要)</param>
-    ''' <returns>0:OK、-255:NG、-100:他処理から更新、-150:他処理からロック中</returns>
+    ''' <returns>0:OK、-255:NG、-100:他処理から更新、-150:対象データが削除済み</returns>
     Public Function DeleteOneDenpyo_IkkatuZei(ByRef PI_HdStruct As gtypSirHd, _
                                               ByVal PI_MntYmd As String, _
                                               ByVal PI_CanCommit As Boolean, _

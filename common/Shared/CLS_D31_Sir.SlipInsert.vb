@@ -35,7 +35,7 @@ Partial Public Class CLS_D31_Sir
 
         Dim wHtuUpdStruct As New List(Of CLS_D31_Sir.typHtuUpd)
 
-        Dim wSirSK As String = ""
+        Dim wkTanCd As String = ""
 
         Try
             PO_ErrMsg = ""
@@ -131,9 +131,9 @@ Partial Public Class CLS_D31_Sir
                 ' is blank.
                 Case genmHaisoDefaultTanto.FromMaster
                     If PI_HdStruct.M27_TAN_CD.Trim <> vbNullString Then
-                        wSirSK = PI_HdStruct.M27_TAN_CD.Trim
+                        wkTanCd = PI_HdStruct.M27_TAN_CD.Trim
                     Else
-                        wSirSK = PI_HdStruct.M42_TAN_CD.Trim
+                        wkTanCd = PI_HdStruct.M42_TAN_CD.Trim
                     End If
                 Case genmHaisoDefaultTanto.FromDenpyo
             End Select
@@ -370,7 +370,7 @@ Partial Public Class CLS_D31_Sir
                 End If
 
 
-                '直送先マスタの「最終使用年月日」を更新する
+                '直送先マスタの使用頻度(HINDO)を更新する
                 If Trim(PI_HdStruct.CHOKUSO_CD) <> vbNullString Then
                     L_iRtn = Update_M34_CHOKUSOSAKI(PI_HdStruct.KAISYA_CD, PI_HdStruct.CHOKUSO_CD, PI_MntYmd, PO_ErrMsg)
                     Select Case L_iRtn

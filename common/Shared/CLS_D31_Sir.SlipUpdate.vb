@@ -280,8 +280,8 @@ Partial Public Class CLS_D31_Sir
             '   削除（Ｒ２３期間内支払予定）[再作成/更新の時、すなわち、支払が入力された時だけ]
             '---------------------------------------------------------------------
             If PI_HdStruct.AutoMake_KesaiYoteiData <> enmAutoMakeKesaiYotei.None Then
-                ' Schedule rows are deleted for every mode except CreateNew. They are written
-                ' again below only for ReMake, so any other non-CreateNew mode leaves this slip
+                ' Schedule rows are deleted for every mode except None. They are written
+                ' again below only for ReMake, so any other mode but None leaves this slip
                 ' with no R23 rows.
                 status = Delete_R23_KESAI_YOTEI(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PO_ErrMsg)
                 If status <> STS_OK Then Exit Function
@@ -732,7 +732,7 @@ Partial Public Class CLS_D31_Sir
             '   削除（Ｒ２３期間内支払予定）[再作成/更新の時、すなわち、支払が入力された時だけ]
             '------------------------------------ ---------------------------------
             If PI_HdStruct.AutoMake_KesaiYoteiData <> enmAutoMakeKesaiYotei.None Then
-                ' As in UpdateOneDenpyo, schedules are deleted for any mode other than CreateNew
+                ' As in UpdateOneDenpyo, schedules are deleted for any mode other than None
                 ' and recreated only for ReMake.
                 status = Delete_R23_KESAI_YOTEI(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PO_ErrMsg)
                 If status <> STS_OK Then Exit Function

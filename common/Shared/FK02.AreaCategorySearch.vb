@@ -91,7 +91,7 @@ Partial Public Module FK02
                 ' The query without the code filter, together with the trimmed code, is left in
                 ' these globals just before FRM_FK02_002 is shown.
                 gstrFK02_Sql = strSQL
-                gblnFK02_initCd = PI_TikuCd
+                gstrFK02_InitCd = PI_TikuCd
                 UsrFrmFK02_002 = New FRM_FK02_002()
                 UsrFrmFK02_002.ShowDialog()
                 ' The form is disposed and cleared here so the Finally block does not dispose it a
@@ -216,7 +216,7 @@ Partial Public Module FK02
                 genmFK02_Mode = FK02Mode.TokskBnr
                 gblnFK02_Select = False
                 gstrFK02_Sql = strSQL
-                gblnFK02_initCd = PI_TokskBnrCd
+                gstrFK02_InitCd = PI_TokskBnrCd
                 UsrFrmFK02_002 = New FRM_FK02_002()
                 UsrFrmFK02_002.ShowDialog()
                 UsrFrmFK02_002.Dispose()
@@ -323,7 +323,7 @@ Partial Public Module FK02
                 genmFK02_Mode = FK02Mode.SirskBnr
                 gblnFK02_Select = False
                 gstrFK02_Sql = strSQL
-                gblnFK02_initCd = PI_SirskBnrCd
+                gstrFK02_InitCd = PI_SirskBnrCd
                 UsrFrmFK02_002 = New FRM_FK02_002()
                 UsrFrmFK02_002.ShowDialog()
                 UsrFrmFK02_002.Dispose()
@@ -431,7 +431,7 @@ Partial Public Module FK02
                 genmFK02_Mode = FK02Mode.HinBnr1
                 gblnFK02_Select = False
                 gstrFK02_Sql = strSQL
-                gblnFK02_initCd = PI_HinBnrCd1
+                gstrFK02_InitCd = PI_HinBnrCd1
                 UsrFrmFK02_002 = New FRM_FK02_002()
                 UsrFrmFK02_002.ShowDialog()
                 UsrFrmFK02_002.Dispose()
@@ -560,7 +560,7 @@ Partial Public Module FK02
                 genmFK02_Mode = FK02Mode.HinBnr2
                 gblnFK02_Select = False
                 gstrFK02_Sql = strSQL
-                gblnFK02_initCd = PI_HinBnrCd2
+                gstrFK02_InitCd = PI_HinBnrCd2
                 UsrFrmFK02_002 = New FRM_FK02_002()
                 UsrFrmFK02_002.ShowDialog()
                 UsrFrmFK02_002.Dispose()
@@ -692,7 +692,7 @@ Partial Public Module FK02
                 genmFK02_Mode = FK02Mode.HinBnr3
                 gblnFK02_Select = False
                 gstrFK02_Sql = strSQL
-                gblnFK02_initCd = PI_HinBnrCd3
+                gstrFK02_InitCd = PI_HinBnrCd3
                 UsrFrmFK02_002 = New FRM_FK02_002()
                 UsrFrmFK02_002.ShowDialog()
                 UsrFrmFK02_002.Dispose()
@@ -801,7 +801,7 @@ Partial Public Module FK02
                 genmFK02_Mode = FK02Mode.SoukoBnr
                 gblnFK02_Select = False
                 gstrFK02_Sql = strSQL
-                gblnFK02_initCd = PI_SoukoBnrCd
+                gstrFK02_InitCd = PI_SoukoBnrCd
                 UsrFrmFK02_002 = New FRM_FK02_002()
                 UsrFrmFK02_002.ShowDialog()
                 UsrFrmFK02_002.Dispose()

@@ -16,7 +16,7 @@ Partial Public Module FK02
     ''' Every dialog lookup except the account one sets this from the trimmed code. The account
     ''' lookup leaves the previous value in place.
     ''' </summary>
-    Public gblnFK02_initCd As String            ' 選択項目のINDEX(担当者と部課の初期表示コード)
+    Public gstrFK02_InitCd As String            ' 選択項目のINDEX(担当者と部課の初期表示コード)
 
     '------------------------------------------------------------------------------------------
     '   外部参照用マスタ格納用ユーザー定義型変数
@@ -259,7 +259,7 @@ Err_EXIT:
                 genmFK02_Mode = FK02Mode.Tanto
                 gblnFK02_Select = False
                 gstrFK02_Sql = strSQL
-                gblnFK02_initCd = PI_TanCd
+                gstrFK02_InitCd = PI_TanCd
                 ' These are written after Initialize so the dialog receives the department and
                 ' office codes through the shared record.
                 gusrFK02_Tanto.BUKA_CD = PI_BukaCd
@@ -390,7 +390,7 @@ Err_EXIT:
                 genmFK02_Mode = FK02Mode.Buka
                 gblnFK02_Select = False
                 gstrFK02_Sql = strSQL
-                gblnFK02_initCd = PI_BukaCd
+                gstrFK02_InitCd = PI_BukaCd
 
                 ' The office code reaches the dialog only through gusrFK02_Buka, which was reset
                 ' just above.
@@ -510,7 +510,7 @@ Err_EXIT:
                 genmFK02_Mode = FK02Mode.Jigyou
                 gblnFK02_Select = False
                 gstrFK02_Sql = strSQL
-                gblnFK02_initCd = PI_JigyouCd
+                gstrFK02_InitCd = PI_JigyouCd
                 objForm = New FRM_FK02_002
                 objForm.ShowDialog()
                 objForm.Dispose()
@@ -634,7 +634,7 @@ Err_EXIT:
                 genmFK02_Mode = FK02Mode.Souko
                 gblnFK02_Select = False
                 gstrFK02_Sql = strSQL
-                gblnFK02_initCd = PI_SoukoCd
+                gstrFK02_InitCd = PI_SoukoCd
                 ' The office code reaches the dialog through gusrFK02_Souko after the reset.
                 gusrFK02_Souko.JIGYOU_CD = PI_JigyouCd
                 objForm = New FRM_FK02_002

@@ -6,7 +6,7 @@ Option Explicit On
 ''' </summary>
 ''' <remarks>
 ''' The FK02 module sets genmFK02_Mode, gstrFK02_Sql (a complete SELECT of the company's rows),
-''' gblnFK02_initCd (the code to show first) and, for staff, departments and warehouses, the office
+''' gstrFK02_InitCd (the code to show first) and, for staff, departments and warehouses, the office
 ''' or department to narrow to in the mode's record; it resets gblnFK02_Select to False and shows
 ''' this dialog. OK (Enter, double click) copies the chosen row into the mode's record
 ''' gusrFK02_* the same way the module's direct read does and sets gblnFK02_Select to True;
@@ -124,7 +124,7 @@ Public Class FRM_FK02_002
             ApplyFilter()
 
             '初期表示コードの行を選ぶ
-            SelectCode(Trim(FK02.gblnFK02_initCd))
+            SelectCode(Trim(FK02.gstrFK02_InitCd))
 
             Me.ActiveControl = grdMain
 
