@@ -760,7 +760,7 @@ Public Class FRM_F32_001
     ''' </summary>
     Private Structure typBgKickInfo
         Public TaskType As bgKickType           '起動するタスク種別
-        Public TagerPdId As String              '起動するタスクのPG_ID
+        Public TargetPgId As String             '起動するタスクのPG_ID
 
         Public ExeFullPath As String            '実行ファイルのフルパス
         Public ExeCmdLine As String             '起動時に渡すコマンドライン
@@ -772,7 +772,7 @@ Public Class FRM_F32_001
 
         Public Sub Initialize()
             TaskType = bgKickType.Empty
-            TagerPdId = ""
+            TargetPgId = ""
 
             ExeFullPath = ""
             ExeCmdLine = ""
@@ -1007,7 +1007,7 @@ Public Class FRM_F32_001
                 .Initialize()
 
                 .TaskType = bgKickType.KickNhn
-                .TagerPdId = C_NHNLST_PGID
+                .TargetPgId = C_NHNLST_PGID
                 ' The caller checks Count > 0 first, so item 0 exists. The numbers are joined with
                 ' commas: 12, 15 and 20 give "12,15,20".
                 Dim DataNoStr As String = m_JikkouResult.SokudenDataNoLst.Item(0)
@@ -1032,7 +1032,7 @@ Public Class FRM_F32_001
             End If
 
             'タスク起動チェック
-            RtnCode = FK01_FncEntry_PGID(m_BgKick.TagerPdId, yobidasimoto_PG_ID, yobidasimoto_PG_Name, PO_ErrMsg, False)
+            RtnCode = FK01_FncEntry_PGID(m_BgKick.TargetPgId, yobidasimoto_PG_ID, yobidasimoto_PG_Name, PO_ErrMsg, False)
             If RtnCode <> 0 Then
                 ' A positive return means the program is already registered by this or another
                 ' terminal, and the name shown comes from yobidasimoto_PG_Name. A negative return
@@ -1207,7 +1207,7 @@ Public Class FRM_F32_001
                 m_BgKick.IsKickOk = False
                 m_BgKick.IsEntryOk = False
 
-                FK01_FncClear_PGID(m_BgKick.TagerPdId, ErrMsg)
+                FK01_FncClear_PGID(m_BgKick.TargetPgId, ErrMsg)
 
                 If ErrMsg <> "" Then
                     If m_BgKick.ErrMsg <> "" Then

@@ -43,10 +43,10 @@ Partial Module PurchaseConversionModule
             'ヘッダー情報の設定
             '---------------------------------------------------------------------------
             '仕入明細SEQ
-            usrSirBd.MEI_SEQ = CInt(sirBd_LineNo)
+            usrSirBd.MEI_SEQ = sirBd_LineNo
 
             '仕入行No
-            usrSirBd.LINE_NO = CInt(sirBd_LineNo)
+            usrSirBd.LINE_NO = sirBd_LineNo
 
             '---------------------------------------------------------------------------
             '伝区
