@@ -20,8 +20,8 @@ Partial Public Class FRM_LU43_001
         Dim strOldSYUKEI_CD1 As String = "12345678901234567890"
         Dim strOldSYUKEI_NM1 As String = ""
         ' Holds the rate as the text returned by ToEffectiveDigit_Zero, not as a Decimal.
-        Dim decARARI_RITU1 As String = ""
-        Dim decARARI_RITU2 As String = ""
+        Dim strArariRitu1 As String = ""
+        Dim strArariRitu2 As String = ""
         Dim strOldSYUKEI_CD2 As String
         Dim strOldSYUKEI_NM2 As String
         ' Stays -255 unless the Try body reaches its end.
@@ -139,8 +139,8 @@ Partial Public Class FRM_LU43_001
                         .Cell("**値引額1", 0, intI).Value = CType(dt.Rows(intRow)("NEBIKI_1"), Decimal)
                         .Cell("**経費額1", 0, intI).Value = CType(dt.Rows(intRow)("KEIHI_1"), Decimal)
                         .Cell("**純売上額1", 0, intI).Value = CType(dt.Rows(intRow)("JUNURI_1"), Decimal)
-                        decARARI_RITU1 = Com06.ToEffectiveDigit_Zero(Str(CalcArariRitu(CType(dt.Rows(intRow)("JUNURI_1"), Decimal), CType(dt.Rows(intRow)("GENKA_1"), Decimal))), 1)
-                        .Cell("**粗利率1", 0, intI).Value = decARARI_RITU1
+                        strArariRitu1 = Com06.ToEffectiveDigit_Zero(Str(CalcArariRitu(CType(dt.Rows(intRow)("JUNURI_1"), Decimal), CType(dt.Rows(intRow)("GENKA_1"), Decimal))), 1)
+                        .Cell("**粗利率1", 0, intI).Value = strArariRitu1
                         ' Gross profit is net sales minus cost, e.g. 1,000 - 700 = 300.
                         .Cell("**粗利額1", 0, intI).Value = CType(dt.Rows(intRow)("JUNURI_1"), Decimal) - CType(dt.Rows(intRow)("GENKA_1"), Decimal)
                         .Cell("**総売上額2", 0, intI).Value = CType(dt.Rows(intRow)("URIAGE_2"), Decimal)
@@ -148,8 +148,8 @@ Partial Public Class FRM_LU43_001
                         .Cell("**値引額2", 0, intI).Value = CType(dt.Rows(intRow)("NEBIKI_2"), Decimal)
                         .Cell("**経費額2", 0, intI).Value = CType(dt.Rows(intRow)("KEIHI_2"), Decimal)
                         .Cell("**純売上額2", 0, intI).Value = CType(dt.Rows(intRow)("JUNURI_2"), Decimal)
-                        decARARI_RITU2 = Com06.ToEffectiveDigit_Zero(Str(CalcArariRitu(CType(dt.Rows(intRow)("JUNURI_2"), Decimal), CType(dt.Rows(intRow)("GENKA_2"), Decimal))), 1)
-                        .Cell("**粗利率2", 0, intI).Value = decARARI_RITU2
+                        strArariRitu2 = Com06.ToEffectiveDigit_Zero(Str(CalcArariRitu(CType(dt.Rows(intRow)("JUNURI_2"), Decimal), CType(dt.Rows(intRow)("GENKA_2"), Decimal))), 1)
+                        .Cell("**粗利率2", 0, intI).Value = strArariRitu2
                         .Cell("**粗利額2", 0, intI).Value = CType(dt.Rows(intRow)("JUNURI_2"), Decimal) - CType(dt.Rows(intRow)("GENKA_2"), Decimal)
 
                         '行の計に加算
@@ -227,8 +227,8 @@ Partial Public Class FRM_LU43_001
                         ' 100 + 50 + 20 = 170. The totals below still keep the three separately.
                         .Cell("**返品値引額1", 0, intI).Value = CType(dt.Rows(intRow)("HENHIN_1"), Decimal) + CType(dt.Rows(intRow)("NEBIKI_1"), Decimal) + CType(dt.Rows(intRow)("KEIHI_1"), Decimal)
                         .Cell("**純売上額1", 0, intI).Value = CType(dt.Rows(intRow)("JUNURI_1"), Decimal)
-                        decARARI_RITU1 = Com06.ToEffectiveDigit_Zero(Str(CalcArariRitu(CType(dt.Rows(intRow)("JUNURI_1"), Decimal), CType(dt.Rows(intRow)("GENKA_1"), Decimal))), 1)
-                        .Cell("**粗利率1", 0, intI).Value = decARARI_RITU1
+                        strArariRitu1 = Com06.ToEffectiveDigit_Zero(Str(CalcArariRitu(CType(dt.Rows(intRow)("JUNURI_1"), Decimal), CType(dt.Rows(intRow)("GENKA_1"), Decimal))), 1)
+                        .Cell("**粗利率1", 0, intI).Value = strArariRitu1
                         .Cell("**粗利額1", 0, intI).Value = CType(dt.Rows(intRow)("JUNURI_1"), Decimal) - CType(dt.Rows(intRow)("GENKA_1"), Decimal)
                         .Cell("**総売上数量2", 0, intI).Value = CType(dt.Rows(intRow)("URIAGESU_2"), Decimal)
                         .Cell("**返品数量2", 0, intI).Value = CType(dt.Rows(intRow)("HENHINSU_2"), Decimal)
@@ -236,8 +236,8 @@ Partial Public Class FRM_LU43_001
                         .Cell("**総売上額2", 0, intI).Value = CType(dt.Rows(intRow)("URIAGE_2"), Decimal)
                         .Cell("**返品値引額2", 0, intI).Value = CType(dt.Rows(intRow)("HENHIN_2"), Decimal) + CType(dt.Rows(intRow)("NEBIKI_2"), Decimal) + CType(dt.Rows(intRow)("KEIHI_2"), Decimal)
                         .Cell("**純売上額2", 0, intI).Value = CType(dt.Rows(intRow)("JUNURI_2"), Decimal)
-                        decARARI_RITU2 = Com06.ToEffectiveDigit_Zero(Str(CalcArariRitu(CType(dt.Rows(intRow)("JUNURI_2"), Decimal), CType(dt.Rows(intRow)("GENKA_2"), Decimal))), 1)
-                        .Cell("**粗利率2", 0, intI).Value = decARARI_RITU2
+                        strArariRitu2 = Com06.ToEffectiveDigit_Zero(Str(CalcArariRitu(CType(dt.Rows(intRow)("JUNURI_2"), Decimal), CType(dt.Rows(intRow)("GENKA_2"), Decimal))), 1)
+                        .Cell("**粗利率2", 0, intI).Value = strArariRitu2
                         .Cell("**粗利額2", 0, intI).Value = CType(dt.Rows(intRow)("JUNURI_2"), Decimal) - CType(dt.Rows(intRow)("GENKA_2"), Decimal)
 
                         '行の計に加算

@@ -158,9 +158,9 @@ Partial Public Class FRM_LU43_001
     End Sub
 
     ''' <summary>
-    ''' FRM_LU41_001_Load
+    ''' FRM_LU43_001_Load
     ''' </summary>
-    Private Sub FRM_LU41_001_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FRM_LU43_001_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         Dim Msg As String = ""
 
@@ -194,7 +194,7 @@ Partial Public Class FRM_LU43_001
 
     End Sub
 
-    Private Sub FRM_LU41_001_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub FRM_LU43_001_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
 
         FK01_WriteOpeLog("終了", "")
         'ウィンドウの状態を保存
@@ -210,7 +210,7 @@ Partial Public Class FRM_LU43_001
 
     End Sub
 
-    Private Sub FRM_LU41_001_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+    Private Sub FRM_LU43_001_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
 
         If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) Then Exit Sub
 
