@@ -394,9 +394,9 @@ Partial Public Class OrderCostReportForm
     Protected Overrides Sub SubF10Syori()
 
         Dim objPreview As FRM_COM01_Preview
-        Dim pname As String = ""
+        Dim defaultPrinterNm As String = ""
 
-        Dim permitCancel As Boolean
+        Dim isWanPrinter As Boolean
         Dim wanPrinterNm As String
         Dim errMsg As String = ""                'エラーメッセージ
 
@@ -433,14 +433,14 @@ Partial Public Class OrderCostReportForm
             'プリンタの選択と前回使用しているものが有効かのチェック・・・・・
             wanPrinterNm = ""
             ' The printer saved from the last run is validated first. When it is rejected, the
-            ' empty result falls back to pname.
-            wanPrinterNm = Com02.Com02_CheckWanPrinter(zenkaiNm, pname, permitCancel)
+            ' empty result falls back to defaultPrinterNm.
+            wanPrinterNm = Com02.Com02_CheckWanPrinter(zenkaiNm, defaultPrinterNm, isWanPrinter)
 
             'プリンタが決定していない場合
             If wanPrinterNm = "" Then
                 ' With preview on, the report can still be built with no printer. Without preview,
                 ' an empty name stops here.
-                wanPrinterNm = pname
+                wanPrinterNm = defaultPrinterNm
 
                 'プレビューでなく、使えるプリンタもない場合は印刷を中止する
                 If chkPreview.Checked = False And wanPrinterNm = "" Then
