@@ -4005,7 +4005,7 @@ Partial Public Class OrderReferenceForm
     ''' </summary>
     Private Structure typBgKickInfo
         Dim TaskType As bgKickType
-        Dim TagerPdId As String
+        Dim TargetPgId As String
         Dim ExeFullPath As String
         Dim ExeCmdLine As String
         Dim DoujiHtuIdx As Integer
@@ -4018,7 +4018,7 @@ Partial Public Class OrderReferenceForm
         ''' </summary>
         Public Sub Initialize()
             TaskType = bgKickType.Empty
-            TagerPdId = ""
+            TargetPgId = ""
             ExeFullPath = ""
             ExeCmdLine = ""
             DoujiHtuIdx = -1
