@@ -194,11 +194,11 @@ namespace MiteRio {
                     }
                 }
 
-                // g_UriSiwake is indexed from 1, so slot 0 is never filled here and Length - 1 is
-                // the index of the last entry already stored; new rows are appended after it.
+                // Length - 1 is the index of the last entry already stored, so new rows are appended
+                // after it; while g_UriSiwake is still empty it is -1 and the first row goes to 0.
                 nDjnSiwakeCnt = g_UriSiwake.Length - 1;
                 // Grows the array by exactly the number of rows read, keeping earlier entries.
-                // Example: Length 6 (entries 1..5) and 3 rows gives Length 9, and rows go into 6,
+                // Example: Length 6 (entries 0..5) and 3 rows gives Length 9, and rows go into 6,
                 // 7 and 8.
                 Array.Resize(ref g_UriSiwake, nDjnSiwakeCnt + dsReadData.Tables[0].Rows.Count + 1);
 
@@ -220,11 +220,12 @@ namespace MiteRio {
                         m_nDjnDenNo += 1;
                         wNowGrpKey.DEN_NO = m_nDjnDenNo;
 
-                        // With output by closing, the slip date is the end of the period.
-                        // Otherwise it comes from the start date run through Com06_99toDD.
+                        // With output by slip date range, the slip date is the end of the range.
+                        // Otherwise (by closing date) it comes from the start date run through
+                        // Com06_99toDD.
                         if (g_nSyutuKjn == genmSyutuKjn.DenYmd)
                         {
-                            //締めで出力
+                            //伝票日付で出力
                             wNowGrpKey.DEN_YMD = g_sDenYmdTo.Trim();
                         }
                         else

@@ -244,7 +244,7 @@ namespace MiteRio
 
                     // The line is reversed when quantity and unit price signs differ (for example
                     // 1 × -1 = -1), or when both are 0 and the amount sign is negative.
-                    var antiGyakuSiwakeFlg = Conversions.ToInteger(stRec["SUR_FUGO"]) * Conversions.ToInteger(stRec["TANKA_FUGO"]) == -1 || Conversions.ToInteger(stRec["SUR_FUGO"]) == 0 && Conversions.ToInteger(stRec["TANKA_FUGO"]) == 0 && Conversions.ToInteger(stRec["KNG_FUGO"]) == -1;
+                    var isGyakuSiwake = Conversions.ToInteger(stRec["SUR_FUGO"]) * Conversions.ToInteger(stRec["TANKA_FUGO"]) == -1 || Conversions.ToInteger(stRec["SUR_FUGO"]) == 0 && Conversions.ToInteger(stRec["TANKA_FUGO"]) == 0 && Conversions.ToInteger(stRec["KNG_FUGO"]) == -1;
 
                     // 大臣仕訳伝票を作成
                     g_UriSiwake[++nIdx] = new gtypSiwakeRec();
@@ -327,7 +327,7 @@ namespace MiteRio
                     g_UriSiwake[nIdx].KASI_ZEI = System.Convert.ToDecimal(stRec["KASI_ZEI"]);
                     // The credit tax flag depends on the transfer mode, the voucher's tax
                     // handling, whether the row is a tax line, and the reversal flag.
-                    g_UriSiwake[nIdx].KASI_ZEI_FL = GetKasiZeiFl(g_nUriTenkiKbn, PreKey.TAX_PROC_FL, (FKDef.genmZeidenFl)System.Convert.ToInt32(stRec["ZEIDEN_FL"]), antiGyakuSiwakeFlg);
+                    g_UriSiwake[nIdx].KASI_ZEI_FL = GetKasiZeiFl(g_nUriTenkiKbn, PreKey.TAX_PROC_FL, (FKDef.genmZeidenFl)System.Convert.ToInt32(stRec["ZEIDEN_FL"]), isGyakuSiwake);
 
 
                     g_UriSiwake[nIdx].TEKIYOU = stRec["C84_TEKIYOU"].ToString().Trim();
@@ -355,7 +355,7 @@ namespace MiteRio
                     g_UriSiwake[nIdx].BANK_NM = "";
 
 
-                    g_UriSiwake[nIdx].GyakuSiwakeFlg = antiGyakuSiwakeFlg;
+                    g_UriSiwake[nIdx].GyakuSiwakeFlg = isGyakuSiwake;
                     // The reversal is applied after every field is set, so GyakuSiwake sees the
                     // finished line.
                     if(g_UriSiwake[nIdx].GyakuSiwakeFlg)
