@@ -323,7 +323,7 @@ Partial Module MDL_F23_001
                     '仮取引先
                     Dim wKariTorisk As FKDef.genmBubyoIToriskKbn = CType(Rd.Item("C83_KARI_TORISK_KBN"), Integer)
 
-                    Select Case CType(wKariTorisk, FKDef.genmBubyoIToriskKbn)
+                    Select Case wKariTorisk
                         Case FKDef.genmBubyoIToriskKbn.Sirsk
                             .KARI_TORISK = liGrpKey.SIRSK_BUGYO_TORISK
                         Case Else
@@ -375,7 +375,7 @@ Partial Module MDL_F23_001
 
                     '貸取引先
                     Dim wKasiTorisk As FKDef.genmBubyoIToriskKbn = CType(Rd.Item("C83_KASI_TORISK_KBN"), Integer)
-                    Select Case CType(wKasiTorisk, FKDef.genmBubyoIToriskKbn)
+                    Select Case wKasiTorisk
                         Case FKDef.genmBubyoIToriskKbn.Sirsk
                             .KASI_TORISK = liGrpKey.SIRSK_BUGYO_TORISK
                         Case Else

@@ -22,7 +22,7 @@ Partial Module MDL_F23_001
                                             ByVal PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
         ' Returned unchanged when an exception is caught or the select fails with anything other
         ' than Inv.
-        Dim cnt As Integer = -255
+        Dim nRet As Integer = -255
         Dim rtn As Com01Def.Com01Err
         Dim strSQL As String
         Dim ds As DataSet = Nothing
@@ -141,7 +141,7 @@ Partial Module MDL_F23_001
                 If rtn = Com01Def.Com01Err.Inv Then
                     ' Inv returns 15 with no message; the caller must not expect PO_ErrMsg to be
                     ' set.
-                    cnt = 15
+                    nRet = 15
                 Else
                     PO_ErrMsg = "奉行仕訳ワーク(入金)の読み込みに失敗しました。"
                 End If
@@ -311,7 +311,7 @@ Partial Module MDL_F23_001
                 If PI_frmSyori.CancelClicked = True Then
                     ' Lines already written stay in the array, and the unfilled tail left by ReDim
                     ' stays too.
-                    cnt = -100
+                    nRet = -100
                     PO_ErrMsg = "処理を中止しました。"
                     Exit Try
                 End If
@@ -327,7 +327,7 @@ Partial Module MDL_F23_001
                 End If
             End If
 
-            cnt = 0
+            nRet = 0
 
         Catch ex As Exception
             Dim st As New StackTrace()
@@ -355,7 +355,7 @@ Partial Module MDL_F23_001
                                          m_Step_ReadWk.PbrMax)
         End Try
 
-        ReadWkData_Nyk_4_Gokei = cnt
+        ReadWkData_Nyk_4_Gokei = nRet
 
     End Function
 #End Region

@@ -189,7 +189,7 @@ Partial Module MDL_F23_001
             IsChange = False
 
             For lCnt = 0 To ds.Tables(0).Rows.Count - 1
-                Dim IsAkakuro As Boolean
+                Dim IsGyakuSiwake As Boolean
                 Dim row As DataRow = ds.Tables(0).Rows(lCnt)
                 ' A change of customer, tax handling or department starts a new voucher group.
                 If (CStr(row.Item("TOKSK_CD")).Trim <> keyStt.TORISK_CD) OrElse _
@@ -226,16 +226,16 @@ Partial Module MDL_F23_001
                     cntSiwake = 0
                 End If
 
-                '赤黒の判断
+                '逆仕訳の判断
                 If (CInt(row.Item("SUR_FUGO")) * CInt(row.Item("TANKA_FUGO"))) = -1 Then
-                    IsAkakuro = True
+                    IsGyakuSiwake = True
                 Else
 
                     If CInt(row.Item("SUR_FUGO")) = 0 AndAlso CInt(row.Item("TANKA_FUGO")) = 0 AndAlso _
                         CInt(row.Item("KNG_FUGO")) = -1 Then
-                        IsAkakuro = True
+                        IsGyakuSiwake = True
                     Else
-                        IsAkakuro = False
+                        IsGyakuSiwake = False
                     End If
 
                 End If
@@ -294,7 +294,7 @@ Partial Module MDL_F23_001
                     End If
                     .KASI_GAK = CDec(row.Item("KASI_GAK"))
                     .KASI_ZEI = CDec(row.Item("KASI_ZEI"))
-                    .KASI_ZEIKEISAN = GetKasiZeiKeisan(g_nUriTenkiKbn, keyStt.TAX_PROC_FL, row.Item("ZEIDEN_FL"), IsAkakuro)
+                    .KASI_ZEIKEISAN = GetKasiZeiKeisan(g_nUriTenkiKbn, keyStt.TAX_PROC_FL, row.Item("ZEIDEN_FL"), IsGyakuSiwake)
                     .KASI_ZEIKBN = CStr(row.Item("BUGYO_I_ZEIKBN"))
                     ' Tax rate category and rate are set only when the package tax category is not
                     ' blank.
@@ -324,7 +324,7 @@ Partial Module MDL_F23_001
                     End If
                     .FUSEN_COLOR = CInt(row.Item("C83_FUSEN_COLOR"))
                     .FUSEN_MOJI = CStr(row.Item("C83_FUSEN_MOJI")).Trim
-                    .GyakuSiwakeFlg = IsAkakuro
+                    .GyakuSiwakeFlg = IsGyakuSiwake
 
                     '① ［訂正（赤伝・黒伝）で生成される仕訳］について
                     If g_UriSiwake(ix).GyakuSiwakeFlg = True Then
