@@ -192,7 +192,7 @@ Partial Public Class FRM_D61_001
     ''' </summary>
     ''' <param name="sender"></param>
     ''' <remarks></remarks>
-    Private Sub FRM_D41_001_AfterBgwKick(ByRef sender As Object) Handles Me.AfterBgwKick
+    Private Sub FRM_D61_001_AfterBgwKick(ByRef sender As Object) Handles Me.AfterBgwKick
 
         Dim ErrMsg As String = ""
         Dim bErrFlg As Boolean = False
@@ -211,7 +211,7 @@ Partial Public Class FRM_D61_001
                 m_BgKick.IsEntryOk = False
 
                 ' P_FK01_PGID 初期化
-                FK01.FK01_FncClear_PGID(m_BgKick.TagerPdId, ErrMsg)
+                FK01.FK01_FncClear_PGID(m_BgKick.TargetPgId, ErrMsg)
 
                 If ErrMsg <> "" Then
                     If m_BgKick.ErrMsg <> "" Then
@@ -358,7 +358,7 @@ Partial Public Class FRM_D61_001
                 MessageBox.Show(ErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
 
-            ' 自動呼出ボックス表示でかつ処理が「登録」または「更新」のとき、伝票呼出ボックスを表示する
+            ' 自動呼出ボックス表示でかつ処理が「更新」または「削除」のとき、伝票呼出ボックスを表示する
             If m_bAutoDenpyoBox = True AndAlso _
                 m_BgKousin.Result = bgKousinResult.Ok Then
                 ' The call box opens only after a normal update or delete. An insert has switched

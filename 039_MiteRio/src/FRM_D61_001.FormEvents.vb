@@ -14,7 +14,7 @@ Partial Public Class FRM_D61_001
 
 #End Region
 
-    Private Sub FRM_D41_001_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FRM_D61_001_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim intRet As Integer
         Dim strMsg As String = ""
         Dim strIni As String = ""
@@ -186,7 +186,7 @@ Partial Public Class FRM_D61_001
     ''' Disabling the form is what shows the wait cursor and the progress animation, and enabling it
     ''' removes them. Long operations rely on toggling Enabled.
     ''' </summary>
-    Private Sub FRM_D41_001_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.EnabledChanged
+    Private Sub FRM_D61_001_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.EnabledChanged
         If Me.Enabled Then
             Me.Cursor = Cursors.Default
             Ani_ProgressRev1.EndDsp()
@@ -196,7 +196,7 @@ Partial Public Class FRM_D61_001
         End If
     End Sub
 
-    Private Sub FRM_D41_001_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub FRM_D61_001_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Only Add_2 and Edit_2 ask before closing, and only while btnF5 is enabled, which is
         ' taken as the sign of unsaved input. Any answer other than Yes cancels the close.
         Select Case m_Mode

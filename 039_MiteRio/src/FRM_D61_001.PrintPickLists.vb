@@ -252,8 +252,6 @@ Partial Public Class FRM_D61_001
 
                 .Text = ""
                 If IsNumeric(PI_Value) Then
-                    Dim LabelName As String
-                    LabelName = PI_Label.Name
                     ' Example: 1234567 shows as "1,234,567", and -1500 shows as "-1,500" in red.
                     .Text = Format((CDec(PI_Value)), "#,##0")
                 End If

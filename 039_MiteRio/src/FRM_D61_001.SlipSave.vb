@@ -1071,7 +1071,7 @@ Partial Public Class FRM_D61_001
 
     End Sub
 
-    Private Sub FRM_D41_001_AfterBgwKousin(ByRef sender As Object) Handles Me.AfterBgwKousin
+    Private Sub FRM_D61_001_AfterBgwKousin(ByRef sender As Object) Handles Me.AfterBgwKousin
 
         Dim strApp As String = ""
         Dim EndFlg As Boolean = False

@@ -119,7 +119,7 @@ Partial Public Class FRM_D61_001
 
     Private Structure typBgKickInfo
         Dim TaskType As bgKickType
-        Dim TagerPdId As String
+        Dim TargetPgId As String
         Dim ExeFullPath As String
         Dim ExeCmdLine As String
         Dim IsEntryOk As Boolean
@@ -127,7 +127,7 @@ Partial Public Class FRM_D61_001
         Dim ErrMsg As String
         Public Sub Initialize()
             Me.TaskType = bgKickType.Empty
-            Me.TagerPdId = ""
+            Me.TargetPgId = ""
             Me.ExeFullPath = ""
             Me.ExeCmdLine = ""
             ' Both flags start False, so a launch counts as successful only once each step sets
