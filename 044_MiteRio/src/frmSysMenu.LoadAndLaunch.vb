@@ -400,7 +400,7 @@ Partial Public Class frmSysMenu
 
 
         Dim strPgNm As String = ""              '起動PG名
-        Dim strExeNm As String = ""               '起動するEXE名
+        Dim strTanmatuNm As String = ""           '起動を妨げている端末名
         Dim strExeFileNm As String                  '起動するEXEファイル名
         Dim blnStartFl As Boolean                   '起動可否フラグ
         Dim strKeyNm As String = ""               '起動時コマンドライン引数
@@ -418,7 +418,7 @@ Partial Public Class frmSysMenu
             blnStartFl = False
             ' mstrPgid is cleared here so that Finally releases only an entry registered by this
             ' click.
-            strExeNm = "" : strDspKeyNm = "" : mstrPgid = ""
+            strTanmatuNm = "" : strDspKeyNm = "" : mstrPgid = ""
 
             'ANIME追加
             Me.Enabled = False : Me.Cursor = Cursors.WaitCursor : Ani_ProgressRev1.StartDsp()
@@ -498,7 +498,7 @@ Partial Public Class frmSysMenu
                 ' 0 means registered; mstrPgid is kept so Finally can release it if the start
                 ' fails. A positive result means blocked, and blnDoubleFl picks the message. A
                 ' negative result leaves the error from the call.
-                Select Case FK01_FncEntry_PGID(strPgid, strExeNm, strDspKeyNm, strErrMsg, blnDoubleFl)
+                Select Case FK01_FncEntry_PGID(strPgid, strTanmatuNm, strDspKeyNm, strErrMsg, blnDoubleFl)
                     Case 0
                         mstrPgid = strPgid
                     Case Is > 0

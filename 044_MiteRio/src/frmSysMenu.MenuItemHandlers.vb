@@ -765,8 +765,8 @@ Partial Public Class frmSysMenu
         Try
             strMessage = ""
             Dim strParam As String
-            Dim strPgMsg As String = ""
-            Dim strSyori_Pgid As String = ""
+            Dim strBlockTanmatuNm As String = ""
+            Dim strBlockPgNm As String = ""
             Dim drpg_kanri As DataRow
 
             ' Cleared before any check so that a program ID from an earlier launch is not reused.
@@ -868,7 +868,7 @@ Partial Public Class frmSysMenu
             If gstrTanmatu <> "AS01" Then
 
                 ' Terminal AS01 skips this registration, so this check never blocks it.
-                iRtn = FK01_FncEntry_PGID("C16", strPgMsg, strSyori_Pgid, strMessage, chk_Flg)
+                iRtn = FK01_FncEntry_PGID("C16", strBlockTanmatuNm, strBlockPgNm, strMessage, chk_Flg)
                 ' A return of 0 registers C16 for this terminal. A positive value means another
                 ' program blocks the launch, and chk_Flg tells a screen open under this login
                 ' apart from one on another terminal. A negative value leaves quietly, and any
@@ -880,10 +880,10 @@ Partial Public Class frmSysMenu
 
                     Case Is > 0 '他で起動中(同一ログインと他でログイン中を判別)
                         If chk_Flg = True Then
-                            strMessage = "『" & strSyori_Pgid & "』" & " が表示中のため、" & vbCrLf & _
+                            strMessage = "『" & strBlockPgNm & "』" & " が表示中のため、" & vbCrLf & _
                                         "『" & strPgname & "』 を起動することはできません。"
                         Else
-                            strMessage = "他の端末で 『" & strSyori_Pgid & "』 が起動されているため、" & vbCrLf & _
+                            strMessage = "他の端末で 『" & strBlockPgNm & "』 が起動されているため、" & vbCrLf & _
                                         "この端末で 『" & strPgname & "』 を起動することはできません。"
                         End If
                         Exit Sub
