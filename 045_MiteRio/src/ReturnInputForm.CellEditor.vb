@@ -399,7 +399,7 @@ Partial Public Class ReturnInputForm
         Dim blnModified As Boolean = False
         Dim strTmp As String = ""
         Dim decTmp As Decimal = 0
-        Dim blnModified_Ctl_GcColorCombo As Boolean = False
+        Dim blnCellChanged As Boolean = False
 
         Try
             If m_curEditor Is Nothing Then
@@ -481,27 +481,27 @@ Partial Public Class ReturnInputForm
                     Case 8                                  '取引年月日
 
                         With m_SpdInfo.Fld(8)
-                            SpdComm.SetCellValue_Date(Me.spd1_Main, intcurBlkRow + .Dan, .Retu, strTmp, blnModified_Ctl_GcColorCombo)
+                            SpdComm.SetCellValue_Date(Me.spd1_Main, intcurBlkRow + .Dan, .Retu, strTmp, blnCellChanged)
                         End With
 
 
                     Case 9                                  '金額
 
                         With m_SpdInfo.Fld(9)
-                            SpdComm.SetCellValue_Decimal(Me.spd1_Main, intcurBlkRow + .Dan, .Retu, decTmp, blnModified_Ctl_GcColorCombo)
+                            SpdComm.SetCellValue_Decimal(Me.spd1_Main, intcurBlkRow + .Dan, .Retu, decTmp, blnCellChanged)
                         End With
 
                         Call SpdSetCellState_OneLine(intcurBlkRow)
 
                         ' The recalculation here and the F5 change below depend on this flag,
                         ' which starts False and is passed to the setter above.
-                        If blnModified_Ctl_GcColorCombo Then
+                        If blnCellChanged Then
                             Call SpdInput_On_KonHenkSur(intcurBlkRow)
                         End If
 
                     Case 10                                 '摘要
                         With m_SpdInfo.Fld(10)
-                            SpdComm.SetCellValue_String(Me.spd1_Main, intcurBlkRow + .Dan, .Retu, strTmp, blnModified_Ctl_GcColorCombo)
+                            SpdComm.SetCellValue_String(Me.spd1_Main, intcurBlkRow + .Dan, .Retu, strTmp, blnCellChanged)
                         End With
 
                     Case Else
@@ -509,7 +509,7 @@ Partial Public Class ReturnInputForm
                         Exit Sub
                 End Select
 
-                If blnModified_Ctl_GcColorCombo Then
+                If blnCellChanged Then
                     Call ChangeKosinBtnStateToCanUse()
                 End If
 
