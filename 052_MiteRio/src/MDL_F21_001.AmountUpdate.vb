@@ -264,7 +264,7 @@ Partial Module MDL_F21_001
             '------------------------------------------------------------------------------
             If gunyZEI_SANSYUTU = FKDef.genmZeiSansyutu.Gyou Then
 
-                ' 行区分=本体行のレコードの消費税額に「(ZEIOFF + ZEI)」を設定
+                ' 行区分=本体行のレコードの金額に「(ZEIOFF + ZEI)」を設定
                 If Update_WF21_SIWAKE_URI(FKDef.genmTaxProcFl.SeiqSoto, FKDef.genmZeidenFl.NrmLine, "(ZEIOFF + ZEI)", _
                                           "0", "(ZEIOFF + ZEI)", "ZEI", PO_ErrMsg) <> 0 Then
                     ' With per-line tax, the body line gets the tax-inclusive amount: 1100 in the
@@ -395,7 +395,7 @@ Partial Module MDL_F21_001
             ' 行区分=消費税行のレコードを更新する。
             '------------------------------------------------------------------------------
             If gunyZEI_SANSYUTU = FKDef.genmZeiSansyutu.Gyou Then
-                ' 行区分=本体行のレコードの消費税額に「(ZEIOFF + ZEI)」を設定
+                ' 行区分=本体行のレコードの金額に「(ZEIOFF + ZEI)」を設定
                 If Update_WF21_SIWAKE_SIR(FKDef.genmTaxProcFl.SeiqSoto, FKDef.genmZeidenFl.NrmLine, "(ZEIOFF + ZEI)", _
                                           "ZEI", "(ZEIOFF + ZEI)", "0", PO_ErrMsg) <> 0 Then
                     Exit Try

@@ -270,18 +270,18 @@ Partial Module MDL_F21_001
                         i = 0
                     End If
 
-                    '仮受消費税発生フラグをセット
-                    Dim bIsKariUkeZei As Boolean
+                    '逆仕訳フラグをセット
+                    Dim bIsGyakuSiwake As Boolean
                     ' An integer product of -1 means quantity and unit price signs are 1 and -1 in
                     ' some order; with both zero, a negative amount sign sets the same flag.
                     If CInt(.Item("SUR_FUGO")) * CInt(.Item("TANKA_FUGO")) = -1 Then
-                        bIsKariUkeZei = True
+                        bIsGyakuSiwake = True
                     ElseIf (CInt(.Item("SUR_FUGO")) = 0) _
                         AndAlso (CInt(.Item("TANKA_FUGO")) = 0) _
                         AndAlso (CInt(.Item("KNG_FUGO")) = -1) Then
-                        bIsKariUkeZei = True
+                        bIsGyakuSiwake = True
                     Else
-                        bIsKariUkeZei = False
+                        bIsGyakuSiwake = False
                     End If
 
                     '弥生仕訳構造体にセット
@@ -349,7 +349,7 @@ Partial Module MDL_F21_001
                                                      CInt(drRow.Item("ZEIRIT_KBN")), _
                                                      CInt(drRow.Item("ZEIRIT")), _
                                                      CType(CInt(drRow.Item("ZEIDEN_FL")), genmZeidenFl), _
-                                                     bIsKariUkeZei)
+                                                     bIsGyakuSiwake)
                         '貸方金額
                         .KASI_GAK = CDec(drRow.Item("KASI_GAK"))
                         '貸方税額
@@ -386,7 +386,7 @@ Partial Module MDL_F21_001
                         .TYOUSEI = drRow.Item("C81_TYOUSEI").ToString.Trim
 
                         ' GyakuSiwake runs only after every field is set.
-                        .GyakuSiwakeFlg = bIsKariUkeZei
+                        .GyakuSiwakeFlg = bIsGyakuSiwake
 
                         '逆仕訳処理呼出
                         If g_UriSiwake(nIx).GyakuSiwakeFlg Then

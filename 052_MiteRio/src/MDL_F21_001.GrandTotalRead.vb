@@ -52,7 +52,7 @@ Partial Module MDL_F21_001
         Dim MaxIndex As Integer
         Dim RowIndex As Integer
         Dim bFirstRow As Boolean
-        Dim LastTorisCd As New typGrpKey
+        Dim prevGrpKey As New typGrpKey
         Dim DataCount As Integer
         Dim GyakuSiwakeFlg As Boolean
 
@@ -228,7 +228,7 @@ Partial Module MDL_F21_001
             ' This sentinel cannot equal a trimmed department code, so the first row always starts
             ' a new group. Without departments every row carries 24 spaces, which trim to "", so
             ' all rows fall into one group.
-            LastTorisCd.BUKA_YAYOI_BMN = "*---Dummy---*"
+            prevGrpKey.BUKA_YAYOI_BMN = "*---Dummy---*"
             DataCount = 0
             bFirstRow = False
 
@@ -237,25 +237,25 @@ Partial Module MDL_F21_001
                 Dim drWk As DataRow = DsWk.Tables(0).Rows(RowIndex)
 
                 '最初の行の時
-                If CStr(drWk.Item("M28_YAYOI_BMN")).Trim() <> LastTorisCd.BUKA_YAYOI_BMN Then
+                If CStr(drWk.Item("M28_YAYOI_BMN")).Trim() <> prevGrpKey.BUKA_YAYOI_BMN Then
                     bFirstRow = True
-                    LastTorisCd.DATA_NO = 0
+                    prevGrpKey.DATA_NO = 0
                     ' Every entry in a group shares data number 0, total voucher number 9999 and
                     ' the same date.
-                    LastTorisCd.DEN_NO = C_DEN_NO_TOTAL
+                    prevGrpKey.DEN_NO = C_DEN_NO_TOTAL
                     ' The month basis uses the end date. Otherwise the date is Com06_99toDD
                     ' applied to the start date.
                     If g_nSyutuKjn = genmSyutuKjn.DenYmd Then
-                        LastTorisCd.DEN_YMD = g_sDenYmdTo.Trim
+                        prevGrpKey.DEN_YMD = g_sDenYmdTo.Trim
                     Else
-                        LastTorisCd.DEN_YMD = Com06.Com06_99toDD(g_sDenYmdFr.Trim)
+                        prevGrpKey.DEN_YMD = Com06.Com06_99toDD(g_sDenYmdFr.Trim)
                     End If
-                    LastTorisCd.TORISK_CD = ""
+                    prevGrpKey.TORISK_CD = ""
                     ' No row ever sets this field in this method, so GetKasiZeiKbn always receives
                     ' -1 here.
-                    LastTorisCd.TAX_PROC_FL = CType(-1, genmTaxProcFl) ' ダミーをセット
-                    LastTorisCd.TORISK_YAYOI_HJO = ""
-                    LastTorisCd.BUKA_YAYOI_BMN = CStr(drWk.Item("M28_YAYOI_BMN")).Trim
+                    prevGrpKey.TAX_PROC_FL = CType(-1, genmTaxProcFl) ' ダミーをセット
+                    prevGrpKey.TORISK_YAYOI_HJO = ""
+                    prevGrpKey.BUKA_YAYOI_BMN = CStr(drWk.Item("M28_YAYOI_BMN")).Trim
 
                     '1つ前のデータの識別フラグを設定
                     If DataCount > 0 Then
@@ -297,10 +297,10 @@ Partial Module MDL_F21_001
                         .SIKIBETU_FL = C_SIKIBETU_FL_MIDDLE          '識別フラグ = 途中
                     End If
 
-                    .DATA_NO = LastTorisCd.DATA_NO              'データ№
-                    .DENPYO_NO = CStr(LastTorisCd.DEN_NO)         '伝票№
+                    .DATA_NO = prevGrpKey.DATA_NO              'データ№
+                    .DENPYO_NO = CStr(prevGrpKey.DEN_NO)         '伝票№
                     .KESSAN = Space(4)                                 '決算
-                    .DENPYO_YMD = LastTorisCd.DEN_YMD               '伝票日付
+                    .DENPYO_YMD = prevGrpKey.DEN_YMD               '伝票日付
 
                     '-----借方-----
                     .KARI_KMK = CStr(drWk.Item("KARI_KMK")).Trim           '借方科目
@@ -311,7 +311,7 @@ Partial Module MDL_F21_001
                         ' With the department-number setting, the entry takes the group's
                         ' department instead of the fixed department from C81_YAYOI.
                         If CInt(drWk.Item("C81_KARI_BMN_FL")) = 1 Then
-                            .KARI_BMN = Trim(LastTorisCd.BUKA_YAYOI_BMN)          '借方部門
+                            .KARI_BMN = Trim(prevGrpKey.BUKA_YAYOI_BMN)          '借方部門
                         Else
                             .KARI_BMN = CStr(drWk.Item("C81_KARI_BMN")).Trim      '借方部門
                         End If
@@ -329,7 +329,7 @@ Partial Module MDL_F21_001
                     '貸方部門
                     If FK01.gunySIWAKE_BMN = genmSiwakeBmn.Ari Then
                         If CInt(drWk.Item("C81_KASI_BMN_FL")) = 1 Then
-                            .KASI_BMN = Trim(LastTorisCd.BUKA_YAYOI_BMN)
+                            .KASI_BMN = Trim(prevGrpKey.BUKA_YAYOI_BMN)
                         Else
                             .KASI_BMN = CStr(drWk.Item("C81_KASI_BMN")).Trim
                         End If
@@ -338,7 +338,7 @@ Partial Module MDL_F21_001
                     End If
                     '------------ 貸方税区分（ 売上 ）
                     .KASI_ZEIKBN = GetKasiZeiKbn(g_nUriTenkiKbn, _
-                                                        LastTorisCd.TAX_PROC_FL, _
+                                                        prevGrpKey.TAX_PROC_FL, _
                                                         CType(drWk.Item("ZEIRIT_KBN"), genmZeiRitKbn), _
                                                         CInt(drWk.Item("ZEIRIT")), _
                                                         CType(drWk.Item("ZEIDEN_FL"), genmZeidenFl), _
