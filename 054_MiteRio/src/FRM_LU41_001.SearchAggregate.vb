@@ -304,7 +304,7 @@ Partial Public Class FRM_LU41_001
             ' Still being hidden here means the run did not finish, so the screen returns to Init
             ' mode. A failed input check exits before the hide, so earlier results and mode stay
             ' as they were.
-            If spdMain.Visible = False Then     'スプレッドが表示されている＝エラーが無かった
+            If spdMain.Visible = False Then     'スプレッドが非表示＝処理が完了しなかった（初期モードに戻す）
                 Call SubChangeMode(MyMode.Init)
             End If
 
