@@ -406,7 +406,7 @@ Partial Public Class FRM_D11_001
                 If m_bLetSokudenNhn Then
                     ' True means a background launch has started. Exit Do skips the simultaneous
                     ' purchase step, and the Finally block then skips the screen reset.
-                    swDoKousinFlg = Sokuden_Mit(swErr_Msg)
+                    swDoKousinFlg = Sokuden_Nouhin(swErr_Msg)
                     If swDoKousinFlg Then
                         Exit Do
                     End If
@@ -515,16 +515,16 @@ Partial Public Class FRM_D11_001
     End Sub
 #End Region
 
-#Region "Sokuden_Mit(納品書即時発行処理)"
+#Region "Sokuden_Nouhin(納品書即時発行処理)"
     '***************************************************************
-    'メソッド名     Sokuden_Mit(納品書即時発行処理)
+    'メソッド名     Sokuden_Nouhin(納品書即時発行処理)
     '機能           納品書を連続起動用のBG処理から起動する。
     '戻り値         内容
     '               True/False      起動した/起動しなかった
     '引数           I/O 変数名      内容
     '               O   PO_ErrMsg   エラーメッセージ
     '****************************************************************/
-    Private Function Sokuden_Mit(ByRef PO_ErrMsg As String) As Boolean
+    Private Function Sokuden_Nouhin(ByRef PO_ErrMsg As String) As Boolean
         Dim Ret As Boolean = False
         Dim FncRtn As Integer
         Dim swNowTanmatu As String = ""

@@ -17,8 +17,6 @@ Partial Public Class FRM_D11_001
 
 			With m_SpdInfo
 
-				Dim WW_CellVal_KKK As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(31).Dan, .Fld(31).Retu)
-
 				' Child lines are matched against this group number of the parent line.
 				Dim WW_GNUM As Integer = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(64).Dan, .Fld(64).Retu)
 
@@ -31,12 +29,12 @@ Partial Public Class FRM_D11_001
 				' the same group number.
 				For ii As Integer = WW_Row To (spd1_Main.RowCount - 1) Step .DanSuu
 
-					Dim WW_CellVal_DENKU As Integer = SpdComm.GetCellValue_Integer(spd1_Main, ii + .Fld(58).Dan, .Fld(58).Retu)
+					Dim WW_CellVal_SetOyakoFl As Integer = SpdComm.GetCellValue_Integer(spd1_Main, ii + .Fld(58).Dan, .Fld(58).Retu)
 					Dim WW_CellVal_GNUM As Integer
 					WW_CellVal_GNUM = SpdComm.GetCellValue_Integer(spd1_Main, ii + .Fld(64).Dan, .Fld(64).Retu)
 
 					'子行
-					If WW_CellVal_DENKU = 2 AndAlso
+					If WW_CellVal_SetOyakoFl = 2 AndAlso
 						WW_GNUM = WW_CellVal_GNUM Then
 						'子行配置
 						SpdInput_On_Denku(ii, True)

@@ -570,7 +570,7 @@ Partial Public Class FRM_D11_001
     ''' CheckedChanged fires only when the value actually changes. The reset in SetSokudenCheck
     ''' therefore enables the update button only if the box was checked before.
     ''' </summary>
-    Private Sub chkSokuden_Mit_CheckedChanged(sender As Object, e As EventArgs) Handles chkSokuden_Nouhin.CheckedChanged
+    Private Sub chkSokuden_Nouhin_CheckedChanged(sender As Object, e As EventArgs) Handles chkSokuden_Nouhin.CheckedChanged
         '2013.04.12 更新ボタンを使用可能にする。
         ChangeKosinBtnStateToCanUse()
     End Sub

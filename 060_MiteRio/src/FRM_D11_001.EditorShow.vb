@@ -215,17 +215,16 @@ Partial Public Class FRM_D11_001
     Private Sub SetEditor()
 
         Dim t_ErrMsg As String = ""  'エラーメッセージ
-        Dim t_Col As Integer        '列
+        Dim t_TopRow As Integer     '先頭行
 
         '設定テーブル情報
         Dim t_SpdDataType As Integer  '// データタイプ
         Dim t_Enable As Boolean = False
         Dim t_UriDenSet As FKDef.genmSetOyakoFl = FKDef.genmSetOyakoFl.Nasi
-        Dim t_UriAftDenSet As FKDef.genmSetOyakoFl = FKDef.genmSetOyakoFl.Nasi
+        Dim t_PrevSetOyakoFl As FKDef.genmSetOyakoFl = FKDef.genmSetOyakoFl.Nasi
         Dim t_FocusKey As Integer
-        Dim WK_DENKU_CD As Integer
-        Dim WK_KAMOKA As String
-        Dim That As SheetView
+        Dim wJMeiSeq As Integer
+        Dim wDenkuCd As String
 
         Try
             ' Cleared first so that an early exit or an exception leaves no editor chosen.
@@ -237,15 +236,10 @@ Partial Public Class FRM_D11_001
             End If
 
             '指定されたセルのデータタイプを取得
-            SpdComm2.GetSpdFldIdx(m_SpdInfo, m_curRow, m_curCol, t_SpdDataType, t_Col)
+            SpdComm2.GetSpdFldIdx(m_SpdInfo, m_curRow, m_curCol, t_SpdDataType, t_TopRow)
 
             'セルの入力可否を取得する
-            That = spd1_Main
-            ' The sheet goes through a local and is written back after the call, so spd1_Main
-            ' holds whatever the helper leaves in That. The same pattern repeats for each read
-            ' below.
-            t_Enable = SpdComm.GetCellState_Editable(That, m_curRow, m_curCol)
-            spd1_Main = That
+            t_Enable = SpdComm.GetCellState_Editable(spd1_Main, m_curRow, m_curCol)
 
             'セル単位のデータ取得（売上＆売上赤）
             Dim t_UriRow As Integer
@@ -254,53 +248,41 @@ Partial Public Class FRM_D11_001
             ' 0 makes Mod throw, so no editor is chosen and the error message is shown.
             t_UriRow = m_curRow - (m_curRow Mod m_SpdInfo.DanSuu)
 
-            WK_KAMOKA = ""
+            wDenkuCd = ""
 
-            '科目
+            '伝区
             With m_SpdInfo.Fld(31)
-                That = spd1_Main
-                WK_KAMOKA = SpdComm.GetCellValue_String(That, t_UriRow + .Dan, .Retu)
-                spd1_Main = That
+                wDenkuCd = SpdComm.GetCellValue_String(spd1_Main, t_UriRow + .Dan, .Retu)
             End With
 
-            '電区契約CD
+            'JMEI_SEQ
             With m_SpdInfo.Fld(30)
-                That = spd1_Main
-                WK_DENKU_CD = SpdComm.GetCellValue_Integer(That, t_UriRow + .Dan, .Retu)
-                spd1_Main = That
+                wJMeiSeq = SpdComm.GetCellValue_Integer(spd1_Main, t_UriRow + .Dan, .Retu)
             End With
 
-            '科目
+            '伝区
             With m_SpdInfo.Fld(31)
-                That = spd1_Main
-                WK_KAMOKA = SpdComm.GetCellValue_String(That, t_UriRow + .Dan, .Retu)
-                spd1_Main = That
+                wDenkuCd = SpdComm.GetCellValue_String(spd1_Main, t_UriRow + .Dan, .Retu)
             End With
 
             '売伝（IS/IP)
             With m_SpdInfo.Fld(58)
-                That = spd1_Main
-                t_UriDenSet = CType(SpdComm.GetCellValue_Integer(That, t_UriRow + .Dan, .Retu), FKDef.genmSetOyakoFl)
-                spd1_Main = That
+                t_UriDenSet = CType(SpdComm.GetCellValue_Integer(spd1_Main, t_UriRow + .Dan, .Retu), FKDef.genmSetOyakoFl)
             End With
 
             With m_SpdInfo.Fld(58)
                 If t_UriRow > 0 Then
-                    That = spd1_Main
                     ' Reads the flag of the record above (t_UriRow - DanSuu). On the first record
                     ' it is not read and keeps its initial Nasi.
-                    t_UriAftDenSet = CType(SpdComm.GetCellValue_Integer(That, t_UriRow - m_SpdInfo.DanSuu + .Dan, .Retu), FKDef.genmSetOyakoFl)
-                    spd1_Main = That
+                    t_PrevSetOyakoFl = CType(SpdComm.GetCellValue_Integer(spd1_Main, t_UriRow - m_SpdInfo.DanSuu + .Dan, .Retu), FKDef.genmSetOyakoFl)
                 End If
             End With
 
             With m_SpdInfo.Fld(30)
                 If t_UriRow > 0 Then
-                    That = spd1_Main
                     ' Field 30 of the record above. On the first record it stays at the Integer
                     ' default 0, so the "591" item can then be shown.
-                    t_FocusKey = SpdComm.GetCellValue_Integer(That, t_UriRow - m_SpdInfo.DanSuu + .Dan, .Retu)
-                    spd1_Main = That
+                    t_FocusKey = SpdComm.GetCellValue_Integer(spd1_Main, t_UriRow - m_SpdInfo.DanSuu + .Dan, .Retu)
                 End If
             End With
 
@@ -332,7 +314,7 @@ Partial Public Class FRM_D11_001
 
                         '#6286 2.電区歩掛科目使用(3256/4374) の対応
                         '汎用電区（歩掛以外）の表示切り替え
-                        If WK_DENKU_CD <> 0 Then
+                        If wJMeiSeq <> 0 Then
                             For Each VI_ListItem As GrapeCity.Win.Editors.ListItem In cboEditor_Denku.Items
                                 Select Case CType(VI_ListItem.Tag, String)
                                     ' An empty Case, so these six codes keep whatever visibility
@@ -355,7 +337,7 @@ Partial Public Class FRM_D11_001
                                 ' of the record above is 0. Items(t_count) is indexed by the
                                 ' position in m_DenkuUri, so both lists must hold the same entries
                                 ' in the same order. A shorter item list makes this throw.
-                                If t_UriAftDenSet = 0 OrElse t_UriDenSet = FKDef.genmSetOyakoFl.Oya Then
+                                If t_PrevSetOyakoFl = 0 OrElse t_UriDenSet = FKDef.genmSetOyakoFl.Oya Then
                                     cboEditor_Denku.Items(t_count).Visible = False
                                 Else
                                     If t_FocusKey = 0 Then
@@ -412,7 +394,7 @@ Partial Public Class FRM_D11_001
                             .ImeMode = ImeMode.Hiragana
 
                             '#3768 前回の修正の取り消し
-                            If WK_KAMOKA = "590" Then
+                            If wDenkuCd = "590" Then
                                 .SideButtons(0).Visible = ButtonVisibility.ShowAlways
                             Else
                                 .SideButtons(0).Visible = ButtonVisibility.NotShown
@@ -477,7 +459,7 @@ Partial Public Class FRM_D11_001
                             '親の場合
                             If t_UriDenSet = FKDef.genmSetOyakoFl.Oya Then
                                 '#3853 売上入力減殺額の追加対応
-                                If WK_KAMOKA = "511" Or WK_KAMOKA = "521" Then
+                                If wDenkuCd = "511" Or wDenkuCd = "521" Then
                                     .orgMinValue = CLng(-9999999)       '18ケタ制限のため、桁数注意
                                 Else
                                     .orgMinValue = CLng(0)              '18ケタ制限のため、桁数注意

@@ -93,8 +93,8 @@ Partial Public Class FRM_D11_001
             ' passed on.
             If m_Yobidasimoto_Handle <> 0 Then
                 Dim tempvar As System.IntPtr = CType(m_Yobidasimoto_Handle, System.IntPtr)
-                Dim biffer As String = ""
-                FK01.FK01_FncToTopGamenEx(tempvar, biffer)
+                Dim wErrMsg As String = ""
+                FK01.FK01_FncToTopGamenEx(tempvar, wErrMsg)
             End If
 
         Catch ex As System.Exception

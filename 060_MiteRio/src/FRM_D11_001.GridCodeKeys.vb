@@ -40,7 +40,7 @@ Partial Public Class FRM_D11_001
         Dim sMsg As String = ""
         Dim nRet As Integer
         Dim nTopRow As Integer
-        Dim typToksk As typHinKnskInitJoken = New typHinKnskInitJoken
+        Dim hinKnskInit As typHinKnskInitJoken = New typHinKnskInitJoken
         ' This is taken before any branch rewrites the editor, so the product search is seeded
         ' with the text as it stood when the key was pressed.
         Dim prevText As String = txtEditorStr_Cd.Text
@@ -156,7 +156,7 @@ Partial Public Class FRM_D11_001
                             ' 商品検索画面を起動
                             If txtEditorStr_Cd.ReadOnly = False Then
                                 e.Handled = True
-                                typToksk.Initialize()
+                                hinKnskInit.Initialize()
 
                                 ' 初期条件として使用する情報をセット
                                 Select Case gunyKNSK_INIT_URI_HIN
@@ -164,10 +164,10 @@ Partial Public Class FRM_D11_001
                                     ' gunyKNSK_INIT_URI_HIN. For any other value, both customer
                                     ' and business stay as set by Initialize.
                                     Case FKDef.genmKnskInitUriHin.TanJigyou
-                                        typToksk.JigyouCd = m_Tanto.JIGYOU_CD       ' 担当者事業
+                                        hinKnskInit.JigyouCd = m_Tanto.JIGYOU_CD       ' 担当者事業
 
                                     Case FKDef.genmKnskInitUriHin.Toksk
-                                        typToksk.TokskCd = txtTokskCd.Text          ' 得意先
+                                        hinKnskInit.TokskCd = txtTokskCd.Text          ' 得意先
                                 End Select
 
                                 If e.KeyCode = Keys.Space Then
@@ -178,9 +178,9 @@ Partial Public Class FRM_D11_001
                                     If nOyako = FKDef.genmSetOyakoFl.Ko Then
                                         ' Both calls differ only in the eighth argument, 0 for
                                         ' child rows and -1 otherwise.
-                                        nRet = FK02.FK02_Search_Hin(txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn, typToksk.TokskCd, "", typToksk.JigyouCd, 0, 0, 1, 3)
+                                        nRet = FK02.FK02_Search_Hin(txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn, hinKnskInit.TokskCd, "", hinKnskInit.JigyouCd, 0, 0, 1, 3)
                                     Else
-                                        nRet = FK02.FK02_Search_Hin(txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn, typToksk.TokskCd, "", typToksk.JigyouCd, 0, -1, 1, 3)
+                                        nRet = FK02.FK02_Search_Hin(txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn, hinKnskInit.TokskCd, "", hinKnskInit.JigyouCd, 0, -1, 1, 3)
                                     End If
 
                                     If nRet = 0 Then
@@ -201,9 +201,9 @@ Partial Public Class FRM_D11_001
                                     gusrFK02_HinCdTop = prevText
 
                                     If nOyako = FKDef.genmSetOyakoFl.Ko Then
-                                        nRet = FK02.FK02_SearchMulti_Hin(FK02.FK02Siyokbn.SiyoOn, typToksk.TokskCd, "", typToksk.JigyouCd, 0, 0, 1, 3)
+                                        nRet = FK02.FK02_SearchMulti_Hin(FK02.FK02Siyokbn.SiyoOn, hinKnskInit.TokskCd, "", hinKnskInit.JigyouCd, 0, 0, 1, 3)
                                     Else
-                                        nRet = FK02.FK02_SearchMulti_Hin(FK02.FK02Siyokbn.SiyoOn, typToksk.TokskCd, "", typToksk.JigyouCd, 0, -1, 1, 3)
+                                        nRet = FK02.FK02_SearchMulti_Hin(FK02.FK02Siyokbn.SiyoOn, hinKnskInit.TokskCd, "", hinKnskInit.JigyouCd, 0, -1, 1, 3)
                                     End If
 
                                     If nRet = 0 Then
@@ -318,15 +318,15 @@ Partial Public Class FRM_D11_001
                                 ' does not move on from a blank product code.
                                 If txtEditorStr_Cd.Text = "" Then
                                     e.Handled = True
-                                    typToksk.Initialize()
+                                    hinKnskInit.Initialize()
 
                                     ' 初期条件として使用する情報をセット
                                     Select Case gunyKNSK_INIT_URI_HIN
                                         Case FKDef.genmKnskInitUriHin.TanJigyou
-                                            typToksk.JigyouCd = m_Tanto.JIGYOU_CD       ' 担当者事業
+                                            hinKnskInit.JigyouCd = m_Tanto.JIGYOU_CD       ' 担当者事業
 
                                         Case FKDef.genmKnskInitUriHin.Toksk
-                                            typToksk.TokskCd = txtTokskCd.Text          ' 得意先
+                                            hinKnskInit.TokskCd = txtTokskCd.Text          ' 得意先
                                     End Select
 
                                     '==========================================================================================
@@ -334,9 +334,9 @@ Partial Public Class FRM_D11_001
                                     '==========================================================================================
                                     gusrFK02_HinCdTop = prevText
                                     If nOyako = FKDef.genmSetOyakoFl.Ko Then
-                                        nRet = FK02.FK02_Search_Hin(txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn, typToksk.TokskCd, "", typToksk.JigyouCd, 0, 0, 1, 3)
+                                        nRet = FK02.FK02_Search_Hin(txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn, hinKnskInit.TokskCd, "", hinKnskInit.JigyouCd, 0, 0, 1, 3)
                                     Else
-                                        nRet = FK02.FK02_Search_Hin(txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn, typToksk.TokskCd, "", typToksk.JigyouCd, 0, -1, 1, 3)
+                                        nRet = FK02.FK02_Search_Hin(txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn, hinKnskInit.TokskCd, "", hinKnskInit.JigyouCd, 0, -1, 1, 3)
                                     End If
 
                                     If nRet = 0 Then

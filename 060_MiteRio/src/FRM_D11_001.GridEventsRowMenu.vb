@@ -71,8 +71,8 @@ Partial Public Class FRM_D11_001
         Dim strSelectedShiiresake As String = ""
         ' セット親子区分
         Dim enmSetOyakoFl As FKDef.genmSetOyakoFl
-        ' 品種
-        Dim intCurHinSyu As Integer
+        ' セット親明細キー
+        Dim curSetOyaMeiKey As Integer
 
         Try
             ' データベースでの列番号
@@ -85,8 +85,8 @@ Partial Public Class FRM_D11_001
                 enmSetOyakoFl = SpdComm.GetCellValue_Integer(spd1_Main, curRow_Logical + .Dan, .Retu)
             End With
 
-            With m_SpdInfo.Fld(64) ' 品種
-                intCurHinSyu = SpdComm.GetCellValue_Integer(spd1_Main, curRow_Logical + .Dan, .Retu)
+            With m_SpdInfo.Fld(64) ' セット親明細キー
+                curSetOyaMeiKey = SpdComm.GetCellValue_Integer(spd1_Main, curRow_Logical + .Dan, .Retu)
             End With
 
             Select Case e.KeyCode
@@ -132,7 +132,6 @@ Partial Public Class FRM_D11_001
                                 enmPurFk08HinSyuBnr = SpdComm.GetCellValue_Integer(spd1_Main, curRow_Logical + .Fld(41).Dan, .Fld(41).Retu)
                                 ' 納品数
                                 curPurFk08NounyuSu = SpdComm.GetCellValue_Decimal(spd1_Main, curRow_Logical + .Fld(9).Dan, .Fld(9).Retu)
-                                Dim tmpHinCd As String = SpdComm.GetCellValue_Date(spd1_Main, curRow_Logical + .Fld(11).Dan, .Fld(11).Retu)
                             End With
 
                             ' 仕入先
@@ -187,7 +186,7 @@ Partial Public Class FRM_D11_001
 
                                         Dim iRowFind As Integer
                                         Dim enmSetOyakoFl_Find As FKDef.genmSetOyakoFl
-                                        Dim intHinSyu As Integer
+                                        Dim findSetOyaMeiKey As Integer
 
                                         ' 次の行から１つずつ確認していく
                                         For iRowFind = curRow_Logical + m_SpdInfo.DanSuu To spd1_Main.RowCount - 1 Step m_SpdInfo.DanSuu
@@ -199,13 +198,13 @@ Partial Public Class FRM_D11_001
                                                 ' supplier.
                                                 enmSetOyakoFl_Find = SpdComm.GetCellValue_Integer(spd1_Main, iRowFind + .Dan, .Retu)
                                             End With
-                                            ' 品種
+                                            ' セット親明細キー
                                             With m_SpdInfo.Fld(64)
-                                                intHinSyu = SpdComm.GetCellValue_Integer(spd1_Main, iRowFind + .Dan, .Retu)
+                                                findSetOyaMeiKey = SpdComm.GetCellValue_Integer(spd1_Main, iRowFind + .Dan, .Retu)
                                             End With
 
-                                            ' 認識してきた行が子供で、且つ今の親と品種が一致する場合
-                                            If enmSetOyakoFl_Find = FKDef.genmSetOyakoFl.Ko AndAlso intHinSyu = intCurHinSyu Then
+                                            ' 認識してきた行が子供で、且つ今の親とセット親明細キーが一致する場合
+                                            If enmSetOyakoFl_Find = FKDef.genmSetOyakoFl.Ko AndAlso findSetOyaMeiKey = curSetOyaMeiKey Then
                                                 ' 仕入先欄を上書き
                                                 With m_SpdInfo.Fld(21)
                                                     SpdComm.SetCellValue_String(spd1_Main, iRowFind + .Dan, .Retu, strSelectedShiiresake, False)
@@ -635,11 +634,11 @@ Partial Public Class FRM_D11_001
         Dim strMsg As String = ""
 
         Dim curRow_Logical As Integer
-        Dim strHinCd As String = ""             ' 品名コード
-        Dim curTanka As Decimal
-        Dim strSouko As String = ""             ' 倉庫コード
-        Dim curRow_KonPoFk08DenkuIdx As Integer = 0
-        Dim intShouhinCd As Integer = 0         ' 商品コード
+        Dim setOyaDenkuCd As String = ""        ' セット親伝区コード
+        Dim setOyaSur As Decimal
+        Dim setOyaHinSyuCd As String = ""       ' セット親品種コード
+        Dim setOyaMeiSeq As Integer = 0
+        Dim setOyaMeiKey As Integer = 0         ' セット親明細キー
         Dim blnShouhinFl As Boolean = False
         Dim enmHinSyuBnr As FKDef.genmHinSyuBnr = FKDef.genmHinSyuBnr.Hanbai
 
@@ -659,16 +658,16 @@ Partial Public Class FRM_D11_001
                         enmSetOyakoFl = SpdComm.GetCellValue_Integer(spd1_Main, curRow_Logical + .Dan, .Retu)
                     End With
 
-                    With m_SpdInfo.Fld(59) ' 品名コード
-                        strHinCd = SpdComm.GetCellValue_String(spd1_Main, curRow_Logical + .Dan, .Retu)
+                    With m_SpdInfo.Fld(59) ' セット親伝区コード
+                        setOyaDenkuCd = SpdComm.GetCellValue_String(spd1_Main, curRow_Logical + .Dan, .Retu)
                     End With
 
-                    With m_SpdInfo.Fld(60) ' 単価
-                        curTanka = SpdComm.GetCellValue_Decimal(spd1_Main, curRow_Logical + .Dan, .Retu)
+                    With m_SpdInfo.Fld(60) ' セット親数量
+                        setOyaSur = SpdComm.GetCellValue_Decimal(spd1_Main, curRow_Logical + .Dan, .Retu)
                     End With
 
-                    With m_SpdInfo.Fld(61) ' 倉庫             
-                        strSouko = SpdComm.GetCellValue_String(spd1_Main, curRow_Logical + .Dan, .Retu)
+                    With m_SpdInfo.Fld(61) ' セット親品種コード             
+                        setOyaHinSyuCd = SpdComm.GetCellValue_String(spd1_Main, curRow_Logical + .Dan, .Retu)
                     End With
 
                     With m_SpdInfo.Fld(41) ' 品種部分
@@ -676,11 +675,11 @@ Partial Public Class FRM_D11_001
                     End With
 
                     With m_SpdInfo.Fld(63) ' 梱包枝番
-                        curRow_KonPoFk08DenkuIdx = SpdComm.GetCellValue_Integer(spd1_Main, curRow_Logical + .Dan, .Retu)
+                        setOyaMeiSeq = SpdComm.GetCellValue_Integer(spd1_Main, curRow_Logical + .Dan, .Retu)
                     End With
 
-                    With m_SpdInfo.Fld(64) ' 品種
-                        intShouhinCd = SpdComm.GetCellValue_Integer(spd1_Main, curRow_Logical + .Dan, .Retu)
+                    With m_SpdInfo.Fld(64) ' セット親明細キー
+                        setOyaMeiKey = SpdComm.GetCellValue_Integer(spd1_Main, curRow_Logical + .Dan, .Retu)
                     End With
 
                     ' セットの子ならtrue
@@ -702,7 +701,7 @@ Partial Public Class FRM_D11_001
                 If blnShouhinFl Then
                     ' セットの子行として挿入
 
-                    SpdAddNewRow_SetKo(curRow_Logical, strHinCd, curTanka, strSouko, enmHinSyuBnr, curRow_KonPoFk08DenkuIdx, intShouhinCd)
+                    SpdAddNewRow_SetKo(curRow_Logical, setOyaDenkuCd, setOyaSur, setOyaHinSyuCd, enmHinSyuBnr, setOyaMeiSeq, setOyaMeiKey)
 
                 Else
                     ' その他の場合
@@ -754,7 +753,7 @@ Partial Public Class FRM_D11_001
 
         Dim curRow_Logical As Integer
         Dim enmSetOyakoFl As FKDef.genmSetOyakoFl
-        Dim curRow_HinCd As Integer
+        Dim curSetOyaMeiKey As Integer
         Dim i As Integer, ii As Integer
         Dim iDanSuuRowNo As Integer = 0
         Dim iDanSuuRowNo_Znzk As Integer = 0
@@ -770,9 +769,9 @@ Partial Public Class FRM_D11_001
                 enmSetOyakoFl = SpdComm.GetCellValue_Integer(spd1_Main, curRow_Logical + .Dan, .Retu)
             End With
 
-            ' 品種
+            ' セット親明細キー
             With m_SpdInfo.Fld(64)
-                curRow_HinCd = SpdComm.GetCellValue_Integer(spd1_Main, curRow_Logical + .Dan, .Retu)
+                curSetOyaMeiKey = SpdComm.GetCellValue_Integer(spd1_Main, curRow_Logical + .Dan, .Retu)
             End With
 
             ' A set parent moves together with the records below it that share its 品種. The block
@@ -814,14 +813,14 @@ Partial Public Class FRM_D11_001
                     ' Only the run of records starting at the parent with the same 品種 moves. The
                     ' first record with another 品種 ends it. The first pass matches the parent
                     ' itself.
-                    Dim curRow_HinCd_Find As Integer = 0
+                    Dim findSetOyaMeiKey As Integer = 0
 
-                    ' 品種
+                    ' セット親明細キー
                     With m_SpdInfo.Fld(64)
-                        curRow_HinCd_Find = SpdComm.GetCellValue_Integer(spd1_Main, i + .Dan, .Retu)
+                        findSetOyaMeiKey = SpdComm.GetCellValue_Integer(spd1_Main, i + .Dan, .Retu)
                     End With
 
-                    If curRow_HinCd_Find = curRow_HinCd Then
+                    If findSetOyaMeiKey = curSetOyaMeiKey Then
                         ' 段ごとに入れ替え
 
                         ' 現在の段の上段へ

@@ -411,8 +411,8 @@ Partial Public Class FRM_D11_001
         Dim WW_Return As Integer
         Dim WW_EXE_PATH As String = ""
         Dim WW_EXE_PARAM As String = ""
-        Dim WW_Trn_Cd As String = ""
-        Dim WW_PG_Entory As String = ""
+        Dim WW_TanmatuNm As String = ""
+        Dim WW_PgNm As String = ""
         Dim WW_EntrySub_Flg As Boolean = False
         Dim WW_Bg_Flg As Boolean = False
         Dim WW_FK01_FncToTopGamen As Boolean = False
@@ -448,12 +448,12 @@ Partial Public Class FRM_D11_001
             End If
 
             '起動PG登録チェック
-            WW_Return = FK01.FK01_FncEntry_PGID(PI_MstPgId, WW_Trn_Cd, WW_PG_Entory, WW_ErrMsg, False)
+            WW_Return = FK01.FK01_FncEntry_PGID(PI_MstPgId, WW_TanmatuNm, WW_PgNm, WW_ErrMsg, False)
             If WW_Return <> 0 Then
                 ' A positive result means another terminal holds this program. A negative result
                 ' keeps the message from FK01_FncEntry_PGID.
                 If WW_Return > 0 Then
-                    WW_ErrMsg = "他の端末で 『" + WW_PG_Entory + "』 が起動されているため、" + vbCrLf + "この端末で 『" + PI_MstPgName + "』 を起動することはできません。"
+                    WW_ErrMsg = "他の端末で 『" + WW_PgNm + "』 が起動されているため、" + vbCrLf + "この端末で 『" + PI_MstPgName + "』 を起動することはできません。"
                 End If
                 Exit Sub
             End If

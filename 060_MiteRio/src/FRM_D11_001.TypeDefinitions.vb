@@ -629,7 +629,7 @@ Partial Public Class FRM_D11_001
     '-------------------------------------------------------------------------------
     Private Enum bgKickType
         Empty = 0       'キック指定をかけていない｢空状態｣である
-        KickYoteiLst = 1      '請求書起動をキック指定している
+        KickYoteiLst = 1      '品名予定一覧起動をキック指定している
         KickNhn = 2     '納品書起動をキック指定している
         KickDeleteSir = 3   '仕入の一括行削除後処理をキック指定している
         KickSir_AddEdtRelay = 4 '仕入登録時の連結保守指定をキック指定している
