@@ -301,11 +301,10 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception ex2 = ex;
                 StackFrame frame = new StackTrace().GetFrame(0);
                 // The message gets the exception text plus the type and method name taken from the
                 // current stack frame, to show where the failure happened. num is still -255 here.
-                PO_ErrMsg = ex2.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() + "\r\n" + frame.GetMethod().Name;
+                PO_ErrMsg = ex.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() + "\r\n" + frame.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
             return num;

@@ -58,8 +58,7 @@ public partial class FRM_D31_001 : FRM_COM01_001
 				m_bAutoUnload = true;
 				// In the concurrent-entry modes the form unloads itself even after a Warikomi. The
 				// message is extended to tell the user how to redo the entry from the menu.
-				ref string errMsg = ref m_BgKousin.ErrMsg;
-				errMsg += "\r\n\r\nこの仕入先に対する仕入入力を行うには、\r\n売上入力画面の終了後に、メニューから仕入入力を開き、\r\n仕入入力の新規登録で、仕入先コードを入力して下さい。";
+				m_BgKousin.ErrMsg += "\r\n\r\nこの仕入先に対する仕入入力を行うには、\r\n売上入力画面の終了後に、メニューから仕入入力を開き、\r\n仕入入力の新規登録で、仕入先コードを入力して下さい。";
 			}
 			else if (ret == 0)
 			{
@@ -78,8 +77,7 @@ public partial class FRM_D31_001 : FRM_COM01_001
 			{
 				m_BgKousin.Result = bgKousinResult.Warikomi;
 				m_bAutoUnload = true;
-				ref string errMsg2 = ref m_BgKousin.ErrMsg;
-				errMsg2 += "\r\n\r\nこの発注Noに対する仕入入力を行うには、\r\n売上入力画面の終了後に、メニューから仕入入力を開き、\r\n仕入入力の新規登録で、発注Noを入力して下さい。";
+				m_BgKousin.ErrMsg += "\r\n\r\nこの発注Noに対する仕入入力を行うには、\r\n売上入力画面の終了後に、メニューから仕入入力を開き、\r\n仕入入力の新規登録で、発注Noを入力して下さい。";
 			}
 			else if (ret == 0)
 			{
@@ -321,9 +319,8 @@ public partial class FRM_D31_001 : FRM_COM01_001
 		catch (Exception ex)
 		{
 			ProjectData.SetProjectError(ex);
-			Exception ex2 = ex;
 			StackFrame frame = new StackTrace().GetFrame(0);
-			msgbuf = ex2.Message + "\r\n\r\n" + Conversions.ToString(frame.GetMethod().ReflectedType) + "\r\n" + frame.GetMethod().Name;
+			msgbuf = ex.Message + "\r\n\r\n" + Conversions.ToString(frame.GetMethod().ReflectedType) + "\r\n" + frame.GetMethod().Name;
 			ProjectData.ClearProjectError();
 		}
 		finally
@@ -351,7 +348,7 @@ public partial class FRM_D31_001 : FRM_COM01_001
 	{
 		bool result = false;
 		int ret = 0;
-		string handleStr = "";
+		string tanmatuNm = "";
 		string kaiKeyNm = "";
 		try
 		{
@@ -379,12 +376,8 @@ public partial class FRM_D31_001 : FRM_COM01_001
 			{
 				return result;
 			}
-			string targetPgId = m_BgKick.TargetPgId;
-			ref string pOUT_HANDLE = ref handleStr;
-			ref string pOUT_KAIKEYNM = ref kaiKeyNm;
-			ref string errmsg = ref PO_ErrMsg;
-			bool ocnnOpenFlg = false;
-			ret = FK01.FK01_FncEntry_PGID(targetPgId, ref pOUT_HANDLE, ref pOUT_KAIKEYNM, ref errmsg, ref ocnnOpenFlg);
+			bool doubleFl = false;
+			ret = FK01.FK01_FncEntry_PGID(m_BgKick.TargetPgId, ref tanmatuNm, ref kaiKeyNm, ref PO_ErrMsg, ref doubleFl);
 			if (ret != 0)
 			{
 				// A positive return means the program is already registered as running on some
@@ -406,9 +399,8 @@ public partial class FRM_D31_001 : FRM_COM01_001
 		catch (Exception ex)
 		{
 			ProjectData.SetProjectError(ex);
-			Exception ex2 = ex;
 			StackFrame frame = new StackTrace().GetFrame(0);
-			PO_ErrMsg = ex2.Message + "\r\n\r\n" + Conversions.ToString(frame.GetMethod().ReflectedType) + "\r\n" + frame.GetMethod().Name;
+			PO_ErrMsg = ex.Message + "\r\n\r\n" + Conversions.ToString(frame.GetMethod().ReflectedType) + "\r\n" + frame.GetMethod().Name;
 			ProjectData.ClearProjectError();
 		}
 		return result;
@@ -452,9 +444,8 @@ public partial class FRM_D31_001 : FRM_COM01_001
 		catch (Exception ex)
 		{
 			ProjectData.SetProjectError(ex);
-			Exception ex2 = ex;
 			StackFrame frame = new StackTrace().GetFrame(0);
-			PO_ErrMsg = ex2.Message + "\r\n\r\n" + Conversions.ToString(frame.GetMethod().ReflectedType) + "\r\n" + frame.GetMethod().Name;
+			PO_ErrMsg = ex.Message + "\r\n\r\n" + Conversions.ToString(frame.GetMethod().ReflectedType) + "\r\n" + frame.GetMethod().Name;
 			ProjectData.ClearProjectError();
 		}
 		return result;
@@ -514,9 +505,8 @@ public partial class FRM_D31_001 : FRM_COM01_001
 		catch (Exception ex)
 		{
 			ProjectData.SetProjectError(ex);
-			Exception ex2 = ex;
 			StackFrame frame = new StackTrace().GetFrame(0);
-			PO_ErrMsg = ex2.Message + "\r\n\r\n" + Conversions.ToString(frame.GetMethod().ReflectedType) + "\r\n" + frame.GetMethod().Name;
+			PO_ErrMsg = ex.Message + "\r\n\r\n" + Conversions.ToString(frame.GetMethod().ReflectedType) + "\r\n" + frame.GetMethod().Name;
 			ProjectData.ClearProjectError();
 		}
 		finally
@@ -591,9 +581,8 @@ public partial class FRM_D31_001 : FRM_COM01_001
 		catch (Exception ex)
 		{
 			ProjectData.SetProjectError(ex);
-			Exception ex2 = ex;
 			StackFrame frame = new StackTrace().GetFrame(0);
-			PO_ErrMsg = ex2.Message + "\r\n\r\n" + Conversions.ToString(frame.GetMethod().ReflectedType) + "\r\n" + frame.GetMethod().Name;
+			PO_ErrMsg = ex.Message + "\r\n\r\n" + Conversions.ToString(frame.GetMethod().ReflectedType) + "\r\n" + frame.GetMethod().Name;
 			ProjectData.ClearProjectError();
 		}
 		finally
@@ -662,9 +651,8 @@ public partial class FRM_D31_001 : FRM_COM01_001
 		catch (Exception ex)
 		{
 			ProjectData.SetProjectError(ex);
-			Exception ex2 = ex;
 			StackFrame frame = new StackTrace().GetFrame(0);
-			msgbuf = ex2.Message + "\r\n\r\n" + Conversions.ToString(frame.GetMethod().ReflectedType) + "\r\n" + frame.GetMethod().Name;
+			msgbuf = ex.Message + "\r\n\r\n" + Conversions.ToString(frame.GetMethod().ReflectedType) + "\r\n" + frame.GetMethod().Name;
 			ProjectData.ClearProjectError();
 		}
 		finally

@@ -417,9 +417,8 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception exp = ex;
                 StackFrame ObjStack = new StackTrace().GetFrame(0);
-                PP_Context = exp.Message + "\r\n\r\n" + ObjStack.GetMethod().ReflectedType.ToString() + "\r\n" + ObjStack.GetMethod().Name;
+                PP_Context = ex.Message + "\r\n\r\n" + ObjStack.GetMethod().ReflectedType.ToString() + "\r\n" + ObjStack.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
             finally

@@ -31,7 +31,6 @@ namespace MiteRio
                 // PO_SirData is passed by ref, so it is reset here before any field is filled.
                 // This keeps nothing from an earlier call in the header or in Bd.
                 PO_SirData.Initialize();
-                PO_SirData.Initialize(); // ワーク変数初期化
 
                 // ----------
                 // ヘッダー部
@@ -483,11 +482,10 @@ namespace MiteRio
                 // The exception does not escape. The caller sees -255 and reads the message plus
                 // this method's type and name from PO_ErrMsg.
                 ProjectData.SetProjectError(ex);
-                var udeEx = ex;
                 // Frame 0 of a new stack trace is this method itself, so the message names where
                 // the failure was caught, not where it was thrown.
                 var udeStackFrame = new System.Diagnostics.StackTrace().GetFrame(0);
-                PO_ErrMsg = udeEx.Message + "\r\n\r\n" + udeStackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + udeStackFrame.GetMethod().Name;
+                PO_ErrMsg = ex.Message + "\r\n\r\n" + udeStackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + udeStackFrame.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
 
