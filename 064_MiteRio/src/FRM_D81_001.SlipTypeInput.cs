@@ -64,32 +64,32 @@ namespace MiteRio
             }
 
             // Non-empty only after an exception; the finally block shows it.
-            string rtnSyubetu = "";
+            string errMsg = "";
 
             try
             {
-                string strZei;
-                string strCby;
+                string strDenku;
+                string strZeiku;
                 string strKozaCd;
                 string strSkjYmd;
                 string strTgtYmd;
 
-                strZei = GetString(FLD_DENKU);
+                strDenku = GetString(FLD_DENKU);
                 // Looks up the slip type before the switch so m_Denku matches the new type.
-                FK07.FK07_GetDenkuIdx(ref m_Denku, strZei);
+                FK07.FK07_GetDenkuIdx(ref m_Denku, strDenku);
 
                 // The tax category lookup goes to the purchase table for 317, 318 and 387 and to
                 // the sales table for 311 and 381; the cases below read index 0 of whichever table
                 // these types fill.
-                if (strZei == "317" || strZei == "318" || strZei == "387")
+                if (strDenku == "317" || strDenku == "318" || strDenku == "387")
                 {
-                    strCby = GetString(FLD_ZEIKU);
-                    FK07.FK07_GetKazeiIdx(ref m_Zeiku_Sir, strCby);
+                    strZeiku = GetString(FLD_ZEIKU);
+                    FK07.FK07_GetKazeiIdx(ref m_Zeiku_Sir, strZeiku);
                 }
-                else if (strZei == "311" || strZei == "381")
+                else if (strDenku == "311" || strDenku == "381")
                 {
-                    strCby = GetString(FLD_ZEIKU);
-                    FK07.FK07_GetKazeiIdx(ref m_Zeiku_Uri, strCby);
+                    strZeiku = GetString(FLD_ZEIKU);
+                    FK07.FK07_GetKazeiIdx(ref m_Zeiku_Uri, strZeiku);
                 }
 
                 // Read the existing account and dates before the switch so that values already
@@ -98,7 +98,7 @@ namespace MiteRio
                 strSkjYmd = GetDate(FLD_DENYMD);
                 strTgtYmd = GetDate(FLD_KIJYUNBI);
 
-                switch (strZei)
+                switch (strDenku)
                 {
                     // For 314 and 384, blank bank, slip date and due date are filled from the
                     // supplier and header, while entered values stay.
@@ -146,7 +146,7 @@ namespace MiteRio
                     case "380":
                     case "381":
                     case "383":
-                        if (strZei == "311" || strZei == "381")
+                        if (strDenku == "311" || strDenku == "381")
                         {
                             SetString(FLD_ZEIKU, m_Zeiku_Uri[0].KAZEI);
                             SetString(FLD_ZEIKU_RM, m_Zeiku_Uri[0].KAZEI_RM);
@@ -189,7 +189,7 @@ namespace MiteRio
                     // Any other type clears every field this method manages; 317 and 387 still get
                     // the purchase tax category.
                     default:
-                        if (strZei == "317" || strZei == "387")
+                        if (strDenku == "317" || strDenku == "387")
                         {
                             SetString(FLD_ZEIKU, m_Zeiku_Sir[0].KAZEI);
                             SetString(FLD_ZEIKU_RM, m_Zeiku_Sir[0].KAZEI_RM);
@@ -222,7 +222,7 @@ namespace MiteRio
             catch (Exception ex)
             {
                 StackFrame frame = new StackTrace().GetFrame(0);
-                rtnSyubetu = ex.Message +
+                errMsg = ex.Message +
                       "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() +
                       "\r\n" + frame.GetMethod().Name;
             }
@@ -230,7 +230,7 @@ namespace MiteRio
             {
                 // Runs in finally so an error from any step, including the total refresh, reaches
                 // the user as one message.
-                if (rtnSyubetu != "") MessageBox.Show(rtnSyubetu, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+                if (errMsg != "") MessageBox.Show(errMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
             }
         }
     }
