@@ -21,7 +21,7 @@ Partial Public Class EstimatePrintForm
     ''' <summary>
     ''' Returns 0 on success and -255 after any exception, once the message box has been shown.
     ''' </summary>
-    Private Function PrintDenpyo(ByVal PI_MitNo As Integer) As Integer
+    Private Function PrintDenpyo(ByVal PI_MDataNo As Integer) As Integer
 
         Dim WW_ERRCODE As Integer = -255
         Dim WW_ERR As String = ""
@@ -46,7 +46,7 @@ Partial Public Class EstimatePrintForm
 
                 ' With no rows for this estimate, DR(0) below throws, so the message box is shown
                 ' and the function returns -255 without printing.
-                Dim DR() As DataRow = MDL_DL01_Main.m_dtMeisai.Select("MDATA_NO =" & PI_MitNo, "LINE_NO ASC")
+                Dim DR() As DataRow = MDL_DL01_Main.m_dtMeisai.Select("MDATA_NO =" & PI_MDataNo, "LINE_NO ASC")
 
                 WW_PAGE_NO = 1
 

@@ -129,7 +129,7 @@ Partial Public Class EstimatePrintForm
                     VS_Report.Dispose()
                     VS_Report = Nothing
 
-                    '見積書（控）を発行した時、電発日付設定
+                    '見積書（正）を発行した時、電発日付設定
                     If VS_PrtIdx = 0 Then
                         If Update_DENHA_FL(VS_ErrMsg) < 0 Then Exit Sub
                     End If
@@ -227,7 +227,7 @@ Partial Public Class EstimatePrintForm
     Private Function CheckZenkaiPritner(ByRef PO_PrinterNm() As String, ByRef PO_ErrMsg As String) As Integer
         Dim VS_Idx As Integer
         Dim VS_PrinterNm As String
-        Dim VS_CheckType As String
+        Dim defaultPrinterNm As String
 
         CheckZenkaiPritner = -255
 
@@ -236,19 +236,19 @@ Partial Public Class EstimatePrintForm
 
                 ' Cleared first so that unchecked outputs always stay empty.
                 PO_PrinterNm(VS_Idx) = ""
-                VS_CheckType = ""
+                defaultPrinterNm = ""
                 VS_PrinterNm = ""
 
                 If m_chkInsatuOn(VS_Idx).Checked = True Then
-                    Dim V_CheckVocFlg As Boolean = False
+                    Dim isWanPrinter As Boolean = False
                     Call Com05_IniGet(gstrMyPgIniFullPath, Me.Name, m_iniKeyPrinterNm(VS_Idx), VS_PrinterNm)
                     Dim VS_PrinterNm2 As String = ""
-                    ' If the name read from the INI is rejected, VS_CheckType is used as a
+                    ' If the name read from the INI is rejected, defaultPrinterNm is used as a
                     ' fallback.
-                    VS_PrinterNm2 = COM02_CheckWanPrinter(VS_PrinterNm, VS_CheckType, V_CheckVocFlg)
+                    VS_PrinterNm2 = COM02_CheckWanPrinter(VS_PrinterNm, defaultPrinterNm, isWanPrinter)
                     If VS_PrinterNm2 = "" Then
                         'Wan未定義のとき
-                        VS_PrinterNm2 = VS_CheckType
+                        VS_PrinterNm2 = defaultPrinterNm
                         If chkPreview.Checked = False And VS_PrinterNm2 = "" Then
                             MessageBox.Show("使えるプリンタがありませんでした。印刷を中止します" & vbNewLine & "プリンタを設定してください", C_XLS_SHEET_NM_COMMON, MessageBoxButtons.OK)
                             Exit Function

@@ -596,12 +596,12 @@ Partial Public Class EstimatePrintForm
 
             m_nowDocNm = strSubWinLbls(0)
 
-            Dim lngPageCnt2 As Integer = 0
-            If Upload_WR_Denpyo(tmpDirPath, lngPageCnt2, strErrMsg) <> 0 Then Exit Sub
+            Dim intUploadFl As Integer = 0
+            If Upload_WR_Denpyo(tmpDirPath, intUploadFl, strErrMsg) <> 0 Then Exit Sub
 
-            ' The completion message and the print question appear only when exactly one page was
-            ' uploaded.
-            If lngPageCnt2 = 1 Then
+            ' The completion message and the print question appear only when at least one estimate
+            ' was uploaded (the upload flag is 1).
+            If intUploadFl = 1 Then
                 If m_sokuden Then
                     ' In this mode a No answer sets m_PriSkipFl to 1, and printing after the
                     ' upload is skipped.
