@@ -354,16 +354,16 @@ Partial Public Class DeliveryDocumentPrintForm
         Try
 
             '---------------------
-            '得意先コード降順設定
+            '得意先コード順設定
             '---------------------
             sTmp = ""
             Call Com05_IniGet(AppSettings.gstrMyPgIniFullPath, Me.Name, "SortTokskCd", sTmp)
-            ' Only "1" selects descending order. A missing or other value means ascending.
+            ' Only "1" sorts by customer code first. Any other value sorts by date and slip number.
             If sTmp = "1" Then
-                '降順設定
+                '得意先コードを先頭の並び順にする
                 m_Joken.SortTokskCd = True
             Else
-                '昇順設定
+                '得意先コードで並べない
                 m_Joken.SortTokskCd = False
             End If
 
@@ -428,7 +428,7 @@ Partial Public Class DeliveryDocumentPrintForm
         Try
 
             '---------------------
-            '得意先コード降順設定
+            '得意先コード順設定
             '---------------------
             If m_Joken.SortTokskCd Then
                 ' Writes the same "1"/"0" values that ReadIni reads back.

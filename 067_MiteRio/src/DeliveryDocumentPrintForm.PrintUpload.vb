@@ -467,12 +467,12 @@ Partial Public Class DeliveryDocumentPrintForm
                 '前回チェックが入っている場合
                 If m_chkInsatuOn(intCntN).Checked = True Then
 
-                    Dim bolIni As Boolean            'iniファイル有無
-                    Dim strWanPrinterNm As String        '強制印刷プリンタ名
+                    Dim isWanPrinter As Boolean      'WANプリンタかどうか
+                    Dim defaultPrinterNm As String       'デフォルトプリンタ名
                     Dim strOziPrinterNm As String        '前回使用時プリンタ
                     Dim strMsg As String        'メッセージ
-                    bolIni = False
-                    strWanPrinterNm = ""
+                    isWanPrinter = False
+                    defaultPrinterNm = ""
                     strOziPrinterNm = ""
 
                     'iniファイルから前回使用時のプリンタ名を取得する
@@ -481,15 +481,15 @@ Partial Public Class DeliveryDocumentPrintForm
                     strMsg = ""
 
                     'プリンターの存在をチェックする(強制印刷プリンター優先のチェック)
-                    strMsg = PrinterUtility.Com02_CheckWanPrinter(strOziPrinterNm, strWanPrinterNm, bolIni)
+                    strMsg = PrinterUtility.Com02_CheckWanPrinter(strOziPrinterNm, defaultPrinterNm, isWanPrinter)
 
                     ' An empty result means the check passed. The printer used is then the one
-                    ' returned in strWanPrinterNm.
+                    ' returned in defaultPrinterNm.
                     If strMsg = "" Then
                         '前回のプリンタが設定できた場合
 
                         '強制印刷プリンタ優先のチェックOK
-                        strMsg = strWanPrinterNm
+                        strMsg = defaultPrinterNm
 
                         'プレビューでない場合に限り、プリンタ設定のチェックをする
                         If chkPreview.Checked = False And strMsg = "" Then

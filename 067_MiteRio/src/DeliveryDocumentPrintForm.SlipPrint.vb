@@ -239,18 +239,18 @@ Partial Public Class DeliveryDocumentPrintForm
                     If m_nowDocNm <> C_XLS_SHEET_NM_JURYO AndAlso m_nowDocNm <> "(仮)納品書" AndAlso m_nowDocNm <> "(仮)受領書" Then
                         '内税算出 行があふれるときには改ページする
                         If M_Joken.injiKubunKisai = True Then
-                            Dim nHIDE_IKKATU As Integer = 0
+                            Dim nShowIkkatu As Integer = 0
 
                             ' mRow is the last row left by the loop above. For flags 1, 2 and 3
                             ' the inner loop runs twice, giving an amount line and a tax line per
                             ' rate; for other flags only the amount line is printed.
                             Select Case CType(mRow("TAX_PROC_FL"), Integer)
                                 Case 1, 2, 3
-                                    '手動の場合以外は印字区分を隠す
-                                    nHIDE_IKKATU = 1
+                                    '伝票外税・伝票内税・明細外税の時は消費税の行も印字する
+                                    nShowIkkatu = 1
                                 Case Else
                                     '税処理区分が内税時は常に内税合計を印字
-                                    nHIDE_IKKATU = 0
+                                    nShowIkkatu = 0
                             End Select
 
                             '一括設定有り
@@ -269,7 +269,7 @@ Partial Public Class DeliveryDocumentPrintForm
                                 End If
 
                                 For i As Integer = 0 To m_TotalByZeirit.Count - 1
-                                    For idxIkkatuPrint As Integer = 0 To CType(nHIDE_IKKATU, Integer)
+                                    For idxIkkatuPrint As Integer = 0 To nShowIkkatu
                                         ' Rates of 0 get no tax line.
                                         If idxIkkatuPrint = 1 AndAlso m_TotalByZeirit(i).ZEIRIT = 0 Then
                                             Continue For
@@ -298,20 +298,20 @@ Partial Public Class DeliveryDocumentPrintForm
                                             Select Case CType(mRow("TAX_PROC_FL"), genmTaxProcFl)
                                                 Case genmTaxProcFl.DenUti '内税
                                                     .Cell("**明細_規格型番", 0, lineCnt).Value = "税込金額 (" & sKAZEI_RM & ")"
-                                                    .Cell("**明細_入力金額", 0, lineCnt).Value = CType(m_TotalByZeirit(i).KIN, Decimal)
+                                                    .Cell("**明細_入力金額", 0, lineCnt).Value = m_TotalByZeirit(i).KIN
                                                 Case Else
                                                     .Cell("**明細_規格型番", 0, lineCnt).Value = "税抜金額 (" & sKAZEI_RM & ")"
-                                                    .Cell("**明細_入力金額", 0, lineCnt).Value = CType(m_TotalByZeirit(i).KIN, Decimal)
+                                                    .Cell("**明細_入力金額", 0, lineCnt).Value = m_TotalByZeirit(i).KIN
                                             End Select
                                         Else
                                             Select Case CType(mRow("TAX_PROC_FL"), genmTaxProcFl)
                                                 Case genmTaxProcFl.DenMeisaiSoto, genmTaxProcFl.DenSoto
                                                     .Cell("**明細_規格型番", 0, lineCnt).Value = "消費税   (" & sKAZEI_RM & ")"
-                                                    .Cell("**明細_入力金額", 0, lineCnt).Value = CType(m_TotalByZeirit(i).ZEI, Decimal)
+                                                    .Cell("**明細_入力金額", 0, lineCnt).Value = m_TotalByZeirit(i).ZEI
 
                                                 Case genmTaxProcFl.DenUti '内税
                                                     .Cell("**明細_規格型番", 0, lineCnt).Value = "内消費税 (" & sKAZEI_RM & ")"
-                                                    .Cell("**明細_入力金額", 0, lineCnt).Value = CType(m_TotalByZeirit(i).ZEI, Decimal)
+                                                    .Cell("**明細_入力金額", 0, lineCnt).Value = m_TotalByZeirit(i).ZEI
                                                 Case Else
                                                     Continue For
                                             End Select
