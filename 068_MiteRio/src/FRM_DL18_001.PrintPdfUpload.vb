@@ -468,7 +468,7 @@ Partial Public Class FRM_DL18_001
 			For i = 0 To uRow.Length - 1
 				intRtn = GetWRUser(uRow(i)("WR_USER_NAME"), PO_ErrMsg)
 
-				If intRtn = C_DSN_MEISAI_CNT OrElse intRtn < 0 Then
+				If intRtn = 15 OrElse intRtn < 0 Then
 				Else
 					blnUploadFl = 1
 					Exit For
@@ -506,7 +506,7 @@ Partial Public Class FRM_DL18_001
 					' rejects are skipped before any transaction is opened.
 					intRtn = GetWRUser(uRow(ii)("WR_USER_NAME"), PO_ErrMsg)
 
-					If intRtn = C_DSN_MEISAI_CNT OrElse intRtn < 0 Then
+					If intRtn = 15 OrElse intRtn < 0 Then
 						GoTo BeforeLoopEnd
 					End If
 
@@ -746,12 +746,12 @@ AfterTry:
 					'動作環境．印刷処理用．プリンタ※が存在しているかチェックする
 					'　　→　無い時、ローカルデフォルトプリンタを印刷処理用．プリンタ※にセットする
 
-					Dim blnDefaultCopy As Boolean = False
+					Dim isWanPrinter As Boolean = False
 
 					Call Com05_IniGet(gstrMyPgIniFullPath, Me.Name, m_iniKeyPrinterNm(i), strMyPrinter)
 					Dim strCheckWanPrinter As String = ""
 
-					strCheckWanPrinter = Com02_CheckWanPrinter(strMyPrinter, strDefaultPrinter, blnDefaultCopy)
+					strCheckWanPrinter = Com02_CheckWanPrinter(strMyPrinter, strDefaultPrinter, isWanPrinter)
 
 					If strCheckWanPrinter = "" Then strCheckWanPrinter = strDefaultPrinter
 					' A missing printer is an error only when printing directly. With preview on,
