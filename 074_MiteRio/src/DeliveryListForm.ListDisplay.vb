@@ -376,8 +376,8 @@ Partial Public Class DeliveryListForm
         Dim wkEXEName As String = ""
         Dim wkDENBNR As String = ""
         Dim wkDenNum As String = ""
-        Dim wkKokyaku As String = ""
-        Dim wkSyouhin As String = ""
+        Dim wkTargetPgId As String = ""
+        Dim wkPgTitle As String = ""
 
         Try
             'マウスがWaitに
@@ -395,23 +395,23 @@ Partial Public Class DeliveryListForm
             ' Slip type 4 is order entry, 5 is sales, 0 is purchase order and 1 is purchase. Any
             ' other value leaves the program ID and exe name empty.
             If wkDENBNR = "4" Then    'from ｶｰｿﾙ.伝票分類 "4"　受注入力
-                wkKokyaku = C_JYU_PGID
-                wkSyouhin = "受注"
+                wkTargetPgId = C_JYU_PGID
+                wkPgTitle = "受注"
                 wkEXEName = "SeldaFen_D06.exe"
             ElseIf wkDENBNR = "5" Then   'from ｶｰｿﾙ.伝票分類 "5" 売上入力 
-                wkKokyaku = C_URI_PGID
-                wkSyouhin = "売上"
+                wkTargetPgId = C_URI_PGID
+                wkPgTitle = "売上"
                 wkEXEName = "FkHb_D11.exe"
             ElseIf wkDENBNR = "0" Then    'from ｶｰｿﾙ.伝票分類 "0" 発注入力
-                wkKokyaku = C_HTU_PGID
-                wkSyouhin = "発注"
+                wkTargetPgId = C_HTU_PGID
+                wkPgTitle = "発注"
                 wkEXEName = "FkHb_D21.exe"
             ElseIf wkDENBNR = "1" Then   'from ｶｰｿﾙ.伝票分類 "1" 仕入入力
-                wkKokyaku = C_SIR_PGID
-                wkSyouhin = "仕入"
+                wkTargetPgId = C_SIR_PGID
+                wkPgTitle = "仕入"
                 wkEXEName = "FkHb_D31.exe"
             End If
-            wkRtn = FK01_GetKengen(wkKokyaku, gstrInpMan, wkKengen, wkMsgTxt)
+            wkRtn = FK01_GetKengen(wkTargetPgId, gstrInpMan, wkKengen, wkMsgTxt)
             If wkRtn <> 0 Then
                 Exit Sub
             End If
@@ -428,12 +428,12 @@ Partial Public Class DeliveryListForm
                 wkArgument = gstrKaiCd & " " & gstrInpMan & " " & gstrTanmatu & " " & gstrTanmatuName & " 0 即時修正 " & wkDenNum
 
                 '指定された画面が既に起動中かを確認する
-                wkRtn = FK01_FncCheckHyojiPG(wkKokyaku, wkWinHandle, wkMsgTxt)
+                wkRtn = FK01_FncCheckHyojiPG(wkTargetPgId, wkWinHandle, wkMsgTxt)
                 ' A return of 15 means the target screen is already open on this terminal.
                 If wkRtn < 0 Then
                     Exit Sub
                 ElseIf wkRtn = 15 Then
-                    MessageBox.Show(wkSyouhin & "入力画面は表示中です。先に" & wkSyouhin & "入力画面を閉じてください", "入出荷予定表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    MessageBox.Show(wkPgTitle & "入力画面は表示中です。先に" & wkPgTitle & "入力画面を閉じてください", "入出荷予定表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Exit Sub
                 End If
 
@@ -442,13 +442,13 @@ Partial Public Class DeliveryListForm
                 wkKidoPgNm = ""
 
                 '呼び出し先 PGIDセット
-                wkRtn = FK01_FncEntry_PGID(wkKokyaku, wkKeyValCom, wkKidoPgNm, wkMsgTxt, False)
+                wkRtn = FK01_FncEntry_PGID(wkTargetPgId, wkKeyValCom, wkKidoPgNm, wkMsgTxt, False)
                 ' A positive return means the program is running on another terminal, and
                 ' wkKidoPgNm names it. A negative return keeps the message that FK01_FncEntry_PGID
                 ' set.
                 If wkRtn <> 0 Then
                     If wkRtn > 0 Then
-                        wkMsgTxt = "他の端末で 『" & wkKidoPgNm & "』 が起動されているため、" & vbCrLf & "この端末で 『" & wkSyouhin & "入力』 を起動することはできません。"
+                        wkMsgTxt = "他の端末で 『" & wkKidoPgNm & "』 が起動されているため、" & vbCrLf & "この端末で 『" & wkPgTitle & "入力』 を起動することはできません。"
                     End If
                     Exit Sub
                 End If
@@ -466,7 +466,7 @@ Partial Public Class DeliveryListForm
                 For wkPageCnt = 0 To C_DSN_PAGEROW2
                     System.Threading.Thread.Sleep(10 * 10)
 
-                    wkRtn = ReadPgHandle(wkKokyaku, wkMsgTxt)
+                    wkRtn = ReadPgHandle(wkTargetPgId, wkMsgTxt)
 
                     If wkRtn = 0 Then
 

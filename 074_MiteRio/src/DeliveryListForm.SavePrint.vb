@@ -235,7 +235,7 @@ Partial Public Class DeliveryListForm
                 End If
 
                 Dim strZenkaiPrinterNm As String = ""
-                Dim blIsPrintError As Boolean = False
+                Dim isWanPrinter As Boolean = False
                 Dim strDefoPrinterNm As String = ""
 
                 ' These layout values are repeated in SubF11Syori, so keep both in step. The page
@@ -262,7 +262,7 @@ Partial Public Class DeliveryListForm
 
                 '最新のプリンタ名取得
                 Dim strPrinterType As String = ""
-                strPrinterType = Com02_CheckWanPrinter(strZenkaiPrinterNm, strDefoPrinterNm, blIsPrintError)
+                strPrinterType = Com02_CheckWanPrinter(strZenkaiPrinterNm, strDefoPrinterNm, isWanPrinter)
 
                 ' Falls back to the default printer name. Only direct printing needs a printer, so
                 ' a preview continues with an empty name.
@@ -551,11 +551,11 @@ Partial Public Class DeliveryListForm
 
         Dim intPageNo As Integer = 0
 
-        Dim strKeyKai_xls As String = ""
-        Dim strKeyKai_pre_xls As String = ""
+        Dim strKeyKai_prev_xls As String = ""
+        Dim strKeyKai_now_xls As String = ""
 
-        Dim strKeyKai As String = ""
-        Dim strKeyKai_pre As String = ""
+        Dim strKeyKai_prev As String = ""
+        Dim strKeyKai_now As String = ""
 
         Try
             '出力対象データなしの場合は印刷条件画面に戻る
@@ -597,11 +597,11 @@ Partial Public Class DeliveryListForm
                     If intLoop = 0 Then
                         dtrRowPre = Nothing
 
-                        strKeyKai_xls = ""      '前回のレコードキー(Control Break判定用)
-                        strKeyKai_pre_xls = ""  '現在のレコードキー(Control Break判定用)
+                        strKeyKai_prev_xls = ""      '前回のレコードキー(Control Break判定用)
+                        strKeyKai_now_xls = ""  '現在のレコードキー(Control Break判定用)
 
-                        strKeyKai = ""      '前回の伝票キー
-                        strKeyKai_pre = ""  '現在の伝票キー
+                        strKeyKai_prev = ""      '前回の伝票キー
+                        strKeyKai_now = ""  '現在の伝票キー
                     Else
                         dtrRowPre = dtrRows(intLoop - 1)
 
@@ -610,26 +610,26 @@ Partial Public Class DeliveryListForm
                         ' which splits the page. With paging by staff, the staff code is appended,
                         ' so a staff change also breaks the page.
                         If m_Joken.chkKaiPage = False Then          '配送日，入出荷，配送NOどれか変わると改頁
-                            strKeyKai_xls = CStr(dtrRowPre("HAISO_YMD")) & "-" & _
+                            strKeyKai_prev_xls = CStr(dtrRowPre("HAISO_YMD")) & "-" & _
                                             CStr(dtrRowPre("HAI_HIKI_KBN")) & "-" & _
                                             CStr(dtrRowPre("HAISO_NO"))
-                            strKeyKai_pre_xls = CStr(dtrRow("HAISO_YMD")) & "-" & _
+                            strKeyKai_now_xls = CStr(dtrRow("HAISO_YMD")) & "-" & _
                                                 CStr(dtrRow("HAI_HIKI_KBN")) & "-" & _
                                                 CStr(dtrRow("HAISO_NO"))
                         Else                                        '配送日，入出荷，配送NOに配送担当者を加える。
-                            strKeyKai_xls = CStr(dtrRowPre("HAISO_YMD")) & "-" & _
+                            strKeyKai_prev_xls = CStr(dtrRowPre("HAISO_YMD")) & "-" & _
                                             CStr(dtrRowPre("HAI_HIKI_KBN")) & "-" & _
                                             CStr(dtrRowPre("HAISO_NO")) & "-" & _
                                             CStr(dtrRowPre("HAISO_TAN_CD"))
-                            strKeyKai_pre_xls = CStr(dtrRow("HAISO_YMD")) & "-" & _
+                            strKeyKai_now_xls = CStr(dtrRow("HAISO_YMD")) & "-" & _
                                                 CStr(dtrRow("HAI_HIKI_KBN")) & "-" & _
                                                 CStr(dtrRow("HAISO_NO")) & "-" & _
                                                 CStr(dtrRow("HAISO_TAN_CD"))
                         End If
                         ' These DEN_KEY values of the previous and current row decide whether the
                         ' delivery columns are printed for this row.
-                        strKeyKai = dtrRowPre("DEN_KEY")
-                        strKeyKai_pre = dtrRow("DEN_KEY")
+                        strKeyKai_prev = dtrRowPre("DEN_KEY")
+                        strKeyKai_now = dtrRow("DEN_KEY")
 
                     End If
 
@@ -638,7 +638,7 @@ Partial Public Class DeliveryListForm
                     ' and route (and each staff member when paging by staff) is numbered on its
                     ' own.
                     If (intLoop = 0 OrElse _
-                        strKeyKai_xls <> strKeyKai_pre_xls) Then        '改頁する場合
+                        strKeyKai_prev_xls <> strKeyKai_now_xls) Then        '改頁する場合
 
                         intPageNo = 1
                         KaiPage_Haiso(PI_ForExcel, intPageNo, dtrRow)
@@ -659,7 +659,7 @@ Partial Public Class DeliveryListForm
                     End If
 
                     '同じ伝票の2行目以降は配送情報を印字しない
-                    If (strKeyKai <> "" And strKeyKai_pre <> "") And strKeyKai = strKeyKai_pre Then
+                    If (strKeyKai_prev <> "" And strKeyKai_now <> "") And strKeyKai_prev = strKeyKai_now Then
                         ' A row with the same DEN_KEY as the previous row leaves the delivery
                         ' columns blank, so they print once per document. The test looks only at
                         ' the previous row, not at page breaks, so a document carried over to a
