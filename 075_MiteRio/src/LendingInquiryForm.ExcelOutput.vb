@@ -17,7 +17,7 @@ Partial Public Class LendingInquiryForm
         Dim strJoken As String = ""
         Dim strMsg As String = ""
         Dim intIdx As Integer
-        Dim intHin As String = ""
+        Dim strJokenText As String = ""
         Dim iMergeEndRow As Integer
         Dim iMergeEndCol As Integer
         Dim Rep As AdvanceSoftware.VBReport.CellReport
@@ -148,86 +148,86 @@ Partial Public Class LendingInquiryForm
             Rep.Cell("**修理済", 0, 0).Value = strMsg
             Rep.Cell("**修理済", 0, 0).Attr.FontColor = m_colorSyuSumi
 
-            ' intHin holds the condition text. A comma is added only when earlier text exists, so
+            ' strJokenText holds the condition text. A comma is added only when earlier text exists, so
             ' the first condition never starts with one.
             strMsg = ""
             '商品コード
             If m_Joken.ItemCode <> "" Then
-                intHin = "商品：" & txtHinCd.Text & " " & lblHinRm.Text
+                strJokenText = "商品：" & txtHinCd.Text & " " & lblHinRm.Text
             End If
 
             '商品名
             If m_Joken.HinNm_Like <> "" Then
-                If intHin.Trim <> "" Then
-                    intHin += ","
+                If strJokenText.Trim <> "" Then
+                    strJokenText += ","
                 End If
-                intHin += "商品名：" & txtHinmei.Text & ChrW(12288) & "含む "
+                strJokenText += "商品名：" & txtHinmei.Text & ChrW(12288) & "含む "
             End If
 
             If m_Joken.ItemCategoryCode1 <> "" Then
-                If intHin.Trim <> "" Then
-                    intHin += ","
+                If strJokenText.Trim <> "" Then
+                    strJokenText += ","
                 End If
-                intHin += FK01.gstrHIN_BNR1 & "：" & txtHinBnrCd1.Text & " " & lblHinBnrNm1.Text & " "
+                strJokenText += FK01.gstrHIN_BNR1 & "：" & txtHinBnrCd1.Text & " " & lblHinBnrNm1.Text & " "
             End If
 
             If m_Joken.ItemCategoryCode2 <> "" Then
-                If intHin.Trim <> "" Then
-                    intHin += ","
+                If strJokenText.Trim <> "" Then
+                    strJokenText += ","
                 End If
-                intHin += FK01.gstrHIN_BNR2 & "：" & txtHinBnrCd2.Text & " " & lblHinBnrNm2.Text & " "
+                strJokenText += FK01.gstrHIN_BNR2 & "：" & txtHinBnrCd2.Text & " " & lblHinBnrNm2.Text & " "
             End If
 
             If m_Joken.ItemCategoryCode3 <> "" Then
-                If intHin.Trim <> "" Then
-                    intHin += ","
+                If strJokenText.Trim <> "" Then
+                    strJokenText += ","
                 End If
-                intHin += FK01.gstrHIN_BNR3 & ("：") & txtHinBnrCd3.Text & " " & lblHinBnrNm3.Text & " "
+                strJokenText += FK01.gstrHIN_BNR3 & ("：") & txtHinBnrCd3.Text & " " & lblHinBnrNm3.Text & " "
             End If
 
             '商品区分1
             If m_Joken.ItemTypeCode1 <> "" Then
-                If intHin.Trim <> "" Then
-                    intHin += ","
+                If strJokenText.Trim <> "" Then
+                    strJokenText += ","
                 End If
-                intHin += FK01.gstrHIN_KBN1 & ":" & txtHinKbn1.Text & " "
+                strJokenText += FK01.gstrHIN_KBN1 & ":" & txtHinKbn1.Text & " "
             End If
             '商品区分2
             If m_Joken.ItemTypeCode2 <> "" Then
-                If intHin.Trim <> "" Then
-                    intHin += ","
+                If strJokenText.Trim <> "" Then
+                    strJokenText += ","
                 End If
-                intHin += FK01.gstrHIN_KBN2 & ":" & txtHinKbn2.Text & " "
+                strJokenText += FK01.gstrHIN_KBN2 & ":" & txtHinKbn2.Text & " "
             End If
             '商品区分3
             If m_Joken.ItemTypeCode3 <> "" Then
-                If intHin.Trim <> "" Then
-                    intHin += ","
+                If strJokenText.Trim <> "" Then
+                    strJokenText += ","
                 End If
-                intHin += FK01.gstrHIN_KBN3 & ":" & txtHinKbn3.Text & " "
+                strJokenText += FK01.gstrHIN_KBN3 & ":" & txtHinKbn3.Text & " "
             End If
             '商品区分4
             If m_Joken.ItemTypeCode4 <> "" Then
-                If intHin.Trim <> "" Then
-                    intHin += ","
+                If strJokenText.Trim <> "" Then
+                    strJokenText += ","
                 End If
-                intHin += FK01.gstrHIN_KBN4 & ":" & txtHinKbn4.Text & " "
+                strJokenText += FK01.gstrHIN_KBN4 & ":" & txtHinKbn4.Text & " "
             End If
             '商品区分5
             If m_Joken.ItemTypeCode5 <> "" Then
-                If intHin.Trim <> "" Then
-                    intHin += ","
+                If strJokenText.Trim <> "" Then
+                    strJokenText += ","
                 End If
-                intHin += FK01.gstrHIN_KBN5 & ":" & txtHinKbn5.Text & " "
+                strJokenText += FK01.gstrHIN_KBN5 & ":" & txtHinKbn5.Text & " "
             End If
 
             '得意先
             If m_Joken.TokskCd <> "" Then
-                intHin = "得意先：" & txtTokskCd.Text & " " & lblTokskRm.Text
+                strJokenText = "得意先：" & txtTokskCd.Text & " " & lblTokskRm.Text
             End If
 
             ''条件
-            Rep.Cell("**条件", 0, 0).Value = "出力条件：" & ChrW(12288) & intHin
+            Rep.Cell("**条件", 0, 0).Value = "出力条件：" & ChrW(12288) & strJokenText
             ''倉庫
             If m_Joken.SoukoCd = "" Then
                 Rep.Cell("**倉庫", 0, 0).Value = "倉庫：" & ChrW(12288) & "全て"
