@@ -525,7 +525,7 @@ Partial Public Class FRM_LU54_001
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub txtNoukiYmdFr_Validated(sender As Object, e As EventArgs) Handles txtDenYmdFr.Validated
+    Private Sub txtDenYmdFr_Validated(sender As Object, e As EventArgs) Handles txtDenYmdFr.Validated
 
         With txtDenYmdFr
 
@@ -549,7 +549,7 @@ Partial Public Class FRM_LU54_001
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub txtJyuNo_DropDownOpening(ByVal sender As Object, ByVal e As GrapeCity.Win.Editors.DropDownOpeningEventArgs) Handles txtDenNoFr.DropDownOpening, txtDenNoTo.DropDownOpening
+    Private Sub txtDenNo_DropDownOpening(ByVal sender As Object, ByVal e As GrapeCity.Win.Editors.DropDownOpeningEventArgs) Handles txtDenNoFr.DropDownOpening, txtDenNoTo.DropDownOpening
 
         ' Cancels the built-in dropdown and opens the same lookup dialog that F4 opens.
         CType(e, System.ComponentModel.CancelEventArgs).Cancel = True
@@ -652,7 +652,7 @@ Partial Public Class FRM_LU54_001
 
         End Try
     End Sub
-    Private Sub txtJyuNoFr_Validated(sender As Object, e As EventArgs) Handles txtDenNoFr.Validated
+    Private Sub txtDenNoFr_Validated(sender As Object, e As EventArgs) Handles txtDenNoFr.Validated
         txtDenNoFr.Text = Trim(txtDenNoFr.Text)
 
 
@@ -678,7 +678,7 @@ Partial Public Class FRM_LU54_001
     ''' <summary>
     ''' Only the To value is normalized here. No range check is done in this handler.
     ''' </summary>
-    Private Sub txtJyuNoTo_Validated(sender As Object, e As EventArgs) Handles txtDenNoTo.Validated
+    Private Sub txtDenNoTo_Validated(sender As Object, e As EventArgs) Handles txtDenNoTo.Validated
 
         txtDenNoTo.Text = Trim(txtDenNoTo.Text)
 
