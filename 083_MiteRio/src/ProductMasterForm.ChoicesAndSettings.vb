@@ -608,7 +608,7 @@ Partial Public Class ProductMasterForm
                         ' Columns 21 to 24 are shown whenever item 20 is selected, even when they
                         ' are not selected themselves. Otherwise they follow their own selection.
                         If 21 <= PL_Idx And PL_Idx <= 24 Then
-                            '分類系項目は仕入先が選択されている場合は表示する
+                            '商品区分1が選択されている場合は区分2～5も表示する
                             For PL_IdxSelect As Integer = 0 To m_itiranColSelect.Count - 1
                                 If MDL_M52_Main.m_itiranColSelect(PL_IdxSelect).itemId = 20 Then
                                     PL_Select = True

@@ -92,7 +92,7 @@ Partial Public Class ProductMasterForm
 
 #Region "事業所コンボリスト"
 
-    Private Sub txtJigyouCd_KeyDown(sender As Object, e As KeyEventArgs) Handles txtItiranMstCd.KeyDown, txtItiranStr.KeyDown, txtItiranCd.KeyDown, txtItiranNum.KeyDown, txtItiranDate.KeyDown, cboItiranCombo.KeyDown, cboItiranTaniNm.KeyDown, txtItiranMultiLine.KeyDown, txtItiranHinBnr2.KeyDown, txtItiranHinBnr1.KeyDown, txtItiranHinBnr3.KeyDown, txtItiranYayoiHjo.KeyDown, txtItiranBugyoHjo.KeyDown, txtItiranBugyoKmk.KeyDown, txtItiranDaijinHjo.KeyDown, txtItiranDaijinKmk.KeyDown
+    Private Sub ItiranEditor_KeyDown(sender As Object, e As KeyEventArgs) Handles txtItiranMstCd.KeyDown, txtItiranStr.KeyDown, txtItiranCd.KeyDown, txtItiranNum.KeyDown, txtItiranDate.KeyDown, cboItiranCombo.KeyDown, cboItiranTaniNm.KeyDown, txtItiranMultiLine.KeyDown, txtItiranHinBnr2.KeyDown, txtItiranHinBnr1.KeyDown, txtItiranHinBnr3.KeyDown, txtItiranYayoiHjo.KeyDown, txtItiranBugyoHjo.KeyDown, txtItiranBugyoKmk.KeyDown, txtItiranDaijinHjo.KeyDown, txtItiranDaijinKmk.KeyDown
         FncItiranKeyDown(sender, e)
 
     End Sub

@@ -75,8 +75,8 @@ Partial Public Class ProductMasterForm
                                     '商品名（一覧セル）
                                     typHin.NM1 = .Cells(lngRow, 4).Text             '商品名１
                                     typHin.NM2 = .Cells(lngRow, 5).Text             '商品名２
-                                    typHin.KM = .Cells(lngRow, 6).Text              '略名
-                                    typHin.RM = .Cells(lngRow, 7).Text              'かな名
+                                    typHin.KM = .Cells(lngRow, 6).Text              'かな名
+                                    typHin.RM = .Cells(lngRow, 7).Text              '略名
                                     '商品種類コード
                                     typHin.HIN_SYU_CD = .Cells(lngRow, 8).Text    '商品種類コード
 
@@ -213,8 +213,8 @@ Partial Public Class ProductMasterForm
                     '商品名
                     typHin.NM1 = Trim(txtNm1.Text)              '商品名１
                     typHin.NM2 = Trim(txtNm2.Text)              '商品名２
-                    typHin.KM = Trim(Account.Text)                '略名
-                    typHin.RM = Trim(txtRm.Text)                'かな名
+                    typHin.KM = Trim(Account.Text)                'かな名
+                    typHin.RM = Trim(txtRm.Text)                '略名
                     '商品種類コード
                     typHin.HIN_SYU_CD = cboHinSyuCd.SelectedItem.Tag    '商品種類コード
 

@@ -74,7 +74,7 @@ Partial Public Class ProductMasterForm
     Private m_cdCol As Integer       '商品コード列
     Private m_nmCol As Integer
     Private m_rmCol As Integer
-    Private m_trkCol As Integer       '追跡FL列
+    Private m_trkCol As Integer       '登録日時列（空なら未登録行）
 
     ''' <summary>
     ''' This starts at the zero value of MyMode until it is set, so that value is the mode in effect
