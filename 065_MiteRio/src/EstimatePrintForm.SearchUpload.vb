@@ -178,7 +178,7 @@ Partial Public Class EstimatePrintForm
                     ' A result of 15 means no matching user, and that row is left out without a
                     ' message. A negative result stops the search. Exit Sub still runs the Finally
                     ' block, which re-enables the form and shows strErrMsg.
-                    If rtn = 15 Then
+                    If rtn = Com01Def.Com01Err.Inv Then
                         '該当ユーザー無し
                     ElseIf rtn < 0 Then
                         Exit Sub

@@ -283,7 +283,7 @@ Partial Public Class EstimatePrintForm
                     intResult = GetWRUser(CStr(wRows(i)("WR_USER_NAME")), PO_ErrMsg)
 
                     '正常で、存在するならループからぬける
-                    If intResult <> 15 AndAlso intResult >= 0 Then
+                    If intResult <> Com01Def.Com01Err.Inv AndAlso intResult >= 0 Then
                         wrUseExistFl = 1
                         Exit For
                     End If

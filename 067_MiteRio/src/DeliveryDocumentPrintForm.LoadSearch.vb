@@ -335,7 +335,7 @@ Partial Public Class DeliveryDocumentPrintForm
                     ' A return of 15 drops this slip from the list and moves on. A negative return
                     ' aborts the search and leaves m_dtDenpyo holding only the rows imported so
                     ' far.
-                    If intRtn = 15 Then
+                    If intRtn = Com01Def.Com01Err.Inv Then
                         Continue For
                     ElseIf intRtn < 0 Then
                         Exit Try

@@ -82,7 +82,7 @@ Partial Public Class DeliveryDocumentPrintForm
                     Ret = GetWRUser(CStr(R(i).Item("WR_USER_NAME")), PO_ErrMsg)
                     ' Any result other than 15 that is not negative counts as an upload target.
                     ' One such row is enough to go on.
-                    If Ret <> 15 AndAlso Ret >= 0 Then
+                    If Ret <> Com01Def.Com01Err.Inv AndAlso Ret >= 0 Then
                         HasOne = 1
                         Exit For
                     End If

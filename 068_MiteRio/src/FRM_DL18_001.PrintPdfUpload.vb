@@ -468,7 +468,7 @@ Partial Public Class FRM_DL18_001
 			For i = 0 To uRow.Length - 1
 				intRtn = GetWRUser(uRow(i)("WR_USER_NAME"), PO_ErrMsg)
 
-				If intRtn = 15 OrElse intRtn < 0 Then
+				If intRtn = Com01Def.Com01Err.Inv OrElse intRtn < 0 Then
 				Else
 					blnUploadFl = 1
 					Exit For
@@ -506,7 +506,7 @@ Partial Public Class FRM_DL18_001
 					' rejects are skipped before any transaction is opened.
 					intRtn = GetWRUser(uRow(ii)("WR_USER_NAME"), PO_ErrMsg)
 
-					If intRtn = 15 OrElse intRtn < 0 Then
+					If intRtn = Com01Def.Com01Err.Inv OrElse intRtn < 0 Then
 						GoTo BeforeLoopEnd
 					End If
 

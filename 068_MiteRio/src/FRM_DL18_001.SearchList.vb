@@ -133,7 +133,7 @@ Partial Public Class FRM_DL18_001
                     iRet = GetWRUser(dt.Rows(iRead).Item("WR_USER_NAME"), wkMsg)
                     ' This return value skips the row without importing it; any negative return
                     ' aborts the whole search.
-                    If iRet = 15 Then
+                    If iRet = Com01Def.Com01Err.Inv Then
                         GoTo NexkRow
                     End If
                     If iRet < 0 Then
