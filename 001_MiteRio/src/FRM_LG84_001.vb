@@ -455,6 +455,8 @@ Public Class FRM_LG84_001
             '該当データなし
             If m_ds.Tables(0).Rows.Count = 0 Then
                 strErr = "集計結果は０件でした。"
+                spdBody.ActiveSheet.RowCount = 0
+                Call SubChangeMode(MyMode.Init)
                 Exit Try
             End If
 
@@ -1177,7 +1179,9 @@ Public Class FRM_LG84_001
                     ' This check runs once per source row, before writing. Heading and detail
                     ' lines both count toward the 36 lines per page. A page break resets both
                     ' counters together.
-                    If iKenCount >= m_Design_MeiCnt Then
+                    If iKenCount >= m_Design_MeiCnt OrElse _
+                            (iKenCount + 1 >= m_Design_MeiCnt AndAlso _
+                             CStr(m_ds.Tables(0).Rows(Math.Max(i - 1, 0)).Item("HIN_CD")).Trim <> CStr(dr.Item("HIN_CD")).Trim) Then
                         '１ページの明細数が定義数を超えたら、改ページする
                         iPageNo += 1
                         Call MakeNewPage(iPageNo, dr, "", PI_ForExcel)

@@ -430,6 +430,8 @@ EndRtn:
             ' gets an empty table.
             If m_dtDenpyo.Rows.Count < 1 Then
                 LW_ErrMsg = "集計結果は０件でした。"
+                spdBody.ActiveSheet.RowCount = 0
+                SubChangeMode(MyMode.Init)
                 Exit Try
             End If
             If m_dtDenpyo.Rows.Count = 0 Then

@@ -84,6 +84,24 @@ Namespace DL16
         End Sub
 
         <Fact>
+        Public Sub Search_ThenASearchWithNoHits_ClearsTheListAndDisablesPrint()
+            Ui.Run(Sub()
+                       Using drv As New ModalDriver
+                           Dim f As CustomerNoticeForm = OpenAndSearch()
+                           Assert.True(f.btnF10.Enabled)
+                           Ctl(Of Ctl_GcColorDate)(f, "txtDenYmdFr").Text = "20260101"
+                           Ctl(Of Ctl_GcColorDate)(f, "txtDenYmdTo").Text = "20260131"
+                           Ctl(Of Button)(f, "btnSearch").PerformClick()
+                           Ui.PumpFor(100)
+                           Assert.Equal("集計結果は０件でした。", drv.AllMessages())
+                           Assert.Equal(0, Sheet(f).RowCount)
+                           Assert.False(f.btnF10.Enabled)
+                           SlipEnv.Close(f)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub Detail_OkNarrowsTheSlipNosAndStoresTheQuantitySetting()
             Ui.Run(Sub()
                        Using drv As New ModalDriver

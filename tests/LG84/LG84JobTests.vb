@@ -59,6 +59,23 @@ Namespace LG84
         End Sub
 
         <Fact>
+        Public Sub Search_ThenASearchWithNoRows_ClearsTheListAndDisablesPrintAndExcel()
+            Ui.Run(Sub()
+                       Using s As New LG84Screen
+                           s.Search("2026/12/01", "2026/12/31")
+                           Assert.True(s.Form.btnF10.Enabled)
+                           s.Ctl(Of Control)("txtDenNo").Text = "9999"
+                           s.Search("2026/12/01", "2026/12/31")
+                           s.Driver.Check()
+                           Assert.Equal("集計結果は０件でした。", s.Driver.AllMessages())
+                           Assert.Equal(0, s.Sheet.RowCount)
+                           Assert.False(s.Form.btnF10.Enabled)
+                           Assert.False(s.Form.btnF11.Enabled)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub Mistake_ReversedPeriod_IsRefused()
             Ui.Run(Sub()
                        Using s As New LG84Screen
