@@ -169,6 +169,7 @@ Public Class FRM_F32_001
             If nSaibanHou = FKDef.genmSaibanHou.Nyuryoku Then
                 sErrMsg = "システムエラーです。" & vbCrLf &
                           "（採番管理マスタで売上伝票Noの採番方法が手入力に設定されています。）"
+                Exit Try
             End If
 
             ' 採番管理マスタから採番方法を取得
@@ -180,6 +181,7 @@ Public Class FRM_F32_001
             If nSaibanHou = FKDef.genmSaibanHou.Nyuryoku Then
                 sErrMsg = "システムエラーです。" & vbCrLf &
                           "（採番管理マスタで仕入伝票Noの採番方法が手入力に設定されています。）"
+                Exit Try
             End If
 
             ' F10 opens this path in Notepad, and F10 is enabled only after a successful run.
@@ -278,14 +280,14 @@ Public Class FRM_F32_001
             RtnCode = Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "LetDoujiSir", LastSizeState)
             ' CBool throws on text that is not a Boolean. The exception is caught, and the screen
             ' falls into InitErr mode.
-            If RtnCode = 0 AndAlso Not CBool(LastSizeState) Then
+            If RtnCode = 0 AndAlso LastSizeState <> "" AndAlso Not CBool(LastSizeState) Then
                 chkDoujiSir.Checked = False
             End If
 
             ' Unchecked by default, and only a stored True turns it on.
             chkSokuden.Checked = False
             RtnCode = Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "LetSokuden", LastSizeState)
-            If RtnCode = 0 AndAlso CBool(LastSizeState) Then
+            If RtnCode = 0 AndAlso LastSizeState <> "" AndAlso CBool(LastSizeState) Then
                 chkSokuden.Checked = True
             End If
 
@@ -835,7 +837,7 @@ Public Class FRM_F32_001
                 .HAIT_YMD_To = txtHaitYmd_To.Text.Replace("/", "").Trim
                 .DEN_YMD = txtDenYmd.Text.Replace("/", "").Trim
                 .DOUJI_SIR = chkDoujiSir.Checked
-                .SOKUDEN_FL = chkDoujiSir.Checked
+                .SOKUDEN_FL = chkSokuden.Checked
 
                 .TOKSK_CD_Fr = txtTokskCd_Fr.Text.Trim
                 .TOKSK_CD_To = txtTokskCd_To.Text.Trim
@@ -1151,6 +1153,7 @@ Public Class FRM_F32_001
             m_BgKick.IsKickOk = True
 
             cProc.WaitForExit()
+            cProc.Dispose()
             ' Both flags are cleared once the program exits, so AfterBgwKick skips
             ' FK01_FncClear_PGID after a completed run.
             m_BgKick.IsKickOk = False

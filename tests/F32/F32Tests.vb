@@ -90,6 +90,21 @@ Namespace F32
         End Sub
 
         <Fact>
+        Public Sub Start_WithEmptyStoredChecks_KeepsTheDefaultsAndTheScreenUsable()
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, "FRM_F32_001", "LetDoujiSir", "")
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, "FRM_F32_001", "LetSokuden", "")
+            Ui.Run(Sub()
+                       Using drv As New ModalDriver, frm As FRM_F32_001 = Open()
+                           drv.Check()
+                           Assert.Equal("", drv.AllMessages())
+                           Assert.True(Ui.Find(Of Ctl_ColorCheck)(frm, "chkDoujiSir").Checked)
+                           Assert.False(Ui.Find(Of Ctl_ColorCheck)(frm, "chkSokuden").Checked)
+                           Assert.True(frm.btnF5.Enabled)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub Execute_MakesSalesSlipsAndTheDirectDeliverysPurchaseSlip()
             Ui.Run(Sub()
                        Using frm As FRM_F32_001 = Open(), drv As New ModalDriver
