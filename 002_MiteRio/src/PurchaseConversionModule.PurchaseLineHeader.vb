@@ -225,8 +225,8 @@ Partial Module PurchaseConversionModule
             If P_SirHd.DEN_YMD < minSekou Then
                 PO_ErrMsg = "システムエラーです。" & vbNewLine _
                                   & "指定した税区分の施工日(" & Com06.Com06_DayFmt(minSekou) & ")より仕入日が古い日付になっているため、登録できません。" & vbNewLine _
-                                  & "（発注No＝" & P_SirHd.HTU_NO & vbNewLine _
-                                  & "  発注データNo＝" & P_SirHd.HDATA_NO & vbNewLine _
+                                  & "（発注No＝" & PI_HtuBd.Hd_HTU_NO & vbNewLine _
+                                  & "  発注データNo＝" & PI_HtuBd.Hd_HDATA_NO & vbNewLine _
                                   & "　発注明細SEQ＝" & PI_HtuBd.HMEI_SEQ & vbNewLine _
                                   & "　発注行No＝" & PI_HtuBd.LINE_NO & "）"
 
