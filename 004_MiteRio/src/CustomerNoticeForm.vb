@@ -415,7 +415,7 @@ EndRtn:
 
             spdBody.Visible = False
 
-            If m_frmSyori IsNot Nothing Then
+            If m_frmSyori Is Nothing Then
                 LR_frm = Me
                 m_frmSyori = New FRM_COM09_001(LR_frm, True, New String() {"データ取得中", "データ表示中"})
                 m_frmSyori.SetBarValue(1, 0, 0)
@@ -1208,7 +1208,7 @@ EndRtn:
                 ' one.
                 LD_Row = LD_Rows(LW_rowIndex)
                 '２ページ目以降の1行目
-                If LW_rowIndex <> 0 AndAlso LW_meisaiRow = m_meisaiCntArr * LW_PageNo + 1 _
+                If LW_rowIndex <> 0 AndAlso LW_meisaiRow >= m_meisaiCntArr * LW_PageNo + 1 _
                    AndAlso CInt(LD_Row("LINE_NO")) <> gunyTAX_LAST_LINE_NO Then
                     LW_PageNo += 1
                     MakeNewPage(LW_PageNo, LD_Row)
