@@ -491,6 +491,11 @@ Public Class FRM_F70_001
                                                     True, New String() {"ファイル読み込み中"})
                 MDL_F70_Main.m_frmSyori.ShowProgress(0, 0, 1) '最大値は仮
                 Select Case CType(cboTaisyo.SelectedItem.Tag, Integer)
+                    Case MDL_F70_001.enmTaisyo.HinBnrCd1
+                        iRit = MDL_F70_001.ReadFile_HinBnr(frmFile.FileName, chkSkipFirst.Checked, stMsg)
+                        If iRit < 0 Then
+                            Exit Try
+                        End If
                     Case MDL_F70_001.enmTaisyo.HinBnrCd2
                         iRit = MDL_F70_001.ReadFile_HinBnr2(frmFile.FileName, chkSkipFirst.Checked, stMsg)
                         If iRit < 0 Then
@@ -537,7 +542,7 @@ Public Class FRM_F70_001
 
             '処理対象を更新
             Select Case CType(cboTaisyo.SelectedItem.Tag, Integer)
-                Case MDL_F70_001.enmTaisyo.HinBnrCd2, MDL_F70_001.enmTaisyo.HinBnrCd3
+                Case MDL_F70_001.enmTaisyo.HinBnrCd1, MDL_F70_001.enmTaisyo.HinBnrCd2, MDL_F70_001.enmTaisyo.HinBnrCd3
                     MDL_F70_Main.m_frmSyori.ShowProgress(0, 0, MDL_F70_Main.m_ChgList_HinBnr.Count)
                 Case Else
                     MDL_F70_Main.m_frmSyori.ShowProgress(0, 0, MDL_F70_Main.m_ChgList.Count)

@@ -38,6 +38,7 @@ Namespace F70
             TestEnv.Exec("DELETE FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND DATA_NO = 970001", kai)
             TestEnv.Exec("DELETE FROM C15_UNYO WHERE KAISYA_CD = @p0 AND PG_ID = 'F70'", kai)
             TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TF70'", kai)
+            TestEnv.Exec("DELETE FROM M51_HIN_BNR WHERE KAISYA_CD = @p0 AND HIN_BNR_KBN = '1' AND HIN_BNR_CD IN ('T7A', 'T7B')", kai)
         End Sub
 
         Private Shared Function Count(ByVal PI_Sql As String) As Integer
@@ -100,6 +101,34 @@ Namespace F70
             Assert.Contains("旧コードと新コードが同じです", ChangeCustomer("T70A", "T70A"))
             Assert.Contains("指定された新コードは既に使用されています。別のコードを指定してください", ChangeCustomer("T70A", "T70C"))
             Assert.Equal(1, Count("SELECT COUNT(*) FROM M32_TOKSK WHERE KAISYA_CD = @p0 AND TOKSK_CD = 'T70A'"))
+        End Sub
+
+        <Fact>
+        Public Sub F5_FromAFile_ChangesACategory1Code()
+            TestEnv.Exec("INSERT INTO M51_HIN_BNR (KAISYA_CD, HIN_BNR_KBN, HIN_BNR_CD1, HIN_BNR_CD2, HIN_BNR_CD, HIN_BNR_NM) VALUES (@p0, '1', '', '', 'T7A', N'変更分類')", TestEnv.KaiCd)
+            Dim inFile As String = Path.Combine(Path.GetTempPath(), "F70_" & Guid.NewGuid().ToString("N") & ".txt")
+            File.WriteAllText(inFile, "T7A" & vbTab & "T7B" & vbCrLf)
+            Dim msgs As String = ""
+            Ui.Run(Sub()
+                       Using drv As New ModalDriver, frm As New FRM_F70_001
+                           frm.Show()
+                           Ui.Pump(Function() frm.Visible, 10000, "the screen")
+                           Ui.Find(Of Ctl_GcColorCombo)(frm, "cboTaisyo").SelectedIndex = 12
+                           Ui.Find(Of RadioButton)(frm, "radConvImport").Checked = True
+                           Ui.Find(Of CheckBox)(frm, "chkSkipFirst").Checked = False
+                           drv.Answer(DialogResult.Yes, DialogResult.OK)
+                           Using dlg As New LG83.FileDialogDriver(inFile)
+                               Ui.PressKey(frm, Keys.F5)
+                               Ui.Pump(Function() frm.Enabled, 60000, "the change")
+                           End Using
+                           drv.Check()
+                           msgs = drv.AllMessages()
+                           frm.Close()
+                       End Using
+                   End Sub)
+            Assert.Contains("変更しました", msgs)
+            Assert.Equal(0, Count("SELECT COUNT(*) FROM M51_HIN_BNR WHERE KAISYA_CD = @p0 AND HIN_BNR_KBN = '1' AND HIN_BNR_CD = 'T7A'"))
+            Assert.Equal(1, Count("SELECT COUNT(*) FROM M51_HIN_BNR WHERE KAISYA_CD = @p0 AND HIN_BNR_KBN = '1' AND HIN_BNR_CD = 'T7B'"))
         End Sub
 
     End Class
