@@ -1049,7 +1049,7 @@ Module MDL_F70_001
                 '
                 intRet = FK02.FK02_Search_Chokuso("", m_ChgList(ii).OldCd, False, FK02.FK02Siyokbn.SiyoAll, "")
                 If intRet = 0 Then
-                    Nm = gusrFK02_Chokuso.CHOKUSO_NM1.Trim + " " + gusrFK02_Chokuso.CHOKUSO_NM1.Trim
+                    Nm = gusrFK02_Chokuso.CHOKUSO_NM1.Trim + " " + gusrFK02_Chokuso.CHOKUSO_NM2.Trim
                 Else
                     If intRet = 15 Then
                         PO_ErrMsg = "旧コード [ " & m_ChgList(ii).OldCd & "] は登録されていません"

@@ -36,6 +36,7 @@ Namespace F70
             Dim kai As String = TestEnv.KaiCd
             TestEnv.Exec("DELETE FROM M32_TOKSK WHERE KAISYA_CD = @p0 AND TOKSK_CD IN ('T70A', 'T70B', 'T70C')", kai)
             TestEnv.Exec("DELETE FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND DATA_NO = 970001", kai)
+            TestEnv.Exec("DELETE FROM M34_CHOKUSOSAKI WHERE KAISYA_CD = @p0 AND CHOKUSO_CD IN ('T70D', 'T70E')", kai)
             TestEnv.Exec("DELETE FROM C15_UNYO WHERE KAISYA_CD = @p0 AND PG_ID = 'F70'", kai)
             TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TF70'", kai)
             TestEnv.Exec("DELETE FROM M51_HIN_BNR WHERE KAISYA_CD = @p0 AND HIN_BNR_KBN = '1' AND HIN_BNR_CD IN ('T7A', 'T7B')", kai)
@@ -93,6 +94,31 @@ Namespace F70
             Dim tanNm As String = CStr(TestEnv.Query("SELECT TAN_NM FROM M29_TANTO WHERE KAISYA_CD = @p0 AND TAN_CD = @p1", TestEnv.KaiCd, TestEnv.InpMan).Rows(0)(0)).Trim
             Assert.True(hist.Exists(Function(h) h Like "####/##/## ##:##:## " & tanNm & " | *T70A*T70B* | 変更得意先*"), String.Join(" / ", hist))
             Assert.Equal(0, otherRows)
+        End Sub
+
+        <Fact>
+        Public Sub F5_DirectShipCode_HistoryKeepsBothNameParts()
+            TestEnv.Exec("INSERT INTO M34_CHOKUSOSAKI (KAISYA_CD, SIRSK_CD, CHOKUSO_CD, CHOKUSO_NM1, CHOKUSO_NM2, CHOKUSO_RM) VALUES (@p0, '', 'T70D', N'直送名一', N'直送名二', N'直送')", TestEnv.KaiCd)
+            Dim msgs As String = ""
+            Ui.Run(Sub()
+                       Using drv As New ModalDriver, frm As New FRM_F70_001
+                           frm.Show()
+                           Ui.Pump(Function() frm.Visible, 10000, "the screen")
+                           Ui.Find(Of Ctl_GcColorCombo)(frm, "cboTaisyo").SelectedIndex = 5
+                           Ui.Find(Of Control)(frm, "txtOldCd").Text = "T70D"
+                           Ui.Find(Of Control)(frm, "txtNewCd").Text = "T70E"
+                           drv.Answer(DialogResult.Yes, DialogResult.OK)
+                           Ui.PressKey(frm, Keys.F5)
+                           Ui.Pump(Function() frm.Enabled, 60000, "the change")
+                           drv.Check()
+                           msgs = drv.AllMessages()
+                           frm.Close()
+                       End Using
+                   End Sub)
+            Assert.Contains("変更しました", msgs)
+            Dim hist As DataTable = TestEnv.Query("SELECT BIKOU_2 FROM C15_UNYO WHERE KAISYA_CD = @p0 AND PG_ID = 'F70' AND UNYO_VAL LIKE N'直送先コード%'", TestEnv.KaiCd)
+            Assert.Equal(1, hist.Rows.Count)
+            Assert.Equal("直送名一 直送名二", CStr(hist.Rows(0)(0)).Trim)
         End Sub
 
         <Fact>
