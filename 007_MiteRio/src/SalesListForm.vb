@@ -881,6 +881,9 @@ Public Class SalesListForm
             ' Reads the hidden column 0 (データNo), not the visible 伝票No, and passes it as the
             ' last launch argument. The total row leaves this cell empty, so double-clicking
             ' the total does nothing.
+            If e.ColumnHeader Then
+                Exit Try
+            End If
             strDenNo = Trim(spdMain.ActiveSheet.Cells(e.Row, enmCol.DataNo).Text)
             If strDenNo = "" Then
                 Exit Try
@@ -1311,6 +1314,8 @@ Public Class SalesListForm
 
                 .Page.Start(m_Design_ShtNm, CType(1, String))           '１頁目開始
                 .Page.Repeat(1, m_Design_PageRow)
+                .Cell("**会社コード", 0, 0).Value = AppContext.gstrKaiCd
+                .Cell("**会社略名", 0, 0).Value = AppContext.gstrKaiRyk
                 .Cell("**条件", 0, 0).Value = m_prtJoken
                 .Cell("**作成日", 0, 0).Value = DateAndTime.Now.ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "作成"
                 If PI_ForExcel Then

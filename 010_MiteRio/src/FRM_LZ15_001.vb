@@ -580,6 +580,7 @@ Public Class FRM_LZ15_001
             '修理入力がダブルクリックされた
 
             'なみなみの行ではないならメソッドをスルー
+            If e.ColumnHeader Then Exit Sub
 
             Select Case spdMain.ActiveSheet.Cells(e.Row, enmCol.DataType).Text
 

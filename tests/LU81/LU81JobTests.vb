@@ -65,6 +65,30 @@ Namespace LU81
         End Sub
 
         <Fact>
+        Public Sub DrillDown_OnTheColumnHeader_StartsNothing()
+            Dim exeDir As String = ListPrograms.SlipProgram("FkHb_D11.exe")
+            Ui.Run(Sub()
+                       LU81Screen.Init()
+                       Dim binDir As String = FK01.gstrExeDirNm
+                       FK01.gstrExeDirNm = exeDir
+                       Try
+                           Using s As New LU81Screen(False)
+                               s.Conditions("20261101", "20261130")
+                               s.Search()
+                               TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TLU81' AND PG_ID = 'D11'", TestEnv.KaiCd)
+                               Ui.CallPrivate(s.Form, "spdMain_CellDoubleClick", s.Form, New FarPoint.Win.Spread.CellClickEventArgs(Nothing, 0, 2, 0, 0, MouseButtons.Left, True, False))
+                               Ui.PumpFor(200)
+                               Assert.Equal(0, TestEnv.Query("SELECT PG_ID FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TLU81' AND PG_ID = 'D11'", TestEnv.KaiCd).Rows.Count)
+                               Assert.False(File.Exists(Path.Combine(exeDir, "args.txt")))
+                           End Using
+                       Finally
+                           FK01.gstrExeDirNm = binDir
+                           TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = 'TLU81' AND PG_ID = 'D11'", TestEnv.KaiCd)
+                       End Try
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub Print_FillsTheTemplateAndPreviewsIt()
             Ui.Run(Sub()
                        Using s As New LU81Screen

@@ -162,6 +162,10 @@ Namespace LZ15
                                Ui.CallPrivate(s.Form, "spdMain_CellDoubleClick", spd, New FarPoint.Win.Spread.CellClickEventArgs(Nothing, s.Sheet.RowCount - 1, 2, 0, 0, MouseButtons.Left, False, False))
                                Ui.PumpFor(100)
                                Assert.Equal(1, s.Driver.Messages.Count)
+                               ' Nor does the column header.
+                               Ui.CallPrivate(s.Form, "spdMain_CellDoubleClick", spd, New FarPoint.Win.Spread.CellClickEventArgs(Nothing, 0, 2, 0, 0, MouseButtons.Left, True, False))
+                               Ui.PumpFor(100)
+                               Assert.Equal(1, s.Driver.Messages.Count)
                                Assert.True(s.Form.Enabled)
                            Finally
                                TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = @p1", TestEnv.KaiCd, FK01.gstrTanmatu)
