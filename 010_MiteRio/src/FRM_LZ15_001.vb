@@ -2195,7 +2195,7 @@ lblExit:
 
             'SQL文の実行
             ds = New DataSet()
-            If FK01.gcnnMain.ExecuteAdapter(sbSQL.ToString, ds, "") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(sbSQL.ToString, ds, "") < 0 OrElse ds.Tables.Count = 0 OrElse ds.Tables(0).Rows.Count = 0 Then
                 Me.lblSyutokuYmd.Text = ""
                 Me.lblSyutokuKin.Text = ""
                 Me.lblTaiyoNensu.Text = ""
