@@ -678,10 +678,10 @@ Module MDL_LZ15_001
             ' warehouse. If no warehouse exists, SOUKO_CD comes back as ''.
             strSQL.AppendLine("LEFT JOIN M50_SOUKO AS M50 ON ")
             strSQL.AppendLine("M50.KAISYA_CD = '" & gstrKaiCd & "'  ")
-            ' R31 is matched on product and company, not on warehouse. Each warehouse row of a
-            ' product carries the same ST_KAZN_SUR. A product with no matching R31 row gets 0.
+            ' R31 is matched on product, warehouse and company, so each warehouse row of a
+            ' product carries its own ST_KAZN_SUR. A product with no matching R31 row gets 0.
             strSQL.AppendLine("LEFT JOIN R31_SOUKO_HIN AS R31 ON ")
-            strSQL.AppendLine("M52.HIN_CD = R31.HIN_CD AND  ")
+            strSQL.AppendLine("M52.HIN_CD = R31.HIN_CD AND M50.SOUKO_CD = R31.SOUKO_CD AND  ")
             ' Only R31 rows with a blank DEN_BNR_CD and DATA_NO = 0 are read as the opening
             ' quantity.
             strSQL.AppendLine("R31.DEN_BNR_CD ='" & "" & "' AND R31.DATA_NO = 0 AND  ")
