@@ -576,7 +576,7 @@ Module MDL_LZ13_001
                 Case TyohyoSyu.HinSouko
                     objSqlText.AppendLine(" A.HIN_CD = '" & FncSqlStr(PI_GroupCd) & "' AND ")
                 Case TyohyoSyu.Bnr1Hin
-                    objSqlText.AppendLine(" A.HIN_BNR_CD1 = '" & FncSqlStr(PI_GroupCd) & "' AND ")
+                    objSqlText.AppendLine(" A.HIN_BNR_CD1 = '" & FncSqlStr(PI_GroupCd.Trim) & "' AND ")
             End Select
         End If
         objSqlText.AppendLine(" A.TANID = '" & gstrTanmatu & "' ")
@@ -1019,7 +1019,7 @@ Module MDL_LZ13_001
             objSqlText.AppendLine(" R31.HIN_CD,")
             ' Missing master values become a single space rather than NULL.
             objSqlText.AppendLine(" IsNull(HN.HIN_KM, ' '),")
-            objSqlText.AppendLine(" HN.HIN_BNR_CD1,")
+            objSqlText.AppendLine(" IsNull(HN.HIN_BNR_CD1, ' '),")
             objSqlText.AppendLine(" IsNull(HNB1.HIN_BNR_NM, ' '),")
             objSqlText.AppendLine(" IsNull(HN.HIN_BNR_CD2, ' '),")
             ' Category 2 and 3 names are looked up under their parent codes, so the same child
@@ -1314,7 +1314,8 @@ Module MDL_LZ13_001
 
     ''' <summary>
     ''' Among the product's slips dated LSR_SIR_YMD, takes the latest CHG_YMD. It then takes the
-    ''' highest DATA_NO among the product's slips carrying that CHG_YMD. Example: if slips 105 and
+    ''' highest DATA_NO among the product's price-updating slips dated LSR_SIR_YMD carrying that
+    ''' CHG_YMD. Example: if slips 105 and
     ''' 112 both carry the latest CHG_YMD, LSR_DATA_NO becomes 112.
     ''' </summary>
     Private Function FncMakeWk1_LsrDataNo(ByRef PO_ErrMsg As String) As Integer
@@ -1344,6 +1345,7 @@ Module MDL_LZ13_001
             objSqlText.AppendLine(" INNER JOIN (")
             objSqlText.AppendLine("SELECT")
             objSqlText.AppendLine(" WK.HIN_CD,")
+            objSqlText.AppendLine(" MAX(WK.LSR_SIR_YMD) AS LSR_SIR_YMD,")
             objSqlText.AppendLine(" MAX(SH.CHG_YMD) AS MAX_CHG_YMD ")
             objSqlText.AppendLine("FROM")
             objSqlText.AppendLine(" D31_SIR_HD AS SH ")
@@ -1365,7 +1367,11 @@ Module MDL_LZ13_001
             objSqlText.AppendLine("GROUP BY WK.HIN_CD ")
             objSqlText.AppendLine("  ) AS S2 ON ")
             objSqlText.AppendLine(" S2.HIN_CD = SB.HIN_CD AND ")
-            objSqlText.AppendLine(" S2.MAX_CHG_YMD = SH.CHG_YMD ")
+            objSqlText.AppendLine(" S2.MAX_CHG_YMD = SH.CHG_YMD AND ")
+            objSqlText.AppendLine(" S2.LSR_SIR_YMD = SH.DEN_YMD ")
+            objSqlText.AppendLine(" INNER JOIN C06_DENKU AS DN ON ")
+            objSqlText.AppendLine(" DN.TANKA_UPD_FL = 1 AND")
+            objSqlText.AppendLine(" DN.DENKU_CD = SB.DENKU_CD AND DN.KAISYA_CD = '" & gstrKaiCd & "' ")
             objSqlText.AppendLine("WHERE ")
             objSqlText.AppendLine(" SH.KAISYA_CD = '" & gstrKaiCd & "' ")
             objSqlText.AppendLine("GROUP BY S2.HIN_CD ")

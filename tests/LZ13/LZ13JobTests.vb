@@ -107,6 +107,35 @@ Namespace LZ13
         End Sub
 
         <Fact>
+        Public Sub Search_ByCategory1_ListsAProductWithoutACategory()
+            Ui.Run(Sub()
+                       Using s As New LZ13Screen
+                           ' A product of this test with no category 1 code and a stock of 5.
+                           TestEnv.Exec("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, JIGYOU_CD, SOUKO_CD, HIN_SYU_CD, ZAIKO_YOUHI, TANA_HOU, GENKA_HOU, SIYO_KBN, INPMAN) VALUES (@p0, 'T13B', N'分類なし', N'分類なし', '01', '0001', '002', 1, 1, 1, 1, '9999')", TestEnv.KaiCd)
+                           TestEnv.Exec("INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, DEN_BNR_CD, DATA_NO, HIN_SYU_CD, SUR, INPMAN) VALUES (@p0, '0001', 'T13B', '20250301', '20250301', '', 0, '', 5, '9999')", TestEnv.KaiCd)
+                           Try
+                               s.Ctl(Of ComboBox)("cboTyohyo").SelectedIndex = 3
+                               s.Search("R0001", "T13B")
+                               Assert.Equal("", s.Driver.AllMessages())
+                               Dim texts As New List(Of String)
+                               For Each sh As FarPoint.Win.Spread.SheetView In Spread(s).Sheets
+                                   For r As Integer = 0 To sh.RowCount - 1
+                                       For c As Integer = 0 To 3
+                                           texts.Add(sh.Cells(r, c).Text.Trim())
+                                       Next
+                                   Next
+                               Next
+                               Assert.Contains("T13B", texts)
+                               Assert.Contains("R0001", texts)
+                           Finally
+                               TestEnv.Exec("DELETE FROM R31_SOUKO_HIN WHERE KAISYA_CD = @p0 AND HIN_CD = 'T13B'", TestEnv.KaiCd)
+                               TestEnv.Exec("DELETE FROM M52_HIN WHERE KAISYA_CD = @p0 AND HIN_CD = 'T13B'", TestEnv.KaiCd)
+                           End Try
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub Cancel_OnTheProgress_StopsWithTheCodesMessage()
             Ui.Run(Sub()
                        Using s As New LZ13Screen
