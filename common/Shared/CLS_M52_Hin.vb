@@ -1586,6 +1586,8 @@ Public Class CLS_M52_Hin
                     ' A row starts a new product whenever its HIN_CD differs from the previous
                     ' one. This works only while rows for one code arrive consecutively.
                     SetToStruct(cReadData.Tables(0).Rows(ii), wkHin)
+                    wkHin.TrkSoukoCd.Add(cReadData.Tables(0).Rows(ii).Item("SOHN_SOUKO_CD"))
+                    wkHin.TrkSoukoRm.Add(cReadData.Tables(0).Rows(ii).Item("SOHN_SOUKO_RM"))
                     PO_DataList.Add(wkHin)
 
                 Else
@@ -2923,7 +2925,7 @@ Public Class CLS_M52_Hin
     '******************************************************************************
     Public Function FncCheck_HenkZan(ByRef PI_HinCd As String, _
                                      ByRef PO_ErrMsg As String) As Integer
-        ' Returns 15 when a rental product has sales lines with a positive quantity, 0 when it has
+        ' Returns 15 when a rental product has a positive quantity still on loan, 0 when it has
         ' none. It runs on gcnnMain, not on this instance's connection.
         Dim strSQL As New Text.StringBuilder
         Dim cErr As Com01Def.Com01Err
@@ -2964,7 +2966,8 @@ Public Class CLS_M52_Hin
             strSQL.AppendLine(" HNS.HIN_SYU_BNR = " & 101 & " AND ") '101:レンタル商品
             strSQL.AppendLine(" B.SUR > 0 AND ")
             strSQL.AppendLine(" B.KAISYA_CD = '" & gstrKaiCd & "' ")
-            strSQL.AppendLine("GROUP BY B.HIN_CD")
+            strSQL.AppendLine("GROUP BY B.HIN_CD ")
+            strSQL.AppendLine("HAVING SUM(B.SUR - IsNull(HENSUM.SUR, 0)) > 0")
 
             cReadData = New DataSet
             cErr = gcnnMain.ExecuteAdapter(strSQL.ToString, cReadData)
