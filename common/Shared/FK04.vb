@@ -1180,7 +1180,9 @@ P_EXIT:
                         L_Cbo.AddList(L_DsKeisyo.Tables(0).Rows(L_Cnt2)("NYUKIN_GRP_KBN").ToString.Trim, L_DsKeisyo.Tables(0).Rows(L_Cnt2)("NYUKIN_GRP_KBN").ToString.Trim)
                     End If
                 Next L_Cnt2
-                CType(PO_CboBox(L_Cnt), Ctl_GcColorCombo).SelectedIndex = 0
+                If L_Cbo.Items.Count > 0 Then
+                    CType(PO_CboBox(L_Cnt), Ctl_GcColorCombo).SelectedIndex = 0
+                End If
             Next L_Cnt
 
             L_Ret = 0
