@@ -315,7 +315,7 @@ Partial Public Class FRM_FK02_001
     ''' <remarks></remarks>
     Private Sub SetColSirsk()
         Dim sheet As SheetView = spdMain.ActiveSheet
-        ' Same steps as SetColToksk apart from the labels and the default widths set below.
+        ' Same steps as SetColToksk; only the first label differs.
         sheet.ColumnCount = 4
         ' 2016/05/31 表示項目追加
         sheet.Columns(0, 3).Visible = True
@@ -336,8 +336,8 @@ Partial Public Class FRM_FK02_001
         ' 2013/02/23 変更 ↓
 
         If Not m_exixtIni_ColWidth Then
+            sheet.Columns(0).Width = 110
             sheet.Columns(1).Width = 110
-            sheet.Columns(2).Width = 110
             sheet.Columns(2).Width = 290
             sheet.Columns(3).Width = 290
 
