@@ -21,16 +21,16 @@ Partial Public Class FRM_FK02_001
 
         Try
 
-            If m_iniFK02Mode = FK02.FK02Mode.Hin_Multi Then
-                Dim dr As DataRow = m_ds.Tables(0).Rows(spdMain.ActiveSheet.ActiveRowIndex)
-                AddRow_spdSub(dr)
-                Exit Try
-            End If
-
             If m_ds.Tables.Count = 0 Then
                 Exit Try
             End If
             If m_ds.Tables(0).Rows.Count = 0 Then
+                Exit Try
+            End If
+
+            If m_iniFK02Mode = FK02.FK02Mode.Hin_Multi Then
+                Dim dr As DataRow = m_ds.Tables(0).Rows(spdMain.ActiveSheet.ActiveRowIndex)
+                AddRow_spdSub(dr)
                 Exit Try
             End If
 
