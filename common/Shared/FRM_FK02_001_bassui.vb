@@ -270,7 +270,7 @@ Partial Public Class FRM_FK02_001
                     'パラメータの判定：Where句（仕入先名で検索した場合）
                     For Each Para_Bassui In PI_Bassui
                         If Not Para_Bassui = "" Then
-                            Q_Where = Q_Where & " AND ((LOWER(SK.SIRSK_NM1) LIKE LOWER(N'" & m_TopWiidCard & Com06_ForSql(Para_Bassui, False) & "%') COLLATE Japanese_CI_AS_KS ) OR (LOWER(SK.SIRSK_NM2) LIKE LOWER('" & m_TopWiidCard & Com06_ForSql(Para_Bassui, False) & "%') COLLATE Japanese_CI_AS_KS ))"
+                            Q_Where = Q_Where & " AND ((LOWER(SK.SIRSK_NM1) LIKE LOWER(N'" & m_TopWiidCard & Com06_ForSql(Para_Bassui, False) & "%') COLLATE Japanese_CI_AS_KS ) OR (LOWER(SK.SIRSK_NM2) LIKE LOWER(N'" & m_TopWiidCard & Com06_ForSql(Para_Bassui, False) & "%') COLLATE Japanese_CI_AS_KS ))"
                         End If
                     Next
 
