@@ -500,14 +500,17 @@ Partial Public Class FRM_LU43_001
             pFrmPrev = New FRM_COM01_Preview("売上実績表", gstrMyTmpDirNm & "\売上実績表", strPrinterNm, True)
             pFrmPrev.SetDocument(XlsxReport1.GetDocument("売上実績表"))
 
-            If chkPreview.Checked Then
-                pFrmPrev.ShowDialog(Me)
+            Try
+                If chkPreview.Checked Then
+                    pFrmPrev.ShowDialog(Me)
 
-            Else
-                pFrmPrev.PrintDirect()
+                Else
+                    pFrmPrev.PrintDirect()
 
-            End If
-            pFrmPrev.Dispose()
+                End If
+            Finally
+                pFrmPrev.Dispose()
+            End Try
             pFrmPrev = Nothing
 
         Catch oExcept As System.Exception
