@@ -338,7 +338,7 @@ Partial Class FRM_LU43_001
         Me.radTan_Hin.Location = New System.Drawing.Point(620, 31)
         Me.radTan_Hin.Name = "radTan_Hin"
         Me.radTan_Hin.Size = New System.Drawing.Size(123, 17)
-        Me.radTan_Hin.TabIndex = C_DSN_START
+        Me.radTan_Hin.TabIndex = 11
         Me.radTan_Hin.TabStop = True
         Me.radTan_Hin.Text = "担当者別商品別"
         Me.radTan_Hin.UseVisualStyleBackColor = True
@@ -400,7 +400,7 @@ Partial Class FRM_LU43_001
         Me.txtTitleCdTo2.orgSiyoFlg = MiteRio.FK02.FK02Siyokbn.SiyoAll
         Me.txtTitleCdTo2.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Toksk
         Me.txtTitleCdTo2.Size = New System.Drawing.Size(126, 19)
-        Me.txtTitleCdTo2.TabIndex = C_DSN_START
+        Me.txtTitleCdTo2.TabIndex = 11
         Me.txtTitleCdTo2.Text = "12345678901234"
         '
         'lblTitleRmTo2
