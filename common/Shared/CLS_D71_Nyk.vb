@@ -337,7 +337,7 @@ Public Class CLS_D71_Nyk
             If .Inpman <> "" Then sb.AppendLine(" NH.INPMAN = '" & Replace(.Inpman, "'", "''") & "' AND ")
             If .TotalKin <> "" Then
                 If IsNumeric(.TotalKin) = True Then
-                    sb.AppendLine(" NH.TOTAL_KIN = " & .TotalKin & " AND ")
+                    sb.AppendLine(" NH.TOTAL_KIN = " & CDec(.TotalKin) & " AND ")
                 Else
                     sb.AppendLine(" NH.TOTAL_KIN = '" & Replace(.TotalKin, "'", "''") & "' AND ")
                 End If
@@ -1243,7 +1243,7 @@ Public Class CLS_D71_Nyk
                         Else
                             Lock_M32_TOKSK = -200
                             PO_ErrMsg = CStr(wkDr("TOKSK_RM")).Trim & " [" & PI_TokskCd & "]　は " & _
-                                        Com06_DayFmt(strWk2) & " で請求確定済みです。" & vbCrLf & _
+                                        Com06_DayFmt(strWk1) & " で請求確定済みです。" & vbCrLf & _
                                         "請求締切日が " & Com06_DayFmt(strWk2) & " の伝票は登録できません"
                             Exit Try
                         End If
