@@ -89,8 +89,9 @@ Partial Public Class OrderCostReportForm
 
             'スプレッドの初期化
             If SetSpdDefine() <> 0 Then
-                ' Exit Sub still runs Finally, so a message left in wMsg by a failing call is
-                ' shown and the result becomes Abort. The input fields below are then left unset.
+                ' SetSpdDefine has already shown its own message, so only the result is set to
+                ' Abort here. The input fields below are then left unset.
+                Me.DialogResult = Windows.Forms.DialogResult.Abort
                 Exit Sub
             End If
 
