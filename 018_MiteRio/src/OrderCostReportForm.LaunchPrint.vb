@@ -221,8 +221,8 @@ Partial Public Class OrderCostReportForm
 
                 'PGテーブルの読み取り
                 iRtn = ReadPgHandle(sPgid, ErrMsg)
-                ' ReadPgHandle has already shown its own message on error, so Case Else only has
-                ' to leave.
+                ' ReadPgHandle has already shown its own message on error, so Case Else clears
+                ' the message and leaves.
                 Select Case iRtn
                     Case 0
                         '起動を確認した
@@ -238,6 +238,7 @@ Partial Public Class OrderCostReportForm
                             Continue Do
                         End If
                     Case Else
+                        ErrMsg = ""
                         Exit Sub
 
                 End Select
@@ -393,7 +394,7 @@ Partial Public Class OrderCostReportForm
     ''' <remarks></remarks>
     Protected Overrides Sub SubF10Syori()
 
-        Dim objPreview As FRM_COM01_Preview
+        Dim objPreview As FRM_COM01_Preview = Nothing
         Dim defaultPrinterNm As String = ""
 
         Dim isWanPrinter As Boolean
@@ -483,6 +484,11 @@ Partial Public Class OrderCostReportForm
                        sf.GetMethod.Name
 
         Finally
+            If objPreview IsNot Nothing Then
+                objPreview.Dispose()
+                objPreview = Nothing
+            End If
+
             ' The default printer is restored on every exit path, including the early exit when no
             ' printer is found.
             Call FK01.FK01_SetDefaultPrinter(FK01.gstrDefaultPrinterNm)
