@@ -81,6 +81,14 @@ Public Class FRM_M61_003
     End Sub
 
 
+    Private Sub txtNewHinCd_TextChanged(sender As Object, e As EventArgs) Handles txtNewHinCd.TextChanged
+
+        ' A changed code must be checked with Enter again before OK.
+        btnOk.Enabled = False
+
+    End Sub
+
+
     ''' <summary>
     ''' KeyPreview is True, so Escape and F5 reach here whichever control has focus.
     ''' </summary>
@@ -94,7 +102,9 @@ Public Class FRM_M61_003
 
             Case Keys.F5
                 e.Handled = True
-                btnOk_Click(Nothing, Nothing)
+                If btnOk.Enabled Then
+                    btnOk_Click(Nothing, Nothing)
+                End If
 
         End Select
 

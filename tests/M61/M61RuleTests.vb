@@ -143,6 +143,34 @@ Namespace M61
                          "|True"}, steps.ToArray())
             Assert.Equal("", M61Data.Saved(M61Data.HinNone))
         End Sub
+
+        <Fact>
+        Public Sub Copy_F5WaitsForTheCheckOfTheCodeAsTyped()
+            ' A free code checked with Enter, then changed to one with period prices: OK goes off
+            ' again, and F5 does not copy while it is off.
+            Dim okAfterEdit As Boolean = True
+            Ui.Run(Sub()
+                       M61Data.Seed()
+                       Using s As New M61Screen
+                           s.Confirm(M61Data.HinTnk)
+                           s.Driver.When(Of FRM_M61_003)(
+                               Sub(d)
+                                   Dim box As Ctl_GcCdBox = Ui.Find(Of Ctl_GcCdBox)(d, "txtNewHinCd")
+                                   box.Text = M61Data.HinNone
+                                   Ui.PressKey(box, Keys.Enter)
+                                   box.Text = M61Data.HinRit
+                                   okAfterEdit = Ui.Find(Of Button)(d, "btnOk").Enabled
+                               End Sub,
+                               Sub(d) Ui.PressKey(d, Keys.F5),
+                               Sub(d) Ui.Find(Of Button)(d, "btnCancel").PerformClick())
+                           s.Key(Keys.F11)
+                           s.Driver.Check()
+                           Assert.Equal(M61Data.HinTnk, s.HinCd.Text)
+                       End Using
+                   End Sub)
+            Assert.False(okAfterEdit)
+            Assert.Equal(C_RIT_SAVED, M61Data.Saved(M61Data.HinRit))
+        End Sub
     #End Region
 
     #Region "更新のトランザクション"
