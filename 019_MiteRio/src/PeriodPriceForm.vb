@@ -1011,7 +1011,13 @@ Public Class PeriodPriceForm
                         e.Handled = True
                         HideEditor()
                         NewRow = Me.m_curRow
-                        NewCol = Me.m_sht.ColumnCount - 1
+                        NewCol = Me.m_curCol
+                        For i As Integer = Me.m_sht.ColumnCount - 1 To Me.m_curCol + 1 Step -1
+                            If m_sht.Columns(i).Visible Then
+                                NewCol = i
+                                Exit For
+                            End If
+                        Next
                         ShowEditor(NewRow, NewCol)
                     End If
 
@@ -1217,11 +1223,12 @@ Public Class PeriodPriceForm
                 Exit Try
             End If
 
-            ' The rows on screen are kept. Only the product code and names change, so the next F5
-            ' saves these rows under the new code.
+            ' The rows on screen are kept. Only the product code, names and tax information
+            ' change, so the next F5 saves these rows under the new code.
             Me.txtHinCd.Text = frmWk_BasicNyuryoku.txtNewHinCd.Text
             Me.lblHinNm.Text = frmWk_BasicNyuryoku.txtNewHinCd.m_Nm1
             Me.lblHinNm2.Text = frmWk_BasicNyuryoku.txtNewHinCd.m_Nm2
+            txtHinCd_Validated(Nothing, Nothing)
 
             ' The form is disposed and set to Nothing here so the cleanup in Finally does not
             ' dispose it again.
@@ -1263,11 +1270,13 @@ Public Class PeriodPriceForm
         Catch ex As Exception
             strWk_ErrMSg = ex.Message & vbCrLf & vbCrLf & New StackTrace().GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & New StackTrace().GetFrame(0).GetMethod.Name
         Finally
-            ' This Finally re-enables the form and stops the progress display on every call.
-            ' SubModeKakutei therefore starts the display worker with the form enabled.
-            Me.Enabled = True
-            Me.Cursor = Cursors.Default
-            Ani_ProgressRev1.EndDsp()
+            ' This Finally re-enables the form and stops the progress display only when the check
+            ' fails. On success the form stays disabled while the display worker runs.
+            If i_Ret <> 0 Then
+                Me.Enabled = True
+                Me.Cursor = Cursors.Default
+                Ani_ProgressRev1.EndDsp()
+            End If
             If (strWk_ErrMSg <> "") Then
                 MessageBox.Show(strWk_ErrMSg, "商品別期間単価登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
@@ -1309,7 +1318,8 @@ Public Class PeriodPriceForm
                 '期間重複チェック
                 For ii As Integer = 0 To i - 1
                     ' Periods are compared by the displayed text of the month and day cells
-                    ' against every earlier row.
+                    ' against every earlier row not marked for deletion.
+                    If CBool(m_sht.Cells(ii, enmCol.DelBtn).Value) Then Continue For
                     If m_sht.Cells(ii, enmCol.ToMon).Text = m_sht.Cells(i, enmCol.ToMon).Text And m_sht.Cells(ii, enmCol.ToDay).Text = m_sht.Cells(i, enmCol.ToDay).Text Then
                         strWk_ErrMSg = "期間が重複しています"
                         intErrRow = i
@@ -1320,6 +1330,7 @@ Public Class PeriodPriceForm
 
                 '期間名重複チェック
                 For ii As Integer = 0 To i - 1
+                    If CBool(m_sht.Cells(ii, enmCol.DelBtn).Value) Then Continue For
                     If m_sht.Cells(ii, enmCol.KikanNm).Text = m_sht.Cells(i, enmCol.KikanNm).Text Then
                         strWk_ErrMSg = "期間名が重複しています"
                         intErrRow = i
@@ -1344,10 +1355,10 @@ Public Class PeriodPriceForm
                     Dim From_Mon As Integer = CInt(m_sht.Cells(ii, enmCol.ToMon).Value)
                     Dim From_Day As Integer = CInt(m_sht.Cells(ii, enmCol.ToDay).Value)
 
-                    ' A row is rejected only when both its months and its days exceed those of a
-                    ' later, non-deleted row. For example, 3 months 10 days above 1 month 5 days
-                    ' is an error.
-                    If To_Mon > From_Mon And To_Day > From_Day Then
+                    ' A row is rejected when its period is longer than that of a later,
+                    ' non-deleted row: more months, or the same months and more days. For example,
+                    ' 3 months 0 days above 1 month 5 days is an error.
+                    If To_Mon > From_Mon Or (To_Mon = From_Mon And To_Day > From_Day) Then
                         strWk_ErrMSg = CStr(i + 1) & "行目の期間が" & CStr(ii + 1) & "行目の期間より長いです。" & vbCrLf & _
                                                                              "期間は小さいほうを上から順に並べてください"
                         intErrRow = i

@@ -234,18 +234,20 @@ Namespace M61
                            s.TypeInCell(3000D)
                            s.SelectCell(4, M61Screen.ColNm)
                            s.Click("btnUp")
+                           s.SelectCell(3, M61Screen.ColNm)
+                           s.Click("btnUp")
                            s.Key(Keys.F5)
                            s.Driver.Check()
                            ' Saved: the screen is back at the product.
                            Assert.False(s.InInput)
                            Assert.False(s.HinCd.ReadOnly)
                        End Using
-                       Assert.Equal("1:3日:0/3 2:1週間:0/7 3:1か月:1/0 4:2週間:0/14 5:上限:999/999", M61Data.Saved(M61Data.HinTnk))
+                       Assert.Equal("1:3日:0/3 2:1週間:0/7 3:2週間:0/14 4:1か月:1/0 5:上限:999/999", M61Data.Saved(M61Data.HinTnk))
                        Dim rows As DataTable = M61Data.SavedRows(M61Data.HinTnk)
                        Assert.Equal(1500D, CDec(rows.Rows(0)("TNK_NUKI")))
                        Assert.Equal(1650D, CDec(rows.Rows(0)("TNK_KOMI")))
-                       Assert.Equal(3000D, CDec(rows.Rows(3)("TNK_NUKI")))
-                       Assert.Equal(3300D, CDec(rows.Rows(3)("TNK_KOMI")))
+                       Assert.Equal(3000D, CDec(rows.Rows(2)("TNK_NUKI")))
+                       Assert.Equal(3300D, CDec(rows.Rows(2)("TNK_KOMI")))
                        For Each dr As DataRow In rows.Rows
                            Assert.Equal(1, CInt(dr("KIKAN_TNK_FL")))
                            Assert.Equal(0D, CDec(dr("KAKERIT")))
@@ -426,6 +428,25 @@ Namespace M61
                            Assert.Equal(700, s2.Form.Height)
                        End Using
                    End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub End_InAnEditor_GoesToTheLastShownColumn()
+            Dim col As Integer
+            Dim ed As Control = Nothing
+            Ui.Run(Sub()
+                       M61Data.Seed()
+                       Using s As New M61Screen
+                           s.Confirm(M61Data.HinRit)
+                           GoToCell(s, 0, M61Screen.ColNm)
+                           s.MoveInGrid(Keys.End)
+                           col = Ui.Member(Of Integer)(s.Form, "m_curCol")
+                           ed = s.Editor
+                       End Using
+                   End Sub)
+            ' Rates: 掛率 is the last column shown; the counter column is hidden.
+            Assert.Equal(M61Screen.ColRit, col)
+            Assert.NotNull(ed)
         End Sub
 
         ''' <summary>

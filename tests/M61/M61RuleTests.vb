@@ -76,7 +76,7 @@ Namespace M61
 
         <Fact>
         Public Sub Save_RefusesALongerPeriodAboveAShorterOne()
-            ' 1か月 (1/0) above 1週間 (0/7) is allowed: only months and days both longer are refused.
+            ' 上限 (999/999) above 1週間 (0/7): a row with more months, or the same months and more days, is refused.
             Dim msgs As String = SaveAfter(M61Data.HinRit,
                                            Sub(s)
                                                s.SelectCell(3, M61Screen.ColNm)
@@ -86,6 +86,18 @@ Namespace M61
                                            End Sub)
             Assert.StartsWith("2行目の期間が3行目の期間より長いです。", msgs)
             Assert.Contains("期間は小さいほうを上から順に並べてください", msgs)
+            Assert.Equal(C_RIT_SAVED, M61Data.Saved(M61Data.HinRit))
+        End Sub
+
+        <Fact>
+        Public Sub Save_RefusesMoreMonthsAboveMoreDays()
+            ' 1か月 (1/0) above 1週間 (0/7): more months with fewer days is still the longer period.
+            Dim msgs As String = SaveAfter(M61Data.HinRit,
+                                           Sub(s)
+                                               s.SelectCell(2, M61Screen.ColNm)
+                                               s.Click("btnUp")
+                                           End Sub)
+            Assert.StartsWith("2行目の期間が3行目の期間より長いです。", msgs)
             Assert.Equal(C_RIT_SAVED, M61Data.Saved(M61Data.HinRit))
         End Sub
 
@@ -104,6 +116,28 @@ Namespace M61
             Assert.Equal("", msgs)
             Assert.False(inInput)
             Assert.Equal("1:1日:0/1 3:1か月:1/0 4:上限:999/999", M61Data.Saved(M61Data.HinRit))
+        End Sub
+
+        <Fact>
+        Public Sub Save_TakesAgainThePeriodAndNameOfADeletedRow()
+            ' 1週間 is marked for deletion and entered anew in a new row: the deleted row is not
+            ' compared, so neither its period nor its name counts as a repeat.
+            Dim msgs As String = SaveAfter(M61Data.HinRit,
+                                           Sub(s)
+                                               s.SelectCell(1, M61Screen.ColNm)
+                                               s.Click("btnDelRow")
+                                               s.Click("btnAddRow")
+                                               M61JobTests.GoToCell(s, 4, M61Screen.ColDay)
+                                               s.TypeInCell(7D)
+                                               s.TypeInCell("1週間")
+                                               s.TypeInCell(300D)
+                                               s.SelectCell(4, M61Screen.ColNm)
+                                               s.Click("btnUp")
+                                               s.SelectCell(3, M61Screen.ColNm)
+                                               s.Click("btnUp")
+                                           End Sub)
+            Assert.Equal("", msgs)
+            Assert.Equal("1:1日:0/1 3:1週間:0/7 4:1か月:1/0 5:上限:999/999", M61Data.Saved(M61Data.HinRit))
         End Sub
     #End Region
 
