@@ -99,6 +99,7 @@ Public Class FRM_LG83_001
     ''' use the data of the last search, not the current filter fields.
     ''' </summary>
     Private m_ds As New DataSet
+    Private m_JigyouNm As String = ""
 
     Private m_xlsOutRowCount As Integer
     Public m_ExcelTemplateNm As String  '出力するエクセルテンプレート名（フォルダパス含まず）
@@ -590,6 +591,7 @@ Public Class FRM_LG83_001
             ' Needs an item to be selected in the office combo. With no selection, SelectedItem is
             ' Nothing and this line throws.
             MDL_LG83_Main.m_Joken.JigyouCd = CStr(cboJigyou.SelectedItem.Tag)
+            m_JigyouNm = cboJigyou.SelectedItem.Text
             MDL_LG83_Main.m_Joken.TokskCd = txtTokskCd.Text
             MDL_LG83_Main.m_Joken.HinCd = txtHinCd.Text
             MDL_LG83_Main.m_Joken.DenNo = txtDenNo.Text
@@ -896,9 +898,9 @@ Public Class FRM_LG83_001
         Dim strPrintNm As String = ""
 
         Try
-            ' Counts grid rows, not data rows. PrintData reads row 0 of the last result without
+            ' Counts the rows of the last result. PrintData reads row 0 of the last result without
             ' its own check, so this guard must stay before it.
-            If Me.spdBody.ActiveSheet.RowCount = 0 Then
+            If m_ds.Tables.Count = 0 OrElse m_ds.Tables(0).Rows.Count = 0 Then
                 strMsg = "出力するデータがありません"
                 Exit Try
             End If
@@ -931,13 +933,16 @@ Public Class FRM_LG83_001
             Dim frm整理区分 As New FRM_COM01_Preview(C_XLS_SHEET_NM, FK01.gstrMyTmpDirNm & "\" & "得意先貸出追跡表", strPrintNm, True)
             frm整理区分.SetDocument(Me.XlsxReport1.GetDocument(C_XLS_SHEET_NM))
 
-            If chkPreview.Checked = True Then
-                frm整理区分.ShowDialog(Me)
-            Else
-                'printするだけ
-                frm整理区分.PrintDirect()
-            End If
-            frm整理区分.Dispose()
+            Try
+                If chkPreview.Checked = True Then
+                    frm整理区分.ShowDialog(Me)
+                Else
+                    'printするだけ
+                    frm整理区分.PrintDirect()
+                End If
+            Finally
+                frm整理区分.Dispose()
+            End Try
             frm整理区分 = Nothing
 
         Catch ex As Exception
@@ -978,7 +983,7 @@ Public Class FRM_LG83_001
         Dim strMsg As String = ""
 
         Try
-            If Me.spdBody.ActiveSheet.RowCount = 0 Then
+            If m_ds.Tables.Count = 0 OrElse m_ds.Tables(0).Rows.Count = 0 Then
                 strMsg = "出力するデータがありません"
                 Exit Try
             End If
@@ -1137,10 +1142,10 @@ Public Class FRM_LG83_001
             '----- 印刷条件 -----
             m_prtJoken.Length = 0
             ' Uses the values saved at the last search, so the printed conditions always describe
-            ' the rows being printed. The office name is the one exception: it is read from the
-            ' combo as it is now.
+            ' the rows being printed. The office name is the one taken from the combo at that
+            ' search.
             m_prtJoken.Append("納品日:" & Com06.Com06_DayFmt(MDL_LG83_Main.m_Joken.HaitYmdFr) & "～" & Com06.Com06_DayFmt(MDL_LG83_Main.m_Joken.HaitYmdTo))
-            m_prtJoken.Append("　事業所:" & cboJigyou.SelectedItem.Text)
+            m_prtJoken.Append("　事業所:" & m_JigyouNm)
             m_prtJoken.Append("　得意先ｺｰﾄﾞ:" & MDL_LG83_Main.m_Joken.TokskCd)
             m_prtJoken.Append("　商品ｺｰﾄﾞ:" & MDL_LG83_Main.m_Joken.HinCd)
             m_prtJoken.Append("　売上伝票No:" & MDL_LG83_Main.m_Joken.DenNo)
@@ -1214,9 +1219,9 @@ Public Class FRM_LG83_001
             For i As Integer = 0 To m_ds.Tables(0).Rows.Count - 1
                 Dim row As DataRow = m_ds.Tables(0).Rows(i)
 
-                ' Checked once per data row. A customer line written earlier in the same pass
-                ' counts only from the next row, so a page can end one line past 36.
-                If i指定行 >= m_Design_MeiCnt Then
+                ' Checked once per data row. A new customer needs room for its customer line and
+                ' its detail line, so it starts a new page when only one line is left.
+                If i指定行 >= m_Design_MeiCnt OrElse (i指定行 >= m_Design_MeiCnt - 1 AndAlso i > 0 AndAlso Not m_ds.Tables(0).Rows(i - 1).Item("TOKSK_CD").ToString.Trim = row.Item("TOKSK_CD").ToString.Trim) Then
                     iPageNo += 1
                     Me.MakeNewPage(iPageNo, row, "", PI_ForExcel)
                     i指定行 = 0
@@ -1580,6 +1585,7 @@ Public Class FRM_LG83_001
                             Exit Do
                         End If
                     Case Else
+                        strMsg = ""
                         Exit Sub
                 End Select
             Loop

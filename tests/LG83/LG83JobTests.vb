@@ -75,6 +75,21 @@ Namespace LG83
         End Sub
 
         <Fact>
+        Public Sub F10_F11_AfterASearchWithNoRows_SayThereIsNothingToOutput()
+            Ui.Run(Sub()
+                       Using s As New LG83Screen
+                           s.Search("2026/12/01", "2026/12/31")
+                           s.Ctl(Of Control)("txtDenNo").Text = "9999"
+                           s.Search("2026/12/01", "2026/12/31")
+                           s.Key(Keys.F10)
+                           s.Key(Keys.F11)
+                           s.Driver.Check()
+                           Assert.Equal("集計結果は０件でした。 / 出力するデータがありません / 出力するデータがありません", s.Driver.AllMessages())
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub F10_Print_PreviewShowsTheReport_OrPrintsDirect()
             Dim outFile As String = Path.Combine(Path.GetTempPath(), "LG83_" & Guid.NewGuid().ToString("N") & ".xlsx")
             Ui.Run(Sub()
