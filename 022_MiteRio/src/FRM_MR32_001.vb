@@ -614,7 +614,7 @@ Public Class FRM_MR32_001
             lblCounter.Text = String.Format("{0,3}", m_rowIdx + 1) & "/" & String.Format("{0,3}", m_dtMain.Rows.Count)
             ' LOG_FL 1 takes the inputter and time from rowNew, so this branch needs a Sub row to
             ' have been found above. rowNew is only assigned when the label reads "変更".
-            If CInt(row("LOG_FL")) = 1 Then
+            If CInt(row("LOG_FL")) = 1 AndAlso rowNew IsNot Nothing Then
                 lblInpman.Text = rowNew.Item("INP_NM").ToString
                 ' InvariantInfo keeps "/" and ":" as the separators whatever the user's culture.
                 txtUpdTime.Text = CDate(rowNew.Item("MNT_YMD")).ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo)

@@ -43,6 +43,31 @@ Namespace MR32
                    End Sub)
         End Sub
 
+
+        <Fact>
+        Public Sub ChangeWithoutItsAfterImage_ShowsTheEntryItself()
+            ' MR3202: registered, then a change entry (変更前) whose 変更後 row is missing.
+            TestEnv.Exec("INSERT INTO MR32_TOKSK_LOG (KAISYA_CD, LOG_FL, NEW_CNTER, TOKSK_CD, TOKSK_NM1, TOKSK_RM, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES" &
+                         " (@p0, 0, 0, 'MR3202', N'後像なし商会', N'後像なし', '2026-10-01 09:00:00', '2026-10-01 09:00:00', '9999', 0)," &
+                         " (@p0, 1, 1, 'MR3202', N'後像なし商会', N'後像なし', '2026-10-01 09:00:00', '2026-10-05 09:00:00', '9999', 0)", TestEnv.KaiCd)
+            Try
+                Ui.Run(Sub()
+                           Using s As New Screen(PgID, PgNm)
+                               s.EnterCd("MR3202")
+                               s.Driver.Check()
+                               Assert.Empty(s.Driver.Messages)
+                               Assert.Equal("変更", s.Text("lblLogFl"))
+                               Assert.Equal("システム管理者", s.Text("lblInpman"))
+                               Assert.Equal("2026/10/05 09:00:00", s.Text("txtUpdTime"))
+                               Assert.False(s.Ctl(Of System.Windows.Forms.Button)("btnAfter").Enabled)
+                               Assert.True(s.Ctl(Of System.Windows.Forms.Button)("btnPrev").Enabled)
+                           End Using
+                       End Sub)
+            Finally
+                TestEnv.Exec("DELETE FROM MR32_TOKSK_LOG WHERE KAISYA_CD = @p0 AND TOKSK_CD = 'MR3202'", TestEnv.KaiCd)
+            End Try
+        End Sub
+
     End Class
 
 End Namespace
