@@ -951,6 +951,7 @@ ExitPoint:
                                 Exit Do
                             End If
                         Case Else
+                            strMsg = ""
                             Exit Sub
                     End Select
                 Loop
@@ -1314,6 +1315,8 @@ ExitPoint:
             rep.Report.File()
             rep.Page.Start(m_Design_ShtNm, "1")
             rep.Page.Repeat(1, m_Design_PageRow)
+            rep.Cell("**会社コード", 0, 0).Value = FK01.gstrKaiCd
+            rep.Cell("**会社略名", 0, 0).Value = FK01.gstrKaiRyk
             rep.Cell("**条件", 0, 0).Value = m_prtJoken
             rep.Cell("**作成日", 0, 0).Value = Now.ToString("yyyy/MM/dd", Globalization.DateTimeFormatInfo.InvariantInfo) & "作成"
 
@@ -1344,7 +1347,7 @@ ExitPoint:
                 rep.Cell("**入金合計", 0, intDtRow).Value = sheet1.Cells(i, enmCol.NyuKin).Value
                 rep.Cell("**差引残高", 0, intDtRow).Value = sheet1.Cells(i, enmCol.HikiKin).Value
 
-                If sheet1.Cells(i, enmCol.DenYmd).Text.LastIndexOf("計") <> -1 Then
+                If sheet1.Cells(i, enmCol.TokskNm).Text.EndsWith(" 計") Then
                     Dim intRow As Integer = m_Design_StartRow + m_xlsOutRowCount - 1
                     rep.Pos(1, intRow, m_Design_Cols, intRow + (m_Design_Rows - 1)).Attr.FontStyle = AdvanceSoftware.VBReport.FontStyle.Bold
 

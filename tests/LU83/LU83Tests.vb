@@ -92,6 +92,10 @@ Namespace LU83
                                Assert.Equal("8000", ws.Cells("N5").Text.Replace(",", ""))
                                Assert.Equal("合 計", ws.Cells("C10").Text)
                                Assert.Contains("請求締日: 2025/03/01～2025/03/31", ws.Cells("B2").Text)
+                               ' The first page has the company as every later page has; subtotals and the total are bold.
+                               Assert.Equal(TestEnv.KaiCd & "/" & FK01.gstrKaiRyk, ws.Cells("K1").Text & "/" & ws.Cells("L1").Text)
+                               Assert.True(ws.Cells("C7").Style.Font.Bold AndAlso ws.Cells("C10").Style.Font.Bold, "total rows not bold")
+                               Assert.False(ws.Cells("C5").Style.Font.Bold)
                            End Using
                            Assert.True(TestEnv.Query("SELECT 1 FROM C16_OPERATION_LOG WHERE PG_ID = 'LU83' AND TANMATU = 'TLU83' AND SYORI = @p0", "印刷").Rows.Count > 0)
                        End Using
