@@ -6,6 +6,9 @@ Option Explicit On
 ''' </summary>
 Public Class FRM_LU83_002
 
+    ' Set when setup in the constructor fails; Load then ends the dialog with Abort.
+    Private m_blnInitFailed As Boolean
+
     '-------------------------------------------------------
     'コンストラクタ
     '　引数：なし
@@ -80,8 +83,21 @@ Public Class FRM_LU83_002
             If strMsg <> "" Then
                 MessageBox.Show(strMsg, "未収売上確認表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Me.DialogResult = DialogResult.Abort
+                m_blnInitFailed = True
             End If
         End Try
+    End Sub
+
+    '-------------------------------------------------------
+    'フォームロード
+    '　引数：sender②e EventArgs
+    '　戻値：なし
+    '-------------------------------------------------------
+    Private Sub FRM_LU83_002_Load(sender As Object, e As EventArgs) Handles Me.Load
+
+        ' ShowDialog resets DialogResult, so a setup failure is applied again here.
+        If m_blnInitFailed Then Me.DialogResult = DialogResult.Abort
+
     End Sub
 
     '-------------------------------------------------------
