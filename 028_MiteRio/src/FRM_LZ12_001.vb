@@ -209,12 +209,12 @@ Public Class FRM_LZ12_001
 
             'ウィンドウの高さデフォルト設定処理 +++++++++++++++
             If (Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "WindowState", strBuf) = 0) And (strBuf <> "") Then
-                ' Compared as the enum's numeric text, the same form FormClosing writes. Normal
+                ' Compared as the enum's numeric text, the same form FormClosing writes. Minimized
                 ' keeps the designer size. Any other non-maximized value restores the saved size
                 ' and position.
                 If strBuf = CStr(FormWindowState.Maximized) Then
                     Me.WindowState = FormWindowState.Maximized
-                ElseIf strBuf = CStr(FormWindowState.Normal) Then
+                ElseIf strBuf = CStr(FormWindowState.Minimized) Then
                 Else
                     If (Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", strBuf) = 0) And (strBuf <> "") Then
                         Me.Width = CInt(strBuf)
@@ -1244,11 +1244,11 @@ Public Class FRM_LZ12_001
                                     m_hinKei.StartZan = CDec(tblJyoken.Rows(i)("START_ZAN_SUR"))
                                     m_hinKei.CurrentZan = m_hinKei.StartZan
 
-                                    ' Only the first balance row writes onto page 1 directly.
+                                    ' Only the first printed product writes onto page 1 directly.
                                     ' Every later product forces a new page through KaiPage(True),
                                     ' so each product starts on its own page, or its own sheet in
                                     ' Excel.
-                                    If i = 0 Then
+                                    If m_xlsOutRowCount = 0 Then
                                         'Page 1
                                         .Cell("**会社コード", 0, 0).Value = gstrKaiCd 'ヘッダー
                                         .Cell("**会社略名", 0, 0).Value = gstrKaiRyk 'ヘッダー

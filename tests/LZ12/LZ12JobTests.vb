@@ -176,6 +176,39 @@ Namespace LZ12
                    End Sub)
         End Sub
 
+        <Fact>
+        Public Sub Print_WithTheFirstProductLeftOut_StartsOnPageOne()
+            Ui.Run(Sub()
+                       Using s As New LZ12Screen
+                           ' On 11/12 only A0002 moves (slip 18102): A0001, the first product, has no movement.
+                           s.Search("A0001", "A0002", "2026/11/12", "2026/11/12")
+                           s.Driver.When(Of FRM_LZ12_002)(
+                               Sub(d)
+                                   ' Products without movement in the period are left out.
+                                   Ui.Find(Of CheckBox)(d, "chkJogai_Hassei0").Checked = True
+                                   Dim cbo As Ctl_GcColorCombo = Ui.Find(Of Ctl_GcColorCombo)(d, "cboPrinter")
+                                   cbo.AddList("TestPrinter", "TestPrinter")
+                                   cbo.SelectedIndex = cbo.Items.Count - 1
+                                   Ui.PressKey(d, Keys.F5)
+                               End Sub)
+                           s.Ctl(Of Button)("btnSyosai").PerformClick()
+                           Ui.PumpFor(100)
+                           Dim saved As String = Path.Combine(FK01.gstrMyTmpDirNm, "商品台帳.xlsx")
+                           If File.Exists(saved) Then File.Delete(saved)
+                           s.Driver.When(Of FRM_COM01_Preview)(Sub(pv) pv.ExcelOutDirect())
+                           s.Form.btnF10.PerformClick()
+                           Ui.PumpFor(100)
+                           s.Driver.Check()
+                           Assert.True(s.Driver.ScriptsDone, s.Driver.AllMessages())
+                           Using pkg As New ExcelPackage(New FileInfo(saved))
+                               Dim ws As ExcelWorksheet = pkg.Workbook.Worksheets(1)
+                               ' Page 1 has the first printed product, with its header.
+                               Assert.Equal("A0002", ws.Cells("B3").Text)
+                           End Using
+                       End Using
+                   End Sub)
+        End Sub
+
     End Class
 
 End Namespace
