@@ -272,7 +272,7 @@ Public Class ShipInspectionListForm
                 End If
 
 
-                If txtDenNoFr.Text > txtDenNoTo.Text Then
+                If If(txtDenNoFr.Text <> "" AndAlso txtDenNoTo.Text <> "", Val(txtDenNoFr.Text) > Val(txtDenNoTo.Text), txtDenNoFr.Text > txtDenNoTo.Text) Then
                     Me.ActiveControl = txtDenNoTo
                     strMsg = "伝票Noの指定が不正です"
                     Exit Try
