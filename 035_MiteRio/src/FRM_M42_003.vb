@@ -80,6 +80,7 @@ Public Class FRM_M42_003
                 With txtKaisyuCdTudo
                     .ReadOnly = True
                     .Text = ""
+                    .m_Rm = ""
                     .TabStop = False
                 End With
                 With cboSimeYmd1
