@@ -133,7 +133,7 @@ Public Class FRM_M63_003
             Next
             If iwk_ImportKmk = 0 Then
                 strMsg = "１つ以上のインポートする項目をチェックONにしてください"
-                Me.ActiveControl = m_chkArr(0)
+                Me.ActiveControl = m_chkArr(1)
                 Exit Sub
             End If
 
