@@ -71,7 +71,7 @@ Module MDL_LZ12_Main
 
         Catch ex As Exception
 
-            Dim st As New StackTrace()
+            Dim st As New StackTrace(ex, False)
             Dim sf As StackFrame = st.GetFrame(0)
             strProcName = ex.Message & ControlChars.CrLf _
                         & ControlChars.CrLf & sf.GetMethod().ToString

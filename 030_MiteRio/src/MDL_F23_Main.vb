@@ -38,7 +38,7 @@ Module MDL_F23_Main
             '終了処理
             FK01_Finalize()
         Catch ex As System.Exception
-            wstrMsg = ex.Message & vbCrLf & vbCrLf & New StackTrace().GetFrame(0).GetMethod().ToString()
+            wstrMsg = ex.Message & vbCrLf & vbCrLf & New StackTrace(ex, False).GetFrame(0).GetMethod().ToString()
         Finally
             If wstrMsg <> "" Then
                 MessageBox.Show(wstrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

@@ -109,8 +109,8 @@ Module MDL_LG82_Main
 
         Catch ex As Exception
             '想定外エラー
-            Dim st As New StackTrace()
-            ' Frame 0 of a new StackTrace is Main itself, not where the exception was thrown.
+            Dim st As New StackTrace(ex, False)
+            ' Frame 0 of the exception's StackTrace is the method that threw.
             Dim sf As StackFrame = st.GetFrame(0)
             strErrMsg = ex.Message & vbNewLine & vbNewLine & sf.GetMethod().ToString()
 

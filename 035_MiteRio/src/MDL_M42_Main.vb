@@ -92,9 +92,9 @@ Module MDL_M42_Main
             FK01.FK01_Finalize()
 
         Catch ex As Exception
-            Dim objStackFrame As StackFrame = New StackTrace().GetFrame(0)
+            Dim objStackFrame As StackFrame = New StackTrace(ex, False).GetFrame(0)
             ' The error text reuses strDB_CON_STR, and Finally shows it only when it is non-empty.
-            ' Frame 0 is Main itself.
+            ' Frame 0 is the method that threw.
             strDB_CON_STR = ex.Message & vbCrLf & vbCrLf & objStackFrame.GetMethod.ToString
 
         Finally

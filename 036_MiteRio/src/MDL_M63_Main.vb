@@ -42,7 +42,7 @@ Module MDL_M63_Main
 
             FK01_Finalize()
         Catch ex As Exception
-            strMsg = ex.Message & vbCrLf & vbCrLf & New StackTrace().GetFrame(0).GetMethod.ToString
+            strMsg = ex.Message & vbCrLf & vbCrLf & New StackTrace(ex, False).GetFrame(0).GetMethod.ToString
         Finally
             If strMsg <> "" Then MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             If blnMutex Then m_mutex.ReleaseMutex()

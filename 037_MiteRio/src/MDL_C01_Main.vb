@@ -125,6 +125,7 @@ Module MDL_C01_Main
             'エラーの場合は戻す
             If Not (intRtn.Equals(0)) Then
                 System.Windows.Forms.MessageBox.Show(strMsg, MDL_C01_Main.C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                strMsg = ""
                 Exit Sub
             End If
 
@@ -147,9 +148,9 @@ Module MDL_C01_Main
 
         Catch ex As Exception
 
-            ' Frame 0 of a new StackTrace is Main itself, so the message names Main and not the
-            ' method that threw.
-            Dim trace As StackTrace = New StackTrace
+            ' Frame 0 of the exception's StackTrace is the method that threw, so the message names
+            ' that method.
+            Dim trace As StackTrace = New StackTrace(ex, False)
             Dim stackFrame As StackFrame = trace.GetFrame(0)
 
             strMsg = ex.Message & vbCrLf & vbCrLf & stackFrame.GetMethod.ToString

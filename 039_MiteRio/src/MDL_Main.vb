@@ -63,7 +63,7 @@ Module MDL_Main
             FK01.FK01_Finalize()
 
         Catch ex As Exception
-            Dim objStackFrame As StackFrame = New StackTrace().GetFrame(0)
+            Dim objStackFrame As StackFrame = New StackTrace(ex, False).GetFrame(0)
             strDB_CON_STR = ex.Message & vbCrLf & vbCrLf & objStackFrame.GetMethod.ToString
 
         Finally
