@@ -1203,7 +1203,11 @@ PROC_EXIT:
                     .Cell("**商品コードタイトル", 0, 0).Value = "倉庫コード"
                     .Cell("**商品名タイトル", 0, 0).Value = "倉庫略名"
                 Else
-                    .Cell("**商品コードタイトル", 0, 0).Value = "商品コード"
+                    If MDL_LZ11_Main.m_Joken.HinJun = HinNarabi.Cd Then
+                        .Cell("**商品コードタイトル", 0, 0).Value = "商品コード"
+                    Else
+                        .Cell("**商品コードタイトル", 0, 0).Value = "商品カナ"
+                    End If
                     .Cell("**商品名タイトル", 0, 0).Value = "商品名"
                 End If
 
