@@ -1499,6 +1499,7 @@ ERREXIT:
          Sql.AppendLine(" INNER JOIN (")
          Sql.AppendLine("SELECT")    'WLZ11_ZAIKO_1
          Sql.AppendLine(" WK.HIN_CD,")
+         Sql.AppendLine(" MAX(WK.LSR_SIR_YMD) AS LSR_SIR_YMD,")
          Sql.AppendLine(" MAX(SH.CHG_YMD) AS MAX_CHG_YMD ")
          Sql.AppendLine("FROM")
          Sql.AppendLine(" D31_SIR_HD AS SH ")
@@ -1521,7 +1522,11 @@ ERREXIT:
          Sql.AppendLine("GROUP BY WK.HIN_CD ")
          Sql.AppendLine("  ) AS S2 ON ")      'WLZ11_ZAIKO_1
          Sql.AppendLine(" S2.HIN_CD = SB.HIN_CD AND ")
+         Sql.AppendLine(" S2.LSR_SIR_YMD = SH.DEN_YMD AND ")
          Sql.AppendLine(" S2.MAX_CHG_YMD = SH.CHG_YMD ")
+         Sql.AppendLine(" INNER JOIN C06_DENKU AS DN ON ")
+         Sql.AppendLine(" DN.TANKA_UPD_FL = 1 AND")
+         Sql.AppendLine(" DN.DENKU_CD = SB.DENKU_CD AND DN.KAISYA_CD = '" & gstrKaiCd & "' ")
          Sql.AppendLine("WHERE ")
          Sql.AppendLine(" SH.KAISYA_CD = '" & gstrKaiCd & "' ")
          Sql.AppendLine("GROUP BY S2.HIN_CD ")

@@ -196,6 +196,39 @@ Namespace LZ11
                    End Sub)
         End Sub
 
+        <Fact>
+        Public Sub Search_LastPurchasePrice_IsTheSlipOfTheLastPurchaseDate()
+            ' An earlier purchase of R0001 (11/05, 9,999) with a higher data No, changed on the same
+            ' day as the last one (slip 5301 of 12/01, 15,000).
+            Dim copy As Func(Of String, String, String) =
+                Function(tbl, sets)
+                    Dim cols As New List(Of String), vals As New List(Of String)
+                    For Each c As DataColumn In TestEnv.Query("SELECT * FROM " & tbl & " WHERE KAISYA_CD = @p0 AND DATA_NO = 53001", TestEnv.KaiCd).Columns
+                        cols.Add(c.ColumnName)
+                        Dim v As String = c.ColumnName
+                        For Each kv As String In sets.Split(","c)
+                            If kv.Split("="c)(0) = c.ColumnName.ToUpper() Then v = kv.Split("="c)(1)
+                        Next
+                        vals.Add(v)
+                    Next
+                    Return "INSERT INTO " & tbl & " (" & String.Join(", ", cols) & ") SELECT " & String.Join(", ", vals) & " FROM " & tbl & " WHERE KAISYA_CD = @p0 AND DATA_NO = 53001"
+                End Function
+            TestEnv.Exec(copy("D31_SIR_HD", "DATA_NO=99001,DEN_NO=99001,DEN_YMD='20261105'"), TestEnv.KaiCd)
+            TestEnv.Exec(copy("D32_SIR_BD", "DATA_NO=99001,TANKA=9999"), TestEnv.KaiCd)
+            Try
+                Ui.Run(Sub()
+                           Using s As New LZ11Screen
+                               s.Search("R0001", "R0003")
+                               s.Driver.Check()
+                               Assert.Equal("R0001|電動ドリル|最終仕入|15,000.00|5", s.Cells(0, 5, 5))
+                           End Using
+                       End Sub)
+            Finally
+                TestEnv.Exec("DELETE FROM D32_SIR_BD WHERE KAISYA_CD = @p0 AND DATA_NO = 99001", TestEnv.KaiCd)
+                TestEnv.Exec("DELETE FROM D31_SIR_HD WHERE KAISYA_CD = @p0 AND DATA_NO = 99001", TestEnv.KaiCd)
+            End Try
+        End Sub
+
     End Class
 
 End Namespace
