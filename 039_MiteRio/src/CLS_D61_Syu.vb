@@ -864,7 +864,7 @@ Public Class CLS_D61_Syu
     sql.AppendLine(" ISNULL(SK1.JIGYOU_CD, '') AS SOUKO_JIGYOU_CD, ")
     sql.AppendLine(" ISNULL(TN.TAN_RM, '') AS TAN_RM, ")
     sql.AppendLine(" ISNULL(JG.JIGYOU_RM, '') AS JIGYOU_RM, ")
-    sql.AppendLine(" HN.ZAIKO_YOUHI, ")
+    sql.AppendLine(" ISNULL(HN.ZAIKO_YOUHI, " & CInt(genmZaikoYouhi.NotNeed) & ") AS ZAIKO_YOUHI, ")
     sql.AppendLine(" ISNULL(HN.JIGYOU_CD, '') AS HIN_JIGYOU_CD, ")
     sql.AppendLine(" ISNULL(TK.TOKSK_NM1, '') AS TOKSK_NM1, ")
     sql.AppendLine(" ISNULL(TK.TOKSK_NM2, '') AS TOKSK_NM2, ")
@@ -1816,10 +1816,10 @@ Public Class CLS_D61_Syu
                        "(修理データ　データNo[" & PI_DataNo & "])"
           Exit Try
 
-        ' A lock failure sets only the message and rtn stays -255. Callers get -100 only from a
-        ' CNTER mismatch, never from a lock timeout.
+        ' A lock failure is reported as -100, the same as a CNTER mismatch.
         Case Com01Def.Com01Err.LockErr
 
+          rtn = -100
           PO_ErrMsg = "他端末もしくは自端末で処理中のため更新できません。" & vbCrLf & _
                        "(修理データ　データNo[" & PI_DataNo & "])"
           Exit Try
@@ -2094,8 +2094,6 @@ Public Class CLS_D61_Syu
       sql = sql & " DEN_FL = " & PI_SrStruct.DEN_FL & ", " & vbCrLf
       sql = sql & " MNT_PG_ID = 'D61', " & vbCrLf
       sql = sql & " MNT_PC_NM = N'" & SqlEsc(gstrTanmatuName) & "', " & vbCrLf
-      ' An update overwrites TRK_YMD with the update time as well, not only MNT_YMD and CHG_YMD.
-      sql = sql & " TRK_YMD = '" & SqlEsc(PI_MntYmd) & "', " & vbCrLf
       sql = sql & " MNT_YMD = '" & SqlEsc(PI_MntYmd) & "', " & vbCrLf
       sql = sql & " CHG_YMD = '" & SqlEsc(PI_MntYmd) & "', " & vbCrLf
       sql = sql & " INPMAN = '" & SqlEsc(PI_SrStruct.INPMAN) & "', " & vbCrLf

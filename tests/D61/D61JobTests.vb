@@ -266,6 +266,39 @@ Namespace D61
                    End Sub)
         End Sub
 
+        <Fact>
+        Public Sub EditSlip_OfAProductGoneFromTheMaster_OpensTheSlip()
+            Ui.Run(Sub()
+                       Using s As New D61Screen
+                           ' The repair slip's product has no product master row (any more).
+                           TestEnv.Exec("UPDATE D61_SYURI SET HIN_CD = 'R0099' WHERE KAISYA_CD = @p0 AND DATA_NO = @p1", TestEnv.KaiCd, D61Env.SeedDataNo)
+                           s.OpenSlip(Keys.F8, CStr(D61Env.SeedDataNo))
+                           s.Driver.Check()
+                           Assert.Equal("", s.Driver.AllMessages())
+                           Assert.Equal("Edit_2", s.Mode)
+                           Assert.Equal("R0099", s.Txt("txtHinCd").Text)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub EditSlip_F5_KeepsTheRegistrationTime()
+            Ui.Run(Sub()
+                       Using s As New D61Screen
+                           TestEnv.Exec("UPDATE D61_SYURI SET TRK_YMD = '2026-12-10 09:00:00' WHERE KAISYA_CD = @p0 AND DATA_NO = @p1", TestEnv.KaiCd, D61Env.SeedDataNo)
+                           s.OpenSlip(Keys.F8, CStr(D61Env.SeedDataNo))
+                           s.Type("txtRepairResult", "部品待ち")
+                           ' R0002 stands below its minimum stock in db/data.sql: the question is answered Yes.
+                           s.Driver.Answer(DialogResult.Yes)
+                           s.Key(Keys.F5)
+                           s.Driver.Check()
+                           Assert.Equal("部品待ち", CStr(D61Env.Slip(D61Env.SeedDataNo)("KEKKA")))
+                       End Using
+                   End Sub)
+            Dim row As DataRow = TestEnv.Query("SELECT TRK_YMD FROM D61_SYURI WHERE KAISYA_CD = @p0 AND DATA_NO = @p1", TestEnv.KaiCd, D61Env.SeedDataNo).Rows(0)
+            Assert.Equal("2026/12/10 09:00:00", CDate(row("TRK_YMD")).ToString("yyyy/MM/dd HH:mm:ss"))
+        End Sub
+
     End Class
 
 End Namespace
