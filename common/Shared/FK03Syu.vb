@@ -551,7 +551,7 @@ Public Module FK03Syu
 
 
     ''' <summary>
-    ''' Copies one joined row into the structure. Every column read here must be non-null,
+    ''' Copies one joined row into the structure. Every column read here except ZAIKO_YOUHI must be non-null,
     ''' because CStr and CDate throw on DBNull and the exception goes to the caller.
     ''' </summary>
     Public Sub SetToStruct(ByRef PI_dr As DataRow, ByRef PO_Struct As gtypFK03Syu)
@@ -567,8 +567,11 @@ Public Module FK03Syu
         PO_Struct.DEN_NO = PI_dr("DEN_NO")
         PO_Struct.URI_DATA_NO = PI_dr("URI_DATA_NO")
         PO_Struct.URI_DEN_NO = PI_dr("URI_DEN_NO")
+        PO_Struct.TOKSK_CD = CStr(PI_dr("TOKSK_CD")).Trim
         PO_Struct.NOUNYU_CD = CStr(PI_dr("NOUNYU_CD")).Trim
         PO_Struct.POST_NO = CStr(PI_dr("POST_NO")).Trim
+        PO_Struct.ADR1 = CStr(PI_dr("ADR1")).Trim
+        PO_Struct.ADR2 = CStr(PI_dr("ADR2")).Trim
         PO_Struct.NOUNYU_NM1 = CStr(PI_dr("NOUNYU_NM1")).Trim
         PO_Struct.NOUNYU_NM2 = CStr(PI_dr("NOUNYU_NM2")).Trim
         PO_Struct.TELNO = CStr(PI_dr("TELNO")).Trim
@@ -612,7 +615,11 @@ Public Module FK03Syu
         PO_Struct.TAN_RM = CStr(PI_dr("TAN_RM")).Trim
         PO_Struct.JIGYOU_RM = CStr(PI_dr("JIGYOU_RM")).Trim
         PO_Struct.HIN_JIGYOU_CD = CStr(PI_dr("HIN_JIGYOU_CD")).Trim
-        PO_Struct.HIN_ZAIKO_YOUHI = PI_dr("ZAIKO_YOUHI")
+        ' With no matching item master row the value is NULL, and the default from
+        ' Initialize is kept.
+        If Not IsDBNull(PI_dr("ZAIKO_YOUHI")) Then
+            PO_Struct.HIN_ZAIKO_YOUHI = PI_dr("ZAIKO_YOUHI")
+        End If
 
     End Sub
 
