@@ -22,6 +22,10 @@ Partial Public Class FRM_D61_001
 
         Dim wList As New List(Of CLS_D11_Uri.gtypUriHd)
 
+        If txtUriDenNo.Modified = False Then
+            Exit Sub
+        End If
+
         '売上伝票番号から売上伝票情報を検索する。
         If txtUriDenNo.Text <> "" Then
 
@@ -95,7 +99,7 @@ Partial Public Class FRM_D61_001
                 txtFaxNo.Text = ""
                 txtGotantou.Text = ""
 
-                m_Target.DATA_NO = 0
+                m_Target.URI_DATA_NO = 0
                 If ret <> RetCode.SyoriNG Then
                     MessageBox.Show(wMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End If
@@ -115,7 +119,7 @@ Partial Public Class FRM_D61_001
             txtTelNo.Text = ""
             txtFaxNo.Text = ""
             txtGotantou.Text = ""
-            m_Target.DATA_NO = 0
+            m_Target.URI_DATA_NO = 0
         End If
 
         ' Text set in code above must not count as a user edit.

@@ -102,6 +102,40 @@ Namespace D61
                    End Sub)
         End Sub
 
+        <Fact>
+        Public Sub SalesSlipNo_LeftAgainUnchanged_KeepsTheEditedDeliveryPlace()
+            Ui.Run(Sub()
+                       Using s As New D61Screen
+                           s.Type("txtUriDenNo", "1102")
+                           Assert.Equal("T1002", s.Txt("txtTokskCd").Text)
+                           s.Txt("txtNounyuNm1").Text = "直送先テスト"
+                           ' The focus passes through the sales slip No again without a change.
+                           Ui.CallPrivate(s.Form, "txtUriDenNo_Validating", s.Txt("txtUriDenNo"), New System.ComponentModel.CancelEventArgs())
+                           Assert.Equal("直送先テスト", s.Txt("txtNounyuNm1").Text)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub SalesSlipNo_AnUnknownOneAfterAKnownOne_SavesNoSalesLink()
+            Ui.Run(Sub()
+                       Using s As New D61Screen
+                           s.Type("txtUriDenNo", "1102")
+                           s.Enter("txtUriDenNo", "99999")
+                           Assert.Contains("入力した売上伝票Noは存在しません。", s.Driver.AllMessages())
+                           s.Type("txtHinCd", D61Env.Hin)
+                           s.Type("txtSoukoCd", D61Env.Souko)
+                           s.Txt("txtRepNm1").Text = "売上なし"
+                           s.State("radRepair")
+                           s.Driver.Answer(DialogResult.Yes)
+                           s.Key(Keys.F5)
+                           s.Driver.Check()
+                       End Using
+                   End Sub)
+            Dim added As DataRow = TestEnv.Query("SELECT URI_DATA_NO, URI_DEN_NO FROM D61_SYURI WHERE KAISYA_CD = @p0 AND DATA_NO < 900000", TestEnv.KaiCd).Rows(0)
+            Assert.Equal("0/0", CStr(added("URI_DATA_NO")) & "/" & CStr(added("URI_DEN_NO")))
+        End Sub
+
     End Class
 
 End Namespace
