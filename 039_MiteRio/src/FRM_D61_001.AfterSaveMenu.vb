@@ -744,7 +744,7 @@ Partial Public Class FRM_D61_001
                 ' 更新対象情報の設定
                 With m_Target
                     .DATA_NO = syuriLst(sanshoIdx).DATA_NO
-                    .URI_DATA_NO = syuriLst(sanshoIdx).URI_DEN_NO
+                    .URI_DATA_NO = syuriLst(sanshoIdx).URI_DATA_NO
                     .ZAIKO_YOUHI = syuriLst(sanshoIdx).HIN_ZAIKO_YOUHI
                     .SYURI_STATE = syuriLst(sanshoIdx).SYURI_STATE
                 End With

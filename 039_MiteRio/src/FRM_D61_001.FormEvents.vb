@@ -392,7 +392,7 @@ Partial Public Class FRM_D61_001
                             End With
                             With m_Target
                                 .DATA_NO = lstSyu(0).DATA_NO
-                                .URI_DATA_NO = lstSyu(0).URI_DEN_NO
+                                .URI_DATA_NO = lstSyu(0).URI_DATA_NO
                                 .ZAIKO_YOUHI = lstSyu(0).HIN_ZAIKO_YOUHI
                                 .SYURI_STATE = lstSyu(0).SYURI_STATE
                             End With
@@ -442,7 +442,7 @@ Partial Public Class FRM_D61_001
                                 End With
                                 With m_Target
                                     .DATA_NO = lstSyu(0).DATA_NO
-                                    .URI_DATA_NO = lstSyu(0).URI_DEN_NO
+                                    .URI_DATA_NO = lstSyu(0).URI_DATA_NO
                                     .ZAIKO_YOUHI = lstSyu(0).HIN_ZAIKO_YOUHI
                                     .SYURI_STATE = lstSyu(0).SYURI_STATE
                                 End With
@@ -504,7 +504,7 @@ Partial Public Class FRM_D61_001
                             End With
                             With m_Target
                                 .DATA_NO = lstSyuri(idx).DATA_NO
-                                .URI_DATA_NO = lstSyuri(idx).URI_DEN_NO
+                                .URI_DATA_NO = lstSyuri(idx).URI_DATA_NO
                                 .ZAIKO_YOUHI = lstSyuri(idx).HIN_ZAIKO_YOUHI
                                 .SYURI_STATE = lstSyuri(idx).SYURI_STATE
                             End With

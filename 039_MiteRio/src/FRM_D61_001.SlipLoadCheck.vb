@@ -669,7 +669,7 @@ Err_Exit:
                         Me.txtUriDenNo.Modified = False
                     End If
                     m_UriNew = m_UriOld.Clone()
-                    m_Target.URI_DATA_NO = m_UriNew.DEN_NO
+                    m_Target.URI_DATA_NO = m_UriNew.DATA_NO
                 End If
             End If
 
