@@ -741,9 +741,9 @@ Partial Public Class FRM_D61_001
                 End If
 
                 '入力可能年月日至
-                If Trim(FK01.gunyINP_MAX_YMD) <> "" Then
+                If Trim(FK01.gunyINP_MAX_YMD_JYUHTU) <> "" Then
 
-                    If txtRepYmdTo.Text > FK01.gunyINP_MAX_YMD Then
+                    If txtRepYmdTo.Text > FK01.gunyINP_MAX_YMD_JYUHTU Then
                         PO_FocusCtl = txtRepYmdTo
                         PO_ErrMsg = "修理期間の終了日には、受発注入力可能年月日至(" & Com06.ToYMDFormat(FK01.gunyINP_MAX_YMD_JYUHTU, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ入力可能です。"
                         Exit Try
