@@ -149,6 +149,7 @@ Partial Public Class FRM_D61_001
             ' This blocks the worker until the helper exits, so RunWorkerCompleted, and with it
             ' the screen restore, runs only after the helper has finished.
             htmlProcess.WaitForExit()
+            htmlProcess.Dispose()
 
             ' Both flags are cleared after a normal exit so AfterBgwKick does not mistake it for a
             ' failed start.
@@ -761,6 +762,7 @@ Partial Public Class FRM_D61_001
                 ' errMsg.
                 If iRet <> 15 Then
                     MessageBox.Show(errMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    errMsg = ""
                 End If
 
             End If
