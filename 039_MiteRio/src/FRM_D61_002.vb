@@ -1039,16 +1039,29 @@ Public Class FRM_D61_002
             ' empty, and IsSelected is left as it was.
             FK03Syu.m_SansyoInfo.SelLst.Clear()
 
-            ' ActiveRowIndex is used directly as a DataTable row index. This holds only while
+            ' Sheet row indices are used directly as DataTable row indices. This holds only while
             ' sheet rows map one to one onto table rows, in the same order.
             If m_ds Is Nothing OrElse m_ds.Tables.Count = 0 OrElse m_ds.Tables(0).Rows.Count = 0 _
                     OrElse spd1_Main.ActiveRowIndex < 0 Then
                 Exit Sub
             End If
 
-            '選択された行(1件分）をセット
-            FK03Syu.SetToStruct(m_ds.Tables(0).Rows(spd1_Main.ActiveRowIndex), OttoInfo)
-            FK03Syu.m_SansyoInfo.SelLst.Add(OttoInfo)
+            If m_InitialCond.CanMultiSelect AndAlso spd1_Main.SelectionCount > 0 Then
+                '選択された行(複数件）をセット
+                For Each oRange As CellRange In spd1_Main.GetSelections()
+                    Dim nFrom As Integer = If(oRange.Row < 0, 0, oRange.Row)
+                    Dim nTo As Integer = If(oRange.Row < 0 OrElse oRange.RowCount < 0, spd1_Main.RowCount - 1, oRange.Row + oRange.RowCount - 1)
+                    For nRow As Integer = nFrom To nTo
+                        OttoInfo = Nothing
+                        FK03Syu.SetToStruct(m_ds.Tables(0).Rows(nRow), OttoInfo)
+                        FK03Syu.m_SansyoInfo.SelLst.Add(OttoInfo)
+                    Next
+                Next
+            Else
+                '選択された行(1件分）をセット
+                FK03Syu.SetToStruct(m_ds.Tables(0).Rows(spd1_Main.ActiveRowIndex), OttoInfo)
+                FK03Syu.m_SansyoInfo.SelLst.Add(OttoInfo)
+            End If
 
             If FK03Syu.m_SansyoInfo.SelLst.Count > 0 Then
                 FK03Syu.m_SansyoInfo.IsSelected = True
