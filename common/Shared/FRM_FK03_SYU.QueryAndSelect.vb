@@ -641,7 +641,7 @@ Partial Public Class FRM_FK03_SYU
                     '他の端末で参照されているので
                     'ERRMSG設定
                     '下記エラーメッセージで終了
-                    m_sBgErrMsg = "他の端末で 『" & strHisGamenNm & "』 が起動されているため、" & _
+                    prmErrMsg = "他の端末で 『" & strHisGamenNm & "』 が起動されているため、" & _
                                   vbCrLf & _
                                   "この端末で 『修理参照』 を起動することはできません。"
                     Exit Sub
