@@ -1189,7 +1189,7 @@ Public Class FRM_D61_002
                 If .RowCount > 0 Then
                     ' A fresh search, or a refresh with no saved row (-1), selects row 0. A
                     ' refresh reselects the row active when the form was last hidden.
-                    If Not m_RefreshOnly_On_Knsk OrElse m_nSelectRowIdx < 0 Then
+                    If Not m_RefreshOnly_On_Knsk OrElse m_nSelectRowIdx < 0 OrElse m_nSelectRowIdx >= .RowCount Then
                         m_nSelectRowIdx = 0
                     End If
                     .SetActiveCell(m_nSelectRowIdx, 0)

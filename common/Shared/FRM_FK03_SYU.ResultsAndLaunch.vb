@@ -47,7 +47,7 @@ Partial Public Class FRM_FK03_SYU
                         Else
                             ' The previous row is kept only on a refresh with a valid index. A new
                             ' search or a negative index starts at row 0.
-                            If m_RefreshOnly_On_Knsk = False OrElse m_nSelectRowIdx < 0 Then
+                            If m_RefreshOnly_On_Knsk = False OrElse m_nSelectRowIdx < 0 OrElse m_nSelectRowIdx >= .RowCount Then
                                 m_nSelectRowIdx = 0
                             End If
                             ' The active cell is set before scrolling so ShowActiveCell brings
