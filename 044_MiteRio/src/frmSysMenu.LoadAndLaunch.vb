@@ -82,7 +82,6 @@ Partial Public Class frmSysMenu
             'ボタンの選択色を戻す
             pnlInfoMain.Controls.Clear() : btnMenuRen.BackColor = Color.FromArgb(40, 74, 102)
             Call SetTitleColor_FromIni(Label2)
-            Me.Height = Me.Height - (tabMenu.Size.Height - tabMenu.TabPages.Item(0).Size.Height)
 
 
             '*** 画面項目作成 ***
@@ -642,10 +641,10 @@ Partial Public Class frmSysMenu
         Me.SetStyle(ControlStyles.AllPaintingInWmPaint, True)
 
         If pnlDoc.Width = 0 Then
-            btnRenDoc.Text = "管理帳票　《" : btnSeqDoc.Text = "管理帳票　《" : btnSirDoc.Text = "管理帳票　《" : btnZaiDoc.Text = "管理帳票　《" : pnlDoc.Width = C_npnlDocWidth
+            btnRenDoc.Text = "管理帳票　《" : btnSeqDoc.Text = "管理帳票　《" : btnSirDoc.Text = "管理帳票　《" : btnZaiDoc.Text = "管理帳票　《" : btnHandyDoc.Text = "管理帳票　《" : pnlDoc.Width = C_npnlDocWidth
             Me.Width = Me.Width + C_npnlDocWidth : pnlDoc.Visible = True
         Else
-            btnRenDoc.Text = "管理帳票　》" : btnSeqDoc.Text = "管理帳票　》" : btnSirDoc.Text = "管理帳票　》" : btnZaiDoc.Text = "管理帳票　》" : pnlDoc.Width = 0
+            btnRenDoc.Text = "管理帳票　》" : btnSeqDoc.Text = "管理帳票　》" : btnSirDoc.Text = "管理帳票　》" : btnZaiDoc.Text = "管理帳票　》" : btnHandyDoc.Text = "管理帳票　》" : pnlDoc.Width = 0
             Me.Width = Me.Width - C_npnlDocWidth : pnlDoc.Visible = False
         End If
 
