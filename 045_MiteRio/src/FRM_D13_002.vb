@@ -74,6 +74,11 @@ Public Class FRM_D13_002
 	''' </summary>
 	Private m_bCanEdit As Boolean = False
 	Private m_nIdx As Integer
+	''' <summary>
+	''' True when the constructor could not set up the styles or field layout. Load then ends
+	''' the dialog with Abort.
+	''' </summary>
+	Private m_bSetupFailed As Boolean = False
 
 	''' <summary>コンストラクタ</summary>
 	''' <remarks></remarks>
@@ -117,6 +122,7 @@ Public Class FRM_D13_002
 				MessageBox.Show(strErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 				' Abort tells the caller the dialog could not be set up.
 				Me.DialogResult = System.Windows.Forms.DialogResult.Abort
+				m_bSetupFailed = True
 			End If
 		End Try
 
@@ -133,6 +139,13 @@ Public Class FRM_D13_002
 		Dim buf As String = ""
 		Dim setFocusCtl As Control = Nothing	'初期フォーカスコントロール
 		Dim bInitialized As Boolean = False
+
+		If m_bSetupFailed Then
+			' The constructor already showed the message. A modal showing resets the result, so it
+			' is set again here, which also closes the dialog.
+			Me.DialogResult = System.Windows.Forms.DialogResult.Abort
+			Exit Sub
+		End If
 
 		Try
 
