@@ -125,8 +125,8 @@ Public Class KouseiDetailForm
         Dim formShownFlg As Boolean = False
 
         ' Order matters here. SpdInitialize needs the m_SpdInfo built in the constructor,
-        ' SetSpdFromList refills the rows and resets cell states, and SpdSetCellState must come
-        ' last to open the tracking cells.
+        ' SetSpdFromList refills the rows, resets cell states and, through SpdSetCellState, opens the
+        ' tracking cells before it looks for the first editable cell.
         Try
             'フォームショートカットキーの使用許諾を取得
             If SetShortcutsAll(wkMsg) <> 0 Then Exit Sub
@@ -176,12 +176,6 @@ Public Class KouseiDetailForm
 
             'スプレッド明細行設定
             If SetSpdFromList(wkMsg) <> 0 Then Exit Sub
-
-            '-----------------------------------------
-            ' スプレッド -> 画面 切り替え(2)
-            '-----------------------------------------
-            'スプレッド セルの状態を設定
-            Call SpdSetCellState()
 
             ctlSetFocus = Me.spd1
             formShownFlg = True
@@ -1469,6 +1463,9 @@ Public Class KouseiDetailForm
             End With
             '----------------------------------------------------------------
 
+            'スプレッド セルの状態を設定（入力可セル検索の前に行う）
+            Call SpdSetCellState()
+
             If spd1_Main.RowCount > 0 Then
                 'フォーカスセルの設定
                 '   （選択解除も兼ねる）
@@ -1636,7 +1633,7 @@ Public Class KouseiDetailForm
 
 
             With Me.spd1_Main
-                ' This must run after SetSpdFromList, which refills the values and resets every
+                ' This must run after SetSpdFromList has refilled the values and reset every
                 ' cell's state.
                 For i = 0 To CInt(.RowCount - 1)
                     With m_SpdInfo
