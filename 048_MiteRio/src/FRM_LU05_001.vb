@@ -1166,10 +1166,12 @@ Public Class FRM_LU05_001
             End If
 
             '起動---------------------------------
-            If Process.Start(exeNm, strCmdLine) Is Nothing Then
+            Dim prc As Process = Process.Start(exeNm, strCmdLine)
+            If prc Is Nothing Then
                 strErrMsg = "プログラムの起動に失敗しました。" & vbCrLf & strErrMsg
                 Exit Sub
             End If
+            prc.Dispose()
 
             'プログラムタイトル出現待ち
             Dim intCnt As Integer = 0
