@@ -148,7 +148,7 @@ Module ReturnQuery
             ' This gives one row per return record, so a line with several returns appears several
             ' times, ordered by HENK_YMD.
             strSQL.AppendLine("LEFT JOIN D13_URI_HENKYAK AS HEN ON ")
-            strSQL.AppendLine(" HEN.DATA_NO = B.DATA_NO AND HEN.MEI_SEQ = B.MEI_SEQ AND B.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
+            strSQL.AppendLine(" HEN.DATA_NO = B.DATA_NO AND HEN.MEI_SEQ = B.MEI_SEQ AND HEN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             strSQL.AppendLine("INNER JOIN M32_TOKSK AS TK ON ")
             strSQL.AppendLine(" TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             strSQL.AppendLine("INNER JOIN M52_HIN AS HN ON ")
