@@ -348,7 +348,11 @@ Partial Module MDL_F21_001
                     .KARI_ZEIKBN = "対象外"
 
                     .KARI_GAK = CType(drRow.Item("KARI_GAK"), Decimal)
-                    .KARI_ZEI = CType(drRow.Item("KARI_ZEI"), Decimal)
+                    If CType(drRow.Item("C81_KARI_ZEI_ZERO_FL"), Integer) <> 0 Then
+                        .KARI_ZEI = 0
+                    Else
+                        .KARI_ZEI = CType(drRow.Item("KARI_ZEI"), Decimal)
+                    End If
 
                     .KASI_KMK = CStr(drRow.Item("KASI_KMK")).Trim
                     .KASI_HJO = CStr(drRow.Item("KASI_HJO")).Trim

@@ -327,7 +327,11 @@ Partial Module MDL_F21_001
                         '借方金額
                         .KARI_GAK = CDec(drRow.Item("KARI_GAK"))
                         '借方税額
-                        .KARI_ZEI = CDec(drRow.Item("KARI_ZEI"))
+                        If CInt(drRow.Item("C81_KARI_ZEI_ZERO_FL")) = 0 Then
+                            .KARI_ZEI = CDec(drRow.Item("KARI_ZEI"))
+                        Else
+                            .KARI_ZEI = 0
+                        End If
                         '貸方科目コード
                         .KASI_KMK = drRow.Item("KASI_KMK").ToString.Trim
                         '貸方補助科目コード

@@ -321,7 +321,11 @@ Partial Module MDL_F21_001
                     ' The debit tax class is always "対象外" for these entries.
                     .KARI_ZEIKBN = "対象外"                                               '借方税区分
                     .KARI_GAK = CDec(drWk.Item("KARI_GAK"))
-                    .KARI_ZEI = CDec(drWk.Item("KARI_ZEI"))
+                    If CInt(drWk.Item("C81_KARI_ZEI_ZERO_FL")) <> 0 Then
+                        .KARI_ZEI = 0
+                    Else
+                        .KARI_ZEI = CDec(drWk.Item("KARI_ZEI"))
+                    End If
 
                     '-----貸方-----
                     .KASI_KMK = CStr(drWk.Item("KASI_KMK")).Trim         '貸方科目

@@ -300,7 +300,11 @@ Partial Module MDL_F21_001
                     End If
                     .KARI_ZEIKBN = "対象外"     '科目設定時に必ずNON扱いなので
                     .KARI_GAK = CDec(dr("KARI_GAK"))
-                    .KARI_ZEI = CDec(dr("KARI_ZEI"))
+                    If CInt(dr("C81_KARI_ZEI_ZERO_FL")) <> 0 Then
+                        .KARI_ZEI = 0
+                    Else
+                        .KARI_ZEI = CDec(dr("KARI_ZEI"))
+                    End If
                     .KASI_KMK = CStr(dr("KASI_KMK")).Trim
                     .KASI_HJO = CStr(dr("KASI_HJO")).Trim
                     If CInt(dr("C81_KASI_BMN_FL")) = 1 Then
@@ -312,8 +316,8 @@ Partial Module MDL_F21_001
                     ' GyakuSiwake swaps debit and credit.
                     .KASI_ZEIKBN = GetKasiZeiKbn(g_nUriTenkiKbn, typPrevKey.TAX_PROC_FL, CType(dr("ZEIRIT_KBN"), FKDef.genmZeiRitKbn), CInt(dr("ZEIRIT")), CType(dr("ZEIDEN_FL"), FKDef.genmZeidenFl), blnGyakuSiwake)
                     .KASI_GAK = CDec(dr("KASI_GAK"))
-                    ' A nonzero zero-tax flag forces the credit tax to 0. The debit tax is
-                    ' always taken as summed.
+                    ' A nonzero zero-tax flag forces the credit tax to 0, as the debit flag does
+                    ' for the debit tax above.
                     If CInt(dr("C81_KASI_ZEI_ZERO_FL")) <> 0 Then
                         .KASI_ZEI = 0
                     Else
