@@ -1108,7 +1108,7 @@ Public Class FRM_LU05_001
                 ' Without permission the double-click does nothing and shows no message.
                 If FK01_Kengen_CanUse(m_nKyokaKbn_Uri) = False Then Exit Sub
                 pgId = C_URI_PGID
-                exeNm = C_URI_EXENAME
+                exeNm = m_exePath_Uri
                 title = "売上入力"
                 UriDataNo = spdMain.ActiveSheet.Cells(e.Row, enmCol_Henk.UriDataNo).Text.Trim()
                 If UriDataNo = "" Then
@@ -1124,7 +1124,7 @@ Public Class FRM_LU05_001
             Else
                 If FK01_Kengen_CanUse(m_nKyokaKbn_Hen) = False Then Exit Sub
                 pgId = C_HEN_PGID
-                exeNm = C_HEN_EXENAME
+                exeNm = m_exePath_Hen
                 title = "返却入力"
                 UriDataNo = spdMain.ActiveSheet.Cells(e.Row, enmCol_Henk.UriDataNo).Text.Trim()
                 If UriDataNo = "" Then

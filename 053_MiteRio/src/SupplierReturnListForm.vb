@@ -1017,7 +1017,7 @@ Public Class SupplierReturnListForm
                     Exit Try
                 End If
                 strKeyPgId = C_SIR_PGID
-                strExeName = C_SIR_EXENAME
+                strExeName = m_exePath_Sir
                 strYobidasiPgNm = "仕入入力"
                 strKeyDateiNo = spdMain.ActiveSheet.Cells(e.Row, enmCol_Henk.SirDataNo).Text.Trim()
                 If strKeyDateiNo = "" Then
@@ -1035,7 +1035,7 @@ Public Class SupplierReturnListForm
                     Exit Try
                 End If
                 strKeyPgId = C_HEN_PGID
-                strExeName = C_HEN_EXENAME
+                strExeName = m_exePath_Hen
                 strYobidasiPgNm = "仕入返却入力"
                 strKeyDateiNo = spdMain.ActiveSheet.Cells(e.Row, enmCol_Henk.SirDataNo).Text.Trim()
                 If strKeyDateiNo = "" Then
@@ -1085,6 +1085,7 @@ Public Class SupplierReturnListForm
                 strErrMsg = "プログラムの起動に失敗しました。" & vbCrLf & strErrMsg
                 Exit Try
             End If
+            objSyori.Dispose()
 
             '入力画面が起動するまで待つ
             Dim intLoop As Integer = 0

@@ -6,8 +6,8 @@ Namespace LS05
     Public NotInheritable Class LS05Screen
         Inherits ReturnListScreen(Of SupplierReturnListForm)
 
-        Public Sub New()
-            MyBase.New("LS05", "仕入返却一覧表", "txtSirskCd", "LS0501", "NotReturnedCheck")
+        Public Sub New(Optional ByVal PI_Init As Boolean = True)
+            MyBase.New("LS05", "仕入返却一覧表", "txtSirskCd", "LS0501", "NotReturnedCheck", PI_Init)
         End Sub
 
     End Class
@@ -17,8 +17,8 @@ Namespace LS05
     Public Class LS05Tests
         Inherits ReturnListTests(Of SupplierReturnListForm, SupplierReturnDetailForm)
 
-        Protected Overrides Function NewScreen() As ReturnListScreen(Of SupplierReturnListForm)
-            Return New LS05Screen()
+        Protected Overrides Function NewScreen(Optional ByVal PI_Init As Boolean = True) As ReturnListScreen(Of SupplierReturnListForm)
+            Return New LS05Screen(PI_Init)
         End Function
         Protected Overrides ReadOnly Property PgID As String = "LS05"
         Protected Overrides ReadOnly Property PgNm As String = "仕入返却一覧表"

@@ -13,8 +13,8 @@ Public MustInherit Class ReturnListScreen(Of TForm As {Form, New})
     Private ReadOnly m_partnerCd As String
     Private ReadOnly m_miHenBox As String
 
-    Protected Sub New(ByVal PI_PgID As String, ByVal PI_PgNm As String, ByVal PI_PartnerBox As String, ByVal PI_PartnerCd As String, ByVal PI_MiHenBox As String)
-        MyBase.New(PI_PgID, PI_PgNm, True)
+    Protected Sub New(ByVal PI_PgID As String, ByVal PI_PgNm As String, ByVal PI_PartnerBox As String, ByVal PI_PartnerCd As String, ByVal PI_MiHenBox As String, Optional ByVal PI_Init As Boolean = True)
+        MyBase.New(PI_PgID, PI_PgNm, PI_Init)
         m_partnerBox = PI_PartnerBox
         m_partnerCd = PI_PartnerCd
         m_miHenBox = PI_MiHenBox

@@ -12,7 +12,7 @@ Imports Xunit
 ''' </summary>
 Public MustInherit Class ReturnListTests(Of TForm As {Form, New}, TDetail As Form)
 
-    Protected MustOverride Function NewScreen() As ReturnListScreen(Of TForm)
+    Protected MustOverride Function NewScreen(Optional ByVal PI_Init As Boolean = True) As ReturnListScreen(Of TForm)
     ''' <summary>The program id and the report's name (its sheet and saved file).</summary>
     Protected MustOverride ReadOnly Property PgID As String
     Protected MustOverride ReadOnly Property PgNm As String
@@ -93,24 +93,26 @@ Public MustInherit Class ReturnListTests(Of TForm As {Form, New}, TDetail As For
     Public Sub DrillDown_StartsTheSlipProgram()
         Dim exeDir As String = ListPrograms.SlipProgram(SlipExe)
         Ui.Run(Sub()
-                   Using s As ReturnListScreen(Of TForm) = NewScreen()
-                       s.Dates("20261201", "20261215")
-                       s.Search()
-                       Dim tan As String = FK01.gstrTanmatu
-                       TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = @p1", TestEnv.KaiCd, tan)
-                       ' The program is started by its name from the current folder (bin/ when the menu starts it).
-                       Dim cwd As String = Environment.CurrentDirectory
-                       Environment.CurrentDirectory = exeDir
-                       Try
+                   ' The program is started by the name built at load from the exe folder, whatever
+                   ' the current folder is.
+                   ReturnListScreen(Of TForm).SetUp(PgID, PgNm)
+                   Dim binDir As String = FK01.gstrExeDirNm
+                   FK01.gstrExeDirNm = exeDir
+                   Try
+                       Using s As ReturnListScreen(Of TForm) = NewScreen(False)
+                           s.Dates("20261201", "20261215")
+                           s.Search()
+                           Dim tan As String = FK01.gstrTanmatu
+                           TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = @p1", TestEnv.KaiCd, tan)
                            Ui.CallPrivate(s.Form, "spdMain_CellDoubleClick", s.Form, New FarPoint.Win.Spread.CellClickEventArgs(Nothing, 0, 2, 0, 0, MouseButtons.Left, False, False))
                            ' Registered for this terminal, then started on the not-returned slip for correction.
                            Assert.Equal("0001 9999 " & tan & " " & FK01.gstrTanmatuName & " 0 即時修正 " & Slip & "001", ListPrograms.SlipProgramArgs(exeDir))
-                       Finally
-                           Environment.CurrentDirectory = cwd
-                       End Try
-                       Assert.Equal(1, TestEnv.Query("SELECT PG_ID FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = @p1 AND PG_ID = @p2", TestEnv.KaiCd, tan, SlipPgID).Rows.Count)
-                       TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = @p1", TestEnv.KaiCd, tan)
-                   End Using
+                           Assert.Equal(1, TestEnv.Query("SELECT PG_ID FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = @p1 AND PG_ID = @p2", TestEnv.KaiCd, tan, SlipPgID).Rows.Count)
+                           TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = @p1", TestEnv.KaiCd, tan)
+                       End Using
+                   Finally
+                       FK01.gstrExeDirNm = binDir
+                   End Try
                End Sub)
     End Sub
 

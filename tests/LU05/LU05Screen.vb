@@ -7,8 +7,8 @@ Namespace LU05
     Public NotInheritable Class LU05Screen
         Inherits ReturnListScreen(Of FRM_LU05_001)
 
-        Public Sub New()
-            MyBase.New("LU05", "返却一覧表", "txtTokskCd", "LU0501", "chkMiHen")
+        Public Sub New(Optional ByVal PI_Init As Boolean = True)
+            MyBase.New("LU05", "返却一覧表", "txtTokskCd", "LU0501", "chkMiHen", PI_Init)
         End Sub
 
     End Class
@@ -18,8 +18,8 @@ Namespace LU05
     Public Class LU05Tests
         Inherits ReturnListTests(Of FRM_LU05_001, FRM_LU05_002)
 
-        Protected Overrides Function NewScreen() As ReturnListScreen(Of FRM_LU05_001)
-            Return New LU05Screen()
+        Protected Overrides Function NewScreen(Optional ByVal PI_Init As Boolean = True) As ReturnListScreen(Of FRM_LU05_001)
+            Return New LU05Screen(PI_Init)
         End Function
         Protected Overrides ReadOnly Property PgID As String = "LU05"
         Protected Overrides ReadOnly Property PgNm As String = "返却一覧表"
@@ -32,22 +32,27 @@ Namespace LU05
         Public Sub DrillDown_OnAReturnedLine_StartsReturnEntry()
             Dim exeDir As String = ListPrograms.SlipProgram("FkHb_D13.exe")
             Ui.Run(Sub()
-                       Using s As New LU05Screen
-                           s.Dates("20261201", "20271231")
-                           s.Search()
-                           Dim tan As String = FK01.gstrTanmatu
-                           TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = @p1", TestEnv.KaiCd, tan)
-                           Dim cwd As String = Environment.CurrentDirectory
-                           Environment.CurrentDirectory = exeDir
-                           Try
-                               ' Row 1 is slip 4802, partly returned: 返却入力 on its sales line (DATA_NO 48002, SEQ 1).
-                               Ui.CallPrivate(s.Form, "spdMain_CellDoubleClick", s.Form, New FarPoint.Win.Spread.CellClickEventArgs(Nothing, 1, 2, 0, 0, MouseButtons.Left, False, False))
-                               Assert.Equal("0001 9999 " & tan & " " & FK01.gstrTanmatuName & " 0 即時修正 48002 1", ListPrograms.SlipProgramArgs(exeDir))
-                           Finally
-                               Environment.CurrentDirectory = cwd
+                       ' Started by the name built at load from the exe folder, whatever the current folder is.
+                       LU05Screen.SetUp("LU05", "返却一覧表")
+                       Dim binDir As String = FK01.gstrExeDirNm
+                       FK01.gstrExeDirNm = exeDir
+                       Try
+                           Using s As New LU05Screen(False)
+                               s.Dates("20261201", "20271231")
+                               s.Search()
+                               Dim tan As String = FK01.gstrTanmatu
                                TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = @p1", TestEnv.KaiCd, tan)
-                           End Try
-                       End Using
+                               Try
+                                   ' Row 1 is slip 4802, partly returned: 返却入力 on its sales line (DATA_NO 48002, SEQ 1).
+                                   Ui.CallPrivate(s.Form, "spdMain_CellDoubleClick", s.Form, New FarPoint.Win.Spread.CellClickEventArgs(Nothing, 1, 2, 0, 0, MouseButtons.Left, False, False))
+                                   Assert.Equal("0001 9999 " & tan & " " & FK01.gstrTanmatuName & " 0 即時修正 48002 1", ListPrograms.SlipProgramArgs(exeDir))
+                               Finally
+                                   TestEnv.Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @p0 AND TANID = @p1", TestEnv.KaiCd, tan)
+                               End Try
+                           End Using
+                       Finally
+                           FK01.gstrExeDirNm = binDir
+                       End Try
                    End Sub)
         End Sub
 
