@@ -343,7 +343,6 @@ Partial Public Class FRM_LU41_001
                 '表示
                 With spdMain.ActiveSheet
 
-                    .SheetName = m_ds.Tables(intTableCnt).TableName
                     .RowCount = 0
 
                     .RowHeader.Visible = False
