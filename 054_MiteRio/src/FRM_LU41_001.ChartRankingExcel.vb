@@ -157,7 +157,9 @@ Partial Public Class FRM_LU41_001
                 For Each sr In chrtShare.Series
 
                     'シリーズの色を透明に
-                    sr.Color = Color.FromArgb(150, sr.Color.R, sr.Color.G, sr.Color.B)
+                    If Not sr.Color.IsEmpty Then
+                        sr.Color = Color.FromArgb(150, sr.Color.R, sr.Color.G, sr.Color.B)
+                    End If
 
                     '上記のシリーズの色が透明色になってしまうので、データマーカーの色は非透明にしておわなければならない
                     sr.MarkerBorderColor = sr.Color    '透明色だとエラー
@@ -300,6 +302,8 @@ Partial Public Class FRM_LU41_001
 
         MakeExcelDirect_Juni = -255
 
+        Dim wEx As ExcelPackage = Nothing
+
         Try
 
             PO_ErrMsg = ""
@@ -319,7 +323,7 @@ Partial Public Class FRM_LU41_001
             Dim wSaveFile As New System.IO.FileInfo(gstrXlsDirNm & "\" & m_ExcelTemplateNm)
             ' The template is only read; changes are written to PI_FileNm by SaveAs, so the
             ' template file stays unchanged.
-            Dim wEx As New ExcelPackage(wSaveFile)
+            wEx = New ExcelPackage(wSaveFile)
 
             'シートの不要な部分を削除する
             'テンプレートのシートだけを残す
@@ -484,8 +488,8 @@ Partial Public Class FRM_LU41_001
             Dim PO_WsP As ExcelWorksheet = wEx.Workbook.Worksheets.Add("シェア")
             wImage = System.Drawing.Image.FromFile(IO.Path.Combine(gstrMyTmpDirNm, "chrtShare.JPG"))
             Dim wPicShare As ExcelPicture = PO_WsP.Drawings.AddPicture("chrtShare", wImage)
-            wPicMain.SetPosition(0, 0, 0, 0)
-            wPicMain.SetSize(780, 331)
+            wPicShare.SetPosition(0, 0, 0, 0)
+            wPicShare.SetSize(780, 331)
             wImage.Dispose()
             PO_WsP.View.ActiveCell = "A1"
 
@@ -507,6 +511,9 @@ Partial Public Class FRM_LU41_001
                                 sf.GetMethod.Name
 
         Finally
+            If wEx IsNot Nothing Then
+                wEx.Dispose()
+            End If
             Try
                 If m_frmSyori IsNot Nothing Then
                     m_frmSyori.Close()
