@@ -86,6 +86,7 @@ Partial Public Class FRM_LU41_001
         Dim intLastRow As Integer   '最終行数
 
         Dim intKoumokuStart As Integer
+        Dim uBook As OfficeOpenXml.ExcelPackage = Nothing
 
 
         Try
@@ -108,7 +109,7 @@ Partial Public Class FRM_LU41_001
 
             ' The workbook is loaded from the template and written with SaveAs under PI_FileNm, so
             ' the template file is not overwritten.
-            Dim uBook As New OfficeOpenXml.ExcelPackage(objFS_OP)
+            uBook = New OfficeOpenXml.ExcelPackage(objFS_OP)
 
             i = 1
             ' Deletes every sheet except the format sheet. Indexes start at 1 here. i is not
@@ -361,6 +362,10 @@ Partial Public Class FRM_LU41_001
                 If Not m_frmSyori Is Nothing Then
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
+                End If
+                If Not uBook Is Nothing Then
+                    uBook.Dispose()
+                    uBook = Nothing
                 End If
             Catch ex As Exception
             End Try
