@@ -41,7 +41,7 @@ Module MDL_LU41_003
             End If
 
             ' Names the only result table as the company table. It stays the only data table when
-            ' no grouping is chosen, and is replaced by per-group tables otherwise.
+            ' no grouping is chosen, and is replaced by per-group tables otherwise, unless it has no rows.
             PO_ds.Tables(0).TableName = "全社"
 
             '***********************
@@ -172,6 +172,7 @@ Module MDL_LU41_003
                             '初回処理
                             pv_dsTMP = .Clone
                             pv_ID = CStr(.Rows(idx)("BNR_CD"))
+                            If IsDBNull(.Rows(idx)("BNR_NM")) Then .Rows(idx)("BNR_NM") = ""
                             pv_Name = CStr(.Rows(idx)("BNR_NM"))
 
                             '同じ品目を1つにまとめる処理
@@ -202,7 +203,7 @@ Module MDL_LU41_003
                 End With
 
                 '元々の全社計を削除
-                PO_ds.Tables.RemoveAt(0)
+                If PO_ds.Tables.Count > 1 Then PO_ds.Tables.RemoveAt(0)
 
             End If
 

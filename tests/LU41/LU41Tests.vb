@@ -106,6 +106,22 @@ Namespace LU41
         End Sub
 
         <Fact>
+        Public Sub Trend_ByCustomerGroup_ListsCustomersWithoutAGroup()
+            Ui.Run(Sub()
+                       Using s As New LU41Screen
+                           s.Conditions(1, 0, "202606", "202606")
+                           ' 得意先分類・得意先コード順: LU4101 and LU4102 have no customer group.
+                           s.Ctl(Of Ctl_GcColorCombo)("cboSort").SelectedIndex = 1
+                           s.Ctl(Of Button)("btnSearch").PerformClick()
+                           Ui.PumpFor(100)
+                           s.Driver.Check()
+                           Assert.Equal("", s.Driver.AllMessages())
+                           Assert.Equal("LU4101", s.Sheet.Cells(0, 2).Text.Trim)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub Excel_WritesTheRankingWithItsCharts()
             Ui.Run(Sub()
                        Using s As New LU41Screen
