@@ -179,7 +179,7 @@ Public Class FRM_DL15_002
                 ' Order numbers are compared as strings, not with CInt. This depends on the
                 ' width-9 padding applied in the Validated handlers.
                 If (txtJyuNoFr.Text > txtJyuNoTo.Text) Then
-                    Me.ActiveControl = txtDenNoTo
+                    Me.ActiveControl = txtJyuNoTo
                     MessageBox.Show("受注Noの範囲指定が不正です", "領収書", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     Exit Try
                 End If
