@@ -324,9 +324,8 @@ Public Class ReceiptIssueForm
             spdBody.Visible = False
 
 
-            ' A progress dialog is shown only when m_frmSyori is already set; otherwise the search
-            ' runs without one.
-            If Not m_frmSyori Is Nothing Then
+            ' A progress dialog is created for the search when none is open yet.
+            If m_frmSyori Is Nothing Then
                 frmF01 = Me
                 m_frmSyori = New FRM_COM09_001(frmF01, True, {"データ取得中", "データ表示中"})
                 m_frmSyori.SetBarValue(1, 0, 0)
@@ -339,6 +338,7 @@ Public Class ReceiptIssueForm
             ' With no rows, the list and Panel2 stay hidden and the message is shown from Finally.
             If m_dtDenpyo.Rows.Count < 1 Then
                 strMsg = "集計結果は０件でした。"
+                SubChangeMode(MyMode.Init)
                 Exit Sub
             Else
                 ' For example, 1234 rows show "1,234 件".
@@ -765,13 +765,15 @@ Public Class ReceiptIssueForm
 
             ' Checked shows the preview dialog; unchecked sends the document straight to the
             ' printer.
-            If chkPreview.Checked Then
-                frmPreview.ShowDialog(Me)
-            Else
-                frmPreview.PrintDirect()
-            End If
-
-            frmPreview.Dispose()
+            Try
+                If chkPreview.Checked Then
+                    frmPreview.ShowDialog(Me)
+                Else
+                    frmPreview.PrintDirect()
+                End If
+            Finally
+                frmPreview.Dispose()
+            End Try
             frmPreview = Nothing
             Exit Try
 

@@ -91,6 +91,24 @@ Namespace DL15
         End Sub
 
         <Fact>
+        Public Sub Search_NoHitsAfterAList_LeavesNothingToPrint()
+            Ui.Run(Sub()
+                       Using drv As New ModalDriver
+                           Dim f As ReceiptIssueForm = OpenAndSearch(drv)
+                           Ctl(Of Ctl_GcColorDate)(f, "txtDenYmdFr").Text = "20260101"
+                           Ctl(Of Ctl_GcColorDate)(f, "txtDenYmdTo").Text = "20260131"
+                           Ctl(Of Button)(f, "btnSearch").PerformClick()
+                           ' The list of the first search is gone, so F10 has nothing to print.
+                           f.btnF10.PerformClick()
+                           Ui.PumpFor(100)
+                           Assert.Equal("集計結果は０件でした。", drv.AllMessages())
+                           Assert.False(f.btnF10.Enabled)
+                           SlipEnv.Close(f)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub Detail_OkNarrowsTheSlipNosAndStoresTheNotice()
             Dim annai As String = "お品代として " & Guid.NewGuid().ToString("N").Substring(0, 6)
             Ui.Run(Sub()
