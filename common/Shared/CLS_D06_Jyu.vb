@@ -1531,7 +1531,10 @@ Public Class CLS_D06_Jyu
                                                    PO_ErrMsg, _
                                                    PO_SaiWrnMsg)
 
-                        If p_Ret <> 0 Then
+                        If p_Ret = -100 Then
+                            WriteFromList = p_Ret
+                            Exit Try
+                        ElseIf p_Ret <> 0 Then
                             Exit Try
                         End If
 
@@ -1710,13 +1713,15 @@ Public Class CLS_D06_Jyu
                 End If
 
 
-                p_Ret = Update_D01_MIT_HD(PI_HdStruct.KAISYA_CD, _
-                                            PI_HdStruct.MDATA_NO, _
-                                            FKDef.genmJyuRelayFl.Ari, _
-                                            PI_MntYmd, _
-                                            PO_ErrMsg)
-                If p_Ret <> 0 Then
-                    Exit Try
+                If p_Ret <> -150 Then
+                    p_Ret = Update_D01_MIT_HD(PI_HdStruct.KAISYA_CD, _
+                                                PI_HdStruct.MDATA_NO, _
+                                                FKDef.genmJyuRelayFl.Ari, _
+                                                PI_MntYmd, _
+                                                PO_ErrMsg)
+                    If p_Ret <> 0 Then
+                        Exit Try
+                    End If
                 End If
 
             End If
