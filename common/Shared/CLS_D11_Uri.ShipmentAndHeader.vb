@@ -140,7 +140,7 @@ Partial Public Class CLS_D11_Uri
             W_Sql &= "WHERE "
             W_Sql &= " URI_DATA_NO = " & PI_UriDataNo & " AND "                       '売上データNo
             W_Sql &= " MEI_SEQ = " & PI_UriMeiSeq & " AND "                           '売上明細SEQ
-            W_Sql &= " KAISYA_CD = '" & EscSqlLiteral(gstrKaiCd) & "' "                              '会社CD
+            W_Sql &= " KAISYA_CD = '" & EscSqlLiteral(PI_KaisyaCd) & "' "                              '会社CD
 
             ' I_UpdRec is read below as the number of rows the statement changed.
             Select Case m_Com01.RunSql(W_Sql, I_UpdRec)
