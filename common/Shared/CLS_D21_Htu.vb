@@ -1931,6 +1931,7 @@ Public Class CLS_D21_Htu
                         "(受注データヘッダ　データNo[" & CStr(PI_JDataNo) & "])"
                     Exit Try
                 Case Com01Def.Com01Err.LockErr
+                    Lock_D06_JYU_HD = -100
                     PO_ErrMsg = "他で処理中のため、更新できません。" & vbCrLf & _
                         "(受注データヘッダ　データNo[" & CStr(PI_JDataNo) & "])"
                     Exit Try
@@ -2000,6 +2001,7 @@ Public Class CLS_D21_Htu
                         "(発注データヘッダ　データNo[" & CStr(PI_HDataNo) & "])"
                     Exit Try
                 Case Com01Def.Com01Err.LockErr
+                    Lock_D21_HTU_HD = -100
                     PO_ErrMsg = "他で処理中のため、更新できません。" & vbCrLf & _
                         "(発注データヘッダ　データNo[" & CStr(PI_HDataNo) & "])"
                     Exit Try
