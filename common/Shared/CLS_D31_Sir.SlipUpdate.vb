@@ -745,6 +745,7 @@ Partial Public Class CLS_D31_Sir
                 For iCnt As Integer = 0 To PI_HdStruct.Bd.Count - 1
                     'データ更新
                     status = Update_D32_SIR_BD(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PI_HdStruct.Bd.Item(iCnt), PI_MntYmd, PO_ErrMsg)
+                    If status <> STS_OK Then Exit Function
                 Next
             End If
             If status <> STS_OK Then Exit Function
