@@ -102,11 +102,9 @@ Partial Public Class CLS_D31_Sir
                                        PO_ErrMsg, _
                                        HtuUpdList(i).CNTER)
                 Select Case iRet
-                    ' A -150 here is not fatal. That order header is neither updated nor reported,
-                    ' and the loop moves on to the next one. Only -100 is returned to the caller
-                    ' as is; any other failure returns -255.
-                    Case -150
-                    Case -100
+                    ' Both -150 and -100 abort and are returned to the caller as is; any other
+                    ' failure returns -255.
+                    Case -150, -100
                         RtnCode = iRet
                         Exit Try
                     Case 0

@@ -193,12 +193,10 @@ Partial Public Class CLS_D31_Sir
                     status = Lock_D21_HTU_HD(PI_HdStruct.KAISYA_CD, .HDATA_NO, PO_ErrMsg, .CNTER)
                 End With
                 Select Case status
-                    ' A -150 from an order-header lock skips that header's update, and the loop
-                    ' goes on to the next entry. The M42 and D31 locks below return -150 to the
-                    ' caller instead.
-                    Case -150
-                    Case STS_LOCKED
-                        UpdateOneDenpyo = STS_LOCKED : Exit Function
+                    ' A -150 from an order-header lock is returned to the caller, as from the
+                    ' M42 and D31 locks below.
+                    Case -150, STS_LOCKED
+                        UpdateOneDenpyo = status : Exit Function
                     Case STS_OK
                         '更新
                         With HtuUpdList.Item(iCnt)
