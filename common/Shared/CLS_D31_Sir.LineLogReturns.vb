@@ -529,10 +529,8 @@ Partial Public Class CLS_D31_Sir
             ' HENK_YMD is part of the match and is not in SET, so this method cannot move a return
             ' to another date.
             strSQL.AppendLine(" HENK_YMD = '" & Replace(PI_SirHenkyak.HENK_YMD, "'", "''") & "' AND ")        '--返却日
-            ' The company filter comes from FK01.gstrKaiCd, not from PI_SirHenkyak.KAISYA_CD, so
-            ' the record's own company code plays no part here; both must agree for the intended
-            ' row to be matched.
-            strSQL.AppendLine(" KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")                   '--会社コード
+            ' The company filter comes from the record's own PI_SirHenkyak.KAISYA_CD.
+            strSQL.AppendLine(" KAISYA_CD = '" & Replace(PI_SirHenkyak.KAISYA_CD, "'", "''") & "' ")                   '--会社コード
 
             'SQL実行
             retCd = m_Com01.RunSql(strSQL.ToString, 0)

@@ -705,8 +705,8 @@ Partial Public Class CLS_D31_Sir
             strSQL = strSQL & "WHERE "
             strSQL = strSQL & " HNR.HDATA_NO = " & PI_HDataNo & " AND"
             strSQL = strSQL & " HNR.HMEI_SEQ = " & PI_HMeiSeq & " AND"
-            ' The company filter comes from gstrKaiCd, and PI_KaisyaCd is not used in this query.
-            strSQL = strSQL & " HNR.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
+            ' The company filter comes from PI_KaisyaCd.
+            strSQL = strSQL & " HNR.KAISYA_CD = '" & Replace(PI_KaisyaCd, "'", "''") & "' "
 
             drDataSet = New DataSet
             ' This query runs through gcnnMain, while every other statement in this class goes

@@ -114,9 +114,8 @@ Partial Public Class CLS_D31_Sir
             strSQL.AppendLine("  (D32.KAISYA_CD = M52.KAISYA_CD AND ")
             strSQL.AppendLine("   D32.HIN_CD = M52.HIN_CD) ")
             strSQL.AppendLine(" LEFT JOIN M62_HIN_SYU AS HNS ON ")
-            ' The product type lookup is keyed on FK01.gstrKaiCd, not PI_KaisyaCd, so HIN_SYU_BNR
-            ' comes from that company's rows.
-            strSQL.AppendLine("  D32.HIN_SYU_CD = HNS.HIN_SYU_CD AND HNS.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
+            ' The product type lookup is keyed on PI_KaisyaCd, the slip's company.
+            strSQL.AppendLine("  D32.HIN_SYU_CD = HNS.HIN_SYU_CD AND HNS.KAISYA_CD = '" & Replace(PI_KaisyaCd, "'", "''") & "' ")
             strSQL.AppendLine("WHERE ")
             strSQL.AppendLine(" D31.DATA_NO = " & CStr(PI_DataNo) & " AND ")
             ' Lines with a blank warehouse code or product code are not posted.
