@@ -386,7 +386,7 @@ Partial Public Class CLS_D31_Sir
             ' count, including more than one row, is treated as success.
             strSQL = strSQL & " SIR_DATA_NO = " & PI_SirDataNo & " AND "
             strSQL = strSQL & " MEI_SEQ = " & PI_SirMeiSeq & " AND "
-            strSQL = strSQL & " KAISYA_CD = '" & EscapeSqlText(FK01.gstrKaiCd) & "' "
+            strSQL = strSQL & " KAISYA_CD = '" & EscapeSqlText(PI_KaisyaCd) & "' "
 
             'SQL実行
             Dim err As Com01Def.Com01Err = m_Com01.RunSql(strSQL, iUpdCnt)
