@@ -143,7 +143,11 @@ Partial Public Class CLS_D31_Sir
             End If
 
             If .DenkuCd <> "" Then
-                strSQL.AppendLine(" D32.DENKU_CD = " & .DenkuCd & " AND ")
+                If PI_GetHdOnly Then
+                    strSQL.AppendLine(" EXISTS (SELECT * FROM D32_SIR_BD AS D32 WHERE D32.DATA_NO = D31.DATA_NO AND D32.KAISYA_CD = '" & gstrKaiCd & "' AND D32.DENKU_CD = " & .DenkuCd & ") AND ")
+                Else
+                    strSQL.AppendLine(" D32.DENKU_CD = " & .DenkuCd & " AND ")
+                End If
             End If
 
             strSQL.AppendLine(" D31.KAISYA_CD = '" & gstrKaiCd & "' ")
@@ -365,16 +369,18 @@ Partial Public Class CLS_D31_Sir
             strSQL.AppendLine(" SUM(D23.SIR_SUR) AS NyuukaSur, ")
             strSQL.AppendLine(" SUM(D23.SIR_KIN) AS NyuukaKin ")
             strSQL.AppendLine("FROM ")
-            strSQL.AppendLine(" D31_SIR_HD AS D31 ")
+            strSQL.AppendLine(" D23_HTU_NYUUKA AS D23 ")
+            strSQL.AppendLine("WHERE ")
+            strSQL.AppendLine("   D23.KAISYA_CD = '" & gstrKaiCd & "' AND ")
+            strSQL.AppendLine(" EXISTS (SELECT * FROM D31_SIR_HD AS D31 ")
             strSQL.AppendLine(" INNER JOIN D32_SIR_BD AS D32 ON ")
             strSQL.AppendLine("   D32.DATA_NO = D31.DATA_NO AND ")
             strSQL.AppendLine("   D32.KAISYA_CD = '" & gstrKaiCd & "' ")
-            strSQL.AppendLine(" INNER JOIN D23_HTU_NYUUKA AS D23 ON ")
-            strSQL.AppendLine("   D23.HDATA_NO = D32.HDATA_NO AND ")
-            strSQL.AppendLine("   D23.HMEI_SEQ = D32.HMEI_SEQ AND ")
-            strSQL.AppendLine("   D23.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine("WHERE ")
+            strSQL.AppendLine("   D32.HDATA_NO = D23.HDATA_NO AND ")
+            strSQL.AppendLine("   D32.HMEI_SEQ = D23.HMEI_SEQ AND ")
             strSQL.AppendLine(strJoken)
+            strSQL.AppendLine(" ) ")
             strSQL.AppendLine("GROUP BY ")
             strSQL.AppendLine(" D23.HDATA_NO, D23.HMEI_SEQ ")
             strSQL.AppendLine()
