@@ -262,7 +262,7 @@ Public Class CLS_M29_Tanto
 
             '担当者略名Like
             If .Rm_Like <> "" Then
-                sql = sql & " TN.TAN_RM LIKE '%" & FncSqlEsc(.Rm_Like) & "' AND "
+                sql = sql & " TN.TAN_RM LIKE '%" & FncSqlEsc(.Rm_Like) & "%' AND "
             End If
 
             '部課コード
@@ -342,6 +342,7 @@ Public Class CLS_M29_Tanto
                                 Optional ByRef PI_SiyoKbn As MstDef.defFindSiyoKbn = MstDef.defFindSiyoKbn.SiyoOn) _
                                 As Integer
 
+        Dim udtJokenSv As gtypSearch = m_Joken
         Dim strSelect As String
         Dim RS As DataSet = Nothing
         Dim intRc As Integer = -255
@@ -356,6 +357,7 @@ Public Class CLS_M29_Tanto
 
             m_Joken.Cd1 = PI_Cd
             m_Joken.Cd2 = PI_Cd
+            m_Joken.SiyoKbn = PI_SiyoKbn
 
             strSelect = ""
 
@@ -397,6 +399,7 @@ Public Class CLS_M29_Tanto
                     & sf.GetMethod.ReflectedType.ToString _
                     & vbCrLf & sf.GetMethod.Name
         Finally
+            m_Joken = udtJokenSv
             'インスタンスの解放
             Try
                 If RS IsNot Nothing Then
@@ -428,6 +431,7 @@ Public Class CLS_M29_Tanto
         Dim com01Reg As Com01Def.Com01Err
         Dim strSql As String
         Dim intAfCnt As Integer
+        Dim ErrTrans As Boolean = False         'TRUEならロールバックが必要(エラー時ロールバックできないため)
 
 
         Try
@@ -440,6 +444,7 @@ Public Class CLS_M29_Tanto
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
+                ErrTrans = True
             End If
 
             strSql = ""
@@ -508,6 +513,7 @@ Public Class CLS_M29_Tanto
 
             If PI_CanCommit Then
                 m_Com01.Commit()
+                ErrTrans = False
             End If
 
             intRc = 0
@@ -520,6 +526,13 @@ Public Class CLS_M29_Tanto
                     & vbCrLf & vbCrLf _
                     & sf.GetMethod.ReflectedType.ToString _
                     & vbCrLf & sf.GetMethod.Name
+        Finally
+            If intRc <> 0 And _
+               PI_CanCommit And _
+               ErrTrans Then
+                m_Com01.RollBack()
+                ErrTrans = False
+            End If
         End Try
 
         Return intRc
