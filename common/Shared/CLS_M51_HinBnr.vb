@@ -771,8 +771,8 @@ EndRoutine:
 	''' <returns>0：使用されていない  0＜：エラー  0＞：使用されていた</returns>
 	''' <remarks></remarks>
 	Public Function FncDeleteCheck(ByVal PI_DelKbn As String, ByVal PI_HinBnrCd1 As String, ByVal PI_HinBnrCd2 As String, ByVal PI_DelCd As String, ByRef PO_ErrMsg As String) As Integer
-		' Returns 0 when nothing refers to the code. A reference found or a failed query
-		' leaves the result at -255, with a message naming the referring table or screen.
+		' Returns 0 when nothing refers to the code. A reference found returns 15 and a failed
+		' query leaves the result at -255, with a message naming the referring table or screen.
 		Dim c As Com01Def.Com01Err
 		Dim strSQL As String = ""
 		Dim ds As DataSet = Nothing
@@ -888,6 +888,7 @@ EndRoutine:
 					Else
 						PO_ErrMsg = "この" & gstrHIN_BNR3 & "は" & strDispNm & "で使用されているため削除できません(" & gstrHIN_BNR3 & "コード[" & PI_DelCd & "])"
 					End If
+					intRtn = 15
 					GoTo EndRoutine
 				ElseIf c <> Com01Def.Com01Err.Inv Then
 					If PI_DelKbn = "1" Then
