@@ -773,7 +773,8 @@ Public Class CLS_M70_Siharai
   Public Function FncDeleteCheck(ByVal PI_DelCd As String,
                                  ByRef PO_ErrMsg As String) As Integer
     '      1 : 0     :正常終了(使用されていない)
-    '                : -255 : 他で使用されている / チェックエラー
+    '                : 15 : 他で使用されている
+    '                : -255 : チェックエラー
     Dim L_Com_Err As Com01Def.Com01Err                          ' Com01のエラー番号
     Dim L_Sql As String                                         'SQL分
     Dim L_Ds As DataSet = Nothing                               'データセット
@@ -817,10 +818,11 @@ Public Class CLS_M70_Siharai
         L_Ds = New DataSet
         L_Com_Err = m_Com01.ExecuteAdapter(L_Sql, L_Ds, "")
 
-        ' Ok means at least one row references the code, so it is in use. The result stays -255
+        ' Ok means at least one row references the code, so it is in use. The result is 15
         ' and the message explains which data uses it.
         If L_Com_Err = Com01Def.Com01Err.Ok Then
           PO_ErrMsg = "この支払方法は" & L_CheckOtherUse & "で使用されているため削除できません(支払方法コード[" & PI_DelCd & "])"
+          FncDeleteCheck = 15
           Exit Function
         ElseIf L_Com_Err <> Com01Def.Com01Err.Inv Then
           PO_ErrMsg = L_CheckOtherUse & "での使用チェックに失敗しました(支払方法コード[" & PI_DelCd & "])"
