@@ -734,7 +734,7 @@ PROC_EXIT:
                 Select Case iCheckTblCnt
                     Case 0
                         strTblNm = "D01_MIT_HD"
-                        strMsg = "受注データ"
+                        strMsg = "見積データ"
                     Case 1
                         strTblNm = "D06_JYU_HD"
                         strMsg = "受注データ"
