@@ -589,6 +589,7 @@ ExitShowSansyo:
         PO_Struct.END_YMD = CStr(PI_dr.Item("END_YMD")).Trim
         PO_Struct.HENK_TIME = CStr(PI_dr.Item("HENK_TIME")).Trim
         PO_Struct.HENK_KBN = CStr(PI_dr.Item("HENK_KBN")).Trim
+        PO_Struct.HENK_JOKEN = CStr(PI_dr.Item("HENK_JOKEN")).Trim
         PO_Struct.KIKAN = CStr(PI_dr.Item("KIKAN")).Trim
         PO_Struct.TIKU_CD = CStr(PI_dr.Item("TIKU_CD")).Trim
         PO_Struct.SIHSK_CD = CStr(PI_dr.Item("SIHSK_CD")).Trim
@@ -614,6 +615,7 @@ ExitShowSansyo:
         PO_Struct.TEKI_NM1 = CStr(PI_dr.Item("TEKI_NM1")).Trim
         PO_Struct.TEKI_NM2 = CStr(PI_dr.Item("TEKI_NM2")).Trim
         PO_Struct.MEMO = CStr(PI_dr.Item("MEMO")).Trim
+        PO_Struct.TORIHIKI_HOU = CStr(PI_dr.Item("TORIHIKI_HOU")).Trim
         PO_Struct.CHECK_FL = CInt(PI_dr.Item("CHECK_FL"))
         PO_Struct.DENHA_FL = CInt(PI_dr.Item("DENHA_FL"))
         ' InvariantInfo keeps '/' and ':' as written and HH as a 24-hour hour, whatever the
