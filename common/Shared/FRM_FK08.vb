@@ -225,7 +225,7 @@ Public Class FRM_FK08
                         lblTkaKakeRate_Title.Text = "得意先掛率"
                 End Select
             End With
-            If FK08.m_FK08Info.TnkType = FK08.FK08TnkType.Uri_Hanbai Then
+            If FK08.m_FK08Info.TnkType = FK08.FK08TnkType.Uri_Rental Then
                 If FK08.m_FK08Info.KikanIdx >= 0 AndAlso FK08.m_FK08Info.KikanIdx < cboKikanTnk.Items.Count Then
                     ' The SelectedIndexChanged handler does nothing while the combo is not
                     ' visible, so the multiplier fields are set here directly.
@@ -357,7 +357,7 @@ Public Class FRM_FK08
         End Select
         bUseTkaKakerate = m_SelTnk.IsUseTkaKakerate
 
-        If FK08.m_FK08Info.TnkType = FK08.FK08TnkType.Uri_Hanbai Then
+        If FK08.m_FK08Info.TnkType = FK08.FK08TnkType.Uri_Rental Then
             If cboKikanTnk.SelectedIndex >= 0 Then
                 With FK08.m_FK08Info
                     ' A multiplier period bases the price on the selected cell. For example, 1,200
@@ -648,6 +648,7 @@ Public Class FRM_FK08
     ''' <returns>処理結果[0:正常終了　0以外:エラー]</returns>
     Private Function SpdDataSetting(ByRef PO_ErrMsg As String) As Integer
 
+        SpdDataSetting = -255
         Try
             '-------------------------------------------------------------
             '初期化
@@ -701,6 +702,8 @@ Public Class FRM_FK08
             ' before the user moves.
             Dim arg As New LeaveCellEventArgs(Nothing, 0, 0, FK08.m_FK08Info.InitRowIdx, FK08.m_FK08Info.InitColIdx)
             spd1_LeaveCell(spd1, arg)
+
+            SpdDataSetting = 0
 
         Catch ex As Exception
             With New StackTrace().GetFrame(0) : PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & .GetMethod().ReflectedType.ToString & vbCrLf & .GetMethod().Name : End With
