@@ -2171,7 +2171,6 @@ Err_Exit:
                                     AddToImpErrLst(m_ImpDataErrLst, 1, PO_sLineArray(0).ToString)
                                 End If
                                 AddToImpErrLst(m_ImpDataErrLst, CInt(dt.Rows(intErrRow)("RowIdxInTxtFile")), PO_sLineArray(CInt(dt.Rows(intErrRow)("RowIdxInTxtFile")) - 1).ToString)
-                                GoTo konxt
                             End If
                         Next
 
@@ -2179,6 +2178,7 @@ Err_Exit:
                             m_joken.TorikomiErrType = enmTorikomiErrType.AllErr Then
                             GoTo konxt
                         End If
+                        GoTo konxt
 
 
                     End If
@@ -2408,11 +2408,16 @@ KonTinue:
                 PO_BdStruct.TANKA = CDec(PO_ImpData("TANKA"))
             Else
                 ' KIN divided by SUR, rounded to gKetaTANKA_SYOSU_DISP decimals; for example, 1000
-                ' over 4 gives 250. A SUR of 0 with a nonzero KIN throws DivideByZeroException, so
-                ' the method returns -255 and the build stops.
+                ' over 4 gives 250. A SUR of 0 with a nonzero KIN is logged as a line error, and
+                ' the method returns -50.
                 If CDec(PO_ImpData("KIN")) <> 0 Then
-                    PO_BdStruct.TANKA = CDec(COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.SUR,
-                                    gKetaTANKA_SYOSU_DISP, Com07.Com07_RoundKbn.UpDown, False))
+                    If PO_BdStruct.SUR = 0 Then
+                        AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData("RowIdxInTxtFile")), "数量が0のため、単価を算出できません。")
+                        blnAddErrList = True
+                    Else
+                        PO_BdStruct.TANKA = CDec(COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.SUR,
+                                        gKetaTANKA_SYOSU_DISP, Com07.Com07_RoundKbn.UpDown, False))
+                    End If
                 Else
                     PO_BdStruct.TANKA = 0
                 End If

@@ -2998,8 +2998,7 @@ TakeNext_3:
                         End If
 
                         If bBangoAddFl = True Then
-                            ' Rows are sorted, so the first row found for this key is row i
-                            ' itself. Only that one file line (plus the header, once) is listed,
+                            ' Every file line of this key (plus the header, once) is listed,
                             ' and the slip is left out of m_JyuHdLst.
                             For iRoop As Integer = 0 To wToritugiTantoAll.Rows.Count - 1
                                 If wToritugiTantoAll.Rows(iRoop).Item("IMP_KEY").ToString = wOldKey Then
@@ -3011,7 +3010,6 @@ TakeNext_3:
                                     Call AddToImpErrLst(m_ImpDataErrLst, _
                                                         CInt(wToritugiTantoAll.Rows(iRoop).Item("RowIdxInTxtFile")), _
                                                         PO_sLineArray(CInt(wToritugiTantoAll.Rows(iRoop).Item("RowIdxInTxtFile")) - 1).ToString) 'エラー項目についても値を設定
-                                    GoTo TakeNext_1
                                 End If
                             Next
                             If m_ImpDataErrLst.Count <> 0 Then
@@ -3019,6 +3017,7 @@ TakeNext_3:
                                     GoTo TakeNext_1
                                 End If
                             End If
+                            GoTo TakeNext_1
                         End If
 
 

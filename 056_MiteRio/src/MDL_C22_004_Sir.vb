@@ -2466,11 +2466,10 @@ Partial Module MDL_C22_004_Sir
                         If IsExistErr Then
                             '一つでも取込エラーとなったレコードの場合
                             For iRow_den = 0 To dtDetail.Rows.Count - 1
-                                ' The current row carries strBefKey, so this loop always matches
-                                ' the slip's first row. It records only that row and jumps to
-                                ' LoopEnd, so the slip is never added to m_SirHdLst. Later rows of
-                                ' the same key skip the header branch because strBefKey now equals
-                                ' their key.
+                                ' The current row carries strBefKey, so this loop records every
+                                ' row of the slip, then jumps to LoopEnd, so the slip is never
+                                ' added to m_SirHdLst. Later rows of the same key skip the header
+                                ' branch because strBefKey now equals their key.
                                 If dtDetail.Rows(iRow_den)("IMP_KEY").ToString = strBefKey Then
                                     'ヘッダがある場合
                                     If PI_IsIncludeHeader = True Then
@@ -2479,12 +2478,12 @@ Partial Module MDL_C22_004_Sir
                                         End If
                                     End If
                                     Call AddToImpErrLst(m_ImpDataErrLst, CInt(dtDetail.Rows(iRow_den)("RowIdxInTxtFile")), PO_sLineArray(CInt(dtDetail.Rows(iRow_den)("RowIdxInTxtFile")) - 1).ToString)
-                                    GoTo LoopEnd
                                 End If
                             Next
                             If m_ImpDataErrLst.Count <> 0 AndAlso m_joken.TorikomiErrType = enmTorikomiErrType.AllErr Then
                                 GoTo LoopEnd
                             End If
+                            GoTo LoopEnd
                         End If
 
                         '入力データシートを作成
@@ -2770,13 +2769,18 @@ LoopEnd:
                 If CDec(PO_ImpData("KIN")) <> 0 Then
                     ' With no TANKA in the import, the unit price is KIN / SUR rounded to
                     ' gKetaTANKA_SYOSU_DISP digits, e.g. KIN 1000 and SUR 4 give 250. A KIN of 0
-                    ' gives 0 without dividing. SUR 0 with a nonzero KIN throws, and the method
-                    ' returns -255.
-                    PO_BdStruct.TANKA = COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.SUR _
-                                                                    , gKetaTANKA_SYOSU_DISP _
-                                                                    , Com07_RoundKbn.UpDown _
-                                                                    , False _
-                                                                    )
+                    ' gives 0 without dividing. SUR 0 with a nonzero KIN is logged as a line
+                    ' error, and the method returns -50.
+                    If PO_BdStruct.SUR = 0 Then
+                        Call AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData("RowIdxInTxtFile")), "数量が0のため、単価を算出できません。")
+                        IsExistErr = True
+                    Else
+                        PO_BdStruct.TANKA = COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.SUR _
+                                                                        , gKetaTANKA_SYOSU_DISP _
+                                                                        , Com07_RoundKbn.UpDown _
+                                                                        , False _
+                                                                        )
+                    End If
 
                 Else
                     PO_BdStruct.TANKA = 0
@@ -2901,9 +2905,14 @@ Partial Module MDL_C22_004_Sir
                 If CDec(PO_ImpData("KIN")) <> 0 Then
                     ' When no unit price column is selected, the price is worked back from KIN /
                     ' SUR. For example, 1000 / 3 rounded to 2 places gives 333.33. If KIN is not
-                    ' zero and SUR is zero, the division throws, the catch runs, and the function
-                    ' returns -255.
-                    PO_BdStruct.TANKA = Com07.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.SUR, gKetaTANKA_SYOSU_DISP, Com07.Com07_RoundKbn.UpDown)
+                    ' zero and SUR is zero, the line error is logged and the function returns
+                    ' -50.
+                    If PO_BdStruct.SUR = 0 Then
+                        AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData("RowIdxInTxtFile")), "数量が0のため、単価を算出できません。")
+                        w_ZeiErr = True
+                    Else
+                        PO_BdStruct.TANKA = Com07.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.SUR, gKetaTANKA_SYOSU_DISP, Com07.Com07_RoundKbn.UpDown)
+                    End If
                 Else
                     PO_BdStruct.TANKA = 0
                 End If
@@ -3008,7 +3017,12 @@ Partial Module MDL_C22_004_Sir
                 PO_BdStruct.TANKA = CDec(PO_ImpData("TANKA"))
             Else
                 If CDec(PO_ImpData("KIN")) <> 0 Then
-                    PO_BdStruct.TANKA = Com07.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.SUR, gKetaTANKA_SYOSU_DISP, Com07.Com07_RoundKbn.UpDown)
+                    If PO_BdStruct.SUR = 0 Then
+                        AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData("RowIdxInTxtFile")), "数量が0のため、単価を算出できません。")
+                        w_ZeiErr = True
+                    Else
+                        PO_BdStruct.TANKA = Com07.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.SUR, gKetaTANKA_SYOSU_DISP, Com07.Com07_RoundKbn.UpDown)
+                    End If
                 Else
                     PO_BdStruct.TANKA = 0
                 End If

@@ -3163,7 +3163,6 @@ Hinmokuchk:
                                         AddToImpErrLst(m_ImpDataErrLst, 1, PO_sLineArray(0).ToString)
                                     End If
                                     AddToImpErrLst(m_ImpDataErrLst, CInt(dt.Rows(k)("RowIdxInTxtFile")), PO_sLineArray(CInt(dt.Rows(k)("RowIdxInTxtFile")) - 1).ToString)
-                                    GoTo CONTINUE_Inport_Loop
                                 End If
                             Next
 
@@ -3171,6 +3170,7 @@ Hinmokuchk:
                             If m_ImpDataErrLst.Count <> 0 AndAlso m_joken.TorikomiErrType = enmTorikomiErrType.AllErr Then
                                 GoTo CONTINUE_Inport_Loop
                             End If
+                            GoTo CONTINUE_Inport_Loop
 
                         End If
 

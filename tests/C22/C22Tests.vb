@@ -197,6 +197,23 @@ Namespace C22
             Assert.Equal(0, TestEnv.Query("SELECT DATA_NO FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND IMPORT_FL = 1", TestEnv.KaiCd).Rows.Count)
         End Sub
 
+        <Fact>
+        Public Sub Import_PurchaseOrderWithAnAmountAndNoQuantity_FlagsTheRow()
+            C22Screen.Init()
+            Dim f As String = C22Screen.WriteFile("htu0.csv", "発注日,仕入先コード,開始日,商品コード,倉庫コード,数量,金額", "20261210,F32S01,20261212,A0002,0001,,1400")
+            Dim msgs As String = ""
+            Ui.Run(Sub()
+                       Using s As New C22Screen
+                           s.Choose("radHtu", "発注日", "仕入先コード", "開始日", "商品コード", "倉庫コード", "発注数量", "発注金額")
+                           msgs = s.Import(f)
+                       End Using
+                   End Sub)
+            Assert.Contains("取込データにエラーがありました。", msgs)
+            Dim log As String = String.Join(vbLf, Directory.GetFiles(FK01.gstrMyLogDirNm, "C22_ErrLog_*").OrderBy(Function(x) File.GetLastWriteTime(x)).Select(Function(x) File.ReadAllText(x, Text.Encoding.GetEncoding(932))).ToArray())
+            Assert.Contains("2行目：数量が0のため、単価を算出できません。", log)
+            Assert.Equal(0, TestEnv.Query("SELECT HDATA_NO FROM D21_HTU_HD WHERE KAISYA_CD = @p0 AND IMPORT_FL = 1", TestEnv.KaiCd).Rows.Count)
+        End Sub
+
     End Class
 
 End Namespace
