@@ -216,10 +216,16 @@ Public Class FRM_C30_001
 
             '確認ダイアログの表示
             Dim dlg As New FRM_C30_002
+            Dim dlgResult As DialogResult
+            Try
+                dlgResult = dlg.ShowDialog(Me)
+            Finally
+                dlg.Dispose()
+            End Try
 
             ' First confirmation. Any result other than OK ends the run before anything is
             ' written.
-            If dlg.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then
+            If dlgResult <> Windows.Forms.DialogResult.OK Then
                 Exit Try
 
             End If
