@@ -180,17 +180,18 @@ Module MDL_C30_002
             sSQL.AppendLine("M52.HIN_CD = R31.HIN_CD AND  ")
             sSQL.AppendLine("M52.KAISYA_CD = R31.KAISYA_CD ")
             sSQL.AppendLine("WHERE  ")
-            ' Chooses which date bounds the range, movement date or slip date. Both ends are
-            ' inclusive.
+            ' Chooses which date bounds the range, movement date or slip date. The upper end is
+            ' inclusive; on the start date only opening-balance rows are taken.
             If FK01.gunyZAIKO_KJN = FKDef.genmZaikoKjn.HaitYmd Then
                 ' Last month's opening-balance rows are dated the closing date, and that date
-                ' becomes the next start date. This inclusive lower bound therefore brings the
-                ' carried-forward balance back in as one more movement. Those rows are deleted
+                ' becomes the next start date. On that date only those rows are taken, so the
+                ' carried-forward balance comes back in as one more movement and the movements
+                ' already in it are not summed again. Those rows are deleted
                 ' only in ReCreateZaikoZan, after this copy has summed them.
-                sSQL.AppendLine("R31.INOUT_YMD >= '" & SqlStr(FK01.gunyZAIKO_KAISI_YMD) & "' AND ")
+                sSQL.AppendLine("(R31.INOUT_YMD > '" & SqlStr(FK01.gunyZAIKO_KAISI_YMD) & "' OR (R31.INOUT_YMD = '" & SqlStr(FK01.gunyZAIKO_KAISI_YMD) & "' AND R31.DEN_BNR_CD = '' AND R31.DATA_NO = 0 AND R31.DENKU_CD = '')) AND ")
                 sSQL.AppendLine("R31.INOUT_YMD <= '" & SqlStr(m_DelSetlYmd) & "' AND ")
             Else
-                sSQL.AppendLine("R31.DEN_YMD >= '" & SqlStr(FK01.gunyZAIKO_KAISI_YMD) & "' AND ")
+                sSQL.AppendLine("(R31.DEN_YMD > '" & SqlStr(FK01.gunyZAIKO_KAISI_YMD) & "' OR (R31.DEN_YMD = '" & SqlStr(FK01.gunyZAIKO_KAISI_YMD) & "' AND R31.DEN_BNR_CD = '' AND R31.DATA_NO = 0 AND R31.DENKU_CD = '')) AND ")
                 sSQL.AppendLine("R31.DEN_YMD <= '" & SqlStr(m_DelSetlYmd) & "' AND ")
             End If
 
@@ -800,7 +801,7 @@ Module MDL_C30_002
             ' Removes the previous opening-balance rows, picked by data number 0 and blank
             ' DENKU_CD as the inserts below write them. It runs before the inserts so each
             ' warehouse and item keeps a single carried-forward row.
-            sSQL.AppendLine("DELETE FROM R31_SOUKO_HIN WHERE DEN_BNR_CD = 0 AND DATA_NO = 0 AND DENKU_CD ='' AND  KAISYA_CD ='" & SqlStr(FK01.gstrKaiCd) & "'")
+            sSQL.AppendLine("DELETE FROM R31_SOUKO_HIN WHERE DEN_BNR_CD = '' AND DATA_NO = 0 AND DENKU_CD ='' AND  KAISYA_CD ='" & SqlStr(FK01.gstrKaiCd) & "'")
 
             iRet = FK01.gcnnMain.RunSql(sSQL.ToString, 0)
 
@@ -852,8 +853,8 @@ Module MDL_C30_002
                 sSQL.AppendLine(" 0, ")
                 sSQL.AppendLine(" '', ")
                 sSQL.AppendLine(" '', ")
-                sSQL.AppendLine(" " & CDec(dr("ZAN_SUR")) & ", ")
-                sSQL.AppendLine(" " & CDec(dr("ZAN_KIN")) & ", ")
+                sSQL.AppendLine(" " & If(IsDBNull(dr("ZAN_SUR")), 0D, CDec(dr("ZAN_SUR"))) & ", ")
+                sSQL.AppendLine(" " & If(IsDBNull(dr("ZAN_KIN")), 0D, CDec(dr("ZAN_KIN"))) & ", ")
                 sSQL.AppendLine(" '0', ")
                 sSQL.AppendLine(" '" & FK01.gcnnMain.GetSvrTime(False) & "' , ")
                 sSQL.AppendLine(" '" & FK01.gcnnMain.GetSvrTime(False) & "' , ")

@@ -166,6 +166,31 @@ Namespace C30
         End Sub
 
         <Fact>
+        Public Sub F5_MovementsOnTheStockStart_AreNotCountedTwice()
+            Dim kai As String = TestEnv.KaiCd
+            Dim opening As DataTable = TestEnv.Query("SELECT SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, DEN_BNR_CD, DENKU_CD, HIN_SYU_CD, SUR, ZEIOFF FROM R31_SOUKO_HIN WHERE KAISYA_CD = @p0 AND DATA_NO = 0", kai)
+            Try
+                ' The last closing was 2023/03/01: its opening row already holds the 5 that came in that day.
+                FK01.gunyZAIKO_KAISI_YMD = "20230301"
+                TestEnv.Exec("INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, DEN_BNR_CD, DATA_NO, DENKU_CD, HIN_SYU_CD, SUR, ZEIOFF)" &
+                             " VALUES (@p0, '01', 'A0001', '20230301', '20230301', '', 0, '', '', 5, 5000)", kai)
+                TestEnv.Exec("INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, DEN_BNR_CD, DATA_NO, DENKU_CD, HIN_SYU_CD, SUR, ZEIOFF)" &
+                             " VALUES (@p0, '01', 'A0001', '20230301', '20230301', '7', 930021, '71', '002', 5, 5000)", kai)
+                Assert.Contains("データを削除しました。", RunF5("2023/03/31", True, DialogResult.Yes))
+                Dim r As DataTable = TestEnv.Query("SELECT DEN_YMD, SUR FROM R31_SOUKO_HIN WHERE KAISYA_CD = @p0 AND DATA_NO = 0 AND SOUKO_CD = '01' AND HIN_CD = 'A0001'", kai)
+                Assert.Equal(1, r.Rows.Count)
+                Assert.Equal(5D, CDec(r.Rows(0)(1)))
+            Finally
+                TestEnv.Exec("UPDATE C15_UNYO SET UNYO_VAL = '20250301' WHERE KAISYA_CD = @p0 AND UNYO_KEY = 'ZAIKO_KAISI_YMD'", kai)
+                TestEnv.Exec("DELETE FROM R31_SOUKO_HIN WHERE KAISYA_CD = @p0 AND DATA_NO IN (0, 930021)", kai)
+                For Each o As DataRow In opening.Rows
+                    TestEnv.Exec("INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, DEN_BNR_CD, DATA_NO, DENKU_CD, HIN_SYU_CD, SUR, ZEIOFF)" &
+                                 " VALUES (@p0, @p1, @p2, @p3, @p4, @p5, 0, @p6, @p7, @p8, @p9)", kai, o(0), o(1), o(2), o(3), o(4), o(5), o(6), o(7), o(8))
+                Next
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub F5_NoYear_AsksForTheClosingDate()
             TestEnv.Exec("DELETE FROM C02_HANB_NDO WHERE KAISYA_CD = @p0 AND SETL_YMD = '20230331'", TestEnv.KaiCd)
             Try
