@@ -818,9 +818,14 @@ DelNykData_EndSub:
 
                 '第2EDI誤データコード
                 L_sbSQL.AppendLine("WK.DEN_BNR_CD ='3' AND  ")
-                ' Every listed table, R21_SIRSHA and R22_SIHA included, is matched on DATA_NO with
-                ' no kind filter.
+                ' Every listed table is matched on DATA_NO. In R21_SIRSHA and R22_SIHA, only rows
+                ' of kind '3' are removed.
                 L_sbSQL.AppendLine("WK.DATA_NO = SHA.DATA_NO AND  ")
+
+                Select Case L_AryTable(L_ZZ)
+                    Case "R21_SIRSHA", "R22_SIHA"
+                        L_sbSQL.AppendLine("SHA.DEN_BNR_CD ='3' AND  ")
+                End Select
 
                 L_sbSQL.AppendLine("WK.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
                 L_sbSQL.AppendLine("WHERE  ")
@@ -1043,12 +1048,13 @@ InsertDelWK_Uri_EndSub:
             L_sbSQL.AppendLine("DATA_NO ")
             L_sbSQL.AppendLine("FROM WC30_DEL_DENPYO ")
             L_sbSQL.AppendLine("WHERE ")
-            ' Only returns against sales already in the work table are taken. No HENK_YMD limit
-            ' applies here.
+            ' Only returns against sales already in the work table, dated up to the cutoff, are
+            ' taken.
             L_sbSQL.AppendLine("DEN_BNR_CD = '5' AND KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
             L_sbSQL.AppendLine(") AS WK ON ")
             L_sbSQL.AppendLine("WK.DATA_NO=D13.DATA_NO AND ")
             L_sbSQL.AppendLine("WK.KAISYA_CD=D13.KAISYA_CD ")
+            L_sbSQL.AppendLine("WHERE D13.HENK_YMD <= '" & m_DelSetlYmd & "' ")
 
             If FK01.gcnnMain.RunSql(L_sbSQL.ToString, 0) <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "削除対象ワークの更新に失敗しました（売上返却）"
