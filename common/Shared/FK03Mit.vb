@@ -618,10 +618,14 @@ Public Module FK03Mit
 
         l_str.AppendLine("ORDER BY ")
 
-        ' Newest slip date first, then highest data number, then latest maintenance time, so for
-        ' one MDATA_NO the first row is the most recently maintained of the current and logged
-        ' rows.
-        l_str.AppendLine(" MHA.DEN_YMD DESC, MHA.MDATA_NO DESC, MHA.MNT_YMD DESC ")
+        ' When reading by data number, latest maintenance time comes first, so the first row is the
+        ' most recently maintained of the current and logged rows. Otherwise newest slip date
+        ' first, then highest data number, then latest maintenance time.
+        If PI_DataNo <> 0 Then
+            l_str.AppendLine(" MHA.MNT_YMD DESC, MHA.DEN_YMD DESC, MHA.MDATA_NO DESC ")
+        Else
+            l_str.AppendLine(" MHA.DEN_YMD DESC, MHA.MDATA_NO DESC, MHA.MNT_YMD DESC ")
+        End If
 
         Return l_str.ToString()
 
