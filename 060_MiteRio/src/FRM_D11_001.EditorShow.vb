@@ -658,12 +658,14 @@ Partial Public Class FRM_D11_001
             End Select
 
             ' Side button visibility changes per cell, so the drop rule from
-            ' InitChildCtrlAllowDrop is applied again each time. AllowDrop is only ever set to
-            ' True here, never back to False.
+            ' InitChildCtrlAllowDrop is applied again each time. AllowDrop is set to True while
+            ' the side button is shown and back to False while it is hidden.
             If Object.ReferenceEquals(m_curEditor, txtEditorStr_Cd) OrElse Object.ReferenceEquals(m_curEditor, txtEditorStr_Nm) Then
                 If CType(m_curEditor, Ctl_GcColorText).SideButtons.Count > 0 Then
                     If CType(m_curEditor, Ctl_GcColorText).SideButtons(0).Visible <> ButtonVisibility.NotShown Then
                         CType(m_curEditor, Ctl_GcColorText).DropDown.AllowDrop = True
+                    Else
+                        CType(m_curEditor, Ctl_GcColorText).DropDown.AllowDrop = False
                     End If
                 End If
             End If
