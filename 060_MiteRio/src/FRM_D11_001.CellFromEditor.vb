@@ -232,7 +232,7 @@ Partial Public Class FRM_D11_001
                     '親なら、セットの子にもいっしょに設定する
                     If WkSetOyakoFl = FKDef.genmSetOyakoFl.Oya Then
                         ' A set parent also copies the line type into its set-child column.
-                        SpdComm.SetCellValue_String(spd1_Main, WkTopRow + m_SpdInfo.Fld(59).Dan, m_SpdInfo.Fld(59).Retu, WkCmbTag, WkCellModifyFlg)
+                        SpdComm.SetCellValue_String(spd1_Main, WkTopRow + m_SpdInfo.Fld(59).Dan, m_SpdInfo.Fld(59).Retu, WkCmbTag, False)
                     End If
 
                     If WkCellModifyFlg = True Then
@@ -242,7 +242,7 @@ Partial Public Class FRM_D11_001
                         If WkSetOyakoFl = FKDef.genmSetOyakoFl.Oya Then
                             ' Changing a parent's line type empties its product code, and its set
                             ' children are cleared with it.
-                            SpdComm.SetCellValue_String(spd1_Main, WkTopRow + m_SpdInfo.Fld(4).Dan, m_SpdInfo.Fld(4).Retu, "", WkCellModifyFlg)
+                            SpdComm.SetCellValue_String(spd1_Main, WkTopRow + m_SpdInfo.Fld(4).Dan, m_SpdInfo.Fld(4).Retu, "", False)
 
                             SpdInput_On_HinCd_Clear_SetHinOya(WkTopRow, True, True)
                         Else
