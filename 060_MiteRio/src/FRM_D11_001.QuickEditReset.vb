@@ -753,7 +753,7 @@ Partial Public Class FRM_D11_001
                     PO_FocusCtl = txtJyuNo
                     If intRtn = 15 Then
                         PO_ErrMsg = "システムエラーです。" & vbCrLf & vbCrLf & _
-                                    "指定受注伝票の得意先コード（" & m_UriNew.TOKSK_CD & "）が得意先マスタから削除されているため、" & vbCrLf & _
+                                    "指定受注伝票の得意先コード（" & t_Jd.TOKSK_CD & "）が得意先マスタから削除されているため、" & vbCrLf & _
                                     "処理を続行できません"
                     End If
                     Exit Function
