@@ -419,7 +419,7 @@ Partial Public Class FRM_D11_001
                     enmHinSyuBnr = CType(SpdComm.GetCellValue_Integer(Me.spd1_Main, intDetailRow + .Fld(FK09.gsFLD_TAX_PROC_NO_SYU).Dan, .Fld(FK09.gsFLD_TAX_PROC_NO_SYU).Retu), FKDef.genmHinSyuBnr)
                     intZei_Ritu = SpdComm.GetCellValue_Integer(Me.spd1_Main, intDetailRow + .Fld(FK09.gsFLD_ZEIRIT).Dan, .Fld(FK09.gsFLD_ZEIRIT).Retu)
                     enmGenkaHou = CType(SpdComm.GetCellValue_Integer(Me.spd1_Main, intDetailRow + .Fld(FK09.gsFLD_GENKAMETHOD).Dan, .Fld(FK09.gsFLD_GENKAMETHOD).Retu), FKDef.genmGenkaHou)
-                    Call SpdComm.GetCellValue_Decimal(Me.spd1_Main, intDetailRow + .Fld(FK09.gsFLD_GENTANKA_ORG).Dan, .Fld(FK09.gsFLD_GENTANKA_ORG).Retu)
+                    decGentnk = SpdComm.GetCellValue_Decimal(Me.spd1_Main, intDetailRow + .Fld(FK09.gsFLD_GENTANKA_ORG).Dan, .Fld(FK09.gsFLD_GENTANKA_ORG).Retu)
 
 
                     ' A blank cost date leaves every line unchanged.
