@@ -254,8 +254,8 @@ Partial Public Class FRM_D11_001
                             SetCellValue_Decimal(Spd1_Main, PI_FirstRow + .Fld(60).Dan, .Fld(60).Retu, LDe_OYA_SUR, False)
                             SetCellValue_String(Spd1_Main, PI_FirstRow + .Fld(61).Dan, .Fld(61).Retu, LST_OYA_HIN_SYU_CD, False)
                             ' The classification read from Fld(62) of the line above is written to
-                            ' Fld(41) of this line.
-                            SetCellValue_Integer(Spd1_Main, PI_FirstRow + .Fld(41).Dan, .Fld(41).Retu, CInt(LEN_HIN_SYU_BNR), False)
+                            ' Fld(62) of this line.
+                            SetCellValue_Integer(Spd1_Main, PI_FirstRow + .Fld(62).Dan, .Fld(62).Retu, CInt(LEN_HIN_SYU_BNR), False)
 
                             SetCellValue_Integer(Spd1_Main, PI_FirstRow + .Fld(63).Dan, .Fld(63).Retu, LIN_SET_NO, False)
                             SetCellValue_Integer(Spd1_Main, PI_FirstRow + .Fld(64).Dan, .Fld(64).Retu, LIN_OYAKO_CD, False)
