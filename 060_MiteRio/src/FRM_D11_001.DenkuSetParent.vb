@@ -24,7 +24,7 @@ Partial Public Class FRM_D11_001
 				SpdInput_On_Denku(PI_FirstRow, True)
 
 				'子行に親行表示
-				WW_Row += .DanSuu
+				WW_Row = PI_FirstRow + .DanSuu
 				' Each line spans .DanSuu sheet rows. A child line has slip type 2 in field 58 and
 				' the same group number.
 				For ii As Integer = WW_Row To (spd1_Main.RowCount - 1) Step .DanSuu
