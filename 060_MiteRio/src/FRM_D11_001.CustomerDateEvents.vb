@@ -775,10 +775,10 @@ EXIT_SUB:
             If chkKeijoFl.Checked = True And m_Mode = MyMode.Add_2 Then
 
                 '例： 明細が 2件中 1件目が更新中 通常計上フラグが入っていた場合は減算
-                For SpdRC As Integer = 0 To spd1_Main.RowCount - 1 - m_SpdInfo.DanSuu Step m_SpdInfo.DanSuu
-                    ' Steps one detail block of DanSuu rows at a time and stops before the last
-                    ' block, so the trailing entry rows are never read. This runs only in Add_2
-                    ' with posting checked.
+                For SpdRC As Integer = 0 To spd1_Main.RowCount - 1 - If(m_GamenKyoka.RowAdd, m_SpdInfo.DanSuu, 0) Step m_SpdInfo.DanSuu
+                    ' Steps one detail block of DanSuu rows at a time. When rows may be added it
+                    ' stops before the last block, so the trailing entry rows are never read. This
+                    ' runs only in Add_2 with posting checked.
                     Dim KeijoFl As Boolean = SpdComm.GetCellValue_Boolean(spd1_Main, SpdRC + m_SpdInfo.Fld(0).Dan, m_SpdInfo.Fld(0).Retu)
                     Dim KeijoNo As Integer = SpdComm.GetCellValue_Integer(spd1_Main, SpdRC + m_SpdInfo.Fld(28).Dan, m_SpdInfo.Fld(28).Retu)
 
