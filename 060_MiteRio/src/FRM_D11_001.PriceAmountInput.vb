@@ -53,11 +53,17 @@ Partial Public Class FRM_D11_001
                 'SURの総数量
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu, WK_KOS_SUT, WK_CHANGE)
 
+                '数量が変わった場合、売上金額と原価金額を再計算
+                If WK_CHANGE = True Then
+                    Call SpdInput_On_Tanka(PI_FirstRow, False)
+                    Call SpdInput_On_GenTanka(PI_FirstRow, False)
+                End If
+
 
                 'スプレッド再表示
                 If PI_RefreshTotal Then
                     ' Only totals are refreshed here. The amounts that are computed from field 9
-                    ' are not recalculated, even when field 9 changes.
+                    ' are recalculated above, without their own refresh, when field 9 changes.
                     Call RefreshTotal(PI_FirstRow)
                 End If
 
