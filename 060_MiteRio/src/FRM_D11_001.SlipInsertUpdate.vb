@@ -188,7 +188,7 @@ ExitSub:
                     bMyEntry = True
                 Case Is > 0
                     '別の端末で起動中
-                    m_BgKick.ErrMsg = _
+                    strErrMsg = _
                         "他の端末で 『" & strTanmatuName & "』 が起動されているため、" & vbNewLine & _
                         "この端末で 『商品予定表』 を起動することはできません。"
                     GoTo ExitSub
