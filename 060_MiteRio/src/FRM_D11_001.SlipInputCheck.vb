@@ -133,7 +133,7 @@ Partial Public Class FRM_D11_001
                         PO_ErrMsg = "回収予定日を入力して下さい。"
                         Exit Try
                     ElseIf txtKaisyuYmd.Text < txtSimeYmd.Text Then
-                        PO_FocusCtl = txtSimeYmd
+                        PO_FocusCtl = txtKaisyuYmd
                         PO_ErrMsg = "回収予定日には請求締日以降の日付を入力して下さい。"
                         Exit Try
                     End If
@@ -295,6 +295,7 @@ Partial Public Class FRM_D11_001
 
                 ' A set parent may not use a product whose TUISEKI_FL is Need.
                 If m_UriNew.Bd(ii).SET_OYAKO_FL = genmSetOyakoFl.Oya AndAlso _
+                    m_UriNew.Bd(ii).HIN_CD.Trim <> "" AndAlso _
                     lhinrec.TUISEKI_FL = genmTuisekiFl.Need Then
                     With m_SpdInfo.Fld(4)
                         PO_ErrRow = lSpdIdxTop + .Dan
