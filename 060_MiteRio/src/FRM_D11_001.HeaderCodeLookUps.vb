@@ -355,8 +355,11 @@ Partial Public Class FRM_D11_001
                     End If
                     e.Handled = True
                     'インスタンス化のタイミングにもご注意を
-                    Dim frmInput As New FRM_D11_006(m_Target.TAX_PROC_FL)
-                    If frmInput.ShowDialog(Me) <> DialogResult.OK Then
+                    Dim dlgResult As DialogResult
+                    Using frmInput As New FRM_D11_006(m_Target.TAX_PROC_FL)
+                        dlgResult = frmInput.ShowDialog(Me)
+                    End Using
+                    If dlgResult <> DialogResult.OK Then
                         Exit Sub
                     End If
 
