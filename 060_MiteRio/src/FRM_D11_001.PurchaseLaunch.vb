@@ -459,10 +459,11 @@ RtnCheckFromIdx:
                     ' WaitForExit holds the worker until the purchase program closes, so
                     ' RunWorkerCompleted, and with it the next slip, follows that exit. If Start
                     ' throws, IsKickOk stays False and AfterBgwKick releases the program ID.
-                    Dim proc As Process = Process.Start(m_BgKick.ExeFullPath, strStartPara)
-                    m_BgKick.IsKickOk = True
+                    Using proc As Process = Process.Start(m_BgKick.ExeFullPath, strStartPara)
+                        m_BgKick.IsKickOk = True
 
-                    proc.WaitForExit()
+                        proc.WaitForExit()
+                    End Using
 
                     m_BgKick.IsKickOk = False
                     m_BgKick.IsEntryOk = False
