@@ -293,13 +293,12 @@ Partial Public Class FRM_D11_001
 
         PO_ErrMsg = ""
 
-        'トランザクションデータの請求先コードに新しい請求先コードを設定
-        m_UriNew.SEQSK_CD = m_Toksk.SEQSK_CD.Trim()
-
         '親となる請求先マスタレコードをゲット
         lngRtn = m_clsToksk.GetOneToksk(m_Toksk.SEQSK_CD.Trim(), PO_ErrMsg, MstDef.defFindSiyoKbn.All)
         If lngRtn = 0 Then
             m_Seqsk = m_clsToksk.myData
+            'トランザクションデータの請求先コードに新しい請求先コードを設定
+            m_UriNew.SEQSK_CD = m_Toksk.SEQSK_CD.Trim()
 
         ElseIf lngRtn = 15 Then
             PO_ErrMsg = "システムエラーです。請求先のデータが削除されています。" & _
@@ -395,7 +394,7 @@ GetSeqskExit:
                             txtNounyuCd.Visible = iVal
                             txtNounyuNm1.Visible = iVal
                             txtNounyuNm2.Visible = iVal
-                            ctrl = lblTelNo_Title
+                            ctrl = lblNounyu_Title
 
                         Case 5
                             lblTelNo_Title.Visible = iVal
