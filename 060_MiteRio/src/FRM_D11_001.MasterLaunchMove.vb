@@ -794,6 +794,7 @@ Partial Public Class FRM_D11_001
                 ' Return 15 shows no box here.
                 If WW_Return <> 15 Then
                     MessageBox.Show(WW_ErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    WW_ErrMsg = ""
                 End If
             End If
 
