@@ -192,9 +192,9 @@ Partial Public Class FRM_D11_001
                                         For iRowFind = curRow_Logical + m_SpdInfo.DanSuu To spd1_Main.RowCount - 1 Step m_SpdInfo.DanSuu
                                             ' セット親子区分
                                             With m_SpdInfo.Fld(58)
-                                                ' The scan runs to the last sheet row and does not
-                                                ' stop at the end of the set. Every child record
-                                                ' below whose 品種 equals this parent's gets the new
+                                                ' The scan stops at the first record that is not a
+                                                ' child, which ends the set. Every child record of
+                                                ' the set whose 品種 equals this parent's gets the new
                                                 ' supplier.
                                                 enmSetOyakoFl_Find = SpdComm.GetCellValue_Integer(spd1_Main, iRowFind + .Dan, .Retu)
                                             End With
@@ -209,6 +209,8 @@ Partial Public Class FRM_D11_001
                                                 With m_SpdInfo.Fld(21)
                                                     SpdComm.SetCellValue_String(spd1_Main, iRowFind + .Dan, .Retu, strSelectedShiiresake, False)
                                                 End With
+                                            ElseIf enmSetOyakoFl_Find <> FKDef.genmSetOyakoFl.Ko Then
+                                                Exit For
                                             End If
                                         Next
                                     End If
@@ -235,7 +237,7 @@ Partial Public Class FRM_D11_001
                                 curSelectedUriTnk = Math.Abs(curSelectedUriTnk) * m_DenkuUri(intPurFk08DenkuUriIdx).TANKA_FUGO
 
                                 ' An unchanged pick does not go through CellUpdateFromEditor.
-                                If txtEditorNum.Value.Value <> curSelectedUriTnk Then
+                                If Not txtEditorNum.Value.HasValue OrElse txtEditorNum.Value.Value <> curSelectedUriTnk Then
                                     txtEditorNum.Value = curSelectedUriTnk
                                     ' Modified is raised only for the duration of the
                                     ' CellUpdateFromEditor call and reset right after it.
@@ -289,7 +291,7 @@ Partial Public Class FRM_D11_001
                                 ' 画面に表示する時の符号にする。(掛けて負数を正数にする)
                                 curSelectedUriTnk = Math.Abs(curSelectedUriTnk) * m_DenkuUri(intPurFk08DenkuUriIdx).TANKA_FUGO
 
-                                If txtEditorNum.Value.Value <> curSelectedUriTnk Then
+                                If Not txtEditorNum.Value.HasValue OrElse txtEditorNum.Value.Value <> curSelectedUriTnk Then
                                     txtEditorNum.Value = curSelectedUriTnk
                                     txtEditorNum.Modified = True
                                     ' スプレッドに送る

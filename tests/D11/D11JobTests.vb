@@ -443,6 +443,51 @@ Namespace D11
         End Sub
 
         <Fact>
+        Public Sub PriceReference_F3OnAnEmptiedPrice_WritesThePickedPrice()
+            Ui.Run(Sub()
+                       D11Data.Seed()
+                       Using s As New D11Screen
+                           ' An earlier slip sold the product at 100 yen: the reference lists it.
+                           s.AddSlip(D11Data.Toksk, D11Data.Hin, 3D)
+                           s.Enter("txtTokskCd", D11Data.Toksk)
+                           s.GoCell(0, "HIN_CD")
+                           s.TypeInCell(D11Data.Hin)
+                           s.GoCell(0, "SUR")
+                           s.TypeInCell(3D)
+                           s.GoCell(0, "TANKA")
+                           s.TypeInCell(150D)
+                           Assert.Equal(450D, CDec(s.Cell(0, "KIN")))
+                           ' The price editor emptied (Delete), then F3 and the listed sale taken with 選択.
+                           s.GoCell(0, "TANKA")
+                           Dim ed As GrapeCity.Win.Editors.GcNumber = CType(s.Editor, GrapeCity.Win.Editors.GcNumber)
+                           ed.Value = Nothing
+                           Dim opened As Boolean = False
+                           Dim before As Integer = s.Driver.Messages.Count
+                           ' The reference is a plain Form (found by its title), so it is answered here, not by When(Of T).
+                           Dim pick As New Timer With {.Interval = 40}
+                           AddHandler pick.Tick, Sub()
+                                                     Dim ref As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.Text.StartsWith("売上単価参照"))
+                                                     If ref Is Nothing Then Exit Sub
+                                                     pick.Stop()
+                                                     opened = True
+                                                     ref.BeginInvoke(New Action(Sub() Ui.Find(Of Button)(ref, "btnOk").PerformClick()))
+                                                 End Sub
+                           pick.Start()
+                           ed.Focus()
+                           Ui.PressKey(ed, Keys.F3)
+                           Ui.PumpFor(200)
+                           pick.Stop()
+                           pick.Dispose()
+                           s.Driver.Check()
+                           Assert.True(opened, "the price reference did not open: " & s.Driver.AllMessages())
+                           Assert.Equal("", String.Join(" / ", s.Driver.Messages.Skip(before)))
+                           Assert.Equal(100D, CDec(s.Cell(0, "TANKA")))
+                           Assert.Equal(300D, CDec(s.Cell(0, "KIN")))
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub GridMenu_MovesALineUpAndInsertsALine()
             Ui.Run(Sub()
                        D11Data.Seed()
