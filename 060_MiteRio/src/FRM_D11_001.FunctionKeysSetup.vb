@@ -56,6 +56,10 @@ Partial Public Class FRM_D11_001
                         Exit For
                     End If
                 Next
+                '下に移動できる行がない場合は何もしない
+                If OyaRowLimit = 0 Then
+                    Exit Try
+                End If
                 ' From here on, EditMode and EditMeisaiNo describe the line just below the group,
                 ' not the current one. Oya moves that whole lower group above this one. 0 moves
                 ' that single line above this group. Any other value only swaps it with the
