@@ -521,7 +521,7 @@ Public Class FRM_D11_004
             Case genmGenKakeFl.Cash
                 cboGenkakeFl_New.SelectedIndex = enmCboGenkakeFlLstIdx.Cash
             Case genmGenKakeFl.Mae
-                cboGenkakeFl_New.SelectedIndex = enmCboGenkakeFlLstIdx.Kari
+                cboGenkakeFl_New.SelectedIndex = enmCboGenkakeFlLstIdx.Kake
             ' Kake and every unlisted value select the Kake position.
             Case Else   'Kake
                 cboGenkakeFl_New.SelectedIndex = enmCboGenkakeFlLstIdx.Kake

@@ -325,6 +325,35 @@ Namespace D11
             End Try
         End Sub
 
+        <Fact>
+        Public Sub CopyDialog_ACustomerOnAdvanceReceipt_OpensWithItsNewSlipOnCredit()
+            ' The dialog's 現掛 list holds 掛売上 and 現金売上 only; a customer on 前受 (GENKAKE_FL 3) takes 掛売上.
+            Try
+                Ui.Run(Sub()
+                           D11Data.Seed()
+                           Using s As New D11Screen
+                               s.AddSlip(D11Data.Toksk, D11Data.Hin, 1D)
+                               TestEnv.Exec("UPDATE M32_TOKSK SET GENKAKE_FL = @p2 WHERE KAISYA_CD = @p0 AND TOKSK_CD = @p1", TestEnv.KaiCd, D11Data.Toksk, CInt(FKDef.genmGenKakeFl.Mae))
+                               s.OpenSlip(Keys.F8, CStr(D11Data.Slips().Rows(0)("DEN_NO")))
+                               Dim okEnabled As Boolean = False
+                               Dim genkake As String = Nothing
+                               s.Driver.When(Of FRM_D11_004)(Sub(f)
+                                                                   okEnabled = Ui.Find(Of Button)(f, "btnOk").Enabled
+                                                                   genkake = Ui.Find(Of Control)(f, "cboGenkakeFl_New").Text
+                                                                   Ui.Find(Of Button)(f, "btnCancel").PerformClick()
+                                                               End Sub)
+                               s.Key(Keys.F10)
+                               s.Driver.Check()
+                               Assert.True(s.Driver.ScriptsDone, "the copy dialog did not open")
+                               Assert.True(okEnabled, "the copy dialog can only be cancelled: " & s.Driver.AllMessages())
+                               Assert.Equal("掛売上", genkake)
+                           End Using
+                       End Sub)
+            Finally
+                TestEnv.Exec("UPDATE M32_TOKSK SET GENKAKE_FL = @p2 WHERE KAISYA_CD = @p0 AND TOKSK_CD = @p1", TestEnv.KaiCd, D11Data.Toksk, CInt(FKDef.genmGenKakeFl.Kake))
+            End Try
+        End Sub
+
     End Class
 
 End Namespace
