@@ -290,6 +290,7 @@ Public Class FRM_FK23
 
             Me.Enabled = True
             Me.Cursor = Cursors.Default
+            spdMain.Visible = True
             lblKikanSetumei.Visible = True
 
         Catch ex As Exception
@@ -710,6 +711,9 @@ Public Class FRM_FK23
             ' Only the upper row of each pair has a code written to it. A double-click on the
             ' lower row reads empty and opens nothing.
             denpyoBnrCd = m_sht.Cells(e.Row, enmCol.Cd).Value
+            If m_sht.Cells(e.Row, enmCol.SetOyakoFl).Text = "2" AndAlso Strings.Left(denpyoBnrCd, 1) = "┗" Then
+                denpyoBnrCd = Mid(denpyoBnrCd, 2)
+            End If
 
             If denpyoBnrCd = "" Then
                 Exit Try
@@ -781,7 +785,7 @@ Public Class FRM_FK23
             End If
 
             ' 商品予定表の起動
-            If System.Diagnostics.Process.Start(menuFuncExe, strParam) Is Nothing Then
+            If System.Diagnostics.Process.Start(m_exePath_HinYotei, strParam) Is Nothing Then
                 retStr = "プログラムの起動に失敗しました。" & vbCrLf & retStr
                 Exit Try
             End If
