@@ -506,6 +506,9 @@ Public Module MDL_FK23
 
                     If CInt(dsHin.Tables(0).Rows(I)("ZAIKO_YOUHI")) = 0 Then
                         r.ST_KAZN_YMD_MAX = ""
+                    Else
+                        errSts = GetMaxStKaznYmd(r.HIN_CD, sttStartYmd, PO_ErrMsg)
+                        If (errSts < Com01Err.Ok) Then Exit Try
                     End If
                     r.ST_KAZN_YMD_MAX = sttStartYmd
 
@@ -939,7 +942,8 @@ Public Module MDL_FK23
             sbSql.AppendLine(" SELECT * FROM ")
             sbSql.AppendLine(" ( SELECT ")
             ' Repair rows are split by SYURI_STATE: '0' is tagged SyuriYoyaku, '1' and '2' Syuri,
-            ' and '10' SyuriSumi. SOUKO_CD comes from the sale line with the same DATA_NO.
+            ' and '10' SyuriSumi. SOUKO_CD comes from the sale slip with the same DATA_NO (lowest
+            ' warehouse code among its lines), one row per repair record.
             sbSql.AppendLine(" '" & C_SYURI_YOYAKU & "' AS SYU_NM, ")
             sbSql.AppendLine(" H.HIN_CD AS HIN_CD, ")
             sbSql.AppendLine(" B.SOUKO_CD AS SOUKO_CD,")
@@ -955,7 +959,7 @@ Public Module MDL_FK23
             sbSql.AppendLine(" H.SUR AS SUR ")
             sbSql.AppendLine("FROM ")
             sbSql.AppendLine(" D61_SYURI AS H ")
-            sbSql.AppendLine("INNER JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "'")
+            sbSql.AppendLine("INNER JOIN (SELECT DATA_NO, MIN(SOUKO_CD) AS SOUKO_CD FROM D12_URI_BD WHERE KAISYA_CD = '" & gstrKaiCd & "' GROUP BY DATA_NO) AS B ON B.DATA_NO = H.DATA_NO ")
             sbSql.AppendLine("WHERE ")
             sbSql.AppendLine(" H.SYURI_STATE = '0' AND ")
             sbSql.AppendLine(" H.HIN_CD = '" & hinCd & "' AND ")
@@ -989,7 +993,7 @@ Public Module MDL_FK23
             sbSql.AppendLine(" H.SUR AS SUR ")
             sbSql.AppendLine("FROM ")
             sbSql.AppendLine(" D61_SYURI AS H ")
-            sbSql.AppendLine("INNER JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "'")
+            sbSql.AppendLine("INNER JOIN (SELECT DATA_NO, MIN(SOUKO_CD) AS SOUKO_CD FROM D12_URI_BD WHERE KAISYA_CD = '" & gstrKaiCd & "' GROUP BY DATA_NO) AS B ON B.DATA_NO = H.DATA_NO ")
             sbSql.AppendLine("WHERE ")
             sbSql.AppendLine("(H.SYURI_STATE = '1' OR H.SYURI_STATE = '2') AND ")
             sbSql.AppendLine(" H.HIN_CD = '" & hinCd & "' AND ")
@@ -1025,7 +1029,7 @@ Public Module MDL_FK23
             sbSql.AppendLine(" H.SUR AS SUR ")
             sbSql.AppendLine("FROM ")
             sbSql.AppendLine(" D61_SYURI AS H ")
-            sbSql.AppendLine("INNER JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "'")
+            sbSql.AppendLine("INNER JOIN (SELECT DATA_NO, MIN(SOUKO_CD) AS SOUKO_CD FROM D12_URI_BD WHERE KAISYA_CD = '" & gstrKaiCd & "' GROUP BY DATA_NO) AS B ON B.DATA_NO = H.DATA_NO ")
             sbSql.AppendLine("WHERE ")
             sbSql.AppendLine(" H.SYURI_STATE = '10' AND ")
             sbSql.AppendLine(" H.HIN_CD = '" & hinCd & "' AND ")
@@ -1342,7 +1346,7 @@ Public Module MDL_FK23
             ' DENKU_CD '790' are excluded in both transfer blocks.
             sbSql.AppendLine(" '" & C_NYUKO & "' AS SYU_NM, ")
             sbSql.AppendLine(" RTRIM(B.HIN_CD) AS HIN_CD, ")
-            sbSql.AppendLine(" D32.SOUKO_CD AS SOUKO_CD, ")
+            sbSql.AppendLine(" H.NYUSOUKO_CD AS SOUKO_CD, ")
             sbSql.AppendLine(" H.DEN_YMD AS HAIT_YMD, ")
             sbSql.AppendLine(" '' AS END_YMD, ")
             sbSql.AppendLine(" B.HIN_SYU_CD, ")
@@ -1351,8 +1355,6 @@ Public Module MDL_FK23
             sbSql.AppendLine("  D41_NYUSYU_HD AS H ")
             sbSql.AppendLine(" INNER JOIN D42_NYUSYU_BD AS B ON ")
             sbSql.AppendLine("  B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "' ")
-            sbSql.AppendLine("  INNER JOIN D32_SIR_BD AS D32 ON ")
-            sbSql.AppendLine(" D32.DATA_NO = H.DATA_NO AND D32.KAISYA_CD = '" & gstrKaiCd & "' ")
             sbSql.AppendLine("WHERE ")
             sbSql.AppendLine(" B.DENKU_CD <> '790' AND ")
             ' Header type '710' is read only when a warehouse is given. A '710' slip then counts
@@ -1379,7 +1381,7 @@ Public Module MDL_FK23
             ' the two blocks apart.
             sbSql.AppendLine(" '" & C_NYUKO & "' AS SYU_NM, ")
             sbSql.AppendLine(" RTRIM(B.HIN_CD) AS HIN_CD, ")
-            sbSql.AppendLine(" D32.SOUKO_CD AS SOUKO_CD, ")
+            sbSql.AppendLine(" H.SYUSOUKO_CD AS SOUKO_CD, ")
             sbSql.AppendLine(" H.DEN_YMD AS HAIT_YMD, ")
             sbSql.AppendLine(" '' AS END_YMD, ")
             sbSql.AppendLine(" B.HIN_SYU_CD, ")
@@ -1388,8 +1390,6 @@ Public Module MDL_FK23
             sbSql.AppendLine("  D41_NYUSYU_HD AS H ")
             sbSql.AppendLine(" INNER JOIN D42_NYUSYU_BD AS B ON ")
             sbSql.AppendLine("  B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "' ")
-            sbSql.AppendLine("  INNER JOIN D32_SIR_BD AS D32 ON ")
-            sbSql.AppendLine(" D32.DATA_NO = H.DATA_NO AND D32.KAISYA_CD = '" & gstrKaiCd & "' ")
             sbSql.AppendLine("WHERE ")
             sbSql.AppendLine(" (B.DENKU_CD <> '790') AND ")
             If PI_TaisyoHin.SOUKO_CD <> "" Then
@@ -1662,11 +1662,12 @@ Public Module MDL_FK23
                 If (m_ds_Ks.Tables(C_TABLE_KASI).Rows.Count > 0) Then
                     ' Only JyuZanKasi, UriKasi, UriHen and Syuri rows reduce daily availability.
                     ' SyuriYoyaku and SyuriSumi rows are not counted per day. Unlike the
-                    ' opening-balance filters above, this filter also matches SOUKO_CD.
+                    ' opening-balance filters above, this filter also matches SOUKO_CD when one
+                    ' is set.
                     dRowKasiProd = _
                         m_ds_Ks.Tables(C_TABLE_KASI).Select( _
-                                "HIN_CD = '" & SqlStr(PI_TaisyoHin.HIN_CD) & "' AND " _
-                                & "SOUKO_CD = '" & SqlStr(PI_TaisyoHin.SOUKO_CD) & "'" _
+                                "HIN_CD = '" & SqlStr(PI_TaisyoHin.HIN_CD) & "' " _
+                                & If(PI_TaisyoHin.SOUKO_CD <> "", "AND SOUKO_CD = '" & SqlStr(PI_TaisyoHin.SOUKO_CD) & "' ", "") _
                                 & "AND (SYU_NM = '" & C_JYUZAN_KASI & "' OR " _
                                  & "SYU_NM = '" & C_URI_KASI & "' OR " _
                                  & "SYU_NM = '" & C_URI_HEN & "' OR SYU_NM = '" & C_SYURI & "') ", _
@@ -1682,8 +1683,8 @@ Public Module MDL_FK23
                     ' was given in the query.
                     dRowKasiIgai = _
                         m_ds_Ig.Tables(C_TABLE_KASI_IGAI).Select( _
-                                "HIN_CD = '" & SqlStr(PI_TaisyoHin.HIN_CD) & "' AND " _
-                                & "SOUKO_CD = '" & SqlStr(PI_TaisyoHin.SOUKO_CD) & "'" _
+                                "HIN_CD = '" & SqlStr(PI_TaisyoHin.HIN_CD) & "' " _
+                                & If(PI_TaisyoHin.SOUKO_CD <> "", "AND SOUKO_CD = '" & SqlStr(PI_TaisyoHin.SOUKO_CD) & "' ", "") _
                                 & "AND (SYU_NM = '" & C_JYUZAN_HAN & "' OR " _
                                  & "SYU_NM = '" & C_URI_HAN & "' OR " _
                                  & "SYU_NM = '" & C_HTUZAN & "' OR " _

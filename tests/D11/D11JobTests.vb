@@ -596,6 +596,48 @@ Namespace D11
                    End Sub)
         End Sub
 
+        <Fact>
+        Public Sub StockCheck_CountsAnIncomingTransferFromItsDay()
+            ' A transfer slip (711) of 5 A0001 into warehouse 0001 today, its data No matching no purchase slip.
+            Const xfer As Integer = 911103
+            Dim kai As String = TestEnv.KaiCd
+            Dim today As String = Date.Today.ToString("yyyyMMdd")
+            Try
+                Ui.Run(Sub()
+                           D11Data.Seed()
+                           Dim dataNo As Integer
+                           Using s As New D11Screen
+                               s.AddSlip(D11Data.Toksk, D11Data.Hin, 1D)
+                               dataNo = CInt(D11Data.Slips().Rows(0)("DATA_NO"))
+                           End Using
+                           Dim before As Decimal() = StockCheckDays(dataNo)
+                           TestEnv.Exec("INSERT INTO D41_NYUSYU_HD (KAISYA_CD, DATA_NO, DEN_YMD, DEN_NO, DENKU_CD, NYUSOUKO_CD, TAN_CD, JIGYOU_CD, LINE_CNT, INPMAN) VALUES (@p0, @p1, @p2, @p1, '711', '0001', '9999', '01', 1, '9999')", kai, xfer, today)
+                           TestEnv.Exec("INSERT INTO D42_NYUSYU_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, SOUKO_CD, SUR, INPMAN) VALUES (@p0, @p1, 1, 1, '711', @p2, '0001', 5, '9999')", kai, xfer, D11Data.Hin)
+                           Dim after As Decimal() = StockCheckDays(dataNo)
+                           Assert.Equal(before.Length, after.Length)
+                           For i As Integer = 0 To before.Length - 1
+                               Assert.Equal(before(i) + 5D, after(i))
+                           Next
+                       End Sub)
+            Finally
+                TestEnv.Exec("DELETE FROM D42_NYUSYU_BD WHERE KAISYA_CD = @p0 AND DATA_NO = @p1", kai, xfer)
+                TestEnv.Exec("DELETE FROM D41_NYUSYU_HD WHERE KAISYA_CD = @p0 AND DATA_NO = @p1", kai, xfer)
+            End Try
+        End Sub
+
+        ''' <summary>The stock check (FRM_FK23) of a saved slip, a week from today: the available quantity of its A0001 line per day.</summary>
+        Private Shared Function StockCheckDays(ByVal PI_DataNo As Integer) As Decimal()
+            Using d As New ModalDriver, f As New FRM_FK23("5", PI_DataNo, Date.Today.ToString("yyyy/MM/dd"), "")
+                f.Show()
+                Ui.PumpFor(100)
+                d.Check()
+                Assert.Equal("", d.AllMessages())
+                Dim l As MDL_FK23.OneLine = MDL_FK23.m_meiRent.First(Function(r) r.HIN_CD = D11Data.Hin)
+                f.Close()
+                Return l.EIGYO_SUR.ToArray()
+            End Using
+        End Function
+
         ''' <summary>
         ''' A new slip of D11001 from 開始日 (left at its default, today) to 終了日 PI_End, 返却日 set
         ''' the same, with one R0002 and one R0001, saved; its data No.
