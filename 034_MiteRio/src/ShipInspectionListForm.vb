@@ -1015,7 +1015,9 @@ Public Class ShipInspectionListForm
             Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Barcode_Height", CStr(txtBarcode_Height.Value.Value))
 
             'プレビュー用に前回印刷した呼び出し元のプリンタを保存
-            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", cboPrinter.SelectedItem.Text)
+            If cboPrinter.SelectedItem IsNot Nothing Then
+                Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", cboPrinter.SelectedItem.Text)
+            End If
 
             intRtn = 0
 

@@ -110,7 +110,9 @@ Public Class FRM_DL15_002
             Call FK01.FK01_WriteOpeLog("設定", "詳細設定の保存")
 
             '共通項目を出力
-            Call Com05.Com05_IniSet(gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), m_iniKeyPrinterNm, cboPrinter_Nouhin.SelectedItem.Text)
+            If cboPrinter_Nouhin.SelectedItem IsNot Nothing Then
+                Call Com05.Com05_IniSet(gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), m_iniKeyPrinterNm, cboPrinter_Nouhin.SelectedItem.Text)
+            End If
 
             'iniファイルに出力
             '出力先・プリンタ等

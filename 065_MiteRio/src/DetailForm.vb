@@ -119,7 +119,9 @@ Public Class DetailForm
 
             For i As Integer = 0 To 1
                 '印刷先プリンター設定保存
-                FileCommon.Com05_IniSet(SystemCommon.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), MDL_DL01_Main.m_iniKeyPrinterNm(i), m_cboPrinter(i).SelectedItem.Text)
+                If m_cboPrinter(i).SelectedItem IsNot Nothing Then
+                    FileCommon.Com05_IniSet(SystemCommon.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), MDL_DL01_Main.m_iniKeyPrinterNm(i), m_cboPrinter(i).SelectedItem.Text)
+                End If
             Next
 
             '処理：F005_UNYOの共有化設定部の更新
@@ -239,8 +241,8 @@ Public Class DetailForm
                 Else
                     '最優先プリンターなし
                     FK04.FK04_GetComboSelectIndex(cbo, strDefaultPrinter, True, 0, 1)
-                    ' With an empty printer list, SelectedIndex stays -1. Saving reads
-                    ' SelectedItem of both combos, so each needs a selection by then.
+                    ' With an empty printer list, SelectedIndex stays -1, and saving then
+                    ' keeps the printer stored before.
                     If cbo.SelectedIndex = -1 And cbo.Items.Count > 0 Then
                         cbo.SelectedIndex = 0
                     End If

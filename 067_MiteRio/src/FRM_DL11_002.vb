@@ -111,9 +111,10 @@ Public Class FRM_DL11_002
             '入力されたプリンタをINIファイルに書き出す
             For idx As Integer = 0 To 6 - 1
                 ' Index idx must match between m_cboPrinter and m_iniKeyPrinterNm. If no item is
-                ' selected, SelectedItem is Nothing, and the exception is shown by the Finally
-                ' block with the dialog left open.
-                FileUtility.Com05_IniSet(AppSettings.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001", 1), MDL_DL11_Main.m_iniKeyPrinterNm(idx), m_cboPrinter(idx).SelectedItem.Text)
+                ' selected, the printer stored before is kept.
+                If m_cboPrinter(idx).SelectedItem IsNot Nothing Then
+                    FileUtility.Com05_IniSet(AppSettings.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001", 1), MDL_DL11_Main.m_iniKeyPrinterNm(idx), m_cboPrinter(idx).SelectedItem.Text)
+                End If
             Next
 
             '共有部分をINIファイルに書き出す

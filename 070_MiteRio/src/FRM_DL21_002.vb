@@ -106,7 +106,9 @@ Public Class FRM_DL21_002
 			For i = 0 To 1
                 ' The section name is the form name with "002" replaced by "001", giving
                 ' "FRM_DL21_001". The printer is saved under that section. Key i matches combo i.
-                Com05_IniSet(gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), m_iniKeyPrinterNm(i), m_cboPrinter(i).SelectedItem.Text)
+                If m_cboPrinter(i).SelectedItem IsNot Nothing Then
+                    Com05_IniSet(gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), m_iniKeyPrinterNm(i), m_cboPrinter(i).SelectedItem.Text)
+                End If
 			Next i
             '共有設定を保存
             WriteUnyo_Kyoyu()

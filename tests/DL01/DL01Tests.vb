@@ -135,6 +135,36 @@ Namespace DL01
         End Sub
 
         <Fact>
+        Public Sub Detail_OkWithNoPrinterChosen_StillStoresTheGuidance()
+            Dim annai As String = "ご検討よろしくお願いいたします " & Guid.NewGuid().ToString("N").Substring(0, 6)
+            Ui.Run(Sub()
+                       PrinterStandin.Use()
+                       Try
+                           Using drv As New ModalDriver
+                               Dim f As EstimatePrintForm = OpenAndSearch()
+                               drv.When(Of DetailForm)(
+                                   Sub(d)
+                                       For Each nm As String In New String() {"cboPrinter_Sei", "cboPrinter_Hikae"}
+                                           Ui.Find(Of Ctl_GcColorCombo)(d, nm).SelectedIndex = -1
+                                       Next
+                                       Ui.Find(Of Control)(d, "txtAnnai").Text = annai
+                                       Ui.Find(Of Button)(d, "btnOk").PerformClick()
+                                   End Sub)
+                               Ctl(Of Button)(f, "btnSyosai").PerformClick()
+                               Ui.PumpFor(100)
+                               drv.Check()
+                               Assert.True(drv.ScriptsDone)
+                               Assert.Equal("", drv.AllMessages())
+                               SlipEnv.Close(f)
+                           End Using
+                       Finally
+                           PrinterStandin.Release()
+                       End Try
+                   End Sub)
+            Assert.Equal(annai, CStr(TestEnv.Query("SELECT UNYO_VAL FROM C15_UNYO WHERE KAISYA_CD = @p0 AND PG_ID = 'DL01' AND UNYO_KEY = 'GUIDE'", TestEnv.KaiCd).Rows(0)(0)))
+        End Sub
+
+        <Fact>
         Public Sub F10_PrintsTheQuotationAndItsCopyAndMarksTheQuotesIssued()
             Dim docs As New List(Of String)
             Ui.Run(Sub()
