@@ -144,7 +144,7 @@ Partial Public Class EstimatePrintForm
             spdBody.Visible = False         '描写遅延の軽減
 
             'プログレスバーをインスタンス化
-            If m_frmSyori IsNot Nothing Then
+            If m_frmSyori Is Nothing Then
                 m_frmSyori = New ProgressForm(Me, True _
                     , New String() {"データ取得中", "データ表示中"})
                 m_frmSyori.SetBarValue(1, 0, 0)
