@@ -153,6 +153,7 @@ Partial Public Class EstimatePrintForm
                 If COM08_ShowOpenFileDialog("保存先のファイルを指定してください", "FAX送信案内.xlsx", VS_DirNm, VS_FileNm, VS_ErrMsg) < 0 Then
                     If VS_ErrMsg <> "" Then
                         MessageBox.Show(VS_ErrMsg, C_XLS_SHEET_NM_COMMON, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+                        VS_ErrMsg = ""
                     End If
                     Exit Sub
                 End If
