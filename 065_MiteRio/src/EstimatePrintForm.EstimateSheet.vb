@@ -86,9 +86,9 @@ Partial Public Class EstimatePrintForm
                 End If
 
                 '' for WRUP社コード
-                m_WRUploadKin = WW_TotalKIN + WW_TotalIKKATUZEI
-                ' The upload amount set just above always adds IKKATUZEI, even when flag 2 prints
-                ' KIN alone as the total.
+                m_WRUploadKin = If(CInt(DR(0)("TAX_PROC_FL")) <> 2, WW_TotalKIN + WW_TotalIKKATUZEI, WW_TotalKIN)
+                ' The upload amount set just above matches the printed total, so flag 2 uses KIN
+                ' alone.
                 m_WRUploadKaiNm = CStr(DR(0)("KAISYA_NM")).Trim()
 
 

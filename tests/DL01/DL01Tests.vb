@@ -248,6 +248,28 @@ Namespace DL01
             Assert.Equal(1, DenhaFl(6501))
         End Sub
 
+        <Fact>
+        Public Sub F7_WithTaxProcessing2_UploadsThePrintedTotalWithoutTheTax()
+            TestEnv.Exec("UPDATE D01_MIT_HD SET TAX_PROC_FL = 2 WHERE KAISYA_CD = @p0 AND MDATA_NO = 6501", TestEnv.KaiCd)
+            Try
+                Ui.Run(Sub()
+                           Using drv As New ModalDriver
+                               FK01.gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari
+                               Dim f As EstimatePrintForm = OpenAndSearch("6501", "6501")
+                               f.btnF7.PerformClick()
+                               Ui.PumpFor(100)
+                               drv.Check()
+                               Assert.Equal("電子帳簿「見積書（正）」をアップロードしました", drv.AllMessages())
+                               SlipEnv.Close(f)
+                           End Using
+                       End Sub)
+            Finally
+                TestEnv.Exec("UPDATE D01_MIT_HD SET TAX_PROC_FL = 0 WHERE KAISYA_CD = @p0 AND MDATA_NO = 6501", TestEnv.KaiCd)
+            End Try
+            ' 12000 + 5000 without the 1200 + 500 of tax, as the sheet prints it under flag 2.
+            Assert.Equal(17000D, CDec(TestEnv.Query("SELECT GOKEI_KIN FROM WR_CHOBO").Rows(0)(0)))
+        End Sub
+
     End Class
 
 End Namespace
