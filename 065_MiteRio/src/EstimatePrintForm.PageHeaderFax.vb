@@ -374,6 +374,11 @@ Partial Public Class EstimatePrintForm
             ' Runs on every exit, including cancel and exception, so the page and report are
             ' ended and the template file is released. On a normal exit both were already
             ' ended, and any error from ending them again is ignored.
+            If Not m_frmSyori Is Nothing Then
+                m_frmSyori.Close()
+                m_frmSyori = Nothing
+            End If
+
             Try
                 Me.XlsxReport1.Page.End()
             Catch ex2 As Exception
