@@ -383,6 +383,7 @@ Partial Public Class EstimatePrintForm
                         ' handles it.
                         If intResult < 0 Then
                             wrFlNo = 1
+                            .Report.End()
                         Else
                             ''*終了宣言
                             .Report.End()
@@ -431,6 +432,10 @@ Partial Public Class EstimatePrintForm
 
                                     'FKの変更流れを保持
                                     intResult = QuotationReportData.Update_DENHA_FL_WRUpload(wRows(i), PO_ErrMsg)
+                                    If intResult <> 0 AndAlso PO_ErrMsg <> "" Then
+                                        MessageBox.Show(PO_ErrMsg, C_XLS_SHEET_NM_COMMON, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                                        PO_ErrMsg = ""
+                                    End If
                                 End If
                             End If
 
@@ -455,9 +460,12 @@ Partial Public Class EstimatePrintForm
                     Application.DoEvents()
 
                     If m_frmSyori.CancelClicked Then
-                        ' Exit Try skips closing the progress form and deleting the temporary
-                        ' directory, and leaves the return value at -255.
+                        ' Closes the progress form and deletes the temporary directory, then
+                        ' Exit Try leaves the return value at -255.
                         PO_ErrMsg = "処理を中止しました。"
+                        m_frmSyori.Close()
+                        m_frmSyori = Nothing
+                        If Directory.Exists(PI_WRTempDirectory) Then Directory.Delete(PI_WRTempDirectory, True)
                         Exit Try
                     End If
                 Next

@@ -190,12 +190,12 @@ Partial Public Class DeliveryDocumentPrintForm
                         '納品書
                         .Report.Start(AdvanceSoftware.VBReport.ReportMode.Speed, C_XLS_SHEET_NM_SEI & CStr(R(i).Item("DATA_NO")) & nowDateTime)
                         .Report.File()
-                        ' A negative result skips this slip without calling Report.End. The report
-                        ' is ended in the cleanup after the loop.
+                        ' A negative result ends the report and skips this slip.
                         Ret = PrintDenpyo(CInt(R(i).Item("DATA_NO")))
 
                         If Ret < 0 Then
                             resKbn = 1
+                            .Report.End()
                             GoTo lblUpSkip
                         End If
 
