@@ -414,7 +414,7 @@ Module QuotationReportData
 
                 '納入先名LIKE
                 If .NounyuNm_Like <> "" Then
-                    m_JokenSql.AppendLine(" (LOWER(H.NOUNYU_NM1) LIKE LOWER('%" & Com06_ForSql(.NounyuNm_Like, False) & "%') OR  LOWER(H.NOUNYU_NM2) LIKE LOWER('%" & Com06_ForSql(.NounyuNm_Like, False) & "%')) AND ")
+                    m_JokenSql.AppendLine(" (LOWER(H.NOUNYU_NM1) LIKE LOWER( N'%" & Com06_ForSql(.NounyuNm_Like, False) & "%') OR  LOWER(H.NOUNYU_NM2) LIKE LOWER( N'%" & Com06_ForSql(.NounyuNm_Like, False) & "%')) AND ")
                 End If
                 '事業所CD
                 If .JigyouCd <> "" Then
