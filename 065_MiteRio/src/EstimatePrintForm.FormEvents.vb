@@ -197,7 +197,7 @@ Partial Public Class EstimatePrintForm
 
                     If gunyWEB_REPORT_OPTION = genmWebReportOption.Ari Then
                         If ConnectToWebReportDB(strMsg) = 0 Then
-                            If GetWRUser(CStr(m_dtDenpyo.Rows(0).Item("WR_USER_NAME")).Trim(), strMsg) = 0 Then
+                            If m_dtDenpyo.Rows.Count > 0 AndAlso GetWRUser(CStr(m_dtDenpyo.Rows(0).Item("WR_USER_NAME")).Trim(), strMsg) = 0 Then
                                 If m_Joken.WrOn_Mitumori_Sd Then
                                     ' No is the default button, so pressing Enter does not upload.
                                     If MessageBox.Show("電子帳簿「見積書（正）」をアップロードしますか？", C_XLS_SHEET_NM_COMMON, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then

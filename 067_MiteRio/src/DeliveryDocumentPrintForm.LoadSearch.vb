@@ -60,7 +60,7 @@ Partial Public Class DeliveryDocumentPrintForm
                 If gunyWEB_REPORT_OPTION = genmWebReportOption.Ari Then
                     If MDL_FK30_WebReport.ConnectToWebReportDB(strErrMsg) <> 0 Then
                         MessageBox.Show("WebReportデータベースに接続できません。" & vbCrLf & "アップロード処理はスキップします。", C_XLS_SHEET_NM_SEI, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                    ElseIf MDL_FK30_WebReport.GetWRUser(CStr(m_dtDenpyo.Rows(0)("WR_USER_NAME")).Trim(), strErrMsg) = 0 Then
+                    ElseIf m_dtDenpyo.Rows.Count > 0 AndAlso MDL_FK30_WebReport.GetWRUser(CStr(m_dtDenpyo.Rows(0)("WR_USER_NAME")).Trim(), strErrMsg) = 0 Then
                         ' The upload prompt appears only if at least one document kind has
                         ' WebReport output on for direct issue. Otherwise printing goes ahead
                         ' without asking.
@@ -303,7 +303,7 @@ Partial Public Class DeliveryDocumentPrintForm
 
             ' Progress updates below only run while m_frmSyori is set. Every call on it is guarded
             ' by the same Nothing check.
-            If (m_frmSyori Is Nothing) = False Then
+            If m_frmSyori Is Nothing Then
                 m_frmSyori = New ProgressForm(Me, True, _
                                                        {"データ取得中", _
                                                         "データ表示中"})

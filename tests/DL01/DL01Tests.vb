@@ -204,6 +204,37 @@ Namespace DL01
         End Sub
 
         <Fact>
+        Public Sub Sokuden_WithWebReportForAQuoteTheSearchDoesNotFind_StillCloses()
+            Dim main As Type = GetType(EstimatePrintForm).Assembly.GetType("MiteRio.MDL_DL01_Main")
+            Dim joken As Object = main.GetField("m_Joken").GetValue(Nothing)
+            Dim msgs As String = ""
+            Dim closed As Boolean = False
+            Ui.Run(Sub()
+                       PrinterStandin.Use()
+                       Try
+                           Using drv As New ModalDriver
+                               FK01.gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari
+                               FK01.gstrAddParam = New String() {"PCD01", "0", "見積即伝", "6599"}
+                               Dim f As New EstimatePrintForm()
+                               f.Show()
+                               Ui.PumpFor(200)
+                               msgs = drv.AllMessages()
+                               closed = f.IsDisposed OrElse Not f.Visible
+                               f.Dispose()
+                           End Using
+                       Finally
+                           FK01.gstrAddParam = New String() {""}
+                           main.GetField("m_Joken").SetValue(Nothing, joken)
+                           main.GetField("m_sokuden").SetValue(Nothing, False)
+                           PrinterStandin.Release()
+                       End Try
+                   End Sub)
+            ' The hidden screen goes on to F10 and closes; no error is raised by its start.
+            Assert.DoesNotContain("FRM_DL01_001_Load", msgs)
+            Assert.True(closed)
+        End Sub
+
+        <Fact>
         Public Sub FaxCover_FillsTheCoverSheetOfTheChosenQuotations()
             ' F10 saves the FAX cover where the user says and opens it with the desktop's program,
             ' which this machine lacks; the cover itself (PrintData_FAX) is driven as F10 drives it.

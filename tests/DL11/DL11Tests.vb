@@ -210,6 +210,38 @@ Namespace DL11
         End Sub
 
         <Fact>
+        Public Sub Sokuden_WithWebReportForASlipTheSearchDoesNotFind_StillCloses()
+            Dim main As Type = GetType(DeliveryDocumentPrintForm).Assembly.GetType("MiteRio.MDL_DL11_Main")
+            Dim joken As Object = main.GetField("m_Joken").GetValue(Nothing)
+            Dim msgs As String = ""
+            Dim closed As Boolean = False
+            Ui.Run(Sub()
+                       PrinterStandin.Use()
+                       Try
+                           Using drv As New ModalDriver
+                               FK01.gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari
+                               Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, "DeliveryDocumentPrintForm", "SokudenPreviewOn", "0")
+                               FK01.gstrAddParam = New String() {"PCF32", "0", "売上即伝", "1199"}
+                               Dim f As New DeliveryDocumentPrintForm()
+                               f.Show()
+                               Ui.PumpFor(200)
+                               msgs = drv.AllMessages()
+                               closed = f.IsDisposed OrElse Not f.Visible
+                               f.Dispose()
+                           End Using
+                       Finally
+                           FK01.gstrAddParam = New String() {""}
+                           main.GetField("m_Joken").SetValue(Nothing, joken)
+                           main.GetField("m_sokuden").SetValue(Nothing, False)
+                           PrinterStandin.Release()
+                       End Try
+                   End Sub)
+            ' The hidden screen goes on to F10 and closes; no error is raised by its start.
+            Assert.DoesNotContain("FRM_DL11_001_Load", msgs)
+            Assert.True(closed)
+        End Sub
+
+        <Fact>
         Public Sub F9_WritesTheChosenSlipsLinesToCsv()
             Dim csv As String = Path.Combine(FK01.gstrMyTmpDirNm, "dl11_" & Guid.NewGuid().ToString("N") & ".csv")
             Ui.Run(Sub()
