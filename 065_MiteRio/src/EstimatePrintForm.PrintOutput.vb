@@ -194,6 +194,7 @@ Partial Public Class EstimatePrintForm
         Finally
             '印刷設定を既定に戻す
             Call FK01_SetDefaultPrinter(gstrDefaultPrinterNm)
+            If VS_Report IsNot Nothing Then VS_Report.Dispose()
 
             Try
                 ' The progress form may still be open if PrintData returned early.

@@ -392,16 +392,19 @@ Partial Public Class DeliveryDocumentPrintForm
                     Dim pv As FRM_COM01_Preview
                     ' The preview's temp path is the temp folder plus the document name.
                     pv = New FRM_COM01_Preview(m_nowDocNm, AppSettings.gstrMyTmpDirNm & "\" & m_nowDocNm, strPrinterNm(i), False)
-                    pv.SetDocument(XlsxReport1.GetDocument(m_nowDocNm))
-                    If chkPreview.Checked = True Then
-                        'プレビュー
-                        pv.ShowDialog(Me)
-                    Else
-                        '印刷
-                        pv.PrintDirect()
-                    End If
-                    pv.Dispose()
-                    pv = Nothing
+                    Try
+                        pv.SetDocument(XlsxReport1.GetDocument(m_nowDocNm))
+                        If chkPreview.Checked = True Then
+                            'プレビュー
+                            pv.ShowDialog(Me)
+                        Else
+                            '印刷
+                            pv.PrintDirect()
+                        End If
+                    Finally
+                        pv.Dispose()
+                        pv = Nothing
+                    End Try
 
                     ' Only printing the delivery slip (index 0) marks the slips as issued. Its
                     ' preview path also reaches this point after the dialog closes.

@@ -222,15 +222,17 @@ Partial Public Class FRM_DL18_001
 					'プレビュー表示・印刷
 					Dim frmPriview As New FRM_COM01_Preview(m_nowDocNm, gstrMyTmpDirNm & "\" & m_nowDocNm, strPrinterNm(i), False)
 
-                    frmPriview.SetDocument(XlsxReport1.GetDocument(m_nowDocNm))
-                    If chkPreview.Checked = True Then
-                        frmPriview.ShowDialog(Me)
-                    Else
-                        frmPriview.PrintDirect()
-                    End If
-
-                    frmPriview.Dispose()
-                    frmPriview = Nothing
+                    Try
+                        frmPriview.SetDocument(XlsxReport1.GetDocument(m_nowDocNm))
+                        If chkPreview.Checked = True Then
+                            frmPriview.ShowDialog(Me)
+                        Else
+                            frmPriview.PrintDirect()
+                        End If
+                    Finally
+                        frmPriview.Dispose()
+                        frmPriview = Nothing
+                    End Try
 
 
 					' Only the original pass marks invoices as printed.

@@ -870,15 +870,17 @@ Exit_Try:
 
                 Dim frmPreview As FRM_COM01_Preview = New FRM_COM01_Preview(C_XLS_SHEET_NM_CHUMON, FK01.gstrMyTmpDirNm & "\注文書", PrinterNm(i), False)
                 ' The document name must match the name passed to Report.Start in PrintData.
-                frmPreview.SetDocument(XlsxReport1.GetDocument(m_nowDocNm))
-                If chkPreview.Checked Then
-                    frmPreview.ShowDialog(Me)
-                Else
-                    frmPreview.PrintDirect()
-                End If
-
-                frmPreview.Dispose()
-                frmPreview = Nothing
+                Try
+                    frmPreview.SetDocument(XlsxReport1.GetDocument(m_nowDocNm))
+                    If chkPreview.Checked Then
+                        frmPreview.ShowDialog(Me)
+                    Else
+                        frmPreview.PrintDirect()
+                    End If
+                Finally
+                    frmPreview.Dispose()
+                    frmPreview = Nothing
+                End Try
 
                 ' Only the order sheet marks orders as issued. The flag is updated after the
                 ' preview dialog closes or direct printing finishes, whatever the dialog's result.
