@@ -149,6 +149,7 @@ Partial Public Class DeliveryDocumentPrintForm
                         ' The first row of each run opens one transaction, and that transaction
                         ' covers every page of the slip.
                         If i = 0 OrElse (i <> 0 AndAlso CStr(R(i - 1).Item("DATA_NO")).Trim() <> CStr(R(i).Item("DATA_NO")).Trim()) Then
+                            resKbn = 0
                             'トランザクションまたはデータベースにアクセスできないなどの原因で処理継続不可な場合の処理
                             If gcnnWReport.BeginTrans() <> 0 Then
                                 MessageBox.Show("トランザクションの開始に失敗しました。" &
@@ -185,6 +186,8 @@ Partial Public Class DeliveryDocumentPrintForm
                                 resKbn = 1
                                 GoTo lblUpSkip
                             End If
+                        ElseIf isTukNumExist = False Then
+                            GoTo lblUpSkip
                         End If
 
                         '納品書
@@ -338,6 +341,11 @@ lblUpSkip:
                 Catch ex As Exception
 
                 End Try
+            End If
+
+            If m_frmSyori IsNot Nothing Then
+                m_frmSyori.Close()
+                m_frmSyori = Nothing
             End If
 
             Try
