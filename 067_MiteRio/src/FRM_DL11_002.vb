@@ -100,6 +100,10 @@ Public Class FRM_DL11_002
             ' The handler ignores sender, so txtStartYmdFr is passed only to match the signature.
             Call txtDenYmdFr_Validated(txtStartYmdFr, Nothing)     '開始日のバリデート呼び出し
 
+            If ErrCheck(strErrMsg) < 0 Then
+                Exit Try
+            End If
+
             ' SetJoken updates m_Joken before any file write. The INI writes and WriteUnyo_Kyoyu
             ' run only when it returns 0.
             If SetJoken(strErrMsg) < 0 Then

@@ -139,6 +139,36 @@ Namespace DL11
         End Sub
 
         <Fact>
+        Public Sub Detail_OkWithAReversedOrderNoRange_IsRefusedAndNothingIsKept()
+            Ui.Run(Sub()
+                       PrinterStandin.Use()
+                       Try
+                           Using drv As New ModalDriver
+                               Dim f As DeliveryDocumentPrintForm = OpenAndSearch()
+                               drv.When(Of FRM_DL11_002)(
+                                   Sub(d)
+                                       GivePrinters(d)
+                                       Ui.Find(Of Control)(d, "txtJyuNoFr").Text = "5"
+                                       Ui.Find(Of Control)(d, "txtJyuNoTo").Text = "3"
+                                       Ui.Find(Of Button)(d, "btnOk").PerformClick()
+                                       Assert.True(d.Visible)
+                                       Ui.Find(Of Button)(d, "btnCancel").PerformClick()
+                                   End Sub)
+                               Ctl(Of Button)(f, "btnSyosai").PerformClick()
+                               Ui.PumpFor(100)
+                               drv.Check()
+                               Assert.True(drv.ScriptsDone)
+                               Assert.Equal("受注Noの範囲指定が不正です", drv.AllMessages())
+                               Assert.Equal(2, Sheet(f).RowCount)
+                               SlipEnv.Close(f)
+                           End Using
+                       Finally
+                           PrinterStandin.Release()
+                       End Try
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub F10_PrintsTheCheckedDocumentsAndMarksTheSlipsIssued()
             Dim docs As New List(Of String)
             Ui.Run(Sub()
