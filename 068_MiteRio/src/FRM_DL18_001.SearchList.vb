@@ -101,7 +101,7 @@ Partial Public Class FRM_DL18_001
                              ", 請求先コード: " & txtSeqskCdFr.Text.Trim & _
                              ", 事業所コード: " & cboJigyou.Text)
 
-            If MDL_DL18_Main.m_frmSyori IsNot Nothing Then
+            If MDL_DL18_Main.m_frmSyori Is Nothing Then
                 Dim objFrm As Form = Me
                 MDL_DL18_Main.m_frmSyori = New FRM_COM09_001(objFrm, True, {"データ取得中", "データ表示中"})
                 MDL_DL18_Main.m_frmSyori.SetBarValue(1, 0, 0)
