@@ -394,7 +394,7 @@ Partial Public Class EstimatePrintForm
                                 ' The name is temp dir\customer code__program
                                 ' name__DEN_YMD__amount__member name.pdf. It uses whatever
                                 ' m_WRUploadKin and m_WRUploadKaiNm hold at this point.
-                                wrFLDir = PI_WRTempDirectory & "\" & m_WRUploadTorihikiskCd.Trim & "__" & m_PgTableInfo.PG_NM & "__" & CStr(wRows(i)("DEN_YMD")).Trim & "__" & CStr(m_WRUploadKin) & "__" & m_WRUploadKaiNm & ".pdf"
+                                wrFLDir = PI_WRTempDirectory & "\" & m_WRUploadTorihikiskCd.Trim & "__" & m_PgTableInfo.PG_NM & "__" & CStr(wRows(i)("DEN_YMD")).Trim & "__" & CStr(m_WRUploadKin) & "__" & String.Join("", m_WRUploadKaiNm.Split(System.IO.Path.GetInvalidFileNameChars())) & ".pdf"
 
                                 ' ファイルを出力
                                 .Report.SavePdf(wrFLDir)

@@ -219,7 +219,7 @@ Partial Public Class DeliveryDocumentPrintForm
                             ' The amount and the names are parts of the file name. For example,
                             ' customer "A01", document 納品書 and amount 1500 give
                             ' "A01__納品書__<DEN_YMD>__1500__<m_WRUploadKaiNm>.pdf".
-                            strFILEPATH = PI_WRTempDirectory & "\" & m_WRUploadTorihikiskCd.Trim() & "__" & m_PgTableInfo.PG_NM & "__" & CStr(R(i).Item("DEN_YMD")).Trim() & "__" & m_WRUploadKin & "__" & m_WRUploadKaiNm & ".pdf"
+                            strFILEPATH = PI_WRTempDirectory & "\" & m_WRUploadTorihikiskCd.Trim() & "__" & m_PgTableInfo.PG_NM & "__" & CStr(R(i).Item("DEN_YMD")).Trim() & "__" & m_WRUploadKin & "__" & String.Join("", m_WRUploadKaiNm.Split(System.IO.Path.GetInvalidFileNameChars())) & ".pdf"
 
                             .Report.SavePdf(strFILEPATH)
 

@@ -42,6 +42,7 @@ Partial Public Class FRM_DL18_001
 
 		Catch ex As Exception
 			Dim strErrMsg As String = ex.Message & vbNewLine & vbNewLine & New StackTrace().GetFrame(0).GetMethod().ReflectedType.ToString() & vbNewLine & New StackTrace().GetFrame(0).GetMethod().Name
+			MessageBox.Show(strErrMsg, C_XLS_SHEET_NM_SEI, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 		Finally
 			Me.Cursor = Cursors.Default
 			Enabled = True
@@ -304,6 +305,11 @@ Partial Public Class FRM_DL18_001
 			End If
 
 
+			If m_chkInsatuOn(0).Checked = False AndAlso m_chkInsatuOn(1).Checked = False Then
+				strErrMsg = "出力で「正」か「控」のどちらかをチェックONにしてください"
+				Exit Sub
+			End If
+
 			fbd.Description = "保存先を指定してください。"
 			fbd.RootFolder = System.Environment.SpecialFolder.Desktop
 
@@ -363,8 +369,7 @@ Partial Public Class FRM_DL18_001
 					MDL_DL18_001.m_dtPrintOn.Rows(ii).Item("Sumi") = 0
 				Next
 
-				' A pass is skipped when its checkbox is off. With both boxes off, no PDF is
-				' saved.
+				' A pass is skipped when its checkbox is off.
 				If (m_chkInsatuOn(0).Checked = False And i = 0) OrElse (m_chkInsatuOn(1).Checked = False And i = 1) Then
 				Else
 					m_nowDocNm = strDocNm(i)
@@ -613,7 +618,7 @@ Partial Public Class FRM_DL18_001
 								  & m_PgTableInfo.PG_NM & "__" _
 								  & m_Joken.SimeYmd & "__" _
 								  & CStr(m_drSeqsk("URI_KIN")).Trim & "__" _
-								  & CStr(dRow(0)("KAISYA_NM")).Trim _
+								  & String.Join("", CStr(dRow(0)("KAISYA_NM")).Trim.Split(System.IO.Path.GetInvalidFileNameChars())) _
 								  & ".pdf"
                     .Report.SavePdf(strFilePath)
 
@@ -661,6 +666,12 @@ Partial Public Class FRM_DL18_001
 						End If
 					End If
 BeforeLoopEnd:
+					If intRollBack = 1 Then
+						Try
+							.Report.End()
+						Catch ex As Exception
+						End Try
+					End If
 					' Rolls back only when a transaction is open and a step failed. Clearing
 					' intRollBack and the upload fields lets the next customer start clean.
 					If blnTransFl = True And intRollBack = 1 Then
