@@ -695,6 +695,7 @@ Partial Class FRM_DL18_001
         Me.spdBody_Sheet1.Columns.Get(8).CellType = CurrencyCellType6
         Me.spdBody_Sheet1.Columns.Get(8).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
         Me.spdBody_Sheet1.Columns.Get(8).Label = "今回売上額"
+        Me.spdBody_Sheet1.Columns.Get(8).Locked = True
         Me.spdBody_Sheet1.Columns.Get(8).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
         Me.spdBody_Sheet1.Columns.Get(8).Width = 110.0!
         CurrencyCellType7.DecimalPlaces = 0
