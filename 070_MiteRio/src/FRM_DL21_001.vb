@@ -407,7 +407,7 @@ Exit_Try:
 
             '先にvisible=falseもしておかないと、再検索時に非表示データが見えてしまう問題あり2019/03/20
             spdBody.Visible = False
-            If MDL_DL21_Main.m_frmSyori IsNot Nothing Then 'プログレスバー使いまわし
+            If MDL_DL21_Main.m_frmSyori Is Nothing Then 'プログレスバー使いまわし
                 MDL_DL21_Main.m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ表示中"})
                 MDL_DL21_Main.m_frmSyori.SetBarValue(1, 0, 0)
             End If
@@ -1134,10 +1134,10 @@ Exit_Try:
 
                         ' Paging rule: YSLINE starts at 1 and counts printed rows, so with 15
                         ' details per page the break comes when YSLINE reaches 16, 31, 46 and so
-                        ' on. The first row of DRS sits at offset 0. Each later printed row moves
+                        ' on. The first printed row sits at offset 0. Each later printed row moves
                         ' two sheet rows down, so one page uses offsets 0 to 28 before the offset
                         ' is reset to 0.
-                        If ii <> 0 Then
+                        If YSLINE <> 1 Then
                             '明細最大行まで出力済みならPAGEを追加
 
                             If YSLINE = YSNO * PageNo + 1 Then

@@ -181,6 +181,56 @@ Namespace DL21
             Assert.Equal("0", val("INJI_HIN_CD"))
         End Sub
 
+        ''' <summary>Prints the request only (F10 with preview) and returns the sheet row that holds PI_Text.</summary>
+        Private Shared Function PrintRequestAndFindRow(ByVal PI_Text As String) As Integer
+            Ui.Run(Sub()
+                       PrinterStandin.Use()
+                       Try
+                           Using drv As New ModalDriver
+                               Dim f As FRM_DL21_001 = OpenAndSearch()
+                               Ctl(Of CheckBox)(f, "chkPreview").Checked = True
+                               Ctl(Of CheckBox)(f, "chkInsatuOn_Irai").Checked = True
+                               Ctl(Of CheckBox)(f, "chkInsatuOn_Chumon").Checked = False
+                               drv.When(Of FRM_COM01_Preview)(
+                                   Sub(pv)
+                                       Assert.Equal(0, pv.ExcelOutDirect())
+                                       pv.Close()
+                                   End Sub)
+                               f.btnF10.PerformClick()
+                               Ui.PumpFor(100)
+                               drv.Check()
+                               Assert.Equal("", drv.AllMessages())
+                               SlipEnv.Close(f)
+                           End Using
+                       Finally
+                           PrinterStandin.Release()
+                       End Try
+                   End Sub)
+            Using p As New ExcelPackage(New FileInfo(Path.Combine(FK01.gstrMyTmpDirNm, "注文書.xlsx")))
+                For Each ws As ExcelWorksheet In p.Workbook.Worksheets
+                    If ws.Dimension Is Nothing Then Continue For
+                    For Each c As ExcelRangeBase In ws.Cells(ws.Dimension.Address)
+                        If c.Text = PI_Text Then Return c.Start.Row
+                    Next
+                Next
+            End Using
+            Return -1
+        End Function
+
+        <Fact>
+        Public Sub F10_RequestWithoutItsFirstLine_PrintsTheNextLineInTheFirstSlot()
+            Dim firstRow As Integer = PrintRequestAndFindRow("ボールペン　黒")
+            Assert.True(firstRow > 0)
+            ' Line 1 becomes a discount (012), which the request leaves out when told so.
+            TestEnv.Exec("INSERT INTO C15_UNYO (KAISYA_CD, PG_ID, UNYO_KEY, UNYO_VAL) VALUES (@p0, 'DL21', 'IRAI_NOT_PRINT_NEBIKI', '1')", TestEnv.KaiCd)
+            TestEnv.Exec("UPDATE D22_HTU_BD SET DENKU_CD = '012' WHERE KAISYA_CD = @p0 AND HDATA_NO = 250001 AND LINE_NO = 1", TestEnv.KaiCd)
+            Try
+                Assert.Equal(firstRow, PrintRequestAndFindRow("コピー用紙　Ａ４"))
+            Finally
+                TestEnv.Exec("UPDATE D22_HTU_BD SET DENKU_CD = '010' WHERE KAISYA_CD = @p0 AND HDATA_NO = 250001 AND LINE_NO = 1", TestEnv.KaiCd)
+            End Try
+        End Sub
+
     End Class
 
 End Namespace
