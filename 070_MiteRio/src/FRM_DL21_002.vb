@@ -93,6 +93,11 @@ Public Class FRM_DL21_002
 			' The start date field goes through the same handler as the order date field.
 			Call txtDenYmdFr_Validated(txtStartYmdFr, Nothing)
 
+            'エラーチェック
+            If ErrCheck(strErrMsg) < 0 Then
+                Exit Try
+            End If
+
             '設定
             If SetJoken(strErrMsg) < 0 Then
                 Exit Try
