@@ -49,6 +49,7 @@ Module MDL_F01_KikanTnk
       PO_ErrMsg = ""                                                            'エラーメッセージクリア
       m_insCnt = 0
       m_updCnt = 0
+      m_hinCdList.Clear()
 
       '========権限の取得(更新権限か)========================================
       If FK01_GetKengen(C_PG_ID, gstrInpMan, PrgAuthority, PO_ErrMsg) < 0 Then

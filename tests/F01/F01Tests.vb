@@ -130,6 +130,18 @@ Namespace F01
         End Sub
 
         <Fact>
+        Public Sub KikanTnk_AfterAFailedImport_ASecondOneOfAnotherProductSucceeds()
+            AddProductA2()
+            TestEnv.Exec("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, JIGYOU_CD, HIN_SYU_CD, KAZEI_URICD, KAZEI_SIRCD, KNG_HSU_FL, SIYO_KBN, INPMAN) VALUES (@p0, 'F01P2', N'取込単価商品二', N'取込単価二', '01', '002', 'A2', 'Q2', 0, 1, '9999')", TestEnv.KaiCd)
+            Dim header As String = T("0", "1", "2", "3", "4", "5", "7")
+            ' The first file lacks the line No, so it is refused and rolled back.
+            Assert.Contains("が指定されていません", Import(4, {header, T("F01P1", "", "1", "3日", "0", "3", "1000")}))
+            Dim msgs As String = Import(4, {header, T("F01P2", "1", "1", "3日", "0", "3", "1000")})
+            Assert.Contains("期間単価マスタのインポートが終了しました", msgs)
+            Assert.Equal("F01P2,1 / F01P2,2", Row("SELECT HIN_CD, LINE_NO FROM M61_KIKAN_TNK WHERE KAISYA_CD = @p0 AND HIN_CD LIKE 'F01%' ORDER BY HIN_CD, LINE_NO", TestEnv.KaiCd))
+        End Sub
+
+        <Fact>
         Public Sub KouseiHin_MakesASetOfItsComponents()
             Try
                 Dim msgs As String = Import(5, {T("0", "1", "2"), T("S0002", "A0001", "2"), T("S0002", "A0002", "3")})
