@@ -119,13 +119,12 @@ Module MDL_F01_KouseiHin
                     strLine = arrLine(i)
 
                     If m_txtSeparator = 0 Then
-                        ' The set code is taken from the first field of the raw line, so the set
-                        ' code is expected in the first column. Only consecutive lines with the
-                        ' same code form one set. A line without the separator throws here, which
-                        ' ends the import through the Catch and rolls back.
-                        strCdKouseiHin = strLine.Substring(0, strLine.IndexOf(Chr(9)))
+                        ' The set code is taken from the column given by the ID line, with the
+                        ' same quote removal as the header check. Only consecutive lines with the
+                        ' same code form one set.
+                        strCdKouseiHin = GetKanseiHinCd(strLine.Split(Chr(9)))
                     Else        '1 は ,
-                        strCdKouseiHin = strLine.Substring(0, strLine.IndexOf(","c))
+                        strCdKouseiHin = GetKanseiHinCd(strLine.Split(","c))
                     End If
 
                     If Not lstCdList(lstCdList.Count - 1).Trim = strCdKouseiHin.Trim Then
@@ -172,7 +171,7 @@ Module MDL_F01_KouseiHin
 
             ' The last set has no following code change to trigger its write, so it is written
             ' here.
-            If Not Kousin(usrKousei, PO_ErrMsg) = 0 Then
+            If lstCdList.Count > 0 AndAlso Not Kousin(usrKousei, PO_ErrMsg) = 0 Then
                 ' Reports the last line of the file, since the final set is only written after the
                 ' loop.
                 PO_ErrMsg = CStr(arrLine.Length - 1 + 1) & "行目" & vbNewLine & PO_ErrMsg
@@ -215,6 +214,21 @@ PROC_EXIT:
 
         Return rtn
 
+    End Function
+
+    ''' <summary>
+    ''' Returns the set code field of one split line, trimmed and without enclosing quotes.
+    ''' </summary>
+    Private Function GetKanseiHinCd(ByVal PI_Items() As String) As String
+        Dim strItem As String = ""
+        For k As Integer = 0 To Math.Min(m_arrID.Count, PI_Items.Length) - 1
+            If CInt(m_arrID(k)) = ColumnId.KANSEIHIN_CD Then
+                strItem = PI_Items(k).Trim
+                If strItem.StartsWith("""") Then strItem = strItem.Substring(1)
+                If strItem.EndsWith("""") Then strItem = strItem.Substring(0, strItem.Length - 1)
+            End If
+        Next
+        Return strItem
     End Function
 
     ''' <summary>

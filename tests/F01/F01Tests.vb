@@ -156,6 +156,19 @@ Namespace F01
         End Sub
 
         <Fact>
+        Public Sub KouseiHin_QuotedFields_StillMakeOneSet()
+            Try
+                Dim msgs As String = Import(5, {T("0", "1", "2"), T("""S0002""", """A0001""", "2"), T("""S0002""", """A0002""", "3")})
+                Assert.Contains("構成品マスタのインポートが終了しました", msgs)
+                Assert.Equal("1,A0001,2 / 2,A0002,3", Row("SELECT LINE_NO, HIN_CD, KOUSEI_SUR FROM M60_KOUSEI_HIN_B WHERE KAISYA_CD = @p0 AND KANSEIHIN_CD = 'S0002' ORDER BY LINE_NO", TestEnv.KaiCd))
+            Finally
+                TestEnv.Exec("DELETE FROM M60_KOUSEI_HIN_B WHERE KAISYA_CD = @p0 AND KANSEIHIN_CD = 'S0002'", TestEnv.KaiCd)
+                TestEnv.Exec("DELETE FROM M59_KOUSEI_HIN_H WHERE KAISYA_CD = @p0 AND KANSEIHIN_CD = 'S0002'", TestEnv.KaiCd)
+                TestEnv.Exec("UPDATE M52_HIN SET SET_OYAKO_FL = CASE HIN_CD WHEN 'S0002' THEN 0 ELSE SET_OYAKO_FL END, CNTER = 0 WHERE KAISYA_CD = @p0 AND HIN_CD IN ('S0002', 'A0001', 'A0002')", TestEnv.KaiCd)
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub ColumnList_ShowsTheChosenMastersColumnsWithTheirIds()
             Ui.Run(Sub()
                        Using frm As New FRM_F01_001, drv As New ModalDriver
