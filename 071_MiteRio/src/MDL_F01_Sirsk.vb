@@ -1458,7 +1458,7 @@ Module MDL_F01_Sirsk
                         If gunyKAIKEI_SOFT <> genmKaikeiSoft.Yayoi Then Continue For
                         lview.Text = "弥生補助"
                         lview.ToolTipText = vbCrLf & CType(24, String) & " ﾊﾞｲﾄまで"
-                        lview.ToolTipText = vbCrLf & "弥生補助はシフトJISで入力可能な文字しか設定できません。" & "シフトJIS以外の文字が指定された場合は文字化けする可能性があります"
+                        lview.ToolTipText &= vbCrLf & "弥生補助はシフトJISで入力可能な文字しか設定できません。" & "シフトJIS以外の文字が指定された場合は文字化けする可能性があります"
                     Case CType(MyId.BUGYO_TORISK, Integer)
                         If gunyKAIKEI_SOFT <> genmKaikeiSoft.Bugyo_i Then Continue For
                         lview.Text = "奉行取引先"
