@@ -313,7 +313,7 @@ Module MDL_F01_KikanTnk
           If val.Substring(0, 1) = Chr(34) Then
             val = val.Substring(1)
           End If
-          If val.Substring(val.Length - 1, 1) = Chr(34) Then
+          If val <> "" AndAlso val.Substring(val.Length - 1, 1) = Chr(34) Then
             val = val.Substring(0, val.Length - 1)
           End If
         End If

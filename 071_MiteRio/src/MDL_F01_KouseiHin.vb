@@ -342,7 +342,7 @@ PROC_EXIT:
                     End If
 
                     '後尾テキスト囲み文字（"）がある場合、取り除く
-                    If strCheckItem.Substring(strCheckItem.Length - 1, 1) = Chr(34) Then
+                    If strCheckItem <> "" AndAlso strCheckItem.Substring(strCheckItem.Length - 1, 1) = Chr(34) Then
                         strCheckItem = strCheckItem.Substring(0, strCheckItem.Length - 1)
                     End If
                 End If
@@ -529,7 +529,7 @@ PROC_EXIT:
                     End If
 
                     '後尾テキスト囲み文字（"）がある場合、取り除く
-                    If strCheckItem.Substring(strCheckItem.Length - 1, 1) = Chr(34) Then
+                    If strCheckItem <> "" AndAlso strCheckItem.Substring(strCheckItem.Length - 1, 1) = Chr(34) Then
                         strCheckItem = strCheckItem.Substring(0, strCheckItem.Length - 1)
                     End If
                 End If

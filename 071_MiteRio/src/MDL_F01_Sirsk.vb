@@ -462,7 +462,7 @@ Module MDL_F01_Sirsk
                     If strData.Substring(0, 1) = """" Then
                         strData = strData.Substring(1)
                     End If
-                    If strData.Substring(strData.Length - 1, 1) = """" Then
+                    If strData <> "" AndAlso strData.Substring(strData.Length - 1, 1) = """" Then
                         strData = strData.Substring(0, strData.Length - 1)
                     End If
                 End If

@@ -575,7 +575,7 @@ SetJigyou_Exit:
                     If wrkColumn.Substring(0, 1) = """" Then
                         wrkColumn = wrkColumn.Substring(1)
                     End If
-                    If wrkColumn.Substring(wrkColumn.Length - 1, 1) = """" Then
+                    If wrkColumn <> "" AndAlso wrkColumn.Substring(wrkColumn.Length - 1, 1) = """" Then
                         wrkColumn = wrkColumn.Substring(0, wrkColumn.Length - 1)
                     End If
                 End If

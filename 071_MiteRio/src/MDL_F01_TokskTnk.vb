@@ -299,7 +299,7 @@ Module MDL_F01_TokskTnk
                     ' Strips at most one quote at each end. Separators inside quotes are not
                     ' handled, since the line was already split.
                     If astVal.Substring(0, 1) = """" Then astVal = astVal.Substring(1)
-                    If astVal.Substring(astVal.Length - 1, 1) = """" Then astVal = astVal.Substring(0, astVal.Length - 1)
+                    If astVal <> "" AndAlso astVal.Substring(astVal.Length - 1, 1) = """" Then astVal = astVal.Substring(0, astVal.Length - 1)
                 End If
 
                 Select Case m_arrID(ncol)

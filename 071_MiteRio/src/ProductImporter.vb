@@ -628,7 +628,7 @@ Module ProductImporter
                     If StrVal.Substring(0, 1) = """" Then
                         StrVal = StrVal.Substring(1)
                     End If
-                    If StrVal.Substring(StrVal.Length - 1, 1) = """" Then
+                    If StrVal <> "" AndAlso StrVal.Substring(StrVal.Length - 1, 1) = """" Then
                         StrVal = StrVal.Substring(0, StrVal.Length - 1)
                     End If
                 End If

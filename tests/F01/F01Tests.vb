@@ -169,6 +169,15 @@ Namespace F01
         End Sub
 
         <Fact>
+        Public Sub TokskTnk_AFieldOfOneQuote_IsNamedAsEmpty()
+            AddProductA2()
+            Dim msgs As String = Import(3, {T("0", "1", "2"), T("T1001", """", "1200")})
+            Assert.Contains("2行目", msgs)
+            Assert.Contains("が指定されていません", msgs)
+            Assert.Equal("", Row("SELECT HIN_CD FROM M54_TOKSK_HIN_TNK WHERE KAISYA_CD = @p0 AND HIN_CD LIKE 'F01%'", TestEnv.KaiCd))
+        End Sub
+
+        <Fact>
         Public Sub ColumnList_ShowsTheChosenMastersColumnsWithTheirIds()
             Ui.Run(Sub()
                        Using frm As New FRM_F01_001, drv As New ModalDriver
