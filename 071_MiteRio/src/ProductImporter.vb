@@ -1172,7 +1172,7 @@ Module ProductImporter
                         Dim CheckOK As Boolean = False
                         For dataCnt As Integer = 0 To m_lstKazei.Count - 1
                             If m_lstKazei(dataCnt).ZEIBUN = 1 And
-                               m_lstKazei(dataCnt).KAZEI = StrVal Then
+                               m_lstKazei(dataCnt).KAZEI.Trim = StrVal Then
                                 CheckOK = True
                                 Exit For
                             End If
@@ -1196,7 +1196,7 @@ Module ProductImporter
                         Dim CheckOK As Boolean = False
                         For dataCnt As Integer = 0 To m_lstKazei.Count - 1
                             If m_lstKazei(dataCnt).ZEIBUN = 2 And
-                               m_lstKazei(dataCnt).KAZEI = StrVal Then
+                               m_lstKazei(dataCnt).KAZEI.Trim = StrVal Then
                                 CheckOK = True
                                 Exit For
                             End If
