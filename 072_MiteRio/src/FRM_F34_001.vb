@@ -314,6 +314,8 @@ Public Class FRM_F34_001
         ElseIf s.ToLower = "@MAGIC@".ToLower Then
             frm.m_Kyoka_DataUpdate = False
             frm.Show()
+        Else
+            frm.Dispose()
         End If
     End Sub
 
