@@ -88,9 +88,8 @@ Module MDL_F34_001
                     For Each dr As DataRow In PI_dt.Rows
                         strColstring = ""
                         For Each dc As DataColumn In PI_dt.Columns
-                            ' A DBNull cell makes CStr throw; the catch drops the remaining rows
-                            ' and the message, and Finally still closes the file.
-                            strColstring = strColstring & CStr(dr(dc)).Trim & " / "
+                            ' A DBNull cell is written as an empty string.
+                            strColstring = strColstring & CStr(If(IsDBNull(dr(dc)), "", dr(dc))).Trim & " / "
                         Next
                         wSw.WriteLine(strColstring)
                     Next
