@@ -434,7 +434,7 @@ Module MDL_F34_006_TANA
 
                 If ddr.Length = 0 Then
                     '在庫数行がない場合、在庫数0から棚卸検品数を減じる
-                    If MakeNskBd(PI_hinCdList(i), PI_surList(i), PI_surList(i), NskHd, PO_ErrMsg) < 0 Then
+                    If MakeNskBd(PI_hinCdList(i), PI_surList(i), 0 - PI_surList(i), NskHd, PO_ErrMsg) < 0 Then
                         Exit Try
                     End If
                 Else
@@ -618,10 +618,12 @@ Module MDL_F34_006_TANA
 
             intRet = FK01.FK01_CalcKessanYmd(PO_NskHd.DEN_YMD, PO_NskHd.SETL_YMD)
             If (intRet <> 0) Then
-                ' Only -100 sets a message. Other nonzero results still abort, but they leave
-                ' PO_ErrMsg empty, so ProcTanaKenpin writes no log entry.
+                ' -100 gets its own message. Other nonzero results abort with a general message,
+                ' so ProcTanaKenpin still writes a log entry.
                 If intRet = -100 Then
                     PO_ErrMsg = "登録されている販売年度情報の最古の決算期より古い日付を" & vbCrLf & "入出荷日に入力することはできません。"
+                Else
+                    PO_ErrMsg = "決算日の算出に失敗しました（検品日＝" & PO_NskHd.DEN_YMD & "）"
                 End If
                 Exit Try
             End If

@@ -129,6 +129,21 @@ Namespace F34
         End Sub
 
         <Fact>
+        Public Sub Run_PostsTheStockTakeOfAProductWithoutStockAsStockMinusCount()
+            F34Screen.Init()
+            F34Screen.ClearHandy()
+            TestEnv.Exec("DELETE FROM D41_NYUSYU_HD WHERE KAISYA_CD = @p0 AND DEN_YMD = '20261212'", TestEnv.KaiCd)
+            ' LentHin has no stock row at all, so the difference is 0 - 3.
+            TestEnv.Exec("DELETE FROM M52_HIN WHERE KAISYA_CD = @p0 AND HIN_CD = @p1", TestEnv.KaiCd, LentHin)
+            TestEnv.Exec("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_KM, HIN_NM, HIN_RM, JIGYOU_CD, SOUKO_CD, HIN_SYU_CD, HAN_BNR_FL, ZAIKO_YOUHI, TUISEKI_FL, KAZEI_URICD, KAZEI_SIRCD, TANI_NM, SIYO_KBN, INPMAN) VALUES (@p0, @p1, N'ﾃｽﾄｺｰﾝ', N'テストコーン', N'テストコーン', '01', '0001', '001', 4, 1, 0, '110', '210', N'本', 1, '9999')", TestEnv.KaiCd, LentHin)
+            F34Screen.HExec("INSERT INTO H05_TANA (KAISYA_CD, SOUKO_CD, KENPIN_YMD, HIN_CD, KENPIN_SUR, INPMAN) VALUES (@p0, '0001', '20261212', @p1, 3, '9999')", TestEnv.KaiCd, LentHin)
+            NoErrors(RunOnce())
+            Dim bd As DataTable = TestEnv.Query("SELECT B.SUR FROM D41_NYUSYU_HD H JOIN D42_NYUSYU_BD B ON B.KAISYA_CD = H.KAISYA_CD AND B.DATA_NO = H.DATA_NO WHERE H.KAISYA_CD = @p0 AND H.DEN_YMD = '20261212' AND B.HIN_CD = @p1", TestEnv.KaiCd, LentHin)
+            Assert.Equal(1, bd.Rows.Count)
+            Assert.Equal(-3D, CDec(bd.Rows(0)("SUR")))
+        End Sub
+
+        <Fact>
         Public Sub Run_PostsTheReturnInspection()
             F34Screen.Init()
             F34Screen.ClearHandy()
