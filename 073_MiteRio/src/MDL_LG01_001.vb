@@ -2574,6 +2574,7 @@ Module MDL_LG01_001
             strYoteiMemo = ""
 
             For r As Integer = 0 To m_TaisyoHinCd.Count - 1
+                strYoteiMemo = ""
                 Dim prevData As OneLine = New OneLine
                 prevData.Initialize("")
                 prevData.HIN_CD = m_TaisyoHinCd(r).HIN_CD.Trim
