@@ -1319,7 +1319,7 @@ Public Class ProductScheduleForm
                     Exit Try
                 End If
                 strPgID = C_URI_PGID
-                strExePath = C_URI_EXENAME
+                strExePath = m_exePath_Uri
                 strPgNm = "売上入力"
 
             ElseIf m_sht.Cells(e.Row, 1).Text = "修予" Or
@@ -1329,7 +1329,7 @@ Public Class ProductScheduleForm
                     Exit Try
                 End If
                 strPgID = C_SYU_PGID
-                strExePath = C_SYU_EXENAME
+                strExePath = m_exePath_Syu
                 strPgNm = "修理入力"
 
             Else
@@ -1338,7 +1338,7 @@ Public Class ProductScheduleForm
                     Exit Try
                 End If
                 strPgID = C_JYU_PGID
-                strExePath = C_JYU_EXENAME
+                strExePath = m_exePath_Jyu
                 strPgNm = "見積受注入力"
 
             End If
@@ -1979,11 +1979,11 @@ Public Class ProductScheduleForm
                 .Cell("B" + lineRowIdx + ":H" + lineRowIdx).Attr.FontName = "ＭＳ ゴシック"
                 .Cell("B" + lineRowIdx + ":H" + lineRowIdx).Attr.FontPoint = 10
 
-                ' Formats the day block from I10 (zero-based column 8) across m_kikanList.Count
-                ' columns.
-                .Cell("I10", m_kikanList.Count, 1).Attr.Format = gstrFmtSurSyosuDisp
-                .Cell("I10", m_kikanList.Count, 1).Attr.FontName = "ＭＳ ゴシック"
-                .Cell("I10", m_kikanList.Count, 1).Attr.FontPoint = 10
+                ' Formats the current row's day block from column I (zero-based column 8) across
+                ' m_kikanList.Count columns.
+                .Pos(C_DSN_KIKAN_START_COL, C_DSN_START_ROW - 1 + rowIdx, C_DSN_KIKAN_START_COL + m_kikanList.Count - 1, C_DSN_START_ROW - 1 + rowIdx).Attr.Format = gstrFmtSurSyosuDisp
+                .Pos(C_DSN_KIKAN_START_COL, C_DSN_START_ROW - 1 + rowIdx, C_DSN_KIKAN_START_COL + m_kikanList.Count - 1, C_DSN_START_ROW - 1 + rowIdx).Attr.FontName = "ＭＳ ゴシック"
+                .Pos(C_DSN_KIKAN_START_COL, C_DSN_START_ROW - 1 + rowIdx, C_DSN_KIKAN_START_COL + m_kikanList.Count - 1, C_DSN_START_ROW - 1 + rowIdx).Attr.FontPoint = 10
 
                 For ii As Integer = 0 To m_kikanList.Count - 1
                     If m_SetHin.Count > 0 And PI_MeiKbn = 5 Then

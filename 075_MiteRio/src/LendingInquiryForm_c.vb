@@ -335,7 +335,7 @@ Partial Public Class LendingInquiryForm
                 End If
 
                 w_PgID = C_URI_PGID
-                w_PID = C_URI_EXENAME
+                w_PID = m_exePath_Uri
                 w_PgName = "売上入力"
 
             ElseIf m_sht.Cells(e.Row, 1).Text = "修予" Or m_sht.Cells(e.Row, 1).Text = "修中" Or m_sht.Cells(e.Row, 1).Text = "修済" Then
@@ -344,7 +344,7 @@ Partial Public Class LendingInquiryForm
                 End If
 
                 w_PgID = C_SYU_PGID
-                w_PID = C_SYU_EXENAME
+                w_PID = m_exePath_Syu
                 w_PgName = "修理入力"
 
             Else
@@ -356,7 +356,7 @@ Partial Public Class LendingInquiryForm
                 End If
 
                 w_PgID = C_JYU_PGID
-                w_PID = C_JYU_EXENAME
+                w_PID = m_exePath_Jyu
                 w_PgName = "見積受注入力"
 
             End If
