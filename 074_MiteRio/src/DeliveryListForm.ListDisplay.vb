@@ -263,7 +263,7 @@ Partial Public Class DeliveryListForm
                 ShowEditor(0, 7)
             End If
 
-            SubChangeMode(MyMode.Init)
+            SubChangeMode(MyMode.Hyoji)
 
             wkRtn = 0
         Catch ex As Exception
