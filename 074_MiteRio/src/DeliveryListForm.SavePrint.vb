@@ -212,6 +212,10 @@ Partial Public Class DeliveryListForm
 
                     'データ更新処理へ
                     SubF5Syori()
+                    ' F5 is still enabled when the save did not succeed, so printing stops here.
+                    If btnF5.Enabled = True Then
+                        Exit Try
+                    End If
 
                 End If
             End If
@@ -491,6 +495,9 @@ Partial Public Class DeliveryListForm
             ' keeps its default of 0.
             If PI_PrintType = 0 Then
                 PRT_MODE = PrintData_Haiso(PI_PrintType, PI_ForExcel)
+            Else
+                PO_ErrMsg = m_DocNm & "は出力できません。"
+                Exit Try
             End If
 
             ' On failure the progress form is left open, and the callers' Finally blocks close it.
