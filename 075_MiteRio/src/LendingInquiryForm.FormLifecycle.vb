@@ -171,7 +171,7 @@ Partial Public Class LendingInquiryForm
 			If intRet <> 0 Then
 				Exit Sub
 			End If
-			Call Com05.Com05_PathBuild(FK01.gstrExeDirNm, C_JYU_EXENAME, m_exePath_Uri)
+			Call Com05.Com05_PathBuild(FK01.gstrExeDirNm, C_URI_EXENAME, m_exePath_Uri)
 
 			intRet = FK01.FK01_GetKengen(C_SYU_PGID, FK01.gstrInpMan, m_nKyokaKbn_Syu, strMsg)
 			If intRet <> 0 Then
