@@ -1245,7 +1245,7 @@ Public Class DailyStockInquiryForm
             strEXE_NAME = C_HIN_YOTEI_EXENAME
             strDispPgNm = "商品予定表"
 
-            SourceCd = Me.m_sht.Cells(e.Row, 2).Value
+            SourceCd = Me.m_sht.Cells(e.Row, 2).Text.TrimStart("┗"c)
             ' An empty code cell ends the handler before the form is disabled. Finally still
             ' restores the cursor.
             If SourceCd = "" Then
@@ -1338,7 +1338,7 @@ Public Class DailyStockInquiryForm
 
             ' Process.Start returns Nothing when no new process is started, and that is treated as
             ' a launch failure.
-            If Process.Start(strEXE_NAME, HIN_PG_ARGS) Is Nothing Then
+            If Process.Start(m_exePath_HinYotei, HIN_PG_ARGS) Is Nothing Then
 
                 STR_ProcName = "プログラムの起動に失敗しました。" & vbNewLine & STR_ProcName
 
