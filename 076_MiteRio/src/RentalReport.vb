@@ -2067,7 +2067,7 @@ NextLoop:
             If m_Joken.SoukoCd <> "" Then
                 W_sql.AppendLine("  RUI.SOUKO_CD = '" & SqlEsc(m_Joken.SoukoCd) & "' AND ")
             End If
-            W_sql.AppendLine(" RUI.DEN_BNR_CD <> '' AND DATA_NO <> 0 AND  ")
+            W_sql.AppendLine(" (RUI.DEN_BNR_CD <> '' OR DATA_NO <> 0) AND  ")
             W_sql.AppendLine(" RUI.KAISYA_CD = '" & SqlEsc(gstrKaiCd) & "' ")
 
             W_ds_First = New DataSet

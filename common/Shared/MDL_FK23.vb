@@ -2122,9 +2122,9 @@ Public Module MDL_FK23
             If PI_TaisyoHin.SOUKO_CD <> "" Then
                 sbSql.AppendLine("  RUI.SOUKO_CD = '" & SqlStr(PI_TaisyoHin.SOUKO_CD) & "' AND ")
             End If
-            ' Only slip-generated ledger rows are read here; the opening-stock entries come from
-            ' GetHinKaisiZan.
-            sbSql.AppendLine(" RUI.DEN_BNR_CD <> '' AND RUI.DATA_NO <> 0 AND ")
+            ' Every ledger row but the opening-stock entries (empty DEN_BNR_CD and DATA_NO 0) is read
+            ' here; those come from GetHinKaisiZan.
+            sbSql.AppendLine(" (RUI.DEN_BNR_CD <> '' OR RUI.DATA_NO <> 0) AND ")
             sbSql.AppendLine(" RUI.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             'データセットの生成処理

@@ -57,6 +57,23 @@ Namespace LG04
         End Sub
 
         <Fact>
+        Public Sub Search_CountsAnEarlierMovementWithoutSlipClassInTheOpeningStock()
+            Ui.Run(Sub()
+                       Using s As New LG04Screen
+                           ' LG003 (2 in stock) received 4 more on 11/15 by a movement with data number but no slip class.
+                           TestEnv.Exec("INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, DEN_BNR_CD, DATA_NO, HIN_SYU_CD, SUR, INPMAN)" &
+                                        " VALUES (@p0, '0001', 'LG003', '20261115', '20261115', '', 920001, '001', 4, @p1)", TestEnv.KaiCd, TestEnv.InpMan)
+                           s.Search("2026/12/01")
+                           s.Driver.Check()
+                           Assert.Equal("", s.Driver.AllMessages())
+                           Assert.Equal("LG003", s.Cells(RowLG001 + 4, 2, 1))
+                           Assert.Equal("6|0|0|0|1|1|1|1", s.Cells(RowLG001 + 4, 6, 8))
+                           Assert.Equal("6|6|6|5|5|5|5", s.Cells(RowLG001 + 5, 7, 7))
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub Search_DayCellsShowTheirQuantitiesWhole()
             ' R0001 of db/data.sql from 12/01 (-12 expected on some days): every day cell's text fits its column.
             Ui.Run(Sub()
