@@ -1396,7 +1396,7 @@ Public Class ProductScheduleForm
                 Dim nCount As Integer = 0
                 ' This polls every 100 ms. After more than 50 misses (about 5 seconds) it stops
                 ' waiting without a handle and without an error message. Any other result leaves
-                ' through Exit Try with the message ReadPgHandle set.
+                ' through Exit Try. ReadPgHandle has already shown its message.
                 Do While True
                     Threading.Thread.Sleep(100)
 
@@ -1411,6 +1411,7 @@ Public Class ProductScheduleForm
                             Exit Do
                         End If
                     Else
+                        cERR = ""
                         Exit Try
                     End If
                 Loop

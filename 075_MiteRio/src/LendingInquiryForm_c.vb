@@ -444,6 +444,7 @@ Partial Public Class LendingInquiryForm
                         ''50回を超えたらあきらめる
                         Exit Do
                     Case Else       ''閉じられている
+                        w_ErrMsg = ""
                         Exit Try
                 End Select
             Loop

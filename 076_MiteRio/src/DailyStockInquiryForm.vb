@@ -1365,8 +1365,9 @@ Public Class DailyStockInquiryForm
                     '他の端末操作、または読み込みエラー
                 ElseIf nLngRtn <> 15 Then
 
-                    ' Any result other than 0 or 15 ends the wait, and ReadPgHandle's message is
-                    ' left in STR_ProcName for Finally.
+                    ' Any result other than 0 or 15 ends the wait. ReadPgHandle has already shown
+                    ' its message, so it is cleared here.
+                    STR_ProcName = ""
                     Exit Sub
 
                 End If

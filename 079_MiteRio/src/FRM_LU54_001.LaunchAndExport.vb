@@ -289,6 +289,7 @@ Partial Public Class FRM_LU54_001
                             Exit Do
                         End If
                     Case Else
+                        strMsg = ""
                         Exit Sub
                 End Select
 
