@@ -59,8 +59,8 @@ Public Class SalesDailyReportForm
                 Select Case strBuf
                     Case FormWindowState.Maximized
                         Me.WindowState = FormWindowState.Maximized
-                    Case FormWindowState.Normal
-                    ' Only states other than Maximized and Normal restore the saved size and
+                    Case FormWindowState.Minimized
+                    ' Only states other than Maximized and Minimized restore the saved size and
                     ' position.
                     Case Else
                         If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", strBuf) = 0 _
