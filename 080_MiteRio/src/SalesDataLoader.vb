@@ -376,12 +376,11 @@ Module SalesDataLoader
                     PO_ErrMsg = "決算年月日の算出に失敗しました"
                     Exit Function
                 End If
-                m_kessanArr.Add(kessanYmd)
 
                 For i As Integer = 0 To hanbayoTB.Rows.Count - 1
                     ' Only months whose computed settlement date equals a row's SETL_YMD get a
-                    ' budget field. Months with no such row get a settlement date but no
-                    ' budget.
+                    ' budget field. Months with no such row, or with no matching slot, add
+                    ' nothing to any of the three lists.
                     If kessanYmd = hanbayoTB.Rows(i)("SETL_YMD").ToString() Then
                         Dim yosanMon As String = ymd.ToString("yyyyMM", DateTimeFormatInfo.InvariantInfo)
                         ' Substring(0, 6) needs at least six characters. A short value, or a
@@ -415,7 +414,10 @@ Module SalesDataLoader
                         ElseIf yosanMon = hanbayoTB.Rows(i)("MON_SIMYMD_12").ToString().Substring(0, 6) Then
                             m_yosanFieldArr.Add("TUKI_YSN_12")
                         End If
-                        m_yosanMonArr.Add(ymd.ToString("yyyyMM", DateTimeFormatInfo.InvariantInfo))
+                        If m_yosanFieldArr.Count > m_yosanMonArr.Count Then
+                            m_kessanArr.Add(kessanYmd)
+                            m_yosanMonArr.Add(ymd.ToString("yyyyMM", DateTimeFormatInfo.InvariantInfo))
+                        End If
                     End If
                 Next
 
@@ -617,7 +619,7 @@ Module SalesDataLoader
             SQLtxt.AppendLine("  B.HIN_SYU_CD = HNS.HIN_SYU_CD AND HNS.KAISYA_CD = '" & ToSqlText(gstrKaiCd) & "' ")
             SQLtxt.AppendLine(" WHERE")
             SQLtxt.AppendLine(" H.KEIJO_FL = " & CInt(1) & " AND ")
-            SQLtxt.AppendLine(" HNS.HIN_SYU_BNR <> " & CInt(101) & " AND ")
+            SQLtxt.AppendLine(" (HNS.HIN_SYU_BNR IS NULL OR HNS.HIN_SYU_BNR <> " & CInt(101) & ") AND ")
             SQLtxt.AppendLine(" HN.HAN_BNR_FL <> " & CInt(4) & " AND ")
 
             With m_Joken

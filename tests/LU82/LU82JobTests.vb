@@ -61,6 +61,48 @@ Namespace LU82
         End Sub
 
         <Fact>
+        Public Sub Excel_CountsALineWhoseItemTypeHasNoMasterRow()
+            TestEnv.Exec("INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, KEIJO_FL, HAIT_KBN, JIGYOU_CD, BUKA_CD, TAN_CD, INPMAN, TOKSK_CD, TOKSK_NM1, SEQSK_CD, SETL_YMD, MON_SIMYMD, SIME_YMD, GENKAKE_FL) VALUES (@p0, 80009, 80009, '20261103', 1, '1000', '01', '0080', 'T080', '9999', 'T1002', N'山田工務店', 'T1002', '20270331', '20261130', '20261199', 1)", TestEnv.KaiCd)
+            TestEnv.Exec("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, HIN_SYU_CD, SIRSK_CD, SUR, KIN, ZEIOFF, IKKATUZEI, INPMAN, DENKU_CD) VALUES (@p0, 80009, 1, 1, 'A0001', 'Z99', '', 7, 700, 700, 70, '9999', '510')", TestEnv.KaiCd)
+            Try
+                Ui.Run(Sub()
+                           Using s As New LU82Screen
+                               Dim outPath As String = Path.Combine(FK01.gstrMyTmpDirNm, "日計_" & Guid.NewGuid().ToString("N") & ".xlsx")
+                               s.Conditions("202611", "202611", "0080")
+                               s.Excel(outPath)
+                               s.Driver.Check()
+                               Assert.Equal("", s.Driver.AllMessages())
+                               Dim lines() As String = File.ReadAllLines(Path.Combine(FK01.gstrMyTmpDirNm, "wk_売上日計表.txt"), Text.Encoding.GetEncoding("shift_jis"))
+                               ' 11/03: the counter sale of 700 whose item type Z99 is in no M62_HIN_SYU row.
+                               Assert.Contains("700", lines(4))
+                           End Using
+                       End Sub)
+            Finally
+                TestEnv.Exec("DELETE FROM D12_URI_BD WHERE KAISYA_CD = @p0 AND DATA_NO = 80009", TestEnv.KaiCd)
+                TestEnv.Exec("DELETE FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND DATA_NO = 80009", TestEnv.KaiCd)
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub Excel_TwoMonths_WritesEachMonthsBudget()
+            Ui.Run(Sub()
+                       Using s As New LU82Screen
+                           Dim outPath As String = Path.Combine(FK01.gstrMyTmpDirNm, "日計_" & Guid.NewGuid().ToString("N") & ".xlsx")
+                           s.Conditions("202610", "202611", "0080")
+                           s.Excel(outPath)
+                           s.Driver.Check()
+                           Assert.Equal("", s.Driver.AllMessages())
+                           Dim lines() As String = File.ReadAllLines(Path.Combine(FK01.gstrMyTmpDirNm, "wk_売上日計表.txt"), Text.Encoding.GetEncoding("shift_jis"))
+                           ' Each month's total line carries that month's own budget: October 800, November 1,000 (thousands of yen).
+                           Dim totals As List(Of String) = lines.Where(Function(l) l.StartsWith(vbTab & "合計")).ToList()
+                           Assert.Equal(2, totals.Count)
+                           Assert.Equal(800000D, CDec(totals(0).Split(ControlChars.Tab)(3 + 2)))
+                           Assert.Equal(1000000D, CDec(totals(1).Split(ControlChars.Tab)(3 + 2)))
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub DetailSettings_OkSavesTheHolidays_EscKeepsThem()
             Ui.Run(Sub()
                        Using s As New LU82Screen
