@@ -681,7 +681,7 @@ Partial Public Class CustomerMasterForm
                     PI_Row, .ColumnCount - 1, _
                     genmCellState.UnEditable_Skip)
                     .Cells(PI_Row, 2, PI_Row, .ColumnCount - 1).BackColor = spdDeathRowBackColor
-                    .RowHeader.Rows(m_curRow).BackColor = gcolorChangeRow
+                    .RowHeader.Rows(PI_Row).BackColor = gcolorChangeRow
                 Else
                     '進行の場合は死亡・消込取消で背景色・ロック設定されている
                     If SetSpdCellLock(PI_Row, PI_Row, wkErrMsg) < 0 Then Exit Sub
