@@ -774,7 +774,7 @@ Partial Public Class ProductMasterForm
 
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
@@ -783,8 +783,8 @@ Partial Public Class ProductMasterForm
     End Sub
 
     ''' <summary>
-    ''' DoWork catches every exception, so e.Error is never set and e.Result always holds at least
-    ''' the preset -255.
+    ''' DoWork passes any exception on, so e.Error is set in that case and e.Result is read only
+    ''' when e.Error is empty.
     ''' </summary>
     Private Sub bgWorker_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgWorkerKousin.RunWorkerCompleted
 
@@ -793,9 +793,12 @@ Partial Public Class ProductMasterForm
 
         Try
             ''異常終了なら
-            If CInt(e.Result) = -255 Then
+            If e.Error IsNot Nothing OrElse CInt(e.Result) = -255 Then
                 ' If this call fills strErrMsg, the Finally block shows it.
                 AppGlobals.FK01_FncToTopGamenEx(Me.Handle, strErrMsg)
+                If e.Error IsNot Nothing Then
+                    strErrMsg = e.Error.Message & ControlChars.CrLf & strErrMsg
+                End If
             Else
 
                 ' The panel that was showing before the save is refreshed.
