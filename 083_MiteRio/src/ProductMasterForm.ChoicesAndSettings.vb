@@ -463,10 +463,11 @@ Partial Public Class ProductMasterForm
         Try
             ' The product code is set and checked before the form opens, so the modal dialog
             ' starts on the current product.
-            Dim PL_Form05 As New TurnoverRateForm
-            PL_Form05.txtHinCd.Text = txtCd.Text
-            PL_Form05.txtHinCd.CdCheck()
-            PL_Form05.ShowDialog()
+            Using PL_Form05 As New TurnoverRateForm
+                PL_Form05.txtHinCd.Text = txtCd.Text
+                PL_Form05.txtHinCd.CdCheck()
+                PL_Form05.ShowDialog()
+            End Using
         Catch PL_Ex As Exception
             Dim PL_sTrace As New StackTrace
             Dim PL_sFrame As StackFrame = PL_sTrace.GetFrame(0)
