@@ -293,6 +293,7 @@ Partial Public Class ProductMasterForm
                         Dim optSyoki As New FRM_M52_006
                         Dim rtn As DialogResult
                         rtn = optSyoki.ShowDialog(Me)
+                        optSyoki.Dispose()
                         If rtn = Windows.Forms.DialogResult.OK Then
                         Else
                             Exit Sub
@@ -309,6 +310,7 @@ Partial Public Class ProductMasterForm
 
                         Dim rtn As DialogResult
                         rtn = optItiran.ShowDialog(Me)
+                        optItiran.Dispose()
                         If rtn = Windows.Forms.DialogResult.OK Then
                             WriteSetteiFile()
                             SetColumnHyoji_Itiran()
