@@ -551,7 +551,7 @@ Partial Public Class ProductMasterForm
                     SpdComm.SetCellState(Me.spdMaster.ActiveSheet, PI_Row, 3, PI_Row, .ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
                     .Cells(PI_Row, 3, PI_Row, .ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
                     'ラインをアクティブにする
-                    .RowHeader.Rows(m_curRow).BackColor = gcolorChangeRow
+                    .RowHeader.Rows(PI_Row).BackColor = gcolorChangeRow
                 Else
                     ' A negative result returns early. Finally still runs, so any message
                     ' SetSpdCellLock put into wMsg is shown.
