@@ -132,7 +132,7 @@ Partial Public Class ProductMasterForm
             Case cboGenkaHou.Name : ShowSetumei(0, 39)
             Case cboTanaHou.Name : ShowSetumei(0, 41)
             Case cboKazeiUricd.Name : ShowSetumei(0, 43)
-            Case cboKazeiSircd.Name : ShowSetumei(0, 45) : ShowSetumei(0, 17)
+            Case cboKazeiSircd.Name : ShowSetumei(0, 45)
             Case txtHiriSur.Name : ShowSetumei(0, 46)
             Case txtLeadTime.Name : ShowSetumei(0, 47)
             Case ExpenseFlagCheck.Name : ShowSetumei(0, 48)
