@@ -439,6 +439,7 @@ Partial Public Class ProductMasterForm
             ' becomes 0 only after GetHin succeeds.
             e.Result = -255
 
+            Me.Invoke(New MethodInvoker(Sub()
             With MDL_M52_Main._productData.m_Joken
                 .Initialize()
 
@@ -497,6 +498,7 @@ Partial Public Class ProductMasterForm
                 End If
 
             End With
+            End Sub))
 
             ' A negative return means the fetch failed. The message in WW_ERR_MES is shown in
             ' Finally.
