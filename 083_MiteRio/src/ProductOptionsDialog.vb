@@ -399,7 +399,7 @@ Public Class ProductOptionsDialog
 
                     .Cell("**滅損単価税抜", 0, intTitleIdx).Value = lisHin(intIdx).MESSON_TNK_NUKI
                     .Cell("**滅損単価税込", 0, intTitleIdx).Value = lisHin(intIdx).MESSON_TNK_KOMI
-                    .Cell("**在庫単価税込", 0, intTitleIdx).Value = lisHin(intIdx).ZAIKO_TNK_NUKI
+                    .Cell("**在庫単価税抜", 0, intTitleIdx).Value = lisHin(intIdx).ZAIKO_TNK_NUKI
 
                     .Cell("**単位", 0, intTitleIdx).Value = lisHin(intIdx).TANI_NM
                     .Cell("**得意先コード", 0, intTitleIdx).Value = lisHin(intIdx).TOKSK_CD
@@ -1625,13 +1625,12 @@ Public Class ProductOptionsDialog
 
                 Dim intIdx As Integer
 
-                ' When requested, the header row is always joined with tabs, whatever PI_Kugiri
-                ' is.
+                ' When requested, the header row is joined with PI_Kugiri, like the data rows.
                 If PI_ColTitle = True Then
                     strLine = ""
                     For intIdx = 0 To PI_OutList.Count - 1
                         If intIdx <> 0 Then
-                            strLine &= vbTab
+                            strLine &= PI_Kugiri
                         End If
                         strLine &= PI_OutList(intIdx).JpnColNm
                     Next

@@ -172,6 +172,8 @@ Namespace M52
                        End Using
                        Dim lines() As String = File.ReadAllLines(outFile, Text.Encoding.GetEncoding(932))
                        Assert.Equal(3, lines.Length)
+                       ' The title row is joined with the chosen delimiter (a comma, the dialog's default), like the data rows.
+                       Assert.StartsWith("商品コード,品名,カナ,", lines(0))
                        Assert.Contains("T52A", lines(1))
                        Assert.Contains("テスト台車", lines(2))
                    End Sub)
@@ -183,6 +185,7 @@ Namespace M52
             Dim msgs As String = ""
             Ui.Run(Sub()
                        M52Env.Seed()
+                       TestEnv.Exec("UPDATE M52_HIN SET ZAIKO_TNK_NUKI = 777 WHERE KAISYA_CD = @p0 AND HIN_CD = 'T52A'", TestEnv.KaiCd)
                        Using s As New M52Screen
                            Dim before() As String = Directory.GetFiles(Path.GetTempPath(), "商品登録_*.xlsx")
                            s.Driver.When(Of ProductOptionsDialog)(
@@ -204,9 +207,13 @@ Namespace M52
             Using p As New OfficeOpenXml.ExcelPackage(New FileInfo(printed(0)))
                 Dim ws As OfficeOpenXml.ExcelWorksheet = p.Workbook.Worksheets(1)
                 Dim texts As New List(Of String)
+                Dim zaikoCols As New List(Of Integer)
                 For Each c As OfficeOpenXml.ExcelRangeBase In ws.Cells(ws.Dimension.Address)
                     texts.Add(c.Text)
+                    If c.Text.StartsWith("777") Then zaikoCols.Add(c.Start.Column)
                 Next
+                ' The stock price without tax stands in its own column (G, under 在庫単価税抜), not under 在庫単価税込 (N).
+                Assert.Equal(New Integer() {7}, zaikoCols.ToArray())
                 Assert.Contains("T52A", texts)
                 Assert.Contains("テスト台車", texts)
                 Assert.DoesNotContain(texts, Function(t) t.StartsWith("**"))
