@@ -1329,7 +1329,13 @@ Public Class FRM_M54_001
                         Call Me.HideEditor(True)
 
                         intRow = Me.m_curRow
-                        intCol = Me.spdMeisai.ActiveSheet.ColumnCount - 1
+                        intCol = Me.m_curCol
+                        For intRet As Integer = Me.spdMeisai.ActiveSheet.ColumnCount - 1 To Me.m_curCol + 1 Step -1
+                            If Me.spdMeisai.ActiveSheet.Columns(intRet).Visible = True Then
+                                intCol = intRet
+                                Exit For
+                            End If
+                        Next
                         Call Me.ShowEditor(intRow, intCol)
                     End If
 
@@ -1859,7 +1865,10 @@ Public Class FRM_M54_001
             Next
 
             'トランザクション
-            Call m_clsTokTnk.m_Com01.Commit()
+            If m_clsTokTnk.m_Com01.Commit() <> 0 Then
+                PO_ErrMsg = "トランザクションのコミットに失敗しました。"
+                Exit Try
+            End If
             WK_IsTrans = False
 
             TokskHinTnkWriteList = 0

@@ -182,6 +182,23 @@ Namespace M54
         End Sub
 
         <Fact>
+        Public Sub EndKey_GoesToTheLastVisibleColumn()
+            Ui.Run(Sub()
+                       Using s As New Screen
+                           s.Read("T1001")
+                           Dim r As Integer = s.RowOf("A0002")
+                           Assert.True(r >= 0, s.Driver.AllMessages())
+                           Ui.CallPrivate(s.Form, "ShowEditor", r, CInt(FRM_M54_001.enmCol.HinCd))
+                           Ui.PressKey(Ui.Find(Of FpSpread)(s.Form, "spdMeisai"), Keys.End)
+                           Ui.PumpFor(50)
+                           Dim col As Integer = Ui.Member(Of Integer)(s.Form, "m_curCol")
+                           Assert.True(col > FRM_M54_001.enmCol.HinCd, CStr(col))
+                           Assert.True(s.Sheet.Columns(col).Visible, CStr(col))
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub Checks_RefuseAMissingCustomerAndBadLines()
             Ui.Run(Sub()
                        Using s As New Screen
