@@ -37,6 +37,7 @@ Public Class FRM_M59_004
                     End If
 
                     '商品コードが登録可能か確認する
+                    btnOk.Enabled = False
                     If MDL_M59_Main.m_clsKouseiHin.GetKouseiHin( _
                             txtNewHinCd.Text, lstTblHin, strMsg) < 0 Then Exit Sub
                     ' No rows means the code is free; only the first row's flag is compared.
@@ -75,7 +76,7 @@ Public Class FRM_M59_004
             Case Keys.F5
                 '確定ファンクションキー
                 e.Handled = True
-                Me.btnOk_Click(Nothing, Nothing)
+                If Me.btnOk.Enabled Then Me.btnOk_Click(Nothing, Nothing)
             Case Keys.Escape
                 'ESC押下
                 e.Handled = True

@@ -100,6 +100,36 @@ Namespace M59
                    End Sub)
         End Sub
 
+        <Fact>
+        Public Sub Copy_F5WhileOkIsDisabled_DoesNotConfirm()
+            Ui.Run(Sub()
+                       M59Env.Seed()
+                       Using s As New M59Screen
+                           s.Confirm("S0001")
+                           Dim closed As Boolean = True
+                           s.Driver.When(Of FRM_M59_004)(
+                               Sub(d)
+                                   Dim txt As Ctl_GcCdBox = Ui.Find(Of Ctl_GcCdBox)(d, "txtNewHinCd")
+                                   txt.Text = "S0001"
+                                   Ui.PressKey(txt, Keys.Enter)
+                               End Sub,
+                               Sub(d)
+                                   Ui.PressKey(d, Keys.F5)
+                               End Sub,
+                               Sub(d)
+                                   closed = Not d.Visible
+                                   If Not closed Then Ui.PressKey(d, Keys.Escape)
+                               End Sub)
+                           s.Key(Keys.F11)
+                           Ui.Pump(Function() s.Driver.ScriptsDone, 20000, "the copy dialog")
+                           s.Driver.Check()
+                           Assert.False(closed)
+                           Assert.Equal("S0001", s.SetCd.Text)
+                           Assert.Equal("修正", s.Mode)
+                       End Using
+                   End Sub)
+        End Sub
+
     End Class
 
 End Namespace
