@@ -250,7 +250,7 @@ Public Class SetProductForm
 
             With spdMeisai.ActiveSheet
                 .ColumnHeader.Cells(0, enmCol.HinNm2).Text = gstrKIKAKU_TITLE
-                ' Seven columns, matching enmCol, which replaces the designer's larger count.
+                ' Seven columns, matching enmCol.
                 ' Column 6 (Cnter) is hidden.
                 .ColumnCount = 7
                 .RowCount = 0
