@@ -150,6 +150,29 @@ Namespace D33
         End Sub
 
         <Fact>
+        Public Sub History_DeleteCheckOnTheSecondRow_MarksThatRow()
+            WithScreen(Sub(frm, drv)
+                           CType(Ctl(frm, "chkHenkZanOnly"), CheckBox).Checked = False
+                           Ctl(frm, "txtDenNo").Text = "5303"
+                           Ui.PressKey(frm, Keys.F11)
+                           Dim colors As New List(Of Drawing.Color)
+                           drv.When(Of FRM_D33_002)(Sub(d)
+                                                        Dim sp As FpSpread = Ui.Find(Of FpSpread)(d, "spd1")
+                                                        sp.ActiveSheet.Cells(1, 2).Value = True
+                                                        Ui.CallPrivate(d, "spd1_ButtonClicked", sp, New EditorNotifyEventArgs(Nothing, Nothing, 1, 2))
+                                                        colors.Add(sp.ActiveSheet.Cells(0, 0).BackColor)
+                                                        colors.Add(sp.ActiveSheet.Cells(1, 0).BackColor)
+                                                        Ui.PressKey(d, Keys.Escape)
+                                                    End Sub)
+                           Ui.PressKey(frm, Keys.F8)
+                           drv.Check()
+                           Assert.NotEqual(SpdComm.spdDeathRowBackColor, colors(0))
+                           Assert.Equal(SpdComm.spdDeathRowBackColor, colors(1))
+                           Assert.Equal(2, Returns(53003).Rows.Count)
+                       End Sub)
+        End Sub
+
+        <Fact>
         Public Sub History_WithoutTheRightToEdit_TheDeleteCheckStaysLocked()
             WithScreen(Sub(frm, drv)
                            Ui.PressKey(frm, Keys.F11)
