@@ -4,6 +4,9 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
+# A native abort ends Mono at once, without its crash reporter (which can hang there), so that
+# the run below is repeated as it says.
+export MONO_DEBUG=no-gdb-backtrace
 # The screens' fonts (tools/fonts.conf), as start.sh runs the programs.
 export FONTCONFIG_FILE="$PWD/tools/fonts.conf"
 dotnet build MiteRio.sln -nologo -v:q -clp:ErrorsOnly
