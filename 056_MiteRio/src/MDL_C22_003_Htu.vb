@@ -2174,10 +2174,6 @@ Err_Exit:
                             End If
                         Next
 
-                        If m_ImpDataErrLst.Count <> 0 AndAlso
-                            m_joken.TorikomiErrType = enmTorikomiErrType.AllErr Then
-                            GoTo konxt
-                        End If
                         GoTo konxt
 
 

@@ -3012,11 +3012,6 @@ TakeNext_3:
                                                         PO_sLineArray(CInt(wToritugiTantoAll.Rows(iRoop).Item("RowIdxInTxtFile")) - 1).ToString) 'エラー項目についても値を設定
                                 End If
                             Next
-                            If m_ImpDataErrLst.Count <> 0 Then
-                                If m_joken.TorikomiErrType = enmTorikomiErrType.AllErr Then
-                                    GoTo TakeNext_1
-                                End If
-                            End If
                             GoTo TakeNext_1
                         End If
 

@@ -2480,9 +2480,6 @@ Partial Module MDL_C22_004_Sir
                                     Call AddToImpErrLst(m_ImpDataErrLst, CInt(dtDetail.Rows(iRow_den)("RowIdxInTxtFile")), PO_sLineArray(CInt(dtDetail.Rows(iRow_den)("RowIdxInTxtFile")) - 1).ToString)
                                 End If
                             Next
-                            If m_ImpDataErrLst.Count <> 0 AndAlso m_joken.TorikomiErrType = enmTorikomiErrType.AllErr Then
-                                GoTo LoopEnd
-                            End If
                             GoTo LoopEnd
                         End If
 

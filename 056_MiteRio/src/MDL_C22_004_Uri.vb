@@ -3166,10 +3166,6 @@ Hinmokuchk:
                                 End If
                             Next
 
-                            '全行エラーの場合はスキップ
-                            If m_ImpDataErrLst.Count <> 0 AndAlso m_joken.TorikomiErrType = enmTorikomiErrType.AllErr Then
-                                GoTo CONTINUE_Inport_Loop
-                            End If
                             GoTo CONTINUE_Inport_Loop
 
                         End If
