@@ -43,7 +43,6 @@ Namespace MR32
                    End Sub)
         End Sub
 
-
         <Fact>
         Public Sub ChangeWithoutItsAfterImage_ShowsTheEntryItself()
             ' MR3202: registered, then a change entry (変更前) whose 変更後 row is missing.
