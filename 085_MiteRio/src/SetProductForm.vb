@@ -532,8 +532,8 @@ Public Class SetProductForm
             Dim rectCell As Rectangle
             rectCell = SpdComm.GetCellRectangle(spdMeisai, spdMeisai.ActiveSheet, PI_Row, PI_Col)
 
-            m_curEditor.Top = rectCell.Top + 4
-            m_curEditor.Left = rectCell.Left + 4
+            m_curEditor.Top = rectCell.Top + 2
+            m_curEditor.Left = rectCell.Left + 2
             m_curEditor.Width = rectCell.Width - 4
             m_curEditor.Height = rectCell.Height - 4
             m_curEditor.BringToFront()
@@ -1087,7 +1087,13 @@ Public Class SetProductForm
                     Call HideEditor()
 
                     nextRow = m_curRow
-                    nextCol = spdMeisai.ActiveSheet.ColumnCount - 1
+                    nextCol = m_curCol
+                    For colCnt As Integer = spdMeisai.ActiveSheet.ColumnCount - 1 To m_curCol + 1 Step -1
+                        If spdMeisai.ActiveSheet.Columns(colCnt).Visible Then
+                            nextCol = colCnt
+                            Exit For
+                        End If
+                    Next
                     Call ShowEditor(nextRow, nextCol)
             End Select
 
@@ -1362,6 +1368,10 @@ Public Class SetProductForm
                 Exit Try
             End If
 
+            If ErrMsg <> "" Then
+                Exit Try
+            End If
+
             If ZaikoyouhiSyokeihiChk(txtKanseiHinCd.Text.Trim, ZaikoYouhi, SyokeihiFl, ErrMsg) = 0 Then
                 ' Stock management is tested before the expense flag. Each one blocks only when
                 ' its value is "1".
@@ -1629,7 +1639,11 @@ Public Class SetProductForm
                 End If
             End If
 
-            m_clsKouseiHin.m_Com01.Commit()
+            rtn = m_clsKouseiHin.m_Com01.Commit()
+            If rtn <> C_NORMAL Then
+                PO_ErrMsg = "トランザクションの確定に失敗しました。"
+                Exit Try
+            End If
             BeginTrans = False
 
             rtn = C_NORMAL
