@@ -966,6 +966,9 @@ Public Class FRM_M62_001
                             ' 一覧全体に対して 編集可／不可、カーソルスキップ設定
                             ' 商品種別分類、コードは入力不可・スキップ
                             SetCellState(Me.spdMaster.ActiveSheet, 0, 0, .RowCount - 1, .ColumnCount - 1, genmCellState.Editable_NoSkip)
+                            If Not m_kengenDel Then
+                                SetCellState(Me.spdMaster.ActiveSheet, 0, enmCol.DelBtn, .RowCount - 1, enmCol.DelBtn, genmCellState.UnEditable_Skip)
+                            End If
                             ' Columns 3 and 4 are HinSyuBnrNm and Cd. On loaded rows the
                             ' classification and the code are read-only.
                             SetCellState(Me.spdMaster.ActiveSheet, 0, 3, .RowCount - 1, 3, genmCellState.UnEditable_Skip)
@@ -3149,81 +3152,82 @@ Public Class FRM_M62_001
                 sFileInfo = New System.IO.FileInfo(PI_FileNm)
             End If
 
-            Dim xlsPackage As New OfficeOpenXml.ExcelPackage(sFileInfo)
-            Dim xlsWorksheet As ExcelWorksheet
-            xlsWorksheet = xlsPackage.Workbook.Worksheets.Add("Sheet1")
+            Using xlsPackage As New OfficeOpenXml.ExcelPackage(sFileInfo)
+                Dim xlsWorksheet As ExcelWorksheet
+                xlsWorksheet = xlsPackage.Workbook.Worksheets.Add("Sheet1")
 
-            ' 1行目設定
-            rowcntMax = 1
-            For cnt As Integer = 0 To PI_OutList.Count - 1
+                ' 1行目設定
+                rowcntMax = 1
+                For cnt As Integer = 0 To PI_OutList.Count - 1
 
-                xlsWorksheet.Cells(rowcntMax, cnt + 1).Value = PI_OutList(cnt).JpnColNm
-                xlsWorksheet.Column(cnt + 1).Style.Font.Name = "Meiryo UI"
+                    xlsWorksheet.Cells(rowcntMax, cnt + 1).Value = PI_OutList(cnt).JpnColNm
+                    xlsWorksheet.Column(cnt + 1).Style.Font.Name = "Meiryo UI"
 
-                If PI_OutList(cnt).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral _
-                    AndAlso PI_OutList(cnt).FormatStr <> "" Then
+                    If PI_OutList(cnt).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral _
+                        AndAlso PI_OutList(cnt).FormatStr <> "" Then
 
-                    xlsWorksheet.Column(cnt + 1).Style.Numberformat.Format = PI_OutList(cnt).FormatStr
-
-                Else
-
-                    ' Every column not marked numeric gets the text format "@", so a code such as
-                    ' "001" stays "001" instead of becoming 1.
-                    xlsWorksheet.Column(cnt + 1).Style.Numberformat.Format = "@"
-
-                End If
-
-            Next
-
-            ' 2行目以降
-            rowcntMax += 1
-
-            ' 行ループ
-            For rowCnt = 0 To wkDs.Tables(0).Rows.Count - 1
-
-                Dim wkDr As DataRow = wkDs.Tables(0).Rows.Item(rowCnt)
-
-                ' 列ループ
-                For colCnt As Integer = 0 To PI_OutList.Count - 1
-
-                    Dim wkClName As String = PI_OutList(colCnt).SqlColNm
-                    Dim wkJpnName As String = PI_OutList(colCnt).JpnColNm
-
-                    If PI_OutList(colCnt).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral And PI_OutList(colCnt).FormatStr <> "" Then
-                        If wkDr.IsNull(wkClName) <> True Then
-
-                            ' Numeric columns take the value as a decimal. A null becomes 0 and,
-                            ' in text columns, an empty string.
-                            xlsWorksheet.Cells(rowcntMax, colCnt + 1).Value = CDec(wkDr.Item(wkClName))
-
-                        Else
-                            xlsWorksheet.Cells(rowcntMax, colCnt + 1).Value = 0
-
-                        End If
+                        xlsWorksheet.Column(cnt + 1).Style.Numberformat.Format = PI_OutList(cnt).FormatStr
 
                     Else
 
-                        If wkDr.IsNull(wkClName) <> True Then
-
-                            ' Line breaks inside a value become a space, so each record stays on
-                            ' one spreadsheet row.
-                            xlsWorksheet.Cells(rowcntMax, colCnt + 1).Value = Replace(CStr(wkDr.Item(wkClName)).Trim, vbCrLf, " ")
-                        Else
-                            xlsWorksheet.Cells(rowcntMax, colCnt + 1).Value = ""
-
-                        End If
+                        ' Every column not marked numeric gets the text format "@", so a code such as
+                        ' "001" stays "001" instead of becoming 1.
+                        xlsWorksheet.Column(cnt + 1).Style.Numberformat.Format = "@"
 
                     End If
 
                 Next
+
+                ' 2行目以降
                 rowcntMax += 1
 
-            Next
+                ' 行ループ
+                For rowCnt = 0 To wkDs.Tables(0).Rows.Count - 1
 
-            ' 列幅を自動調整し保存
-            xlsWorksheet.Cells().AutoFitColumns()
-            ' Column widths are fitted after all rows are written, so the widths cover the data.
-            xlsPackage.Save()
+                    Dim wkDr As DataRow = wkDs.Tables(0).Rows.Item(rowCnt)
+
+                    ' 列ループ
+                    For colCnt As Integer = 0 To PI_OutList.Count - 1
+
+                        Dim wkClName As String = PI_OutList(colCnt).SqlColNm
+                        Dim wkJpnName As String = PI_OutList(colCnt).JpnColNm
+
+                        If PI_OutList(colCnt).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral And PI_OutList(colCnt).FormatStr <> "" Then
+                            If wkDr.IsNull(wkClName) <> True Then
+
+                                ' Numeric columns take the value as a decimal. A null becomes 0 and,
+                                ' in text columns, an empty string.
+                                xlsWorksheet.Cells(rowcntMax, colCnt + 1).Value = CDec(wkDr.Item(wkClName))
+
+                            Else
+                                xlsWorksheet.Cells(rowcntMax, colCnt + 1).Value = 0
+
+                            End If
+
+                        Else
+
+                            If wkDr.IsNull(wkClName) <> True Then
+
+                                ' Line breaks inside a value become a space, so each record stays on
+                                ' one spreadsheet row.
+                                xlsWorksheet.Cells(rowcntMax, colCnt + 1).Value = Replace(CStr(wkDr.Item(wkClName)).Trim, vbCrLf, " ")
+                            Else
+                                xlsWorksheet.Cells(rowcntMax, colCnt + 1).Value = ""
+
+                            End If
+
+                        End If
+
+                    Next
+                    rowcntMax += 1
+
+                Next
+
+                ' 列幅を自動調整し保存
+                xlsWorksheet.Cells().AutoFitColumns()
+                ' Column widths are fitted after all rows are written, so the widths cover the data.
+                xlsPackage.Save()
+            End Using
 
             ' 完成したエクセルを表示する
             Process.Start(PI_FileNm)

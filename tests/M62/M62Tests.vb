@@ -129,6 +129,24 @@ Namespace M62
         End Sub
 
         <Fact>
+        Public Sub WithEditButNoDeleteRight_TheDeleteTickIsLocked()
+            ' Rights 15: use, view, add and edit, no delete.
+            TestEnv.Exec("INSERT INTO M30_KENGEN (KAISYA_CD, TAN_CD, PG_ID, KYOKA_KBN) VALUES (@p0, 'M6T1', 'M62', 15)", TestEnv.KaiCd)
+            Try
+                FK01.gstrInpMan = "M6T1"
+                Ui.Run(Sub()
+                           Using s As New Screen
+                               Dim r As Integer = s.RowOf("001")
+                               Assert.True(s.Sheet.Cells(r, FRM_M62_001.enmCol.DelBtn).Locked)
+                               Assert.False(s.Sheet.Cells(r, FRM_M62_001.enmCol.Nm).Locked)
+                           End Using
+                       End Sub)
+            Finally
+                TestEnv.Exec("DELETE FROM M30_KENGEN WHERE KAISYA_CD = @p0 AND TAN_CD = 'M6T1'", TestEnv.KaiCd)
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub F5_AnEmptyAbbreviationTakesTheNameAsItsBoxHoldsIt()
             Ui.Run(Sub()
                        Using s As New Screen
