@@ -249,7 +249,7 @@ Public Class FRM_ML61_001
             If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "yousi", strVal) = 0 Then
                 ' The layout must be restored before Col and Row, because a change of layout index
                 ' rebuilds both lists and resets them to their first item. A non-numeric value
-                ' throws here, and the Catch then skips every later step, including the template
+                ' throws here, and the Catch then skips the later steps; it still sets the template
                 ' name.
                 cboYousi.SelectedIndex = CInt(strVal)
             Else
@@ -290,6 +290,8 @@ Public Class FRM_ML61_001
             Dim strMsg As String = ex.Message & Environment.NewLine + Environment.NewLine + _
                                 objCurFrame.GetMethod().ReflectedType.ToString() & Environment.NewLine & _
                                 objCurFrame.GetMethod().Name
+            MessageBox.Show(strMsg, ML61_Const.CSTR_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            m_ExcelTemplateNm = "SeldaFen_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
         End Try
 
     End Sub
@@ -990,7 +992,7 @@ Public Class FRM_ML61_001
                         If Not MeisaiRow(intMeisaiCnt - IntSkip)("T_TOKSK_CD").ToString = MeisaiRow(intMeisaiCnt)("T_TOKSK_CD").ToString Then
                             IntSkip = 1
                         Else
-                            If Not MeisaiRow(intMeisaiCnt - IntSkip)("N_HINDO").ToString < MeisaiRow(intMeisaiCnt)("N_HINDO").ToString Then
+                            If Not Val(MeisaiRow(intMeisaiCnt - IntSkip)("N_HINDO").ToString) < Val(MeisaiRow(intMeisaiCnt)("N_HINDO").ToString) Then
                                 MeisaiRow(intMeisaiCnt)("T_TOKSK_CD") = ""
                             End If
 
@@ -1603,7 +1605,7 @@ Public Class FRM_ML61_001
                             ' One customer's rows stay together, with the highest HINDO first. The
                             ' pass in SetReportData that sets T_TOKSK_CD to "" compares each row
                             ' with the earlier rows of the same customer.
-                            .AppendFormat(" ORDER BY TOK.TOKSK_CD ASC,NOU.HINDO DESC,NOU.N_CD ASC " & vbCrLf)
+                            .AppendFormat(" ORDER BY TOK.TOKSK_CD ASC,NOU.HINDO DESC,NOU.NOUNYU_CD ASC " & vbCrLf)
                         End If
 
                     ' Supplier mode reuses the txtTokskKbn boxes for SIRSK_KBN1 to 5; in this mode

@@ -115,6 +115,23 @@ Namespace ML61
         End Sub
 
         <Fact>
+        Public Sub F10_WithDestinations_OnlyTheMostFrequentOnePrints()
+            ' Frequencies 10 and 9: the query sorts them as numbers, and the label of 9 is left out.
+            TestEnv.Exec("INSERT INTO M33_NOUNYUSAKI (KAISYA_CD, TOKSK_CD, NOUNYU_CD, NOUNYU_NM1, HINDO) VALUES (@p0, 'T1001', 'ML61N1', '納入先十', 10), (@p0, 'T1001', 'ML61N2', '納入先九', 9)", TestEnv.KaiCd)
+            Try
+                Dim all As String = IssueLabels(Sub(f)
+                                                    Range(f, "T1001", "T1001", "Toksk")
+                                                    Ctl(Of CheckBox)(f, "chkTokskOnly").Checked = False
+                                                    Ctl(Of Control)(f, "cboCol").Text = "1"
+                                                    Ctl(Of Control)(f, "cboRow").Text = "1"
+                                                End Sub)
+                Assert.Equal("A5=納入先十 |A7=( ML61N1 )", all)
+            Finally
+                TestEnv.Exec("DELETE FROM M33_NOUNYUSAKI WHERE KAISYA_CD = @p0 AND NOUNYU_CD LIKE 'ML61N%'", TestEnv.KaiCd)
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub F10_FillsTheSuppliersLabelsOnTheSevenByThreeSheet()
             Dim all As String = IssueLabels(Sub(f)
                                                 Range(f, "D21S01", "D21S01", "Sirsk")
