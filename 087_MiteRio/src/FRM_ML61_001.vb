@@ -189,6 +189,10 @@ Public Class FRM_ML61_001
         InitializeComponent()
 
         Dim strVal As String = ""
+        ' This is the template file name, looked up under gstrXlsDirNm by ChkOutputInput and
+        ' SetReport. FK01.gstrPgID and FK01.gstrPgNm must already be set when this form is
+        ' built.
+        m_ExcelTemplateNm = "SeldaFen_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
         Try
 
             Me.Text = lblFrmTitle.Text
@@ -249,8 +253,8 @@ Public Class FRM_ML61_001
             If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "yousi", strVal) = 0 Then
                 ' The layout must be restored before Col and Row, because a change of layout index
                 ' rebuilds both lists and resets them to their first item. A non-numeric value
-                ' throws here, and the Catch then skips the later steps; it still sets the template
-                ' name.
+                ' throws here, and the Catch then skips the later steps; the template name is
+                ' already set.
                 cboYousi.SelectedIndex = CInt(strVal)
             Else
                 cboYousi.SelectedIndex = 0
@@ -280,18 +284,12 @@ Public Class FRM_ML61_001
                 Me.cboRow.Text = "2"
             End If
 
-            ' This is the template file name, looked up under gstrXlsDirNm by ChkOutputInput and
-            ' SetReport. FK01.gstrPgID and FK01.gstrPgNm must already be set when this form is
-            ' built.
-            m_ExcelTemplateNm = "SeldaFen_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
-
         Catch ex As Exception
             Dim objCurFrame As StackFrame = New StackTrace().GetFrame(0)
             Dim strMsg As String = ex.Message & Environment.NewLine + Environment.NewLine + _
                                 objCurFrame.GetMethod().ReflectedType.ToString() & Environment.NewLine & _
                                 objCurFrame.GetMethod().Name
             MessageBox.Show(strMsg, ML61_Const.CSTR_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            m_ExcelTemplateNm = "SeldaFen_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
         End Try
 
     End Sub
