@@ -318,7 +318,7 @@ INSERT INTO C12_PROGRAM (PG_ID, PG_NM, KYOKA_KBN, HAITA_KEY) VALUES
  ('C83', N'奉行i仕訳データ作成', 127, ''), ('C84', N'会計大臣仕訳データ作成', 127, ''),
  ('F23', N'奉行i連携設定', 127, ''), ('F24', N'会計大臣連携設定', 127, '');
 
--- [part-085 M59] セット品登録: set products (not stock-managed), a set with two components, a
+-- M59 セット品登録: set products (not stock-managed), a set with two components, a
 -- shipping charge (not an expense item: M52 shows that flag only with 未払オプション), and a free set code to copy to.
 INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_KM, HIN_NM, HIN_NM2, HIN_RM, JIGYOU_CD, SOUKO_CD, HIN_SYU_CD, SYOKEIHI_FL, ZAIKO_YOUHI, KAZEI_URICD, KAZEI_SIRCD, TANI_NM, HURI_TNK_NUKI, HURI_TNK_KOMI, SET_OYAKO_FL, SIYO_KBN, INPMAN) VALUES
     ('0001', 'S0001', N'ｼﾞﾑﾖｳﾋﾝｾｯﾄ', N'事務用品セット', '', N'事務用品セット', '01', '0001', '002', 0, 0, '110', '210', N'組', 900, 990, 1, 1, '9999'),
@@ -330,7 +330,7 @@ INSERT INTO M59_KOUSEI_HIN_H (KAISYA_CD, KANSEIHIN_CD, KOUSEIHIN_FL, INPMAN, CNT
 INSERT INTO M60_KOUSEI_HIN_B (KAISYA_CD, KANSEIHIN_CD, LINE_NO, KOUSEIHIN_FL, HIN_CD, KOUSEI_SUR, INPMAN) VALUES
     ('0001', 'S0001', 1, 2, 'A0001', 2, '9999'),
     ('0001', 'S0001', 2, 2, 'A0002', 1, '9999');
--- [part-055 DL15] 領収書 (also read by the other slip prints DL16, DL11): the company's address,
+-- DL15 領収書 (also read by the other slip prints DL16, DL11): the company's address,
 -- two customers and three sales slips with their lines (DENKU_CD 591 = a line that prints no
 -- receipt; DEN_NO 999999999 = a slip that no list shows).
 UPDATE M02_KAISYA SET POST_NO = '100-0001', ADR1 = N'東京都千代田区千代田1-1', ADR2 = N'サンプルビル3F',
@@ -351,7 +351,7 @@ INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, SOUKO_CD
     ('0001', 1101, 3, 3, '591', '0001', 'A0001', N'（値引）', '002', '110', 10, 0, N'', 0, 0, 0, 0, 0, N'', '9999'),
     ('0001', 1102, 1, 1, '510', '0001', 'R0001', N'電動ドリル', '001', '110', 10, 10, N'本', 500, 5000, 5000, 500, 500, N'', '9999'),
     ('0001', 1103, 1, 1, '510', '0001', 'A0002', N'コピー用紙A4', '002', '110', 10, 1, N'箱', 600, 600, 600, 60, 60, N'', '9999');
--- [part-053 LS05] 仕入返却一覧表: a rental supplier, the delivery/return kinds, three rental purchase
+-- LS05 仕入返却一覧表: a rental supplier, the delivery/return kinds, three rental purchase
 -- lines (DATA_NO 53001..53003): one not returned (overdue), one partly returned, one fully returned
 -- in two returns
 INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIYO_KBN, INPMAN, SIHSK_CD, OYA_FL, JIGYOU_CD, EIG_TNT_CD, KAISYU_CD1, SIME_YMD1, GENKAKE_FL) VALUES
@@ -371,7 +371,7 @@ INSERT INTO D33_SIR_HENKYAK (KAISYA_CD, DATA_NO, MEI_SEQ, HENK_YMD, HENK_SUR, IN
     ('0001', 53002, 1, '20261205', 4, '9999'),
     ('0001', 53003, 1, '20261210', 1, '9999'),
     ('0001', 53003, 1, '20261212', 2, '9999');
--- [part-021 LG83] 得意先貸出追跡表: one customer, a lending slip with two lines, three outgoing
+-- LG83 得意先貸出追跡表: one customer, a lending slip with two lines, three outgoing
 -- tracking codes (TUISEKI_SYORI_FL 0 出荷) and one of them returned (1 返却, with its D13 return)
 INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, JIGYOU_CD, SIYO_KBN, INPMAN, SEQSK_CD, OYA_FL, EIG_TNT_CD, KAISYU_CD1, KAISYU_CD_TUDO, SIME_YMD1, GENKAKE_FL) VALUES
     ('0001', 'T8301', N'株式会社　追跡建設', N'追跡建設', '01', 1, '9999', 'T8301', 1, '9999', '01', '01', 99, 1);
@@ -387,7 +387,7 @@ INSERT INTO R32_HIN_TUISEKI (KAISYA_CD, TUISEKI_DATA_NO, TUISEKI_SYORI_FL, HIN_C
     ('0001', 8304, 1, 'R0001', 'DR-001', '20261210', '0001', '8', '810', 8301, 1, 8301, '9999');
 INSERT INTO D13_URI_HENKYAK (KAISYA_CD, HENK_DATA_NO, DATA_NO, MEI_SEQ, HENK_YMD, HENK_SUR, INPMAN) VALUES
     ('0001', 8301, 8301, 1, '20261210', 1, '9999');
--- [part-060 D11] 売上入力: 配送・返却区分（既定 2000）、支払方法、目的、売上の伝区（伝票分類 5）、得意先 2 件
+-- D11 売上入力: 配送・返却区分（既定 2000）、支払方法、目的、売上の伝区（伝票分類 5）、得意先 2 件
 -- （D11001 掛売・月末締・請求時外税、D11002 現金・都度締・伝票外税）
 INSERT INTO M37_HAIHEN (KAISYA_CD, HAIHEN_CD, HAIHEN_FL, HAIHEN_NM, INPMAN) VALUES
     ('0001', '1000', 0, N'引取', '9999'),
@@ -414,7 +414,7 @@ INSERT INTO M23_KAISYU (KAISYA_CD, KAISYU_CD, LINE_NO, HAIBUN_HOU_FL, HAIBUN_RIT
 INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_KM, TOKSK_NM1, TOKSK_NM2, TOKSK_RM, SEQSK_CD, POST_NO, ADR1, ADR2, TELNO, TIKU_CD, JIGYOU_CD, EIG_TNT_CD, KAISYU_CD1, KAISYU_CD_TUDO, SIME_TYPE, SIME_YMD1, TAX_PROC_FL, GENKAKE_FL, TAX_HSU_FL, KNG_HSU_FL, NHN_PRN_FL, SIYO_KBN, OYA_FL, YSN_T_DAY, YSN_T_GAK, YSN_R_DAY, YSN_R_GAK, INPMAN) VALUES
     ('0001', 'D11001', N'ｻﾄｳｺｳｷﾞｮｳ', N'佐藤工業株式会社', N'', N'佐藤工業', 'D11001', '100-0001', N'東京都千代田区千代田1-1', N'', '03-0000-0001', '', '01', '9999', '01', '01', 0, 99, 0, 1, 0, 0, 1, 1, 1, '', 0, '', 0, '9999'),
     ('0001', 'D11002', N'ｽｽﾞｷｼｮｳﾃﾝ', N'鈴木商店', N'', N'鈴木商店', 'D11002', '150-0001', N'東京都渋谷区神宮前1-1', N'', '03-0000-0002', '', '01', '9999', '01', '01', 2, 99, 1, 2, 0, 0, 1, 1, 1, '', 0, '', 0, '9999');
--- [part-075 LG03] [part-076 LG04] [part-073 LG01] [part-074 LG02] 貸出の伝票（2026年12月）:
+-- LG03 / LG04 / LG01 / LG02 貸出の伝票（2026年12月）:
 -- 受注 J900001（R0001 2台、12/03～12/10、未出荷＝受残）、売上 900001（R0002 1台、12/01～12/15、貸中）、
 -- 売上 900002（R0001 1台、12/02～12/05、12/05 に返却＝返済）、修理 900001（R0003 1台、12/04～12/08、修理中）
 INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_NM2, TOKSK_RM, SEQSK_CD, OYA_FL, JIGYOU_CD, EIG_TNT_CD, SIYO_KBN, INPMAN, KAISYU_CD1, KAISYU_CD_TUDO, SIME_YMD1, GENKAKE_FL) VALUES
@@ -433,21 +433,21 @@ INSERT INTO D13_URI_HENKYAK (KAISYA_CD, HENK_DATA_NO, DATA_NO, MEI_SEQ, HENK_YMD
     ('0001', 900001, 900002, 1, '20261205', 1, '9999');
 INSERT INTO D61_SYURI (KAISYA_CD, DATA_NO, DEN_NO, HIN_CD, SOUKO_CD, SUR, START_YMD, HAIT_YMD, END_YMD, SYURI_STATE, SYRSK_NM1, JIGYOU_CD, TAN_CD) VALUES
     ('0001', 900001, 900001, 'R0003', '0001', 1, '20261204', '20261204', '20261208', 1, N'修理センター', '01', '9999');
--- [part-076 LG04] 在庫（倉庫 0001 の開始残: R0001 5台、R0002 3台、R0003 2台、開始在庫登録 F02 が書くとおり在庫開始年月日
+-- LG04 在庫（倉庫 0001 の開始残: R0001 5台、R0002 3台、R0003 2台、開始在庫登録 F02 が書くとおり在庫開始年月日
 -- 2025/03/01（最初の伝票 2025/03 より前: 営業在庫はそれ以前の入出庫も数える）に伝票分類・伝区・品種なし）
 INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, DEN_BNR_CD, DATA_NO, HIN_SYU_CD, SUR, INPMAN) VALUES
     ('0001', '0001', 'R0001', '20250301', '20250301', '', 0, '', 5, '9999'),
     ('0001', '0001', 'R0002', '20250301', '20250301', '', 0, '', 3, '9999'),
     ('0001', '0001', 'R0003', '20250301', '20250301', '', 0, '', 2, '9999');
 
--- [part-067 DL11] 納品書: the two December slips are booked (計上), and T1001 has a WebReport user
+-- DL11 納品書: the two December slips are booked (計上), and T1001 has a WebReport user
 -- (the company's WebReport contract K0001 keeps its files in bin/WebReport).
 UPDATE D11_URI_HD SET KEIJO_FL = 1 WHERE KAISYA_CD = '0001' AND DATA_NO IN (1101, 1102);
 UPDATE M32_TOKSK SET WR_USER_NAME = 'wr_t1001' WHERE KAISYA_CD = '0001' AND TOKSK_CD = 'T1001';
 INSERT INTO WR_KEIYAKU (KAISYA_CD, KEIYAKU_ID) VALUES ('0001', 'K0001');
 INSERT INTO WR_AZURE (KEIYAKU_ID, STORAGE_DIR) VALUES ('K0001', 'WebReport');
 INSERT INTO WR_USER (USER_NAME, KEIYAKU_ID) VALUES ('wr_t1001', 'K0001');
--- [part-002 F32] 一括出荷処理 (仕入の伝区 110 仕入 は [part-072 F34] の行)
+-- F32 一括出荷処理 (仕入の伝区 110 仕入 は F34 の行)
 -- 受注残（納品日 2026/12/20）: 320001 は通常の配達（A0001 10本）、320002 は直送（HAIT_KBN 4000、A0002 2箱、仕入先 F32S01）
 -- (直送 is a 配達 kind of the sales slip's list, as the order and D11 take it)
 INSERT INTO M37_HAIHEN (KAISYA_CD, HAIHEN_CD, HAIHEN_FL, HAIHEN_NM, INPMAN) VALUES
@@ -462,7 +462,7 @@ INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, SETL_YMD, DEN_YMD, START_YM
 INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, JYU_NO, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, HIN_SYU_CD, SOUKO_CD, KAZEI_CD, ZEIRIT, SUR, TANI_NM, TANKA, KIN, ZEIOFF, ZEI, GENTANKA, GENKA, SYUKKA_FL, SET_OYAKO_FL, SET_JMEI_SEQ, MEI_START_YMD, MEI_END_YMD, SIRSK_CD) VALUES
     ('0001', 320001, 1, '   320001', 1, '410', 'A0001', N'ボールペン　黒', '002', '0001', '110', 10, 10, N'本', 100, 1000, 1000, 100, 60, 600, 0, 0, 0, '20261220', '20261220', ''),
     ('0001', 320002, 1, '   320002', 1, '410', 'A0002', N'コピー用紙　Ａ４', '002', '0001', '110', 10, 2, N'箱', 500, 1000, 1000, 100, 350, 700, 0, 0, 0, '20261220', '20261220', 'F32S01');
--- [part-045 D13] 返却入力: 返却の伝区（伝票分類 8）、得意先 D13001 とそのレンタル売上 450001（R0003 2台、12/01～12/25、未返却）
+-- D13 返却入力: 返却の伝区（伝票分類 8）、得意先 D13001 とそのレンタル売上 450001（R0003 2台、12/01～12/25、未返却）
 INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, GENKAKE_FL, KAIK_FUGO, KNG_FUGO, MHAR_FUGO, MUKE_FUGO, SIYO_KBN, SUR_FUGO, TANKA_FUGO, TANKA_UPD_FL, URIK_FUGO, ZAIK_FUGO, SIWAKE_FL, ZEIDEN_FL) VALUES
     ('0001', '810', N'返却', '8', 0, 0, 0, 0, 0, 1, 1, 0, 0, 0, 1, 0, 0);
 INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_KM, TOKSK_NM1, TOKSK_NM2, TOKSK_RM, SEQSK_CD, SIME_TYPE, SIME_YMD1, GENKAKE_FL, NHN_PRN_FL, SIYO_KBN, INPMAN, OYA_FL, JIGYOU_CD, EIG_TNT_CD, KAISYU_CD1, KAISYU_CD_TUDO) VALUES
@@ -472,7 +472,7 @@ INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, START_YMD, HAIT_YMD
 INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, HIN_SYU_CD, SOUKO_CD, SUR, TANI_NM, SET_OYAKO_FL, SET_MEI_SEQ, MEI_START_YMD, MEI_END_YMD) VALUES
     ('0001', 450001, 1, 1, '510', 'R0003', N'発電機　２ｋＶＡ', '001', '0001', 2, N'台', 0, 0, '20261201', '20261225');
 
--- [part-080 LU82] 売上日計表: a department 0080 with one person and a November budget (TUKI_YSN_8 of
+-- LU82 売上日計表: a department 0080 with one person and a November budget (TUKI_YSN_8 of
 -- the year closing 2027/03/31), and its November 2026 sales slips to T1002 (DATA_NO 80001..80004): a sale
 -- over the counter, a rental delivered, a rental bought in from a supplier, one not yet posted
 INSERT INTO M28_BUKA (KAISYA_CD, BUKA_CD, BUKA_NM, BUKA_RM, JIGYOU_CD) VALUES
@@ -497,7 +497,7 @@ INSERT INTO C15_UNYO (KAISYA_CD, PG_ID, TAN_CD, UNYO_KEY, UNYO_VAL, KEY_NM, HENK
     ('0001', 'LU82', '', '12Holiday', '3', N'12月休日日数', 1, 1, '9999'),
     ('0001', 'LU82', '', '1Holiday', '3', N'1月休日日数', 1, 1, '9999');
 
--- [part-048 LU05] 返却一覧表: a rental customer, the delivery/return kinds of sales slips, three rental
+-- LU05 返却一覧表: a rental customer, the delivery/return kinds of sales slips, three rental
 -- sales lines (DATA_NO 48001..48003): one not returned (overdue), one partly returned, one returned in
 -- full in two returns
 INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SIYO_KBN, INPMAN, SEQSK_CD, OYA_FL, JIGYOU_CD, EIG_TNT_CD, KAISYU_CD1, KAISYU_CD_TUDO, SIME_YMD1, GENKAKE_FL) VALUES
@@ -518,7 +518,7 @@ INSERT INTO D13_URI_HENKYAK (KAISYA_CD, HENK_DATA_NO, DATA_NO, MEI_SEQ, HENK_YMD
     ('0001', 48102, 48003, 1, '20261210', 1, '9999'),
     ('0001', 48103, 48003, 1, '20261212', 2, '9999');
 
--- [part-007 LU81] 売上一覧表: a customer and its posted sales slips of November 2026 (DATA_NO
+-- LU81 売上一覧表: a customer and its posted sales slips of November 2026 (DATA_NO
 -- 7001..7004): three on credit, one in cash (with the customer name on the slip)
 INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SIYO_KBN, INPMAN, SEQSK_CD, OYA_FL, JIGYOU_CD, EIG_TNT_CD, KAISYU_CD1, KAISYU_CD_TUDO, SIME_YMD1, GENKAKE_FL) VALUES
     ('0001', 'LU8101', N'川崎工務店', N'川崎工務', 1, '9999', 'LU8101', 1, '01', '9999', '01', '01', 99, 1);
@@ -533,7 +533,7 @@ INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, HIN_NM1, H
     ('0001', 7002, 1, 1, 'R0001', N'電動ドリル', '001', 1, 5000, 5000, 500, '9999', '520'),
     ('0001', 7003, 1, 1, 'R0002', N'高所作業台', '001', 1, 30000, 30000, 3000, '9999', '510'),
     ('0001', 7004, 1, 1, 'A0001', N'ボールペン　黒', '002', 1, 100, 100, 10, '9999', '510');
--- [part-034 LG82] 出荷検品リスト: a sales slip delivered 2026/12/08 from warehouse 0001 with a set
+-- LG82 出荷検品リスト: a sales slip delivered 2026/12/08 from warehouse 0001 with a set
 -- (parent: no inspection, SET_OYAKO_FL 1; its part, 2) and a plain line, none inspected yet (MEI_SYUKKA_KENPIN_FL 1)
 INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, HAIT_YMD, START_YMD, END_YMD, JIGYOU_CD, TOKSK_CD, TOKSK_NM1, NOUNYU_NM1, INPMAN, SEQSK_CD, SETL_YMD, MON_SIMYMD, SIME_YMD, GENKAKE_FL, BUKA_CD) VALUES
     ('0001', 8201, 8201, '20261208', '20261208', '20261208', '20261215', '01', 'T8301', N'株式会社　追跡建設', N'第二工事現場', '9999', 'T8301', '20270331', '20261231', '20261299', 1, '0001');
@@ -542,7 +542,7 @@ INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, SOUKO_CD
     ('0001', 8201, 2, 2, '510', '0001', 'S0001', N'工具セット', '002', '', 1, 1, N'式', 1, '9999'),
     ('0001', 8201, 3, 3, '510', '0001', 'R0001', N'電動ドリル', '001', N'充電式 18V', 2, 2, N'台', 1, '9999');
 
--- [part-072 F34] ハンディ連携処理: 伝区 of the purchase slips (入荷検品; the middle digit is GENKAKE_FL as D31
+-- F34 ハンディ連携処理: 伝区 of the purchase slips (入荷検品; the middle digit is GENKAKE_FL as D31
 -- maps a sale's kind: 11x 掛, 12x 現金, 13x 前金; journalled) and the stock slips
 -- (棚卸検品; CLS_D41_Nsk reads 711 入庫, 712 出庫, 713 棚卸 when it is made)
 INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, GENKAKE_FL, KAIK_FUGO, KNG_FUGO, MHAR_FUGO, MUKE_FUGO, SIYO_KBN, SUR_FUGO, TANKA_FUGO, TANKA_UPD_FL, URIK_FUGO, ZAIK_FUGO, SIWAKE_FL, ZEIDEN_FL) VALUES
@@ -556,7 +556,7 @@ INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, GENKAKE_FL, KA
     ('0001', '712', N'出庫', '7', 0, 0, 0, 0, 0, 1, 1, 1, 0, 0, -1, 0, 0),
     ('0001', '713', N'棚卸', '7', 0, 0, 0, 0, 0, 1, 1, 1, 0, 0, 1, 0, 0);
 
--- [part-025 D21S] 発注参照: supplier D21S01, its purchase order 250001 (A0001 8本, A0002 2箱) and
+-- D21S 発注参照: supplier D21S01, its purchase order 250001 (A0001 8本, A0002 2箱) and
 -- the order 250002, deleted on 12/03 (only its log rows, LOG_FL 4 = 削除, A0001 5本)
 INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, SIYO_KBN, INPMAN, OYA_FL, JIGYOU_CD, EIG_TNT_CD, KAISYU_CD1, SIME_YMD1, GENKAKE_FL) VALUES
     ('0001', 'D21S01', N'発注参照文具株式会社', N'参照文具', 'D21S01', 1, '9999', 1, '01', '9999', '01', 99, 1);
@@ -570,7 +570,7 @@ INSERT INTO DR21_HTU_HD_LOG (KAISYA_CD, HDATA_NO, HTU_NO, SETL_YMD, DEN_YMD, STA
 INSERT INTO DR22_HTU_BD_LOG (KAISYA_CD, HDATA_NO, HMEI_SEQ, HTU_NO, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, HIN_SYU_CD, SOUKO_CD, SUR, TANI_NM, TANKA, KIN, ZEIOFF, MEI_END_YMD, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
     ('0001', 250002, 1, '   250002', 1, '010', 'A0001', N'ボールペン　黒', '002', '0001', 5, N'本', 60, 300, 300, '20261205', '2026-12-01 10:00:00', '2026-12-03 10:00:00', '9999', 0);
 
--- [part-065 DL01] 見積書: two quotations not yet issued (6501 of T1001 with two lines, 6502 of T1002); the
+-- DL01 見積書: two quotations not yet issued (6501 of T1001 with two lines, 6502 of T1002); the
 -- quotation line kind C10 見積 (class C, as C12 送料 / C90 摘要 / CA1.. of the quotation print)
 INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, GENKAKE_FL, KAIK_FUGO, KNG_FUGO, MHAR_FUGO, MUKE_FUGO, SIYO_KBN, SUR_FUGO, TANKA_FUGO, TANKA_UPD_FL, URIK_FUGO, ZAIK_FUGO, SIWAKE_FL, ZEIDEN_FL) VALUES
     ('0001', 'C10', N'見積', 'C', 0, 0, 1, 0, 0, 1, 1, 1, 1, 0, 0, 0, 0);
@@ -582,7 +582,7 @@ INSERT INTO D02_MIT_BD (KAISYA_CD, MDATA_NO, MMEI_SEQ, LINE_NO, DENKU_CD, HIN_CD
     ('0001', 6501, 2, 2, 'C10', 'A0001', N'ボールペン黒', '002', '110', 10, 50, N'本', 100, 5000, 5000, 500, 500, '9999'),
     ('0001', 6502, 1, 1, 'C10', 'R0001', N'電動ドリル', '001', '110', 10, 2, N'台', 25000, 50000, 50000, 5000, 5000, '9999');
 
--- [part-018 LU51] 受注No別原価表: a customer's two orders of November 2026 with the sales and purchases
+-- LU51 受注No別原価表: a customer's two orders of November 2026 with the sales and purchases
 -- made from them: order 5101 (JDATA_NO 18001; line 1 sold and bought in, line 2 still open), order
 -- 5102 (18002; its one line sold on 2026/11/12, so delivered in full)
 INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SIYO_KBN, INPMAN, SEQSK_CD, OYA_FL, JIGYOU_CD, EIG_TNT_CD, KAISYU_CD1, KAISYU_CD_TUDO, SIME_YMD1, GENKAKE_FL) VALUES
@@ -605,7 +605,7 @@ INSERT INTO D31_SIR_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, SIRSK_CD, JIGYOU_CD
 INSERT INTO D32_SIR_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, JDATA_NO, JMEI_SEQ, HIN_CD, HIN_NM1, HIN_SYU_CD, SUR, TANKA, KIN, ZEIOFF, INPMAN, DENKU_CD) VALUES
     ('0001', 18201, 1, 1, 18001, 1, 'R0001', N'電動ドリル', '001', 2, 3000, 6000, 6000, '9999', '110');
 
--- [part-008 DR41] 入出庫更新履歴照会: inbound slip 4101 (入庫 into warehouse 0001) entered on 12/10
+-- DR41 入出庫更新履歴照会: inbound slip 4101 (入庫 into warehouse 0001) entered on 12/10
 -- and changed on 12/11 (line 1: 5 -> 4, a line 2 added), with its history; slip 4102 entered and
 -- then deleted (only its history is left)
 INSERT INTO D41_NYUSYU_HD (KAISYA_CD, DATA_NO, SETL_YMD, MON_SIMYMD, DEN_YMD, DEN_NO, DENKU_CD, NYUSOUKO_CD, TAN_CD, BUKA_CD, JIGYOU_CD, TEKI_NM1, LINE_CNT, MNT_PG_ID, MNT_PC_NM, TRK_YMD, MNT_YMD, INPMAN) VALUES
@@ -626,7 +626,7 @@ INSERT INTO DR42_NYUSYU_BD_LOG (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, 
     ('0001', 4102, 1, 1, '712', 'A0001', N'ボールペン　黒', '0.7mm', '0001', 3, N'本', '', 'D41', '2026-12-12 09:00:00', '9999'),
     ('0001', 4102, 1, 1, '712', 'A0001', N'ボールペン　黒', '0.7mm', '0001', 3, N'本', '', 'D41', '2026-12-13 15:00:00', '9999');
 
--- [part-056 C22] 伝票インポート: 伝区 of the order slips (伝票分類 4) and the purchase-order slips (0)
+-- C22 伝票インポート: 伝区 of the order slips (伝票分類 4) and the purchase-order slips (0)
 -- that an import gives a line without one (410 受注 / 420 返品, 010 発注 / 020 返品)
 INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, GENKAKE_FL, KAIK_FUGO, KNG_FUGO, MHAR_FUGO, MUKE_FUGO, SIYO_KBN, SUR_FUGO, TANKA_FUGO, TANKA_UPD_FL, URIK_FUGO, ZAIK_FUGO, SIWAKE_FL, ZEIDEN_FL) VALUES
     ('0001', '410', N'受注', '4', 0, 0, 1, 0, 0, 1, 1, 1, 1, 0, 0, 0, 0),
@@ -634,7 +634,7 @@ INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, GENKAKE_FL, KA
     ('0001', '010', N'発注', '0', 0, 0, 1, 0, 0, 1, 1, 1, 1, 0, 0, 0, 0),
     ('0001', '020', N'返品', '0', 0, 0, -1, 0, 0, 1, -1, 1, 1, 0, 0, 0, 0);
 
--- [part-033 M21] 補助分類登録: a few rows of the classification masters that M21 keeps (the
+-- M21 補助分類登録: a few rows of the classification masters that M21 keeps (the
 -- others, 単位, 配達/返却区分, 支払方法, 使用目的, are above)
 INSERT INTO M31_TOKSK_BNR (KAISYA_CD, TOKSK_BNR_CD, TOKSK_BNR_NM, INPMAN) VALUES
     ('0001', '01', N'一般', '9999'),
@@ -936,7 +936,7 @@ INSERT INTO C83_BUGYO (KAISYA_CD, DENKU_CD, TENKI_KBN, KARI_KMK, KARI_HJO_FL, KA
     ('0001', '590', 3, '135', 1, 1, 1, '311', 0, N''),
     ('0001', '590', 4, '135', 0, 1, 0, '311', 0, N'消費税合計');
 
--- [fix-journal-settings] the line kinds that the sales entry D11 writes beside 510 / 520 / 530 / 590 / 591 (by 現掛,
+-- The line kinds that the sales entry D11 writes beside 510 / 520 / 530 / 590 / 591 (by 現掛,
 -- GENKAKE_FL 1 掛 / 2 現金 / 3 前受): 5x1 返品 (quantity below zero: stock back in, journalled reversed as
 -- 数量符号 × 単価符号 = -1), 5x2 値引 (a price below zero, no stock), 5x3 運賃 (no stock), and the tax line of a slip
 -- with per-slip tax, 961 / 971 / 981 (class 9, as its receivable rows are kept; not a line kind of the D11 grid)
@@ -953,7 +953,7 @@ INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, GENKAKE_FL, KA
     ('0001', '961', N'消費税', '9', 1, 0, 1, 0, 0, 1, 0, 0, 0, 1, 0, 1, 1),
     ('0001', '971', N'現金消費税', '9', 2, 0, 1, 0, 0, 1, 0, 0, 0, 1, 0, 1, 1),
     ('0001', '981', N'前受消費税', '9', 3, 0, 1, 0, 0, 1, 0, 0, 0, 1, 0, 1, 1);
--- [fix-journal-settings] the journal settings of every kind that the 弥生 (F21), 大臣 (F24) and 奉行 (F23 / C83)
+-- The journal settings of every kind that the 弥生 (F21), 大臣 (F24) and 奉行 (F23 / C83)
 -- readers journal (SIWAKE_FL 1), for each posting method (TENKI_KBN 1 伝票 / 2 日 / 3 得意先 / 4 合計), as the
 -- 510 / 590 / 610 rows above: the customer's or supplier's sub-account on 1 and 3, a 合計 text on 4.
 -- Sales kinds (C81, C84, C83): 掛 on 売掛金 (135), 現金 on 現金 (100), 前受 on 前受金 (221), against 売上高 (511) or
@@ -1247,7 +1247,7 @@ INSERT INTO C83_BUGYO (KAISYA_CD, DENKU_CD, TENKI_KBN, KARI_KMK, KARI_HJO_FL, KA
     ('0001', '318', 2, '213', 0, 0, 0, '135', 0, 0, 0, N''),
     ('0001', '318', 3, '213', 1, 0, 1, '135', 0, 0, 0, N''),
     ('0001', '318', 4, '213', 0, 0, 0, '135', 0, 0, 0, N'相殺合計');
--- [fix-journal-settings] the purchase line kinds that D31 writes beside 110 / 120 / 130 (from an order's 4x2 / 4x3 lines,
+-- The purchase line kinds that D31 writes beside 110 / 120 / 130 (from an order's 4x2 / 4x3 lines,
 -- by 現掛): 1x1 返品 (quantity below zero, stock out), 1x2 値引 (a price below zero, no stock), 1x3 運賃 (no stock),
 -- journalled as their 1x0 kind in 弥生 (F21) and 奉行 (F23)
 INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, GENKAKE_FL, KAIK_FUGO, KNG_FUGO, MHAR_FUGO, MUKE_FUGO, SIYO_KBN, SUR_FUGO, TANKA_FUGO, TANKA_UPD_FL, URIK_FUGO, ZAIK_FUGO, SIWAKE_FL, ZEIDEN_FL) VALUES

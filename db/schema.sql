@@ -2756,7 +2756,7 @@ CREATE TABLE R32_HIN_TUISEKI (
     CNTER INT NOT NULL DEFAULT 0
 );
 
--- [part-055 DL15] 領収書: the company's address lines that the receipt prints, and the sales
+-- DL15 領収書: the company's address lines that the receipt prints, and the sales
 -- header's 摘要 that the detail conditions search (H.TEKI_NM).
 ALTER TABLE M02_KAISYA ADD
     POST_NO NVARCHAR(8) NOT NULL DEFAULT '',
@@ -2765,7 +2765,7 @@ ALTER TABLE M02_KAISYA ADD
     TELNO NVARCHAR(27) NOT NULL DEFAULT '',
     FAXNO NVARCHAR(27) NOT NULL DEFAULT '';
 ALTER TABLE D11_URI_HD ADD TEKI_NM NVARCHAR(40) NOT NULL DEFAULT '';
--- [part-060 D11] 売上入力: 項目スキップ（伝票分類ごとに、入力時にとばす項目）
+-- D11 売上入力: 項目スキップ（伝票分類ごとに、入力時にとばす項目）
 CREATE TABLE C11_KOUMOKU (
     KAISYA_CD NVARCHAR(4) NOT NULL,
     DEN_BNR_CD NVARCHAR(1) NOT NULL,
@@ -2774,11 +2774,11 @@ CREATE TABLE C11_KOUMOKU (
     SIYO_KBN INT NOT NULL DEFAULT 1,
     PRIMARY KEY (KAISYA_CD, DEN_BNR_CD, KOUMOKU)
 );
--- [part-075 LG03] 貸出照会: the repair slip's number and repairer name that the inquiry shows
+-- LG03 貸出照会: the repair slip's number and repairer name that the inquiry shows
 ALTER TABLE D61_SYURI ADD DEN_NO INT NOT NULL DEFAULT 0;
 ALTER TABLE D61_SYURI ADD SYRSK_NM1 NVARCHAR(60) NOT NULL DEFAULT '';
 
--- [part-074 LG02] 入出荷予定表: the delivery plan of a slip (D91_HAISO), one row per slip and direction
+-- LG02 入出荷予定表: the delivery plan of a slip (D91_HAISO), one row per slip and direction
 ALTER TABLE D91_HAISO ADD OUT_IN_KBN INT NOT NULL DEFAULT 0;
 ALTER TABLE D91_HAISO ADD HAISO_YMD NVARCHAR(8) NOT NULL DEFAULT '';
 ALTER TABLE D91_HAISO ADD HAISO_NO INT NOT NULL DEFAULT 0;
@@ -2790,7 +2790,7 @@ ALTER TABLE D91_HAISO ADD TRK_YMD DATETIME NOT NULL DEFAULT GETDATE();
 ALTER TABLE D91_HAISO ADD MNT_YMD DATETIME NOT NULL DEFAULT GETDATE();
 ALTER TABLE D91_HAISO ADD INPMAN NVARCHAR(20) NOT NULL DEFAULT '';
 ALTER TABLE D91_HAISO ADD CNTER INT NOT NULL DEFAULT 0;
--- [part-004 DL16] 得意先ご案内: the customer's own product code that the notice prints.
+-- DL16 得意先ご案内: the customer's own product code that the notice prints.
 ALTER TABLE M09_TOKSK_HIN_INSATU ADD OUTHIN_CD NVARCHAR(14) NOT NULL DEFAULT '';
 
 -- [common MDL_FK30_WebReport] WebReport（電子帳簿）: the customer's WebReport user, and the WebReport
@@ -2830,13 +2830,13 @@ CREATE TABLE WR_CHOBO (
     TRK_YMD DATETIME NOT NULL DEFAULT GETDATE()
 );
 
--- [part-067 DL11] 納品書: the delivery address's honorific and note, and the company's invoice
+-- DL11 納品書: the delivery address's honorific and note, and the company's invoice
 -- registration number (適格請求書発行事業者登録番号) that the slip prints.
 ALTER TABLE M33_NOUNYUSAKI ADD
     KEISYO_NM NVARCHAR(4) NOT NULL DEFAULT '',
     BIKOU NVARCHAR(40) NOT NULL DEFAULT '';
 ALTER TABLE M02_KAISYA ADD TAXINVOICE_NO NVARCHAR(14) NOT NULL DEFAULT '';
--- [part-080 LU82] 売上日計表: the monthly budgets per person (settlement date, sales/gross-profit
+-- LU82 売上日計表: the monthly budgets per person (settlement date, sales/gross-profit
 -- flag, 12 monthly budgets) that its budget rows read
 ALTER TABLE M93_TANTO_YOSAN ADD SETL_YMD NVARCHAR(8) NOT NULL DEFAULT '';
 ALTER TABLE M93_TANTO_YOSAN ADD URI_ARA_FL INT NOT NULL DEFAULT 0;
@@ -2852,7 +2852,7 @@ ALTER TABLE M93_TANTO_YOSAN ADD TUKI_YSN_9 DECIMAL(19,0) NOT NULL DEFAULT 0;
 ALTER TABLE M93_TANTO_YOSAN ADD TUKI_YSN_10 DECIMAL(19,0) NOT NULL DEFAULT 0;
 ALTER TABLE M93_TANTO_YOSAN ADD TUKI_YSN_11 DECIMAL(19,0) NOT NULL DEFAULT 0;
 ALTER TABLE M93_TANTO_YOSAN ADD TUKI_YSN_12 DECIMAL(19,0) NOT NULL DEFAULT 0;
--- [part-072 F34] ハンディ連携処理: the master columns that it copies to the handheld database
+-- F34 ハンディ連携処理: the master columns that it copies to the handheld database
 -- (db/handydb/schema.sql, the database that bin/Reg/HandyDB.udl names)
 ALTER TABLE M29_TANTO ADD YAKU NVARCHAR(20) NOT NULL DEFAULT '';
 ALTER TABLE M50_SOUKO ADD SOUKO_KM NVARCHAR(30) NOT NULL DEFAULT '';
@@ -2870,7 +2870,7 @@ ALTER TABLE M42_SIRSK ADD BUGYO_HJO NVARCHAR(4) NOT NULL DEFAULT '';
 ALTER TABLE M37_HAIHEN DROP CONSTRAINT m37_haihen_pkey;
 ALTER TABLE M37_HAIHEN ADD PRIMARY KEY (KAISYA_CD, HAIHEN_FL, HAIHEN_CD);
 
--- [part-065 DL01] 見積書: the quotation's header and line columns that the quotation print reads
+-- DL01 見積書: the quotation's header and line columns that the quotation print reads
 -- (the slip columns as D11_URI_HD / D12_URI_BD hold them; MIT_NO right-aligned text of 9 as JYU_NO).
 ALTER TABLE D01_MIT_HD ADD
     MIT_NO NVARCHAR(9) NOT NULL DEFAULT '',
@@ -2933,10 +2933,10 @@ ALTER TABLE D02_MIT_BD ADD
     BIKOU NVARCHAR(40) NOT NULL DEFAULT '',
     BIKOU2 NVARCHAR(40) NOT NULL DEFAULT '';
 
--- [part-082 M32] 得意先登録: the customer row as the code reader FK02_Search_Toksk (SetTokskRec) reads it
+-- M32 得意先登録: the customer row as the code reader FK02_Search_Toksk (SetTokskRec) reads it
 ALTER TABLE M32_TOKSK ADD BUGYO_HJO NVARCHAR(4) NOT NULL DEFAULT '';
 
--- [part-020 DR01] 見積更新履歴照会: the quotation columns that its readers join on (地区, 倉庫, 仕入先)
+-- DR01 見積更新履歴照会: the quotation columns that its readers join on (地区, 倉庫, 仕入先)
 -- and the quotation history that they read (header and lines per version, by MNT_YMD)
 ALTER TABLE D01_MIT_HD ADD TIKU_CD NVARCHAR(4) NOT NULL DEFAULT '';
 ALTER TABLE D02_MIT_BD ADD

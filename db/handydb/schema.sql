@@ -1,4 +1,4 @@
--- [part-072 F34] ハンディ連携の中継DB（一時DB）: the database that bin/Reg/HandyDB.udl names
+-- F34 ハンディ連携の中継DB（一時DB）: the database that bin/Reg/HandyDB.udl names
 -- (Initial Catalog HANDYDB). The handheld terminals write their inspections into H01..H05 and
 -- H03; ハンディ連携処理 (F34) posts them into the program's database and copies the masters and
 -- the order backlog here for the terminals.
