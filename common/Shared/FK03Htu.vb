@@ -551,7 +551,7 @@ ExitShowSansyo:
         End If
         ' Only log rows whose LOG_FL is 4 are read. Log rows with any other LOG_FL value never
         ' appear in either lookup.
-        strRtn = strRtn & " HHL.LOG_FL = " & 4 & " AND "
+        strRtn = strRtn & " HHL.LOG_FL = " & FKDef.genmLogKbn.Delete & " AND "
         strRtn = strRtn & " HHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
         strRtn = strRtn & ")"
         strRtn = strRtn & " ) AS HHA "

@@ -412,7 +412,7 @@ Public Module FK03Jyu
             strSqlTxt = strSqlTxt & " JHL.JYU_NO = '" & Replace(PI_JyuNo.Trim.PadLeft(9), "'", "''") & "' AND "
         End If
         ' Only history rows with LOG_FL 4 are included. Other history rows never reach the caller.
-        strSqlTxt = strSqlTxt & " JHL.LOG_FL = " & 4 & " AND "
+        strSqlTxt = strSqlTxt & " JHL.LOG_FL = " & FKDef.genmLogKbn.Delete & " AND "
         strSqlTxt = strSqlTxt & " JHL.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
         strSqlTxt = strSqlTxt & ")"
 

@@ -608,7 +608,7 @@ Public Module FK03Mit
 
         ' Only log rows with LOG_FL 4 are unioned in; current rows are tagged LOG_FL 0 above, so
         ' callers can tell current from logged revisions.
-        l_str.AppendLine(" MHL.LOG_FL = " & 4 & " AND ")
+        l_str.AppendLine(" MHL.LOG_FL = " & FKDef.genmLogKbn.Delete & " AND ")
 
         l_str.AppendLine(" MHL.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 

@@ -799,7 +799,7 @@ Public Module FK03Sir
         End If
 
         '仕入履歴は当日のみを取り出す
-        strSQL &= " SHL.LOG_FL = " & 4 & " AND "
+        strSQL &= " SHL.LOG_FL = " & FKDef.genmLogKbn.Delete & " AND "
         ' Only log rows whose LOG_FL is 4 are included. The company condition carries no trailing
         ' AND, so it must remain the last condition in both WHERE clauses.
         strSQL &= " SHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "

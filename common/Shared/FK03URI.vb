@@ -621,7 +621,7 @@ PROC_RTN:
         End If
         ' Only history rows whose LOG_FL is 4 are read. Rows with other LOG_FL values never appear
         ' in these results.
-        sql &= " UHL.LOG_FL = " & 4 & " AND "
+        sql &= " UHL.LOG_FL = " & FKDef.genmLogKbn.Delete & " AND "
         sql &= " UHL.KAISYA_CD = " & "'" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
         sql &= ")"

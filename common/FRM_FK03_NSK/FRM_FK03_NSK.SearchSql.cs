@@ -280,7 +280,7 @@ private int MakeSqlRead(ref string PO_Sql, ref string PO_ErrMsg)
             w_sb.AppendLine("  (NSHL.KAISYA_CD = TN2.KAISYA_CD AND ");
             w_sb.AppendLine("   NSHL.INPMAN = TN2.TAN_CD) ");
             w_sb.AppendLine("WHERE ");
-            w_sb.AppendLine(" NSHL.LOG_FL = " + Conversions.ToString(4) + " AND ");
+            w_sb.AppendLine(" NSHL.LOG_FL = " + Conversions.ToString((int)FKDef.genmLogKbn.Delete) + " AND ");
             if (Strings.Trim(txtNshYmd_Fr.Text) != "")
             {
                 w_sb.AppendLine(" NSHL.DEN_YMD >= '" + EscapeSqlText(txtNshYmd_Fr.Text) + "' AND ");
