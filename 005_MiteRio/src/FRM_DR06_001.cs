@@ -237,12 +237,11 @@ namespace MiteRio
 
 			catch (Exception ex)
 			{
-				Exception ex1 = ex;
 				var stackTrace = new StackTrace();
 				// Frame 0 is this method, so the message names this class and method, not where
 				// the exception was thrown.
 				StackFrame stackFrame = stackTrace.GetFrame(0);
-				PO_ErrMsg = ex1.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
+				PO_ErrMsg = ex.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
 			}
 
 			finally
@@ -354,10 +353,9 @@ namespace MiteRio
 
 			catch (Exception ex)
 			{
-				Exception ex1 = ex;
 				var stackTrace = new StackTrace();
 				StackFrame stackFrame = stackTrace.GetFrame(0);
-				PO_ErrMsg = ex1.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
+				PO_ErrMsg = ex.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
 			}
 
 			finally
@@ -565,10 +563,9 @@ namespace MiteRio
 
 			catch (Exception ex)
 			{
-				Exception ex1 = ex;
 				var stackTrace = new StackTrace();
 				StackFrame stackFrame = stackTrace.GetFrame(0);
-				PO_ErrMsg = ex1.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
+				PO_ErrMsg = ex.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
 			}
 
 			finally
