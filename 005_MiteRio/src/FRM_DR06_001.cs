@@ -118,8 +118,7 @@ namespace MiteRio
 						P_OneHd.ZEI_Sum += wkBd.ZEI;
 						P_OneHd.KIN_Sum += wkBd.KIN;
 						P_OneHd.GENKA_Sum += wkBd.GENKA;
-						var switchExpr = wkBd.DENKU_CD;
-						switch (switchExpr)
+						switch (wkBd.DENKU_CD)
 						{
 							// Lines with these slip codes add amount, tax and cost but are left
 							// out of the quantity total Jur_Sum.
@@ -142,10 +141,9 @@ namespace MiteRio
 								}
 						}
 						// ﾚﾝﾀﾙ売上金額
-						var switchExpr1 = wkBd.HIN_SYU_BNR;
 						// Every non-total line goes into exactly one of Hanbai_Sum, Rental_Sum or
 						// Other_Sum, so the three always add up to KIN_Sum.
-						switch (switchExpr1)
+						switch (wkBd.HIN_SYU_BNR)
 						{
 							case FKDef.genmHinSyuBnr.Hanbai:
 								{
@@ -457,8 +455,7 @@ namespace MiteRio
 						P_OneHd.ZEI_Sum += wkBd.ZEI;
 						P_OneHd.KIN_Sum += wkBd.KIN;
 						P_OneHd.GENKA_Sum += wkBd.GENKA;
-						var switchExpr = wkBd.DENKU_CD;
-						switch (switchExpr)
+						switch (wkBd.DENKU_CD)
 						{
 							case "412":
 							case "413":
@@ -477,8 +474,7 @@ namespace MiteRio
 								}
 						}
 						// ﾚﾝﾀﾙ売上金額
-						var switchExpr1 = wkBd.HIN_SYU_BNR;
-						switch (switchExpr1)
+						switch (wkBd.HIN_SYU_BNR)
 						{
 							case FKDef.genmHinSyuBnr.Hanbai:
 								{
