@@ -280,9 +280,9 @@ public partial class FRM_DR71_001 : FRM_COM01_001
 					dataSet = null;
 				}
 			}
-			catch (Exception ex2)
+			catch (Exception ex)
 			{
-				ProjectData.SetProjectError(ex2);
+				ProjectData.SetProjectError(ex);
 				ProjectData.ClearProjectError();
 			}
 		}
@@ -359,9 +359,9 @@ public partial class FRM_DR71_001 : FRM_COM01_001
 					dataSet = null;
 				}
 			}
-			catch (Exception ex2)
+			catch (Exception ex)
 			{
-				ProjectData.SetProjectError(ex2);
+				ProjectData.SetProjectError(ex);
 				ProjectData.ClearProjectError();
 			}
 		}
@@ -434,9 +434,9 @@ public partial class FRM_DR71_001 : FRM_COM01_001
 					dataSet = null;
 				}
 			}
-			catch (Exception ex2)
+			catch (Exception ex)
 			{
-				ProjectData.SetProjectError(ex2);
+				ProjectData.SetProjectError(ex);
 				ProjectData.ClearProjectError();
 			}
 		}
@@ -512,9 +512,9 @@ public partial class FRM_DR71_001 : FRM_COM01_001
 					dataSet = null;
 				}
 			}
-			catch (Exception ex2)
+			catch (Exception ex)
 			{
-				ProjectData.SetProjectError(ex2);
+				ProjectData.SetProjectError(ex);
 				ProjectData.ClearProjectError();
 			}
 		}
