@@ -232,7 +232,7 @@ namespace MiteRio
 				{
 					PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" + "\r\n" + "(大臣仕訳ワーク(売上))";
 				}
-				else if (lErr != 0)
+				else if (lErr != Com01Def.Com01Err.Ok)
 				{
 					PO_ErrMsg = "大臣仕訳ワーク(売上)の追加に失敗しました。";
 				}
@@ -241,12 +241,11 @@ namespace MiteRio
 					functionReturnValue = 0;
 				}
 			}
-			catch (Exception e)
+			catch (Exception ex)
 			{
 				// The exception is turned into a message with the class and method names. The
 				// return value stays -255, so callers must check it and not rely on an exception.
-				Microsoft.VisualBasic.CompilerServices.ProjectData.SetProjectError(e);
-				Exception ex = e;
+				Microsoft.VisualBasic.CompilerServices.ProjectData.SetProjectError(ex);
 				StackFrame st = new StackTrace().GetFrame(0);
 				PO_ErrMsg = ex.Message + "\r\n" + "\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
 				Microsoft.VisualBasic.CompilerServices.ProjectData.ClearProjectError();
@@ -427,7 +426,7 @@ namespace MiteRio
 				{
 					PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" + "\r\n" + "(大臣仕訳ワーク(売上))";
 				}
-				else if (lErr != 0)
+				else if (lErr != Com01Def.Com01Err.Ok)
 				{
 					PO_ErrMsg = "大臣仕訳ワーク(売上)の追加に失敗しました。";
 				}
@@ -436,10 +435,9 @@ namespace MiteRio
 					fncRet = 0;
 				}
 			}
-			catch (Exception e)
+			catch (Exception ex)
 			{
-				Microsoft.VisualBasic.CompilerServices.ProjectData.SetProjectError(e);
-				Exception ex = e;
+				Microsoft.VisualBasic.CompilerServices.ProjectData.SetProjectError(ex);
 				StackFrame st = new StackTrace().GetFrame(0);
 				PO_ErrMsg = ex.Message + "\r\n" + "\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
 				Microsoft.VisualBasic.CompilerServices.ProjectData.ClearProjectError();
