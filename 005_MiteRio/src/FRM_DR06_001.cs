@@ -1334,8 +1334,7 @@ namespace MiteRio
                 int wkRow;
                 bool wkb;
                 string wkMemoStr;
-                FarPoint.Win.Spread.SheetView wkSpd;
-                bool wkFlg;
+                bool wkFlg = false;
 
                 // The sheet must be resized before any cell is written, because rows past the old
                 // row count would not exist yet.
@@ -1360,30 +1359,18 @@ namespace MiteRio
 
                     // 伝票摘要
                     ref SpdComm2.gtypSpdFldInfo refSpdFldInfo = ref refSpdInfo.Fld[0];
-                    // Each cell write works on a local copy of the sheet reference, because the
-                    // helper takes the sheet by ref. The possibly replaced reference is then
-                    // written back to spd1_Main. The changed flag is reset before every call and
+                    // The cell helpers take the sheet by ref. The changed flag they set in wkFlg is
                     // never read.
-                    wkSpd = spd1_Main; wkFlg = false;
-                    SpdComm.SetCellValue_String(ref wkSpd, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].DENKU_RM, ref wkFlg);
-                    spd1_Main = wkSpd;
+                    SpdComm.SetCellValue_String(ref spd1_Main, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].DENKU_RM, ref wkFlg);
 
                     refSpdFldInfo = ref refSpdInfo.Fld[1];
-                    wkSpd = spd1_Main; wkFlg = false;
-                    SpdComm.SetCellValue_String(ref wkSpd, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].SYUKKA_FL_NM, ref wkFlg);
-                    spd1_Main = wkSpd;
+                    SpdComm.SetCellValue_String(ref spd1_Main, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].SYUKKA_FL_NM, ref wkFlg);
                     refSpdFldInfo = ref refSpdInfo.Fld[2];
-                    wkSpd = spd1_Main; wkFlg = false;
-                    SpdComm.SetCellValue_String(ref wkSpd, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].HIN_CD, ref wkFlg);
-                    spd1_Main = wkSpd;
+                    SpdComm.SetCellValue_String(ref spd1_Main, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].HIN_CD, ref wkFlg);
                     refSpdFldInfo = ref refSpdInfo.Fld[3];
-                    wkSpd = spd1_Main; wkFlg = false;
-                    SpdComm.SetCellValue_String(ref wkSpd, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].HIN_NM1, ref wkFlg);
-                    spd1_Main = wkSpd;
+                    SpdComm.SetCellValue_String(ref spd1_Main, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].HIN_NM1, ref wkFlg);
                     refSpdFldInfo = ref refSpdInfo.Fld[4];
-                    wkSpd = spd1_Main; wkFlg = false;
-                    SpdComm.SetCellValue_String(ref wkSpd, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].KIKAKU, ref wkFlg);
-                    spd1_Main = wkSpd;
+                    SpdComm.SetCellValue_String(ref spd1_Main, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].KIKAKU, ref wkFlg);
                     // A cell note holding the full text is only attached when the value runs past
                     // 20 bytes. Otherwise any note left from a previous version in the same reused
                     // row is removed.
@@ -1401,53 +1388,31 @@ namespace MiteRio
                     if (FK01.gunyUSE_SOUKO == FKDef.genmKyokaKbn.Ari) // 倉庫使用する場合
                     {
                         refSpdFldInfo = ref refSpdInfo.Fld[5];
-                        wkSpd = spd1_Main; wkFlg = false;
-                        SpdComm.SetCellValue_String(ref wkSpd, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].SOUKO_RM, ref wkFlg);
-                        spd1_Main = wkSpd;
+                        SpdComm.SetCellValue_String(ref spd1_Main, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].SOUKO_RM, ref wkFlg);
                     }
 
                     refSpdFldInfo = ref refSpdInfo.Fld[6];
-                    wkSpd = spd1_Main; wkFlg = false;
-                    SpdComm.SetCellValue_String(ref wkSpd, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].HIN_SYU_RM, ref wkFlg);
-                    spd1_Main = wkSpd;
+                    SpdComm.SetCellValue_String(ref spd1_Main, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].HIN_SYU_RM, ref wkFlg);
                     refSpdFldInfo = ref refSpdInfo.Fld[7];
-                    wkSpd = spd1_Main; wkFlg = false;
-                    SpdComm.SetCellValue_Decimal(ref wkSpd, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].SUR, ref wkFlg);
-                    spd1_Main = wkSpd;
+                    SpdComm.SetCellValue_Decimal(ref spd1_Main, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].SUR, ref wkFlg);
                     refSpdFldInfo = ref refSpdInfo.Fld[8];
-                    wkSpd = spd1_Main; wkFlg = false;
-                    SpdComm.SetCellValue_String(ref wkSpd, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].TANI_NM, ref wkFlg);
-                    spd1_Main = wkSpd;
+                    SpdComm.SetCellValue_String(ref spd1_Main, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].TANI_NM, ref wkFlg);
                     refSpdFldInfo = ref refSpdInfo.Fld[9];
-                    wkSpd = spd1_Main; wkFlg = false;
-                    SpdComm.SetCellValue_Date(ref wkSpd, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].MEI_END_YMD, ref wkFlg);
-                    spd1_Main = wkSpd;
+                    SpdComm.SetCellValue_Date(ref spd1_Main, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].MEI_END_YMD, ref wkFlg);
                     // Fld[19] is written between Fld[9] and Fld[10]. Each field goes to its own
                     // Dan and Retu, so the order of writing does not change where a value lands.
                     refSpdFldInfo = ref refSpdInfo.Fld[19];
-                    wkSpd = spd1_Main; wkFlg = false;
-                    SpdComm.SetCellValue_String(ref wkSpd, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].KIKAN, ref wkFlg);
-                    spd1_Main = wkSpd;
+                    SpdComm.SetCellValue_String(ref spd1_Main, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].KIKAN, ref wkFlg);
                     refSpdFldInfo = ref refSpdInfo.Fld[10];
-                    wkSpd = spd1_Main; wkFlg = false;
-                    SpdComm.SetCellValue_Decimal(ref wkSpd, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].GENTANKA, ref wkFlg);
-                    spd1_Main = wkSpd;
+                    SpdComm.SetCellValue_Decimal(ref spd1_Main, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].GENTANKA, ref wkFlg);
                     refSpdFldInfo = ref refSpdInfo.Fld[11];
-                    wkSpd = spd1_Main; wkFlg = false;
-                    SpdComm.SetCellValue_Decimal(ref wkSpd, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].GENKA, ref wkFlg);
-                    spd1_Main = wkSpd;
+                    SpdComm.SetCellValue_Decimal(ref spd1_Main, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].GENKA, ref wkFlg);
                     refSpdFldInfo = ref refSpdInfo.Fld[12];
-                    wkSpd = spd1_Main; wkFlg = false;
-                    SpdComm.SetCellValue_Decimal(ref wkSpd, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].TANKA, ref wkFlg);
-                    spd1_Main = wkSpd;
+                    SpdComm.SetCellValue_Decimal(ref spd1_Main, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].TANKA, ref wkFlg);
                     refSpdFldInfo = ref refSpdInfo.Fld[13];
-                    wkSpd = spd1_Main; wkFlg = false;
-                    SpdComm.SetCellValue_Decimal(ref wkSpd, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].KIN, ref wkFlg);
-                    spd1_Main = wkSpd;
+                    SpdComm.SetCellValue_Decimal(ref spd1_Main, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].KIN, ref wkFlg);
                     refSpdFldInfo = ref refSpdInfo.Fld[14];
-                    wkSpd = spd1_Main; wkFlg = false;
-                    SpdComm.SetCellValue_String(ref wkSpd, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].BIKOU, ref wkFlg);
-                    spd1_Main = wkSpd;
+                    SpdComm.SetCellValue_String(ref spd1_Main, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].BIKOU, ref wkFlg);
                     if (Com06.GetByteLength(PI_Bd[i].BIKOU) > 20)
                     {
                         spd1_Main.Cells[wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu].Note = PI_Bd[i].BIKOU;
@@ -1457,9 +1422,7 @@ namespace MiteRio
                         spd1_Main.Cells[wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu].ResetNote();
                     }
                     refSpdFldInfo = ref refSpdInfo.Fld[15];
-                    wkSpd = spd1_Main; wkFlg = false;
-                    SpdComm.SetCellValue_String(ref wkSpd, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].BIKOU2, ref wkFlg);
-                    spd1_Main = wkSpd;
+                    SpdComm.SetCellValue_String(ref spd1_Main, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].BIKOU2, ref wkFlg);
                     if (Com06.GetByteLength(PI_Bd[i].BIKOU2) > 20)
                     {
                         spd1_Main.Cells[wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu].Note = PI_Bd[i].BIKOU2;
@@ -1469,9 +1432,7 @@ namespace MiteRio
                         spd1_Main.Cells[wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu].ResetNote();
                     }
                     refSpdFldInfo = ref refSpdInfo.Fld[16];
-                    wkSpd = spd1_Main; wkFlg = false;
-                    SpdComm.SetCellValue_String(ref wkSpd, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].SIRSK_RM, ref wkFlg);
-                    spd1_Main = wkSpd;
+                    SpdComm.SetCellValue_String(ref spd1_Main, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].SIRSK_RM, ref wkFlg);
                     refSpdFldInfo = ref refSpdInfo.Fld[17];
                     string wkOYAKO = "";
                     // Only parent set lines get the label. Child lines and plain lines both show
@@ -1484,23 +1445,15 @@ namespace MiteRio
                     {
                         wkOYAKO = "";
                     }
-                    wkSpd = spd1_Main; wkFlg = false;
-                    SpdComm.SetCellValue_String(ref wkSpd, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, wkOYAKO, ref wkFlg);
-                    spd1_Main = wkSpd;
+                    SpdComm.SetCellValue_String(ref spd1_Main, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, wkOYAKO, ref wkFlg);
                     refSpdFldInfo = ref refSpdInfo.Fld[18];
-                    wkSpd = spd1_Main; wkFlg = false;
-                    SpdComm.SetCellValue_Decimal(ref wkSpd, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].KOUSEI_SUR, ref wkFlg);
-                    spd1_Main = wkSpd;
+                    SpdComm.SetCellValue_Decimal(ref spd1_Main, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].KOUSEI_SUR, ref wkFlg);
                     refSpdFldInfo = ref refSpdInfo.Fld[20];
-                    wkSpd = spd1_Main; wkFlg = false;
-                    SpdComm.SetCellValue_String(ref wkSpd, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].KAZEI_RM, ref wkFlg);
-                    spd1_Main = wkSpd;
+                    SpdComm.SetCellValue_String(ref spd1_Main, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, PI_Bd[i].KAZEI_RM, ref wkFlg);
                     refSpdFldInfo = ref refSpdInfo.Fld[21];
                     // Any CHECK_MK other than 0 shows as checked.
                     wkb = PI_Bd[i].CHECK_MK == 0 ? false : true;
-                    wkSpd = spd1_Main; wkFlg = false;
-                    SpdComm.SetCellValue_Boolean(ref wkSpd, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, wkb, ref wkFlg);
-                    spd1_Main = wkSpd;
+                    SpdComm.SetCellValue_Boolean(ref spd1_Main, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, wkb, ref wkFlg);
 
                     refSpdFldInfo = ref refSpdInfo.Fld[22];
                     // The line breaks are stripped for the cell itself, while the note keeps the
@@ -1509,16 +1462,12 @@ namespace MiteRio
                     if (PI_Bd[i].MEI_MEMO.Trim() != "")
                     {
                         wkMemoStr = PI_Bd[i].MEI_MEMO.Replace("\r\n", "");
-                        wkSpd = spd1_Main; wkFlg = false;
-                        SpdComm.SetCellValue_String(ref wkSpd, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, wkMemoStr, ref wkFlg);
-                        spd1_Main = wkSpd;
+                        SpdComm.SetCellValue_String(ref spd1_Main, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, wkMemoStr, ref wkFlg);
                         spd1_Main.Cells[wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu].Note = PI_Bd[i].MEI_MEMO;
                     }
                     else
                     {
-                        wkSpd = spd1_Main; wkFlg = false;
-                        SpdComm.SetCellValue_String(ref wkSpd, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, "", ref wkFlg);
-                        spd1_Main = wkSpd;
+                        SpdComm.SetCellValue_String(ref spd1_Main, wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu, "", ref wkFlg);
                         spd1_Main.Cells[wkRow + refSpdFldInfo.Dan, refSpdFldInfo.Retu].ResetNote();
                     }
 
@@ -1562,10 +1511,7 @@ namespace MiteRio
                     // Spread明細数 < 明細クラス数　→　Spread明細数を増やして、Spread明細数 = 明細数
                     for (int i = wkSpdSuu; i < wkSetSuu; i = spd1_Main.RowCount)
                     {
-                        ref SpdComm2.gtypSpdInfo refInfo = ref m_SpdInfo;
-                        FarPoint.Win.Spread.SheetView wkSpd = spd1_Main;
-                        SpdComm2.AddNewRow(ref refInfo, ref wkSpd, i, SpdComm2.cellBorderType.Meisai_Top, null);
-                        spd1_Main = wkSpd;
+                        SpdComm2.AddNewRow(ref m_SpdInfo, ref spd1_Main, i, SpdComm2.cellBorderType.Meisai_Top, null);
 
 
                         // 背景色
