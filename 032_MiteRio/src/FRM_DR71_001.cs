@@ -19,7 +19,7 @@ public partial class FRM_DR71_001 : FRM_COM01_001
 			{
 			case MyMode.RirekiDsp:
 				SubChangeMode(MyMode.KeyInp);
-				((Control)txtDenNo).Focus();
+				txtDenNo.Focus();
 				if (m_bAutoDenpyoBox)
 				{
 					txtDenNo_KeyDown(txtDenNo, new KeyEventArgs(Keys.F4));
@@ -81,7 +81,7 @@ public partial class FRM_DR71_001 : FRM_COM01_001
 		{
 			PO_FocusCtl = null;
 			PO_ErrMsg = "";
-			if (Operators.CompareString(((Control)txtDenNo).Text, "", TextCompare: false) == 0)
+			if (Operators.CompareString(txtDenNo.Text, "", TextCompare: false) == 0)
 			{
 				PO_FocusCtl = txtDenNo;
 				PO_ErrMsg = "伝票Noを入力して下さい。";
