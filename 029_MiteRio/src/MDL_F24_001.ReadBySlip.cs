@@ -18,7 +18,7 @@ namespace MiteRio
             System.Data.DataSet ds = null;
             Com01Def.Com01Err rc = default(Com01Def.Com01Err);
 
-            var typGrpKey = new MDL_F24_001.typGrpKey();
+            var grpKey = new typGrpKey();
 
             try
             {
@@ -155,7 +155,7 @@ namespace MiteRio
 
                 ds = new System.Data.DataSet();
                 rc = FK01.gcnnMain.ExecuteAdapter(sb.ToString(), ref ds, "");
-                if ((rc != 0))
+                if (rc != Com01Def.Com01Err.Ok)
                 {
                     if (rc == Com01Def.Com01Err.Inv)
                     {
@@ -172,14 +172,14 @@ namespace MiteRio
                 }
 
                 //---- 行数を調整 ----
-                int rowLen = g_UriSiwake.Length - 1;
+                int lastIdx = g_UriSiwake.Length - 1;
                 // g_UriSiwake.Length - 1 is the last index already used, so new rows go from there
                 // plus one. For example, a length of 5 with 3 fetched rows grows the array to 8,
                 // and the rows are written at indices 5, 6 and 7.
-                Array.Resize(ref g_UriSiwake, rowLen + ds.Tables[0].Rows.Count + 1);
+                Array.Resize(ref g_UriSiwake, lastIdx + ds.Tables[0].Rows.Count + 1);
 
                 //---- 集計用Ｋｅｙ初期化 ----
-                typGrpKey.DATA_NO = -32768;
+                grpKey.DATA_NO = -32768;
                 //---- 行番号初期化 ----
                 int rowCtr = 0;
 
@@ -187,26 +187,25 @@ namespace MiteRio
                 //---- 大臣仕訳ワーク　作成読込 ----
                 //-------------------------------
                 bool gyaku = false;
-                gyaku = false;
                 for (int rowIdx = 0; rowIdx < ds.Tables[0].Rows.Count; rowIdx++)
                 {
                     System.Data.DataRow dr = ds.Tables[0].Rows[rowIdx];
                     //---- データNo比較 ----
-                    if (Convert.ToInt32(dr["DATA_NO"]) != typGrpKey.DATA_NO)
+                    if (Convert.ToInt32(dr["DATA_NO"]) != grpKey.DATA_NO)
                     {
-                        typGrpKey.DATA_NO = Convert.ToInt32(dr["DATA_NO"]);
+                        grpKey.DATA_NO = Convert.ToInt32(dr["DATA_NO"]);
                         //-------------------------------
                         //---- 伝票番号 = 伝票番号 + 1 ----
                         //-------------------------------
                         m_nDjnDenNo = m_nDjnDenNo + 1;
-                        typGrpKey.DEN_NO = m_nDjnDenNo;
-                        typGrpKey.DEN_YMD = Convert.ToString(dr["DEN_YMD"]).Trim();
-                        typGrpKey.TEKI_NM1 = Convert.ToString(dr["TEKI_NM1"]).Trim();
-                        typGrpKey.TEKI_NM2 = Convert.ToString(dr["TEKI_NM2"]).Trim();
-                        typGrpKey.TORISK_CD = Convert.ToString(dr["TOKSK_CD"]).Trim();
-                        typGrpKey.TAX_PROC_FL = (FKDef.genmTaxProcFl)Convert.ToInt32(dr["TAX_PROC_FL"]);
-                        typGrpKey.TORISK_DAIJIN_HJO = Convert.ToString(dr["M32_DAIJIN_HJO"]).Trim();
-                        typGrpKey.BUKA_DAIJIN_BMN = Convert.ToString(dr["M28_DAIJIN_BMN"]).Trim();
+                        grpKey.DEN_NO = m_nDjnDenNo;
+                        grpKey.DEN_YMD = Convert.ToString(dr["DEN_YMD"]).Trim();
+                        grpKey.TEKI_NM1 = Convert.ToString(dr["TEKI_NM1"]).Trim();
+                        grpKey.TEKI_NM2 = Convert.ToString(dr["TEKI_NM2"]).Trim();
+                        grpKey.TORISK_CD = Convert.ToString(dr["TOKSK_CD"]).Trim();
+                        grpKey.TAX_PROC_FL = (FKDef.genmTaxProcFl)Convert.ToInt32(dr["TAX_PROC_FL"]);
+                        grpKey.TORISK_DAIJIN_HJO = Convert.ToString(dr["M32_DAIJIN_HJO"]).Trim();
+                        grpKey.BUKA_DAIJIN_BMN = Convert.ToString(dr["M28_DAIJIN_BMN"]).Trim();
                         //---- 行番号初期化 ----
                         rowCtr = 0;
                     }
@@ -223,15 +222,15 @@ namespace MiteRio
                         gyaku = false;
 
                     //---- 行番号 = 行番号 + 1 ----
-                    rowLen = rowLen + 1;
+                    lastIdx = lastIdx + 1;
                     rowCtr = rowCtr + 1;
                     // This aliases the array element, so the assignments below write directly into
                     // g_UriSiwake.
-                    ref var siw = ref g_UriSiwake[rowLen];
+                    ref var siw = ref g_UriSiwake[lastIdx];
                     //---- 共通情報 ----
-                    siw.DATA_NO = typGrpKey.DATA_NO;
-                    siw.DENPYO_YMD = typGrpKey.DEN_YMD;
-                    siw.DENPYO_NO = typGrpKey.DEN_NO;
+                    siw.DATA_NO = grpKey.DATA_NO;
+                    siw.DENPYO_YMD = grpKey.DEN_YMD;
+                    siw.DENPYO_NO = grpKey.DEN_NO;
                     //---- 借方科目(C82KAMOKU.JIDAI_CD,KAMOKU_CD+S) ----
                     siw.KARI_KMK = Convert.ToString(dr["KARI_KMK"]);
                     //---- 借方補助(補助専用科目という初期値を設定しない) ----
@@ -239,7 +238,7 @@ namespace MiteRio
                     {
                         // The sub-account is right-aligned to 4 characters, so "12" becomes "
                         // 12". PadLeft does not truncate longer values.
-                        siw.KARI_HJO = typGrpKey.TORISK_DAIJIN_HJO.Trim().PadLeft(4);
+                        siw.KARI_HJO = grpKey.TORISK_DAIJIN_HJO.Trim().PadLeft(4);
                     }
                     else
                     {
@@ -263,7 +262,7 @@ namespace MiteRio
                     //---- 借方部門(部門専用科目という初期値を設定しない) ----
                     if (Convert.ToInt32(dr["C84_KARI_BMN_FL"]) == 1)
                     {
-                        siw.KARI_BMN = typGrpKey.BUKA_DAIJIN_BMN.Trim().PadLeft(4);
+                        siw.KARI_BMN = grpKey.BUKA_DAIJIN_BMN.Trim().PadLeft(4);
                     }
                     else
                     {
@@ -296,7 +295,7 @@ namespace MiteRio
                     //---- 貸方部門(部門専用科目という初期値を設定しない) ----
                     if (Convert.ToInt32(dr["C84_KASI_BMN_FL"]) == 1)
                     {
-                        siw.KASI_BMN = typGrpKey.BUKA_DAIJIN_BMN.Trim().PadLeft(4);
+                        siw.KASI_BMN = grpKey.BUKA_DAIJIN_BMN.Trim().PadLeft(4);
                     }
                     else
                     {
@@ -309,7 +308,7 @@ namespace MiteRio
                     siw.KASI_ZEI = Convert.ToDecimal(dr["KASI_ZEI"]);
                     // The credit tax flag depends on the reversal flag computed for this row, not
                     // only on the tax settings.
-                    siw.KASI_ZEI_FL = GetKasiZeiFl(g_nUriTenkiKbn, typGrpKey.TAX_PROC_FL, (FKDef.genmZeidenFl)Convert.ToInt32(dr["ZEIDEN_FL"]), gyaku);
+                    siw.KASI_ZEI_FL = GetKasiZeiFl(g_nUriTenkiKbn, grpKey.TAX_PROC_FL, (FKDef.genmZeidenFl)Convert.ToInt32(dr["ZEIDEN_FL"]), gyaku);
 
                     //---- 摘要 ----
                     siw.TEKIYOU = Convert.ToString(dr["C84_TEKIYOU"]).Trim();
@@ -322,11 +321,11 @@ namespace MiteRio
                             case genmTekiyou.DataNo:
                                 // This builds text like "C001 12 57(1033)": customer code,
                                 // sub-account, voucher number, then DATA_NO in parentheses.
-                                siw.TEKIYOU = Strings.Trim(typGrpKey.TORISK_CD) + " " + Strings.Trim(typGrpKey.TORISK_DAIJIN_HJO) + " " + typGrpKey.DEN_NO + "(" + typGrpKey.DATA_NO + ")";
+                                siw.TEKIYOU = Strings.Trim(grpKey.TORISK_CD) + " " + Strings.Trim(grpKey.TORISK_DAIJIN_HJO) + " " + grpKey.DEN_NO + "(" + grpKey.DATA_NO + ")";
                                 break;
                             case genmTekiyou.TekiNm:
                                 //---- 取引先摘要名、得意先名で始まる摘要 ----
-                                siw.TEKIYOU = Strings.Trim(typGrpKey.TEKI_NM1) + Strings.Trim(typGrpKey.TEKI_NM2);
+                                siw.TEKIYOU = Strings.Trim(grpKey.TEKI_NM1) + Strings.Trim(grpKey.TEKI_NM2);
                                 break;
                             default:
                                 //---- 空白 ----
@@ -352,8 +351,8 @@ namespace MiteRio
                     //---- 逆仕訳フラグ ----
                     siw.GyakuSiwakeFlg = gyaku;
                     //---- 逆仕訳対応 ----
-                    if (g_UriSiwake[rowLen].GyakuSiwakeFlg == true)
-                        GyakuSiwake(ref g_UriSiwake[rowLen]);
+                    if (g_UriSiwake[lastIdx].GyakuSiwakeFlg == true)
+                        GyakuSiwake(ref g_UriSiwake[lastIdx]);
 
 
                     //---- 進捗状況を更新 ----
