@@ -105,7 +105,7 @@ public partial class FRM_DR71_001 : FRM_COM01_001
 				PO_ErrMsg = "入力された伝票Noは存在しません。";
 				return result;
 			}
-			if (m_Rireki.Count > 1 && m_Rireki[checked(m_Rireki.Count - 1)].LOG_FL == 0)
+			if (m_Rireki.Count > 1 && m_Rireki[checked(m_Rireki.Count - 1)].LOG_FL == FKDef.genmLogKbn.None)
 			{
 				int latestIdx = checked(m_Rireki.Count - 1);
 				int previousIdx = checked(m_Rireki.Count - 2);
@@ -241,7 +241,7 @@ public partial class FRM_DR71_001 : FRM_COM01_001
 			sqlCmd += " NHL.MNT_YMD ";
 			dataSet = new System.Data.DataSet();
 			Com01Def.Com01Err err = FK01.gcnnMain.ExecuteAdapter(sqlCmd, ref dataSet, "");
-			if (err != 0)
+			if (err != Com01Def.Com01Err.Ok)
 			{
 				if (err == Com01Def.Com01Err.Inv)
 				{
@@ -323,7 +323,7 @@ public partial class FRM_DR71_001 : FRM_COM01_001
 			sqlCmd += " NBL.LINE_NO ";
 			dataSet = new System.Data.DataSet();
 			Com01Def.Com01Err err = FK01.gcnnMain.ExecuteAdapter(sqlCmd, ref dataSet, "");
-			if (err != 0)
+			if (err != Com01Def.Com01Err.Ok)
 			{
 				if (err == Com01Def.Com01Err.Inv)
 				{
@@ -399,7 +399,7 @@ public partial class FRM_DR71_001 : FRM_COM01_001
 			sqlCmd = sqlCmd + " NH.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ";
 			dataSet = new System.Data.DataSet();
 			Com01Def.Com01Err err = FK01.gcnnMain.ExecuteAdapter(sqlCmd, ref dataSet, "");
-			if (err != 0)
+			if (err != Com01Def.Com01Err.Ok)
 			{
 				if (err == Com01Def.Com01Err.Inv)
 				{
@@ -476,7 +476,7 @@ public partial class FRM_DR71_001 : FRM_COM01_001
 			sqlCmd += " NB.LINE_NO ";
 			dataSet = new System.Data.DataSet();
 			Com01Def.Com01Err err = FK01.gcnnMain.ExecuteAdapter(sqlCmd, ref dataSet, "");
-			if (err != 0)
+			if (err != Com01Def.Com01Err.Ok)
 			{
 				if (err == Com01Def.Com01Err.Inv)
 				{
@@ -849,9 +849,9 @@ public partial class FRM_DR71_001 : FRM_COM01_001
 	private void SetNumericLabelText(Label PI_Label, object PI_Value)
 	{
 		if (PI_Label == null) return;
-		bool num = Information.IsNumeric(PI_Value);
-		PI_Label.ForeColor = num && Convert.ToDecimal(PI_Value) < 0 ? Color.Red : Color.Black;
-		PI_Label.Text = num ? Convert.ToDecimal(PI_Value).ToString("#,##0") : "";
+		bool isNumeric = Information.IsNumeric(PI_Value);
+		PI_Label.ForeColor = isNumeric && Convert.ToDecimal(PI_Value) < 0 ? Color.Red : Color.Black;
+		PI_Label.Text = isNumeric ? Convert.ToDecimal(PI_Value).ToString("#,##0") : "";
 	}
 
 	/// <summary>2 つの版が同じなら 0、違えば 50（履歴の印と更新情報は比べない）</summary>
