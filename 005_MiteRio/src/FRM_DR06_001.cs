@@ -918,9 +918,9 @@ namespace MiteRio
 		private void SetNumericLabelText(Label PI_Label, object PI_Value)
 		{
 			if (PI_Label == null) return;
-			bool num = Information.IsNumeric(PI_Value);
-			PI_Label.ForeColor = num && Convert.ToDecimal(PI_Value) < 0 ? System.Drawing.Color.Red : System.Drawing.Color.Black;
-			PI_Label.Text = num ? Convert.ToDecimal(PI_Value).ToString("#,##0") : "";
+			bool isNumeric = Information.IsNumeric(PI_Value);
+			PI_Label.ForeColor = isNumeric && Convert.ToDecimal(PI_Value) < 0 ? System.Drawing.Color.Red : System.Drawing.Color.Black;
+			PI_Label.Text = isNumeric ? Convert.ToDecimal(PI_Value).ToString("#,##0") : "";
 		}
 
 		/// <summary>2 つの版が同じなら 0、違えば 50（履歴の印と更新情報は比べない）</summary>
@@ -1547,7 +1547,7 @@ namespace MiteRio
                 // doing anything.
                 switch (PI_Button.Name)
                 {
-                    case var @case when @case == btnMoveFirst.Name:
+                    case var btnName when btnName == btnMoveFirst.Name:
                         {
                             // When the move is already at the edge, it beeps and returns before
                             // the redraw. The screen is not refreshed and no message is shown.
@@ -1562,7 +1562,7 @@ namespace MiteRio
                             break;
                         }
 
-                    case var case1 when case1 == btnMovePrevious.Name:
+                    case var btnName when btnName == btnMovePrevious.Name:
                         {
                             if (m_nRirekiPos > 0)
                                 m_nRirekiPos -= 1;
@@ -1575,7 +1575,7 @@ namespace MiteRio
                             break;
                         }
 
-                    case var case2 when case2 == btnMoveNext.Name:
+                    case var btnName when btnName == btnMoveNext.Name:
                         {
                             if (m_nRirekiPos < (m_Rireki.Count - 1))
                                 m_nRirekiPos += 1;
@@ -1588,7 +1588,7 @@ namespace MiteRio
                             break;
                         }
 
-                    case var case3 when case3 == btnMoveLast.Name:
+                    case var btnName when btnName == btnMoveLast.Name:
                         {
                             if (m_nRirekiPos < (m_Rireki.Count - 1))
                                 m_nRirekiPos = m_Rireki.Count - 1;
