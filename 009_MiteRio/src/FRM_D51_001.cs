@@ -100,10 +100,9 @@ namespace MiteRio
 						result = 0;
 					}
 				}
-				catch (Exception projectError)
+				catch (Exception ex)
 				{
-					ProjectData.SetProjectError(projectError);
-					Exception ex = projectError;
+					ProjectData.SetProjectError(ex);
 					StackFrame frame = new StackTrace().GetFrame(0);
 					PO_ErrMsg = ex.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() + "\r\n" + frame.GetMethod().Name;
 					ProjectData.ClearProjectError();
@@ -120,9 +119,9 @@ namespace MiteRio
 							dataSet = null;
 						}
 					}
-					catch (Exception projectError2)
+					catch (Exception ex)
 					{
-						ProjectData.SetProjectError(projectError2);
+						ProjectData.SetProjectError(ex);
 						ProjectData.ClearProjectError();
 					}
 				}
@@ -308,10 +307,9 @@ namespace MiteRio
 						result = 0;
 					}
 				}
-				catch (Exception projectError)
+				catch (Exception ex)
 				{
-					ProjectData.SetProjectError(projectError);
-					Exception ex = projectError;
+					ProjectData.SetProjectError(ex);
 					StackFrame frame = new StackTrace().GetFrame(0);
 					PO_ErrMsg = ex.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() + "\r\n" + frame.GetMethod().Name;
 					ProjectData.ClearProjectError();
@@ -326,9 +324,9 @@ namespace MiteRio
 							dataSet = null;
 						}
 					}
-					catch (Exception projectError2)
+					catch (Exception ex)
 					{
-						ProjectData.SetProjectError(projectError2);
+						ProjectData.SetProjectError(ex);
 						ProjectData.ClearProjectError();
 					}
 				}
@@ -353,10 +351,9 @@ namespace MiteRio
 				PO_SoukoAvgTnk = num;
 				result = 0;
 			}
-			catch (Exception projectError)
+			catch (Exception ex)
 			{
-				ProjectData.SetProjectError(projectError);
-				Exception ex = projectError;
+				ProjectData.SetProjectError(ex);
 				StackFrame frame = new StackTrace().GetFrame(0);
 				PO_ErrMsg = ex.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() + "\r\n" + frame.GetMethod().Name;
 				ProjectData.ClearProjectError();
@@ -483,10 +480,9 @@ namespace MiteRio
 						continue;
 					}
 				}
-				catch (Exception projectError)
+				catch (Exception ex)
 				{
-					ProjectData.SetProjectError(projectError);
-					Exception ex = projectError;
+					ProjectData.SetProjectError(ex);
 					StackFrame frame = new StackTrace().GetFrame(0);
 					PO_ErrMsg = ex.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() + "\r\n" + frame.GetMethod().Name;
 					ProjectData.ClearProjectError();
@@ -548,10 +544,9 @@ namespace MiteRio
 					SpdSetCellState_OneLine(PI_FirstRow);
 				}
 			}
-			catch (Exception projectError)
+			catch (Exception ex)
 			{
-				ProjectData.SetProjectError(projectError);
-				Exception ex = projectError;
+				ProjectData.SetProjectError(ex);
 				StackFrame frame = new StackTrace().GetFrame(0);
 				empty = ex.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() + "\r\n" + frame.GetMethod().Name;
 				ProjectData.ClearProjectError();
