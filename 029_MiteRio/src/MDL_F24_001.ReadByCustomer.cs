@@ -194,7 +194,7 @@ namespace MiteRio
                 // so each row can be stored at ++nIdx without resizing inside the loop. If the
                 // query returns no rows the array size is unchanged.
                 nIdx = g_UriSiwake.Length - 1;
-                Array.Resize(ref g_UriSiwake, nIdx + System.Convert.ToInt32(dsList.Tables[0].Rows.Count) + 1); // 予め検索結果分の配列を確保しておく
+                Array.Resize(ref g_UriSiwake, nIdx + dsList.Tables[0].Rows.Count + 1); // 予め検索結果分の配列を確保しておく
 
                 // The previous key starts with values no real row carries, so the first row always
                 // opens a new voucher.
@@ -225,9 +225,9 @@ namespace MiteRio
                         // earlier reads instead of restarting at 1.
                         m_nDjnDenNo = m_nDjnDenNo + 1;
                         PreKey.DEN_NO = m_nDjnDenNo;
-                        // Mode 0 dates every voucher with the end of the period; otherwise the
+                        // DenYmd dates every voucher with the end of the period; otherwise the
                         // start date is passed through Com06_99toDD.
-                        if (g_nSyutuKjn == 0)
+                        if (g_nSyutuKjn == genmSyutuKjn.DenYmd)
                         {
                             PreKey.DEN_YMD = g_sDenYmdTo.Trim();
                         }
@@ -335,7 +335,7 @@ namespace MiteRio
                     // dates, the customer code and the customer sub-account.
                     if (g_UriSiwake[nIdx].TEKIYOU  == "")
                     {
-                        if (g_nSyutuKjn == 0)
+                        if (g_nSyutuKjn == genmSyutuKjn.DenYmd)
                         {
                             g_UriSiwake[nIdx].TEKIYOU = Strings.Right(g_sDenYmdFr, 4) + "～" + Strings.Right(g_sDenYmdTo, 4) + " " + Strings.Trim(PreKey.TORISK_CD) + " " + Strings.Trim(PreKey.TORISK_DAIJIN_HJO);
                         }
@@ -365,7 +365,7 @@ namespace MiteRio
                     nDjnDenSyu = nDjnDenSyu + 1;
 
                     // ----- 進捗状況をスプレットに表示 -----
-                    PI_frmSyori.ShowProgress(m_Step_ReadWk.StepNo, m_Step_ReadWk.PbrVal + (int)Math.Round(System.Convert.ToDouble(((intCtrl + 1) * 100) / System.Convert.ToDouble(dsList.Tables[0].Rows.Count))), m_Step_ReadWk.PbrMax);
+                    PI_frmSyori.ShowProgress(m_Step_ReadWk.StepNo, m_Step_ReadWk.PbrVal + (int)Math.Round(((intCtrl + 1) * 100) / System.Convert.ToDouble(dsList.Tables[0].Rows.Count)), m_Step_ReadWk.PbrMax);
                     // DoEvents lets the Cancel button be processed between rows; on cancel the
                     // lines already appended stay in g_UriSiwake.
                     System.Windows.Forms.Application.DoEvents();
