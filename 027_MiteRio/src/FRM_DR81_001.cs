@@ -473,7 +473,7 @@ namespace MiteRio
         private int Read_DR81_SHA_HD_LOG(int PI_DataNo, ref string PO_ErrMsg, bool PI_DelOnly = false)
         {
             int functionReturnValue = (int)Com01Def.Com01Err.Ers;
-            Com01Def.Com01Err mcls_Happy;
+            Com01Def.Com01Err dbReadRet;
             string strSQL;
             DataSet objDSet = null;
             var typOneHd = new typHd();
@@ -512,13 +512,13 @@ namespace MiteRio
                 // for m_Rireki[0] and for treating the last entry as the newest.
                 strSQL = strSQL + " SHL.MNT_YMD ";
                 objDSet = new DataSet();
-                mcls_Happy = FK01.gcnnMain.ExecuteAdapter(strSQL, ref objDSet, "");
-                if (mcls_Happy != Com01Def.Com01Err.Ok)
+                dbReadRet = FK01.gcnnMain.ExecuteAdapter(strSQL, ref objDSet, "");
+                if (dbReadRet != Com01Def.Com01Err.Ok)
                 {
                     // Inv from the adapter means the query returned no rows. It is passed back as
                     // its own code, with no message, so callers can tell "not found" apart from a
                     // read failure.
-                    if (mcls_Happy == Com01Def.Com01Err.Inv)
+                    if (dbReadRet == Com01Def.Com01Err.Inv)
                     {
                         functionReturnValue = (int)Com01Def.Com01Err.Inv;
                         return functionReturnValue;
@@ -579,7 +579,7 @@ namespace MiteRio
         private int Read_DR82_SHA_BD_LOG(ref typHd P_OneHd, ref string PO_ErrMsg)
         {
             int functionReturnValue = (int)Com01Def.Com01Err.Ers;
-            Com01Def.Com01Err mcls_Happy;
+            Com01Def.Com01Err dbReadRet;
             string strSQL;
             DataSet objDSet = null;
             var typOneBd = new typBd();
@@ -616,10 +616,10 @@ namespace MiteRio
                 // Ordering by LINE_NO keeps the grid rows in the order the lines were entered.
                 strSQL = strSQL + " SBL.LINE_NO ";
                 objDSet = new DataSet();
-                mcls_Happy = FK01.gcnnMain.ExecuteAdapter(strSQL, ref objDSet, "");
-                if (mcls_Happy != Com01Def.Com01Err.Ok)
+                dbReadRet = FK01.gcnnMain.ExecuteAdapter(strSQL, ref objDSet, "");
+                if (dbReadRet != Com01Def.Com01Err.Ok)
                 {
-                    if (mcls_Happy == Com01Def.Com01Err.Inv)
+                    if (dbReadRet == Com01Def.Com01Err.Inv)
                     {
                         functionReturnValue = (int)Com01Def.Com01Err.Inv;
                         return functionReturnValue;
@@ -675,7 +675,7 @@ namespace MiteRio
         private int Read_D81_SHA_HD(int PI_DataNo, ref string PO_ErrMsg)
         {
             int functionReturnValue = (int)Com01Def.Com01Err.Ers;
-            Com01Def.Com01Err mcls_Happy;
+            Com01Def.Com01Err dbReadRet;
             string strSQL;
             DataSet objDSet = null;
             var typOneHd = new typHd();
@@ -708,10 +708,10 @@ namespace MiteRio
                 strSQL = strSQL + " SH.DATA_NO = " + Conversions.ToString(PI_DataNo) + " AND ";
                 strSQL = strSQL + " SH.KAISYA_CD = " + "'" + EscapeSqlText(FK01.gstrKaiCd) + "' ";
                 objDSet = new DataSet();
-                mcls_Happy = FK01.gcnnMain.ExecuteAdapter(strSQL, ref objDSet, "");
-                if (mcls_Happy != Com01Def.Com01Err.Ok)
+                dbReadRet = FK01.gcnnMain.ExecuteAdapter(strSQL, ref objDSet, "");
+                if (dbReadRet != Com01Def.Com01Err.Ok)
                 {
-                    if (mcls_Happy == Com01Def.Com01Err.Inv)
+                    if (dbReadRet == Com01Def.Com01Err.Inv)
                     {
                         functionReturnValue = (int)Com01Def.Com01Err.Inv;
                         return functionReturnValue;
@@ -767,7 +767,7 @@ namespace MiteRio
         private int Read_D82_SHA_BD(ref typHd P_OneHd, ref string PO_ErrMsg)
         {
             int functionReturnValue = (int)Com01Def.Com01Err.Ers;
-            Com01Def.Com01Err mcls_Happy;
+            Com01Def.Com01Err dbReadRet;
             string strSQL;
             DataSet objDSet = null;
             var typOneBd = new typBd();
@@ -802,10 +802,10 @@ namespace MiteRio
                 strSQL = strSQL + "ORDER BY ";
                 strSQL = strSQL + " SB.LINE_NO ";
                 objDSet = new DataSet();
-                mcls_Happy = FK01.gcnnMain.ExecuteAdapter(strSQL, ref objDSet, "");
-                if (mcls_Happy != Com01Def.Com01Err.Ok)
+                dbReadRet = FK01.gcnnMain.ExecuteAdapter(strSQL, ref objDSet, "");
+                if (dbReadRet != Com01Def.Com01Err.Ok)
                 {
-                    if (mcls_Happy == Com01Def.Com01Err.Inv)
+                    if (dbReadRet == Com01Def.Com01Err.Inv)
                     {
                         functionReturnValue = (int)Com01Def.Com01Err.Inv;
                         return functionReturnValue;
