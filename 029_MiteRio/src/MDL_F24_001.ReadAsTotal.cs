@@ -30,7 +30,7 @@ namespace MiteRio {
             StringBuilder sbSQL = new StringBuilder();
             DataSet dsReadData = null;
 
-            int nDjnSiwakeCnt;
+            int nLastIdx;
             int nRow;
             typGrpKey wNowGrpKey;
 
@@ -196,11 +196,11 @@ namespace MiteRio {
 
                 // Length - 1 is the index of the last entry already stored, so new rows are appended
                 // after it; while g_UriSiwake is still empty it is -1 and the first row goes to 0.
-                nDjnSiwakeCnt = g_UriSiwake.Length - 1;
+                nLastIdx = g_UriSiwake.Length - 1;
                 // Grows the array by exactly the number of rows read, keeping earlier entries.
                 // Example: Length 6 (entries 0..5) and 3 rows gives Length 9, and rows go into 6,
                 // 7 and 8.
-                Array.Resize(ref g_UriSiwake, nDjnSiwakeCnt + dsReadData.Tables[0].Rows.Count + 1);
+                Array.Resize(ref g_UriSiwake, nLastIdx + dsReadData.Tables[0].Rows.Count + 1);
 
                 // A value no trimmed department code can equal, so the first row always opens a
                 // new slip.
@@ -260,29 +260,29 @@ namespace MiteRio {
                         IsGyakusiwake = false;
                     }
 
-                    nDjnSiwakeCnt += 1;
+                    nLastIdx += 1;
                     nRow += 1;
 
                     // 大臣仕訳用配列
-                    ref gtypSiwakeRec mysory = ref g_UriSiwake[nDjnSiwakeCnt];
+                    ref gtypSiwakeRec siw = ref g_UriSiwake[nLastIdx];
                     
-                    mysory.DATA_NO = wNowGrpKey.DATA_NO;
-                    mysory.DENPYO_YMD = wNowGrpKey.DEN_YMD;
-                    mysory.DENPYO_NO = wNowGrpKey.DEN_NO;
-                    mysory.KARI_KMK = Conversions.ToString(row["KARI_KMK"]);
+                    siw.DATA_NO = wNowGrpKey.DATA_NO;
+                    siw.DENPYO_YMD = wNowGrpKey.DEN_YMD;
+                    siw.DENPYO_NO = wNowGrpKey.DEN_NO;
+                    siw.KARI_KMK = Conversions.ToString(row["KARI_KMK"]);
                     // The debit side never has a sub-account in a totals row, so KARI_ZEI_HJO
                     // becomes four spaces in both branches.
-                    mysory.KARI_HJO = Strings.Space(4);
-                    mysory.KARI_ZEI_KMK = Conversions.ToString(row["KARI_ZEI_KMK"]);
+                    siw.KARI_HJO = Strings.Space(4);
+                    siw.KARI_ZEI_KMK = Conversions.ToString(row["KARI_ZEI_KMK"]);
 
                     if (Conversions.ToInteger(row["KARI_ZEI_HJO_FL"]) == 1)
                     {
                         // 本体の補助科目をセットする
-                        mysory.KARI_ZEI_HJO = mysory.KARI_HJO;
+                        siw.KARI_ZEI_HJO = siw.KARI_HJO;
                     }
                     else
                     {
-                        mysory.KARI_ZEI_HJO = Strings.Space(4);
+                        siw.KARI_ZEI_HJO = Strings.Space(4);
                     }
 
                     if (FK01.gunySIWAKE_BMN == FKDef.genmSiwakeBmn.Ari)
@@ -292,90 +292,90 @@ namespace MiteRio {
                         // the mapping master is used.
                         if (Conversions.ToInteger(row["C84_KARI_BMN_FL"]) == 1)
                         {
-                            mysory.KARI_BMN = wNowGrpKey.BUKA_DAIJIN_BMN.Trim().PadLeft(4);
+                            siw.KARI_BMN = wNowGrpKey.BUKA_DAIJIN_BMN.Trim().PadLeft(4);
                         }
                         else
                         {
-                            mysory.KARI_BMN = Conversions.ToString(row["C84_KARI_BMN"]);
+                            siw.KARI_BMN = Conversions.ToString(row["C84_KARI_BMN"]);
                         }
                     }
                     else
                     {
-                        mysory.KARI_BMN = Strings.Space(4);
+                        siw.KARI_BMN = Strings.Space(4);
                     }
 
                     // Only the credit side carries the tax class taken from the row. The debit
                     // side is blank and its tax is always treated as excluded.
-                    mysory.KARI_ZEIKBN = C_ZEIKBN_BLANK;
-                    mysory.KARI_GAK = Conversions.ToDecimal(row["KARI_GAK"]);
-                    mysory.KARI_ZEI = Conversions.ToDecimal(row["KARI_ZEI"]);
-                    mysory.KARI_ZEI_FL = genmDjnZeiFl.Nuki;
+                    siw.KARI_ZEIKBN = C_ZEIKBN_BLANK;
+                    siw.KARI_GAK = Conversions.ToDecimal(row["KARI_GAK"]);
+                    siw.KARI_ZEI = Conversions.ToDecimal(row["KARI_ZEI"]);
+                    siw.KARI_ZEI_FL = genmDjnZeiFl.Nuki;
 
-                    mysory.KASI_KMK = Conversions.ToString(row["KASI_KMK"]);
-                    mysory.KASI_HJO = Conversions.ToString(row["KASI_HJO"]);
-                    mysory.KASI_ZEI_KMK = Conversions.ToString(row["KASI_ZEI_KMK"]);
+                    siw.KASI_KMK = Conversions.ToString(row["KASI_KMK"]);
+                    siw.KASI_HJO = Conversions.ToString(row["KASI_HJO"]);
+                    siw.KASI_ZEI_KMK = Conversions.ToString(row["KASI_ZEI_KMK"]);
 
                     if (Conversions.ToInteger(row["KASI_ZEI_HJO_FL"]) == 1)
                     {
                         // 本体の補助科目をセットする
-                        mysory.KASI_ZEI_HJO = mysory.KASI_HJO;
+                        siw.KASI_ZEI_HJO = siw.KASI_HJO;
                     }
                     else
                     {
-                        mysory.KASI_ZEI_HJO = Strings.Space(4);
+                        siw.KASI_ZEI_HJO = Strings.Space(4);
                     }
 
                     if (FK01.gunySIWAKE_BMN == FKDef.genmSiwakeBmn.Ari)
                     {
                         if (Conversions.ToInteger(row["C84_KASI_BMN_FL"]) == 1)
                         {
-                            mysory.KASI_BMN = wNowGrpKey.BUKA_DAIJIN_BMN.Trim().PadLeft(4);
+                            siw.KASI_BMN = wNowGrpKey.BUKA_DAIJIN_BMN.Trim().PadLeft(4);
                         }
                         else
                         {
-                            mysory.KASI_BMN = Conversions.ToString(row["C84_KASI_BMN"]);
+                            siw.KASI_BMN = Conversions.ToString(row["C84_KASI_BMN"]);
                         }
                     }
                     else
                     {
-                        mysory.KASI_BMN = Strings.Space(4);
+                        siw.KASI_BMN = Strings.Space(4);
                     }
 
-                    mysory.KASI_ZEIKBN = Conversions.ToString(row["DAIJIN_ZEIKBN"]);
-                    mysory.KASI_GAK = Conversions.ToDecimal(row["KASI_GAK"]);
-                    mysory.KASI_ZEI = Conversions.ToDecimal(row["KASI_ZEI"]);
-                    mysory.KASI_ZEI_FL = GetKasiZeiFl(g_nUriTenkiKbn, wNowGrpKey.TAX_PROC_FL, (FKDef.genmZeidenFl)Conversions.ToInteger(row["ZEIDEN_FL"]), IsGyakusiwake);
+                    siw.KASI_ZEIKBN = Conversions.ToString(row["DAIJIN_ZEIKBN"]);
+                    siw.KASI_GAK = Conversions.ToDecimal(row["KASI_GAK"]);
+                    siw.KASI_ZEI = Conversions.ToDecimal(row["KASI_ZEI"]);
+                    siw.KASI_ZEI_FL = GetKasiZeiFl(g_nUriTenkiKbn, wNowGrpKey.TAX_PROC_FL, (FKDef.genmZeidenFl)Conversions.ToInteger(row["ZEIDEN_FL"]), IsGyakusiwake);
 
-                    mysory.TEKIYOU = Conversions.ToString(row["C84_TEKIYOU"]).Trim();
+                    siw.TEKIYOU = Conversions.ToString(row["C84_TEKIYOU"]).Trim();
                     // When the mapping master has no description, one is built from the last four
                     // characters of the dates and the slip class name. Example: "20240101" to
                     // "20240131" with "売上" gives "0101～0131 売上".
-                    if (Operators.CompareString(mysory.TEKIYOU, "", false) == 0)
+                    if (Operators.CompareString(siw.TEKIYOU, "", false) == 0)
                     {
                         if (g_nSyutuKjn == genmSyutuKjn.DenYmd)
                         {
-                            mysory.TEKIYOU = Strings.Right(g_sDenYmdFr, 4) + "～" + Strings.Right(g_sDenYmdTo, 4) + " " + Conversions.ToString(row["DENKU_RM"]).Trim();
+                            siw.TEKIYOU = Strings.Right(g_sDenYmdFr, 4) + "～" + Strings.Right(g_sDenYmdTo, 4) + " " + Conversions.ToString(row["DENKU_RM"]).Trim();
                         }
                         else
                         {
-                            mysory.TEKIYOU = Strings.Right(Com06.Com06_99toDD(g_sDenYmdFr), 4) + " " + Conversions.ToString(row["DENKU_RM"]).Trim();
+                            siw.TEKIYOU = Strings.Right(Com06.Com06_99toDD(g_sDenYmdFr), 4) + " " + Conversions.ToString(row["DENKU_RM"]).Trim();
                         }
                     }
 
-                    mysory.FUSEN = Conversions.ToInteger(row["C84_FUSEN"]);
-                    mysory.DENSI_BUNSYO = Conversions.ToString(row["C84_DENSI_BUNSYO"]).Trim();
-                    mysory.TEG_NO = "";
-                    mysory.TEG_SYUBETU = genmDjnTegSyubetu.None;
-                    mysory.TEG_YMD = "";
-                    mysory.TORISK_NM = "";
-                    mysory.BANK_NM = "";
-                    mysory.GyakuSiwakeFlg = IsGyakusiwake;
+                    siw.FUSEN = Conversions.ToInteger(row["C84_FUSEN"]);
+                    siw.DENSI_BUNSYO = Conversions.ToString(row["C84_DENSI_BUNSYO"]).Trim();
+                    siw.TEG_NO = "";
+                    siw.TEG_SYUBETU = genmDjnTegSyubetu.None;
+                    siw.TEG_YMD = "";
+                    siw.TORISK_NM = "";
+                    siw.BANK_NM = "";
+                    siw.GyakuSiwakeFlg = IsGyakusiwake;
 
                     // Must come after every field is set, because GyakuSiwake works on the
                     // finished entry in place through its array slot.
-                    if (g_UriSiwake[nDjnSiwakeCnt].GyakuSiwakeFlg)
+                    if (g_UriSiwake[nLastIdx].GyakuSiwakeFlg)
                     {
-                        GyakuSiwake(ref g_UriSiwake[nDjnSiwakeCnt]);
+                        GyakuSiwake(ref g_UriSiwake[nLastIdx]);
                     }
 
                     //パグレスバー表示処理
