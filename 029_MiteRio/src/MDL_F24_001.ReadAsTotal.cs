@@ -117,7 +117,7 @@ namespace MiteRio {
                 sbSQL.AppendLine("   DSM.TENKI_KBN = " + ((int)genmTenkiKbn.Gokei).ToString() + ") ");
                 sbSQL.AppendLine("WHERE ");
                 sbSQL.AppendLine(" SW.KEIJO_FL = " + ((int)genmKeijoFl.Sumi).ToString() + " AND ");
-                // Leaves out tax slips whose tax handling flag is Timing_Kazi or Timing_Timewari.
+                // Leaves out tax slips whose tax handling flag is DenSoto or DenMeisaiSoto.
                 sbSQL.AppendLine(" NOT (SW.TAX_PROC_FL IN ( " + ((int)FKDef.genmTaxProcFl.DenSoto).ToString() + ", " + ((int)FKDef.genmTaxProcFl.DenMeisaiSoto).ToString() + ") AND SW.ZEIDEN_FL = " + ((int)FKDef.genmZeidenFl.ZeiLine).ToString() + ") AND ");
 
                 // A reversal slip takes every row whose data class is not Normal, and an ordinary

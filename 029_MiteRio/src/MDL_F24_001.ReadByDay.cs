@@ -111,7 +111,7 @@ namespace MiteRio
                 in_SQL.AppendLine("   DSM.TENKI_KBN = " + ((int)FKDef.genmTenkiKbn.DayGrp).ToString() + ") ");
                 in_SQL.AppendLine("WHERE ");
                 in_SQL.AppendLine(" SW.KEIJO_FL = " + ((int)FKDef.genmKeijoFl.Sumi).ToString() + " AND ");
-                // Tax-only rows whose TAX_PROC_FL is Kai or Tyuu are left out of the totals.
+                // Tax-only rows whose TAX_PROC_FL is DenSoto or DenMeisaiSoto are left out of the totals.
                 in_SQL.AppendLine(" NOT (SW.TAX_PROC_FL IN ( " + ((int)FKDef.genmTaxProcFl.DenSoto).ToString() + ", " + ((int)FKDef.genmTaxProcFl.DenMeisaiSoto).ToString() + ") AND SW.ZEIDEN_FL = " + ((int)FKDef.genmZeidenFl.ZeiLine).ToString() + ") AND ");
 
                 if (PI_IsAkaTenki)
@@ -282,7 +282,7 @@ namespace MiteRio
                      g_UriSiwake[lngLen].KASI_GAK = Decimal.Parse(objDr["KASI_GAK"].ToString());
                      g_UriSiwake[lngLen].KASI_ZEI = Decimal.Parse(objDr["KASI_ZEI"].ToString());
                      // The credit tax flag is worked out from the transfer kind, the header's tax
-                     // process flag (always TUJO here), the tax slip flag and the reversal state.
+                     // process flag (always -1 here), the tax slip flag and the reversal state.
                      g_UriSiwake[lngLen].KASI_ZEI_FL = GetKasiZeiFl( g_nUriTenkiKbn, udtBefKey.TAX_PROC_FL, (FKDef.genmZeidenFl)Convert.ToInt32(objDr["ZEIDEN_FL"]), isGyakuSiwake);
 
                     g_UriSiwake[lngLen].TEKIYOU = objDr["C84_TEKIYOU"].ToString().Trim();
