@@ -372,50 +372,46 @@ namespace MiteRio
 					// The grid is emptied first, so an empty list leaves zero rows and skips the
 					// locking and cursor steps.
 					spd1_Main.RowCount = 0;
-					int num = PI_Bd.Count - 1;
-					int num2 = 0;
+					int lastIndex = PI_Bd.Count - 1;
+					int recIdx = 0;
 					while (true)
 					{
-						if (num2 > num)
+						if (recIdx > lastIndex)
 						{
 							// Without edit permission, the whole displayed area is locked and
 							// marked to be skipped.
 							if (!m_GamenKyoka.EditValue)
 							{
-								SheetView activeSheet = spd1_Main;
-								if (activeSheet.RowCount > 0)
+								SheetView sheet = spd1_Main;
+								if (sheet.RowCount > 0)
 								{
-									activeSheet.Cells[0, 0, activeSheet.RowCount - 1, m_SpdInfo.ColCnt_Dsp - 1].Locked = true;
-									SheetView ao = spd1_Main;
-									SpdComm.SetCellState(ref ao, 0, 0, activeSheet.RowCount - 1, m_SpdInfo.ColCnt_Dsp - 1, SpdComm.genmCellState.UnEditable_Skip);
-									spd1_Main = ao;
+									sheet.Cells[0, 0, sheet.RowCount - 1, m_SpdInfo.ColCnt_Dsp - 1].Locked = true;
+									SpdComm.SetCellState(ref spd1_Main, 0, 0, sheet.RowCount - 1, m_SpdInfo.ColCnt_Dsp - 1, SpdComm.genmCellState.UnEditable_Skip);
 								}
 							}
 							if (spd1_Main.RowCount > 0)
 							{
 								int frozenRowCount = 0;
 								int frozenColumnCount = 0;
-								SheetView activeSheet2 = spd1.ActiveSheet;
-								if (activeSheet2.FrozenRowCount > 0)
+								SheetView activeSheet = spd1.ActiveSheet;
+								if (activeSheet.FrozenRowCount > 0)
 								{
-									frozenRowCount = activeSheet2.FrozenRowCount;
+									frozenRowCount = activeSheet.FrozenRowCount;
 								}
-								if (activeSheet2.FrozenColumnCount > 0)
+								if (activeSheet.FrozenColumnCount > 0)
 								{
-									frozenColumnCount = activeSheet2.FrozenColumnCount;
+									frozenColumnCount = activeSheet.FrozenColumnCount;
 								}
 								// The cursor is first placed at the first cell past the frozen
 								// rows and columns. The search then moves it to the first editable
 								// cell.
-								activeSheet2.SetActiveCell(frozenRowCount, frozenColumnCount);
+								activeSheet.SetActiveCell(frozenRowCount, frozenColumnCount);
 								spd1.ShowActiveCell(VerticalPosition.Top, HorizontalPosition.Left);
-								SheetView activeSheet3 = spd1.ActiveSheet;
-								ref int curRow = ref m_curRow;
-								ref int curCol = ref m_curCol;
+								SheetView searchSheet = spd1.ActiveSheet;
 								// The search writes the target cell into m_curRow and m_curCol,
 								// which the next lines use.
-								SpdComm2.SearchNextCell(ref m_SpdInfo, ref activeSheet3, 0, 0, SpdComm2.SearchDirection.NextEditableNoSkip, ref curRow, ref curCol);
-								spd1.ActiveSheet = activeSheet3;
+								SpdComm2.SearchNextCell(ref m_SpdInfo, ref searchSheet, 0, 0, SpdComm2.SearchDirection.NextEditableNoSkip, ref m_curRow, ref m_curCol);
+								spd1.ActiveSheet = searchSheet;
 								spd1.ActiveSheet.SetActiveCell(m_curRow, m_curCol);
 								spd1.ShowActiveCell(VerticalPosition.Top, HorizontalPosition.Left);
 								ShowEditor(m_curRow, m_curCol);
@@ -424,59 +420,25 @@ namespace MiteRio
 							break;
 						}
 						ref SpdComm2.gtypSpdInfo spdInfo = ref m_SpdInfo;
-						SheetView activeSheet4 = spd1_Main;
-						SpdComm2.AddNewRow(ref spdInfo, ref activeSheet4, spd1_Main.RowCount);
-						spd1_Main = activeSheet4;
+						SpdComm2.AddNewRow(ref spdInfo, ref spd1_Main, spd1_Main.RowCount);
 						// Each record spans DanSuu sheet rows, and this is its first row. For
 						// example, with a DanSuu of 2, record 3 starts at row 6.
-						int num3 = num2 * spdInfo.DanSuu;
-						bool flag = false;
-						SheetView activeSheet5 = spd1_Main;
-						SpdComm.SetCellValue_String(ref activeSheet5, num3 + spdInfo.Fld[0].Dan, spdInfo.Fld[0].Retu, PI_Bd[num2].HIN_CD, ref flag);
-						spd1_Main = activeSheet5;
-						SheetView activeSheet6 = spd1_Main;
-						flag = false;
-						SpdComm.SetCellValue_String(ref activeSheet6, num3 + spdInfo.Fld[1].Dan, spdInfo.Fld[1].Retu, PI_Bd[num2].HIN_NM1, ref flag);
-						spd1_Main = activeSheet6;
-						SheetView activeSheet7 = spd1_Main;
-						flag = false;
-						SpdComm.SetCellValue_String(ref activeSheet7, num3 + spdInfo.Fld[2].Dan, spdInfo.Fld[2].Retu, PI_Bd[num2].KIKAKU, ref flag);
-						spd1_Main = activeSheet7;
-						SheetView activeSheet8 = spd1_Main;
-						flag = false;
-						SpdComm.SetCellValue_String(ref activeSheet8, num3 + spdInfo.Fld[3].Dan, spdInfo.Fld[3].Retu, PI_Bd[num2].TANI_NM, ref flag);
-						spd1_Main = activeSheet8;
-						SheetView activeSheet9 = spd1_Main;
-						flag = false;
-						SpdComm.SetCellValue_Decimal(ref activeSheet9, num3 + spdInfo.Fld[4].Dan, spdInfo.Fld[4].Retu, PI_Bd[num2].TYOUBO_SUR, ref flag);
-						spd1_Main = activeSheet9;
-						SheetView activeSheet10 = spd1_Main;
-						flag = false;
-						SpdComm.SetCellValue_Decimal(ref activeSheet10, num3 + spdInfo.Fld[5].Dan, spdInfo.Fld[5].Retu, PI_Bd[num2].RENT_SUR, ref flag);
-						spd1_Main = activeSheet10;
-						SheetView activeSheet11 = spd1_Main;
-						flag = false;
-						SpdComm.SetCellValue_Decimal(ref activeSheet11, num3 + spdInfo.Fld[6].Dan, spdInfo.Fld[6].Retu, PI_Bd[num2].TANA_SUR, ref flag);
-						spd1_Main = activeSheet11;
-						SheetView activeSheet12 = spd1_Main;
-						flag = false;
-						SpdComm.SetCellValue_Decimal(ref activeSheet12, num3 + spdInfo.Fld[7].Dan, spdInfo.Fld[7].Retu, PI_Bd[num2].GAP_SUR, ref flag);
-						spd1_Main = activeSheet12;
-						SheetView activeSheet13 = spd1_Main;
-						flag = false;
-						SpdComm.SetCellValue_String(ref activeSheet13, num3 + spdInfo.Fld[8].Dan, spdInfo.Fld[8].Retu, PI_Bd[num2].TANA_HOU_NM, ref flag);
-						spd1_Main = activeSheet13;
-						SheetView activeSheet14 = spd1_Main;
-						flag = false;
-						SpdComm.SetCellValue_String(ref activeSheet14, num3 + spdInfo.Fld[9].Dan, spdInfo.Fld[9].Retu, PI_Bd[num2].BIKOU, ref flag);
-						spd1_Main = activeSheet14;
-						SheetView activeSheet15 = spd1_Main;
-						flag = false;
-						SpdComm.SetCellValue_Boolean(ref activeSheet15, num3 + spdInfo.Fld[10].Dan, spdInfo.Fld[10].Retu, PI_Bd[num2].CHECK_MK, ref flag);
-						spd1_Main = activeSheet15;
+						int firstRow = recIdx * spdInfo.DanSuu;
+						bool modified = false;
+						SpdComm.SetCellValue_String(ref spd1_Main, firstRow + spdInfo.Fld[0].Dan, spdInfo.Fld[0].Retu, PI_Bd[recIdx].HIN_CD, ref modified);
+						SpdComm.SetCellValue_String(ref spd1_Main, firstRow + spdInfo.Fld[1].Dan, spdInfo.Fld[1].Retu, PI_Bd[recIdx].HIN_NM1, ref modified);
+						SpdComm.SetCellValue_String(ref spd1_Main, firstRow + spdInfo.Fld[2].Dan, spdInfo.Fld[2].Retu, PI_Bd[recIdx].KIKAKU, ref modified);
+						SpdComm.SetCellValue_String(ref spd1_Main, firstRow + spdInfo.Fld[3].Dan, spdInfo.Fld[3].Retu, PI_Bd[recIdx].TANI_NM, ref modified);
+						SpdComm.SetCellValue_Decimal(ref spd1_Main, firstRow + spdInfo.Fld[4].Dan, spdInfo.Fld[4].Retu, PI_Bd[recIdx].TYOUBO_SUR, ref modified);
+						SpdComm.SetCellValue_Decimal(ref spd1_Main, firstRow + spdInfo.Fld[5].Dan, spdInfo.Fld[5].Retu, PI_Bd[recIdx].RENT_SUR, ref modified);
+						SpdComm.SetCellValue_Decimal(ref spd1_Main, firstRow + spdInfo.Fld[6].Dan, spdInfo.Fld[6].Retu, PI_Bd[recIdx].TANA_SUR, ref modified);
+						SpdComm.SetCellValue_Decimal(ref spd1_Main, firstRow + spdInfo.Fld[7].Dan, spdInfo.Fld[7].Retu, PI_Bd[recIdx].GAP_SUR, ref modified);
+						SpdComm.SetCellValue_String(ref spd1_Main, firstRow + spdInfo.Fld[8].Dan, spdInfo.Fld[8].Retu, PI_Bd[recIdx].TANA_HOU_NM, ref modified);
+						SpdComm.SetCellValue_String(ref spd1_Main, firstRow + spdInfo.Fld[9].Dan, spdInfo.Fld[9].Retu, PI_Bd[recIdx].BIKOU, ref modified);
+						SpdComm.SetCellValue_Boolean(ref spd1_Main, firstRow + spdInfo.Fld[10].Dan, spdInfo.Fld[10].Retu, PI_Bd[recIdx].CHECK_MK, ref modified);
 						// The cell states are set after all of the row's values are written.
-						SpdSetCellState_OneLine(num3);
-						num2++;
+						SpdSetCellState_OneLine(firstRow);
+						recIdx++;
 						continue;
 					}
 				}
