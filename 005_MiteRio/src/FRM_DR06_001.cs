@@ -835,7 +835,7 @@ namespace MiteRio
 			if (Read_D06_JYU_HD(m_nJDataNo, ref PO_ErrMsg) < 0) return -255;
 			if (m_Rireki.Count == 0) { PO_ErrMsg = "入力された受注Noは存在しません。"; return -255; }
 			// 現在の受注が最後の履歴と同じなら、現在の版は重ねて出さない
-			if (m_Rireki.Count > 1 && m_Rireki[m_Rireki.Count - 1].LOG_FL == 0 && CompareDataList(m_Rireki[m_Rireki.Count - 1], m_Rireki[m_Rireki.Count - 2]) == 0)
+			if (m_Rireki.Count > 1 && m_Rireki[m_Rireki.Count - 1].LOG_FL == FKDef.genmLogKbn.MAX_FKDef_genmLogKbn && CompareDataList(m_Rireki[m_Rireki.Count - 1], m_Rireki[m_Rireki.Count - 2]) == 0)
 				m_Rireki.RemoveAt(m_Rireki.Count - 1);
 			m_nRirekiPos = m_Rireki.Count - 1;
 			PO_FocusCtl = null;
