@@ -302,13 +302,13 @@ namespace MiteRio
                 if (m_Rireki.Count > 1 && m_Rireki[m_Rireki.Count - 1].LOG_FL == FKDef.genmLogKbn.Insert)
                 {
                     // 最新版の行いずれかの行と同一であれば最新版を削除
-                    var argRhs = m_Rireki[m_Rireki.Count - 1];
-                    var argRhs1 = m_Rireki[m_Rireki.Count - 2];
+                    var latest = m_Rireki[m_Rireki.Count - 1];
+                    var previous = m_Rireki[m_Rireki.Count - 2];
                     // The entries are copied into locals because list items cannot be passed by
                     // ref. Both are written back in case CompareDataList changed them.
-                    iRet = CompareDataList(ref argRhs, ref argRhs1, ref PO_ErrMsg);
-                    m_Rireki[m_Rireki.Count - 2] = argRhs1;
-                    m_Rireki[m_Rireki.Count - 1] = argRhs;
+                    iRet = CompareDataList(ref latest, ref previous, ref PO_ErrMsg);
+                    m_Rireki[m_Rireki.Count - 2] = previous;
+                    m_Rireki[m_Rireki.Count - 1] = latest;
                     switch (iRet)
                     {
                         // A return of 50 means the entries differ, and both are kept.
@@ -340,11 +340,8 @@ namespace MiteRio
 
 
                 // 仕入先マスタ読込み
-                var argPO_ErrMsg = PO_ErrMsg;
-                var argSiyoKbn = MstDef.defFindSiyoKbn.All;
-                var argNM_FL = m_clsSirsk.GetOneSirsk(m_Rireki[m_nRirekiPos].SIRSK_CD, ref argPO_ErrMsg, ref argSiyoKbn);
-                iRet = argNM_FL;
-                PO_ErrMsg = argPO_ErrMsg;
+                var findSiyoKbn = MstDef.defFindSiyoKbn.All;
+                iRet = m_clsSirsk.GetOneSirsk(m_Rireki[m_nRirekiPos].SIRSK_CD, ref PO_ErrMsg, ref findSiyoKbn);
                 // Inv means the supplier was not found. That is not treated as an error: the
                 // record is reset so the screen can flag a deleted supplier master.
                 if (iRet == (int)Com01Def.Com01Err.Ok)
@@ -395,8 +392,7 @@ namespace MiteRio
                     {
                         // Passing true restricts the read to deletion log rows. An empty result is
                         // reported as the "does not exist" message with the data number.
-                        var argRhs = Read_DR81_SHA_HD_LOG(m_nDataNo, ref PO_ErrMsg, true);
-                        iRet = argRhs;
+                        iRet = Read_DR81_SHA_HD_LOG(m_nDataNo, ref PO_ErrMsg, true);
                         if (iRet == 0)
                         {
                             // エラーなし
@@ -422,11 +418,8 @@ namespace MiteRio
 
 
                 // 仕入先マスタ読込み
-                var argPO_ErrMsg = PO_ErrMsg;
-                var argSiyoKbn = MstDef.defFindSiyoKbn.All;
-                var argNM_FL = m_clsSirsk.GetOneSirsk(m_Rireki[m_nRirekiPos].SIRSK_CD, ref argPO_ErrMsg, ref argSiyoKbn);
-                iRet = argNM_FL;
-                PO_ErrMsg = argPO_ErrMsg;
+                var findSiyoKbn = MstDef.defFindSiyoKbn.All;
+                iRet = m_clsSirsk.GetOneSirsk(m_Rireki[m_nRirekiPos].SIRSK_CD, ref PO_ErrMsg, ref findSiyoKbn);
                 if (iRet == (int)Com01Def.Com01Err.Ok)
                 {
                     m_Sirsk = m_clsSirsk.myData;
