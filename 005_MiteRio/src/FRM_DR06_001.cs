@@ -581,7 +581,6 @@ namespace MiteRio
 
 			return returnValue;
 		}
-			// ---- the rest of the screen (fields, start, keys, the header log reader), written for the pieces above ----
 
 		private const string C_MSG_TITLE = "受注更新履歴照会";
 
