@@ -60,19 +60,18 @@ namespace MiteRio
                 lblNotice.Visible = typOneHd.LOG_FL == FKDef.genmLogKbn.Delete;
 
                 lblSirskCd.Text = typOneHd.SIRSK_CD;
-                var with_1 = lblSirskNm;
                 // m_Sirsk was loaded in ErrCheck_QuickDsp. A blank code means GetOneSirsk returned
                 // Inv and the record was reset by Initialize(false), so the supplier master has
                 // been removed.
                 if (Strings.Trim(m_Sirsk.CD) == "")
                 {
-                    with_1.ForeColor = Color.Red;
-                    with_1.Text = "（仕入先マスタが削除されています）";
+                    lblSirskNm.ForeColor = Color.Red;
+                    lblSirskNm.Text = "（仕入先マスタが削除されています）";
                 }
                 else
                 {
-                    with_1.ForeColor = Color.Black;
-                    with_1.Text = Strings.Trim(m_Sirsk.NM1) + " " + Strings.Trim(m_Sirsk.NM2);
+                    lblSirskNm.ForeColor = Color.Black;
+                    lblSirskNm.Text = Strings.Trim(m_Sirsk.NM1) + " " + Strings.Trim(m_Sirsk.NM2);
                 }
                 Set_radShaDenSyuFl(typOneHd.SHADEN_SYU_FL);
                 typOneHd = new typHd();
@@ -86,14 +85,13 @@ namespace MiteRio
                 // from the logged voucher. If the master is missing, they show whatever
                 // Initialize(false) left in the record.
                 lblTegataSite.Text = Conversions.ToString(m_Sirsk.TEGATA_SITE) + "日";
-                var with_2 = lblTesuuryoFl;
                 if (m_Sirsk.TESUURYO_FL == FKDef.genmTesuuryoFl.Senpou)
                 {
-                    with_2.Text = "先方負担";
+                    lblTesuuryoFl.Text = "先方負担";
                 }
                 else
                 {
-                    with_2.Text = "当方負担";
+                    lblTesuuryoFl.Text = "当方負担";
                 }
                 lblTekiCd.Text = typOneHd.TEKI_CD;
                 lblTekiNm1.Text = typOneHd.TEKI_NM1;
@@ -1146,9 +1144,9 @@ namespace MiteRio
         private void SetNumericLabelText(Label PI_Label, object PI_Value)
         {
             if (PI_Label == null) return;
-            bool num = Information.IsNumeric(PI_Value);
-            PI_Label.ForeColor = num && Convert.ToDecimal(PI_Value) < 0 ? Color.Red : Color.Black;
-            PI_Label.Text = num ? Convert.ToDecimal(PI_Value).ToString("#,##0") : "";
+            bool isNumeric = Information.IsNumeric(PI_Value);
+            PI_Label.ForeColor = isNumeric && Convert.ToDecimal(PI_Value) < 0 ? Color.Red : Color.Black;
+            PI_Label.Text = isNumeric ? Convert.ToDecimal(PI_Value).ToString("#,##0") : "";
         }
 
         /// <summary>2 つの版が同じなら 0、違えば 50（履歴の印と更新情報は比べない）</summary>
