@@ -455,53 +455,28 @@ namespace MiteRio
 
 		private void SpdInput_On_TanaSur(int PI_FirstRow)
 		{
-			string empty = "";
+			string strMsg = "";
 			try
 			{
 				checked
 				{
-					ref SpdComm2.gtypSpdInfo reference = ref m_SpdInfo;
-					SheetView activeSheet = spd1_Main;
-					decimal cellValue_Decimal = SpdComm.GetCellValue_Decimal(ref activeSheet, PI_FirstRow + reference.Fld[4].Dan, reference.Fld[4].Retu);
-					spd1_Main = activeSheet;
-					SheetView activeSheet2 = spd1_Main;
-					decimal cellValue_Decimal2 = SpdComm.GetCellValue_Decimal(ref activeSheet2, PI_FirstRow + reference.Fld[5].Dan, reference.Fld[5].Retu);
-					spd1_Main = activeSheet2;
-					decimal num = cellValue_Decimal2;
-					SheetView activeSheet3 = spd1_Main;
-					decimal cellValue_Decimal3 = SpdComm.GetCellValue_Decimal(ref activeSheet3, PI_FirstRow + reference.Fld[6].Dan, reference.Fld[6].Retu);
-					spd1_Main = activeSheet3;
-					decimal num2 = cellValue_Decimal3;
+					ref SpdComm2.gtypSpdInfo spdInfo = ref m_SpdInfo;
+					decimal tyouboSur = SpdComm.GetCellValue_Decimal(ref spd1_Main, PI_FirstRow + spdInfo.Fld[4].Dan, spdInfo.Fld[4].Retu);
+					decimal rentSur = SpdComm.GetCellValue_Decimal(ref spd1_Main, PI_FirstRow + spdInfo.Fld[5].Dan, spdInfo.Fld[5].Retu);
+					decimal tanaSur = SpdComm.GetCellValue_Decimal(ref spd1_Main, PI_FirstRow + spdInfo.Fld[6].Dan, spdInfo.Fld[6].Retu);
 					// The difference is book minus rented minus counted. For example, 10 - 3 - 7 =
 					// 0, while a count of 6 gives 1. It is recalculated from the cells each time,
 					// so it never relies on the stored GAP_SUR.
-					decimal num3 = cellValue_Decimal - num - num2;
-					SheetView activeSheet4 = spd1_Main;
-					int pI_FirstRow = PI_FirstRow + reference.Fld[7].Dan;
-					int retu = reference.Fld[7].Retu;
-					decimal cellValue = num3;
-					bool flag = false;
-					SpdComm.SetCellValue_Decimal(ref activeSheet4, pI_FirstRow, retu, cellValue, ref flag);
-					spd1_Main = activeSheet4;
+					decimal gapSur = tyouboSur - rentSur - tanaSur;
+					bool modified = false;
+					SpdComm.SetCellValue_Decimal(ref spd1_Main, PI_FirstRow + spdInfo.Fld[7].Dan, spdInfo.Fld[7].Retu, gapSur, ref modified);
 					// When the difference is exactly zero, the note and the check mark are
 					// cleared, so a row that balances never keeps them. A nonzero difference
 					// leaves both as they are.
-					if (decimal.Compare(num3, 0m) == 0)
+					if (gapSur == 0m)
 					{
-						SheetView activeSheet5 = spd1_Main;
-						int pI_FirstRow2 = PI_FirstRow + reference.Fld[9].Dan;
-						int retu2 = reference.Fld[9].Retu;
-						string cellValue2 = "";
-						flag = false;
-						SpdComm.SetCellValue_String(ref activeSheet5, pI_FirstRow2, retu2, cellValue2, ref flag);
-						spd1_Main = activeSheet5;
-						SheetView activeSheet6 = spd1_Main;
-						int pI_FirstRow3 = PI_FirstRow + reference.Fld[10].Dan;
-						int retu3 = reference.Fld[10].Retu;
-						bool cellValue3 = false;
-						flag = false;
-						SpdComm.SetCellValue_Boolean(ref activeSheet6, pI_FirstRow3, retu3, cellValue3, ref flag);
-						spd1_Main = activeSheet6;
+						SpdComm.SetCellValue_String(ref spd1_Main, PI_FirstRow + spdInfo.Fld[9].Dan, spdInfo.Fld[9].Retu, "", ref modified);
+						SpdComm.SetCellValue_Boolean(ref spd1_Main, PI_FirstRow + spdInfo.Fld[10].Dan, spdInfo.Fld[10].Retu, false, ref modified);
 					}
 					SpdSetCellState_OneLine(PI_FirstRow);
 				}
@@ -510,16 +485,16 @@ namespace MiteRio
 			{
 				ProjectData.SetProjectError(ex);
 				StackFrame frame = new StackTrace().GetFrame(0);
-				empty = ex.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() + "\r\n" + frame.GetMethod().Name;
+				strMsg = ex.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() + "\r\n" + frame.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 			finally
 			{
 				// A message appears only when an exception produced text. Normal runs show
 				// nothing.
-				if (Operators.CompareString(empty, "", TextCompare: false) != 0)
+				if (Operators.CompareString(strMsg, "", TextCompare: false) != 0)
 				{
-					MessageBox.Show(empty, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+					MessageBox.Show(strMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
 				}
 			}
 		}
