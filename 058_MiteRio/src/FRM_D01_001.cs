@@ -18,38 +18,38 @@ namespace MiteRio
 		private void ShowSetumei(string PI_CtrlName, int PI_Row = -1, int PI_Col = -1)
 		{
 			int II_FldIdx = 0;
-			int II_ColIdx = 0;
+			int II_TopRow = 0;
 
 			// Cleared first so that any name or grid field not matched below leaves the help line
 			// empty instead of showing the previous control's text.
 			lblSetumei.Text = "";
 
 			// 見積No
-			if (PI_CtrlName == ((Control)txtMitNo).Name)
+			if (PI_CtrlName == txtMitNo.Name)
 			{
 				lblSetumei.Text = "【見積No】新規時は自動採番されます。修正・削除時は対象の見積Noを入力します";
 				return;
 			}
 			// 得意先
-			if (PI_CtrlName == ((Control)txtTokskCd).Name)
+			if (PI_CtrlName == txtTokskCd.Name)
 			{
 				lblSetumei.Text = "【得意先】新規時のみ必須項目です。伝票登録後の変更はできません。ダブルクリックまはたＦ３ボタン押下すると得意先登録画面が表示されます。";
 				return;
 			}
 			// 得意先名
-			if (PI_CtrlName == ((Control)txtTokskNm1).Name || PI_CtrlName == ((Control)txtTokskNm2).Name)
+			if (PI_CtrlName == txtTokskNm1.Name || PI_CtrlName == txtTokskNm2.Name)
 			{
 				lblSetumei.Text = "【得意先名】変更する場合は入力してください。（伝票の得意先名のみ変わります。マスタの得意先名は変わりません。）";
 				return;
 			}
 			// 税処理区分
-			if (PI_CtrlName == ((Control)cboTaxProcFl).Name)
+			if (PI_CtrlName == cboTaxProcFl.Name)
 			{
 				lblSetumei.Text = "【税処理区分】新規時のみ選択可能です";
 				return;
 			}
 			// 得意先締
-			if (PI_CtrlName == ((Control)cboSimeType).Name)
+			if (PI_CtrlName == cboSimeType.Name)
 			{
 				lblSetumei.Text = "【締切】月締の得意先で都度請求の伝票を作成する場合は「都度」を選択してください";
 				return;
@@ -61,175 +61,175 @@ namespace MiteRio
 				return;
 			}
 			// 見積日
-			if (PI_CtrlName == ((Control)txtDenYmd).Name)
+			if (PI_CtrlName == txtDenYmd.Name)
 			{
 				lblSetumei.Text = "【見積日】必須項目です";
 				return;
 			}
 			// 受注確度
-			if (PI_CtrlName == ((Control)txtJyuKakudo).Name)
+			if (PI_CtrlName == txtJyuKakudo.Name)
 			{
 				lblSetumei.Text = "【受注確度】任意項目です";
 				return;
 			}
 			// 終了日
-			if (PI_CtrlName == ((Control)txtKikanEndYmd).Name)
+			if (PI_CtrlName == txtKikanEndYmd.Name)
 			{
 				lblSetumei.Text = "【終了日】レンタル期間の終了日を指定します。開始日～終了日で期間と掛け率が採用されます。開始日以降の日付のみ入力可能です";
 				return;
 			}
 			// 使用日程
-			if (PI_CtrlName == ((Control)txtSiyoNittei).Name)
+			if (PI_CtrlName == txtSiyoNittei.Name)
 			{
 				lblSetumei.Text = "【使用日程】使用日程を入力します。見積書に印字されます";
 				return;
 			}
 			// 開始日
-			if (PI_CtrlName == ((Control)txtStartYmd).Name)
+			if (PI_CtrlName == txtStartYmd.Name)
 			{
 				lblSetumei.Text = "【開始日】レンタル期間の開始日を指定します。開始日～終了日で期間と掛け率が採用されます。必須項目です";
 				return;
 			}
 			// 納品日
-			if (PI_CtrlName == ((Control)txtHaitYmd).Name)
+			if (PI_CtrlName == txtHaitYmd.Name)
 			{
 				lblSetumei.Text = "【納品日】納品日を指定します。開始日以前の日付のみ入力可能です";
 				return;
 			}
 			// 納品時刻
-			if (PI_CtrlName == ((Control)txtHaitTime).Name)
+			if (PI_CtrlName == txtHaitTime.Name)
 			{
 				lblSetumei.Text = "【納品時刻】任意項目です";
 				return;
 			}
 			// 納品区分
-			if (PI_CtrlName == ((Control)cboHaitKbn).Name)
+			if (PI_CtrlName == cboHaitKbn.Name)
 			{
 				lblSetumei.Text = "【納品区分】リストから選択して下さい";
 				return;
 			}
 			// 納品条件
-			if (PI_CtrlName == ((Control)txtHaitJoken).Name)
+			if (PI_CtrlName == txtHaitJoken.Name)
 			{
 				lblSetumei.Text = "【納品条件】見積書に印字されます";
 				return;
 			}
 			// 返却日
-			if (PI_CtrlName == ((Control)txtEndYmd).Name)
+			if (PI_CtrlName == txtEndYmd.Name)
 			{
 				lblSetumei.Text = "【返却日】返却日を指定します。開始日以降の日付のみ入力可能です";
 				return;
 			}
 			// 返却時刻
-			if (PI_CtrlName == ((Control)txtHenkTime).Name)
+			if (PI_CtrlName == txtHenkTime.Name)
 			{
 				lblSetumei.Text = "【返却時刻】任意項目です";
 				return;
 			}
 			// 返却区分
-			if (PI_CtrlName == ((Control)cboHenkKbn).Name)
+			if (PI_CtrlName == cboHenkKbn.Name)
 			{
 				lblSetumei.Text = "【返却区分】リストから選択して下さい";
 				return;
 			}
 			// 返却条件
-			if (PI_CtrlName == ((Control)txtHenkJoken).Name)
+			if (PI_CtrlName == txtHenkJoken.Name)
 			{
 				lblSetumei.Text = "【返却条件】見積書に印字されます";
 				return;
 			}
 			// 期間
-			if (PI_CtrlName == ((Control)txtKikan).Name)
+			if (PI_CtrlName == txtKikan.Name)
 			{
 				lblSetumei.Text = "【期間】開始日と終了日が指定されると、その日数から商品別期間単価マスタの共通設定（商品コード指定なし）の期間が採用され表示されます。手入力により変更することもできます。";
 				return;
 			}
 			// 担当者
-			if (PI_CtrlName == ((Control)txtTanCd).Name)
+			if (PI_CtrlName == txtTanCd.Name)
 			{
 				lblSetumei.Text = "【担当者】新規時は運用設定により得意先の担当者か、ログオン担当者の何れかが初期設定されます。必須項目です";
 				return;
 			}
 			// ご担当者名
-			if (PI_CtrlName == ((Control)cboGotantou).Name)
+			if (PI_CtrlName == cboGotantou.Name)
 			{
 				lblSetumei.Text = "【ご担当者名】先方(得意先)の担当者の名前をリストから選択するか入力します";
 				return;
 			}
 			// 納入先コード
-			if (PI_CtrlName == ((Control)txtNounyuCd).Name)
+			if (PI_CtrlName == txtNounyuCd.Name)
 			{
 				lblSetumei.Text = "【納入先コード】任意項目です";
 				return;
 			}
 			// 納入先名１
-			if (PI_CtrlName == ((Control)txtNounyuNm1).Name)
+			if (PI_CtrlName == txtNounyuNm1.Name)
 			{
 				lblSetumei.Text = "【納入先名１】納入先コード入力時にマスタの内容で自動設定されます";
 				return;
 			}
 			// 納入先名２
-			if (PI_CtrlName == ((Control)txtNounyuNm2).Name)
+			if (PI_CtrlName == txtNounyuNm2.Name)
 			{
 				lblSetumei.Text = "【納入先名２】納入先コード入力時にマスタの内容で自動設定されます";
 				return;
 			}
 			// 納入先郵便番号
-			if (PI_CtrlName == ((Control)txtPostNo).Name)
+			if (PI_CtrlName == txtPostNo.Name)
 			{
 				lblSetumei.Text = "【納入先〒】納入先コード入力時にマスタの内容で自動設定されます";
 				return;
 			}
 			// 納入先住所１
-			if (PI_CtrlName == ((Control)txtAdr1).Name)
+			if (PI_CtrlName == txtAdr1.Name)
 			{
 				lblSetumei.Text = "【納入先住所１】納入先コード入力時にマスタの内容で自動設定されます";
 				return;
 			}
 			// 納入先住所２
-			if (PI_CtrlName == ((Control)txtAdr2).Name)
+			if (PI_CtrlName == txtAdr2.Name)
 			{
 				lblSetumei.Text = "【納入先住所２】納入先コード入力時にマスタの内容で自動設定されます";
 				return;
 			}
 			// 納入先電話番号
-			if (PI_CtrlName == ((Control)txtTelNo).Name)
+			if (PI_CtrlName == txtTelNo.Name)
 			{
 				lblSetumei.Text = "【納入先TEL】納入先コード入力時にマスタの内容で自動設定されます";
 				return;
 			}
 			// 地区
-			if (PI_CtrlName == ((Control)txtTikuCd).Name)
+			if (PI_CtrlName == txtTikuCd.Name)
 			{
 				lblSetumei.Text = "【地区】新規時は運用設定により得意先の地区が初期設定されます";
 				return;
 			}
 			// 先方注文No
-			if (PI_CtrlName == ((Control)txtTokskTno).Name)
+			if (PI_CtrlName == txtTokskTno.Name)
 			{
 				lblSetumei.Text = "【先方注文No】先方(得意先)側で管理している注文番号を入力します";
 				return;
 			}
 			// 件名
-			if (PI_CtrlName == ((Control)txtKenmei).Name)
+			if (PI_CtrlName == txtKenmei.Name)
 			{
 				lblSetumei.Text = "【件名】入力しておくことで伝票検索時の条件にして絞り込むことができます";
 				return;
 			}
 			// 摘要コード
-			if (PI_CtrlName == ((Control)txtTekiCd).Name)
+			if (PI_CtrlName == txtTekiCd.Name)
 			{
 				lblSetumei.Text = "【摘要コード】事前に摘要マスタで登録しておいたコードを入力することで摘要文の入力の手間を省きます";
 				return;
 			}
 			// 摘要１
-			if (PI_CtrlName == ((Control)txtTekiNm1).Name)
+			if (PI_CtrlName == txtTekiNm1.Name)
 			{
 				lblSetumei.Text = "【摘要１】摘要コード入力時にマスタの内容で自動設定されます";
 				return;
 			}
 			// 摘要２
-			if (PI_CtrlName == ((Control)txtTekiNm2).Name)
+			if (PI_CtrlName == txtTekiNm2.Name)
 			{
 				lblSetumei.Text = "【摘要２】摘要コード入力時にマスタの内容で自動設定されます";
 				return;
@@ -247,25 +247,25 @@ namespace MiteRio
 				return;
 			}
 			// 取引方法
-			if (PI_CtrlName == ((Control)txtTorihikiHou).Name)
+			if (PI_CtrlName == txtTorihikiHou.Name)
 			{
 				lblSetumei.Text = "【取引方法】見積書に印字されます";
 				return;
 			}
 			// 支払方法
-			if (PI_CtrlName == ((Control)cboSiharai).Name)
+			if (PI_CtrlName == cboSiharai.Name)
 			{
 				lblSetumei.Text = "【支払方法】リストから選択して下さい";
 				return;
 			}
 			// 使用目的
-			if (PI_CtrlName == ((Control)cboMokuteki).Name)
+			if (PI_CtrlName == cboMokuteki.Name)
 			{
 				lblSetumei.Text = "【使用目的】リストから選択して下さい";
 				return;
 			}
 			// 有効期限
-			if (PI_CtrlName == ((Control)txtYukoKigen).Name)
+			if (PI_CtrlName == txtYukoKigen.Name)
 			{
 				lblSetumei.Text = "【有効期限】見積書に印字されます";
 				return;
@@ -277,7 +277,7 @@ namespace MiteRio
 				return;
 			}
 			// 内/外税計
-			if (PI_CtrlName == ((Control)txtZeiSum).Name)
+			if (PI_CtrlName == txtZeiSum.Name)
 			{
 				lblSetumei.Text = "【内/外税計】伝票毎消費税額が自動計算されます。伝票外税の場合のみ訂正入力可能です";
 				return;
@@ -331,7 +331,7 @@ namespace MiteRio
 			}
 
 			// この伝票の明細
-			SpdComm2.GetSpdFldIdx(ref m_SpdInfo, PI_Row, PI_Col, ref II_FldIdx, ref II_ColIdx);
+			SpdComm2.GetSpdFldIdx(ref m_SpdInfo, PI_Row, PI_Col, ref II_FldIdx, ref II_TopRow);
 
 			// PI_Row and PI_Col default to -1 when the caller passes no grid cell; whatever field
 			// index GetSpdFldIdx yields for that case is handled by the default branch, which
@@ -455,11 +455,11 @@ namespace MiteRio
 		{
 
 			string wMsgTmp;
-			string wFocusCtrlName;
+			string wMitNo;
 			Control objFocus;
 
 			wMsgTmp = "";
-			wFocusCtrlName = "";
+			wMitNo = "";
 
 			objFocus = null;
 
@@ -481,11 +481,11 @@ namespace MiteRio
 					// goes to the quotation number for the user to type it; for any other method
 					// the drawn number is shown and focus skips to the customer code.
 					case FKDef.genmSaibanHou.Nyuryoku:
-						wFocusCtrlName = "";
+						wMitNo = "";
 						objFocus = txtMitNo;
 						break;
 					default:
-						wFocusCtrlName = Conversions.ToString(MDL_Main.g_Saiban.DEN_NO);
+						wMitNo = Conversions.ToString(MDL_Main.g_Saiban.DEN_NO);
 						objFocus = txtTokskCd;
 						break;
 				}
@@ -494,7 +494,7 @@ namespace MiteRio
 				m_Target.Initialize();
 
 				// 見積番号
-				txtMitNo.Text = wFocusCtrlName;
+				txtMitNo.Text = wMitNo;
 				// Reset after the programmatic assignment so the drawn number does not count as a
 				// user edit.
 				txtMitNo.Modified = false;
