@@ -384,14 +384,14 @@ namespace MiteRio
 
                 // データを取得
                 int iRet = Read_D81_SHA_HD(m_nDataNo, ref PO_ErrMsg);
-                if (iRet != 0)
+                if (iRet != (int)Com01Def.Com01Err.Ok)
                 {
-                    if (iRet == 15)
+                    if (iRet == (int)Com01Def.Com01Err.Inv)
                     {
                         // Passing true restricts the read to deletion log rows. An empty result is
                         // reported as the "does not exist" message with the data number.
                         iRet = Read_DR81_SHA_HD_LOG(m_nDataNo, ref PO_ErrMsg, true);
-                        if (iRet == 0)
+                        if (iRet == (int)Com01Def.Com01Err.Ok)
                         {
                             // エラーなし
                         }
