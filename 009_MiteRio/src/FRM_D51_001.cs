@@ -53,8 +53,8 @@ namespace MiteRio
 					}
 					else
 					{
-						int num = dataSet.Tables[0].Rows.Count - 1;
-						for (int i = 0; i <= num; i++)
+						int lastIndex = dataSet.Tables[0].Rows.Count - 1;
+						for (int i = 0; i <= lastIndex; i++)
 						{
 							DataRow dataRow = dataSet.Tables[0].Rows[i];
 							typMeisai item = default(typMeisai);
@@ -293,17 +293,17 @@ namespace MiteRio
 					{
 						// Any result other than Inv with a zero error code is taken to hold at
 						// least one row, and only the first row is read.
-						decimal num = Conversions.ToDecimal(dataSet.Tables[0].Rows[0]["TANKA_ZEIOFF"]);
+						decimal lastSirTnk = Conversions.ToDecimal(dataSet.Tables[0].Rows[0]["TANKA_ZEIOFF"]);
 						if (PI_TaxProcFl == FKDef.genmTaxProcFl.DenUti)
 						{
 							// The tax-inclusive price is computed through double, so it can differ
 							// from exact decimal arithmetic in its last digits. For example, 100
 							// at a PI_Zeirit of 10 gives 110. The rounding on the next step then
 							// fixes the digit count.
-							num = new decimal(Convert.ToDouble(num) * (1.0 + PI_Zeirit / 100.0));
+							lastSirTnk = new decimal(Convert.ToDouble(lastSirTnk) * (1.0 + PI_Zeirit / 100.0));
 						}
-						num = Conversions.ToDecimal(Com07.COM07_RoundDecimal(num, FK01.gKetaTANKA_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown));
-						PO_LastSirTnk = num;
+						lastSirTnk = Conversions.ToDecimal(Com07.COM07_RoundDecimal(lastSirTnk, FK01.gKetaTANKA_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown));
+						PO_LastSirTnk = lastSirTnk;
 						result = 0;
 					}
 				}
@@ -344,11 +344,11 @@ namespace MiteRio
 				// The average is the opening amount plus the cumulative amount, divided by the
 				// opening quantity plus the cumulative quantity. For example, (1000 + 500) / (10 +
 				// 5) gives 100. A total quantity of zero gives 0 instead of dividing by zero.
-				decimal num = ((!(PI_StKaznSur + PI_RuikeiSur == 0m)) ? ((PI_StKaznKinNuki + PI_RuikeiZeioff) / (PI_StKaznSur + PI_RuikeiSur)) : 0m);
+				decimal soukoAvgTnk = ((!(PI_StKaznSur + PI_RuikeiSur == 0m)) ? ((PI_StKaznKinNuki + PI_RuikeiZeioff) / (PI_StKaznSur + PI_RuikeiSur)) : 0m);
 				// The result is rounded to the unit-price calculation digits after the division,
 				// not before it.
-				num = Conversions.ToDecimal(Com07.COM07_RoundDecimal(num, FK01.gKetaTANKA_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown));
-				PO_SoukoAvgTnk = num;
+				soukoAvgTnk = Conversions.ToDecimal(Com07.COM07_RoundDecimal(soukoAvgTnk, FK01.gKetaTANKA_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown));
+				PO_SoukoAvgTnk = soukoAvgTnk;
 				result = 0;
 			}
 			catch (Exception ex)
