@@ -118,9 +118,8 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception ex2 = ex;
                 StackFrame frame = new StackTrace().GetFrame(0);
-                PO_ErrMsg = ex2.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() + "\r\n" + frame.GetMethod().Name;
+                PO_ErrMsg = ex.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() + "\r\n" + frame.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
             return result;
@@ -148,67 +147,61 @@ namespace MiteRio
         {
             if (PI_Label != null)
             {
-                var label = PI_Label;
                 if (Versioned.IsNumeric(RuntimeHelpers.GetObjectValue(PI_Value)) && Conversions.ToDecimal(PI_Value) < 0m)
                 {
-                    label.ForeColor = Color.Red;
+                    PI_Label.ForeColor = Color.Red;
                 }
                 else
                 {
-                    label.ForeColor = Color.Black;
+                    PI_Label.ForeColor = Color.Black;
                 }
-                label.Text = "";
+                PI_Label.Text = "";
                 if (Versioned.IsNumeric(RuntimeHelpers.GetObjectValue(PI_Value)))
                 {
                     if (Operators.CompareString(PI_Label.Name, lblJurSum.Name, false) == 0)
                     {
-                        label.Text = Strings.Format(Conversions.ToDecimal(PI_Value), FK01.gstrFmtJurSyosuDisp);
+                        PI_Label.Text = Strings.Format(Conversions.ToDecimal(PI_Value), FK01.gstrFmtJurSyosuDisp);
                     }
                     else
                     {
-                        label.Text = Strings.Format(Conversions.ToDecimal(PI_Value), "#,##0");
+                        PI_Label.Text = Strings.Format(Conversions.ToDecimal(PI_Value), "#,##0");
                     }
                 }
-
-                label = null;
             }
         }
 
         private string GetKikanName(string PI_StartYmd, string PI_EndYmd)
         {
-            var text = "";
+            var kikanName = "";
             if (Com06.Com06_CheckYmd(PI_StartYmd) == 0 && Com06.Com06_CheckYmd(PI_EndYmd) == 0)
             {
-                var startDay_ = Com06.Com06_ToDate(PI_StartYmd, false);
-                var endDay_ = Com06.Com06_ToDate(PI_EndYmd, false);
-                var text2 = "";
+                var startDate = Com06.Com06_ToDate(PI_StartYmd, false);
+                var endDate = Com06.Com06_ToDate(PI_EndYmd, false);
                 if (Operators.CompareString(PI_StartYmd, PI_EndYmd, false) == 0)
                 {
-                    text2 = "当日";
+                    kikanName = "当日";
                 }
                 else if (Operators.CompareString(PI_StartYmd, PI_EndYmd, false) < 0)
                 {
-                    var num = checked(DateAndTime.DateDiff("d", startDay_, endDay_, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) + 1L);
-                    if (num < 9999L)
+                    var dayCnt = checked(DateAndTime.DateDiff("d", startDate, endDate, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) + 1L);
+                    if (dayCnt < 9999L)
                     {
-                        text2 = Conversions.ToString(checked(num - 1L)) + "泊";
+                        kikanName = Conversions.ToString(checked(dayCnt - 1L)) + "泊";
                     }
                     else
                     {
-                        text2 = Conversions.ToString(checked(DateAndTime.DateDiff("m", startDay_, endDay_, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) + 1L)) + "ヵ月";
+                        kikanName = Conversions.ToString(checked(DateAndTime.DateDiff("m", startDate, endDate, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) + 1L)) + "ヵ月";
                     }
                 }
-
-                text = text2;
             }
 
-            return text;
+            return kikanName;
         }
 
         private void ResetKjnDate(string PI_DenYmd, string PI_StartYmd, string PI_HaitYmd, bool PI_ResetZeiritAndKikan_AllLine = true)
         {
-            var text = "";
-            var flag = false;
+            var strErrMsg = "";
+            var isLineChanged = false;
             try
             {
                 PI_DenYmd = PI_DenYmd.Trim();
@@ -241,7 +234,7 @@ namespace MiteRio
                     m_PreVal.TaxKjnYmd = m_KjnDate.TaxKjnYmd;
                     if (PI_ResetZeiritAndKikan_AllLine && SpdResetZeiritAndKikan_AllLine(m_KjnDate.TaxKjnYmd) > 0)
                     {
-                        flag = true;
+                        isLineChanged = true;
                     }
                 }
 
@@ -250,7 +243,7 @@ namespace MiteRio
                     m_PreVal.ZaikoKjnYmd = m_KjnDate.ZaikoKjnYmd;
                 }
 
-                if (flag)
+                if (isLineChanged)
                 {
                     RefreshTotal(-1);
                 }
@@ -258,72 +251,56 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                var ex2 = ex;
                 var frame = new StackTrace().GetFrame(0);
-                text = ex2.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() + "\r\n" + frame.GetMethod().Name;
+                strErrMsg = ex.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() + "\r\n" + frame.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
 
-            if (Operators.CompareString(text, "", false) != 0)
+            if (Operators.CompareString(strErrMsg, "", false) != 0)
             {
-                MessageBox.Show(text, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+                MessageBox.Show(strErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
             }
         }
 
         private int SpdResetZeiritAndKikan_AllLine(string PI_TaxKjnYmd)
         {
             bool IsChanged = default;
-            var text = "";
+            var strErrMsg = "";
             checked
             {
                 var result = 0;
                 try
                 {
-                    var num = spd1_Main.RowCount - 1;
+                    var lastRow = spd1_Main.RowCount - 1;
                     if (m_GamenKyoka.RowAdd)
                     {
-                        num -= m_SpdInfo.DanSuu;
+                        lastRow -= m_SpdInfo.DanSuu;
                     }
 
                     var danSuu = m_SpdInfo.DanSuu;
-                    for (var i = 0; i <= num - m_SpdInfo.DanSuu + 1; i += danSuu)
+                    for (var i = 0; i <= lastRow - m_SpdInfo.DanSuu + 1; i += danSuu)
                     {
-                        var sheetView = spd1_Main;
-                        var cellValue_Boolean = SpdComm.GetCellValue_Boolean(ref sheetView, i + m_SpdInfo.Fld[0].Dan, m_SpdInfo.Fld[0].Retu);
-                        spd1_Main = sheetView;
-                        sheetView = spd1_Main;
-                        var cellValue_Date = SpdComm.GetCellValue_Date(ref sheetView, i + m_SpdInfo.Fld[11].Dan, m_SpdInfo.Fld[11].Retu);
-                        spd1_Main = sheetView;
-                        sheetView = spd1_Main;
-                        var cellValue_ = SpdComm.GetCellValue_String(ref sheetView, i + m_SpdInfo.Fld[33].Dan, m_SpdInfo.Fld[33].Retu);
-                        spd1_Main = sheetView;
-                        sheetView = spd1_Main;
-                        var cellValue_2 = SpdComm.GetCellValue_String(ref sheetView, i + m_SpdInfo.Fld[37].Dan, m_SpdInfo.Fld[37].Retu);
-                        spd1_Main = sheetView;
-                        sheetView = spd1_Main;
-                        var cellValue_Integer = SpdComm.GetCellValue_Integer(ref sheetView, i + m_SpdInfo.Fld[38].Dan, m_SpdInfo.Fld[38].Retu);
-                        spd1_Main = sheetView;
-                        if (cellValue_Integer == 101 && Operators.CompareString(cellValue_Date.Trim(), "", false) != 0)
+                        var isDeleted = SpdComm.GetCellValue_Boolean(ref spd1_Main, i + m_SpdInfo.Fld[F_DEL].Dan, m_SpdInfo.Fld[F_DEL].Retu);
+                        var meiEndYmd = SpdComm.GetCellValue_Date(ref spd1_Main, i + m_SpdInfo.Fld[F_MEI_END].Dan, m_SpdInfo.Fld[F_MEI_END].Retu);
+                        var kazeiCd = SpdComm.GetCellValue_String(ref spd1_Main, i + m_SpdInfo.Fld[F_KAZEI].Dan, m_SpdInfo.Fld[F_KAZEI].Retu);
+                        var hinSyuBnr = SpdComm.GetCellValue_Integer(ref spd1_Main, i + m_SpdInfo.Fld[F_HINSYU_BNR].Dan, m_SpdInfo.Fld[F_HINSYU_BNR].Retu);
+                        if (hinSyuBnr == (int)FKDef.genmHinSyuBnr.Rent_Ikkatu && Operators.CompareString(meiEndYmd.Trim(), "", false) != 0)
                         {
-                            sheetView = spd1_Main;
-                            var row = i + m_SpdInfo.Fld[12].Dan;
-                            var retu = m_SpdInfo.Fld[12].Retu;
-                            var text2 = GetKikanName(PI_TaxKjnYmd, cellValue_Date);
+                            var row = i + m_SpdInfo.Fld[F_KIKAN].Dan;
+                            var retu = m_SpdInfo.Fld[F_KIKAN].Retu;
+                            var kikanName = GetKikanName(PI_TaxKjnYmd, meiEndYmd);
                             var kikanChanged = false;
-                            SpdComm.SetCellValue_String(ref sheetView, row, retu, text2, ref kikanChanged);
-                            spd1_Main = sheetView;
+                            SpdComm.SetCellValue_String(ref spd1_Main, row, retu, kikanName, ref kikanChanged);
                         }
 
-                        var num3 = MDL_FK14.FK14_GetZeirit(ref m_KazeiAll, cellValue_, PI_TaxKjnYmd);
-                        sheetView = spd1_Main;
-                        SpdComm.SetCellValue_Integer(ref sheetView, i + m_SpdInfo.Fld[34].Dan, m_SpdInfo.Fld[34].Retu, num3, ref IsChanged);
-                        spd1_Main = sheetView;
+                        var zeirit = MDL_FK14.FK14_GetZeirit(ref m_KazeiAll, kazeiCd, PI_TaxKjnYmd);
+                        SpdComm.SetCellValue_Integer(ref spd1_Main, i + m_SpdInfo.Fld[F_ZEIRIT].Dan, m_SpdInfo.Fld[F_ZEIRIT].Retu, zeirit, ref IsChanged);
                         if (!IsChanged)
                         {
                             continue;
                         }
 
-                        if (!cellValue_Boolean)
+                        if (!isDeleted)
                         {
                             result++;
                         }
@@ -334,15 +311,14 @@ namespace MiteRio
                 catch (Exception ex)
                 {
                     ProjectData.SetProjectError(ex);
-                    var ex2 = ex;
                     var frame = new StackTrace().GetFrame(0);
-                    text = ex2.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() + "\r\n" + frame.GetMethod().Name;
+                    strErrMsg = ex.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() + "\r\n" + frame.GetMethod().Name;
                     ProjectData.ClearProjectError();
                 }
 
-                if (Operators.CompareString(text, "", false) != 0)
+                if (Operators.CompareString(strErrMsg, "", false) != 0)
                 {
-                    MessageBox.Show(text, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+                    MessageBox.Show(strErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
                 }
 
                 return result;
@@ -352,49 +328,40 @@ namespace MiteRio
         private int SpdResetMeiEndYmd_AllLine(string PI_EndYmd)
         {
             bool IsChanged = default;
-            var text = "";
+            var strErrMsg = "";
             checked
             {
-                int num2 = default;
+                int result = default;
                 try
                 {
-                    var num = spd1_Main.RowCount - 1;
+                    var lastRow = spd1_Main.RowCount - 1;
                     if (m_GamenKyoka.RowAdd)
                     {
-                        num -= m_SpdInfo.DanSuu;
+                        lastRow -= m_SpdInfo.DanSuu;
                     }
 
                     var danSuu = m_SpdInfo.DanSuu;
-                    for (var i = 0; i <= num - m_SpdInfo.DanSuu + 1; i += danSuu)
+                    for (var i = 0; i <= lastRow - m_SpdInfo.DanSuu + 1; i += danSuu)
                     {
-                        var sheetView = spd1_Main;
-                        var cellValue_Boolean = SpdComm.GetCellValue_Boolean(ref sheetView, i + m_SpdInfo.Fld[0].Dan, m_SpdInfo.Fld[0].Retu);
-                        spd1_Main = sheetView;
-                        sheetView = spd1_Main;
-                        var cellValue_ = SpdComm.GetCellValue_String(ref sheetView, i + m_SpdInfo.Fld[37].Dan, m_SpdInfo.Fld[37].Retu);
-                        spd1_Main = sheetView;
-                        sheetView = spd1_Main;
-                        var cellValue_Integer = SpdComm.GetCellValue_Integer(ref sheetView, i + m_SpdInfo.Fld[38].Dan, m_SpdInfo.Fld[38].Retu);
-                        spd1_Main = sheetView;
-                        if (cellValue_Integer != 101)
+                        var isDeleted = SpdComm.GetCellValue_Boolean(ref spd1_Main, i + m_SpdInfo.Fld[F_DEL].Dan, m_SpdInfo.Fld[F_DEL].Retu);
+                        var hinSyuBnr = SpdComm.GetCellValue_Integer(ref spd1_Main, i + m_SpdInfo.Fld[F_HINSYU_BNR].Dan, m_SpdInfo.Fld[F_HINSYU_BNR].Retu);
+                        if (hinSyuBnr != (int)FKDef.genmHinSyuBnr.Rent_Ikkatu)
                         {
                             continue;
                         }
 
-                        sheetView = spd1_Main;
-                        var row = i + m_SpdInfo.Fld[11].Dan;
-                        var retu = m_SpdInfo.Fld[11].Retu;
-                        var text2 = PI_EndYmd.Trim();
-                        SpdComm.SetCellValue_Date(ref sheetView, row, retu, text2, ref IsChanged);
-                        spd1_Main = sheetView;
+                        var row = i + m_SpdInfo.Fld[F_MEI_END].Dan;
+                        var retu = m_SpdInfo.Fld[F_MEI_END].Retu;
+                        var meiEndYmd = PI_EndYmd.Trim();
+                        SpdComm.SetCellValue_Date(ref spd1_Main, row, retu, meiEndYmd, ref IsChanged);
                         if (!IsChanged)
                         {
                             continue;
                         }
 
-                        if (!cellValue_Boolean)
+                        if (!isDeleted)
                         {
-                            num2++;
+                            result++;
                         }
 
                         SpdInput_On_MeiEndYmd(i);
@@ -403,18 +370,17 @@ namespace MiteRio
                 catch (Exception ex)
                 {
                     ProjectData.SetProjectError(ex);
-                    var ex2 = ex;
                     var frame = new StackTrace().GetFrame(0);
-                    text = ex2.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() + "\r\n" + frame.GetMethod().Name;
+                    strErrMsg = ex.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() + "\r\n" + frame.GetMethod().Name;
                     ProjectData.ClearProjectError();
                 }
 
-                if (Operators.CompareString(text, "", false) != 0)
+                if (Operators.CompareString(strErrMsg, "", false) != 0)
                 {
-                    MessageBox.Show(text, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+                    MessageBox.Show(strErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
                 }
 
-                return num2;
+                return result;
             }
         }
     }
