@@ -211,10 +211,9 @@ namespace MiteRio
             catch (Exception e)
             {
                     ProjectData.SetProjectError(e);
-                Exception ex = e;
                 var st = new StackTrace();
                 var sf = st.GetFrame(0);
-                PO_ErrMsg = ex.Message + "\r\n\r\n" + sf.GetMethod().ReflectedType.ToString() + "\r\n" + sf.GetMethod().Name;
+                PO_ErrMsg = e.Message + "\r\n\r\n" + sf.GetMethod().ReflectedType.ToString() + "\r\n" + sf.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
 
@@ -227,7 +226,6 @@ namespace MiteRio
                 catch (Exception e)
                 {
                     ProjectData.SetProjectError(e);
-                    Exception ex = e;
                     ProjectData.ClearProjectError();
                 }
             }
@@ -340,10 +338,9 @@ namespace MiteRio
             catch (Exception e)
             {
                     ProjectData.SetProjectError(e);
-                Exception ex = e;
                 var st = new StackTrace();
                 var sf = st.GetFrame(0);
-                PO_ErrMsg = ex.Message + "\r\n\r\n" + sf.GetMethod().ReflectedType.ToString() + "\r\n" + sf.GetMethod().Name;
+                PO_ErrMsg = e.Message + "\r\n\r\n" + sf.GetMethod().ReflectedType.ToString() + "\r\n" + sf.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
 
@@ -356,7 +353,6 @@ namespace MiteRio
                 catch (Exception e)
                 {
                     ProjectData.SetProjectError(e);
-                    Exception ex = e;
                     ProjectData.ClearProjectError();
                 }
             }
@@ -555,10 +551,9 @@ namespace MiteRio
             catch (Exception e)
             {
                     ProjectData.SetProjectError(e);
-                Exception ex = e;
                 var st = new StackTrace();
                 var sf = st.GetFrame(0);
-                PO_ErrMsg = ex.Message + "\r\n\r\n" + sf.GetMethod().ReflectedType.ToString() + "\r\n" + sf.GetMethod().Name;
+                PO_ErrMsg = e.Message + "\r\n\r\n" + sf.GetMethod().ReflectedType.ToString() + "\r\n" + sf.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
             finally
@@ -570,7 +565,6 @@ namespace MiteRio
                 catch (Exception e)
                 {
                     ProjectData.SetProjectError(e);
-                    Exception ex = e;
                     ProjectData.ClearProjectError();
                 }
             }
