@@ -563,7 +563,7 @@ namespace MiteRio
 				if (Read_D01_MIT_HD(m_nMDataNo, ref strMsg) < 0) return;
 				if (m_Rireki.Count == 0) { strMsg = "入力された見積Noは存在しません。"; return; }
 				// 現在の見積が最後の履歴と同じなら、現在の版は重ねて出さない
-				if (m_Rireki.Count > 1 && m_Rireki[m_Rireki.Count - 1].LOG_FL == 0 && CompareDataList(m_Rireki[m_Rireki.Count - 1], m_Rireki[m_Rireki.Count - 2]) == 0)
+				if (m_Rireki.Count > 1 && m_Rireki[m_Rireki.Count - 1].LOG_FL == FKDef.genmLogKbn.None && CompareDataList(m_Rireki[m_Rireki.Count - 1], m_Rireki[m_Rireki.Count - 2]) == 0)
 					m_Rireki.RemoveAt(m_Rireki.Count - 1);
 				m_nRirekiPos = m_Rireki.Count - 1;
 				lblRirekiCnt.Text = m_Rireki.Count.ToString();
