@@ -196,12 +196,9 @@ namespace MiteRio
                         k = FK07.FK07_GetDenkuIdx(ref m_Denku, m_NskNew.Bd[i].DENKU_CD);
 
                         ref var withBlock1 = ref m_SpdInfo.Fld[7];
-                        FarPoint.Win.Spread.SheetView t_Sheet = this.spd1_Main;
-                        // The sheet goes in by ref and is written back, because the helper may
-                        // replace the reference. t_UmuCol records whether the quantity cell (field
-                        // 7) can be edited; the sign and zero checks only apply when it can.
-                        t_UmuCol = SpdComm.GetCellState_Editable(ref t_Sheet, t_Row + withBlock1.Dan, withBlock1.Retu);
-                        this.spd1_Main = t_Sheet;
+                        // t_UmuCol records whether the quantity cell (FLD_SUR) can be edited; the
+                        // sign and zero checks only apply when it can.
+                        t_UmuCol = SpdComm.GetCellState_Editable(ref this.spd1_Main, t_Row + withBlock1.Dan, withBlock1.Retu);
 
                         // Trim with ?? "" keeps a null code from breaking the switch; a null or
                         // unlisted code simply skips these required-field checks.
@@ -262,12 +259,11 @@ namespace MiteRio
                                 if (!Strings.Trim(m_NyuSouko.SOUKO_CD).Equals("") | (this.cboSyoriKbn.SelectedIndex == 4 && m_NskNew.Bd[i].DENKU_CD == "711"))
                                 {
                                     // 現在庫数量チェック
-                                    CLS_D41_Nsk.gtypNskBd argBdCur = m_NskNew.Bd[i];
                                     // Calc type 0 is passed for the receiving side and 1 for the
                                     // issuing side. ZaikoCheck returns 0 at once for a warehouse
                                     // and product pair already checked in this run, so each pair
                                     // is warned about only once.
-                                    t_Ret = ZaikoCheck(m_NyuSouko.SOUKO_CD, m_NyuSouko.SOUKO_RM, argBdCur.HIN_CD, ref PO_ErrMsg, 0);
+                                    t_Ret = ZaikoCheck(m_NyuSouko.SOUKO_CD, m_NyuSouko.SOUKO_RM, m_NskNew.Bd[i].HIN_CD, ref PO_ErrMsg, 0);
                                     switch (t_Ret)
                                     {
                                         case 0:
@@ -342,8 +338,7 @@ namespace MiteRio
                                 if (!Strings.Trim(m_SyuSouko.SOUKO_CD).Equals("") | (this.cboSyoriKbn.SelectedIndex == 4 && m_NskNew.Bd[i].DENKU_CD == "712"))
                                 {
                                     // 現在庫数量チェック
-                                    CLS_D41_Nsk.gtypNskBd argBdCur1 = m_NskNew.Bd[i];
-                                    t_Ret = ZaikoCheck(m_SyuSouko.SOUKO_CD, m_SyuSouko.SOUKO_RM, argBdCur1.HIN_CD, ref PO_ErrMsg, 1);
+                                    t_Ret = ZaikoCheck(m_SyuSouko.SOUKO_CD, m_SyuSouko.SOUKO_RM, m_NskNew.Bd[i].HIN_CD, ref PO_ErrMsg, 1);
                                     switch (t_Ret)
                                     {
                                         case 0:
@@ -569,12 +564,11 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception exc = ex;
                 // エラー
                 var st = new StackTrace();
                 var sf = st.GetFrame(0);
                 // Frame 0 is this method, so the message names this class and method.
-                PO_ErrMsg = exc.Message + "\r\n\r\n" + sf.GetMethod().ReflectedType.ToString() + "\r\n" + sf.GetMethod().Name;
+                PO_ErrMsg = ex.Message + "\r\n\r\n" + sf.GetMethod().ReflectedType.ToString() + "\r\n" + sf.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
 
@@ -671,11 +665,10 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception exc = ex;
                 // エラー
                 var st = new StackTrace();
                 var sf = st.GetFrame(0);
-                PO_ErrMsg = exc.Message + "\r\n"
+                PO_ErrMsg = ex.Message + "\r\n"
 					+ "\r\n"
 					+ sf.GetMethod().ReflectedType.ToString() + "\r\n"
 					+ sf.GetMethod().Name;
@@ -740,11 +733,10 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception exc = ex;
                 // エラー
                 var st = new StackTrace();
                 var sf = st.GetFrame(0);
-                PO_ErrMsg = exc.Message + "\r\n" + "\r\n" + sf.GetMethod().ReflectedType.ToString() + "\r\n" + sf.GetMethod().Name;
+                PO_ErrMsg = ex.Message + "\r\n" + "\r\n" + sf.GetMethod().ReflectedType.ToString() + "\r\n" + sf.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
 
@@ -895,11 +887,10 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception exc = ex;
                 // エラー
                 var st = new StackTrace();
                 var sf = st.GetFrame(0);
-                t_ErrMsg = exc.Message + "\r\n" + "\r\n" + sf.GetMethod().ReflectedType.ToString() + "\r\n" + sf.GetMethod().Name;
+                t_ErrMsg = ex.Message + "\r\n" + "\r\n" + sf.GetMethod().ReflectedType.ToString() + "\r\n" + sf.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
             finally
