@@ -9,7 +9,7 @@ namespace MiteRio
     {
         private void ShowSetumei(string PI_CtrlName, int PI_Row = -1, int PI_Col = -1)
         {
-            int intFldIdx = 0, intSubIdx = 0;
+            int intFldIdx = 0, intTopRow = 0;
             lblSetumei.Text = "";
             switch (PI_CtrlName ?? "")
             {
@@ -302,7 +302,7 @@ namespace MiteRio
 
                 default:
                     {
-                        SpdComm2.GetSpdFldIdx(ref m_SpdInfo, PI_Row, PI_Col, ref intFldIdx, ref intSubIdx);
+                        SpdComm2.GetSpdFldIdx(ref m_SpdInfo, PI_Row, PI_Col, ref intFldIdx, ref intTopRow);
                         switch (intFldIdx)
                         {
                             case 0:
@@ -470,9 +470,8 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                var objErr = ex;
                 var stkTrace = new StackTrace().GetFrame(0);
-                strErrMsg = objErr.Message + "\r\n\r\n" + stkTrace.GetMethod().ReflectedType.ToString() + "\r\n" + stkTrace.GetMethod().Name;
+                strErrMsg = ex.Message + "\r\n\r\n" + stkTrace.GetMethod().ReflectedType.ToString() + "\r\n" + stkTrace.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
             finally
@@ -531,9 +530,8 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                var objErr = ex;
                 var stkTrace = new StackTrace().GetFrame(0);
-                strErrMsg = objErr.Message + "\r\n\r\n" + stkTrace.GetMethod().ReflectedType.ToString() + "\r\n" + stkTrace.GetMethod().Name;
+                strErrMsg = ex.Message + "\r\n\r\n" + stkTrace.GetMethod().ReflectedType.ToString() + "\r\n" + stkTrace.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
             finally
