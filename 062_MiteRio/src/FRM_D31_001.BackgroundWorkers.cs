@@ -19,7 +19,6 @@ public partial class FRM_D31_001 : FRM_COM01_001
 		int wrResult;
 		int lastIdx;
 		int i;
-		int lastIdx2;
 		switch (taskType)
 		{
 		case bgKousinType.DataInsert:
@@ -233,8 +232,8 @@ public partial class FRM_D31_001 : FRM_COM01_001
 			}
 			else if (chkDenchoUpload.Checked)
 			{
-				lastIdx2 = checked(m_SirNew.Bd.Count - 1);
-				for (int j = 0; j <= lastIdx2; j = checked(j + 1))
+				lastIdx = checked(m_SirNew.Bd.Count - 1);
+				for (int j = 0; j <= lastIdx; j = checked(j + 1))
 				{
 					if (m_SirNew.Bd[j].KousinSiji != CLS_D31_Sir.enmKouSiji.Del && !m_SirNew.Bd[j].DelChk)
 					{
@@ -278,7 +277,7 @@ public partial class FRM_D31_001 : FRM_COM01_001
 	private void FRM_D31_001_AfterBgwKousin(ref object sender)
 	{
 		string msgbuf = "";
-		bool flag = false;
+		bool bIsKick = false;
 		try
 		{
 			if (Operators.CompareString(m_BgKousin.SaiWrnMsg, "", TextCompare: false) != 0)
@@ -313,7 +312,7 @@ public partial class FRM_D31_001 : FRM_COM01_001
 			}
 			if (m_bLetSokudenNyu)
 			{
-				flag = Sokuden_Nyu(ref msgbuf);
+				bIsKick = Sokuden_Nyu(ref msgbuf);
 			}
 		}
 		catch (Exception ex)
@@ -337,7 +336,7 @@ public partial class FRM_D31_001 : FRM_COM01_001
 			}
 			// SubAfterKousinBtn is skipped only when Sokuden_Nyu started the bgwKick worker. In
 			// that case FRM_D31_001_AfterBgwKick calls it once the started program ends.
-			if (!flag)
+			if (!bIsKick)
 			{
 				SubAfterKousinBtn();
 			}
@@ -519,9 +518,9 @@ public partial class FRM_D31_001 : FRM_COM01_001
 					boxDse = null;
 				}
 			}
-			catch (Exception ex3)
+			catch (Exception ex)
 			{
-				ProjectData.SetProjectError(ex3);
+				ProjectData.SetProjectError(ex);
 				ProjectData.ClearProjectError();
 			}
 		}
@@ -566,8 +565,7 @@ public partial class FRM_D31_001 : FRM_COM01_001
 			}
 			case bgKickType.KickNyu:
 			{
-				string exeCmdLine = m_BgKick.ExeCmdLine;
-				Process process = Process.Start(m_BgKick.ExeFullPath, exeCmdLine);
+				Process process = Process.Start(m_BgKick.ExeFullPath, m_BgKick.ExeCmdLine);
 				m_BgKick.IsKickOk = true;
 				// Blocks the worker until the receipt slip program exits. IsKickOk is true only
 				// while that process is running.
@@ -606,15 +604,15 @@ public partial class FRM_D31_001 : FRM_COM01_001
 	{
 		if (m_BgKick.TaskType == bgKickType.KickYoteiLst)
 		{
-			string text = "";
+			string strErrMsg = "";
 			if (Conversions.ToInteger(e.Result) != 0)
 			{
-				text = ((Operators.CompareString(m_BgKick.ErrMsg, "", TextCompare: false) == 0) ? "バックグラウンド処理でエラーが発生しました。" : m_BgKick.ErrMsg);
+				strErrMsg = ((Operators.CompareString(m_BgKick.ErrMsg, "", TextCompare: false) == 0) ? "バックグラウンド処理でエラーが発生しました。" : m_BgKick.ErrMsg);
 			}
 			Enabled = true;
-			if (Operators.CompareString(text, "", TextCompare: false) != 0)
+			if (Operators.CompareString(strErrMsg, "", TextCompare: false) != 0)
 			{
-				MessageBox.Show(text, "仕入入力", MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+				MessageBox.Show(strErrMsg, "仕入入力", MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
 			}
 		}
 		else
@@ -626,7 +624,7 @@ public partial class FRM_D31_001 : FRM_COM01_001
 	private void FRM_D31_001_AfterBgwKick(ref object sender)
 	{
 		string msgbuf = "";
-		bool flag = false;
+		bool bIsKick = false;
 		try
 		{
 			// This branch runs only when the entry was made and DL31 never started: Process.Start
@@ -665,7 +663,7 @@ public partial class FRM_D31_001 : FRM_COM01_001
 				}
 				m_BgKick.ErrMsg += msgbuf;
 			}
-			if (!flag)
+			if (!bIsKick)
 			{
 				SubAfterKousinBtn();
 			}
