@@ -39,7 +39,7 @@ namespace MiteRio
 					string sQL = MakeSqlRead();
 					dataSet = new DataSet();
 					Com01Def.Com01Err com01Err = FK01.gcnnMain.ExecuteAdapter(sQL, ref dataSet);
-					if (com01Err != 0)
+					if (com01Err != Com01Def.Com01Err.Ok)
 					{
 						if (com01Err == Com01Def.Com01Err.Inv)
 						{
@@ -171,9 +171,9 @@ namespace MiteRio
 				stringBuilder.AppendLine(" R31.HIN_CD, ");
 				// Rows whose HIN_SYU_BNR is 101 are kept out of the book cumulative and summed
 				// separately as RUIKEI_SUR_Rent. The two sums never share a row.
-				stringBuilder.AppendLine("ISNULL(SUM(CASE M62.HIN_SYU_BNR WHEN " + Conversions.ToString(101) + " THEN 0 ELSE R31.SUR END ), 0) AS RUIKEI_SUR, ");
-				stringBuilder.AppendLine("ISNULL(SUM(CASE M62.HIN_SYU_BNR WHEN " + Conversions.ToString(101) + " THEN 0 ELSE R31.ZEIOFF END ), 0) AS RUIKEI_ZEIOFF, ");
-				stringBuilder.AppendLine("ISNULL(SUM(CASE M62.HIN_SYU_BNR WHEN " + Conversions.ToString(101) + " THEN R31.SUR ELSE 0 END ), 0) AS RUIKEI_SUR_Rent ");
+				stringBuilder.AppendLine("ISNULL(SUM(CASE M62.HIN_SYU_BNR WHEN " + Conversions.ToString((int)FKDef.genmHinSyuBnr.Rent_Ikkatu) + " THEN 0 ELSE R31.SUR END ), 0) AS RUIKEI_SUR, ");
+				stringBuilder.AppendLine("ISNULL(SUM(CASE M62.HIN_SYU_BNR WHEN " + Conversions.ToString((int)FKDef.genmHinSyuBnr.Rent_Ikkatu) + " THEN 0 ELSE R31.ZEIOFF END ), 0) AS RUIKEI_ZEIOFF, ");
+				stringBuilder.AppendLine("ISNULL(SUM(CASE M62.HIN_SYU_BNR WHEN " + Conversions.ToString((int)FKDef.genmHinSyuBnr.Rent_Ikkatu) + " THEN R31.SUR ELSE 0 END ), 0) AS RUIKEI_SUR_Rent ");
 				stringBuilder.AppendLine("FROM  ");
 				stringBuilder.AppendLine("R31_SOUKO_HIN AS R31 ");
 				stringBuilder.AppendLine(" LEFT JOIN M62_HIN_SYU AS M62 ON ");
@@ -205,8 +205,8 @@ namespace MiteRio
 				stringBuilder.AppendLine(") AS RUI ON ");
 				stringBuilder.AppendLine("RUI.HIN_CD = M52.HIN_CD ");
 				stringBuilder.AppendLine("WHERE  ");
-				stringBuilder.AppendLine(" M52.SIYO_KBN = " + Conversions.ToString(1) + " AND ");
-				stringBuilder.AppendLine(" M52.ZAIKO_YOUHI = " + Conversions.ToString(1) + " AND ");
+				stringBuilder.AppendLine(" M52.SIYO_KBN = " + Conversions.ToString((int)FKDef.genmSiyoKbn.SiyoOn) + " AND ");
+				stringBuilder.AppendLine(" M52.ZAIKO_YOUHI = " + Conversions.ToString((int)FKDef.genmZaikoYouhi.Need) + " AND ");
 				// Each optional filter ends with AND. The company condition always comes last, so
 				// no AND is ever left dangling.
 				if (Operators.CompareString(Strings.Trim(txtHinBnrCd.Text), "", TextCompare: false) != 0)
@@ -259,10 +259,10 @@ namespace MiteRio
 					// Purchases of the HIN_SYU_BNR values 101 and 51 are left out of the last
 					// price. Rows with no M62 match also drop out, because NOT IN on a null is not
 					// true.
-					sQL = sQL + " M62.HIN_SYU_BNR NOT IN (" + Conversions.ToString(101) + ", " + Conversions.ToString(51) + ") AND ";
+					sQL = sQL + " M62.HIN_SYU_BNR NOT IN (" + Conversions.ToString((int)FKDef.genmHinSyuBnr.Rent_Ikkatu) + ", " + Conversions.ToString((int)FKDef.genmHinSyuBnr.Messon) + ") AND ";
 					// Only voucher types whose TANKA_UPD_FL is nonzero count as price-setting
 					// purchases.
-					sQL = sQL + " DN.TANKA_UPD_FL <> " + Conversions.ToString(0) + " AND ";
+					sQL = sQL + " DN.TANKA_UPD_FL <> " + Conversions.ToString((int)FKDef.genmTankaUpdFl.Nasi) + " AND ";
 					// With a blank base date there is no upper date limit, so the latest purchase
 					// ever recorded is used.
 					if (Operators.CompareString(Strings.Trim(PI_GenkaKjnYmd), "", TextCompare: false) != 0)
@@ -276,7 +276,7 @@ namespace MiteRio
 					sQL += " SH.DEN_YMD DESC, SH.DATA_NO DESC, SB.LINE_NO DESC, SB.MEI_SEQ DESC ";
 					dataSet = new DataSet();
 					Com01Def.Com01Err com01Err = FK01.gcnnMain.ExecuteAdapter(sQL, ref dataSet);
-					if (com01Err != 0)
+					if (com01Err != Com01Def.Com01Err.Ok)
 					{
 						// Inv is treated as "no purchase found". It returns success with a price
 						// of 0 and an empty message, not an error.
