@@ -20,7 +20,7 @@ namespace MiteRio
 
         private int Read_DR32_SIR_BD_LOG(ref typHd P_OneHd, ref string PO_ErrMsg)
         {
-            int bolRtn = -255;
+            int iRet = -255;
             Com01Def.Com01Err Com01Err;
             StringBuilder strSql = new StringBuilder();
             DataSet dstRead = null;
@@ -96,7 +96,7 @@ namespace MiteRio
                     {
                         case Com01Def.Com01Err.Inv:
                             {
-                                bolRtn = 15;
+                                iRet = 15;
                                 break;
                             }
                         default:
@@ -106,7 +106,7 @@ namespace MiteRio
                             }
                     }
 
-                    return bolRtn;
+                    return iRet;
                 }
 
                 //　伝票番号が９９９９９９９９９の場合は手入力
@@ -204,8 +204,8 @@ namespace MiteRio
                     }
                 }
 
-                bolRtn = 0;
-                return bolRtn;
+                iRet = 0;
+                return iRet;
             }
 
             catch (Exception e)
@@ -230,12 +230,12 @@ namespace MiteRio
                 }
             }
 
-            return bolRtn;
+            return iRet;
         }
 
         private int Read_D31_SIR_HD(int PI_DataNo, ref string PO_ErrMsg)
         {
-            int bolRtn = -255;
+            int iRet = -255;
             Com01Def.Com01Err Com01Err;
             StringBuilder strSql = new StringBuilder();
             DataSet dstRead = null;
@@ -305,7 +305,7 @@ namespace MiteRio
                     {
                         case Com01Def.Com01Err.Inv:
                             {
-                                bolRtn = 15;
+                                iRet = 15;
                                 break;
                             }
                         default:
@@ -315,7 +315,7 @@ namespace MiteRio
                             }
                     }
 
-                    return bolRtn;
+                    return iRet;
                 }
 
                 //構造体に格納
@@ -325,14 +325,14 @@ namespace MiteRio
                 //ボディの読み込み
                 if (Read_D32_SIR_BD(ref OneHd, ref PO_ErrMsg) < 0)
                 {
-                    return bolRtn;
+                    return iRet;
                 }
 
                 //ヘッダの格納
                 m_Rireki.Add(OneHd);
 
-                bolRtn = 0;
-                return bolRtn;
+                iRet = 0;
+                return iRet;
             }
 
             catch (Exception e)
@@ -357,12 +357,12 @@ namespace MiteRio
                 }
             }
 
-            return bolRtn;
+            return iRet;
         }
 
         private int Read_D32_SIR_BD(ref typHd P_OneHd, ref string PO_ErrMsg)
         {
-            int bolRtn = -255;
+            int iRet = -255;
             Com01Def.Com01Err Com01Err;
             StringBuilder strSql = new StringBuilder();
             DataSet dstRead = null;
@@ -436,7 +436,7 @@ namespace MiteRio
                     {
                         case Com01Def.Com01Err.Inv:
                             {
-                                bolRtn = 15;
+                                iRet = 15;
                                 break;
                             }
                         default:
@@ -446,7 +446,7 @@ namespace MiteRio
                             }
                     }
 
-                    return bolRtn;
+                    return iRet;
                 }
 
                 //　伝票番号が９９９９９９９９９の場合は手入力
@@ -544,8 +544,8 @@ namespace MiteRio
                     }
                 }
 
-                bolRtn = 0;
-                return bolRtn;
+                iRet = 0;
+                return iRet;
             }
 
             catch (Exception e)
@@ -568,7 +568,7 @@ namespace MiteRio
                     ProjectData.ClearProjectError();
                 }
             }
-            return bolRtn;
+            return iRet;
         }
 
         // ---- the screen for the readers above (fields, start, keys, the header log reader, display) ----
