@@ -195,7 +195,7 @@ namespace MiteRio
                         // runs only when k >= 0.
                         k = FK07.FK07_GetDenkuIdx(ref m_Denku, m_NskNew.Bd[i].DENKU_CD);
 
-                        ref var withBlock1 = ref m_SpdInfo.Fld[7];
+                        ref var withBlock1 = ref m_SpdInfo.Fld[FLD_SUR];
                         // t_UmuCol records whether the quantity cell (FLD_SUR) can be edited; the
                         // sign and zero checks only apply when it can.
                         t_UmuCol = SpdComm.GetCellState_Editable(ref this.spd1_Main, t_Row + withBlock1.Dan, withBlock1.Retu);
@@ -212,7 +212,7 @@ namespace MiteRio
                                     // 商品コードは必須入力
                                     if (Strings.Trim(m_NskNew.Bd[i].HIN_CD).Equals(""))
                                     {
-                                        ref var withBlock2 = ref m_SpdInfo.Fld[2];
+                                        ref var withBlock2 = ref m_SpdInfo.Fld[FLD_HIN];
                                         PO_ErrRow = t_Row + withBlock2.Dan;
                                         PO_ErrCol = withBlock2.Retu;
                                         PO_ErrMsg = "商品コードを入力して下さい。";
@@ -225,7 +225,7 @@ namespace MiteRio
                                         // 出倉は必須入力
                                         if (Strings.Trim(m_NskNew.Bd[i].SOUKO_CD).Equals(""))
                                         {
-                                            ref var withBlock3 = ref m_SpdInfo.Fld[5];
+                                            ref var withBlock3 = ref m_SpdInfo.Fld[FLD_SOUKO];
                                             PO_ErrRow = t_Row + withBlock3.Dan;
                                             PO_ErrCol = withBlock3.Retu;
                                             PO_ErrMsg = "倉庫コードを入力して下さい。";
@@ -246,7 +246,7 @@ namespace MiteRio
                             // 在庫管理必要か？
                             if (m_NskNew.Bd[i].Hin_ZAIKO_YOUHI != FKDef.genmZaikoYouhi.Need)
                             {
-                                ref var withBlock4 = ref m_SpdInfo.Fld[2];
+                                ref var withBlock4 = ref m_SpdInfo.Fld[FLD_HIN];
                                 PO_ErrRow = t_Row + withBlock4.Dan;
                                 PO_ErrCol = withBlock4.Retu;
                                 PO_ErrMsg = "この商品は在庫管理不要の商品です。";
@@ -280,7 +280,7 @@ namespace MiteRio
                                                 // 警告かエラーか、導入環境依存
                                                 if (FK01.gunyCHECK_ZAIKO == FKDef.genmCheck3Type.Warning)
                                                 {
-                                                    ref var withBlock5 = ref m_SpdInfo.Fld[2];
+                                                    ref var withBlock5 = ref m_SpdInfo.Fld[FLD_HIN];
                                                     PO_ErrRow = t_Row + withBlock5.Dan;
                                                     PO_ErrCol = withBlock5.Retu;
                                                     // フォームをロック解除（エラーセル表示に必要)
@@ -311,7 +311,7 @@ namespace MiteRio
                                                 else
                                                 {
                                                     // エラー
-                                                    ref var withBlock6 = ref m_SpdInfo.Fld[2];
+                                                    ref var withBlock6 = ref m_SpdInfo.Fld[FLD_HIN];
                                                     PO_ErrRow = t_Row + withBlock6.Dan;
                                                     PO_ErrCol = withBlock6.Retu;
                                                     goto LABEL_ERR_CHECK_2;
@@ -326,7 +326,7 @@ namespace MiteRio
                                         default:
                                             {
                                                 // エラー
-                                                ref var withBlock7 = ref m_SpdInfo.Fld[2];
+                                                ref var withBlock7 = ref m_SpdInfo.Fld[FLD_HIN];
                                                 PO_ErrRow = t_Row + withBlock7.Dan;
                                                 PO_ErrCol = withBlock7.Retu;
                                                 goto LABEL_ERR_CHECK_2;
@@ -352,7 +352,7 @@ namespace MiteRio
                                                 // 警告かエラーか、導入環境依存
                                                 if (FK01.gunyCHECK_ZAIKO == FKDef.genmCheck3Type.Warning)
                                                 {
-                                                    ref var withBlock8 = ref m_SpdInfo.Fld[2];
+                                                    ref var withBlock8 = ref m_SpdInfo.Fld[FLD_HIN];
                                                     PO_ErrRow = t_Row + withBlock8.Dan;
                                                     PO_ErrCol = withBlock8.Retu;
                                                     // フォームをロック解除（エラーセル表示に必要)
@@ -377,7 +377,7 @@ namespace MiteRio
                                                 else
                                                 {
                                                     // エラー
-                                                    ref var withBlock9 = ref m_SpdInfo.Fld[2];
+                                                    ref var withBlock9 = ref m_SpdInfo.Fld[FLD_HIN];
                                                     PO_ErrRow = t_Row + withBlock9.Dan;
                                                     PO_ErrCol = withBlock9.Retu;
                                                     goto LABEL_ERR_CHECK_2;
@@ -389,7 +389,7 @@ namespace MiteRio
                                         default:
                                             {
                                                 // エラー
-                                                ref var withBlock10 = ref m_SpdInfo.Fld[2];
+                                                ref var withBlock10 = ref m_SpdInfo.Fld[FLD_HIN];
                                                 PO_ErrRow = t_Row + withBlock10.Dan;
                                                 PO_ErrCol = withBlock10.Retu;
                                                 goto LABEL_ERR_CHECK_2;
@@ -450,7 +450,7 @@ namespace MiteRio
                             // comes from the dialog above and not from an earlier call.
                             if (t_DispMsg)
                             {
-                                ref var withBlock11 = ref m_SpdInfo.Fld[1];
+                                ref var withBlock11 = ref m_SpdInfo.Fld[FLD_DENKU];
                                 PO_ErrRow = t_Row + withBlock11.Dan;
                                 PO_ErrCol = withBlock11.Retu;
 
@@ -500,7 +500,7 @@ namespace MiteRio
                             {
                                 if (m_NskNew.Bd[i].SUR == 0)
                                 {
-                                    ref var withBlock12 = ref m_SpdInfo.Fld[7];
+                                    ref var withBlock12 = ref m_SpdInfo.Fld[FLD_SUR];
                                     PO_ErrRow = t_Row + withBlock12.Dan;
                                     PO_ErrCol = withBlock12.Retu;
                                 }
@@ -537,7 +537,7 @@ namespace MiteRio
                 // ④ 明細最後まで（明細が0件の場合）
                 if (m_BdTotal.LineCnt == 0)
                 {
-                    ref var withBlock13 = ref m_SpdInfo.Fld[2];
+                    ref var withBlock13 = ref m_SpdInfo.Fld[FLD_HIN];
                     PO_ErrRow = 0 + withBlock13.Dan;
                     PO_ErrCol = withBlock13.Retu;
                     PO_ErrMsg = "明細を1行以上入力して下さい。";
@@ -551,7 +551,7 @@ namespace MiteRio
                 // 明細行数チェック
                 if (m_BdTotal.LineCnt > 255 && this.cboSyoriKbn.SelectedIndex != 5)
                 {
-                    ref var withBlock14 = ref m_SpdInfo.Fld[1];
+                    ref var withBlock14 = ref m_SpdInfo.Fld[FLD_DENKU];
                     PO_ErrRow = (m_NskNew.Bd.Count - 1) * m_SpdInfo.DanSuu + withBlock14.Dan;
                     PO_ErrCol = withBlock14.Retu;
                     PO_ErrMsg = "明細が" + Conversions.ToString(255) + "行を超えています。";

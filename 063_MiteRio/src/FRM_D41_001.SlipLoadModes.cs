@@ -163,14 +163,14 @@ namespace MiteRio
                 // 倉庫区分の列は処理区分により表示を切り替える
                 if (cboSyoriKbn.SelectedIndex == 4)
                 {
-                    spd1_Main.Columns[m_SpdInfo.Fld[5].Retu].Visible = true;
+                    spd1_Main.Columns[m_SpdInfo.Fld[FLD_SOUKO].Retu].Visible = true;
                 }
                 else
                 {
-                    spd1_Main.Columns[m_SpdInfo.Fld[5].Retu].Visible = false;
+                    spd1_Main.Columns[m_SpdInfo.Fld[FLD_SOUKO].Retu].Visible = false;
                 }
                 // ***** 画面表示：明細項目 *****
-                SpdComm2.gtypSpdFldInfo WW_Fld = m_SpdInfo.Fld[7];
+                SpdComm2.gtypSpdFldInfo WW_Fld = m_SpdInfo.Fld[FLD_SUR];
                 // Only the header text of the quantity column changes with processing type; the
                 // cell values loaded below are the same.
                 switch (cboSyoriKbn.SelectedIndex)
@@ -400,7 +400,7 @@ namespace MiteRio
                 }
 
                 // ***** 画面表示：明細項目 *****
-                SpdComm2.gtypSpdFldInfo WW_Fld = m_SpdInfo.Fld[7];
+                SpdComm2.gtypSpdFldInfo WW_Fld = m_SpdInfo.Fld[FLD_SUR];
                 switch (cboSyoriKbn.SelectedIndex)
                 {
                     case 3:
@@ -603,7 +603,7 @@ namespace MiteRio
                     m_nInitDenkuIdx = FK07.FK07_GetDenkuIdx(ref m_Denku, Conversions.ToString(this.cboSyoriKbn.SelectedItem.Tag));
                 }
                 // ***** 画面表示：明細項目 *****
-                SpdComm2.gtypSpdFldInfo WW_Fld = m_SpdInfo.Fld[7];
+                SpdComm2.gtypSpdFldInfo WW_Fld = m_SpdInfo.Fld[FLD_SUR];
                 switch (cboSyoriKbn.SelectedIndex)
                 {
                     case 3:

@@ -331,34 +331,34 @@ namespace MiteRio
                         SpdComm2.GetSpdFldIdx(ref m_SpdInfo, PI_Row, PI_Col, ref iFld, ref iVal);
                         switch (iFld)
                         {
-                            case 0:
+                            case FLD_DEL:
                                 lblSetumei.Text = "【行削除】この行を削除する場合はチェックをつけて下さい";
                                 break;
-                            case 1:
+                            case FLD_DENKU:
                                 lblSetumei.Text = "【伝区】リストから選択して下さい";
                                 break;
-                            case 2:
+                            case FLD_HIN:
                                 lblSetumei.Text = "【商品コード】摘要以外の伝区で必須入力です。入力することで他の項目を入力できるようになります";
                                 break;
-                            case 3:
+                            case FLD_HINNM:
                                 lblSetumei.Text = "【品名】商品コード入力時にマスタの品名１が自動設定されます";
                                 break;
-                            case 4:
+                            case FLD_KIKAKU:
                                 lblSetumei.Text = "【型番・規格】商品コード入力時にマスタの品名２が自動設定されます";
                                 break;
-                            case 5:
+                            case FLD_SOUKO:
                                 lblSetumei.Text = "【倉庫】在庫を増減する倉庫を指定します。F4、Space=倉庫参照";
                                 break;
-                            case 7:
+                            case FLD_SUR:
                                 lblSetumei.Text = "【数量】入力すると金額が自動的に再計算されます";
                                 break;
-                            case 8:
+                            case FLD_TANI:
                                 lblSetumei.Text = "【単位】商品コード入力時にマスタの単位が自動設定されます";
                                 break;
-                            case 9:
+                            case FLD_BIKOU:
                                 lblSetumei.Text = "【備考】この明細に関するコメント等を入力します";
                                 break;
-                            case 10:
+                            case FLD_CHECK:
                                 lblSetumei.Text = "【チェックマーク】付箋代わりとして利用します";
                                 break;
                         }
@@ -647,10 +647,10 @@ namespace MiteRio
                 }
                 // The warehouse column is shown only for processing index 4.
                 if (this.cboSyoriKbn.SelectedIndex == 4)
-                    spd1_Main.Columns[m_SpdInfo.Fld[5].Retu].Visible = true;
+                    spd1_Main.Columns[m_SpdInfo.Fld[FLD_SOUKO].Retu].Visible = true;
                 else
-                    spd1_Main.Columns[m_SpdInfo.Fld[5].Retu].Visible = false;
-                var _with13 = m_SpdInfo.Fld[7];
+                    spd1_Main.Columns[m_SpdInfo.Fld[FLD_SOUKO].Retu].Visible = false;
+                var _with13 = m_SpdInfo.Fld[FLD_SUR];
                 // The quantity header wording follows the processing index. Unlisted indexes show
                 // the plain wording.
                 switch (this.cboSyoriKbn.SelectedIndex)
