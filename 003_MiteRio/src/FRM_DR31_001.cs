@@ -1066,8 +1066,7 @@ namespace MiteRio
                 for (int i = 0; i < PI_Bd.Count; i++) {
                     typBd b = PI_Bd[i];
                     int row = i * m_SpdInfo.DanSuu;
-                    var sheet = spd1_Main;
-                    SpdComm2.AddNewRow(ref m_SpdInfo, ref sheet, row, SpdComm2.cellBorderType.Meisai_Top, "*");
+                    SpdComm2.AddNewRow(ref m_SpdInfo, ref spd1_Main, row, SpdComm2.cellBorderType.Meisai_Top, "*");
                     spd1_Main.Cells[row, 0, row, m_SpdInfo.ColCnt_Dsp - 1].BackColor = FK01.gcolorLightBlue;
                     spd1_Main.RowHeader.Cells[row, 0].Value = b.LINE_NO;
                     object[] v = { b.HTU_NO, b.HDATA_NO == 0 ? "" : b.HLINE_NO.ToString(), b.DENKU_RM, b.HIN_CD, b.HIN_NM1, b.KIKAKU,
