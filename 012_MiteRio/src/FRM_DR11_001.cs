@@ -196,10 +196,9 @@ namespace MiteRio
 					return functionReturnValue;
 				}
 			} catch (Exception ex) {
-				System.Exception excep = ex;
 				StackFrame sf = new StackTrace().GetFrame(0);
 				// The error text names this method's type and name from the current stack frame.
-				PO_ErrMsg = excep.Message + "\r\n\r\n" + sf.GetMethod().ReflectedType.ToString() + "\r\n" + sf.GetMethod().Name;
+				PO_ErrMsg = ex.Message + "\r\n\r\n" + sf.GetMethod().ReflectedType.ToString() + "\r\n" + sf.GetMethod().Name;
 			} finally {
 				if (ds != null) ds.Dispose();
 			}
@@ -300,9 +299,8 @@ namespace MiteRio
 					return functionReturnValue;
 				}
 			} catch (Exception ex) {
-				System.Exception excep = ex;
 				StackFrame sf = new StackTrace().GetFrame(0);
-				PO_ErrMsg = excep.Message + "\r\n\r\n" + sf.GetMethod().ReflectedType.ToString() + "\r\n" + sf.GetMethod().Name;
+				PO_ErrMsg = ex.Message + "\r\n\r\n" + sf.GetMethod().ReflectedType.ToString() + "\r\n" + sf.GetMethod().Name;
 			} finally {
 				if (ds != null)
 					ds.Dispose();
@@ -471,9 +469,8 @@ namespace MiteRio
 					return functionReturnValue;
 				}
 			} catch (Exception ex) {
-				System.Exception excep = ex;
 				StackFrame sf = new StackTrace().GetFrame(0);
-				PO_ErrMsg = excep.Message + "\r\n\r\n" + sf.GetMethod().ReflectedType.ToString() + "\r\n" + sf.GetMethod().Name;
+				PO_ErrMsg = ex.Message + "\r\n\r\n" + sf.GetMethod().ReflectedType.ToString() + "\r\n" + sf.GetMethod().Name;
 			} finally {
 				if (ds != null) ds.Dispose();
 
