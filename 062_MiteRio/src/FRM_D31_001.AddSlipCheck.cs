@@ -22,7 +22,7 @@ namespace MiteRio
         {
             // Starts as the failure code. It becomes 0 only after every branch has passed, so any
             // early return or caught exception reports failure.
-            int num = -255;
+            int result = -255;
             try
             {
                 int ret;
@@ -40,7 +40,7 @@ namespace MiteRio
                     {
                         PO_FocusCtl = txtDenNo;
                         PO_ErrMsg = "伝票Noを入力して下さい。";
-                        return num;
+                        return result;
                     }
                     // Conversions.ToInteger throws on text that is not numeric. The catch below
                     // then turns that into a failure return with the exception message.
@@ -48,7 +48,7 @@ namespace MiteRio
                     {
                         PO_FocusCtl = txtDenNo;
                         PO_ErrMsg = "入力された伝票Noは、消費税伝票の伝票Noとしてシステムで使用されています。\r\n他の番号を入力して下さい。";
-                        return num;
+                        return result;
                     }
                     m_clsSir.m_Joken.Initialize();
                     m_clsSir.m_Joken.DenNo_Fr = txtDenNo.Text;
@@ -61,14 +61,14 @@ namespace MiteRio
                     {
                         if (ret != 0)
                         {
-                            return num;
+                            return result;
                         }
                         // The default button is No, so pressing Enter keeps the duplicate number
                         // from being accepted by accident.
                         if (MessageBox.Show("入力された伝票Noは既に存在していますが、\r\nこの伝票Noで新規伝票の作成を続行しますか？", "仕入入力", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) != DialogResult.Yes)
                         {
                             PO_FocusCtl = txtDenNo;
-                            return num;
+                            return result;
                         }
                     }
                 }
@@ -82,13 +82,13 @@ namespace MiteRio
                     {
                         PO_FocusCtl = txtHtuNo;
                         PO_ErrMsg = "発注Noを入力して下さい。";
-                        return num;
+                        return result;
                     }
                     if (Operators.CompareString(txtSirskCd.Text, "", false) == 0)
                     {
                         PO_FocusCtl = txtSirskCd;
                         PO_ErrMsg = "仕入先コードを入力して下さい。";
-                        return num;
+                        return result;
                     }
                     ret = GetSirskStruct(txtSirskCd.Text, "", MstDef.defFindSiyoKbn.All);
                     if (ret != 0)
@@ -98,30 +98,30 @@ namespace MiteRio
                         {
                             PO_ErrMsg = "入力された仕入先コードは存在しません。";
                         }
-                        return num;
+                        return result;
                     }
                     if (m_Sirsk.SIYO_KBN != FKDef.genmSiyoKbn.SiyoOn)
                     {
                         PO_ErrMsg = "指定されたデータは、仕入先の使用区分が「使用する」に設定されていないため、新規伝票を作成できません。\r\n仕入先登録で使用区分の設定を変更して下さい。";
                         PO_FocusCtl = txtSirskCd;
-                        return num;
+                        return result;
                     }
                     // The stored code replaces the typed text. Clearing Modified keeps the field
                     // from being treated as a fresh user edit.
                     txtSirskCd.Text = Strings.Trim(m_Sirsk.CD);
-                    ((EditBase)txtSirskCd).Modified = false;
+                    txtSirskCd.Modified = false;
                     lblSirskNm.Text = Strings.Trim(m_Sirsk.NM1) + " " + Strings.Trim(m_Sirsk.NM2);
                     // A supplier on per-transaction settlement cannot use the tax mode where
-                    // TAX_PROC_FL is 0, the mode this message calls tax-exclusive at payment.
-                    if (m_Sirsk.SIME_TYPE == FKDef.genmSimeType.Tudo && m_Target.TAX_PROC_FL == 0)
+                    // TAX_PROC_FL is SeiqSoto, the mode this message calls tax-exclusive at payment.
+                    if (m_Sirsk.SIME_TYPE == FKDef.genmSimeType.Tudo && m_Target.TAX_PROC_FL == FKDef.genmTaxProcFl.SeiqSoto)
                     {
                         PO_FocusCtl = cboTaxProcFl;
                         PO_ErrMsg = "指定された仕入先は締切形式が都度支払のため、税処理区分を支払時外税にすることはできません。";
-                        return num;
+                        return result;
                     }
                     // In that same tax mode a cash setting is turned into credit, and any other
                     // value is copied as it is. The other tax modes copy the setting unchanged.
-                    if (m_Target.TAX_PROC_FL == 0)
+                    if (m_Target.TAX_PROC_FL == FKDef.genmTaxProcFl.SeiqSoto)
                     {
                         if (m_Sirsk.GENKAKE_FL == FKDef.genmGenKakeFl.Cash)
                         {
@@ -152,8 +152,8 @@ namespace MiteRio
                     // purchase.
                     if (m_Target.JDATA_NO != 0)
                     {
-                        CLS_D06_Jyu.gtypJyuHd poTyp = default(CLS_D06_Jyu.gtypJyuHd);
-                        ret = m_clsJyu.GetOneDenpyo(m_Target.JDATA_NO, ref poTyp, ref PO_ErrMsg, false);
+                        CLS_D06_Jyu.gtypJyuHd jyuHd = default(CLS_D06_Jyu.gtypJyuHd);
+                        ret = m_clsJyu.GetOneDenpyo(m_Target.JDATA_NO, ref jyuHd, ref PO_ErrMsg, false);
                         if (ret != 0)
                         {
                             PO_FocusCtl = txtJyuNo;
@@ -161,7 +161,7 @@ namespace MiteRio
                             {
                                 PO_ErrMsg = "入力された受注Noは存在しません。";
                             }
-                            return num;
+                            return result;
                         }
                         ret = Seek_D21_HTU_HD_JDataNo(m_Target.JDATA_NO, ref PO_ErrMsg);
                         // For these seeks, 15 means no record was found, which is the passing
@@ -174,7 +174,7 @@ namespace MiteRio
                             {
                                 PO_ErrMsg = "指定された受注Noは既に発注入力されています。";
                             }
-                            return num;
+                            return result;
                         }
                         ret = Seek_D12_URI_BD_JDataNo(m_Target.JDATA_NO, ref PO_ErrMsg);
                         if (ret != 15)
@@ -184,12 +184,12 @@ namespace MiteRio
                             {
                                 PO_ErrMsg = "指定された受注Noは既に売上同時仕入されています。";
                             }
-                            return num;
+                            return result;
                         }
                         // Reference dates are set from the order before the lines are built,
                         // because the line build may depend on them.
-                        ResetKjnDate(m_KjnDate.DefaultDenYmd, poTyp.START_YMD, poTyp.HAIT_YMD, false);
-                        ret = MakeSirData_From_JyuData(ref poTyp, ref m_SirNew, ref PO_ErrMsg);
+                        ResetKjnDate(m_KjnDate.DefaultDenYmd, jyuHd.START_YMD, jyuHd.HAIT_YMD, false);
+                        ret = MakeSirData_From_JyuData(ref jyuHd, ref m_SirNew, ref PO_ErrMsg);
                         if (ret != 0)
                         {
                             PO_FocusCtl = txtJyuNo;
@@ -197,7 +197,7 @@ namespace MiteRio
                             {
                                 PO_ErrMsg = "指定された受注伝票には、仕入対象となる明細がありません。";
                             }
-                            return num;
+                            return result;
                         }
                     }
                     else
@@ -209,8 +209,8 @@ namespace MiteRio
                 }
                 else
                 {
-                    CLS_D21_Htu.gtypHtuHd poTyp2 = default(CLS_D21_Htu.gtypHtuHd);
-                    ret = m_clsHtu.GetOneDenpyo(m_Target.HDATA_NO, ref poTyp2, ref PO_ErrMsg, false);
+                    CLS_D21_Htu.gtypHtuHd htuHd = default(CLS_D21_Htu.gtypHtuHd);
+                    ret = m_clsHtu.GetOneDenpyo(m_Target.HDATA_NO, ref htuHd, ref PO_ErrMsg, false);
                     if (ret != 0)
                     {
                         PO_FocusCtl = txtHtuNo;
@@ -218,21 +218,21 @@ namespace MiteRio
                         {
                             PO_ErrMsg = "入力された発注Noは存在しません。";
                         }
-                        return num;
+                        return result;
                     }
-                    // A nonzero HTU_STATE means the order is still only a reservation, so it
+                    // An HTU_STATE other than Hatyu means the order is still only a reservation, so it
                     // cannot be booked as a purchase yet.
-                    if (poTyp2.HTU_STATE != 0)
+                    if (htuHd.HTU_STATE != FKDef.genmHtuState.Hatyu)
                     {
                         PO_FocusCtl = txtHtuNo;
                         PO_ErrMsg = "指定された発注伝票は予約の段階です。";
                         PO_ErrMsg = PO_ErrMsg + "\r\n仕入計上する場合は、発注入力で[状況]を発注に変更して下さい。";
-                        return num;
+                        return result;
                     }
-                    ResetKjnDate(m_KjnDate.DefaultDenYmd, poTyp2.START_YMD, poTyp2.HAIT_YMD, false);
+                    ResetKjnDate(m_KjnDate.DefaultDenYmd, htuHd.START_YMD, htuHd.HAIT_YMD, false);
                     // The supplier is looked up with both the supplier code and the payee code
                     // stored on the purchase order.
-                    ret = GetSirskStruct(poTyp2.SIRSK_CD, poTyp2.SIHSK_CD, MstDef.defFindSiyoKbn.All);
+                    ret = GetSirskStruct(htuHd.SIRSK_CD, htuHd.SIHSK_CD, MstDef.defFindSiyoKbn.All);
                     if (ret != 0)
                     {
                         PO_FocusCtl = txtHtuNo;
@@ -240,39 +240,39 @@ namespace MiteRio
                         {
                             PO_ErrMsg = "システムエラーです。\r\n\r\n指定発注伝票の仕入先コード（" + m_SirNew.SIRSK_CD + "）が仕入先マスタから削除されているため、\r\n処理を続行できません";
                         }
-                        return num;
+                        return result;
                     }
                     if (m_Sirsk.SIYO_KBN != FKDef.genmSiyoKbn.SiyoOn)
                     {
                         PO_ErrMsg = "指定されたデータは、仕入先の使用区分が「使用する」に設定されていないため、新規伝票を作成できません。\r\n仕入先登録で使用区分の設定を変更して下さい。";
                         PO_FocusCtl = txtHtuNo;
-                        return num;
+                        return result;
                     }
                     txtSirskCd.Text = Strings.Trim(m_Sirsk.CD);
-                    ((EditBase)txtSirskCd).Modified = false;
+                    txtSirskCd.Modified = false;
                     lblSirskNm.Text = Strings.Trim(m_Sirsk.NM1) + " " + Strings.Trim(m_Sirsk.NM2);
-                    if (m_Sirsk.SIME_TYPE == FKDef.genmSimeType.Tudo && m_Target.TAX_PROC_FL == 0)
+                    if (m_Sirsk.SIME_TYPE == FKDef.genmSimeType.Tudo && m_Target.TAX_PROC_FL == FKDef.genmTaxProcFl.SeiqSoto)
                     {
                         PO_FocusCtl = cboTaxProcFl;
                         PO_ErrMsg = "指定された仕入先は締切形式が都度支払のため、税処理区分を支払時外税にすることはできません。";
-                        return num;
+                        return result;
                     }
                     // Same rule as the manual path, except that the cash or credit setting is
                     // taken from the purchase order instead of the supplier master.
-                    if (m_Target.TAX_PROC_FL == 0)
+                    if (m_Target.TAX_PROC_FL == FKDef.genmTaxProcFl.SeiqSoto)
                     {
-                        if (poTyp2.GENKAKE_FL == FKDef.genmGenKakeFl.Cash)
+                        if (htuHd.GENKAKE_FL == FKDef.genmGenKakeFl.Cash)
                         {
                             m_Target.GENKAKE_FL = FKDef.genmGenKakeFl.Kake;
                         }
                         else
                         {
-                            m_Target.GENKAKE_FL = poTyp2.GENKAKE_FL;
+                            m_Target.GENKAKE_FL = htuHd.GENKAKE_FL;
                         }
                     }
                     else
                     {
-                        m_Target.GENKAKE_FL = poTyp2.GENKAKE_FL;
+                        m_Target.GENKAKE_FL = htuHd.GENKAKE_FL;
                     }
                     m_FK08SirTnkArg.SIRSK_CD = m_Sirsk.CD;
                     m_FK08SirTnkArg.TKA_SYURUI = m_Sirsk.TKA_SYURUI;
@@ -285,7 +285,7 @@ namespace MiteRio
                     m_FK08SirTnkArg.SIRHIN_TANKA_KBN = FK01.gunySIRHIN_TANKA_KBN;
                     // A result of 15 means every line on the order has already been received, so
                     // nothing is left to purchase.
-                    ret = MakeSirData_From_HtuData(ref poTyp2, ref m_SirNew, ref PO_ErrMsg);
+                    ret = MakeSirData_From_HtuData(ref htuHd, ref m_SirNew, ref PO_ErrMsg);
                     if (ret != 0)
                     {
                         PO_FocusCtl = txtHtuNo;
@@ -293,21 +293,21 @@ namespace MiteRio
                         {
                             PO_ErrMsg = "指定された発注伝票は全行入荷済みです。";
                         }
-                        return num;
+                        return result;
                     }
                 }
-                num = 0;
+                result = 0;
             }
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
                 StackFrame frame = new StackTrace().GetFrame(0);
                 // The message gets the exception text plus the type and method name taken from the
-                // current stack frame, to show where the failure happened. num is still -255 here.
+                // current stack frame, to show where the failure happened. result is still -255 here.
                 PO_ErrMsg = ex.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() + "\r\n" + frame.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
-            return num;
+            return result;
         }
     }
 }
