@@ -1,6 +1,3 @@
-// The designer piece reads the layout constants (C_SPD_COLHD_HEIGHT) unqualified.
-global using static MiteRio.FkHBMnD01;
-
 namespace MiteRio
 {
     /// <summary>

@@ -288,7 +288,7 @@ namespace MiteRio
             // Label10
             // 
             this.Label10.BackColor = System.Drawing.Color.FromArgb(153, 221, 187);
-            this.Label10.Location = new System.Drawing.Point(399, C_SPD_COLHD_HEIGHT);
+            this.Label10.Location = new System.Drawing.Point(399, 21);
             this.Label10.Name = "Label10";
             this.Label10.Size = new System.Drawing.Size(77, 19);
             this.Label10.TabIndex = 95;
@@ -304,7 +304,7 @@ namespace MiteRio
             this.cboJoken.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup;
             this.cboJoken.ImeMode = System.Windows.Forms.ImeMode.Off;
             this.cboJoken.ListHeaderPane.Visible = false;
-            this.cboJoken.Location = new System.Drawing.Point(120, C_SPD_COLHD_HEIGHT);
+            this.cboJoken.Location = new System.Drawing.Point(120, 21);
             this.cboJoken.Name = "cboJoken";
             this.cboJoken.Padding = new System.Windows.Forms.Padding(1, 0, 1, 1);
             this.GcShortcut1.SetShortcuts(this.cboJoken, new GrapeCity.Win.Editors.ShortcutCollection(new System.Windows.Forms.Keys[] { System.Windows.Forms.Keys.Space }, new object[] { this.cboJoken }, new string[] { "SwitchDropDown" }));
@@ -360,7 +360,7 @@ namespace MiteRio
             this.Label27.AutoSize = true;
             this.Label27.Location = new System.Drawing.Point(580, 66);
             this.Label27.Name = "Label27";
-            this.Label27.Size = new System.Drawing.Size(C_SPD_COLHD_HEIGHT, 13);
+            this.Label27.Size = new System.Drawing.Size(21, 13);
             this.Label27.TabIndex = 91;
             this.Label27.Text = "～";
             // 
@@ -413,7 +413,7 @@ namespace MiteRio
             this.Label22.AutoSize = true;
             this.Label22.Location = new System.Drawing.Point(580, 45);
             this.Label22.Name = "Label22";
-            this.Label22.Size = new System.Drawing.Size(C_SPD_COLHD_HEIGHT, 13);
+            this.Label22.Size = new System.Drawing.Size(21, 13);
             this.Label22.TabIndex = 89;
             this.Label22.Text = "～";
             // 
@@ -466,7 +466,7 @@ namespace MiteRio
             this.Label30.AutoSize = true;
             this.Label30.Location = new System.Drawing.Point(225, 66);
             this.Label30.Name = "Label30";
-            this.Label30.Size = new System.Drawing.Size(C_SPD_COLHD_HEIGHT, 13);
+            this.Label30.Size = new System.Drawing.Size(21, 13);
             this.Label30.TabIndex = 87;
             this.Label30.Text = "～";
             // 
@@ -623,7 +623,7 @@ namespace MiteRio
             this.btnSearch.Location = new System.Drawing.Point(512, 136);
             this.btnSearch.Name = "btnSearch";
             this.btnSearch.Size = new System.Drawing.Size(100, 27);
-            this.btnSearch.TabIndex = C_SPD_COLHD_HEIGHT;
+            this.btnSearch.TabIndex = 21;
             this.btnSearch.Text = "集計(F1)";
             this.btnSearch.UseVisualStyleBackColor = false;
             // 
@@ -729,7 +729,7 @@ namespace MiteRio
             // Label2
             // 
             this.Label2.BackColor = System.Drawing.Color.FromArgb(153, 221, 187);
-            this.Label2.Location = new System.Drawing.Point(43, C_SPD_COLHD_HEIGHT);
+            this.Label2.Location = new System.Drawing.Point(43, 21);
             this.Label2.Name = "Label2";
             this.Label2.Size = new System.Drawing.Size(77, 19);
             this.Label2.TabIndex = 0;
@@ -741,7 +741,7 @@ namespace MiteRio
             this.Label5.AutoSize = true;
             this.Label5.Location = new System.Drawing.Point(607, 87);
             this.Label5.Name = "Label5";
-            this.Label5.Size = new System.Drawing.Size(C_SPD_COLHD_HEIGHT, 13);
+            this.Label5.Size = new System.Drawing.Size(21, 13);
             this.Label5.TabIndex = 0;
             this.Label5.Text = "～";
             // 
@@ -750,7 +750,7 @@ namespace MiteRio
             this.Label6.AutoSize = true;
             this.Label6.Location = new System.Drawing.Point(225, 45);
             this.Label6.Name = "Label6";
-            this.Label6.Size = new System.Drawing.Size(C_SPD_COLHD_HEIGHT, 13);
+            this.Label6.Size = new System.Drawing.Size(21, 13);
             this.Label6.TabIndex = 0;
             this.Label6.Text = "～";
             // 

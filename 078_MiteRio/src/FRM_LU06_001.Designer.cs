@@ -12,7 +12,6 @@ using AdvanceSoftware;
 using FarPoint.Win.Spread;
 using FarPoint.Win.Spread.CellType;
 using FarPoint.Win.Spread.Model;
-using static MiteRio.FkHBMnD01;
 
 namespace MiteRio
 {
@@ -371,7 +370,7 @@ namespace MiteRio
             Label27.AutoSize = true;
             Label27.Location = new System.Drawing.Point(584, 66);
             Label27.Name = "Label27";
-            Label27.Size = new System.Drawing.Size(C_SPD_COLHD_HEIGHT, 13);
+            Label27.Size = new System.Drawing.Size(21, 13);
             Label27.TabIndex = 69;
             Label27.Text = "～";
             // 
@@ -407,7 +406,7 @@ namespace MiteRio
             Label22.AutoSize = true;
             Label22.Location = new System.Drawing.Point(584, 45);
             Label22.Name = "Label22";
-            Label22.Size = new System.Drawing.Size(C_SPD_COLHD_HEIGHT, 13);
+            Label22.Size = new System.Drawing.Size(21, 13);
             Label22.TabIndex = 67;
             Label22.Text = "～";
             // 
@@ -460,7 +459,7 @@ namespace MiteRio
             Label30.AutoSize = true;
             Label30.Location = new System.Drawing.Point(225, 66);
             Label30.Name = "Label30";
-            Label30.Size = new System.Drawing.Size(C_SPD_COLHD_HEIGHT, 13);
+            Label30.Size = new System.Drawing.Size(21, 13);
             Label30.TabIndex = 65;
             Label30.Text = "～";
             // 
@@ -689,7 +688,7 @@ namespace MiteRio
             cboJoken.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup;
             cboJoken.ImeMode = System.Windows.Forms.ImeMode.Off;
             cboJoken.ListHeaderPane.Visible = false;
-            cboJoken.Location = new System.Drawing.Point(120, C_SPD_COLHD_HEIGHT);
+            cboJoken.Location = new System.Drawing.Point(120, 21);
             cboJoken.Name = "cboJoken";
             cboJoken.Padding = new System.Windows.Forms.Padding(1, 0, 1, 1);
             GcShortcut1.SetShortcuts(
@@ -744,7 +743,7 @@ namespace MiteRio
             // Label2
             // 
             Label2.BackColor = System.Drawing.Color.FromArgb(153, 221, 187);
-            Label2.Location = new System.Drawing.Point(43, C_SPD_COLHD_HEIGHT);
+            Label2.Location = new System.Drawing.Point(43, 21);
             Label2.Name = "Label2";
             Label2.Size = new System.Drawing.Size(77, 19);
             Label2.TabIndex = 0;
@@ -756,7 +755,7 @@ namespace MiteRio
             Label7.AutoSize = true;
             Label7.Location = new System.Drawing.Point(610, 87);
             Label7.Name = "Label7";
-            Label7.Size = new System.Drawing.Size(C_SPD_COLHD_HEIGHT, 13);
+            Label7.Size = new System.Drawing.Size(21, 13);
             Label7.TabIndex = 0;
             Label7.Text = "～";
             // 
@@ -765,7 +764,7 @@ namespace MiteRio
             Label6.AutoSize = true;
             Label6.Location = new System.Drawing.Point(225, 45);
             Label6.Name = "Label6";
-            Label6.Size = new System.Drawing.Size(C_SPD_COLHD_HEIGHT, 13);
+            Label6.Size = new System.Drawing.Size(21, 13);
             Label6.TabIndex = 0;
             Label6.Text = "～";
             // 
