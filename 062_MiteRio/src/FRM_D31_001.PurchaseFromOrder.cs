@@ -23,13 +23,12 @@ namespace MiteRio
             {
                 PO_ErrMsg = "";
                 PO_SirData.Initialize();
-                PO_SirData.Initialize();
                 PO_SirData.KAISYA_CD = PI_JyuData.KAISYA_CD;
                 PO_SirData.SIYO_NITTEI = PI_JyuData.SIYO_NITTEI;
                 PO_SirData.START_YMD = PI_JyuData.START_YMD;
                 PO_SirData.HAIT_YMD = PI_JyuData.HAIT_YMD;
                 PO_SirData.HAIT_TIME = PI_JyuData.HAIT_TIME;
-                if ((PI_JyuData.HAIT_KBN ?? "") == ((string)"4000"))
+                if ((PI_JyuData.HAIT_KBN ?? "") == "4000")
                 {
                     PO_SirData.HAIT_KBN = "4000";
                     PO_SirData.HAIT_JOKEN = PI_JyuData.HAIT_JOKEN;
@@ -41,7 +40,7 @@ namespace MiteRio
                 }
                 PO_SirData.END_YMD = PI_JyuData.END_YMD;
                 PO_SirData.HENK_TIME = PI_JyuData.HENK_TIME;
-                if ((PI_JyuData.HENK_KBN ?? "") == ((string)"4000"))
+                if ((PI_JyuData.HENK_KBN ?? "") == "4000")
                 {
                     PO_SirData.HENK_KBN = "4000";
                     PO_SirData.HENK_JOKEN = PI_JyuData.HENK_JOKEN;
@@ -76,7 +75,7 @@ namespace MiteRio
                 var loopTo = PI_JyuData.Bd.Count - 1;
                 for (l = 0; l <= loopTo; l++)
                 {
-                    if (PI_JyuData.Bd[l].LINE_NO >= FK01.gunyTAX_LAST_LINE_NO || (PI_JyuData.Bd[l].DENKU_CD ?? "") == ((string)"490") || PI_JyuData.Bd[l].HDATA_NO != 0)
+                    if (PI_JyuData.Bd[l].LINE_NO >= FK01.gunyTAX_LAST_LINE_NO || (PI_JyuData.Bd[l].DENKU_CD ?? "") == "490" || PI_JyuData.Bd[l].HDATA_NO != 0)
                     {
                     }
                     else
@@ -237,11 +236,11 @@ namespace MiteRio
                         Bd.KIKAN = PI_JyuData.Bd[l].KIKAN;
                         Bd.BIKOU = PI_JyuData.Bd[l].BIKOU;
                         Bd.BIKOU2 = PI_JyuData.Bd[l].BIKOU2;
-                        if ((PI_JyuData.Bd[l].KAZEI_CD ?? "") == ((string)"A9"))
+                        if ((PI_JyuData.Bd[l].KAZEI_CD ?? "") == "A9")
                         {
                             Bd.KAZEI_CD = "Q9";
                         }
-                        else if ((PI_JyuData.Bd[l].KAZEI_CD ?? "") == ((string)"A3"))
+                        else if ((PI_JyuData.Bd[l].KAZEI_CD ?? "") == "A3")
                         {
                             Bd.KAZEI_CD = "Q3";
                         }
@@ -355,9 +354,8 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                var exception = ex;
                 var oS = new StackFrame(0);
-                PO_ErrMsg = exception.Message + "\r\n\r\n" + oS.GetMethod().ReflectedType.ToString() + "\r\n" + oS.GetMethod().Name;
+                PO_ErrMsg = ex.Message + "\r\n\r\n" + oS.GetMethod().ReflectedType.ToString() + "\r\n" + oS.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
 

@@ -22,7 +22,7 @@ namespace MiteRio
             int i = 0;
             int j = 0;
             CLS_D31_Sir.gtypSirBd udeSirData_Bd = default(CLS_D31_Sir.gtypSirBd);
-            int m_SirCnt = 0;
+            int sirLine = 0;
 
             try
             {
@@ -112,11 +112,11 @@ namespace MiteRio
 
                         // Purchase line numbers run 1, 2, 3 over the accepted lines only. If sales
                         // lines 1 and 3 qualify, they become purchase lines 1 and 2.
-                        m_SirCnt = m_SirCnt + 1;
+                        sirLine = sirLine + 1;
                         // udeSirData_Bd is reused on every pass. It must be reset so that fields a
                         // branch does not set do not carry over from the previous line.
                         udeSirData_Bd.Initialize();
-                        udeSirData_Bd.LINE_NO = m_SirCnt;   // 仕入データ明細.行No＝一旦行No
+                        udeSirData_Bd.LINE_NO = sirLine;    // 仕入データ明細.行No＝一旦行No
                                                             // 伝区を変える
                         switch (PI_UriData.Bd[i].DENKU_CD ?? "")
                         {
