@@ -42,7 +42,7 @@ namespace MiteRio
 					sb.AppendLine(" ISNULL(HS.HIN_SYU_RM, '') AS HIN_SYU_RM, ");
 					// A product kind with no master row gets category 0 and is totalled under
 					// Other_Sum.
-					sb.AppendLine(" ISNULL(HS.HIN_SYU_BNR, " + 0 + ") AS HIN_SYU_BNR, ");
+					sb.AppendLine(" ISNULL(HS.HIN_SYU_BNR, " + (int)FKDef.genmHinSyuBnr.Hanbai + ") AS HIN_SYU_BNR, ");
 					sb.AppendLine(" ISNULL(SR.SIRSK_RM, '') AS SIRSK_RM, ");
 					// A product with no master row gets unit weight 0 and adds nothing to Jur_Sum.
 					sb.AppendLine(" ISNULL(HN.TANI_JUR, 0) AS Hin_TANI_JUR, ");
@@ -83,7 +83,7 @@ namespace MiteRio
 					Com01Def.Com01Err emErrRet = FK01.gcnnMain.ExecuteAdapter(sb.ToString(), ref ds);
 					switch (emErrRet) {
 						case Com01Def.Com01Err.Inv:
-							functionReturnValue = 15;
+							functionReturnValue = M00_EndCode.NF_END;
 							return functionReturnValue;
 						default:
 							PO_ErrMsg = "売上履歴データボディの読み込みに失敗しました。";
@@ -242,11 +242,11 @@ namespace MiteRio
 					sb.AppendLine(" LEFT JOIN M37_HAIHEN AS HAIHEN_1 ON ");
 					// One master table serves both codes: flag 0 gives the delivery-type name and
 					// flag 1 the return-type name.
-					sb.AppendLine("   HAIHEN_1.HAIHEN_FL = " + 0 + " AND ");
+					sb.AppendLine("   HAIHEN_1.HAIHEN_FL = " + (int)FKDef.genmHaihenFl.UriHaitatu + " AND ");
 					sb.AppendLine("   HAIHEN_1.HAIHEN_CD = UH.HAIT_KBN AND ");
 					sb.AppendLine("   HAIHEN_1.KAISYA_CD = '" + kaiCd + "'");
 					sb.AppendLine(" LEFT JOIN M37_HAIHEN AS HAIHEN_2 ON ");
-					sb.AppendLine("   HAIHEN_2.HAIHEN_FL = " + 1 + " AND ");
+					sb.AppendLine("   HAIHEN_2.HAIHEN_FL = " + (int)FKDef.genmHaihenFl.UriHenkyaku + " AND ");
 					sb.AppendLine("   HAIHEN_2.HAIHEN_CD = UH.HENK_KBN AND ");
 					sb.AppendLine("   HAIHEN_2.KAISYA_CD = '" + kaiCd + "'");
 					sb.AppendLine(" LEFT JOIN M70_SIHARAI AS M70 ON ");
@@ -275,7 +275,7 @@ namespace MiteRio
 					Com01Def.Com01Err emErrRet = FK01.gcnnMain.ExecuteAdapter(sb.ToString(), ref ds);
 					switch (emErrRet) {
 						case Com01Def.Com01Err.Inv:
-							functionReturnValue = 15;
+							functionReturnValue = M00_EndCode.NF_END;
 							return functionReturnValue;
 						default:
 							PO_ErrMsg = "売上データヘッダの読み込みに失敗しました。";
@@ -336,7 +336,7 @@ namespace MiteRio
 					sb.AppendLine(" ISNULL(DK.DENKU_RM, '') AS DENKU_RM, ");
 					sb.AppendLine(" ISNULL(SK.SOUKO_RM, '') AS SOUKO_RM, ");
 					sb.AppendLine(" ISNULL(HS.HIN_SYU_RM, '') AS HIN_SYU_RM, ");
-					sb.AppendLine(" ISNULL(HS.HIN_SYU_BNR, " + 0 + ") AS HIN_SYU_BNR, ");
+					sb.AppendLine(" ISNULL(HS.HIN_SYU_BNR, " + (int)FKDef.genmHinSyuBnr.Hanbai + ") AS HIN_SYU_BNR, ");
 					sb.AppendLine(" ISNULL(SR.SIRSK_RM, '') AS SIRSK_RM, ");
 					sb.AppendLine(" ISNULL(HN.TANI_JUR, 0) AS Hin_TANI_JUR, ");
 					sb.AppendLine(" ISNULL(KZ.KAZEI_RM, '') AS KAZEI_RM ");
@@ -373,7 +373,7 @@ namespace MiteRio
 					Com01Def.Com01Err emErrRet = FK01.gcnnMain.ExecuteAdapter(sb.ToString(), ref ds);
 					switch (emErrRet) {
 						case Com01Def.Com01Err.Inv:
-							functionReturnValue = 15;
+							functionReturnValue = M00_EndCode.NF_END;
 							return functionReturnValue;
 						default:
 							PO_ErrMsg = "売上データボディの読み込みに失敗しました。";
@@ -677,7 +677,7 @@ namespace MiteRio
 			if (!txtDenNo.Modified) return;
 			string strErrMsg = "";
 			var lst = new System.Collections.Generic.List<FK03Uri.gtypFK03Uri>();
-			int nRtn = 15;
+			int nRtn = M00_EndCode.NF_END;
 			if (txtDenNo.Text != "" && Information.IsNumeric(txtDenNo.Text))
 				nRtn = FK03Uri.GetDenpyoLstWithLog(Convert.ToInt32(txtDenNo.Text), ref lst, ref strErrMsg);
 			if (nRtn == 0) {
@@ -688,7 +688,7 @@ namespace MiteRio
 				// 該当なしの伝票Noは残し、表示時の入力チェックで知らせる
 				if (txtDenNo.Text == "") txtDenNo.Text = "";
 				m_nDataNo = 0;
-				if (nRtn != 15) MessageBox.Show(strErrMsg, C_MSG_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning);
+				if (nRtn != M00_EndCode.NF_END) MessageBox.Show(strErrMsg, C_MSG_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning);
 			}
 			txtDenNo.Modified = false;
 		}
@@ -1523,7 +1523,7 @@ namespace MiteRio
                 }
 
                 // 最終データが削除行ならば
-                if (m_Rireki.Count > 1 && (int)m_Rireki[m_Rireki.Count - 1].LOG_FL == 0)
+                if (m_Rireki.Count > 1 && m_Rireki[m_Rireki.Count - 1].LOG_FL == FKDef.genmLogKbn.None)
                 {
                     FRM_DR11_001.typHd lastHd = m_Rireki[m_Rireki.Count - 1];
                     FRM_DR11_001.typHd prevHd = m_Rireki[m_Rireki.Count - 2];
@@ -1697,7 +1697,7 @@ namespace MiteRio
 
                 Ds = new System.Data.DataSet();
                 iRet = FK01.gcnnMain.ExecuteAdapter(SbSQL.ToString(), ref Ds);
-                if (iRet != 0)
+                if (iRet != Com01Def.Com01Err.Ok)
                 {
                     if (iRet == Com01Def.Com01Err.Inv)
                         functionReturnValue = M00_EndCode.NF_END;
