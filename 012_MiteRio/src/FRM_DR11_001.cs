@@ -40,8 +40,8 @@ namespace MiteRio
 					sb.AppendLine(" ISNULL(DK.DENKU_RM, '') AS DENKU_RM, ");
 					sb.AppendLine(" ISNULL(SK.SOUKO_RM, '') AS SOUKO_RM, ");
 					sb.AppendLine(" ISNULL(HS.HIN_SYU_RM, '') AS HIN_SYU_RM, ");
-					// A product kind with no master row gets category 0 and is totalled under
-					// Other_Sum.
+					// A product kind with no master row gets category 0 (Hanbai) and is totalled
+					// under Hanbai_Sum.
 					sb.AppendLine(" ISNULL(HS.HIN_SYU_BNR, " + (int)FKDef.genmHinSyuBnr.Hanbai + ") AS HIN_SYU_BNR, ");
 					sb.AppendLine(" ISNULL(SR.SIRSK_RM, '') AS SIRSK_RM, ");
 					// A product with no master row gets unit weight 0 and adds nothing to Jur_Sum.
