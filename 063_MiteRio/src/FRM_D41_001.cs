@@ -22,7 +22,6 @@ namespace MiteRio
             int intTmpRow = 0;
             int intTmpCol = 0;
             string strMsg = "";
-            FarPoint.Win.Spread.SheetView spdWork = null;
 
             try
             {
@@ -40,12 +39,10 @@ namespace MiteRio
                             break;
 
                         this.CellUpdateFromEditor(null);
-                        spdWork = this.spd1_Main;
                         // Commit the editor's value to the cell before searching. Otherwise the
                         // value would be lost when the editor is hidden and moved to the next
                         // cell.
-                        SpdComm2.SearchNextCell(ref m_SpdInfo, ref spdWork, m_curRow, m_curCol, SpdComm2.SearchDirection.NextEditableNoSkip, ref intTmpRow, ref intTmpCol);
-                        this.spd1_Main = spdWork;
+                        SpdComm2.SearchNextCell(ref m_SpdInfo, ref spd1_Main, m_curRow, m_curCol, SpdComm2.SearchDirection.NextEditableNoSkip, ref intTmpRow, ref intTmpCol);
                         // SearchNextCell returns the current cell when there is no editable cell
                         // in that direction. The key is then left unhandled rather than re-showing
                         // the same editor.
@@ -67,9 +64,7 @@ namespace MiteRio
                         if (this.m_curRow == 0)  // 上に行けない
                             break;
 
-                        spdWork = this.spd1_Main;
-                        SpdComm2.SearchNextCell(ref m_SpdInfo, ref spdWork, m_curRow, m_curCol, SpdComm2.SearchDirection.Up, ref intTmpRow, ref intTmpCol);
-                        this.spd1_Main = spdWork;
+                        SpdComm2.SearchNextCell(ref m_SpdInfo, ref spd1_Main, m_curRow, m_curCol, SpdComm2.SearchDirection.Up, ref intTmpRow, ref intTmpCol);
                         if (intTmpRow == m_curRow && intTmpCol == m_curCol) return e.Handled;
 
                         e.Handled = true;
@@ -87,9 +82,7 @@ namespace MiteRio
                         if (this.m_curRow == spd1_Main.RowCount - 1)  // 下に行けない
                             break;
 
-                        spdWork = this.spd1_Main;
-                        SpdComm2.SearchNextCell(ref m_SpdInfo, ref spdWork, m_curRow, m_curCol, SpdComm2.SearchDirection.Down, ref intTmpRow, ref intTmpCol);
-                        this.spd1_Main = spdWork;
+                        SpdComm2.SearchNextCell(ref m_SpdInfo, ref spd1_Main, m_curRow, m_curCol, SpdComm2.SearchDirection.Down, ref intTmpRow, ref intTmpCol);
                         if (intTmpRow == m_curRow && intTmpCol == m_curCol) return e.Handled;
 
                         e.Handled = true;
@@ -136,9 +129,7 @@ namespace MiteRio
                                 break;
                         }
 
-                        spdWork = this.spd1_Main;
-                        SpdComm2.SearchNextCell(ref m_SpdInfo, ref spdWork, m_curRow, m_curCol, SpdComm2.SearchDirection.Left, ref intTmpRow, ref intTmpCol);
-                        this.spd1_Main = spdWork;
+                        SpdComm2.SearchNextCell(ref m_SpdInfo, ref spd1_Main, m_curRow, m_curCol, SpdComm2.SearchDirection.Left, ref intTmpRow, ref intTmpCol);
                         if (intTmpRow == m_curRow && intTmpCol == m_curCol) return e.Handled;
 
                         e.Handled = true;
@@ -179,9 +170,7 @@ namespace MiteRio
                                 break;
                         }
 
-                        spdWork = this.spd1_Main;
-                        SpdComm2.SearchNextCell(ref m_SpdInfo, ref spdWork, m_curRow, m_curCol, SpdComm2.SearchDirection.Right, ref intTmpRow, ref intTmpCol);
-                        this.spd1_Main = spdWork;
+                        SpdComm2.SearchNextCell(ref m_SpdInfo, ref spd1_Main, m_curRow, m_curCol, SpdComm2.SearchDirection.Right, ref intTmpRow, ref intTmpCol);
                         if (intTmpRow == m_curRow && intTmpCol == m_curCol) return e.Handled;
 
                         e.Handled = true;
@@ -245,7 +234,7 @@ namespace MiteRio
                 // after the work is done.
                 if (strMsg != "")
                 {
-                    var _with1 = MessageBox.Show(strMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+                    MessageBox.Show(strMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
                 }
             }
 
@@ -464,7 +453,7 @@ namespace MiteRio
 
                 if (strMsg != "")
                 {
-                    var _with6 = MessageBox.Show(strMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+                    MessageBox.Show(strMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
                 }
             }
 
@@ -542,7 +531,7 @@ namespace MiteRio
 
                 if (strMsg != "")
                 {
-                    var _with9 = MessageBox.Show(strMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+                    MessageBox.Show(strMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
                 }
             }
 
@@ -622,25 +611,20 @@ namespace MiteRio
                 }
                 txtTekiNm1.Text = "";
                 txtTekiNm2.Text = "";
-                Ctl_GcColorCombo cboDenku = cboEditor_Denku;
                 int intRet;
                 // Index 4 gets a fixed list of three type codes. Every other index gets the code
                 // in the selected item's Tag plus 790. The default row type is taken from that
                 // same list.
                 if (this.cboSyoriKbn.SelectedIndex == 4)
                 {
-                    intRet = FK07.FK07_SetDenkuLst("7", ref m_Denku, ref cboDenku, ref strMsg, 1, "(C06.DENKU_CD IN ('711','712', '790'))");
-                    // The combo is passed by ref through a local, so the field is written back
-                    // from that local.
-                    cboEditor_Denku = cboDenku;
+                    intRet = FK07.FK07_SetDenkuLst("7", ref m_Denku, ref cboEditor_Denku, ref strMsg, 1, "(C06.DENKU_CD IN ('711','712', '790'))");
                     if (intRet < 0)
                         return;
                     m_nInitDenkuIdx = FK07.FK07_GetDenkuIdx(ref m_Denku, "711");
                 }
                 else
                 {
-                    intRet = FK07.FK07_SetDenkuLst("7", ref m_Denku, ref cboDenku, ref strMsg, 1, "(C06.DENKU_CD IN ('" + Conversions.ToString(cboSyoriKbn.SelectedItem.Tag) + "', '790'))");
-                    cboEditor_Denku = cboDenku;
+                    intRet = FK07.FK07_SetDenkuLst("7", ref m_Denku, ref cboEditor_Denku, ref strMsg, 1, "(C06.DENKU_CD IN ('" + Conversions.ToString(cboSyoriKbn.SelectedItem.Tag) + "', '790'))");
                     if (intRet < 0)
                         return;
                     m_nInitDenkuIdx = FK07.FK07_GetDenkuIdx(ref m_Denku, Conversions.ToString(cboSyoriKbn.SelectedItem.Tag));
@@ -727,7 +711,7 @@ namespace MiteRio
 
                 if (strMsg != "")
                 {
-                    var _with15 = MessageBox.Show(strMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+                    MessageBox.Show(strMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
                 }
             }
 
