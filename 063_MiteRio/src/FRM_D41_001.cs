@@ -253,59 +253,59 @@ namespace MiteRio
 
             switch (PI_CtrlName)
             {
-                case var @case when @case == txtDenNo.Name:
+                case var ctrlName when ctrlName == txtDenNo.Name:
                     lblSetumei.Text = "【伝票No】新規時は自動採番されます。修正・削除時は対象の伝票Noを入力します";
                     break;
-                case var case1 when case1 == cboSyoriKbn.Name:
+                case var ctrlName when ctrlName == cboSyoriKbn.Name:
                     lblSetumei.Text = "【処理区分】新規伝票登録時のみ必須項目です。伝票登録後の変更はできません";
                     break;
-                case var case2 when case2 == txtNyuSoukoCd.Name:
+                case var ctrlName when ctrlName == txtNyuSoukoCd.Name:
                     lblSetumei.Text = "【入庫倉庫】入庫処理/倉庫間移動時の入庫先の倉庫を入力します。必須項目です。伝票登録後の変更はできません";
                     break;
-                case var case3 when case3 == txtSyuSoukoCd.Name:
+                case var ctrlName when ctrlName == txtSyuSoukoCd.Name:
                     lblSetumei.Text = "【出庫倉庫】出庫処理/倉庫間移動時の出庫元の倉庫を入力します。必須項目です。伝票登録後の変更はできません";
                     break;
-                case var case4 when case4 == txtDenYmd.Name:
+                case var ctrlName when ctrlName == txtDenYmd.Name:
                     lblSetumei.Text = "【入出庫日】必須項目です";
                     break;
-                case var case5 when case5 == txtJyuNo.Name:
+                case var ctrlName when ctrlName == txtJyuNo.Name:
                     lblSetumei.Text = "【受注No】出庫時のみ入力可能です。入力することで受注No別原価表の集計にこの出庫データが加味されます";
                     break;
-                case var case6 when case6 == txtTanCd.Name:
+                case var ctrlName when ctrlName == txtTanCd.Name:
                     lblSetumei.Text = "【担当者】新規時はログオン担当者が初期設定されます。必須項目です";
                     break;
-                case var case7 when case7 == txtTekiCd.Name:
+                case var ctrlName when ctrlName == txtTekiCd.Name:
                     lblSetumei.Text = "【摘要コード】事前に摘要マスタで登録しておいたコードを入力することで摘要文の入力の手間を省きます";
                     break;
-                case var case8 when case8 == txtTekiNm1.Name:
+                case var ctrlName when ctrlName == txtTekiNm1.Name:
                     lblSetumei.Text = "【摘要１】摘要コード入力時にマスタの内容で自動設定されます";
                     break;
-                case var case9 when case9 == txtTekiNm2.Name:
+                case var ctrlName when ctrlName == txtTekiNm2.Name:
                     lblSetumei.Text = "【摘要２】摘要コード入力時にマスタの内容で自動設定されます";
                     break;
 
                 // 明細左下ボタン
-                case var case10 when case10 == btnF5.Name:
+                case var ctrlName when ctrlName == btnF5.Name:
                     lblSetumei.Text = "【更新】伝票の新規登録 / 伝票の修正更新 / 伝票の削除 を行います。最終的にこのボタンを押さない限り、システムには反映されません";
                     break;
-                case var case11 when case11 == btnF6.Name:
+                case var ctrlName when ctrlName == btnF6.Name:
                     lblSetumei.Text = "【取消】入力/変更内容を破棄して伝票指定に戻ります";
                     break;
-                case var case12 when case12 == btnF7.Name:
+                case var ctrlName when ctrlName == btnF7.Name:
                     lblSetumei.Text = "【新規】新たな伝票を入力するためのモードに移行します";
                     break;
-                case var case13 when case13 == btnF8.Name:
+                case var ctrlName when ctrlName == btnF8.Name:
                     lblSetumei.Text = "【修正】既存の伝票を修正するためのモードに移行します";
                     break;
-                case var case14 when case14 == btnF9.Name:
+                case var ctrlName when ctrlName == btnF9.Name:
                     lblSetumei.Text = "【削除】既存の伝票を削除するためのモードに移行します";
                     break;
-                case var case15 when case15 == btnF10.Name:
+                case var ctrlName when ctrlName == btnF10.Name:
                     lblSetumei.Text = "【複写】この伝票をコピーして新規伝票の入力作業を行います";
                     break;
-                case var case16 when case16 == btnF11.Name:
+                case var ctrlName when ctrlName == btnF11.Name:
                     break;
-                case var case17 when case17 == btnF12.Name:
+                case var ctrlName when ctrlName == btnF12.Name:
                     lblSetumei.Text = "【終了】入力/変更内容を破棄してこの画面を終了します";
                     break;
 
@@ -313,11 +313,11 @@ namespace MiteRio
                 default:
                     {
                         int iFld = 0;
-                        int iVal = 0;
+                        int iTopRow = 0;
                         // Grid cells are matched by field index, not by column, so help text
                         // follows the field even if columns are rearranged. Field 6 and unknown
                         // fields have no text.
-                        SpdComm2.GetSpdFldIdx(ref m_SpdInfo, PI_Row, PI_Col, ref iFld, ref iVal);
+                        SpdComm2.GetSpdFldIdx(ref m_SpdInfo, PI_Row, PI_Col, ref iFld, ref iTopRow);
                         switch (iFld)
                         {
                             case FLD_DEL:
