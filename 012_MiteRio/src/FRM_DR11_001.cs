@@ -1014,7 +1014,7 @@ namespace MiteRio
             {
                 // 伝票No
                 txtDenNo.Text = "";
-                (txtDenNo).Modified = false;
+                txtDenNo.Modified = false;
 
                 // データNo
                 m_nDataNo = 0;
@@ -1331,12 +1331,12 @@ namespace MiteRio
                 SetNumericLabelText(lblZeiSum, ws_P1.ZEI_Denpyo);
                 switch (ws_P1.TAX_PROC_FL)
                 {
-                    case var @case when @case == FKDef.genmTaxProcFl.DenSoto || @case == FKDef.genmTaxProcFl.DenMeisaiSoto:
+                    case FKDef.genmTaxProcFl.DenSoto:
+                    case FKDef.genmTaxProcFl.DenMeisaiSoto:
                         {
                             // 外税
-                            var withBlock = lblZeiSum_Title;
-                            withBlock.Text = "外税計";
-                            withBlock.Visible = true;
+                            lblZeiSum_Title.Text = "外税計";
+                            lblZeiSum_Title.Visible = true;
                             lblZeiSum.Visible = true;
                             break;
                         }
@@ -1344,9 +1344,8 @@ namespace MiteRio
                     case FKDef.genmTaxProcFl.DenUti:
                         {
                             // 内税
-                            var withBlock1 = lblZeiSum_Title;
-                            withBlock1.Text = "内税計";
-                            withBlock1.Visible = true;
+                            lblZeiSum_Title.Text = "内税計";
+                            lblZeiSum_Title.Visible = true;
                             lblZeiSum.Visible = true;
                             break;
                         }
@@ -1354,9 +1353,8 @@ namespace MiteRio
                     default:
                         {
                             // 非課税
-                            var withBlock2 = lblZeiSum_Title;
-                            withBlock2.Text = "";
-                            withBlock2.Visible = false;
+                            lblZeiSum_Title.Text = "";
+                            lblZeiSum_Title.Visible = false;
                             lblZeiSum.Visible = false;
                             break;
                         }
@@ -1410,8 +1408,7 @@ namespace MiteRio
 
             try
             {
-                var withBlock = m_Mode;
-                if (withBlock == MyMode.RirekiDsp)
+                if (m_Mode == MyMode.RirekiDsp)
                 {
                     // 入力モードへ移行
                     SubChangeMode(MyMode.KeyInp);
