@@ -47,12 +47,9 @@ namespace MiteRio
                         }
 
                         //伝票Noが重複して登録されていないか
-                        {
-                            ref var withBlock = ref m_clsSir.m_Joken;
-                            withBlock.Initialize();
-                            withBlock.DenNo_Fr = txtDenNo.Text;
-                            withBlock.DenNo_To = txtDenNo.Text;
-                        }
+                        m_clsSir.m_Joken.Initialize();
+                        m_clsSir.m_Joken.DenNo_Fr = txtDenNo.Text;
+                        m_clsSir.m_Joken.DenNo_To = txtDenNo.Text;
                         bRC = m_clsSir.GetDenpyoLst(ref ilstSir, ref PO_ErrMsg, true);
                         if (bRC != 15)
                         {
@@ -233,7 +230,6 @@ namespace MiteRio
                     bool bTANKA_G_0_ok;
                     bool bKIN_G_0_ok;
                     bool bMsgChk = false;
-                    FarPoint.Win.Spread.SheetView oSheet;
 
                     string sSur_Fugo;
                     string sTanka_Fugo;
@@ -252,8 +248,8 @@ namespace MiteRio
                             // 新規登録かつ既存データの削除　はOK
                             if (Strings.Trim(m_SirNew.Bd[intLine].HENK_YMD_Min) != "")
                             {
-                                PO_ErrRow = w + m_SpdInfo.Fld[0].Dan;
-                                PO_ErrCol = m_SpdInfo.Fld[0].Retu;
+                                PO_ErrRow = w + m_SpdInfo.Fld[F_DEL].Dan;
+                                PO_ErrCol = m_SpdInfo.Fld[F_DEL].Retu;
                                 this.Enabled = true;
                                 HideEditor(false);
                                 spd1.Focus();                                  //必ずGotFocus発生実行
@@ -279,15 +275,9 @@ namespace MiteRio
                         }
 
 
-                        oSheet = spd1_Main;
-                        bSUR_G_0_ok = SpdComm.GetCellState_Editable(ref oSheet, w + m_SpdInfo.Fld[(int)spdCol.Col_SURYO].Dan, m_SpdInfo.Fld[(int)spdCol.Col_SURYO].Retu);
-                        spd1_Main = oSheet;
-                        oSheet = spd1_Main;
-                        bTANKA_G_0_ok = SpdComm.GetCellState_Editable(ref oSheet, w + m_SpdInfo.Fld[(int)spdCol.Col_TANKA].Dan, m_SpdInfo.Fld[(int)spdCol.Col_TANKA].Retu);
-                        spd1_Main = oSheet;
-                        oSheet = spd1_Main;
-                        bKIN_G_0_ok = SpdComm.GetCellState_Editable(ref oSheet, w + m_SpdInfo.Fld[(int)spdCol.Col_KIN].Dan, m_SpdInfo.Fld[(int)spdCol.Col_KIN].Retu);
-                        spd1_Main = oSheet;
+                        bSUR_G_0_ok = SpdComm.GetCellState_Editable(ref spd1_Main, w + m_SpdInfo.Fld[(int)spdCol.Col_SURYO].Dan, m_SpdInfo.Fld[(int)spdCol.Col_SURYO].Retu);
+                        bTANKA_G_0_ok = SpdComm.GetCellState_Editable(ref spd1_Main, w + m_SpdInfo.Fld[(int)spdCol.Col_TANKA].Dan, m_SpdInfo.Fld[(int)spdCol.Col_TANKA].Retu);
+                        bKIN_G_0_ok = SpdComm.GetCellState_Editable(ref spd1_Main, w + m_SpdInfo.Fld[(int)spdCol.Col_KIN].Dan, m_SpdInfo.Fld[(int)spdCol.Col_KIN].Retu);
 
                         if (m_DenkuSir[x].GENKAKE_FL != 0 && m_DenkuSir[x].GENKAKE_FL != m_Target.GENKAKE_FL)
                         {
@@ -318,8 +308,8 @@ namespace MiteRio
                                 {
                                     if (m_SirNew.Bd[intLine].HDATA_NO == 0)
                                     {
-                                        PO_ErrRow = w + m_SpdInfo.Fld[4].Dan;
-                                        PO_ErrCol = m_SpdInfo.Fld[4].Retu;
+                                        PO_ErrRow = w + m_SpdInfo.Fld[(int)spdCol.Col_SYOHIN].Dan;
+                                        PO_ErrCol = m_SpdInfo.Fld[(int)spdCol.Col_SYOHIN].Retu;
                                         PO_ErrMsg = "商品コードを入力して下さい。";
                                         return functionReturnValue;
                                     }
@@ -341,8 +331,8 @@ namespace MiteRio
                             {
                                 if (m_SirNew.Bd[intLine].Hin_SYOKEIHI_FL != 1)
                                 {
-                                    PO_ErrRow = w + m_SpdInfo.Fld[4].Dan;
-                                    PO_ErrCol = m_SpdInfo.Fld[4].Retu;
+                                    PO_ErrRow = w + m_SpdInfo.Fld[(int)spdCol.Col_SYOHIN].Dan;
+                                    PO_ErrCol = m_SpdInfo.Fld[(int)spdCol.Col_SYOHIN].Retu;
                                     PO_ErrMsg = "諸経費伝区の場合、商品コードには仕入経費用商品を入力して下さい。";
                                     return functionReturnValue;
                                 }
@@ -351,8 +341,8 @@ namespace MiteRio
                             {
                                 if (m_SirNew.Bd[intLine].Hin_SYOKEIHI_FL == 1)
                                 {
-                                    PO_ErrRow = w + m_SpdInfo.Fld[4].Dan;
-                                    PO_ErrCol = m_SpdInfo.Fld[4].Retu;
+                                    PO_ErrRow = w + m_SpdInfo.Fld[(int)spdCol.Col_SYOHIN].Dan;
+                                    PO_ErrCol = m_SpdInfo.Fld[(int)spdCol.Col_SYOHIN].Retu;
                                     PO_ErrMsg = "この商品コードは仕入経費用商品のため、諸経費伝区以外では入力できません。";
                                     return functionReturnValue;
                                 }
@@ -365,13 +355,12 @@ namespace MiteRio
                             if (m_SirNew.Bd[intLine].HIN_SYU_BNR == FKDef.genmHinSyuBnr.Rent_Ikkatu)
                             {
                                 {
-                                    var withBlock1 = m_SirNew.Bd[intLine];
-                                    if (Strings.Trim(withBlock1.HENK_YMD_Min) != "")
+                                    if (Strings.Trim(m_SirNew.Bd[intLine].HENK_YMD_Min) != "")
                                     {
-                                        if ((sMaxHENK_YMD == "" || string.CompareOrdinal(withBlock1.HENK_YMD_Min, sMaxHENK_YMD) < 0))
+                                        if ((sMaxHENK_YMD == "" || string.CompareOrdinal(m_SirNew.Bd[intLine].HENK_YMD_Min, sMaxHENK_YMD) < 0))
                                         {
-                                            sMaxHENK_YMD = withBlock1.HENK_YMD_Min;
-                                            iHENK_LINE_NO = withBlock1.LINE_NO;
+                                            sMaxHENK_YMD = m_SirNew.Bd[intLine].HENK_YMD_Min;
+                                            iHENK_LINE_NO = m_SirNew.Bd[intLine].LINE_NO;
                                         }
                                     }
                                 }
@@ -420,8 +409,8 @@ namespace MiteRio
 
                             if (!bWorkKazei)
                             {
-                                PO_ErrRow = w + m_SpdInfo.Fld[4].Dan;
-                                PO_ErrCol = m_SpdInfo.Fld[4].Retu;
+                                PO_ErrRow = w + m_SpdInfo.Fld[(int)spdCol.Col_SYOHIN].Dan;
+                                PO_ErrCol = m_SpdInfo.Fld[(int)spdCol.Col_SYOHIN].Retu;
 
                                 this.Enabled = true;
                                 HideEditor(false);
