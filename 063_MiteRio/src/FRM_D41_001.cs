@@ -215,7 +215,7 @@ namespace MiteRio
                             if (ChangeMenuEnabled(m_curRow, ref strMsg) != 0)
                                 break;
                             if (this.mnuRowDown.Enabled)
-                                mnuRowDown_Click(mnuRowUp, null);
+                                mnuRowDown_Click(mnuRowDown, null);
                         }
                         break;
                 }
@@ -358,7 +358,7 @@ namespace MiteRio
 
         }
 
-        // メニュー  行挿入
+        // メニュー  新規
         private void SubModeAdd_1()
         {
             string strMsg = "";
@@ -459,7 +459,7 @@ namespace MiteRio
 
         }
 
-        // メニュー  行修正/行削除
+        // メニュー  修正/削除
         private void SubModeEdit_1(MyMode PI_Mode)
         {
             string strMsg = "";
