@@ -892,9 +892,9 @@ namespace MiteRio
 		private void SetNumericLabelText(Label PI_Label, object PI_Value)
 		{
 			if (PI_Label == null) return;
-			bool num = Information.IsNumeric(PI_Value);
-			PI_Label.ForeColor = num && Convert.ToDecimal(PI_Value) < 0 ? System.Drawing.Color.Red : System.Drawing.Color.Black;
-			PI_Label.Text = num ? Convert.ToDecimal(PI_Value).ToString("#,##0") : "";
+			bool isNumeric = Information.IsNumeric(PI_Value);
+			PI_Label.ForeColor = isNumeric && Convert.ToDecimal(PI_Value) < 0 ? System.Drawing.Color.Red : System.Drawing.Color.Black;
+			PI_Label.Text = isNumeric ? Convert.ToDecimal(PI_Value).ToString("#,##0") : "";
 		}
 
 		private int SetSpdFromList(System.Collections.Generic.List<typBd> PI_Bd, ref string PO_ErrMsg)
