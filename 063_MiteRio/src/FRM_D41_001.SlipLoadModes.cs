@@ -118,27 +118,21 @@ namespace MiteRio
                 txtTekiNm1.Text = WW_Nsk.TEKI_NM1;
                 txtTekiNm2.Text = WW_Nsk.TEKI_NM2;
 
-                Ctl_GcColorCombo WW_DenkuCombo;
                 int WW_Ret;
                 // The slip-type list in the grid editor depends on the processing type: index 5
                 // lists only the type in the selected item's Tag, index 4 lists a fixed set of
-                // three codes, and all others list the Tag code plus '790'. The combo is passed by
-                // ref through a local because a property cannot be passed by ref.
+                // three codes, and all others list the Tag code plus '790'.
                 if (this.cboSyoriKbn.SelectedIndex == 5)
                 {
-                    WW_DenkuCombo = this.cboEditor_Denku;
                     // In this branch the return value is not read and m_nInitDenkuIdx is not set,
                     // so the default index stays as it was.
-                    FK07.FK07_SetDenkuLst("7", ref m_Denku, ref WW_DenkuCombo, ref WW_Errmsg,
+                    FK07.FK07_SetDenkuLst("7", ref m_Denku, ref this.cboEditor_Denku, ref WW_Errmsg,
                         1, "(C06.DENKU_CD IN ('" + Conversions.ToString(this.cboSyoriKbn.SelectedItem.Tag) + "'))");
-                    this.cboEditor_Denku = WW_DenkuCombo;
                 }
                 else if (this.cboSyoriKbn.SelectedIndex == 4)
                 {
-                    WW_DenkuCombo = this.cboEditor_Denku;
-                    WW_Ret = FK07.FK07_SetDenkuLst("7", ref m_Denku, ref WW_DenkuCombo, ref WW_Errmsg,
+                    WW_Ret = FK07.FK07_SetDenkuLst("7", ref m_Denku, ref this.cboEditor_Denku, ref WW_Errmsg,
                         1, "(C06.DENKU_CD IN ('711','712', '790'))");
-                    this.cboEditor_Denku = WW_DenkuCombo;
                     if (WW_Ret < 0)
                     {  // 20150710 手入力の出庫部分だけ複数表示とする
                         return;
@@ -149,10 +143,8 @@ namespace MiteRio
                 }
                 else
                 {
-                    WW_DenkuCombo = this.cboEditor_Denku;
-                    WW_Ret = FK07.FK07_SetDenkuLst("7", ref m_Denku, ref WW_DenkuCombo, ref WW_Errmsg,
+                    WW_Ret = FK07.FK07_SetDenkuLst("7", ref m_Denku, ref this.cboEditor_Denku, ref WW_Errmsg,
                         1, "(C06.DENKU_CD IN ('" + Conversions.ToString(this.cboSyoriKbn.SelectedItem.Tag) + "', '790'))");
-                    this.cboEditor_Denku = WW_DenkuCombo;
                     if (WW_Ret < 0)
                     {
                         return;
@@ -210,12 +202,11 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception e = ex;
                 StackFrame callStack = new StackTrace().GetFrame(0);
                 // The message carries the exception text plus the declaring type and method name
                 // of this frame, so the dialog shown in finally identifies where the load failed;
                 // the method itself returns normally and the caller sees no exception.
-                WW_Errmsg = e.Message + "\r\n\r\n" + callStack.GetMethod().ReflectedType.ToString() + "\r\n" + callStack.GetMethod().Name;
+                WW_Errmsg = ex.Message + "\r\n\r\n" + callStack.GetMethod().ReflectedType.ToString() + "\r\n" + callStack.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
             finally
@@ -245,7 +236,6 @@ namespace MiteRio
                 catch (Exception ex)
                 {
                     ProjectData.SetProjectError(ex);
-                    Exception e = ex;
                     ProjectData.ClearProjectError();
                 }
                 if (WW_Errmsg != "")
@@ -371,15 +361,12 @@ namespace MiteRio
                 txtTekiNm1.Text = WW_Nsk.TEKI_NM1;
                 txtTekiNm2.Text = WW_Nsk.TEKI_NM2;
 
-                Ctl_GcColorCombo WW_DenkuCombo;
                 int WW_Ret;
                 // No index 5 branch is needed here, since that item was hidden for copies above.
                 if (this.cboSyoriKbn.SelectedIndex == 4)
                 {
-                    WW_DenkuCombo = this.cboEditor_Denku;
-                    WW_Ret = FK07.FK07_SetDenkuLst("7", ref m_Denku, ref WW_DenkuCombo, ref WW_Errmsg,
+                    WW_Ret = FK07.FK07_SetDenkuLst("7", ref m_Denku, ref this.cboEditor_Denku, ref WW_Errmsg,
                         1, "(C06.DENKU_CD IN ('711','712', '790'))");
-                    this.cboEditor_Denku = WW_DenkuCombo;
                     if (WW_Ret < 0)
                     {  // 20150710 手入力の出庫部分だけ複数表示とする
                         return;
@@ -388,10 +375,8 @@ namespace MiteRio
                 }
                 else
                 {
-                    WW_DenkuCombo = this.cboEditor_Denku;
-                    WW_Ret = FK07.FK07_SetDenkuLst("7", ref m_Denku, ref WW_DenkuCombo, ref WW_Errmsg,
+                    WW_Ret = FK07.FK07_SetDenkuLst("7", ref m_Denku, ref this.cboEditor_Denku, ref WW_Errmsg,
                         1, "(C06.DENKU_CD IN ('" + Conversions.ToString(this.cboSyoriKbn.SelectedItem.Tag) + "', '790'))");
-                    this.cboEditor_Denku = WW_DenkuCombo;
                     if (WW_Ret < 0)
                     {
                         return;
@@ -436,9 +421,8 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception e = ex;
                 StackFrame callStack = new StackTrace().GetFrame(0);
-                WW_Errmsg = e.Message + "\r\n\r\n" + callStack.GetMethod().ReflectedType.ToString() + "\r\n" + callStack.GetMethod().Name;
+                WW_Errmsg = ex.Message + "\r\n\r\n" + callStack.GetMethod().ReflectedType.ToString() + "\r\n" + callStack.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
             finally
@@ -460,7 +444,6 @@ namespace MiteRio
                 catch (Exception ex)
                 {
                     ProjectData.SetProjectError(ex);
-                    Exception e = ex;
                     ProjectData.ClearProjectError();
                 }
 
@@ -569,21 +552,16 @@ namespace MiteRio
                 txtTekiNm1.Text = WW_Nsk.TEKI_NM1;
                 txtTekiNm2.Text = WW_Nsk.TEKI_NM2;
 
-                Ctl_GcColorCombo WW_DenkuCombo;
                 int WW_Ret;
                 if (this.cboSyoriKbn.SelectedIndex == 5)
                 {
-                    WW_DenkuCombo = this.cboEditor_Denku;
-                    FK07.FK07_SetDenkuLst("7", ref m_Denku, ref WW_DenkuCombo, ref WW_Errmsg,
+                    FK07.FK07_SetDenkuLst("7", ref m_Denku, ref this.cboEditor_Denku, ref WW_Errmsg,
                         1, "(C06.DENKU_CD IN ('" + Conversions.ToString(this.cboSyoriKbn.SelectedItem.Tag) + "'))");
-                    this.cboEditor_Denku = WW_DenkuCombo;
                 }
                 else if (this.cboSyoriKbn.SelectedIndex == 4)
                 {
-                    WW_DenkuCombo = this.cboEditor_Denku;
-                    WW_Ret = FK07.FK07_SetDenkuLst("7", ref m_Denku, ref WW_DenkuCombo, ref WW_Errmsg,
+                    WW_Ret = FK07.FK07_SetDenkuLst("7", ref m_Denku, ref this.cboEditor_Denku, ref WW_Errmsg,
                         1, "(C06.DENKU_CD IN ('711','712', '790'))");
-                    this.cboEditor_Denku = WW_DenkuCombo;
                     if (WW_Ret < 0)
                     {  // 20150710 手入力の出庫部分だけ複数表示とする
                         return;
@@ -592,10 +570,8 @@ namespace MiteRio
                 }
                 else
                 {
-                    WW_DenkuCombo = this.cboEditor_Denku;
-                    WW_Ret = FK07.FK07_SetDenkuLst("7", ref m_Denku, ref WW_DenkuCombo, ref WW_Errmsg,
+                    WW_Ret = FK07.FK07_SetDenkuLst("7", ref m_Denku, ref this.cboEditor_Denku, ref WW_Errmsg,
                         1, "(C06.DENKU_CD IN ('" + Conversions.ToString(this.cboSyoriKbn.SelectedItem.Tag) + "', '790'))");
-                    this.cboEditor_Denku = WW_DenkuCombo;
                     if (WW_Ret < 0)
                     {
                         return;
@@ -639,9 +615,8 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception e = ex;
                 StackFrame callStack = new StackTrace().GetFrame(0);
-                WW_Errmsg = e.Message + "\r\n\r\n" + callStack.GetMethod().ReflectedType.ToString() + "\r\n" + callStack.GetMethod().Name;
+                WW_Errmsg = ex.Message + "\r\n\r\n" + callStack.GetMethod().ReflectedType.ToString() + "\r\n" + callStack.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
             finally
@@ -665,7 +640,6 @@ namespace MiteRio
                 catch (Exception ex)
                 {
                     ProjectData.SetProjectError(ex);
-                    Exception e = ex;
                     ProjectData.ClearProjectError();
                 }
                 if (WW_Errmsg != "")
@@ -754,9 +728,8 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception e = ex;
                 StackFrame callStack = new StackTrace().GetFrame(0);
-                WW_Errmsg = e.Message + "\r\n\r\n" + callStack.GetMethod().ReflectedType.ToString() + "\r\n" + callStack.GetMethod().Name;
+                WW_Errmsg = ex.Message + "\r\n\r\n" + callStack.GetMethod().ReflectedType.ToString() + "\r\n" + callStack.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
             finally
@@ -776,7 +749,6 @@ namespace MiteRio
                 catch (Exception ex)
                 {
                     ProjectData.SetProjectError(ex);
-                    Exception e = ex;
                     ProjectData.ClearProjectError();
                 }
 
@@ -834,9 +806,8 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception e = ex;
                 StackFrame callStack = new StackTrace().GetFrame(0);
-                WW_Errmsg = e.Message + "\r\n\r\n" + callStack.GetMethod().ReflectedType.ToString() + "\r\n" + callStack.GetMethod().Name;
+                WW_Errmsg = ex.Message + "\r\n\r\n" + callStack.GetMethod().ReflectedType.ToString() + "\r\n" + callStack.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
             finally
