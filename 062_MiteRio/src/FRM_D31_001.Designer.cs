@@ -385,9 +385,7 @@ namespace MiteRio
                 LC_ShortcutsDefault.Clear();
 
                 System.Windows.Forms.Form LC_Form = this;
-                GrapeCity.Win.Editors.GcShortcut LC_Shortcut = GcShortcut1;
-                CtlDef.SetShortcuts(ref LC_Form, ref LC_Shortcut, LC_ShortcutsDefault.ToArray(), false);
-                GcShortcut1 = LC_Shortcut;
+                CtlDef.SetShortcuts(ref LC_Form, ref GcShortcut1, LC_ShortcutsDefault.ToArray(), false);
 
                 FUNCTION_RETURN = 0;    //処理終了
             }

@@ -396,9 +396,7 @@ namespace MiteRio
                     {
                         // 削除区分セルを入力可能にする
                         spd1_Main.Cells[PI_FirstRow + m_SpdInfo.Fld[0].Dan, m_SpdInfo.Fld[0].Retu].Locked = false;
-                        wk_Spd = spd1_Main;
-                        SpdComm.SetCellState_Editable(ref wk_Spd, PI_FirstRow + m_SpdInfo.Fld[0].Dan, m_SpdInfo.Fld[0].Retu, true);
-                        spd1_Main = wk_Spd;
+                        SpdComm.SetCellState_Editable(ref spd1_Main, PI_FirstRow + m_SpdInfo.Fld[0].Dan, m_SpdInfo.Fld[0].Retu, true);
                     }
 
                     // 空行を追加
