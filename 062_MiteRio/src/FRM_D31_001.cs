@@ -472,7 +472,7 @@ namespace MiteRio
         private void SubModeAdd_1()
         {
             string strMsg = "";
-            string lblDenNo = "";
+            string denNoText = "";
             Control inputCtrl = null;
 
             try
@@ -490,12 +490,12 @@ namespace MiteRio
                 // the first reachable key field.
                 if (m_Saiban.SAIBANHOU == FKDef.genmSaibanHou.Nyuryoku)
                 {
-                    lblDenNo = "";
+                    denNoText = "";
                     inputCtrl = txtDenNo;
                 }
                 else
                 {
-                    lblDenNo = Conversions.ToString(m_Saiban.DEN_NO);
+                    denNoText = Conversions.ToString(m_Saiban.DEN_NO);
 
                     // TabStop on the order and order-received boxes decides where focus starts:
                     // order No first, then order-received No, and the supplier code if neither can
@@ -517,7 +517,7 @@ namespace MiteRio
                 // Every key text box gets Modified = false after its text is set, so clearing it
                 // here is not taken later as a user edit.
                 m_Target.Initialize();
-                txtDenNo.Text = lblDenNo;
+                txtDenNo.Text = denNoText;
                 txtDenNo.Modified = false;
                 txtHtuNo.Text = "";
                 txtHtuNo.Modified = false;
@@ -569,7 +569,7 @@ namespace MiteRio
 
                     inputCtrl = null;
                 }
-                catch (Exception ex2)
+                catch (Exception ex)
                 {
                 }
 
@@ -647,7 +647,7 @@ namespace MiteRio
 
                     inputCtrl = null;
                 }
-                catch (Exception ex2)
+                catch (Exception ex)
                 {
                 }
 
