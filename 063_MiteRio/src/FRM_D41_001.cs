@@ -441,7 +441,7 @@ namespace MiteRio
                     }
                     else
                     {
-                        Com09.SetFocusToNextControl(this, (Control)pnlKey);
+                        Com09.SetFocusToNextControl(this, pnlKey);
                     }
 
                     objNext = null;
@@ -519,7 +519,7 @@ namespace MiteRio
                     }
                     else
                     {
-                        Com09.SetFocusToNextControl(this, (Control)pnlKey);
+                        Com09.SetFocusToNextControl(this, pnlKey);
                     }
 
                     objNext = null;
@@ -699,7 +699,7 @@ namespace MiteRio
                     {
                         // On failure, or when no target was set, focus moves to the control after
                         // pnlHd.
-                        Com09.SetFocusToNextControl(this, (Control)pnlHd);
+                        Com09.SetFocusToNextControl(this, pnlHd);
                     }
 
                     objNext = null;
