@@ -102,10 +102,9 @@ namespace MiteRio
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception PL_Err = ex;
 				StackFrame PL_CallerMethod = new StackTrace().GetFrame(0);
 
-				PO_ErrMsg = PL_Err.Message + "\r\n\r\n" + PL_CallerMethod.GetMethod().ReflectedType.ToString() + "\r\n" + PL_CallerMethod.GetMethod().Name;
+				PO_ErrMsg = ex.Message + "\r\n\r\n" + PL_CallerMethod.GetMethod().ReflectedType.ToString() + "\r\n" + PL_CallerMethod.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 
@@ -124,11 +123,8 @@ namespace MiteRio
 
 				m_RefreshOnly_On_Knsk = PI_RefreshOnly;
 
-				FarPoint.Win.Spread.SheetView l1Sheet;
-				l1Sheet = spd1_Main;
-
-				l1Sheet.DataSource = null;
-				l1Sheet.RowCount = 0;
+				spd1_Main.DataSource = null;
+				spd1_Main.RowCount = 0;
 
 				if (m_RefreshOnly_On_Knsk == false)
 				{
@@ -165,10 +161,9 @@ namespace MiteRio
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception PL_Err = ex;
 				StackFrame PL_CallerMethod = new StackTrace().GetFrame(0);
 
-				PL_ErrMsg = PL_Err.Message + "\r\n\r\n" + PL_CallerMethod.GetMethod().ReflectedType.ToString() + "\r\n" + PL_CallerMethod.GetMethod().Name;
+				PL_ErrMsg = ex.Message + "\r\n\r\n" + PL_CallerMethod.GetMethod().ReflectedType.ToString() + "\r\n" + PL_CallerMethod.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 
@@ -178,11 +173,8 @@ namespace MiteRio
 				{
 					try
 					{
-						FarPoint.Win.Spread.SheetView l1Sheet;
-						l1Sheet = spd1_Main;
-
-						l1Sheet.DataSource = null;
-						l1Sheet.RowCount = 0;
+						spd1_Main.DataSource = null;
+						spd1_Main.RowCount = 0;
 
 						m_ds = null;
 						m_sBaseSql = "";
@@ -195,7 +187,6 @@ namespace MiteRio
 					catch (Exception ex)
 					{
 						ProjectData.SetProjectError(ex);
-						Exception PL_Err = ex;
 						ProjectData.ClearProjectError();
 					}
 					Enabled = true;
@@ -222,7 +213,6 @@ namespace MiteRio
 					catch (Exception ex)
 					{
 						ProjectData.SetProjectError(ex);
-						Exception PL_Err = ex;
 						ProjectData.ClearProjectError();
 					}
 					if (!string.IsNullOrEmpty(PL_ErrMsg))
@@ -482,10 +472,9 @@ namespace MiteRio
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception PL_Err = ex;
 				StackFrame PL_CallerMethod = new StackTrace().GetFrame(0);
 
-				PO_ErrMsg = PL_Err.Message + "\r\n\r\n" + PL_CallerMethod.GetMethod().ReflectedType.ToString() + "\r\n" + PL_CallerMethod.GetMethod().Name;
+				PO_ErrMsg = ex.Message + "\r\n\r\n" + PL_CallerMethod.GetMethod().ReflectedType.ToString() + "\r\n" + PL_CallerMethod.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 
@@ -565,10 +554,9 @@ namespace MiteRio
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception PL_Err = ex;
 				StackFrame PL_CallerMethod = new StackTrace().GetFrame(0);
 
-				PO_ErrMsg = PL_Err.Message + "\r\n\r\n" + PL_CallerMethod.GetMethod().ReflectedType.ToString() + "\r\n" + PL_CallerMethod.GetMethod().Name;
+				PO_ErrMsg = ex.Message + "\r\n\r\n" + PL_CallerMethod.GetMethod().ReflectedType.ToString() + "\r\n" + PL_CallerMethod.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 
@@ -621,10 +609,9 @@ namespace MiteRio
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception PL_Err = ex;
 				StackFrame PL_CallerMethod = new StackTrace().GetFrame(0);
 
-				PO_ErrMsg = PL_Err.Message + "\r\n\r\n" + PL_CallerMethod.GetMethod().ReflectedType.ToString() + "\r\n" + PL_CallerMethod.GetMethod().Name;
+				PO_ErrMsg = ex.Message + "\r\n\r\n" + PL_CallerMethod.GetMethod().ReflectedType.ToString() + "\r\n" + PL_CallerMethod.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 
@@ -656,20 +643,14 @@ namespace MiteRio
 				FarPoint.Win.Spread.SpreadView l1Workbook = spd1.GetRootWorkbook();
 				l1Workbook.SetActiveWorkbook(l1Workbook.GetSpreadView(m_shtActiveChild, 0, 0));
 
-				FarPoint.Win.Spread.SheetView l1Sheet;
-				l1Sheet = m_shtActiveChild;
-				l1Sheet.SetActiveCell(l1Sheet.ActiveRowIndex, l1Sheet.ActiveColumnIndex);
-				l1Sheet = null;
+				m_shtActiveChild.SetActiveCell(m_shtActiveChild.ActiveRowIndex, m_shtActiveChild.ActiveColumnIndex);
 			}
 			else
 			{
 				FarPoint.Win.Spread.SpreadView l1Workbook = spd1.GetRootWorkbook();
 				l1Workbook.SetActiveWorkbook(l1Workbook.GetSpreadView(spd1_Main, 0, 0));
 
-				FarPoint.Win.Spread.SheetView l1Sheet;
-				l1Sheet = spd1_Main;
-				l1Sheet.SetActiveCell(l1Sheet.ActiveRowIndex, l1Sheet.ActiveColumnIndex);
-				l1Sheet = null;
+				spd1_Main.SetActiveCell(spd1_Main.ActiveRowIndex, spd1_Main.ActiveColumnIndex);
 			}
 			spd1.Focus();
 		}
