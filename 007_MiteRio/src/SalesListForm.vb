@@ -1146,7 +1146,7 @@ Public Class SalesListForm
                     MDL_LU81_Main.m_frmSyori.Close()
                     MDL_LU81_Main.m_frmSyori = Nothing
                 End If
-            Catch ex2 As Exception
+            Catch ex As Exception
 
             End Try
 
@@ -1214,7 +1214,7 @@ Public Class SalesListForm
                     MDL_LU81_Main.m_frmSyori.Close()
                     MDL_LU81_Main.m_frmSyori = Nothing
                 End If
-            Catch ex2 As Exception
+            Catch ex As Exception
 
             End Try
 
