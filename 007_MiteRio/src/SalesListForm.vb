@@ -1263,10 +1263,10 @@ Public Class SalesListForm
                               & "～" & txtTokskCdTo.Text & " " & lblTokskRmTo.Text & " ")
 
             '雛形定義
-            m_Design_StartRow = 7
-            m_Design_Rows = 1
-            m_Design_Cols = 10
-            m_Design_PageRow = 54
+            m_Design_StartRow = C_DSN_START_ROW
+            m_Design_Rows = C_DSN_ROWS
+            m_Design_Cols = C_DSN_COLS
+            m_Design_PageRow = C_DSN_PAGEROW
             m_Design_ShtNm = C_XLS_SHEET_NM
 
             'データ印刷
@@ -1363,7 +1363,7 @@ Public Class SalesListForm
                         ' r is the sheet row of the line just written. With m_Design_StartRow
                         ' 7, offset 0 gives 6 and offset 3 gives 9. The marker offsets and
                         ' this row number must move together.
-                        Dim r As Integer = CInt(m_Design_StartRow + m_xlsOutRowCount - 1)
+                        Dim r As Integer = m_Design_StartRow + m_xlsOutRowCount - 1
                         .Pos(1, r, m_Design_Cols, r + (m_Design_Rows - 1)).Attr.FontStyle = AdvanceSoftware.VBReport.FontStyle.Bold
                     End If
 
