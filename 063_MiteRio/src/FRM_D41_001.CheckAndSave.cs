@@ -58,10 +58,9 @@ namespace MiteRio
                     else
                     {
                         // 入力されている
-                        ref var withBlock = ref m_clsNsk.m_Joken;
-                        withBlock.Initialize();
-                        withBlock.DenNo_Fr = txtDenNo.Text;
-                        withBlock.DenNo_To = txtDenNo.Text;
+                        m_clsNsk.m_Joken.Initialize();
+                        m_clsNsk.m_Joken.DenNo_Fr = txtDenNo.Text;
+                        m_clsNsk.m_Joken.DenNo_To = txtDenNo.Text;
                         t_Ret = m_clsNsk.GetDenpyoLst(ref t_NskHds, ref PO_ErrMsg, true);
                         // 15 from GetDenpyoLst is treated as "no voucher with this number", which
                         // lets entry continue; 0 means it already exists; any other value is a
@@ -195,10 +194,9 @@ namespace MiteRio
                         // runs only when k >= 0.
                         k = FK07.FK07_GetDenkuIdx(ref m_Denku, m_NskNew.Bd[i].DENKU_CD);
 
-                        ref var withBlock1 = ref m_SpdInfo.Fld[FLD_SUR];
                         // t_UmuCol records whether the quantity cell (FLD_SUR) can be edited; the
                         // sign and zero checks only apply when it can.
-                        t_UmuCol = SpdComm.GetCellState_Editable(ref this.spd1_Main, t_Row + withBlock1.Dan, withBlock1.Retu);
+                        t_UmuCol = SpdComm.GetCellState_Editable(ref this.spd1_Main, t_Row + m_SpdInfo.Fld[FLD_SUR].Dan, m_SpdInfo.Fld[FLD_SUR].Retu);
 
                         // Trim with ?? "" keeps a null code from breaking the switch; a null or
                         // unlisted code simply skips these required-field checks.
@@ -212,9 +210,8 @@ namespace MiteRio
                                     // 商品コードは必須入力
                                     if (Strings.Trim(m_NskNew.Bd[i].HIN_CD).Equals(""))
                                     {
-                                        ref var withBlock2 = ref m_SpdInfo.Fld[FLD_HIN];
-                                        PO_ErrRow = t_Row + withBlock2.Dan;
-                                        PO_ErrCol = withBlock2.Retu;
+                                        PO_ErrRow = t_Row + m_SpdInfo.Fld[FLD_HIN].Dan;
+                                        PO_ErrCol = m_SpdInfo.Fld[FLD_HIN].Retu;
                                         PO_ErrMsg = "商品コードを入力して下さい。";
                                         goto LABEL_ERR_CHECK_2;
                                     }
@@ -225,9 +222,8 @@ namespace MiteRio
                                         // 出倉は必須入力
                                         if (Strings.Trim(m_NskNew.Bd[i].SOUKO_CD).Equals(""))
                                         {
-                                            ref var withBlock3 = ref m_SpdInfo.Fld[FLD_SOUKO];
-                                            PO_ErrRow = t_Row + withBlock3.Dan;
-                                            PO_ErrCol = withBlock3.Retu;
+                                            PO_ErrRow = t_Row + m_SpdInfo.Fld[FLD_SOUKO].Dan;
+                                            PO_ErrCol = m_SpdInfo.Fld[FLD_SOUKO].Retu;
                                             PO_ErrMsg = "倉庫コードを入力して下さい。";
                                             goto LABEL_ERR_CHECK_2;
                                         }
@@ -246,9 +242,8 @@ namespace MiteRio
                             // 在庫管理必要か？
                             if (m_NskNew.Bd[i].Hin_ZAIKO_YOUHI != FKDef.genmZaikoYouhi.Need)
                             {
-                                ref var withBlock4 = ref m_SpdInfo.Fld[FLD_HIN];
-                                PO_ErrRow = t_Row + withBlock4.Dan;
-                                PO_ErrCol = withBlock4.Retu;
+                                PO_ErrRow = t_Row + m_SpdInfo.Fld[FLD_HIN].Dan;
+                                PO_ErrCol = m_SpdInfo.Fld[FLD_HIN].Retu;
                                 PO_ErrMsg = "この商品は在庫管理不要の商品です。";
                                 goto LABEL_ERR_CHECK_2;
                             }
@@ -280,9 +275,8 @@ namespace MiteRio
                                                 // 警告かエラーか、導入環境依存
                                                 if (FK01.gunyCHECK_ZAIKO == FKDef.genmCheck3Type.Warning)
                                                 {
-                                                    ref var withBlock5 = ref m_SpdInfo.Fld[FLD_HIN];
-                                                    PO_ErrRow = t_Row + withBlock5.Dan;
-                                                    PO_ErrCol = withBlock5.Retu;
+                                                    PO_ErrRow = t_Row + m_SpdInfo.Fld[FLD_HIN].Dan;
+                                                    PO_ErrCol = m_SpdInfo.Fld[FLD_HIN].Retu;
                                                     // フォームをロック解除（エラーセル表示に必要)
                                                     this.Enabled = true;
                                                     this.HideEditor(false);
@@ -311,9 +305,8 @@ namespace MiteRio
                                                 else
                                                 {
                                                     // エラー
-                                                    ref var withBlock6 = ref m_SpdInfo.Fld[FLD_HIN];
-                                                    PO_ErrRow = t_Row + withBlock6.Dan;
-                                                    PO_ErrCol = withBlock6.Retu;
+                                                    PO_ErrRow = t_Row + m_SpdInfo.Fld[FLD_HIN].Dan;
+                                                    PO_ErrCol = m_SpdInfo.Fld[FLD_HIN].Retu;
                                                     goto LABEL_ERR_CHECK_2;
                                                 }
 
@@ -326,9 +319,8 @@ namespace MiteRio
                                         default:
                                             {
                                                 // エラー
-                                                ref var withBlock7 = ref m_SpdInfo.Fld[FLD_HIN];
-                                                PO_ErrRow = t_Row + withBlock7.Dan;
-                                                PO_ErrCol = withBlock7.Retu;
+                                                PO_ErrRow = t_Row + m_SpdInfo.Fld[FLD_HIN].Dan;
+                                                PO_ErrCol = m_SpdInfo.Fld[FLD_HIN].Retu;
                                                 goto LABEL_ERR_CHECK_2;
                                             }
                                     }
@@ -352,9 +344,8 @@ namespace MiteRio
                                                 // 警告かエラーか、導入環境依存
                                                 if (FK01.gunyCHECK_ZAIKO == FKDef.genmCheck3Type.Warning)
                                                 {
-                                                    ref var withBlock8 = ref m_SpdInfo.Fld[FLD_HIN];
-                                                    PO_ErrRow = t_Row + withBlock8.Dan;
-                                                    PO_ErrCol = withBlock8.Retu;
+                                                    PO_ErrRow = t_Row + m_SpdInfo.Fld[FLD_HIN].Dan;
+                                                    PO_ErrCol = m_SpdInfo.Fld[FLD_HIN].Retu;
                                                     // フォームをロック解除（エラーセル表示に必要)
                                                     this.Enabled = true;
                                                     this.HideEditor(false);
@@ -377,9 +368,8 @@ namespace MiteRio
                                                 else
                                                 {
                                                     // エラー
-                                                    ref var withBlock9 = ref m_SpdInfo.Fld[FLD_HIN];
-                                                    PO_ErrRow = t_Row + withBlock9.Dan;
-                                                    PO_ErrCol = withBlock9.Retu;
+                                                    PO_ErrRow = t_Row + m_SpdInfo.Fld[FLD_HIN].Dan;
+                                                    PO_ErrCol = m_SpdInfo.Fld[FLD_HIN].Retu;
                                                     goto LABEL_ERR_CHECK_2;
                                                 }
 
@@ -389,9 +379,8 @@ namespace MiteRio
                                         default:
                                             {
                                                 // エラー
-                                                ref var withBlock10 = ref m_SpdInfo.Fld[FLD_HIN];
-                                                PO_ErrRow = t_Row + withBlock10.Dan;
-                                                PO_ErrCol = withBlock10.Retu;
+                                                PO_ErrRow = t_Row + m_SpdInfo.Fld[FLD_HIN].Dan;
+                                                PO_ErrCol = m_SpdInfo.Fld[FLD_HIN].Retu;
                                                 goto LABEL_ERR_CHECK_2;
                                             }
                                     }
@@ -450,9 +439,8 @@ namespace MiteRio
                             // comes from the dialog above and not from an earlier call.
                             if (t_DispMsg)
                             {
-                                ref var withBlock11 = ref m_SpdInfo.Fld[FLD_DENKU];
-                                PO_ErrRow = t_Row + withBlock11.Dan;
-                                PO_ErrCol = withBlock11.Retu;
+                                PO_ErrRow = t_Row + m_SpdInfo.Fld[FLD_DENKU].Dan;
+                                PO_ErrCol = m_SpdInfo.Fld[FLD_DENKU].Retu;
 
                                 // フォームをロック解除（エラーセル表示に必要)
                                 this.Enabled = true;
@@ -500,9 +488,8 @@ namespace MiteRio
                             {
                                 if (m_NskNew.Bd[i].SUR == 0)
                                 {
-                                    ref var withBlock12 = ref m_SpdInfo.Fld[FLD_SUR];
-                                    PO_ErrRow = t_Row + withBlock12.Dan;
-                                    PO_ErrCol = withBlock12.Retu;
+                                    PO_ErrRow = t_Row + m_SpdInfo.Fld[FLD_SUR].Dan;
+                                    PO_ErrCol = m_SpdInfo.Fld[FLD_SUR].Retu;
                                 }
 
                                 // フォームをロック解除（エラーセル表示に必要)
@@ -537,9 +524,8 @@ namespace MiteRio
                 // ④ 明細最後まで（明細が0件の場合）
                 if (m_BdTotal.LineCnt == 0)
                 {
-                    ref var withBlock13 = ref m_SpdInfo.Fld[FLD_HIN];
-                    PO_ErrRow = 0 + withBlock13.Dan;
-                    PO_ErrCol = withBlock13.Retu;
+                    PO_ErrRow = 0 + m_SpdInfo.Fld[FLD_HIN].Dan;
+                    PO_ErrCol = m_SpdInfo.Fld[FLD_HIN].Retu;
                     PO_ErrMsg = "明細を1行以上入力して下さい。";
                     if (m_Mode != MyMode.Add_2)
                     {
@@ -551,9 +537,8 @@ namespace MiteRio
                 // 明細行数チェック
                 if (m_BdTotal.LineCnt > 255 && this.cboSyoriKbn.SelectedIndex != 5)
                 {
-                    ref var withBlock14 = ref m_SpdInfo.Fld[FLD_DENKU];
-                    PO_ErrRow = (m_NskNew.Bd.Count - 1) * m_SpdInfo.DanSuu + withBlock14.Dan;
-                    PO_ErrCol = withBlock14.Retu;
+                    PO_ErrRow = (m_NskNew.Bd.Count - 1) * m_SpdInfo.DanSuu + m_SpdInfo.Fld[FLD_DENKU].Dan;
+                    PO_ErrCol = m_SpdInfo.Fld[FLD_DENKU].Retu;
                     PO_ErrMsg = "明細が" + Conversions.ToString(255) + "行を超えています。";
                     goto LABEL_ERR_CHECK_2;
                 }
@@ -615,10 +600,9 @@ namespace MiteRio
                 // The pair is recorded before the stock is read, so even a failed or
                 // limit-breaking read is not checked again in the same validation run.
                 Array.Resize(ref m_ZaikoChecked, i + 1);
-                ref var withBlock = ref m_ZaikoChecked[i];
-                withBlock.SOUKO_CD = PI_SoukoCd;
-                withBlock.SOUKO_RM = PI_SoukoRm;
-                withBlock.HIN_CD = PI_HinCd;
+                m_ZaikoChecked[i].SOUKO_CD = PI_SoukoCd;
+                m_ZaikoChecked[i].SOUKO_RM = PI_SoukoRm;
+                m_ZaikoChecked[i].HIN_CD = PI_HinCd;
                 int t_Ret = CalcGenZaiko(PI_SoukoCd, PI_HinCd, m_KjnDate.ZaikoKjnYmd, ref tGenZ, ref PO_ErrMsg, PI_CalcKbn);
                 // -255 from CalcGenZaiko is a failure whose message is passed on. 0 means stock
                 // was computed. Any other value is treated as nothing to check and counts as OK.

@@ -386,39 +386,29 @@ namespace MiteRio
                     objNext = cboSyoriKbn;
                 }
 
-                var _with1 = cboSyoriKbn;
                 // Items 0 and 5 are hidden while adding a new slip. SubModeEdit_1 makes them
                 // visible again.
-                _with1.Items[0].Visible = false;
-                _with1.Items[5].Visible = false;  // 新規登録では「その他」はなしとする
+                cboSyoriKbn.Items[0].Visible = false;
+                cboSyoriKbn.Items[5].Visible = false;  // 新規登録では「その他」はなしとする
                 // m_Target is initialized before the fields are set, so no values from a previous
                 // slip survive.
                 m_Target.Initialize();
-                {
-                    var _with2 = this.txtDenNo;
-                    _with2.Text = strNewDenNo;
-                    // Modified is reset after each programmatic Text assignment, so the value does
-                    // not count as a user change.
-                    _with2.Modified = false;
-                }
+                this.txtDenNo.Text = strNewDenNo;
+                // Modified is reset after each programmatic Text assignment, so the value does
+                // not count as a user change.
+                this.txtDenNo.Modified = false;
                 // The processing type starts at the index used for the last new slip. SubModeAdd_2
                 // saves that index at the end.
                 this.cboSyoriKbn.SelectedIndex = m_nInitSyoriKbnIdx;
                 // Warehouse visibility depends on the selected item's Tag, so this must follow the
                 // SelectedIndex assignment.
                 ChangeSoukoVisible(Conversions.ToString(this.cboSyoriKbn.SelectedItem.Tag));
-                {
-                    var _with3 = this.txtNyuSoukoCd;
-                    _with3.Text = "";
-                    _with3.Modified = false;
-                }
+                this.txtNyuSoukoCd.Text = "";
+                this.txtNyuSoukoCd.Modified = false;
                 m_NyuSouko.Initialize();
                 this.lblNyuSoukoRm.Text = "";
-                {
-                    var _with4 = this.txtSyuSoukoCd;
-                    _with4.Text = "";
-                    _with4.Modified = false;
-                }
+                this.txtSyuSoukoCd.Text = "";
+                this.txtSyuSoukoCd.Modified = false;
                 m_SyuSouko.Initialize();
                 this.lblSyuSoukoRm.Text = "";
                 SubChangeMode(MyMode.Add_1);
@@ -471,31 +461,21 @@ namespace MiteRio
 
                 if (this.m_Mode != MyMode.Edit_1 & this.m_Mode != MyMode.Delete_1)
                 {
-                    var _with4 = cboSyoriKbn;
                     // All processing types are shown again, because existing slips can have the
                     // types that new entry hides.
-                    _with4.Items[0].Visible = true;
-                    _with4.Items[5].Visible = true;
+                    cboSyoriKbn.Items[0].Visible = true;
+                    cboSyoriKbn.Items[5].Visible = true;
                     m_Target.Initialize();
-                    {
-                        var _with5 = this.txtDenNo;
-                        _with5.Text = "";
-                        _with5.Modified = false;
-                    }
+                    this.txtDenNo.Text = "";
+                    this.txtDenNo.Modified = false;
                     // Index 0 is selected, unlike new entry, which restores the last used type.
                     this.cboSyoriKbn.SelectedIndex = 0;
-                    {
-                        var _with6 = this.txtNyuSoukoCd;
-                        _with6.Text = "";
-                        _with6.Modified = false;
-                    }
+                    this.txtNyuSoukoCd.Text = "";
+                    this.txtNyuSoukoCd.Modified = false;
                     m_NyuSouko.Initialize();
                     this.lblNyuSoukoRm.Text = "";
-                    {
-                        var _with7 = this.txtSyuSoukoCd;
-                        _with7.Text = "";
-                        _with7.Modified = false;
-                    }
+                    this.txtSyuSoukoCd.Text = "";
+                    this.txtSyuSoukoCd.Modified = false;
                     m_SyuSouko.Initialize();
                     this.lblSyuSoukoRm.Text = "";
                 }
@@ -557,17 +537,11 @@ namespace MiteRio
                 // On a validation error, objNext holds the control at fault, so focus lands there.
                 if (ErrCheck_Add_1(ref objNext, ref strMsg) != 0)
                     return;
-                {
-                    var _with8 = txtDenYmd;
-                    _with8.Text = m_KjnDate.DefaultDenYmd;
-                    _with8.Modified = false;
-                    _with8.ReadOnly = false;
-                }
-                {
-                    var _with9 = txtJyuNo;
-                    _with9.Text = "";
-                    _with9.Modified = false;
-                }
+                txtDenYmd.Text = m_KjnDate.DefaultDenYmd;
+                txtDenYmd.Modified = false;
+                txtDenYmd.ReadOnly = false;
+                txtJyuNo.Text = "";
+                txtJyuNo.Modified = false;
 
                 m_Target.JDATA_NO = 0;
 
@@ -586,29 +560,20 @@ namespace MiteRio
                     this.lblJyuNo_Title.Visible = false;
                 }
 
-                {
-                    var _with10 = this.txtTanCd;
-                    // The staff field defaults to the logged-on staff member, who is then looked
-                    // up. A negative result stops setup.
-                    _with10.Text = FK01.gstrInpMan;
-                    _with10.Modified = false;
-                }
+                // The staff field defaults to the logged-on staff member, who is then looked
+                // up. A negative result stops setup.
+                this.txtTanCd.Text = FK01.gstrInpMan;
+                this.txtTanCd.Modified = false;
                 if (FK02.FK02_Search_Tanto(this.txtTanCd.Text, false, FK02.FK02Siyokbn.SiyoAll) < 0)
                     return;
                 m_Tanto = FK02.gusrFK02_Tanto;
-                {
-                    var _with11 = m_Tanto;
-                    lblTanRm.Text = _with11.TAN_RM.Trim();
-                    lblJigyouRm.Text = _with11.JIGYOU_RM;
-                    // The staff member's business code is kept as the previous value for later
-                    // comparison.
-                    m_PreVal.JigyouCd = _with11.JIGYOU_CD;
-                }
-                {
-                    var _with12 = this.txtTekiCd;
-                    _with12.Text = "";
-                    _with12.Modified = false;
-                }
+                lblTanRm.Text = m_Tanto.TAN_RM.Trim();
+                lblJigyouRm.Text = m_Tanto.JIGYOU_RM;
+                // The staff member's business code is kept as the previous value for later
+                // comparison.
+                m_PreVal.JigyouCd = m_Tanto.JIGYOU_CD;
+                this.txtTekiCd.Text = "";
+                this.txtTekiCd.Modified = false;
                 txtTekiNm1.Text = "";
                 txtTekiNm2.Text = "";
                 int intRet;
@@ -634,38 +599,38 @@ namespace MiteRio
                     spd1_Main.Columns[m_SpdInfo.Fld[FLD_SOUKO].Retu].Visible = true;
                 else
                     spd1_Main.Columns[m_SpdInfo.Fld[FLD_SOUKO].Retu].Visible = false;
-                var _with13 = m_SpdInfo.Fld[FLD_SUR];
+                var surFld = m_SpdInfo.Fld[FLD_SUR];
                 // The quantity header wording follows the processing index. Unlisted indexes show
                 // the plain wording.
                 switch (this.cboSyoriKbn.SelectedIndex)
                 {
                     case 3:
                         {
-                            spd1_Main.ColumnHeader.Cells[_with13.Dan, _with13.Retu].Value = "入出庫数量";
+                            spd1_Main.ColumnHeader.Cells[surFld.Dan, surFld.Retu].Value = "入出庫数量";
                             break;
                         }
 
                     case 1:
                         {
-                            spd1_Main.ColumnHeader.Cells[_with13.Dan, _with13.Retu].Value = "入庫数量";
+                            spd1_Main.ColumnHeader.Cells[surFld.Dan, surFld.Retu].Value = "入庫数量";
                             break;
                         }
 
                     case 2:
                         {
-                            spd1_Main.ColumnHeader.Cells[_with13.Dan, _with13.Retu].Value = "出庫数量";
+                            spd1_Main.ColumnHeader.Cells[surFld.Dan, surFld.Retu].Value = "出庫数量";
                             break;
                         }
 
                     case 5:
                         {
-                            spd1_Main.ColumnHeader.Cells[_with13.Dan, _with13.Retu].Value = "差異(出庫)数量";
+                            spd1_Main.ColumnHeader.Cells[surFld.Dan, surFld.Retu].Value = "差異(出庫)数量";
                             break;
                         }
 
                     default:
                         {
-                            spd1_Main.ColumnHeader.Cells[_with13.Dan, _with13.Retu].Value = "数量";
+                            spd1_Main.ColumnHeader.Cells[surFld.Dan, surFld.Retu].Value = "数量";
                             break;
                         }
                 }
