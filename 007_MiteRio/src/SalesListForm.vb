@@ -652,25 +652,25 @@ Public Class SalesListForm
 
                     'スタイルシート設定
                     .Cells(newRow, 0, newRow, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
-                    .Cells(newRow, 2).StyleName = C_STYLENAME_TEXT_RIGHT
+                    .Cells(newRow, enmCol.DenNo).StyleName = C_STYLENAME_TEXT_RIGHT
                     ' C_DSN_COLS is 10, so this styles columns 9 and 10 (掛売上, 現金売上) as
                     ' currency.
-                    .Cells(newRow, 9, newRow, C_DSN_COLS).StyleName = C_STYLENAME_CURRENCY
+                    .Cells(newRow, enmCol.KakeKin, newRow, C_DSN_COLS).StyleName = C_STYLENAME_CURRENCY
 
                     'データセット
-                    .Cells(newRow, 0).Text = dt.Rows(loopCnt)("DATA_NO").ToString        'データNo
-                    .Cells(newRow, 1).Text = DateFormatHelper.Com06_DayFmt(dt.Rows(loopCnt)("DEN_YMD").ToString)  '売上日
-                    .Cells(newRow, 2).Text = dt.Rows(loopCnt)("DEN_NO").ToString                      '伝票No
-                    .Cells(newRow, 3).Text = dt.Rows(loopCnt)("HAIT_KBN_NM").ToString                 '配区名
-                    .Cells(newRow, 4).Value = DateFormatHelper.Com06_DayFmt(dt.Rows(loopCnt)("HAIT_YMD").ToString)   '配達日
-                    .Cells(newRow, 5).Value = DateFormatHelper.Com06_DayFmt(dt.Rows(loopCnt)("END_YMD").ToString)    '返却日
-                    .Cells(newRow, 6).Value = dt.Rows(loopCnt)("TAN_RM").ToString               '担当者名
-                    .Cells(newRow, 7).Value = dt.Rows(loopCnt)("TOKSK_CD").ToString             '得意先コード
-                    .Cells(newRow, 8).Value = dt.Rows(loopCnt)("TOKSK_NM1").ToString            '得意先名１
+                    .Cells(newRow, enmCol.DataNo).Text = dt.Rows(loopCnt)("DATA_NO").ToString        'データNo
+                    .Cells(newRow, enmCol.DenYmd).Text = DateFormatHelper.Com06_DayFmt(dt.Rows(loopCnt)("DEN_YMD").ToString)  '売上日
+                    .Cells(newRow, enmCol.DenNo).Text = dt.Rows(loopCnt)("DEN_NO").ToString                      '伝票No
+                    .Cells(newRow, enmCol.HaitKbnNm).Text = dt.Rows(loopCnt)("HAIT_KBN_NM").ToString                 '配区名
+                    .Cells(newRow, enmCol.HaitYmd).Value = DateFormatHelper.Com06_DayFmt(dt.Rows(loopCnt)("HAIT_YMD").ToString)   '配達日
+                    .Cells(newRow, enmCol.EndYmd).Value = DateFormatHelper.Com06_DayFmt(dt.Rows(loopCnt)("END_YMD").ToString)    '返却日
+                    .Cells(newRow, enmCol.TanRm).Value = dt.Rows(loopCnt)("TAN_RM").ToString               '担当者名
+                    .Cells(newRow, enmCol.TokskCd).Value = dt.Rows(loopCnt)("TOKSK_CD").ToString             '得意先コード
+                    .Cells(newRow, enmCol.TokskNm1).Value = dt.Rows(loopCnt)("TOKSK_NM1").ToString            '得意先名１
                     ' CDec throws on DBNull, so a null KAKE_KIN or CASH_KIN aborts the whole
                     ' display through the Catch.
-                    .Cells(newRow, 9).Value = CDec(dt.Rows(loopCnt)("KAKE_KIN"))                      '掛売上
-                    .Cells(newRow, 10).Value = CDec(dt.Rows(loopCnt)("CASH_KIN"))                     '現金売上
+                    .Cells(newRow, enmCol.KakeKin).Value = CDec(dt.Rows(loopCnt)("KAKE_KIN"))                      '掛売上
+                    .Cells(newRow, enmCol.CashKin).Value = CDec(dt.Rows(loopCnt)("CASH_KIN"))                     '現金売上
 
                     '３．合計セット
                     m_souKei.KakeKin += CDec(dt.Rows(loopCnt)("KAKE_KIN"))  '掛金額
@@ -728,8 +728,8 @@ Public Class SalesListForm
 
                 'スタイルシート設定
                 .Cells(newRow, 0, newRow, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
-                .Cells(newRow, 2).StyleName = C_STYLENAME_TEXT_RIGHT
-                .Cells(newRow, 9, newRow, C_DSN_COLS).StyleName = C_STYLENAME_CURRENCY
+                .Cells(newRow, enmCol.DenNo).StyleName = C_STYLENAME_TEXT_RIGHT
+                .Cells(newRow, enmCol.KakeKin, newRow, C_DSN_COLS).StyleName = C_STYLENAME_CURRENCY
 
                 '合計行コピー
                 Dim kei As KeiStruct
@@ -742,28 +742,28 @@ Public Class SalesListForm
 
                 ' Left empty so that spdMain_CellDoubleClick finds no データNo on the total row
                 ' and launches nothing.
-                .Cells(newRow, 0).Text = ""
+                .Cells(newRow, enmCol.DataNo).Text = ""
 
                 If PI_IsAllKei Then
                     ' PrintData bolds a printed row only when this cell contains "計". The
                     ' label must keep that character and stay in column 1.
-                    .Cells(newRow, 1).Text = "合 計"
+                    .Cells(newRow, enmCol.DenYmd).Text = "合 計"
                 Else
-                    .Cells(newRow, 1).Text = kei.TanRm & " 計"
+                    .Cells(newRow, enmCol.DenYmd).Text = kei.TanRm & " 計"
                 End If
 
 
-                .Cells(newRow, 2).Text = ""
-                .Cells(newRow, 3).Text = ""
+                .Cells(newRow, enmCol.DenNo).Text = ""
+                .Cells(newRow, enmCol.HaitKbnNm).Text = ""
 
-                .Cells(newRow, 4).Text = ""
-                .Cells(newRow, 5).Text = ""
-                .Cells(newRow, 6).Text = ""
-                .Cells(newRow, 7).Text = ""
-                .Cells(newRow, 8).Text = ""
+                .Cells(newRow, enmCol.HaitYmd).Text = ""
+                .Cells(newRow, enmCol.EndYmd).Text = ""
+                .Cells(newRow, enmCol.TanRm).Text = ""
+                .Cells(newRow, enmCol.TokskCd).Text = ""
+                .Cells(newRow, enmCol.TokskNm1).Text = ""
 
-                .Cells(newRow, 9).Value = kei.KakeKin    '掛金額小計
-                .Cells(newRow, 10).Value = kei.CashKin  '現金額小計
+                .Cells(newRow, enmCol.KakeKin).Value = kei.KakeKin    '掛金額小計
+                .Cells(newRow, enmCol.CashKin).Value = kei.CashKin  '現金額小計
 
             End With
 
