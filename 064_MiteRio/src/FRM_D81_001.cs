@@ -21,13 +21,10 @@ namespace MiteRio
             try
             {
                 // 現在セルが編集可であれば、対応した独自エディタを設定
-                SheetView vObjSheet;
                 bool fl_Editable = false;
                 if (m_curRow >= 0 && m_curCol >= 0)
                 {
-                    vObjSheet = spd1_Main;
-                    fl_Editable = SpdComm.GetCellState_Editable(ref vObjSheet, m_curRow, m_curCol);
-                    spd1_Main = vObjSheet;
+                    fl_Editable = SpdComm.GetCellState_Editable(ref spd1_Main, m_curRow, m_curCol);
                 }
                 if (fl_Editable)
                 {
@@ -166,11 +163,9 @@ namespace MiteRio
                 // With no active editor there is nothing to load.
                 if (m_curEditor == null) { return; }
                 SpdComm2.GetSpdFldIdx(ref m_SpdInfo, m_curRow, m_curCol, ref Wk_HintField, ref Wk_TopCurRow);
-                SheetView vSheet = spd1_Main;
                 // The category code is read from the record's top row plus Fld[14]'s row offset,
                 // wherever the current cell sits within the record.
-                PI_DenkuCd = SpdComm.GetCellValue_String(ref vSheet, Wk_TopCurRow + m_SpdInfo.Fld[14].Dan, m_SpdInfo.Fld[14].Retu);
-                spd1_Main = vSheet;
+                PI_DenkuCd = SpdComm.GetCellValue_String(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[14].Dan, m_SpdInfo.Fld[14].Retu);
                 DenkuIndex = FK07.FK07_GetDenkuIdx(ref m_Denku, PI_DenkuCd);
 
                 // エディタの種類ごとにセル内容を表示
@@ -179,18 +174,14 @@ namespace MiteRio
                     case "Ctl_GcColorText":
                         {
                             var vEditor = (Ctl_GcColorText)m_curEditor;
-                            vSheet = spd1_Main;
-                            vEditor.Text = SpdComm.GetCellValue_String(ref vSheet, m_curRow, m_curCol);
-                            spd1_Main = vSheet;
+                            vEditor.Text = SpdComm.GetCellValue_String(ref spd1_Main, m_curRow, m_curCol);
                             vEditor.Modified = false;
                             break;
                         }
 
                     case "Ctl_GcColorNum":
                         {
-                            vSheet = spd1_Main;
-                            fl_Num = SpdComm.GetCellValue_Decimal(ref vSheet, m_curRow, m_curCol);
-                            spd1_Main = vSheet;
+                            fl_Num = SpdComm.GetCellValue_Decimal(ref spd1_Main, m_curRow, m_curCol);
                             if (Wk_HintField == (int)SPD_D81_Meisai.ShiharaiKingaku
                                 || Wk_HintField == (int)SPD_D81_Meisai.Tesuuryou)
                             {
@@ -223,9 +214,7 @@ namespace MiteRio
                     case "Ctl_GcColorDate":
                         {
                             var vEditor = (Ctl_GcColorDate)m_curEditor;
-                            vSheet = spd1_Main;
-                            vEditor.Text = SpdComm.GetCellValue_Date(ref vSheet, m_curRow, m_curCol);
-                            spd1_Main = vSheet;
+                            vEditor.Text = SpdComm.GetCellValue_Date(ref spd1_Main, m_curRow, m_curCol);
                             vEditor.Modified = false;
                             break;
                         }
@@ -241,9 +230,7 @@ namespace MiteRio
                                     vEditor.Modified = false;
                                     break;
                                 case (int)SPD_D81_Meisai.KozaCode:
-                                    vSheet = spd1_Main;
-                                    PI_KozaCd = SpdComm.GetCellValue_String(ref vSheet, Wk_TopCurRow + m_SpdInfo.Fld[16].Dan, m_SpdInfo.Fld[16].Retu);
-                                    spd1_Main = vSheet;
+                                    PI_KozaCd = SpdComm.GetCellValue_String(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[16].Dan, m_SpdInfo.Fld[16].Retu);
                                     // An account code that is not found (index below 0) falls back
                                     // to the first combo item.
                                     fl_ComboBox = FK07.FK07_GetKozaIdx(ref m_Koza, PI_KozaCd, 0);
@@ -285,11 +272,7 @@ namespace MiteRio
             GridRect = new System.Drawing.Rectangle();
             if (m_curEditor != null)
             {
-                FpSpread SpdTemp = spd1;
-                SheetView theSheet = spd1_Main;
-                GridRect = SpdComm.GetCellRectangle(ref SpdTemp, ref theSheet, m_curRow, m_curCol);
-                spd1_Main = theSheet;
-                spd1 = SpdTemp;
+                GridRect = SpdComm.GetCellRectangle(ref spd1, ref spd1_Main, m_curRow, m_curCol);
                 var vBase = m_curEditor;
                 // A 2-pixel inset on each side keeps the cell's grid lines visible around the
                 // editor.
@@ -443,57 +426,42 @@ namespace MiteRio
                 if (!fl_Modified) { return; }
 
                 // 制御用タグ値からスプレッド項目固有の入力検証
-                SheetView vSheet;
                 string PI_DenkuCd;
-                vSheet = spd1_Main;
                 // The transfer category code is read before the switch, so it is the value from
                 // before this edit. Even when this edit changes the category, the fee-line check
                 // at the end still compares the old code.
-                PI_DenkuCd = SpdComm.GetCellValue_String(ref vSheet, Wk_TopCurRow + m_SpdInfo.Fld[14].Dan, m_SpdInfo.Fld[14].Retu);
-                spd1_Main = vSheet;
+                PI_DenkuCd = SpdComm.GetCellValue_String(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[14].Dan, m_SpdInfo.Fld[14].Retu);
                 int DenkuIndex = FK07.FK07_GetDenkuIdx(ref m_Denku, PI_DenkuCd);
 
                 switch (Wk_HintField)
                 {
                     case (int)SPD_D81_Meisai.DenkuCd:
-                        vSheet = spd1_Main;
                         // Flg is set by the write helper and gates every follow-up below. The
                         // dependent cells (name, account details, payee name, payment date) are
                         // written only when the primary cell actually changed.
-                        SpdComm.SetCellValue_String(ref vSheet, Wk_TopCurRow + m_SpdInfo.Fld[14].Dan, m_SpdInfo.Fld[14].Retu, fl_ComboBoxValue, ref Flg);
-                        spd1_Main = vSheet;
+                        SpdComm.SetCellValue_String(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[14].Dan, m_SpdInfo.Fld[14].Retu, fl_ComboBoxValue, ref Flg);
                         if (Flg)
                         {
-                            vSheet = spd1_Main;
                             FlgSub = false;
-                            SpdComm.SetCellValue_String(ref vSheet, Wk_TopCurRow + m_SpdInfo.Fld[2].Dan, m_SpdInfo.Fld[2].Retu, fl_ComboBoxText, ref FlgSub);
-                            spd1_Main = vSheet;
+                            SpdComm.SetCellValue_String(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[2].Dan, m_SpdInfo.Fld[2].Retu, fl_ComboBoxText, ref FlgSub);
                             // 強制的に預金科目マスタの文脈を参照させるため、現在値はnothingとして扱う
                             SpdInput_On_Denku(Wk_TopCurRow, true);
                         }
                         break;
                     case (int)SPD_D81_Meisai.KozaCode:
-                        vSheet = spd1_Main;
                         // fl_ComboBox indexes m_Koza directly, so the account combo items are
                         // expected to be in the same order as m_Koza.
-                        SpdComm.SetCellValue_String(ref vSheet, Wk_TopCurRow + m_SpdInfo.Fld[16].Dan, m_SpdInfo.Fld[16].Retu, m_Koza[fl_ComboBox].KOZA_CD, ref Flg);
-                        spd1_Main = vSheet;
+                        SpdComm.SetCellValue_String(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[16].Dan, m_SpdInfo.Fld[16].Retu, m_Koza[fl_ComboBox].KOZA_CD, ref Flg);
                         if (Flg)
                         {
-                            vSheet = spd1_Main;
                             FlgSub = false;
-                            SpdComm.SetCellValue_String(ref vSheet, Wk_TopCurRow + m_SpdInfo.Fld[3].Dan, m_SpdInfo.Fld[3].Retu, m_Koza[fl_ComboBox].KOZA_NM, ref FlgSub);
-                            spd1_Main = vSheet;
-                            vSheet = spd1_Main;
+                            SpdComm.SetCellValue_String(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[3].Dan, m_SpdInfo.Fld[3].Retu, m_Koza[fl_ComboBox].KOZA_NM, ref FlgSub);
                             FlgSub = false;
-                            SpdComm.SetCellValue_String(ref vSheet, Wk_TopCurRow + m_SpdInfo.Fld[7].Dan, m_SpdInfo.Fld[7].Retu, GetKozaSyuNm(m_Koza[fl_ComboBox].KOZA_SYU), ref FlgSub);
-                            spd1_Main = vSheet;
+                            SpdComm.SetCellValue_String(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[7].Dan, m_SpdInfo.Fld[7].Retu, GetKozaSyuNm(m_Koza[fl_ComboBox].KOZA_SYU), ref FlgSub);
                         }
                         break;
                     case (int)SPD_D81_Meisai.FurikomiBi:
-                        vSheet = spd1_Main;
-                        SpdComm.SetCellValue_Date(ref vSheet, Wk_TopCurRow + m_SpdInfo.Fld[5].Dan, m_SpdInfo.Fld[5].Retu, fl_Text, ref Flg);
-                        spd1_Main = vSheet;
+                        SpdComm.SetCellValue_Date(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[5].Dan, m_SpdInfo.Fld[5].Retu, fl_Text, ref Flg);
                         // An empty transfer date still gets written to the cell, but no payment
                         // date is derived from it.
                         if (Flg && fl_Text.Trim() != "")
@@ -504,48 +472,34 @@ namespace MiteRio
                             // the invariant yyyyMMdd form.
                             var tmp = Com06.Com06_ToDate(fl_Text, Com06.DATESTR_TYPE.YMD).AddDays(m_Sirsk.TEGATA_SITE);
                             FurikomiBi = tmp.ToString("yyyyMMdd", CultureInfo.InvariantCulture);
-                            vSheet = spd1_Main;
                             FlgSub = false;
-                            SpdComm.SetCellValue_Date(ref vSheet, Wk_TopCurRow + m_SpdInfo.Fld[6].Dan, m_SpdInfo.Fld[6].Retu, FurikomiBi, ref FlgSub);
-                            spd1_Main = vSheet;
+                            SpdComm.SetCellValue_Date(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[6].Dan, m_SpdInfo.Fld[6].Retu, FurikomiBi, ref FlgSub);
                         }
                         break;
                     case (int)SPD_D81_Meisai.ShiharaiJitsuseki:
-                        vSheet = spd1_Main;
-                        SpdComm.SetCellValue_Date(ref vSheet, Wk_TopCurRow + m_SpdInfo.Fld[6].Dan, m_SpdInfo.Fld[6].Retu, fl_Text, ref Flg);
-                        spd1_Main = vSheet;
+                        SpdComm.SetCellValue_Date(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[6].Dan, m_SpdInfo.Fld[6].Retu, fl_Text, ref Flg);
                         break;
                     case (int)SPD_D81_Meisai.ShiharaiKingaku:
-                        vSheet = spd1_Main;
-                        SpdComm.SetCellValue_Decimal(ref vSheet, Wk_TopCurRow + m_SpdInfo.Fld[8].Dan, m_SpdInfo.Fld[8].Retu, fl_Num, ref Flg);
-                        spd1_Main = vSheet;
+                        SpdComm.SetCellValue_Decimal(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[8].Dan, m_SpdInfo.Fld[8].Retu, fl_Num, ref Flg);
                         break;
                     case (int)SPD_D81_Meisai.Tesuuryou:
-                        vSheet = spd1_Main;
-                        SpdComm.SetCellValue_Decimal(ref vSheet, Wk_TopCurRow + m_SpdInfo.Fld[9].Dan, m_SpdInfo.Fld[9].Retu, fl_Num, ref Flg);
-                        spd1_Main = vSheet;
+                        SpdComm.SetCellValue_Decimal(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[9].Dan, m_SpdInfo.Fld[9].Retu, fl_Num, ref Flg);
                         break;
                     case (int)SPD_D81_Meisai.FurikomiKokyakuKn:
-                        vSheet = spd1_Main;
                         // The payee code comes from m_MeisaiInput_Toksk and not from the editor
                         // text. The editor is read-only and is filled through its side button.
-                        SpdComm.SetCellValue_String(ref vSheet, Wk_TopCurRow + m_SpdInfo.Fld[17].Dan, m_SpdInfo.Fld[17].Retu, m_MeisaiInput_Toksk.TOKSK_CD, ref Flg);
-                        spd1_Main = vSheet;
+                        SpdComm.SetCellValue_String(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[17].Dan, m_SpdInfo.Fld[17].Retu, m_MeisaiInput_Toksk.TOKSK_CD, ref Flg);
                         if (Flg)
                         {
-                            vSheet = spd1_Main;
                             FlgSub = false;
-                            SpdComm.SetCellValue_String(ref vSheet, Wk_TopCurRow + m_SpdInfo.Fld[11].Dan, m_SpdInfo.Fld[11].Retu, m_MeisaiInput_Toksk.TOKSK_RM, ref FlgSub);
-                            spd1_Main = vSheet;
+                            SpdComm.SetCellValue_String(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[11].Dan, m_SpdInfo.Fld[11].Retu, m_MeisaiInput_Toksk.TOKSK_RM, ref FlgSub);
                         }
                         break;
                     case (int)SPD_D81_Meisai.DenkuNm:
                     case (int)SPD_D81_Meisai.FurikomiKokyakuCd:
-                        vSheet = spd1_Main;
                         // These two fields are stored at their own Fld position, since their field
                         // index doubles as the Fld index.
-                        SpdComm.SetCellValue_String(ref vSheet, Wk_TopCurRow + m_SpdInfo.Fld[Wk_HintField].Dan, m_SpdInfo.Fld[Wk_HintField].Retu, fl_Text, ref Flg);
-                        spd1_Main = vSheet;
+                        SpdComm.SetCellValue_String(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[Wk_HintField].Dan, m_SpdInfo.Fld[Wk_HintField].Retu, fl_Text, ref Flg);
                         break;
                     case (int)SPD_D81_Meisai.GyoNo:
                         break;
@@ -573,9 +527,7 @@ namespace MiteRio
                             {
                                 var withBlock = spd1_Main.Cells[Wk_TopCurRow + argfi.Dan, argfi.Retu];
                                 withBlock.Locked = false;
-                                vSheet = spd1_Main;
-                                SpdComm.SetCellState_Editable(ref vSheet, Wk_TopCurRow + argfi.Dan, argfi.Retu, true);
-                                spd1_Main = vSheet;
+                                SpdComm.SetCellState_Editable(ref spd1_Main, Wk_TopCurRow + argfi.Dan, argfi.Retu, true);
                             }
                         }
 
