@@ -168,7 +168,7 @@ Module SalesListQueries
 
             ' DEN_NO is compared unquoted, as a number, so slips that still carry the input
             ' default slip number are excluded.
-            m_JokenSql.Append(" H.KEIJO_FL = " & CInt(1) & " AND ")
+            m_JokenSql.Append(" H.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Sumi) & " AND ")
             m_JokenSql.Append(" (H.GENKAKE_FL = " & CInt(hsTblMeiCnst.HsCON_HAIHEN_KB.Genkin) & " OR H.GENKAKE_FL = " & CInt(hsTblMeiCnst.HsCON_HAIHEN_KB.Kake) & ") AND ")
             m_JokenSql.Append(" H.DEN_NO <> " & AppContext.HsAPL_INP_SYOKI.DEN_NO & " AND ")
 
