@@ -1163,7 +1163,7 @@ PROC_EXIT:
             Try
                 XlsxReport1.Page.End()
                 XlsxReport1.Report.End()
-            Catch ex1 As Exception
+            Catch ex As Exception
                 '二重Endは、エラーの原因
             End Try
 
