@@ -16,7 +16,7 @@ namespace MiteRio
         /// <remarks>可変で設けられるエディタは、Editor.Tag = Spd列Idxを属性として持つ</remarks>
         private void SetEditor()
         {
-            int Wk_HintField = 0;
+            int Wk_FldIdx = 0;
             string wMsg = "";
             try
             {
@@ -31,8 +31,8 @@ namespace MiteRio
                     int Wk_TopCurRow = 0;
                     // Maps the sheet cell to a field index and to the top row of its record, which
                     // spans several sheet rows.
-                    SpdComm2.GetSpdFldIdx(ref m_SpdInfo, m_curRow, m_curCol, ref Wk_HintField, ref Wk_TopCurRow);
-                    switch (Wk_HintField)
+                    SpdComm2.GetSpdFldIdx(ref m_SpdInfo, m_curRow, m_curCol, ref Wk_FldIdx, ref Wk_TopCurRow);
+                    switch (Wk_FldIdx)
                     {
                         case (int)SPD_D81_Meisai.GyoNo:
                             break;
@@ -130,7 +130,7 @@ namespace MiteRio
                 {
                     // CellUpdateFromEditor relies on this Tag to know which field the editor
                     // belongs to. Without it, the edit is rejected.
-                    m_curEditor.Tag = Wk_HintField;
+                    m_curEditor.Tag = Wk_FldIdx;
                 }
             }
             catch (Exception ex)
@@ -150,23 +150,23 @@ namespace MiteRio
         /// <summary>現在セルの内容をエディタへ表示する</summary>
         private void EditorUpdateFromCell()
         {
-            int Wk_HintField = 0, Wk_TopCurRow = 0;
+            int Wk_FldIdx = 0, Wk_TopCurRow = 0;
             string wMsg = "";
             int fl_ComboBox = 0;
-            string PI_DenkuCd;
+            string Wk_DenkuCd;
             int DenkuIndex;
-            string PI_KozaCd;
+            string Wk_KozaCd;
             decimal fl_Num;
             GrapeCity.Win.Editors.ValueSignControl fl_ValueSign = GrapeCity.Win.Editors.ValueSignControl.Both;
             try
             {
                 // With no active editor there is nothing to load.
                 if (m_curEditor == null) { return; }
-                SpdComm2.GetSpdFldIdx(ref m_SpdInfo, m_curRow, m_curCol, ref Wk_HintField, ref Wk_TopCurRow);
+                SpdComm2.GetSpdFldIdx(ref m_SpdInfo, m_curRow, m_curCol, ref Wk_FldIdx, ref Wk_TopCurRow);
                 // The category code is read from the record's top row plus Fld[14]'s row offset,
                 // wherever the current cell sits within the record.
-                PI_DenkuCd = SpdComm.GetCellValue_String(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[14].Dan, m_SpdInfo.Fld[14].Retu);
-                DenkuIndex = FK07.FK07_GetDenkuIdx(ref m_Denku, PI_DenkuCd);
+                Wk_DenkuCd = SpdComm.GetCellValue_String(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[14].Dan, m_SpdInfo.Fld[14].Retu);
+                DenkuIndex = FK07.FK07_GetDenkuIdx(ref m_Denku, Wk_DenkuCd);
 
                 // エディタの種類ごとにセル内容を表示
                 switch (Information.TypeName(m_curEditor))
@@ -182,8 +182,8 @@ namespace MiteRio
                     case "Ctl_GcColorNum":
                         {
                             fl_Num = SpdComm.GetCellValue_Decimal(ref spd1_Main, m_curRow, m_curCol);
-                            if (Wk_HintField == (int)SPD_D81_Meisai.ShiharaiKingaku
-                                || Wk_HintField == (int)SPD_D81_Meisai.Tesuuryou)
+                            if (Wk_FldIdx == (int)SPD_D81_Meisai.ShiharaiKingaku
+                                || Wk_FldIdx == (int)SPD_D81_Meisai.Tesuuryou)
                             {
                                 // The sign rule is the quantity sign times the unit-price sign.
                                 // When either of those is 0, the amount sign is used instead.
@@ -222,7 +222,7 @@ namespace MiteRio
                     case "Ctl_GcColorCombo":
                         {
                             var vEditor = (Ctl_GcColorCombo)m_curEditor;
-                            switch (Wk_HintField)
+                            switch (Wk_FldIdx)
                             {
                                 case (int)SPD_D81_Meisai.DenkuCd:
                                     fl_ComboBox = DenkuIndex;
@@ -230,10 +230,10 @@ namespace MiteRio
                                     vEditor.Modified = false;
                                     break;
                                 case (int)SPD_D81_Meisai.KozaCode:
-                                    PI_KozaCd = SpdComm.GetCellValue_String(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[16].Dan, m_SpdInfo.Fld[16].Retu);
+                                    Wk_KozaCd = SpdComm.GetCellValue_String(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[16].Dan, m_SpdInfo.Fld[16].Retu);
                                     // An account code that is not found (index below 0) falls back
                                     // to the first combo item.
-                                    fl_ComboBox = FK07.FK07_GetKozaIdx(ref m_Koza, PI_KozaCd, 0);
+                                    fl_ComboBox = FK07.FK07_GetKozaIdx(ref m_Koza, Wk_KozaCd, 0);
                                     if (fl_ComboBox < 0)
                                     {
                                         fl_ComboBox = 0;
@@ -325,7 +325,7 @@ namespace MiteRio
         private void CellUpdateFromEditor(Control PI_NewFocusCtl = null)
         {
             string wMsg = "";
-            int Wk_HintField = -1;
+            int Wk_FldIdx = -1;
             int Wk_TopCurRow;
             bool fl_Modified = false;
             string fl_Text = "";
@@ -344,7 +344,7 @@ namespace MiteRio
 
                 // メインスプレッドの表示行の入力支援エディタ時は、これへフォーカスをセットして(ロストフォーカスを発生)にして表示内容反映
                 this.ActiveControl = btnF12;
-                if (PI_NewFocusCtl == (Control)null)
+                if (PI_NewFocusCtl == null)
                 {
                     this.ActiveControl = m_curEditor;
                 } else
@@ -362,11 +362,11 @@ namespace MiteRio
                 {
                     // The Tag is read only. SetEditor stored the field index in it, and this value
                     // decides which cells the edit is written to.
-                    Wk_HintField = (int)Conversions.ToInteger(m_curEditor.Tag);
+                    Wk_FldIdx = Conversions.ToInteger(m_curEditor.Tag);
                 }
                 // A Tag that is missing or not numeric leaves -1 here. The method then reports the
                 // error and writes nothing.
-                if (Wk_HintField == -1)
+                if (Wk_FldIdx == -1)
                 {
                     wMsg = "カレントセルに該当するスプレッド項目Idxがありません。(CellUpdateFromEditor関数)\r\n"
                         + "m_curEditor.Tag = " + Conversions.ToString(m_curEditor.Tag);
@@ -411,7 +411,7 @@ namespace MiteRio
                             if (vEditor.DropDownStyle == ComboBoxStyle.DropDownList)
                             {
                                 fl_ComboBox = vEditor.SelectedIndex;
-                                fl_ComboBoxValue = (string)Conversions.ToString(vEditor.SelectedItem.Tag);
+                                fl_ComboBoxValue = Conversions.ToString(vEditor.SelectedItem.Tag);
                                 fl_ComboBoxText = vEditor.SelectedItem.Text;
                             }
                             else
@@ -426,14 +426,14 @@ namespace MiteRio
                 if (!fl_Modified) { return; }
 
                 // 制御用タグ値からスプレッド項目固有の入力検証
-                string PI_DenkuCd;
+                string Wk_DenkuCd;
                 // The transfer category code is read before the switch, so it is the value from
                 // before this edit. Even when this edit changes the category, the fee-line check
                 // at the end still compares the old code.
-                PI_DenkuCd = SpdComm.GetCellValue_String(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[14].Dan, m_SpdInfo.Fld[14].Retu);
-                int DenkuIndex = FK07.FK07_GetDenkuIdx(ref m_Denku, PI_DenkuCd);
+                Wk_DenkuCd = SpdComm.GetCellValue_String(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[14].Dan, m_SpdInfo.Fld[14].Retu);
+                int DenkuIndex = FK07.FK07_GetDenkuIdx(ref m_Denku, Wk_DenkuCd);
 
-                switch (Wk_HintField)
+                switch (Wk_FldIdx)
                 {
                     case (int)SPD_D81_Meisai.DenkuCd:
                         // Flg is set by the write helper and gates every follow-up below. The
@@ -499,7 +499,7 @@ namespace MiteRio
                     case (int)SPD_D81_Meisai.FurikomiKokyakuCd:
                         // These two fields are stored at their own Fld position, since their field
                         // index doubles as the Fld index.
-                        SpdComm.SetCellValue_String(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[Wk_HintField].Dan, m_SpdInfo.Fld[Wk_HintField].Retu, fl_Text, ref Flg);
+                        SpdComm.SetCellValue_String(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[Wk_FldIdx].Dan, m_SpdInfo.Fld[Wk_FldIdx].Retu, fl_Text, ref Flg);
                         break;
                     case (int)SPD_D81_Meisai.GyoNo:
                         break;
@@ -523,12 +523,9 @@ namespace MiteRio
                         // while the record is the trailing blank row.
                         if (m_GamenKyoka.RowDel)
                         {
-                            ref var argfi = ref m_SpdInfo.Fld[0];
-                            {
-                                var withBlock = spd1_Main.Cells[Wk_TopCurRow + argfi.Dan, argfi.Retu];
-                                withBlock.Locked = false;
-                                SpdComm.SetCellState_Editable(ref spd1_Main, Wk_TopCurRow + argfi.Dan, argfi.Retu, true);
-                            }
+                            ref var vGyoNoFld = ref m_SpdInfo.Fld[(int)SPD_D81_Meisai.GyoNo];
+                            spd1_Main.Cells[Wk_TopCurRow + vGyoNoFld.Dan, vGyoNoFld.Retu].Locked = false;
+                            SpdComm.SetCellState_Editable(ref spd1_Main, Wk_TopCurRow + vGyoNoFld.Dan, vGyoNoFld.Retu, true);
                         }
 
                         // The new trailing row starts with the initial category at
@@ -540,8 +537,8 @@ namespace MiteRio
                         SpdReNumber();  // 行追加に伴う再テキスト入力
                     }
 
-                    if (Wk_HintField == (int)SPD_D81_Meisai.ShiharaiKingaku
-                        || Wk_HintField == (int)SPD_D81_Meisai.Tesuuryou)
+                    if (Wk_FldIdx == (int)SPD_D81_Meisai.ShiharaiKingaku
+                        || Wk_FldIdx == (int)SPD_D81_Meisai.Tesuuryou)
                     {
                         // Totals are recalculated only for amount and fee edits. Other fields do
                         // not feed the totals.
@@ -553,10 +550,10 @@ namespace MiteRio
                 // A fee line is added automatically only when all of these hold: the supplier's
                 // fee flag is Senpou, chkFbFl is checked, and the category is "310". In addition,
                 // the payment amount or the account must have actually changed.
-                if (m_Sirsk.TESUURYO_FL == FKDef.genmTesuuryoFl.Senpou && chkFbFl.Checked && PI_DenkuCd == "310")
+                if (m_Sirsk.TESUURYO_FL == FKDef.genmTesuuryoFl.Senpou && chkFbFl.Checked && Wk_DenkuCd == "310")
                 {
-                    if (Wk_HintField == (int)SPD_D81_Meisai.ShiharaiKingaku 
-                        || Wk_HintField == (int)SPD_D81_Meisai.KozaCode)
+                    if (Wk_FldIdx == (int)SPD_D81_Meisai.ShiharaiKingaku 
+                        || Wk_FldIdx == (int)SPD_D81_Meisai.KozaCode)
                     {
                         if (Flg)
                         {
