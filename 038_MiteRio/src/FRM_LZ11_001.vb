@@ -1724,9 +1724,9 @@ PROC_EXIT:
                               "～" & txtHinCdTo.Text & " " & lblTokskRmTo.Text)
 
             'デザイン上セル範囲
-            m_Design_StartRow = 9
-            m_Design_Rows = 1
-            m_Design_Cols = 13
+            m_Design_StartRow = C_DSN_START_ROW
+            m_Design_Rows = C_DSN_ROWS
+            m_Design_Cols = C_DSN_COLS
 
             m_Design_PageRow = C_DSN_PAGEROW
             m_Design_ShtNm = C_XLS_SHEET_NM
