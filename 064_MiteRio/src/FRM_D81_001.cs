@@ -443,7 +443,7 @@ namespace MiteRio
                         if (Flg)
                         {
                             FlgSub = false;
-                            SpdComm.SetCellValue_String(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[2].Dan, m_SpdInfo.Fld[2].Retu, fl_ComboBoxText, ref FlgSub);
+                            SpdComm.SetCellValue_String(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[(int)SPD_D81_Meisai.DenkuCd].Dan, m_SpdInfo.Fld[(int)SPD_D81_Meisai.DenkuCd].Retu, fl_ComboBoxText, ref FlgSub);
                             // 強制的に預金科目マスタの文脈を参照させるため、現在値はnothingとして扱う
                             SpdInput_On_Denku(Wk_TopCurRow, true);
                         }
@@ -455,13 +455,13 @@ namespace MiteRio
                         if (Flg)
                         {
                             FlgSub = false;
-                            SpdComm.SetCellValue_String(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[3].Dan, m_SpdInfo.Fld[3].Retu, m_Koza[fl_ComboBox].KOZA_NM, ref FlgSub);
+                            SpdComm.SetCellValue_String(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[(int)SPD_D81_Meisai.KozaCode].Dan, m_SpdInfo.Fld[(int)SPD_D81_Meisai.KozaCode].Retu, m_Koza[fl_ComboBox].KOZA_NM, ref FlgSub);
                             FlgSub = false;
                             SpdComm.SetCellValue_String(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[7].Dan, m_SpdInfo.Fld[7].Retu, GetKozaSyuNm(m_Koza[fl_ComboBox].KOZA_SYU), ref FlgSub);
                         }
                         break;
                     case (int)SPD_D81_Meisai.FurikomiBi:
-                        SpdComm.SetCellValue_Date(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[5].Dan, m_SpdInfo.Fld[5].Retu, fl_Text, ref Flg);
+                        SpdComm.SetCellValue_Date(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[(int)SPD_D81_Meisai.FurikomiBi].Dan, m_SpdInfo.Fld[(int)SPD_D81_Meisai.FurikomiBi].Retu, fl_Text, ref Flg);
                         // An empty transfer date still gets written to the cell, but no payment
                         // date is derived from it.
                         if (Flg && fl_Text.Trim() != "")
@@ -473,17 +473,17 @@ namespace MiteRio
                             var tmp = Com06.Com06_ToDate(fl_Text, Com06.DATESTR_TYPE.YMD).AddDays(m_Sirsk.TEGATA_SITE);
                             FurikomiBi = tmp.ToString("yyyyMMdd", CultureInfo.InvariantCulture);
                             FlgSub = false;
-                            SpdComm.SetCellValue_Date(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[6].Dan, m_SpdInfo.Fld[6].Retu, FurikomiBi, ref FlgSub);
+                            SpdComm.SetCellValue_Date(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[(int)SPD_D81_Meisai.ShiharaiJitsuseki].Dan, m_SpdInfo.Fld[(int)SPD_D81_Meisai.ShiharaiJitsuseki].Retu, FurikomiBi, ref FlgSub);
                         }
                         break;
                     case (int)SPD_D81_Meisai.ShiharaiJitsuseki:
-                        SpdComm.SetCellValue_Date(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[6].Dan, m_SpdInfo.Fld[6].Retu, fl_Text, ref Flg);
+                        SpdComm.SetCellValue_Date(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[(int)SPD_D81_Meisai.ShiharaiJitsuseki].Dan, m_SpdInfo.Fld[(int)SPD_D81_Meisai.ShiharaiJitsuseki].Retu, fl_Text, ref Flg);
                         break;
                     case (int)SPD_D81_Meisai.ShiharaiKingaku:
-                        SpdComm.SetCellValue_Decimal(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[8].Dan, m_SpdInfo.Fld[8].Retu, fl_Num, ref Flg);
+                        SpdComm.SetCellValue_Decimal(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[(int)SPD_D81_Meisai.ShiharaiKingaku].Dan, m_SpdInfo.Fld[(int)SPD_D81_Meisai.ShiharaiKingaku].Retu, fl_Num, ref Flg);
                         break;
                     case (int)SPD_D81_Meisai.Tesuuryou:
-                        SpdComm.SetCellValue_Decimal(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[9].Dan, m_SpdInfo.Fld[9].Retu, fl_Num, ref Flg);
+                        SpdComm.SetCellValue_Decimal(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[(int)SPD_D81_Meisai.Tesuuryou].Dan, m_SpdInfo.Fld[(int)SPD_D81_Meisai.Tesuuryou].Retu, fl_Num, ref Flg);
                         break;
                     case (int)SPD_D81_Meisai.FurikomiKokyakuKn:
                         // The payee code comes from m_MeisaiInput_Toksk and not from the editor
@@ -492,7 +492,7 @@ namespace MiteRio
                         if (Flg)
                         {
                             FlgSub = false;
-                            SpdComm.SetCellValue_String(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[11].Dan, m_SpdInfo.Fld[11].Retu, m_MeisaiInput_Toksk.TOKSK_RM, ref FlgSub);
+                            SpdComm.SetCellValue_String(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[(int)SPD_D81_Meisai.FurikomiKokyakuKn].Dan, m_SpdInfo.Fld[(int)SPD_D81_Meisai.FurikomiKokyakuKn].Retu, m_MeisaiInput_Toksk.TOKSK_RM, ref FlgSub);
                         }
                         break;
                     case (int)SPD_D81_Meisai.DenkuNm:
