@@ -609,7 +609,7 @@ PROC_EXIT:
     Private Function ReadPgHandle(PI_PgId As String, ByRef PO_ErrMsg As String) As Integer
         Dim ErrCode As Com01Def.Com01Err
 
-        Dim SqlErrMsg As String
+        Dim strSql As String
 
         Dim ds As DataSet = Nothing
         ReadPgHandle = -255
@@ -623,20 +623,20 @@ PROC_EXIT:
                 Exit Function
             End If
 
-            SqlErrMsg = ""
-            SqlErrMsg = SqlErrMsg & "SELECT HWND FROM C14_ACTIVE_PG "
-            SqlErrMsg = SqlErrMsg & " WHERE"
+            strSql = ""
+            strSql = strSql & "SELECT HWND FROM C14_ACTIVE_PG "
+            strSql = strSql & " WHERE"
 
             ' Only rows with a non-zero HWND count, so a registered program without a window is
             ' still reported as 15.
-            SqlErrMsg = SqlErrMsg & "   HWND <> 0 AND "
+            strSql = strSql & "   HWND <> 0 AND "
             ' Single quotes are doubled so the values stay inside their SQL literals.
-            SqlErrMsg = SqlErrMsg & "   PG_ID = '" & PI_PgId.Replace("'", "''") & "' AND "
-            SqlErrMsg = SqlErrMsg & "   TANID = '" & CStr(FK01.gstrTanmatu).Replace("'", "''") & "' AND "
-            SqlErrMsg = SqlErrMsg & "   KAISYA_CD = '" & CStr(FK01.gstrKaiCd).Replace("'", "''") & "' "
+            strSql = strSql & "   PG_ID = '" & PI_PgId.Replace("'", "''") & "' AND "
+            strSql = strSql & "   TANID = '" & FK01.gstrTanmatu.Replace("'", "''") & "' AND "
+            strSql = strSql & "   KAISYA_CD = '" & FK01.gstrKaiCd.Replace("'", "''") & "' "
 
             ds = New DataSet()
-            ErrCode = FK01.gcnnMain.ExecuteAdapter(SqlErrMsg, ds, "")
+            ErrCode = FK01.gcnnMain.ExecuteAdapter(strSql, ds, "")
             If ErrCode < Com01Err.Ok Then
                 PO_ErrMsg = "起動PGテーブルの読み込みに失敗しました。"
                 Exit Function
