@@ -27,40 +27,28 @@ namespace MiteRio
             const int FLD_KOZA_CD = 16;
             const int FLD_URI_TOKSK_CD = 17;
 
-            // Each accessor copies spd1_Main into a local because a field can't be passed by ref,
-            // then stores it back so any replacement sheet from SpdComm takes effect.
             string GetString(int fld)
             {
-                FarPoint.Win.Spread.SheetView sheet = spd1_Main;
                 // checked makes an overflowing row index throw, which the catch below turns into a
                 // message box.
-                string value = SpdComm.GetCellValue_String(ref sheet, checked(PI_FirstRow + m_SpdInfo.Fld[fld].Dan), m_SpdInfo.Fld[fld].Retu);
-                spd1_Main = sheet;
-                return value;
+                return SpdComm.GetCellValue_String(ref spd1_Main, checked(PI_FirstRow + m_SpdInfo.Fld[fld].Dan), m_SpdInfo.Fld[fld].Retu);
             }
 
             string GetDate(int fld)
             {
-                FarPoint.Win.Spread.SheetView sheet = spd1_Main;
-                string value = SpdComm.GetCellValue_Date(ref sheet, checked(PI_FirstRow + m_SpdInfo.Fld[fld].Dan), m_SpdInfo.Fld[fld].Retu);
-                spd1_Main = sheet;
-                return value;
+                return SpdComm.GetCellValue_Date(ref spd1_Main, checked(PI_FirstRow + m_SpdInfo.Fld[fld].Dan), m_SpdInfo.Fld[fld].Retu);
             }
 
             void SetString(int fld, string value)
             {
-                FarPoint.Win.Spread.SheetView sheet = spd1_Main;
-                bool flag = false;
-                SpdComm.SetCellValue_String(ref sheet, checked(PI_FirstRow + m_SpdInfo.Fld[fld].Dan), m_SpdInfo.Fld[fld].Retu, value, ref flag);
-                spd1_Main = sheet;
+                bool modified = false;
+                SpdComm.SetCellValue_String(ref spd1_Main, checked(PI_FirstRow + m_SpdInfo.Fld[fld].Dan), m_SpdInfo.Fld[fld].Retu, value, ref modified);
             }
 
             void SetDate(int fld, string value)
             {
-                FarPoint.Win.Spread.SheetView sheet = spd1_Main;
-                bool flag = false;
-                SpdComm.SetCellValue_Date(ref sheet, checked(PI_FirstRow + m_SpdInfo.Fld[fld].Dan), m_SpdInfo.Fld[fld].Retu, value, ref flag);
-                spd1_Main = sheet;
+                bool modified = false;
+                SpdComm.SetCellValue_Date(ref spd1_Main, checked(PI_FirstRow + m_SpdInfo.Fld[fld].Dan), m_SpdInfo.Fld[fld].Retu, value, ref modified);
             }
 
             // Non-empty only after an exception; the finally block shows it.
@@ -129,7 +117,7 @@ namespace MiteRio
                         {
                             DateTime Date1;
                             Date1 = Com06.Com06_ToDate(strSkjYmd, Com06.DATESTR_TYPE.YMD);
-                            Date1 = Date1.AddDays((double)m_Sirsk.TEGATA_SITE);
+                            Date1 = Date1.AddDays(m_Sirsk.TEGATA_SITE);
                             strTgtYmd = Date1.ToString("yyyyMMdd", DateTimeFormatInfo.InvariantInfo);
                             SetDate(FLD_KIJYUNBI, strTgtYmd);
                         }
