@@ -1280,7 +1280,7 @@ PROC_EXIT:
 
         Try
             frm = New FRM_LZ11_002
-            If frm.ShowDialog(CType(Me, IWin32Window)) <> Windows.Forms.DialogResult.OK Then
+            If frm.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then
                 Exit Sub
             End If
             ' After OK, the aggregation runs again at once with the conditions just set.
@@ -1336,7 +1336,7 @@ PROC_EXIT:
                 spdMain.Sheets.RemoveAt(1)
             Next
 
-            MDL_LZ11_Main.m_frmSyori = New FRM_COM09_001(CType(Me, System.Windows.Forms.Form), True,
+            MDL_LZ11_Main.m_frmSyori = New FRM_COM09_001(Me, True,
                                                          New String() {"ワーク１作成中", "データ取得中", "データ表示中"})
 
             MDL_LZ11_Main.m_frmSyori.SetBarValue(1, 0, 0)
@@ -1590,7 +1590,7 @@ PROC_EXIT:
             P.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
 
             If chkPreview.Checked = True Then
-                P.ShowDialog(CType(Me, IWin32Window))
+                P.ShowDialog(Me)
             Else
                 P.PrintDirect()
             End If
@@ -1706,7 +1706,7 @@ PROC_EXIT:
 
             ' The progress form is held in a module field. If PrintData fails it stays open, and
             ' the caller's Finally closes it.
-            MDL_LZ11_Main.m_frmSyori = New FRM_COM09_001(CType(Me, System.Windows.Forms.Form), True, _
+            MDL_LZ11_Main.m_frmSyori = New FRM_COM09_001(Me, True, _
                                                          New String() {"データ出力中"})
 
 
