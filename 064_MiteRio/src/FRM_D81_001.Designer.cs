@@ -132,11 +132,10 @@ namespace MiteRio
 
 			} catch (Exception ex) {
 				ProjectData.SetProjectError(ex);
-				Exception exc = ex;
 
 				StackFrame sfrm = new StackTrace().GetFrame(0);
 
-				strErrmsg = exc.Message + "\r\n\r\n" + sfrm.GetMethod().ReflectedType.ToString() + "\r\n" + sfrm.GetMethod().Name;
+				strErrmsg = ex.Message + "\r\n\r\n" + sfrm.GetMethod().ReflectedType.ToString() + "\r\n" + sfrm.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			} finally {
 				if (bInitDone) {
@@ -146,7 +145,6 @@ namespace MiteRio
 						btnF5.Focus();
 					} catch (Exception e1) {
 						ProjectData.SetProjectError(e1);
-						Exception e2 = e1;
 
 						ProjectData.ClearProjectError();
 					}
@@ -167,7 +165,6 @@ namespace MiteRio
 						btnF12.Focus();
 					} catch (Exception e1) {
 						ProjectData.SetProjectError(e1);
-						Exception e2 = e1;
 
 						ProjectData.ClearProjectError();
 					}
@@ -230,10 +227,9 @@ namespace MiteRio
 				}
 			} catch (Exception ex) {
 				ProjectData.SetProjectError(ex);
-				Exception exc = ex;
 				StackFrame sfrm = new StackTrace().GetFrame(0);
 
-				strMsg = exc.Message + "\r\n\r\n" + sfrm.GetMethod().ReflectedType.ToString() + "\r\n" + sfrm.GetMethod().Name;
+				strMsg = ex.Message + "\r\n\r\n" + sfrm.GetMethod().ReflectedType.ToString() + "\r\n" + sfrm.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			} finally {
 				try {
@@ -245,7 +241,6 @@ namespace MiteRio
 					focusControl = null;
 				} catch (Exception e1) {
 					ProjectData.SetProjectError(e1);
-					Exception e2 = e1;
 
 					ProjectData.ClearProjectError();
 				}
@@ -278,9 +273,7 @@ namespace MiteRio
 						break;
 				}
 
-				Ctl_GcColorCombo cbo = cboEditor_Denku;
-				int nSetRet = FK07.FK07_SetDenkuLst("3", ref m_Denku, ref cbo, ref PO_ErrMsg, 1, strWhr, false);
-				cboEditor_Denku = cbo;
+				int nSetRet = FK07.FK07_SetDenkuLst("3", ref m_Denku, ref cboEditor_Denku, ref PO_ErrMsg, 1, strWhr, false);
 				if (nSetRet < 0) {
 					return result;
 				}
@@ -318,10 +311,9 @@ namespace MiteRio
 
 			} catch (Exception ex) {
 				ProjectData.SetProjectError(ex);
-				Exception exc = ex;
 				StackFrame sfrm = new StackTrace().GetFrame(0);
 
-				PO_ErrMsg = exc.Message + "\r\n\r\n" + sfrm.GetMethod().ReflectedType.ToString() + "\r\n" + sfrm.GetMethod().Name;
+				PO_ErrMsg = ex.Message + "\r\n\r\n" + sfrm.GetMethod().ReflectedType.ToString() + "\r\n" + sfrm.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 			return result;
@@ -356,10 +348,9 @@ namespace MiteRio
 
 			} catch (Exception ex) {
 				ProjectData.SetProjectError(ex);
-				Exception exc = ex;
 				StackFrame sfrm = new StackTrace().GetFrame(0);
 
-				strMsg = exc.Message + "\r\n\r\n" + sfrm.GetMethod().ReflectedType.ToString() + "\r\n" + sfrm.GetMethod().Name;
+				strMsg = ex.Message + "\r\n\r\n" + sfrm.GetMethod().ReflectedType.ToString() + "\r\n" + sfrm.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			} finally {
 				if (Operators.CompareString(strMsg, "", false) != 0)
@@ -454,10 +445,9 @@ namespace MiteRio
 
 			} catch (Exception ex) {
 				ProjectData.SetProjectError(ex);
-				Exception exc = ex;
 				StackFrame sfrm = new StackTrace().GetFrame(0);
 
-				PO_ErrMsg = exc.Message + "\r\n\r\n" + sfrm.GetMethod().ReflectedType.ToString() + "\r\n" + sfrm.GetMethod().Name;
+				PO_ErrMsg = ex.Message + "\r\n\r\n" + sfrm.GetMethod().ReflectedType.ToString() + "\r\n" + sfrm.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 
