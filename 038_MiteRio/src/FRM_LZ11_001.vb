@@ -354,7 +354,7 @@ PROC_EXIT:
             Dim curDt As DataTable
             ' Sheet 0 is the hidden template, so the first result sheet is index 1. Empty tables
             ' are skipped and do not use up an index.
-            Dim m_curSplitRow As Integer = 0
+            Dim sheetIdx As Integer = 0
 
             Dim spd As FarPoint.Win.Spread.SheetView
 
@@ -363,7 +363,7 @@ PROC_EXIT:
                 If m_ds.Tables(i).Rows.Count = 0 Then
                     '対象外（明細なし）
                 Else
-                    m_curSplitRow = m_curSplitRow + 1
+                    sheetIdx = sheetIdx + 1
                     spd = Nothing
 
                     'spdのﾃﾝﾌﾟﾚｰﾄをロード
@@ -387,7 +387,7 @@ PROC_EXIT:
                     spd.Visible = True
                     spdMain.Sheets.Add(spd)
 
-                    With spdMain.Sheets(m_curSplitRow)
+                    With spdMain.Sheets(sheetIdx)
                         curDt = m_ds.Tables(i)
                         row = 0
                         For j As Integer = 0 To curDt.Rows.Count - 1    '商品毎の処理
@@ -1558,22 +1558,22 @@ PROC_EXIT:
                                   "商品コード: " & txtHinCdFr.Text & " ～ " & txtHinCdTo.Text)
 
             Dim strZenkaiPrinterNm As String = ""
-            Dim blnZenkaiPrinter As Boolean = False
-            Dim strErrMsgPrinterNm As String = ""
+            Dim blnIsWan As Boolean = False
+            Dim strDfltPrinterNm As String = ""
 
             '環境設定ファイルから前回使用プリンター名読込
             Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", strZenkaiPrinterNm)
 
-            Dim strFB11Prin As String = ""
+            Dim strPrinterNm As String = ""
 
             'プリンター存在チェック
-            strFB11Prin = Com02.Com02_CheckWanPrinter(strZenkaiPrinterNm, strErrMsgPrinterNm, blnZenkaiPrinter)
+            strPrinterNm = Com02.Com02_CheckWanPrinter(strZenkaiPrinterNm, strDfltPrinterNm, blnIsWan)
 
-            If strFB11Prin = "" Then
-                strFB11Prin = strErrMsgPrinterNm
+            If strPrinterNm = "" Then
+                strPrinterNm = strDfltPrinterNm
                 ' Without a usable printer, printing is still allowed when preview is on. It stops
                 ' only for direct printing.
-                If chkPreview.Checked = False And strFB11Prin = "" Then
+                If chkPreview.Checked = False And strPrinterNm = "" Then
                     MessageBox.Show("使えるプリンタがありませんでした。印刷を中止します" & vbCrLf & "プリンタを設定してください",
                                     C_XLS_SHEET_NM, MessageBoxButtons.OK)
 
@@ -1586,7 +1586,7 @@ PROC_EXIT:
             End If
 
             Dim P As New FRM_COM01_Preview(
-                C_XLS_SHEET_NM, FK01.gstrMyTmpDirNm & "\帳簿在庫一覧表", strFB11Prin, True)
+                C_XLS_SHEET_NM, FK01.gstrMyTmpDirNm & "\帳簿在庫一覧表", strPrinterNm, True)
             P.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
 
             If chkPreview.Checked = True Then
@@ -1754,7 +1754,7 @@ PROC_EXIT:
 
 #Region " テキストボックスバリデート処理 "
 
-    Private Sub txtTokskCdFr_Validated(sender As Object, e As EventArgs) Handles txtHinCdFr.Validated
+    Private Sub txtHinCdFr_Validated(sender As Object, e As EventArgs) Handles txtHinCdFr.Validated
         ' The comparison is a string comparison. An empty To is "less" than any non-empty From, so
         ' it is filled from From. A To below From is raised to From.
         If Me.txtHinCdTo.Text < Me.txtHinCdFr.Text Then
