@@ -359,7 +359,7 @@ namespace MiteRio
 		}
 		#endregion
 
-		#region "同時支払相殺入力関連"
+		#region "仕入先指定関連"
 		private int ErrCheck_Add_1(ref Control PO_FocusCtl, ref string PO_ErrMsg)
 		{
 			int result = -255;
