@@ -466,14 +466,14 @@ namespace MiteRio
                         // date is derived from it.
                         if (Flg && fl_Text.Trim() != "")
                         {
-                            string FurikomiBi;
+                            string Wk_KijituYmd;
                             // Payment date = transfer date + TEGATA_SITE days. For example,
                             // 20240110 with a site of 30 gives 20240209. The result is written in
                             // the invariant yyyyMMdd form.
-                            var tmp = Com06.Com06_ToDate(fl_Text, Com06.DATESTR_TYPE.YMD).AddDays(m_Sirsk.TEGATA_SITE);
-                            FurikomiBi = tmp.ToString("yyyyMMdd", CultureInfo.InvariantCulture);
+                            var Wk_Kijitu = Com06.Com06_ToDate(fl_Text, Com06.DATESTR_TYPE.YMD).AddDays(m_Sirsk.TEGATA_SITE);
+                            Wk_KijituYmd = Wk_Kijitu.ToString("yyyyMMdd", CultureInfo.InvariantCulture);
                             FlgSub = false;
-                            SpdComm.SetCellValue_Date(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[(int)SPD_D81_Meisai.ShiharaiJitsuseki].Dan, m_SpdInfo.Fld[(int)SPD_D81_Meisai.ShiharaiJitsuseki].Retu, FurikomiBi, ref FlgSub);
+                            SpdComm.SetCellValue_Date(ref spd1_Main, Wk_TopCurRow + m_SpdInfo.Fld[(int)SPD_D81_Meisai.ShiharaiJitsuseki].Dan, m_SpdInfo.Fld[(int)SPD_D81_Meisai.ShiharaiJitsuseki].Retu, Wk_KijituYmd, ref FlgSub);
                         }
                         break;
                     case (int)SPD_D81_Meisai.ShiharaiJitsuseki:
