@@ -34,8 +34,8 @@ Module MDL_LZ11_001
       Dim HinKbn5 As String
       Dim Keta As String
 
-      Dim LastSirYmd As String        '0000 ADD 前回仕入日
-      Dim LastUriYmd As String        '2016 ADD 前回売上日
+      Dim LastSirYmd As String        '前回仕入日
+      Dim LastUriYmd As String        '前回売上日
 
       Dim Zaiko As ZaikoJotai
       Dim Jogai_Hassei0 As Boolean
@@ -66,8 +66,8 @@ Module MDL_LZ11_001
          HinKbn4 = ""
          HinKbn5 = ""
          Keta = ""
-         LastSirYmd = ""      '0000 ADD 前回仕入日
-         LastUriYmd = ""      '2016 ADD 前回売上日
+         LastSirYmd = ""      '前回仕入日
+         LastUriYmd = ""      '前回売上日
          Zaiko = ZaikoJotai.NoCheck
          Jogai_Hassei0 = False
          Jogai_StartZan0 = False
@@ -78,7 +78,7 @@ Module MDL_LZ11_001
    End Structure
 
    ''' <summary>
-   ''' 表示順列挙型        't15 ADD
+   ''' 表示順列挙型
    ''' </summary>
    ''' <remarks></remarks>
    Public Enum TyohyoSyu
@@ -89,7 +89,7 @@ Module MDL_LZ11_001
    End Enum
 
    ''' <summary>
-   ''' 商品並び順列挙型        't15 ADD
+   ''' 商品並び順列挙型
    ''' </summary>
    ''' <remarks></remarks>
    Public Enum HinNarabi
@@ -98,7 +98,7 @@ Module MDL_LZ11_001
    End Enum
 
    ''' <summary>
-   ''' 在庫状態列挙型  't15 ADD
+   ''' 在庫状態列挙型
    ''' </summary>
    ''' <remarks></remarks>
    Public Enum ZaikoJotai
@@ -192,7 +192,7 @@ Module MDL_LZ11_001
          dsSouko.Dispose()
          dsSouko = Nothing
 
-         'データの読み込み（会社計）（WLZ13_URIAGE_2の最後に追加する）  't06 ADD
+         'データの読み込み（会社計）（WLZ13_URIAGE_2の最後に追加する）
          If PO_ds.Tables.Count > 0 Then
             ' The company total is read only when at least one group had rows. An empty DataSet
             ' therefore means there is nothing to print.
@@ -295,7 +295,7 @@ ERREXIT:
             End If
          Next
 
-         'データの読み込み（会社計）（WLZ13_URIAGE_2の最後に追加する）  't06 ADD
+         'データの読み込み（会社計）（WLZ13_URIAGE_2の最後に追加する）
          If PO_ds.Tables.Count > 0 Then
             Sql.Length = 0
             Sql.AppendLine(SubMakeSql_ReadWk1("会社計", ""))
@@ -359,7 +359,7 @@ ERREXIT:
             PO_ds.Tables.RemoveAt(0)
          End If
 
-         'データの読み込み（会社計）（WLZ13_URIAGE_2の最後に追加する）  't06 ADD
+         'データの読み込み（会社計）（WLZ13_URIAGE_2の最後に追加する）
          If PO_ds.Tables.Count > 0 Then
             Sql.Length = 0
             Sql.AppendLine(SubMakeSql_ReadWk1("会社計", ""))
@@ -389,7 +389,7 @@ ERREXIT:
    ''' </summary>
    Public Function GetData_Bnr1Hin(ByRef PO_ds As DataSet, ByRef PO_ErrMsg As String) As Integer
       '================================================================================
-      ' 機能      : WKテーブルの読み込み（分類１別商品コード順)  't15 ADD
+      ' 機能      : WKテーブルの読み込み（分類１別商品コード順)
       ' 返り値    : 0: 正常、0以外: 異常
       ' 機能説明  : 
       ' 引数      : ByRef PO_ds As DataSet      In  : 商品抽出データセット
@@ -460,7 +460,7 @@ ERREXIT:
          ds.Dispose()
          ds = Nothing
 
-         'データの読み込み（会社計）（WLZ13_URIAGE_2の最後に追加する）  't06 ADD
+         'データの読み込み（会社計）（WLZ13_URIAGE_2の最後に追加する）
          If PO_ds.Tables.Count > 0 Then
             Sql.Length = 0
             Sql.Append(SubMakeSql_ReadWk1("会社計", ""))
@@ -533,7 +533,7 @@ ERREXIT:
                   Sql.AppendLine(" SOUKO_CD AS GROUP_CD, SOUKO_RM AS GROUP_NM,")
                Case TyohyoSyu.HinSouko
                   Sql.AppendLine(" HIN_CD AS GROUP_CD, HIN_NM AS GROUP_NM,")
-               Case TyohyoSyu.Bnr1Hin        't15 ADD
+               Case TyohyoSyu.Bnr1Hin
                   Sql.AppendLine(" HIN_BNR_CD1 AS GROUP_CD, HIN_BNR_NM1 AS GROUP_NM,")
             End Select
          End If
@@ -552,7 +552,7 @@ ERREXIT:
                   Sql.AppendLine("('＊　' + SOUKO_RM + '計　＊') AS HIN_NM, ")
                Case TyohyoSyu.HinSouko
                   Sql.AppendLine("('＊　' + HIN_NM + '計　＊') AS HIN_NM, ")
-               Case TyohyoSyu.Bnr1Hin        't15 ADD
+               Case TyohyoSyu.Bnr1Hin
                   Sql.AppendLine("('＊　' + HIN_BNR_NM1 + '計　＊') AS HIN_NM, ")
             End Select
          End If
@@ -585,7 +585,7 @@ ERREXIT:
                ' In the product-by-warehouse report the product is the group. The detail columns
                ' HIN_CD and HIN_NM carry the warehouse code and name instead.
                Sql.AppendLine(" SOUKO_CD AS HIN_CD, SOUKO_RM AS HIN_NM, ")
-            Case TyohyoSyu.Bnr1Hin        't15 ADD
+            Case TyohyoSyu.Bnr1Hin
                Sql.AppendLine(" HIN_BNR_CD1 AS GROUP_CD, HIN_BNR_NM1 AS GROUP_NM,")
                Sql.AppendLine(" HIN_CD, HIN_NM, ")
          End Select
@@ -694,7 +694,7 @@ ERREXIT:
                Sql.AppendLine(" A.SOUKO_CD = '" & FncSqlStr(PI_GroupCd) & "' AND ")
             Case TyohyoSyu.HinSouko 'Long	2		商品倉庫
                Sql.AppendLine(" A.HIN_CD = '" & FncSqlStr(PI_GroupCd) & "' AND ")
-            Case TyohyoSyu.Bnr1Hin     't15 ADD
+            Case TyohyoSyu.Bnr1Hin
                Sql.AppendLine(" A.HIN_BNR_CD1 = '" & FncSqlStr(PI_GroupCd) & "' AND ")
          End Select
       End If
@@ -730,7 +730,7 @@ ERREXIT:
             End If
             Sql.AppendLine(" A.SOUKO_CD, A.SOUKO_RM, ")
             Sql.AppendLine(" A.HIN_SIYO_KBN, A.TANA_HOU_NM, A.HIN_CD_HIHYOJI, A.KNG_HSU_FL, A.TANKA")
-         Case TyohyoSyu.Bnr1Hin  'Long	3		分類１商品   't15 ADD
+         Case TyohyoSyu.Bnr1Hin  'Long	3		分類１商品
             Sql.AppendLine(" A.HIN_BNR_CD1, A.HIN_BNR_NM1, ")
             If m_Joken.HinJun = HinNarabi.Cd Then
                'コード順
@@ -794,7 +794,7 @@ ERREXIT:
 
       Sql.AppendLine(" ) AS A1 ")
       Sql.AppendLine("WHERE")
-      '在庫状態(WLZ11_ZAIKO_1／ワリ込み在庫 or 超過在庫) 't15
+      '在庫状態(WLZ11_ZAIKO_1／ワリ込み在庫 or 超過在庫)
       Select Case m_Joken.Zaiko
          Case ZaikoJotai.WareOnly
             ' This keeps only rows whose closing quantity is below the summed minimum stock.
@@ -804,19 +804,17 @@ ERREXIT:
             Sql.AppendLine(" A1.KON_ZAN_SUR > A1.SAIDAI_ZAI AND")
       End Select
 
-      ' 't22 ADD 　----------- 前回仕入日　-----------
+      '----------- 前回仕入日　-----------
       If m_Joken.LastSirYmd <> "" Then
          ' Dates are compared as strings, so both sides must use the same fixed-width digit format
          ' for the order to hold.
          Sql.AppendLine(" LAST_SIR_YMD <= '" & FncSqlStr(m_Joken.LastSirYmd) & "' AND ")
       End If
 
-      '---------------------- ADD end -----------
-
-      '2016 ADD start 　----------- 前回売上日　-----------
+      '----------- 前回売上日　-----------
       If m_Joken.LastUriYmd <> "" Then
          Sql.AppendLine(" LAST_URI_YMD <= '" & FncSqlStr(m_Joken.LastUriYmd) & "' AND ")
-      End If  '2016　ADD end----------------------------------
+      End If
 
       If m_Joken.Jogai_Hassei0 = True Then
          '発生なしの商品を除く
@@ -876,7 +874,7 @@ ERREXIT:
                Sql.AppendLine("GROUP BY A1.SOUKO_CD, A1.SOUKO_RM ")
             Case TyohyoSyu.HinSouko 'Long	2		商品倉庫
                Sql.AppendLine("GROUP BY A1.HIN_CD, A1.HIN_NM ")
-            Case TyohyoSyu.Bnr1Hin                 't15 ADD
+            Case TyohyoSyu.Bnr1Hin
                Sql.AppendLine("GROUP BY A1.HIN_BNR_CD1, A1.HIN_BNR_NM1")
          End Select
       End If
@@ -1005,13 +1003,13 @@ ERREXIT:
          End If
 
          'プログレスバーに経過を表示させる
-         If FncMakeWk1_LastSirYmd(PO_ErrMsg) < 0 Then      't22 ADD
+         If FncMakeWk1_LastSirYmd(PO_ErrMsg) < 0 Then
             GoTo ERREXIT
          End If
          m_frmSyori.CountUp(0)
          System.Windows.Forms.Application.DoEvents()
 
-         '2016 ADD 前回売上日
+         '前回売上日
          If m_frmSyori.CancelClicked = True Then
             PO_ErrMsg = "処理を中止しました。"
             GoTo ERREXIT
@@ -1252,15 +1250,15 @@ ERREXIT:
          ' The category range limits the rows only for the category report.
          If m_Joken.BnrCdFr <> "" Then
             Select Case m_Joken.Tyohyo
-               Case TyohyoSyu.Bnr1Hin     't15 ADD
+               Case TyohyoSyu.Bnr1Hin
                   Sql.AppendLine(" HN.HIN_BNR_CD1 >= '" & FncSqlStr(m_Joken.BnrCdFr) & "' AND ")
             End Select
          End If
 
-         '分類１TO   't15 ADD
+         '分類１TO
          If m_Joken.BnrCdTo <> "" Then
             Select Case m_Joken.Tyohyo
-               Case TyohyoSyu.Bnr1Hin     't15 ADD
+               Case TyohyoSyu.Bnr1Hin
                   Sql.AppendLine(" HN.HIN_BNR_CD1 <= '" & FncSqlStr(m_Joken.BnrCdTo) & "' AND ")
             End Select
          End If
@@ -1665,7 +1663,7 @@ ERREXIT:
       Return -255
    End Function
 
-   '前回仕入日 't22 ADD
+   '前回仕入日
    Private Function FncMakeWk1_LastSirYmd(ByRef PO_ErrMsg As String) As Integer
       '================================================================================
       ' 機能      : 前回仕入れ日を設定する
@@ -1734,7 +1732,7 @@ ERREXIT:
       Return -255
    End Function
 
-   '2016 ADD 前回売上日
+   '前回売上日
    Private Function FncMakeWk1_LastUriYmd(ByRef PO_ErrMsg As String) As Integer
       '================================================================================
       ' 機能      : 前回売上日を設定する
@@ -1888,7 +1886,7 @@ ERREXIT:
          Sql.AppendLine(" WK.TANID = '" & gstrTanmatu & "' AND WK.KAISYA_CD = '" & gstrKaiCd & "' ")
          ' The LEFT JOIN keeps ledger rows whose HIN_SYU_CD has no M62_HIN_SYU entry, and ISNULL
          ' lets them through the 101 test.
-         Sql.AppendLine(" LEFT JOIN M62_HIN_SYU AS HNS ON ")    't20
+         Sql.AppendLine(" LEFT JOIN M62_HIN_SYU AS HNS ON ")
          Sql.AppendLine(" SHR.HIN_SYU_CD = HNS.HIN_SYU_CD AND HNS.KAISYA_CD = '" & gstrKaiCd & "' ")
          Sql.AppendLine("WHERE")
          '抽出条件（日付）
@@ -1973,7 +1971,7 @@ ERREXIT:
          Sql.AppendLine(" WK.SOUKO_CD = SHR.SOUKO_CD AND")
          Sql.AppendLine(" WK.HIN_CD = SHR.HIN_CD AND ")
          Sql.AppendLine(" WK.TANID = '" & gstrTanmatu & "' AND WK.KAISYA_CD = '" & gstrKaiCd & "'")
-         Sql.AppendLine(" LEFT JOIN M62_HIN_SYU AS HNS ON ")    't20
+         Sql.AppendLine(" LEFT JOIN M62_HIN_SYU AS HNS ON ")
          Sql.AppendLine(" SHR.HIN_SYU_CD = HNS.HIN_SYU_CD AND HNS.KAISYA_CD = '" & gstrKaiCd & "' ")
          Sql.AppendLine("WHERE")
          '抽出条件（日付）
