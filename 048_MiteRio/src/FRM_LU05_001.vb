@@ -702,7 +702,7 @@ Public Class FRM_LU05_001
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
                 End If
-            Catch ex2 As Exception
+            Catch ex As Exception
             End Try
 
             Me.Enabled = True
