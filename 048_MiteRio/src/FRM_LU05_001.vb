@@ -513,8 +513,8 @@ Public Class FRM_LU05_001
 
                 ' The two hidden columns hold the sales data number and detail SEQ. Grouping and
                 ' the double-click launch read them.
-                m_sht.Columns(0).Visible = False
-                m_sht.Columns(1).Visible = False
+                m_sht.Columns(enmCol_Henk.UriDataNo).Visible = False
+                m_sht.Columns(enmCol_Henk.UriMeiSeq).Visible = False
 
             End With
 
@@ -876,9 +876,9 @@ Public Class FRM_LU05_001
                 ' The caller returns before this point when the result is empty, so RowCount - 1
                 ' is at least 0 here.
                 .Cells(0, 0, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT '文字列設定
-                .Cells(0, 16, .RowCount - 1, 16).StyleName = C_STYLENAME_SUR
-                .Cells(0, 17, .RowCount - 1, 17).StyleName = C_STYLENAME_SUR
-                .Cells(0, 19, .RowCount - 1, 19).StyleName = C_STYLENAME_SUR
+                .Cells(0, enmCol_Henk.UriSur, .RowCount - 1, enmCol_Henk.UriSur).StyleName = C_STYLENAME_SUR
+                .Cells(0, enmCol_Henk.HenkZan, .RowCount - 1, enmCol_Henk.HenkZan).StyleName = C_STYLENAME_SUR
+                .Cells(0, enmCol_Henk.HenkSur, .RowCount - 1, enmCol_Henk.HenkSur).StyleName = C_STYLENAME_SUR
 
                 For iCnt As Integer = 0 To dt.Rows.Count - 1
                     .Cells(iCnt, enmCol_Henk.UriDataNo).Text = dt.Rows(iCnt).Item("URI_DATA_NO").ToString
