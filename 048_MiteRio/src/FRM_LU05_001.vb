@@ -908,7 +908,7 @@ Public Class FRM_LU05_001
                         .Cells(iCnt, enmCol_Henk.TokskRm).Text = dt.Rows(iCnt).Item("TOKSK_RM").ToString
                         .Cells(iCnt, enmCol_Henk.NounyuNm1).Text = dt.Rows(iCnt).Item("NOUNYU_NM1").ToString
                         .Cells(iCnt, enmCol_Henk.JigyouRm).Text = dt.Rows(iCnt).Item("JIGYOU_RM").ToString
-                        .Cells(iCnt, enmCol_Henk.HaitYmd).Text = Com06_DayFmt(dt.Rows(iCnt).Item("HAIT_YMD").ToString.ToString)
+                        .Cells(iCnt, enmCol_Henk.HaitYmd).Text = Com06_DayFmt(dt.Rows(iCnt).Item("HAIT_YMD").ToString)
                         .Cells(iCnt, enmCol_Henk.HaitKbnNm).Text = dt.Rows(iCnt).Item("HAIT_KBN_NM").ToString
                         .Cells(iCnt, enmCol_Henk.HinCd).Text = dt.Rows(iCnt).Item("HIN_CD").ToString
                         .Cells(iCnt, enmCol_Henk.HinNm1).Text = dt.Rows(iCnt).Item("HIN_NM1").ToString
@@ -925,7 +925,7 @@ Public Class FRM_LU05_001
                         ' overdue whenever something remains. This is checked after the state
                         ' colour, so the overdue colour replaces it.
                         If (CInt(dt.Rows(iCnt).Item("HEN_STATE_KBN")) = 0 Or CInt(dt.Rows(iCnt).Item("HEN_STATE_KBN")) = 1) _
-                        And CStr(dt.Rows(iCnt).Item("HENK_YOTEI_YMD").ToString) < Now.ToString("yyyyMMdd") _
+                        And dt.Rows(iCnt).Item("HENK_YOTEI_YMD").ToString < Now.ToString("yyyyMMdd") _
                         And CDec(dt.Rows(iCnt).Item("HENK_ZAN")) > 0 Then
                             .Cells(iCnt, enmCol_Henk.HenState, iCnt, enmCol_Henk.HenkZan).ForeColor = m_colorKeikoku
                         End If
@@ -1584,19 +1584,19 @@ Err_Exit:
                         .Cell("**得意先コード", 0, intOffset).Value = dt.Rows(RowIdx).Item("TOKSK_CD")
                         .Cell("**得意先略名", 0, intOffset).Value = dt.Rows(RowIdx).Item("TOKSK_RM")
                         .Cell("**納入先名１", 0, intOffset).Value = dt.Rows(RowIdx).Item("NOUNYU_NM1")
-                        If CStr(dt.Rows(RowIdx).Item("JIGYOU_RM").ToString.Trim) = "" Then
+                        If dt.Rows(RowIdx).Item("JIGYOU_RM").ToString.Trim = "" Then
                             .Cell("**事業所", 0, intOffset).Value = " " '空文字だとブラウザのクエスト文字になる
                         Else
-                            .Cell("**事業所", 0, intOffset).Value = CStr(dt.Rows(RowIdx).Item("JIGYOU_RM").ToString)
+                            .Cell("**事業所", 0, intOffset).Value = dt.Rows(RowIdx).Item("JIGYOU_RM").ToString
                         End If
-                        .Cell("**納品日", 0, intOffset).Value = Com06_DayFmt(dt.Rows(RowIdx).Item("HAIT_YMD").ToString.ToString)
-                        .Cell("**配区", 0, intOffset).Value = CStr(dt.Rows(RowIdx).Item("HAIT_KBN_NM").ToString)
+                        .Cell("**納品日", 0, intOffset).Value = Com06_DayFmt(dt.Rows(RowIdx).Item("HAIT_YMD").ToString)
+                        .Cell("**配区", 0, intOffset).Value = dt.Rows(RowIdx).Item("HAIT_KBN_NM").ToString
                         .Cell("**商品コード", 0, intOffset).Value = dt.Rows(RowIdx).Item("HIN_CD")
                         .Cell("**品名", 0, intOffset).Value = dt.Rows(RowIdx).Item("HIN_NM1")
-                        If CStr(dt.Rows(RowIdx).Item("SOUKO_RM").ToString.Trim) = "" Then
+                        If dt.Rows(RowIdx).Item("SOUKO_RM").ToString.Trim = "" Then
                             .Cell("**倉庫略名", 0, intOffset).Value = " " '空文字だとブラウザのクエスト文字になる
                         Else
-                            .Cell("**倉庫略名", 0, intOffset).Value = CStr(dt.Rows(RowIdx).Item("SOUKO_RM").ToString)
+                            .Cell("**倉庫略名", 0, intOffset).Value = dt.Rows(RowIdx).Item("SOUKO_RM").ToString
                         End If
                         .Cell("**返区", 0, intOffset).Value = dt.Rows(RowIdx).Item("HENK_KBN_NM")
                         .Cell("**返却予定日", 0, intOffset).Value = Com06_DayFmt(CStr(dt.Rows(RowIdx).Item("HENK_YOTEI_YMD")))
@@ -1606,7 +1606,7 @@ Err_Exit:
                         ' The same overdue test as ShowData, so the printout and the screen colour
                         ' the same rows.
                         If (CInt(dt.Rows(RowIdx).Item("HEN_STATE_KBN")) = 0 Or CInt(dt.Rows(RowIdx).Item("HEN_STATE_KBN")) = 1) And _
-                            CStr(dt.Rows(RowIdx).Item("HENK_YOTEI_YMD").ToString) < Now.ToString("yyyyMMdd") And _
+                            dt.Rows(RowIdx).Item("HENK_YOTEI_YMD").ToString < Now.ToString("yyyyMMdd") And _
                             CDec(dt.Rows(RowIdx).Item("HENK_ZAN")) > 0 Then
                             .Cell("B" & strMeiRow & ":Q" & strMeiRow).Attr.FontColor = m_colorKeikoku
                         End If
@@ -1855,7 +1855,7 @@ Err_Exit:
         Dim Lbl As Label = DirectCast(sender, Label)
         Dim colDialog As ColorDialog = New ColorDialog()
 
-        colDialog.Color = DirectCast(sender, Label).BackColor
+        colDialog.Color = Lbl.BackColor
 
         If colDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
 
