@@ -1765,7 +1765,7 @@ Err_Exit:
 
         Try
             With Me.XlsxReport1
-                Dim LineStyle As AdvanceSoftware.VBReport.BorderStyle = CType(16777216, AdvanceSoftware.VBReport.BorderStyle)  ' 罫線の種類
+                Dim LineStyle As AdvanceSoftware.VBReport.BorderStyle = AdvanceSoftware.VBReport.BorderStyle.Thin  ' 罫線の種類
                 Dim KeisenCol As Integer = 1                     ' 罫線出力開始列インデックス値
                 ' Zero-based position of the current record row. Example: offset 0 gives 6 - 1 =
                 ' 5, which is sheet row 6. Columns run from index 1 to 1 + 17 = 18, column B to
@@ -1775,11 +1775,11 @@ Err_Exit:
                 Dim KeisenRowMax As Integer = KeisenRow + (m_Design_Rows - 1)       ' 罫線出力終了行インデックス値
 
                 ' 罫線(外枠付き)
-                .Pos(KeisenCol, KeisenRow, KeisenColMax, KeisenRowMax).Attr.LineRight(LineStyle, CType(1879048200, xlColor))      ' 右                    
-                .Pos(KeisenCol, KeisenRow, KeisenColMax, KeisenRow).Attr.LineTop(LineStyle, CType(1879048200, xlColor))         ' 上
-                .Pos(KeisenCol, KeisenRowMax, KeisenColMax, KeisenRowMax).Attr.LineBottom(LineStyle, CType(1879048200, xlColor))    ' 下
-                .Pos(KeisenCol, KeisenRow, KeisenCol, KeisenRowMax).Attr.LineLeft(LineStyle, CType(1879048200, xlColor))       ' 左
-                .Pos(KeisenColMax, KeisenRow, KeisenColMax, KeisenRowMax).Attr.LineRight(LineStyle, CType(1879048200, xlColor))      ' 右
+                .Pos(KeisenCol, KeisenRow, KeisenColMax, KeisenRowMax).Attr.LineRight(LineStyle, xlColor.Black)      ' 右                    
+                .Pos(KeisenCol, KeisenRow, KeisenColMax, KeisenRow).Attr.LineTop(LineStyle, xlColor.Black)         ' 上
+                .Pos(KeisenCol, KeisenRowMax, KeisenColMax, KeisenRowMax).Attr.LineBottom(LineStyle, xlColor.Black)    ' 下
+                .Pos(KeisenCol, KeisenRow, KeisenCol, KeisenRowMax).Attr.LineLeft(LineStyle, xlColor.Black)       ' 左
+                .Pos(KeisenColMax, KeisenRow, KeisenColMax, KeisenRowMax).Attr.LineRight(LineStyle, xlColor.Black)      ' 右
             End With
 
             PrintKeisen = 0
