@@ -541,7 +541,7 @@ Public Class FRM_LU05_001
     Private Sub btnSyosai_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSyosai.Click
         Dim strMsg As String = ""
         Dim Form2 As FRM_LU05_002 = Nothing
-        Dim dump As DialogResult
+        Dim dlgResult As DialogResult
 
         Try
             '画面項目の集約処理
@@ -549,8 +549,8 @@ Public Class FRM_LU05_001
 
             ' Any result other than OK leaves the current list as it is. OK runs the search again
             ' with the screen conditions.
-            dump = Form2.ShowDialog(Me)
-            If dump <> System.Windows.Forms.DialogResult.OK Then
+            dlgResult = Form2.ShowDialog(Me)
+            If dlgResult <> System.Windows.Forms.DialogResult.OK Then
                 Exit Sub
             End If
 
@@ -1073,7 +1073,7 @@ Public Class FRM_LU05_001
 
     End Sub
 
-    Private Sub txtNoukiYmdFr_Validated(sender As Object, e As EventArgs) Handles txtHenkYmdFr.Validated
+    Private Sub txtHenkYmdFr_Validated(sender As Object, e As EventArgs) Handles txtHenkYmdFr.Validated
         ' Text comparison of the two dates: an earlier or empty To date is set to the From date.
         ' Example: From 20240310 and To 20240301 make To become 20240310.
         If Trim(Me.txtHenkYmdTo.Text) < Trim(Me.txtHenkYmdFr.Text) Then
@@ -1805,13 +1805,13 @@ Err_Exit:
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub txtDenNo_DropDownOpen(ByVal sender As Object, ByVal e As GrapeCity.Win.Editors.DropDownOpeningEventArgs) Handles txtUriDenNo.DropDownOpening
+    Private Sub txtUriDenNo_DropDownOpen(ByVal sender As Object, ByVal e As GrapeCity.Win.Editors.DropDownOpeningEventArgs) Handles txtUriDenNo.DropDownOpening
         ' The built-in drop-down is cancelled, and the slip search opens through the same path as
         ' pressing F4.
         e.Cancel = True
-        Call txtDenNo_KeyDown(sender, New System.Windows.Forms.KeyEventArgs(Keys.F4))
+        Call txtUriDenNo_KeyDown(sender, New System.Windows.Forms.KeyEventArgs(Keys.F4))
     End Sub
-    Private Sub txtDenNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtUriDenNo.KeyDown
+    Private Sub txtUriDenNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtUriDenNo.KeyDown
         Dim strMsg As String = ""
 
         Try
