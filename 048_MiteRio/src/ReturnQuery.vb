@@ -139,7 +139,7 @@ Module ReturnQuery
                 strSQL.AppendLine("  B.SOUKO_CD = '" & SqlEsc(m_Joken.SoukoCd) & "' AND ")
             End If
             ' Product types with no M62 row count as 0 and are left out. Only type 101 is listed.
-            strSQL.AppendLine("  ISNULL(HNS.HIN_SYU_BNR," & CStr(0) & ") = " & CStr(101) & " AND ")
+            strSQL.AppendLine("  ISNULL(HNS.HIN_SYU_BNR," & CStr(FKDef.genmHinSyuBnr.Hanbai) & ") = " & CStr(FKDef.genmHinSyuBnr.Rent_Ikkatu) & " AND ")
             strSQL.AppendLine("  B.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             strSQL.AppendLine(" ) AS KENSAKU_HIN ON ")
             strSQL.AppendLine("  B.DATA_NO = KENSAKU_HIN.DATA_NO AND ")
@@ -158,9 +158,9 @@ Module ReturnQuery
             strSQL.AppendLine("LEFT JOIN M50_SOUKO AS M50 ON ")
             strSQL.AppendLine(" M50.SOUKO_CD = B.SOUKO_CD AND M50.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             strSQL.AppendLine("LEFT JOIN M37_HAIHEN AS HAIKBN ON ")
-            strSQL.AppendLine(" HAIKBN.HAIHEN_FL = " & CStr(0) & " AND HAIKBN.HAIHEN_CD = H.HAIT_KBN AND HAIKBN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
+            strSQL.AppendLine(" HAIKBN.HAIHEN_FL = " & CStr(FKDef.genmHaihenFl.UriHaitatu) & " AND HAIKBN.HAIHEN_CD = H.HAIT_KBN AND HAIKBN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             strSQL.AppendLine("LEFT JOIN M37_HAIHEN AS HENKBN ON ")
-            strSQL.AppendLine(" HENKBN.HAIHEN_FL = " & CStr(1) & " AND HENKBN.HAIHEN_CD = H.HENK_KBN AND HENKBN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
+            strSQL.AppendLine(" HENKBN.HAIHEN_FL = " & CStr(FKDef.genmHaihenFl.UriHenkyaku) & " AND HENKBN.HAIHEN_CD = H.HENK_KBN AND HENKBN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             strSQL.AppendLine(" LEFT JOIN M62_HIN_SYU AS HNS ON ")
             strSQL.AppendLine("  B.HIN_SYU_CD = HNS.HIN_SYU_CD AND HNS.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             strSQL.AppendLine("LEFT JOIN ")
@@ -173,7 +173,7 @@ Module ReturnQuery
             strSQL.AppendLine(" ) AS HENSUM ON ")
             strSQL.AppendLine(" HENSUM.DATA_NO = B.DATA_NO AND HENSUM.MEI_SEQ = B.MEI_SEQ ")
             strSQL.AppendLine("WHERE ")
-            strSQL.AppendLine("  ISNULL(HNS.HIN_SYU_BNR," & CStr(0) & ") = " & CStr(101) & " AND ")
+            strSQL.AppendLine("  ISNULL(HNS.HIN_SYU_BNR," & CStr(FKDef.genmHinSyuBnr.Hanbai) & ") = " & CStr(FKDef.genmHinSyuBnr.Rent_Ikkatu) & " AND ")
             ' Lines with zero or negative quantity are never listed.
             strSQL.AppendLine(" B.SUR > 0 AND ")
             ' Every fragment in m_JokenSql ends in AND, so it must come before the closing company
