@@ -290,7 +290,7 @@ Partial Public Class FRM_LU41_001
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
                 End If
-            Catch ex2 As Exception
+            Catch ex As Exception
             End Try
 
             Me.Enabled = True
