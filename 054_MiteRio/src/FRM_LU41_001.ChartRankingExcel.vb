@@ -407,9 +407,9 @@ Partial Public Class FRM_LU41_001
             End If
             ' Columns F, J and K hold KOUMOKU_SEL, KOUMOKU_ZEN and KOUMOKU_HOJO. These numbers
             ' assume column E is still present.
-            PO_Ws.Column(6).Style.Numberformat.Format = wKoumokuFmt
-            PO_Ws.Column(10).Style.Numberformat.Format = wKoumokuFmt
-            PO_Ws.Column(11).Style.Numberformat.Format = wKoumokuFmt
+            PO_Ws.Column(enmXlsCol_Juni.KoumokuSel).Style.Numberformat.Format = wKoumokuFmt
+            PO_Ws.Column(enmXlsCol_Juni.Zennen).Style.Numberformat.Format = wKoumokuFmt
+            PO_Ws.Column(enmXlsCol_Juni.KoumokuHojo).Style.Numberformat.Format = wKoumokuFmt
 
             'エクセル出力開始行
             Dim wRowNo As Integer = 8
@@ -422,18 +422,18 @@ Partial Public Class FRM_LU41_001
 
                     ' A row without a rank leaves column B blank.
                     If wRow("JUNI") IsNot DBNull.Value Then
-                        .Cells(wRowNo, 2).Value = CType(wRow("JUNI"), String)
+                        .Cells(wRowNo, enmXlsCol_Juni.Juni).Value = CType(wRow("JUNI"), String)
                     End If
 
-                    .Cells(wRowNo, 3).Value = CType(wRow("GRP_CD"), String).Trim
-                    .Cells(wRowNo, 4).Value = CType(wRow("GRP_RM"), String).Trim
-                    .Cells(wRowNo, 5).Value = CType(wRow("KIKAKU"), String).Trim
-                    .Cells(wRowNo, 6).Value = wRow("KOUMOKU_SEL")
-                    .Cells(wRowNo, 7).Value = CType(wRow("KOUSEIHI"), String)
-                    .Cells(wRowNo, 8).Value = CType(wRow("RUIKEIHI"), String)
-                    .Cells(wRowNo, 9).Value = CType(wRow("NOBIRITU"), String)
-                    .Cells(wRowNo, 10).Value = wRow("KOUMOKU_ZEN")
-                    .Cells(wRowNo, 11).Value = wRow("KOUMOKU_HOJO")
+                    .Cells(wRowNo, enmXlsCol_Juni.GrpCd).Value = CType(wRow("GRP_CD"), String).Trim
+                    .Cells(wRowNo, enmXlsCol_Juni.GrpRm).Value = CType(wRow("GRP_RM"), String).Trim
+                    .Cells(wRowNo, enmXlsCol_Juni.Kikaku).Value = CType(wRow("KIKAKU"), String).Trim
+                    .Cells(wRowNo, enmXlsCol_Juni.KoumokuSel).Value = wRow("KOUMOKU_SEL")
+                    .Cells(wRowNo, enmXlsCol_Juni.KouseiHi).Value = CType(wRow("KOUSEIHI"), String)
+                    .Cells(wRowNo, enmXlsCol_Juni.RuikeiHi).Value = CType(wRow("RUIKEIHI"), String)
+                    .Cells(wRowNo, enmXlsCol_Juni.Nobiritu).Value = CType(wRow("NOBIRITU"), String)
+                    .Cells(wRowNo, enmXlsCol_Juni.Zennen).Value = wRow("KOUMOKU_ZEN")
+                    .Cells(wRowNo, enmXlsCol_Juni.KoumokuHojo).Value = wRow("KOUMOKU_HOJO")
 
                 End With
 
@@ -453,7 +453,7 @@ Partial Public Class FRM_LU41_001
 
             ' Data starts at row 8, so 3 rows give a last row of 10.
             Dim wLastRow As Integer = 8 + PI_ds.Tables(0).Rows.Count - 1
-            With PO_Ws.Cells(8, 2, wLastRow, 11)
+            With PO_Ws.Cells(8, enmXlsCol_Juni.Juni, wLastRow, enmXlsCol_Juni.KoumokuHojo)
 
                 'セルの下枠線（細い実線）
                 .Style.Border.Bottom.Style = Style.ExcelBorderStyle.Thin
@@ -467,7 +467,7 @@ Partial Public Class FRM_LU41_001
             ' Column E (KIKAKU) is kept only for product totals. It is deleted after all writes
             ' and borders, so every fixed column number above counts E.
             If m_Joken.Syukei <> SyukeiTaisyo.Hin Then
-                PO_Ws.DeleteColumn(5)
+                PO_Ws.DeleteColumn(enmXlsCol_Juni.Kikaku)
             End If
 
             PO_Ws.View.ActiveCell = "A1"
