@@ -381,12 +381,12 @@ Partial Public Class EstimatePrintForm
 
             Try
                 Me.XlsxReport1.Page.End()
-            Catch ex2 As Exception
+            Catch ex As Exception
             End Try
 
             Try
                 Me.XlsxReport1.Report.End()
-            Catch ex2 As Exception
+            Catch ex As Exception
             End Try
         End Try
 
