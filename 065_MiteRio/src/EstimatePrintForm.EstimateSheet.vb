@@ -77,7 +77,7 @@ Partial Public Class EstimatePrintForm
                 ' total is placed on it.
                 Call MakeNewPage(WW_PAGE_NO, DR(0))
                 '' 総合計
-                If CInt(DR(0)("TAX_PROC_FL")) <> 2 Then
+                If CInt(DR(0)("TAX_PROC_FL")) <> AppDefinitions.genmTaxProcFl.DenUti Then
                     .Cell("**御見積合計金額").Attr.Format = "\\#,##0"
                     .Cell("**御見積合計金額").Value = WW_TotalKIN + WW_TotalIKKATUZEI
                 Else
@@ -86,7 +86,7 @@ Partial Public Class EstimatePrintForm
                 End If
 
                 '' for WRUP社コード
-                m_WRUploadKin = If(CInt(DR(0)("TAX_PROC_FL")) <> 2, WW_TotalKIN + WW_TotalIKKATUZEI, WW_TotalKIN)
+                m_WRUploadKin = If(CInt(DR(0)("TAX_PROC_FL")) <> AppDefinitions.genmTaxProcFl.DenUti, WW_TotalKIN + WW_TotalIKKATUZEI, WW_TotalKIN)
                 ' The upload amount set just above matches the printed total, so flag 2 uses KIN
                 ' alone.
                 m_WRUploadKaiNm = CStr(DR(0)("KAISYA_NM")).Trim()
@@ -345,7 +345,7 @@ Partial Public Class EstimatePrintForm
                 End If
 
                 '' 総合計
-                If CInt(DR(0)("TAX_PROC_FL")) <> 2 Then
+                If CInt(DR(0)("TAX_PROC_FL")) <> AppDefinitions.genmTaxProcFl.DenUti Then
                     .Cell("**合計").Attr.Format = "\\#,##0"
                     .Cell("**合計").Value = WW_TotalKIN + WW_TotalIKKATUZEI
                 Else
@@ -353,7 +353,7 @@ Partial Public Class EstimatePrintForm
                     .Cell("**合計").Value = WW_TotalKIN
                 End If
 
-                If CInt(DR(0)("TAX_PROC_FL")) <> 2 Then
+                If CInt(DR(0)("TAX_PROC_FL")) <> AppDefinitions.genmTaxProcFl.DenUti Then
                     ' With flag 2, the tax-excluded cell shows KIN, and the tax is shown in
                     ' parentheses as included tax.
                     .Cell("**税抜合計金額").Value = WW_TotalZEIOFF.ToString("\\#,##0")
