@@ -32,283 +32,283 @@ namespace MiteRio
                 // Each case compares against the control's current Name at run time, not a
                 // constant, so renaming a control in the designer keeps its help text without
                 // editing this switch.
-                case var @case when @case == txtDenNo.Name:
+                case var ctrlName when ctrlName == txtDenNo.Name:
                     {
                         lblSetumei.Text = "【伝票No】新規時は自動採番されます。修正・削除時は対象の伝票Noを入力します";
                         break;
                     }
 
-                case var case1 when case1 == txtHtuNo.Name:
+                case var ctrlName when ctrlName == txtHtuNo.Name:
                     {
                         lblSetumei.Text = "【発注No】新規時のみ入力可能です。発注伝票からのリレー入力の場合に入力します。伝票登録後の変更はできません";
                         break;
                     }
 
-                case var case2 when case2 == txtJyuNo.Name:
+                case var ctrlName when ctrlName == txtJyuNo.Name:
                     {
                         lblSetumei.Text = "【受注No】新規時のみ入力可能です。受注伝票からのリレー入力の場合に入力します。伝票登録後の変更はできません";
                         break;
                     }
 
-                case var case3 when case3 == txtSirskCd.Name:
+                case var ctrlName when ctrlName == txtSirskCd.Name:
                     {
                         lblSetumei.Text = "【仕入先】新規時のみ必須項目です。伝票登録後の変更はできません";
                         break;
                     }
 
-                case var case4 when case4 == cboTaxProcFl.Name:
+                case var ctrlName when ctrlName == cboTaxProcFl.Name:
                     {
                         lblSetumei.Text = "【税処理区分】新規時のみ選択可能です";
                         break;
                     }
 
-                case var case5 when case5 == chkKeijoFl.Name:
+                case var ctrlName when ctrlName == chkKeijoFl.Name:
                     {
                         lblSetumei.Text = "【仕入計上】チェックONで仕入として計上されます";
                         break;
                     }
 
-                case var case6 when case6 == txtDenYmd.Name:
+                case var ctrlName when ctrlName == txtDenYmd.Name:
                     {
                         lblSetumei.Text = "【仕入日】必須項目です";
                         break;
                     }
 
-                case var case7 when case7 == txtSimeYmd.Name:
+                case var ctrlName when ctrlName == txtSimeYmd.Name:
                     {
                         lblSetumei.Text = "【支払締日】仕入日に応じて自動設定されます。必須項目です";
                         break;
                     }
 
-                case var case8 when case8 == txtSiyoNittei.Name:
+                case var ctrlName when ctrlName == txtSiyoNittei.Name:
                     {
                         lblSetumei.Text = "【使用日程】使用日程を入力します";
                         break;
                     }
 
-                case var case9 when case9 == txtStartYmd.Name:
+                case var ctrlName when ctrlName == txtStartYmd.Name:
                     {
                         lblSetumei.Text = "【開始日】必須項目です";
                         break;
                     }
 
-                case var case10 when case10 == txtHaitYmd.Name:
+                case var ctrlName when ctrlName == txtHaitYmd.Name:
                     {
                         lblSetumei.Text = "【納品日】開始日以前の日付のみ入力可能です";
                         break;
                     }
 
-                case var case11 when case11 == txtHaitTime.Name:
+                case var ctrlName when ctrlName == txtHaitTime.Name:
                     {
                         lblSetumei.Text = "【配達時刻】任意項目です";
                         break;
                     }
 
-                case var case12 when case12 == cboHaitKbn.Name:
+                case var ctrlName when ctrlName == cboHaitKbn.Name:
                     {
                         lblSetumei.Text = "【配達区分】リストから選択して下さい";
                         break;
                     }
 
-                case var case13 when case13 == txtHaitJoken.Name:
+                case var ctrlName when ctrlName == txtHaitJoken.Name:
                     {
                         lblSetumei.Text = "【配達条件】配達条件を入力します";
                         break;
                     }
 
-                case var case14 when case14 == txtEndYmd.Name:
+                case var ctrlName when ctrlName == txtEndYmd.Name:
                     {
                         lblSetumei.Text = "【返却日】開始日以降の日付のみ入力可能です。必須項目です";
                         break;
                     }
 
-                case var case15 when case15 == txtHenkTime.Name:
+                case var ctrlName when ctrlName == txtHenkTime.Name:
                     {
                         lblSetumei.Text = "【返却時刻】任意項目です";
                         break;
                     }
 
-                case var case16 when case16 == cboHenkKbn.Name:
+                case var ctrlName when ctrlName == cboHenkKbn.Name:
                     {
                         lblSetumei.Text = "【返却区分】リストから選択して下さい";
                         break;
                     }
 
-                case var case17 when case17 == txtHenkJoken.Name:
+                case var ctrlName when ctrlName == txtHenkJoken.Name:
                     {
                         lblSetumei.Text = "【返却条件】見積書に返却条件を入力します";
                         break;
                     }
 
-                case var case18 when case18 == txtKikan.Name:
+                case var ctrlName when ctrlName == txtKikan.Name:
                     {
                         lblSetumei.Text = "【期間】開始日～返却日までの期間が自動表示されます";
                         break;
                     }
 
-                case var case19 when case19 == txtTanCd.Name:
+                case var ctrlName when ctrlName == txtTanCd.Name:
                     {
                         lblSetumei.Text = "【担当者】新規時は運用設定により仕入先の担当者か、ログオン担当者の何れかが初期設定されます。必須項目です";
                         break;
                     }
 
-                case var case20 when case20 == txtGotantou.Name:
+                case var ctrlName when ctrlName == txtGotantou.Name:
                     {
                         lblSetumei.Text = "【先方担当者】先方(仕入先)の担当者の名前を入力します";
                         break;
                     }
 
-                case var case21 when case21 == txtChokusoCd.Name:
+                case var ctrlName when ctrlName == txtChokusoCd.Name:
                     {
                         lblSetumei.Text = "【直送先コード】任意項目です";
                         break;
                     }
 
-                case var case22 when case22 == txtChokusoNm1.Name:
+                case var ctrlName when ctrlName == txtChokusoNm1.Name:
                     {
                         lblSetumei.Text = "【直送先名１】直送先コード入力時にマスタの内容で自動設定されます";
                         break;
                     }
 
-                case var case23 when case23 == txtChokusoNm2.Name:
+                case var ctrlName when ctrlName == txtChokusoNm2.Name:
                     {
                         lblSetumei.Text = "【直送先名２】直送先コード入力時にマスタの内容で自動設定されます";
                         break;
                     }
 
-                case var case24 when case24 == txtPostNo.Name:
+                case var ctrlName when ctrlName == txtPostNo.Name:
                     {
                         lblSetumei.Text = "【直送先〒】直送先コード入力時にマスタの内容で自動設定されます";
                         break;
                     }
 
-                case var case25 when case25 == txtAdr1.Name:
+                case var ctrlName when ctrlName == txtAdr1.Name:
                     {
                         lblSetumei.Text = "【直送先住所１】直送先コード入力時にマスタの内容で自動設定されます";
                         break;
                     }
 
-                case var case26 when case26 == txtAdr2.Name:
+                case var ctrlName when ctrlName == txtAdr2.Name:
                     {
                         lblSetumei.Text = "【直送先住所２】直送先コード入力時にマスタの内容で自動設定されます";
                         break;
                     }
 
-                case var case27 when case27 == txtTelNo.Name:
+                case var ctrlName when ctrlName == txtTelNo.Name:
                     {
                         lblSetumei.Text = "【直送先TEL】直送先コード入力時にマスタの内容で自動設定されます";
                         break;
                     }
 
-                case var case28 when case28 == txtTikuCd.Name:
+                case var ctrlName when ctrlName == txtTikuCd.Name:
                     {
                         lblSetumei.Text = "【地区】新規時は運用設定により仕入先の地区が初期設定されます";
                         break;
                     }
 
-                case var case29 when case29 == txtKenmei.Name:
+                case var ctrlName when ctrlName == txtKenmei.Name:
                     {
                         lblSetumei.Text = "【件名】入力しておくことで伝票検索時の条件にして絞り込むことができます";
                         break;
                     }
 
-                case var case30 when case30 == txtTekiCd.Name:
+                case var ctrlName when ctrlName == txtTekiCd.Name:
                     {
                         lblSetumei.Text = "【摘要コード】事前に摘要マスタで登録しておいたコードを入力することで摘要文の入力の手間を省きます";
                         break;
                     }
 
-                case var case31 when case31 == txtTekiNm1.Name:
+                case var ctrlName when ctrlName == txtTekiNm1.Name:
                     {
                         lblSetumei.Text = "【摘要１】摘要コード入力時にマスタの内容で自動設定されます";
                         break;
                     }
 
-                case var case32 when case32 == txtTekiNm2.Name:
+                case var ctrlName when ctrlName == txtTekiNm2.Name:
                     {
                         lblSetumei.Text = "【摘要２】摘要コード入力時にマスタの内容で自動設定されます";
                         break;
                     }
 
-                case var case33 when case33 == pnlGenkakeFl.Name:
+                case var ctrlName when ctrlName == pnlGenkakeFl.Name:
                     {
                         lblSetumei.Text = "【現掛区分】変更すると、明細の伝区が対応するものに置き換わります";
                         break;
                     }
 
-                case var case34 when case34 == btnMemo.Name:
+                case var ctrlName when ctrlName == btnMemo.Name:
                     {
                         lblSetumei.Text = "【メモ】メモ入力用の小画面が表示されます";
                         break;
                     }
 
-                case var case35 when case35 == lblFilePath.Name:
+                case var ctrlName when ctrlName == lblFilePath.Name:
                     {
                         lblSetumei.Text = "【ファイルパス】この伝票と関連するファイル（仕入先からの納品書など）のパスです。参照ボタンから指定できます";
                         break;
                     }
 
-                case var case36 when case36 == btnFileSansyo.Name:
+                case var ctrlName when ctrlName == btnFileSansyo.Name:
                     {
                         lblSetumei.Text = "【ファイル　参照】ファイル選択画面を表示します";
                         break;
                     }
 
-                case var case37 when case37 == btnFileClear.Name:
+                case var ctrlName when ctrlName == btnFileClear.Name:
                     {
                         lblSetumei.Text = "【ファイル　クリア】指定されているファイルパスを指定無しにします";
                         break;
                     }
 
-                case var case38 when case38 == chkDenchoUpload.Name:
+                case var ctrlName when ctrlName == chkDenchoUpload.Name:
                     {
                         lblSetumei.Text = "【電帳(pdf/png/bmp/jpg/jpeg/csv/txt)アップロード】チェックONで更新すると指定されているファイルをAzureストレージにアップロードします";
                         break;
                     }
 
-                case var case39 when case39 == txtTorihikiHou.Name:
+                case var ctrlName when ctrlName == txtTorihikiHou.Name:
                     {
                         lblSetumei.Text = "【取引方法】取引方法を入力します";
                         break;
                     }
 
-                case var case40 when case40 == txtZeiSum.Name:
+                case var ctrlName when ctrlName == txtZeiSum.Name:
                     {
                         lblSetumei.Text = "【内/外税計】伝票毎消費税額が自動計算されます。伝票外税の場合のみ訂正入力可能です";
                         break;
                     }
 
-                case var case41 when case41 == btnF5.Name:
+                case var ctrlName when ctrlName == btnF5.Name:
                     {
                         lblSetumei.Text = "【更新】伝票の新規登録 / 伝票の修正更新 / 伝票の削除 を行います。最終的にこのボタンを押さない限り、システムには反映されません";
                         break;
                     }
 
-                case var case42 when case42 == btnF6.Name:
+                case var ctrlName when ctrlName == btnF6.Name:
                     {
                         lblSetumei.Text = "【取消】入力/変更内容を破棄して伝票指定に戻ります";
                         break;
                     }
 
-                case var case43 when case43 == btnF7.Name:
+                case var ctrlName when ctrlName == btnF7.Name:
                     {
                         lblSetumei.Text = "【新規】新たな伝票を入力するためのモードに移行します";
                         break;
                     }
 
-                case var case44 when case44 == btnF8.Name:
+                case var ctrlName when ctrlName == btnF8.Name:
                     {
                         lblSetumei.Text = "【修正】既存の伝票を修正するためのモードに移行します";
                         break;
                     }
 
-                case var case45 when case45 == btnF9.Name:
+                case var ctrlName when ctrlName == btnF9.Name:
                     {
                         lblSetumei.Text = "【削除】既存の伝票を削除するためのモードに移行します";
                         break;
                     }
 
-                case var case46 when case46 == btnF10.Name:
+                case var ctrlName when ctrlName == btnF10.Name:
                     {
                         lblSetumei.Text = "【複写】この伝票をコピーして新規伝票の入力作業を行います";
                         break;
@@ -316,12 +316,12 @@ namespace MiteRio
 
                 // This case is matched on purpose but sets nothing, so focusing btnF11 shows an
                 // empty help line instead of falling into the grid lookup in default.
-                case var case47 when case47 == btnF11.Name:
+                case var ctrlName when ctrlName == btnF11.Name:
                     {
                         break;
                     }
 
-                case var case48 when case48 == btnF12.Name:
+                case var ctrlName when ctrlName == btnF12.Name:
                     {
                         lblSetumei.Text = "【終了】入力/変更内容を破棄してこの画面を終了します";
                         break;
