@@ -186,7 +186,7 @@ Partial Public Class EstimatePrintForm
                     '発行分類 未発のみ(即伝）
                     rdoHakkoAll.Checked = True
                     '即伝設定のプレビュー可否　且つ メンテでのプレビュー可否をみて実行
-                    Dim bln1 As Boolean = chkPreview.Checked
+                    Dim blnOrgPreview As Boolean = chkPreview.Checked
                     If m_Joken.SokudenPreviewOn = True Then
                         chkPreview.Checked = True
                     Else
@@ -227,7 +227,7 @@ Partial Public Class EstimatePrintForm
                         Call SubF10Syori()
                     End If
 
-                    chkPreview.Checked = bln1
+                    chkPreview.Checked = blnOrgPreview
 
                     ' Closing from Load still fires FormClosing, which logs the exit and writes
                     ' the ini values.

@@ -23,7 +23,7 @@ Partial Public Class EstimatePrintForm
         ' GetDocument.
         Dim VS_DocNm() As String = {C_XLS_SHEET_NM_COMMON, "見積書_控", C_XLS_SHEET_NM_FAX}
         Dim VS_CellRanges() As FarPoint.Win.Spread.Model.CellRange
-        Dim VS_RowIdx As Integer
+        Dim VS_RngIdx As Integer
         Dim VS_RowPos As Integer
         Dim VS_Idx As Integer
         Dim VS_PrtIdx As Integer
@@ -49,9 +49,9 @@ Partial Public Class EstimatePrintForm
                 ' must show rows in the table's order. For example, a range with Row=3 and
                 ' RowCount=2 imports rows 3 and 4. Rows in overlapping ranges are imported once
                 ' per range.
-                For VS_RowIdx = 0 To VS_CellRanges.Length - 1
-                    For VS_RowPos = 0 To VS_CellRanges(VS_RowIdx).RowCount - 1
-                        VS_Idx = VS_CellRanges(VS_RowIdx).Row + VS_RowPos
+                For VS_RngIdx = 0 To VS_CellRanges.Length - 1
+                    For VS_RowPos = 0 To VS_CellRanges(VS_RngIdx).RowCount - 1
+                        VS_Idx = VS_CellRanges(VS_RngIdx).Row + VS_RowPos
                         m_dtPrintOn.ImportRow(m_dtDenpyo.Rows(VS_Idx))
                     Next
                 Next
@@ -244,19 +244,19 @@ Partial Public Class EstimatePrintForm
                 If m_chkInsatuOn(VS_Idx).Checked = True Then
                     Dim isWanPrinter As Boolean = False
                     Call Com05_IniGet(gstrMyPgIniFullPath, Me.Name, m_iniKeyPrinterNm(VS_Idx), VS_PrinterNm)
-                    Dim VS_PrinterNm2 As String = ""
+                    Dim VS_UsePrinterNm As String = ""
                     ' If the name read from the INI is rejected, defaultPrinterNm is used as a
                     ' fallback.
-                    VS_PrinterNm2 = COM02_CheckWanPrinter(VS_PrinterNm, defaultPrinterNm, isWanPrinter)
-                    If VS_PrinterNm2 = "" Then
+                    VS_UsePrinterNm = COM02_CheckWanPrinter(VS_PrinterNm, defaultPrinterNm, isWanPrinter)
+                    If VS_UsePrinterNm = "" Then
                         'Wan未定義のとき
-                        VS_PrinterNm2 = defaultPrinterNm
-                        If chkPreview.Checked = False And VS_PrinterNm2 = "" Then
+                        VS_UsePrinterNm = defaultPrinterNm
+                        If chkPreview.Checked = False And VS_UsePrinterNm = "" Then
                             MessageBox.Show("使えるプリンタがありませんでした。印刷を中止します" & vbNewLine & "プリンタを設定してください", C_XLS_SHEET_NM_COMMON, MessageBoxButtons.OK)
                             Exit Function
                         End If
                     End If
-                    PO_PrinterNm(VS_Idx) = VS_PrinterNm2
+                    PO_PrinterNm(VS_Idx) = VS_UsePrinterNm
                 End If
             Next
 

@@ -187,7 +187,7 @@ Partial Public Class EstimatePrintForm
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub txtDenYmdFr_Validated(sender As Object, e As EventArgs) Handles ChangeDateFrom.Validated
+    Private Sub ChangeDateFrom_Validated(sender As Object, e As EventArgs) Handles ChangeDateFrom.Validated
         With ChangeDateFrom
             With ChangeDateTo
                 If .Text.Trim <> "" Then
