@@ -1090,7 +1090,7 @@ Public Class ReceiptIssueForm
     ''' Copies a From date into its To box when To is empty or earlier. It handles the delivery,
     ''' start, return and update From boxes; the sale date pair is not wired here.
     ''' </summary>
-    Private Sub txtDenYmdFr_Validated(sender As Object, e As EventArgs) Handles txtHaitYmdFr.Validated, _
+    Private Sub txtYmdFr_Validated(sender As Object, e As EventArgs) Handles txtHaitYmdFr.Validated, _
                                                                                 txtStartYmdFr.Validated, _
                                                                                 txtEndYmdFr.Validated, _
                                                                                 txtChgYmdFr.Validated
