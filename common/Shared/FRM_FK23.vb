@@ -704,18 +704,18 @@ Public Class FRM_FK23
             Dim menuFuncId As String = C_HIN_YOTEI_PGID
             Dim menuFuncExe As String = C_HIN_YOTEI_EXENAME
             Dim menuFuncNm As String = "商品予定表"
-            Dim denpyoBnrCd As String
-            Dim argHinCd As String
+            Dim hinCd As String
+            Dim soukoCd As String
             Dim strParam As String
 
             ' Only the upper row of each pair has a code written to it. A double-click on the
             ' lower row reads empty and opens nothing.
-            denpyoBnrCd = m_sht.Cells(e.Row, enmCol.Cd).Value
-            If m_sht.Cells(e.Row, enmCol.SetOyakoFl).Text = "2" AndAlso Strings.Left(denpyoBnrCd, 1) = "┗" Then
-                denpyoBnrCd = Mid(denpyoBnrCd, 2)
+            hinCd = m_sht.Cells(e.Row, enmCol.Cd).Value
+            If m_sht.Cells(e.Row, enmCol.SetOyakoFl).Text = "2" AndAlso Strings.Left(hinCd, 1) = "┗" Then
+                hinCd = Mid(hinCd, 2)
             End If
 
-            If denpyoBnrCd = "" Then
+            If hinCd = "" Then
                 Exit Try
             End If
 
@@ -723,33 +723,33 @@ Public Class FRM_FK23
             Me.Cursor = Cursors.WaitCursor
 
             'パラメータ生成
-            Dim ARGikanKb As Integer = 0
+            Dim kikanKbn As Integer = 0
             Select Case True
                 Case radKikan1Month.Checked
-                    ARGikanKb = 1
+                    kikanKbn = 1
                 Case radKikan3Month.Checked
-                    ARGikanKb = 2
+                    kikanKbn = 2
                 Case radKikanHalfYear.Checked
-                    ARGikanKb = 3
+                    kikanKbn = 3
                 Case radKikan1Year.Checked
-                    ARGikanKb = 4
+                    kikanKbn = 4
                 Case radKikanSitei.Checked
-                    ARGikanKb = 5
+                    kikanKbn = 5
                 Case Else
-                    ARGikanKb = 0
+                    kikanKbn = 0
             End Select
-            argHinCd = ""
-            argHinCd = m_sht.Cells(e.Row, enmCol.SoukoCd).Text
+            soukoCd = ""
+            soukoCd = m_sht.Cells(e.Row, enmCol.SoukoCd).Text
             ' An empty warehouse code would leave an empty field in the space-separated parameter
             ' list, so a fixed placeholder is passed instead.
-            If argHinCd.Trim = "" Then
-                argHinCd = "ZZZZZ"
+            If soukoCd.Trim = "" Then
+                soukoCd = "ZZZZZ"
             End If
 
             ' 起動パラメータの作成
             strParam = gstrKaiCd & " " & gstrInpMan & " " & gstrTanmatu & " " & gstrTanmatuName & " 0  " &
-                        denpyoBnrCd.Trim & " " & argHinCd & " " &
-                        m_Joken.KikanFr & " 0 " & m_Joken.HtuData & " " & m_Joken.HenYmd & " " & ARGikanKb & " " &
+                        hinCd.Trim & " " & soukoCd & " " &
+                        m_Joken.KikanFr & " 0 " & m_Joken.HtuData & " " & m_Joken.HenYmd & " " & kikanKbn & " " &
                         txtKikanTo.Text.Trim
 
             ' ウィンドウハンドル取得
