@@ -302,7 +302,6 @@ Public Class ReceiptIssueForm
 
     Private Sub btnSearch_Click(sender As Object, e As EventArgs) Handles btnSearch.Click
         Dim strMsg As String = ""
-        Dim frmF01 As System.Windows.Forms.Form
 
         Try
 
@@ -326,8 +325,7 @@ Public Class ReceiptIssueForm
 
             ' A progress dialog is created for the search when none is open yet.
             If m_frmSyori Is Nothing Then
-                frmF01 = Me
-                m_frmSyori = New FRM_COM09_001(frmF01, True, {"データ取得中", "データ表示中"})
+                m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ表示中"})
                 m_frmSyori.SetBarValue(1, 0, 0)
             End If
 
@@ -728,10 +726,9 @@ Public Class ReceiptIssueForm
                 Call FK01_WriteOpeLog("発行", "1行目の伝票No: " & CInt(m_dtPrintOn.Rows(0)("DEN_NO")) & ", 指定伝票件数: " & m_dtPrintOn.Rows.Count)
             End If
 
-            Dim frm As System.Windows.Forms.Form = Me
             ' PrintData calls m_frmSyori.SetBarValue without a Nothing check, so the progress
             ' dialog must exist before PrintData runs.
-            m_frmSyori = New FRM_COM09_001(frm, True, {"領収書" & "　" & "出力中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, {"領収書" & "　" & "出力中"})
 
             ' Detail rows are loaded through m_ds, so the data set from the last search must still
             ' be alive.
