@@ -16,8 +16,8 @@ Public Class ReceiptIssueForm
     End Enum
 
     ''' <summary>
-    ''' Column order must match the designer columns and the literal indices in ShowData. ListEnd
-    ''' equals the designer ColumnCount of 12.
+    ''' Column order must match the designer columns, which ShowData fills through these members.
+    ''' ListEnd equals the designer ColumnCount of 12.
     ''' </summary>
     Private Enum enmCol As Integer
         DenYmd = 0              '売上日
@@ -540,31 +540,31 @@ Public Class ReceiptIssueForm
                     .StyleName = C_STYLENAME_TEXT
                 End With
 
-                .Cells(0, 1, .RowCount - 1, 1).StyleName = C_STYLENAME_TEXT_RIGHT
+                .Cells(0, enmCol.DenNo, .RowCount - 1, enmCol.DenNo).StyleName = C_STYLENAME_TEXT_RIGHT
 
                 For i As Integer = 0 To m_dtDenpyo.Rows.Count - 1
                     Dim dr As DataRow = m_dtDenpyo.Rows(i)
 
                     ' Sheet row i mirrors m_dtDenpyo row i, and SubF10Syori maps selected sheet
                     ' rows back to the table by that index.
-                    .Cells(i, 0).Text = Com06.Com06_DayFmt(dr("DEN_YMD").ToString)
-                    .Cells(i, 1).Text = dr("DEN_NO").ToString
+                    .Cells(i, enmCol.DenYmd).Text = Com06.Com06_DayFmt(dr("DEN_YMD").ToString)
+                    .Cells(i, enmCol.DenNo).Text = dr("DEN_NO").ToString
                     ' The first name part is trimmed and the second is not; they are joined with
                     ' one space.
-                    .Cells(i, 2).Text = dr("TOKSK_NM1").ToString.Trim & " " & dr("TOKSK_NM2").ToString
-                    .Cells(i, 3).Text = dr("NOUNYU_NM1").ToString.Trim & " " & dr("NOUNYU_NM2").ToString
+                    .Cells(i, enmCol.TokskNm).Text = dr("TOKSK_NM1").ToString.Trim & " " & dr("TOKSK_NM2").ToString
+                    .Cells(i, enmCol.NounyuNm).Text = dr("NOUNYU_NM1").ToString.Trim & " " & dr("NOUNYU_NM2").ToString
 
-                    .Cells(i, 4).Text = Com06.Com06_DayFmt(dr("START_YMD").ToString)
-                    .Cells(i, 5).Text = Com06.Com06_DayFmt(dr("HAIT_YMD").ToString)
-                    .Cells(i, 6).Text = Com06.Com06_DayFmt(dr("END_YMD").ToString)
+                    .Cells(i, enmCol.StartYmd).Text = Com06.Com06_DayFmt(dr("START_YMD").ToString)
+                    .Cells(i, enmCol.HaitYmd).Text = Com06.Com06_DayFmt(dr("HAIT_YMD").ToString)
+                    .Cells(i, enmCol.EndYmd).Text = Com06.Com06_DayFmt(dr("END_YMD").ToString)
 
-                    .Cells(i, 7).Text = dr("HIN_NM1_Line1").ToString.Trim
+                    .Cells(i, enmCol.HinNm1_Line1).Text = dr("HIN_NM1_Line1").ToString.Trim
 
-                    .Cells(i, 8).Text = dr("HIN_NM1_Line2").ToString.Trim
+                    .Cells(i, enmCol.HinNm1_Line2).Text = dr("HIN_NM1_Line2").ToString.Trim
 
-                    .Cells(i, 9).Text = dr("JIGYOU_RM").ToString
-                    .Cells(i, 10).Text = dr("TAN_RM").ToString
-                    .Cells(i, 11).Text = dr("INPMAN_RM").ToString
+                    .Cells(i, enmCol.JigyouRm).Text = dr("JIGYOU_RM").ToString
+                    .Cells(i, enmCol.TanRm).Text = dr("TAN_RM").ToString
+                    .Cells(i, enmCol.InpmanRm).Text = dr("INPMAN_RM").ToString
 
                     If Not m_frmSyori Is Nothing Then
                         m_frmSyori.CountUp(1)
