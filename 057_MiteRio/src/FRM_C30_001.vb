@@ -101,7 +101,7 @@ Public Class FRM_C30_001
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub FRM_M21_001_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FRM_C30_001_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         Dim strErrMSG As String = ""
         Dim blnLoadOK As Boolean = False
