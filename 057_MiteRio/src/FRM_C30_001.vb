@@ -109,10 +109,9 @@ Public Class FRM_C30_001
         Try
 
             '操作ログ出力
-            Dim strName As String = FK01.gstrPgID : Dim piHwnd As IntPtr = Me.Handle
             ' A negative result exits with blnLoadOK still False. Finally then switches to
             ' InitErr, which hides the input panel and disables F5.
-            If FK01.FK01_UpdateActivePG(strName, piHwnd, strErrMSG) < 0 Then Exit Try
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strErrMSG) < 0 Then Exit Try
 
             'クラウド版の場合メッセージを書き換える
             If FK01.gcnnMain.m_DBServerFl = Com01Def.genmDBServerFl.Cloud Then
