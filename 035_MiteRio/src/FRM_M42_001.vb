@@ -2749,9 +2749,7 @@ Exit_Sub:
     ''' <remarks></remarks>
     Private Sub ShowSetumei(ByVal PI_Row As Integer, ByVal PI_Col As Integer)
 
-        Dim wkCol As Integer = PI_Col
-
-        Select Case wkCol
+        Select Case PI_Col
 
             Case COL_DEL
                 lblSetumei.Text = "【削除】この行を削除する場合はチェックをつけてください"
