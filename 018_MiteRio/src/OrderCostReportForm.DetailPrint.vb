@@ -507,7 +507,7 @@ Partial Public Class OrderCostReportForm
         End Try
     End Sub
 
-    Private Sub txtNoukiYmdFr_Validated(sender As Object, e As System.EventArgs) Handles txtJyuYmdFr.Validated
+    Private Sub txtJyuYmdFr_Validated(sender As Object, e As System.EventArgs) Handles txtJyuYmdFr.Validated
         Dim ctlFr As Ctl_GcColorDate = txtJyuYmdFr
         Dim ctlTo As Ctl_GcColorDate = txtJyuYmdTo
         ' This is a plain string comparison of the trimmed texts, so the order holds only for

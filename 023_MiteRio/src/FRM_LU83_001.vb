@@ -1468,7 +1468,7 @@ ExitPoint:
             Me.lblTokskRmTo.Text = Me.lblTokskRmFr.Text
         End If
     End Sub
-    Private Sub txtNoukiYmdFr_Validated(sender As Object, e As EventArgs) Handles txtSimeYmdFr.Validated
+    Private Sub txtSimeYmdFr_Validated(sender As Object, e As EventArgs) Handles txtSimeYmdFr.Validated
 
 
         If sender Is txtSimeYmdFr Then

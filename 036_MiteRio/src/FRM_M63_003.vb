@@ -449,7 +449,7 @@ Public Class FRM_M63_003
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub btnKaikake_Click(sender As Object, e As EventArgs) Handles btnUrikake.Click
+    Private Sub btnUrikake_Click(sender As Object, e As EventArgs) Handles btnUrikake.Click
 
         chkUrznYmd.Checked = True
         chkUrznKin.Checked = True
@@ -464,7 +464,7 @@ Public Class FRM_M63_003
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub btnSiharai_Click(sender As Object, e As EventArgs) Handles btnSeiq.Click
+    Private Sub btnSeiq_Click(sender As Object, e As EventArgs) Handles btnSeiq.Click
 
         chkUrznYmd.Checked = False
         chkUrznKin.Checked = False

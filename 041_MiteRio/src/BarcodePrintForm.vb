@@ -2307,7 +2307,7 @@ Partial Public Class BarcodePrintForm
         spdBody.ActiveSheet.RemoveSelection(0, 0, spdBody_Sheet1.Rows.Count, intColumn - 1)
         spdBody_SelectionChanged(Nothing, Nothing)
     End Sub
-    Private Sub txtDenYmdFr_Validated(sender As Object, e As EventArgs) Handles txtTrkYmdFr.Validated
+    Private Sub txtTrkYmdFr_Validated(sender As Object, e As EventArgs) Handles txtTrkYmdFr.Validated
         Dim votxtCtl As Ctl_GcColorDate
         Dim votxtBaseCtl As Ctl_GcColorDate
         votxtBaseCtl = txtTrkYmdFr

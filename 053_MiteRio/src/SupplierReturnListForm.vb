@@ -978,7 +978,7 @@ Public Class SupplierReturnListForm
     ''' the start date. An empty end date is always filled this way, while an empty start date
     ''' changes nothing.
     ''' </summary>
-    Private Sub txtNoukiYmdFr_Validated(sender As Object, e As EventArgs) Handles txtHenkYmdFr.Validated
+    Private Sub txtHenkYmdFr_Validated(sender As Object, e As EventArgs) Handles txtHenkYmdFr.Validated
         With Me.txtHenkYmdFr
             With Me.txtHenkYmdTo
                 If Trim(.Text) < Trim(Me.txtHenkYmdFr.Text) Then

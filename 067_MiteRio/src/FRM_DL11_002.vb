@@ -98,7 +98,7 @@ Public Class FRM_DL11_002
             Call txtJyuNoFr_Validated(Nothing, Nothing)      '受注Noのバリデート呼び出し
             Call txtJyuNoTo_Validated(Nothing, Nothing)      '受注Noのバリデート呼び出し
             ' The handler ignores sender, so txtStartYmdFr is passed only to match the signature.
-            Call txtDenYmdFr_Validated(txtStartYmdFr, Nothing)     '開始日のバリデート呼び出し
+            Call txtStartYmdFr_Validated(txtStartYmdFr, Nothing)     '開始日のバリデート呼び出し
 
             If ErrCheck(strErrMsg) < 0 Then
                 Exit Try
@@ -586,9 +586,9 @@ Public Class FRM_DL11_002
 
     End Sub
 
-    Private Sub txtDenYmdFr_Validated(sender As Object, e As EventArgs) Handles txtStartYmdFr.Validated
+    Private Sub txtStartYmdFr_Validated(sender As Object, e As EventArgs) Handles txtStartYmdFr.Validated
         '状態：開始日バリデート
-        Const FCNAME As String = "txtDenYmdFr_Validated"
+        Const FCNAME As String = "txtStartYmdFr_Validated"
 
         Dim tmpFr As Ctl_GcColorDate = txtStartYmdFr
         Dim tmpTo As Ctl_GcColorDate = txtStartYmdTo

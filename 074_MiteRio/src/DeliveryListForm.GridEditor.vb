@@ -691,7 +691,7 @@ Partial Public Class DeliveryListForm
     ''' <summary>
     ''' The time editor also raises KeyDownArrow, so arrow keys take the same grid navigation.
     ''' </summary>
-    Private Sub txtJigyouCd_KeyDownArrow(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtItiranTime.KeyDownArrow
+    Private Sub txtItiranTime_KeyDownArrow(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtItiranTime.KeyDownArrow
         Call FncItiranKeyDown(sender, e)
     End Sub
 

@@ -451,7 +451,7 @@ Partial Public Class DeliveryListForm
         End Try
 
     End Sub
-    Private Sub txtNoukiYmdFr_Validated(sender As Object, e As EventArgs) Handles txtKikanFr.Validated
+    Private Sub txtKikanFr_Validated(sender As Object, e As EventArgs) Handles txtKikanFr.Validated
         Dim objTxtFr As Ctl_GcColorDate
         objTxtFr = CType(Me.txtKikanFr, Ctl_GcColorDate)
         Dim objTxtTo As Ctl_GcColorDate

@@ -966,7 +966,7 @@ Exit_Function:
 
 #Region "日付型コントロールのValidated前カーソルが移動した時"
 
-    Private Sub txtNoukiYmdFr_Validated(sender As Object, e As EventArgs) Handles txtDenYmFr.Validated
+    Private Sub txtDenYmFr_Validated(sender As Object, e As EventArgs) Handles txtDenYmFr.Validated
 
         If sender Is Me.txtDenYmFr Then
             Dim objTxtFr As Ctl_GcColorDate_NoFormat = txtDenYmFr

@@ -6115,7 +6115,7 @@ Partial Public Class CustomerMasterForm
         End If
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles btnMail.Click
+    Private Sub btnMail_Click(sender As Object, e As EventArgs) Handles btnMail.Click
         If Trim(txtMail.Text) <> "" Then
 
             ' The mailto: prefix hands the address to the system's default mail handler.

@@ -534,7 +534,7 @@ Public Class ProductOptionsDialog
     End Sub
 
     '適用ボタン押下処理
-    Private Sub btnDesignTekiyou_Click(sender As Object, e As EventArgs) Handles btnDesignHozon.Click
+    Private Sub btnDesignHozon_Click(sender As Object, e As EventArgs) Handles btnDesignHozon.Click
         ' Saved values take effect for the next print in this session as well as on later loads.
         ' Only the sheet name is trimmed.
         m_DesignSheetNm = Trim(txtDesignSheetNm.Text)

@@ -16,7 +16,7 @@ Namespace LU82
                            s.Conditions("202612", "202611", "")
                            s.Excel(Path.Combine(FK01.gstrMyTmpDirNm, "x.xlsx"))
                            ' Leaving the From month moves a smaller To month up to it.
-                           Ui.CallPrivate(s.Form, "txtNoukiYmdFr_Validated", s.Ctl(Of Control)("txtDenYmFr"), EventArgs.Empty)
+                           Ui.CallPrivate(s.Form, "txtDenYmFr_Validated", s.Ctl(Of Control)("txtDenYmFr"), EventArgs.Empty)
                            Assert.Equal("202612/202612", s.Ctl(Of Control)("txtDenYmFr").Text & "/" & s.Ctl(Of Control)("txtDenYmTo").Text)
                            s.Conditions("202611", "", "")
                            Assert.Equal("202611/", s.Ctl(Of Control)("txtDenYmFr").Text & "/" & s.Ctl(Of Control)("txtDenYmTo").Text)
