@@ -1509,7 +1509,7 @@ Public Class SalesListForm
     ''' <summary>
     ''' 売上日(自)，納品日(自)，開始日(自)，返却日(自) ロストフォーカス処理
     ''' </summary>
-    Private Sub txtNoukiYmdFr_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDenYmdFr.Validated, txtHaitYmdFr.Validated, txtStartYmdFr.Validated, txtEndYmdFr.Validated
+    Private Sub txtYmdFr_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDenYmdFr.Validated, txtHaitYmdFr.Validated, txtStartYmdFr.Validated, txtEndYmdFr.Validated
         If sender Is Me.txtDenYmdFr Then
             ' For each pair, an empty To sorts below any non-empty From, so leaving From
             ' filled also fills To with the same date. An empty From changes nothing.

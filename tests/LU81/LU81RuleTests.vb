@@ -43,7 +43,7 @@ Namespace LU81
             Ui.Run(Sub()
                        Using s As New LU81Screen
                            s.Conditions("20261105", "", "LU8101", "")
-                           Ui.CallPrivate(s.Form, "txtNoukiYmdFr_Validated", s.Ctl(Of Control)("txtDenYmdFr"), EventArgs.Empty)
+                           Ui.CallPrivate(s.Form, "txtYmdFr_Validated", s.Ctl(Of Control)("txtDenYmdFr"), EventArgs.Empty)
                            Ui.CallPrivate(s.Form, "txtTokskCdFr_Validated", s.Ctl(Of Control)("txtTokskCdFr"), EventArgs.Empty)
                            Assert.Equal(s.Ctl(Of Control)("txtDenYmdFr").Text, s.Ctl(Of Control)("txtDenYmdTo").Text)
                            Assert.Equal("LU8101", s.Ctl(Of Control)("txtTokskCdTo").Text)
