@@ -21,7 +21,7 @@ Module MDL_F70_Main
     ''' </summary>
     <STAThread()>
     Public Sub Main()
-        Dim strDB_CON_STR As String = ""
+        Dim strErrMsg As String = ""
         Dim strKeyName As String
         Dim fTargetReleaseMutex As Boolean = False
         Try
@@ -57,7 +57,7 @@ Module MDL_F70_Main
             gstrPgID = C_PG_ID
 
             'システム共通の初期処理
-            If FK01_Initialize(True, strDB_CON_STR) <> 0 Then Exit Sub
+            If FK01_Initialize(True, strErrMsg) <> 0 Then Exit Sub
             FK01_WriteOpeLog("起動", "")
 
 
@@ -72,13 +72,13 @@ Module MDL_F70_Main
 
         Catch ex As Exception
             Dim objStackFrame As StackFrame = New StackTrace().GetFrame(0)
-            ' The error text reuses strDB_CON_STR, and Finally shows it only when it is non-empty.
+            ' The error text goes to strErrMsg, and Finally shows it only when it is non-empty.
             ' Frame 0 is Main itself.
-            strDB_CON_STR = ex.Message & vbCrLf & vbCrLf & objStackFrame.GetMethod.ToString
+            strErrMsg = ex.Message & vbCrLf & vbCrLf & objStackFrame.GetMethod.ToString
 
         Finally
-            If strDB_CON_STR <> "" Then
-                MessageBox.Show(strDB_CON_STR, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            If strErrMsg <> "" Then
+                MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
 
             ' Finally also runs after the early Exit Sub on a failed initialize, so the mutex is

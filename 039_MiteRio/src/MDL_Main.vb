@@ -28,7 +28,7 @@ Module MDL_Main
     ''' </summary>
     <STAThread()>
     Public Sub Main()
-        Dim strDB_CON_STR As String = ""
+        Dim strErrMsg As String = ""
         Dim strKeyName As String
         Dim fTargetReleaseMutex As Boolean = False
         Try
@@ -51,7 +51,7 @@ Module MDL_Main
             g_Settei.Initialize()
 
             'システム共通の初期処理
-            If FK01_Initialize(True, strDB_CON_STR) <> 0 Then Exit Sub
+            If FK01_Initialize(True, strErrMsg) <> 0 Then Exit Sub
             FK01_WriteOpeLog("起動", "")
 
             Using objFrm As New FRM_D61_001
@@ -64,11 +64,11 @@ Module MDL_Main
 
         Catch ex As Exception
             Dim objStackFrame As StackFrame = New StackTrace(ex, False).GetFrame(0)
-            strDB_CON_STR = ex.Message & vbCrLf & vbCrLf & objStackFrame.GetMethod.ToString
+            strErrMsg = ex.Message & vbCrLf & vbCrLf & objStackFrame.GetMethod.ToString
 
         Finally
-            If strDB_CON_STR <> "" Then
-                MessageBox.Show(strDB_CON_STR, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            If strErrMsg <> "" Then
+                MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
             If fTargetReleaseMutex = True Then
                 m_mutex.ReleaseMutex()

@@ -17,8 +17,8 @@ Module MDL_LU01_Main
     ''' </summary>
     Public Sub Main()
 
-        Dim strProcName As String = ""
-        Dim strMsg As String
+        Dim strErrMsg As String = ""
+        Dim strMutexNm As String
         Dim flgMutex As Boolean = False
 
         Try
@@ -28,8 +28,8 @@ Module MDL_LU01_Main
             ' Backslashes are removed because Windows reserves them in mutex names for the Global\
             ' or Local\ prefix. The name depends on the folder, so copies in different folders are
             ' not blocked.
-            strMsg = Replace(My.Application.Info.DirectoryPath & My.Application.Info.AssemblyName & ".exe", "\", "")
-            m_mutex = New System.Threading.Mutex(False, strMsg)
+            strMutexNm = Replace(My.Application.Info.DirectoryPath & My.Application.Info.AssemblyName & ".exe", "\", "")
+            m_mutex = New System.Threading.Mutex(False, strMutexNm)
             ' A timeout of 0 checks ownership without waiting.
             If m_mutex.WaitOne(0, False) = False Then
                 flgMutex = False
@@ -49,8 +49,8 @@ Module MDL_LU01_Main
             gstrPgID = C_PG_ID
 
             ''イニシャライズ
-            If FK01_Initialize(True, strProcName) <> 0 Then
-                ' Any text left in strProcName is shown in Finally.
+            If FK01_Initialize(True, strErrMsg) <> 0 Then
+                ' Any text left in strErrMsg is shown in Finally.
                 Exit Try
             End If
 
@@ -74,14 +74,14 @@ Module MDL_LU01_Main
 
             Dim st As New StackTrace()
             Dim sf As StackFrame = st.GetFrame(0)
-            strProcName = ex.Message & ControlChars.CrLf _
+            strErrMsg = ex.Message & ControlChars.CrLf _
                         & ControlChars.CrLf & sf.GetMethod().ToString
 
         Finally
 
             ''エラーメッセージを表示
-            If strProcName <> "" Then
-                MessageBox.Show(strProcName, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            If strErrMsg <> "" Then
+                MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
 
             ''二重起動チェック用Mutexクラス開放
