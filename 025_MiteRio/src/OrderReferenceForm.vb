@@ -3779,7 +3779,7 @@ PROC_EXIT:
                         End With
                     End If
 
-                    With .Fld(6)                'Add 2023/06/13 #3027
+                    With .Fld(6)
                         SetCellValue_String(spd1_Main, nRow + .Dan, .Retu, PI_Bd.Item(i).HIN_SYU_RM, False)
                     End With
 

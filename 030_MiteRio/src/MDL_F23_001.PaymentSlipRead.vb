@@ -203,11 +203,11 @@ Partial Module MDL_F23_001
                             liBukaTorisk = liGrpKey.SIRSK_BUGYO_TORISK
                             SetMiharaiSiwake_Sha_1_Denpyo(g_ShaSiwake(rec), liGrpKey, PI_MiharaiKariKmk, liBukaTorisk, PI_MiharaiKasiKmk, liBukaTorisk, mihariKin)
 
-                        Else    '#346
+                        Else
                             ' When no unpaid entry is added, the voucher's last row ends as "*"
                             ' only if it is also its only row; otherwise it is " ".
-                            If cnt = 1 Then   '#346
-                                g_ShaSiwake(rec).DENPYO_FL = "*"   '#346
+                            If cnt = 1 Then
+                                g_ShaSiwake(rec).DENPYO_FL = "*"
                             Else
                                 g_ShaSiwake(rec).DENPYO_FL = " "
                             End If
@@ -459,9 +459,9 @@ Partial Module MDL_F23_001
                     liBukaTorisk = liGrpKey.SIRSK_BUGYO_TORISK
                     SetMiharaiSiwake_Sha_1_Denpyo(g_ShaSiwake(rec), liGrpKey, PI_MiharaiKariKmk, liBukaTorisk, PI_MiharaiKasiKmk, liBukaTorisk, mihariKin)
 
-                Else    '#346
-                    If cnt = 1 Then   '#346
-                        g_ShaSiwake(rec).DENPYO_FL = "*"   '#346
+                Else
+                    If cnt = 1 Then
+                        g_ShaSiwake(rec).DENPYO_FL = "*"
                     Else
                         g_ShaSiwake(rec).DENPYO_FL = " "
                     End If

@@ -45,7 +45,7 @@ Public Class SupplierReturnDetailForm
                 Call FK04.FK04_GetComboSelectIndex(Me.cboPrinter, strWP, True, 0, 1)
             Else
                 Call FK04.FK04_GetComboSelectIndex(Me.cboPrinter, strPrtName, True, 0, 1)
-                'Initializeで選択されなかったとき対応　２０１５／１０／２７　要望104
+                'Initializeで選択されなかったとき対応　２０１５／１０／２７
                 If Me.cboPrinter.SelectedIndex = -1 And Me.cboPrinter.Items.Count > 0 Then
                     ' If no item matched, the first printer is selected so the choice does not
                     ' start empty.

@@ -3012,7 +3012,7 @@ Partial Module MDL_C22_004_Uri
 
             PO_ErrMsg = ""
 
-            '#36577 IMP_KEY,ROW_NO順にソート
+            'IMP_KEY,ROW_NO順にソート
             Dim drs As DataRow() = m_ds_ImpUri.Tables("UriImp").Select(Nothing, "IMP_KEY ASC , ROW_NO ASC ")
 
             ' Rows arrive sorted by IMP_KEY, so ReadCnt counts distinct keys, i.e. slips, not
@@ -3413,21 +3413,17 @@ Partial Module MDL_C22_004_Uri
             PO_BdStruct.JYU_NO = ""
             PO_BdStruct.JMEI_SEQ = 0
 
-            '20240724 20240428_資料2.2.3-1 ADD↓
             If CType(PO_ImpData("HinLstIdx"), Integer) >= 0 Then
                 PO_BdStruct.SOUKO_CD = PO_ImpData("SOUKO_CD").ToString.Trim     ' 倉庫CD
             End If
-            '20240724 20240428_資料2.2.3-1 ADD↑
             PO_BdStruct.HIN_CD = PO_ImpData("HIN_CD").ToString.Trim         ' 品番CD
             PO_BdStruct.HIN_NM1 = PO_ImpData("HIN_NM1").ToString           ' 品名１
             PO_BdStruct.KIKAKU = PO_ImpData("KIKAKU").ToString              ' 規格
             PO_BdStruct.HIN_SYU_CD = PO_ImpData("HIN_SYU_CD").ToString           ' 品種区分CD
 
-'20240724 20240428_資料2.2.3-1 MOD↓
             If CType(PO_ImpData("HinSyuLstIdx"), Integer) >= 0 Then
                 PO_BdStruct.HIN_SYU_BNR = g_HinSyuLst(CType(PO_ImpData("HinSyuLstIdx"), Integer)).HinSyuMst.HIN_SYU_BNR
             End If
-'20240724 20240428_資料2.2.3-1 MOD↑
 
             PO_BdStruct.SUR = CType(PO_ImpData("SUR"), Decimal)           ' 数量
             PO_BdStruct.TANI_NM = PO_ImpData("TANI_NM").ToString.Trim         ' 単位名称
@@ -3582,11 +3578,9 @@ Partial Module MDL_C22_004_Uri
             PO_BdStruct.KIKAKU = PO_ImpData("KIKAKU").ToString              ' 規格
             PO_BdStruct.HIN_SYU_CD = PO_ImpData("HIN_SYU_CD").ToString           ' 品種区分CD
 
-'20240724 20240428_資料2.2.3-1 MOD↓
             If CType(PO_ImpData("HinSyuLstIdx"), Integer) >= 0 Then
                 PO_BdStruct.HIN_SYU_BNR = g_HinSyuLst(CType(PO_ImpData("HinSyuLstIdx"), Integer)).HinSyuMst.HIN_SYU_BNR
             End If
-'20240724 20240428_資料2.2.3-1 MOD↑
 
             PO_BdStruct.KOUSEI_SUR = CType(PO_ImpData("KOUSEI_SUR"), Decimal)
             PO_BdStruct.SUR = CType(PO_ImpData("SUR"), Decimal)           ' 数量
@@ -3661,11 +3655,9 @@ Partial Module MDL_C22_004_Uri
             PO_BdStruct.KIKAKU = PO_ImpData("KIKAKU").ToString              ' 規格
             PO_BdStruct.HIN_SYU_CD = PO_ImpData("HIN_SYU_CD").ToString           ' 品種区分CD
 
-'20240724 20240428_資料2.2.3-1 MOD↓
             If CType(PO_ImpData("HinSyuLstIdx"), Integer) >= 0 Then
                 PO_BdStruct.HIN_SYU_BNR = g_HinSyuLst(CType(PO_ImpData("HinSyuLstIdx"), Integer)).HinSyuMst.HIN_SYU_BNR
             End If
-'20240724 20240428_資料2.2.3-1 MOD↑
 
             PO_BdStruct.KOUSEI_SUR = CType(PO_ImpData("KOUSEI_SUR"), Decimal)
             PO_BdStruct.SUR = CType(PO_ImpData("SUR"), Decimal)           ' 数量

@@ -325,7 +325,6 @@ Partial Public Class FRM_D11_001
                     If m_Toksk.GOTANTOU2.Trim <> "" Then
                         cboGotantou.Items.Add(m_Toksk.GOTANTOU2)
                     End If
-                    '#3643 
                     If m_Toksk.GOTANTOU3.Trim <> "" Then
                         cboGotantou.Items.Add(m_Toksk.GOTANTOU3)
                     End If

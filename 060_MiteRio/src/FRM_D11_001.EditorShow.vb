@@ -308,11 +308,11 @@ Partial Public Class FRM_D11_001
 
                 Case 3 '// エディタ NO.3「１０選択」
                     If t_Enable Then
-                        '#6286 1.電区歩掛科目使用(3256/4374) の対応を戻す
+                        '1.電区歩掛科目使用の対応を戻す
                         '// 歩掛電区／通常電区を区別
                         ChangeVisible_cboDenkuList(m_Target.GENKAKE_FL)
 
-                        '#6286 2.電区歩掛科目使用(3256/4374) の対応
+                        '2.電区歩掛科目使用の対応
                         '汎用電区（歩掛以外）の表示切り替え
                         If wJMeiSeq <> 0 Then
                             For Each VI_ListItem As GrapeCity.Win.Editors.ListItem In cboEditor_Denku.Items
@@ -326,10 +326,10 @@ Partial Public Class FRM_D11_001
                             Next
                         End If
 
-                        '#6305 明細問題まとめ (3369/4374)の対応start
+                        '明細問題まとめの対応start
                         'コメント付「出金伝票（財務）」「入金伝票（財務）」を表示する
                         For t_count As Integer = 0 To m_DenkuUri.Length - 1
-                            '#6305 明細問題まとめ (3369/4374)の対応
+                            '明細問題まとめの対応
                             'コメント付「出金伝票（財務）」「入金伝票（財務）」の親子区分をNo.510,520,530を元に設定する
                             If m_DenkuUri(t_count).DENKU_CD = "591" Then
                                 ' The "591" item is hidden when the record above has flag 0 or
@@ -393,7 +393,7 @@ Partial Public Class FRM_D11_001
                             .AllowSpace = AllowSpace.Both
                             .ImeMode = ImeMode.Hiragana
 
-                            '#3768 前回の修正の取り消し
+                            '前回の修正の取り消し
                             If wDenkuCd = "590" Then
                                 .SideButtons(0).Visible = ButtonVisibility.ShowAlways
                             Else
@@ -458,7 +458,7 @@ Partial Public Class FRM_D11_001
                         With txtEditorNum
                             '親の場合
                             If t_UriDenSet = FKDef.genmSetOyakoFl.Oya Then
-                                '#3853 売上入力減殺額の追加対応
+                                '売上入力減殺額の追加対応
                                 If wDenkuCd = "511" Or wDenkuCd = "521" Then
                                     .orgMinValue = CLng(-9999999)       '18ケタ制限のため、桁数注意
                                 Else
@@ -497,7 +497,7 @@ Partial Public Class FRM_D11_001
                 Case 21
                     If t_Enable Then
 
-                        '#6271 2.請求行も歩掛・請求単位の表示桁数通り収まら (3240/4374) の対応 2016.02.24 add
+                        '2.請求行も歩掛・請求単位の表示桁数通り収まら の対応 2016.02.24 add
                         With txtEditorStr_Nm
                             .MaxLength = 8
                             .ContentAlignment = ContentAlignment.MiddleCenter
@@ -515,7 +515,7 @@ Partial Public Class FRM_D11_001
                 Case 12 '// エディタ NO.12「Ｇ−１単価」
                     If t_Enable Then
                         With txtEditorNum
-                            '△#3791 請求単位・歩掛
+                            '△請求単位・歩掛
                             .orgMinValue = CLng(-999999999)      '18ケタ制限のため、桁数注意
                             .orgMaxValue = CLng(999999999)       '18ケタ制限のため、桁数注意
                             .SetInputFields(9, FK01.gKetaTANKA_SYOSU_DISP, "")         '小数桁数を超えた場合からの四捨五入（単価も切り捨て？⇒四捨五入で問題なし）
@@ -523,7 +523,7 @@ Partial Public Class FRM_D11_001
 
                             .SideButtons(0).Visible = ButtonVisibility.NotShown
                             .ReadOnly = False
-                            '▲#3791 請求単位・歩掛
+                            '▲請求単位・歩掛
                         End With
                         m_curEditor = txtEditorNum
                     End If
@@ -549,10 +549,10 @@ Partial Public Class FRM_D11_001
                     If t_Enable Then
                         '√表示直後にCG内容チェックするための処理
                         With txtEditorNum
-                            '2017/06/20 #5324 摘要コメントを経費科目によって使い分け ADD S------------------------->
+                            '2017/06/20 摘要コメントを経費科目によって使い分け ADD S------------------------->
                             .orgMinValue = CLng(-999999999)      '18ケタ制限のため、桁数注意
                             .orgMaxValue = CLng(999999999)          '18ケタ制限のため、桁数注意
-                            '2017/06/20 #5324 摘要コメントを経費科目によって使い分け ADD E------------------------->
+                            '2017/06/20 摘要コメントを経費科目によって使い分け ADD E------------------------->
                             .SetInputFields(9, FK01.gKetaTANKA_SYOSU_DISP, "")         '小数桁数を超えた場合からの四捨五入（単価も切り捨て？⇒四捨五入で問題なし）
                             .SetDisplayFields(FK01.gKetaTANKA_SYOSU_DISP, ",")
 

@@ -433,11 +433,9 @@ Partial Public Class FRM_D11_001
                 'カーソル行の情報を退避
                 WK_GenKIN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu)
 
-                '#6647 Str ---------------------------------------------------------------------
 
                 WK_ZeiKbn = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(35).Dan, .Fld(35).Retu)
 
-                '#6647 end ---------------------------------------------------------------------
 
                 WK_SYO = WK_GenKIN          '税抜額
                 ' The cost amount is stored as the tax-excluded amount as it is, and its included

@@ -1538,7 +1538,7 @@ Exit_Try:
     End Sub
 
     Private Sub rdoHakkoAlready_CheckedChanged(sender As Object, e As EventArgs) Handles rdoHakkoAlready.CheckedChanged
-        '発行済を選択し、更新日指定が空なら、今日から1か月前の期間をセット（開発No.0020467とのこと）
+        '発行済を選択し、更新日指定が空なら、今日から1か月前の期間をセット
         If rdoHakkoAlready.Checked = True AndAlso txtChgYmdFr.Text.Trim = "" Then
             ' AddMonths(-1) falls back to the last day of the shorter month when the day does not
             ' exist there. To and From are filled only when From is empty.

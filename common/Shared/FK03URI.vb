@@ -174,12 +174,10 @@ Public Module FK03Uri
 
     '■サブ： OwnerFormのCenter表示部にポップアップで開く
     '  OwnerForm = オーナーフォーム     or サブV画面の場合、Me.parentformを渡す事(nothingの場合NG)
-    '##2011/07/22 PhaseII//
     '  PO_SelLst = 選択された売上情報
     '  PI_InitialCond_KeijoFl  [Opt]初期条件 計上済、未計上
     '  PI_CanMultiSelect       [Opt]複数選択可能なら True
     '  PI_CanUseDenpyoHyouji   [Opt]伝票表示可能なら True
-    '##2011///
     '  PI_InitialCond_LogData [Opt]初期条件 ログデータの取扱い
     '■戻り値： =0, OK
     '         =<0, Error or Warning

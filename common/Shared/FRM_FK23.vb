@@ -457,9 +457,7 @@ Public Class FRM_FK23
             End If
             m_sht.Columns.Add(enmCol.ListEnd, m_kikanList.Count)
 
-            '#946対応START 20170803
             m_sht.Columns(enmCol.ListEnd, colMax).Width = 35
-            '#946対応END 20170803
 
             'ヘッダー作成
             Dim kikanIdx As Integer = 0
