@@ -1196,7 +1196,7 @@ Public Class FRM_F32_001
 
     End Sub
 
-    Private Sub FRM_D32_001_AfterBgwKick(ByRef sender As Object) Handles Me.AfterBgwKick
+    Private Sub FRM_F32_001_AfterBgwKick(ByRef sender As Object) Handles Me.AfterBgwKick
 
         Dim ErrMsg As String = ""
         Dim IsFinWrite_Kakuteisiji As Boolean = False

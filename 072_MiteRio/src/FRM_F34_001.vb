@@ -160,7 +160,7 @@ Public Class FRM_F34_001
         End Try
     End Sub
 
-    Private Sub FRM_M32_001_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub FRM_F34_001_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ' Saved on every close. Load restores size and position only when the saved state is
         ' Normal.
         Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))

@@ -475,7 +475,7 @@ Partial Public Class FRM_F34_002
     '　引数：　Sender    : イベントの発生元
     '　戻値：　なし
     '*******************************************************************************
-    Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete_Syukka.Click
+    Private Sub btnDelete_Syukka_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete_Syukka.Click
         Dim strSQL As New System.Text.StringBuilder
         Dim SelectedList() As FarPoint.Win.Spread.Model.CellRange
         Dim lngSelCnt As Integer                 '選択範囲ループカウンタ
