@@ -21,7 +21,7 @@ Partial Module MDL_C22_004_Uri
     ''' throws.
     ''' </summary>
     Public Function MakeKoumokuList_Uri(ByRef PO_ErrMsg As String) As Integer
-        Dim COUTN As Integer = -255
+        Dim intRet As Integer = -255
         Dim koumoku As KoumokuLabel = New KoumokuLabel()
 
         Try
@@ -432,7 +432,7 @@ NextExit3:
             Loop
 NextExit4:
 
-            COUTN = 0
+            intRet = 0
 
         Catch ex As Exception
             ' Frame 0 of a trace taken here is this method, so the message names this module and
@@ -445,7 +445,7 @@ NextExit4:
 
         End Try
 
-        Return COUTN
+        Return intRet
 
     End Function
     Private m_OneErrMsg As gtypErrMsg
@@ -493,7 +493,7 @@ NextExit4:
         ' Return codes: 0 = committed. 10 = committed with warnings logged. -50 = errors were
         ' logged and nothing was committed. 100 = passed on from a step. -100 and -150 = passed on
         ' from the insert step. -255 = any other failure or an exception.
-        Dim COUTN As Integer = -255
+        Dim intRet As Integer = -255
         Dim ret As Integer
         ' Stays True only between a successful BeginTrans and Commit, so Finally rolls back any
         ' run that leaves in between.
@@ -595,7 +595,7 @@ NextExit4:
                         ' to.
                         If m_ImpErrLst.Count > 0 Then
                             '取込ファイルにエラーがあった場合、エラーログ書込み
-                            COUTN = -50
+                            intRet = -50
                             m_OneErrMsg.Initialize()
                             If MakeErrLogFile(m_ImpErrLst, PI_ErrLogFullPath) <> 0 Then
                                 m_OneErrMsg.strErrMsg = "取込データにエラーがありましたが、" & vbCrLf _
@@ -617,7 +617,7 @@ NextExit4:
                         ' In AllErr mode any read error stops the run before slips are built.
                         If m_ImpErrLst.Count > 0 Then
                             '取込ファイルにエラーがあった場合、エラーログ書込み
-                            COUTN = -50
+                            intRet = -50
                             m_OneErrMsg.Initialize()
                             If MakeErrLogFile(m_ImpErrLst, PI_ErrLogFullPath) <> 0 Then
                                 m_OneErrMsg.strErrMsg = "取込データにエラーがありましたが、" & vbCrLf _
@@ -638,7 +638,7 @@ NextExit4:
 
                 Case 100
                     ' 100 from a step is passed to the caller and stops the import.
-                    COUTN = 100
+                    intRet = 100
                     GoTo EndProc
 
                 ' Any other result stops the run. It returns -50 if errors were logged, otherwise
@@ -647,7 +647,7 @@ NextExit4:
                     'ADD 2019/05/20 BEGIN エラーログ出力しないといけないため以下へ
                     If m_ImpErrLst.Count > 0 Then
                         '取込ファイルにエラーがあった場合、エラーログ書込み
-                        COUTN = -50
+                        intRet = -50
                         m_OneErrMsg.Initialize()
                         If MakeErrLogFile(m_ImpErrLst, PI_ErrLogFullPath) <> 0 Then
                             m_OneErrMsg.strErrMsg = "取込データにエラーがありましたが、" & vbCrLf _
@@ -669,12 +669,12 @@ NextExit4:
             ' On 0, m_ImpErrLst holds both read and slip check errors.
             Select Case ret
                 Case 0
-                    ' COUTN is set to -50 here, but once the transaction commits it is replaced
+                    ' intRet is set to -50 here, but once the transaction commits it is replaced
                     ' with 10 or 0. In that case the logged errors reach the caller only through
                     ' g_Errmsg.
                     If m_ImpErrLst.Count > 0 Then
                         '取込ファイルにエラーがあった場合、エラーログ書込み
-                        COUTN = -50
+                        intRet = -50
                         m_OneErrMsg.Initialize()
                         If MakeErrLogFile(m_ImpErrLst, PI_ErrLogFullPath) <> 0 Then
                             m_OneErrMsg.strErrMsg = "取込データにエラーがありましたが、" & vbCrLf _
@@ -723,7 +723,7 @@ NextExit4:
                         End If
                     End If
                 Case 100
-                    COUTN = 100
+                    intRet = 100
                     GoTo EndProc
 
                 Case Else
@@ -734,7 +734,7 @@ NextExit4:
 
             'トランザクション開始
             If FK01.gcnnMain.BeginTrans() <> Com01Def.Com01Err.Ok Then
-                ' No transaction was opened, so COUTN stays -50 or -255 and nothing needs rolling
+                ' No transaction was opened, so intRet stays -50 or -255 and nothing needs rolling
                 ' back.
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
 
@@ -747,12 +747,12 @@ NextExit4:
             ret = InsertUriDataFromList(frmProg, PO_ErrMsg, PO_SaiWrnMsg)
 
             Select Case ret
-                ' -150 and -100 are passed to the caller. Every other negative result leaves COUTN
+                ' -150 and -100 are passed to the caller. Every other negative result leaves intRet
                 ' as it was, and Finally rolls back everything saved so far.
                 Case Is <= -100
                     Select Case ret
                         Case -150, -100
-                            COUTN = ret
+                            intRet = ret
                             GoTo EndProc
                         Case Else
                             '致命的なエラーで処理中断
@@ -761,7 +761,7 @@ NextExit4:
                 Case 0 '正常終了
                     GoTo NormalEnd
                 Case 100 '処理対象ファイル無し
-                    COUTN = ret
+                    intRet = ret
                     GoTo EndProc
                 Case Else
                     GoTo EndProc
@@ -780,7 +780,7 @@ NormalEnd:
             ' Warnings are written to the same PI_ErrLogFullPath used for errors earlier in this
             ' call, and PO_ErrMsg then holds the warning notice.
             If m_ImpWrnLst.Count > 0 Then
-                COUTN = 10
+                intRet = 10
                 If MakeErrLogFile(m_ImpWrnLst, PI_ErrLogFullPath) <> 0 Then
                     PO_ErrMsg = "取込データに警告がありましたが、" & vbCrLf _
                                & "エラーログを作成できませんでした。"
@@ -789,7 +789,7 @@ NormalEnd:
                                & "詳細は " & PI_ErrLogFullPath & " を参照して下さい。"
                 End If
             Else
-                COUTN = 0
+                intRet = 0
             End If
 
 
@@ -832,7 +832,7 @@ EndProc:
 
         End Try
 
-        Return COUTN
+        Return intRet
     End Function
 
 End Module
@@ -860,7 +860,7 @@ Partial Module MDL_C22_004_Uri
                                                 ) As Integer
         ' Every early exit leaves -255 unless it sets a code of its own. Only cancel sets 100, and
         ' only a full pass sets 0.
-        Dim wSw As Integer = -255
+        Dim wRtn As Integer = -255
         Dim wCol() As String
         Dim wStartRow As Integer = 0
         Dim wErrFlg As Boolean = False
@@ -1002,7 +1002,7 @@ Partial Module MDL_C22_004_Uri
                 ' DoEvents lets the cancel click be handled during the loop.
                 System.Windows.Forms.Application.DoEvents()
                 If PI_frmSyori.CancelClicked Then
-                    wSw = 100
+                    wRtn = 100
                     PO_ErrMsg = "処理を中止しました。"
                     GoTo Exit_ReadImportData
                 End If
@@ -1014,7 +1014,7 @@ Partial Module MDL_C22_004_Uri
             ' and the result is -255.
             m_ds_ImpUri.Tables.Add(m_dtImp)
 
-            wSw = 0
+            wRtn = 0
 
 Exit_ReadImportData:
 
@@ -1029,7 +1029,7 @@ Exit_ReadImportData:
                         & st.GetMethod().Name
         End Try
 
-        ReadImportDataToList = wSw
+        ReadImportDataToList = wRtn
     End Function
 
 
