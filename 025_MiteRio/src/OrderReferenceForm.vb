@@ -1764,7 +1764,7 @@ Partial Public Class OrderReferenceForm
     '========================================================================================
     Private Sub SubModeRirekiDsp()
 
-        Dim strProcName As String = ""
+        Dim strErrMsg As String = ""
         Dim ctlReFocus As System.Windows.Forms.Control = Nothing
 
         Try
@@ -1777,7 +1777,7 @@ Partial Public Class OrderReferenceForm
             Call HensuuClear_On_DataInput()
 
             '読込チェック
-            If ValidateOrderNo(ctlReFocus, strProcName) <> 0 Then
+            If ValidateOrderNo(ctlReFocus, strErrMsg) <> 0 Then
                 Exit Sub
             End If
 
@@ -1805,7 +1805,7 @@ Partial Public Class OrderReferenceForm
             FK01.FK01_WriteOpeLog("表示", "発注No: " & txtHtuNo.Text & ",  仕入先コード: " & lblSirskCd.Text)
 
             '下部スプレッドに表示
-            If RefreshRireki(strProcName) <> 0 Then
+            If RefreshRireki(strErrMsg) <> 0 Then
                 Exit Sub
             End If
 
@@ -1817,7 +1817,7 @@ Partial Public Class OrderReferenceForm
         Catch ex As Exception
             Dim objStack As New StackTrace()
             Dim objFrame As StackFrame = objStack.GetFrame(0)
-            strProcName = ex.Message & vbNewLine & vbNewLine & objFrame.GetMethod.ReflectedType.ToString & vbNewLine & objFrame.GetMethod.Name
+            strErrMsg = ex.Message & vbNewLine & vbNewLine & objFrame.GetMethod.ReflectedType.ToString & vbNewLine & objFrame.GetMethod.Name
 
         Finally
 
@@ -1838,7 +1838,7 @@ Partial Public Class OrderReferenceForm
             End Try
 
             'メッセージがある場合、ここで表示
-            If strProcName <> "" Then MessageBox.Show(strProcName, "発注参照", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            If strErrMsg <> "" Then MessageBox.Show(strErrMsg, "発注参照", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
     End Sub
 
@@ -1848,7 +1848,7 @@ Partial Public Class OrderReferenceForm
     ''' <param name="PI_HDataNo">発注データヘッダデータNo</param>
     Private Sub SubModeQuickDsp(ByVal PI_HDataNo As Integer)
 
-        Dim strProcName As String = ""
+        Dim strErrMsg As String = ""
         Dim ctlReFocus As System.Windows.Forms.Control = Nothing
         Dim bSuccess As Boolean = False
 
@@ -1860,7 +1860,7 @@ Partial Public Class OrderReferenceForm
             m_nDataNo = PI_HDataNo
 
             '読込チェック
-            If ErrCheck_QuickDsp(strProcName) <> 0 Then
+            If ErrCheck_QuickDsp(strErrMsg) <> 0 Then
                 Exit Sub
             End If
 
@@ -2034,7 +2034,7 @@ Partial Public Class OrderReferenceForm
             End With
 
             'スプレッドに明細をセット
-            If SetSpdFromList(m_Rireki(0).Bd, strProcName) <> 0 Then
+            If SetSpdFromList(m_Rireki(0).Bd, strErrMsg) <> 0 Then
                 Exit Sub
             End If
 
@@ -2090,7 +2090,7 @@ Partial Public Class OrderReferenceForm
         Catch ex As Exception
             Dim objStack As New StackTrace()
             Dim objFrame As StackFrame = objStack.GetFrame(0)
-            strProcName = ex.Message & vbNewLine & vbNewLine & objFrame.GetMethod.ReflectedType.ToString & vbNewLine & objFrame.GetMethod.Name
+            strErrMsg = ex.Message & vbNewLine & vbNewLine & objFrame.GetMethod.ReflectedType.ToString & vbNewLine & objFrame.GetMethod.Name
 
         Finally
             ' Any early exit or exception leaves bSuccess False, so the screen is put into the
@@ -2117,7 +2117,7 @@ Partial Public Class OrderReferenceForm
             End Try
 
             'メッセージがある場合、ここで表示
-            If strProcName <> "" Then MessageBox.Show(strProcName, "発注参照", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            If strErrMsg <> "" Then MessageBox.Show(strErrMsg, "発注参照", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
     End Sub
 
@@ -2126,7 +2126,7 @@ Partial Public Class OrderReferenceForm
     ''' </summary>
     Private Sub SubModeInit()
 
-        Dim strProcName As String = ""
+        Dim strErrMsg As String = ""
 
         Try
             '呼び出し元
@@ -2151,18 +2151,18 @@ Partial Public Class OrderReferenceForm
         Catch ex As Exception
             Dim objStack As New StackTrace()
             Dim objFrame As StackFrame = objStack.GetFrame(0)
-            strProcName = ex.Message & vbNewLine & vbNewLine & objFrame.GetMethod.ReflectedType.ToString & vbNewLine & objFrame.GetMethod.Name
+            strErrMsg = ex.Message & vbNewLine & vbNewLine & objFrame.GetMethod.ReflectedType.ToString & vbNewLine & objFrame.GetMethod.Name
 
         Finally
 
             'メッセージがある場合、ここで表示
-            If strProcName <> "" Then MessageBox.Show(strProcName, "発注参照", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            If strErrMsg <> "" Then MessageBox.Show(strErrMsg, "発注参照", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
     End Sub
 
     Private Sub HensuuClear_On_DataInput()
 
-        Dim strProcName As String = ""
+        Dim strErrMsg As String = ""
 
         Try
             '明細部
@@ -2183,12 +2183,12 @@ Partial Public Class OrderReferenceForm
         Catch ex As Exception
             Dim objStack As New StackTrace()
             Dim objFrame As StackFrame = objStack.GetFrame(0)
-            strProcName = ex.Message & vbNewLine & vbNewLine & objFrame.GetMethod.ReflectedType.ToString & vbNewLine & objFrame.GetMethod.Name
+            strErrMsg = ex.Message & vbNewLine & vbNewLine & objFrame.GetMethod.ReflectedType.ToString & vbNewLine & objFrame.GetMethod.Name
 
         Finally
 
             'メッセージがある場合、ここで表示
-            If strProcName <> "" Then MessageBox.Show(strProcName, "発注参照", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            If strErrMsg <> "" Then MessageBox.Show(strErrMsg, "発注参照", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
     End Sub
 
