@@ -17,18 +17,18 @@ Module MDL_Main
 
         '----------初期処理開始----------
         Dim strErrMsg As String = ""
-        Dim sPgID As String
+        Dim strMutexNm As String
         Dim IsMutexLocked As Boolean = False
 
         Try
 
             IsMutexLocked = False
             'Mutex初期化部分開始
-            sPgID = Replace(My.Application.Info.DirectoryPath & My.Application.Info.AssemblyName & ".exe", "\", "")
+            strMutexNm = Replace(My.Application.Info.DirectoryPath & My.Application.Info.AssemblyName & ".exe", "\", "")
             ' The name is the exe's full path with backslashes removed, because Windows reads a
             ' backslash in a mutex name as a namespace separator. Copies in different folders get
             ' different names.
-            m_mutex = New System.Threading.Mutex(False, sPgID)
+            m_mutex = New System.Threading.Mutex(False, strMutexNm)
             'Mutex初期化部分終了
 
             '二重起動をチェックする
