@@ -2,7 +2,7 @@ Imports Microsoft.VisualBasic.FileIO
 
 Public Class PurchaseOrderMemoForm
 
-    Private Sub FRM_DR21_002_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub PurchaseOrderMemoForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         '----------初期処理開始----------
         Me.Text = "発注参照－メモ"
         ' Reads the module-wide memo when the form loads, so set g_sMemo before showing the
