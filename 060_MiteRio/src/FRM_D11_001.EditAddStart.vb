@@ -10,7 +10,7 @@ Partial Public Class FRM_D11_001
 
     '' DATAモード
 
-    '2021/11/11 ADD START（保留No17 消費税増税対応）
+    '2021/11/11 ADD START（消費税増税対応）
     '2021/11/11 ADD END
 
 #End Region

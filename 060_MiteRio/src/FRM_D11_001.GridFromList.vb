@@ -53,12 +53,12 @@ Partial Public Class FRM_D11_001
                     SetCellValue_Boolean(spd1_Main, r_base + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu, False, False)         '行操作可フラグ    'ADD 2013/02/13 共通 New
                     SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.JDATA_NO).Dan, .Fld(fldId.JDATA_NO).Retu, PI_Bd(ii).JDATA_NO, False)
                     SetCellValue_String(spd1_Main, r_base + .Fld(fldId.JYU_NO).Dan, .Fld(fldId.JYU_NO).Retu, PI_Bd(ii).JYU_NO, False)     'ADD 2013/02/08 共通 New
-                    SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.JCNTER).Dan, .Fld(fldId.JCNTER).Retu, PI_Bd(ii).CNTER_Jyu, False) 'ADD 2013/02/06 共通 No.471か所問屋
-                    SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.JMEI_SEQ).Dan, .Fld(fldId.JMEI_SEQ).Retu, PI_Bd(ii).JMEI_SEQ, False)       'ADD 2013/02/06 共通 No.471か所問屋
+                    SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.JCNTER).Dan, .Fld(fldId.JCNTER).Retu, PI_Bd(ii).CNTER_Jyu, False) 'ADD 2013/02/06 共通 か所問屋
+                    SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.JMEI_SEQ).Dan, .Fld(fldId.JMEI_SEQ).Retu, PI_Bd(ii).JMEI_SEQ, False)       'ADD 2013/02/06 共通 か所問屋
                     SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.JLINE_NO).Dan, .Fld(fldId.JLINE_NO).Retu, PI_Bd(ii).JLINE_NO, False)       'ADD 2013/02/08 共通 New
                     SetCellValue_String(spd1_Main, r_base + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu, PI_Bd(ii).DENKU_CD, False)
                     SetCellValue_String(spd1_Main, r_base + .Fld(fldId.DENKU_RM).Dan, .Fld(fldId.DENKU_RM).Retu, PI_Bd(ii).DENKU_RM, False)
-                    SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.SYUKKA_FL).Dan, .Fld(fldId.SYUKKA_FL).Retu, PI_Bd(ii).SYUKKA_FL, False)       'ADD 2013/02/07 共通 No.521 要件②No.54
+                    SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.SYUKKA_FL).Dan, .Fld(fldId.SYUKKA_FL).Retu, PI_Bd(ii).SYUKKA_FL, False)       'ADD 2013/02/07 共通
                     SetCellValue_String(spd1_Main, r_base + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, PI_Bd(ii).HIN_CD, False)
                     SetCellValue_String(spd1_Main, r_base + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, PI_Bd(ii).HIN_NM1, False)
                     SetCellValue_String(spd1_Main, r_base + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, PI_Bd(ii).KIKAKU, False)
@@ -76,28 +76,28 @@ Partial Public Class FRM_D11_001
 
                     SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu, PI_Bd(ii).SUR, False)
                     SetCellValue_String(spd1_Main, r_base + .Fld(fldId.TANI_NM).Dan, .Fld(fldId.TANI_NM).Retu, PI_Bd(ii).TANI_NM, False)
-                    SetCellValue_Date(spd1_Main, r_base + .Fld(fldId.MEI_END_YMD).Dan, .Fld(fldId.MEI_END_YMD).Retu, PI_Bd(ii).MEI_END_YMD, False)   'ADD 2013/11/27 共通 No.1143
+                    SetCellValue_Date(spd1_Main, r_base + .Fld(fldId.MEI_END_YMD).Dan, .Fld(fldId.MEI_END_YMD).Retu, PI_Bd(ii).MEI_END_YMD, False)   'ADD 2013/11/27 共通
                     SetCellValue_String(spd1_Main, r_base + .Fld(fldId.KIKAN).Dan, .Fld(fldId.KIKAN).Retu, PI_Bd(ii).KIKAN, False)                   'ADD 2013/02/06 共通 賞味期限機能
                     SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, PI_Bd(ii).GENTANKA, False)
                     SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, PI_Bd(ii).GENKA, False)
                     SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, PI_Bd(ii).TANKA, False)
                     ' On a new slip the amount cell shows IKKATUZEI instead of the stored KIN.
-                    If m_UriNew.DEN_NO = 999999999 Then                                                               'UPD 2013/02/08 共通 BUGNo.-
+                    If m_UriNew.DEN_NO = 999999999 Then                                                               'UPD 2013/02/08 共通
                         SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, PI_Bd(ii).IKKATUZEI, False)
                     Else
                         SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, PI_Bd(ii).KIN, False)
                     End If
                     SetCellValue_String(spd1_Main, r_base + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu, PI_Bd(ii).BIKOU, False)
-                    SetCellValue_String(spd1_Main, r_base + .Fld(fldId.BIKOU2).Dan, .Fld(fldId.BIKOU2).Retu, PI_Bd(ii).BIKOU2, False)       'ADD 2013/02/08 共通 BUGNo.-
-                    SetCellValue_String(spd1_Main, r_base + .Fld(fldId.SIRSK_CD).Dan, .Fld(fldId.SIRSK_CD).Retu, PI_Bd(ii).SIRSK_CD, False) 'ADD 2014/12/24 No.2080困）セット品の仕入先表示
-                    SetCellValue_String(spd1_Main, r_base + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, PI_Bd(ii).SIRSK_RM, False) 'ADD 2013/02/08 共通 BUGNo.-
+                    SetCellValue_String(spd1_Main, r_base + .Fld(fldId.BIKOU2).Dan, .Fld(fldId.BIKOU2).Retu, PI_Bd(ii).BIKOU2, False)       'ADD 2013/02/08 共通
+                    SetCellValue_String(spd1_Main, r_base + .Fld(fldId.SIRSK_CD).Dan, .Fld(fldId.SIRSK_CD).Retu, PI_Bd(ii).SIRSK_CD, False) 'ADD 2014/12/24 セット品の仕入先表示
+                    SetCellValue_String(spd1_Main, r_base + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, PI_Bd(ii).SIRSK_RM, False) 'ADD 2013/02/08 共通
                     ' Only set parents get the visible label. Children and ordinary lines show an
                     ' empty string.
-                    If PI_Bd(ii).SET_OYAKO_FL = genmSetOyakoFl.Oya Then                                                         'ADD 2013/02/07 共通 要件シートNo.54
+                    If PI_Bd(ii).SET_OYAKO_FL = genmSetOyakoFl.Oya Then                                                         'ADD 2013/02/07 共通
                         SetCellValue_String(spd1_Main, r_base + .Fld(fldId.SET_FL).Dan, .Fld(fldId.SET_FL).Retu, "セット", False)
                     Else
                         SetCellValue_String(spd1_Main, r_base + .Fld(fldId.SET_FL).Dan, .Fld(fldId.SET_FL).Retu, "", False)
-                    End If                                                                                                  'ADD 2013/02/07 共通 要件シートNo.54
+                    End If                                                                                                  'ADD 2013/02/07 共通
                     SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.KOUSEI_SUR).Dan, .Fld(fldId.KOUSEI_SUR).Retu, PI_Bd(ii).KOUSEI_SUR, False)  'ADD 2012/12/04 賞味期限機能
                     ' Any nonzero CHECK_MK shows as checked.
                     SetCellValue_Boolean(spd1_Main, r_base + .Fld(fldId.CHECK_MK).Dan, .Fld(fldId.CHECK_MK).Retu, PI_Bd(ii).CHECK_MK <> 0, False)      'UPD 2013/02/08 共通 New ハンディ関連 判定にラジオボタン追加
@@ -108,20 +108,20 @@ Partial Public Class FRM_D11_001
                     End If                                                                                                  'ADD 2015/02/06 ハンディ関連 END
                     SetCellValue_Date(spd1_Main, r_base + .Fld(fldId.HENK_YMD_Min).Dan, .Fld(fldId.HENK_YMD_Min).Retu, PI_Bd(ii).HENK_YMD_Min, False)      'ADD 2013/02/07 売上修正 返品数不備
                     SetCellValue_Date(spd1_Main, r_base + .Fld(fldId.HENK_YMD_Max).Dan, .Fld(fldId.HENK_YMD_Max).Retu, PI_Bd(ii).HENK_YMD_Max, False)      'ADD 2013/02/07 売上修正 返品数不備
-                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.HENK_SUR_Total).Dan, .Fld(fldId.HENK_SUR_Total).Retu, PI_Bd(ii).HENK_SUR_Total, False)  'ADD 2013/02/08 BUGNo.- 売上修正 返品数反映無し
+                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.HENK_SUR_Total).Dan, .Fld(fldId.HENK_SUR_Total).Retu, PI_Bd(ii).HENK_SUR_Total, False)  'ADD 2013/02/08 売上修正 返品数反映無し
                     SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.MEI_SEQ).Dan, .Fld(fldId.MEI_SEQ).Retu, PI_Bd(ii).MEI_SEQ, False)               'ADD 2013/02/07 売上修正 返品数不備
-                    SetCellValue_String(spd1_Main, r_base + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu, PI_Bd(ii).KAZEI_CD, False)             'ADD 2013/02/07 BUGNo.- KAZEI_CDをセットしないと登録されない
-                    SetCellValue_String(spd1_Main, r_base + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu, PI_Bd(ii).KAZEI_RM, False)             'ADD 2013/02/07 BUGNo.- KAZEI_RMもセットしたほうが親切
-                    SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu, PI_Bd(ii).ZEIRIT, False)                  'ADD 2013/02/07 BUGNo.-
-                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.ZEIOFF).Dan, .Fld(fldId.ZEIOFF).Retu, PI_Bd(ii).ZEIOFF, False)                  'ADD 2013/02/08 BUGNo.-
-                    If m_UriNew.DEN_NO = 999999999 Then                                                                               'UPD 2013/02/08 BUGNo.- 新規モードの場合は未消費税に0をセットする
+                    SetCellValue_String(spd1_Main, r_base + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu, PI_Bd(ii).KAZEI_CD, False)             'ADD 2013/02/07 KAZEI_CDをセットしないと登録されない
+                    SetCellValue_String(spd1_Main, r_base + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu, PI_Bd(ii).KAZEI_RM, False)             'ADD 2013/02/07 KAZEI_RMもセットしたほうが親切
+                    SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu, PI_Bd(ii).ZEIRIT, False)                  'ADD 2013/02/07
+                    SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.ZEIOFF).Dan, .Fld(fldId.ZEIOFF).Retu, PI_Bd(ii).ZEIOFF, False)                  'ADD 2013/02/08
+                    If m_UriNew.DEN_NO = 999999999 Then                                                                               'UPD 2013/02/08 新規モードの場合は未消費税に0をセットする
                         SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.ZEI).Dan, .Fld(fldId.ZEI).Retu, 0, False)
                     Else
                         SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.ZEI).Dan, .Fld(fldId.ZEI).Retu, PI_Bd(ii).ZEI, False)
                     End If
                     SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.GEN_ZEIOFF).Dan, .Fld(fldId.GEN_ZEIOFF).Retu, PI_Bd(ii).GEN_ZEIOFF, False)      'ADD 2019/10/01 軽減税率
                     SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.GEN_ZEI).Dan, .Fld(fldId.GEN_ZEI).Retu, PI_Bd(ii).GEN_ZEI, False)               'ADD 2019/10/01 軽減税率
-                    SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.SIR_DATA_NO).Dan, .Fld(fldId.SIR_DATA_NO).Retu, PI_Bd(ii).SIR_DATA_NO, False)    'ADD 2013/02/08 共通 BUGNo.シリアル対象の返品処理が残る
+                    SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.SIR_DATA_NO).Dan, .Fld(fldId.SIR_DATA_NO).Retu, PI_Bd(ii).SIR_DATA_NO, False)    'ADD 2013/02/08 共通 シリアル対象の返品処理が残る
                     SetCellValue_Integer(spd1_Main, r_base + .Fld(fldId.SyukkaCnt_Other).Dan, .Fld(fldId.SyukkaCnt_Other).Retu, PI_Bd(ii).SyukkaCnt_Other, False)   'ADD 2013/02/13 他の出荷済数を持つ場合は、合計出荷数の集計をスプレッドから行う(++でスプレッドの'出荷済'は初期化する)
                     SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.SyukkaSur_Other).Dan, .Fld(fldId.SyukkaSur_Other).Retu, PI_Bd(ii).SyukkaSur_Other, False)           'ADD 2013/02/13     
                     SetCellValue_Decimal(spd1_Main, r_base + .Fld(fldId.SyukkaKin_Other).Dan, .Fld(fldId.SyukkaKin_Other).Retu, PI_Bd(ii).SyukkaKin_Other, False)           'ADD 2013/02/13     
