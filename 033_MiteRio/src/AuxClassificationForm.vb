@@ -5293,7 +5293,7 @@ ExitErrCheck:
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub txtInputDummy_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles txtItiranNm.KeyDown, txtItiranCd.KeyDown, txtItiranTanCd.KeyDown
+    Private Sub ItiranEditor_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles txtItiranNm.KeyDown, txtItiranCd.KeyDown, txtItiranTanCd.KeyDown
 
         FncItiranKeyDown(sender, e)
 

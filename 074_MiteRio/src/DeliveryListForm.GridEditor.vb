@@ -684,7 +684,7 @@ Partial Public Class DeliveryListForm
     ''' <summary>
     ''' Keys in every grid editor go through the same handler as keys in the grid.
     ''' </summary>
-    Private Sub txtJigyouCd_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cboItiranHaisoTanto.KeyDown, txtItiranTime.KeyDown, txtItiranMemo1.KeyDown, txtItiranMemo2.KeyDown, txtItiranHaisoNo.KeyDown, txtItiranHaisoJyun.KeyDown, txtItiranHaisoYmd.KeyDown
+    Private Sub ItiranEditor_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cboItiranHaisoTanto.KeyDown, txtItiranTime.KeyDown, txtItiranMemo1.KeyDown, txtItiranMemo2.KeyDown, txtItiranHaisoNo.KeyDown, txtItiranHaisoJyun.KeyDown, txtItiranHaisoYmd.KeyDown
         Call FncItiranKeyDown(sender, e)
     End Sub
 
