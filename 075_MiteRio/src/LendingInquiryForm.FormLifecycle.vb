@@ -312,8 +312,8 @@ Partial Public Class LendingInquiryForm
 
 #End Region
 
-#Region "フォームロード[FRM_LG03_001_Load]"
-	Private Sub FRM_LG03_001_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+#Region "フォームロード[LendingInquiryForm_Load]"
+	Private Sub LendingInquiryForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
 		Dim strMsg As String = ""
 
@@ -351,12 +351,12 @@ Partial Public Class LendingInquiryForm
 
 #End Region
 
-#Region "フォームクロース[FRM_LG03_001_FormClosing]"
+#Region "フォームクロース[LendingInquiryForm_FormClosing]"
 
 	''' <summary>
 	''' Saves layout, filters and colours on every close without looking at e.Cancel.
 	''' </summary>
-	Private Sub FRM_LG03_001_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+	Private Sub LendingInquiryForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
 		Dim strMsg As String = ""
 
@@ -448,8 +448,8 @@ Partial Public Class LendingInquiryForm
 
 #End Region
 
-#Region "Key Down処理[FRM_LG03_001_KeyDown]"
-	Private Sub FRM_LG03_001_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+#Region "Key Down処理[LendingInquiryForm_KeyDown]"
+	Private Sub LendingInquiryForm_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
 
 		' F1 is ignored while the active control's drop-down is open or the form is disabled.
 		If GetCustomControlIsDroppedDown(Me.ActiveControl) = False AndAlso Me.Enabled = True Then
