@@ -172,7 +172,7 @@ Partial Public Class LendingInquiryForm
         Dim myColor As Color                                        '選択された色を保持するための変数
 
         'ラベルの背景色をダイアログの初期色に設定
-        myColorDialog.Color = DirectCast(sender, Label).BackColor   '現在の色を表示
+        myColorDialog.Color = myLabel.BackColor                     '現在の色を表示
 
         '色選択用ダイアログが選択され時
         If myColorDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
