@@ -318,8 +318,7 @@ Partial Public Class FRM_D61_001
             '   ※バックグラウンド処理後、画面操作に必要となることを行う。
 
             ' 前画面をアクティブ化
-            Dim frmHandle As IntPtr = Me.Handle
-            FK01.FK01_FncToTopGamen(frmHandle, "")
+            FK01.FK01_FncToTopGamen(Me.Handle, "")
 
             ' The order matters: the form is brought to the front and shown before Enabled and
             ' Focus, because focus cannot move into a hidden or disabled form.
@@ -502,10 +501,8 @@ Partial Public Class FRM_D61_001
 
         Try
 
-            Dim f As Font = Me.Font
-
             ' Only the name and size are kept, so the style returns to regular.
-            Me.Font = New Font(f.Name, PI_fontSize)
+            Me.Font = New Font(Me.Font.Name, PI_fontSize)
 
             ' This is written only after the font is set. ReadUnyo_Settei reads the same D61 /
             ' "FormFontSize" key back into FromFontSize.

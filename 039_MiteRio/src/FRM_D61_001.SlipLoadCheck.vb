@@ -452,10 +452,9 @@ Partial Public Class FRM_D61_001
     Private Sub HensuuClear_On_DataInput()
         Dim ErrMsg As String = ""
         Try
-            Dim PnlCtl As Control = Me.pnlHd
             ' Header controls are re-enabled and the modified flags of both panels are reset
             ' before a new slip is loaded. Errors are shown here, but the caller carries on.
-            SetChildCtrlEnabled(PnlCtl, True)
+            SetChildCtrlEnabled(Me.pnlHd, True)
             InitChildCtrlModified(New Control() {Me.pnlHd, Me.pnlBd})
             m_GamenKyoka.Initialize()
             m_SyuriNew.Initialize()
