@@ -1531,7 +1531,7 @@ EndRtn:
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub txtDenYmdFr_Validated(sender As Object, e As EventArgs) Handles _chgDateFromBox2.Validated, txtHaitYmdFr.Validated, txtStartYmdFr.Validated, txtEndYmdFr.Validated
+    Private Sub txtYmdFr_Validated(sender As Object, e As EventArgs) Handles _chgDateFromBox2.Validated, txtHaitYmdFr.Validated, txtStartYmdFr.Validated, txtEndYmdFr.Validated
         ' Handles the From boxes for delivery, start, return and update dates only; the sales date
         ' has no such handler.
         Dim LW_YmdFr As Ctl_GcColorDate

@@ -173,7 +173,7 @@ Public Class PeriodPriceForm
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub FRM_M32_001_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub FRM_M61_001_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' F5 is enabled only in the input stage, so closing asks for confirmation only when there
         ' may be unsaved rows.
         If btnF5.Enabled Then

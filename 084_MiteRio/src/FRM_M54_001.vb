@@ -255,7 +255,7 @@ Public Class FRM_M54_001
     '戻り値：
     '備　考：
     '********************************************************************************
-    Private Sub FRM_M32_001_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub FRM_M54_001_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
 
         '終了しますか？  いいえ(標準)
         If Me.btnF5.Enabled = True AndAlso

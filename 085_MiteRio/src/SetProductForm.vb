@@ -144,7 +144,7 @@ Public Class SetProductForm
         End Try
     End Sub
 
-    Private Sub FRM_M32_001_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub FRM_M59_001_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
 
         ' F5 is enabled only in Kakutei mode with add or edit rights, so it marks a set open for
@@ -181,7 +181,7 @@ Public Class SetProductForm
     ''' <summary>
     ''' Enter on the kind combo jumps into the grid at the product code cell of row 0.
     ''' </summary>
-    Private Sub FRM_M52_001_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
+    Private Sub FRM_M59_001_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
         If Not CtlDef.GetCustomControlIsDroppedDown(sender) AndAlso Me.Enabled Then
             Select Case e.KeyCode
                 Case Keys.Enter
@@ -1997,7 +1997,7 @@ Public Class SetProductForm
     ''' <param name="sender">セレクトされたコントロール</param>
     ''' <param name="Cd">商品コード</param>
     ''' <remarks></remarks>
-    Private Sub txtItiranMstCd_SansyoSelected(ByRef sender As Object, Cd As String) Handles txtItiranHinCd.SansyoSelected
+    Private Sub txtItiranHinCd_SansyoSelected(ByRef sender As Object, Cd As String) Handles txtItiranHinCd.SansyoSelected
         '現在アクティブになっているセルの行で処理する
 
         With spdMeisai.ActiveSheet
