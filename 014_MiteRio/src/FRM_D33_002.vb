@@ -407,7 +407,7 @@ Public Class FRM_D33_002
     ''' Passing the newly active control lets CellUpdateFromEditor send focus on to it after
     ''' committing, rather than back to the editor.
     ''' </summary>
-    Private Sub pnlBd_Spd_Leave(sender As Object, e As System.EventArgs) Handles pnlDenpyo_Spd.Leave
+    Private Sub pnlDenpyo_Spd_Leave(sender As Object, e As System.EventArgs) Handles pnlDenpyo_Spd.Leave
         'エディタデータのアップデート
         CellUpdateFromEditor(Me.ActiveControl)
     End Sub

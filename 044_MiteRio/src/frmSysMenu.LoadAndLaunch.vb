@@ -634,7 +634,7 @@ Partial Public Class frmSysMenu
     ''' Toggles the report panel between width 0 and its stored width, growing or shrinking the form
     ''' by the same amount. The arrow in the button text shows the direction.
     ''' </summary>
-    Private Sub btnUriDoc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRenDoc.Click, btnSeqDoc.Click, btnHandyDoc.Click, btnSirDoc.Click, btnZaiDoc.Click
+    Private Sub btnDoc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRenDoc.Click, btnSeqDoc.Click, btnHandyDoc.Click, btnSirDoc.Click, btnZaiDoc.Click
 
         Me.SetStyle(ControlStyles.DoubleBuffer, True)
         Me.SetStyle(ControlStyles.UserPaint, True)

@@ -39,7 +39,7 @@ Partial Public Class frmSysMenu
 
     End Sub
 #End Region
-#Region " 関数名 : btnMenuUri_Click "
+#Region " 関数名 : btnMenu_Click "
     ''' <summary>
     ''' 機能      : メニューボタンがクリックされた場合の処理
     ''' </summary>
@@ -48,7 +48,7 @@ Partial Public Class frmSysMenu
     ''' <hisotry>
     ''' 作成      : 2011.04.07
     ''' </hisotry>
-    Private Sub btnMenuUri_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnMenuRen.Click,
+    Private Sub btnMenu_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnMenuRen.Click,
                                                     btnMenuSir.Click,
                                                     btnMenuZai.Click,
                                                     btnMenuKai.Click,

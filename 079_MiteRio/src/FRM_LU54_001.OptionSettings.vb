@@ -341,7 +341,7 @@ Partial Public Class FRM_LU54_001
     ''' twice. The final state always follows whichever radio is checked last. It overwrites every
     ''' relay check box, so anything the user ticked for the previous base type is lost.
     ''' </summary>
-    Private Sub radJyuNoGokei_CheckedChanged(sender As Object, e As EventArgs) Handles radSir.CheckedChanged, radHtu.CheckedChanged, radUri.CheckedChanged, radJyu.CheckedChanged
+    Private Sub radTaisyo_CheckedChanged(sender As Object, e As EventArgs) Handles radSir.CheckedChanged, radHtu.CheckedChanged, radUri.CheckedChanged, radJyu.CheckedChanged
 
         ' For each base type, its own relay box is always disabled and unchecked. The pairs that
         ' cannot relay to it are disabled too: Jyu disables Sir, Uri disables Htu, and Htu

@@ -1909,7 +1909,7 @@ Public Class FRM_M62_001
     ''' Every editor's keys go through the same grid navigation as the spread's own keys. The
     ''' numeric box's arrow event is included.
     ''' </summary>
-    Private Sub txtJigyouCd_KeyDown(sender As Object, e As KeyEventArgs) Handles _
+    Private Sub txtItiran_KeyDown(sender As Object, e As KeyEventArgs) Handles _
         txtItiranCd.KeyDown, txtItiranNm.KeyDown, txtItiranRm.KeyDown, cboItiranCombo.KeyDown, _
         txtItiranJunjo.KeyDown, txtItiranJunjo.KeyDownArrow, txtItiranYayoiKmk.KeyDown, txtItiranBugyo_i_Kmk.KeyDown, _
         txtItiranDaijinKmk.KeyDown
