@@ -828,7 +828,7 @@ Err_Exit:
                                             ByRef PO_strImpKey As String, ByRef PO_ErrMsg As String) As Integer
         Dim rtn As Integer = -255
         Dim ret As Integer = 0
-        Dim HaitIdx As Integer = -1
+        Dim idx As Integer = -1
 
         Try
             Select Case PI_OneKmk.ID
@@ -955,7 +955,7 @@ Err_Exit:
                             PO_blnErrFlg = True
                         End If
 
-                        ret = AddToHaihenKbnLst(CStr(PO_newRow("HAIT_KBN")), genmHaihenFl.UriHaitatu, g_HaitKbnLst, HaitIdx,
+                        ret = AddToHaihenKbnLst(CStr(PO_newRow("HAIT_KBN")), genmHaihenFl.UriHaitatu, g_HaitKbnLst, idx,
                                            PO_ImpErrLst, PI_Row, "インポートデータの", PO_ErrMsg)
                         If ret <> 0 Then
                             ' 15 means the code was not found. The code is cleared so later steps
@@ -969,10 +969,10 @@ Err_Exit:
                             End If
                         End If
                     End If
-                    ' Stored even when the field is empty, in which case it is -1. HaitIdx is
+                    ' Stored even when the field is empty, in which case it is -1. idx is
                     ' reset because every lookup in this method shares it.
-                    PO_newRow("HaitLstIdx") = HaitIdx
-                    HaitIdx = -1
+                    PO_newRow("HaitLstIdx") = idx
+                    idx = -1
 
                 Case "HAIT_JOKEN"
                     PO_newRow("HAIT_JOKEN") = PI_sImpCol.Trim
@@ -1011,7 +1011,7 @@ Err_Exit:
                             PO_blnErrFlg = True
                         End If
 
-                        ret = AddToHaihenKbnLst(CStr(PO_newRow("HENK_KBN")), genmHaihenFl.UriHenkyaku, g_HenkKbnLst, HaitIdx,
+                        ret = AddToHaihenKbnLst(CStr(PO_newRow("HENK_KBN")), genmHaihenFl.UriHenkyaku, g_HenkKbnLst, idx,
                                            PO_ImpErrLst, PI_Row, "インポートデータの", PO_ErrMsg)
                         If ret <> 0 Then
                             If ret = 15 Then
@@ -1022,8 +1022,8 @@ Err_Exit:
                             End If
                         End If
                     End If
-                    PO_newRow("HenkLstIdx") = HaitIdx
-                    HaitIdx = -1
+                    PO_newRow("HenkLstIdx") = idx
+                    idx = -1
 
 
                 Case "HENK_JOKEN"
@@ -1051,7 +1051,7 @@ Err_Exit:
                             PO_blnErrFlg = True
                         End If
 
-                        ret = AddToTikuLst(CStr(PO_newRow("TIKU_CD")), g_TikuLst, HaitIdx,
+                        ret = AddToTikuLst(CStr(PO_newRow("TIKU_CD")), g_TikuLst, idx,
                                            PO_ImpErrLst, PI_Row, "インポートデータの", PO_ErrMsg)
                         If ret <> 0 Then
                             If ret = 15 Then
@@ -1062,8 +1062,8 @@ Err_Exit:
                             End If
                         End If
                     End If
-                    PO_newRow("TikuLstIdx") = HaitIdx
-                    HaitIdx = -1
+                    PO_newRow("TikuLstIdx") = idx
+                    idx = -1
 
 
                 Case "SIRSK_CD"
@@ -1082,7 +1082,7 @@ Err_Exit:
                             PO_blnErrFlg = True
                         End If
 
-                        ret = AddToSirskLst(CStr(PO_newRow("SIRSK_CD")), g_SirskLst, HaitIdx,
+                        ret = AddToSirskLst(CStr(PO_newRow("SIRSK_CD")), g_SirskLst, idx,
                                            PO_ImpErrLst, PI_Row, "インポートデータの", PO_ErrMsg)
                         If ret <> 0 Then
                             If ret = 15 Then
@@ -1093,8 +1093,8 @@ Err_Exit:
                             End If
                         End If
                     End If
-                    PO_newRow("SirskLstIdx") = HaitIdx
-                    HaitIdx = -1
+                    PO_newRow("SirskLstIdx") = idx
+                    idx = -1
 
                     ' A supplier found in the master must also be marked as in use.
                     If CInt(PO_newRow("SirskLstIdx")) >= 0 Then
@@ -1126,7 +1126,7 @@ Err_Exit:
                             PO_blnErrFlg = True
                         End If
 
-                        ret = AddToTanLst(CStr(PO_newRow("TAN_CD")), g_TanLst, HaitIdx,
+                        ret = AddToTanLst(CStr(PO_newRow("TAN_CD")), g_TanLst, idx,
                                            PO_ImpErrLst, PI_Row, "インポートデータの", PO_ErrMsg)
                         If ret <> 0 Then
                             If ret = 15 Then
@@ -1137,8 +1137,8 @@ Err_Exit:
                             End If
                         End If
                     End If
-                    PO_newRow("TanLstIdx") = HaitIdx
-                    HaitIdx = -1
+                    PO_newRow("TanLstIdx") = idx
+                    idx = -1
 
 
                 Case "KENMEI"
@@ -1159,7 +1159,7 @@ Err_Exit:
                             PO_blnErrFlg = True
                         End If
 
-                        ret = AddToChokusoLst(CStr(PO_newRow("CHOKUSO_CD")), g_ChokusoLst, HaitIdx,
+                        ret = AddToChokusoLst(CStr(PO_newRow("CHOKUSO_CD")), g_ChokusoLst, idx,
                                            PO_ImpErrLst, PI_Row, "インポートデータの", PO_ErrMsg)
                         If ret <> 0 Then
                             If ret = 15 Then
@@ -1170,8 +1170,8 @@ Err_Exit:
                             End If
                         End If
                     End If
-                    PO_newRow("ChokusoLstIdx") = HaitIdx
-                    HaitIdx = -1
+                    PO_newRow("ChokusoLstIdx") = idx
+                    idx = -1
 
                 Case "CHOKUSO_NM1"
                     PO_newRow("CHOKUSO_NM1") = PI_sImpCol.Trim
@@ -1226,7 +1226,7 @@ Err_Exit:
                             PO_blnErrFlg = True
                         End If
 
-                        ret = AddToTekiyouLst(CStr(PO_newRow("TEKI_CD")), g_TekiyouLst, HaitIdx,
+                        ret = AddToTekiyouLst(CStr(PO_newRow("TEKI_CD")), g_TekiyouLst, idx,
                                            PO_ImpErrLst, PI_Row, "インポートデータの", PO_ErrMsg)
                         If ret <> 0 Then
                             If ret = 15 Then
@@ -1237,8 +1237,8 @@ Err_Exit:
                             End If
                         End If
                     End If
-                    PO_newRow("TekiyouLstIdx") = HaitIdx
-                    HaitIdx = -1
+                    PO_newRow("TekiyouLstIdx") = idx
+                    idx = -1
 
                 Case "TEKI_NM1"
                     PO_newRow("TEKI_NM1") = PI_sImpCol.Trim
@@ -1298,7 +1298,7 @@ Err_Exit:
                             PO_blnErrFlg = True
                         End If
 
-                        ret = AddToSoukoLst(CStr(PO_newRow("SOUKO_CD")), g_SoukoLst, HaitIdx,
+                        ret = AddToSoukoLst(CStr(PO_newRow("SOUKO_CD")), g_SoukoLst, idx,
                                            PO_ImpErrLst, PI_Row, "インポートデータの", PO_ErrMsg)
                         If ret <> 0 Then
                             If ret = 15 Then
@@ -1309,8 +1309,8 @@ Err_Exit:
                             End If
                         End If
                     End If
-                    PO_newRow("SoukoLstIdx") = HaitIdx
-                    HaitIdx = -1
+                    PO_newRow("SoukoLstIdx") = idx
+                    idx = -1
 
                 Case "HIN_CD"    ''<<入力NG＋警告>>_M20.商品の存在チェックを行い、チェックに引っかからない場合
                     ''④_商品マスタに該当する商品の伝区CDなし＝入力NG
@@ -1325,7 +1325,7 @@ Err_Exit:
                             PO_blnErrFlg = True
                         End If
 
-                        ret = AddToHinLst(CStr(PO_newRow("HIN_CD")), g_HinLst, HaitIdx,
+                        ret = AddToHinLst(CStr(PO_newRow("HIN_CD")), g_HinLst, idx,
                                     PO_ImpErrLst, PI_Row, "インポートデータの", PO_ErrMsg)
                         If ret <> 0 Then
                             If ret = 15 Then
@@ -1336,8 +1336,8 @@ Err_Exit:
                             End If
                         End If
                     End If
-                    PO_newRow("HinLstIdx") = HaitIdx
-                    HaitIdx = -1
+                    PO_newRow("HinLstIdx") = idx
+                    idx = -1
                     ' A product found in the master must also be marked as in use.
                     If CInt(PO_newRow("HinLstIdx")) >= 0 Then
                         If g_HinLst(CInt(PO_newRow("HinLstIdx"))).HinMst.SIYO_KBN <> genmSiyoKbn.SiyoOn Then
@@ -1373,7 +1373,7 @@ Err_Exit:
                             PO_blnErrFlg = True
                         End If
 
-                        ret = AddToHinSyuLst(CStr(PO_newRow("HIN_SYU_CD")), g_HinSyuLst, HaitIdx,
+                        ret = AddToHinSyuLst(CStr(PO_newRow("HIN_SYU_CD")), g_HinSyuLst, idx,
                                            PO_ImpErrLst, PI_Row, "インポートデータの", PO_ErrMsg)
                         If ret <> 0 Then
                             If ret = 15 Then
@@ -1384,8 +1384,8 @@ Err_Exit:
                             End If
                         End If
                     End If
-                    PO_newRow("HinSyuLstIdx") = HaitIdx
-                    HaitIdx = -1
+                    PO_newRow("HinSyuLstIdx") = idx
+                    idx = -1
 
 
                 Case "KAZEI_CD"    ''⑨
@@ -1400,7 +1400,7 @@ Err_Exit:
                             PO_blnErrFlg = True
                         End If
 
-                        ret = AddToKazeiLst(CStr(PO_newRow("KAZEI_CD")), g_KazeiLst, HaitIdx,
+                        ret = AddToKazeiLst(CStr(PO_newRow("KAZEI_CD")), g_KazeiLst, idx,
                                            PO_ImpErrLst, PI_Row, "インポートデータの", PO_ErrMsg)
                         If ret <> 0 Then
                             If ret = 15 Then
@@ -1411,8 +1411,8 @@ Err_Exit:
                             End If
                         End If
                     End If
-                    PO_newRow("KazeiLstIdx") = HaitIdx
-                    HaitIdx = -1
+                    PO_newRow("KazeiLstIdx") = idx
+                    idx = -1
 
                 Case "SUR"    ''⑩
                     ' IsNumeric tests the untrimmed text, while CDec converts the trimmed text.
@@ -1603,7 +1603,7 @@ Err_Exit:
 
         Dim rtn As Integer = -255
         Dim ret As Integer = 0
-        Dim HaitIdx As Integer = -1
+        Dim idx As Integer = -1
 
 
         Try
@@ -1621,7 +1621,7 @@ Err_Exit:
 
                         PO_newRow("TIKU_CD") = g_SirskLst(CInt(PO_newRow("SirskLstIdx"))).SirskMst.TIKU_CD.Trim
 
-                        ret = AddToTikuLst(CStr(PO_newRow("TIKU_CD")), g_TikuLst, HaitIdx,
+                        ret = AddToTikuLst(CStr(PO_newRow("TIKU_CD")), g_TikuLst, idx,
                                     PO_ImpErrLst, PI_Row, "仕入先マスタの", PO_ErrMsg)
                         If ret <> 0 Then
                             If ret = 15 Then
@@ -1631,8 +1631,8 @@ Err_Exit:
                                 GoTo Err_Exit
                             End If
                         End If
-                        PO_newRow("TikuLstIdx") = HaitIdx
-                        HaitIdx = -1
+                        PO_newRow("TikuLstIdx") = idx
+                        idx = -1
                     End If
                 End If
             End If
@@ -1655,7 +1655,7 @@ Err_Exit:
                     If CInt(PO_newRow("SirskLstIdx")) >= 0 Then
                         PO_newRow("TAN_CD") = g_SirskLst(CInt(PO_newRow("SirskLstIdx"))).SirskMst.EIG_TNT_CD
 
-                        ret = AddToTanLst(PO_newRow("TAN_CD").ToString, g_TanLst, HaitIdx,
+                        ret = AddToTanLst(PO_newRow("TAN_CD").ToString, g_TanLst, idx,
                                             PO_ImpErrLst, PI_Row, "仕入先マスタの", PO_ErrMsg)
                         If ret <> 0 Then
                             If ret = 15 Then
@@ -1668,8 +1668,8 @@ Err_Exit:
                     End If
                     ' Written even when no supplier was found. TanLstIdx is then -1 and BUKA_CD
                     ' and JIGYOU_CD are not set.
-                    PO_newRow("TanLstIdx") = HaitIdx
-                    HaitIdx = -1
+                    PO_newRow("TanLstIdx") = idx
+                    idx = -1
 
                     If CInt(PO_newRow("TanLstIdx")) >= 0 Then
                         PO_newRow("BUKA_CD") = g_TanLst(CInt(PO_newRow("TanLstIdx"))).TanMst.BUKA_CD.Trim
@@ -1778,7 +1778,7 @@ Err_Exit:
                         If g_HinLst(CInt(PO_newRow("HinLstIdx"))).HinMst.HIN_SYU_CD.Trim <> "" Then
                             PO_newRow("HIN_SYU_CD") = g_HinLst(CInt(PO_newRow("HinLstIdx"))).HinMst.HIN_SYU_CD.Trim
 
-                            ret = AddToHinSyuLst(CStr(PO_newRow("HIN_SYU_CD")), g_HinSyuLst, HaitIdx,
+                            ret = AddToHinSyuLst(CStr(PO_newRow("HIN_SYU_CD")), g_HinSyuLst, idx,
                                         PO_ImpErrLst, PI_Row, "商品マスタのの", PO_ErrMsg)
                             If ret <> 0 Then
                                 If ret = 15 Then
@@ -1788,8 +1788,8 @@ Err_Exit:
                                     GoTo Err_Exit
                                 End If
                             End If
-                            PO_newRow("HinSyuLstIdx") = HaitIdx
-                            HaitIdx = -1
+                            PO_newRow("HinSyuLstIdx") = idx
+                            idx = -1
                         End If
                     End If
                 End If
@@ -1800,7 +1800,7 @@ Err_Exit:
 
                         PO_newRow("KAZEI_CD") = g_HinLst(CInt(PO_newRow("HinLstIdx"))).HinMst.KAZEI_SIRCD.Trim
 
-                        ret = AddToKazeiLst(CStr(PO_newRow("KAZEI_CD")), g_KazeiLst, HaitIdx,
+                        ret = AddToKazeiLst(CStr(PO_newRow("KAZEI_CD")), g_KazeiLst, idx,
                                     PO_ImpErrLst, PI_Row, "商品マスタの", PO_ErrMsg)
                         If ret <> 0 Then
                             If ret = 15 Then
@@ -1810,8 +1810,8 @@ Err_Exit:
                                 GoTo Err_Exit
                             End If
                         End If
-                        PO_newRow("KazeiLstIdx") = HaitIdx
-                        HaitIdx = -1
+                        PO_newRow("KazeiLstIdx") = idx
+                        idx = -1
 
                     End If
                 End If

@@ -1806,7 +1806,7 @@ Partial Module MDL_C22_004_Sir
 
         ' One index variable receives the list index from every AddTo*Lst call. It is reset to -1
         ' after each use so a stale index is never written into a later *LstIdx column.
-        Dim P_TikuLstIdx2 As Integer = -1
+        Dim idx As Integer = -1
 
         Try
             '選択した仕入先コードの仕入先情報をセットする
@@ -1833,7 +1833,7 @@ Partial Module MDL_C22_004_Sir
                         PO_newRow.Item("TIKU_CD") = MDL_C22_001.g_SirskLst(CInt(PO_newRow.Item("SirskLstIdx"))).SirskMst.TIKU_CD.Trim()
                         ' A return of 15 clears the code and flags the row, and filling continues.
                         ' Any other nonzero return leaves the function with -255.
-                        Select Case MDL_C22_001.AddToTikuLst(CStr(PO_newRow.Item("TIKU_CD")), MDL_C22_001.g_TikuLst, P_TikuLstIdx2, PO_ImpErrLst, PI_Row, "仕入先マスタの", PO_ErrMsg)
+                        Select Case MDL_C22_001.AddToTikuLst(CStr(PO_newRow.Item("TIKU_CD")), MDL_C22_001.g_TikuLst, idx, PO_ImpErrLst, PI_Row, "仕入先マスタの", PO_ErrMsg)
                             Case 15 '指定したコードは件名マスタにありません
                                 PO_newRow.Item("TIKU_CD") = ""
                                 PO_blnErrFlg = True
@@ -1843,8 +1843,8 @@ Partial Module MDL_C22_004_Sir
                         End Select
                         ' This is also written after a return of 15, using the index the call gave
                         ' back.
-                        PO_newRow.Item("TikuLstIdx") = P_TikuLstIdx2
-                        P_TikuLstIdx2 = -1
+                        PO_newRow.Item("TikuLstIdx") = idx
+                        idx = -1
                     End If
                 End If
             End If
@@ -1871,7 +1871,7 @@ Partial Module MDL_C22_004_Sir
 
                     If CInt(PO_newRow.Item("SirskLstIdx")) >= 0 Then
                         PO_newRow.Item("TAN_CD") = MDL_C22_001.g_SirskLst(CInt(PO_newRow.Item("SirskLstIdx"))).SirskMst.EIG_TNT_CD
-                        Select Case MDL_C22_001.AddToTanLst(PO_newRow.Item("TAN_CD").ToString, MDL_C22_001.g_TanLst, P_TikuLstIdx2, PO_ImpErrLst, PI_Row, "仕入先マスタの", PO_ErrMsg)
+                        Select Case MDL_C22_001.AddToTanLst(PO_newRow.Item("TAN_CD").ToString, MDL_C22_001.g_TanLst, idx, PO_ImpErrLst, PI_Row, "仕入先マスタの", PO_ErrMsg)
                             Case 15 '指定したコードは件名マスタにありません
                                 PO_newRow.Item("TAN_CD") = ""
                                 PO_blnErrFlg = True
@@ -1882,8 +1882,8 @@ Partial Module MDL_C22_004_Sir
                     End If
                     ' This runs even when no supplier was matched. The reset above then leaves
                     ' TanLstIdx at -1, and the department and business codes below are skipped.
-                    PO_newRow.Item("TanLstIdx") = P_TikuLstIdx2
-                    P_TikuLstIdx2 = -1
+                    PO_newRow.Item("TanLstIdx") = idx
+                    idx = -1
 
                     If CInt(PO_newRow.Item("TanLstIdx")) >= 0 Then
                         PO_newRow.Item("BUKA_CD") = MDL_C22_001.g_TanLst(CInt(PO_newRow.Item("TanLstIdx"))).TanMst.BUKA_CD.Trim
@@ -2020,7 +2020,7 @@ Partial Module MDL_C22_004_Sir
                     If CInt(PO_newRow.Item("HinLstIdx")) >= 0 Then
                         If MDL_C22_001.g_HinLst(CInt(PO_newRow.Item("HinLstIdx"))).HinMst.HIN_SYU_CD.Trim() <> "" Then
                             PO_newRow.Item("HIN_SYU_CD") = MDL_C22_001.g_HinLst(CInt(PO_newRow.Item("HinLstIdx"))).HinMst.HIN_SYU_CD.Trim()
-                            Select Case MDL_C22_001.AddToHinSyuLst(CStr(PO_newRow.Item("HIN_SYU_CD")), MDL_C22_001.g_HinSyuLst, P_TikuLstIdx2, PO_ImpErrLst, PI_Row, "商品マスタの", PO_ErrMsg)
+                            Select Case MDL_C22_001.AddToHinSyuLst(CStr(PO_newRow.Item("HIN_SYU_CD")), MDL_C22_001.g_HinSyuLst, idx, PO_ImpErrLst, PI_Row, "商品マスタの", PO_ErrMsg)
                                 Case 15 '指定したコードは件名マスタにありません
                                     PO_newRow.Item("HIN_SYU_CD") = ""
                                     PO_blnErrFlg = True
@@ -2028,8 +2028,8 @@ Partial Module MDL_C22_004_Sir
                                 Case Else
                                     Exit Function
                             End Select
-                            PO_newRow.Item("HinSyuLstIdx") = P_TikuLstIdx2
-                            P_TikuLstIdx2 = -1
+                            PO_newRow.Item("HinSyuLstIdx") = idx
+                            idx = -1
                         End If
                     End If
                 End If
@@ -2041,7 +2041,7 @@ Partial Module MDL_C22_004_Sir
                 If CInt(PO_newRow.Item("HinLstIdx")) >= 0 Then
                     If MDL_C22_001.g_HinLst(CInt(PO_newRow.Item("HinLstIdx"))).HinMst.KAZEI_SIRCD.Trim() <> "" Then
                         PO_newRow.Item("KAZEI_CD") = MDL_C22_001.g_HinLst(CInt(PO_newRow.Item("HinLstIdx"))).HinMst.KAZEI_SIRCD.Trim()
-                        Select Case MDL_C22_001.AddToKazeiLst(CStr(PO_newRow.Item("KAZEI_CD")), MDL_C22_001.g_KazeiLst, P_TikuLstIdx2, PO_ImpErrLst, PI_Row, "商品マスタの", PO_ErrMsg)
+                        Select Case MDL_C22_001.AddToKazeiLst(CStr(PO_newRow.Item("KAZEI_CD")), MDL_C22_001.g_KazeiLst, idx, PO_ImpErrLst, PI_Row, "商品マスタの", PO_ErrMsg)
                             Case 15 '指定したコードは件名マスタにありません
                                 PO_newRow.Item("KAZEI_CD") = ""
                                 PO_blnErrFlg = True
@@ -2049,8 +2049,8 @@ Partial Module MDL_C22_004_Sir
                             Case Else
                                 Exit Function
                         End Select
-                        PO_newRow.Item("KazeiLstIdx") = P_TikuLstIdx2
-                        P_TikuLstIdx2 = -1
+                        PO_newRow.Item("KazeiLstIdx") = idx
+                        idx = -1
                     End If
                 End If
             End If

@@ -2275,7 +2275,7 @@ Partial Module MDL_C22_004_Uri
         SetImportDataDefault = -255
         ' Shared out-index for the district, staff, product-type and tax lookups. Each user resets
         ' it to -1 after use, so one lookup's index never carries into the next.
-        Dim WK_TanLstIdx As Integer = -1
+        Dim intIdx As Integer = -1
 
         Try
 
@@ -2307,7 +2307,7 @@ Partial Module MDL_C22_004_Uri
                         ' Return codes: 0 means the code was found. 15 means it was rejected: the
                         ' field is cleared, the row is flagged, and processing continues. Any
                         ' other value leaves the function and returns -255.
-                        Select Case AddToTikuLst(PO_newRow("TIKU_CD"), g_TikuLst, WK_TanLstIdx, PO_ImpErrLst, PI_Row, "得意先マスタの", PO_ErrMsg)
+                        Select Case AddToTikuLst(PO_newRow("TIKU_CD"), g_TikuLst, intIdx, PO_ImpErrLst, PI_Row, "得意先マスタの", PO_ErrMsg)
                             Case 0
                             Case 15
                                 PO_newRow("TIKU_CD") = ""
@@ -2318,8 +2318,8 @@ Partial Module MDL_C22_004_Uri
 
                         ' Stored for code 15 as well, using whatever AddToTikuLst left in the
                         ' shared index.
-                        PO_newRow("TikuLstIdx") = WK_TanLstIdx
-                        WK_TanLstIdx = -1
+                        PO_newRow("TikuLstIdx") = intIdx
+                        intIdx = -1
 
                     End If
                 End If
@@ -2426,7 +2426,7 @@ Partial Module MDL_C22_004_Uri
                         Else
                             PO_newRow("TAN_CD") = g_TokskLst(PO_newRow("TokskLstIdx")).TokskMst.EIG_TNT_CD
 
-                            Select Case AddToTanLst(PO_newRow("TAN_CD").ToString, g_TanLst, WK_TanLstIdx, PO_ImpErrLst, PI_Row, "得意先マスタの", PO_ErrMsg)
+                            Select Case AddToTanLst(PO_newRow("TAN_CD").ToString, g_TanLst, intIdx, PO_ImpErrLst, PI_Row, "得意先マスタの", PO_ErrMsg)
                                 Case 0
                                 Case 15
                                     PO_newRow("TAN_CD") = ""
@@ -2442,8 +2442,8 @@ Partial Module MDL_C22_004_Uri
                     ' Written whenever this branch runs, even if no lookup happened. With no
                     ' customer index or a blank EIG_TNT_CD, TanLstIdx becomes -1, so the
                     ' department and business defaults below are skipped.
-                    PO_newRow("TanLstIdx") = WK_TanLstIdx
-                    WK_TanLstIdx = -1
+                    PO_newRow("TanLstIdx") = intIdx
+                    intIdx = -1
 
                     '担当コードの有無は関係なく、商品については担当者マスタより設定する。
                     If CInt(PO_newRow("TanLstIdx")) >= 0 Then
@@ -2660,7 +2660,7 @@ Partial Module MDL_C22_004_Uri
 
                             ' Same 0 / 15 / other rules. HinSyuLstIdx is only written when the
                             ' product has a non-blank HIN_SYU_CD.
-                            Select Case AddToHinSyuLst(PO_newRow("HIN_SYU_CD"), g_HinSyuLst, WK_TanLstIdx, PO_ImpErrLst, PI_Row, "商品マスタの", PO_ErrMsg)
+                            Select Case AddToHinSyuLst(PO_newRow("HIN_SYU_CD"), g_HinSyuLst, intIdx, PO_ImpErrLst, PI_Row, "商品マスタの", PO_ErrMsg)
                                 Case 0
                                 Case 15
                                     PO_newRow("HIN_SYU_CD") = ""
@@ -2669,8 +2669,8 @@ Partial Module MDL_C22_004_Uri
                                     Exit Function
                             End Select
 
-                            PO_newRow("HinSyuLstIdx") = WK_TanLstIdx
-                            WK_TanLstIdx = -1
+                            PO_newRow("HinSyuLstIdx") = intIdx
+                            intIdx = -1
 
                         End If
 
@@ -2693,7 +2693,7 @@ Partial Module MDL_C22_004_Uri
 
                         ' Same 0 / 15 / other rules. On 15, KAZEI_CD is cleared before the
                         ' tax-rate step reads it.
-                        Select Case AddToKazeiLst(PO_newRow("KAZEI_CD"), g_KazeiLst, WK_TanLstIdx, PO_ImpErrLst, PI_Row, "商品マスタの", PO_ErrMsg)
+                        Select Case AddToKazeiLst(PO_newRow("KAZEI_CD"), g_KazeiLst, intIdx, PO_ImpErrLst, PI_Row, "商品マスタの", PO_ErrMsg)
                             Case 0
                             Case 15
                                 PO_newRow("KAZEI_CD") = ""
@@ -2702,8 +2702,8 @@ Partial Module MDL_C22_004_Uri
                                 Exit Function
                         End Select
 
-                        PO_newRow("KazeiLstIdx") = WK_TanLstIdx
-                        WK_TanLstIdx = -1
+                        PO_newRow("KazeiLstIdx") = intIdx
+                        intIdx = -1
 
                     End If
                 Else
