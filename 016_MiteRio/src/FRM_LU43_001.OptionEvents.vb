@@ -359,7 +359,7 @@ Partial Public Class FRM_LU43_001
     ''' Only the enabled state changes. Values already in the second period are kept while it is
     ''' disabled.
     ''' </summary>
-    Private Sub radTyohyo_SelectedKikanChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkKikanSiyo.CheckedChanged
+    Private Sub chkKikanSiyo_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkKikanSiyo.CheckedChanged
 
         If chkKikanSiyo.Checked = True Then
 
