@@ -315,7 +315,7 @@ Public Class FRM_LU51_002
         End If
     End Sub
 
-    Private Sub txtNoukiYmdFr_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtStartYmdFr.Validated, txtSumiYmdFr.Validated
+    Private Sub txtYmdFr_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtStartYmdFr.Validated, txtSumiYmdFr.Validated
         Dim txtFr As Ctl_GcColorDate
         Dim txtTo As Ctl_GcColorDate
 
@@ -334,7 +334,7 @@ Public Class FRM_LU51_002
         End If
     End Sub
 
-    Private Sub chkeKanno_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkKanno.CheckedChanged
+    Private Sub chkKanno_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkKanno.CheckedChanged
 
         ' Unchecking Kanno clears and locks the completion date range. SetJoken then stores empty
         ' SumiYmdFr and SumiYmdTo.
