@@ -46,11 +46,11 @@ Module MDL_LU51_Main
 
         Dim strMutexName As String ' ミューテックス名
 
-        Dim lngMutexMode As Boolean = False
+        Dim blnMutex As Boolean = False
 
         Try
 
-            lngMutexMode = False
+            blnMutex = False
             ' Mutex name is the install folder plus exe name with backslashes removed, e.g.
             ' "C:\Apps" & "LU51.exe" gives "C:AppsLU51.exe", so copies in different folders can
             ' run side by side.
@@ -63,7 +63,7 @@ Module MDL_LU51_Main
             ' すでに起動していないかﾁｪｯｸ
             If Not m_mutex.WaitOne(0, False) Then
 
-                lngMutexMode = False
+                blnMutex = False
                 MessageBox.Show("このアプリケーションを複数起動することはできません", C_MSGBOX_TITLE,
                          MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
@@ -73,7 +73,7 @@ Module MDL_LU51_Main
             End If
 
             'Lock
-            lngMutexMode = True
+            blnMutex = True
 
 
             ' ビジュアルスタイル有効
@@ -123,7 +123,7 @@ Module MDL_LU51_Main
 
             ' Release only after WaitOne succeeded, because ReleaseMutex on an unowned mutex
             ' throws.
-            If lngMutexMode = True Then
+            If blnMutex = True Then
                 m_mutex.ReleaseMutex()
             End If
 
