@@ -241,11 +241,11 @@ Partial Public Class FRM_D11_001
                 ' These flags record whether the quantity (9), cost unit price (12), unit price
                 ' (14), cost (13) and amount (15) cells are editable. The sign and zero checks
                 ' below judge only values the user can edit.
-                Dim k01ebc2 As Boolean = SpdComm.GetCellState_Editable(spd1_Main, lSpdIdxTop + m_SpdInfo.Fld(9).Dan, m_SpdInfo.Fld(9).Retu)
-                Dim gtebc2 As Boolean = SpdComm.GetCellState_Editable(spd1_Main, lSpdIdxTop + m_SpdInfo.Fld(12).Dan, m_SpdInfo.Fld(12).Retu)
-                Dim ttebc2 As Boolean = SpdComm.GetCellState_Editable(spd1_Main, lSpdIdxTop + m_SpdInfo.Fld(14).Dan, m_SpdInfo.Fld(14).Retu)
-                Dim kikebc2 As Boolean = SpdComm.GetCellState_Editable(spd1_Main, lSpdIdxTop + m_SpdInfo.Fld(13).Dan, m_SpdInfo.Fld(13).Retu)
-                Dim gkebc2 As Boolean = SpdComm.GetCellState_Editable(spd1_Main, lSpdIdxTop + m_SpdInfo.Fld(15).Dan, m_SpdInfo.Fld(15).Retu)
+                Dim bSurEditable As Boolean = SpdComm.GetCellState_Editable(spd1_Main, lSpdIdxTop + m_SpdInfo.Fld(9).Dan, m_SpdInfo.Fld(9).Retu)
+                Dim bGentankaEditable As Boolean = SpdComm.GetCellState_Editable(spd1_Main, lSpdIdxTop + m_SpdInfo.Fld(12).Dan, m_SpdInfo.Fld(12).Retu)
+                Dim bTankaEditable As Boolean = SpdComm.GetCellState_Editable(spd1_Main, lSpdIdxTop + m_SpdInfo.Fld(14).Dan, m_SpdInfo.Fld(14).Retu)
+                Dim bGenkaEditable As Boolean = SpdComm.GetCellState_Editable(spd1_Main, lSpdIdxTop + m_SpdInfo.Fld(13).Dan, m_SpdInfo.Fld(13).Retu)
+                Dim bKinEditable As Boolean = SpdComm.GetCellState_Editable(spd1_Main, lSpdIdxTop + m_SpdInfo.Fld(15).Dan, m_SpdInfo.Fld(15).Retu)
 
                 ' These division codes require a product code. Rows with other codes may leave it
                 ' blank.
@@ -449,17 +449,17 @@ Partial Public Class FRM_D11_001
                     Select Case juSuFugo
                         Case 1
                             suMsg = "+"
-                            If k01ebc2 AndAlso m_UriNew.Bd(ii).SUR < 0 Then
+                            If bSurEditable AndAlso m_UriNew.Bd(ii).SUR < 0 Then
                                 chk_fugo = True
                             End If
                         Case -1
                             suMsg = "-"
-                            If k01ebc2 AndAlso m_UriNew.Bd(ii).SUR > 0 Then
+                            If bSurEditable AndAlso m_UriNew.Bd(ii).SUR > 0 Then
                                 chk_fugo = True
                             End If
                         Case Else
                             suMsg = "0"
-                            If k01ebc2 AndAlso m_UriNew.Bd(ii).SUR <> 0 Then
+                            If bSurEditable AndAlso m_UriNew.Bd(ii).SUR <> 0 Then
                                 chk_fugo = True
                             End If
                     End Select
@@ -469,26 +469,26 @@ Partial Public Class FRM_D11_001
                     Select Case juTankaFugo
                         Case 1
                             tankaMsg = "+"
-                            If gtebc2 AndAlso m_UriNew.Bd(ii).GENTANKA < 0 Then
+                            If bGentankaEditable AndAlso m_UriNew.Bd(ii).GENTANKA < 0 Then
                                 chk_fugo = True
                             End If
-                            If ttebc2 AndAlso m_UriNew.Bd(ii).TANKA < 0 Then
+                            If bTankaEditable AndAlso m_UriNew.Bd(ii).TANKA < 0 Then
                                 chk_fugo = True
                             End If
                         Case -1
                             tankaMsg = "-"
-                            If gtebc2 AndAlso m_UriNew.Bd(ii).GENTANKA > 0 Then
+                            If bGentankaEditable AndAlso m_UriNew.Bd(ii).GENTANKA > 0 Then
                                 chk_fugo = True
                             End If
-                            If ttebc2 AndAlso m_UriNew.Bd(ii).TANKA > 0 Then
+                            If bTankaEditable AndAlso m_UriNew.Bd(ii).TANKA > 0 Then
                                 chk_fugo = True
                             End If
                         Case Else
                             tankaMsg = "0"
-                            If gtebc2 AndAlso m_UriNew.Bd(ii).GENTANKA <> 0 Then
+                            If bGentankaEditable AndAlso m_UriNew.Bd(ii).GENTANKA <> 0 Then
                                 chk_fugo = True
                             End If
-                            If ttebc2 AndAlso m_UriNew.Bd(ii).TANKA <> 0 Then
+                            If bTankaEditable AndAlso m_UriNew.Bd(ii).TANKA <> 0 Then
                                 chk_fugo = True
                             End If
                     End Select
@@ -501,26 +501,26 @@ Partial Public Class FRM_D11_001
                         Select Case juKinFugo
                             Case 1
                                 kinMsg = "+"
-                                If kikebc2 AndAlso m_UriNew.Bd(ii).GENKA < 0 Then
+                                If bGenkaEditable AndAlso m_UriNew.Bd(ii).GENKA < 0 Then
                                     chk_fugo = True
                                 End If
-                                If gkebc2 AndAlso m_UriNew.Bd(ii).KIN < 0 Then
+                                If bKinEditable AndAlso m_UriNew.Bd(ii).KIN < 0 Then
                                     chk_fugo = True
                                 End If
                             Case -1
                                 kinMsg = "-"
-                                If kikebc2 AndAlso m_UriNew.Bd(ii).GENKA > 0 Then
+                                If bGenkaEditable AndAlso m_UriNew.Bd(ii).GENKA > 0 Then
                                     chk_fugo = True
                                 End If
-                                If gkebc2 AndAlso m_UriNew.Bd(ii).KIN > 0 Then
+                                If bKinEditable AndAlso m_UriNew.Bd(ii).KIN > 0 Then
                                     chk_fugo = True
                                 End If
                             Case Else
                                 kinMsg = "0"
-                                If kikebc2 AndAlso m_UriNew.Bd(ii).GENKA <> 0 Then
+                                If bGenkaEditable AndAlso m_UriNew.Bd(ii).GENKA <> 0 Then
                                     chk_fugo = True
                                 End If
-                                If gkebc2 AndAlso m_UriNew.Bd(ii).KIN <> 0 Then
+                                If bKinEditable AndAlso m_UriNew.Bd(ii).KIN <> 0 Then
                                     chk_fugo = True
                                 End If
                         End Select
@@ -534,27 +534,27 @@ Partial Public Class FRM_D11_001
                                 ' still demands zero.
                                 If m_DenkuUri(lDenkuIdx).SUR_FUGO * m_DenkuUri(lDenkuIdx).TANKA_FUGO = 1 Then
                                     kinMsg = "+"
-                                    If kikebc2 AndAlso m_UriNew.Bd(ii).GENKA < 0 Then
+                                    If bGenkaEditable AndAlso m_UriNew.Bd(ii).GENKA < 0 Then
                                         chk_fugo = True
                                     End If
-                                    If gkebc2 AndAlso m_UriNew.Bd(ii).KIN < 0 Then
+                                    If bKinEditable AndAlso m_UriNew.Bd(ii).KIN < 0 Then
                                         chk_fugo = True
                                     End If
                                 Else
                                     kinMsg = "-"
-                                    If kikebc2 AndAlso m_UriNew.Bd(ii).GENKA > 0 Then
+                                    If bGenkaEditable AndAlso m_UriNew.Bd(ii).GENKA > 0 Then
                                         chk_fugo = True
                                     End If
-                                    If gkebc2 AndAlso m_UriNew.Bd(ii).KIN > 0 Then
+                                    If bKinEditable AndAlso m_UriNew.Bd(ii).KIN > 0 Then
                                         chk_fugo = True
                                     End If
                                 End If
                             Case Else
                                 kinMsg = "0"
-                                If kikebc2 AndAlso m_UriNew.Bd(ii).GENKA <> 0 Then
+                                If bGenkaEditable AndAlso m_UriNew.Bd(ii).GENKA <> 0 Then
                                     chk_fugo = True
                                 End If
-                                If gkebc2 AndAlso m_UriNew.Bd(ii).KIN <> 0 Then
+                                If bKinEditable AndAlso m_UriNew.Bd(ii).KIN <> 0 Then
                                     chk_fugo = True
                                 End If
                         End Select
@@ -596,8 +596,8 @@ Partial Public Class FRM_D11_001
                         ' VB gives AndAlso higher precedence than OrElse, so this reads as
                         ' (quantity editable and zero) or (unit price editable and zero). A zero
                         ' in a locked cell never raises the prompt.
-                        If k01ebc2 AndAlso m_UriNew.Bd(ii).SUR = 0 OrElse _
-                            ttebc2 AndAlso m_UriNew.Bd(ii).TANKA = 0 Then
+                        If bSurEditable AndAlso m_UriNew.Bd(ii).SUR = 0 OrElse _
+                            bTankaEditable AndAlso m_UriNew.Bd(ii).TANKA = 0 Then
                             ' The cursor goes to the quantity cell whenever the quantity is zero,
                             ' even if the prompt came from the unit price. Otherwise it goes to
                             ' the unit price cell.
