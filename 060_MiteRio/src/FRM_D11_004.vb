@@ -95,7 +95,7 @@ Public Class FRM_D11_004
 
             ' 0 shows 月締 and every other value shows 都度, matching the designer tags 0 and 2.
             Select Case CInt(g_CopySetting.Old_SIME_TYPE)
-                Case 0
+                Case genmSimeType.Tuki
                     lblSimeType_Old.Text = "月締"
                 Case Else
                     lblSimeType_Old.Text = "都度"
@@ -340,8 +340,8 @@ Public Class FRM_D11_004
             ' Tag 2 is the 都度 item from the designer list. Tag 0 is the tax item the message names
             ' as 請求時外税. If either combo has no selection, SelectedItem is Nothing, and the
             ' exception is shown by the Catch below.
-            If CInt(cboSimeType_New.SelectedItem.Tag) = 2 _
-             AndAlso CInt(cboTaxProcFl_New.SelectedItem.Tag) = 0 Then
+            If CInt(cboSimeType_New.SelectedItem.Tag) = genmSimeType.Tudo _
+             AndAlso CInt(cboTaxProcFl_New.SelectedItem.Tag) = genmTaxProcFl.SeiqSoto Then
                 ctlFocus = cboTaxProcFl_New
                 strErrMsg = "締切＝都度で税処理区分＝請求時外税の伝票は作成できません。"
                 Exit Try
