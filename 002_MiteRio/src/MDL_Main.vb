@@ -69,14 +69,14 @@ Module MDL_Main
         Call FK01_WriteOpeLog("起動", "")
 
 
-        Dim cls03 As New FRM_F32_001
+        Dim frmMain As New FRM_F32_001
         ' The constructor can set DialogResult to Abort to cancel startup before the form is
         ' shown.
-        If cls03.DialogResult <> DialogResult.Abort Then
-          Application.Run(cls03)
+        If frmMain.DialogResult <> DialogResult.Abort Then
+          Application.Run(frmMain)
         Else
           ' The form never reaches Application.Run, so it is disposed here.
-          cls03.Dispose()
+          frmMain.Dispose()
         End If
 
         'コネクション破棄、共通変数の破棄

@@ -29,10 +29,10 @@ Module MDL_F34_Main
     <STAThread()>
     Public Sub Main()
         Dim strMsg As String = ""
-        Dim blnRet As Boolean = False
+        Dim blnMutexOwned As Boolean = False
         
         Try
-            blnRet = False
+            blnMutexOwned = False
             ' Backslashes are removed because a Mutex name treats them as a namespace separator.
             ' Because the key is built from the folder path, copies of the program in different
             ' folders do not block each other.
@@ -44,13 +44,13 @@ Module MDL_F34_Main
             ' A zero timeout tests ownership without blocking. A second instance warns the user
             ' and exits at once.
             If m_mutex.WaitOne(0, False) = False Then
-                blnRet = False
+                blnMutexOwned = False
                 MessageBox.Show("このアプリケーションを複数起動することはできません", C_MSGBOX_TITLE,
                     MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Application.Exit()
                 Return
             Else
-                blnRet = True
+                blnMutexOwned = True
             End If
 
             Application.EnableVisualStyles()
@@ -61,8 +61,7 @@ Module MDL_F34_Main
 
             ' An Exit Sub here skips FK01_Finalize, but the Finally block still releases the
             ' mutex.
-            Dim reti As Integer = FK01.FK01_Initialize(True, strMsg)    'メッセージ有り　エラーの場合アプリを終了
-            If (reti <> 0) Then
+            If FK01.FK01_Initialize(True, strMsg) <> 0 Then    'メッセージ有り　エラーの場合アプリを終了
                 Exit Sub
             End If
 
@@ -83,7 +82,7 @@ Module MDL_F34_Main
                 End If
                 ' The mutex is released only when this instance acquired it, since releasing an
                 ' unowned mutex throws.
-                If blnRet Then
+                If blnMutexOwned Then
                     m_mutex.ReleaseMutex()
                 End If
             End Try
