@@ -384,7 +384,7 @@ Partial Public Class DeliveryListForm
                 Next
 
                 ' 初期表示
-                CType(PO_CboBox(I), Ctl_GcColorCombo).SelectedIndex = 0
+                cbo.SelectedIndex = 0
 
             Next
             ComNO = 0
@@ -453,9 +453,9 @@ Partial Public Class DeliveryListForm
     End Sub
     Private Sub txtKikanFr_Validated(sender As Object, e As EventArgs) Handles txtKikanFr.Validated
         Dim objTxtFr As Ctl_GcColorDate
-        objTxtFr = CType(Me.txtKikanFr, Ctl_GcColorDate)
+        objTxtFr = Me.txtKikanFr
         Dim objTxtTo As Ctl_GcColorDate
-        objTxtTo = CType(Me.txtKikanTo, Ctl_GcColorDate)
+        objTxtTo = Me.txtKikanTo
 
         Dim strKikanFr As String = Trim(objTxtFr.Text)
         Dim strKikanTo As String = Trim(objTxtTo.Text)

@@ -17,7 +17,7 @@ Public Class FRM_LG02_002
         Try
 
             ' ショートカットキー設定
-            ControlDefs.SetShortcuts(CType(Me, Form), GcShortcut1, Nothing, True)
+            ControlDefs.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
             '初期化
             If InitControl(strMsg) < 0 Then
