@@ -331,7 +331,7 @@ Partial Public Class DeliveryListForm
         Dim cbo As Ctl_GcColorCombo
         Dim UBound_PO_CboBox As Integer
 
-        Dim ComNO As Integer = -255
+        Dim ComNO As Integer = CommonDefs.Com01Err.Ers
 
         Try
             PO_ErrMsg = ""
@@ -354,7 +354,7 @@ Partial Public Class DeliveryListForm
             strSQL &= "FROM"
             strSQL &= " M29_TANTO AS A "
             strSQL &= "WHERE"
-            strSQL &= " A.SIYO_KBN =" & 1 & "  AND "
+            strSQL &= " A.SIYO_KBN =" & FKDef.genmSiyoKbn.SiyoOn & "  AND "
             ' Single quotes in the company code are doubled so the value stays inside the SQL
             ' literal.
             strSQL &= " A.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
@@ -368,7 +368,7 @@ Partial Public Class DeliveryListForm
                 PO_ErrMsg = "担当者マスタの読み込みに失敗しました。"
                 Exit Try
             ElseIf FncRtn = CommonDefs.Com01Err.Inv Then
-                ComNO = 15
+                ComNO = CommonDefs.Com01Err.Inv
                 PO_ErrMsg = "担当者マスタにデータが登録されていません。"
                 Exit Try
             End If
@@ -387,7 +387,7 @@ Partial Public Class DeliveryListForm
                 cbo.SelectedIndex = 0
 
             Next
-            ComNO = 0
+            ComNO = CommonDefs.Com01Err.Ok
 
         Catch ex As Exception
             Dim st As New System.Diagnostics.StackTrace()
