@@ -102,8 +102,7 @@ Partial Public Class FRM_DL18_001
                              ", 事業所コード: " & cboJigyou.Text)
 
             If MDL_DL18_Main.m_frmSyori Is Nothing Then
-                Dim objFrm As Form = Me
-                MDL_DL18_Main.m_frmSyori = New FRM_COM09_001(objFrm, True, {"データ取得中", "データ表示中"})
+                MDL_DL18_Main.m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ表示中"})
                 MDL_DL18_Main.m_frmSyori.SetBarValue(1, 0, 0)
             End If
 
@@ -628,8 +627,7 @@ RtnSub:
 
 
 
-            Dim objFrm As Form = Me
-            MDL_DL18_Main.m_frmSyori = New FRM_COM09_001(objFrm, True, {"データ取得中"})
+            MDL_DL18_Main.m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中"})
 
             '出力対象項目取得
             If GetData_Seiqsyo(wkMsg) < 0 Then
