@@ -1601,8 +1601,7 @@ lblExit:
             End If
 
             'マウスカーソルを元に戻す
-            Dim ptr As IntPtr = Me.Handle
-            Call FK01_FncToTopGamen(ptr, strMsg)
+            Call FK01_FncToTopGamen(Me.Handle, strMsg)
 
             m_frmSyori.Close()
             ' Set to Nothing so Finally does not close it a second time.
@@ -1625,9 +1624,8 @@ lblExit:
                 'カーソルを砂時計
                 If Not (m_frmSyori Is Nothing) Then
                     'マウスカーソルを元に戻す
-                    Dim ptr As IntPtr = Me.Handle
                     Dim strWk As String = ""
-                    Call FK01_FncToTopGamen(ptr, strWk)
+                    Call FK01_FncToTopGamen(Me.Handle, strWk)
 
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
@@ -1765,9 +1763,8 @@ lblExit:
                 'カーソルを元に戻す
                 If Not (m_frmSyori Is Nothing) Then
                     'マウスカーソルを元に戻す
-                    Dim ptr As IntPtr = Me.Handle
                     Dim strWk As String = ""
-                    Call FK01_FncToTopGamen(ptr, strWk)
+                    Call FK01_FncToTopGamen(Me.Handle, strWk)
 
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
@@ -1830,9 +1827,8 @@ lblExit:
                 'カーソルを元に戻す
                 If Not (m_frmSyori Is Nothing) Then
                     'マウスカーソルを元に戻す
-                    Dim ptr As IntPtr = Me.Handle
                     Dim strWk As String = ""
-                    Call FK01_FncToTopGamen(ptr, strWk)
+                    Call FK01_FncToTopGamen(Me.Handle, strWk)
 
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
@@ -1907,8 +1903,7 @@ lblExit:
             If PrintData(PI_ForExcel) < 0 Then Exit Function
 
             'マウスカーソルを元に戻す
-            Dim ptr As IntPtr = Me.Handle
-            Call FK01_FncToTopGamen(ptr, PO_ErrMsg)
+            Call FK01_FncToTopGamen(Me.Handle, PO_ErrMsg)
 
             m_frmSyori.Close()
             m_frmSyori = Nothing
