@@ -1182,26 +1182,26 @@ lblExit:
 
                 intXlsRow = m_xlsOutRowCount
 
-                .Cell("**納品日", 0, intXlsRow).Value = PI_nowSht.Cells(PI_spdRow, 0).Text()     '納品日
-                .Cell("**得意先修理先", 0, intXlsRow).Value = PI_nowSht.Cells(PI_spdRow, 2).Text()     '得意先/修理先
-                .Cell("**最終返却日", 0, intXlsRow).Value = PI_nowSht.Cells(PI_spdRow, 3).Text()     '最終返却日
-                .Cell("**返却済", 0, intXlsRow).Value = PI_nowSht.Cells(PI_spdRow, 4).Text()
-                .Cell("**伝票No", 0, intXlsRow).Value = PI_nowSht.Cells(PI_spdRow, 5).Text()
-                .Cell("**商品種別", 0, intXlsRow).Value = PI_nowSht.Cells(PI_spdRow, 1).Text()
+                .Cell("**納品日", 0, intXlsRow).Value = PI_nowSht.Cells(PI_spdRow, enmCol.HaitYmd).Text()     '納品日
+                .Cell("**得意先修理先", 0, intXlsRow).Value = PI_nowSht.Cells(PI_spdRow, enmCol.SakiRm).Text()     '得意先/修理先
+                .Cell("**最終返却日", 0, intXlsRow).Value = PI_nowSht.Cells(PI_spdRow, enmCol.HenkYmd).Text()     '最終返却日
+                .Cell("**返却済", 0, intXlsRow).Value = PI_nowSht.Cells(PI_spdRow, enmCol.HenkState).Text()
+                .Cell("**伝票No", 0, intXlsRow).Value = PI_nowSht.Cells(PI_spdRow, enmCol.DenNo).Text()
+                .Cell("**商品種別", 0, intXlsRow).Value = PI_nowSht.Cells(PI_spdRow, enmCol.Syubetu).Text()
 
                 .Cell("**単価", 0, intXlsRow).Attr.Format = gstrFmtTankaSyosuDisp   '売上単価
-                .Cell("**単価", 0, intXlsRow).Value = PI_nowSht.Cells(PI_spdRow, 9).Value  '売上単価
+                .Cell("**単価", 0, intXlsRow).Value = PI_nowSht.Cells(PI_spdRow, enmCol.Tanka).Value  '売上単価
                 .Cell("**出荷数量", 0, intXlsRow).Attr.Format = gstrFmtSurSyosuDisp   '出荷数量
-                .Cell("**出荷数量", 0, intXlsRow).Value = PI_nowSht.Cells(PI_spdRow, 6).Value  '出荷数量
+                .Cell("**出荷数量", 0, intXlsRow).Value = PI_nowSht.Cells(PI_spdRow, enmCol.Sur).Value  '出荷数量
                 .Cell("**返却数量", 0, intXlsRow).Attr.Format = gstrFmtSurSyosuDisp   '返却数量
-                .Cell("**返却数量", 0, intXlsRow).Value = PI_nowSht.Cells(PI_spdRow, 7).Value  '返却数量
-                .Cell("**稼働日数", 0, intXlsRow).Value = PI_nowSht.Cells(PI_spdRow, 8).Value  '稼働日数
+                .Cell("**返却数量", 0, intXlsRow).Value = PI_nowSht.Cells(PI_spdRow, enmCol.HenSur).Value  '返却数量
+                .Cell("**稼働日数", 0, intXlsRow).Value = PI_nowSht.Cells(PI_spdRow, enmCol.NissuNobe).Value  '稼働日数
                 .Cell("**金額", 0, intXlsRow).Attr.Format = "#,##0"   '売上金額
-                .Cell("**金額", 0, intXlsRow).Value = PI_nowSht.Cells(PI_spdRow, 10).Value  '売上金額
+                .Cell("**金額", 0, intXlsRow).Value = PI_nowSht.Cells(PI_spdRow, enmCol.Kin).Value  '売上金額
 
-                .Cell("**修理金額", 0, intXlsRow).Value = PI_nowSht.Cells(PI_spdRow, 11).Text()  '修理金額
+                .Cell("**修理金額", 0, intXlsRow).Value = PI_nowSht.Cells(PI_spdRow, enmCol.SyuriKin).Text()  '修理金額
 
-                .Cell("**納入先名１", 0, intXlsRow).Value = PI_nowSht.Cells(PI_spdRow, 12).Text()  '納入先名１
+                .Cell("**納入先名１", 0, intXlsRow).Value = PI_nowSht.Cells(PI_spdRow, enmCol.NounyuNm1).Text()  '納入先名１
 
                 'フォントボールドにする
 
