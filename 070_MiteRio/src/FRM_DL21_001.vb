@@ -1267,7 +1267,7 @@ Exit_Try:
                         ' TAX_PROC_FL is read from the first detail row only. When it is 2, the
                         ' total leaves out tax. Otherwise tax is added: KIN 1000 and 2000 with
                         ' IKKATUZEI 300 print 3300.
-                        If CInt(DRS(0)("TAX_PROC_FL")) <> 2 Then
+                        If CInt(DRS(0)("TAX_PROC_FL")) <> genmTaxProcFl.DenUti Then
                             ' VB strings do not escape backslashes, so the format holds two of
                             ' them. In an Excel number format the first one escapes the second, so
                             ' one literal backslash is shown before the amount.
