@@ -27,9 +27,8 @@ Partial Public Class FRM_D11_001
             Dim nCol As Integer
             Dim nRow As Integer
             Dim DenkuIdx As Integer
-            Dim VyakaIdx As Integer = 0
+            Dim SelectedIdx As Integer = 0
             Dim fstr As String
-            Dim vstr As String
             Dim fdec As Decimal
             Dim eSign As ValueSignControl 'Ctl_GcColorNumにセットする符号付き
             eSign = ValueSignControl.Default  'とりあえず初期化
@@ -44,10 +43,9 @@ Partial Public Class FRM_D11_001
             With m_SpdInfo.Fld(31) '伝区
                 fstr = SpdComm.GetCellValue_String(spd1_Main, nRow + .Dan, .Retu)
             End With
-            vstr = fstr
             ' DenkuIdx indexes m_DenkuUri directly below, so the lookup must give a valid
             ' position. Otherwise the exception is caught and shown as a message.
-            DenkuIdx = FK07.FK07_GetDenkuIdx(m_DenkuUri, vstr)
+            DenkuIdx = FK07.FK07_GetDenkuIdx(m_DenkuUri, fstr)
 
             Select Case TypeName(m_curEditor)
                 Case "Ctl_GcColorText"
@@ -116,9 +114,9 @@ Partial Public Class FRM_D11_001
                         Case 3 '伝票区分
                             ' The combo is set by position, so its items must follow the order of
                             ' m_DenkuUri.
-                            VyakaIdx = DenkuIdx
+                            SelectedIdx = DenkuIdx
                             With CType(m_curEditor, Ctl_GcColorCombo)
-                                .SelectedIndex = VyakaIdx
+                                .SelectedIndex = SelectedIdx
                                 .Modified = False
                             End With
                         Case 8 '自品種
@@ -127,10 +125,9 @@ Partial Public Class FRM_D11_001
                             With m_SpdInfo.Fld(40)
                                 fstr = SpdComm.GetCellValue_String(spd1_Main, nRow + .Dan, .Retu)
                             End With
-                            vstr = fstr
-                            VyakaIdx = FK07.FK07_GetHinsyuIdx(m_Hinsyu, vstr, 0)
+                            SelectedIdx = FK07.FK07_GetHinsyuIdx(m_Hinsyu, fstr, 0)
                             With CType(m_curEditor, Ctl_GcColorCombo)
-                                .SelectedIndex = VyakaIdx
+                                .SelectedIndex = SelectedIdx
                                 .Modified = False
                             End With
                         ' This combo is matched by text, not by list position.
@@ -145,10 +142,9 @@ Partial Public Class FRM_D11_001
                             With m_SpdInfo.Fld(34)
                                 fstr = SpdComm.GetCellValue_String(spd1_Main, nRow + .Dan, .Retu)
                             End With
-                            vstr = fstr
-                            VyakaIdx = FK07.FK07_GetKazeiIdx(m_KazeiUri, vstr)
+                            SelectedIdx = FK07.FK07_GetKazeiIdx(m_KazeiUri, fstr)
                             With CType(m_curEditor, Ctl_GcColorCombo)
-                                .SelectedIndex = VyakaIdx
+                                .SelectedIndex = SelectedIdx
                                 .Modified = False
                             End With
                     End Select

@@ -92,9 +92,8 @@ Partial Public Class FRM_D11_001
             ' Zero means no handle was stored. Only a nonzero handle is converted to IntPtr and
             ' passed on.
             If m_Yobidasimoto_Handle <> 0 Then
-                Dim tempvar As System.IntPtr = CType(m_Yobidasimoto_Handle, System.IntPtr)
                 Dim wErrMsg As String = ""
-                FK01.FK01_FncToTopGamenEx(tempvar, wErrMsg)
+                FK01.FK01_FncToTopGamenEx(CType(m_Yobidasimoto_Handle, System.IntPtr), wErrMsg)
             End If
 
         Catch ex As System.Exception
