@@ -556,7 +556,7 @@ Module ProductImporter
         ' the rules and the loaded masters. Returns 0 on success. Otherwise it returns -255 with a
         ' message naming the column, counted from 1, and usually the value.
         Dim RtnCode As Integer = -255
-        Dim WordCount As Integer
+        Dim rtn As Integer
         ' Byte counts always use Shift_JIS, whatever the file encoding. A double-byte character
         ' counts 2 bytes and a single-byte one counts 1, so byte count equals character count only
         ' for single-byte text. For example, "AB" gives 2 and 2, while "Aあ" gives 3 bytes for 2
@@ -715,25 +715,25 @@ Module ProductImporter
                         '存在チェック
                         m_existMyRec = False
 
-                        WordCount = m_clsHin.FncLockMyRec(PO_Struct.CD, PO_ErrMsg, -1)
+                        rtn = m_clsHin.FncLockMyRec(PO_Struct.CD, PO_ErrMsg, -1)
 
                         ' Any other result from FncLockMyRec is treated as a failure.
-                        If WordCount = 0 Then
+                        If rtn = 0 Then
                             '存在する場合の処理
                             m_existMyRec = True
                             '登録済みの値を取得する
-                            WordCount = m_clsHin.GetOneHin(
+                            rtn = m_clsHin.GetOneHin(
                                         PO_Struct.CD,
                                         PO_Struct,
                                         PO_ErrMsg,
                                         MasterDefinitions.defFindSiyoKbn.All)
                             ' A failed read of the stored record stops the row. The message from
                             ' GetOneHin is kept.
-                            If WordCount < 0 Then
+                            If rtn < 0 Then
                                 Exit Try
                             End If
 
-                        ElseIf WordCount = -150 Then
+                        ElseIf rtn = -150 Then
                             '存在しない場合(新規追加可能なデータ)
                             m_existMyRec = False
                         Else
@@ -1660,9 +1660,9 @@ Module ProductImporter
 
                 ' A non-zero result means the class 2 code is not registered under this class 1.
                 ' The lookups below only fetch names for the message.
-                WordCount = BillingCustomerSearch.FK02_Search_HinBnr2(PO_Struct.HIN_BNR_CD1, PO_Struct.HIN_BNR_CD2, False)
+                rtn = BillingCustomerSearch.FK02_Search_HinBnr2(PO_Struct.HIN_BNR_CD1, PO_Struct.HIN_BNR_CD2, False)
 
-                If WordCount <> 0 Then
+                If rtn <> 0 Then
 
                     ' The search call leaves its result in BillingCustomerSearch.gusrFK02_HinBnr,
                     ' so BNR_NM must be read right after the matching call.
@@ -1683,9 +1683,9 @@ Module ProductImporter
             ' without a class 2 is checked against a blank class 2.
             If PO_Struct.HIN_BNR_CD3.Trim <> "" Then
 
-                WordCount = BillingCustomerSearch.FK02_Search_HinBnr3(PO_Struct.HIN_BNR_CD1, PO_Struct.HIN_BNR_CD2, PO_Struct.HIN_BNR_CD3, False)
+                rtn = BillingCustomerSearch.FK02_Search_HinBnr3(PO_Struct.HIN_BNR_CD1, PO_Struct.HIN_BNR_CD2, PO_Struct.HIN_BNR_CD3, False)
 
-                If WordCount <> 0 Then
+                If rtn <> 0 Then
                     BillingCustomerSearch.FK02_Search_HinBnr1(PO_Struct.HIN_BNR_CD1, False)
                     Dim BnrNm1 As String = BillingCustomerSearch.gusrFK02_HinBnr.BNR_NM
                     ' Each call overwrites gusrFK02_HinBnr, so the class 1 name is copied out
