@@ -250,8 +250,8 @@ Module MDL_F01_Toksk
                 If errstruct.Count <> 0 Then
                     PO_ErrMsg = (ii + 1).ToString & "行目" & vbCrLf & _
                         "登録前チェックでエラー"
-                    For ee As Integer = 0 To errstruct.Count - 1
-                        PO_ErrMsg &= vbCrLf & "・" & errstruct(ee).ErrMsg
+                    For iErr As Integer = 0 To errstruct.Count - 1
+                        PO_ErrMsg &= vbCrLf & "・" & errstruct(iErr).ErrMsg
                     Next
                     GoTo Import_Toksk_Exit
                 End If
@@ -584,7 +584,7 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.TOKSK_CD
                         '得意先コード
-                        strColmnName = "得意先コード (" & CStr(ii + 1).ToString & "列目) "
+                        strColmnName = "得意先コード (" & CStr(ii + 1) & "列目) "
                         If wrkColumn = "" Then
                             PO_ErrMsg = strColmnName & "が指定されていません"
                             GoTo CheckDataLine_Exit
@@ -697,7 +697,7 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.TOKSK_NM1
                         '得意先名１
-                        strColmnName = "得意先名１ (" & CStr(ii + 1).ToString & "列目) "
+                        strColmnName = "得意先名１ (" & CStr(ii + 1) & "列目) "
                         If wrkColumn = "" Then
                             PO_ErrMsg = "インポート項目に指定する場合、" & strColmnName & "は必ず値を指定してください"
                             GoTo CheckDataLine_Exit
@@ -743,7 +743,7 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.TOKSK_RM
                         '得意先略名
-                        strColmnName = "得意先略名 (" & CStr(ii + 1).ToString & "列目) "
+                        strColmnName = "得意先略名 (" & CStr(ii + 1) & "列目) "
                         If wrkColumn = "" Then
                             PO_ErrMsg = "インポート項目に指定する場合、" & strColmnName & "は必ず値を指定してください"
                             GoTo CheckDataLine_Exit
@@ -797,7 +797,7 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.BUGYO_TORISK
                         '奉行取引先
-                        strColmnName = "奉行取引先 (" & CStr(ii + 1).ToString & "列目) "
+                        strColmnName = "奉行取引先 (" & CStr(ii + 1) & "列目) "
 
                         If sjis.GetByteCount(wrkColumn) <> wrkColumn.Length Then
                             PO_ErrMsg = strColmnName & "に全角文字が入っています" &
@@ -844,7 +844,7 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.DAIJIN_HJO
                         '大臣補助
-                        strColmnName = "大臣取引先 (" & CStr(ii + 1).ToString & "列目) "
+                        strColmnName = "大臣取引先 (" & CStr(ii + 1) & "列目) "
 
                         If sjis.GetByteCount(wrkColumn) <> wrkColumn.Length Then
                             PO_ErrMsg = strColmnName & "に全角文字が入っています" &
@@ -900,7 +900,7 @@ SetJigyou_Exit:
                                 End If
                             Next
                             If existData = False Then
-                                PO_ErrMsg = "地区コード (" & CStr(ii + 1).ToString & "列目) に未登録のコードが指定されています" &
+                                PO_ErrMsg = "地区コード (" & CStr(ii + 1) & "列目) に未登録のコードが指定されています" &
                                     "     値 = " & wrkColumn
                                 GoTo CheckDataLine_Exit
                             End If
@@ -954,7 +954,7 @@ SetJigyou_Exit:
                         If wrkColumn <> CStr(genmSimeType.tuki) _
                             And wrkColumn <> CStr(genmSimeType.tudo) Then
 
-                            PO_ErrMsg = "締切形式 (" & CStr(ii + 1).ToString & "列目) に " & CStr(genmSimeType.tuki) & "," & CStr(genmSimeType.tudo) & " 以外の値が指定されています" &
+                            PO_ErrMsg = "締切形式 (" & CStr(ii + 1) & "列目) に " & CStr(genmSimeType.tuki) & "," & CStr(genmSimeType.tudo) & " 以外の値が指定されています" &
                                         "     値 = " & wrkColumn
                             GoTo CheckDataLine_Exit
 
@@ -977,7 +977,7 @@ SetJigyou_Exit:
                                 End If
                             Next
                             If existData = False Then
-                                PO_ErrMsg = "回収方法コード都度請求用 (" & CStr(ii + 1).ToString & "列目) に未登録のコードが指定されています" & _
+                                PO_ErrMsg = "回収方法コード都度請求用 (" & CStr(ii + 1) & "列目) に未登録のコードが指定されています" & _
                                     "     値 = " & wrkColumn
                                 GoTo CheckDataLine_Exit
                             End If
@@ -987,7 +987,7 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.SIME_YMD1
                         '締日1
-                        strColmnName = "締日1 (" & CStr(ii + 1).ToString & "列目) "
+                        strColmnName = "締日1 (" & CStr(ii + 1) & "列目) "
 
                         ' IsNumeric("") is False, so an empty closing day is rejected when the
                         ' column is chosen.
@@ -1014,7 +1014,7 @@ SetJigyou_Exit:
                                 End If
                             Next
                             If existData = False Then
-                                PO_ErrMsg = "回収方法コード１ (" & CStr(ii + 1).ToString & "列目) に未登録のコードが指定されています" & _
+                                PO_ErrMsg = "回収方法コード１ (" & CStr(ii + 1) & "列目) に未登録のコードが指定されています" & _
                                     "     値 = " & wrkColumn
                                 GoTo CheckDataLine_Exit
                             End If
@@ -1025,7 +1025,7 @@ SetJigyou_Exit:
                     Case ImportColumnId.CHUKET_MD
                         ' 中間決算月日
                         If wrkColumn <> "" Then
-                            strColmnName = "中間決算月日 (" & CStr(ii + 1).ToString & "列目) "
+                            strColmnName = "中間決算月日 (" & CStr(ii + 1) & "列目) "
                             If IsNumeric(wrkColumn) = False Then
 
                                 PO_ErrMsg = strColmnName & "が数値ではありません" &
@@ -1042,16 +1042,16 @@ SetJigyou_Exit:
                                         "     値 = " & wrkColumn
                                 GoTo CheckDataLine_Exit
                             End If
-                            Dim v_Value As Integer = CInt(wrkColumn.Substring(0, 2))
-                            Dim v_Value2 As Integer = CInt(wrkColumn.Substring(2, 2))
-                            If v_Value < 1 _
-                                Or v_Value > 12 Then
+                            Dim mm As Integer = CInt(wrkColumn.Substring(0, 2))
+                            Dim dd As Integer = CInt(wrkColumn.Substring(2, 2))
+                            If mm < 1 _
+                                Or mm > 12 Then
                                 PO_ErrMsg = strColmnName & "の月部分が1～12ではありません" &
                                         "     値 = " & wrkColumn
                                 GoTo CheckDataLine_Exit
                             End If
-                            If v_Value2 < 1 _
-                                Or (v_Value2 > 27 And v_Value2 <> 99) Then
+                            If dd < 1 _
+                                Or (dd > 27 And dd <> 99) Then
                                 PO_ErrMsg = strColmnName & "の日部分が1～27または99ではありません" &
                                         "     値 = " & wrkColumn
                                 GoTo CheckDataLine_Exit
@@ -1074,7 +1074,7 @@ SetJigyou_Exit:
                                 End If
                             Next
                             If existData = False Then
-                                PO_ErrMsg = "中間決算　回収方法コード (" & CStr(ii + 1).ToString & "列目) に未登録のコードが指定されています" & _
+                                PO_ErrMsg = "中間決算　回収方法コード (" & CStr(ii + 1) & "列目) に未登録のコードが指定されています" & _
                                     "     値 = " & wrkColumn
                                 GoTo CheckDataLine_Exit
                             End If
@@ -1085,7 +1085,7 @@ SetJigyou_Exit:
                     Case ImportColumnId.HONKET_MD
                         '本決算月日
                         If wrkColumn <> "" Then
-                            strColmnName = "本決算月日 (" & CStr(ii + 1).ToString & "列目) "
+                            strColmnName = "本決算月日 (" & CStr(ii + 1) & "列目) "
                             If IsNumeric(wrkColumn) = False Then
                                 PO_ErrMsg = strColmnName & "が数値ではありません" &
                                         "     値 = " & wrkColumn
@@ -1096,16 +1096,16 @@ SetJigyou_Exit:
                                         "     値 = " & wrkColumn
                                 GoTo CheckDataLine_Exit
                             End If
-                            Dim v_Value As Integer = CInt(wrkColumn.Substring(0, 2))
-                            Dim v_Value2 As Integer = CInt(wrkColumn.Substring(2, 2))
-                            If v_Value < 1 _
-                                Or v_Value > 12 Then
+                            Dim mm As Integer = CInt(wrkColumn.Substring(0, 2))
+                            Dim dd As Integer = CInt(wrkColumn.Substring(2, 2))
+                            If mm < 1 _
+                                Or mm > 12 Then
                                 PO_ErrMsg = strColmnName & "の月部分が1～12ではありません" &
                                         "     値 = " & wrkColumn
                                 GoTo CheckDataLine_Exit
                             End If
-                            If v_Value2 < 1 _
-                                Or (v_Value2 > 27 And v_Value2 <> 99) Then
+                            If dd < 1 _
+                                Or (dd > 27 And dd <> 99) Then
                                 PO_ErrMsg = strColmnName & "の日部分が1～27または99ではありません" &
                                         "     値 = " & wrkColumn
                                 GoTo CheckDataLine_Exit
@@ -1126,7 +1126,7 @@ SetJigyou_Exit:
                                 End If
                             Next
                             If existData = False Then
-                                PO_ErrMsg = "本決算　回収方法コード (" & CStr(ii + 1).ToString & "列目) に未登録のコードが指定されています" &
+                                PO_ErrMsg = "本決算　回収方法コード (" & CStr(ii + 1) & "列目) に未登録のコードが指定されています" &
                                     "     値 = " & wrkColumn
                                 GoTo CheckDataLine_Exit
                             End If
@@ -1136,7 +1136,7 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.GENKAKE_FL
                         '現掛区分
-                        strColmnName = "現掛区分 (" & CStr(ii + 1).ToString & "列目) "
+                        strColmnName = "現掛区分 (" & CStr(ii + 1) & "列目) "
                         If wrkColumn <> CStr(genmGenKakeFl.Kake) _
                             And wrkColumn <> CStr(genmGenKakeFl.Cash) Then
 
@@ -1153,7 +1153,7 @@ SetJigyou_Exit:
                         If wrkColumn <> CStr(genmTesuuryoFl.Touhou) _
                             And wrkColumn <> CStr(genmTesuuryoFl.Senpou) Then
 
-                            PO_ErrMsg = "手数料負担区分 (" & CStr(ii + 1).ToString & "列目) に " & CStr(genmTesuuryoFl.Touhou) & "," & CStr(genmTesuuryoFl.Senpou) & " 以外の値が指定されています" &
+                            PO_ErrMsg = "手数料負担区分 (" & CStr(ii + 1) & "列目) に " & CStr(genmTesuuryoFl.Touhou) & "," & CStr(genmTesuuryoFl.Senpou) & " 以外の値が指定されています" &
                                         "     値 = " & wrkColumn
                             GoTo CheckDataLine_Exit
 
@@ -1163,7 +1163,7 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.TEGATA_SITE
                         '手形サイト
-                        strColmnName = "手形サイト (" & CStr(ii + 1).ToString & "列目) "
+                        strColmnName = "手形サイト (" & CStr(ii + 1) & "列目) "
 
                         If IsNumeric(wrkColumn) = False Then
                             PO_ErrMsg = strColmnName & "が数値ではありません" &
@@ -1187,7 +1187,7 @@ SetJigyou_Exit:
                         If wrkColumn <> CStr(genmNhnPrnFl.Nasi) _
                             And wrkColumn <> CStr(genmNhnPrnFl.Common) Then
 
-                            PO_ErrMsg = "納品書種類 (" & CStr(ii + 1).ToString & "列目) に " & CStr(genmNhnPrnFl.Nasi) & "," & CStr(genmNhnPrnFl.Common) & " 以外の値が指定されています" &
+                            PO_ErrMsg = "納品書種類 (" & CStr(ii + 1) & "列目) に " & CStr(genmNhnPrnFl.Nasi) & "," & CStr(genmNhnPrnFl.Common) & " 以外の値が指定されています" &
                                         "     値 = " & wrkColumn
                             GoTo CheckDataLine_Exit
 
@@ -1200,7 +1200,7 @@ SetJigyou_Exit:
                         If wrkColumn <> CStr(genmSekPrnFl.Nasi) _
                             And wrkColumn <> CStr(genmSekPrnFl.Common) Then
 
-                            PO_ErrMsg = "請求書種類 (" & CStr(ii + 1).ToString & "列目) に " & CStr(genmSekPrnFl.Nasi) & "," & CStr(genmSekPrnFl.Common) & " 以外の値が指定されています" &
+                            PO_ErrMsg = "請求書種類 (" & CStr(ii + 1) & "列目) に " & CStr(genmSekPrnFl.Nasi) & "," & CStr(genmSekPrnFl.Common) & " 以外の値が指定されています" &
                                         "     値 = " & wrkColumn
                             GoTo CheckDataLine_Exit
 
@@ -1213,7 +1213,7 @@ SetJigyou_Exit:
                         If wrkColumn <> CStr(genmTokskSyubetu.Common) _
                             And wrkColumn <> CStr(genmTokskSyubetu.Jisya) Then
 
-                            PO_ErrMsg = "得意先種別 (" & CStr(ii + 1).ToString & "列目) に " & CStr(genmTokskSyubetu.Common) & "," & CStr(genmTokskSyubetu.Jisya) & " 以外の値が指定されています" &
+                            PO_ErrMsg = "得意先種別 (" & CStr(ii + 1) & "列目) に " & CStr(genmTokskSyubetu.Common) & "," & CStr(genmTokskSyubetu.Jisya) & " 以外の値が指定されています" &
                                         "     値 = " & wrkColumn
                             GoTo CheckDataLine_Exit
                         End If
@@ -1222,7 +1222,7 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.TOKSK_KBN1
                         '得意先区分１
-                        strColmnName = "得意先区分１  (" & CStr(ii + 1).ToString & "列目)  "
+                        strColmnName = "得意先区分１  (" & CStr(ii + 1) & "列目)  "
 
                         If sjis.GetByteCount(wrkColumn) <> wrkColumn.Length Then
                             PO_ErrMsg = strColmnName & "に全角文字が入っています" &
@@ -1243,7 +1243,7 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.TOKSK_KBN2
                         '得意先区分２
-                        strColmnName = "得意先区分２  (" & CStr(ii + 1).ToString & "列目)  "
+                        strColmnName = "得意先区分２  (" & CStr(ii + 1) & "列目)  "
 
                         If sjis.GetByteCount(wrkColumn) <> wrkColumn.Length Then
                             PO_ErrMsg = strColmnName & "に全角文字が入っています" &
@@ -1262,7 +1262,7 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.TOKSK_KBN3
                         '得意先区分３
-                        strColmnName = "得意先区分３  (" & CStr(ii + 1).ToString & "列目)  "
+                        strColmnName = "得意先区分３  (" & CStr(ii + 1) & "列目)  "
 
                         If sjis.GetByteCount(wrkColumn) <> wrkColumn.Length Then
                             PO_ErrMsg = strColmnName & "に全角文字が入っています" &
@@ -1281,7 +1281,7 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.TOKSK_KBN4
                         '得意先区分４
-                        strColmnName = "得意先区分４  (" & CStr(ii + 1).ToString & "列目)  "
+                        strColmnName = "得意先区分４  (" & CStr(ii + 1) & "列目)  "
 
                         If sjis.GetByteCount(wrkColumn) <> wrkColumn.Length Then
                             PO_ErrMsg = strColmnName & "に全角文字が入っています" &
@@ -1300,7 +1300,7 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.TOKSK_KBN5
                         '得意先区分５
-                        strColmnName = "得意先区分５  (" & CStr(ii + 1).ToString & "列目)  "
+                        strColmnName = "得意先区分５  (" & CStr(ii + 1) & "列目)  "
 
                         If sjis.GetByteCount(wrkColumn) <> wrkColumn.Length Then
                             PO_ErrMsg = strColmnName & "に全角文字が入っています" &
@@ -1325,7 +1325,7 @@ SetJigyou_Exit:
                             And wrkColumn <> CStr(genmKngHsuFl.Up_2dan) _
                             And wrkColumn <> CStr(genmKngHsuFl.UpDown_2dan) Then
 
-                            PO_ErrMsg = "金額端数区分 (" & CStr(ii + 1).ToString & "列目) に " & CStr(genmKngHsuFl.Down) & "," & CStr(genmKngHsuFl.Up) & "," & CStr(genmKngHsuFl.UpDown) & "," & CStr(genmKngHsuFl.Up_2dan) & "," & CStr(genmKngHsuFl.UpDown_2dan) & " 以外の値が指定されています" &
+                            PO_ErrMsg = "金額端数区分 (" & CStr(ii + 1) & "列目) に " & CStr(genmKngHsuFl.Down) & "," & CStr(genmKngHsuFl.Up) & "," & CStr(genmKngHsuFl.UpDown) & "," & CStr(genmKngHsuFl.Up_2dan) & "," & CStr(genmKngHsuFl.UpDown_2dan) & " 以外の値が指定されています" &
                                         "     値 = " & wrkColumn
                             GoTo CheckDataLine_Exit
 
@@ -1335,7 +1335,7 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.OfficeCode
                         '事業所コード
-                        strColmnName = "事業所コード (" & CStr(ii + 1).ToString & "列目)" & "  "
+                        strColmnName = "事業所コード (" & CStr(ii + 1) & "列目)" & "  "
 
                         If wrkColumn <> "" Then
                             existData = False
@@ -1356,7 +1356,7 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.SalesStaffCode
                         '営業担当コード
-                        strColmnName = "営業担当コード (" & CStr(ii + 1).ToString & "列目)" & "  "
+                        strColmnName = "営業担当コード (" & CStr(ii + 1) & "列目)" & "  "
                         ' Unlike the optional code lookups, an empty sales staff code is rejected
                         ' once the column is chosen. Without the column, EIG_TNT_CD keeps
                         ' gstrInpMan from the line defaults, or the stored value for an existing
@@ -1383,7 +1383,7 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.TOKSK_BNR_CD
                         '得意先分類コード
-                        strColmnName = "得意先分類コード (" & CStr(ii + 1).ToString & "列目)" & "  "
+                        strColmnName = "得意先分類コード (" & CStr(ii + 1) & "列目)" & "  "
                         ' m_lstTokskBnr may be empty, since GetMasterList_NeedAlways does not stop
                         ' on an empty classification master. In that case every value for this
                         ' column fails.
@@ -1409,7 +1409,7 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.BillingCustomerCode
                         '請求先コード
-                        strColmnName = "請求先コード (" & CStr(ii + 1).ToString & "列目)" & "  "
+                        strColmnName = "請求先コード (" & CStr(ii + 1) & "列目)" & "  "
                         If wrkColumn = "" Then
                             PO_ErrMsg = "インポート項目に指定する場合、" & strColmnName & "は必ず値を指定してください"
                             GoTo CheckDataLine_Exit
@@ -1434,7 +1434,7 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.NYUKIN_GRP_KBN
                         '入金グループ
-                        strColmnName = "入金グループ(" & CStr(ii + 1).ToString & "列目)" & "  "
+                        strColmnName = "入金グループ(" & CStr(ii + 1) & "列目)" & "  "
 
                         '一旦グループを作らないことに。
 
@@ -1450,7 +1450,7 @@ SetJigyou_Exit:
                             And wrkColumn <> CStr(genmTokskTkaSyurui.UriTka3) _
                             And wrkColumn <> CStr(genmTokskTkaSyurui.UriTka4) Then
 
-                            PO_ErrMsg = "販売単価種類 (" & CStr(ii + 1).ToString & "列目) に " &
+                            PO_ErrMsg = "販売単価種類 (" & CStr(ii + 1) & "列目) に " &
                                 CStr(genmTokskTkaSyurui.HyojunUri) & "," &
                                 CStr(genmTokskTkaSyurui.UriTka1) & "," &
                                 CStr(genmTokskTkaSyurui.UriTka2) & "," &
@@ -1465,7 +1465,7 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.TKA_KAKE_RATE
                         '販売単価掛率
-                        strColmnName = "販売単価掛率 (" & CStr(ii + 1).ToString & "列目)" & " "
+                        strColmnName = "販売単価掛率 (" & CStr(ii + 1) & "列目)" & " "
 
                         If IsNumeric(wrkColumn) = False Then
                             PO_ErrMsg = strColmnName & "が数値ではありません" &
@@ -1492,7 +1492,7 @@ SetJigyou_Exit:
                             And wrkColumn <> CStr(genmTokskTkaSyurui.UriTka3) _
                             And wrkColumn <> CStr(genmTokskTkaSyurui.UriTka4) Then
 
-                            PO_ErrMsg = "ﾚﾝﾀﾙ単価種類 (" & CStr(ii + 1).ToString & "列目) に " &
+                            PO_ErrMsg = "ﾚﾝﾀﾙ単価種類 (" & CStr(ii + 1) & "列目) に " &
                                 CStr(genmTokskTkaSyurui.HyojunUri) & "," &
                                 CStr(genmTokskTkaSyurui.UriTka1) & "," &
                                 CStr(genmTokskTkaSyurui.UriTka2) & "," &
@@ -1507,7 +1507,7 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.TKA_KAKE_RATE_RENT
                         'ﾚﾝﾀﾙ単価掛率
-                        strColmnName = "ﾚﾝﾀﾙ単価掛率 (" & CStr(ii + 1).ToString & "列目)" & " "
+                        strColmnName = "ﾚﾝﾀﾙ単価掛率 (" & CStr(ii + 1) & "列目)" & " "
 
                         If IsNumeric(wrkColumn) = False Then
                             PO_ErrMsg = strColmnName & "が数値ではありません" &
@@ -1532,7 +1532,7 @@ SetJigyou_Exit:
                             And wrkColumn <> CStr(genmTaxProcFl.DenUti) _
                             And wrkColumn <> CStr(genmTaxProcFl.Nasi) Then
 
-                            PO_ErrMsg = "税処理区分 (" & CStr(ii + 1).ToString & "列目) に " &
+                            PO_ErrMsg = "税処理区分 (" & CStr(ii + 1) & "列目) に " &
                                 CStr(genmTaxProcFl.SeiqSoto) & "," &
                                 CStr(genmTaxProcFl.DenSoto) & "," &
                                 CStr(genmTaxProcFl.DenUti) & "," &
@@ -1550,7 +1550,7 @@ SetJigyou_Exit:
                             And wrkColumn <> CStr(genmTaxHsuFl.Up) _
                             And wrkColumn <> CStr(genmTaxHsuFl.UpDown) Then
 
-                            PO_ErrMsg = "税端数区分 (" & CStr(ii + 1).ToString & "列目) に " &
+                            PO_ErrMsg = "税端数区分 (" & CStr(ii + 1) & "列目) に " &
                                 CStr(genmTaxHsuFl.Down) & "," &
                                 CStr(genmTaxHsuFl.Up) & "," &
                                 CStr(genmTaxHsuFl.UpDown) & " 以外の値が指定されています" &
@@ -1572,7 +1572,7 @@ SetJigyou_Exit:
                                 End If
                             Next
                             If existData = False Then
-                                PO_ErrMsg = "口座コード (" & CStr(ii + 1).ToString & "列目) に未登録のコードが指定されています" &
+                                PO_ErrMsg = "口座コード (" & CStr(ii + 1) & "列目) に未登録のコードが指定されています" &
                                             "     値 = " & wrkColumn
                                 GoTo CheckDataLine_Exit
                             End If
@@ -1591,7 +1591,7 @@ SetJigyou_Exit:
                                 End If
                             Next
                             If existData = False Then
-                                PO_ErrMsg = "相殺仕入先コード (" & CStr(ii + 1).ToString & "列目) に未登録のコードが指定されています" &
+                                PO_ErrMsg = "相殺仕入先コード (" & CStr(ii + 1) & "列目) に未登録のコードが指定されています" &
                                             "     値 = " & wrkColumn
                                 GoTo CheckDataLine_Exit
                             End If
@@ -1605,7 +1605,7 @@ SetJigyou_Exit:
 
                         If wrkColumn <> "" _
                             AndAlso Com06_IsZenginString(wrkColumn) = False Then
-                            PO_ErrMsg = "振込依頼人名 (" & CStr(ii + 1).ToString & "列目) に全銀フォーマットで使用できない値が指定されています" &
+                            PO_ErrMsg = "振込依頼人名 (" & CStr(ii + 1) & "列目) に全銀フォーマットで使用できない値が指定されています" &
                                         "     値 = " & wrkColumn
                             GoTo CheckDataLine_Exit
                         End If
@@ -1617,7 +1617,7 @@ SetJigyou_Exit:
                         If wrkColumn <> "0" _
                             And wrkColumn <> "1" Then
                             ' Exactly "0" or "1"; an empty field is rejected.
-                            PO_ErrMsg = "FB振替依頼 (" & CStr(ii + 1).ToString & "列目) に 0,1  以外の値が指定されています"
+                            PO_ErrMsg = "FB振替依頼 (" & CStr(ii + 1) & "列目) に 0,1  以外の値が指定されています"
                             GoTo CheckDataLine_Exit
                         End If
 
@@ -1627,7 +1627,7 @@ SetJigyou_Exit:
                         '自動引落口座 0取引 1得意先
                         If wrkColumn <> "0" _
                             And wrkColumn <> "1" Then
-                            PO_ErrMsg = "引落口座指定 (" & CStr(ii + 1).ToString & "列目) に 0,1  以外の値が指定されています"
+                            PO_ErrMsg = "引落口座指定 (" & CStr(ii + 1) & "列目) に 0,1  以外の値が指定されています"
                             GoTo CheckDataLine_Exit
                         End If
 
@@ -1635,7 +1635,7 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.JIDO_BANK_CD
                         '引落銀行コード
-                        strColmnName = "引落銀行コード (" & CStr(ii + 1).ToString & "列目)" & " "
+                        strColmnName = "引落銀行コード (" & CStr(ii + 1) & "列目)" & " "
 
                         If wrkColumn.Trim <> "" Then
                             ' The single-byte check makes bytes equal characters, so the
@@ -1665,7 +1665,7 @@ SetJigyou_Exit:
                         '引落銀行名
                         If wrkColumn <> "" Then
                             If Com06_IsZenginString(wrkColumn) = False Then
-                                PO_ErrMsg = "引落銀行名 (" & CStr(ii + 1).ToString & "列目) に全銀フォーマットで使用できない値が指定されています" &
+                                PO_ErrMsg = "引落銀行名 (" & CStr(ii + 1) & "列目) に全銀フォーマットで使用できない値が指定されています" &
                                             "     値 = " & wrkColumn
                                 GoTo CheckDataLine_Exit
                             End If
@@ -1677,7 +1677,7 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.JIDO_SITEN_CD
                         '引落支店コード
-                        strColmnName = "引落支店コード (" & CStr(ii + 1).ToString & "列目)" & " "
+                        strColmnName = "引落支店コード (" & CStr(ii + 1) & "列目)" & " "
 
                         ' An empty branch code is stored empty. The auto-debit block at the end
                         ' decides whether it is required.
@@ -1707,7 +1707,7 @@ SetJigyou_Exit:
                         '引落支店名
                         If wrkColumn <> "" Then
                             If Com06_IsZenginString(wrkColumn) = False Then
-                                PO_ErrMsg = "引落支店名 (" & CStr(ii + 1).ToString & "列目) に全銀フォーマットで使用できない値が指定されています" &
+                                PO_ErrMsg = "引落支店名 (" & CStr(ii + 1) & "列目) に全銀フォーマットで使用できない値が指定されています" &
                                             "     値 = " & wrkColumn
                                 GoTo CheckDataLine_Exit
                             End If
@@ -1723,7 +1723,7 @@ SetJigyou_Exit:
                             wrkColumn <> CStr(genmKozaSyu.Toza) _
                             And wrkColumn <> CStr(genmKozaSyu.Futu) Then
 
-                            PO_ErrMsg = "引落口座種別 (" & CStr(ii + 1).ToString & "列目) に " & CStr(genmKozaSyu.Toza) & "," & CStr(genmKozaSyu.Futu) & " 以外の値が指定されています"
+                            PO_ErrMsg = "引落口座種別 (" & CStr(ii + 1) & "列目) に " & CStr(genmKozaSyu.Toza) & "," & CStr(genmKozaSyu.Futu) & " 以外の値が指定されています"
                             GoTo CheckDataLine_Exit
                         End If
 
@@ -1734,7 +1734,7 @@ SetJigyou_Exit:
                     Case ImportColumnId.JIDO_KOZA_NO
                         '引落口座番号
                         If wrkColumn.Trim <> "" Then
-                            strColmnName = "引落口座番号 (" & CStr(ii + 1).ToString & "列目)" & " "
+                            strColmnName = "引落口座番号 (" & CStr(ii + 1) & "列目)" & " "
                             If sjis.GetByteCount(wrkColumn) <> wrkColumn.Length Then
                                 PO_ErrMsg = strColmnName & "に全角文字が入っています" &
                                             "     値 = " & wrkColumn
@@ -1760,7 +1760,7 @@ SetJigyou_Exit:
                         '引落口座名義
                         If wrkColumn <> "" Then
                             If Com06_IsZenginString(wrkColumn) = False Then
-                                PO_ErrMsg = "引落口座名義 (" & CStr(ii + 1).ToString & "列目) に全銀フォーマットで使用できない値が指定されています" &
+                                PO_ErrMsg = "引落口座名義 (" & CStr(ii + 1) & "列目) に全銀フォーマットで使用できない値が指定されています" &
                                             "     値 = " & wrkColumn
                                 GoTo CheckDataLine_Exit
                             End If
@@ -1775,7 +1775,7 @@ SetJigyou_Exit:
                         If wrkColumn <> "" AndAlso _
                             Com06_CheckYmd(wrkColumn) <> 0 Then
 
-                            PO_ErrMsg = "与信常備終了日 (" & CStr(ii + 1).ToString & "列目) が正しい日付ではありません" &
+                            PO_ErrMsg = "与信常備終了日 (" & CStr(ii + 1) & "列目) が正しい日付ではありません" &
                                         "     値 = " & wrkColumn
                             GoTo CheckDataLine_Exit
                         End If
@@ -1784,7 +1784,7 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.CreditRegularLimit
                         '与信常備限度額
-                        strColmnName = "予信常備限度額 (" & CStr(ii + 1).ToString & "列目)" & " "
+                        strColmnName = "予信常備限度額 (" & CStr(ii + 1) & "列目)" & " "
 
                         If IsNumeric(wrkColumn) = False Then
                             PO_ErrMsg = strColmnName & "が数値ではありません" &
@@ -1809,7 +1809,7 @@ SetJigyou_Exit:
                         If wrkColumn <> "" AndAlso _
                             Com06_CheckYmd(wrkColumn) <> 0 Then
 
-                            PO_ErrMsg = "与信臨時終了日 (" & CStr(ii + 1).ToString & "列目) が正しい日付ではありません" &
+                            PO_ErrMsg = "与信臨時終了日 (" & CStr(ii + 1) & "列目) が正しい日付ではありません" &
                                         "     値 = " & wrkColumn
                             GoTo CheckDataLine_Exit
                         End If
@@ -1818,7 +1818,7 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.CreditTempLimit
                         '与信臨時限度額
-                        strColmnName = "予信臨時限度額 (" & CStr(ii + 1).ToString & "列目)" & " "
+                        strColmnName = "予信臨時限度額 (" & CStr(ii + 1) & "列目)" & " "
 
                         If IsNumeric(wrkColumn) = False Then
                             PO_ErrMsg = strColmnName & "が数値ではありません" &
@@ -1860,7 +1860,7 @@ SetJigyou_Exit:
                             And wrkColumn <> CStr(genmSiyoKbn.SiyoOn) _
                             And wrkColumn <> CStr(genmSiyoKbn.SiyoTeisi) Then
 
-                            PO_ErrMsg = "使用区分 (" & CStr(ii + 1).ToString & "列目) に " & CStr(genmSiyoKbn.SiyoOff) & "," & CStr(genmSiyoKbn.SiyoOn) & "," & CStr(genmSiyoKbn.SiyoTeisi) & " 以外の値が指定されています"
+                            PO_ErrMsg = "使用区分 (" & CStr(ii + 1) & "列目) に " & CStr(genmSiyoKbn.SiyoOff) & "," & CStr(genmSiyoKbn.SiyoOn) & "," & CStr(genmSiyoKbn.SiyoTeisi) & " 以外の値が指定されています"
                             GoTo CheckDataLine_Exit
 
                         End If
@@ -1963,10 +1963,10 @@ SetJigyou_Exit:
                 ' year-end code when HONKET_MD is set. 5 checks the per-slip code only when
                 ' SIME_TYPE is Tudo. 1 and 2 always continue. Each checked code must give exactly
                 ' one collection-method row whose KAISYU_SYU_FL_1 is Koufuri.
-                For aa As Integer = 0 To 5
+                For i As Integer = 0 To 5
                     Dim checkKaisyu As String = ""
 
-                    Select Case aa
+                    Select Case i
 
                         Case 0
                             If PO_Struct.SIME_YMD1 = 0 Then
@@ -2122,11 +2122,11 @@ Kousin_Exit:
 
             ' ListEnd must stay the last member. The loop stops before it, so an ID added after
             ' ListEnd would never be listed.
-            For aa As Integer = 0 To CInt(ImportColumnId.ListEnd) - 1
+            For i As Integer = 0 To CInt(ImportColumnId.ListEnd) - 1
 
                 obj = New ListViewItem
 
-                Select Case CType(aa, ImportColumnId)
+                Select Case CType(i, ImportColumnId)
 
                     ' TOKSK_CD is never offered in the list.
                     Case ImportColumnId.TOKSK_CD
@@ -2295,11 +2295,11 @@ Kousin_Exit:
                         obj.ToolTipText &= vbCrLf & "0:通常得意先　" _
                                          & "1:自社"
 
-                    ' The number shown is the offset from TOKSK_KBN1 plus one. Example: aa = 33
+                    ' The number shown is the offset from TOKSK_KBN1 plus one. Example: i = 33
                     ' gives 得意先区分3.
                     Case ImportColumnId.TOKSK_KBN1 To ImportColumnId.TOKSK_KBN5
 
-                        obj.Text = "得意先区分" & CStr(aa - ImportColumnId.TOKSK_KBN1 + 1)
+                        obj.Text = "得意先区分" & CStr(i - ImportColumnId.TOKSK_KBN1 + 1)
                         obj.ToolTipText &= vbCrLf & "半角1文字のみ"
 
                     Case ImportColumnId.AmountRoundingFlag
@@ -2389,7 +2389,7 @@ Kousin_Exit:
 
                         Else
 
-                            Select Case aa
+                            Select Case i
                                 Case CInt(ImportColumnId.IRAININ_NM)
                                     obj.Text = "振込依頼人名"
                                     obj.ToolTipText &= vbCrLf & "振込依頼人名のカナを指定"
@@ -2511,7 +2511,7 @@ Kousin_Exit:
 
                 End Select
 
-                obj.Tag = CInt(aa)
+                obj.Tag = i
 
                 ' Only items given a Text are added, so an ID without a branch here is not
                 ' offered.
