@@ -1356,7 +1356,7 @@ Gcd_Rightward:
             '初期状態をセット
             With m_SpdInfo
                 For col As Integer = 0 To .FldCnt_All - 1
-                    SpdComm.SetCellState(Me.spd1_Main, 0, .Fld(col).Retu, Me.spd1_Main.RowCount - 1, .Fld(col).Retu, CInt(CInt(CInt(.Fld(col).CanEditAsNewRow) * SpdComm.genmCellState.Locked) Or CInt(CInt(Not .Fld(col).IsSkip) * SpdComm.genmCellState.Editable)))
+                    SpdComm.SetCellState(Me.spd1_Main, 0, .Fld(col).Retu, Me.spd1_Main.RowCount - 1, .Fld(col).Retu, (CInt(.Fld(col).CanEditAsNewRow) * SpdComm.genmCellState.Locked) Or (CInt(Not .Fld(col).IsSkip) * SpdComm.genmCellState.Editable))
                 Next
             End With
 
