@@ -5270,7 +5270,7 @@ Partial Public Class CustomerMasterForm
                         End If
 
                         ' The code is taken untrimmed, unlike the name fields below.
-                        .CD = CStr(txtCd.Text)            'コード
+                        .CD = txtCd.Text            'コード
 
                         '一般
 
@@ -5302,11 +5302,11 @@ Partial Public Class CustomerMasterForm
                         .TOKSK_KBN5 = Trim(txtTokskKbn5.Text)            '得意先区分5
 
                         .JIGYOU_CD = CStr(cboJigyou.SelectedItem.Tag)
-                        .TOKSK_BNR_CD = CStr(txtTokskBnrCd.Text)          '得意先バナーコード
-                        .EIG_TNT_CD = CStr(txtEigTntCd.Text)              '営業担当者
+                        .TOKSK_BNR_CD = txtTokskBnrCd.Text          '得意先バナーコード
+                        .EIG_TNT_CD = txtEigTntCd.Text              '営業担当者
                         .TOKSK_SYUBETU = CInt(cboTokskSyubetu.SelectedItem.Tag)       '得意先種別
 
-                        .TIKU_CD = CStr(txtTikuCd.Text)       '地区コード
+                        .TIKU_CD = txtTikuCd.Text       '地区コード
 
                         If chkOyaFl.Checked Then                'OYA_FL
                             .OYA_FL = AppDefinitions.genmOyaFl.Oya
@@ -5314,30 +5314,30 @@ Partial Public Class CustomerMasterForm
                             .OYA_FL = AppDefinitions.genmOyaFl.Ko
                         End If
 
-                        .SEQSK_CD = CStr(txtSeqskCd.Text)                                             '請求先コード
-                        .NYUKIN_GRP_KBN = CStr(cboNyukinGrpKbn.Text.Trim)                             '入金グループ区分
+                        .SEQSK_CD = txtSeqskCd.Text                                             '請求先コード
+                        .NYUKIN_GRP_KBN = cboNyukinGrpKbn.Text.Trim                             '入金グループ区分
                         If radSimeTuki.Checked Then                'SIME_TYPE
                             .SIME_TYPE = AppDefinitions.genmSimeType.Tuki
                         Else
                             .SIME_TYPE = AppDefinitions.genmSimeType.Tudo
                         End If
 
-                        .KAISYU_CD_TUDO = CStr(txtKaisyuCdTudo.Text)          '回収区分（月度）
+                        .KAISYU_CD_TUDO = txtKaisyuCdTudo.Text          '回収区分（月度）
                         ' An empty or non-numeric closing day throws here and is reported through
                         ' the catch block.
                         .SIME_YMD1 = CInt(cboSimeYmd1.Text)                   '締日１
-                        .KAISYU_CD1 = CStr(txtKaisyuCd1.Text)                 '回収区分１
+                        .KAISYU_CD1 = txtKaisyuCd1.Text                 '回収区分１
                         ' Month and day text are joined as they appear. For example, "03" and "15"
                         ' give "0315".
-                        .CHUKET_MD = CStr(cboChuketM.Text & cboChuketD.Text)
-                        .CHUKET_KAISYU_CD = CStr(txtChuketKaisyuCd.Text)      '中決算回収区分
-                        .HONKET_MD = CStr(cboHonketM.Text & cboHonketD.Text)
-                        .HONKET_KAISYU_CD = CStr(txtHonketKaisyuCd.Text)      '本決算回収区分
+                        .CHUKET_MD = cboChuketM.Text & cboChuketD.Text
+                        .CHUKET_KAISYU_CD = txtChuketKaisyuCd.Text      '中決算回収区分
+                        .HONKET_MD = cboHonketM.Text & cboHonketD.Text
+                        .HONKET_KAISYU_CD = txtHonketKaisyuCd.Text      '本決算回収区分
 
                         '与信項目
-                        .YSN_T_DAY = CStr(Trim(txtYsn_t_day.Text))
+                        .YSN_T_DAY = Trim(txtYsn_t_day.Text)
                         .YSN_T_GAK = CDec(txtYsn_t_gak.Value)                 '2019/10/09 追加
-                        .YSN_R_DAY = CStr(Trim(txtYsn_r_day.Text))
+                        .YSN_R_DAY = Trim(txtYsn_r_day.Text)
                         .YSN_R_GAK = CDec(txtYsn_r_gak.Value)                 '2019/10/09 追加
 
                         .TAX_PROC_FL = CInt(cboTaxProcFl.SelectedItem.Tag)    '消費税処理区分
@@ -5352,18 +5352,18 @@ Partial Public Class CustomerMasterForm
 
                         .NHN_PRN_FL = CInt(cboNhnPrnFl.SelectedItem.Tag)      '日本円印字区分
                         .SEK_PRN_FL = CInt(cboSekPrnFl.SelectedItem.Tag)      '赤印字区分
-                        .UNSOU_CD = CStr(txtUnsouCd.Text)                     '運送コード
-                        .SOUFU_CD = CStr(txtSoufuCd.Text)                     '送付コード
+                        .UNSOU_CD = txtUnsouCd.Text                     '運送コード
+                        .SOUFU_CD = txtSoufuCd.Text                     '送付コード
 
                         .TESUURYO_FL = CInt(cboTesuuryoFl.SelectedItem.Tag)   '手数料区分（自動引落）
                         .TEGATA_SITE = CInt(txtTegataSite.Value)              '手形サイト
-                        .KOZA_CD = CStr(txtKozaCd.Text)                       '口座コード
-                        .SOUSAI_SIRSK_CD = CStr(txtSousaiSirskCd.Text)        '相殺仕入先コード
-                        .GOTANTOU1 = CStr(txtGotantou1.Text)                  '御担当1
-                        .GOTANTOU2 = CStr(txtGotantou2.Text)                  '御担当2
-                        .GOTANTOU3 = CStr(txtGotantou3.Text)                  '御担当3
-                        .GOTANTOU4 = CStr(txtGotantou4.Text)                  '御担当4
-                        .GOTANTOU5 = CStr(txtGotantou5.Text)                  '御担当5
+                        .KOZA_CD = txtKozaCd.Text                       '口座コード
+                        .SOUSAI_SIRSK_CD = txtSousaiSirskCd.Text        '相殺仕入先コード
+                        .GOTANTOU1 = txtGotantou1.Text                  '御担当1
+                        .GOTANTOU2 = txtGotantou2.Text                  '御担当2
+                        .GOTANTOU3 = txtGotantou3.Text                  '御担当3
+                        .GOTANTOU4 = txtGotantou4.Text                  '御担当4
+                        .GOTANTOU5 = txtGotantou5.Text                  '御担当5
 
                         .IRAININ_NM = txtIraininNm.Text.Trim
                         .JIDO_HIKI_YOUHI = If(chkJidoHikiYouhi.Checked, 1, 0)
@@ -5378,9 +5378,9 @@ Partial Public Class CustomerMasterForm
                         .JIDO_KOZA_NO = txtJidoKozaNo.Text
                         .JIDO_MEIGI = txtJidoMeigi.Text
 
-                        .YAYOI_HJO = CStr(Me.AccountingCodeBox.Text)           '弥生補助
-                        .DAIJIN_HJO = CStr(Me.txtDaijinHjo.Text)          '大臣補助
-                        .BUGYO_TORISK = CStr(Me.txtBugyoTorisk.Text)      '奉行取引先
+                        .YAYOI_HJO = Me.AccountingCodeBox.Text           '弥生補助
+                        .DAIJIN_HJO = Me.txtDaijinHjo.Text          '大臣補助
+                        .BUGYO_TORISK = Me.txtBugyoTorisk.Text      '奉行取引先
 
                         .INPMAN = AppCore.gstrInpMan          '入力者
                         ' The counter label is expected to read digits followed by "回". For
