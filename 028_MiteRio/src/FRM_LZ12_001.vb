@@ -126,8 +126,7 @@ Public Class FRM_LZ12_001
     End Enum
 
     ''' <summary>
-    ''' Column order of spdMain. Code uses literal indexes (12 for the balance, 16–18 for the keys),
-    ''' which must stay in step with this enum and the designer's 19 columns.
+    ''' Column order of spdMain, which must stay in step with the designer's 19 columns.
     ''' </summary>
     Private Enum enmCol As Integer
         Ymd = 0
@@ -547,10 +546,10 @@ Public Class FRM_LZ12_001
 
                                 '在庫表示により非表示にする列を切り替える
                                 If MDL_LZ12_Main.m_Joken.ZaikoHyoji = ZaikoHyouji.EigyoZaiko Then
-                                    Me.spdMain.ActiveSheet.Columns(6).Visible = False
+                                    Me.spdMain.ActiveSheet.Columns(enmCol.Tanka).Visible = False
                                 Else
-                                    Me.spdMain.ActiveSheet.Columns(8).Visible = False
-                                    Me.spdMain.ActiveSheet.Columns(14).Visible = False
+                                    Me.spdMain.ActiveSheet.Columns(enmCol.HenkSur).Visible = False
+                                    Me.spdMain.ActiveSheet.Columns(enmCol.Kikan).Visible = False
                                 End If
 
                                 If AddRowKurikosi(strErr) < 0 Then Exit Try
@@ -642,7 +641,7 @@ Public Class FRM_LZ12_001
             If AddNamedStyle_Currency(Me.spdMain, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP, -99999999999999, 99999999999999, True, strErr, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, LeadingZero.Yes) <> 0 Then Exit Try
 
             'キー列(DATA_TYPE, DATA_NO, MEI_SEQ)は非表示
-            Me.spdMain.Sheets(0).Columns(16, 18).Visible = False
+            Me.spdMain.Sheets(0).Columns(enmCol.DataType, enmCol.MeiSeq).Visible = False
 
             nRtn = 0
 
@@ -679,7 +678,7 @@ Public Class FRM_LZ12_001
 
             ' Column 16 holds DATA_TYPE from the data row. Carry-over and total rows store ""
             ' there, so Case Else ignores them.
-            Select Case Me.spdMain.ActiveSheet.Cells(e.Row, 16).Text
+            Select Case Me.spdMain.ActiveSheet.Cells(e.Row, enmCol.DataType).Text
                 Case "5"
                     ' Either edit or view permission for the target program is enough to open it.
                     If Not (FK01_Kengen_CanEdit(m_nKyokaKbn_UriInp) Or FK01_Kengen_CanSyokai(m_nKyokaKbn_UriInp)) Then
@@ -735,7 +734,7 @@ Public Class FRM_LZ12_001
             Me.Cursor = Cursors.WaitCursor
 
             'データNoがはっきりしないデータは起動しない
-            strDataNo = Me.spdMain.ActiveSheet.Cells(e.Row, 17).Text
+            strDataNo = Me.spdMain.ActiveSheet.Cells(e.Row, enmCol.DataNo).Text
             ' DATA_NO "" or "0" marks rows without a slip, such as carry-over and total rows.
             If strDataNo = "" Or strDataNo = "0" Then
                 Exit Sub
@@ -747,7 +746,7 @@ Public Class FRM_LZ12_001
                         & " 0 即時修正 " & strDataNo
             ' The return programs also receive the line sequence from column 18.
             If strPgId = C_HENINP_PGID Or strPgId = C_SHEINP_PGID Then
-                strParam = strParam & " " & Me.spdMain.ActiveSheet.Cells(e.Row, 18).Text
+                strParam = strParam & " " & Me.spdMain.ActiveSheet.Cells(e.Row, enmCol.MeiSeq).Text
             End If
 
             '同一プログラムが表示中か
@@ -910,17 +909,17 @@ Public Class FRM_LZ12_001
                 Dim nNewRow As Integer
                 nNewRow = sv.RowCount - m_spdRows
 
-                .Cells(nNewRow, 3).StyleName = C_STYLENAME_TEXT_RIGHT   '行No
-                .Cells(nNewRow, 2).StyleName = C_STYLENAME_TEXT_RIGHT   '伝票No
-                .Cells(nNewRow, 13).StyleName = C_STYLENAME_TEXT_RIGHT  '受注No
+                .Cells(nNewRow, enmCol.LineNo).StyleName = C_STYLENAME_TEXT_RIGHT   '行No
+                .Cells(nNewRow, enmCol.DenNo).StyleName = C_STYLENAME_TEXT_RIGHT   '伝票No
+                .Cells(nNewRow, enmCol.JyuNo).StyleName = C_STYLENAME_TEXT_RIGHT  '受注No
 
-                .Cells(nNewRow, 6).StyleName = C_STYLENAME_TANKA    '単価
-                .Cells(nNewRow, 7).StyleName = C_STYLENAME_SUR     '売上数量
-                .Cells(nNewRow, 9).StyleName = C_STYLENAME_SUR     '仕入数量
-                .Cells(nNewRow, 8).StyleName = C_STYLENAME_SUR     '返却数量
-                .Cells(nNewRow, 10).StyleName = C_STYLENAME_SUR    '入庫数量
-                .Cells(nNewRow, 11).StyleName = C_STYLENAME_SUR    '出庫数量
-                .Cells(nNewRow, 12).StyleName = C_STYLENAME_SUR    '残高数量
+                .Cells(nNewRow, enmCol.Tanka).StyleName = C_STYLENAME_TANKA    '単価
+                .Cells(nNewRow, enmCol.UriSur).StyleName = C_STYLENAME_SUR     '売上数量
+                .Cells(nNewRow, enmCol.SirSur).StyleName = C_STYLENAME_SUR     '仕入数量
+                .Cells(nNewRow, enmCol.HenkSur).StyleName = C_STYLENAME_SUR     '返却数量
+                .Cells(nNewRow, enmCol.NyuSur).StyleName = C_STYLENAME_SUR    '入庫数量
+                .Cells(nNewRow, enmCol.SyuSur).StyleName = C_STYLENAME_SUR    '出庫数量
+                .Cells(nNewRow, enmCol.ZanSur).StyleName = C_STYLENAME_SUR    '残高数量
 
             End With
 
@@ -961,21 +960,21 @@ Public Class FRM_LZ12_001
             nNewRow = sv.RowCount - m_spdRows
 
             If CStr(PI_row.Item("YMD_FIRST_LINE")) = "1" Then
-                sv.Cells(nNewRow, 0).Text = Com06_DayFmt(CStr(PI_row.Item("YMD")))    '日付
+                sv.Cells(nNewRow, enmCol.Ymd).Text = Com06_DayFmt(CStr(PI_row.Item("YMD")))    '日付
             End If
-            sv.Cells(nNewRow, 1).Text = CStr(PI_row.Item("SAKI_NM"))    '入出庫先
+            sv.Cells(nNewRow, enmCol.SakiRm).Text = CStr(PI_row.Item("SAKI_NM"))    '入出庫先
             If CStr(PI_row.Item("DEN_FIRST_LINE")) = "1" Then
-                sv.Cells(nNewRow, 2).Text = CStr(PI_row.Item("DEN_NO"))    '伝票No
+                sv.Cells(nNewRow, enmCol.DenNo).Text = CStr(PI_row.Item("DEN_NO"))    '伝票No
             End If
-            sv.Cells(nNewRow, 3).Value = PI_row.Item("LINE_NO")    '行No
-            sv.Cells(nNewRow, 4).Text = CStr(PI_row.Item("DENKU_RM"))    '伝区
-            sv.Cells(nNewRow, 5).Text = CStr(PI_row.Item("HIN_SYU_RM"))    '種別
-            sv.Cells(nNewRow, 6).Value = PI_row.Item("TANKA")    '単価
-            sv.Cells(nNewRow, 9).Value = PI_row.Item("SIR_SUR")    '仕入数量
-            sv.Cells(nNewRow, 7).Value = PI_row.Item("URI_SUR")    '売上数量
-            sv.Cells(nNewRow, 8).Value = PI_row.Item("HENK_SUR")    '返却数量
-            sv.Cells(nNewRow, 10).Value = PI_row.Item("NYU_SUR")    '入庫数量
-            sv.Cells(nNewRow, 11).Value = PI_row.Item("SYU_SUR")    '出庫数量
+            sv.Cells(nNewRow, enmCol.LineNo).Value = PI_row.Item("LINE_NO")    '行No
+            sv.Cells(nNewRow, enmCol.DenkuRm).Text = CStr(PI_row.Item("DENKU_RM"))    '伝区
+            sv.Cells(nNewRow, enmCol.Syubetu).Text = CStr(PI_row.Item("HIN_SYU_RM"))    '種別
+            sv.Cells(nNewRow, enmCol.Tanka).Value = PI_row.Item("TANKA")    '単価
+            sv.Cells(nNewRow, enmCol.SirSur).Value = PI_row.Item("SIR_SUR")    '仕入数量
+            sv.Cells(nNewRow, enmCol.UriSur).Value = PI_row.Item("URI_SUR")    '売上数量
+            sv.Cells(nNewRow, enmCol.HenkSur).Value = PI_row.Item("HENK_SUR")    '返却数量
+            sv.Cells(nNewRow, enmCol.NyuSur).Value = PI_row.Item("NYU_SUR")    '入庫数量
+            sv.Cells(nNewRow, enmCol.SyuSur).Value = PI_row.Item("SYU_SUR")    '出庫数量
             If CStr(PI_row.Item("YMD_LAST_LINE")) = "1" Then
                 Dim decSir As Decimal = 0
                 Dim decUri As Decimal = 0
@@ -992,22 +991,22 @@ Public Class FRM_LZ12_001
                 ' after this call returns. So the row's own quantities are added here. Example:
                 ' start 10, earlier rows purchase 5 and sales 3, this row sales 2 gives 10 + 5 − 3
                 ' − 2 = 10.
-                sv.Cells(nNewRow, 12).Value = m_hinKei.StartZan + m_hinKei.SirSur - m_hinKei.UriSur + m_hinKei.NyuSur - m_hinKei.SyuSur + m_hinKei.HenkSur + decSir - decUri + decNyu - decSyu + decHenk
+                sv.Cells(nNewRow, enmCol.ZanSur).Value = m_hinKei.StartZan + m_hinKei.SirSur - m_hinKei.UriSur + m_hinKei.NyuSur - m_hinKei.SyuSur + m_hinKei.HenkSur + decSir - decUri + decNyu - decSyu + decHenk
             End If
-            sv.Cells(nNewRow, 13).Text = CStr(PI_row.Item("JYU_NO_LINE_NO"))  '受注No
+            sv.Cells(nNewRow, enmCol.JyuNo).Text = CStr(PI_row.Item("JYU_NO_LINE_NO"))  '受注No
 
             If Not Trim(CStr(PI_row.Item("MEI_START_YMD"))) = "" Then
                 '期間
-                sv.Cells(nNewRow, 14).Text = Com06_DayFmt(CStr(PI_row.Item("MEI_START_YMD"))) & " ～ " & Com06_DayFmt(CStr(PI_row.Item("MEI_END_YMD")))
+                sv.Cells(nNewRow, enmCol.Kikan).Text = Com06_DayFmt(CStr(PI_row.Item("MEI_START_YMD"))) & " ～ " & Com06_DayFmt(CStr(PI_row.Item("MEI_END_YMD")))
             End If
             ' The column index comes from C_DSN_COLS_TYOBO (15), which equals enmCol.Bikou.
             ' Changing that constant also moves where 備考 is written.
             sv.Cells(nNewRow, C_DSN_COLS_TYOBO).Text = CStr(PI_row.Item("BIKOU")) '備考
 
             For i As Integer = 0 To m_spdRows - 1
-                sv.Cells(nNewRow + i, 16).Value = PI_row.Item("DATA_TYPE")
-                sv.Cells(nNewRow + i, 17).Value = PI_row.Item("DATA_NO")
-                sv.Cells(nNewRow + i, 18).Value = PI_row.Item("MEI_SEQ")
+                sv.Cells(nNewRow + i, enmCol.DataType).Value = PI_row.Item("DATA_TYPE")
+                sv.Cells(nNewRow + i, enmCol.DataNo).Value = PI_row.Item("DATA_NO")
+                sv.Cells(nNewRow + i, enmCol.MeiSeq).Value = PI_row.Item("MEI_SEQ")
             Next
             sv = Nothing
 
@@ -1046,22 +1045,22 @@ Public Class FRM_LZ12_001
                 .Cells(nNewRow, 0, sv.RowCount - 1, sv.ColumnCount - 1).ForeColor = gcolorGokeiFore
 
                 '合計行
-                .Cells(nNewRow, 1).Value = "＊　" & m_hinKei.HinRm & "計　＊"
+                .Cells(nNewRow, enmCol.SakiRm).Value = "＊　" & m_hinKei.HinRm & "計　＊"
 
-                .Cells(nNewRow, 9).Value = m_hinKei.SirSur
-                .Cells(nNewRow, 7).Value = m_hinKei.UriSur
-                .Cells(nNewRow, 8).Value = m_hinKei.HenkSur
-                .Cells(nNewRow, 10).Value = m_hinKei.NyuSur
-                .Cells(nNewRow, 11).Value = m_hinKei.SyuSur
+                .Cells(nNewRow, enmCol.SirSur).Value = m_hinKei.SirSur
+                .Cells(nNewRow, enmCol.UriSur).Value = m_hinKei.UriSur
+                .Cells(nNewRow, enmCol.HenkSur).Value = m_hinKei.HenkSur
+                .Cells(nNewRow, enmCol.NyuSur).Value = m_hinKei.NyuSur
+                .Cells(nNewRow, enmCol.SyuSur).Value = m_hinKei.SyuSur
                 ' The end balance equals the start balance plus purchases, receipts and returns,
                 ' minus sales and issues. Example: 10 + 5 − 3 + 2 − 4 + 1 = 11.
-                .Cells(nNewRow, 12).Value = m_hinKei.StartZan + m_hinKei.SirSur - m_hinKei.UriSur + m_hinKei.NyuSur - _
+                .Cells(nNewRow, enmCol.ZanSur).Value = m_hinKei.StartZan + m_hinKei.SirSur - m_hinKei.UriSur + m_hinKei.NyuSur - _
                                         m_hinKei.SyuSur + m_hinKei.HenkSur
 
                 ' Blank DATA_TYPE and a DATA_NO of 0 make double-click ignore the total row.
-                .Cells(nNewRow, 16).Value = ""
-                .Cells(nNewRow, 17).Value = 0
-                .Cells(nNewRow, 18).Value = 0
+                .Cells(nNewRow, enmCol.DataType).Value = ""
+                .Cells(nNewRow, enmCol.DataNo).Value = 0
+                .Cells(nNewRow, enmCol.MeiSeq).Value = 0
             End With
 
             sv = Nothing
@@ -1095,13 +1094,13 @@ Public Class FRM_LZ12_001
             nNewRow = sv.RowCount - m_spdRows
 
             '繰越残高行
-            sv.Cells(nNewRow, 1).Value = "【繰越】"
+            sv.Cells(nNewRow, enmCol.SakiRm).Value = "【繰越】"
             ' The carry-over row shows only the start balance. Its key columns are blank or 0, so
             ' double-click ignores it.
-            sv.Cells(nNewRow, 12).Value = m_hinKei.StartZan      '残高
-            sv.Cells(nNewRow, 16).Value = ""
-            sv.Cells(nNewRow, 17).Value = 0
-            sv.Cells(nNewRow, 18).Value = 0
+            sv.Cells(nNewRow, enmCol.ZanSur).Value = m_hinKei.StartZan      '残高
+            sv.Cells(nNewRow, enmCol.DataType).Value = ""
+            sv.Cells(nNewRow, enmCol.DataNo).Value = 0
+            sv.Cells(nNewRow, enmCol.MeiSeq).Value = 0
 
             sv = Nothing
 
