@@ -234,7 +234,7 @@ Module SalesDataLoader
             SQLtxt.AppendLine("FROM ")
             SQLtxt.AppendLine(" D11_URI_HD AS H ")
             SQLtxt.AppendLine(" WHERE ")
-            SQLtxt.AppendLine(" H.KEIJO_FL = " & CInt(1) & " AND ")
+            SQLtxt.AppendLine(" H.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Sumi) & " AND ")
 
             With m_Joken
                 If .DenYmFr <> "" Then
@@ -303,7 +303,7 @@ Module SalesDataLoader
             ' same company as their header.
             SQLtxt.AppendLine(" B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & ToSqlText(gstrKaiCd) & "' ")
             SQLtxt.AppendLine(" WHERE ")
-            SQLtxt.AppendLine(" H.KEIJO_FL = " & CInt(1) & " AND ")
+            SQLtxt.AppendLine(" H.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Sumi) & " AND ")
 
             With m_Joken
                 If .DenYmFr <> "" Then
@@ -547,11 +547,11 @@ Module SalesDataLoader
             SQLtxt.AppendLine(" LEFT JOIN M62_HIN_SYU AS HNS ON ")
             SQLtxt.AppendLine("  B.HIN_SYU_CD = HNS.HIN_SYU_CD AND HNS.KAISYA_CD = '" & ToSqlText(gstrKaiCd) & "' ")
             SQLtxt.AppendLine(" WHERE")
-            SQLtxt.AppendLine(" H.KEIJO_FL = " & CInt(1) & " AND ")
+            SQLtxt.AppendLine(" H.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Sumi) & " AND ")
             ' Both masters are LEFT JOINed, so a line qualifies through either condition even
             ' when its row in the other master is missing.
-            SQLtxt.AppendLine(" (HNS.HIN_SYU_BNR = " & CInt(101) & " OR ")
-            SQLtxt.AppendLine(" HN.HAN_BNR_FL = " & CInt(4) & ") AND ")
+            SQLtxt.AppendLine(" (HNS.HIN_SYU_BNR = " & CInt(FKDef.genmHinSyuBnr.Rent_Ikkatu) & " OR ")
+            SQLtxt.AppendLine(" HN.HAN_BNR_FL = " & CInt(FKDef.genmHanBnrFl.Rental) & ") AND ")
 
             With m_Joken
                 If .DenYmFr <> "" Then
@@ -603,10 +603,10 @@ Module SalesDataLoader
             SQLtxt.AppendLine(" H.DEN_YMD, ")
             ' IsNull keeps each category at 0 rather than NULL, so the four columns can be
             ' added together directly.
-            SQLtxt.AppendLine(" IsNull(SUM(CASE HN.HAN_BNR_FL WHEN " & CInt(0) & " THEN B.ZEIOFF ELSE 0 END), 0) AS HANBAI_KIN, ")
-            SQLtxt.AppendLine(" IsNull(SUM(CASE HN.HAN_BNR_FL WHEN " & CInt(1) & " THEN B.ZEIOFF ELSE 0 END), 0) AS SYURI_KIN, ")
-            SQLtxt.AppendLine(" IsNull(SUM(CASE HN.HAN_BNR_FL WHEN " & CInt(2) & " THEN B.ZEIOFF ELSE 0 END), 0) AS SETUEI_KIN, ")
-            SQLtxt.AppendLine(" IsNull(SUM(CASE HN.HAN_BNR_FL WHEN " & CInt(3) & " THEN B.ZEIOFF ELSE 0 END), 0) AS UNTIN_KIN ")
+            SQLtxt.AppendLine(" IsNull(SUM(CASE HN.HAN_BNR_FL WHEN " & CInt(FKDef.genmHanBnrFl.Hanbai) & " THEN B.ZEIOFF ELSE 0 END), 0) AS HANBAI_KIN, ")
+            SQLtxt.AppendLine(" IsNull(SUM(CASE HN.HAN_BNR_FL WHEN " & CInt(FKDef.genmHanBnrFl.Syuri) & " THEN B.ZEIOFF ELSE 0 END), 0) AS SYURI_KIN, ")
+            SQLtxt.AppendLine(" IsNull(SUM(CASE HN.HAN_BNR_FL WHEN " & CInt(FKDef.genmHanBnrFl.Setuei) & " THEN B.ZEIOFF ELSE 0 END), 0) AS SETUEI_KIN, ")
+            SQLtxt.AppendLine(" IsNull(SUM(CASE HN.HAN_BNR_FL WHEN " & CInt(FKDef.genmHanBnrFl.Untin) & " THEN B.ZEIOFF ELSE 0 END), 0) AS UNTIN_KIN ")
             SQLtxt.AppendLine("FROM ")
             SQLtxt.AppendLine(" D11_URI_HD AS H ")
             SQLtxt.AppendLine(" INNER JOIN D12_URI_BD AS B ON ")
@@ -618,9 +618,9 @@ Module SalesDataLoader
             SQLtxt.AppendLine(" LEFT JOIN M62_HIN_SYU AS HNS ON ")
             SQLtxt.AppendLine("  B.HIN_SYU_CD = HNS.HIN_SYU_CD AND HNS.KAISYA_CD = '" & ToSqlText(gstrKaiCd) & "' ")
             SQLtxt.AppendLine(" WHERE")
-            SQLtxt.AppendLine(" H.KEIJO_FL = " & CInt(1) & " AND ")
-            SQLtxt.AppendLine(" (HNS.HIN_SYU_BNR IS NULL OR HNS.HIN_SYU_BNR <> " & CInt(101) & ") AND ")
-            SQLtxt.AppendLine(" HN.HAN_BNR_FL <> " & CInt(4) & " AND ")
+            SQLtxt.AppendLine(" H.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Sumi) & " AND ")
+            SQLtxt.AppendLine(" (HNS.HIN_SYU_BNR IS NULL OR HNS.HIN_SYU_BNR <> " & CInt(FKDef.genmHinSyuBnr.Rent_Ikkatu) & ") AND ")
+            SQLtxt.AppendLine(" HN.HAN_BNR_FL <> " & CInt(FKDef.genmHanBnrFl.Rental) & " AND ")
 
             With m_Joken
                 If .DenYmFr <> "" Then
@@ -677,7 +677,7 @@ Module SalesDataLoader
             SQLtxt.AppendLine(" INNER JOIN D12_URI_BD AS B ON ")
             SQLtxt.AppendLine(" B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & ToSqlText(gstrKaiCd) & "' ")
             SQLtxt.AppendLine(" WHERE")
-            SQLtxt.AppendLine(" H.KEIJO_FL = " & CInt(1) & " AND ")
+            SQLtxt.AppendLine(" H.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Sumi) & " AND ")
 
             With m_Joken
                 If .DenYmFr <> "" Then
@@ -695,7 +695,7 @@ Module SalesDataLoader
 
                 ' Only the tax total leaves out slips with this DEN_NO. The other queries keep
                 ' them.
-                SQLtxt.AppendLine(" H.DEN_NO <> '" & CInt(999999999) & "' AND ")
+                SQLtxt.AppendLine(" H.DEN_NO <> '" & 999999999 & "' AND ")
                 SQLtxt.AppendLine(" H.KAISYA_CD = '" & ToSqlText(gstrKaiCd) & "' ")
             End With
 
