@@ -414,7 +414,7 @@ Public Class PeriodPriceForm
         End If
 
         m_SpdMouseDownFlg = False
-        ShowSetumei(m_curRow, CInt(m_curCol))
+        ShowSetumei(m_curRow, m_curCol)
     End Sub
 
     Private Sub spdMeisai_EnterCell(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.EnterCellEventArgs) Handles spdMeisai.EnterCell
@@ -536,7 +536,7 @@ Public Class PeriodPriceForm
         End If
 
         If m_curEditor Is Nothing Then
-            ShowEditor(m_curRow, CInt(m_curCol))
+            ShowEditor(m_curRow, m_curCol)
             Exit Sub
         End If
 
@@ -654,14 +654,14 @@ Public Class PeriodPriceForm
             If TypeOf m_curEditor Is GrapeCity.Win.Editors.GcNumber Then
                 ' Commas are stripped because the grid cell shows thousands separators. Without
                 ' that, equal numbers would compare as changed.
-                If (Replace(Trim(m_sht.Cells(m_curRow, CInt(m_curCol)).Text), ",", "") <> Trim(m_curEditor.Text)) Then
+                If (Replace(Trim(m_sht.Cells(m_curRow, m_curCol).Text), ",", "") <> Trim(m_curEditor.Text)) Then
                     blnWk_DataChanged = True
-                    m_sht.Cells(m_curRow, CInt(m_curCol)).Value = DirectCast(m_curEditor, GrapeCity.Win.Editors.GcNumber).Value
+                    m_sht.Cells(m_curRow, m_curCol).Value = DirectCast(m_curEditor, GrapeCity.Win.Editors.GcNumber).Value
                 End If
             Else
-                If (Trim(m_sht.Cells(m_curRow, CInt(m_curCol)).Text) <> Trim(m_curEditor.Text)) Then
+                If (Trim(m_sht.Cells(m_curRow, m_curCol).Text) <> Trim(m_curEditor.Text)) Then
                     blnWk_DataChanged = True
-                    m_sht.Cells(m_curRow, CInt(m_curCol)).Text = Trim(m_curEditor.Text)
+                    m_sht.Cells(m_curRow, m_curCol).Text = Trim(m_curEditor.Text)
                 End If
             End If
 
@@ -1103,7 +1103,7 @@ Public Class PeriodPriceForm
                 If m_curRow < 0 Then
                     ShowEditor(0, 1)
                 Else
-                    ShowEditor(m_curRow, CInt(m_curCol))
+                    ShowEditor(m_curRow, m_curCol)
                 End If
 
                 Exit Sub
@@ -1821,8 +1821,8 @@ Public Class PeriodPriceForm
                 If m_kikanTnk.Count <> 0 Then
                     ' Only loaded data gets an editor at once. A fresh set starts on the mode
                     ' radio so the mode can be chosen first.
-                    ShowEditor(0, CInt(intWk_FocusCol))
-                    ShowSetumei(0, CInt(intWk_FocusCol))
+                    ShowEditor(0, intWk_FocusCol)
+                    ShowSetumei(0, intWk_FocusCol)
                 Else
                     Me.ActiveControl = radKikanFl_Rit
                 End If

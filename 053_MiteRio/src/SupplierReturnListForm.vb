@@ -771,7 +771,7 @@ Public Class SupplierReturnListForm
                         '事業所
                         .Cells(i, enmCol_Henk.JigyouRm).Text = tbl.Rows(i)("JIGYOU_RM").ToString
                         '納品日
-                        .Cells(i, enmCol_Henk.HaitYmd).Text = Com06_DayFmt(tbl.Rows(i)("HAIT_YMD").ToString.ToString())
+                        .Cells(i, enmCol_Henk.HaitYmd).Text = Com06_DayFmt(tbl.Rows(i)("HAIT_YMD").ToString)
                         '配区
                         .Cells(i, enmCol_Henk.HaitKbnNm).Text = tbl.Rows(i)("HAIT_KBN_NM").ToString
                         '商品ｺｰﾄﾞ
@@ -1492,7 +1492,7 @@ Public Class SupplierReturnListForm
                         End If
 
                         '納品日
-                        .Cell("**納品日", 0, kRowIdx).Value = Com06_DayFmt(tbl.Rows(row)("HAIT_YMD").ToString.ToString())
+                        .Cell("**納品日", 0, kRowIdx).Value = Com06_DayFmt(tbl.Rows(row)("HAIT_YMD").ToString)
                         '配区
                         .Cell("**配区", 0, kRowIdx).Value = tbl.Rows(row)("HAIT_KBN_NM").ToString
                         '商品ｺｰﾄﾞ

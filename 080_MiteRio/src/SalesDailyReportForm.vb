@@ -720,16 +720,16 @@ Exit_Function:
                                     ' get 0. If the holiday count equals the month's days, the
                                     ' divisor is zero, the Decimal conversion throws, and the
                                     ' export ends in the Catch.
-                                    decYosan = CDec(COM07_RoundDecimal(CDec(decCalcZoyo / (iDays - CDbl(m_Joken.Holiday12))), 0, Com07_RoundKbn.Down, False))
+                                    decYosan = COM07_RoundDecimal(CDec(decCalcZoyo / (iDays - CDbl(m_Joken.Holiday12))), 0, Com07_RoundKbn.Down, False)
                                 ElseIf dr(0).Item("MON").ToString.Substring(4, 2) = "01" Then
                                     ' January uses Holiday1 the same way. The January rows below
                                     ' also give no budget to the first Holiday1 days.
-                                    decYosan = CDec(COM07_RoundDecimal(CDec(decCalcZoyo / (iDays - CDbl(m_Joken.Holiday1))), 0, Com07_RoundKbn.Down, False))
+                                    decYosan = COM07_RoundDecimal(CDec(decCalcZoyo / (iDays - CDbl(m_Joken.Holiday1))), 0, Com07_RoundKbn.Down, False)
                                 Else
                                     ' Other months divide by all their days and round down, and
                                     ' the last day takes what is left. Example: 100000 over 30
                                     ' days gives 3333 a day, and day 30 takes the remaining 3343.
-                                    decYosan = CDec(COM07_RoundDecimal(CDec(decCalcZoyo) / CDec(iDays), 0, Com07_RoundKbn.Down, False))
+                                    decYosan = COM07_RoundDecimal(decCalcZoyo / CDec(iDays), 0, Com07_RoundKbn.Down, False)
                                 End If
                             End If
                         End If
@@ -762,13 +762,13 @@ Exit_Function:
                         If CInt(m_Joken.kikan.Item(ii).Substring(6, 2)) > CInt(m_Joken.Holiday1) Then
                             If (decYosan * 2) <= decCalcZoyo Then
                                 strBuf.Append(decYosan & vbTab)
-                                keiStr.yosan += CDec(decYosan)
-                                keiStr.yosanRuikei += CDec(decYosan)
+                                keiStr.yosan += decYosan
+                                keiStr.yosanRuikei += decYosan
                                 decCalcZoyo -= decYosan
                             Else
                                 strBuf.Append(decCalcZoyo & vbTab)
-                                keiStr.yosan += CDec(decCalcZoyo)
-                                keiStr.yosanRuikei += CDec(decCalcZoyo)
+                                keiStr.yosan += decCalcZoyo
+                                keiStr.yosanRuikei += decCalcZoyo
                             End If
                         Else
                             strBuf.Append(CDec(0) & vbTab)
@@ -781,13 +781,13 @@ Exit_Function:
                             ' cleared, so this month's rows sum exactly to the budget.
                             If (decYosan * 2) <= decCalcZoyo Then
                                 strBuf.Append(decYosan & vbTab)
-                                keiStr.yosan += CDec(decYosan)
-                                keiStr.yosanRuikei += CDec(decYosan)
+                                keiStr.yosan += decYosan
+                                keiStr.yosanRuikei += decYosan
                                 decCalcZoyo -= decYosan
                             Else
                                 strBuf.Append(decCalcZoyo & vbTab)
-                                keiStr.yosan += CDec(decCalcZoyo)
-                                keiStr.yosanRuikei += CDec(decCalcZoyo)
+                                keiStr.yosan += decCalcZoyo
+                                keiStr.yosanRuikei += decCalcZoyo
                                 decCalcZoyo = 0
                             End If
                         Else
