@@ -427,14 +427,14 @@ PROC_EXIT:
                 GoTo PROC_EXIT
             End If
 
-            rtn = BillingCustomerSearch.FK02_Search_Hin(PO_Struct.KANSEIHIN_CD.Trim, False, BillingCustomerSearch.FK02Siyokbn.SiyoAll, "", "", "", 0, -1, 0, 0)
+            rtn = FK02.FK02_Search_Hin(PO_Struct.KANSEIHIN_CD.Trim, False, FK02.FK02Siyokbn.SiyoAll, "", "", "", 0, -1, 0, 0)
             ' Both checks apply only when the search returns 0. A stock-managed or overhead
             ' product cannot be a set.
             If rtn = 0 Then
-                If BillingCustomerSearch.gusrFK02_Hin.ZAIKO_YOUHI = 1 Then
+                If FK02.gusrFK02_Hin.ZAIKO_YOUHI = 1 Then
                     PO_ErrMsg = "商品コード [ " & PO_Struct.KANSEIHIN_CD.Trim & " ] は在庫管理「必要」のためセット品に指定できません"
                     GoTo PROC_EXIT
-                ElseIf BillingCustomerSearch.gusrFK02_Hin.SYOKEIHI_FL = 1 Then
+                ElseIf FK02.gusrFK02_Hin.SYOKEIHI_FL = 1 Then
                     PO_ErrMsg = "商品コード [ " & PO_Struct.KANSEIHIN_CD.Trim & " ] は諸経費の商品のためセット品に指定できません"
                     GoTo PROC_EXIT
                 End If

@@ -1062,7 +1062,7 @@ Module MDL_F01_Sirsk
                         '自分と一緒の場合、他の仕入先を探し自分が見つかった場合は自分
                         If strData <> PO_Struct.CD.Trim Then
                             ' Any result other than 0 is reported as an unregistered code.
-                            Rtn_Func = BillingCustomerSearch.FK02_Search_Sihsk(strData, False, BillingCustomerSearch.FK02Siyokbn.SiyoAll, "")
+                            Rtn_Func = FK02.FK02_Search_Sihsk(strData, False, FK02.FK02Siyokbn.SiyoAll, "")
                             If Rtn_Func <> 0 Then
                                 PO_ErrMsg = errFieldName & "に未登録のコードが指定されています     値 = " & strData
                                 Exit Try

@@ -2,7 +2,7 @@ Option Strict On
 Option Explicit On
 
 Imports AppCore
-Imports BillingCustomerSearch
+Imports MiteRio.FK02
 Imports CommonStringUtils
 Imports Definitions
 
@@ -1418,7 +1418,7 @@ SetJigyou_Exit:
                         'チェックが加速されているので請求先マスタのキー自身と請求先
                         '以外の場合のみ有効チェックを行う
                         If wrkColumn <> PO_Struct.CD.Trim Then
-                            rtn = FK02_Search_Seqsk(wrkColumn, False, BillingCustomerSearch.FK02Siyokbn.SiyoAll, "")
+                            rtn = FK02_Search_Seqsk(wrkColumn, False, FK02.FK02Siyokbn.SiyoAll, "")
 
                             ' Any non-zero result from FK02_Search_Seqsk is treated as an unknown
                             ' billing code.

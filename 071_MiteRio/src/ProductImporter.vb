@@ -1660,15 +1660,15 @@ Module ProductImporter
 
                 ' A non-zero result means the class 2 code is not registered under this class 1.
                 ' The lookups below only fetch names for the message.
-                rtn = BillingCustomerSearch.FK02_Search_HinBnr2(PO_Struct.HIN_BNR_CD1, PO_Struct.HIN_BNR_CD2, False)
+                rtn = FK02.FK02_Search_HinBnr2(PO_Struct.HIN_BNR_CD1, PO_Struct.HIN_BNR_CD2, False)
 
                 If rtn <> 0 Then
 
-                    ' The search call leaves its result in BillingCustomerSearch.gusrFK02_HinBnr,
+                    ' The search call leaves its result in FK02.gusrFK02_HinBnr,
                     ' so BNR_NM must be read right after the matching call.
-                    BillingCustomerSearch.FK02_Search_HinBnr1(PO_Struct.HIN_BNR_CD1, False)
+                    FK02.FK02_Search_HinBnr1(PO_Struct.HIN_BNR_CD1, False)
 
-                    Dim BnrNm As String = BillingCustomerSearch.gusrFK02_HinBnr.BNR_NM
+                    Dim BnrNm As String = FK02.gusrFK02_HinBnr.BNR_NM
 
                     PO_ErrMsg = AppCore.gstrHIN_BNR2 & " [" & PO_Struct.HIN_BNR_CD2 & "] は " _
                                     & AppCore.gstrHIN_BNR1 & " [" & PO_Struct.HIN_BNR_CD1 & " " & BnrNm & "] に属していません"
@@ -1683,15 +1683,15 @@ Module ProductImporter
             ' without a class 2 is checked against a blank class 2.
             If PO_Struct.HIN_BNR_CD3.Trim <> "" Then
 
-                rtn = BillingCustomerSearch.FK02_Search_HinBnr3(PO_Struct.HIN_BNR_CD1, PO_Struct.HIN_BNR_CD2, PO_Struct.HIN_BNR_CD3, False)
+                rtn = FK02.FK02_Search_HinBnr3(PO_Struct.HIN_BNR_CD1, PO_Struct.HIN_BNR_CD2, PO_Struct.HIN_BNR_CD3, False)
 
                 If rtn <> 0 Then
-                    BillingCustomerSearch.FK02_Search_HinBnr1(PO_Struct.HIN_BNR_CD1, False)
-                    Dim BnrNm1 As String = BillingCustomerSearch.gusrFK02_HinBnr.BNR_NM
+                    FK02.FK02_Search_HinBnr1(PO_Struct.HIN_BNR_CD1, False)
+                    Dim BnrNm1 As String = FK02.gusrFK02_HinBnr.BNR_NM
                     ' Each call overwrites gusrFK02_HinBnr, so the class 1 name is copied out
                     ' before the class 2 lookup runs.
-                    BillingCustomerSearch.FK02_Search_HinBnr2(PO_Struct.HIN_BNR_CD1, PO_Struct.HIN_BNR_CD2, False)
-                    Dim BnrNm2 As String = BillingCustomerSearch.gusrFK02_HinBnr.BNR_NM
+                    FK02.FK02_Search_HinBnr2(PO_Struct.HIN_BNR_CD1, PO_Struct.HIN_BNR_CD2, False)
+                    Dim BnrNm2 As String = FK02.gusrFK02_HinBnr.BNR_NM
                     PO_ErrMsg = AppCore.gstrHIN_BNR3 & " [" & PO_Struct.HIN_BNR_CD3 & "] は " & vbCrLf _
                                     & AppCore.gstrHIN_BNR1 & " [" & PO_Struct.HIN_BNR_CD1 & " " & BnrNm1 & "]" _
                                     & " " & AppCore.gstrHIN_BNR2 & " [" & PO_Struct.HIN_BNR_CD2 & " " & BnrNm2 & "] に属していません"
