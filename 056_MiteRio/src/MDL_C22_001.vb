@@ -442,7 +442,7 @@ Module MDL_C22_001
                                ByVal PI_Nm As String, ByRef PO_ErrMsg As String) As Integer
         PO_ErrMsg = ""
         Dim n As Long
-        If Not Long.TryParse(CStr(PI_DenNo).Trim, n) OrElse n < 1 OrElse n > 999999999 Then
+        If Not Long.TryParse(PI_DenNo.Trim, n) OrElse n < 1 OrElse n > 999999999 Then
             AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, PI_Nm & "が不正です。")
             Return 1
         End If
@@ -453,7 +453,7 @@ Module MDL_C22_001
     Public Function CheckJyuHtuNo(ByVal PI_No As String, ByRef PO_ImpErrLst As List(Of typImpErr), ByVal PI_Row As Integer,
                                   ByVal PI_Nm As String, ByRef PO_ErrMsg As String) As Integer
         PO_ErrMsg = ""
-        Dim t As String = CStr(PI_No).Trim
+        Dim t As String = PI_No.Trim
         If Not Text.RegularExpressions.Regex.IsMatch(t, "^[0-9A-Za-z\-]{1,9}$") Then
             AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, PI_Nm & "が不正です。")
             Return 1

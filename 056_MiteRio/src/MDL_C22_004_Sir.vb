@@ -821,7 +821,7 @@ STEP3_END:
                     wIsImpErr = True
                 End If
 
-                wNewRow("RowIdxInTxtFile") = CInt(ii) + 1
+                wNewRow("RowIdxInTxtFile") = ii + 1
                 ' Field jj is read as the jj-th item of Koumoku_Sir, so column order in the file
                 ' must match that list. A line with fewer fields makes the index throw, and the
                 ' Catch then ends the read with -255.
