@@ -35,23 +35,23 @@ Module MDL_LG81_Main
         Dim strErrMsg As String = ""
 
         'mutexハンドル追加
-        Dim strMyPath As String
-        Dim Readflg As Boolean = False
+        Dim strMutexNm As String
+        Dim blnMutex As Boolean = False
 
         Try
-            Readflg = False
+            blnMutex = False
             ' Backslashes are removed from the mutex name. A folder "C:\App" and assembly "LG81"
             ' give "C:AppLG81.exe", so only copies started from the same path collide.
-            strMyPath = Replace(My.Application.Info.DirectoryPath & My.Application.Info.AssemblyName & ".exe", "\", "")
-            m_mutex = New System.Threading.Mutex(False, strMyPath)
+            strMutexNm = Replace(My.Application.Info.DirectoryPath & My.Application.Info.AssemblyName & ".exe", "\", "")
+            m_mutex = New System.Threading.Mutex(False, strMutexNm)
             ' A zero timeout tests ownership without blocking. It fails at once while another copy
             ' holds the mutex.
             If Not m_mutex.WaitOne(0, False) Then
-                Readflg = False
+                blnMutex = False
                 MessageBox.Show("このアプリケーションを複数起動することはできません", "バーコード印刷", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Application.Exit()
             Else
-                Readflg = True
+                blnMutex = True
                 '起動していない場合の処理
                 Application.EnableVisualStyles()
                 Application.SetCompatibleTextRenderingDefault(False)
@@ -88,7 +88,7 @@ Module MDL_LG81_Main
             End If
 
             ' Only the owning process may release the mutex; releasing it unowned throws.
-            If Readflg Then
+            If blnMutex Then
                 m_mutex.ReleaseMutex()
             End If
 
