@@ -299,7 +299,7 @@ PROC_EXIT:
         Dim i As Integer
         Dim strCheckItem As String
         Dim strAns As String
-        Dim bRigth As Boolean
+        Dim bFound As Boolean
         Dim rtn As Integer
         Dim strKouseiHinCd As String
 
@@ -366,20 +366,20 @@ PROC_EXIT:
                         End If
 
                         '■■存在チェック
-                        bRigth = False
+                        bFound = False
 
                         If m_lstHin.Count > 0 Then
                             For j As Integer = 0 To m_lstHin.Count - 1
                                 ' The code is compared case-sensitively with the trimmed master
                                 ' code, stopping at the first match.
                                 If m_lstHin(j).CD.Trim = strCheckItem Then
-                                    bRigth = True
+                                    bFound = True
                                     Exit For
                                 End If
                             Next j
                         End If
 
-                        If Not bRigth Then
+                        If Not bFound Then
                             PO_ErrMsg = strAns & "に未登録のコードが指定されています     値 = " & strCheckItem
                             GoTo PROC_EXIT
                         End If
@@ -481,7 +481,7 @@ PROC_EXIT:
         Dim i As Integer
         Dim strCheckItem As String
         Dim strAns As String
-        Dim bRigth As Boolean
+        Dim bFound As Boolean
         Dim rtn As Integer
 
         Dim usrKouseiBd As CLS_M59_KouseiHin.gtypKouseiHinBd
@@ -548,17 +548,17 @@ PROC_EXIT:
                         End If
 
                         '■■存在チェック
-                        bRigth = False
+                        bFound = False
                         If m_lstHin.Count > 0 Then
                             For j = 0 To m_lstHin.Count - 1
                                 If m_lstHin(j).CD.Trim = strCheckItem Then
-                                    bRigth = True
+                                    bFound = True
                                     Exit For
                                 End If
                             Next j
                         End If
 
-                        If Not bRigth Then
+                        If Not bFound Then
                             PO_ErrMsg = strAns & "に未登録のコードが指定されています     値 = " & strCheckItem
                             GoTo PROC_EXIT
                         End If
