@@ -273,8 +273,8 @@ Partial Public Class DeliveryListForm
             ' PG起動を待っているタームを追加
             Dim Count As Integer = 0
             ' Polls every 100 ms until the launched program reports a handle. A return of 15
-            ' means it is not ready yet. The wait gives up after C_DSN_PAGEROW2 + 1 tries,
-            ' about 5.1 seconds of sleep at 50, and then finishes normally. Any other return
+            ' means it is not ready yet. The wait gives up after 51 tries,
+            ' about 5.1 seconds of sleep, and then finishes normally. Any other return
             ' leaves with strMSG shown. The UI thread is blocked while it waits.
             While (True)
                 Threading.Thread.Sleep(100)
@@ -283,7 +283,7 @@ Partial Public Class DeliveryListForm
                     Exit While
                 ElseIf rtn = 15 Then
                     Count = Count + 1
-                    If Count > C_DSN_PAGEROW2 Then      ' 明細画面が表示されるまで
+                    If Count > 50 Then                  ' 明細画面が表示されるまで
                         Exit While                      ' 待ち続けることがないようにする
                     End If
                     Continue While

@@ -103,9 +103,9 @@ Partial Public Class DeliveryListForm
                 .Cells(0, 0, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
                 .Cells(0, 7, .RowCount - 1, 11).StyleName = C_STYLENAME_TEXT_CENTER
                 .Cells(0, 14, .RowCount - 1, 14).StyleName = C_STYLENAME_TEXT_CENTER
-                .Cells(0, C_DSN_MEISAI_CNT2, .RowCount - 1, 21).StyleName = C_STYLENAME_TEXT_CENTER
+                .Cells(0, enmCol.HaitYmd, .RowCount - 1, 21).StyleName = C_STYLENAME_TEXT_CENTER
                 .Cells(0, 12, .RowCount - 1, 13).StyleName = C_STYLENAME_SUR
-                .Cells(0, C_DSN_START_ROW1, .RowCount - 1, C_DSN_START_ROW1).StyleName = C_STYLENAME_TEXT
+                .Cells(0, enmCol.DenNo, .RowCount - 1, enmCol.DenNo).StyleName = C_STYLENAME_TEXT
                 .Cells(0, 19, .RowCount - 1, 19).StyleName = C_STYLENAME_BUTTON_JYOHO
 
                 SpdComm.SetCellState(spd1_Sheet1, 0, 0, .RowCount - 1, .ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
@@ -185,7 +185,7 @@ Partial Public Class DeliveryListForm
                         End If
                         .Cells(wkRow, 8).Text = CStr(wkNowRow("HAIHEN_NM")).Trim()
                         .Cells(wkRow, 9).Text = CStr(wkNowRow("DEN_SYU_NM")).Trim()
-                        .Cells(wkRow, C_DSN_START_ROW1).Text = CStr(wkNowRow("DEN_NO")).Trim()
+                        .Cells(wkRow, enmCol.DenNo).Text = CStr(wkNowRow("DEN_NO")).Trim()
                         .Cells(wkRow, 11).Text = Com06_DayFmt(CStr(wkNowRow("HAISO_YMD")))
                         If CInt(wkNowRow("HAI_HIKI_KBN")) = 1 Then
                             .Cells(wkRow, 12).Value = CInt(wkNowRow("HAISO_NO"))
@@ -199,7 +199,7 @@ Partial Public Class DeliveryListForm
                         .Cells(wkRow, 16).Text = CStr(wkNowRow("HAISO_TAN_RM")).Trim()
                         .Cells(wkRow, 17).Text = CStr(wkNowRow("HAISO_MEMO1")).Trim()
                         .Cells(wkRow, 18).Text = CStr(wkNowRow("HAISO_MEMO2")).Trim()
-                        .Cells(wkRow, C_DSN_MEISAI_CNT2).Text = Com06_DayFmt(CStr(wkNowRow("HAIT_YMD")))
+                        .Cells(wkRow, enmCol.HaitYmd).Text = Com06_DayFmt(CStr(wkNowRow("HAIT_YMD")))
                         .Cells(wkRow, 21).Text = Com06_DayFmt(CStr(wkNowRow("HENK_YMD")))
                         .Cells(wkRow, 22).Text = CStr(wkNowRow("HAISO_NM")).Trim()
                         .Cells(wkRow, 23).Text = CStr(wkNowRow("HAISO_ADR")).Trim()
@@ -366,7 +366,7 @@ Partial Public Class DeliveryListForm
 
         Dim wkWinHandle As IntPtr
         Dim wkKengen As Integer
-        Dim wkPageCnt As Integer
+        Dim wkWaitCnt As Integer
         Dim wkMsgTxt As String = ""
         Dim wkRtn As Integer
         Dim wkKeyValCom As String 'セル変更時検索キー値
@@ -463,7 +463,7 @@ Partial Public Class DeliveryListForm
                 End If
 
                 'Winhandle  待ち
-                For wkPageCnt = 0 To C_DSN_PAGEROW2
+                For wkWaitCnt = 0 To 50
                     System.Threading.Thread.Sleep(10 * 10)
 
                     wkRtn = ReadPgHandle(wkTargetPgId, wkMsgTxt)

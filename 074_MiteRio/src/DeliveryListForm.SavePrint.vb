@@ -133,7 +133,7 @@ Partial Public Class DeliveryListForm
                     jyu.MESSAGE += "配送No." & Me.spd1_Sheet1.Cells(i, 12).Text.Trim
                     jyu.MESSAGE += " 配送順." & Me.spd1_Sheet1.Cells(i, 13).Text.Trim
                     jyu.MESSAGE += " " & Me.spd1_Sheet1.Cells(i, 9).Text.Trim _
-                                    & "No. " & Me.spd1_Sheet1.Cells(i, C_DSN_START_ROW1).Text.Trim
+                                    & "No. " & Me.spd1_Sheet1.Cells(i, enmCol.DenNo).Text.Trim
                     '配列へ格納
                     lstdata.Add(jyu)
                 End If

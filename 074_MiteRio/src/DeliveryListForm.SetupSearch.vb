@@ -466,9 +466,7 @@ Partial Public Class DeliveryListForm
             spd1_Sheet1.SetColumnSizeable(7, True)
             spd1_Sheet1.SetColumnSizeable(8, True)
             spd1_Sheet1.SetColumnSizeable(9, True)
-            ' C_DSN_START_ROW1 and C_DSN_MEISAI_CNT2 are used here as column indexes. Changing
-            ' their values changes which columns can be resized.
-            spd1_Sheet1.SetColumnSizeable(C_DSN_START_ROW1, True)
+            spd1_Sheet1.SetColumnSizeable(enmCol.DenNo, True)
             spd1_Sheet1.SetColumnSizeable(11, True)
             spd1_Sheet1.SetColumnSizeable(12, True)
             spd1_Sheet1.SetColumnSizeable(13, True)
@@ -476,7 +474,7 @@ Partial Public Class DeliveryListForm
             spd1_Sheet1.SetColumnSizeable(16, True)
             spd1_Sheet1.SetColumnSizeable(17, True)
             spd1_Sheet1.SetColumnSizeable(18, True)
-            spd1_Sheet1.SetColumnSizeable(C_DSN_MEISAI_CNT2, True)
+            spd1_Sheet1.SetColumnSizeable(enmCol.HaitYmd, True)
             spd1_Sheet1.SetColumnSizeable(21, True)
 
             spd1_Sheet1.SetColumnSizeable(22, True)
