@@ -108,39 +108,39 @@ Partial Public Class LendingInquiryForm
                 Else
                     ''見出し行の場合以外
 
-                    m_sht.Cells(w_CurRow, 0).Value = PI_Data.DATA_NO
+                    m_sht.Cells(w_CurRow, enmCol.DataNo).Value = PI_Data.DATA_NO
                     ' The double-click handler reads this column's text to pick which program to
                     ' open, so the texts here must match the strings it compares against.
-                    m_sht.Cells(w_CurRow, 1).Text = PI_Data.DATA_SYU        ''作表区分
-                    m_sht.Cells(w_CurRow, 2).Text = PI_Data.SlipNumber
+                    m_sht.Cells(w_CurRow, enmCol.DataSyu).Text = PI_Data.DATA_SYU        ''作表区分
+                    m_sht.Cells(w_CurRow, enmCol.DenNo).Text = PI_Data.SlipNumber
 
                     ' Syuyaku = 0 shows customer code and name in columns 3 and 4. Any other value
                     ' shows item code and name in the same two columns.
                     If MDL_LG03_Main.m_Joken.GroupByCustomer = 0 Then           ''得意先別にて集約する場合
-                        m_sht.Cells(w_CurRow, 3).Text = PI_Data.TOKSK_CD
-                        m_sht.Cells(w_CurRow, 4).Text = PI_Data.TOKSK_NM
+                        m_sht.Cells(w_CurRow, enmCol.Cd).Text = PI_Data.TOKSK_CD
+                        m_sht.Cells(w_CurRow, enmCol.Nm).Text = PI_Data.TOKSK_NM
                     Else
-                        m_sht.Cells(w_CurRow, 3).Text = PI_Data.ItemCode
-                        m_sht.Cells(w_CurRow, 4).Text = PI_Data.ItemName
+                        m_sht.Cells(w_CurRow, enmCol.Cd).Text = PI_Data.ItemCode
+                        m_sht.Cells(w_CurRow, enmCol.Nm).Text = PI_Data.ItemName
                     End If
 
-                    m_sht.Cells(w_CurRow, 5).Text = Com06.Com06_DayFmt(PI_Data.HAIT_YMD)
-                    m_sht.Cells(w_CurRow, 6).Value = Com06.Com06_DayFmt(PI_Data.MEI_END_YMD)
-                    m_sht.Cells(w_CurRow, 7).Value = Com06.Com06_DayFmt(PI_Data.HENK_YMD)
-                    m_sht.Cells(w_CurRow, 8).Value = PI_Data.SOUKO_RM
-                    m_sht.Cells(w_CurRow, 9).Value = PI_Data.Quantity.ToString(FK01.gstrFmtSurSyosuDisp)
-                    m_sht.Cells(w_CurRow, 10).Value = PI_Data.SUMI_SUR.ToString(FK01.gstrFmtSurSyosuDisp)
-                    m_sht.Cells(w_CurRow, 11).Value = PI_Data.RemainingQuantity.ToString(FK01.gstrFmtSurSyosuDisp)
+                    m_sht.Cells(w_CurRow, enmCol.HaitYmd).Text = Com06.Com06_DayFmt(PI_Data.HAIT_YMD)
+                    m_sht.Cells(w_CurRow, enmCol.EndYmd).Value = Com06.Com06_DayFmt(PI_Data.MEI_END_YMD)
+                    m_sht.Cells(w_CurRow, enmCol.HenkYmd).Value = Com06.Com06_DayFmt(PI_Data.HENK_YMD)
+                    m_sht.Cells(w_CurRow, enmCol.SoukoRm).Value = PI_Data.SOUKO_RM
+                    m_sht.Cells(w_CurRow, enmCol.Sur).Value = PI_Data.Quantity.ToString(FK01.gstrFmtSurSyosuDisp)
+                    m_sht.Cells(w_CurRow, enmCol.SumiSur).Value = PI_Data.SUMI_SUR.ToString(FK01.gstrFmtSurSyosuDisp)
+                    m_sht.Cells(w_CurRow, enmCol.ZanSur).Value = PI_Data.RemainingQuantity.ToString(FK01.gstrFmtSurSyosuDisp)
 
                     ''表示位置を設定する
-                    m_sht.Cells(w_CurRow, 1).HorizontalAlignment = CellHorizontalAlignment.Center
-                    m_sht.Cells(w_CurRow, 2).HorizontalAlignment = CellHorizontalAlignment.Left
-                    m_sht.Cells(w_CurRow, 3).HorizontalAlignment = CellHorizontalAlignment.Left
-                    m_sht.Cells(w_CurRow, 4).HorizontalAlignment = CellHorizontalAlignment.Left
-                    m_sht.Cells(w_CurRow, 5).HorizontalAlignment = CellHorizontalAlignment.Center
-                    m_sht.Cells(w_CurRow, 6).HorizontalAlignment = CellHorizontalAlignment.Center
-                    m_sht.Cells(w_CurRow, 7).HorizontalAlignment = CellHorizontalAlignment.Center
-                    m_sht.Cells(w_CurRow, 8).HorizontalAlignment = CellHorizontalAlignment.Center
+                    m_sht.Cells(w_CurRow, enmCol.DataSyu).HorizontalAlignment = CellHorizontalAlignment.Center
+                    m_sht.Cells(w_CurRow, enmCol.DenNo).HorizontalAlignment = CellHorizontalAlignment.Left
+                    m_sht.Cells(w_CurRow, enmCol.Cd).HorizontalAlignment = CellHorizontalAlignment.Left
+                    m_sht.Cells(w_CurRow, enmCol.Nm).HorizontalAlignment = CellHorizontalAlignment.Left
+                    m_sht.Cells(w_CurRow, enmCol.HaitYmd).HorizontalAlignment = CellHorizontalAlignment.Center
+                    m_sht.Cells(w_CurRow, enmCol.EndYmd).HorizontalAlignment = CellHorizontalAlignment.Center
+                    m_sht.Cells(w_CurRow, enmCol.HenkYmd).HorizontalAlignment = CellHorizontalAlignment.Center
+                    m_sht.Cells(w_CurRow, enmCol.SoukoRm).HorizontalAlignment = CellHorizontalAlignment.Center
 
                     '見出し行の場合以外
                     Select Case PI_Data.DATA_SYU
@@ -327,7 +327,7 @@ Partial Public Class LendingInquiryForm
             Dim w_Wait As Integer
 
             ''売上入力
-            If m_sht.Cells(e.Row, 1).Text = "貸中" Or m_sht.Cells(e.Row, 1).Text = "返済" Then
+            If m_sht.Cells(e.Row, enmCol.DataSyu).Text = "貸中" Or m_sht.Cells(e.Row, enmCol.DataSyu).Text = "返済" Then
                 ' The type text in column 1 chooses the program. Rental and returned rows open
                 ' sales entry.
                 If FK01.FK01_Kengen_CanUse(m_nKyokaKbn_Uri) = False Then
@@ -338,7 +338,7 @@ Partial Public Class LendingInquiryForm
                 w_PID = m_exePath_Uri
                 w_PgName = "売上入力"
 
-            ElseIf m_sht.Cells(e.Row, 1).Text = "修予" Or m_sht.Cells(e.Row, 1).Text = "修中" Or m_sht.Cells(e.Row, 1).Text = "修済" Then
+            ElseIf m_sht.Cells(e.Row, enmCol.DataSyu).Text = "修予" Or m_sht.Cells(e.Row, enmCol.DataSyu).Text = "修中" Or m_sht.Cells(e.Row, enmCol.DataSyu).Text = "修済" Then
                 If FK01.FK01_Kengen_CanUse(m_nKyokaKbn_Syu) = False Then
                     Return
                 End If
@@ -362,7 +362,7 @@ Partial Public Class LendingInquiryForm
             End If
 
             ''伝票番号セット
-            w_den_no = CType(m_sht.Cells(e.Row, 0).Value, Integer)
+            w_den_no = CType(m_sht.Cells(e.Row, enmCol.DataNo).Value, Integer)
 
             ' Heading rows hold 0 in column 0, and an empty cell also converts to 0, so
             ' double-clicking them launches nothing.
