@@ -446,7 +446,7 @@ Public Class FRM_D13_002
 #Region "その他のイベント"
 	''' <summary>スプレッドのパネルからフォーカスが外れた時</summary>
 	''' <remarks></remarks>
-	Private Sub pnlBd_Spd_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles pnlDenpyo_Spd.Leave
+	Private Sub pnlDenpyo_Spd_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles pnlDenpyo_Spd.Leave
 		'スプレッドのエディタ部分からフォーカスが外れた時（他のコントロールや他の行に行く場合は各々のイベントより先に発生）
 		Call CellUpdateFromEditor(Me.ActiveControl)
 	End Sub

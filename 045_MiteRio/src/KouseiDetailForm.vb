@@ -383,7 +383,7 @@ Public Class KouseiDetailForm
     End Sub
 
     'スプレッド明細以外からのFocus移動時イベント　⇒　エディタ値をセルに転写
-    Private Sub pnlBd_Spd_Leave(sender As Object, e As System.EventArgs) Handles pnlDenpyo_Spd.Leave
+    Private Sub pnlDenpyo_Spd_Leave(sender As Object, e As System.EventArgs) Handles pnlDenpyo_Spd.Leave
         ' Passing the control that is taking focus lets CellUpdateFromEditor hand focus to it
         ' after writing, instead of back to the editor.
         Call CellUpdateFromEditor(Me.ActiveControl)
