@@ -595,10 +595,10 @@ Partial Public Class ReturnInputForm
             '「表示モード」を設定
             m_Mode = PI_Mode
 
-        Catch Exp As Exception
+        Catch ex As Exception
             Dim trace As New StackTrace()
             Dim frame As StackFrame = trace.GetFrame(0)
-            WK_Msg = Exp.Message & ControlChars.NewLine & ControlChars.NewLine &
+            WK_Msg = ex.Message & ControlChars.NewLine & ControlChars.NewLine &
                      frame.GetMethod.ReflectedType.ToString & ControlChars.NewLine &
                      frame.GetMethod.Name
         Finally
