@@ -2569,7 +2569,7 @@ Public Class CLS_D61_Syu
       sysSql.AppendLine(" C06.SUR_FUGO <> 0 AND ")
       sysSql.AppendLine(" C06.ZAIK_FUGO <> 0 AND ")
 
-      sysSql.AppendLine(" M52.ZAIKO_YOUHI = " & 1 & " AND ")
+      sysSql.AppendLine(" M52.ZAIKO_YOUHI = " & CInt(genmZaikoYouhi.Need) & " AND ")
       sysSql.AppendLine(" D61.KAISYA_CD = '" & SqlEsc(PI_KaisyaCd) & "' ")
 
       Com01Err = m_Com01.RunSql(sysSql.ToString, 0)

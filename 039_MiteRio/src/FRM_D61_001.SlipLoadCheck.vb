@@ -111,13 +111,13 @@ Partial Public Class FRM_D61_001
                 '御担当者
                 txtGotantou.Text = .GOTANTOU
                 '修理状況
-                If .SYURI_STATE = 0 Then
+                If .SYURI_STATE = FKDef.genmSyuriState.Yoyaku Then
                     radReserve.Checked = True
                     strSyuState = radReserve.Text
-                ElseIf .SYURI_STATE = 1 Then
+                ElseIf .SYURI_STATE = FKDef.genmSyuriState.Syuri Then
                     radRepair.Checked = True
                     strSyuState = radRepair.Text
-                ElseIf .SYURI_STATE = 2 Then
+                ElseIf .SYURI_STATE = FKDef.genmSyuriState.Maintenance Then
                     radMaint.Checked = True
                     strSyuState = radMaint.Text
                 Else
@@ -271,11 +271,11 @@ Partial Public Class FRM_D61_001
                 '御担当者
                 txtGotantou.Text = .GOTANTOU
                 '修理状況
-                If .SYURI_STATE = 0 Then
+                If .SYURI_STATE = FKDef.genmSyuriState.Yoyaku Then
                     radReserve.Checked = True
-                ElseIf .SYURI_STATE = 1 Then
+                ElseIf .SYURI_STATE = FKDef.genmSyuriState.Syuri Then
                     radRepair.Checked = True
-                ElseIf .SYURI_STATE = 2 Then
+                ElseIf .SYURI_STATE = FKDef.genmSyuriState.Maintenance Then
                     radMaint.Checked = True
                 Else
                     radRepMaint_End.Checked = True
