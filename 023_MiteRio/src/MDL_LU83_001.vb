@@ -230,8 +230,8 @@ Module MDL_LU83_001
 
         With m_Joken
 
-            m_JokenSql.Append(" H.KEIJO_FL = " & 1 & " AND ") '計上済み
-            m_JokenSql.Append(" H.GENKAKE_FL = " & 1 & " AND ") '現掛売上のみ
+            m_JokenSql.Append(" H.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Sumi) & " AND ") '計上済み
+            m_JokenSql.Append(" H.GENKAKE_FL = " & CInt(FKDef.genmGenKakeFl.Kake) & " AND ") '現掛売上のみ
             If .SimeYmdFr <> "" Then
                 ' From and To bounds are inclusive; single quotes are doubled so the value cannot
                 ' end the SQL string.

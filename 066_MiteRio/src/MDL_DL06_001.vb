@@ -496,12 +496,12 @@ Module MDL_DL06_001
             ' resolve HENK_KBN into HEN_NM, so each code is looked up only in its own half of the
             ' table.
             SQL.AppendLine(" LEFT JOIN M37_HAIHEN AS HAI ON ")
-            SQL.AppendLine("  HAI.HAIHEN_FL = '" & 0 & "' AND ")
+            SQL.AppendLine("  HAI.HAIHEN_FL = '" & CInt(FKDef.genmHaihenFl.UriHaitatu) & "' AND ")
             SQL.AppendLine("  HAI.HAIHEN_CD = H.HAIT_KBN AND ")
             SQL.AppendLine("  HAI.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             SQL.AppendLine(" LEFT JOIN M37_HAIHEN AS HEN ON ")
-            SQL.AppendLine("  HEN.HAIHEN_FL = '" & 1 & "' AND ")
+            SQL.AppendLine("  HEN.HAIHEN_FL = '" & CInt(FKDef.genmHaihenFl.UriHenkyaku) & "' AND ")
             SQL.AppendLine("  HEN.HAIHEN_CD = H.HENK_KBN AND ")
             SQL.AppendLine("  HEN.KAISYA_CD = '" & gstrKaiCd & "' ")
 
