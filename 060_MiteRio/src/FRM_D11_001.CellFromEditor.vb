@@ -145,7 +145,7 @@ Partial Public Class FRM_D11_001
             Dim WkJDataNo As Integer = SpdComm.GetCellValue_Integer(spd1_Main, WkTopRow + m_SpdInfo.Fld(28).Dan, m_SpdInfo.Fld(28).Retu)
             ' Every column is read as WkTopRow plus the field's Dan offset. WkTopRow is the first
             ' row of the detail block: with DanSuu 2 and m_curRow 5 it is 5 - 1 = 4.
-            WkShiSiyFl = CStr(SpdComm.GetCellValue_String(spd1_Main, WkTopRow + m_SpdInfo.Fld(31).Dan, m_SpdInfo.Fld(31).Retu))
+            WkShiSiyFl = SpdComm.GetCellValue_String(spd1_Main, WkTopRow + m_SpdInfo.Fld(31).Dan, m_SpdInfo.Fld(31).Retu)
             WkSetOyakoFl = CType(SpdComm.GetCellValue_Integer(spd1_Main, WkTopRow + m_SpdInfo.Fld(58).Dan, m_SpdInfo.Fld(58).Retu), FKDef.genmSetOyakoFl)
             WkMeiSetSEQ_No = SpdComm.GetCellValue_Integer(spd1_Main, WkTopRow + m_SpdInfo.Fld(64).Dan, m_SpdInfo.Fld(64).Retu)
 
@@ -363,7 +363,7 @@ Partial Public Class FRM_D11_001
                 Case 10                                     '入り数
                     '設定可能な文字列に変更
                     WkStrValue = Com06_StrCut(WkStrValue, 4, "L", False).Trim
-                    SpdComm.SetCellValue_String(spd1_Main, WkTopRow + m_SpdInfo.Fld(10).Dan, m_SpdInfo.Fld(10).Retu, CStr(WkStrValue), WkCellModifyFlg)
+                    SpdComm.SetCellValue_String(spd1_Main, WkTopRow + m_SpdInfo.Fld(10).Dan, m_SpdInfo.Fld(10).Retu, WkStrValue, WkCellModifyFlg)
 
                 Case 11                                     '納品日
                     SpdComm.SetCellValue_Date(spd1_Main, WkTopRow + m_SpdInfo.Fld(11).Dan, m_SpdInfo.Fld(11).Retu, WkStrValue, WkCellModifyFlg)

@@ -95,15 +95,15 @@ Partial Public Class FRM_D11_001
                 ' Signs come from the slip-type entry found above. The absolute value is taken
                 ' first, so entering a code again never flips a sign twice. With a sign of -1,
                 ' both 3 and -3 become -3; with +1, both become 3.
-                LD_SUR = CDec(Math.Abs(LD_SUR) * m_DenkuUri(LI_Idx).SUR_FUGO)
+                LD_SUR = Math.Abs(LD_SUR) * m_DenkuUri(LI_Idx).SUR_FUGO
                 SetCellValue_Decimal(Spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu, LD_SUR, False)
 
                 ' Both the cost and sales unit prices use TANKA_FUGO, while the quantity uses
                 ' SUR_FUGO. A price sign can therefore differ from the quantity sign.
-                LD_TANKA = CDec(Math.Abs(LD_TANKA) * m_DenkuUri(LI_Idx).TANKA_FUGO)
+                LD_TANKA = Math.Abs(LD_TANKA) * m_DenkuUri(LI_Idx).TANKA_FUGO
                 SetCellValue_Decimal(Spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu, LD_TANKA, False)
 
-                LD_BAITANKA = CDec(Math.Abs(LD_BAITANKA) * m_DenkuUri(LI_Idx).TANKA_FUGO)
+                LD_BAITANKA = Math.Abs(LD_BAITANKA) * m_DenkuUri(LI_Idx).TANKA_FUGO
                 SetCellValue_Decimal(Spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, LD_BAITANKA, False)
 
                 ' Fields are cleared or filled by code only when Fld(30) is 0. Otherwise the line

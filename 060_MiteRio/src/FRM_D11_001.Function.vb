@@ -98,7 +98,7 @@ Partial Public Class FRM_D11_001
                         wSur = (wM53.ST_KAZN_KIN_NUKI + wSum.ZEIOFF) / (wM53.ST_KAZN_SUR + wSum.SUR)
                     End If
                     ' The rounding is applied to the zero result as well.
-                    wSur = CDec(Com07.COM07_RoundDecimal(wSur, FK01.gKetaTANKA_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown, False))
+                    wSur = Com07.COM07_RoundDecimal(wSur, FK01.gKetaTANKA_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown, False)
                     PO_SoukoAvgTnk = wSur
 
                     wRtn = 0

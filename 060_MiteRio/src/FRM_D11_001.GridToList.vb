@@ -121,7 +121,7 @@ Partial Public Class FRM_D11_001
                     '伝区 名
                     W_Uri.DENKU_RM = SpdComm.GetCellValue_String(spd1_Main, W_Dan + .Fld(fldId.DENKU_RM).Dan, .Fld(fldId.DENKU_RM).Retu)
                     '単価参照区分
-                    RtnInt = FK07.FK07_GetDenkuIdx(m_DenkuUri, CStr(W_Uri.DENKU_CD))
+                    RtnInt = FK07.FK07_GetDenkuIdx(m_DenkuUri, W_Uri.DENKU_CD)
                     ' The price-update flag comes from the denku master for the code just read,
                     ' not from a grid cell.
                     W_Uri.TANKA_UPD_FL = m_DenkuUri(RtnInt).TANKA_UPD_FL

@@ -48,7 +48,7 @@ Partial Public Class FRM_D11_001
                 ' Total quantity is the per-SUR count (field 60) times the SUR quantity (field
                 ' 20), rounded after multiplying with FK01.gKetaSUR_SYOSU_CALC. For example 2.5 ×
                 ' 4 gives 10.
-                WK_KOS_SUT = CDec(Com07.COM07_RoundDecimal(WK_KOS_SUT * WK_SUR, FK01.gKetaSUR_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown, False))
+                WK_KOS_SUT = Com07.COM07_RoundDecimal(WK_KOS_SUT * WK_SUR, FK01.gKetaSUR_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown, False)
 
                 'SURの総数量
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu, WK_KOS_SUT, WK_CHANGE)

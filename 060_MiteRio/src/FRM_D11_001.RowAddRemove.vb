@@ -198,7 +198,7 @@ Partial Public Class FRM_D11_001
                 End If
 
                 Dim WW_Val_Chk As Boolean = SpdComm.GetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)           'om_Del状態チェック
-                WW_ChkSetOyakoFl = CInt(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.SET_OYAKO_FL).Dan, .Fld(fldId.SET_OYAKO_FL).Retu))         'セット親子フラグ
+                WW_ChkSetOyakoFl = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.SET_OYAKO_FL).Dan, .Fld(fldId.SET_OYAKO_FL).Retu)         'セット親子フラグ
                 WW_ChkMeiKey = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.SET_OYA_MEI_KEY).Dan, .Fld(fldId.SET_OYA_MEI_KEY).Retu)         'セット親明細キー
 
                 ' The CHK value decides the direction. True marks the line, and a parent's
@@ -213,7 +213,7 @@ Partial Public Class FRM_D11_001
                         ' RowAdd permitted, WW_MaxRow is 7, so blocks 0, 2, 4 and 6 are visited
                         ' and the trailing block at 8 never is.
                         For WW_row As Integer = PI_FirstRow To WW_MaxRow - 1 Step .DanSuu
-                            WW_ChkSetOyakoFl_add = CInt(SpdComm.GetCellValue_Integer(spd1_Main, WW_row + .Fld(fldId.SET_OYAKO_FL).Dan, .Fld(fldId.SET_OYAKO_FL).Retu))         'セット親子フラグ
+                            WW_ChkSetOyakoFl_add = SpdComm.GetCellValue_Integer(spd1_Main, WW_row + .Fld(fldId.SET_OYAKO_FL).Dan, .Fld(fldId.SET_OYAKO_FL).Retu)         'セット親子フラグ
                             WW_ChkMeiKey_add = SpdComm.GetCellValue_Integer(spd1_Main, WW_row + .Fld(fldId.SET_OYA_MEI_KEY).Dan, .Fld(fldId.SET_OYA_MEI_KEY).Retu)         'セット親明細キー
 
                             If WW_ChkMeiKey <> WW_ChkMeiKey_add Then Exit For
@@ -261,7 +261,7 @@ Partial Public Class FRM_D11_001
                         ' Unmarking walks up to RowCount - 1 rather than WW_MaxRow. It stops at
                         ' the first block whose SET_OYA_MEI_KEY differs from the parent's.
                         For WW_row As Integer = PI_FirstRow To spd1_Main.RowCount - 1 Step .DanSuu
-                            WW_ChkSetOyakoFl_add = CInt(SpdComm.GetCellValue_Integer(spd1_Main, WW_row + .Fld(fldId.SET_OYAKO_FL).Dan, .Fld(fldId.SET_OYAKO_FL).Retu))         'セット親子フラグ
+                            WW_ChkSetOyakoFl_add = SpdComm.GetCellValue_Integer(spd1_Main, WW_row + .Fld(fldId.SET_OYAKO_FL).Dan, .Fld(fldId.SET_OYAKO_FL).Retu)         'セット親子フラグ
                             WW_ChkMeiKey_add = SpdComm.GetCellValue_Integer(spd1_Main, WW_row + .Fld(fldId.SET_OYA_MEI_KEY).Dan, .Fld(fldId.SET_OYA_MEI_KEY).Retu)         'セット親明細キー
 
                             If WW_ChkMeiKey <> WW_ChkMeiKey_add Then Exit For
@@ -356,8 +356,8 @@ Partial Public Class FRM_D11_001
                     Dim WW_Val_Chk As Boolean = SpdComm.GetCellValue_Boolean(spd1_Main, pr_Cnt + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)           'om_Del状態チェック
                     WW_eigyou = SpdComm.GetCellValue_String(spd1_Main, pr_Cnt + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                     WW_bumon = SpdComm.GetCellValue_String(spd1_Main, pr_Cnt + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu)
-                    WW_souko_kbn = CInt(SpdComm.GetCellValue_Integer(spd1_Main, pr_Cnt + .Fld(fldId.Sou_SOUKO_KBN).Dan, .Fld(fldId.Sou_SOUKO_KBN).Retu))
-                    WW_ChkSetOyakoFl = CInt(SpdComm.GetCellValue_Integer(spd1_Main, pr_Cnt + .Fld(fldId.SET_OYAKO_FL).Dan, .Fld(fldId.SET_OYAKO_FL).Retu))         'セット親子フラグ
+                    WW_souko_kbn = SpdComm.GetCellValue_Integer(spd1_Main, pr_Cnt + .Fld(fldId.Sou_SOUKO_KBN).Dan, .Fld(fldId.Sou_SOUKO_KBN).Retu)
+                    WW_ChkSetOyakoFl = SpdComm.GetCellValue_Integer(spd1_Main, pr_Cnt + .Fld(fldId.SET_OYAKO_FL).Dan, .Fld(fldId.SET_OYAKO_FL).Retu)         'セット親子フラグ
                     ' The inspection flag is read from the TANAORI_KBN column.
                     WW_Skfl = SpdComm.GetCellValue_Boolean(spd1_Main, pr_Cnt + .Fld(fldId.MEI_SYUKKA_KENPIN_FL).Dan, .Fld(fldId.MEI_SYUKKA_KENPIN_FL).Retu)                   '出荷検品fl
 

@@ -380,7 +380,7 @@ Partial Public Class FRM_D11_001
                         SetNumericLabelText(lblGokeiKin, .KIN)
                 End Select
 
-                SetNumericLabelText(lblArariGak, CDec(.ZEIOFF - .GENKA))
+                SetNumericLabelText(lblArariGak, .ZEIOFF - .GENKA)
 
                 ' 粗利率
                 Dim araririt As Integer = 0
@@ -578,7 +578,7 @@ Partial Public Class FRM_D11_001
                     wkTtlZei = wkRec.ZEI
 
                     ' 消費税額端数処理
-                    wkZei = CDec(COM07_RoundDecimal(wkZei, 0, CType(m_Toksk.TAX_HSU_FL, COM07.Com07_RoundKbn), False))
+                    wkZei = COM07_RoundDecimal(wkZei, 0, CType(m_Toksk.TAX_HSU_FL, COM07.Com07_RoundKbn), False)
 
                     '　　端数額
                     wkHasuuZei = wkZei - wkTtlZei
