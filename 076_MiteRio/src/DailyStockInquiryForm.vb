@@ -829,7 +829,7 @@ Public Class DailyStockInquiryForm
             End If
 
             Me.m_sht.Columns.Add(conKikanKaisiCol, RentalReport.m_kikanList.Count)
-            m_sht.Columns(7, xColEnd).Width = 35
+            m_sht.Columns(conKikanKaisiCol, xColEnd).Width = 35
 
 
             For i = 0 To RentalReport.m_kikanList.Count - 1
@@ -913,8 +913,8 @@ Public Class DailyStockInquiryForm
             Next
             With Me.m_sht
                 ' With Protect set to True in the designer, locking makes the day cells read-only.
-                .Cells(0, 7, .RowCount - 1, .ColumnCount - 1).Locked = True
-                .Cells(0, 7, .RowCount - 1, .ColumnCount - 1).VerticalAlignment = CellVerticalAlignment.Center
+                .Cells(0, conKikanKaisiCol, .RowCount - 1, .ColumnCount - 1).Locked = True
+                .Cells(0, conKikanKaisiCol, .RowCount - 1, .ColumnCount - 1).VerticalAlignment = CellVerticalAlignment.Center
             End With
 
             nFncRtn = 0
@@ -1245,7 +1245,7 @@ Public Class DailyStockInquiryForm
             strEXE_NAME = C_HIN_YOTEI_EXENAME
             strDispPgNm = "商品予定表"
 
-            SourceCd = Me.m_sht.Cells(e.Row, 2).Text.TrimStart("┗"c)
+            SourceCd = Me.m_sht.Cells(e.Row, enmCol.Cd).Text.TrimStart("┗"c)
             ' An empty code cell ends the handler before the form is disabled. Finally still
             ' restores the cursor.
             If SourceCd = "" Then
