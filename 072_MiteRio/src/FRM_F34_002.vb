@@ -332,23 +332,23 @@ Partial Public Class FRM_F34_002
             For lngRowCNT = 0 To ds.Tables(0).Rows.Count - 1
                 drdr = ds.Tables(0).Rows(lngRowCNT)
 
-                spd_Syukka_Sheet.Cells(lngRowCNT, 0).Text = CStr(drdr("KENPIN_SUMI_FL")).Trim
-                spd_Syukka_Sheet.Cells(lngRowCNT, 1).Text = Com06_DayFmt(CStr(drdr("HAIT_YMD")).Trim)
-                spd_Syukka_Sheet.Cells(lngRowCNT, 2).Text = CStr(drdr("DEN_NO")).Trim
-                spd_Syukka_Sheet.Cells(lngRowCNT, 3).Text = CStr(drdr("TOKSK_CD")).Trim
-                spd_Syukka_Sheet.Cells(lngRowCNT, 4).Text = CStr(drdr("TOKSK_NM1")).Trim
-                spd_Syukka_Sheet.Cells(lngRowCNT, 5).Text = CStr(drdr("TOKSK_NM2")).Trim
-                spd_Syukka_Sheet.Cells(lngRowCNT, 6).Text = CStr(drdr("LINE_NO")).Trim
-                spd_Syukka_Sheet.Cells(lngRowCNT, 7).Text = CStr(drdr("HIN_CD")).Trim
-                spd_Syukka_Sheet.Cells(lngRowCNT, 8).Text = CStr(drdr("HIN_NM1")).Trim
-                spd_Syukka_Sheet.Cells(lngRowCNT, 9).Text = CStr(drdr("KIKAKU")).Trim
-                spd_Syukka_Sheet.Cells(lngRowCNT, 10).Text = CStr(CInt(drdr("SUR")))
-                spd_Syukka_Sheet.Cells(lngRowCNT, 11).Text = CStr(drdr("SOUKO_RM")).Trim
-                spd_Syukka_Sheet.Cells(lngRowCNT, 12).Text = CStr(drdr("DATA_NO")).Trim
-                spd_Syukka_Sheet.Cells(lngRowCNT, 13).Text = Com06_DayFmt(CStr(drdr("DEN_YMD")).Trim)
-                spd_Syukka_Sheet.Cells(lngRowCNT, 14).Text = CStr(drdr("TUISEKI_FL")).Trim
-                spd_Syukka_Sheet.Cells(lngRowCNT, 15).Text = CStr(drdr("KAISYA_CD")).Trim
-                spd_Syukka_Sheet.Cells(lngRowCNT, 16).Text = CStr(drdr("MEI_SEQ")).Trim
+                spd_Syukka_Sheet.Cells(lngRowCNT, enmCol_Syukka.KenpinSumiFl).Text = CStr(drdr("KENPIN_SUMI_FL")).Trim
+                spd_Syukka_Sheet.Cells(lngRowCNT, enmCol_Syukka.HaitYmd).Text = Com06_DayFmt(CStr(drdr("HAIT_YMD")).Trim)
+                spd_Syukka_Sheet.Cells(lngRowCNT, enmCol_Syukka.DenNo).Text = CStr(drdr("DEN_NO")).Trim
+                spd_Syukka_Sheet.Cells(lngRowCNT, enmCol_Syukka.TokskCd).Text = CStr(drdr("TOKSK_CD")).Trim
+                spd_Syukka_Sheet.Cells(lngRowCNT, enmCol_Syukka.TokskNm1).Text = CStr(drdr("TOKSK_NM1")).Trim
+                spd_Syukka_Sheet.Cells(lngRowCNT, enmCol_Syukka.TokskNm2).Text = CStr(drdr("TOKSK_NM2")).Trim
+                spd_Syukka_Sheet.Cells(lngRowCNT, enmCol_Syukka.LineNo).Text = CStr(drdr("LINE_NO")).Trim
+                spd_Syukka_Sheet.Cells(lngRowCNT, enmCol_Syukka.HinCd).Text = CStr(drdr("HIN_CD")).Trim
+                spd_Syukka_Sheet.Cells(lngRowCNT, enmCol_Syukka.HinNm).Text = CStr(drdr("HIN_NM1")).Trim
+                spd_Syukka_Sheet.Cells(lngRowCNT, enmCol_Syukka.Kikaku).Text = CStr(drdr("KIKAKU")).Trim
+                spd_Syukka_Sheet.Cells(lngRowCNT, enmCol_Syukka.Sur).Text = CStr(CInt(drdr("SUR")))
+                spd_Syukka_Sheet.Cells(lngRowCNT, enmCol_Syukka.SoukoRm).Text = CStr(drdr("SOUKO_RM")).Trim
+                spd_Syukka_Sheet.Cells(lngRowCNT, enmCol_Syukka.DataNo).Text = CStr(drdr("DATA_NO")).Trim
+                spd_Syukka_Sheet.Cells(lngRowCNT, enmCol_Syukka.DenYmd).Text = Com06_DayFmt(CStr(drdr("DEN_YMD")).Trim)
+                spd_Syukka_Sheet.Cells(lngRowCNT, enmCol_Syukka.TuisekiFl).Text = CStr(drdr("TUISEKI_FL")).Trim
+                spd_Syukka_Sheet.Cells(lngRowCNT, enmCol_Syukka.KaisyaCd).Text = CStr(drdr("KAISYA_CD")).Trim
+                spd_Syukka_Sheet.Cells(lngRowCNT, enmCol_Syukka.MeiSeq).Text = CStr(drdr("MEI_SEQ")).Trim
             Next
 
             spd_Syukka_Sheet.SetActiveCell(0, 0)
@@ -409,14 +409,14 @@ Partial Public Class FRM_F34_002
                     For lngRowCnt = 0 To SelectedList(lngSelCnt).RowCount - 1
                         lngCurrentRow = SelectedList(lngSelCnt).Row + lngRowCnt
 
-                        strDataNo = spd_Syukka_Sheet.Cells(lngCurrentRow, 12).Text      '売上ﾃﾞｰﾀ№
-                        strLineNo = spd_Syukka_Sheet.Cells(lngCurrentRow, 6).Text       '行№
-                        strHinName = spd_Syukka_Sheet.Cells(lngCurrentRow, 8).Text      '品名
-                        strMeiSeq = spd_Syukka_Sheet.Cells(lngCurrentRow, 16).Text      '明細ｼｰｹﾝｽ№
-                        strKaisyaCd = spd_Syukka_Sheet.Cells(lngCurrentRow, 15).Text    '会社ｺｰﾄﾞ
-                        decSur = CDec(spd_Syukka_Sheet.Cells(lngCurrentRow, 10).Text)   '数量
+                        strDataNo = spd_Syukka_Sheet.Cells(lngCurrentRow, enmCol_Syukka.DataNo).Text      '売上ﾃﾞｰﾀ№
+                        strLineNo = spd_Syukka_Sheet.Cells(lngCurrentRow, enmCol_Syukka.LineNo).Text       '行№
+                        strHinName = spd_Syukka_Sheet.Cells(lngCurrentRow, enmCol_Syukka.HinNm).Text      '品名
+                        strMeiSeq = spd_Syukka_Sheet.Cells(lngCurrentRow, enmCol_Syukka.MeiSeq).Text      '明細ｼｰｹﾝｽ№
+                        strKaisyaCd = spd_Syukka_Sheet.Cells(lngCurrentRow, enmCol_Syukka.KaisyaCd).Text    '会社ｺｰﾄﾞ
+                        decSur = CDec(spd_Syukka_Sheet.Cells(lngCurrentRow, enmCol_Syukka.Sur).Text)   '数量
 
-                        If CInt(spd_Syukka_Sheet.Cells(lngCurrentRow, 14).Text) = 1 Then    '追跡ﾌﾗｸﾞがON
+                        If CInt(spd_Syukka_Sheet.Cells(lngCurrentRow, enmCol_Syukka.TuisekiFl).Text) = 1 Then    '追跡ﾌﾗｸﾞがON
 
                             '追跡番号の入力をお願いする
                             strAns = InputBox("データNo＝" & strDataNo & "、行No＝" & strLineNo & "、品名＝" & strHinName & vbCrLf & _
@@ -501,9 +501,9 @@ Partial Public Class FRM_F34_002
                     For lngRowCnt = 0 To SelectedList(lngSelCnt).RowCount - 1
                         lngCurrentRow = SelectedList(lngSelCnt).Row + lngRowCnt
 
-                        strDataNo = spd_Syukka_Sheet.Cells(lngCurrentRow, 12).Text      '売上データNo
-                        strLineNo = spd_Syukka_Sheet.Cells(lngCurrentRow, 6).Text       '行№
-                        strKaisyaCd = spd_Syukka_Sheet.Cells(lngCurrentRow, 15).Text    '会社ｺｰﾄﾞ
+                        strDataNo = spd_Syukka_Sheet.Cells(lngCurrentRow, enmCol_Syukka.DataNo).Text      '売上データNo
+                        strLineNo = spd_Syukka_Sheet.Cells(lngCurrentRow, enmCol_Syukka.LineNo).Text       '行№
+                        strKaisyaCd = spd_Syukka_Sheet.Cells(lngCurrentRow, enmCol_Syukka.KaisyaCd).Text    '会社ｺｰﾄﾞ
 
                         strSQL.Length = 0
                         strSQL.AppendLine("DELETE FROM H01_SYUKKA ")
@@ -579,25 +579,25 @@ Partial Public Class FRM_F34_002
 
                 ' A database null in any column makes CInt or CStr throw, and the whole refresh
                 ' ends in the error message.
-                spd_Henk_sheet.Cells(i, 0).Text = CStr(CInt(dr("KENPIN_SUR")))
-                spd_Henk_sheet.Cells(i, 1).Text = Com06.Com06_DayFmt(CStr(dr("KENPIN_YMD")).Trim)
-                spd_Henk_sheet.Cells(i, 2).Text = CStr(CInt(dr("ZAN_SUR")))
-                spd_Henk_sheet.Cells(i, 3).Text = CStr(dr("TUISEKI_CD_CSV"))
-                spd_Henk_sheet.Cells(i, 4).Text = Com06.Com06_DayFmt(CStr(dr("HAIT_YMD")).Trim)
-                spd_Henk_sheet.Cells(i, 5).Text = CStr(dr("DEN_NO")).Trim
-                spd_Henk_sheet.Cells(i, 6).Text = CStr(dr("TOKSK_CD")).Trim
-                spd_Henk_sheet.Cells(i, 7).Text = CStr(dr("TOKSK_NM1")).Trim
-                spd_Henk_sheet.Cells(i, 8).Text = CStr(dr("TOKSK_NM2")).Trim
-                spd_Henk_sheet.Cells(i, 9).Text = CStr(dr("LINE_NO")).Trim
-                spd_Henk_sheet.Cells(i, 10).Text = CStr(dr("HIN_CD")).Trim
-                spd_Henk_sheet.Cells(i, 11).Text = CStr(dr("HIN_NM1")).Trim
-                spd_Henk_sheet.Cells(i, 12).Text = CStr(dr("KIKAKU")).Trim
-                spd_Henk_sheet.Cells(i, 13).Text = CStr(dr("SOUKO_RM")).Trim
-                spd_Henk_sheet.Cells(i, 14).Text = CStr(dr("DATA_NO")).Trim
-                spd_Henk_sheet.Cells(i, 15).Text = Com06.Com06_DayFmt(CStr(dr("DEN_YMD")).Trim)
-                spd_Henk_sheet.Cells(i, 16).Text = CStr(dr("TUISEKI_FL")).Trim
-                spd_Henk_sheet.Cells(i, 17).Text = CStr(dr("KAISYA_CD")).Trim
-                spd_Henk_sheet.Cells(i, 18).Text = CStr(dr("MEI_SEQ")).Trim
+                spd_Henk_sheet.Cells(i, enmCol_Henk.kenpinSur).Text = CStr(CInt(dr("KENPIN_SUR")))
+                spd_Henk_sheet.Cells(i, enmCol_Henk.kenpinYmd).Text = Com06.Com06_DayFmt(CStr(dr("KENPIN_YMD")).Trim)
+                spd_Henk_sheet.Cells(i, enmCol_Henk.ZanSur).Text = CStr(CInt(dr("ZAN_SUR")))
+                spd_Henk_sheet.Cells(i, enmCol_Henk.TuisekiCdCSV).Text = CStr(dr("TUISEKI_CD_CSV"))
+                spd_Henk_sheet.Cells(i, enmCol_Henk.HaitYmd).Text = Com06.Com06_DayFmt(CStr(dr("HAIT_YMD")).Trim)
+                spd_Henk_sheet.Cells(i, enmCol_Henk.DenNo).Text = CStr(dr("DEN_NO")).Trim
+                spd_Henk_sheet.Cells(i, enmCol_Henk.TokskCd).Text = CStr(dr("TOKSK_CD")).Trim
+                spd_Henk_sheet.Cells(i, enmCol_Henk.TokskNm1).Text = CStr(dr("TOKSK_NM1")).Trim
+                spd_Henk_sheet.Cells(i, enmCol_Henk.TokskNm2).Text = CStr(dr("TOKSK_NM2")).Trim
+                spd_Henk_sheet.Cells(i, enmCol_Henk.LineNo).Text = CStr(dr("LINE_NO")).Trim
+                spd_Henk_sheet.Cells(i, enmCol_Henk.HinCd).Text = CStr(dr("HIN_CD")).Trim
+                spd_Henk_sheet.Cells(i, enmCol_Henk.HinNm).Text = CStr(dr("HIN_NM1")).Trim
+                spd_Henk_sheet.Cells(i, enmCol_Henk.Kikaku).Text = CStr(dr("KIKAKU")).Trim
+                spd_Henk_sheet.Cells(i, enmCol_Henk.SoukoRm).Text = CStr(dr("SOUKO_RM")).Trim
+                spd_Henk_sheet.Cells(i, enmCol_Henk.DataNo).Text = CStr(dr("DATA_NO")).Trim
+                spd_Henk_sheet.Cells(i, enmCol_Henk.DenYmd).Text = Com06.Com06_DayFmt(CStr(dr("DEN_YMD")).Trim)
+                spd_Henk_sheet.Cells(i, enmCol_Henk.TuisekiFl).Text = CStr(dr("TUISEKI_FL")).Trim
+                spd_Henk_sheet.Cells(i, enmCol_Henk.KaisyaCd).Text = CStr(dr("KAISYA_CD")).Trim
+                spd_Henk_sheet.Cells(i, enmCol_Henk.MeiSeq).Text = CStr(dr("MEI_SEQ")).Trim
             Next
 
             ' This is reached only when at least one row was loaded. Focus then goes back to the
@@ -654,13 +654,13 @@ Partial Public Class FRM_F34_002
                 For r As Integer = 0 To 0
                     Dim l_Row = ranges(ranID).Row + r
 
-                    Dim l_DATA_NO As String = spd_Henk_sheet.Cells(l_Row, 14).Text
-                    Dim l_LINE_NO As String = spd_Henk_sheet.Cells(l_Row, 9).Text
-                    Dim l_HIN_NM1 As String = spd_Henk_sheet.Cells(l_Row, 11).Text
-                    Dim l_MEI_SEQ As String = spd_Henk_sheet.Cells(l_Row, 18).Text
-                    Dim l_KAISYA_CD As String = spd_Henk_sheet.Cells(l_Row, 17).Text
-                    Dim l_DENY_YMD As String = spd_Henk_sheet.Cells(l_Row, 4).Text
-                    Dim l_ZAN_SUR As String = spd_Henk_sheet.Cells(l_Row, 2).Text
+                    Dim l_DATA_NO As String = spd_Henk_sheet.Cells(l_Row, enmCol_Henk.DataNo).Text
+                    Dim l_LINE_NO As String = spd_Henk_sheet.Cells(l_Row, enmCol_Henk.LineNo).Text
+                    Dim l_HIN_NM1 As String = spd_Henk_sheet.Cells(l_Row, enmCol_Henk.HinNm).Text
+                    Dim l_MEI_SEQ As String = spd_Henk_sheet.Cells(l_Row, enmCol_Henk.MeiSeq).Text
+                    Dim l_KAISYA_CD As String = spd_Henk_sheet.Cells(l_Row, enmCol_Henk.KaisyaCd).Text
+                    Dim l_DENY_YMD As String = spd_Henk_sheet.Cells(l_Row, enmCol_Henk.HaitYmd).Text
+                    Dim l_ZAN_SUR As String = spd_Henk_sheet.Cells(l_Row, enmCol_Henk.ZanSur).Text
 
                     ' InputBox returns an empty string on Cancel, so Cancel is handled by the
                     ' blank check below.
@@ -699,7 +699,7 @@ Partial Public Class FRM_F34_002
 
                     ' Tracking numbers are asked for only when the row's tracking flag column
                     ' holds 1. A blank flag cell makes CInt throw.
-                    If CInt(spd_Henk_sheet.Cells(l_Row, 16).Text) = 1 Then
+                    If CInt(spd_Henk_sheet.Cells(l_Row, enmCol_Henk.TuisekiFl).Text) = 1 Then
                         ' The entries are not trimmed, so spaces typed around the commas are
                         ' stored as part of each tracking number.
                         Dim tuiseki() As String = InputBox("追跡番号をカンマ区切りで" & l_HENKY_SUR & "個入力してください", "追跡番号指定").Split(","c)
@@ -783,9 +783,9 @@ Partial Public Class FRM_F34_002
                 For r As Integer = 0 To ranges(ranID).RowCount - 1
                     Dim l_Row = ranges(ranID).Row + r
 
-                    Dim l_DATA_NO As String = spd_Henk_sheet.Cells(l_Row, 14).Text
-                    Dim l_LINE_NO As String = spd_Henk_sheet.Cells(l_Row, 9).Text
-                    Dim l_KAISYA_CD As String = spd_Henk_sheet.Cells(l_Row, 17).Text
+                    Dim l_DATA_NO As String = spd_Henk_sheet.Cells(l_Row, enmCol_Henk.DataNo).Text
+                    Dim l_LINE_NO As String = spd_Henk_sheet.Cells(l_Row, enmCol_Henk.LineNo).Text
+                    Dim l_KAISYA_CD As String = spd_Henk_sheet.Cells(l_Row, enmCol_Henk.KaisyaCd).Text
 
                     sql.Length = 0
                     sql.AppendLine("DELETE FROM H02_HENKYAK ")
@@ -848,16 +848,16 @@ Partial Public Class FRM_F34_002
             For i As Integer = 0 To dts.Tables(0).Rows.Count - 1
                 Dim dr As System.Data.DataRow = dts.Tables(0).Rows(i)
 
-                spd_Nyuka_sheet.Cells(i, 0).Text = CStr(dr("AUTO_NO")).Trim
-                spd_Nyuka_sheet.Cells(i, 1).Text = CStr(dr("KAISYA_CD")).Trim
-                spd_Nyuka_sheet.Cells(i, 2).Text = CStr(dr("SOUKO_CD")).Trim
-                spd_Nyuka_sheet.Cells(i, 3).Text = CStr(dr("HDATA_NO")).Trim
-                spd_Nyuka_sheet.Cells(i, 4).Text = CStr(dr("SIRSK_CD")).Trim
-                spd_Nyuka_sheet.Cells(i, 5).Text = Com06.Com06_DayFmt(CStr(dr("KENPIN_YMD")).Trim)
-                spd_Nyuka_sheet.Cells(i, 6).Text = CStr(dr("HIN_CD")).Trim
-                spd_Nyuka_sheet.Cells(i, 7).Text = CStr(CInt(dr("KENPIN_SUR")))
-                spd_Nyuka_sheet.Cells(i, 8).Text = CStr(dr("INPMAN"))
-                spd_Nyuka_sheet.Cells(i, 9).Text = CStr(dr("TRK_YMD"))
+                spd_Nyuka_sheet.Cells(i, enmCol_Nyuka.AutoNo).Text = CStr(dr("AUTO_NO")).Trim
+                spd_Nyuka_sheet.Cells(i, enmCol_Nyuka.KaisyaCd).Text = CStr(dr("KAISYA_CD")).Trim
+                spd_Nyuka_sheet.Cells(i, enmCol_Nyuka.SoukoCd).Text = CStr(dr("SOUKO_CD")).Trim
+                spd_Nyuka_sheet.Cells(i, enmCol_Nyuka.HdataNo).Text = CStr(dr("HDATA_NO")).Trim
+                spd_Nyuka_sheet.Cells(i, enmCol_Nyuka.SirskCd).Text = CStr(dr("SIRSK_CD")).Trim
+                spd_Nyuka_sheet.Cells(i, enmCol_Nyuka.kenpinYmd).Text = Com06.Com06_DayFmt(CStr(dr("KENPIN_YMD")).Trim)
+                spd_Nyuka_sheet.Cells(i, enmCol_Nyuka.HinCd).Text = CStr(dr("HIN_CD")).Trim
+                spd_Nyuka_sheet.Cells(i, enmCol_Nyuka.kenpinSur).Text = CStr(CInt(dr("KENPIN_SUR")))
+                spd_Nyuka_sheet.Cells(i, enmCol_Nyuka.Inpman).Text = CStr(dr("INPMAN"))
+                spd_Nyuka_sheet.Cells(i, enmCol_Nyuka.TnkYmd).Text = CStr(dr("TRK_YMD"))
             Next
 
             spd_Nyuka_sheet.SetActiveCell(0, 0)
@@ -998,7 +998,7 @@ Partial Public Class FRM_F34_002
                 For r As Integer = 0 To ranges(ranID).RowCount - 1
                     Dim l_Row = ranges(ranID).Row + r
 
-                    Dim l_AUTO_NO As String = spd_Nyuka_sheet.Cells(l_Row, 0).Text
+                    Dim l_AUTO_NO As String = spd_Nyuka_sheet.Cells(l_Row, enmCol_Nyuka.AutoNo).Text
 
                     sql.Length = 0
                     sql.AppendLine("DELETE FROM H04_NYUKA ")
