@@ -2198,7 +2198,7 @@ lblExit:
                 Me.lblSyutokuYmd.Text = Com06_DayFmt(CStr(ds.Tables(0).Rows(0).Item("SYUTOKU_YMD")))
                 Me.lblSyutokuKin.Text = CDec(ds.Tables(0).Rows(0).Item("SYUTOKU_KIN")).ToString("#,##0") & " 円"
                 Me.lblTaiyoNensu.Text = CInt(ds.Tables(0).Rows(0).Item("TAIYO_NENSU")).ToString("#,##0") & " 年"
-                If CInt(ds.Tables(0).Rows(0).Item("ZAIKO_YOUHI")) = 0 Then
+                If CInt(ds.Tables(0).Rows(0).Item("ZAIKO_YOUHI")) = FKDef.genmZaikoYouhi.NotNeed Then
                     Me.lblMsg.Text = "在庫管理「不要」の商品のため、稼働率計算はできません"
                     Me.m_ZaikoKbn = 0
                 Else

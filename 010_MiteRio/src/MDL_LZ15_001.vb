@@ -256,7 +256,7 @@ Module MDL_LZ15_001
             strSQL.AppendLine(" WHERE ")
 
             '修理品以外
-            strSQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & 0 & ") = " & 101 & " AND ")
+            strSQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & FKDef.genmHinSyuBnr.Hanbai & ") = " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " AND ")
 
             If m_Joken.HinCd <> "" Then
                 strSQL.AppendLine(" B.HIN_CD = '" & Replace(m_Joken.HinCd, "'", "''") & "' AND")
@@ -335,7 +335,7 @@ Module MDL_LZ15_001
 
             '***** 修理品以外 *****'
 
-            strSQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & 0 & ") <> " & 101 & " AND ")
+            strSQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & FKDef.genmHinSyuBnr.Hanbai & ") <> " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " AND ")
 
 
             If m_Joken.HinCd <> "" Then
@@ -393,14 +393,14 @@ Module MDL_LZ15_001
             strSQL.AppendLine(" '' AS HIN_SYU_CD, ")
             ' Status 1 or 2 is shown as 修理中 and 10 as 修理済. Any other non-zero status gets ''. The
             ' label is carried in the HIN_SYU_RM column.
-            strSQL.AppendLine(" CASE WHEN SR.SYURI_STATE = " & 1 & " OR SR.SYURI_STATE = " & 2 & " THEN '修理中' ")
-            strSQL.AppendLine("      WHEN SR.SYURI_STATE = " & 10 & " THEN '修理済' ELSE '' END AS HIN_SYU_RM, ")
+            strSQL.AppendLine(" CASE WHEN SR.SYURI_STATE = " & FKDef.genmSyuriState.Syuri & " OR SR.SYURI_STATE = " & FKDef.genmSyuriState.Maintenance & " THEN '修理中' ")
+            strSQL.AppendLine("      WHEN SR.SYURI_STATE = " & FKDef.genmSyuriState.Sumi & " THEN '修理済' ELSE '' END AS HIN_SYU_RM, ")
             strSQL.AppendLine(" SR.START_YMD AS HAIT_YMD, ")
             ' Only status 10 gets an end date and a returned quantity, and the quantity is the
             ' full SUR. For example, a finished repair of 3 units gives HENK_SUR = 3, while an
             ' open one gives 0.
-            strSQL.AppendLine(" CASE WHEN SR.SYURI_STATE = " & 10 & " THEN SR.END_YMD ELSE '' END AS HENK_YMD, ")
-            strSQL.AppendLine(" CASE WHEN SR.SYURI_STATE = " & 10 & " THEN SR.SUR ELSE 0 END AS HENK_SUR, ")
+            strSQL.AppendLine(" CASE WHEN SR.SYURI_STATE = " & FKDef.genmSyuriState.Sumi & " THEN SR.END_YMD ELSE '' END AS HENK_YMD, ")
+            strSQL.AppendLine(" CASE WHEN SR.SYURI_STATE = " & FKDef.genmSyuriState.Sumi & " THEN SR.SUR ELSE 0 END AS HENK_SUR, ")
             strSQL.AppendLine(" 0 AS TANKA, ")
             strSQL.AppendLine(" 0 AS KIN, ")
             strSQL.AppendLine(" SR.SUR, ")
@@ -417,7 +417,7 @@ Module MDL_LZ15_001
 
             strSQL.AppendLine("WHERE")
             ' Status 0 rows are never read.
-            strSQL.AppendLine(" SR.SYURI_STATE <> " & 0 & " AND ")
+            strSQL.AppendLine(" SR.SYURI_STATE <> " & FKDef.genmSyuriState.Yoyaku & " AND ")
 
             If m_Joken.HinCd <> "" Then
                 strSQL.AppendLine(" SR.HIN_CD = '" & Replace(m_Joken.HinCd, "'", "''") & "' AND")
@@ -483,7 +483,7 @@ Module MDL_LZ15_001
 
 
             '修理品以外
-            strSQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & 0 & ") = " & 101 & " AND ")
+            strSQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & FKDef.genmHinSyuBnr.Hanbai & ") = " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " AND ")
 
             If m_Joken.HinCd <> "" Then
                 strSQL.AppendLine(" B.HIN_CD = '" & Replace(m_Joken.HinCd, "'", "''") & "' AND")
@@ -592,7 +592,7 @@ Module MDL_LZ15_001
             strSQL.AppendLine(" H.DATA_NO = B.DATA_NO AND H.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine(" INNER JOIN M52_HIN AS HN ON  ")
             ' Only products with ZAIKO_YOUHI = 1 are counted for rental days.
-            strSQL.AppendLine(" HN.ZAIKO_YOUHI = " & 1 & " AND ")
+            strSQL.AppendLine(" HN.ZAIKO_YOUHI = " & FKDef.genmZaikoYouhi.Need & " AND ")
             strSQL.AppendLine(" HN.HIN_CD = B.HIN_CD AND HN.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine(" LEFT JOIN M62_HIN_SYU AS HNS ON ")
             strSQL.AppendLine("  B.HIN_SYU_CD = HNS.HIN_SYU_CD AND HNS.KAISYA_CD = '" & gstrKaiCd & "' ")
@@ -623,7 +623,7 @@ Module MDL_LZ15_001
 
 
             '修理品以外
-            strSQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & 0 & ") = " & 101 & " AND ")
+            strSQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & FKDef.genmHinSyuBnr.Hanbai & ") = " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " AND ")
 
             If m_Joken.HinCd <> "" Then
                 strSQL.AppendLine(" B.HIN_CD = '" & Replace(m_Joken.HinCd, "'", "''") & "' AND")
@@ -691,7 +691,7 @@ Module MDL_LZ15_001
             If m_Joken.HinCd <> "" Then
                 strSQL.AppendLine(" M52.HIN_CD = '" & Replace(m_Joken.HinCd, "'", "''") & "' AND")
             End If
-            strSQL.AppendLine("M52.ZAIKO_YOUHI = " & 1 & " AND  ")
+            strSQL.AppendLine("M52.ZAIKO_YOUHI = " & FKDef.genmZaikoYouhi.Need & " AND  ")
             strSQL.AppendLine("M52.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             strSQL.AppendLine("ORDER BY  ")
@@ -749,13 +749,13 @@ Module MDL_LZ15_001
             strSQL.AppendLine("WHERE")
             ' Because this filter is on the LEFT-joined HN, R31 rows without a product master row
             ' are dropped, the same as with an inner join.
-            strSQL.AppendLine(" HN.ZAIKO_YOUHI = " & 1 & " AND ")
+            strSQL.AppendLine(" HN.ZAIKO_YOUHI = " & FKDef.genmZaikoYouhi.Need & " AND ")
             If m_Joken.HinCd <> "" Then
                 strSQL.AppendLine(" RUI.HIN_CD = '" & Replace(m_Joken.HinCd, "'", "''") & "' AND")
             End If
             ' A missing category counts as 0, so rows without one are kept. Only category 101 is
             ' excluded.
-            strSQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & 0 & ") <> " & 101 & " AND ")
+            strSQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & FKDef.genmHinSyuBnr.Hanbai & ") <> " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " AND ")
             ' Rows with DEN_BNR_CD 'A' are left out of the running quantities. Every other
             ' document type in R31 is included.
             strSQL.AppendLine(" RUI.DEN_BNR_CD <> 'A' AND ")
