@@ -390,33 +390,33 @@ RtnSub:
 
                     With gdtFK26_Seqsk.Rows(iLoopCnt)
                         '請求先コード
-                        spdBody_Sheet1.Cells(iLoopCnt, 0).Text = .Item("SEQSK_CD").ToString
+                        spdBody_Sheet1.Cells(iLoopCnt, enmCol.SeqskCd).Text = .Item("SEQSK_CD").ToString
                         '得意先名１
-                        spdBody_Sheet1.Cells(iLoopCnt, 1).Text = .Item("SEQSK_NM1").ToString
+                        spdBody_Sheet1.Cells(iLoopCnt, enmCol.SeqskNm1).Text = .Item("SEQSK_NM1").ToString
                         '得意先名２
-                        spdBody_Sheet1.Cells(iLoopCnt, 2).Text = .Item("SEQSK_NM2").ToString
+                        spdBody_Sheet1.Cells(iLoopCnt, enmCol.SeqskNm2).Text = .Item("SEQSK_NM2").ToString
                         '請求残
-                        spdBody_Sheet1.Cells(iLoopCnt, 3).Value = CDec(.Item("ZENZAN"))
+                        spdBody_Sheet1.Cells(iLoopCnt, enmCol.Zenkai).Value = CDec(.Item("ZENZAN"))
                         '入金額
-                        spdBody_Sheet1.Cells(iLoopCnt, 4).Value = CDec(.Item("NYU_KIN"))
+                        spdBody_Sheet1.Cells(iLoopCnt, enmCol.KonkaiNyu).Value = CDec(.Item("NYU_KIN"))
                         '当月請求額
-                        spdBody_Sheet1.Cells(iLoopCnt, 5).Value = CDec(.Item("KURIKOSI"))
+                        spdBody_Sheet1.Cells(iLoopCnt, enmCol.Kurikosi).Value = CDec(.Item("KURIKOSI"))
                         '売上額
-                        spdBody_Sheet1.Cells(iLoopCnt, 6).Value = CDec(.Item("URI_KIN")) - CDec(.Item("IKKATUZEI"))
+                        spdBody_Sheet1.Cells(iLoopCnt, enmCol.KonkaiUri_Nuki).Value = CDec(.Item("URI_KIN")) - CDec(.Item("IKKATUZEI"))
                         '一括税
-                        spdBody_Sheet1.Cells(iLoopCnt, 7).Value = CDec(.Item("IKKATUZEI"))
+                        spdBody_Sheet1.Cells(iLoopCnt, enmCol.KonkaiZei).Value = CDec(.Item("IKKATUZEI"))
                         '消費税合計
-                        spdBody_Sheet1.Cells(iLoopCnt, 8).Value = CDec(.Item("URI_KIN"))
+                        spdBody_Sheet1.Cells(iLoopCnt, enmCol.KonkaiUri_Komi).Value = CDec(.Item("URI_KIN"))
                         '今回請求額
-                        spdBody_Sheet1.Cells(iLoopCnt, 9).Value = CDec(.Item("KONZAN"))
+                        spdBody_Sheet1.Cells(iLoopCnt, enmCol.KonkaiZan).Value = CDec(.Item("KONZAN"))
                         '発行有無
                         If CInt(.Item("SEIQ_FL")) = 1 Then
-                            spdBody_Sheet1.Cells(iLoopCnt, 10).Text = "発行済"
+                            spdBody_Sheet1.Cells(iLoopCnt, enmCol.HakkoKbnNm).Text = "発行済"
                         Else
-                            spdBody_Sheet1.Cells(iLoopCnt, 10).Text = "未発行"
+                            spdBody_Sheet1.Cells(iLoopCnt, enmCol.HakkoKbnNm).Text = "未発行"
                         End If
                         '事業所
-                        spdBody_Sheet1.Cells(iLoopCnt, 11).Text = CStr(.Item("JIGYOU_RM"))
+                        spdBody_Sheet1.Cells(iLoopCnt, enmCol.JigyouRm).Text = CStr(.Item("JIGYOU_RM"))
 
                     End With
 
