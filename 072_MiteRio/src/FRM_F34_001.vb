@@ -302,16 +302,16 @@ Public Class FRM_F34_001
 
     Private Sub 中継ﾃﾞｰﾀ確認ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles 中継ﾃﾞｰﾀ確認ToolStripMenuItem.Click
         Dim frm As FRM_F34_002
-        Dim s As String
+        Dim strPassword As String
 
         frm = New FRM_F34_002
-        s = InputBox("パスワードを入力してください", "ハンディ連携処理")
+        strPassword = InputBox("パスワードを入力してください", "ハンディ連携処理")
         ' Comparison ignores case. One entry opens the relay view with updates allowed, another
         ' opens it read-only, and any other entry opens nothing.
-        If s.ToLower = "@MAGIC@lornefen".ToLower Then
+        If strPassword.ToLower = "@MAGIC@lornefen".ToLower Then
             frm.m_Kyoka_DataUpdate = True
             frm.Show()
-        ElseIf s.ToLower = "@MAGIC@".ToLower Then
+        ElseIf strPassword.ToLower = "@MAGIC@".ToLower Then
             frm.m_Kyoka_DataUpdate = False
             frm.Show()
         Else

@@ -659,7 +659,7 @@ Partial Public Class FRM_F34_002
                     Dim l_HIN_NM1 As String = spd_Henk_sheet.Cells(l_Row, enmCol_Henk.HinNm).Text
                     Dim l_MEI_SEQ As String = spd_Henk_sheet.Cells(l_Row, enmCol_Henk.MeiSeq).Text
                     Dim l_KAISYA_CD As String = spd_Henk_sheet.Cells(l_Row, enmCol_Henk.KaisyaCd).Text
-                    Dim l_DENY_YMD As String = spd_Henk_sheet.Cells(l_Row, enmCol_Henk.HaitYmd).Text
+                    Dim l_HAIT_YMD As String = spd_Henk_sheet.Cells(l_Row, enmCol_Henk.HaitYmd).Text
                     Dim l_ZAN_SUR As String = spd_Henk_sheet.Cells(l_Row, enmCol_Henk.ZanSur).Text
 
                     ' InputBox returns an empty string on Cancel, so Cancel is handled by the
@@ -692,7 +692,7 @@ Partial Public Class FRM_F34_002
                     End If
                     ' This is a text comparison against the grid's formatted delivery date, not a
                     ' date comparison.
-                    If l_HENKY_YMD.Trim < l_DENY_YMD Then
+                    If l_HENKY_YMD.Trim < l_HAIT_YMD Then
                         sErMsg = "返却日が配達日より前のため、更新を中止します"
                         Exit Try
                     End If
