@@ -206,7 +206,7 @@ Partial Public Class ProductMasterForm
                         ' Column 42 holds the sales tax class and column 44 the purchase tax
                         ' class. A class not in use prompts the user once per row. Answering No
                         ' stops the save with focus on that cell and no further message.
-                        intRet = _taxData.GetOneMst(CStr(.Cells(i, 42).Text), oneKazei, False, strMsg, True)
+                        intRet = _taxData.GetOneMst(.Cells(i, 42).Text, oneKazei, False, strMsg, True)
                         If intRet < 0 Then
                             GoTo PROC_EXIT
                         End If
@@ -219,7 +219,7 @@ Partial Public Class ProductMasterForm
                                 GoTo PROC_EXIT
                             End If
                         End If
-                        intRet = _taxData.GetOneMst(CStr(.Cells(i, 44).Text), oneKazei, False, strMsg, True)
+                        intRet = _taxData.GetOneMst(.Cells(i, 44).Text, oneKazei, False, strMsg, True)
                         If intRet < 0 Then
                             GoTo PROC_EXIT
                         End If
@@ -423,7 +423,7 @@ PROC_EXIT:
             If m_mode = MyMode.KobetuEditChanged Then
                 ' The check runs only in KobetuEditChanged mode, comparing lblTuisekiFl_Mae's text
                 ' with the selected tracking tag.
-                If CStr(lblTuisekiFl_Mae.Text) <> CStr(cboTuisekiFl.SelectedItem.Tag) Then
+                If lblTuisekiFl_Mae.Text <> CStr(cboTuisekiFl.SelectedItem.Tag) Then
                     '貸出中で未返却の情報がないかチェックする
                     intRet = _productData.FncCheck_HenkZan(txtCd.Text, strMsg)
                     If intRet < 0 Then
