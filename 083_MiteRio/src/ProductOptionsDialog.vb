@@ -35,7 +35,7 @@ Public Class ProductOptionsDialog
     ''' export when Excel is not registered, and loads the layout settings from the program's ini
     ''' file, falling back to the defaults.
     ''' </summary>
-    Private Sub FRM_M52_003_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ProductOptionsDialog_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim strCaption As String = ""
         Dim strValue As String = ""
         Dim frm As System.Windows.Forms.Form
@@ -139,7 +139,7 @@ Public Class ProductOptionsDialog
     ''' KeyPreview is on, so Escape reaches the form before the focused control; Handled stops it
     ''' from going further.
     ''' </summary>
-    Private Sub FRM_M52_003_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
+    Private Sub ProductOptionsDialog_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         Select Case e.KeyCode
             Case Keys.Escape
                 e.Handled = True
