@@ -1794,23 +1794,23 @@ Public Class SupplierReturnListForm
     ''' other controls as they are.
     ''' </summary>
     Private Sub InitChildCtrlAllowDrop(ByVal ParamArray PI_Container() As Control)
-        Dim obj As Control
+        Dim ctl As Control
         Dim i As Integer
 
 
         For i = 0 To PI_Container.Length - 1
-            For Each obj In PI_Container(i).Controls
+            For Each ctl In PI_Container(i).Controls
                 Select Case True
-                    Case TypeOf obj Is Ctl_GcColorText
-                        If CType(obj, Ctl_GcColorText).SideButtons.Count > 0 Then
+                    Case TypeOf ctl Is Ctl_GcColorText
+                        If CType(ctl, Ctl_GcColorText).SideButtons.Count > 0 Then
 
-                            If CType(obj, Ctl_GcColorText).SideButtons(0).Visible <> GrapeCity.Win.Editors.ButtonVisibility.NotShown Then
-                                CType(obj, Ctl_GcColorText).DropDown.AllowDrop = True
+                            If CType(ctl, Ctl_GcColorText).SideButtons(0).Visible <> GrapeCity.Win.Editors.ButtonVisibility.NotShown Then
+                                CType(ctl, Ctl_GcColorText).DropDown.AllowDrop = True
                             End If
                         End If
-                    Case TypeOf obj Is Panel, TypeOf obj Is GroupBox
-                        If obj.HasChildren = True Then
-                            Call InitChildCtrlAllowDrop(obj)
+                    Case TypeOf ctl Is Panel, TypeOf ctl Is GroupBox
+                        If ctl.HasChildren = True Then
+                            Call InitChildCtrlAllowDrop(ctl)
                         End If
                 End Select
             Next

@@ -811,8 +811,8 @@ Module MDL_DL06_001
         ' or group separator. For example, " 00123 " becomes "123". Empty or non-numeric input
         ' throws, and the callers' Catch turns that into an error message. The result is placed
         ' into SQL unquoted.
-        Dim num As Decimal = Decimal.Parse(value.Trim, System.Globalization.NumberStyles.Integer, System.Globalization.CultureInfo.InvariantCulture)
-        Return num.ToString(System.Globalization.CultureInfo.InvariantCulture)
+        Dim jDataNo As Decimal = Decimal.Parse(value.Trim, System.Globalization.NumberStyles.Integer, System.Globalization.CultureInfo.InvariantCulture)
+        Return jDataNo.ToString(System.Globalization.CultureInfo.InvariantCulture)
     End Function
 
 End Module
