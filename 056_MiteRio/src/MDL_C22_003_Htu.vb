@@ -2325,7 +2325,7 @@ Err_Exit:
             PO_HdStruct.CHECK_FL = 0
             PO_HdStruct.DENHA_FL = 0
             ' Every imported slip gets IMPORT_FL 1; the bulk delete selects slips by IMPORT_FL.
-            PO_HdStruct.IMPORT_FL = 1
+            PO_HdStruct.IMPORT_FL = FKDef.genmImportFl.Tran
             PO_HdStruct.INPMAN = gstrInpMan
 
             If CInt(PI_ImpData("SirskLstIdx")) >= 0 Then

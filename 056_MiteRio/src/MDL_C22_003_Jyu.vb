@@ -3165,7 +3165,7 @@ Exit_Function:
                 PO_HdStruct.MOKUTEKI_CD = PI_ImpData("MOKUTEKI_CD").ToString.Trim
                 PO_HdStruct.CHECK_FL = 0
                 PO_HdStruct.DENHA_FL = 0
-                PO_HdStruct.IMPORT_FL = 1
+                PO_HdStruct.IMPORT_FL = FKDef.genmImportFl.Tran
                 PO_HdStruct.INPMAN = gstrInpMan
 
                 ' Both rounding flags come from the customer master, not the file. The line amount

@@ -1866,7 +1866,7 @@ Partial Module MDL_C22_004_Sir
             If MDL_C22_001.IsKoumokuSelected("TAN_CD") = False Then
                 ' 0 takes the staff code from the supplier master's EIG_TNT_CD. Any other value
                 ' uses the input user's staff, department and business codes.
-                If FK01.gunyINP_TAN_KBN = 0 Then
+                If FK01.gunyINP_TAN_KBN = FKDef.genmInpTanKbn.Master Then
                     '担当者区分がマスタの場合
 
                     If CInt(PO_newRow.Item("SirskLstIdx")) >= 0 Then
@@ -2641,7 +2641,7 @@ Err_Exit:
 
             PO_HdStruct.CHECK_FL = 0    '未チェック
             PO_HdStruct.DEN_FL = 0      '未伝票発行
-            PO_HdStruct.IMPORT_FL = 1
+            PO_HdStruct.IMPORT_FL = FKDef.genmImportFl.Tran
             PO_HdStruct.INPMAN = gstrInpMan
 
             '印書用の計算に関わる情報を仕入先マスタから取得

@@ -3342,7 +3342,7 @@ Partial Module MDL_C22_004_Uri
                 PO_HdStruct.CHECK_FL = 0                                                ' チェックフラグ
                 PO_HdStruct.DEN_FL = 0                                                  ' 伝票フラグ
                 ' Marks the header as created by import, as opposed to screen entry.
-                PO_HdStruct.IMPORT_FL = 1                                               ' Importデータフラグ
+                PO_HdStruct.IMPORT_FL = FKDef.genmImportFl.Tran                         ' Importデータフラグ
                 PO_HdStruct.INPMAN = gstrInpMan                                         ' 入力者CD
 
                 ' KNG_HSU_FL and TAX_HSU_FL are later read by the detail builders for amount and
