@@ -521,7 +521,7 @@ Partial Class AuxClassificationForm
         Me.txtHinBnrCd2.orgNeedZaikoYou = False
         Me.txtHinBnrCd2.orgSiyoFlg = FK02.FK02Siyokbn.SiyoOn
         Me.txtHinBnrCd2.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr2
-        Me.txtHinBnrCd2.Size = New System.Drawing.Size(C_WIDTH_NM_TANI, 19)
+        Me.txtHinBnrCd2.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd2.TabIndex = 14
         Me.txtHinBnrCd2.Text = "1234"
         '
@@ -553,7 +553,7 @@ Partial Class AuxClassificationForm
         Me.txtHinBnrCd1.orgNeedZaikoYou = False
         Me.txtHinBnrCd1.orgSiyoFlg = FK02.FK02Siyokbn.SiyoOn
         Me.txtHinBnrCd1.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr1
-        Me.txtHinBnrCd1.Size = New System.Drawing.Size(C_WIDTH_NM_TANI, 19)
+        Me.txtHinBnrCd1.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd1.TabIndex = 13
         Me.txtHinBnrCd1.Text = "1234"
         '

@@ -116,7 +116,7 @@ Partial Class DeliveryDocumentPrintForm
         '
         'lblFrmTitle
         '
-        Me.lblFrmTitle.Text = C_XLS_SHEET_NM_SEI
+        Me.lblFrmTitle.Text = "納品書"
         '
         'pnl1
         '
@@ -404,7 +404,7 @@ Partial Class DeliveryDocumentPrintForm
         Me.chkInsatuOn_Seiq.Name = "chkInsatuOn_Seiq"
         Me.chkInsatuOn_Seiq.Size = New System.Drawing.Size(68, 17)
         Me.chkInsatuOn_Seiq.TabIndex = 3
-        Me.chkInsatuOn_Seiq.Text = C_XLS_SHEET_NM_SEIQ
+        Me.chkInsatuOn_Seiq.Text = "請求書"
         Me.chkInsatuOn_Seiq.UseVisualStyleBackColor = True
         '
         'chkInsatuOn_Juryo
@@ -414,7 +414,7 @@ Partial Class DeliveryDocumentPrintForm
         Me.chkInsatuOn_Juryo.Name = "chkInsatuOn_Juryo"
         Me.chkInsatuOn_Juryo.Size = New System.Drawing.Size(68, 17)
         Me.chkInsatuOn_Juryo.TabIndex = 2
-        Me.chkInsatuOn_Juryo.Text = C_XLS_SHEET_NM_JURYO
+        Me.chkInsatuOn_Juryo.Text = "受領書"
         Me.chkInsatuOn_Juryo.UseVisualStyleBackColor = True
         '
         'chkInsatuOn_Sei
@@ -424,7 +424,7 @@ Partial Class DeliveryDocumentPrintForm
         Me.chkInsatuOn_Sei.Name = "chkInsatuOn_Sei"
         Me.chkInsatuOn_Sei.Size = New System.Drawing.Size(68, 17)
         Me.chkInsatuOn_Sei.TabIndex = 0
-        Me.chkInsatuOn_Sei.Text = C_XLS_SHEET_NM_SEI
+        Me.chkInsatuOn_Sei.Text = "納品書"
         Me.chkInsatuOn_Sei.UseVisualStyleBackColor = True
         '
         'chkInsatuOn_Hikae
@@ -499,7 +499,7 @@ Partial Class DeliveryDocumentPrintForm
         Me.chkPreview.Location = New System.Drawing.Point(39, 140)
         Me.chkPreview.Name = "chkPreview"
         Me.chkPreview.Size = New System.Drawing.Size(152, 17)
-        Me.chkPreview.TabIndex = C_DSN_MEISAI_CNT
+        Me.chkPreview.TabIndex = 11
         Me.chkPreview.Text = "印刷プレビューあり"
         Me.chkPreview.UseVisualStyleBackColor = True
         '
