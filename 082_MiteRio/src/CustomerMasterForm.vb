@@ -4978,18 +4978,18 @@ Partial Public Class CustomerMasterForm
                     End If
 
                     ' Indexes 1 and 2 are always skipped. Every index that is not skipped sets
-                    ' obj, so GetKaisyu never runs with obj unset.
+                    ' ctlKaisyuCd, so GetKaisyu never runs with ctlKaisyuCd unset.
                     For intLop As Integer = 0 To 5
                         '0:月締め,3:中間決算,4:本決算,5:都度請求
                         '各締め毎に回収方法を指定していれば回収種別のチェック
-                        Dim obj As Control = Nothing
+                        Dim ctlKaisyuCd As Control = Nothing
                         Select Case intLop
                             Case 0
                                 '月締めの場合、締日があれば回収コードが必須
                                 If CInt(cboSimeYmd1.Text) = 0 Then
                                     Continue For
                                 Else
-                                    obj = txtKaisyuCd1
+                                    ctlKaisyuCd = txtKaisyuCd1
                                 End If
                             Case 1
                                 Continue For
@@ -5001,7 +5001,7 @@ Partial Public Class CustomerMasterForm
                                 If cboChuketM.Text.Trim = "" Then
                                     Continue For
                                 Else
-                                    obj = txtChuketKaisyuCd
+                                    ctlKaisyuCd = txtChuketKaisyuCd
                                 End If
                             Case 4
                                 '本決算
@@ -5009,14 +5009,14 @@ Partial Public Class CustomerMasterForm
                                 If cboHonketM.Text.Trim = "" Then
                                     Continue For
                                 Else
-                                    obj = txtHonketKaisyuCd
+                                    ctlKaisyuCd = txtHonketKaisyuCd
                                 End If
                             Case 5
                                 '都度ラジオチェックされていたら必須
                                 If radSimeTudo.Checked = False Then
                                     Continue For
                                 Else
-                                    obj = txtKaisyuCdTudo
+                                    ctlKaisyuCd = txtKaisyuCdTudo
                                 End If
                         End Select
 
@@ -5025,20 +5025,20 @@ Partial Public Class CustomerMasterForm
                         ' Every collection code tied to an active closing must resolve to exactly
                         ' one line, and that line must be of the Koufuri type. A failed lookup
                         ' replaces errMsg with a generic message.
-                        intFuncKekka = m_clsKaisyu.GetKaisyu(listKaisyu, errMsg, obj.Text.Trim, 0)
+                        intFuncKekka = m_clsKaisyu.GetKaisyu(listKaisyu, errMsg, ctlKaisyuCd.Text.Trim, 0)
                         If intFuncKekka <> 0 Then
                             errMsg = "回収方法マスタのチェックに失敗しました"
-                            Me.ActiveControl = obj
+                            Me.ActiveControl = ctlKaisyuCd
                             Exit Try
                         End If
                         If listKaisyu.Count > 1 Then
                             errMsg = "振替依頼する得意先の場合、回収方法コードには回収方法が１行のみのコードを指定してください"
-                            Me.ActiveControl = obj
+                            Me.ActiveControl = ctlKaisyuCd
                             Exit Try
                         Else
                             If listKaisyu(0).KAISYU_SYU_FL_1 <> AppDefinitions.genmKaisyuSyuFl.Koufuri Then
                                 errMsg = "振替依頼する得意先の場合、回収種別が「口振」の回収方法コードを指定してください"
-                                Me.ActiveControl = obj
+                                Me.ActiveControl = ctlKaisyuCd
                                 Exit Try
                             End If
                         End If
@@ -6227,13 +6227,13 @@ Partial Public Class CustomerMasterForm
             ' Preset to -255 before the update runs, so an exception caught below leaves -255 as
             ' the result instead of a missing value.
             e.Result = -255
-            Dim rtn1 As Integer = -255
+            Dim intRtn As Integer = -255
 
 
-            rtn1 = KousinToksk()
+            intRtn = KousinToksk()
 
             '戻り値セット
-            e.Result = rtn1
+            e.Result = intRtn
         Catch ex As Exception
             Dim trace As New StackTrace()
             Dim frame As StackFrame = trace.GetFrame(0)
