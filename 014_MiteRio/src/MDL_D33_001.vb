@@ -415,11 +415,11 @@ Module MDL_D33_001
         strSQL.AppendLine("  (D31.KAISYA_CD = M37_1.KAISYA_CD AND ")
         ' The same master is joined twice with different HAIHEN_FL values, to name HAIT_KBN and
         ' HENK_KBN separately. ISNULL turns a missing name into an empty string.
-        strSQL.AppendLine("   M37_1.HAIHEN_FL = " & 2 & " AND ")
+        strSQL.AppendLine("   M37_1.HAIHEN_FL = " & FKDef.genmHaihenFl.SirHaitatu & " AND ")
         strSQL.AppendLine("   D31.HAIT_KBN = M37_1.HAIHEN_CD) ")
         strSQL.AppendLine(" LEFT JOIN M37_HAIHEN AS M37_2 ON ")
         strSQL.AppendLine("  (D31.KAISYA_CD = M37_2.KAISYA_CD AND ")
-        strSQL.AppendLine("   M37_2.HAIHEN_FL = " & 3 & " AND ")
+        strSQL.AppendLine("   M37_2.HAIHEN_FL = " & FKDef.genmHaihenFl.SirHenkyaku & " AND ")
         strSQL.AppendLine("   D31.HENK_KBN = M37_2.HAIHEN_CD) ")
         strSQL.AppendLine(" LEFT JOIN M42_SIRSK AS M42 ON ")
         strSQL.AppendLine("  (D31.KAISYA_CD = M42.KAISYA_CD AND ")
@@ -447,7 +447,7 @@ Module MDL_D33_001
         strSQL.AppendLine("WHERE ")
         ' The test on an M62 column means lines whose HIN_SYU_CD has no M62 row are excluded, even
         ' though M62 is LEFT JOINed.
-        strSQL.AppendLine(" M62.HIN_SYU_BNR = " & 101 & " AND ")
+        strSQL.AppendLine(" M62.HIN_SYU_BNR = " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " AND ")
 
         ' Lines with zero quantity are never listed.
         strSQL.AppendLine(" D32.SUR <> 0 AND ")

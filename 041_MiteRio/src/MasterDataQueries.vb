@@ -231,12 +231,12 @@ Module MasterDataQueries
                 ' True restricts to ZAIKO_YOUHI = 1. False adds no condition at all, so it does
                 ' not select rows with 0.
                 If .ZaikoYou Then
-                    strSQL.AppendLine(" ZAIKO_YOUHI = " & 1 & " AND ")
+                    strSQL.AppendLine(" ZAIKO_YOUHI = " & FKDef.genmZaikoYouhi.Need & " AND ")
                 End If
                 ' True keeps only SIYO_KBN = 1 rows. False drops the condition and returns rows of
                 ' every SIYO_KBN value.
                 If .SiyoOn Then
-                    strSQL.AppendLine(" SIYO_KBN = " & 1 & " AND ")
+                    strSQL.AppendLine(" SIYO_KBN = " & FKDef.genmSiyoKbn.SiyoOn & " AND ")
                 End If
             End With
 
@@ -331,7 +331,7 @@ Module MasterDataQueries
                     strSQL.AppendLine(" TRK_YMD <= '" & Com06.Com06_DayFmt(.TrkYmdTo) & " 23:59:59' AND ")
                 End If
                 If .SiyoOn Then
-                    strSQL.AppendLine(" SIYO_KBN = " & 1 & " AND ")
+                    strSQL.AppendLine(" SIYO_KBN = " & FKDef.genmSiyoKbn.SiyoOn & " AND ")
                 End If
             End With
 
@@ -420,7 +420,7 @@ Module MasterDataQueries
                     strSQL.AppendLine(" TRK_YMD <= '" & Com06.Com06_DayFmt(.TrkYmdTo) & " 23:59:59' AND ")
                 End If
                 If .SiyoOn Then
-                    strSQL.AppendLine(" SIYO_KBN = " & 1 & " AND ")
+                    strSQL.AppendLine(" SIYO_KBN = " & FKDef.genmSiyoKbn.SiyoOn & " AND ")
                 End If
             End With
 
