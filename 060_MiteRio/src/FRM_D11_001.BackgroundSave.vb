@@ -384,17 +384,17 @@ Partial Public Class FRM_D11_001
                 ' the IkkatuZei update never lead to a stock check.
                 If m_DataNo <> 0 And gunyCHECK_ZAIKO <> FKDef.genmKyokaKbn.Nasi Then
                     '在庫確認
-                    Dim frm10 As New FRM_FK23("5", m_DataNo, txtHaitYmd.Text.Trim(), txtEndYmd.Text.Trim())
+                    Dim frmF23 As New FRM_FK23("5", m_DataNo, txtHaitYmd.Text.Trim(), txtEndYmd.Text.Trim())
                     ' If Cancel is already set while the form is constructed, the dialog is not
                     ' shown.
-                    If frm10.DialogResult = DialogResult.Cancel Then
+                    If frmF23.DialogResult = DialogResult.Cancel Then
                         'キャンセル
                     Else
                         'OK・×
-                        frm10.ShowDialog(Me)
+                        frmF23.ShowDialog(Me)
                     End If
-                    frm10.Dispose()
-                    frm10 = Nothing
+                    frmF23.Dispose()
+                    frmF23 = Nothing
                 End If
 
                 '自動採番した伝票Noの表示
