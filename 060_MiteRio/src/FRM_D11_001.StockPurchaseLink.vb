@@ -467,7 +467,7 @@ Partial Public Class FRM_D11_001
         ' row is used.
         sqlComCheck = gcnnMain.ExecuteAdapter(sbSQL, dtsLoad, "")
 
-        If sqlComCheck <> 0 Then
+        If sqlComCheck <> Com01Def.Com01Err.Ok Then
 
             If sqlComCheck = Com01Def.Com01Err.Inv Then
                 ret = 0
@@ -758,7 +758,7 @@ Proc_Exit:
 
             ' Only existence matters, since the rows are discarded in Finally. Returns 0 if found,
             ' 15 if none, and -255 on a read error or exception.
-            If sqlComCheck <> 0 Then
+            If sqlComCheck <> Com01Def.Com01Err.Ok Then
                 If sqlComCheck = Com01Def.Com01Err.Inv Then
                     ret = 15
                 Else
