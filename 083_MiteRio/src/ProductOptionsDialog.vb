@@ -38,14 +38,9 @@ Public Class ProductOptionsDialog
     Private Sub ProductOptionsDialog_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim strCaption As String = ""
         Dim strValue As String = ""
-        Dim frm As System.Windows.Forms.Form
-        Dim shc As GrapeCity.Win.Editors.GcShortcut
 
         Try
-            frm = Me
-            shc = GcShortcut1
-            Call ControlDefaults.SetShortcuts(frm, shc, Nothing, True)
-            GcShortcut1 = shc
+            Call ControlDefaults.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
             ' Assigned on every load, so a value put in this public field before the form is shown
             ' is overwritten. Each program id and name pair gets its own template file in
