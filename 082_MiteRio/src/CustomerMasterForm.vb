@@ -5970,8 +5970,8 @@ Partial Public Class CustomerMasterForm
                     FK04_GetComboSelectIndex(cboKngHsuFl, soToksk.KNG_HSU_FL, True, 0, 0)
                     FK04_GetComboSelectIndex(cboTkaSyurui, soToksk.TKA_SYURUI, True, 0, 0)
                     txtTkaKakeRate.Value = soToksk.TKA_KAKE_RATE
-                    FK04_GetComboSelectIndex(cboTkaSyuruiRent, soToksk.TKA_SYURUI_RENT, True, 0, 0)    ' M56)-2)RentalPriceRateType 20240325
-                    txtTkaKakeRateRent.Value = soToksk.TKA_KAKE_RATE_RENT                  ' M56)-2)RentalPrice掛率 20240325
+                    FK04_GetComboSelectIndex(cboTkaSyuruiRent, soToksk.TKA_SYURUI_RENT, True, 0, 0)    ' RentalPriceRateType 20240325
+                    txtTkaKakeRateRent.Value = soToksk.TKA_KAKE_RATE_RENT                  ' RentalPrice掛率 20240325
                     FK04_GetComboSelectIndex(cboNhnPrnFl, soToksk.NHN_PRN_FL, True, 0, 0)
                     FK04_GetComboSelectIndex(cboSekPrnFl, soToksk.SEK_PRN_FL, True, 0, 0)
                     txtUnsouCd.Text = Trim(soToksk.UNSOU_CD)
@@ -5982,8 +5982,8 @@ Partial Public Class CustomerMasterForm
                     txtTegataSite.Value = soToksk.TEGATA_SITE
                     txtKozaCd.Text = Trim(soToksk.KOZA_CD)
                     lblKozaNm.Text = Trim(soToksk.KOZA_NM)
-                    txtSousaiSirskCd.Text = Trim(soToksk.SOUSAI_SIRSK_CD)   'M56)-2)相殺仕入先コード追加 20240302
-                    lblSousaiSirskRm.Text = Trim(soToksk.SOUSAI_SIRSK_RM)   'M56)-2)相殺仕入先コード追加 20240302
+                    txtSousaiSirskCd.Text = Trim(soToksk.SOUSAI_SIRSK_CD)   '相殺仕入先コード追加 20240302
+                    lblSousaiSirskRm.Text = Trim(soToksk.SOUSAI_SIRSK_RM)   '相殺仕入先コード追加 20240302
                     txtGotantou1.Text = Trim(soToksk.GOTANTOU1)
                     txtGotantou2.Text = Trim(soToksk.GOTANTOU2)
                     txtGotantou3.Text = Trim(soToksk.GOTANTOU3)
