@@ -853,11 +853,11 @@ Partial Public Class AuxClassificationForm
 
                     Select Case m_curTaisyo
                         Case enmTaisyo.HnBnr1, enmTaisyo.HnBnr2, enmTaisyo.HnBnr3
-                            _sheet.Columns(m_nmCol).Width = 150
+                            _sheet.Columns(m_nmCol).Width = C_WIDTH_NM_HIN_BNR
                         Case enmTaisyo.Keisyo, enmTaisyo.Siharai
                             _sheet.Columns(m_nmCol).Width = 55
                         Case Else
-                            _sheet.Columns(m_nmCol).Width = 95
+                            _sheet.Columns(m_nmCol).Width = C_WIDTH_NM_BNR
                     End Select
 
                     ' With no rows, RowCount - 1 would be -1 and the cell ranges below would be
