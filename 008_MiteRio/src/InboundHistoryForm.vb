@@ -2068,7 +2068,7 @@ Partial Public Class InboundHistoryForm
                 ' The current-state row is given LOG_FL 0 by its query, so this compares the last
                 ' entry against the version before it. A result of 0 drops the last entry, 50
                 ' keeps both, and any other value fails with the message set by CompareDataList.
-                If m_Rireki(m_Rireki.Count - 1).LOG_FL = 0 Then
+                If m_Rireki(m_Rireki.Count - 1).LOG_FL = FKDef.genmLogKbn.None Then
                     lw_Ret = Me.CompareDataList(m_Rireki(m_Rireki.Count - 1), m_Rireki(m_Rireki.Count - 2), PO_ErrMsg)
                     Select Case lw_Ret
                         Case 50
@@ -2216,7 +2216,7 @@ Partial Public Class InboundHistoryForm
             lw_Sql.AppendLine(" NSHL.MNT_YMD ")
             lw_Ds = New DataSet
             lw_Err = AppGlobals.gcnnMain.ExecuteAdapter(lw_Sql.ToString, lw_Ds, "")
-            If lw_Err <> 0 Then
+            If lw_Err <> Com01Def.Com01Err.Ok Then
                 ' Inv becomes 15 with no message, which callers read as "no data". Every other
                 ' failure returns -255 with a message.
                 If lw_Err = Com01Def.Com01Err.Inv Then
@@ -2306,7 +2306,7 @@ Partial Public Class InboundHistoryForm
             lw_Sql.AppendLine(" NSBL.LINE_NO ")
             lw_Ds = New DataSet
             lw_Err = AppGlobals.gcnnMain.ExecuteAdapter(lw_Sql.ToString, lw_Ds, "")
-            If lw_Err <> 0 Then
+            If lw_Err <> Com01Def.Com01Err.Ok Then
                 If lw_Err = Com01Def.Com01Err.Inv Then
                     lw_ErrCode = 15
                 Else
@@ -2399,7 +2399,7 @@ Partial Public Class InboundHistoryForm
             lw_Sql.AppendLine(" NSH.KAISYA_CD = '" & lw_KaiCd & "' ")
             lw_Ds = New DataSet
             lw_Err = AppGlobals.gcnnMain.ExecuteAdapter(lw_Sql.ToString, lw_Ds, "")
-            If lw_Err <> 0 Then
+            If lw_Err <> Com01Def.Com01Err.Ok Then
                 If lw_Err = Com01Def.Com01Err.Inv Then
                     lw_ErrCode = 15
                 Else
@@ -2476,7 +2476,7 @@ Partial Public Class InboundHistoryForm
             lw_Sql.AppendLine(" NSB.LINE_NO ")
             lw_Ds = New DataSet
             lw_Err = AppGlobals.gcnnMain.ExecuteAdapter(lw_Sql.ToString, lw_Ds, "")
-            If lw_Err <> 0 Then
+            If lw_Err <> Com01Def.Com01Err.Ok Then
                 If lw_Err = Com01Def.Com01Err.Inv Then
                     lw_ErrCode = 15
                 Else
