@@ -431,7 +431,7 @@ PROC_EXIT:
             ' Both checks apply only when the search returns 0. A stock-managed or overhead
             ' product cannot be a set.
             If rtn = 0 Then
-                If FK02.gusrFK02_Hin.ZAIKO_YOUHI = 1 Then
+                If FK02.gusrFK02_Hin.ZAIKO_YOUHI = Definitions.genmZaikoYouhi.Need Then
                     PO_ErrMsg = "商品コード [ " & PO_Struct.KANSEIHIN_CD.Trim & " ] は在庫管理「必要」のためセット品に指定できません"
                     GoTo PROC_EXIT
                 ElseIf FK02.gusrFK02_Hin.SYOKEIHI_FL = 1 Then
