@@ -1293,7 +1293,7 @@ Public Class CLS_D61_Syu
 
     Dim rtn As Integer = -255
     Dim Saiban As FK01.typSaiban
-    Dim blnBigin As Boolean = False
+    Dim blnBegin As Boolean = False
 
     Try
 
@@ -1344,7 +1344,7 @@ Public Class CLS_D61_Syu
       ' The checks above run before BeginTrans, so a rejected slip never opens a transaction.
       If PI_CanCommit = True Then
         If m_Com01.BeginTrans = Com01Def.Com01Err.Ok Then
-          blnBigin = True
+          blnBegin = True
         Else
           PO_ErrMsg = "トランザクションの開始に失敗しました。"
           Exit Try
@@ -1411,7 +1411,7 @@ Public Class CLS_D61_Syu
 
       If PI_CanCommit = True Then
         m_Com01.Commit()
-        blnBigin = False
+        blnBegin = False
       End If
 
       ' A MAX_NO of 0 means no upper limit was obtained, and no warning is given.
@@ -1445,9 +1445,9 @@ Public Class CLS_D61_Syu
     Finally
 
       If PI_CanCommit = True Then
-        If blnBigin Then
+        If blnBegin Then
           m_Com01.RollBack()
-          blnBigin = False
+          blnBegin = False
         End If
       End If
 

@@ -737,11 +737,11 @@ txtSoukoCd_KeyDown_Exit:
 
         Dim wMsg As String = ""
         Dim wFrm As FRM_D61_002 = Nothing
-        Dim wT As New List(Of gtypFK03Syu)
+        Dim wSelLst As New List(Of gtypFK03Syu)
         Dim wJoken As gtypFK03SyuInitialCond
 
         Try
-            wT.Clear()
+            wSelLst.Clear()
 
             'フォーム表示部の変数初期化
             FK03Syu.m_SansyoInfo.Initialize()
@@ -766,15 +766,15 @@ txtSoukoCd_KeyDown_Exit:
             ' Only the first selected row is used, and SelLst must hold at least one row when
             ' IsSelected is true.
             If FK03Syu.m_SansyoInfo.IsSelected Then '選択された場合
-                wT = FK03Syu.m_SansyoInfo.SelLst
-                txtRepNm1.Text = wT(0).SYRSK_NM1
-                txtRepNm2.Text = wT(0).SYRSK_NM2
-                txtPostNo_Rep.Text = wT(0).SYRSK_POST_NO
-                txtAdr1_Rep.Text = wT(0).SYRSK_ADR1
-                txtAdr2_Rep.Text = wT(0).SYRSK_ADR2
-                txtTelNo_Rep.Text = wT(0).SYRSK_TELNO
-                txtFaxNo_Rep.Text = wT(0).SYRSK_FAXNO
-                txtGotantou_Rep.Text = wT(0).SYRSK_GOTANTOU
+                wSelLst = FK03Syu.m_SansyoInfo.SelLst
+                txtRepNm1.Text = wSelLst(0).SYRSK_NM1
+                txtRepNm2.Text = wSelLst(0).SYRSK_NM2
+                txtPostNo_Rep.Text = wSelLst(0).SYRSK_POST_NO
+                txtAdr1_Rep.Text = wSelLst(0).SYRSK_ADR1
+                txtAdr2_Rep.Text = wSelLst(0).SYRSK_ADR2
+                txtTelNo_Rep.Text = wSelLst(0).SYRSK_TELNO
+                txtFaxNo_Rep.Text = wSelLst(0).SYRSK_FAXNO
+                txtGotantou_Rep.Text = wSelLst(0).SYRSK_GOTANTOU
 
                 ChangeKosinBtnStateToCanUse()
             End If
