@@ -295,11 +295,11 @@ Module MDL_LZ12_001
         ' Each optional condition ends in AND, and the fixed KAISYA_CD test at the end closes the
         ' chain. New conditions must follow the same pattern and go before that last line.
         If m_Joken.Fukumu_ZaikoYouhi_NotNeed = False Then
-            strSQL.AppendLine(" HN.ZAIKO_YOUHI = " & 1 & " AND")
+            strSQL.AppendLine(" HN.ZAIKO_YOUHI = " & FKDef.genmZaikoYouhi.Need & " AND")
         End If
 
         If m_Joken.SoukoKbn_NotChokuso Then
-            strSQL.AppendLine(" SO.SOUKO_KBN <> " & 0 & " AND")
+            strSQL.AppendLine(" SO.SOUKO_KBN <> " & FKDef.genmSoukoKbn.ZaikoNotNeed & " AND")
         End If
 
         ' BETWEEN includes both ends. Because the dates are compared as strings, KikanFr, KikanTo
@@ -348,7 +348,7 @@ Module MDL_LZ12_001
 
         If m_Joken.ZaikoHyoji = ZaikoHyouji.CyoboZaiko Then '20080506
             ' A line with no M62_HIN_SYU row counts as 0 through ISNULL, so it is kept.
-            strSQL.AppendLine(" ISNULL(SB.HIN_SYU_BNR," & 0 & ") <> " & 101 & " AND ")
+            strSQL.AppendLine(" ISNULL(SB.HIN_SYU_BNR," & FKDef.genmHinSyuBnr.Hanbai & ") <> " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " AND ")
         End If
 
         ' This condition has no trailing AND and must stay last in the WHERE clause.
@@ -428,11 +428,11 @@ Module MDL_LZ12_001
         strSQL.AppendLine("  SB.KAISYA_CD = '" & gstrKaiCd & "' ")
         strSQL.AppendLine("WHERE")
         If m_Joken.Fukumu_ZaikoYouhi_NotNeed = False Then
-            strSQL.AppendLine(" HN.ZAIKO_YOUHI = " & 1 & " AND")
+            strSQL.AppendLine(" HN.ZAIKO_YOUHI = " & FKDef.genmZaikoYouhi.Need & " AND")
         End If
 
         If m_Joken.SoukoKbn_NotChokuso Then
-            strSQL.AppendLine(" SO.SOUKO_KBN <> " & 0 & " AND")
+            strSQL.AppendLine(" SO.SOUKO_KBN <> " & FKDef.genmSoukoKbn.ZaikoNotNeed & " AND")
         End If
 
         If m_Joken.Hiduke = FKDef.genmZaikoKjn.HaitYmd Then '20090228
@@ -474,7 +474,7 @@ Module MDL_LZ12_001
         ' Same HIN_SYU_BNR rule as in the purchase branch. Lines without a type row count as 0 and
         ' are kept.
         If m_Joken.ZaikoHyoji = ZaikoHyouji.CyoboZaiko Then  '20080508
-            strSQL.AppendLine(" ISNULL(SB.HIN_SYU_BNR," & 0 & ") <> " & 101 & " AND ")
+            strSQL.AppendLine(" ISNULL(SB.HIN_SYU_BNR," & FKDef.genmHinSyuBnr.Hanbai & ") <> " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " AND ")
         End If
         strSQL.AppendLine(" H.KAISYA_CD = '" & gstrKaiCd & "' ")
 
@@ -574,11 +574,11 @@ Module MDL_LZ12_001
         ' in that mode the other branches skip that filter as well.
         strSQL.AppendLine(" WHERE")
         If m_Joken.Fukumu_ZaikoYouhi_NotNeed = False Then
-            strSQL.AppendLine(" HN.ZAIKO_YOUHI = " & 1 & " AND")
+            strSQL.AppendLine(" HN.ZAIKO_YOUHI = " & FKDef.genmZaikoYouhi.Need & " AND")
         End If
 
         If m_Joken.SoukoKbn_NotChokuso Then
-            strSQL.AppendLine(" SO.SOUKO_KBN <> " & 0 & " AND")
+            strSQL.AppendLine(" SO.SOUKO_KBN <> " & FKDef.genmSoukoKbn.ZaikoNotNeed & " AND")
         End If
 
         ''変更　20090218
@@ -711,11 +711,11 @@ Module MDL_LZ12_001
         strSQL.AppendLine("  SB.KAISYA_CD = '" & gstrKaiCd & "' ")
         strSQL.AppendLine(" WHERE")
         If m_Joken.Fukumu_ZaikoYouhi_NotNeed = False Then
-            strSQL.AppendLine(" HN.ZAIKO_YOUHI = " & 1 & " AND")
+            strSQL.AppendLine(" HN.ZAIKO_YOUHI = " & FKDef.genmZaikoYouhi.Need & " AND")
         End If
 
         If m_Joken.SoukoKbn_NotChokuso Then
-            strSQL.AppendLine(" SO.SOUKO_KBN <> " & 0 & " AND")
+            strSQL.AppendLine(" SO.SOUKO_KBN <> " & FKDef.genmSoukoKbn.ZaikoNotNeed & " AND")
         End If
 
         ''変更　20090218
@@ -819,20 +819,20 @@ Module MDL_LZ12_001
 
         strSQL.AppendLine("WHERE")
         If m_Joken.Fukumu_ZaikoYouhi_NotNeed = False Then
-            strSQL.AppendLine(" HN.ZAIKO_YOUHI = " & 1 & " AND")
+            strSQL.AppendLine(" HN.ZAIKO_YOUHI = " & FKDef.genmZaikoYouhi.Need & " AND")
         End If
 
         If m_Joken.SoukoKbn_NotChokuso Then
-            strSQL.AppendLine(" SO.SOUKO_KBN <> " & 0 & " AND")
+            strSQL.AppendLine(" SO.SOUKO_KBN <> " & FKDef.genmSoukoKbn.ZaikoNotNeed & " AND")
         End If
 
         ' Only repairs with URI_DEN_NO 0 are listed, and only those whose SYURI_STATE is outside
         ' the listed values.
         strSQL.AppendLine(" SR.URI_DEN_NO = 0 AND ")
         ''変更　20090218
-        strSQL.AppendLine(" SR.SYURI_STATE NOT IN ('" & 0 & "','" & _
-                                                        1 & "','" & _
-                                                        2 & "') AND")
+        strSQL.AppendLine(" SR.SYURI_STATE NOT IN ('" & FKDef.genmSyuriState.Yoyaku & "','" & _
+                                                        FKDef.genmSyuriState.Syuri & "','" & _
+                                                        FKDef.genmSyuriState.Maintenance & "') AND")
         strSQL.AppendLine(" (SR.END_YMD BETWEEN '" & EscSql(m_Joken.KikanFr) & "' AND '" & EscSql(m_Joken.KikanTo) & "') AND")
 
         If m_Joken.SoukoCd <> "" Then
@@ -930,18 +930,18 @@ Module MDL_LZ12_001
 
         strSQL.AppendLine("WHERE")
         If m_Joken.Fukumu_ZaikoYouhi_NotNeed = False Then
-            strSQL.AppendLine(" HN.ZAIKO_YOUHI = " & 1 & " AND")
+            strSQL.AppendLine(" HN.ZAIKO_YOUHI = " & FKDef.genmZaikoYouhi.Need & " AND")
         End If
 
         If m_Joken.SoukoKbn_NotChokuso Then
             ' SO_SYU is joined on the same SR.SOUKO_CD as SO, and SO is an inner join. Rows
             ' reaching this test therefore have that warehouse row in both.
-            strSQL.AppendLine(" SO_SYU.SOUKO_KBN <> " & 0 & " AND")
+            strSQL.AppendLine(" SO_SYU.SOUKO_KBN <> " & FKDef.genmSoukoKbn.ZaikoNotNeed & " AND")
         End If
 
         strSQL.AppendLine(" SR.URI_DEN_NO = 0 AND ")
         ''変更　20090218
-        strSQL.AppendLine(" SR.SYURI_STATE <> " & 0 & " AND")
+        strSQL.AppendLine(" SR.SYURI_STATE <> " & FKDef.genmSyuriState.Yoyaku & " AND")
         strSQL.AppendLine(" (SR.START_YMD BETWEEN '" & EscSql(m_Joken.KikanFr) & "' AND '" & EscSql(m_Joken.KikanTo) & "') AND")
 
         If m_Joken.SoukoCd <> "" Then
@@ -1061,14 +1061,14 @@ Module MDL_LZ12_001
         strSQL.AppendLine("  B.DENKU_CD= '711') AND ")
 
         If m_Joken.Fukumu_ZaikoYouhi_NotNeed = False Then
-            strSQL.AppendLine(" HN.ZAIKO_YOUHI = " & 1 & " AND")
+            strSQL.AppendLine(" HN.ZAIKO_YOUHI = " & FKDef.genmZaikoYouhi.Need & " AND")
         End If
 
         If m_Joken.SoukoKbn_NotChokuso Then
             ' A row is kept if either the header warehouse or the body warehouse has SOUKO_KBN <>
             ' 0. A missing warehouse gives Null on its side, so the other side decides.
-            strSQL.AppendLine(" (SO.SOUKO_KBN <> " & 0 & " OR")
-            strSQL.AppendLine(" SO2.SOUKO_KBN <> " & 0 & ") AND")
+            strSQL.AppendLine(" (SO.SOUKO_KBN <> " & FKDef.genmSoukoKbn.ZaikoNotNeed & " OR")
+            strSQL.AppendLine(" SO2.SOUKO_KBN <> " & FKDef.genmSoukoKbn.ZaikoNotNeed & ") AND")
         End If
 
         strSQL.AppendLine(" (H.DEN_YMD BETWEEN '" & EscSql(m_Joken.KikanFr) & "' AND '" & EscSql(m_Joken.KikanTo) & "') AND")
@@ -1192,14 +1192,14 @@ Module MDL_LZ12_001
         strSQL.AppendLine("  B.DENKU_CD= '713') AND ")
 
         If m_Joken.Fukumu_ZaikoYouhi_NotNeed = False Then
-            strSQL.AppendLine(" HN.ZAIKO_YOUHI = " & 1 & " AND")
+            strSQL.AppendLine(" HN.ZAIKO_YOUHI = " & FKDef.genmZaikoYouhi.Need & " AND")
         End If
 
         If m_Joken.SoukoKbn_NotChokuso Then
             ' The same either-warehouse rule as the incoming branch, with SO now being the
             ' header's issuing warehouse.
-            strSQL.AppendLine(" (SO.SOUKO_KBN <> " & 0 & " OR")
-            strSQL.AppendLine(" SO2.SOUKO_KBN <> " & 0 & ") AND")
+            strSQL.AppendLine(" (SO.SOUKO_KBN <> " & FKDef.genmSoukoKbn.ZaikoNotNeed & " OR")
+            strSQL.AppendLine(" SO2.SOUKO_KBN <> " & FKDef.genmSoukoKbn.ZaikoNotNeed & ") AND")
         End If
 
         strSQL.AppendLine(" (H.DEN_YMD BETWEEN '" & EscSql(m_Joken.KikanFr) & "' AND '" & EscSql(m_Joken.KikanTo) & "') AND")
@@ -1330,11 +1330,11 @@ Module MDL_LZ12_001
             ' HN and SO are inner joins here, so these filters only narrow the pairs found in
             ' MAIN.
             If m_Joken.Fukumu_ZaikoYouhi_NotNeed = False Then
-                strSQL.AppendLine(" HN.ZAIKO_YOUHI = " & 1 & " AND")
+                strSQL.AppendLine(" HN.ZAIKO_YOUHI = " & FKDef.genmZaikoYouhi.Need & " AND")
             End If
 
             If m_Joken.SoukoKbn_NotChokuso Then
-                strSQL.AppendLine(" SO.SOUKO_KBN <> " & 0 & " AND")
+                strSQL.AppendLine(" SO.SOUKO_KBN <> " & FKDef.genmSoukoKbn.ZaikoNotNeed & " AND")
             End If
             If m_Joken.SoukoCd <> "" Then
                 strSQL.AppendLine(" MAIN.SOUKO_CD = '" & EscSql(m_Joken.SoukoCd) & "' AND")
@@ -1452,16 +1452,16 @@ Module MDL_LZ12_001
 
 
         If m_Joken.Fukumu_ZaikoYouhi_NotNeed = False Then
-            strSQL.AppendLine(" HN.ZAIKO_YOUHI = " & 1 & " AND")
+            strSQL.AppendLine(" HN.ZAIKO_YOUHI = " & FKDef.genmZaikoYouhi.Need & " AND")
         End If
 
         If m_Joken.SoukoKbn_NotChokuso Then
-            strSQL.AppendLine(" SO.SOUKO_KBN <> " & 0 & " AND")
+            strSQL.AppendLine(" SO.SOUKO_KBN <> " & FKDef.genmSoukoKbn.ZaikoNotNeed & " AND")
         End If
         ' For CyoboZaiko the totals drop the HIN_SYU_BNR 101 lines and any DEN_BNR_CD 'A' rows.
         ' Rows with no type record count as 0 and are kept.
         If m_Joken.ZaikoHyoji = ZaikoHyouji.CyoboZaiko Then '20081003　修正
-            strSQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & 0 & ") <> " & 101 & " AND ")
+            strSQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR," & FKDef.genmHinSyuBnr.Hanbai & ") <> " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " AND ")
             strSQL.AppendLine(" RUI.DEN_BNR_CD <> 'A' AND ")
         End If
         strSQL.AppendLine(" RUI.KAISYA_CD = '" & gstrKaiCd & "' ")
