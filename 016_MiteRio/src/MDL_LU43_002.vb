@@ -237,7 +237,7 @@ Module MDL_LU43_002
                     L_Sql.AppendLine(" H.DEN_YMD <= '" & SqlStr(m_Joken.KikanTo) & "' AND ")
                 End If
                 ' Only headers with KEIJO_FL 1 are counted.
-                L_Sql.AppendLine(" H.KEIJO_FL = " & 1 & " AND ")
+                L_Sql.AppendLine(" H.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")
                 L_Sql.AppendLine(" H.KAISYA_CD = '" & gstrKaiCd & "' ")
             End If
 
@@ -390,7 +390,7 @@ Module MDL_LU43_002
                 If m_Joken.KikanTo2 <> "        " Then
                     L_Sql.AppendLine(" H.DEN_YMD <= '" & SqlStr(m_Joken.KikanTo2) & "' AND ")
                 End If
-                L_Sql.AppendLine(" H.KEIJO_FL = " & 1 & " AND ")
+                L_Sql.AppendLine(" H.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")
                 L_Sql.AppendLine(" H.KAISYA_CD = '" & gstrKaiCd & "' ")
             End If
 
