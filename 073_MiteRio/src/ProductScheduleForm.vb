@@ -2165,14 +2165,14 @@ Public Class ProductScheduleForm
     End Sub
 
     Private Sub lblColorMitumori_Click(sender As Object, e As EventArgs) Handles lblColorMitumori.Click, lblColorJyuZan.Click, lblColorJyuYoyaku.Click, lblColorUri.Click, lblColorUriHen.Click, lblColorSyuYoyaku.Click, lblColorSyu.Click, lblColorSyuSumi.Click
-        Dim obj As Label = CType(sender, Label)
+        Dim lblClicked As Label = CType(sender, Label)
 
         Dim cdgColor As New ColorDialog()
         ' The dialog starts from the clicked label's current colour.
-        cdgColor.Color = CType(sender, Label).BackColor
+        cdgColor.Color = lblClicked.BackColor
 
         If cdgColor.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            obj.BackColor = cdgColor.Color
+            lblClicked.BackColor = cdgColor.Color
         End If
 
         ' All eight fields are reread from the labels whether or not the dialog was accepted. The
