@@ -137,7 +137,7 @@ Partial Public Class FRM_D11_001
             strSQL.AppendLine("   D21.HTU_NO = D22.HTU_NO) ")
             strSQL.AppendLine("WHERE ")
             '未入荷のみを検索し、仕入伝票NoはJDATA_NOから検索する
-            strSQL.AppendLine(" D21.HTU_STATE = " & 0 & " AND ")    '未入荷
+            strSQL.AppendLine(" D21.HTU_STATE = " & FKDef.genmHtuState.Hatyu & " AND ")    '未入荷
             strSQL.AppendLine(" ( ")
             ' A body line matches by its own JDATA_NO, or by the header's JDATA_NO when the line's
             ' JDATA_NO is 0.
@@ -146,7 +146,7 @@ Partial Public Class FRM_D11_001
             strSQL.AppendLine(" ) AND ")
             strSQL.AppendLine(" D22.LINE_NO <> " & gunyTAX_LAST_LINE_NO & " AND ")          '消費税行より前
             strSQL.AppendLine(" D22.DENKU_CD <> '090' AND ")
-            strSQL.AppendLine(" D22.NYUUKA_FL <> " & 1 & " AND ")  '同時発注完納したデータを除く
+            strSQL.AppendLine(" D22.NYUUKA_FL <> " & FKDef.genmNyuukaFl.All & " AND ")  '同時発注完納したデータを除く
             strSQL.AppendLine(" D21.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
             strSQL.AppendLine("GROUP BY ")
             strSQL.AppendLine(" D21.HDATA_NO, D21.HTU_NO, D21.SIRSK_CD, ")

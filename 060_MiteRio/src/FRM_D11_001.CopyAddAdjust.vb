@@ -471,7 +471,7 @@ Partial Public Class FRM_D11_001
             ' SQL literal.
             WK_SQL += " NN.TOKSK_CD = '" & Replace(Trim(PI_TokskCd), "'", "''") & "' AND"
             ' Only rows with SIYO_KBN = 1 are candidates.
-            WK_SQL += " NN.SIYO_KBN = " & 1 & " AND"
+            WK_SQL += " NN.SIYO_KBN = " & FKDef.genmSiyoKbn.SiyoOn & " AND"
             WK_SQL += " NN.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
             WK_SQL += "ORDER BY"
             WK_SQL += " NN.HINDO DESC, NN.NOUNYU_CD ASC "
@@ -669,9 +669,9 @@ Partial Public Class FRM_D11_001
             WK_SQL += " SB.HIN_CD = '" & Replace(Trim(PI_HinCd), "'", "''") & "' AND "
             ' Lines whose product type has a nonzero HIN_SYU_BNR are excluded. Lines with no
             ' M62_HIN_SYU match count as 0 and are kept.
-            WK_SQL += "  ISNULL(HNS.HIN_SYU_BNR," & 0 & ") = " & 0 & " AND "   '1015 品種分類商品以外
+            WK_SQL += "  ISNULL(HNS.HIN_SYU_BNR," & FKDef.genmHinSyuBnr.Hanbai & ") = " & FKDef.genmHinSyuBnr.Hanbai & " AND "   '1015 品種分類商品以外
             ' Only purchases under slip categories that update unit prices count.
-            WK_SQL += " DN.TANKA_UPD_FL <> " & 0 & " AND "
+            WK_SQL += " DN.TANKA_UPD_FL <> " & FKDef.genmTankaUpdFl.Nasi & " AND "
             ' With a blank cost date, the newest purchase of any date is used.
             If Trim(PI_GenkaKjnYmd) <> "" Then
                 WK_SQL += " SH.DEN_YMD <= '" & Replace(Com06_99toDD(PI_GenkaKjnYmd), "'", "''") & "' AND "
