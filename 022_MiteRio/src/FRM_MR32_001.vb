@@ -235,10 +235,10 @@ Public Class FRM_MR32_001
                     ' Copies each item name into the row header because columns 0 and 1 are hidden
                     ' next. Column 0 must stay in the sheet, since MoveRecord reads the field
                     ' names from it.
-                    .RowHeader.Cells(Row, 0).Text = .Cells(Row, 1).Text
+                    .RowHeader.Cells(Row, 0).Text = .Cells(Row, enmCol.FieldKm).Text
                 Next
-                .Columns(0).Visible = False
-                .Columns(1).Visible = False
+                .Columns(enmCol.FieldNm).Visible = False
+                .Columns(enmCol.FieldKm).Visible = False
                 .Columns(enmCol.Setumei).BackColor = CtlDef.lockedBackColor
             End With
             '#終了処理

@@ -97,7 +97,7 @@ Public Class FRM_MR52_001
             btnPrev.Enabled = False
 
             ' Row 0, column 2 is the first value cell, since columns 0 and 1 are hidden.
-            spd1_Sheet1.SetActiveCell(0, 2)
+            spd1_Sheet1.SetActiveCell(0, enmCol.MainVal)
             spd1.ShowActiveCell(VerticalPosition.Nearest, HorizontalPosition.Nearest)
 
         Catch ex As Exception
@@ -300,13 +300,13 @@ Public Class FRM_MR52_001
                 ' and 1 are hidden.
                 For i As Integer = 0 To .RowCount - 1
 
-                    .RowHeader.Cells(i, 0).Text = .Cells(i, 1).Text
+                    .RowHeader.Cells(i, 0).Text = .Cells(i, enmCol.FieldKm).Text
                 Next
             End With
 
             ' Hidden, not removed: MoveRecord still reads the field name from this column.
-            Me.spd1_Sheet1.Columns.Item(0).Visible = False 'フィールド名
-            Me.spd1_Sheet1.Columns.Item(1).Visible = False
+            Me.spd1_Sheet1.Columns.Item(enmCol.FieldNm).Visible = False 'フィールド名
+            Me.spd1_Sheet1.Columns.Item(enmCol.FieldKm).Visible = False
 
             Me.spd1_Sheet1.Columns.Item(enmCol.Setumei).BackColor = CtlDef.lockedBackColor
 
@@ -650,18 +650,18 @@ Public Class FRM_MR52_001
                 Case MstDef.defLogFl.Add
                     lblLogFl.Text = "新規"
                     lblLogFl.ForeColor = Color.Blue
-                    spd1_Sheet1.Columns.Item(3).Visible = False
-                    spd1_Sheet1.Columns.Item(2).Label = "新規登録"
+                    spd1_Sheet1.Columns.Item(enmCol.AftVal).Visible = False
+                    spd1_Sheet1.Columns.Item(enmCol.MainVal).Label = "新規登録"
                 Case MstDef.defLogFl.UpdBefore
                     lblLogFl.Text = "変更"
                     lblLogFl.ForeColor = Color.Green
-                    spd1_Sheet1.Columns.Item(3).Visible = True
-                    spd1_Sheet1.Columns.Item(2).Label = "変更前"
+                    spd1_Sheet1.Columns.Item(enmCol.AftVal).Visible = True
+                    spd1_Sheet1.Columns.Item(enmCol.MainVal).Label = "変更前"
                 Case MstDef.defLogFl.Del
                     lblLogFl.Text = "削除"
                     lblLogFl.ForeColor = Color.Red
-                    spd1_Sheet1.Columns.Item(3).Visible = False
-                    spd1_Sheet1.Columns.Item(2).Label = "削除内容"
+                    spd1_Sheet1.Columns.Item(enmCol.AftVal).Visible = False
+                    spd1_Sheet1.Columns.Item(enmCol.MainVal).Label = "削除内容"
             End Select
 
             drOyaSub = Nothing
@@ -697,61 +697,61 @@ Public Class FRM_MR52_001
             ' Column 0 of every sheet row holds the DataRow column name. Each field listed in the
             ' sheet must exist in both tables, or the indexer throws and the whole display fails.
             For i As Integer = 0 To spd1_Sheet1.RowCount - 1
-                Dim strFldNm As String = spd1_Sheet1.Cells(i, 0).Text
-                spd1_Sheet1.Cells(i, 2).Text = drOyaMain(strFldNm).ToString
+                Dim strFldNm As String = spd1_Sheet1.Cells(i, enmCol.FieldNm).Text
+                spd1_Sheet1.Cells(i, enmCol.MainVal).Text = drOyaMain(strFldNm).ToString
 
                 ' Code fields are shown as "code (short name)". Highlighting still compares the
                 ' raw field values, so a change only in the short name is not marked.
                 Select Case strFldNm
                     Case "HIN_SYU_CD"
-                        spd1_Sheet1.Cells(i, 2).Text = drOyaMain(strFldNm).ToString & " (" & drOyaMain("HIN_SYU_RM").ToString.Trim & ")"
+                        spd1_Sheet1.Cells(i, enmCol.MainVal).Text = drOyaMain(strFldNm).ToString & " (" & drOyaMain("HIN_SYU_RM").ToString.Trim & ")"
                     Case "SOUKO_CD"
-                        spd1_Sheet1.Cells(i, 2).Text = drOyaMain(strFldNm).ToString & " (" & drOyaMain("SOUKO_RM").ToString.Trim & ")"
+                        spd1_Sheet1.Cells(i, enmCol.MainVal).Text = drOyaMain(strFldNm).ToString & " (" & drOyaMain("SOUKO_RM").ToString.Trim & ")"
                     Case "TOKSK_CD"
-                        spd1_Sheet1.Cells(i, 2).Text = drOyaMain(strFldNm).ToString & " (" & drOyaMain("TOKSK_RM").ToString.Trim & ")"
+                        spd1_Sheet1.Cells(i, enmCol.MainVal).Text = drOyaMain(strFldNm).ToString & " (" & drOyaMain("TOKSK_RM").ToString.Trim & ")"
                     Case "SIRSK_CD"
-                        spd1_Sheet1.Cells(i, 2).Text = drOyaMain(strFldNm).ToString & " (" & drOyaMain("SIRSK_RM").ToString.Trim & ")"
+                        spd1_Sheet1.Cells(i, enmCol.MainVal).Text = drOyaMain(strFldNm).ToString & " (" & drOyaMain("SIRSK_RM").ToString.Trim & ")"
                     Case Else
-                        spd1_Sheet1.Cells(i, 2).Text = drOyaMain(strFldNm).ToString
+                        spd1_Sheet1.Cells(i, enmCol.MainVal).Text = drOyaMain(strFldNm).ToString
                 End Select
 
                 '変更後との比較
                 If drOyaSub IsNot Nothing Then
                     Select Case strFldNm
                         Case "HIN_SYU_CD"
-                            spd1_Sheet1.Cells(i, 3).Text = drOyaSub(strFldNm).ToString & " (" & drOyaSub("HIN_SYU_RM").ToString.Trim & ")"
+                            spd1_Sheet1.Cells(i, enmCol.AftVal).Text = drOyaSub(strFldNm).ToString & " (" & drOyaSub("HIN_SYU_RM").ToString.Trim & ")"
                         Case "SOUKO_CD"
-                            spd1_Sheet1.Cells(i, 3).Text = drOyaSub(strFldNm).ToString & " (" & drOyaSub("SOUKO_RM").ToString.Trim & ")"
+                            spd1_Sheet1.Cells(i, enmCol.AftVal).Text = drOyaSub(strFldNm).ToString & " (" & drOyaSub("SOUKO_RM").ToString.Trim & ")"
                         Case "TOKSK_CD"
-                            spd1_Sheet1.Cells(i, 3).Text = drOyaSub(strFldNm).ToString & " (" & drOyaSub("TOKSK_RM").ToString.Trim & ")"
+                            spd1_Sheet1.Cells(i, enmCol.AftVal).Text = drOyaSub(strFldNm).ToString & " (" & drOyaSub("TOKSK_RM").ToString.Trim & ")"
                         Case "SIRSK_CD"
-                            spd1_Sheet1.Cells(i, 3).Text = drOyaSub(strFldNm).ToString & " (" & drOyaSub("SIRSK_RM").ToString.Trim & ")"
+                            spd1_Sheet1.Cells(i, enmCol.AftVal).Text = drOyaSub(strFldNm).ToString & " (" & drOyaSub("SIRSK_RM").ToString.Trim & ")"
                         Case Else
-                            spd1_Sheet1.Cells(i, 3).Text = drOyaSub(strFldNm).ToString
+                            spd1_Sheet1.Cells(i, enmCol.AftVal).Text = drOyaSub(strFldNm).ToString
                     End Select
                     ' Values are compared as strings, so DBNull and an empty string count as
                     ' equal. Matching cells are reset to white and black because cell colours
                     ' persist from the previous record.
                     If drOyaMain(strFldNm).ToString <> drOyaSub(strFldNm).ToString Then
-                        spd1_Sheet1.Cells(i, 3).BackColor = Color.MistyRose
-                        spd1_Sheet1.Cells(i, 3).ForeColor = Color.Red
+                        spd1_Sheet1.Cells(i, enmCol.AftVal).BackColor = Color.MistyRose
+                        spd1_Sheet1.Cells(i, enmCol.AftVal).ForeColor = Color.Red
                     Else
-                        spd1_Sheet1.Cells(i, 3).BackColor = Color.White
-                        spd1_Sheet1.Cells(i, 3).ForeColor = Color.Black
+                        spd1_Sheet1.Cells(i, enmCol.AftVal).BackColor = Color.White
+                        spd1_Sheet1.Cells(i, enmCol.AftVal).ForeColor = Color.Black
                     End If
                 End If
 
                 If drAft IsNot Nothing Then
                     If drOyaMain(strFldNm).ToString <> drAft(strFldNm).ToString Then
-                        spd1_Sheet1.Cells(i, 2).BackColor = Color.LightCyan
-                        spd1_Sheet1.Cells(i, 2).ForeColor = Color.Blue
+                        spd1_Sheet1.Cells(i, enmCol.MainVal).BackColor = Color.LightCyan
+                        spd1_Sheet1.Cells(i, enmCol.MainVal).ForeColor = Color.Blue
                     Else
-                        spd1_Sheet1.Cells(i, 2).BackColor = Color.White
-                        spd1_Sheet1.Cells(i, 2).ForeColor = Color.Black
+                        spd1_Sheet1.Cells(i, enmCol.MainVal).BackColor = Color.White
+                        spd1_Sheet1.Cells(i, enmCol.MainVal).ForeColor = Color.Black
                     End If
                 Else
-                    spd1_Sheet1.Cells(i, 2).BackColor = Color.White
-                    spd1_Sheet1.Cells(i, 2).ForeColor = Color.Black
+                    spd1_Sheet1.Cells(i, enmCol.MainVal).BackColor = Color.White
+                    spd1_Sheet1.Cells(i, enmCol.MainVal).ForeColor = Color.Black
                 End If
             Next
 

@@ -114,9 +114,9 @@ Public Class FRM_MR42_001
                     If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strTmp) = 0 And strTmp <> "" Then Me.Top = CInt(strTmp)
                     If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strTmp) = 0 And strTmp <> "" Then Me.Left = CInt(strTmp)
                 End If
-                If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ColWidthMain", strTmp) = 0 And strTmp <> "" Then spd1_Sheet1.Columns(2).Width = CInt(strTmp)
-                If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ColWidthSub", strTmp) = 0 And strTmp <> "" Then spd1_Sheet1.Columns(3).Width = CInt(strTmp)
-                If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ColWidthSetumei", strTmp) = 0 And strTmp <> "" Then spd1_Sheet1.Columns(4).Width = CInt(strTmp)
+                If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ColWidthMain", strTmp) = 0 And strTmp <> "" Then spd1_Sheet1.Columns(enmCol.MainVal).Width = CInt(strTmp)
+                If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ColWidthSub", strTmp) = 0 And strTmp <> "" Then spd1_Sheet1.Columns(enmCol.AftVal).Width = CInt(strTmp)
+                If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ColWidthSetumei", strTmp) = 0 And strTmp <> "" Then spd1_Sheet1.Columns(enmCol.Setumei).Width = CInt(strTmp)
             End If
 
             SubChangeMode(MyMode.Init)
@@ -140,11 +140,10 @@ Public Class FRM_MR42_001
         Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
         Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
         Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
-        ' Columns 2 to 4 are MainVal, AftVal and Setumei. Load restores the same indexes, so
-        ' reordering enmCol needs both places changed.
-        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "ColWidthMain", CStr(spd1_Sheet1.Columns(2).Width))
-        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "ColWidthSub", CStr(spd1_Sheet1.Columns(3).Width))
-        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "ColWidthSetumei", CStr(spd1_Sheet1.Columns(4).Width))
+        ' Load restores these three widths from the same keys.
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "ColWidthMain", CStr(spd1_Sheet1.Columns(enmCol.MainVal).Width))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "ColWidthSub", CStr(spd1_Sheet1.Columns(enmCol.AftVal).Width))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "ColWidthSetumei", CStr(spd1_Sheet1.Columns(enmCol.Setumei).Width))
     End Sub
 
     Private Sub FRM_MR42_001_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
@@ -187,14 +186,14 @@ Public Class FRM_MR42_001
             ' next. This must run after the designer has filled column 1.
             With spd1_Sheet1
                 For i As Integer = 0 To .RowCount - 1
-                    .RowHeader.Cells(i, 0).Text = .Cells(i, 1).Text
+                    .RowHeader.Cells(i, 0).Text = .Cells(i, enmCol.FieldKm).Text
                 Next
             End With
             ' Column 0 keeps its text while hidden, because MoveRecord reads the field names from
             ' it.
-            spd1_Sheet1.Columns(0).Visible = False
-            spd1_Sheet1.Columns(1).Visible = False
-            spd1_Sheet1.Columns(4).BackColor = CtlDef.lockedBackColor
+            spd1_Sheet1.Columns(enmCol.FieldNm).Visible = False
+            spd1_Sheet1.Columns(enmCol.FieldKm).Visible = False
+            spd1_Sheet1.Columns(enmCol.Setumei).BackColor = CtlDef.lockedBackColor
 
             '正常終了
             rtn = 0
