@@ -2939,7 +2939,7 @@ Partial Public Class InboundHistoryForm
                         .Text = "削除前"
                         .ForeColor = Color.Red
                     ' A LOG_FL of 0 marks the current record rather than a history entry.
-                    Case 0
+                    Case FKDef.genmLogKbn.None
                         .Text = "現在"
                         .ForeColor = Color.Black
                     Case Else

@@ -542,7 +542,7 @@ Module MDL_DL21_001
             PO_ErrMsg = ""
 
             enmKekka = gcnnMain.BeginTrans()
-            If enmKekka <> 0 Then
+            If enmKekka <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Function
             Else
@@ -573,7 +573,7 @@ Module MDL_DL21_001
                 ds = New DataSet
                 enmKekka = gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "")
                 Select Case enmKekka
-                    Case 0
+                    Case Com01Def.Com01Err.Ok
                     Case Com01Def.Com01Err.LockErr
                         PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません（受注データNo= " & strHDataNoCsv & "）"
                         Exit Function
@@ -591,7 +591,7 @@ Module MDL_DL21_001
                 strSQL.Length = 0
                 strSQL.AppendLine("UPDATE D21_HTU_HD SET DENHA_FL = 1 WHERE HDATA_NO IN (" & strHDataNoCsv & ") AND KAISYA_CD = '" & gstrKaiCd & "'")
                 enmKekka = gcnnMain.RunSql(strSQL.ToString, 0)
-                If enmKekka <> 0 Then
+                If enmKekka <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "注文書発行ﾌﾗｸﾞの更新に失敗しました"
                     Exit Function
                 End If
