@@ -523,7 +523,7 @@ Partial Public Class OrderCostReportForm
         ' different lengths. For example, "99" becomes seven spaces plus "99", and "123" becomes
         ' six spaces plus "123", so 99 sorts first. Longer input is not cut, and empty input
         ' becomes nine spaces.
-        txtJyuNoFr.Text = String.Format("{0, " & 9 & "}", txtJyuNoFr.Text)
+        txtJyuNoFr.Text = String.Format("{0, " & FKDef.GC_DATA_NO_KETA_MAX & "}", txtJyuNoFr.Text)
 
         ' An empty To is always less than From, so it takes the From value.
         If txtJyuNoTo.Text < txtJyuNoFr.Text Then
@@ -533,7 +533,7 @@ Partial Public Class OrderCostReportForm
 
     Private Sub txtJyuNoTo_Validated(sender As Object, e As System.EventArgs) Handles txtJyuNoTo.Validated
         txtJyuNoTo.Text = Trim(txtJyuNoTo.Text)
-        txtJyuNoTo.Text = String.Format("{0, " & 9 & "}", txtJyuNoTo.Text)
+        txtJyuNoTo.Text = String.Format("{0, " & FKDef.GC_DATA_NO_KETA_MAX & "}", txtJyuNoTo.Text)
     End Sub
 
     '------------------------------------------------------------------------------
