@@ -150,9 +150,9 @@ Partial Module PurchaseConversionModule
         strSQL.AppendLine(" ISNULL(M52.MESSON_TNK_NUKI, 0) AS M52_MESSON_TNK_NUKI, ")           '目標粗利単価（売上使用）抜
         strSQL.AppendLine(" ISNULL(M52.MESSON_TNK_KOMI, 0) AS M52_MESSON_TNK_KOMI, ")           '目標粗利単価（売上使用）込
         ' The concatenation puts a literal 0 into the SQL, the same as the plain 0 defaults above.
-        strSQL.AppendLine(" ISNULL(M52.ZAIKO_YOUHI, " & 0 & ") AS M52_ZAIKO_YOUHI, ")             '在庫用品
-        strSQL.AppendLine(" ISNULL(M52.GENKA_HOU, " & 0 & ") AS M52_GENKA_HOU, ")             '原価計算区分
-        strSQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR, " & 0 & ") AS HIN_SYU_BNR, ")        '品種分類
+        strSQL.AppendLine(" ISNULL(M52.ZAIKO_YOUHI, " & FKDef.genmZaikoYouhi.NotNeed & ") AS M52_ZAIKO_YOUHI, ")             '在庫用品
+        strSQL.AppendLine(" ISNULL(M52.GENKA_HOU, " & FKDef.genmGenkaHou.StandardCost & ") AS M52_GENKA_HOU, ")             '原価計算区分
+        strSQL.AppendLine(" ISNULL(HNS.HIN_SYU_BNR, " & FKDef.genmHinSyuBnr.Hanbai & ") AS HIN_SYU_BNR, ")        '品種分類
 
         ' The D08 join can give several rows per order line, and the GROUP BY folds them back into
         ' one. COUNT of a column skips NULLs, so a line with no shipments gets SyukkaCnt 0. Its
@@ -207,7 +207,7 @@ Partial Module PurchaseConversionModule
 
         ' Lines flagged 1 are left out. In SQL, NULL <> 1 is not true, so lines with a NULL flag
         ' are left out as well.
-        strSQL.AppendLine(" D07.SYUKKA_FL <> " & 1 & " AND ")
+        strSQL.AppendLine(" D07.SYUKKA_FL <> " & FKDef.genmSyukkaFl.All & " AND ")
         ' Only lines numbered below FK01.gunyTAX_LAST_LINE_NO are read. Lines at or above
         ' that number never appear in the result.
         strSQL.AppendLine(" D07.LINE_NO < " & FK01.gunyTAX_LAST_LINE_NO & " AND ")

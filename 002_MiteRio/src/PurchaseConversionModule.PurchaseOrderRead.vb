@@ -89,7 +89,7 @@ Partial Module PurchaseConversionModule
             strSQL = strSQL & " ISNULL(DK.DENKU_RM, '') AS DENKU_RM, "
             strSQL = strSQL & " ISNULL(SK.SOUKO_RM, '') AS SOUKO_RM, "
             strSQL = strSQL & " ISNULL(HS.HIN_SYU_RM, '') AS HIN_SYU_RM, "
-            strSQL = strSQL & " ISNULL(HS.HIN_SYU_BNR, " & 0 & ") AS HIN_SYU_BNR, "
+            strSQL = strSQL & " ISNULL(HS.HIN_SYU_BNR, " & FKDef.genmHinSyuBnr.Hanbai & ") AS HIN_SYU_BNR, "
             ' The LEFT JOIN to D23_HTU_NYUUKA gives one row per receipt. The aggregates fold these
             ' back into one row per order line. A line with receipts of 3 and 4 gives NyuukaCnt 2
             ' and NyuukaSur 7. A line with no receipts gives 0, 0, 0.
@@ -101,7 +101,7 @@ Partial Module PurchaseConversionModule
             strSQL = strSQL & " ISNULL(HN.MESSON_TNK_NUKI, 0) AS Hin_MESSON_TNK_NUKI, "    '月末単価（税抜き）
             strSQL = strSQL & " ISNULL(HN.MESSON_TNK_KOMI, 0) AS Hin_MESSON_TNK_KOMI, "    '月末単価（税込み）
             strSQL = strSQL & " ISNULL(HN.TANI_JUR, 0) AS Hin_TANI_JUR, "             '単位重量
-            strSQL = strSQL & " ISNULL(HN.ZAIKO_YOUHI, " & 0 & ") AS Hin_ZAIKO_YOUHI, "
+            strSQL = strSQL & " ISNULL(HN.ZAIKO_YOUHI, " & FKDef.genmZaikoYouhi.NotNeed & ") AS Hin_ZAIKO_YOUHI, "
             strSQL = strSQL & " ISNULL(JB.LINE_NO, 0) AS JLINE_NO "
             strSQL = strSQL & "FROM "
             strSQL = strSQL & " D21_HTU_HD AS HH "
@@ -145,9 +145,9 @@ Partial Module PurchaseConversionModule
             strSQL = strSQL & ") AND "
             ' Only orders with HTU_STATE 0 are read. Lines flagged NYUUKA_FL 1 are left out, and
             ' only the listed DENKU_CD values qualify.
-            strSQL = strSQL & " HH.HTU_STATE = " & 0 & " AND "
+            strSQL = strSQL & " HH.HTU_STATE = " & FKDef.genmHtuState.Hatyu & " AND "
             strSQL = strSQL & " HB.DENKU_CD IN ('010', '020', '030', '012', '022', '032', '013', '023', '033') AND "
-            strSQL = strSQL & " HB.NYUUKA_FL <> " & 1 & " AND "
+            strSQL = strSQL & " HB.NYUUKA_FL <> " & FKDef.genmNyuukaFl.All & " AND "
             strSQL = strSQL & " HB.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
             ' Every non-aggregated column in the SELECT must also appear here. Adding a column
             ' above without listing it here makes the query fail, which returns -255 with the

@@ -78,7 +78,7 @@ Partial Module PurchaseConversionModule
             Call SqlSb.AppendLine(" D22.DENKU_CD <> '090' AND ")
             ' Only lines not yet received are counted, so MINYUU_CNT is the number of unreceived
             ' lines per order header.
-            Call SqlSb.AppendLine(" D22.NYUUKA_FL <> " & 1 & " AND ")
+            Call SqlSb.AppendLine(" D22.NYUUKA_FL <> " & FKDef.genmNyuukaFl.All & " AND ")
             ' Single quotes in the company code are doubled so the literal stays closed.
             Call SqlSb.AppendLine(" D21.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
             Call SqlSb.AppendLine("GROUP BY ")
