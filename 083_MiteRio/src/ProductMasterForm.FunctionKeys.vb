@@ -462,19 +462,19 @@ Partial Public Class ProductMasterForm
     End Sub
 
     Protected Overrides Sub SubF10Syori()
-        Dim w As New ProductOptionsDialog
+        Dim frmOption As New ProductOptionsDialog
 
         SyoriBtnChg(SyoriBtnIdxCom.F10, SyoriBtnState.InUse)
 
-        w.ShowDialog(Me)
+        frmOption.ShowDialog(Me)
 
-        w.Dispose()
+        frmOption.Dispose()
         SyoriBtnChg(SyoriBtnIdxCom.F10, SyoriBtnState.CanUse)
     End Sub
 
     Protected Overrides Sub SubF11Syori()
         Dim strMsg As String
-        Dim w As NewProductDialog = Nothing
+        Dim frmNewHin As NewProductDialog = Nothing
 
         strMsg = ""
 
@@ -523,20 +523,20 @@ Partial Public Class ProductMasterForm
                     SubChangeMode(MyMode.ItiranChanged)
                 Case enmTaisyo.Detail
                     '明細から行コピー
-                    w = New NewProductDialog
+                    frmNewHin = New NewProductDialog
 
                     ' The dialog opens with the current code filled in, and the new code is taken
                     ' from it only when OK is pressed.
-                    w.txtNewHinCd.Text = txtCd.Text
+                    frmNewHin.txtNewHinCd.Text = txtCd.Text
 
                     SyoriBtnChg(SyoriBtnIdxCom.F11, SyoriBtnState.InUse)
 
-                    If w.ShowDialog(Me) <> DialogResult.OK Then
-                        w.Dispose()
-                        w = Nothing
+                    If frmNewHin.ShowDialog(Me) <> DialogResult.OK Then
+                        frmNewHin.Dispose()
+                        frmNewHin = Nothing
 
                         SyoriBtnChg(SyoriBtnIdxCom.F11, SyoriBtnState.CanUse)
-                        ' Exit Sub still runs Finally. w is already Nothing here, so it is not
+                        ' Exit Sub still runs Finally. frmNewHin is already Nothing here, so it is not
                         ' disposed twice.
                         Exit Sub
                     End If
@@ -546,7 +546,7 @@ Partial Public Class ProductMasterForm
                     lblMode.BackColor = AppGlobals.gcolorModeNew
 
                     '新規行の商品コード設定
-                    txtCd.Text = w.txtNewHinCd.Text
+                    txtCd.Text = frmNewHin.txtNewHinCd.Text
 
                     'テキストボックスの設定を初期化
                     MaintenanceDateLabel.Text = ""
@@ -561,8 +561,8 @@ Partial Public Class ProductMasterForm
                     ' depend on it follow its current state without a user click.
                     chkSyokeihiFl_CheckedChanged(Nothing, Nothing)
 
-                    w.Dispose()
-                    w = Nothing
+                    frmNewHin.Dispose()
+                    frmNewHin = Nothing
 
                     SyoriBtnChg(SyoriBtnIdxCom.F11, SyoriBtnState.CanUse)
 
@@ -579,11 +579,11 @@ Partial Public Class ProductMasterForm
         Finally
             If strMsg <> "" Then MessageBox.Show(strMsg, "商品登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
-            ' w is still set here only when an exception happened while the dialog was in use. The
+            ' frmNewHin is still set here only when an exception happened while the dialog was in use. The
             ' normal paths already disposed it and set it to Nothing.
-            If Not w Is Nothing Then
-                w.Dispose()
-                w = Nothing
+            If Not frmNewHin Is Nothing Then
+                frmNewHin.Dispose()
+                frmNewHin = Nothing
             End If
         End Try
     End Sub
