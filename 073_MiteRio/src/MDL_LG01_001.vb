@@ -2666,7 +2666,6 @@ Module MDL_LG01_001
         Dim errNo As Com01Def.Com01Err
         Dim objDs As DataSet = Nothing
         Dim objDs2 As DataSet = Nothing
-        Dim tmpInt As Integer
 
 
         'エラー時処理有り
@@ -2722,7 +2721,6 @@ Module MDL_LG01_001
                 sItem.HIN_CD = objDs.Tables(0).Rows(0)("HIN_CD").ToString.Trim
                 sItem.KOUSEI_SUR = 0
                 sItem.ZAIKO_YOUHI = CInt(objDs.Tables(0).Rows(0)("ZAIKO_YOUHI"))
-                tmpInt = CInt(objDs.Tables(0).Rows(0)("ZAIKO_YOUHI"))
                 sItem.KANSEIHIN_CD = ""
                 m_TaisyoHinCd.Add(sItem)
                 sItem.Initialize()
@@ -2771,7 +2769,6 @@ Module MDL_LG01_001
                     sItem.HIN_CD = objDs2.Tables(0).Rows(i)("HIN_CD").ToString.Trim
                     sItem.KOUSEI_SUR = CDec(objDs2.Tables(0).Rows(i)("KOUSEI_SUR"))
                     sItem.ZAIKO_YOUHI = CInt(objDs2.Tables(0).Rows(i)("ZAIKO_YOUHI"))
-                    tmpInt = CInt(objDs2.Tables(0).Rows(i)("ZAIKO_YOUHI"))
                     sItem.KANSEIHIN_CD = objDs2.Tables(0).Rows(i)("KANSEIHIN_CD").ToString.Trim
                     m_TaisyoHinCd.Add(sItem)
                     sItem.Initialize()
