@@ -2765,7 +2765,7 @@ Module MDL_LG01_001
                 For i As Integer = 0 To objDs2.Tables(0).Rows.Count - 1
                     m_SerchHinCd = m_SerchHinCd & ",'" & SqlEsc(objDs2.Tables(0).Rows(i)("HIN_CD").ToString.Trim) & "'"
                     ' Components are flagged 2 and carry their per-set quantity and parent code.
-                    sItem.SET_OYAKO_FL = 2
+                    sItem.SET_OYAKO_FL = FKDef.genmSetOyakoFl.Ko
                     sItem.HIN_CD = objDs2.Tables(0).Rows(i)("HIN_CD").ToString.Trim
                     sItem.KOUSEI_SUR = CDec(objDs2.Tables(0).Rows(i)("KOUSEI_SUR"))
                     sItem.ZAIKO_YOUHI = CInt(objDs2.Tables(0).Rows(i)("ZAIKO_YOUHI"))
