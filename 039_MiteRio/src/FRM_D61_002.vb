@@ -1395,7 +1395,7 @@ Public Class FRM_D61_002
             '起動中PGテーブルを読込
             oGetRet = FK01.gcnnMain.ExecuteAdapter(sSql, oComDs, "")
             ' Any result other than 0 is either "no row" (Inv) or a read error.
-            If oGetRet <> 0 Then
+            If oGetRet <> Com01Def.Com01Err.Ok Then
                 If oGetRet = Com01Def.Com01Err.Inv Then
                     '対象レコードなし
                     ReadPgHandle = 15

@@ -570,7 +570,7 @@ Module MDL_C22_003_Htu
             End Select
 
             ''トランザクションの開始処理
-            If gcnnMain.BeginTrans() <> 0 Then
+            If gcnnMain.BeginTrans() <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 GoTo Err_Exit
             End If

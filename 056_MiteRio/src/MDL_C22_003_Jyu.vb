@@ -643,7 +643,7 @@ Partial Module MDL_C22_003_Jyu
 
             'トランザクション開始
             ret = FK01.gcnnMain.BeginTrans
-            If ret <> 0 Then
+            If ret <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -3960,7 +3960,7 @@ Module MDL_C22_003_Jyu
 
                     'トランザクション開始
                     eRet = gcnnMain.BeginTrans()
-                    If eRet <> 0 Then
+                    If eRet <> Com01Def.Com01Err.Ok Then
                         PO_ErrMsg = "トランザクションの開始に失敗しました。"
                         Exit Try
                     End If

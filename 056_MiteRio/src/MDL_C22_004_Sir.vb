@@ -633,7 +633,7 @@ Partial Module MDL_C22_004_Sir
             'インポートしたデータの登録処理
             '-------------------------------
 
-            If FK01.gcnnMain.BeginTrans <> 0 Then
+            If FK01.gcnnMain.BeginTrans <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 GoTo STEP3_END
             End If
@@ -3869,7 +3869,7 @@ Partial Module MDL_C22_004_Sir
                 GoTo TAIHI_SYORI
             End If
 
-            If FK01.gcnnMain.BeginTrans() <> 0 Then
+            If FK01.gcnnMain.BeginTrans() <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 GoTo TAIHI_SYORI
             End If

@@ -4147,7 +4147,7 @@ Partial Module MDL_C22_004_Uri
                 Return intRet
             End If
 
-            If FK01.gcnnMain.BeginTrans() <> 0 Then
+            If FK01.gcnnMain.BeginTrans() <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Return intRet
             End If
