@@ -574,7 +574,7 @@ Partial Public Class FRM_DL18_001
 											  gstrInpMan,
 											  PO_ErrMsg,
 											  0)
-					If intRtn <> 0 Then
+					If intRtn <> ConstFunctionNoErr Then
 						intRollBack = 1
 						GoTo BeforeLoopEnd
 					End If
