@@ -284,7 +284,7 @@ Module UriReturnModule
 
         Dim hd As New HeaderRow
         Dim bd As New DetailRow
-        Dim dt1 As New gtypHenkyak
+        Dim henk As New gtypHenkyak
 
         Try
             PO_ErrMsg = ""
@@ -356,18 +356,18 @@ Module UriReturnModule
                 ' Zen_HENK_SUR_Total 5 and HENK_ZAN_SUR 5.
                 If CStr(dr("HENK_YMD")).Trim() <> "" OrElse CDec(dr("HENK_SUR")) <> 0D Then
 
-                    dt1.Initialize()
+                    henk.Initialize()
 
-                    dt1.KAISYA_CD = CStr(dr("KAISYA_CD")).Trim()
-                    dt1.HENK_DATA_NO = CInt(dr("D13_HENK_DATA_NO"))
-                    dt1.OYA_HENK_DATA_NO = CInt(dr("D13_OYA_HENK_DATA_NO"))
-                    dt1.HENK_YMD = CStr(dr("HENK_YMD")).Trim()
-                    dt1.HENK_SUR = CDec(dr("HENK_SUR"))
-                    dt1.DelChk = False
+                    henk.KAISYA_CD = CStr(dr("KAISYA_CD")).Trim()
+                    henk.HENK_DATA_NO = CInt(dr("D13_HENK_DATA_NO"))
+                    henk.OYA_HENK_DATA_NO = CInt(dr("D13_OYA_HENK_DATA_NO"))
+                    henk.HENK_YMD = CStr(dr("HENK_YMD")).Trim()
+                    henk.HENK_SUR = CDec(dr("HENK_SUR"))
+                    henk.DelChk = False
 
-                    bd.HenkLst.Add(dt1)
+                    bd.HenkLst.Add(henk)
 
-                    bd.Zen_HENK_SUR_Total += dt1.HENK_SUR
+                    bd.Zen_HENK_SUR_Total += henk.HENK_SUR
                     bd.HENK_ZAN_SUR = bd.SUR - bd.Zen_HENK_SUR_Total
 
                 End If
