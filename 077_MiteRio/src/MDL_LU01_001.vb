@@ -1928,12 +1928,12 @@ Module MDL_LU01_001
                     Dim insCnt As Integer = 0
                     retUpd = gcnnMain.RunSql(psb.ToString, insCnt)
                     ' Any failure stops the loop, and keys already written stay updated.
-                    If retUpd <> 0 Then
+                    If retUpd <> Com01Def.Com01Err.Ok Then
                         PO_ErrMsg = "運用設定マスタの追加に失敗しました。"
                         Exit Try
                     End If
 
-                ElseIf retUpd <> 0 Then
+                ElseIf retUpd <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "運用設定マスタの更新に失敗しました。"
                     Exit Try
                 End If
