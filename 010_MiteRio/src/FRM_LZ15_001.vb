@@ -685,7 +685,7 @@ Public Class FRM_LZ15_001
     ''' </summary>
     Private Function ReadPgHandle(ByVal PI_PgId As String, ByRef PO_ErrMsg As String) As Integer
 
-        Dim f As Com01Def.Com01Err              '関数戻り値
+        Dim cErr As Com01Def.Com01Err              '関数戻り値
         Dim strSQL As String
         Dim ds As DataSet = Nothing             'データセット
         ReadPgHandle = -255               '関数戻り値
@@ -716,11 +716,11 @@ Public Class FRM_LZ15_001
 
             'SQL文の実行
             ds = New DataSet()
-            f = FK01.gcnnMain.ExecuteAdapter(strSQL, ds, "")
-            If f < 0 Then
+            cErr = FK01.gcnnMain.ExecuteAdapter(strSQL, ds, "")
+            If cErr < 0 Then
                 PO_ErrMsg = "起動PGテーブルの読み込みに失敗しました。"
                 Exit Function
-            ElseIf f = Com01Def.Com01Err.Inv Then
+            ElseIf cErr = Com01Def.Com01Err.Inv Then
                 Return 15
             End If
 
