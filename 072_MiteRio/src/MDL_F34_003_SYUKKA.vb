@@ -731,8 +731,8 @@ Module MDL_F34_003_SYUKKA
         sb.AppendLine(" M52.KAISYA_CD = '" & SqlStr(FK01.gstrKaiCd) & "' ")
         sb.AppendLine("WHERE ")
         ' Only lines whose line flag is 1 are loaded, excluding lines with SET_OYAKO_FL = 1.
-        sb.AppendLine(" D12.MEI_SYUKKA_KENPIN_FL = " & CInt(1) & " AND ")
-        sb.AppendLine(" D12.SET_OYAKO_FL <> " & CInt(1) & " AND ") 'セットヘッダー以外の明細が対象
+        sb.AppendLine(" D12.MEI_SYUKKA_KENPIN_FL = " & CInt(FKDef.genmSyukkaKenpinFl.Mi) & " AND ")
+        sb.AppendLine(" D12.SET_OYAKO_FL <> " & CInt(FKDef.genmSetOyakoFl.Oya) & " AND ") 'セットヘッダー以外の明細が対象
         sb.AppendLine(" D11.KAISYA_CD = '" & SqlStr(FK01.gstrKaiCd) & "' ")    '現在は未使用
         sb.AppendLine("ORDER BY D11.KAISYA_CD, D11.DATA_NO ")
 

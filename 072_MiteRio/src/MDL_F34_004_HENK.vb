@@ -515,7 +515,7 @@ Module MDL_F34_004_HENK
                 If CInt(PI_drSetKo(iCnt).Item("DATA_NO")) = PI_uriDataNo AndAlso
                    CInt(PI_drSetKo(iCnt).Item("SET_MEI_SEQ")) = PI_oyaMeiSeq AndAlso
                    CStr(PI_drSetKo(iCnt).Item("KENPIN_YMD")) = PI_konHenkYmd AndAlso
-                   CInt(PI_drSetKo(iCnt).Item("SET_OYAKO_FL")) = 2 Then
+                   CInt(PI_drSetKo(iCnt).Item("SET_OYAKO_FL")) = FKDef.genmSetOyakoFl.Ko Then
 
                     Dim iMeiSeq As Integer = CInt(PI_drSetKo(iCnt).Item("MEI_SEQ"))
                     Dim decKenpinSur As Decimal = CDec(PI_drSetKo(iCnt).Item("KENPIN_SUR"))
@@ -636,7 +636,7 @@ Module MDL_F34_004_HENK
         Try
             PO_ErrMsg = ""
             ' Tracking codes are processed only for items whose TUISEKI_FL is 1.
-            If CInt(PI_drHenkyak("TUISEKI_FL")) = 1 Then
+            If CInt(PI_drHenkyak("TUISEKI_FL")) = FKDef.genmTuisekiFl.Need Then
                 Dim strKaiCd As String = CStr(PI_drHenkyak("KAISYA_CD")).Trim
                 Dim iUriDataNo As Integer = CInt(PI_drHenkyak("DATA_NO"))
                 Dim iMeiSeq As Integer = CInt(PI_drHenkyak("MEI_SEQ"))
@@ -832,7 +832,7 @@ Module MDL_F34_004_HENK
                 ' first, so a later non-zero row always overrides a match.
                 If CStr(drRemain.Item("TUISEKI_CD")).Trim = PI_TuisekiCd Then
                     '追跡番号存在するとき
-                    If CInt(drRemain.Item("TUISEKI_SYORI_FL")) = 0 Then
+                    If CInt(drRemain.Item("TUISEKI_SYORI_FL")) = FKDef.genmTuisekiSyoriFl.Syukka Then
                         bTuisekiCdFind = True
                     Else
                         bTuisekiCdFind = False
@@ -1090,7 +1090,7 @@ Module MDL_F34_004_HENK
         strSql.AppendLine(" D12.HIN_CD, ")
         strSql.AppendLine(" D12.HIN_NM1, ")
         strSql.AppendLine(" D12.KIKAKU, ")
-        strSql.AppendLine(" IsNull(M52.TUISEKI_FL, " & 0 & ") AS TUISEKI_FL, ")
+        strSql.AppendLine(" IsNull(M52.TUISEKI_FL, " & CInt(FKDef.genmTuisekiFl.NotNeed) & ") AS TUISEKI_FL, ")
         strSql.AppendLine(" D12.KOUSEIHIN_FL, ")
         strSql.AppendLine(" D12.SET_MEI_SEQ, ")
         strSql.AppendLine(" D12.SET_OYAKO_FL, ")
@@ -1140,7 +1140,7 @@ Module MDL_F34_004_HENK
         strSql.AppendLine(" D12.HIN_SYU_CD = '001' AND ")
         strSql.AppendLine(" D12.SUR <> 0  AND ")
         strSql.AppendLine(" D12.SUR > IsNull(D13.HENK_SUR, 0) AND ")
-        strSql.AppendLine(" D12.SET_OYAKO_FL <> " & 1 & " AND ")
+        strSql.AppendLine(" D12.SET_OYAKO_FL <> " & CInt(FKDef.genmSetOyakoFl.Oya) & " AND ")
         strSql.AppendLine(" D11.KAISYA_CD = '" & gstrKaiCd & "' ")
         strSql.AppendLine("ORDER BY D11.KAISYA_CD, D11.DATA_NO, D12.MEI_SEQ ")
 
@@ -1202,8 +1202,8 @@ Module MDL_F34_004_HENK
         ' A code is offered when it has a flag-0 row for this line and no flag-1 row with the same
         ' code. For example, flag-0 codes A, B, C with flag-1 code B give "A,C". The result is ""
         ' when none is left.
-        Dim dr_tuiKaisyu() As DataRow = PI_dt.Select("TUISEKI_SYORI_FL = " & 0 & " AND URI_DATA_NO = " & PI_UriDataNo & " AND MEI_SEQ = " & PI_MeiSeq)
-        Dim dr_tuiHenkyaku() As DataRow = PI_dt.Select("TUISEKI_SYORI_FL = " & 1 & " AND URI_DATA_NO = " & PI_UriDataNo & " AND MEI_SEQ = " & PI_MeiSeq)
+        Dim dr_tuiKaisyu() As DataRow = PI_dt.Select("TUISEKI_SYORI_FL = " & CInt(FKDef.genmTuisekiSyoriFl.Syukka) & " AND URI_DATA_NO = " & PI_UriDataNo & " AND MEI_SEQ = " & PI_MeiSeq)
+        Dim dr_tuiHenkyaku() As DataRow = PI_dt.Select("TUISEKI_SYORI_FL = " & CInt(FKDef.genmTuisekiSyoriFl.Henk) & " AND URI_DATA_NO = " & PI_UriDataNo & " AND MEI_SEQ = " & PI_MeiSeq)
 
         For i As Integer = 0 To dr_tuiKaisyu.Length - 1
             Dim strTuisekiCd As String = CStr(dr_tuiKaisyu(i).Item("TUISEKI_CD")).Trim
