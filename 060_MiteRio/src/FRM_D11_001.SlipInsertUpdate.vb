@@ -333,14 +333,14 @@ ExitSub:
                 'マスタに登録されている請求確定日付と伝票の締切日を比較(画面表示も年必要なから付ける)
                 Dim KakuteiYmd As String = Com06.Com06_99toDD(m_Seqsk.SEIQ_KAKUTEI_YMD)
                 Dim DenSimeYmd As String = txtSimeYmd.Text
-                Dim SimeYmd_strErrMsg As String = Com06.ToYMDFormat(txtSimeYmd.Text, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
+                Dim DenSimeYmd_Show As String = Com06.ToYMDFormat(txtSimeYmd.Text, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
 
                 ' Both dates are compared as strings, so they must share the same fixed-width
                 ' digit form for string order to match date order. A confirmed period on or after
                 ' the slip's closing date blocks the insert outright, with no [Yes] offered.
                 If KakuteiYmd >= DenSimeYmd Then
                     'ここにくる時点で出荷日付(伝票日付)＝売上日付＝売上締年月日のはずでこの3つをチェックするロジックは必要ない
-                    strErrMsg &= (SimeYmd_strErrMsg & "の請求確定済みのため、登録できません。")
+                    strErrMsg &= (DenSimeYmd_Show & "の請求確定済みのため、登録できません。")
                     GoTo ExitSub
                 End If
             End If
@@ -527,14 +527,14 @@ ExitSub:
                 'マスタに登録されている請求確定日付と伝票の締切日を比較(画面表示も年必要なから付ける)
                 Dim KakuteiYmd As String = Com06.Com06_99toDD(m_Seqsk.SEIQ_KAKUTEI_YMD)
                 Dim DenSimeYmd As String = txtSimeYmd.Text
-                Dim SimeYmd_strErrMsg As String = Com06.ToYMDFormat(txtSimeYmd.Text, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
+                Dim DenSimeYmd_Show As String = Com06.ToYMDFormat(txtSimeYmd.Text, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
 
                 ' This is the same hard stop as on insert: a confirmed date on or after the
                 ' closing date on screen refuses the update. Only the closed-but-unconfirmed cases
                 ' further down can be overridden with [Yes].
                 If KakuteiYmd >= DenSimeYmd Then
                     'ここにくる時点で出荷日付(伝票日付)＝売上日付＝売上締年月日のはずでこの3つをチェックするロジックは必要ない
-                    strErrMsg &= (SimeYmd_strErrMsg & "の請求確定済みのため、登録できません。")
+                    strErrMsg &= (DenSimeYmd_Show & "の請求確定済みのため、登録できません。")
                     GoTo ExitSub
                 End If
 
