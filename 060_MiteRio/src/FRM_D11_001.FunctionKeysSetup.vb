@@ -18,7 +18,7 @@ Partial Public Class FRM_D11_001
 #Region "プロパティ"
 #End Region
 
-#Region "penu実行メソッド"
+#Region "menu実行メソッド"
     Private Sub mnuRowDown_Click(sender As System.Object, e As System.EventArgs) Handles mnuRowDown.Click
         Dim strMsg As String = ""
         Dim curBaseRow As Integer
