@@ -152,7 +152,7 @@ Partial Public Class DeliveryDocumentPrintForm
             .Cell("**口座名").Value = CStr(PI_dr.Item("KOZA_NM"))                   '口座名を出力
             ' Only account type 2 prints as 当座. Every other value, including unexpected ones,
             ' prints as 普通.
-            If CInt(PI_dr.Item("KOZA_SYU")) = 2 Then
+            If CInt(PI_dr.Item("KOZA_SYU")) = genmKozaSyu.Toza Then
                 .Cell("**口座種別", 0, 0).Value = "当座"                  '口座種別を出力
             Else
                 .Cell("**口座種別", 0, 0).Value = "普通"                  '口座種別を出力
@@ -235,7 +235,7 @@ Partial Public Class DeliveryDocumentPrintForm
 
             ' TAX_PROC_FL values 0 and 9 give the tax-excluded labels. Every other value gives the
             ' tax-included ones.
-            If CInt(PI_dr.Item("TAX_PROC_FL")) = 0 Or CInt(PI_dr.Item("TAX_PROC_FL")) = 9 Then
+            If CInt(PI_dr.Item("TAX_PROC_FL")) = genmTaxProcFl.SeiqSoto Or CInt(PI_dr.Item("TAX_PROC_FL")) = genmTaxProcFl.Nasi Then
                 .Cell("**（税込）").Value = "（税抜）"           '税込区分を出力（税抜）
                 .Cell("**合計金額タイトル").Value = "合計金額"
             Else

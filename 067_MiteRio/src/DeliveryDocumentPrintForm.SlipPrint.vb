@@ -70,7 +70,7 @@ Partial Public Class DeliveryDocumentPrintForm
                 If M_Joken.printKin = True Then
                     ' Flag 2 is handled as tax included, so the total is KIN alone with no
                     ' IKKATUZEI added. The same rule sets the footer total and the upload amount.
-                    If CType(wRows(0)("TAX_PROC_FL"), Integer) <> 2 Then
+                    If CType(wRows(0)("TAX_PROC_FL"), Integer) <> genmTaxProcFl.DenUti Then
                         ' The doubled backslash prints a literal backslash before the number,
                         ' which Japanese fonts show as a yen sign.
                         .Cell("**合計金額").Attr.Format = "\\#,##0"
@@ -245,7 +245,7 @@ Partial Public Class DeliveryDocumentPrintForm
                             ' the inner loop runs twice, giving an amount line and a tax line per
                             ' rate; for other flags only the amount line is printed.
                             Select Case CType(mRow("TAX_PROC_FL"), Integer)
-                                Case 1, 2, 3
+                                Case genmTaxProcFl.DenSoto, genmTaxProcFl.DenUti, genmTaxProcFl.DenMeisaiSoto
                                     '伝票外税・伝票内税・明細外税の時は消費税の行も印字する
                                     nShowIkkatu = 1
                                 Case Else
@@ -322,7 +322,7 @@ Partial Public Class DeliveryDocumentPrintForm
                         End If
                     End If
 
-                    If CType(wRows(0)("TAX_PROC_FL"), Integer) <> 2 Then
+                    If CType(wRows(0)("TAX_PROC_FL"), Integer) <> genmTaxProcFl.DenUti Then
                         .Cell("**合計").Attr.Format = "\\#,##0"
                         .Cell("**合計").Value = vSyzTot + vTotalZei
                         m_WRUploadKin = vSyzTot + vTotalZei
@@ -334,7 +334,7 @@ Partial Public Class DeliveryDocumentPrintForm
                         m_WRUploadKaiNm = CType(wRows(0)("KAISYA_NM"), String).Trim
                     End If
 
-                    If CType(wRows(0)("TAX_PROC_FL"), Integer) <> 2 Then
+                    If CType(wRows(0)("TAX_PROC_FL"), Integer) <> genmTaxProcFl.DenUti Then
                         .Cell("**税抜合計金額").Value = vTotalKin.ToString("\\#,##0")
                         .Cell("**消費税").Value = vTotalZei.ToString("\\#,##0")
                         .Cell("**消費税タイトル").Value = "消　 費 　税"
