@@ -94,7 +94,7 @@ Public Class DailyStockInquiryForm
         InitializeComponent()
 
         '' InitializeComponent() 呼び出しの後で初期化を追加します。
-        Dim STR_ProcName As String = ""
+        Dim strErrMsg As String = ""
         Dim strValue As String = ""
         Try
 
@@ -176,8 +176,8 @@ Public Class DailyStockInquiryForm
             '拡張子（INP画面）呼び出
             '------------------------------------------------------------
             '権限を取得する
-            If SessionContext.FK01_GetKengen(C_HIN_YOTEI_PGID, SessionContext.gstrInpMan, m_nKyokaKbn_HinYotei, STR_ProcName) <> 0 Then
-                ' On failure the rest of the setup is skipped. A message returned in STR_ProcName
+            If SessionContext.FK01_GetKengen(C_HIN_YOTEI_PGID, SessionContext.gstrInpMan, m_nKyokaKbn_HinYotei, strErrMsg) <> 0 Then
+                ' On failure the rest of the setup is skipped. A message returned in strErrMsg
                 ' is shown by Finally, which also sets DialogResult to Abort.
                 Exit Sub
             End If
@@ -233,7 +233,7 @@ Public Class DailyStockInquiryForm
 
         Catch ex As Exception
 
-            STR_ProcName = ex.Message &
+            strErrMsg = ex.Message &
                 "" & vbNewLine &
                 "" & vbNewLine &
                 New StackTrace().GetFrame(0).GetMethod().ReflectedType.ToString() & vbNewLine &
@@ -241,9 +241,9 @@ Public Class DailyStockInquiryForm
 
         Finally
 
-            If STR_ProcName <> "" Then
+            If strErrMsg <> "" Then
 
-                MessageBox.Show(STR_ProcName, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show(strErrMsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Me.DialogResult = DialogResult.Abort
 
             End If
@@ -257,14 +257,14 @@ Public Class DailyStockInquiryForm
     '================================================================================
     Private Sub DailyStockInquiryForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
-        Dim STR_ProcName As String = ""
+        Dim strErrMsg As String = ""
 
         Try
 
             '-------------------------------------------------------------------------------
             '   画面更新処理
             '-------------------------------------------------------------------------------
-            If SessionContext.FK01_UpdateActivePG(SessionContext.gstrPgID, Me.Handle, STR_ProcName) < 0 Then
+            If SessionContext.FK01_UpdateActivePG(SessionContext.gstrPgID, Me.Handle, strErrMsg) < 0 Then
 
                 ' A negative result leaves Load early. The switch to InitErr happens only when a
                 ' message came back.
@@ -283,7 +283,7 @@ Public Class DailyStockInquiryForm
 
         Catch ex As Exception
 
-            STR_ProcName = ex.Message &
+            strErrMsg = ex.Message &
                 "" & vbNewLine &
                 "" & vbNewLine &
                 New StackTrace().GetFrame(0).GetMethod().ReflectedType.ToString() & vbNewLine &
@@ -291,9 +291,9 @@ Public Class DailyStockInquiryForm
 
         Finally
 
-            If STR_ProcName <> "" Then
+            If strErrMsg <> "" Then
 
-                MessageBox.Show(STR_ProcName, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show(strErrMsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 SubChangeMode(MyMode.InitErr)
 
             End If
@@ -353,7 +353,7 @@ Public Class DailyStockInquiryForm
     '================================================================================
     Private Function SetSpdDefine() As Integer
 
-        Dim STR_ProcName As String = ""
+        Dim strErrMsg As String = ""
         Dim nFncRtn As Integer = -255
 
         Try
@@ -402,10 +402,10 @@ Public Class DailyStockInquiryForm
             ''テキスト用
             nFncRtn = SpdComm.AddNamedStyle_Text(spdMain, _
                                                  C_STYLENAME_TEXT, _
-                                                 STR_ProcName, 255, True, _
+                                                 strErrMsg, 255, True, _
                                                  FarPoint.Win.Spread.CellHorizontalAlignment.Left, _
                                                  FarPoint.Win.Spread.CellVerticalAlignment.Center)
-            ' On failure it returns the -255 set above, and the helper's message in STR_ProcName
+            ' On failure it returns the -255 set above, and the helper's message in strErrMsg
             ' is shown by Finally.
             If nFncRtn <> 0 Then
                 Exit Try
@@ -413,7 +413,7 @@ Public Class DailyStockInquiryForm
             ''テキスト用　右寄せ
             nFncRtn = SpdComm.AddNamedStyle_Text(spdMain, _
                                                     C_STYLENAME_TEXT_RIGHT, _
-                                                    STR_ProcName, 255, True, _
+                                                    strErrMsg, 255, True, _
                                                     FarPoint.Win.Spread.CellHorizontalAlignment.Right, _
                                                     FarPoint.Win.Spread.CellVerticalAlignment.Center)
             If nFncRtn <> 0 Then
@@ -426,7 +426,7 @@ Public Class DailyStockInquiryForm
                                                     SessionContext.gKetaSUR_SYOSU_DISP, _
                                                     -9999999.0, 9999999.0, _
                                                     True, _
-                                                    STR_ProcName, _
+                                                    strErrMsg, _
                                                     True, True, True, _
                                                     FarPoint.Win.Spread.CellHorizontalAlignment.Right, _
                                                     FarPoint.Win.Spread.CellVerticalAlignment.Center, _
@@ -448,7 +448,7 @@ Public Class DailyStockInquiryForm
 
         Catch ex As Exception
 
-            STR_ProcName = ex.Message &
+            strErrMsg = ex.Message &
                 "" & vbNewLine &
                 "" & vbNewLine &
                 New StackTrace().GetFrame(0).GetMethod().ReflectedType.ToString() & vbNewLine &
@@ -457,9 +457,9 @@ Public Class DailyStockInquiryForm
 
         Finally
 
-            If STR_ProcName <> "" Then
+            If strErrMsg <> "" Then
 
-                MessageBox.Show(STR_ProcName, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show(strErrMsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
             End If
 
@@ -475,7 +475,7 @@ Public Class DailyStockInquiryForm
     '================================================================================
     Private Sub btnSearch_Click(sender As Object, e As EventArgs) Handles btnSearch.Click
 
-        Dim STR_ProcName As String = ""
+        Dim strErrMsg As String = ""
 
         Try
 
@@ -536,7 +536,7 @@ Public Class DailyStockInquiryForm
             spdMain.ActiveSheet.SetActiveCell(0, 0)
             spdMain.ShowActiveCell(VerticalPosition.Nearest, HorizontalPosition.Nearest)
 
-            SessionContext.FK01_FncToTopGamen(Me.Handle, STR_ProcName)
+            SessionContext.FK01_FncToTopGamen(Me.Handle, strErrMsg)
 
             '------------------------------------------------------------
             MDL_LG04_Main.m_frmSyori.Close()
@@ -555,7 +555,7 @@ Public Class DailyStockInquiryForm
 
         Catch ex As Exception
 
-            STR_ProcName = ex.Message &
+            strErrMsg = ex.Message &
                 "" & vbNewLine &
                 "" & vbNewLine &
                 New StackTrace().GetFrame(0).GetMethod().ReflectedType.ToString() & vbNewLine &
@@ -581,9 +581,9 @@ Public Class DailyStockInquiryForm
             Me.Enabled = True
             Me.Cursor = System.Windows.Forms.Cursors.Default
 
-            If STR_ProcName <> "" Then
+            If strErrMsg <> "" Then
 
-                MessageBox.Show(STR_ProcName, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show(strErrMsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
             End If
 
@@ -601,7 +601,7 @@ Public Class DailyStockInquiryForm
     Private Function FncErrCheck() As Integer
 
         ' Returns 0 when the input passes and -255 otherwise. The end date is checked only for 指定.
-        Dim STR_ProcName As String = ""
+        Dim strErrMsg As String = ""
         Dim nFncRtn As Integer = -255
 
         Try
@@ -612,7 +612,7 @@ Public Class DailyStockInquiryForm
             If Trim(txtKikanFr.Text) = "" Then
 
                 Me.ActiveControl = Me.txtKikanFr
-                STR_ProcName = "期間の開始日を入力してください"
+                strErrMsg = "期間の開始日を入力してください"
 
             Else
                 ''期間指定
@@ -623,26 +623,26 @@ Public Class DailyStockInquiryForm
                     If Trim(txtKikanTo.Text) = "" Then
 
                         Me.ActiveControl = Me.txtKikanTo
-                        STR_ProcName = "期間の終了日を入力してください"
+                        strErrMsg = "期間の終了日を入力してください"
 
                     ElseIf Trim(txtKikanFr.Text) > Trim(txtKikanTo.Text) Then
 
                         Me.ActiveControl = Me.txtKikanTo
-                        STR_ProcName = "期間の終了日は開始日以降を指定してください"
+                        strErrMsg = "期間の終了日は開始日以降を指定してください"
 
                     End If
                 End If
             End If
 
             'アラートに詳細が設定されているならエラー
-            If STR_ProcName <> "" Then
+            If strErrMsg <> "" Then
 
                 ' The caller disabled the form, so it is re-enabled before the message box.
-                ' Clearing STR_ProcName keeps Finally from showing the same message again.
+                ' Clearing strErrMsg keeps Finally from showing the same message again.
                 Me.Enabled = True
                 Me.Cursor = System.Windows.Forms.Cursors.Default
-                MessageBox.Show(STR_ProcName, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                STR_ProcName = ""
+                MessageBox.Show(strErrMsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                strErrMsg = ""
                 Exit Try
 
             End If
@@ -654,7 +654,7 @@ Public Class DailyStockInquiryForm
 
         Catch ex As Exception
 
-            STR_ProcName = ex.Message &
+            strErrMsg = ex.Message &
                 "" & vbNewLine &
                 "" & vbNewLine &
                 New StackTrace().GetFrame(0).GetMethod().ReflectedType.ToString() & vbNewLine &
@@ -662,9 +662,9 @@ Public Class DailyStockInquiryForm
 
         Finally
 
-            If STR_ProcName <> "" Then
+            If strErrMsg <> "" Then
 
-                MessageBox.Show(STR_ProcName, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show(strErrMsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
             End If
 
@@ -681,7 +681,7 @@ Public Class DailyStockInquiryForm
     ''================================================================================
     Private Function GetHinYoteiData() As Integer
 
-        Dim STR_ProcName As String = ""
+        Dim strErrMsg As String = ""
         Dim nFncRtn As Integer = -255
 
         Try
@@ -749,7 +749,7 @@ Public Class DailyStockInquiryForm
                 MDL_LG04_Main.m_Joken.HenYmd = HENYMD_UM.OK
             End If
             '出力パラメータ
-            If RentalReport.GetData(STR_ProcName) < 0 Then
+            If RentalReport.GetData(strErrMsg) < 0 Then
 
                 Exit Try
 
@@ -762,7 +762,7 @@ Public Class DailyStockInquiryForm
             '------------------------------------------------------------------------------
             System.Windows.Forms.Application.DoEvents()
             If MDL_LG04_Main.m_frmSyori.CancelClicked = True Then
-                STR_ProcName = "処理を中止しました。"
+                strErrMsg = "処理を中止しました。"
                 Exit Try
 
             End If
@@ -771,7 +771,7 @@ Public Class DailyStockInquiryForm
 
         Catch ex As Exception
 
-            STR_ProcName = ex.Message &
+            strErrMsg = ex.Message &
                 "" & vbNewLine &
                 "" & vbNewLine &
                 New StackTrace().GetFrame(0).GetMethod().ReflectedType.ToString() & vbNewLine &
@@ -779,9 +779,9 @@ Public Class DailyStockInquiryForm
 
         Finally
 
-            If STR_ProcName <> "" Then
+            If strErrMsg <> "" Then
 
-                MessageBox.Show(STR_ProcName, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show(strErrMsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
             End If
 
@@ -798,7 +798,7 @@ Public Class DailyStockInquiryForm
     ''================================================================================
     Private Function ShowData() As Integer
 
-        Dim STR_ProcName As String = ""
+        Dim strErrMsg As String = ""
         Dim nFncRtn As Integer = -255
         Dim nnSheetIdx As New List(Of Integer)
         Dim nnSheetIdxYoubi As New List(Of Integer)
@@ -888,7 +888,7 @@ Public Class DailyStockInquiryForm
                 '------------------------------------------------------------------------------
                 System.Windows.Forms.Application.DoEvents()
                 If MDL_LG04_Main.m_frmSyori.CancelClicked Then
-                    STR_ProcName = "処理を中止しました。"
+                    strErrMsg = "処理を中止しました。"
                     Exit Try
 
                 End If
@@ -921,7 +921,7 @@ Public Class DailyStockInquiryForm
 
         Catch ex As Exception
 
-            STR_ProcName = ex.Message &
+            strErrMsg = ex.Message &
                 "" & vbNewLine &
                 "" & vbNewLine &
                 New StackTrace().GetFrame(0).GetMethod().ReflectedType.ToString() & vbNewLine &
@@ -929,9 +929,9 @@ Public Class DailyStockInquiryForm
 
         Finally
 
-            If STR_ProcName <> "" Then
+            If strErrMsg <> "" Then
 
-                MessageBox.Show(STR_ProcName, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show(strErrMsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
             End If
 
@@ -952,7 +952,7 @@ Public Class DailyStockInquiryForm
         ' KASI_SUR per day and the lower row holds EIGYO_SUR, or the set minimum for a set parent.
         ' When ERR_FL is 1 both rows from column 2 to the last day take the error color. Otherwise
         ' only the lower row's day cells are colored, by SET_OYAKO_FL.
-        Dim STR_ProcName As String = ""
+        Dim strErrMsg As String = ""
         Dim nFncRtn As Integer = -255
         Try
             ' Column 2 is the first visible column and column 7 is the first day column, the same
@@ -1086,7 +1086,7 @@ Public Class DailyStockInquiryForm
 
         Catch ex As Exception
 
-            STR_ProcName = ex.Message &
+            strErrMsg = ex.Message &
                 "" & vbNewLine &
                 "" & vbNewLine &
                 New StackTrace().GetFrame(0).GetMethod().ReflectedType.ToString() & vbNewLine &
@@ -1094,9 +1094,9 @@ Public Class DailyStockInquiryForm
 
         Finally
 
-            If STR_ProcName <> "" Then
+            If strErrMsg <> "" Then
 
-                MessageBox.Show(STR_ProcName, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show(strErrMsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
             End If
 
@@ -1111,7 +1111,7 @@ Public Class DailyStockInquiryForm
     ''================================================================================
     Private Sub SubChangeMode(ByVal PI_Mode As MyMode)
 
-        Dim STR_ProcName As String = ""
+        Dim strErrMsg As String = ""
 
         Try
 
@@ -1167,7 +1167,7 @@ Public Class DailyStockInquiryForm
 
                     Case Else
 
-                        STR_ProcName = "入力パラメータが不正です。" & vbNewLine &
+                        strErrMsg = "入力パラメータが不正です。" & vbNewLine &
                             "PI_Mode = " & PI_Mode & "  SubChangeModeプロシージャ"
 
                 End Select
@@ -1180,7 +1180,7 @@ Public Class DailyStockInquiryForm
 
         Catch ex As Exception
 
-            STR_ProcName = ex.Message &
+            strErrMsg = ex.Message &
                 "" & vbNewLine &
                 "" & vbNewLine &
                 New StackTrace().GetFrame(0).GetMethod().ReflectedType.ToString() & vbNewLine &
@@ -1188,9 +1188,9 @@ Public Class DailyStockInquiryForm
 
         Finally
 
-            If STR_ProcName <> "" Then
+            If strErrMsg <> "" Then
 
-                MessageBox.Show(STR_ProcName, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show(strErrMsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
 
             End If
@@ -1204,7 +1204,7 @@ Public Class DailyStockInquiryForm
     ''================================================================================
     Private Sub spdMain_CellDoubleClick(sender As Object, e As CellClickEventArgs) Handles spdMain.CellDoubleClick
 
-        Dim STR_ProcName As String = ""
+        Dim strErrMsg As String = ""
 
         '起動PGのハンドル
         Dim lngPgHandle As IntPtr
@@ -1299,7 +1299,7 @@ Public Class DailyStockInquiryForm
                         typAryKikan & " " &    '期間  1WEEK,1MONTH,3MONTH,HALF,1YEAR,SITEI
                         txtKikanTo.Text.Trim        '期間指定の時の終了日
 
-            nLngRtn = SessionContext.FK01_FncCheckHyojiPG(strPG_ID, lngPgHandle, STR_ProcName)
+            nLngRtn = SessionContext.FK01_FncCheckHyojiPG(strPG_ID, lngPgHandle, strErrMsg)
 
             '他の端末操作、または読み込みエラー
             If nLngRtn < 0 Then
@@ -1322,15 +1322,15 @@ Public Class DailyStockInquiryForm
 
             strBefMsg = ""
             ' LG01 is registered for this terminal before it is started. A positive result means
-            ' another terminal has it registered, and STR_ProcName is replaced with a message
+            ' another terminal has it registered, and strErrMsg is replaced with a message
             ' naming both programs.
-            nLngRtn = SessionContext.FK01_FncEntry_PGID(strPG_ID, strBefPgId, strBefMsg, STR_ProcName, False)
+            nLngRtn = SessionContext.FK01_FncEntry_PGID(strPG_ID, strBefPgId, strBefMsg, strErrMsg, False)
 
             '他の端末操作、または読み込みエラー
             If nLngRtn <> 0 Then
 
                 If nLngRtn > 0 Then
-                    STR_ProcName = "他の端末で 『" & strBefMsg & "』 が起動されているため、" & vbNewLine & _
+                    strErrMsg = "他の端末で 『" & strBefMsg & "』 が起動されているため、" & vbNewLine & _
                              "この端末で 『" & strDispPgNm & "』 を起動することはできません。"
                 End If
                 Exit Sub
@@ -1340,7 +1340,7 @@ Public Class DailyStockInquiryForm
             ' a launch failure.
             If Process.Start(m_exePath_HinYotei, HIN_PG_ARGS) Is Nothing Then
 
-                STR_ProcName = "プログラムの起動に失敗しました。" & vbNewLine & STR_ProcName
+                strErrMsg = "プログラムの起動に失敗しました。" & vbNewLine & strErrMsg
 
                 Exit Try
             End If
@@ -1355,7 +1355,7 @@ Public Class DailyStockInquiryForm
                 ''進捗ゲージの表示を行なっている為
                 System.Threading.Thread.Sleep(100)
 
-                nLngRtn = ReadPgHandle(strPG_ID, STR_ProcName)
+                nLngRtn = ReadPgHandle(strPG_ID, strErrMsg)
 
                 '読み込み完了
                 If nLngRtn = 0 Then
@@ -1367,7 +1367,7 @@ Public Class DailyStockInquiryForm
 
                     ' Any result other than 0 or 15 ends the wait. ReadPgHandle has already shown
                     ' its message, so it is cleared here.
-                    STR_ProcName = ""
+                    strErrMsg = ""
                     Exit Sub
 
                 End If
@@ -1387,7 +1387,7 @@ Public Class DailyStockInquiryForm
 
         Catch ex As Exception
 
-            STR_ProcName = ex.Message &
+            strErrMsg = ex.Message &
                 "" & vbNewLine &
                 "" & vbNewLine &
                 New StackTrace().GetFrame(0).GetMethod().ReflectedType.ToString() & vbNewLine &
@@ -1398,9 +1398,9 @@ Public Class DailyStockInquiryForm
             Me.Enabled = True
             Me.Cursor = System.Windows.Forms.Cursors.Default
 
-            If STR_ProcName <> "" Then
+            If strErrMsg <> "" Then
 
-                MessageBox.Show(STR_ProcName, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show(strErrMsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
             End If
 
@@ -1510,7 +1510,7 @@ Public Class DailyStockInquiryForm
     Protected Overrides Sub SubF10Syori()
 
 
-        Dim STR_ProcName As String = ""
+        Dim strErrMsg As String = ""
         Dim strXlsIniValue As String = ""
         Dim strXlsDir As String = ""
         Dim strXlsFile As String = ""
@@ -1540,7 +1540,7 @@ Public Class DailyStockInquiryForm
                 strSaveNm = SessionContext.gstrMyTmpDirNm & "\" & "日別在庫照会.xlsx"
             End If
 
-            ret = FileDialogHelper.COM08_ShowOpenFileDialog("保存先のファイルを指定してください", strXlsFile, strXlsDir, strSaveNm, STR_ProcName)
+            ret = FileDialogHelper.COM08_ShowOpenFileDialog("保存先のファイルを指定してください", strXlsFile, strXlsDir, strSaveNm, strErrMsg)
 
             ' A negative result, from cancelling or a failure, leaves before the form is disabled.
             If ret < 0 Then
@@ -1553,7 +1553,7 @@ Public Class DailyStockInquiryForm
 
             ' The template is checked before anything is logged or the progress form opens.
             If IniFileHelper.Com05_CheckFileExist(SessionContext.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
-                STR_ProcName = "デザインファイルがありません" & vbNewLine & _
+                strErrMsg = "デザインファイルがありません" & vbNewLine & _
                     "(" & SessionContext.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
                 Exit Try
             End If
@@ -1576,7 +1576,7 @@ Public Class DailyStockInquiryForm
 
         Catch ex As Exception
 
-            STR_ProcName = ex.Message & vbNewLine & vbNewLine &
+            strErrMsg = ex.Message & vbNewLine & vbNewLine &
                 New StackTrace().GetFrame(0).GetMethod().ReflectedType.ToString() & vbNewLine &
                 New StackTrace().GetFrame(0).GetMethod().Name
 
@@ -1598,8 +1598,8 @@ Public Class DailyStockInquiryForm
             Me.Enabled = True
             Me.Cursor = System.Windows.Forms.Cursors.Default
 
-            If STR_ProcName <> "" Then
-                MessageBox.Show(STR_ProcName, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            If strErrMsg <> "" Then
+                MessageBox.Show(strErrMsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End If
         End Try
 
@@ -1614,7 +1614,7 @@ Public Class DailyStockInquiryForm
 #Region "エクセル出力"
     Private Function ExcelOut(PI_FilePath As String) As Integer
 
-        Dim STR_ProcName As String = ""
+        Dim strErrMsg As String = ""
         Dim nFncRtn As Integer = -255
 
         Const KOUMOKU_TITLE1 As Integer = 0
@@ -1826,7 +1826,7 @@ Public Class DailyStockInquiryForm
                 '------------------------------------------------------------
                 ' 　進捗表示クローズ（くるくる表示）
                 '------------------------------------------------------------
-                SessionContext.FK01_FncToTopGamen(Me.Handle, STR_ProcName)
+                SessionContext.FK01_FncToTopGamen(Me.Handle, strErrMsg)
 
                 MDL_LG04_Main.m_frmSyori.Close()
                 MDL_LG04_Main.m_frmSyori = Nothing
@@ -1852,7 +1852,7 @@ Public Class DailyStockInquiryForm
 
         Catch ex As Exception
 
-            STR_ProcName = ex.Message &
+            strErrMsg = ex.Message &
                 "" & vbNewLine &
                 "" & vbNewLine &
                 New StackTrace().GetFrame(0).GetMethod().ReflectedType.ToString() & vbNewLine &
@@ -1869,9 +1869,9 @@ Public Class DailyStockInquiryForm
 
             End Try
 
-            If STR_ProcName <> "" Then
+            If strErrMsg <> "" Then
 
-                MessageBox.Show(STR_ProcName, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show(strErrMsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
             End If
 
@@ -1888,7 +1888,7 @@ Public Class DailyStockInquiryForm
     ''================================================================================
     Private Function ExcelAddRow(ByRef PI_Data As RentalReport.OneLine, PI_setColor As Boolean, PI_showZero As Boolean) As Integer
 
-        Dim STR_ProcName As String = ""
+        Dim strErrMsg As String = ""
         Dim nFncRtn As Integer = -255
         Dim mFirstRowSet As Integer
         Const KOUMOKU_COL As Integer = 0
@@ -2019,7 +2019,7 @@ Public Class DailyStockInquiryForm
 
         Catch ex As Exception
 
-            STR_ProcName = ex.Message &
+            strErrMsg = ex.Message &
                 "" & vbNewLine &
                 "" & vbNewLine &
                 New StackTrace().GetFrame(0).GetMethod().ReflectedType.ToString() & vbNewLine &
@@ -2027,9 +2027,9 @@ Public Class DailyStockInquiryForm
 
         Finally
 
-            If STR_ProcName <> "" Then
+            If strErrMsg <> "" Then
 
-                MessageBox.Show(STR_ProcName, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show(strErrMsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
             End If
 
