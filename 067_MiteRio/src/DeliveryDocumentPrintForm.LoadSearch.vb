@@ -369,9 +369,9 @@ Partial Public Class DeliveryDocumentPrintForm
                 If m_dtDenpyo.Rows.Count <> 0 Then
                     ' The count is formatted with a thousands separator and a unit, for example
                     ' 1234 becomes "1,234 件".
-                    lblDataCnt.Text = CType(m_dtDenpyo.Rows.Count, System.Int32).ToString("#,##0 件")
+                    lblDataCnt.Text = m_dtDenpyo.Rows.Count.ToString("#,##0 件")
                     If (m_frmSyori Is Nothing) = False Then
-                        m_frmSyori.SetBarValue(CInt(m_dtDenpyo.Rows.Count), 0, 0)
+                        m_frmSyori.SetBarValue(m_dtDenpyo.Rows.Count, 0, 0)
                     End If
 
                     'スプレッドへデータを表示する
