@@ -293,8 +293,8 @@ Partial Public Class LendingInquiryForm
 
 		Catch ex As Exception
 			'***** エラーメッセージ用の例外処理
-			Dim oMsg As System.Diagnostics.StackTrace = New System.Diagnostics.StackTrace()
-			Dim oFrm As System.Diagnostics.StackFrame = oMsg.GetFrame(0)
+			Dim oStack As System.Diagnostics.StackTrace = New System.Diagnostics.StackTrace()
+			Dim oFrm As System.Diagnostics.StackFrame = oStack.GetFrame(0)
 			strMsg = ex.Message & vbCrLf & vbCrLf & oFrm.GetMethod.ReflectedType.ToString() & vbCrLf & oFrm.GetMethod.Name
 
 		Finally
@@ -335,8 +335,8 @@ Partial Public Class LendingInquiryForm
 
 		Catch ex As Exception
 			'***** エラーメッセージ用の例外処理
-			Dim oMsg As System.Diagnostics.StackTrace = New System.Diagnostics.StackTrace()
-			Dim oFrm As System.Diagnostics.StackFrame = oMsg.GetFrame(0)
+			Dim oStack As System.Diagnostics.StackTrace = New System.Diagnostics.StackTrace()
+			Dim oFrm As System.Diagnostics.StackFrame = oStack.GetFrame(0)
 			strMsg = ex.Message & vbCrLf & vbCrLf & oFrm.GetMethod.ReflectedType.ToString() & vbCrLf & oFrm.GetMethod.Name
 
 		Finally
@@ -532,8 +532,8 @@ Partial Public Class LendingInquiryForm
 
 		Catch ex As Exception
 			'***** エラーメッセージ用の例外処理
-			Dim oMsg As System.Diagnostics.StackTrace = New System.Diagnostics.StackTrace()
-			Dim oFrm As System.Diagnostics.StackFrame = oMsg.GetFrame(0)
+			Dim oStack As System.Diagnostics.StackTrace = New System.Diagnostics.StackTrace()
+			Dim oFrm As System.Diagnostics.StackFrame = oStack.GetFrame(0)
 			strMsg = ex.Message & vbCrLf & vbCrLf & oFrm.GetMethod.ReflectedType.ToString() & vbCrLf & oFrm.GetMethod.Name
 		Finally
 			If strMsg <> "" Then
