@@ -44,10 +44,8 @@ Public Class FRM_M62_001
     ''' </summary>
     Public Enum enmCol
         ''' <summary>
-        ''' Member values double as sheet column indexes. Elsewhere the raw numbers 1, 2, 3, 4, 7
-        ''' and 19 stand for DelBtn, HinSyuBnr, HinSyuBnrNm, Cd, Junjo and Cnter, so reordering
-        ''' members puts those places out of step. Column 0 holds "1" once any value in the row has
-        ''' been changed.
+        ''' Member values double as sheet column indexes. Column 0 holds "1" once any value in the
+        ''' row has been changed.
         ''' </summary>
         HenkoFlg                                                    ' (0)変更フラグ pkey
         DelBtn = 1                                                  ' (1)削除ボタン
@@ -878,14 +876,14 @@ Public Class FRM_M62_001
                     If .RowCount <> 0 Then
 
                         ' チェックボックス・文字列・数字設定
-                        .Cells(0, 1, .RowCount - 1, 1).StyleName = C_STYLENAME_DELCHK
+                        .Cells(0, enmCol.DelBtn, .RowCount - 1, enmCol.DelBtn).StyleName = C_STYLENAME_DELCHK
                         ' Styles are set wide first and narrowed after. Columns 2 to the last get
                         ' text, then Junjo (7) and Cnter (19) get the integer style, then the
                         ' account code columns get right-aligned text. A later assignment replaces
                         ' an earlier one on the same cells.
-                        .Cells(0, 2, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
-                        .Cells(0, 7, .RowCount - 1, 7).StyleName = C_STYLENAME_INTEGER
-                        .Cells(0, 19, .RowCount - 1, 19).StyleName = C_STYLENAME_INTEGER
+                        .Cells(0, enmCol.HinSyuBnr, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
+                        .Cells(0, enmCol.Junjo, .RowCount - 1, enmCol.Junjo).StyleName = C_STYLENAME_INTEGER
+                        .Cells(0, enmCol.Cnter, .RowCount - 1, enmCol.Cnter).StyleName = C_STYLENAME_INTEGER
 
 
                         ' 会計ソフトによって非表示にするカラム
@@ -901,8 +899,8 @@ Public Class FRM_M62_001
                                 ' plain text, so these rows show no delete box. The comparison
                                 ' trims both sides, so " 001" also matches.
                                 If m_hinSyuData(i).CD.Trim() = m_CantDeleteCd(j).Trim Then
-                                    .Cells(i, 1).StyleName = C_STYLENAME_TEXT
-                                    SetCellState(spdMaster.ActiveSheet, i, 1, genmCellState.UnEditable_Skip)
+                                    .Cells(i, enmCol.DelBtn).StyleName = C_STYLENAME_TEXT
+                                    SetCellState(spdMaster.ActiveSheet, i, enmCol.DelBtn, genmCellState.UnEditable_Skip)
                                     Exit For
                                 End If
                             Next
@@ -971,8 +969,8 @@ Public Class FRM_M62_001
                             End If
                             ' Columns 3 and 4 are HinSyuBnrNm and Cd. On loaded rows the
                             ' classification and the code are read-only.
-                            SetCellState(Me.spdMaster.ActiveSheet, 0, 3, .RowCount - 1, 3, genmCellState.UnEditable_Skip)
-                            SetCellState(Me.spdMaster.ActiveSheet, 0, 4, .RowCount - 1, 4, genmCellState.UnEditable_Skip)
+                            SetCellState(Me.spdMaster.ActiveSheet, 0, enmCol.HinSyuBnrNm, .RowCount - 1, enmCol.HinSyuBnrNm, genmCellState.UnEditable_Skip)
+                            SetCellState(Me.spdMaster.ActiveSheet, 0, enmCol.Cd, .RowCount - 1, enmCol.Cd, genmCellState.UnEditable_Skip)
 
                             ' 1行ずつ編集禁止セル設定
                             For rowIndex As Integer = 0 To Me.spdMaster.ActiveSheet.RowCount - 1
@@ -1603,11 +1601,11 @@ Public Class FRM_M62_001
             With spdMaster.ActiveSheet
 
                 ' 削除チェックボックスがチェックされている場合
-                If CBool(.Cells(PI_Row, 1).Value) Then
+                If CBool(.Cells(PI_Row, enmCol.DelBtn).Value) Then
                     ' The columns from 2 on are locked so a row marked for deletion cannot be
                     ' edited. The delete box itself stays usable.
-                    SetCellState(spdMaster.ActiveSheet, PI_Row, 2, PI_Row, .ColumnCount - 1, genmCellState.UnEditable_Skip)
-                    .Cells(PI_Row, 2, PI_Row, .ColumnCount - 1).BackColor = spdDeathRowBackColor
+                    SetCellState(spdMaster.ActiveSheet, PI_Row, enmCol.HinSyuBnr, PI_Row, .ColumnCount - 1, genmCellState.UnEditable_Skip)
+                    .Cells(PI_Row, enmCol.HinSyuBnr, PI_Row, .ColumnCount - 1).BackColor = spdDeathRowBackColor
                     .RowHeader.Rows(m_curRow).BackColor = gcolorChangeRow
 
                 Else
@@ -1673,12 +1671,12 @@ Public Class FRM_M62_001
                 Dim lastRowIndex As Integer = .RowCount - 1
 
                 ' チェックボックス・文字列・数字設定
-                .Cells(lastRowIndex, 1).StyleName = C_STYLENAME_DELCHK
-                .Cells(lastRowIndex, 2, lastRowIndex, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
+                .Cells(lastRowIndex, enmCol.DelBtn).StyleName = C_STYLENAME_DELCHK
+                .Cells(lastRowIndex, enmCol.HinSyuBnr, lastRowIndex, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
                 ' The integer style for column 7 (Junjo) and the right-aligned code style are
                 ' reapplied over all rows, not just the new one.
-                .Cells(0, 7, .RowCount - 1, 7).StyleName = C_STYLENAME_INTEGER
-                .Cells(lastRowIndex, 19).StyleName = C_STYLENAME_INTEGER
+                .Cells(0, enmCol.Junjo, .RowCount - 1, enmCol.Junjo).StyleName = C_STYLENAME_INTEGER
+                .Cells(lastRowIndex, enmCol.Cnter).StyleName = C_STYLENAME_INTEGER
 
 
                 ' 会計ソフトによって非表示にするカラム
@@ -2509,7 +2507,7 @@ Public Class FRM_M62_001
                 End If
                 For row = 0 To rowMax
 
-                    If Not CBool(.Cells(row, 1).Value) _
+                    If Not CBool(.Cells(row, enmCol.DelBtn).Value) _
                         AndAlso CInt(.Cells(row, m_chgCol).Value) = 1 Then
 
                         '入力チェック
@@ -2613,10 +2611,10 @@ Public Class FRM_M62_001
                     ' initialized instruction and is skipped below.
                     If .Cells(row, m_trkCol).Text = "" Then
                         ' 未登録の行は、削除チェックがなければ追加
-                        If Not CBool(.Cells(row, 1).Value) Then
+                        If Not CBool(.Cells(row, enmCol.DelBtn).Value) Then
                             wkHinSyu.KousinSiji = MstDef.defKousin.Add
                         End If
-                    ElseIf CBool(.Cells(row, 1).Value) Then
+                    ElseIf CBool(.Cells(row, enmCol.DelBtn).Value) Then
                         wkHinSyu.KousinSiji = MstDef.defKousin.Del
                     ElseIf CInt(.Cells(row, m_chgCol).Value) = 1 Then
                         wkHinSyu.KousinSiji = MstDef.defKousin.Upd
