@@ -480,14 +480,14 @@ Partial Public Class ReturnInputForm
 
                     Case 8                                  '取引年月日
 
-                        With m_SpdInfo.Fld(8)
+                        With m_SpdInfo.Fld(FieldId.KON_HENK_YMD)
                             SpdComm.SetCellValue_Date(Me.spd1_Main, intcurBlkRow + .Dan, .Retu, strTmp, blnCellChanged)
                         End With
 
 
                     Case 9                                  '金額
 
-                        With m_SpdInfo.Fld(9)
+                        With m_SpdInfo.Fld(FieldId.KON_HENK_SUR)
                             SpdComm.SetCellValue_Decimal(Me.spd1_Main, intcurBlkRow + .Dan, .Retu, decTmp, blnCellChanged)
                         End With
 
@@ -500,7 +500,7 @@ Partial Public Class ReturnInputForm
                         End If
 
                     Case 10                                 '摘要
-                        With m_SpdInfo.Fld(10)
+                        With m_SpdInfo.Fld(FieldId.KON_TUISEKI_CD)
                             SpdComm.SetCellValue_String(Me.spd1_Main, intcurBlkRow + .Dan, .Retu, strTmp, blnCellChanged)
                         End With
 

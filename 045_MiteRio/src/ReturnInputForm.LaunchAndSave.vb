@@ -376,17 +376,17 @@ Partial Public Class ReturnInputForm
 
             With m_SpdInfo
                 For iRow = 0 To g_UriBd.Count - 1
-                    ' Grid row iRow does not map to the same list index. Field 11 holds the
+                    ' Grid row iRow does not map to the same list index. Field BdLstIdx holds the
                     ' g_UriBd index for that row, read with its Dan row offset added, while fields
                     ' 7–10 are read at iRow itself. The loop assumes the grid has one row per
                     ' element of g_UriBd.
-                    iBd = SpdComm.GetCellValue_Integer(spd1_Main, iRow + .Fld(11).Dan, .Fld(11).Retu)
+                    iBd = SpdComm.GetCellValue_Integer(spd1_Main, iRow + .Fld(FieldId.BdLstIdx).Dan, .Fld(FieldId.BdLstIdx).Retu)
                     udtBd = g_UriBd(iBd)
 
-                    udtBd.HENK_ZAN_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, iRow, .Fld(7).Retu)
-                    udtBd.KON_HENK_YMD = SpdComm.GetCellValue_Date(spd1_Main, iRow, .Fld(8).Retu)
-                    udtBd.KON_HENK_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, iRow, .Fld(9).Retu)
-                    udtBd.KON_TUISEKI_CD = SpdComm.GetCellValue_String(spd1_Main, iRow, .Fld(10).Retu)
+                    udtBd.HENK_ZAN_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, iRow, .Fld(FieldId.HENK_ZAN_SUR).Retu)
+                    udtBd.KON_HENK_YMD = SpdComm.GetCellValue_Date(spd1_Main, iRow, .Fld(FieldId.KON_HENK_YMD).Retu)
+                    udtBd.KON_HENK_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, iRow, .Fld(FieldId.KON_HENK_SUR).Retu)
+                    udtBd.KON_TUISEKI_CD = SpdComm.GetCellValue_String(spd1_Main, iRow, .Fld(FieldId.KON_TUISEKI_CD).Retu)
 
                     ' The edited copy is written back so the change reaches g_UriBd whether
                     ' DetailRow is a value type or a reference type.
@@ -441,7 +441,7 @@ Partial Public Class ReturnInputForm
                 For iRow = 0 To g_UriBd.Count - 1
 
                     '-- Gridの行番から、Bdのインデックスを表してるフィールドを読み込み
-                    iBd = SpdComm.GetCellValue_Integer(spd1_Main, iRow + .Fld(11).Dan, .Fld(11).Retu)
+                    iBd = SpdComm.GetCellValue_Integer(spd1_Main, iRow + .Fld(FieldId.BdLstIdx).Dan, .Fld(FieldId.BdLstIdx).Retu)
 
                     '-- 今回返却数があるか
                     If g_UriBd(iBd).KON_HENK_SUR <> 0 Then
@@ -449,7 +449,7 @@ Partial Public Class ReturnInputForm
                         '-- ③今回返却日が未入力の場合はエラー
                         If g_UriBd(iBd).KON_HENK_YMD.Trim = "" Then
                             PO_ErrRow = iRow
-                            PO_ErrCol = .Fld(8).Retu
+                            PO_ErrCol = .Fld(FieldId.KON_HENK_YMD).Retu
                             PO_ErrMsg = "今回返却日を入力して下さい。"
                             Exit Try
                         End If
@@ -457,14 +457,14 @@ Partial Public Class ReturnInputForm
                         '-- ③今回返却日が明細開始日の前日以前の場合はエラー
                         If g_UriBd(iBd).KON_HENK_YMD < g_UriBd(iBd).MEI_START_YMD Then
                             PO_ErrRow = iRow
-                            PO_ErrCol = .Fld(8).Retu
+                            PO_ErrCol = .Fld(FieldId.KON_HENK_YMD).Retu
                             PO_ErrMsg = "今回返却日には開始日(" & Com06.ToYMDFormat(g_UriBd(iBd).MEI_START_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付を入力して下さい。"
                             Exit Try
                         End If
                         ''-- ④残数より、今回返却数が大きい場合はエラー
                         If g_UriBd(iBd).KON_HENK_SUR > g_UriBd(iBd).HENK_ZAN_SUR Then
                             PO_ErrRow = iRow
-                            PO_ErrCol = .Fld(9).Retu
+                            PO_ErrCol = .Fld(FieldId.KON_HENK_SUR).Retu
                             PO_ErrMsg = "返却残数を超える返却（過返却）はできません。"
                             Exit Try
                         End If
@@ -473,7 +473,7 @@ Partial Public Class ReturnInputForm
                         If Trim(gunyINP_MIN_YMD) <> "" Then
                             If gunyINP_MIN_YMD > g_UriBd(iBd).KON_HENK_YMD.Trim Then
                                 PO_ErrRow = iRow
-                                PO_ErrCol = .Fld(8).Retu
+                                PO_ErrCol = .Fld(FieldId.KON_HENK_YMD).Retu
                                 PO_ErrMsg = "返却日が入力可能年月日自(" & Com06.ToYMDFormat(gunyINP_MIN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")より前のため、登録できません"
                                 Exit Try
                             End If
@@ -483,7 +483,7 @@ Partial Public Class ReturnInputForm
                         If Trim(gunyINP_MAX_YMD) <> "" Then
                             If g_UriBd(iBd).KON_HENK_YMD.Trim > gunyINP_MAX_YMD Then
                                 PO_ErrRow = iRow
-                                PO_ErrCol = .Fld(8).Retu
+                                PO_ErrCol = .Fld(FieldId.KON_HENK_YMD).Retu
                                 PO_ErrMsg = "返却日が入力可能年月日至(" & Com06.ToYMDFormat(gunyINP_MAX_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")を超えているため、登録できません"
                                 Exit Try
                             End If
@@ -495,7 +495,7 @@ Partial Public Class ReturnInputForm
                             iRtn = CheckUriBd_TuisekiCd(g_UriBd(iBd), PO_ErrMsg)
                             If iRtn < 0 Then
                                 PO_ErrRow = iRow
-                                PO_ErrCol = .Fld(10).Retu
+                                PO_ErrCol = .Fld(FieldId.KON_TUISEKI_CD).Retu
                                 Exit Try
                             End If
 
@@ -521,7 +521,7 @@ Partial Public Class ReturnInputForm
                                             iRtn = CheckUriBd_TuisekiCd(g_KouseiHin(iKouseiHinBd), PO_ErrMsg)
                                             If iRtn < 0 Then
                                                 PO_ErrRow = iRow
-                                                PO_ErrCol = .Fld(10).Retu
+                                                PO_ErrCol = .Fld(FieldId.KON_TUISEKI_CD).Retu
                                                 ' This replaces the message from
                                                 ' CheckUriBd_TuisekiCd. The focus goes to the parent
                                                 ' row's tracking column because components have no
@@ -554,7 +554,7 @@ Partial Public Class ReturnInputForm
                             If Trim(gunyINP_MIN_YMD) <> "" Then
                                 If gunyINP_MIN_YMD > strHenkYmd.Trim Then
                                     PO_ErrRow = iRow
-                                    PO_ErrCol = .Fld(8).Retu
+                                    PO_ErrCol = .Fld(FieldId.KON_HENK_YMD).Retu
                                     PO_ErrMsg = "返却削除するデータの返却日が入力可能年月日自(" & Com06.ToYMDFormat(gunyINP_MIN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")より前のため、削除できません"
                                     Exit Try
                                 End If
@@ -564,7 +564,7 @@ Partial Public Class ReturnInputForm
                             If Trim(gunyINP_MAX_YMD) <> "" Then
                                 If strHenkYmd.Trim > gunyINP_MAX_YMD Then
                                     PO_ErrRow = iRow
-                                    PO_ErrCol = .Fld(8).Retu
+                                    PO_ErrCol = .Fld(FieldId.KON_HENK_YMD).Retu
                                     PO_ErrMsg = "返却削除するデータの返却日が入力可能年月日至(" & Com06.ToYMDFormat(gunyINP_MAX_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")を超えているため、削除できません"
                                     Exit Try
                                 End If

@@ -68,43 +68,43 @@ Partial Public Class ReturnInputForm
                     '行
                     '表示
                     '売上日付
-                    SpdComm.SetCellValue_Date(spd1_Main, Ri, .Fld(0).Retu, g_UriBd(Ri).MEI_END_YMD, False)
+                    SpdComm.SetCellValue_Date(spd1_Main, Ri, .Fld(FieldId.MEI_END_YMD).Retu, g_UriBd(Ri).MEI_END_YMD, False)
                     '伝票№
-                    SpdComm.SetCellValue_Integer(spd1_Main, Ri, .Fld(1).Retu, g_UriHd(g_UriBd(Ri).HdIdx).DEN_NO, False)
+                    SpdComm.SetCellValue_Integer(spd1_Main, Ri, .Fld(FieldId.DEN_NO).Retu, g_UriHd(g_UriBd(Ri).HdIdx).DEN_NO, False)
                     '直送先名
-                    SpdComm.SetCellValue_String(spd1_Main, Ri, .Fld(2).Retu, g_UriHd(g_UriBd(Ri).HdIdx).TOKSK_RM, False)
+                    SpdComm.SetCellValue_String(spd1_Main, Ri, .Fld(FieldId.TOKSK_RM).Retu, g_UriHd(g_UriBd(Ri).HdIdx).TOKSK_RM, False)
                     '商品コード
-                    SpdComm.SetCellValue_String(spd1_Main, Ri, .Fld(3).Retu, g_UriBd(Ri).HIN_CD, False)
+                    SpdComm.SetCellValue_String(spd1_Main, Ri, .Fld(FieldId.HIN_CD).Retu, g_UriBd(Ri).HIN_CD, False)
                     '商品名
-                    SpdComm.SetCellValue_String(spd1_Main, Ri, .Fld(4).Retu, g_UriBd(Ri).HIN_NM1, False)
+                    SpdComm.SetCellValue_String(spd1_Main, Ri, .Fld(FieldId.HIN_NM1).Retu, g_UriBd(Ri).HIN_NM1, False)
                     '規格
-                    SpdComm.SetCellValue_String(spd1_Main, Ri, .Fld(5).Retu, g_UriBd(Ri).KIKAKU, False)
+                    SpdComm.SetCellValue_String(spd1_Main, Ri, .Fld(FieldId.KIKAKU).Retu, g_UriBd(Ri).KIKAKU, False)
                     '数量
-                    SpdComm.SetCellValue_Decimal(spd1_Main, Ri, .Fld(6).Retu, g_UriBd(Ri).SUR, False)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, Ri, .Fld(FieldId.SUR).Retu, g_UriBd(Ri).SUR, False)
                     '返却残数量
-                    SpdComm.SetCellValue_Decimal(spd1_Main, Ri, .Fld(7).Retu, g_UriBd(Ri).HENK_ZAN_SUR, False)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, Ri, .Fld(FieldId.HENK_ZAN_SUR).Retu, g_UriBd(Ri).HENK_ZAN_SUR, False)
 
                     '変動
                     '今回返却日
-                    SpdComm.SetCellValue_Date(spd1_Main, Ri, .Fld(8).Retu, g_UriBd(Ri).KON_HENK_YMD, False)
+                    SpdComm.SetCellValue_Date(spd1_Main, Ri, .Fld(FieldId.KON_HENK_YMD).Retu, g_UriBd(Ri).KON_HENK_YMD, False)
                     '今回返却数量
-                    SpdComm.SetCellValue_Decimal(spd1_Main, Ri, .Fld(9).Retu, g_UriBd(Ri).KON_HENK_SUR, False)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, Ri, .Fld(FieldId.KON_HENK_SUR).Retu, g_UriBd(Ri).KON_HENK_SUR, False)
                     '今回返却追跡コード
-                    SpdComm.SetCellValue_String(spd1_Main, Ri, .Fld(10).Retu, g_UriBd(Ri).KON_TUISEKI_CD, False)
+                    SpdComm.SetCellValue_String(spd1_Main, Ri, .Fld(FieldId.KON_TUISEKI_CD).Retu, g_UriBd(Ri).KON_TUISEKI_CD, False)
 
                     '非表示
                     '行データ№
-                    SpdComm.SetCellValue_Integer(spd1_Main, Ri, .Fld(11).Retu, Ri, False)
+                    SpdComm.SetCellValue_Integer(spd1_Main, Ri, .Fld(FieldId.BdLstIdx).Retu, Ri, False)
                     '伝票データNo
-                    SpdComm.SetCellValue_Integer(spd1_Main, Ri, .Fld(12).Retu, g_UriHd(g_UriBd(Ri).HdIdx).DATA_NO, False)
+                    SpdComm.SetCellValue_Integer(spd1_Main, Ri, .Fld(FieldId.DATA_NO).Retu, g_UriHd(g_UriBd(Ri).HdIdx).DATA_NO, False)
                     '明細SEQ
-                    SpdComm.SetCellValue_Decimal(spd1_Main, Ri, .Fld(13).Retu, g_UriBd(Ri).MEI_SEQ, False)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, Ri, .Fld(FieldId.MEI_SEQ).Retu, g_UriBd(Ri).MEI_SEQ, False)
                     '商品追跡フラグ
-                    SpdComm.SetCellValue_Decimal(spd1_Main, Ri, .Fld(14).Retu, g_UriBd(Ri).Hin_TUISEKI_FL, False)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, Ri, .Fld(FieldId.Hin_TUISEKI_FL).Retu, g_UriBd(Ri).Hin_TUISEKI_FL, False)
                     '出荷追跡コード
-                    SpdComm.SetCellValue_String(spd1_Main, Ri, .Fld(15).Retu, g_UriBd(Ri).Syukka_TUISEKI_CD, False)
+                    SpdComm.SetCellValue_String(spd1_Main, Ri, .Fld(FieldId.Syukka_TUISEKI_CD).Retu, g_UriBd(Ri).Syukka_TUISEKI_CD, False)
                     '返却追跡コード
-                    SpdComm.SetCellValue_String(spd1_Main, Ri, .Fld(16).Retu, g_UriBd(Ri).Henk_TUISEKI_CD, False)
+                    SpdComm.SetCellValue_String(spd1_Main, Ri, .Fld(FieldId.Henk_TUISEKI_CD).Retu, g_UriBd(Ri).Henk_TUISEKI_CD, False)
 
                     ' PI_MeiSeq of 0, the default, selects no row; if several rows share the
                     ' MEI_SEQ, the last one wins.
@@ -193,11 +193,11 @@ Partial Public Class ReturnInputForm
 
         Try
             With m_SpdInfo
-                wKonHenkSur = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu)
-                ' Fld(11) holds the g_UriBd index written at load time, so the grid row is mapped
+                wKonHenkSur = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FieldId.KON_HENK_SUR).Dan, .Fld(FieldId.KON_HENK_SUR).Retu)
+                ' Fld(BdLstIdx) holds the g_UriBd index written at load time, so the grid row is mapped
                 ' back to its list entry through that hidden value, not through the grid row
                 ' number.
-                wMeiIndex = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu)
+                wMeiIndex = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(FieldId.BdLstIdx).Dan, .Fld(FieldId.BdLstIdx).Retu)
             End With
             SpdSetCellState_OneLine(PI_FirstRow)
             ' Read, change and write back: only the assignment back into g_UriBd stores the new
@@ -226,8 +226,8 @@ Partial Public Class ReturnInputForm
 
         Try
             With m_SpdInfo
-                wKonHenkSur = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu)
-                wTuisekiFl = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu)
+                wKonHenkSur = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FieldId.KON_HENK_SUR).Dan, .Fld(FieldId.KON_HENK_SUR).Retu)
+                wTuisekiFl = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(FieldId.Hin_TUISEKI_FL).Dan, .Fld(FieldId.Hin_TUISEKI_FL).Retu)
             End With
 
             ' A zero quantity always locks the tracking code cell; a nonzero quantity unlocks it
@@ -238,14 +238,14 @@ Partial Public Class ReturnInputForm
 
                     With m_SpdInfo
                         '編集可
-                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(10).Dan, .Fld(10).Retu, True)
+                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.KON_TUISEKI_CD).Dan, .Fld(FieldId.KON_TUISEKI_CD).Retu, True)
                     End With
 
                 End If
             Else
                 With m_SpdInfo
                     '編集不可
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(10).Dan, .Fld(10).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.KON_TUISEKI_CD).Dan, .Fld(FieldId.KON_TUISEKI_CD).Retu, False)
                 End With
 
             End If
@@ -277,7 +277,7 @@ Partial Public Class ReturnInputForm
 
             With m_SpdInfo
                 '行データ№取得
-                wMeiIndex = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu)
+                wMeiIndex = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(FieldId.BdLstIdx).Dan, .Fld(FieldId.BdLstIdx).Retu)
             End With
 
             With g_UriBd(wMeiIndex)
@@ -506,16 +506,16 @@ Partial Public Class ReturnInputForm
                 For Ri As Integer = 0 To g_UriBd.Count - 1
                     '行データ№取得
                     wRowIndex = SpdComm.GetCellValue_Integer(
-                        spd1_Main, Ri + .Fld(11).Dan, .Fld(11).Retu)
+                        spd1_Main, Ri + .Fld(FieldId.BdLstIdx).Dan, .Fld(FieldId.BdLstIdx).Retu)
                     '   変動
 
                     '今回返却日
                     SpdComm.SetCellValue_Date(
-                        spd1_Main, Ri, .Fld(8).Retu, g_UriBd(wRowIndex).KON_HENK_YMD, False)
+                        spd1_Main, Ri, .Fld(FieldId.KON_HENK_YMD).Retu, g_UriBd(wRowIndex).KON_HENK_YMD, False)
 
                     '今回返却数量
                     SpdComm.SetCellValue_Decimal(
-                        spd1_Main, Ri, .Fld(9).Retu, g_UriBd(wRowIndex).KON_HENK_SUR, wIsChangeSur)
+                        spd1_Main, Ri, .Fld(FieldId.KON_HENK_SUR).Retu, g_UriBd(wRowIndex).KON_HENK_SUR, wIsChangeSur)
                     ' Only a changed quantity runs the per-row follow-up, which resets the
                     ' tracking code cell state and writes the quantity back into g_UriBd.
                     If wIsChangeSur Then
@@ -547,13 +547,13 @@ Partial Public Class ReturnInputForm
             '対象行の行データ№を取得
             Dim wMeiIndex As Integer = SpdComm.GetCellValue_Integer(
                         spd1_Main, m_curRow _
-                        , m_SpdInfo.Fld(11).Retu)
+                        , m_SpdInfo.Fld(FieldId.BdLstIdx).Retu)
 
             ' The log entry is written before the dialog opens, so it is kept even when the dialog
             ' is cancelled.
             FK01_WriteOpeLog(
                 "履歴表示" _
-                , "売上No: " & SpdComm.GetCellValue_String(spd1_Main, m_curRow, m_SpdInfo.Fld(1).Retu) _
+                , "売上No: " & SpdComm.GetCellValue_String(spd1_Main, m_curRow, m_SpdInfo.Fld(FieldId.DEN_NO).Retu) _
                     & ", 商品コード: " & g_UriBd(wMeiIndex).HIN_CD.Trim()
             )
             '--------------------------------------------------------------------------------------
@@ -578,7 +578,7 @@ Partial Public Class ReturnInputForm
             '選択行の残計算数量再設定
             SpdComm.SetCellValue_Decimal(
                         spd1_Main, m_curRow _
-                        , m_SpdInfo.Fld(7).Retu, g_UriBd(wMeiIndex).HENK_ZAN_SUR, False)
+                        , m_SpdInfo.Fld(FieldId.HENK_ZAN_SUR).Retu, g_UriBd(wMeiIndex).HENK_ZAN_SUR, False)
 
             '更新ボタンの状態を「使用可」にする
             ChangeKosinBtnStateToCanUse()
