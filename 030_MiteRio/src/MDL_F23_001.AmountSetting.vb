@@ -90,8 +90,8 @@ Partial Module MDL_F23_001
             strSQL = strSQL & " SHL.TEKI_NM2, "                                                      '摘要2
             ' PI_MntYmd_Del is read only on this branch; all other data kinds ignore it.
             If PI_DataKbn = enmDataKbn.Rireki_Del Then
-                strSQL = strSQL & " " & 2 & " AS TENSO_FL, "                                         '転送フラグ
-                strSQL = strSQL & " " & 4 & " AS LOG_FL, "                                           'ログフラグ
+                strSQL = strSQL & " " & FKDef.genmTensoFl.Henko & " AS TENSO_FL, "                                         '転送フラグ
+                strSQL = strSQL & " " & FKDef.genmLogKbn.Delete & " AS LOG_FL, "                                           'ログフラグ
                 ' For deleted history the row takes the deletion date passed in PI_MntYmd_Del, not
                 ' the log's own MNT_YMD. The source rows are still picked by PI_MntYmd in the
                 ' WHERE clause, so the two dates can differ. TENSO_FL 2 and LOG_FL 4 are set to
@@ -120,8 +120,8 @@ Partial Module MDL_F23_001
             strSQL = strSQL & " CASE BSM.KARI_BUN_FL "
             strSQL = strSQL & "  WHEN 1 THEN "
             strSQL = strSQL & "   CASE KZ.KOZA_SYU "
-            strSQL = strSQL & "    WHEN " & 2 & " THEN BSM.KARI_BUN_KMK1 "
-            strSQL = strSQL & "    WHEN " & 1 & " THEN BSM.KARI_BUN_KMK2 "
+            strSQL = strSQL & "    WHEN " & FKDef.genmKozaSyu.Toza & " THEN BSM.KARI_BUN_KMK1 "
+            strSQL = strSQL & "    WHEN " & FKDef.genmKozaSyu.Futu & " THEN BSM.KARI_BUN_KMK2 "
             strSQL = strSQL & "    ELSE BSM.KARI_KMK "
             strSQL = strSQL & "   END "
             strSQL = strSQL & "  ELSE BSM.KARI_KMK "
@@ -130,8 +130,8 @@ Partial Module MDL_F23_001
             strSQL = strSQL & " CASE BSM.KASI_BUN_FL "
             strSQL = strSQL & "  WHEN 1 THEN "
             strSQL = strSQL & "   CASE KZ.KOZA_SYU "
-            strSQL = strSQL & "    WHEN " & 2 & " THEN BSM.KASI_BUN_KMK1 "
-            strSQL = strSQL & "    WHEN " & 1 & " THEN BSM.KASI_BUN_KMK2 "
+            strSQL = strSQL & "    WHEN " & FKDef.genmKozaSyu.Toza & " THEN BSM.KASI_BUN_KMK1 "
+            strSQL = strSQL & "    WHEN " & FKDef.genmKozaSyu.Futu & " THEN BSM.KASI_BUN_KMK2 "
             strSQL = strSQL & "    ELSE BSM.KASI_KMK "
             strSQL = strSQL & "   END "
             strSQL = strSQL & "  ELSE BSM.KASI_KMK "
@@ -164,7 +164,7 @@ Partial Module MDL_F23_001
             ' Only slip kinds flagged with SIWAKE_FL = 1 are taken, together with C83_BUGYO rows
             ' for the vehicle-expense transfer mode. If nothing matches, nothing is inserted.
             strSQL = strSQL & "WHERE "
-            strSQL = strSQL & " DK.SIWAKE_FL = " & 1 & " AND "
+            strSQL = strSQL & " DK.SIWAKE_FL = " & FKDef.genmSiwakeFl.Ari & " AND "
             ' Numbers are concatenated directly; string values are quoted, with any single quote
             ' doubled.
             strSQL = strSQL & " SHL.DATA_NO = " & PI_DataNo & " AND "

@@ -104,15 +104,15 @@ Partial Module MDL_F23_001
             Sql = Sql & "  (SW.DENKU_CD = BSM.DENKU_CD AND "
             ' Single quotes are doubled so the company code stays inside the SQL literal.
             Sql = Sql & "   BSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
-            Sql = Sql & "   BSM.TENKI_KBN = " & 1 & ") "
+            Sql = Sql & "   BSM.TENKI_KBN = " & genmTenkiKbn.Denpyo & ") "
             Sql = Sql & "WHERE "
 
             ' Red-slip mode reads only rows with DATA_KBN other than 0; normal mode reads only
             ' DATA_KBN = 0.
             If PI_IsAkaTenki = True Then
-                Sql = Sql & " SW.DATA_KBN <> " & 0 & " "
+                Sql = Sql & " SW.DATA_KBN <> " & enmDataKbn.Tenki & " "
             Else
-                Sql = Sql & " SW.DATA_KBN = " & 0 & " "
+                Sql = Sql & " SW.DATA_KBN = " & enmDataKbn.Tenki & " "
             End If
 
             Sql = Sql & "GROUP BY "

@@ -91,12 +91,12 @@ Partial Module MDL_F23_001
             SQLcmd = SQLcmd & "   BSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
             ' This is an inner join, so a DENKU_CD with no C83_BUGYO row for this company and
             ' TENKI_KBN 4 produces no line at all.
-            SQLcmd = SQLcmd & "   BSM.TENKI_KBN = " & 4 & ") "
+            SQLcmd = SQLcmd & "   BSM.TENKI_KBN = " & genmTenkiKbn.Gokei & ") "
             SQLcmd = SQLcmd & "WHERE "
             If PI_IsAkaTenki = True Then
-                SQLcmd = SQLcmd & " SW.DATA_KBN <> " & 0 & " "
+                SQLcmd = SQLcmd & " SW.DATA_KBN <> " & enmDataKbn.Tenki & " "
             Else
-                SQLcmd = SQLcmd & " SW.DATA_KBN = " & 0 & " "
+                SQLcmd = SQLcmd & " SW.DATA_KBN = " & enmDataKbn.Tenki & " "
             End If
             SQLcmd = SQLcmd & "GROUP BY "
             If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then

@@ -86,14 +86,14 @@ Partial Module MDL_F23_001
             strSQL = strSQL & "  (SW.DENKU_CD = BSM.DENKU_CD AND "
             ' Single quotes in the company code are doubled so the value stays one SQL literal.
             strSQL = strSQL & "   BSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
-            strSQL = strSQL & "   BSM.TENKI_KBN = " & 1 & ") "
+            strSQL = strSQL & "   BSM.TENKI_KBN = " & genmTenkiKbn.Denpyo & ") "
             strSQL = strSQL & "WHERE "
             ' Reversal runs read only rows with DATA_KBN other than 0, and their sums are negated.
             ' Normal runs read only DATA_KBN 0.
             If PI_IsAkaTenki = True Then
-                strSQL = strSQL & " SW.DATA_KBN <> " & 0 & " "
+                strSQL = strSQL & " SW.DATA_KBN <> " & enmDataKbn.Tenki & " "
             Else
-                strSQL = strSQL & " SW.DATA_KBN = " & 0 & " "
+                strSQL = strSQL & " SW.DATA_KBN = " & enmDataKbn.Tenki & " "
             End If
             strSQL = strSQL & "GROUP BY "
             strSQL = strSQL & " SW.DATA_NO, "

@@ -104,8 +104,8 @@ Partial Module MDL_F23_001
             ' the caller's deletion date. PI_MntYmd_Del is only read on this path. If it is
             ' omitted, an empty string is stored.
             If PI_DataKbn = enmDataKbn.Rireki_Del Then
-                SQL_TXT.AppendLine(" " & 2 & " AS TENSO_FL, ")
-                SQL_TXT.AppendLine(" " & 4 & " AS LOG_FL, ")
+                SQL_TXT.AppendLine(" " & FKDef.genmTensoFl.Henko & " AS TENSO_FL, ")
+                SQL_TXT.AppendLine(" " & FKDef.genmLogKbn.Delete & " AS LOG_FL, ")
                 SQL_TXT.AppendLine(" '" & Replace(PI_MntYmd_Del, "'", "''") & "' AS MNT_YMD, ")
             Else
                 SQL_TXT.AppendLine(" UHL.TENSO_FL, ")
@@ -178,7 +178,7 @@ Partial Module MDL_F23_001
             SQL_TXT.AppendLine("   HNS.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "') ")
 
             SQL_TXT.AppendLine("WHERE ")
-            SQL_TXT.AppendLine(" DK.SIWAKE_FL = " & 1 & " AND ")
+            SQL_TXT.AppendLine(" DK.SIWAKE_FL = " & FKDef.genmSiwakeFl.Ari & " AND ")
             ' Only the one logged revision named by PI_DataNo and PI_MntYmd is copied. A pair with
             ' no log rows inserts nothing and still returns 0.
             SQL_TXT.AppendLine(" UHL.DATA_NO = " & PI_DataNo & " AND ")
@@ -278,7 +278,7 @@ Partial Module MDL_F23_001
             SQL_TXT += "SELECT "
             ' Rows from the live payment tables always get DATA_KBN 0 and LOG_FL 0, whatever is
             ' stored in the source.
-            SQL_TXT += " " & 0 & " AS DATA_KBN, "
+            SQL_TXT += " " & enmDataKbn.Tenki & " AS DATA_KBN, "
             SQL_TXT += " NH.DATA_NO, "
             SQL_TXT += " NB.MEI_SEQ,"
             SQL_TXT += " NB.LINE_NO, "
@@ -291,7 +291,7 @@ Partial Module MDL_F23_001
             SQL_TXT += " NH.TEKI_NM1, "
             SQL_TXT += " NH.TEKI_NM2, "
             SQL_TXT += " NH.TENSO_FL, "
-            SQL_TXT += " " & 0 & " AS LOG_FL, "
+            SQL_TXT += " " & FKDef.genmLogKbn.None & " AS LOG_FL, "
             SQL_TXT += " NH.MNT_YMD, "
             SQL_TXT += " NB.DENKU_CD, "
             SQL_TXT += " DK.DENKU_RM, "
@@ -309,8 +309,8 @@ Partial Module MDL_F23_001
             SQL_TXT += " CASE BSM.KARI_BUN_FL "
             SQL_TXT += "  WHEN 1 THEN "
             SQL_TXT += "   CASE KZ.KOZA_SYU "
-            SQL_TXT += "    WHEN " & 2 & " THEN BSM.KARI_BUN_KMK1 "
-            SQL_TXT += "    WHEN " & 1 & " THEN BSM.KARI_BUN_KMK2 "
+            SQL_TXT += "    WHEN " & FKDef.genmKozaSyu.Toza & " THEN BSM.KARI_BUN_KMK1 "
+            SQL_TXT += "    WHEN " & FKDef.genmKozaSyu.Futu & " THEN BSM.KARI_BUN_KMK2 "
             SQL_TXT += "    ELSE BSM.KARI_KMK "
             SQL_TXT += "   END "
             SQL_TXT += "  ELSE BSM.KARI_KMK "
@@ -344,18 +344,18 @@ Partial Module MDL_F23_001
             SQL_TXT += "WHERE "
             ' Each optional condition ends in " AND ". The company-code condition must stay last
             ' so the statement closes without a dangling AND.
-            SQL_TXT += " DK.SIWAKE_FL = " & 1 & " AND "
+            SQL_TXT += " DK.SIWAKE_FL = " & FKDef.genmSiwakeFl.Ari & " AND "
 
             ' Sumi selects only rows already marked transferred (TENSO_FL = 1). Any other
             ' g_nOutKbn value selects the rest. Rows whose TENSO_FL is NULL match neither, because
             ' a comparison with NULL is never true in SQL.
             Select Case g_nOutKbn
                 Case genmOutKbn.Sumi
-                    SQL_TXT += " NH.TENSO_FL = " & 1 & " AND "
+                    SQL_TXT += " NH.TENSO_FL = " & FKDef.genmTensoFl.Sumi & " AND "
 
                 Case Else
                     'mikakutei
-                    SQL_TXT += " NH.TENSO_FL <> " & 1 & " AND "
+                    SQL_TXT += " NH.TENSO_FL <> " & FKDef.genmTensoFl.Sumi & " AND "
             End Select
 
             ' In slip-date mode each bound is optional and inclusive, and blank bounds add no
@@ -488,8 +488,8 @@ Partial Module MDL_F23_001
             ' Same rule as the sales insert: Rireki_Del forces TENSO_FL 2, LOG_FL 4 and MNT_YMD
             ' from PI_MntYmd_Del. Any other kind copies the log header's values.
             If PI_DataKbn = enmDataKbn.Rireki_Del Then
-                SQL_TXT += " " & 2 & " AS TENSO_FL, "
-                SQL_TXT += " " & 4 & " AS LOG_FL, "
+                SQL_TXT += " " & FKDef.genmTensoFl.Henko & " AS TENSO_FL, "
+                SQL_TXT += " " & FKDef.genmLogKbn.Delete & " AS LOG_FL, "
                 SQL_TXT += " '" & Replace(PI_MntYmd_Del, "'", "''") & "' AS MNT_YMD, "
             Else
                 SQL_TXT += " NHL.TENSO_FL, "
@@ -509,8 +509,8 @@ Partial Module MDL_F23_001
             SQL_TXT += " CASE BSM.KARI_BUN_FL "
             SQL_TXT += "  WHEN 1 THEN "
             SQL_TXT += "   CASE KZ.KOZA_SYU "
-            SQL_TXT += "    WHEN " & 2 & " THEN BSM.KARI_BUN_KMK1 "
-            SQL_TXT += "    WHEN " & 1 & " THEN BSM.KARI_BUN_KMK2 "
+            SQL_TXT += "    WHEN " & FKDef.genmKozaSyu.Toza & " THEN BSM.KARI_BUN_KMK1 "
+            SQL_TXT += "    WHEN " & FKDef.genmKozaSyu.Futu & " THEN BSM.KARI_BUN_KMK2 "
             SQL_TXT += "    ELSE BSM.KARI_KMK "
             SQL_TXT += "   END "
             SQL_TXT += "  ELSE BSM.KARI_KMK "
@@ -543,7 +543,7 @@ Partial Module MDL_F23_001
             SQL_TXT += "  (NBL.KAISYA_CD = SR.KAISYA_CD AND "
             SQL_TXT += "   NBL.SIRSK_CD = SR.SIRSK_CD) "
             SQL_TXT += "WHERE "
-            SQL_TXT += " DK.SIWAKE_FL = " & 1 & " AND "
+            SQL_TXT += " DK.SIWAKE_FL = " & FKDef.genmSiwakeFl.Ari & " AND "
             SQL_TXT += " NHL.DATA_NO = " & PI_DataNo & " AND "
             SQL_TXT += " NHL.MNT_YMD = '" & Replace(PI_MntYmd, "'", "''") & "' AND "
             SQL_TXT += " BSM.TENKI_KBN = " & CInt(g_nNykTenkiKbn) & " AND "

@@ -108,9 +108,9 @@ Partial Module MDL_F23_001
             ' Leaves out tax-only rows whose tax handling is NonTax or EkimenNon.
             sbSQL.AppendLine(" NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.DenSoto & ", " & FKDef.genmTaxProcFl.DenMeisaiSoto & ") AND SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.ZeiLine & ") AND ")
             If PI_IsAkaTenki = True Then
-                sbSQL.AppendLine(" SW.DATA_KBN <> " & 0 & " ")
+                sbSQL.AppendLine(" SW.DATA_KBN <> " & enmDataKbn.Tenki & " ")
             Else
-                sbSQL.AppendLine(" SW.DATA_KBN = " & 0 & " ")
+                sbSQL.AppendLine(" SW.DATA_KBN = " & enmDataKbn.Tenki & " ")
             End If
             sbSQL.AppendLine("GROUP BY ")
             sbSQL.AppendLine(" SW.TOKSK_CD, ")

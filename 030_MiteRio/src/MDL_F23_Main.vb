@@ -227,8 +227,8 @@ Partial Module MDL_F23_001
             strSQL = strSQL & " CASE BSM.KARI_BUN_FL "
             strSQL = strSQL & "  WHEN 1 THEN "
             strSQL = strSQL & "   CASE KZ.KOZA_SYU "
-            strSQL = strSQL & "    WHEN " & 2 & " THEN BSM.KARI_BUN_KMK1 "
-            strSQL = strSQL & "    WHEN " & 1 & " THEN BSM.KARI_BUN_KMK2 "
+            strSQL = strSQL & "    WHEN " & FKDef.genmKozaSyu.Toza & " THEN BSM.KARI_BUN_KMK1 "
+            strSQL = strSQL & "    WHEN " & FKDef.genmKozaSyu.Futu & " THEN BSM.KARI_BUN_KMK2 "
             strSQL = strSQL & "    ELSE BSM.KARI_KMK "
             strSQL = strSQL & "   END "
             strSQL = strSQL & "  ELSE BSM.KARI_KMK "
@@ -237,8 +237,8 @@ Partial Module MDL_F23_001
             strSQL = strSQL & " CASE BSM.KASI_BUN_FL "
             strSQL = strSQL & "  WHEN 1 THEN "
             strSQL = strSQL & "   CASE KZ.KOZA_SYU "
-            strSQL = strSQL & "    WHEN " & 2 & " THEN BSM.KASI_BUN_KMK1 "
-            strSQL = strSQL & "    WHEN " & 1 & " THEN BSM.KASI_BUN_KMK2 "
+            strSQL = strSQL & "    WHEN " & FKDef.genmKozaSyu.Toza & " THEN BSM.KASI_BUN_KMK1 "
+            strSQL = strSQL & "    WHEN " & FKDef.genmKozaSyu.Futu & " THEN BSM.KASI_BUN_KMK2 "
             strSQL = strSQL & "    ELSE BSM.KASI_KMK "
             strSQL = strSQL & "   END "
             strSQL = strSQL & "  ELSE BSM.KASI_KMK "
@@ -268,7 +268,7 @@ Partial Module MDL_F23_001
             ' Only slip kinds flagged with SIWAKE_FL = 1 are taken, together with C83_BUGYO rows
             ' for the vehicle-expense transfer mode. If nothing matches, nothing is inserted.
             strSQL = strSQL & "WHERE "
-            strSQL = strSQL & " DK.SIWAKE_FL = " & 1 & " AND "
+            strSQL = strSQL & " DK.SIWAKE_FL = " & FKDef.genmSiwakeFl.Ari & " AND "
             ' Numbers are concatenated directly; string values are quoted, with any single quote
             ' doubled.
             If g_nOutKbn = genmOutKbn.Sumi Then
