@@ -600,7 +600,7 @@ Public Class FRM_M62_001
         '機能説明:
 
         '戻り変数
-        Dim rtnSts As Integer = -255
+        Dim rtnSts As Integer = RTN_ERR
 
         ' Whether the row is new or saved is judged from PI_FirstRow alone and applied to the
         ' whole range, so the rows passed in must share that status. Callers pass one row.
@@ -742,7 +742,7 @@ Public Class FRM_M62_001
         Dim wkRtn As String = ""
 
         '関数の戻り
-        Dim intRtn As Integer = -255
+        Dim intRtn As Integer = RTN_ERR
 
         ' Clearing the rows before the fetch means the old list is never shown beside stale data.
         Try
@@ -2488,7 +2488,7 @@ Public Class FRM_M62_001
 
 
         Dim row As Integer
-        Dim rtnSts As Integer = -255
+        Dim rtnSts As Integer = RTN_ERR
 
         Try
 
@@ -2584,7 +2584,7 @@ Public Class FRM_M62_001
         Dim wkMsg As String = ""
 
         Dim row As Integer
-        Dim rtnSts As Integer = -255
+        Dim rtnSts As Integer = RTN_ERR
         Dim hinsyuList As New List(Of CLS_M62_HinSyu.gtypHinSyu)
         Dim wkHinSyu As New CLS_M62_HinSyu.gtypHinSyu
 
@@ -2706,7 +2706,7 @@ Public Class FRM_M62_001
         '      0以外 - エラー
         '機能説明:
 
-        Dim rtnSts As Integer = -255
+        Dim rtnSts As Integer = RTN_ERR
         Dim i As Integer          '現在の行インデックス
         Dim rtnCode As Integer
         Dim wkHinSyu As CLS_M62_HinSyu.gtypHinSyu ' 書き込み処理用の明細データ
@@ -2822,11 +2822,7 @@ Public Class FRM_M62_001
             e.Result = RTN_ERR
 
             ' 更新処理
-            Dim wkReturn As Integer = -255
-
-            wkReturn = KousinHinSyu()
-
-            e.Result = wkReturn
+            e.Result = KousinHinSyu()
 
         Catch ex As Exception
             '例外発生時
@@ -3118,7 +3114,7 @@ Public Class FRM_M62_001
         Dim rowCnt As Integer
         Dim rowcntMax As Integer
 
-        Dim rtnSts As Integer = -255
+        Dim rtnSts As Integer = RTN_ERR
 
         Try
 
