@@ -513,7 +513,7 @@ Partial Public Class FRM_LU43_001
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub txtKikanCdFr_Validated(sender As Object, e As EventArgs) Handles txtKikanFr.Validated
+    Private Sub txtKikanFr_Validated(sender As Object, e As EventArgs) Handles txtKikanFr.Validated
 
         '期間２からTOも連動
         Dim WW_ERR_SW As String = ""
@@ -548,7 +548,7 @@ Partial Public Class FRM_LU43_001
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub txtKikanCd2Fr_Validated(sender As Object, e As EventArgs) Handles txtKikanFr2.Validated
+    Private Sub txtKikanFr2_Validated(sender As Object, e As EventArgs) Handles txtKikanFr2.Validated
 
         '期間＿to入力チェック
         If txtKikanTo2.Text < txtKikanFr2.Text Then
