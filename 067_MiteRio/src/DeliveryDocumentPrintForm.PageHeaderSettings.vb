@@ -38,22 +38,22 @@ Partial Public Class DeliveryDocumentPrintForm
             ' provisional names map to the "仮_" sheets. Any name not listed, including the normal
             ' delivery note, falls through to the delivery note sheet.
             Select Case m_nowDocNm
-                Case "納品書(控)"
+                Case C_DOCUMENT_TITLE_HIKAE
                     sheetNm = C_XLS_SHEET_NM_HIKAE
                     RepeatRowCnt = 54
-                Case C_XLS_SHEET_NM_JURYO
+                Case C_DOCUMENT_TITLE_JURYO
                     sheetNm = C_XLS_SHEET_NM_JURYO
                     RepeatRowCnt = 54
 
-                Case C_XLS_SHEET_NM_SEIQ
+                Case C_DOCUMENT_TITLE_SEIQ
                     sheetNm = C_XLS_SHEET_NM_SEIQ
                     RepeatRowCnt = 54
 
-                Case "(仮)納品書"
+                Case C_DOCUMENT_TITLE_NOUHIN_KARI
                     sheetNm = C_XLS_SHEET_NM_NOUHIN_KARI
                     RepeatRowCnt = 62
 
-                Case "(仮)受領書"
+                Case C_DOCUMENT_TITLE_JURYO_KARI
                     sheetNm = C_XLS_SHEET_NM_JURYO_KARI
                     RepeatRowCnt = 54
 

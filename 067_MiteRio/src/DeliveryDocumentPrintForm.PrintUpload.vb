@@ -110,7 +110,7 @@ Partial Public Class DeliveryDocumentPrintForm
         Dim iRet As Integer = 0
 
         '警告レベル警告を防ぐため
-        strSheetMeiA(0) = C_XLS_SHEET_NM_SEIQ
+        strSheetMeiA(0) = C_DOCUMENT_TITLE_SEIQ
         intCntN = 0
 
         Try
@@ -299,12 +299,12 @@ Partial Public Class DeliveryDocumentPrintForm
         Dim intCntN As Integer = 0
 
         '警告レベル警告を防ぐため
-        strSheetMeiA(0) = C_XLS_SHEET_NM_SEI
-        strSheetMeiA(1) = "納品書(控)"
-        strSheetMeiA(2) = C_XLS_SHEET_NM_JURYO
-        strSheetMeiA(3) = C_XLS_SHEET_NM_SEIQ
-        strSheetMeiA(4) = "(仮)納品書"
-        strSheetMeiA(5) = "(仮)受領書"
+        strSheetMeiA(0) = C_DOCUMENT_TITLE_SEI
+        strSheetMeiA(1) = C_DOCUMENT_TITLE_HIKAE
+        strSheetMeiA(2) = C_DOCUMENT_TITLE_JURYO
+        strSheetMeiA(3) = C_DOCUMENT_TITLE_SEIQ
+        strSheetMeiA(4) = C_DOCUMENT_TITLE_NOUHIN_KARI
+        strSheetMeiA(5) = C_DOCUMENT_TITLE_JURYO_KARI
         intCntN = 0
         Try
             ' Immediate-slip mode uses no sheet selection. It starts from a new, empty DataSet

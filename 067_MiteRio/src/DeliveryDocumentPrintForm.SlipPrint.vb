@@ -236,7 +236,7 @@ Partial Public Class DeliveryDocumentPrintForm
 
                 If M_Joken.printKin = True Then
                     ' Receipt and provisional sheets get no per-rate subtotal lines.
-                    If m_nowDocNm <> C_XLS_SHEET_NM_JURYO AndAlso m_nowDocNm <> "(仮)納品書" AndAlso m_nowDocNm <> "(仮)受領書" Then
+                    If m_nowDocNm <> C_DOCUMENT_TITLE_JURYO AndAlso m_nowDocNm <> C_DOCUMENT_TITLE_NOUHIN_KARI AndAlso m_nowDocNm <> C_DOCUMENT_TITLE_JURYO_KARI Then
                         '内税算出 行があふれるときには改ページする
                         If M_Joken.injiKubunKisai = True Then
                             Dim nShowIkkatu As Integer = 0

@@ -29,7 +29,7 @@ Partial Public Class DeliveryDocumentPrintForm
         Dim stopByCondition As Integer = 0
         ' The order here must match the flag order checked in the loop below and the Shn tests (2,
         ' 4 and 5 force a zero amount). Reordering it uploads the wrong document types.
-        Dim XlsSheetNm() As String = {C_XLS_SHEET_NM_SEI, "納品書(控)", C_XLS_SHEET_NM_JURYO, C_XLS_SHEET_NM_SEIQ, "(仮)納品書", "(仮)受領書"}
+        Dim XlsSheetNm() As String = {C_DOCUMENT_TITLE_SEI, C_DOCUMENT_TITLE_HIKAE, C_DOCUMENT_TITLE_JURYO, C_DOCUMENT_TITLE_SEIQ, C_DOCUMENT_TITLE_NOUHIN_KARI, C_DOCUMENT_TITLE_JURYO_KARI}
 
         Try
             PO_ErrMsg = ""
