@@ -701,43 +701,43 @@ EndRtn:
                     LW_Datarow = m_dtDenpyo.Rows(r)
 
                     '得意先コード
-                    .Cells(r, 0).Text = LW_Datarow.Item("TOKSK_CD").ToString.Trim()
+                    .Cells(r, enmCol.TokskCd).Text = LW_Datarow.Item("TOKSK_CD").ToString.Trim()
 
                     '得意先名  
-                    .Cells(r, 1).Text = LW_Datarow.Item("TOKSK_NM1").ToString.Trim & " " & LW_Datarow.Item("TOKSK_NM2").ToString
+                    .Cells(r, enmCol.TokskNm).Text = LW_Datarow.Item("TOKSK_NM1").ToString.Trim & " " & LW_Datarow.Item("TOKSK_NM2").ToString
 
                     '売上日   
-                    .Cells(r, 2).Text = Com06_DayFmt(LW_Datarow.Item("DEN_YMD").ToString)
+                    .Cells(r, enmCol.DenYmd).Text = Com06_DayFmt(LW_Datarow.Item("DEN_YMD").ToString)
 
                     '伝票No     
-                    .Cells(r, 3).Text = LW_Datarow.Item("DEN_NO").ToString
+                    .Cells(r, enmCol.DenNo).Text = LW_Datarow.Item("DEN_NO").ToString
 
                     '納入先名   
-                    .Cells(r, 4).Text = LW_Datarow.Item("NOUNYU_NM1").ToString.Trim & " " & LW_Datarow.Item("NOUNYU_NM2").ToString
+                    .Cells(r, enmCol.NounyuNm).Text = LW_Datarow.Item("NOUNYU_NM1").ToString.Trim & " " & LW_Datarow.Item("NOUNYU_NM2").ToString
 
                     '開始日  
-                    .Cells(r, 5).Text = Com06_DayFmt(LW_Datarow.Item("START_YMD").ToString)
+                    .Cells(r, enmCol.StartYmd).Text = Com06_DayFmt(LW_Datarow.Item("START_YMD").ToString)
 
                     '納品日     
-                    .Cells(r, 6).Text = Com06_DayFmt(LW_Datarow.Item("HAIT_YMD").ToString)
+                    .Cells(r, enmCol.HaitYmd).Text = Com06_DayFmt(LW_Datarow.Item("HAIT_YMD").ToString)
 
                     '返却日    
-                    .Cells(r, 7).Text = Com06_DayFmt(LW_Datarow.Item("END_YMD").ToString)
+                    .Cells(r, enmCol.EndYmd).Text = Com06_DayFmt(LW_Datarow.Item("END_YMD").ToString)
 
                     '１行目商品
-                    .Cells(r, 8).Text = LW_Datarow.Item("HIN_NM1_Line1").ToString.Trim
+                    .Cells(r, enmCol.HinNm1_Line1).Text = LW_Datarow.Item("HIN_NM1_Line1").ToString.Trim
 
                     '２行目商品
-                    .Cells(r, 9).Text = LW_Datarow.Item("HIN_NM1_Line2").ToString.Trim
+                    .Cells(r, enmCol.HinNm1_Line2).Text = LW_Datarow.Item("HIN_NM1_Line2").ToString.Trim
 
                     '伝票事業所
-                    .Cells(r, 10).Text = LW_Datarow.Item("JIGYOU_RM").ToString
+                    .Cells(r, enmCol.JigyouRm).Text = LW_Datarow.Item("JIGYOU_RM").ToString
 
                     '営業担当者名
-                    .Cells(r, 11).Text = LW_Datarow.Item("TAN_RM").ToString
+                    .Cells(r, enmCol.TanRm).Text = LW_Datarow.Item("TAN_RM").ToString
 
                     '入力担当者名 
-                    .Cells(r, 12).Text = LW_Datarow.Item("INPMAN_RM").ToString
+                    .Cells(r, enmCol.InpmanRm).Text = LW_Datarow.Item("INPMAN_RM").ToString
 
                     ' Cancel is checked after each row. Rows already written stay on the sheet.
                     If m_frmSyori IsNot Nothing Then

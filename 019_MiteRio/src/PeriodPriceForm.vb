@@ -251,7 +251,7 @@ Public Class PeriodPriceForm
                 m_sht.RowCount = 0
 
                 'まったく使用しない列を非表示にする
-                m_sht.Columns(9).Visible = False
+                m_sht.Columns(enmCol.Cnter).Visible = False
             End With
 
             i_Ret = 0
@@ -913,7 +913,7 @@ Public Class PeriodPriceForm
 
                 Case Keys.Left
                     If e.Control = False And e.Alt = False And e.Shift = False Then
-                        If Me.m_curCol = 0 Then Exit Try
+                        If Me.m_curCol = enmCol.DelBtn Then Exit Try
                         If TypeOf sender Is GrapeCity.Win.Editors.GcTextBox Then
                             With DirectCast(sender, GrapeCity.Win.Editors.GcTextBox)
                                 ' Arrow and Home/End keys leave the cell only when the caret is at
@@ -974,7 +974,7 @@ Public Class PeriodPriceForm
 
                 Case Keys.Home
                     If e.Control = False And e.Alt = False And e.Shift = False Then
-                        If Me.m_curCol = 0 Then Exit Try
+                        If Me.m_curCol = enmCol.DelBtn Then Exit Try
                         If TypeOf sender Is GrapeCity.Win.Editors.GcTextBox Then
                             With DirectCast(sender, GrapeCity.Win.Editors.GcTextBox)
                                 If .SelectionStart <> 0 Or .SelectionLength <> 0 Then Exit Try
@@ -990,7 +990,7 @@ Public Class PeriodPriceForm
                         NewRow = Me.m_curRow
                         ' Column 0 is the delete column, which has no editor, so focus stays on
                         ' the grid.
-                        NewCol = 0
+                        NewCol = enmCol.DelBtn
 
                         ShowEditor(NewRow, NewCol)
                     End If

@@ -1304,7 +1304,7 @@ Public Class FRM_M54_001
                         intRow = Me.m_curRow
                         ' Column 1, the delete box, is the first visible column; column 0 is
                         ' hidden.
-                        intCol = 1
+                        intCol = enmCol.DelBtn
                         Call Me.ShowEditor(intRow, intCol)
                     End If
 

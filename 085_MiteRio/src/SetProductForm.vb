@@ -255,7 +255,7 @@ Public Class SetProductForm
                 .ColumnCount = 7
                 .RowCount = 0
 
-                .Columns(6).Visible = False
+                .Columns(enmCol.Cnter).Visible = False
 
             End With
 
@@ -744,14 +744,14 @@ Public Class SetProductForm
 
                 ' The text style is applied from column 1 to the end, then column 4 gets the
                 ' quantity style on top of it.
-                .Cells(.RowCount - 1, 0).StyleName = C_STYLENAME_DELCHK
+                .Cells(.RowCount - 1, enmCol.DelBtn).StyleName = C_STYLENAME_DELCHK
                 .Cells(.RowCount - 1, 1, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
 
                 '構成数
-                .Cells(.RowCount - 1, 4).StyleName = C_STYLENAME_SUR
+                .Cells(.RowCount - 1, enmCol.KouseiSur).StyleName = C_STYLENAME_SUR
                 ' New rows start at quantity 1 and get -1 in the hidden Cnter column.
-                .Cells(.RowCount - 1, 4).Value = 1
-                .Cells(.RowCount - 1, 6).Value = -1
+                .Cells(.RowCount - 1, enmCol.KouseiSur).Value = 1
+                .Cells(.RowCount - 1, enmCol.Cnter).Value = -1
 
                 If SetSpdCellLock(.RowCount - 1, .RowCount - 1, ErrMsg) < 0 Then
                     Exit Try
@@ -944,7 +944,7 @@ Public Class SetProductForm
                     If e.Control Or e.Alt Or e.Shift Then
                         Exit Try
                     End If
-                    If m_curCol = 0 Then
+                    If m_curCol = enmCol.DelBtn Then
                         Exit Try
                     End If
 
@@ -1028,7 +1028,7 @@ Public Class SetProductForm
                     If e.Control Or e.Alt Or e.Shift Then
                         Exit Try
                     End If
-                    If m_curCol = 0 Then
+                    If m_curCol = enmCol.DelBtn Then
                         Exit Try
                     End If
 
@@ -1055,7 +1055,7 @@ Public Class SetProductForm
                     nextRow = m_curRow
                     ' Column 0 is the delete checkbox, which has no editor, so focus returns to
                     ' the grid itself.
-                    nextCol = 0
+                    nextCol = enmCol.DelBtn
                     Call ShowEditor(nextRow, nextCol)
 
                 Case Keys.End
@@ -1429,7 +1429,7 @@ Public Class SetProductForm
                 If .RowCount = 1 Then
                     ErrMsg = "構成商品を１つ以上指定してください"
                     ErrRow = 0
-                    ErrCol = 1
+                    ErrCol = enmCol.HinCd
                     Exit Try
                 End If
 
@@ -1442,7 +1442,7 @@ Public Class SetProductForm
                         If .Cells(RowCnt, enmCol.HinCd).Text = "" Then
                             ErrMsg = "構成商品を入力して下さい"
                             ErrRow = RowCnt
-                            ErrCol = 1
+                            ErrCol = enmCol.HinCd
                             Exit Try
                         End If
 
@@ -1450,7 +1450,7 @@ Public Class SetProductForm
                         If .Cells(RowCnt, enmCol.HinCd).Text = m_kanseiHinCd Then
                             ErrMsg = "セット品と同じ商品を構成商品に指定できません"
                             ErrRow = RowCnt
-                            ErrCol = 1
+                            ErrCol = enmCol.HinCd
                             Exit Try
                         End If
 
@@ -1458,7 +1458,7 @@ Public Class SetProductForm
                         If ret < 0 Then
                             ErrMsg = "構成商品のチェックに失敗しました"
                             ErrRow = RowCnt
-                            ErrCol = 1
+                            ErrCol = enmCol.HinCd
                             Exit Try
                         End If
 
@@ -1466,7 +1466,7 @@ Public Class SetProductForm
                             If gtypKouseiHin.KOUSEIHIN_FL = FKDef.genmKouseiHinFl.SetHin Then
                                 ErrMsg = "構成商品にセット品は指定できません"
                                 ErrRow = RowCnt
-                                ErrCol = 1
+                                ErrCol = enmCol.HinCd
                                 Exit Try
                             End If
                         End If
@@ -1476,7 +1476,7 @@ Public Class SetProductForm
                             If .Cells(RowCnt2, enmCol.HinCd).Text = .Cells(RowCnt, enmCol.HinCd).Text Then
                                 ErrMsg = "構成商品が重複しています"
                                 ErrRow = RowCnt
-                                ErrCol = 1
+                                ErrCol = enmCol.HinCd
                                 Exit Try
                             End If
                         Next
@@ -1490,7 +1490,7 @@ Public Class SetProductForm
                 If shohinCount = 0 Then
                     ErrMsg = "構成商品を１つ以上指定してください"
                     ErrRow = 0
-                    ErrCol = 1
+                    ErrCol = enmCol.HinCd
                     Exit Try
                 End If
 
@@ -1984,7 +1984,7 @@ Public Class SetProductForm
         Dim RowCnt As Integer
         Dim rowcount As Integer = 0
         For RowCnt = 0 To spdMeisai.ActiveSheet.RowCount - 2
-            If CBool(spdMeisai.ActiveSheet.Cells(RowCnt, 0).Value) = False Then
+            If CBool(spdMeisai.ActiveSheet.Cells(RowCnt, enmCol.DelBtn).Value) = False Then
                 rowcount += 1
             End If
         Next
