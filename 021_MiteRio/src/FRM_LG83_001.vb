@@ -374,7 +374,7 @@ Public Class FRM_LG83_001
                 Exit Try
             End If
 
-            Me.spdBody_Sheet1.Columns(0).Visible = False 'データNo
+            Me.spdBody_Sheet1.Columns(enmCol.DataNo).Visible = False 'データNo
 
 
             i返り値 = 0 '成功
@@ -1517,15 +1517,15 @@ Public Class FRM_LG83_001
             End If
 
             '引数組み立て　データNO（キー）以外用のフォーマット
-            Dim JutyuNo As String = Trim(Me.spdBody.ActiveSheet.Cells(e.Row, 0).Text)   'データNo列
+            Dim strDataNo As String = Trim(Me.spdBody.ActiveSheet.Cells(e.Row, enmCol.DataNo).Text)   'データNo列
             ' Customer lines and empty rows have no data No and do nothing.
-            If JutyuNo = "" Then Exit Sub
+            If strDataNo = "" Then Exit Sub
 
             Me.Enabled = False
             Me.Cursor = Cursors.WaitCursor
 
             '引数は[会社コード] [入力者] [端末名] [処理名称] [参照リストに送る順indexのPos（固定部分）] [処理指定引数]
-            strArg = FK01.gstrKaiCd & " " & FK01.gstrInpMan & " " & FK01.gstrTanmatu & " " & FK01.gstrTanmatuName & " 0 即時修正 " & JutyuNo
+            strArg = FK01.gstrKaiCd & " " & FK01.gstrInpMan & " " & FK01.gstrTanmatu & " " & FK01.gstrTanmatuName & " 0 即時修正 " & strDataNo
 
 
             '起動判定

@@ -683,9 +683,9 @@ Public Class FRM_MR52_001
             ' after that change. Position 0 has no earlier row, so nothing is highlighted there.
             If m_rowIdx <> 0 AndAlso (lblLogFl.Text = "変更" Or lblLogFl.Text = "削除") Then
                 drAft = m_dtMain.Rows(m_rowIdx - 1)
-                Dim logFl2 As MstDef.defLogFl
-                logFl2 = CInt(drAft("LOG_FL"))
-                Select Case logFl2
+                Dim logFlAft As MstDef.defLogFl
+                logFlAft = CInt(drAft("LOG_FL"))
+                Select Case logFlAft
                     Case MstDef.defLogFl.UpdBefore
                         Dim drsAft As DataRow() = m_dtSub.Select("CNTER = " & CInt(drAft("NEW_CNTER")))
                         If drsAft.Length > 0 Then
