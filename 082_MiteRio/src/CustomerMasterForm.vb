@@ -6199,11 +6199,10 @@ Partial Public Class CustomerMasterForm
                 End If
                 Dim argCtl() As Ctl_GcColorText = {txtJidoBankCd, txtJidoBankNm, txtJidoSitenCd, txtJidoSitenNm, txtJidoKozaNo, txtJidoMeigi}
                 For i As Integer = 0 To argCtl.Count - 1
-                    ' The cast assumes each Ctl_GcColorText is a GcTextBox.
-                    CType(argCtl(i), GcTextBox).ReadOnly = bFlag
-                    CType(argCtl(i), GcTextBox).TabStop = Not bFlag
+                    argCtl(i).ReadOnly = bFlag
+                    argCtl(i).TabStop = Not bFlag
                     If bFlag = True Then
-                        CType(argCtl(i), GcTextBox).Text = ""
+                        argCtl(i).Text = ""
                     End If
                 Next
             End If
