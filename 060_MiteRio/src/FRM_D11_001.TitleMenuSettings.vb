@@ -558,9 +558,8 @@ GetSeqskExit:
             Call HideEditor(True)
             spd1.ActiveSheet.SetActiveCell(m_curRow, m_SpdInfo.Fld(fldId.DelChk).Retu)
 
-            Dim font As Font = Me.Font
             ' Only the name and size are kept; the new Font has regular style.
-            Me.Font = New Font(font.Name, PI_fontSize)
+            Me.Font = New Font(Me.Font.Name, PI_fontSize)
 
             FK01.FK01_WriteUnyoInfo("D11", gstrInpMan, "FormFontSize", CStr(Me.Font.Size), "", True)
 
