@@ -139,7 +139,7 @@ Public Class frmDelKaisyaData
 
             For i As Integer = 0 To dsTanmatu.Tables(0).Rows.Count - 1
                 ' Only rows with ACTKBN = 1 for the chosen company count as a logged-in user.
-                If CInt(dsTanmatu.Tables(0).Rows(i).Item("ACTKBN")) = 1 And CStr(dsTanmatu.Tables(0).Rows(i).Item("KAISYA_CD")) = delKaisyaCode Then
+                If CInt(dsTanmatu.Tables(0).Rows(i).Item("ACTKBN")) = C_ACTKBN_ACTIVE And CStr(dsTanmatu.Tables(0).Rows(i).Item("KAISYA_CD")) = delKaisyaCode Then
                     useCnt += 1
                 End If
             Next
@@ -190,7 +190,7 @@ Public Class frmDelKaisyaData
             End If
 
             'トランザクション開始
-            If m_clsKaisya.m_Com01.BeginTrans() <> 0 Then
+            If m_clsKaisya.m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
                 sErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Sub
             End If

@@ -2728,7 +2728,7 @@ Public Class FRM_M62_001
             End If
 
             ' トランザクション開始宣言
-            If m_clsHinSyu.m_Com01.BeginTrans() <> 0 Then
+            If m_clsHinSyu.m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
 
