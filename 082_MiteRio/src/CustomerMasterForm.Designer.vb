@@ -1,5 +1,5 @@
 Partial Class CustomerMasterForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
@@ -1911,7 +1911,7 @@ Partial Class CustomerMasterForm
 End Class
 
 Partial Class CustomerMasterForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     Friend WithEvents cboTkaSyurui As MiteRio.Ctl_GcColorCombo
     Friend WithEvents Label34 As System.Windows.Forms.Label
@@ -1965,7 +1965,7 @@ Partial Class CustomerMasterForm
 End Class
 
 Partial Class CustomerMasterForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     Friend WithEvents cboItiranKeisyoNm As Ctl_GcColorCombo
     Friend WithEvents lblCnter As System.Windows.Forms.Label
@@ -2010,7 +2010,7 @@ Partial Class CustomerMasterForm
 End Class
 
 Partial Class CustomerMasterForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     Friend WithEvents txtTkaKakeRateRent As Ctl_GcColorNum
     Friend WithEvents Label49 As System.Windows.Forms.Label

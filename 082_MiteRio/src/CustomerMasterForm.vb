@@ -5,7 +5,7 @@ Imports GrapeCity.Win.Editors
 Imports GrapeCity.Win.Presentations.Layout
 Imports FarPoint.Win.Spread.CellType
 Imports FarPoint.Win.Spread.Model
-Imports MasterDefinitions
+Imports MstDef
 Imports GrapeCity.Win.Editors.Fields
 Imports VBReport.Document
 Imports VBReport.CellReport
@@ -18,7 +18,7 @@ Imports System.Security.Permissions
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class CustomerMasterForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
     '-------------------------------------------------------------------------------
     '   定数
     '-------------------------------------------------------------------------------
@@ -169,7 +169,7 @@ Partial Public Class CustomerMasterForm
 End Class
 
 Partial Public Class CustomerMasterForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     Private m_SpdMouseDownFlg As Boolean = False
 
@@ -197,11 +197,11 @@ Partial Public Class CustomerMasterForm
             MDL_M32_Main.m_canUseDaijin = False
             ' All three flags are cleared above and only one branch sets one, so at most one
             ' accounting package is active. The shared position given below relies on this.
-            If gunyKAIKEI_SOFT = AppDefinitions.genmKaikeiSoft.Yayoi Then
+            If gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Yayoi Then
                 MDL_M32_Main.m_canUseYayoi = True
-            ElseIf gunyKAIKEI_SOFT = AppDefinitions.genmKaikeiSoft.Bugyo_i Then
+            ElseIf gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Bugyo_i Then
                 MDL_M32_Main.m_canUseBugyo_i = True
-            ElseIf gunyKAIKEI_SOFT = AppDefinitions.genmKaikeiSoft.Daijin Then
+            ElseIf gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Daijin Then
                 MDL_M32_Main.m_canUseDaijin = True
             End If
 
@@ -225,7 +225,7 @@ Partial Public Class CustomerMasterForm
 
             MDL_M32_Main.m_clsToksk = New CLS_M32_Toksk(gcnnMain)
             MDL_M32_Main.m_clsTokskBnr = New CLS_M31_TokskBnr(gcnnMain)
-            MDL_M32_Main.m_clsKaisyu = New CollectionData(gcnnMain)
+            MDL_M32_Main.m_clsKaisyu = New CLS_M23_Kaisyu(gcnnMain)
 
             m_tokskData = New List(Of CLS_M32_Toksk.gtypToksk)
 
@@ -388,7 +388,7 @@ Partial Public Class CustomerMasterForm
 
             ' The list filter starts on the login business unit only when the startup setting asks
             ' for it.
-            If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then
+            If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                 Call FK04_GetComboSelectIndex(CObj(cboItiranJigyou), gstrInpJigyou, True, 0, 0)
             End If
 
@@ -669,7 +669,7 @@ Exit_Sub:
 End Class
 
 Partial Public Class CustomerMasterForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
 #Region " 定数定義 "
 
@@ -1052,7 +1052,7 @@ Partial Public Class CustomerMasterForm
                 End With
                 ' At 0 the FB columns are hidden, but SetSpdCellLock_ByLine still locks or unlocks
                 ' them per row.
-                If AppCore.gunyFB_HIKI_NYUKIN_OPTION = 0 Then
+                If FK01.gunyFB_HIKI_NYUKIN_OPTION = 0 Then
                     .Columns(65).Visible = False
                     .Columns(66).Visible = False
                     .Columns(68).Visible = False
@@ -1431,7 +1431,7 @@ Partial Public Class CustomerMasterForm
 End Class 'CustomerMasterForm
 
 Partial Public Class CustomerMasterForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     'コントロール
 
@@ -2135,7 +2135,7 @@ Partial Public Class CustomerMasterForm
 End Class
 
 Partial Public Class CustomerMasterForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     '====================================
     '定数宣言
@@ -2211,12 +2211,12 @@ Partial Public Class CustomerMasterForm
                 ' Each list-backed setting is a pair: the code goes in this column and its display
                 ' name, looked up from the value list, in the next one.
                 .Cells(rowNo, 45).Text = typeComboValue
-                .Cells(rowNo, 46).Text = MasterDefinitions.GetValListNm(m_listTokskSyubetu, typeComboValue)
+                .Cells(rowNo, 46).Text = MstDef.GetValListNm(m_listTokskSyubetu, typeComboValue)
 
                 '販売先
                 typeComboValue = CStr(1)
                 .Cells(rowNo, 22).Text = typeComboValue
-                .Cells(rowNo, 23).Text = MasterDefinitions.GetValListNm(m_listSeqSiyoKbn, typeComboValue)
+                .Cells(rowNo, 23).Text = MstDef.GetValListNm(m_listSeqSiyoKbn, typeComboValue)
 
                 '請求先
                 .Cells(rowNo, 26).Text = 0
@@ -2248,27 +2248,27 @@ Partial Public Class CustomerMasterForm
                 ' Tax processing, tax rounding and amount rounding get "0" here only until the
                 ' typToksk defaults replace them further down.
                 .Cells(rowNo, 47).Text = typeComboValue
-                .Cells(rowNo, 48).Text = MasterDefinitions.GetValListNm(m_listTaxProcFl, typeComboValue)
+                .Cells(rowNo, 48).Text = MstDef.GetValListNm(m_listTaxProcFl, typeComboValue)
 
                 '現掛区分
                 typeComboValue = CStr(1)
                 .Cells(rowNo, 49).Text = typeComboValue
-                .Cells(rowNo, 50).Text = MasterDefinitions.GetValListNm(m_listGenkakeFl, typeComboValue)
+                .Cells(rowNo, 50).Text = MstDef.GetValListNm(m_listGenkakeFl, typeComboValue)
 
                 '消費税端数区分
                 typeComboValue = CStr(0)
                 .Cells(rowNo, 51).Text = typeComboValue
-                .Cells(rowNo, 52).Text = MasterDefinitions.GetValListNm(m_listTaxHsuFl, typeComboValue)
+                .Cells(rowNo, 52).Text = MstDef.GetValListNm(m_listTaxHsuFl, typeComboValue)
 
                 '金額端数区分
                 typeComboValue = CStr(0)
                 .Cells(rowNo, 53).Text = typeComboValue
-                .Cells(rowNo, 54).Text = MasterDefinitions.GetValListNm(m_listKngHsuFl, typeComboValue)
+                .Cells(rowNo, 54).Text = MstDef.GetValListNm(m_listKngHsuFl, typeComboValue)
 
                 '販売単価種類
                 typeComboValue = CStr(0)
                 .Cells(rowNo, 82).Text = typeComboValue
-                .Cells(rowNo, 83).Text = MasterDefinitions.GetValListNm(m_listTkaSyurui, typeComboValue)
+                .Cells(rowNo, 83).Text = MstDef.GetValListNm(m_listTkaSyurui, typeComboValue)
 
                 '販売掛率
                 .Cells(rowNo, 84).Value = 100
@@ -2276,7 +2276,7 @@ Partial Public Class CustomerMasterForm
                 'レンタル単価種類
                 typeComboValue = CStr(0)
                 .Cells(rowNo, 85).Text = typeComboValue
-                .Cells(rowNo, 86).Text = MasterDefinitions.GetValListNm(m_listTkaSyuruiRent, typeComboValue)
+                .Cells(rowNo, 86).Text = MstDef.GetValListNm(m_listTkaSyuruiRent, typeComboValue)
 
                 '掛率
                 .Cells(rowNo, 87).Value = 100
@@ -2284,17 +2284,17 @@ Partial Public Class CustomerMasterForm
                 '納品書種類
                 typeComboValue = CStr(1)
                 .Cells(rowNo, 88).Text = typeComboValue
-                .Cells(rowNo, 89).Text = MasterDefinitions.GetValListNm(m_listNhnPrnFl, typeComboValue)
+                .Cells(rowNo, 89).Text = MstDef.GetValListNm(m_listNhnPrnFl, typeComboValue)
 
                 '請求書種類
                 typeComboValue = CStr(1)
                 .Cells(rowNo, 43).Text = typeComboValue
-                .Cells(rowNo, 44).Text = MasterDefinitions.GetValListNm(m_listSekPrnFl, typeComboValue)
+                .Cells(rowNo, 44).Text = MstDef.GetValListNm(m_listSekPrnFl, typeComboValue)
 
                 '手数料負担区分
                 typeComboValue = CStr(0)
                 .Cells(rowNo, 55).Text = typeComboValue
-                .Cells(rowNo, 56).Text = MasterDefinitions.GetValListNm(m_listTesuuryoFl, typeComboValue)
+                .Cells(rowNo, 56).Text = MstDef.GetValListNm(m_listTesuuryoFl, typeComboValue)
 
                 '手形サイト
                 .Cells(rowNo, 57).Value = 0
@@ -2302,7 +2302,7 @@ Partial Public Class CustomerMasterForm
                 '使用区分
                 typeComboValue = CStr(1)
                 .Cells(rowNo, 103).Text = typeComboValue
-                .Cells(rowNo, 104).Text = MasterDefinitions.GetValListNm(m_listSiyoKbn, typeComboValue)
+                .Cells(rowNo, 104).Text = MstDef.GetValListNm(m_listSiyoKbn, typeComboValue)
 
                 'FB振替依頼
                 .Cells(rowNo, 66).Value = False
@@ -2311,12 +2311,12 @@ Partial Public Class CustomerMasterForm
                 typeComboValue = "1"
                 ' This pair is written through Value rather than Text, with the code "1".
                 .Cells(rowNo, 67).Value = typeComboValue
-                .Cells(rowNo, 68).Text = MasterDefinitions.GetValListNm(m_listJidoHikiKozaFl, typeComboValue)
+                .Cells(rowNo, 68).Text = MstDef.GetValListNm(m_listJidoHikiKozaFl, typeComboValue)
 
                 '引落口座種別
                 typeComboValue = CStr(1)
                 .Cells(rowNo, 73).Value = typeComboValue
-                .Cells(rowNo, 74).Text = MasterDefinitions.GetValListNm(m_listJidoKozaSyu, typeComboValue)
+                .Cells(rowNo, 74).Text = MstDef.GetValListNm(m_listJidoKozaSyu, typeComboValue)
 
 
                 '最終請求締切日
@@ -2338,15 +2338,15 @@ Partial Public Class CustomerMasterForm
                 ' These three overwrite the placeholder "0" codes written above with the values
                 ' loaded by Initialize(True); the name column is looked up again from the same
                 ' value so code and name stay paired.
-                .Cells(rowNo, 48).Text = MasterDefinitions.GetValListNm(m_listTaxProcFl, typToksk.TAX_PROC_FL)
+                .Cells(rowNo, 48).Text = MstDef.GetValListNm(m_listTaxProcFl, typToksk.TAX_PROC_FL)
 
                 '消費税端数区分
                 .Cells(rowNo, 51).Text = typToksk.TAX_HSU_FL
-                .Cells(rowNo, 52).Text = MasterDefinitions.GetValListNm(m_listTaxHsuFl, typToksk.TAX_HSU_FL)
+                .Cells(rowNo, 52).Text = MstDef.GetValListNm(m_listTaxHsuFl, typToksk.TAX_HSU_FL)
 
                 '金額端数区分
                 .Cells(rowNo, 53).Text = typToksk.KNG_HSU_FL
-                .Cells(rowNo, 54).Text = MasterDefinitions.GetValListNm(m_listKngHsuFl, typToksk.KNG_HSU_FL)
+                .Cells(rowNo, 54).Text = MstDef.GetValListNm(m_listKngHsuFl, typToksk.KNG_HSU_FL)
 
                 'セルのロックを変更
 
@@ -2532,7 +2532,7 @@ Partial Public Class CustomerMasterForm
 End Class
 
 Partial Public Class CustomerMasterForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' @機能      : 処理概要の説明表示
@@ -2734,7 +2734,7 @@ Partial Public Class CustomerMasterForm
     Private Sub SetItiranCboList(PI_Row As Integer, PI_Col As Integer)
         Dim wt As String = ""
         Dim wi As Integer
-        Dim w_List As List(Of MasterDefinitions.gtypValList) = Nothing
+        Dim w_List As List(Of MstDef.gtypValList) = Nothing
 
         Try
             ' 現在の行列を記録
@@ -2801,7 +2801,7 @@ Partial Public Class CustomerMasterForm
             ' (PI_Col - 1), not from the edited column itself. For column 50, the selection comes
             ' from the text in column 49. If PI_Col is 0, column -1 is addressed and the error is
             ' caught below.
-            ComboHelper.FK04_GetComboSelectIndex(cboItiranCombo, spdMaster.ActiveSheet.Cells(PI_Row, PI_Col - 1).Text, True, 0, 0)
+            FK04.FK04_GetComboSelectIndex(cboItiranCombo, spdMaster.ActiveSheet.Cells(PI_Row, PI_Col - 1).Text, True, 0, 0)
 
         Catch ex As Exception
             wt = ex.Message & vbCrLf & vbCrLf
@@ -2882,7 +2882,7 @@ Partial Public Class CustomerMasterForm
         Try
             '// コンボボックスならドロップダウンを表示していないこと
 
-            If ControlUtil.GetCustomControlIsDroppedDown(sender) Then Exit Try
+            If CtlDef.GetCustomControlIsDroppedDown(sender) Then Exit Try
 
             Select Case e.KeyCode
                 Case Keys.Enter
@@ -3132,7 +3132,7 @@ Partial Public Class CustomerMasterForm
 End Class
 
 Partial Public Class CustomerMasterForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
 #Region "定数定義"
 #End Region
@@ -3165,7 +3165,7 @@ Partial Public Class CustomerMasterForm
                 End If
             End If
 
-            AppCore.FK01_WriteOpeLog("一覧表示", "事業所: " & cboItiranJigyou.Text)
+            FK01.FK01_WriteOpeLog("一覧表示", "事業所: " & cboItiranJigyou.Text)
 
             HideEditor(True)
             lblSetumei.Text = ""
@@ -3217,7 +3217,7 @@ Partial Public Class CustomerMasterForm
             With MDL_M32_Main.m_clsToksk.m_Joken
                 .Initialize()
 
-                .SiyoKbn = MasterDefinitions.defFindSiyoKbn.All
+                .SiyoKbn = MstDef.defFindSiyoKbn.All
 
                 ' SimeType is a bit set: monthly adds 1 and per-delivery adds 4. For example,
                 ' both checked gives 5, and neither leaves the value from Initialize.
@@ -3301,7 +3301,7 @@ Partial Public Class CustomerMasterForm
             If CInt(e.Result) < 0 Then
                 SubChangeMode(MyMode.InitErr)
 
-                AppCore.FK01_FncToTopGamenEx(Me.Handle, strErrMsg)
+                FK01.FK01_FncToTopGamenEx(Me.Handle, strErrMsg)
                 Exit Try
             End If
             Dim v As FarPoint.Win.Spread.SheetView = Me.spdMaster.ActiveSheet
@@ -3361,11 +3361,11 @@ Partial Public Class CustomerMasterForm
                     ' Flag columns come in pairs: the raw code goes in one column and its
                     ' display name, looked up from the matching list, goes in the next.
                     v.Cells(i, 45).Text = CStr(Me.m_tokskData(i).TOKSK_SYUBETU)
-                    v.Cells(i, 46).Text = MasterDefinitions.GetValListNm(MDL_M32_Main.m_listTokskSyubetu, CInt(Me.m_tokskData(i).TOKSK_SYUBETU))
+                    v.Cells(i, 46).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTokskSyubetu, CInt(Me.m_tokskData(i).TOKSK_SYUBETU))
                     v.Cells(i, 94).Text = Trim(Me.m_tokskData(i).TIKU_CD)
                     v.Cells(i, 95).Text = Trim(Me.m_tokskData(i).TIKU_NM)
                     v.Cells(i, 22).Text = CStr(Me.m_tokskData(i).OYA_FL)
-                    v.Cells(i, 23).Text = MasterDefinitions.GetValListNm(MDL_M32_Main.m_listSeqSiyoKbn, CInt(Me.m_tokskData(i).OYA_FL))
+                    v.Cells(i, 23).Text = MstDef.GetValListNm(MDL_M32_Main.m_listSeqSiyoKbn, CInt(Me.m_tokskData(i).OYA_FL))
                     v.Cells(i, 24).Text = Trim(Me.m_tokskData(i).SEQSK_CD)
                     v.Cells(i, 25).Text = Trim(Me.m_tokskData(i).NYUKIN_GRP_KBN)
                     ' Numeric and date-like fields are set through Value rather than Text.
@@ -3384,34 +3384,34 @@ Partial Public Class CustomerMasterForm
                     v.Cells(i, 37).Text = Me.m_tokskData(i).HONKET_KAISYU_CD.Trim
                     v.Cells(i, 38).Text = Me.m_tokskData(i).HONKET_KAISYU_NM.Trim
                     v.Cells(i, 27).Text = CreateSimeTypeString(i)
-                    v.Cells(i, 39).Text = DateCommon.Com06_DayFmt(Trim(Me.m_tokskData(i).YSN_T_DAY))
+                    v.Cells(i, 39).Text = Com06.Com06_DayFmt(Trim(Me.m_tokskData(i).YSN_T_DAY))
                     v.Cells(i, 40).Value = Me.m_tokskData(i).YSN_T_GAK
-                    v.Cells(i, 41).Text = DateCommon.Com06_DayFmt(Trim(Me.m_tokskData(i).YSN_R_DAY))
+                    v.Cells(i, 41).Text = Com06.Com06_DayFmt(Trim(Me.m_tokskData(i).YSN_R_DAY))
                     v.Cells(i, 42).Value = Me.m_tokskData(i).YSN_R_GAK
                     v.Cells(i, 47).Text = CStr(Me.m_tokskData(i).TAX_PROC_FL)
-                    v.Cells(i, 48).Text = MasterDefinitions.GetValListNm(MDL_M32_Main.m_listTaxProcFl, CInt(Me.m_tokskData(i).TAX_PROC_FL))
+                    v.Cells(i, 48).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTaxProcFl, CInt(Me.m_tokskData(i).TAX_PROC_FL))
                     v.Cells(i, 49).Text = CStr(Me.m_tokskData(i).GENKAKE_FL)
-                    v.Cells(i, 50).Text = MasterDefinitions.GetValListNm(MDL_M32_Main.m_listGenkakeFl, CInt(Me.m_tokskData(i).GENKAKE_FL))
+                    v.Cells(i, 50).Text = MstDef.GetValListNm(MDL_M32_Main.m_listGenkakeFl, CInt(Me.m_tokskData(i).GENKAKE_FL))
                     v.Cells(i, 51).Text = CStr(Me.m_tokskData(i).TAX_HSU_FL)
-                    v.Cells(i, 52).Text = MasterDefinitions.GetValListNm(MDL_M32_Main.m_listTaxHsuFl, CInt(Me.m_tokskData(i).TAX_HSU_FL))
+                    v.Cells(i, 52).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTaxHsuFl, CInt(Me.m_tokskData(i).TAX_HSU_FL))
                     v.Cells(i, 53).Text = CStr(Me.m_tokskData(i).KNG_HSU_FL)
-                    v.Cells(i, 54).Text = MasterDefinitions.GetValListNm(MDL_M32_Main.m_listKngHsuFl, CInt(Me.m_tokskData(i).KNG_HSU_FL))
+                    v.Cells(i, 54).Text = MstDef.GetValListNm(MDL_M32_Main.m_listKngHsuFl, CInt(Me.m_tokskData(i).KNG_HSU_FL))
                     v.Cells(i, 82).Text = CStr(Me.m_tokskData(i).TKA_SYURUI)
-                    v.Cells(i, 83).Text = MasterDefinitions.GetValListNm(MDL_M32_Main.m_listTkaSyurui, CInt(Me.m_tokskData(i).TKA_SYURUI))
+                    v.Cells(i, 83).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTkaSyurui, CInt(Me.m_tokskData(i).TKA_SYURUI))
                     v.Cells(i, 84).Value = Me.m_tokskData(i).TKA_KAKE_RATE
                     v.Cells(i, 85).Text = CStr(Me.m_tokskData(i).TKA_SYURUI_RENT)
-                    v.Cells(i, 86).Text = MasterDefinitions.GetValListNm(MDL_M32_Main.m_listTkaSyuruiRent, CInt(Me.m_tokskData(i).TKA_SYURUI_RENT))
+                    v.Cells(i, 86).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTkaSyuruiRent, CInt(Me.m_tokskData(i).TKA_SYURUI_RENT))
                     v.Cells(i, 87).Value = Me.m_tokskData(i).TKA_KAKE_RATE_RENT
                     v.Cells(i, 88).Text = CStr(Me.m_tokskData(i).NHN_PRN_FL)
-                    v.Cells(i, 89).Text = MasterDefinitions.GetValListNm(MDL_M32_Main.m_listNhnPrnFl, CInt(Me.m_tokskData(i).NHN_PRN_FL))
+                    v.Cells(i, 89).Text = MstDef.GetValListNm(MDL_M32_Main.m_listNhnPrnFl, CInt(Me.m_tokskData(i).NHN_PRN_FL))
                     v.Cells(i, 43).Text = CStr(Me.m_tokskData(i).SEK_PRN_FL)
-                    v.Cells(i, 44).Text = MasterDefinitions.GetValListNm(MDL_M32_Main.m_listSekPrnFl, CInt(Me.m_tokskData(i).SEK_PRN_FL))
+                    v.Cells(i, 44).Text = MstDef.GetValListNm(MDL_M32_Main.m_listSekPrnFl, CInt(Me.m_tokskData(i).SEK_PRN_FL))
                     v.Cells(i, 90).Text = Trim(Me.m_tokskData(i).UNSOU_CD)
                     v.Cells(i, 91).Text = Trim(Me.m_tokskData(i).UNSOU_NM)
                     v.Cells(i, 92).Text = Trim(Me.m_tokskData(i).SOUFU_CD)
                     v.Cells(i, 93).Text = Trim(Me.m_tokskData(i).SOUFU_RM)
                     v.Cells(i, 55).Text = CStr(Me.m_tokskData(i).TESUURYO_FL)
-                    v.Cells(i, 56).Text = MasterDefinitions.GetValListNm(MDL_M32_Main.m_listTesuuryoFl, CInt(Me.m_tokskData(i).TESUURYO_FL))
+                    v.Cells(i, 56).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTesuuryoFl, CInt(Me.m_tokskData(i).TESUURYO_FL))
                     v.Cells(i, 57).Value = Me.m_tokskData(i).TEGATA_SITE
                     v.Cells(i, 58).Text = Trim(Me.m_tokskData(i).KOZA_CD)
                     v.Cells(i, 59).Text = Trim(Me.m_tokskData(i).KOZA_NM)
@@ -3425,20 +3425,20 @@ Partial Public Class CustomerMasterForm
                     v.Cells(i, 65).Text = Trim(Me.m_tokskData(i).IRAININ_NM)
                     v.Cells(i, 66).Value = Me.m_tokskData(i).JIDO_HIKI_YOUHI
                     v.Cells(i, 67).Value = Me.m_tokskData(i).JIDO_HIKI_KOZA_FL
-                    v.Cells(i, 68).Text = MasterDefinitions.GetValListNm(MDL_M32_Main.m_listJidoHikiKozaFl, Me.m_tokskData(i).JIDO_HIKI_KOZA_FL)
+                    v.Cells(i, 68).Text = MstDef.GetValListNm(MDL_M32_Main.m_listJidoHikiKozaFl, Me.m_tokskData(i).JIDO_HIKI_KOZA_FL)
                     v.Cells(i, 69).Text = Me.m_tokskData(i).JIDO_BANK_CD.Trim
                     v.Cells(i, 70).Text = Me.m_tokskData(i).JIDO_BANK_NM.Trim
                     v.Cells(i, 71).Text = Me.m_tokskData(i).JIDO_SITEN_CD.Trim
                     v.Cells(i, 72).Text = Me.m_tokskData(i).JIDO_SITEN_NM.Trim
                     v.Cells(i, 73).Text = CStr(Me.m_tokskData(i).JIDO_KOZA_SYU)
-                    v.Cells(i, 74).Text = MasterDefinitions.GetValListNm(MDL_M32_Main.m_listJidoKozaSyu, CInt(Me.m_tokskData(i).JIDO_KOZA_SYU))
+                    v.Cells(i, 74).Text = MstDef.GetValListNm(MDL_M32_Main.m_listJidoKozaSyu, CInt(Me.m_tokskData(i).JIDO_KOZA_SYU))
                     v.Cells(i, 75).Text = Me.m_tokskData(i).JIDO_KOZA_NO.Trim
                     v.Cells(i, 76).Text = Me.m_tokskData(i).JIDO_MEIGI.Trim
                     v.Cells(i, 62).Text = Me.m_tokskData(i).YAYOI_HJO
                     v.Cells(i, 64).Text = Trim(Me.m_tokskData(i).DAIJIN_HJO)
                     v.Cells(i, 63).Text = Trim(Me.m_tokskData(i).BUGYO_TORISK)
                     v.Cells(i, 103).Text = CStr(Me.m_tokskData(i).SIYO_KBN)
-                    v.Cells(i, 104).Text = MasterDefinitions.GetValListNm(MDL_M32_Main.m_listSiyoKbn, CInt(Me.m_tokskData(i).SIYO_KBN))
+                    v.Cells(i, 104).Text = MstDef.GetValListNm(MDL_M32_Main.m_listSiyoKbn, CInt(Me.m_tokskData(i).SIYO_KBN))
                     v.Cells(i, 105).Text = CreateSeiqSimString(Me.m_tokskData(i).SEIQ_SIM_YMD, Me.m_tokskData(i).SEIQ_FL)
                     v.Cells(i, 106).Text = CreateSeiqKakuteiString(Me.m_tokskData(i).SEIQ_KAKUTEI_YMD)
                     v.Cells(i, 107).Text = Me.m_tokskData(i).TRK_YMD
@@ -3458,7 +3458,7 @@ Partial Public Class CustomerMasterForm
             ' The combo is cleared before it is refilled on every load, so its entries do not
             ' pile up.
             Me.cboItiranNyukinGrpKbn.Items.Clear()
-            Call ComboHelper.FK04_SetCombo_NyukinGrp(True, strErrMsg, cboItiranNyukinGrpKbn)
+            Call FK04.FK04_SetCombo_NyukinGrp(True, strErrMsg, cboItiranNyukinGrpKbn)
 
             ' SpdAddRow runs even when nothing was found. It supplies row 0, which
             ' SetActiveCell and ShowEditor below depend on.
@@ -3652,7 +3652,7 @@ Partial Public Class CustomerMasterForm
 End Class
 
 Partial Public Class CustomerMasterForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     'Spreadの列Index
 
@@ -3962,7 +3962,7 @@ Partial Public Class CustomerMasterForm
                             ' 0 means a customer with this code already exists in any usage state.
                             ' A negative result is a lookup failure whose message came from the
                             ' call.
-                            wkRet = clsToksk.GetOneToksk(.Cells(i, m_cdCol).Text, wkMsg, MasterDefinitions.defFindSiyoKbn.All)
+                            wkRet = clsToksk.GetOneToksk(.Cells(i, m_cdCol).Text, wkMsg, MstDef.defFindSiyoKbn.All)
 
                             If wkRet < 0 Then
                                 GoTo NextStep
@@ -4335,7 +4335,7 @@ Step60:
                                     End Select
 
 
-                                    Dim wkKaisyu As New List(Of CollectionData.gtypKaisyu)
+                                    Dim wkKaisyu As New List(Of CLS_M23_Kaisyu.gtypKaisyu)
 
                                     wkRet = m_clsKaisyu.GetKaisyu(wkKaisyu, wkMsg, .Cells(i, stepTarget).Text.Trim, 0D)
                                     ' Any non-zero result replaces the call's message with a
@@ -4358,7 +4358,7 @@ Step60:
                                     End If
 
                                     '更に回収種別に口振が含まれていないとダメ
-                                    If wkKaisyu(0).KAISYU_SYU_FL_1 <> AppDefinitions.genmKaisyuSyuFl.Koufuri Then
+                                    If wkKaisyu(0).KAISYU_SYU_FL_1 <> FKDef.genmKaisyuSyuFl.Koufuri Then
                                         wkMsg = "口座振替をする得意先の場合、回収種別が「口振」の回収方法コードを指定してください"
                                         wkRowIdx = i
                                         wkColIdx = 27
@@ -4538,7 +4538,7 @@ NextStep:
 End Class
 
 Partial Public Class CustomerMasterForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     '一覧入力時の奉行取引先有効チェック
     Private Function ErrCheckItiranBugyoTorisk(ByVal PI_RowIdx As Integer, ByRef PI_HjoList As List(Of hjoCheck)) As Integer
@@ -4711,7 +4711,7 @@ Partial Public Class CustomerMasterForm
         Dim intFuncKekka As Integer
         ' This separate instance on the main connection is used only for the duplicate lookup. All
         ' other checks go through m_clsToksk.
-        Dim clsToksk As New CLS_M32_Toksk(AppCore.gcnnMain)
+        Dim clsToksk As New CLS_M32_Toksk(FK01.gcnnMain)
 
         ' Returns 0 when every check passes. Otherwise it returns -255, shows the message, and
         ' puts focus on the field to correct where one applies.
@@ -4720,7 +4720,7 @@ Partial Public Class CustomerMasterForm
             '入力項目のチェックを行う
             If lblMode.Text = "新規" Then
                 '新規の場合は既存データがないか唯一チェック
-                intFuncKekka = clsToksk.GetOneToksk(txtCd.Text, errMsg, MasterDefinitions.defFindSiyoKbn.All)
+                intFuncKekka = clsToksk.GetOneToksk(txtCd.Text, errMsg, MstDef.defFindSiyoKbn.All)
                 ' A result of 0 means a record with this code already exists under any usage
                 ' state, so the code is taken. A positive result lets the new code through.
                 If intFuncKekka < 0 Then
@@ -4749,7 +4749,7 @@ Partial Public Class CustomerMasterForm
                     Exit Try
                 End If
 
-            ElseIf lblMode.Text = "修正" AndAlso (chkOyaFl.Checked = False And m_clsToksk.myData.OYA_FL = AppDefinitions.genmOyaFl.Oya) Then
+            ElseIf lblMode.Text = "修正" AndAlso (chkOyaFl.Checked = False And m_clsToksk.myData.OYA_FL = FKDef.genmOyaFl.Oya) Then
                 '========================================================
                 '得意先が請求先に設定されていないかチェック
                 '※請求先の場合、去年先区分を変更するとデータ不整合になるため
@@ -5021,7 +5021,7 @@ Partial Public Class CustomerMasterForm
                         End Select
 
                         '紐ずく回収方法が１行の自振・口振であるか
-                        Dim listKaisyu As New List(Of CollectionData.gtypKaisyu)
+                        Dim listKaisyu As New List(Of CLS_M23_Kaisyu.gtypKaisyu)
                         ' Every collection code tied to an active closing must resolve to exactly
                         ' one line, and that line must be of the Koufuri type. A failed lookup
                         ' replaces errMsg with a generic message.
@@ -5036,7 +5036,7 @@ Partial Public Class CustomerMasterForm
                             Me.ActiveControl = ctlKaisyuCd
                             Exit Try
                         Else
-                            If listKaisyu(0).KAISYU_SYU_FL_1 <> AppDefinitions.genmKaisyuSyuFl.Koufuri Then
+                            If listKaisyu(0).KAISYU_SYU_FL_1 <> FKDef.genmKaisyuSyuFl.Koufuri Then
                                 errMsg = "振替依頼する得意先の場合、回収種別が「口振」の回収方法コードを指定してください"
                                 Me.ActiveControl = ctlKaisyuCd
                                 Exit Try
@@ -5073,7 +5073,7 @@ Partial Public Class CustomerMasterForm
 End Class
 
 Partial Public Class CustomerMasterForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' Builds the list of customer records to save, either from every changed grid row or from the
@@ -5110,18 +5110,18 @@ Partial Public Class CustomerMasterForm
                             If .Cells(rec, m_trkCol).Text = "" Then
                                 '追加行の処理
                                 If Not CBool(.Cells(rec, m_delCol).Value) Then
-                                    rtypToksk.KousinSiji = MasterDefinitions.defKousin.Add
+                                    rtypToksk.KousinSiji = MstDef.defKousin.Add
                                 End If
                             Else
                                 ' The delete tick takes priority over the change flag, so a row
                                 ' that was edited and then deleted is only deleted.
                                 If CBool(.Cells(rec, m_delCol).Value) Then
                                     '削除行
-                                    rtypToksk.KousinSiji = MasterDefinitions.defKousin.Del
+                                    rtypToksk.KousinSiji = MstDef.defKousin.Del
                                 ElseIf CInt(.Cells(rec, m_chgCol).Value) = 1 Then
                                     ' Only a change flag of exactly 1 counts as an update. Any
                                     ' other value leaves the row unsent.
-                                    rtypToksk.KousinSiji = MasterDefinitions.defKousin.Upd
+                                    rtypToksk.KousinSiji = MstDef.defKousin.Upd
                                 End If
                             End If
 
@@ -5131,7 +5131,7 @@ Partial Public Class CustomerMasterForm
                                 ' else, so the other fields keep whatever Initialize set.
                                 rtypToksk.CD = .Cells(rec, 2).Text
 
-                                If rtypToksk.KousinSiji = MasterDefinitions.defKousin.Add Or rtypToksk.KousinSiji = MasterDefinitions.defKousin.Upd Then
+                                If rtypToksk.KousinSiji = MstDef.defKousin.Add Or rtypToksk.KousinSiji = MstDef.defKousin.Upd Then
                                     ' Grid columns are addressed by fixed index and are not in
                                     ' field order. Moving or inserting a grid column means
                                     ' updating every index here.
@@ -5225,21 +5225,21 @@ Partial Public Class CustomerMasterForm
 
                                     ' The entry user is always the current login user, whatever
                                     ' the row holds.
-                                    rtypToksk.INPMAN = AppCore.gstrInpMan          '入力者
+                                    rtypToksk.INPMAN = FK01.gstrInpMan          '入力者
                                     rtypToksk.CNTER = .Cells(rec, 110).Value    'カウンター
                                 End If
 
                                 'ログ書き込み
                                 Select Case rtypToksk.KousinSiji
-                                    Case MasterDefinitions.defKousin.Del
+                                    Case MstDef.defKousin.Del
                                         ' The log is written while the list is being built, before
                                         ' the database write. Entries therefore remain even if the
                                         ' transaction later fails and is rolled back.
-                                        AppCore.FK01_WriteOpeLog("登録", "削除" & ", " & "事業所：" & Me.cboItiranJigyou.Text & ", " & "得意先コード:" & rtypToksk.CD)
-                                    Case MasterDefinitions.defKousin.Upd
-                                        AppCore.FK01_WriteOpeLog("登録", "更新" & ", " & "事業所：" & Me.cboItiranJigyou.Text & ", " & "得意先コード:" & rtypToksk.CD)
-                                    Case MasterDefinitions.defKousin.Add
-                                        AppCore.FK01_WriteOpeLog("登録", "追加" & ", " & "事業所：" & Me.cboItiranJigyou.Text & ", " & "得意先コード:" & rtypToksk.CD)
+                                        FK01.FK01_WriteOpeLog("登録", "削除" & ", " & "事業所：" & Me.cboItiranJigyou.Text & ", " & "得意先コード:" & rtypToksk.CD)
+                                    Case MstDef.defKousin.Upd
+                                        FK01.FK01_WriteOpeLog("登録", "更新" & ", " & "事業所：" & Me.cboItiranJigyou.Text & ", " & "得意先コード:" & rtypToksk.CD)
+                                    Case MstDef.defKousin.Add
+                                        FK01.FK01_WriteOpeLog("登録", "追加" & ", " & "事業所：" & Me.cboItiranJigyou.Text & ", " & "得意先コード:" & rtypToksk.CD)
                                 End Select
 
                                 '配列に追加
@@ -5264,9 +5264,9 @@ Partial Public Class CustomerMasterForm
                         If lblMode.Text = "新規" Then
                             ' The mode is decided by the label text, which KobetuInitContorl sets
                             ' to "新規". Both places must use the same literal.
-                            .KousinSiji = MasterDefinitions.defKousin.Add
+                            .KousinSiji = MstDef.defKousin.Add
                         Else
-                            .KousinSiji = MasterDefinitions.defKousin.Upd
+                            .KousinSiji = MstDef.defKousin.Upd
                         End If
 
                         ' The code is taken untrimmed, unlike the name fields below.
@@ -5309,17 +5309,17 @@ Partial Public Class CustomerMasterForm
                         .TIKU_CD = txtTikuCd.Text       '地区コード
 
                         If chkOyaFl.Checked Then                'OYA_FL
-                            .OYA_FL = AppDefinitions.genmOyaFl.Oya
+                            .OYA_FL = FKDef.genmOyaFl.Oya
                         Else
-                            .OYA_FL = AppDefinitions.genmOyaFl.Ko
+                            .OYA_FL = FKDef.genmOyaFl.Ko
                         End If
 
                         .SEQSK_CD = txtSeqskCd.Text                                             '請求先コード
                         .NYUKIN_GRP_KBN = cboNyukinGrpKbn.Text.Trim                             '入金グループ区分
                         If radSimeTuki.Checked Then                'SIME_TYPE
-                            .SIME_TYPE = AppDefinitions.genmSimeType.Tuki
+                            .SIME_TYPE = FKDef.genmSimeType.Tuki
                         Else
-                            .SIME_TYPE = AppDefinitions.genmSimeType.Tudo
+                            .SIME_TYPE = FKDef.genmSimeType.Tudo
                         End If
 
                         .KAISYU_CD_TUDO = txtKaisyuCdTudo.Text          '回収区分（月度）
@@ -5374,7 +5374,7 @@ Partial Public Class CustomerMasterForm
                         .JIDO_BANK_NM = txtJidoBankNm.Text
                         .JIDO_SITEN_CD = txtJidoSitenCd.Text
                         .JIDO_SITEN_NM = txtJidoSitenNm.Text
-                        .JIDO_KOZA_SYU = If(radJidoKozaSyu_Futu.Checked, AppDefinitions.genmKozaSyu.Futu, AppDefinitions.genmKozaSyu.Toza)
+                        .JIDO_KOZA_SYU = If(radJidoKozaSyu_Futu.Checked, FKDef.genmKozaSyu.Futu, FKDef.genmKozaSyu.Toza)
                         .JIDO_KOZA_NO = txtJidoKozaNo.Text
                         .JIDO_MEIGI = txtJidoMeigi.Text
 
@@ -5382,18 +5382,18 @@ Partial Public Class CustomerMasterForm
                         .DAIJIN_HJO = Me.txtDaijinHjo.Text          '大臣補助
                         .BUGYO_TORISK = Me.txtBugyoTorisk.Text      '奉行取引先
 
-                        .INPMAN = AppCore.gstrInpMan          '入力者
+                        .INPMAN = FK01.gstrInpMan          '入力者
                         ' The counter label is expected to read digits followed by "回". For
                         ' example, "12回" gives 12, and the "0回" set for a new record gives 0.
                         .CNTER = CInt(Replace(lblCnter.Text, "回", ""))      'カウンター
 
                         'ログ書き込み
                         Select Case rtypToksk.KousinSiji
-                            Case MasterDefinitions.defKousin.Upd
+                            Case MstDef.defKousin.Upd
                                 ' Panel log entries omit the office, unlike the grid entries.
-                                AppCore.FK01_WriteOpeLog("修正", "得意先コード: " & rtypToksk.CD)
-                            Case MasterDefinitions.defKousin.Add
-                                AppCore.FK01_WriteOpeLog("追加", "得意先コード: " & rtypToksk.CD)
+                                FK01.FK01_WriteOpeLog("修正", "得意先コード: " & rtypToksk.CD)
+                            Case MstDef.defKousin.Add
+                                FK01.FK01_WriteOpeLog("追加", "得意先コード: " & rtypToksk.CD)
                         End Select
 
                         '配列に追加
@@ -5477,17 +5477,17 @@ ExitFunction:
                 recTmp = PI_WriteData(i)
                 ' Records whose instruction is not Del, Add or Upd are passed over without error.
                 Select Case recTmp.KousinSiji
-                    Case MasterDefinitions.defKousin.Del
+                    Case MstDef.defKousin.Del
                         rtn = MDL_M32_Main.m_clsToksk.FncDelete(recTmp.CD, False, PO_ErrMsg)
                         If rtn <> 0 Then
                             GoTo ExitFunction
                         End If
-                    Case MasterDefinitions.defKousin.Add
+                    Case MstDef.defKousin.Add
                         rtn = MDL_M32_Main.m_clsToksk.FncInsert(recTmp, False, PO_ErrMsg)
                         If rtn <> 0 Then
                             GoTo ExitFunction
                         End If
-                    Case MasterDefinitions.defKousin.Upd
+                    Case MstDef.defKousin.Upd
                         rtn = MDL_M32_Main.m_clsToksk.FncUpdate(recTmp, False, PO_ErrMsg)
                         If rtn <> 0 Then
                             GoTo ExitFunction
@@ -5545,7 +5545,7 @@ ExitFunction:
             Me.lblMode.Text = "新規"
             ' KousinToksk checks this label text to choose Add, even though the label itself is
             ' hidden.
-            Me.lblMode.BackColor = AppCore.gcolorModeNew
+            Me.lblMode.BackColor = FK01.gcolorModeNew
             Me.lblMode.Visible = False
 
             '個別モードの本体を非表示にします
@@ -5562,19 +5562,19 @@ ExitFunction:
             Me.txtCd.ReadOnly = False               'コードのREADONLY属性を解除
             Me.txtCd.TabStop = True                 'コードのタブストップを設定
             '基本項目の初期化
-            Me.cboSiyoKbn.SelectedIndex = MasterDefinitions.GetValListIdx(MDL_M32_Main.m_listSiyoKbn, 1) '使用区分
+            Me.cboSiyoKbn.SelectedIndex = MstDef.GetValListIdx(MDL_M32_Main.m_listSiyoKbn, 1) '使用区分
 
             ' The office is preset to the login office only under this setting. Otherwise the
             ' combo keeps its current state.
-            If AppCore.gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then
-                ComboHelper.FK04_GetComboSelectIndex(Me.cboJigyou, AppCore.gstrInpJigyou)        '事業所
+            If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
+                FK04.FK04_GetComboSelectIndex(Me.cboJigyou, FK01.gstrInpJigyou)        '事業所
             End If
 
             Call txtTokskBnrCd.CdCheck()                    'バナーコード
 
             Me.lblTanRm.Text = ""           '営業担当者
 
-            Me.cboTokskSyubetu.SelectedIndex = MasterDefinitions.GetValListIdx(MDL_M32_Main.m_listTokskSyubetu, 0) '得意先種別
+            Me.cboTokskSyubetu.SelectedIndex = MstDef.GetValListIdx(MDL_M32_Main.m_listTokskSyubetu, 0) '得意先種別
             Me.lblTikuRm.Text = ""                              '地区名称
 
             '親子区分
@@ -5587,7 +5587,7 @@ ExitFunction:
             Me.cboNyukinGrpKbn.Items.Clear()
             ' strErrMsg is passed in, so a failure while filling the list is shown by the Finally
             ' block.
-            Call ComboHelper.FK04_SetCombo_NyukinGrp(True, strErrMsg, Me.cboNyukinGrpKbn)
+            Call FK04.FK04_SetCombo_NyukinGrp(True, strErrMsg, Me.cboNyukinGrpKbn)
             Me.cboNyukinGrpKbn.Text = ""
             ' Leaves no deposit group chosen. KousinToksk reads this combo's text, so an untouched
             ' combo saves an empty string.
@@ -5601,15 +5601,15 @@ ExitFunction:
             Me.cboSimeYmd1.SelectedIndex = cboSimeYmd1.Items.Count - 1
 
             '日本円と赤印字フラグ
-            Me.cboNhnPrnFl.SelectedIndex = MasterDefinitions.GetValListIdx(MDL_M32_Main.m_listNhnPrnFl, 1)
-            Me.cboSekPrnFl.SelectedIndex = MasterDefinitions.GetValListIdx(MDL_M32_Main.m_listSekPrnFl, 1)
+            Me.cboNhnPrnFl.SelectedIndex = MstDef.GetValListIdx(MDL_M32_Main.m_listNhnPrnFl, 1)
+            Me.cboSekPrnFl.SelectedIndex = MstDef.GetValListIdx(MDL_M32_Main.m_listSekPrnFl, 1)
 
             '単価適用種類１
-            Me.cboTkaSyurui.SelectedIndex = MasterDefinitions.GetValListIdx(MDL_M32_Main.m_listTkaSyurui, 0)
+            Me.cboTkaSyurui.SelectedIndex = MstDef.GetValListIdx(MDL_M32_Main.m_listTkaSyurui, 0)
             ' The unit price rate defaults to 100, and the rental rate below does too.
             Me.txtTkaKakeRate.Value = 100
             '単価適用種類（レンタル）
-            Me.cboTkaSyuruiRent.SelectedIndex = MasterDefinitions.GetValListIdx(MDL_M32_Main.m_listTkaSyuruiRent, 0)
+            Me.cboTkaSyuruiRent.SelectedIndex = MstDef.GetValListIdx(MDL_M32_Main.m_listTkaSyuruiRent, 0)
             Me.txtTkaKakeRateRent.Value = 100
 
             '運送コード
@@ -5634,7 +5634,7 @@ ExitFunction:
             Me.radJidoKozaSyu_Futu.Checked = True
 
             ' 請求<->回収<->調査依頼 表示用　20191231
-            If AppCore.gunyFB_HIKI_NYUKIN_OPTION = 0 Then
+            If FK01.gunyFB_HIKI_NYUKIN_OPTION = 0 Then
                 ' These fields are hidden only when the option is 0. Otherwise their visibility is
                 ' left unchanged.
                 Me.lblTitle_IraininNm.Visible = False
@@ -5649,9 +5649,9 @@ ExitFunction:
             ' master lists, so the panel and a newly initialised record agree.
             Call rtyp.Initialize(True)
             Me.cboKeisyoNm.Text = rtyp.KEISYO_NM  '敬称名
-            ComboHelper.FK04_GetComboSelectIndex(Me.cboTaxProcFl, rtyp.TAX_PROC_FL)   '消費税処理区分
-            ComboHelper.FK04_GetComboSelectIndex(Me.cboTaxHsuFl, rtyp.TAX_HSU_FL)      '端数区分
-            ComboHelper.FK04_GetComboSelectIndex(Me.cboKngHsuFl, rtyp.KNG_HSU_FL)     '金額端数区分
+            FK04.FK04_GetComboSelectIndex(Me.cboTaxProcFl, rtyp.TAX_PROC_FL)   '消費税処理区分
+            FK04.FK04_GetComboSelectIndex(Me.cboTaxHsuFl, rtyp.TAX_HSU_FL)      '端数区分
+            FK04.FK04_GetComboSelectIndex(Me.cboKngHsuFl, rtyp.KNG_HSU_FL)     '金額端数区分
 
         Catch ex As Exception
             Dim st As New StackTrace()
@@ -5670,7 +5670,7 @@ ExitFunction:
 End Class
 
 Partial Public Class CustomerMasterForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
 
     '---------------------------------------------------------------------------
@@ -5838,7 +5838,7 @@ Partial Public Class CustomerMasterForm
 
 
             '存在確認、存在する場合は内容表示
-            rtn = m_clsToksk.GetOneToksk(txtCd.Text, strErrMsg, MasterDefinitions.defFindSiyoKbn.All)
+            rtn = m_clsToksk.GetOneToksk(txtCd.Text, strErrMsg, MstDef.defFindSiyoKbn.All)
             If rtn < 0 Then Exit Sub
 
             ' A return of 15 is handled as "no such customer" and leads to add mode. Any other
@@ -5881,7 +5881,7 @@ Partial Public Class CustomerMasterForm
 
                     '修正モード
                     lblMode.Text = "修正"
-                    lblMode.BackColor = AppCore.gcolorModeEdt
+                    lblMode.BackColor = FK01.gcolorModeEdt
                     lblMode.Visible = True
 
                     Dim soToksk As CLS_M32_Toksk.gtypToksk
@@ -5925,7 +5925,7 @@ Partial Public Class CustomerMasterForm
                     ' Set after txtTikuCd so the stored name is the last value written to the
                     ' label.
                     lblTikuRm.Text = Trim(soToksk.TIKU_NM)
-                    If soToksk.OYA_FL = AppDefinitions.genmOyaFl.Oya Then
+                    If soToksk.OYA_FL = FKDef.genmOyaFl.Oya Then
                         chkOyaFl.Checked = True
                     Else
                         chkOyaFl.Checked = False
@@ -6004,7 +6004,7 @@ Partial Public Class CustomerMasterForm
                     txtJidoSitenCd.Text = Trim(soToksk.JIDO_SITEN_CD)
                     txtJidoSitenNm.Text = Trim(soToksk.JIDO_SITEN_NM)
                     ' Any account type other than Futu is shown as Toza.
-                    If soToksk.JIDO_KOZA_SYU = AppDefinitions.genmKozaSyu.Futu Then
+                    If soToksk.JIDO_KOZA_SYU = FKDef.genmKozaSyu.Futu Then
                         radJidoKozaSyu_Futu.Checked = True
                     Else
                         radJidoKozaSyu_Toza.Checked = True
@@ -6256,7 +6256,7 @@ Partial Public Class CustomerMasterForm
 End Class
 
 Partial Public Class CustomerMasterForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
 
 #Region "コントロールイベント、関連処理"
@@ -6276,7 +6276,7 @@ Partial Public Class CustomerMasterForm
             If CInt(e.Result) = -255 Then
                 'MSGCTR起動中にシステムクローズ指示出力
                 hld = Me.Handle
-                AppCore.FK01_FncToTopGamenEx(hld, ErrMsg)
+                FK01.FK01_FncToTopGamenEx(hld, ErrMsg)
 
             ElseIf m_curTaisyo = 0 Then
                 ShowItiranPanel(False)
@@ -6305,8 +6305,8 @@ Partial Public Class CustomerMasterForm
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub MakeSentakuList()
-        Dim list As MasterDefinitions.gtypValList
-        Dim wkList As List(Of MasterDefinitions.gtypValList)
+        Dim list As MstDef.gtypValList
+        Dim wkList As List(Of MstDef.gtypValList)
 
         ' wkList points at the member list itself, so Clear and Add fill m_listTokskSyubetu.
         ' Calling this method again rebuilds each list rather than appending to it.
@@ -6521,7 +6521,7 @@ Partial Public Class CustomerMasterForm
         wkList.Add(list)
     End Sub
 
-    Private Sub SetComboItem(ByRef PI_List As List(Of MasterDefinitions.gtypValList), ByRef PO_Cbo As Ctl_GcColorCombo)
+    Private Sub SetComboItem(ByRef PI_List As List(Of MstDef.gtypValList), ByRef PO_Cbo As Ctl_GcColorCombo)
         Dim ix As Integer
 
         ' Clearing first lets the same combo be refilled without duplicate items. Items are added
@@ -6597,11 +6597,11 @@ Partial Public Class CustomerMasterForm
             Me.Cursor = Cursors.WaitCursor
 
             '親データ取得
-            objOya = New CLS_M32_Toksk(AppCore.gcnnMain)
+            objOya = New CLS_M32_Toksk(FK01.gcnnMain)
 
             ' defFindSiyoKbn.All is passed, so the usage class is not used to filter the parent
             ' lookup.
-            If objOya.GetOneToksk(PI_OyaCd, PO_ErrMsg, MasterDefinitions.defFindSiyoKbn.All) <> 0 Then
+            If objOya.GetOneToksk(PI_OyaCd, PO_ErrMsg, MstDef.defFindSiyoKbn.All) <> 0 Then
                 Exit Try
             End If
 
@@ -6610,7 +6610,7 @@ Partial Public Class CustomerMasterForm
             If PI_SpdRowNo = -1 Then
                 With objOya.OyaData
 
-                    ComboHelper.FK04_GetComboSelectIndex(cboNyukinGrpKbn, .NYUKIN_GRP_KBN, True, 0, 1)
+                    FK04.FK04_GetComboSelectIndex(cboNyukinGrpKbn, .NYUKIN_GRP_KBN, True, 0, 1)
 
                     If .SIME_TYPE = 0 Then
                         radSimeTuki.Checked = True
@@ -6620,7 +6620,7 @@ Partial Public Class CustomerMasterForm
                     txtKaisyuCdTudo.Text = .KAISYU_CD_TUDO
                     txtKaisyuCdTudo.m_Rm = .KAISYU_NM_TUDO
 
-                    ComboHelper.FK04_GetComboSelectIndex(cboSimeYmd1, CStr(.SIME_YMD1), True, 0, 1)
+                    FK04.FK04_GetComboSelectIndex(cboSimeYmd1, CStr(.SIME_YMD1), True, 0, 1)
 
                     txtKaisyuCd1.Text = .KAISYU_CD1
                     txtKaisyuCd1.m_Rm = .KAISYU_NM1
@@ -6628,13 +6628,13 @@ Partial Public Class CustomerMasterForm
                     ' CHUKET_MD is read as four characters, month then day. For example, "0315"
                     ' selects month "03" and day "15". A shorter value gives overlapping or short
                     ' parts.
-                    ComboHelper.FK04_GetComboSelectIndex(cboChuketM, VB.Left(.CHUKET_MD, 2), True, 0, 1)
-                    ComboHelper.FK04_GetComboSelectIndex(cboChuketD, VB.Right(.CHUKET_MD, 2), True, 0, 1)
+                    FK04.FK04_GetComboSelectIndex(cboChuketM, VB.Left(.CHUKET_MD, 2), True, 0, 1)
+                    FK04.FK04_GetComboSelectIndex(cboChuketD, VB.Right(.CHUKET_MD, 2), True, 0, 1)
                     txtChuketKaisyuCd.Text = .CHUKET_KAISYU_CD
                     txtChuketKaisyuCd.m_Rm = .CHUKET_KAISYU_NM
 
-                    ComboHelper.FK04_GetComboSelectIndex(cboHonketM, VB.Left(.HONKET_MD, 2), True, 0, 1)
-                    ComboHelper.FK04_GetComboSelectIndex(cboHonketD, VB.Right(.HONKET_MD, 2), True, 0, 1)
+                    FK04.FK04_GetComboSelectIndex(cboHonketM, VB.Left(.HONKET_MD, 2), True, 0, 1)
+                    FK04.FK04_GetComboSelectIndex(cboHonketD, VB.Right(.HONKET_MD, 2), True, 0, 1)
                     txtHonketKaisyuCd.Text = .HONKET_KAISYU_CD
                     txtHonketKaisyuCd.m_Rm = .HONKET_KAISYU_NM
 
@@ -6651,7 +6651,7 @@ Partial Public Class CustomerMasterForm
                     txtJidoBankNm.Text = .JIDO_BANK_NM.Trim
                     txtJidoSitenCd.Text = .JIDO_SITEN_CD.Trim
                     txtJidoSitenNm.Text = .JIDO_SITEN_NM.Trim
-                    radJidoKozaSyu_Futu.Checked = .JIDO_KOZA_SYU = AppDefinitions.genmKozaSyu.Futu
+                    radJidoKozaSyu_Futu.Checked = .JIDO_KOZA_SYU = FKDef.genmKozaSyu.Futu
                     txtJidoKozaNo.Text = .JIDO_KOZA_NO.Trim
                     txtJidoMeigi.Text = .JIDO_MEIGI.Trim
                 End With
@@ -6687,9 +6687,9 @@ Partial Public Class CustomerMasterForm
                     sht.Cells(PI_SpdRowNo, 45).Value = .TOKSK_SYUBETU
                     ' Each code column is paired with a name column, and the name is looked up
                     ' from the same list that fills the combo.
-                    sht.Cells(PI_SpdRowNo, 46).Text = MasterDefinitions.GetValListNm(m_listTokskSyubetu, .TOKSK_SYUBETU)
+                    sht.Cells(PI_SpdRowNo, 46).Text = MstDef.GetValListNm(m_listTokskSyubetu, .TOKSK_SYUBETU)
                     sht.Cells(PI_SpdRowNo, 43).Value = .SEK_PRN_FL
-                    sht.Cells(PI_SpdRowNo, 44).Text = MasterDefinitions.GetValListNm(m_listSekPrnFl, .SEK_PRN_FL)
+                    sht.Cells(PI_SpdRowNo, 44).Text = MstDef.GetValListNm(m_listSekPrnFl, .SEK_PRN_FL)
 
                     '依頼人
                     sht.Cells(PI_SpdRowNo, 65).Text = .IRAININ_NM.Trim
@@ -6702,7 +6702,7 @@ Partial Public Class CustomerMasterForm
                     sht.Cells(PI_SpdRowNo, 71).Text = .JIDO_SITEN_CD
                     sht.Cells(PI_SpdRowNo, 72).Text = .JIDO_SITEN_NM
                     sht.Cells(PI_SpdRowNo, 73).Value = .JIDO_KOZA_SYU
-                    sht.Cells(PI_SpdRowNo, 74).Text = MasterDefinitions.GetValListNm(m_listJidoKozaSyu, .JIDO_KOZA_SYU)
+                    sht.Cells(PI_SpdRowNo, 74).Text = MstDef.GetValListNm(m_listJidoKozaSyu, .JIDO_KOZA_SYU)
                     ' The account number and holder name are trimmed, but the bank and branch
                     ' codes and names in this branch are written untrimmed.
                     sht.Cells(PI_SpdRowNo, 75).Text = .JIDO_KOZA_NO.Trim
@@ -6758,7 +6758,7 @@ Partial Public Class CustomerMasterForm
 
             radSimeTuki.Enabled = False
             radSimeTudo.Enabled = False
-            pnlSime.BackColor = ControlUtil.lockedBackColor
+            pnlSime.BackColor = CtlDef.lockedBackColor
 
             '要請情報
             txtYsn_t_day.Text = ""      ''要請日(月単位)
@@ -6835,14 +6835,14 @@ Partial Public Class CustomerMasterForm
         ' A disabled check box or panel does not take the locked color by itself, so its back
         ' color is set to match the read-only fields.
         If nega Then
-            chkJidoHikiYouhi.BackColor = ControlUtil.lockedBackColor
+            chkJidoHikiYouhi.BackColor = CtlDef.lockedBackColor
         Else
             chkJidoHikiYouhi.BackColor = Color.Transparent
         End If
         radJidoHikiKozaFl_KozaCd.Enabled = Not nega
         radJidoHikiKozaFl_Toksk.Enabled = Not nega
         If nega Then
-            pnlJidoHikiKozaFl.BackColor = ControlUtil.lockedBackColor
+            pnlJidoHikiKozaFl.BackColor = CtlDef.lockedBackColor
         Else
             pnlJidoHikiKozaFl.BackColor = Color.Transparent
         End If
@@ -6859,7 +6859,7 @@ Partial Public Class CustomerMasterForm
         radJidoKozaSyu_Toza.Enabled = Not nega
         radJidoKozaSyu_Futu.Enabled = Not nega
         If nega Then
-            pnlJidoKozaSyu.BackColor = ControlUtil.lockedBackColor
+            pnlJidoKozaSyu.BackColor = CtlDef.lockedBackColor
         Else
             pnlJidoKozaSyu.BackColor = Color.Transparent
         End If
@@ -6958,7 +6958,7 @@ Partial Public Class CustomerMasterForm
 End Class
 
 Partial Public Class CustomerMasterForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
 #Region "内部変数"
 
@@ -7044,7 +7044,7 @@ Partial Public Class CustomerMasterForm
                     ' Setting the change-flag column and colouring the row header marks the row
                     ' for saving.
                     .Cells(m_curRow, m_chgCol).Value = "1"
-                    .RowHeader.Rows(m_curRow).BackColor = AppCore.gcolorChangeRow
+                    .RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow
 
                     SubChangeMode(MyMode.ItiranChanged)
 
@@ -7171,7 +7171,7 @@ Partial Public Class CustomerMasterForm
 End Class
 
 Partial Public Class CustomerMasterForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     Friend WithEvents automaticDebitCheck As Ctl_ColorCheck
     Friend WithEvents automaticDebitAccountPanel As System.Windows.Forms.Panel

@@ -4,7 +4,7 @@ Imports GrapeCity.Win.Editors
 Imports GrapeCity.Win.Editors.Fields
 
 Partial Public Class CustomerMasterForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
 #Region "メンバー変数"
 #End Region
