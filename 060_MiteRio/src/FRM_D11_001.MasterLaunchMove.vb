@@ -415,7 +415,7 @@ Partial Public Class FRM_D11_001
         Dim WW_PgNm As String = ""
         Dim WW_EntrySub_Flg As Boolean = False
         Dim WW_Bg_Flg As Boolean = False
-        Dim WW_FK01_FncToTopGamen As Boolean = False
+        Dim WW_BgKickStarted As Boolean = False
         Dim WW_Handle As IntPtr
 
         Try
@@ -473,7 +473,7 @@ Partial Public Class FRM_D11_001
             '(PGID登録解除・使用不可解除は完了処理内で行う)
             bgwKick_NoWait.RunWorkerAsync()
             'バックグラウンドタスク起動完了
-            WW_FK01_FncToTopGamen = True
+            WW_BgKickStarted = True
 
         Catch ex As Exception
             Dim stFrame As StackFrame = New StackTrace().GetFrame(0)
@@ -483,7 +483,7 @@ Partial Public Class FRM_D11_001
         Finally
             ' Only set once RunWorkerAsync has been called. Until then this block restores the
             ' foreground, enables the form and shows any error.
-            If WW_FK01_FncToTopGamen = False Then
+            If WW_BgKickStarted = False Then
                 'フォアグラウンドに
                 WW_Handle = Me.Handle
                 FK01.FK01_FncToTopGamen(WW_Handle, "")
