@@ -93,8 +93,8 @@ Partial Module MDL_F21_001
             ' They get the fixed values 2 and 4, and the maintenance date passed in PI_MntYmd_Del.
             ' PI_MntYmd still selects which log snapshot is read.
             If PI_DataKbn = enmDataKbn.Rireki_Del Then
-                wkSQL.AppendLine(" " & CStr(2) & " AS TENSO_FL, ")
-                wkSQL.AppendLine(" " & CStr(4) & " AS LOG_FL, ")
+                wkSQL.AppendLine(" " & CStr(FKDef.genmTensoFl.Henko) & " AS TENSO_FL, ")
+                wkSQL.AppendLine(" " & CStr(FKDef.genmLogKbn.Delete) & " AS LOG_FL, ")
                 wkSQL.AppendLine(" " & ToSqlStrLiteral(PI_MntYmd_Del) & " AS MNT_YMD, ")
             Else
                 wkSQL.AppendLine(" UHL.TENSO_FL, ")
@@ -172,7 +172,7 @@ Partial Module MDL_F21_001
             ' YSM.TENKI_KBN. So lines with no division or journal-setting row are dropped. TK, BK
             ' and HNS stay optional, and a missing row leaves its columns NULL.
             wkSQL.AppendLine("WHERE ")
-            wkSQL.AppendLine(" DK.SIWAKE_FL = " & CStr(1) & " AND ")
+            wkSQL.AppendLine(" DK.SIWAKE_FL = " & CStr(FKDef.genmSiwakeFl.Ari) & " AND ")
             wkSQL.AppendLine(" UHL.DATA_NO = " & CStr(PI_DataNo) & " AND ")
             wkSQL.AppendLine(" UHL.MNT_YMD = " & ToSqlStrLiteral(PI_MntYmd) & " AND ")
             wkSQL.AppendLine(" YSM.TENKI_KBN = " & CStr(g_nUriTenkiKbn) & " AND ")
@@ -260,7 +260,7 @@ Partial Module MDL_F21_001
             wkSQL &= " KASI_KMK "
             wkSQL &= ") "
             wkSQL &= "SELECT "
-            wkSQL &= " " & CStr(0) & " AS DATA_KBN, "
+            wkSQL &= " " & CStr(enmDataKbn.Tenki) & " AS DATA_KBN, "
             wkSQL &= " NH.DATA_NO, "
             wkSQL &= " NB.MEI_SEQ,"
             wkSQL &= " NB.LINE_NO, "
@@ -272,7 +272,7 @@ Partial Module MDL_F21_001
             wkSQL &= " NH.TEKI_NM1, "
             wkSQL &= " NH.TEKI_NM2, "
             wkSQL &= " NH.TENSO_FL, "
-            wkSQL &= " " & CStr(0) & " AS LOG_FL, "
+            wkSQL &= " " & CStr(FKDef.genmLogKbn.None) & " AS LOG_FL, "
             wkSQL &= " NH.MNT_YMD, "
             wkSQL &= " NB.DENKU_CD, "
             wkSQL &= " DK.DENKU_RM, "
@@ -291,8 +291,8 @@ Partial Module MDL_F21_001
             wkSQL &= " CASE YSM.KARI_BUN_FL "
             wkSQL &= "  WHEN 1 THEN "
             wkSQL &= "   CASE KZ.KOZA_SYU "
-            wkSQL &= "    WHEN " & CStr(2) & " THEN YSM.KARI_BUN_KMK1 "
-            wkSQL &= "    WHEN " & CStr(1) & " THEN YSM.KARI_BUN_KMK2 "
+            wkSQL &= "    WHEN " & CStr(FKDef.genmKozaSyu.Toza) & " THEN YSM.KARI_BUN_KMK1 "
+            wkSQL &= "    WHEN " & CStr(FKDef.genmKozaSyu.Futu) & " THEN YSM.KARI_BUN_KMK2 "
             wkSQL &= "    ELSE YSM.KARI_KMK "
             wkSQL &= "   END "
             wkSQL &= "  ELSE YSM.KARI_KMK "
@@ -324,16 +324,16 @@ Partial Module MDL_F21_001
             wkSQL &= "  (NB.KAISYA_CD = KZ.KAISYA_CD AND "
             wkSQL &= "   NB.KOZA_CD = KZ.KOZA_CD) "
             wkSQL &= "WHERE "
-            wkSQL &= " DK.SIWAKE_FL = " & CStr(1) & " AND "
+            wkSQL &= " DK.SIWAKE_FL = " & CStr(FKDef.genmSiwakeFl.Ari) & " AND "
             ' Customers whose YAYOI_HJO is this dash string are left out. A NULL YAYOI_HJO is also
             ' left out, because <> against NULL is not true.
             wkSQL &= " TK.YAYOI_HJO <> '------------------------' AND "
             ' Sumi takes only rows with TENSO_FL = 1. Every other setting takes rows whose
             ' TENSO_FL is not 1; rows with a NULL TENSO_FL match neither.
             If g_nOutKbn = genmOutKbn.Sumi Then
-                wkSQL &= " NH.TENSO_FL = " & CStr(1) & " AND "
+                wkSQL &= " NH.TENSO_FL = " & CStr(FKDef.genmTensoFl.Sumi) & " AND "
             Else
-                wkSQL &= " NH.TENSO_FL <> " & CStr(1) & " AND "
+                wkSQL &= " NH.TENSO_FL <> " & CStr(FKDef.genmTensoFl.Sumi) & " AND "
             End If
             ' With g_nSyutuKjn = 0, the voucher date range is applied. A blank bound is skipped,
             ' so the range can be open on either side. Otherwise only g_sDenYmdFr is used, as an
@@ -445,8 +445,8 @@ Partial Module MDL_F21_001
             wkSQL &= " NHL.TEKI_NM1, "
             wkSQL &= " NHL.TEKI_NM2, "
             If PI_DataKbn = enmDataKbn.Rireki_Del Then
-                wkSQL &= " " & CStr(2) & " AS TENSO_FL, "
-                wkSQL &= " " & CStr(4) & " AS LOG_FL, "
+                wkSQL &= " " & CStr(FKDef.genmTensoFl.Henko) & " AS TENSO_FL, "
+                wkSQL &= " " & CStr(FKDef.genmLogKbn.Delete) & " AS LOG_FL, "
                 wkSQL &= " " & ToSqlStrLiteral(PI_MntYmd_Del) & " AS MNT_YMD, "
             Else
                 wkSQL &= " NHL.TENSO_FL, "
@@ -465,8 +465,8 @@ Partial Module MDL_F21_001
             wkSQL &= " CASE YSM.KARI_BUN_FL "
             wkSQL &= "  WHEN 1 THEN "
             wkSQL &= "   CASE KZ.KOZA_SYU "
-            wkSQL &= "    WHEN " & CStr(2) & " THEN YSM.KARI_BUN_KMK1 "
-            wkSQL &= "    WHEN " & CStr(1) & " THEN YSM.KARI_BUN_KMK2 "
+            wkSQL &= "    WHEN " & CStr(FKDef.genmKozaSyu.Toza) & " THEN YSM.KARI_BUN_KMK1 "
+            wkSQL &= "    WHEN " & CStr(FKDef.genmKozaSyu.Futu) & " THEN YSM.KARI_BUN_KMK2 "
             wkSQL &= "    ELSE YSM.KARI_KMK "
             wkSQL &= "   END "
             wkSQL &= "  ELSE YSM.KARI_KMK "
@@ -496,7 +496,7 @@ Partial Module MDL_F21_001
             wkSQL &= "  (NBL.KAISYA_CD = KZ.KAISYA_CD AND "
             wkSQL &= "   NBL.KOZA_CD = KZ.KOZA_CD) "
             wkSQL &= "WHERE "
-            wkSQL &= " DK.SIWAKE_FL = " & CStr(1) & " AND "
+            wkSQL &= " DK.SIWAKE_FL = " & CStr(FKDef.genmSiwakeFl.Ari) & " AND "
             wkSQL &= " NHL.DATA_NO = " & CStr(PI_DataNo) & " AND "
             wkSQL &= " NHL.MNT_YMD = " & ToSqlStrLiteral(PI_MntYmd) & " AND "
             wkSQL &= " YSM.TENKI_KBN = " & CStr(g_nNykTenkiKbn) & " AND "
