@@ -1394,13 +1394,13 @@ Partial Public Class BarcodePrintForm
 
                     Dim dr As DataRow = m_dtMastar.Rows(i)
 
-                    .Cells(i, 0).Text = dr("HIN_CD").ToString().Trim()
-                    .Cells(i, 1).Text = dr("HIN_NM").ToString().Trim()
-                    .Cells(i, 2).Text = dr("HIN_NM2").ToString().Trim()
+                    .Cells(i, enmCol_Hin.HinCd).Text = dr("HIN_CD").ToString().Trim()
+                    .Cells(i, enmCol_Hin.HinNm).Text = dr("HIN_NM").ToString().Trim()
+                    .Cells(i, enmCol_Hin.HinNm2).Text = dr("HIN_NM2").ToString().Trim()
                     ' With the invariant format info, the slashes and colons stay literal whatever
                     ' the user's culture is. The text is always 19 characters, such as 2000/01/02
                     ' 03:04:05.
-                    .Cells(i, 3).Text = CDate(dr("TRK_YMD")).ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo)
+                    .Cells(i, enmCol_Hin.TrkYmd).Text = CDate(dr("TRK_YMD")).ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo)
 
                     ' DoEvents lets the progress form repaint and register a Cancel click. On
                     ' cancel, the rows filled so far stay in the grid, but the mode is not
@@ -1469,10 +1469,10 @@ Partial Public Class BarcodePrintForm
 
                     Dim dr As DataRow = m_dtMastar.Rows(i)
 
-                    .Cells(i, 0).Text = dr("TOKSK_CD").ToString().Trim()
-                    .Cells(i, 1).Text = dr("TOKSK_NM1").ToString().Trim()
-                    .Cells(i, 2).Text = dr("TOKSK_NM2").ToString().Trim()
-                    .Cells(i, 3).Text = CDate(dr("TRK_YMD")).ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo)
+                    .Cells(i, enmCol_Toksk.TokskCd).Text = dr("TOKSK_CD").ToString().Trim()
+                    .Cells(i, enmCol_Toksk.TokskNm).Text = dr("TOKSK_NM1").ToString().Trim()
+                    .Cells(i, enmCol_Toksk.TokskNm2).Text = dr("TOKSK_NM2").ToString().Trim()
+                    .Cells(i, enmCol_Toksk.TrkYmd).Text = CDate(dr("TRK_YMD")).ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo)
 
                     If m_frmSyori IsNot Nothing Then
                         m_frmSyori.CountUp(1)
@@ -1534,10 +1534,10 @@ Partial Public Class BarcodePrintForm
 
                     Dim dr As DataRow = m_dtMastar.Rows(i)
 
-                    .Cells(i, 0).Text = dr("SIRSK_CD").ToString().Trim()
-                    .Cells(i, 1).Text = dr("SIRSK_NM1").ToString().Trim()
-                    .Cells(i, 2).Text = dr("SIRSK_NM2").ToString().Trim()
-                    .Cells(i, 3).Text = CDate(dr("TRK_YMD")).ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo)
+                    .Cells(i, enmCol_Sirsk.SirskCd).Text = dr("SIRSK_CD").ToString().Trim()
+                    .Cells(i, enmCol_Sirsk.SirskNm).Text = dr("SIRSK_NM1").ToString().Trim()
+                    .Cells(i, enmCol_Sirsk.SirskNm2).Text = dr("SIRSK_NM2").ToString().Trim()
+                    .Cells(i, enmCol_Sirsk.TrkYmd).Text = CDate(dr("TRK_YMD")).ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo)
 
                     If m_frmSyori IsNot Nothing Then
                         m_frmSyori.CountUp(1)
@@ -1598,7 +1598,7 @@ Partial Public Class BarcodePrintForm
 
                     Dim dr As DataRow = m_dtMastar.Rows(i)
 
-                    .Cells(i, 0).Text = dr("CD").ToString().Trim()
+                    .Cells(i, enmCol_Nini.Cd).Text = dr("CD").ToString().Trim()
 
                     If m_frmSyori IsNot Nothing Then
                         m_frmSyori.CountUp(1)
