@@ -928,8 +928,6 @@ Public Class FRM_LG84_001
         Dim strErr As String = ""
 
         Dim strXlsFullPath As String
-        Dim myHandle As IntPtr
-        Dim strSet As String
 
         Try
 
@@ -970,9 +968,7 @@ Public Class FRM_LG84_001
             frm.ExcelOutDirect()
             frm.Dispose()
 
-            myHandle = Me.Handle
-            strSet = ""
-            Call FK01.FK01_FncToTopGamen(myHandle, strSet)
+            Call FK01.FK01_FncToTopGamen(Me.Handle, "")
 
             '進捗バーを表示
             MDL_LG84_Main.m_frmSyori = New FRM_COM09_001(Me, True, {"エクセル編集中"})
@@ -990,8 +986,7 @@ Public Class FRM_LG84_001
             End If
 
             MDL_LG84_Main.m_frmSyori.CountUp(0)
-            myHandle = Me.Handle
-            Call FK01.FK01_FncToTopGamen(myHandle, strErr)
+            Call FK01.FK01_FncToTopGamen(Me.Handle, strErr)
 
             '進捗BARを消す
             MDL_LG84_Main.m_frmSyori.Close()
@@ -1009,9 +1004,7 @@ Public Class FRM_LG84_001
             Exit Try
         Finally
             Try
-                myHandle = Me.Handle
-                strSet = ""
-                Call FK01.FK01_FncToTopGamen(myHandle, strSet)
+                Call FK01.FK01_FncToTopGamen(Me.Handle, "")
                 MDL_LG84_Main.m_frmSyori.Close()
                 MDL_LG84_Main.m_frmSyori = Nothing
             Catch ex As Exception

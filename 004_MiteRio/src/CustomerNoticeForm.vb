@@ -937,8 +937,7 @@ EndRtn:
             Next
 
             ''set form
-            Dim LW_Form As Form = Me
-            m_frmSyori = New FRM_COM09_001(LW_Form, True, {"得意先ご案内　出力中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, {"得意先ご案内　出力中"})
 
             ' CInt on DEN_NO throws if the first slip number is not numeric. The Catch then
             ' reports it and nothing is printed.
