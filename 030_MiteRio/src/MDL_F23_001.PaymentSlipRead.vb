@@ -1,4 +1,3 @@
-Imports DOers = GrapeCity.Win.Editors
 Imports GrapeCity.Win.Editors.Fields
 Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
