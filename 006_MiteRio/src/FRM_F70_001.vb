@@ -487,7 +487,7 @@ Public Class FRM_F70_001
 
                 ' This form covers only the file read and is closed once reading ends. The update
                 ' gets its own progress form.
-                MDL_F70_Main.m_frmSyori = New FRM_COM09_001(CType(Me, FRM_COM01_001),
+                MDL_F70_Main.m_frmSyori = New FRM_COM09_001(Me,
                                                     True, New String() {"ファイル読み込み中"})
                 MDL_F70_Main.m_frmSyori.ShowProgress(0, 0, 1) '最大値は仮
                 Select Case CType(cboTaisyo.SelectedItem.Tag, Integer)
@@ -537,7 +537,7 @@ Public Class FRM_F70_001
                 Exit Try
             End If
             inTrnCnt = True
-            MDL_F70_Main.m_frmSyori = New FRM_COM09_001(CType(Me, FRM_COM01_001),
+            MDL_F70_Main.m_frmSyori = New FRM_COM09_001(Me,
                                                 True, New String() {"更新中"})
 
             '処理対象を更新
