@@ -29,8 +29,8 @@ Partial Public Class FRM_D11_001
         Try
 
             Dim nRet As Integer
-            Dim strTanmatu As String = ""
-            Dim strTanmatuName As String = ""
+            Dim strTanmatuNm As String = ""
+            Dim strPgNm As String = ""
 
             PO_ErrMsg = ""
 
@@ -40,7 +40,7 @@ Partial Public Class FRM_D11_001
                 Exit Function
             End If
 
-            Dim bFlag As Boolean
+            Dim bDoubleFl As Boolean
 
 
             If FK01_Kengen_CanEdit(m_nKyokaKbn_SirInp) = True AndAlso m_BgKick.DoujiEditSir_Sumi = False Then
@@ -92,14 +92,14 @@ Partial Public Class FRM_D11_001
                         End If
 
                         'D31/D6起動
-                        bFlag = False
+                        bDoubleFl = False
                         ' A positive return means this or another terminal holds the program,
-                        ' named in strTanmatuName. On a negative return the message set by the
+                        ' named in strPgNm. On a negative return the message set by the
                         ' call is kept. Both cases get the advice to process later from the menu.
-                        nRet = FK01_FncEntry_PGID(m_BgKick.TargetPgId, strTanmatu, strTanmatuName, PO_ErrMsg, bFlag)
+                        nRet = FK01_FncEntry_PGID(m_BgKick.TargetPgId, strTanmatuNm, strPgNm, PO_ErrMsg, bDoubleFl)
                         If nRet <> 0 Then
                             If nRet > 0 Then
-                                PO_ErrMsg = "他端末もしくは自端末で 『" & strTanmatuName & "』 が起動されているため、" & vbCrLf & "この端末で 『仕入入力』 を起動することはできません。"
+                                PO_ErrMsg = "他端末もしくは自端末で 『" & strPgNm & "』 が起動されているため、" & vbCrLf & "この端末で 『仕入入力』 を起動することはできません。"
                             End If
                             PO_ErrMsg = PO_ErrMsg & vbCrLf & vbCrLf & "同時仕入できませんので、後で[メニュー]→[仕入入力]で処理して下さい。"
 
@@ -160,11 +160,11 @@ Partial Public Class FRM_D11_001
                         End If
 
                         'D31/D6起動
-                        bFlag = False
-                        nRet = FK01_FncEntry_PGID(m_BgKick.TargetPgId, strTanmatu, strTanmatuName, PO_ErrMsg, bFlag)
+                        bDoubleFl = False
+                        nRet = FK01_FncEntry_PGID(m_BgKick.TargetPgId, strTanmatuNm, strPgNm, PO_ErrMsg, bDoubleFl)
                         If nRet <> 0 Then
                             If nRet > 0 Then
-                                PO_ErrMsg = "他端末もしくは自端末で 『" & strTanmatuName & "』 が起動されているため、" & vbCrLf & "この端末で 『仕入入力』 を起動することはできません。"
+                                PO_ErrMsg = "他端末もしくは自端末で 『" & strPgNm & "』 が起動されているため、" & vbCrLf & "この端末で 『仕入入力』 を起動することはできません。"
                             End If
                             PO_ErrMsg = PO_ErrMsg & vbCrLf & vbCrLf & "同時仕入できませんので、後で[メニュー]→[仕入入力]で処理して下さい。"
 
@@ -227,11 +227,11 @@ Partial Public Class FRM_D11_001
                         End If
 
                         'D31/D6起動
-                        bFlag = False
-                        nRet = FK01_FncEntry_PGID(m_BgKick.TargetPgId, strTanmatu, strTanmatuName, PO_ErrMsg, bFlag)
+                        bDoubleFl = False
+                        nRet = FK01_FncEntry_PGID(m_BgKick.TargetPgId, strTanmatuNm, strPgNm, PO_ErrMsg, bDoubleFl)
                         If nRet <> 0 Then
                             If nRet > 0 Then
-                                PO_ErrMsg = "他端末もしくは自端末で 『" & strTanmatuName & "』 が起動されているため、" & vbCrLf & "この端末で 『仕入入力』 を起動することはできません。"
+                                PO_ErrMsg = "他端末もしくは自端末で 『" & strPgNm & "』 が起動されているため、" & vbCrLf & "この端末で 『仕入入力』 を起動することはできません。"
                             End If
                             PO_ErrMsg = PO_ErrMsg & vbCrLf & vbCrLf & "同時仕入できませんので、後で[メニュー]→[仕入入力]で処理して下さい。"
 

@@ -138,7 +138,7 @@ ExitSub:
         Dim intRtn As Integer
         Dim strPath As String = ""
         Dim strArg As String = ""
-        Dim strTanmatuName As String = ""
+        Dim strPgNm As String = ""
         Dim strWsNo As String = ""
         Dim bMyEntry As Boolean = False
         Dim bKicked As Boolean = False
@@ -179,9 +179,9 @@ ExitSub:
             If intRtn < 0 Then GoTo ExitSub
 
             ' Registration comes before Process.Start so other terminals see the program as in
-            ' use. A positive return means another terminal has it, and that terminal's name comes
-            ' back in strTanmatuName.
-            intRtn = FK01.FK01_FncEntry_PGID(C_YOTEILST_PGID, strWsNo, strTanmatuName, strErrMsg, False)
+            ' use. A positive return means another terminal has it, and the program's name comes
+            ' back in strPgNm.
+            intRtn = FK01.FK01_FncEntry_PGID(C_YOTEILST_PGID, strWsNo, strPgNm, strErrMsg, False)
             Select Case intRtn
                 Case 0
                     '起動可
@@ -189,7 +189,7 @@ ExitSub:
                 Case Is > 0
                     '別の端末で起動中
                     strErrMsg = _
-                        "他の端末で 『" & strTanmatuName & "』 が起動されているため、" & vbNewLine & _
+                        "他の端末で 『" & strPgNm & "』 が起動されているため、" & vbNewLine & _
                         "この端末で 『商品予定表』 を起動することはできません。"
                     GoTo ExitSub
                 Case Else
