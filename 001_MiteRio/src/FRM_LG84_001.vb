@@ -429,7 +429,6 @@ Public Class FRM_LG84_001
 #Region "検索ボタンクリック"
     Private Sub btnSearch_Click(sender As Object, e As EventArgs) Handles btnSearch.Click
         Dim strErr As String = ""
-        Dim frm As Form
         Try
 
             Me.Enabled = False
@@ -444,9 +443,8 @@ Public Class FRM_LG84_001
 
             spdBody.Visible = False
 
-            frm = Me
             ' ReadData and ShowData drive this progress form, so it must exist before they run.
-            MDL_LG84_Main.m_frmSyori = New FRM_COM09_001(frm, True, {"データ取得中", "データ表示中"})
+            MDL_LG84_Main.m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ表示中"})
 
             If ReadData() < 0 Then
                 Exit Try
@@ -1085,9 +1083,7 @@ Public Class FRM_LG84_001
             End If
 
 
-            Dim myForm As Form
-            myForm = Me
-            MDL_LG84_Main.m_frmSyori = New FRM_COM09_001(myForm, True, {"データ出力中"})
+            MDL_LG84_Main.m_frmSyori = New FRM_COM09_001(Me, True, {"データ出力中"})
 
 
             ' The condition line is built from m_Joken, which holds the values of the last search,

@@ -395,7 +395,6 @@ EndRtn:
     ''' <remarks></remarks>
     Private Sub btnSearch_Click(sender As Object, e As EventArgs) Handles btnSearch.Click
         Dim LW_ErrMsg As String = ""
-        Dim LR_frm As Form
 
         Try
 
@@ -416,8 +415,7 @@ EndRtn:
             spdBody.Visible = False
 
             If m_frmSyori Is Nothing Then
-                LR_frm = Me
-                m_frmSyori = New FRM_COM09_001(LR_frm, True, New String() {"データ取得中", "データ表示中"})
+                m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ表示中"})
                 m_frmSyori.SetBarValue(1, 0, 0)
             End If
 

@@ -574,9 +574,7 @@ Exit_Function:
             If MakeExcelWkTxt(strWkTxtFileNm, m_filePath, strMsg) < 0 Then Exit Sub
 
             '自画面を最前面にする
-            Dim hwnd As IntPtr = Me.Handle
-            Dim strPgNm As String = ""
-            Call FK01_FncToTopGamen(hwnd, strPgNm)
+            Call FK01_FncToTopGamen(Me.Handle, "")
 
             'エクセルVBA呼び出し
             If COM08_RunMacro(gstrXlsDirNm, m_ExcelTemplateNm, C_LST_MACRO_NM, m_filePath, strMsg, _
@@ -595,9 +593,7 @@ Exit_Function:
                 'プログレスバーを閉じる
                 If m_frmSyori IsNot Nothing Then
                     '自画面を最前面にする
-                    Dim hwnd As IntPtr = Me.Handle
-                    Dim strPgNm As String = ""
-                    Call FK01_FncToTopGamen(hwnd, strPgNm)
+                    Call FK01_FncToTopGamen(Me.Handle, "")
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
                 End If
