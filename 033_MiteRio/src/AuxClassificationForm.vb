@@ -715,7 +715,7 @@ Partial Public Class AuxClassificationForm
             If CInt(e.Result) < 0 Then
                 'エラー時制御
                 SubChangeMode(MyMode.InitErr)
-                CommonFunctions.FK01_FncToTopGamenEx(CType(Me.Handle, IntPtr), strErrMsg)
+                CommonFunctions.FK01_FncToTopGamenEx(Me.Handle, strErrMsg)
 
             Else
 
