@@ -163,7 +163,7 @@ Partial Public Class DeliveryListForm
     ''' </summary>
     ''' <param name="PI_Row">操作行</param>
     ''' <history>
-    ''' 2013/02/xx 8434 RESV対応
+    ''' 2013/02/xx RESV対応
     ''' </history>
     Private Sub btnMeisai_Click(PI_Row As Integer)
         Dim strMSG As String = ""
