@@ -1434,7 +1434,7 @@ EndRtn:
             .Cell("**事業所名", 0, 0).Value = CStr(PI_dr.Item("JIGYOU_NM")).Trim
 
             ''売上日範囲
-            .Cell("**売上日範囲", 0, 0).Value = "下記は、" & Com06.ToYMDFormat(txtDenYmdFr.Text.ToString, Com06.FORMAT_DATE_TYPE.JP_YMD) & "～" & Com06.ToYMDFormat(txtDenYmdTo.Text.ToString, Com06.FORMAT_DATE_TYPE.JP_YMD) & "までのご利用実績です"
+            .Cell("**売上日範囲", 0, 0).Value = "下記は、" & Com06.ToYMDFormat(txtDenYmdFr.Text, Com06.FORMAT_DATE_TYPE.JP_YMD) & "～" & Com06.ToYMDFormat(txtDenYmdTo.Text, Com06.FORMAT_DATE_TYPE.JP_YMD) & "までのご利用実績です"
 
         End With
     End Function

@@ -1858,7 +1858,7 @@ Public Class PeriodPriceForm
 
                     ' After confirmation the code box is read-only, so Enter does nothing until
                     ' the screen returns to Init mode.
-                    If DirectCast(sender, Ctl_GcCdBox).ReadOnly Then
+                    If .ReadOnly Then
                         Exit Sub
                     End If
 
@@ -1866,7 +1866,7 @@ Public Class PeriodPriceForm
                     ' empty-code branch below then applies to it as well.
                     If .Text <> "" Then txtHinCd_Validated(Nothing, Nothing)
 
-                    If DirectCast(sender, Ctl_GcCdBox).Text = "" Then
+                    If .Text = "" Then
                         Me.lblHinNm.Text = ""
                         Me.lblHinNm2.Text = ""
 
