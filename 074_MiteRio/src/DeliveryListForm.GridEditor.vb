@@ -281,7 +281,7 @@ Partial Public Class DeliveryListForm
                 rtn = ReadPgHandle(strStartPGID, strMSG)
                 If rtn = C_NORMAL Then
                     Exit While
-                ElseIf rtn = 15 Then
+                ElseIf rtn = C_ERROR_NOTFOUND Then
                     Count = Count + 1
                     If Count > 50 Then                  ' 明細画面が表示されるまで
                         Exit While                      ' 待ち続けることがないようにする

@@ -468,11 +468,11 @@ Partial Public Class DeliveryListForm
 
                     wkRtn = ReadPgHandle(wkTargetPgId, wkMsgTxt)
 
-                    If wkRtn = 0 Then
+                    If wkRtn = C_NORMAL Then
 
                         Exit For
 
-                    ElseIf wkRtn = 15 Then
+                    ElseIf wkRtn = C_ERROR_NOTFOUND Then
                     Else
 
                         Exit Sub

@@ -21,7 +21,7 @@ Partial Public Class DeliveryListForm
         Dim Com01 As CommonDefs.Com01Err
         Dim strSQL As String
         Dim DS_Handle As DataSet = Nothing
-        Dim intRtn As Integer = -255
+        Dim intRtn As Integer = C_ERROR
         Try
             PO_ErrMsg = ""
             PI_PgId = Trim(PI_PgId)
@@ -54,12 +54,12 @@ Partial Public Class DeliveryListForm
             ' Inv means no matching row. This returns 15, and no message is shown because
             ' PO_ErrMsg stays empty.
             If Com01 = CommonDefs.Com01Err.Inv Then     '該当なし
-                intRtn = 15
+                intRtn = C_ERROR_NOTFOUND
                 Exit Try
             End If
 
             '正常時はこのまま抜ける
-            intRtn = 0
+            intRtn = C_NORMAL
 
         Catch ex As System.Exception
             Dim st As StackTrace = New StackTrace
