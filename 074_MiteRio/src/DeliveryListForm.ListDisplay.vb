@@ -169,43 +169,43 @@ Partial Public Class DeliveryListForm
                         ' Column 3 is passed on as the slip number and column 6 chooses the
                         ' program. Header rows leave column 6 empty, so double-clicking them does
                         ' nothing.
-                        .Cells(wkRow, 0).Value = 0
-                        .Cells(wkRow, 1).Value = CInt(wkNowRow("HAI_HIKI_KBN"))
-                        .Cells(wkRow, 2).Value = CInt(wkNowRow("NEW_KBN"))
-                        .Cells(wkRow, 3).Value = CInt(wkNowRow("DATA_NO"))
-                        .Cells(wkRow, 4).Value = CInt(wkNowRow("OUT_IN_KBN"))
-                        .Cells(wkRow, 6).Value = CInt(wkNowRow("DEN_BNR_CD"))
-                        .Cells(wkRow, 7).Text = CStr(wkNowRow("OUT_IN_NM"))
+                        .Cells(wkRow, enmCol.HenkoFlg).Value = 0
+                        .Cells(wkRow, enmCol.HaiHikiKbn).Value = CInt(wkNowRow("HAI_HIKI_KBN"))
+                        .Cells(wkRow, enmCol.NewKbn).Value = CInt(wkNowRow("NEW_KBN"))
+                        .Cells(wkRow, enmCol.DataNo).Value = CInt(wkNowRow("DATA_NO"))
+                        .Cells(wkRow, enmCol.OutInKbn).Value = CInt(wkNowRow("OUT_IN_KBN"))
+                        .Cells(wkRow, enmCol.DenBnrCd).Value = CInt(wkNowRow("DEN_BNR_CD"))
+                        .Cells(wkRow, enmCol.OutInNm).Text = CStr(wkNowRow("OUT_IN_NM"))
                         If CInt(wkNowRow("OUT_IN_KBN")) = 0 Then
-                            .Cells(wkRow, 7).BackColor = Color.Blue
-                            .Cells(wkRow, 7).ForeColor = Color.White
+                            .Cells(wkRow, enmCol.OutInNm).BackColor = Color.Blue
+                            .Cells(wkRow, enmCol.OutInNm).ForeColor = Color.White
                         Else
-                            .Cells(wkRow, 7).BackColor = Color.Khaki
-                            .Cells(wkRow, 7).ForeColor = Color.Black
+                            .Cells(wkRow, enmCol.OutInNm).BackColor = Color.Khaki
+                            .Cells(wkRow, enmCol.OutInNm).ForeColor = Color.Black
                         End If
-                        .Cells(wkRow, 8).Text = CStr(wkNowRow("HAIHEN_NM")).Trim()
-                        .Cells(wkRow, 9).Text = CStr(wkNowRow("DEN_SYU_NM")).Trim()
+                        .Cells(wkRow, enmCol.HaihenKbn).Text = CStr(wkNowRow("HAIHEN_NM")).Trim()
+                        .Cells(wkRow, enmCol.DenSyu).Text = CStr(wkNowRow("DEN_SYU_NM")).Trim()
                         .Cells(wkRow, enmCol.DenNo).Text = CStr(wkNowRow("DEN_NO")).Trim()
-                        .Cells(wkRow, 11).Text = Com06_DayFmt(CStr(wkNowRow("HAISO_YMD")))
+                        .Cells(wkRow, enmCol.HaisoYmd).Text = Com06_DayFmt(CStr(wkNowRow("HAISO_YMD")))
                         If CInt(wkNowRow("HAI_HIKI_KBN")) = 1 Then
-                            .Cells(wkRow, 12).Value = CInt(wkNowRow("HAISO_NO"))
-                            .Cells(wkRow, 13).Value = CInt(wkNowRow("HAISO_SORT_NO"))
+                            .Cells(wkRow, enmCol.HaisoNo).Value = CInt(wkNowRow("HAISO_NO"))
+                            .Cells(wkRow, enmCol.HaisoSortNo).Value = CInt(wkNowRow("HAISO_SORT_NO"))
                         Else
-                            .Cells(wkRow, 12).Text = ""
-                            .Cells(wkRow, 13).Text = ""
+                            .Cells(wkRow, enmCol.HaisoNo).Text = ""
+                            .Cells(wkRow, enmCol.HaisoSortNo).Text = ""
                         End If
-                        .Cells(wkRow, 14).Text = CStr(wkNowRow("HAISO_TIME"))
-                        .Cells(wkRow, 15).Text = CStr(wkNowRow("HAISO_TAN_CD")).Trim()
-                        .Cells(wkRow, 16).Text = CStr(wkNowRow("HAISO_TAN_RM")).Trim()
-                        .Cells(wkRow, 17).Text = CStr(wkNowRow("HAISO_MEMO1")).Trim()
-                        .Cells(wkRow, 18).Text = CStr(wkNowRow("HAISO_MEMO2")).Trim()
+                        .Cells(wkRow, enmCol.HaisoTime).Text = CStr(wkNowRow("HAISO_TIME"))
+                        .Cells(wkRow, enmCol.HaisoTanCd).Text = CStr(wkNowRow("HAISO_TAN_CD")).Trim()
+                        .Cells(wkRow, enmCol.HaisoTanRm).Text = CStr(wkNowRow("HAISO_TAN_RM")).Trim()
+                        .Cells(wkRow, enmCol.HaisoMemo1).Text = CStr(wkNowRow("HAISO_MEMO1")).Trim()
+                        .Cells(wkRow, enmCol.HaisoMemo2).Text = CStr(wkNowRow("HAISO_MEMO2")).Trim()
                         .Cells(wkRow, enmCol.HaitYmd).Text = Com06_DayFmt(CStr(wkNowRow("HAIT_YMD")))
-                        .Cells(wkRow, 21).Text = Com06_DayFmt(CStr(wkNowRow("HENK_YMD")))
-                        .Cells(wkRow, 22).Text = CStr(wkNowRow("HAISO_NM")).Trim()
-                        .Cells(wkRow, 23).Text = CStr(wkNowRow("HAISO_ADR")).Trim()
-                        .Cells(wkRow, 24).Text = CStr(wkNowRow("TOKSK_NM")).Trim()
-                        .Cells(wkRow, 25).Text = CStr(wkNowRow("KENMEI")).Trim()
-                        .Cells(wkRow, 26).Text = CStr(wkNowRow("TAN_RM")).Trim()
+                        .Cells(wkRow, enmCol.HenkYmd).Text = Com06_DayFmt(CStr(wkNowRow("HENK_YMD")))
+                        .Cells(wkRow, enmCol.HaisoNm).Text = CStr(wkNowRow("HAISO_NM")).Trim()
+                        .Cells(wkRow, enmCol.HaisoAdr).Text = CStr(wkNowRow("HAISO_ADR")).Trim()
+                        .Cells(wkRow, enmCol.TokskNm).Text = CStr(wkNowRow("TOKSK_NM")).Trim()
+                        .Cells(wkRow, enmCol.Kenmei).Text = CStr(wkNowRow("KENMEI")).Trim()
+                        .Cells(wkRow, enmCol.TanRm).Text = CStr(wkNowRow("TAN_RM")).Trim()
 
                         ' Only rows with HAIHEN_KBN "2000" may edit columns 11 to 14 and 16 to 18.
                         ' Column 15 keeps the state set for the whole range above.
