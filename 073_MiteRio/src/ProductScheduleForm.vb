@@ -1312,8 +1312,8 @@ Public Class ProductScheduleForm
             ' Column 1 holds the status. Lending and returned rows open sales entry, repair
             ' statuses open repair entry, and every other row opens estimate/order entry. Each is
             ' gated by that program's permission, which was read in the constructor.
-            If m_sht.Cells(e.Row, 1).Text = "貸中" Or
-               m_sht.Cells(e.Row, 1).Text = "返済" Then
+            If m_sht.Cells(e.Row, enmCol.DataSyu).Text = "貸中" Or
+               m_sht.Cells(e.Row, enmCol.DataSyu).Text = "返済" Then
 
                 If FK01_Kengen_CanUse(m_nKyokaKbn_Uri) = False Then
                     Exit Try
@@ -1322,9 +1322,9 @@ Public Class ProductScheduleForm
                 strExePath = m_exePath_Uri
                 strPgNm = "売上入力"
 
-            ElseIf m_sht.Cells(e.Row, 1).Text = "修予" Or
-               m_sht.Cells(e.Row, 1).Text = "修中" Or
-               m_sht.Cells(e.Row, 1).Text = "修済" Then
+            ElseIf m_sht.Cells(e.Row, enmCol.DataSyu).Text = "修予" Or
+               m_sht.Cells(e.Row, enmCol.DataSyu).Text = "修中" Or
+               m_sht.Cells(e.Row, enmCol.DataSyu).Text = "修済" Then
                 If FK01_Kengen_CanUse(m_nKyokaKbn_Syu) = False Then
                     Exit Try
                 End If
@@ -1345,7 +1345,7 @@ Public Class ProductScheduleForm
 
             ' Hidden column 0 holds the data number. An empty cell also converts to 0, and 0 opens
             ' nothing.
-            intDenNo = CInt(m_sht.Cells(e.Row, 0).Value)    '内部データNo
+            intDenNo = CInt(m_sht.Cells(e.Row, enmCol.DataNo).Value)    '内部データNo
             If intDenNo = 0 Then Exit Try
 
             Me.Enabled = False
