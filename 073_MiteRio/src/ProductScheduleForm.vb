@@ -1307,7 +1307,7 @@ Public Class ProductScheduleForm
             Dim strPgID As String
             Dim strExePath As String
             Dim strPgNm As String
-            Dim intDenNo As Integer
+            Dim intDataNo As Integer
 
             ' Column 1 holds the status. Lending and returned rows open sales entry, repair
             ' statuses open repair entry, and every other row opens estimate/order entry. Each is
@@ -1345,8 +1345,8 @@ Public Class ProductScheduleForm
 
             ' Hidden column 0 holds the data number. An empty cell also converts to 0, and 0 opens
             ' nothing.
-            intDenNo = CInt(m_sht.Cells(e.Row, enmCol.DataNo).Value)    '内部データNo
-            If intDenNo = 0 Then Exit Try
+            intDataNo = CInt(m_sht.Cells(e.Row, enmCol.DataNo).Value)    '内部データNo
+            If intDataNo = 0 Then Exit Try
 
             Me.Enabled = False
             Me.Cursor = Cursors.WaitCursor
@@ -1360,7 +1360,7 @@ Public Class ProductScheduleForm
                gstrTanmatuName & " " & _
                "0" & " " &
                "即時修正" & " " &
-               intDenNo
+               intDataNo
             nRet = FK01_FncCheckHyojiPG(strPgID, lngHwnd, cERR)
             If nRet < 0 Then
                 Exit Try
