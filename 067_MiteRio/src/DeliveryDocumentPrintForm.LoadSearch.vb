@@ -639,21 +639,21 @@ Partial Public Class DeliveryDocumentPrintForm
                     row = m_dtDenpyo.Rows(i)
 
                     '伝票日付
-                    .Cells(i, 0).Text = Com06_DayFmt(row("DEN_YMD").ToString)
+                    .Cells(i, enmCol.DenYmd).Text = Com06_DayFmt(row("DEN_YMD").ToString)
                     '売上No
-                    .Cells(i, 1).Text = row("DEN_NO").ToString
+                    .Cells(i, enmCol.DenNo).Text = row("DEN_NO").ToString
                     '得意先
-                    .Cells(i, 2).Text = row("TOKSK_NM1").ToString
+                    .Cells(i, enmCol.TokskNm1).Text = row("TOKSK_NM1").ToString
                     '納入先
-                    .Cells(i, 3).Text = row("NOUNYU_NM1").ToString
+                    .Cells(i, enmCol.NounyuNm1).Text = row("NOUNYU_NM1").ToString
                     '開始日付
-                    .Cells(i, 4).Text = Com06_DayFmt(row("START_YMD").ToString)
+                    .Cells(i, enmCol.StartYmd).Text = Com06_DayFmt(row("START_YMD").ToString)
                     '終了日付
-                    .Cells(i, 5).Text = Com06_DayFmt(row("END_YMD").ToString)
+                    .Cells(i, enmCol.EndYmd).Text = Com06_DayFmt(row("END_YMD").ToString)
                     '担当者名
-                    .Cells(i, 6).Text = row("TAN_RM").ToString
+                    .Cells(i, enmCol.TanNm).Text = row("TAN_RM").ToString
                     '入力者名
-                    .Cells(i, 7).Text = row("INPMAN_RM").ToString
+                    .Cells(i, enmCol.InpmanRm).Text = row("INPMAN_RM").ToString
 
                     If (m_frmSyori Is Nothing) = False Then
                         '処理件数をカウントアップする
