@@ -1,6 +1,6 @@
 Module MDL_LU81_Main
 
-    Public m_frmSyori As ProgressForm = Nothing
+    Public m_frmSyori As FRM_COM09_001 = Nothing
 
     Public m_Joken As SalesListQueries.Joken = New SalesListQueries.Joken
 
@@ -43,16 +43,16 @@ Module MDL_LU81_Main
             System.Windows.Forms.Application.EnableVisualStyles()
             System.Windows.Forms.Application.SetCompatibleTextRenderingDefault(False)
 
-            AppContext.gstrPgID = ProgramId
+            FK01.gstrPgID = ProgramId
 
             '初期処理
-            If AppContext.FK01_Initialize(True, strMsg) <> 0 Then
+            If FK01.FK01_Initialize(True, strMsg) <> 0 Then
                 ' If initialization fails, FK01_Finalize is skipped and strMsg is shown in
                 ' Finally.
                 Exit Try
             End If
 
-            AppContext.FK01_WriteOpeLog("起動", "")
+            FK01.FK01_WriteOpeLog("起動", "")
 
             Using frmLU81_001 As SalesListForm = New SalesListForm
                 ' The form's constructor sets Abort when its own setup fails, and in that case the
@@ -63,7 +63,7 @@ Module MDL_LU81_Main
             End Using
 
             '終了処理
-            AppContext.FK01_Finalize()
+            FK01.FK01_Finalize()
 
         Catch ex As Exception
             Dim st As StackTrace = New StackTrace

@@ -15,7 +15,7 @@ Public Class PrinterSettingsForm
 
         Try
             'ショートカットキー対応
-            ControlDefs.SetShortcuts(Me, GcShortcut1, Nothing, True)
+            CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
             '初期コントロール設定
             If InitControl(strMsg) < 0 Then
@@ -29,15 +29,15 @@ Public Class PrinterSettingsForm
             ' The section is the form name with "002" swapped for "001" ("FRM_LU81_002" becomes
             ' "FRM_LU81_001"), so this dialog shares its saved printer with the list form's
             ' section. Renaming either form breaks the link. An empty saved value is ignored.
-            If IniFileHelper.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", strVal) = 0 And strVal <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", strVal) = 0 And strVal <> "" Then
                 strZenkaiPrinter = Trim(strVal)
             End If
 
-            strWanPrinter = PrinterHelper.Com02_CheckWanPrinter(strZenkaiPrinter, "", False)
+            strWanPrinter = Com02.Com02_CheckWanPrinter(strZenkaiPrinter, "", False)
 
             'プリンタの設定
             Dim strPrinter() As String = Nothing
-            strPrinter = JigyouComboLoader.FK04_GetPrinter(strSetPrinter)
+            strPrinter = FK04.FK04_GetPrinter(strSetPrinter)
 
             '一覧のアイテムを作成
             For i As Integer = 0 To strPrinter.Length - 1
@@ -46,9 +46,9 @@ Public Class PrinterSettingsForm
 
             ' A non-empty name from the check above takes precedence over strSetPrinter.
             If strWanPrinter <> "" Then
-                JigyouComboLoader.FK04_GetComboSelectIndex(cboPrinter, strWanPrinter, True, 0, 1)
+                FK04.FK04_GetComboSelectIndex(cboPrinter, strWanPrinter, True, 0, 1)
             Else
-                JigyouComboLoader.FK04_GetComboSelectIndex(cboPrinter, strSetPrinter, True, 0, 1)
+                FK04.FK04_GetComboSelectIndex(cboPrinter, strSetPrinter, True, 0, 1)
 
                 ' When no saved printer matches, the first entry is selected so OK has a value
                 ' whenever the list has any items.
@@ -86,7 +86,7 @@ Public Class PrinterSettingsForm
     Private Sub FRM_LU81_002_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         ' Esc and F5 are ignored while a dropdown is open, so they reach the dropdown instead.
         ' This handler only sees them because KeyPreview is True.
-        If ControlDefs.GetCustomControlIsDroppedDown(Me.ActiveControl) = False AndAlso Me.Enabled = True Then
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) = False AndAlso Me.Enabled = True Then
             Select Case e.KeyCode
                 Case Keys.Escape            'Esc キー（キャンセルボタンと同等処理）
                     e.Handled = True
@@ -117,7 +117,7 @@ Public Class PrinterSettingsForm
                 Exit Try
             End If
             'INIファイル書込
-            IniFileHelper.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", Me.cboPrinter.SelectedItem.Text)
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", Me.cboPrinter.SelectedItem.Text)
 
             ' DialogResult becomes OK only after SetJoken succeeded and the printer name was
             ' written without an exception.

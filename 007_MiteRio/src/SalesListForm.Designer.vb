@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class SalesListForm
-    Inherits BaseListForm
+    Inherits FRM_COM01_001
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -262,7 +262,7 @@ Partial Class SalesListForm
         Me.txtTokskCdTo.orgNeedKeyDownSansyo = True
         Me.txtTokskCdTo.orgNeedValidCheck = True
         Me.txtTokskCdTo.orgNeedZaikoYou = False
-        Me.txtTokskCdTo.orgSiyoFlg = SiyoKbnDefs.FK02Siyokbn.SiyoAll
+        Me.txtTokskCdTo.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokskCdTo.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Seqsk
         Me.txtTokskCdTo.Size = New System.Drawing.Size(126, 19)
         Me.txtTokskCdTo.TabIndex = 9
@@ -294,7 +294,7 @@ Partial Class SalesListForm
         Me.txtTokskCdFr.orgNeedKeyDownSansyo = True
         Me.txtTokskCdFr.orgNeedValidCheck = True
         Me.txtTokskCdFr.orgNeedZaikoYou = False
-        Me.txtTokskCdFr.orgSiyoFlg = SiyoKbnDefs.FK02Siyokbn.SiyoAll
+        Me.txtTokskCdFr.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokskCdFr.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Seqsk
         Me.txtTokskCdFr.Size = New System.Drawing.Size(126, 19)
         Me.txtTokskCdFr.TabIndex = 8

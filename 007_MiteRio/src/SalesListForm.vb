@@ -9,7 +9,7 @@ Imports AdvanceSoftware.VBReport
 ''' read the grid spdMain, so the grid layout drives both.
 ''' </summary>
 Public Class SalesListForm
-    Inherits BaseListForm
+    Inherits FRM_COM01_001
 
     '#########################################################################################################
     '定数
@@ -134,7 +134,7 @@ Public Class SalesListForm
             Me.pnl1.Dock = DockStyle.Fill
 
             '位置・サイズをiniファイルから読込む
-            If IniFileHelper.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "WindowState", strWork) = 0 And strWork <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strWork) = 0 And strWork <> "" Then
                 ' WindowState is stored as the enum's number: 0 Normal, 1 Minimized, 2
                 ' Maximized. Saved size and position are applied only for Normal. A maximized
                 ' form keeps its designer size, and a minimized one ignores bounds saved while
@@ -142,29 +142,29 @@ Public Class SalesListForm
                 If strWork = CType(FormWindowState.Maximized, String) Then
                     Me.WindowState = FormWindowState.Maximized
                 ElseIf strWork <> CType(FormWindowState.Minimized, String) Then
-                    If IniFileHelper.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWork) = 0 And strWork <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWork) = 0 And strWork <> "" Then
                         Me.Width = CType(strWork, Integer)
                     End If
-                    If IniFileHelper.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWork) = 0 And strWork <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWork) = 0 And strWork <> "" Then
                         Me.Height = CType(strWork, Integer)
                     End If
-                    If IniFileHelper.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenTop", strWork) = 0 And strWork <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strWork) = 0 And strWork <> "" Then
                         Me.Top = CType(strWork, Integer)
                     End If
-                    If IniFileHelper.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWork) = 0 And strWork <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWork) = 0 And strWork <> "" Then
                         Me.Left = CType(strWork, Integer)
                     End If
                 End If
             End If
 
             '印刷プレビューありをiniファイルから読込む
-            If IniFileHelper.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "Preview", strWork) = 0 And strWork = "0" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", strWork) = 0 And strWork = "0" Then
                 Me.chkPreview.Checked = False
             Else
                 Me.chkPreview.Checked = True
             End If
             '印刷時、使用テンプレートの設定
-            m_ExcelTemplateNm = "FkHb_ListFmt" & AppContext.gstrPgID & "_" & AppContext.gstrPgNm & ".xlsx"
+            m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
 
             'メモリー上の印刷条件クラスをクリア
             MDL_LU81_Main.m_Joken.Initialize()
@@ -188,18 +188,18 @@ Public Class SalesListForm
             End If
 
             '売上入力権限取得
-            If AppContext.FK01_GetKengen(C_URIINP_PGID, AppContext.gstrInpMan, m_nKyokaKbn_UriInp, strMSG) <> 0 Then
+            If FK01.FK01_GetKengen(C_URIINP_PGID, FK01.gstrInpMan, m_nKyokaKbn_UriInp, strMSG) <> 0 Then
                 Exit Sub
             End If
 
             'PG存在確認
-            IniFileHelper.Com05_PathBuild(AppContext.gstrExeDirNm, C_URIINP_EXENAME, m_exePath_UriInp)
+            Com05.Com05_PathBuild(FK01.gstrExeDirNm, C_URIINP_EXENAME, m_exePath_UriInp)
 
             '画面初期値セット
             Me.txtDenYmdFr.Text = DateAndTime.Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) + "01"
             ' From is the first of the current month as yyyyMM01. To passes yyyyMM99 to
             ' Com06_99toDD. InvariantInfo keeps the digits Gregorian under any culture.
-            Me.txtDenYmdTo.Text = DateFormatHelper.Com06_99toDD(Format(DateAndTime.Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) + "99", ""))
+            Me.txtDenYmdTo.Text = Com06.Com06_99toDD(Format(DateAndTime.Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) + "99", ""))
             ' Clears the values InitializeComponent put in these boxes, so every range except
             ' 売上日 starts open.
             Me.txtHaitYmdFr.Text = ""
@@ -213,10 +213,10 @@ Public Class SalesListForm
             Me.txtTokskCdTo.Text = ""
             Me.lblTokskRmTo.Text = ""
 
-            JigyouComboLoader.FK04_SetCombo_Jigyou(True, strMSG, JigyouCombo)
+            FK04.FK04_SetCombo_Jigyou(True, strMSG, JigyouCombo)
             ' GetKaisyuYoteiData later reads SelectedItem.Tag, so the search depends on an
             ' item being selected here.
-            JigyouComboLoader.FK04_GetComboSelectIndex(Me.JigyouCombo, MDL_LU81_Main.m_Joken.JigyouCd, True, -1, 0)
+            FK04.FK04_GetComboSelectIndex(Me.JigyouCombo, MDL_LU81_Main.m_Joken.JigyouCd, True, -1, 0)
 
 
         Catch ex As Exception
@@ -238,14 +238,14 @@ Public Class SalesListForm
 
         Try
             'PG起動登録
-            If AppContext.FK01_UpdateActivePG(AppContext.gstrPgID, Me.Handle, strMSG) < 0 Then
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strMSG) < 0 Then
                 ' strMSG from the failed registration is shown by the Finally, which then
                 ' switches to InitErr.
                 Exit Sub
             End If
 
             '初期画面モード設定
-            ControlDefs.SetShortcuts(Me, GcShortcut1, Nothing, True)                       'ショートカットキー設定
+            CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)                       'ショートカットキー設定
             ' Init shows pnl1 with every F-key unusable. F10 and F11 open up only after a
             ' search returns rows.
             SubChangeMode(MyMode.Init)
@@ -265,19 +265,19 @@ Public Class SalesListForm
     End Sub
 
     Private Sub SalesListForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        AppContext.FK01_WriteOpeLog("終了", "")
+        FK01.FK01_WriteOpeLog("終了", "")
         '位置・サイズをiniファイルに書込む
-        IniFileHelper.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "WindowState", CType(Me.WindowState, String))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CType(Me.WindowState, String))
         ' Written in every state. New applies these only when the saved state is Normal.
-        IniFileHelper.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CType(Me.Width, String))
-        IniFileHelper.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CType(Me.Height, String))
-        IniFileHelper.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenTop", CType(Me.Top, String))
-        IniFileHelper.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CType(Me.Left, String))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CType(Me.Width, String))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CType(Me.Height, String))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CType(Me.Top, String))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CType(Me.Left, String))
         '印刷プレビューありをiniファイルに書込む
         If Me.chkPreview.Checked = True Then
-            IniFileHelper.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
         Else
-            IniFileHelper.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
         End If
         'データ取得設定をiniファイルに書込む 
         Me.WriteIni()
@@ -286,7 +286,7 @@ Public Class SalesListForm
     Private Sub SalesListForm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         ' Skipped while a dropdown is open, so its keys stay with it, and while the form is
         ' disabled during a search, print or launch.
-        If ControlDefs.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then
             Exit Sub
         End If
         If Me.Enabled = False Then
@@ -414,7 +414,7 @@ Public Class SalesListForm
                 Exit Sub
             End If
 
-            AppContext.FK01_WriteOpeLog("集計", "売上日: " & Me.txtDenYmdFr.Text & " ～ " & Me.txtDenYmdTo.Text _
+            FK01.FK01_WriteOpeLog("集計", "売上日: " & Me.txtDenYmdFr.Text & " ～ " & Me.txtDenYmdTo.Text _
                   & ", 事業所: " & Me.JigyouCombo.Text)
 
             ' Cleared before the fetch, so a failed or cancelled search leaves the grid empty
@@ -423,7 +423,7 @@ Public Class SalesListForm
             Me.spdMain.Visible = False
 
             ' 進捗画面表示 ###############################################################
-            MDL_LU81_Main.m_frmSyori = New ProgressForm(Me, True, New String() {"データ取得中", "データ表示中"})
+            MDL_LU81_Main.m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ表示中"})
             ' 進捗バー設定（データ取得数を設定）
             MDL_LU81_Main.m_frmSyori.SetBarValue(1, 0, 0)
 
@@ -470,7 +470,7 @@ Public Class SalesListForm
             End If
 
             hWnd = Me.Handle
-            AppContext.FK01_FncToTopGamen(hWnd, strMSG)
+            FK01.FK01_FncToTopGamen(hWnd, strMSG)
             ' 進捗画面閉じ ###############################################################
             MDL_LU81_Main.m_frmSyori.Close()
             MDL_LU81_Main.m_frmSyori = Nothing
@@ -494,7 +494,7 @@ Public Class SalesListForm
                 ' 進捗画面閉じ ###############################################################
                 If MDL_LU81_Main.m_frmSyori IsNot Nothing Then
                     hWnd = Me.Handle
-                    AppContext.FK01_FncToTopGamen(hWnd, "")
+                    FK01.FK01_FncToTopGamen(hWnd, "")
                     MDL_LU81_Main.m_frmSyori.Close()
                     MDL_LU81_Main.m_frmSyori = Nothing
                 End If
@@ -659,11 +659,11 @@ Public Class SalesListForm
 
                     'データセット
                     .Cells(newRow, enmCol.DataNo).Text = dt.Rows(loopCnt)("DATA_NO").ToString        'データNo
-                    .Cells(newRow, enmCol.DenYmd).Text = DateFormatHelper.Com06_DayFmt(dt.Rows(loopCnt)("DEN_YMD").ToString)  '売上日
+                    .Cells(newRow, enmCol.DenYmd).Text = Com06.Com06_DayFmt(dt.Rows(loopCnt)("DEN_YMD").ToString)  '売上日
                     .Cells(newRow, enmCol.DenNo).Text = dt.Rows(loopCnt)("DEN_NO").ToString                      '伝票No
                     .Cells(newRow, enmCol.HaitKbnNm).Text = dt.Rows(loopCnt)("HAIT_KBN_NM").ToString                 '配区名
-                    .Cells(newRow, enmCol.HaitYmd).Value = DateFormatHelper.Com06_DayFmt(dt.Rows(loopCnt)("HAIT_YMD").ToString)   '配達日
-                    .Cells(newRow, enmCol.EndYmd).Value = DateFormatHelper.Com06_DayFmt(dt.Rows(loopCnt)("END_YMD").ToString)    '返却日
+                    .Cells(newRow, enmCol.HaitYmd).Value = Com06.Com06_DayFmt(dt.Rows(loopCnt)("HAIT_YMD").ToString)   '配達日
+                    .Cells(newRow, enmCol.EndYmd).Value = Com06.Com06_DayFmt(dt.Rows(loopCnt)("END_YMD").ToString)    '返却日
                     .Cells(newRow, enmCol.TanRm).Value = dt.Rows(loopCnt)("TAN_RM").ToString               '担当者名
                     .Cells(newRow, enmCol.TokskCd).Value = dt.Rows(loopCnt)("TOKSK_CD").ToString             '得意先コード
                     .Cells(newRow, enmCol.TokskNm1).Value = dt.Rows(loopCnt)("TOKSK_NM1").ToString            '得意先名１
@@ -737,8 +737,8 @@ Public Class SalesListForm
                 kei = m_souKei
 
                 '見出しに色をつける
-                .Cells(newRow, 0, newRow, .ColumnCount - 1).BackColor = AppContext.gcolorGokeiBack
-                .Cells(newRow, 0, newRow, .ColumnCount - 1).ForeColor = AppContext.gcolorGokeiFore
+                .Cells(newRow, 0, newRow, .ColumnCount - 1).BackColor = FK01.gcolorGokeiBack
+                .Cells(newRow, 0, newRow, .ColumnCount - 1).ForeColor = FK01.gcolorGokeiFore
 
                 ' Left empty so that spdMain_CellDoubleClick finds no データNo on the total row
                 ' and launches nothing.
@@ -870,8 +870,8 @@ Public Class SalesListForm
         ' The rights value was read in New.
         Try
             'メニュー（起動したPG）制御
-            If AppContext.FK01_Kengen_CanEdit(Me.m_nKyokaKbn_UriInp) = False And _
-               AppContext.FK01_Kengen_CanSyokai(Me.m_nKyokaKbn_UriInp) = False Then
+            If FK01.FK01_Kengen_CanEdit(Me.m_nKyokaKbn_UriInp) = False And _
+               FK01.FK01_Kengen_CanSyokai(Me.m_nKyokaKbn_UriInp) = False Then
                 'エントリー権限／照会権限なし
                 'メニュー（起動したPG）制御により使用できない
                 Exit Sub
@@ -895,16 +895,16 @@ Public Class SalesListForm
             Me.Cursor = Cursors.WaitCursor
 
             '起動パラメータを作る
-            Dim shellname As String = AppContext.gstrKaiCd & " " & _
-                                      AppContext.gstrInpMan & " " & _
-                                      AppContext.gstrTanmatu & " " & _
-                                      AppContext.gstrTanmatuName & " " & _
+            Dim shellname As String = FK01.gstrKaiCd & " " & _
+                                      FK01.gstrInpMan & " " & _
+                                      FK01.gstrTanmatu & " " & _
+                                      FK01.gstrTanmatuName & " " & _
                                       "0" & " " & _
                                       "即時修正" & " " & _
                                       strDenNo
 
             'すでに起動しているかチェック（作業中のみ）
-            nRet = AppContext.FK01_FncCheckHyojiPG(C_URIINP_PGID, hWnd, strMSG)
+            nRet = FK01.FK01_FncCheckHyojiPG(C_URIINP_PGID, hWnd, strMSG)
             If nRet < 0 Then
                 Exit Try
             ElseIf nRet = 15 Then
@@ -915,7 +915,7 @@ Public Class SalesListForm
                 'エントリーテーブルに登録する
                 Dim strCurPgid As String = ""
                 Dim strMePgNm As String = ""
-                nRet = AppContext.FK01_FncEntry_PGID(C_URIINP_PGID, strCurPgid, strMePgNm, strMSG, False)
+                nRet = FK01.FK01_FncEntry_PGID(C_URIINP_PGID, strCurPgid, strMePgNm, strMSG, False)
                 ' A positive result means another terminal holds the entry, named by
                 ' strMePgNm, and the message replaces strMSG. A negative one keeps the call's
                 ' own strMSG.
@@ -981,7 +981,7 @@ Public Class SalesListForm
         '''=========================================================================
         Dim DsKid1 As DataSet = Nothing
         Dim strSQL As String
-        Dim ret As DbErrorDefs.Com01Err
+        Dim ret As Com01Def.Com01Err
         Dim retErr As Integer = -255
 
         PO_ErrMsg = ""
@@ -1001,10 +1001,10 @@ Public Class SalesListForm
             ' Single quotes are doubled for the SQL literal, e.g. A'B becomes 'A''B'. Because
             ' of HWND <> 0, a row still holding handle 0 counts as not started.
             strSQL = strSQL & "   PG_ID = '" & Replace(PI_PgId, "'", "''") & "' AND "
-            strSQL = strSQL & "   TANID = '" & Replace(AppContext.gstrTanmatu, "'", "''") & "' AND "
-            strSQL = strSQL & "   KAISYA_CD = '" & Replace(AppContext.gstrKaiCd, "'", "''") & "' "
+            strSQL = strSQL & "   TANID = '" & Replace(FK01.gstrTanmatu, "'", "''") & "' AND "
+            strSQL = strSQL & "   KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
             DsKid1 = New DataSet
-            ret = AppContext.gcnnMain.ExecuteAdapter(strSQL, DsKid1, "")
+            ret = FK01.gcnnMain.ExecuteAdapter(strSQL, DsKid1, "")
             If ret < 0 Then
                 PO_ErrMsg = "起動PGテーブルの読み込みに失敗しました。"
                 Exit Try
@@ -1013,7 +1013,7 @@ Public Class SalesListForm
             ' Com01Err.Inv, a non-negative result, is taken as "no matching row". It is
             ' returned as 15 with PO_ErrMsg still empty, so the Finally shows nothing. A
             ' negative ret is a read failure.
-            If ret = DbErrorDefs.Com01Err.Inv Then
+            If ret = Com01Def.Com01Err.Inv Then
                 '読込んだが、対象のレコードがない
                 Return 15
             End If
@@ -1067,8 +1067,8 @@ Public Class SalesListForm
             Me.Cursor = Cursors.WaitCursor
 
             'テンプレートファイル存在チェック
-            If IniFileHelper.Com05_CheckFileExist(AppContext.gstrXlsDirNm & "\" & Me.m_ExcelTemplateNm, False) <> 0 Then
-                strMSG = "デザインファイルがありません" & vbCrLf & "(" & AppContext.gstrXlsDirNm & "\" & Me.m_ExcelTemplateNm & ")"
+            If Com05.Com05_CheckFileExist(FK01.gstrXlsDirNm & "\" & Me.m_ExcelTemplateNm, False) <> 0 Then
+                strMSG = "デザインファイルがありません" & vbCrLf & "(" & FK01.gstrXlsDirNm & "\" & Me.m_ExcelTemplateNm & ")"
                 Exit Try
             End If
 
@@ -1077,14 +1077,14 @@ Public Class SalesListForm
             Dim strZenkaiPrinterName As String = ""
             Dim strAltPrinterName As String = ""
 
-            AppContext.FK01_WriteOpeLog("印刷", "売上日: " & Me.txtDenYmdFr.Text & " ～ " & Me.txtDenYmdTo.Text _
+            FK01.FK01_WriteOpeLog("印刷", "売上日: " & Me.txtDenYmdFr.Text & " ～ " & Me.txtDenYmdTo.Text _
                   & ", 事業所: " & Me.JigyouCombo.Text)
 
             'デフォルトプリンター名称をiniファイルから読込む（前回使用したプリンター）
-            IniFileHelper.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", strZenkaiPrinterName)
+            Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", strZenkaiPrinterName)
 
             'プリンターチェック
-            strPrinterName = PrinterHelper.Com02_CheckWanPrinter(strZenkaiPrinterName, strAltPrinterName, blnDevModeFlg)
+            strPrinterName = Com02.Com02_CheckWanPrinter(strZenkaiPrinterName, strAltPrinterName, blnDevModeFlg)
             ' An empty result falls back to strAltPrinterName. With preview on, printing goes
             ' on even when that is empty too.
             If strPrinterName = "" Then
@@ -1100,7 +1100,7 @@ Public Class SalesListForm
 
             End If
             'デフォルトプリンタ変更
-            AppContext.FK01_SetDefaultPrinter(strPrinterName)
+            FK01.FK01_SetDefaultPrinter(strPrinterName)
 
             'VBReport　印刷
             If PrintCommon(False, strMSG) < 0 Then
@@ -1112,7 +1112,7 @@ Public Class SalesListForm
 
             'VbReportプレビュー
             Dim frm As FRM_COM01_Preview
-            frm = New FRM_COM01_Preview(C_XLS_SHEET_NM, AppContext.gstrMyTmpDirNm & "\" & "売上一覧表", strPrinterName, True)
+            frm = New FRM_COM01_Preview(C_XLS_SHEET_NM, FK01.gstrMyTmpDirNm & "\" & "売上一覧表", strPrinterName, True)
             ' This name must match the one given to Report.Start in PrintData. Both use
             ' C_XLS_SHEET_NM.
             frm.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
@@ -1133,7 +1133,7 @@ Public Class SalesListForm
 
         Finally
             'デフォルトプリンタを戻す
-            AppContext.FK01_SetDefaultPrinter(AppContext.gstrDefaultPrinterNm)
+            FK01.FK01_SetDefaultPrinter(FK01.gstrDefaultPrinterNm)
 
             ' 進捗画面閉じ ###############################################################
             Try
@@ -1142,7 +1142,7 @@ Public Class SalesListForm
                 If MDL_LU81_Main.m_frmSyori IsNot Nothing Then
                     Dim hWnd As IntPtr = Me.Handle
                     Dim GMsg As String = ""
-                    AppContext.FK01_FncToTopGamen(hWnd, GMsg)
+                    FK01.FK01_FncToTopGamen(hWnd, GMsg)
                     MDL_LU81_Main.m_frmSyori.Close()
                     MDL_LU81_Main.m_frmSyori = Nothing
                 End If
@@ -1175,7 +1175,7 @@ Public Class SalesListForm
                 Exit Try
             End If
 
-            AppContext.FK01_WriteOpeLog("印刷", "売上日: " & Me.txtDenYmdFr.Text & " ～ " & Me.txtDenYmdTo.Text _
+            FK01.FK01_WriteOpeLog("印刷", "売上日: " & Me.txtDenYmdFr.Text & " ～ " & Me.txtDenYmdTo.Text _
                   & ", 事業所: " & Me.JigyouCombo.Text)
 
             Me.Enabled = False
@@ -1187,16 +1187,16 @@ Public Class SalesListForm
             ' is shared with PrintCommon. PrintCommon joins its items with spaces instead of
             ' line breaks.
             m_prtJoken.AppendLine("事業所: " & JigyouCombo.SelectedItem.Text & " ")
-            m_prtJoken.AppendLine("売上日: " & DateFormatHelper.Com06_DayFmt(MDL_LU81_Main.m_Joken.DenYmdFr) & "～" & DateFormatHelper.Com06_DayFmt(MDL_LU81_Main.m_Joken.DenYmdTo) & " ")
-            m_prtJoken.AppendLine("納品日: " & DateFormatHelper.Com06_DayFmt(MDL_LU81_Main.m_Joken.HaitYmdFr) & "～" & DateFormatHelper.Com06_DayFmt(MDL_LU81_Main.m_Joken.HaitYmdTo) & " ")
-            m_prtJoken.AppendLine("開始日: " & DateFormatHelper.Com06_DayFmt(MDL_LU81_Main.m_Joken.StartYmdFr) & "～" & DateFormatHelper.Com06_DayFmt(MDL_LU81_Main.m_Joken.StartYmdTo) & " ")
-            m_prtJoken.AppendLine("返却日: " & DateFormatHelper.Com06_DayFmt(MDL_LU81_Main.m_Joken.EndYmdFr) & "～" & DateFormatHelper.Com06_DayFmt(MDL_LU81_Main.m_Joken.EndYmdTo) & " ")
+            m_prtJoken.AppendLine("売上日: " & Com06.Com06_DayFmt(MDL_LU81_Main.m_Joken.DenYmdFr) & "～" & Com06.Com06_DayFmt(MDL_LU81_Main.m_Joken.DenYmdTo) & " ")
+            m_prtJoken.AppendLine("納品日: " & Com06.Com06_DayFmt(MDL_LU81_Main.m_Joken.HaitYmdFr) & "～" & Com06.Com06_DayFmt(MDL_LU81_Main.m_Joken.HaitYmdTo) & " ")
+            m_prtJoken.AppendLine("開始日: " & Com06.Com06_DayFmt(MDL_LU81_Main.m_Joken.StartYmdFr) & "～" & Com06.Com06_DayFmt(MDL_LU81_Main.m_Joken.StartYmdTo) & " ")
+            m_prtJoken.AppendLine("返却日: " & Com06.Com06_DayFmt(MDL_LU81_Main.m_Joken.EndYmdFr) & "～" & Com06.Com06_DayFmt(MDL_LU81_Main.m_Joken.EndYmdTo) & " ")
             m_prtJoken.AppendLine("得意先: " & txtTokskCdFr.Text & " " & lblTokskRmFr.Text _
                                   & "～" & txtTokskCdTo.Text & " " & lblTokskRmTo.Text)
 
             ' The export takes its rows from spdMain, total row included, plus the condition
             ' lines built above.
-            DirectOutputHelper.SetExceDirectOut(Me, C_XLS_SHEET_NM, Me.spdMain, m_prtJoken, strMSG)
+            Com08.SetExceDirectOut(Me, C_XLS_SHEET_NM, Me.spdMain, m_prtJoken, strMSG)
 
         Catch ex As Exception
             Dim objStack As New StackTrace(0)
@@ -1210,7 +1210,7 @@ Public Class SalesListForm
                 If MDL_LU81_Main.m_frmSyori IsNot Nothing Then
                     Dim hWnd As IntPtr = Me.Handle
                     Dim GMsg As String = ""
-                    AppContext.FK01_FncToTopGamen(hWnd, GMsg)
+                    FK01.FK01_FncToTopGamen(hWnd, GMsg)
                     MDL_LU81_Main.m_frmSyori.Close()
                     MDL_LU81_Main.m_frmSyori = Nothing
                 End If
@@ -1243,22 +1243,22 @@ Public Class SalesListForm
             PO_ErrMsg = ""
 
             'テンプレートファイル存在チェック
-            If IniFileHelper.Com05_CheckFileExist(AppContext.gstrXlsDirNm & "\" & Me.m_ExcelTemplateNm, False) <> 0 Then
-                PO_ErrMsg = "デザインファイルがありません" & vbCrLf & "(" & AppContext.gstrXlsDirNm & "\" & Me.m_ExcelTemplateNm & ")"
+            If Com05.Com05_CheckFileExist(FK01.gstrXlsDirNm & "\" & Me.m_ExcelTemplateNm, False) <> 0 Then
+                PO_ErrMsg = "デザインファイルがありません" & vbCrLf & "(" & FK01.gstrXlsDirNm & "\" & Me.m_ExcelTemplateNm & ")"
                 Exit Try
             End If
 
             ' 進捗画面表示 ###############################################################
-            MDL_LU81_Main.m_frmSyori = New ProgressForm(Me, True, New String() {"データ出力中"})
+            MDL_LU81_Main.m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ出力中"})
             MDL_LU81_Main.m_frmSyori.SetBarValue(1, 0, 0)
 
             '印刷項目データの設定
             m_prtJoken.Length = 0
             m_prtJoken.Append("事業所: " & JigyouCombo.SelectedItem.Text & " ")
-            m_prtJoken.Append("売上日: " & DateFormatHelper.Com06_DayFmt(MDL_LU81_Main.m_Joken.DenYmdFr) & "～" & DateFormatHelper.Com06_DayFmt(MDL_LU81_Main.m_Joken.DenYmdTo) & " ")
-            m_prtJoken.Append("納品日: " & DateFormatHelper.Com06_DayFmt(MDL_LU81_Main.m_Joken.HaitYmdFr) & "～" & DateFormatHelper.Com06_DayFmt(MDL_LU81_Main.m_Joken.HaitYmdTo) & " ")
-            m_prtJoken.Append("開始日: " & DateFormatHelper.Com06_DayFmt(MDL_LU81_Main.m_Joken.StartYmdFr) & "～" & DateFormatHelper.Com06_DayFmt(MDL_LU81_Main.m_Joken.StartYmdTo) & " ")
-            m_prtJoken.Append("返却日: " & DateFormatHelper.Com06_DayFmt(MDL_LU81_Main.m_Joken.EndYmdFr) & "～" & DateFormatHelper.Com06_DayFmt(MDL_LU81_Main.m_Joken.EndYmdTo) & " ")
+            m_prtJoken.Append("売上日: " & Com06.Com06_DayFmt(MDL_LU81_Main.m_Joken.DenYmdFr) & "～" & Com06.Com06_DayFmt(MDL_LU81_Main.m_Joken.DenYmdTo) & " ")
+            m_prtJoken.Append("納品日: " & Com06.Com06_DayFmt(MDL_LU81_Main.m_Joken.HaitYmdFr) & "～" & Com06.Com06_DayFmt(MDL_LU81_Main.m_Joken.HaitYmdTo) & " ")
+            m_prtJoken.Append("開始日: " & Com06.Com06_DayFmt(MDL_LU81_Main.m_Joken.StartYmdFr) & "～" & Com06.Com06_DayFmt(MDL_LU81_Main.m_Joken.StartYmdTo) & " ")
+            m_prtJoken.Append("返却日: " & Com06.Com06_DayFmt(MDL_LU81_Main.m_Joken.EndYmdFr) & "～" & Com06.Com06_DayFmt(MDL_LU81_Main.m_Joken.EndYmdTo) & " ")
             m_prtJoken.Append("得意先: " & txtTokskCdFr.Text & " " & lblTokskRmFr.Text _
                               & "～" & txtTokskCdTo.Text & " " & lblTokskRmTo.Text & " ")
 
@@ -1276,7 +1276,7 @@ Public Class SalesListForm
 
             ' 進捗画面閉じ ###############################################################
             Dim hWnd As IntPtr = Me.Handle
-            AppContext.FK01_FncToTopGamen(hWnd, PO_ErrMsg)
+            FK01.FK01_FncToTopGamen(hWnd, PO_ErrMsg)
             MDL_LU81_Main.m_frmSyori.Close()
             MDL_LU81_Main.m_frmSyori = Nothing
 
@@ -1308,14 +1308,14 @@ Public Class SalesListForm
                 MDL_LU81_Main.m_frmSyori.SetBarValue(spdMain.ActiveSheet.RowCount, 0, 0)
 
                 'VBReport設定
-                .FileName = AppContext.gstrXlsDirNm & "\" & m_ExcelTemplateNm      'エクセルファイルオープン
+                .FileName = FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm      'エクセルファイルオープン
                 .Report.Start(ReportMode.Speed, C_XLS_SHEET_NM)    'レポート処理開始（単頁出力）  
                 .Report.File()                       'ファイル作成開始
 
                 .Page.Start(m_Design_ShtNm, CType(1, String))           '１頁目開始
                 .Page.Repeat(1, m_Design_PageRow)
-                .Cell("**会社コード", 0, 0).Value = AppContext.gstrKaiCd
-                .Cell("**会社略名", 0, 0).Value = AppContext.gstrKaiRyk
+                .Cell("**会社コード", 0, 0).Value = FK01.gstrKaiCd
+                .Cell("**会社略名", 0, 0).Value = FK01.gstrKaiRyk
                 .Cell("**条件", 0, 0).Value = m_prtJoken
                 .Cell("**作成日", 0, 0).Value = DateAndTime.Now.ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "作成"
                 If PI_ForExcel Then
@@ -1439,8 +1439,8 @@ Public Class SalesListForm
                 ' restarts at 0.
                 .Page.[Next](True)
                 .Page.Repeat(1, m_Design_PageRow)
-                .Cell("**会社コード", 0, 0).Value = AppContext.gstrKaiCd
-                .Cell("**会社略名", 0, 0).Value = AppContext.gstrKaiRyk
+                .Cell("**会社コード", 0, 0).Value = FK01.gstrKaiCd
+                .Cell("**会社略名", 0, 0).Value = FK01.gstrKaiRyk
                 .Cell("**条件", 0, 0).Value = m_prtJoken
                 .Cell("**作成日", 0, 0).Value = DateAndTime.Now.ToString("yyyy/MM/dd", _
                                                                   System.Globalization.DateTimeFormatInfo.InvariantInfo) & "作成"
@@ -1487,7 +1487,7 @@ Public Class SalesListForm
     End Function
 
     Private Sub XlsxReport1_Error(ByVal sender As Object, ByVal e As AdvanceSoftware.VBReport.ReportErrorEventArgs) Handles XlsxReport1.Error
-        PrinterHelper.Com02_JudgeVBReportError(XlsxReport1, e)
+        Com02.Com02_JudgeVBReportError(XlsxReport1, e)
     End Sub
 
 #End Region

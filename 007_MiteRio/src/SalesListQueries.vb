@@ -33,7 +33,7 @@ Module SalesListQueries
             TokskCdTo = ""
             ' Initialize does not clear the business unit; it defaults to the input business unit.
             ' Set it to "" to drop that filter.
-            JigyouCd = AppContext.gstrInpJigyou
+            JigyouCd = FK01.gstrInpJigyou
         End Sub
     End Structure
 
@@ -92,12 +92,12 @@ Module SalesListQueries
             ' This is an INNER JOIN, so slips with no customer master row for this company are
             ' dropped.
             Sql.AppendLine("INNER JOIN M32_TOKSK AS TK ON " & _
-                           " TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & SqlText(AppContext.gstrKaiCd) & "' ")
+                           " TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & SqlText(FK01.gstrKaiCd) & "' ")
             Sql.AppendLine("LEFT JOIN M29_TANTO AS TN ON " & _
-                           " TN.TAN_CD = H.TAN_CD AND TN.KAISYA_CD = '" & SqlText(AppContext.gstrKaiCd) & "' ")
+                           " TN.TAN_CD = H.TAN_CD AND TN.KAISYA_CD = '" & SqlText(FK01.gstrKaiCd) & "' ")
             Sql.AppendLine("LEFT JOIN M37_HAIHEN AS HaitKB ON " & _
                            " HaitKB.HAIHEN_FL =  " & CInt(hsTblMeiCnst.HsCON_HAIHEN_KB.Hait) & " AND " & _
-                           " HaitKB.HAIHEN_CD = H.HAIT_KBN AND HaitKB.KAISYA_CD = '" & SqlText(AppContext.gstrKaiCd) & "' ")
+                           " HaitKB.HAIHEN_CD = H.HAIT_KBN AND HaitKB.KAISYA_CD = '" & SqlText(FK01.gstrKaiCd) & "' ")
 
             Sql.AppendLine(" INNER JOIN (")
             Sql.AppendLine(" SELECT ")
@@ -110,7 +110,7 @@ Module SalesListQueries
             Sql.AppendLine("FROM ")
             Sql.AppendLine(" D11_URI_HD AS H ")
             Sql.AppendLine(" INNER JOIN D12_URI_BD AS B ON ")
-            Sql.AppendLine("  B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & SqlText(AppContext.gstrKaiCd) & "' ")
+            Sql.AppendLine("  B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & SqlText(FK01.gstrKaiCd) & "' ")
             Sql.AppendLine("WHERE ")
 
             ' The search conditions apply only inside this subquery. The outer query keeps just
@@ -122,19 +122,19 @@ Module SalesListQueries
             Sql.AppendLine(m_JokenSql.ToString)
 
             ' This predicate closes the trailing AND left by m_JokenSql.
-            Sql.AppendLine(" H.KAISYA_CD = '" & SqlText(AppContext.gstrKaiCd) & "' ")
+            Sql.AppendLine(" H.KAISYA_CD = '" & SqlText(FK01.gstrKaiCd) & "' ")
             Sql.AppendLine("GROUP BY H.DATA_NO, H.GENKAKE_FL ")
             Sql.AppendLine(") AS KEI ON ")
             Sql.AppendLine("KEI.DATA_NO = H.DATA_NO ")
 
             Sql.AppendLine("WHERE ")
 
-            Sql.AppendLine(" H.KAISYA_CD = '" & SqlText(AppContext.gstrKaiCd) & "' ")
+            Sql.AppendLine(" H.KAISYA_CD = '" & SqlText(FK01.gstrKaiCd) & "' ")
 
             Sql.AppendLine("ORDER BY H.DEN_YMD ASC, H.DEN_NO ASC")
             '--------------ヘッダーデータ取得SQL-END----------------
 
-            If AppContext.gcnnMain.ExecuteAdapter(Sql.ToString, PO_ds, "") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(Sql.ToString, PO_ds, "") < 0 Then
                 PO_ErrMsg = "売上データの読み込みに失敗しました"
                 Exit Try
             End If
@@ -170,7 +170,7 @@ Module SalesListQueries
             ' default slip number are excluded.
             m_JokenSql.Append(" H.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Sumi) & " AND ")
             m_JokenSql.Append(" (H.GENKAKE_FL = " & CInt(hsTblMeiCnst.HsCON_HAIHEN_KB.Genkin) & " OR H.GENKAKE_FL = " & CInt(hsTblMeiCnst.HsCON_HAIHEN_KB.Kake) & ") AND ")
-            m_JokenSql.Append(" H.DEN_NO <> " & AppContext.HsAPL_INP_SYOKI.DEN_NO & " AND ")
+            m_JokenSql.Append(" H.DEN_NO <> " & FK01.HsAPL_INP_SYOKI.DEN_NO & " AND ")
 
             ' An empty field means no bound. Both bounds are inclusive. Dates compare as strings,
             ' so both sides need the same fixed-width format.

@@ -249,7 +249,7 @@ Partial Public Class InboundHistoryForm
         Try
             ' A negative result stops loading before anything else is set up. Any message in
             ' strErrMsg is shown by the Finally block.
-            If AppGlobals.FK01_UpdateActivePG(AppGlobals.gstrPgID, Me.Handle, strErrMsg) < 0 Then
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strErrMsg) < 0 Then
                 Exit Sub
             End If
 
@@ -274,7 +274,7 @@ Partial Public Class InboundHistoryForm
             '----------------------------------
             '画面表示位置の復元
             '----------------------------------
-            If Com05.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", strRegKey) = 0 Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strRegKey) = 0 Then
                 ' Guards CInt against a missing or non-numeric ini value.
                 If IsNumeric(strRegKey) Then
                     ' Minimized is ignored so the screen never reopens minimized. Maximized skips
@@ -286,16 +286,16 @@ Partial Public Class InboundHistoryForm
                         Case FormWindowState.Maximized
                             Me.WindowState = FormWindowState.Maximized
                         Case Else
-                            If Com05.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strRegKey) = 0 Then
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strRegKey) = 0 Then
                                 If IsNumeric(strRegKey) Then Me.Left = CInt(strRegKey)
                             End If
-                            If Com05.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", strRegKey) = 0 Then
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strRegKey) = 0 Then
                                 If IsNumeric(strRegKey) Then Me.Top = CInt(strRegKey)
                             End If
-                            If Com05.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strRegKey) = 0 Then
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strRegKey) = 0 Then
                                 If IsNumeric(strRegKey) Then Me.Width = CInt(strRegKey)
                             End If
-                            If Com05.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strRegKey) = 0 Then
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strRegKey) = 0 Then
                                 If IsNumeric(strRegKey) Then Me.Height = CInt(strRegKey)
                             End If
                     End Select
@@ -324,10 +324,10 @@ Partial Public Class InboundHistoryForm
             lblSyuSoukoCd.Text = ""
             lblSyuSoukoRm.Text = ""
             ' 起動引数: 呼出元ハンドル、データNo（あればクイック表示）
-            If AppGlobals.gstrAddParam.Length >= 2 AndAlso IsNumeric(AppGlobals.gstrAddParam(1)) Then m_Yobidasimoto_Handle = CInt(AppGlobals.gstrAddParam(1))
-            If AppGlobals.gstrAddParam.Length >= 3 AndAlso IsNumeric(AppGlobals.gstrAddParam(2)) Then
-                SubModeQuickDsp(CInt(AppGlobals.gstrAddParam(2)))
-                AppGlobals.FK01_WriteOpeLog("表示", "入出庫No: " & txtDenNo.Text & ", 処理区分: " & lblSyoriKbn.Text)
+            If FK01.gstrAddParam.Length >= 2 AndAlso IsNumeric(FK01.gstrAddParam(1)) Then m_Yobidasimoto_Handle = CInt(FK01.gstrAddParam(1))
+            If FK01.gstrAddParam.Length >= 3 AndAlso IsNumeric(FK01.gstrAddParam(2)) Then
+                SubModeQuickDsp(CInt(FK01.gstrAddParam(2)))
+                FK01.FK01_WriteOpeLog("表示", "入出庫No: " & txtDenNo.Text & ", 処理区分: " & lblSyoriKbn.Text)
             Else
                 SubModeKeyInp()
             End If
@@ -418,23 +418,23 @@ Partial Public Class InboundHistoryForm
         Try
             ' The whole close sequence is inside Try and every exception is swallowed, so a
             ' failure here never stops the form from closing.
-            AppGlobals.FK01_WriteOpeLog("終了", "")
+            FK01.FK01_WriteOpeLog("終了", "")
             Dim errMsgOnCloseing As String = "" '終了時エラーが発生しても終了します(前に警告を出しています)
 
             'sansyo終了
             FK03Nsk.EndSansyo()
 
             '画面表示位置の保存
-            Com05.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", CInt(Me.WindowState))
-            Com05.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left.ToString)
-            Com05.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top.ToString)
-            Com05.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width.ToString)
-            Com05.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height.ToString)
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CInt(Me.WindowState))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left.ToString)
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top.ToString)
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width.ToString)
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height.ToString)
 
 
             '呼び出し元が伝票選択画面の場合は、伝票選択後に直接呼び出し元へ遷移する
             If m_Yobidasimoto_Handle <> 0 Then
-                AppGlobals.FK01_FncToTopGamenEx(CType(m_Yobidasimoto_Handle, IntPtr), errMsgOnCloseing)
+                FK01.FK01_FncToTopGamenEx(CType(m_Yobidasimoto_Handle, IntPtr), errMsgOnCloseing)
             End If
 
         Catch oExcept As Exception
@@ -507,7 +507,7 @@ Partial Public Class InboundHistoryForm
                 ' used.
                 Dim nRtn As Integer = FK03Nsk.ShowSansyo(Me, lstgtypFK03Nsk, False, False, FK03Nsk.genmFK03NskInitialCond_LogData.Include)
                 ' Brings this screen back to the front after the lookup window closes.
-                AppGlobals.FK01_FncToTopGamen(Me.Handle, "")
+                FK01.FK01_FncToTopGamen(Me.Handle, "")
                 If nRtn = 0 Then
                     With lstgtypFK03Nsk(0)
                         txtDenNo.Text = .DEN_NO
@@ -544,7 +544,7 @@ Partial Public Class InboundHistoryForm
 
                 If Trim(txtDenNo.Text) = "" Then
                     Dim nRtn As Integer = FK03Nsk.ShowSansyo(Me, lstgtypFK03Nsk, False, False, FK03Nsk.genmFK03NskInitialCond_LogData.Include)
-                    AppGlobals.FK01_FncToTopGamen(Me.Handle, "")
+                    FK01.FK01_FncToTopGamen(Me.Handle, "")
                     If nRtn = 0 Then
                         With lstgtypFK03Nsk(0)
                             txtDenNo.Text = .DEN_NO
@@ -815,7 +815,7 @@ Partial Public Class InboundHistoryForm
 
             '----数量用----
             'リセットするか否か：する
-            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_SUR, AppGlobals.gKetaSUR_SYOSU_DISP,
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP,
                                       -9999999.0, 9999999.0, True, PO_ErrMsg, True, True, True,
                                       FarPoint.Win.Spread.CellHorizontalAlignment.Right,
                                       FarPoint.Win.Spread.CellVerticalAlignment.Center,
@@ -825,7 +825,7 @@ Partial Public Class InboundHistoryForm
 
             '----重量用----
             'リセットするか否か：する
-            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_JUR, AppGlobals.gKetaJUR_SYOSU_DISP,
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_JUR, FK01.gKetaJUR_SYOSU_DISP,
                                       -9999999.0, 9999999.0, True, PO_ErrMsg, True, True, True,
                                       FarPoint.Win.Spread.CellHorizontalAlignment.Right,
                                       FarPoint.Win.Spread.CellVerticalAlignment.Center,
@@ -835,7 +835,7 @@ Partial Public Class InboundHistoryForm
 
             '----単価用----
             'リセットするか否か：する
-            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_TANKA, AppGlobals.gKetaTANKA_SYOSU_DISP,
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_TANKA, FK01.gKetaTANKA_SYOSU_DISP,
                                       -999999999.0, 999999999.0, True, PO_ErrMsg, True, True, True,
                                       FarPoint.Win.Spread.CellHorizontalAlignment.Right,
                                       FarPoint.Win.Spread.CellVerticalAlignment.Center,
@@ -1131,7 +1131,7 @@ Partial Public Class InboundHistoryForm
             ' Reads the header cell position from m_SpdInfo.Fld, so that array must already be
             ' filled when this runs.
             With m_SpdInfo.Fld(fldId.KIKAKU)
-                spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = AppGlobals.gstrKIKAKU_TITLE
+                spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = FK01.gstrKIKAKU_TITLE
             End With
 
             DispSetting_By_DenpyoKinou = 0
@@ -1758,7 +1758,7 @@ Partial Public Class InboundHistoryForm
             lblNotice.Visible = False
             ' The operation log is written before RefreshRireki, so a display is logged even when
             ' that step fails.
-            AppGlobals.FK01_WriteOpeLog("表示", "入出庫No: " & txtDenNo.Text _
+            FK01.FK01_WriteOpeLog("表示", "入出庫No: " & txtDenNo.Text _
                                    & ", 処理区分: " & lblSyoriKbn.Text)
 
             '履歴関連項目集計
@@ -2164,7 +2164,7 @@ Partial Public Class InboundHistoryForm
         Dim Ors_Hd As DataRow
         ' Single quotes are doubled because the company code is placed inside a quoted SQL literal
         ' in every join and filter below.
-        Dim lw_KaiCd As String = Replace(AppGlobals.gstrKaiCd, "'", "''")
+        Dim lw_KaiCd As String = Replace(FK01.gstrKaiCd, "'", "''")
 
         Dim w_OneHd As New HeaderRecord
         w_OneHd = Nothing
@@ -2215,7 +2215,7 @@ Partial Public Class InboundHistoryForm
             lw_Sql.AppendLine("ORDER BY ")
             lw_Sql.AppendLine(" NSHL.MNT_YMD ")
             lw_Ds = New DataSet
-            lw_Err = AppGlobals.gcnnMain.ExecuteAdapter(lw_Sql.ToString, lw_Ds, "")
+            lw_Err = FK01.gcnnMain.ExecuteAdapter(lw_Sql.ToString, lw_Ds, "")
             If lw_Err <> Com01Def.Com01Err.Ok Then
                 ' Inv becomes 15 with no message, which callers read as "no data". Every other
                 ' failure returns -255 with a message.
@@ -2272,7 +2272,7 @@ Partial Public Class InboundHistoryForm
         Dim lw_Sql As New System.Text.StringBuilder
         Dim lw_Ds As DataSet = Nothing
         Dim Ors_Bd As DataRow
-        Dim lw_KaiCd As String = Replace(AppGlobals.gstrKaiCd, "'", "''")
+        Dim lw_KaiCd As String = Replace(FK01.gstrKaiCd, "'", "''")
 
         Dim w_OneBd As New BodyRecord
         w_OneBd = Nothing
@@ -2305,7 +2305,7 @@ Partial Public Class InboundHistoryForm
             lw_Sql.AppendLine("ORDER BY ")
             lw_Sql.AppendLine(" NSBL.LINE_NO ")
             lw_Ds = New DataSet
-            lw_Err = AppGlobals.gcnnMain.ExecuteAdapter(lw_Sql.ToString, lw_Ds, "")
+            lw_Err = FK01.gcnnMain.ExecuteAdapter(lw_Sql.ToString, lw_Ds, "")
             If lw_Err <> Com01Def.Com01Err.Ok Then
                 If lw_Err = Com01Def.Com01Err.Inv Then
                     lw_ErrCode = 15
@@ -2352,7 +2352,7 @@ Partial Public Class InboundHistoryForm
         Dim lw_Sql As New System.Text.StringBuilder
         Dim lw_Ds As DataSet = Nothing
         Dim Ors_Hd As DataRow
-        Dim lw_KaiCd As String = Replace(AppGlobals.gstrKaiCd, "'", "''")
+        Dim lw_KaiCd As String = Replace(FK01.gstrKaiCd, "'", "''")
 
         Dim w_OneHd As New HeaderRecord
         w_OneHd = Nothing
@@ -2398,7 +2398,7 @@ Partial Public Class InboundHistoryForm
             lw_Sql.AppendLine(" NSH.DATA_NO = " & PI_DataNo & " AND ")
             lw_Sql.AppendLine(" NSH.KAISYA_CD = '" & lw_KaiCd & "' ")
             lw_Ds = New DataSet
-            lw_Err = AppGlobals.gcnnMain.ExecuteAdapter(lw_Sql.ToString, lw_Ds, "")
+            lw_Err = FK01.gcnnMain.ExecuteAdapter(lw_Sql.ToString, lw_Ds, "")
             If lw_Err <> Com01Def.Com01Err.Ok Then
                 If lw_Err = Com01Def.Com01Err.Inv Then
                     lw_ErrCode = 15
@@ -2444,7 +2444,7 @@ Partial Public Class InboundHistoryForm
         Dim lw_Sql As New System.Text.StringBuilder
         Dim lw_Ds As DataSet = Nothing
         Dim Ors_Bd As DataRow
-        Dim lw_KaiCd As String = Replace(AppGlobals.gstrKaiCd, "'", "''")
+        Dim lw_KaiCd As String = Replace(FK01.gstrKaiCd, "'", "''")
 
         Dim w_OneBd As New BodyRecord
         w_OneBd = Nothing
@@ -2475,7 +2475,7 @@ Partial Public Class InboundHistoryForm
             lw_Sql.AppendLine("ORDER BY ")
             lw_Sql.AppendLine(" NSB.LINE_NO ")
             lw_Ds = New DataSet
-            lw_Err = AppGlobals.gcnnMain.ExecuteAdapter(lw_Sql.ToString, lw_Ds, "")
+            lw_Err = FK01.gcnnMain.ExecuteAdapter(lw_Sql.ToString, lw_Ds, "")
             If lw_Err <> Com01Def.Com01Err.Ok Then
                 If lw_Err = Com01Def.Com01Err.Inv Then
                     lw_ErrCode = 15

@@ -47,15 +47,15 @@ Module MDL_Main
                 Application.SetCompatibleTextRenderingDefault(False)
 
                 'モジュール全体に関わる共通プロパティへの設定
-                AppGlobals.gstrPgID = C_PG_ID
+                FK01.gstrPgID = C_PG_ID
 
                 '初期処理
-                If AppGlobals.FK01_Initialize(True, strErrMsg) <> 0 Then
+                If FK01.FK01_Initialize(True, strErrMsg) <> 0 Then
                     ' Skips the form and FK01_Finalize, but Finally still shows strErrMsg and
                     ' releases the mutex.
                     Exit Try
                 End If
-                AppGlobals.FK01_WriteOpeLog("起動", "")
+                FK01.FK01_WriteOpeLog("起動", "")
 
                 Dim f As New MiteRio.InboundHistoryForm
 
@@ -71,7 +71,7 @@ Module MDL_Main
                 End If
 
                 'モジュール終了処理
-                AppGlobals.FK01_Finalize()
+                FK01.FK01_Finalize()
 
             End If
 

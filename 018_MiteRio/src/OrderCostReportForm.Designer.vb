@@ -2,7 +2,7 @@ Imports GrapeCity.Win.Editors
 Imports adv.Lornefen.Fk.Co01
 
 Partial Public Class OrderCostReportForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     'Windows フォーム デザイナーで必要です。
     '  フォームは Windows フォーム デザイナーを使用して変更できます。

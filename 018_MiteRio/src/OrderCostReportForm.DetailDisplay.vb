@@ -14,7 +14,7 @@ Imports System.Windows.Forms
 Imports DGHLP
 
 Partial Public Class OrderCostReportForm
-    Inherits BaseForm '共通システム基本用フォーム
+    Inherits FRM_COM01_001 '共通システム基本用フォーム
 
 #Region "●宣言"
 

@@ -1,7 +1,7 @@
 Imports FarPoint.Win.Spread
 
 Partial Public Class OrderCostReportForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     '---------------------------------------------------------------
     '   コントロール

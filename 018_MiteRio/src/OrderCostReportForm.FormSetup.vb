@@ -1,7 +1,7 @@
 Imports System.Text
 
 Partial Public Class OrderCostReportForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     '--------------------------------------------
     ' 定数定義

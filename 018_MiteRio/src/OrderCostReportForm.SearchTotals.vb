@@ -1,5 +1,5 @@
 Partial Public Class OrderCostReportForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' Sets up both sheets and registers the named styles used by the display routines. The result

@@ -12,7 +12,7 @@ Imports AdvanceSoftware.VBReport
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class OrderCostReportForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     'Windows フォーム デザイナーで必要です。
     Private components As System.ComponentModel.IContainer

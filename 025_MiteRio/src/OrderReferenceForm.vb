@@ -301,7 +301,7 @@ Partial Public Class OrderReferenceForm
             If SpdInitialize(Msg) <> 0 Then Exit Sub
 
             '画面の大きさを復元
-            If IniFileHelper.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strIniWk) = 0 Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strIniWk) = 0 Then
                 ' IsNumeric guards CInt, which throws on text such as an empty value from a
                 ' missing key.
                 If IsNumeric(strIniWk) Then
@@ -320,22 +320,22 @@ Partial Public Class OrderReferenceForm
                         ' edge only.
                         Case Else
                             '通常サイズの保存
-                            If IniFileHelper.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strIniWk) = 0 Then
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strIniWk) = 0 Then
                                 If IsNumeric(strIniWk) Then
                                     Me.Left = CInt(strIniWk)
                                 End If
                             End If
-                            If IniFileHelper.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strIniWk) = 0 Then
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strIniWk) = 0 Then
                                 If IsNumeric(strIniWk) Then
                                     Me.Top = CInt(strIniWk)
                                 End If
                             End If
-                            If IniFileHelper.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strIniWk) = 0 Then
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strIniWk) = 0 Then
                                 If IsNumeric(strIniWk) Then
                                     Me.Width = CInt(strIniWk)
                                 End If
                             End If
-                            If IniFileHelper.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strIniWk) = 0 Then
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strIniWk) = 0 Then
                                 If IsNumeric(strIniWk) Then
                                     Me.Height = CInt(strIniWk)
                                 End If
@@ -453,11 +453,11 @@ Partial Public Class OrderReferenceForm
             FK03Htu.EndSansyo()
 
             '画面の大きさを保存
-            IniFileHelper.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CInt(Me.WindowState)))
-            IniFileHelper.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
-            IniFileHelper.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-            IniFileHelper.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-            IniFileHelper.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CInt(Me.WindowState)))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
 
             '起動元フォームを最前面にする
             If m_Yobidasimoto_Handle <> 0 Then
@@ -1902,7 +1902,7 @@ Partial Public Class OrderReferenceForm
 
                 Dim D_Work As DateTime
                 '伝票年月日
-                D_Work = CommonUtility.Com06_ToDate(.DEN_YMD, CommonUtility.DATESTR_TYPE.YMD)
+                D_Work = Com06.Com06_ToDate(.DEN_YMD, Com06.DATESTR_TYPE.YMD)
                 ' The date part uses the invariant culture so the separator is always "/". The
                 ' weekday in brackets follows the current culture, giving the form
                 ' yyyy/MM/dd(ddd).
@@ -1913,7 +1913,7 @@ Partial Public Class OrderReferenceForm
 
                 '仕入開始年月日
                 If .START_YMD.Trim() <> "" Then
-                    D_Work = CommonUtility.Com06_ToDate(.START_YMD, CommonUtility.DATESTR_TYPE.YMD)
+                    D_Work = Com06.Com06_ToDate(.START_YMD, Com06.DATESTR_TYPE.YMD)
                     lblStartYmd.Text = D_Work.ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) & D_Work.ToString("(ddd)")
                 Else
                     lblStartYmd.Text = ""
@@ -1921,7 +1921,7 @@ Partial Public Class OrderReferenceForm
 
                 '配日（必要日）
                 If .HAIT_YMD.Trim() <> "" Then
-                    D_Work = CommonUtility.Com06_ToDate(.HAIT_YMD, CommonUtility.DATESTR_TYPE.YMD)
+                    D_Work = Com06.Com06_ToDate(.HAIT_YMD, Com06.DATESTR_TYPE.YMD)
                     lblHaitYmd.Text = D_Work.ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) & D_Work.ToString("(ddd)")
                 Else
                     lblHaitYmd.Text = ""
@@ -1938,7 +1938,7 @@ Partial Public Class OrderReferenceForm
 
                 '返日（終了日）
                 If .END_YMD.Trim() <> "" Then
-                    D_Work = CommonUtility.Com06_ToDate(.END_YMD, CommonUtility.DATESTR_TYPE.YMD)
+                    D_Work = Com06.Com06_ToDate(.END_YMD, Com06.DATESTR_TYPE.YMD)
                     lblEndYmd.Text = D_Work.ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) & D_Work.ToString("(ddd)")
                 Else
                     lblEndYmd.Text = ""
@@ -3378,9 +3378,9 @@ Partial Public Class OrderReferenceForm
 
         Dim sErrmsg As String = ""
 
-        Dim sCols As New ReferenceDialog.gtypFK05ColStyles
-        Dim DataLst As New List(Of ReferenceDialog.gtypFK05Data)
-        Dim Data As New ReferenceDialog.gtypFK05Data
+        Dim sCols As New FK05.gtypFK05ColStyles
+        Dim DataLst As New List(Of FK05.gtypFK05Data)
+        Dim Data As New FK05.gtypFK05Data
         Try
             PO_SelIdx = 0
 
@@ -3462,7 +3462,7 @@ Partial Public Class OrderReferenceForm
                     ' Only an 8-character date is reformatted with SLASH_YMD. Any other length,
                     ' including empty, is shown as stored.
                     If Data.Fld_4.Length = 8 Then
-                        Data.Fld_4 = CommonUtility.ToYMDFormat(Data.Fld_4, CommonUtility.FORMAT_DATE_TYPE.SLASH_YMD)
+                        Data.Fld_4 = Com06.ToYMDFormat(Data.Fld_4, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                     End If
                     ' Statuses other than Hatyu and Yoyaku leave Fld_5 as Initialize set it.
                     Select Case PI_DataLst.Item(i).HTU_STATE
@@ -3482,7 +3482,7 @@ Partial Public Class OrderReferenceForm
 
             ' A nonzero result from ShowSansyo skips the success assignment, so the function
             ' returns -255. Callers should check the return value before using PO_SelIdx.
-            If ReferenceDialog.ShowSansyo(Me, "発注No", sCols, DataLst, PO_SelIdx) <> 0 Then
+            If FK05.ShowSansyo(Me, "発注No", sCols, DataLst, PO_SelIdx) <> 0 Then
                 GoTo PROC_EXIT
             End If
 
@@ -3527,7 +3527,7 @@ PROC_EXIT:
                 Case Else
                     radHtuState_Htu.Checked = True
             End Select
-            Dim dtm As DateTime = CommonUtility.Com06_ToDate(appData.DEN_YMD, CommonUtility.DATESTR_TYPE.YMD)
+            Dim dtm As DateTime = Com06.Com06_ToDate(appData.DEN_YMD, Com06.DATESTR_TYPE.YMD)
             ' The date part is fixed to yyyy/MM/dd, but the weekday uses the current culture.
             ' Under ja-JP, 20230401 shows as 2023/04/01(土).
             _voucherDateLabel.Text = dtm.ToString("yyyy/MM/dd", DateTimeFormatInfo.InvariantInfo) & dtm.ToString("(ddd)")
@@ -3536,13 +3536,13 @@ PROC_EXIT:
             ' An empty date clears the label, so the previous version's date is not left on
             ' screen.
             If appData.START_YMD.Trim <> "" Then
-                dtm = CommonUtility.Com06_ToDate(appData.START_YMD, CommonUtility.DATESTR_TYPE.YMD)
+                dtm = Com06.Com06_ToDate(appData.START_YMD, Com06.DATESTR_TYPE.YMD)
                 lblStartYmd.Text = dtm.ToString("yyyy/MM/dd", DateTimeFormatInfo.InvariantInfo) & dtm.ToString("(ddd)")
             Else
                 lblStartYmd.Text = ""
             End If
             If appData.HAIT_YMD.Trim <> "" Then
-                dtm = CommonUtility.Com06_ToDate(appData.HAIT_YMD, CommonUtility.DATESTR_TYPE.YMD)
+                dtm = Com06.Com06_ToDate(appData.HAIT_YMD, Com06.DATESTR_TYPE.YMD)
                 lblHaitYmd.Text = dtm.ToString("yyyy/MM/dd", DateTimeFormatInfo.InvariantInfo) & dtm.ToString("(ddd)")
             Else
                 lblHaitYmd.Text = ""
@@ -3551,7 +3551,7 @@ PROC_EXIT:
             lblHaitKbn.Text = appData.HAIT_KBN_NM
             lblHaitJoken.Text = appData.HAIT_JOKEN
             If appData.END_YMD.Trim <> "" Then
-                dtm = CommonUtility.Com06_ToDate(appData.END_YMD, CommonUtility.DATESTR_TYPE.YMD)
+                dtm = Com06.Com06_ToDate(appData.END_YMD, Com06.DATESTR_TYPE.YMD)
                 lblEndYmd.Text = dtm.ToString("yyyy/MM/dd", DateTimeFormatInfo.InvariantInfo) & dtm.ToString("(ddd)")
             Else
                 lblEndYmd.Text = ""
@@ -3761,7 +3761,7 @@ PROC_EXIT:
                     With .Fld(4)                    '■規格
                         SetCellValue_String(spd1_Main, nRow + .Dan, .Retu, PI_Bd.Item(i).KIKAKU, False)
                         '2017/03/21 折り返し時ノート Add Start
-                        If CommonUtility.GetByteLength(PI_Bd.Item(i).KIKAKU) > 20 Then
+                        If Com06.GetByteLength(PI_Bd.Item(i).KIKAKU) > 20 Then
                             spd1_Main.Cells.Item(nRow + .Dan, .Retu).Note = PI_Bd.Item(i).KIKAKU
 
                         Else
@@ -3810,7 +3810,7 @@ PROC_EXIT:
                     With .Fld(13)                '■備考
                         SetCellValue_String(spd1_Main, nRow + .Dan, .Retu, PI_Bd.Item(i).BIKOU, False)
                         '2017/03/21 折り返し時ノート Add Start
-                        If CommonUtility.GetByteLength(PI_Bd.Item(i).BIKOU) > 20 Then
+                        If Com06.GetByteLength(PI_Bd.Item(i).BIKOU) > 20 Then
                             spd1_Main.Cells.Item(nRow + .Dan, .Retu).Note = PI_Bd.Item(i).BIKOU
 
                         Else
@@ -3822,7 +3822,7 @@ PROC_EXIT:
                     With .Fld(14)                '■備考２
                         SetCellValue_String(spd1_Main, nRow + .Dan, .Retu, PI_Bd.Item(i).BIKOU2, False)
                         '2017/03/21 折り返し時ノート Add Start
-                        If CommonUtility.GetByteLength(PI_Bd.Item(i).BIKOU2) > 20 Then
+                        If Com06.GetByteLength(PI_Bd.Item(i).BIKOU2) > 20 Then
                             spd1_Main.Cells.Item(nRow + .Dan, .Retu).Note = PI_Bd.Item(i).BIKOU2
 
                         Else

@@ -149,7 +149,7 @@ Partial Public Class BarcodePrintForm
             Dim intRet As Integer = -1
 
             'コントロールの位置・サイズを復元する
-            If IniFile.Com05_IniGet(AppSession.gstrMyPgIniFullPath, Me.Name, "WindowState", strWK) = 0 And strWK <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strWK) = 0 And strWK <> "" Then
                 ' WindowState is saved as its integer value, and CStr of the enum gives the same
                 ' digits, so the two compare equal. A maximized window keeps the designer's size
                 ' and position.
@@ -161,16 +161,16 @@ Partial Public Class BarcodePrintForm
                     If strWK <> CStr(FormWindowState.Minimized) Then
                         ' A non-numeric saved value makes CInt throw. The Catch then reports it
                         ' and sets DialogResult to Abort.
-                        If IniFile.Com05_IniGet(AppSession.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWK) = 0 And strWK <> "" Then
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWK) = 0 And strWK <> "" Then
                             Me.Width = CInt(strWK)
                         End If
-                        If IniFile.Com05_IniGet(AppSession.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWK) = 0 And strWK <> "" Then
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWK) = 0 And strWK <> "" Then
                             Me.Height = CInt(strWK)
                         End If
-                        If IniFile.Com05_IniGet(AppSession.gstrMyPgIniFullPath, Me.Name, "GamenTop", strWK) = 0 And strWK <> "" Then
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strWK) = 0 And strWK <> "" Then
                             Me.Top = CInt(strWK)
                         End If
-                        If IniFile.Com05_IniGet(AppSession.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWK) = 0 And strWK <> "" Then
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWK) = 0 And strWK <> "" Then
                             Me.Left = CInt(strWK)
                         End If
                     End If
@@ -179,7 +179,7 @@ Partial Public Class BarcodePrintForm
 
             '印刷プレビューするかどうか (Initializeより前にやっておく)
             chkPreview.Checked = True
-            Call IniFile.Com05_IniGet(AppSession.gstrMyPgIniFullPath, Me.Name, "Preview", strWK)
+            Call Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", strWK)
             ' Only the exact value "0" turns preview off. A missing key or any other value leaves
             ' it on.
             If strWK = "0" Then
@@ -188,7 +188,7 @@ Partial Public Class BarcodePrintForm
 
             '印刷名を印字するかどうか (Initializeより前にやっておく)
             chkPrintMeisyo.Checked = True
-            Call IniFile.Com05_IniGet(AppSession.gstrMyPgIniFullPath, Me.Name, "PrintMeisyo", strWK)
+            Call Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "PrintMeisyo", strWK)
             If strWK = "0" Then
                 chkPrintMeisyo.Checked = False
             End If
@@ -197,7 +197,7 @@ Partial Public Class BarcodePrintForm
             Me.txtYohaku_Top.Value = 0
             txtYohaku_Top.SetInputFields(2, 1, "")
             txtYohaku_Top.SetDisplayFields(1, ",")
-            Call IniFile.Com05_IniGet(AppSession.gstrMyPgIniFullPath, Me.Name, "Yohaku_Top", strWK)
+            Call Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Yohaku_Top", strWK)
             ' Zero stays as the margin unless the saved text is numeric, so CDec cannot throw on a
             ' bad entry.
             If strWK <> "" AndAlso IsNumeric(strWK) Then
@@ -208,7 +208,7 @@ Partial Public Class BarcodePrintForm
             Me.txtYohaku_Left.Value = 0
             txtYohaku_Left.SetInputFields(2, 1, "")
             txtYohaku_Left.SetDisplayFields(1, ",")
-            Call IniFile.Com05_IniGet(AppSession.gstrMyPgIniFullPath, Me.Name, "Yohaku_Left", strWK)
+            Call Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Yohaku_Left", strWK)
             If strWK <> "" AndAlso IsNumeric(strWK) Then
                 txtYohaku_Left.Value = CDec(strWK)
             End If
@@ -222,7 +222,7 @@ Partial Public Class BarcodePrintForm
             ' The selection is written back at once, so the stored name always matches what the
             ' combo actually selected, including a fallback. This throws if the combo has no
             ' selected item, and the Catch then reports it.
-            Call IniFile.Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, m_iniKeyPrinterNm, Me.cboPrinter.SelectedItem.Text)
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, m_iniKeyPrinterNm, Me.cboPrinter.SelectedItem.Text)
 
             'setting.ini に保持している各種設定を取り出す
             MDL_LG81_Main.m_JokenHin.Initialize()
@@ -264,11 +264,11 @@ Partial Public Class BarcodePrintForm
             Call Me.txtSirskCd.CdCheck()
 
             '名称
-            ProductTypeName1.Text = AppSession.gstrHIN_KBN1
-            ProductTypeName2.Text = AppSession.gstrHIN_KBN2
-            ProductTypeName3.Text = AppSession.gstrHIN_KBN3
-            ProductTypeName4.Text = AppSession.gstrHIN_KBN4
-            ProductTypeName5.Text = AppSession.gstrHIN_KBN5
+            ProductTypeName1.Text = FK01.gstrHIN_KBN1
+            ProductTypeName2.Text = FK01.gstrHIN_KBN2
+            ProductTypeName3.Text = FK01.gstrHIN_KBN3
+            ProductTypeName4.Text = FK01.gstrHIN_KBN4
+            ProductTypeName5.Text = FK01.gstrHIN_KBN5
 
             '選択
             Me.txtHinKbn1.Text = ""
@@ -308,11 +308,11 @@ Partial Public Class BarcodePrintForm
             Me.txtTok_TokskNmLike.Text = ""
 
             '名称
-            lblTok_TokskKbnNm1.Text = AppSession.gstrTOKSK_KBN1
-            lblTok_TokskKbnNm2.Text = AppSession.gstrTOKSK_KBN2
-            lblTok_TokskKbnNm3.Text = AppSession.gstrTOKSK_KBN3
-            lblTok_TokskKbnNm4.Text = AppSession.gstrTOKSK_KBN4
-            lblTok_TokskKbnNm5.Text = AppSession.gstrTOKSK_KBN5
+            lblTok_TokskKbnNm1.Text = FK01.gstrTOKSK_KBN1
+            lblTok_TokskKbnNm2.Text = FK01.gstrTOKSK_KBN2
+            lblTok_TokskKbnNm3.Text = FK01.gstrTOKSK_KBN3
+            lblTok_TokskKbnNm4.Text = FK01.gstrTOKSK_KBN4
+            lblTok_TokskKbnNm5.Text = FK01.gstrTOKSK_KBN5
 
             '選択
             Me.txtTok_TokskKbn1.Text = ""
@@ -342,11 +342,11 @@ Partial Public Class BarcodePrintForm
             Me.txtSir_SirskNmLike.Text = ""
 
             '名称
-            lblSir_SirskKbnNm1.Text = AppSession.gstrSIRSK_KBN1
-            lblSir_SirskKbnNm2.Text = AppSession.gstrSIRSK_KBN2
-            lblSir_SirskKbnNm3.Text = AppSession.gstrSIRSK_KBN3
-            lblSir_SirskKbnNm4.Text = AppSession.gstrSIRSK_KBN4
-            lblSir_SirskKbnNm5.Text = AppSession.gstrSIRSK_KBN5
+            lblSir_SirskKbnNm1.Text = FK01.gstrSIRSK_KBN1
+            lblSir_SirskKbnNm2.Text = FK01.gstrSIRSK_KBN2
+            lblSir_SirskKbnNm3.Text = FK01.gstrSIRSK_KBN3
+            lblSir_SirskKbnNm4.Text = FK01.gstrSIRSK_KBN4
+            lblSir_SirskKbnNm5.Text = FK01.gstrSIRSK_KBN5
 
             '選択
             Me.txtSir_SirskKbn1.Text = ""
@@ -428,13 +428,13 @@ Partial Public Class BarcodePrintForm
         Dim intRet As Integer = -1
         Try
             'アクティブPG更新
-            intRet = AppSession.FK01_UpdateActivePG(AppSession.gstrPgID, Me.Handle, strErrMsg)
+            intRet = FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strErrMsg)
             ' On failure the Finally block reports strErrMsg and switches to InitErr. The shortcut
             ' setup and Init mode are not reached.
             If intRet < 0 Then Exit Sub
 
             '押下されたキーをフォームで取得
-            ControlDefaults.SetShortcuts(Me, GcShortcut1, Nothing, True)
+            CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
             '画面初期表示処理
             Me.SubChangeMode(MyMode.Init)
@@ -461,34 +461,34 @@ Partial Public Class BarcodePrintForm
     '--------------------------------------------------------------------------------
     Private Sub FRM_LG81_001_FormClosing(sender As System.Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         'ログ書き込み
-        Call AppSession.FK01_WriteOpeLog("終了", "")
+        Call FK01.FK01_WriteOpeLog("終了", "")
 
         'コントロールの位置・サイズを保存する
-        Call IniFile.Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CInt(Me.WindowState)))
-        Call IniFile.Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width.ToString)
-        Call IniFile.Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height.ToString)
-        Call IniFile.Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top.ToString)
-        Call IniFile.Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left.ToString)
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CInt(Me.WindowState)))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width.ToString)
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height.ToString)
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top.ToString)
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left.ToString)
 
         '印刷プレビューするかどうか
         If chkPreview.Checked = True Then
-            Call IniFile.Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
         Else
-            Call IniFile.Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
         End If
 
         '印刷名を印刷するかどうか
         If chkPrintMeisyo.Checked = True Then
-            Call IniFile.Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "PrintMeisyo", "1")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "PrintMeisyo", "1")
         Else
-            Call IniFile.Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "PrintMeisyo", "0")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "PrintMeisyo", "0")
         End If
 
         '余白(上)
-        Call IniFile.Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "Yohaku_Top", Me.txtYohaku_Top.Text)
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Yohaku_Top", Me.txtYohaku_Top.Text)
 
         '余白(左)
-        Call IniFile.Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "Yohaku_Left", Me.txtYohaku_Left.Text)
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Yohaku_Left", Me.txtYohaku_Left.Text)
 
         '各種設定をsetting.iniに書き込み
         Call WriteIni()
@@ -497,7 +497,7 @@ Partial Public Class BarcodePrintForm
 
     Private Sub FRM_LG81_001_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         '押下されたキーの処理
-        If ControlDefaults.GetCustomControlIsDroppedDown(Me.ActiveControl) Then Exit Sub
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) Then Exit Sub
         ' Keys are ignored while the form is disabled.
         If Me.Enabled = False Then Exit Sub
 
@@ -527,7 +527,7 @@ Partial Public Class BarcodePrintForm
             Dim strPrinterNM As String = ""
 
             'iniファイルからプリンタ名を取得する
-            If IniFile.Com05_IniGet(AppSession.gstrMyPgIniFullPath, Me.Name, m_iniKeyPrinterNm, strWK) = 0 And strWK <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, m_iniKeyPrinterNm, strWK) = 0 And strWK <> "" Then
                 strIniPrtNM = Trim(strWK)
             End If
 
@@ -537,17 +537,17 @@ Partial Public Class BarcodePrintForm
             '　　２．デフォルトプリンタ
             Dim printer As String = ""
             Dim isWan As Boolean = False
-            Dim wanPrinter As String = PrinterChecker.Com02_CheckWanPrinter(strIniPrtNM, printer, isWan)
-            Dim lstPrinter() As String = PrinterService.FK04_GetPrinter(strPrinterNM)
+            Dim wanPrinter As String = Com02.Com02_CheckWanPrinter(strIniPrtNM, printer, isWan)
+            Dim lstPrinter() As String = FK04.FK04_GetPrinter(strPrinterNM)
             For i = 0 To lstPrinter.Length - 1
                 Me.cboPrinter.AddList(lstPrinter(i), lstPrinter(i))
             Next i
             ' A name obtained from the saved printer takes priority. Otherwise strPrinterNM is
             ' tried, and after that the first listed printer.
             If wanPrinter <> "" Then
-                PrinterService.FK04_GetComboSelectIndex(Me.cboPrinter, wanPrinter, True, 0, 1)
+                FK04.FK04_GetComboSelectIndex(Me.cboPrinter, wanPrinter, True, 0, 1)
             Else
-                PrinterService.FK04_GetComboSelectIndex(Me.cboPrinter, strPrinterNM, True, 0, 1)
+                FK04.FK04_GetComboSelectIndex(Me.cboPrinter, strPrinterNM, True, 0, 1)
                 ' With an empty printer list, SelectedIndex stays -1.
                 If (Me.cboPrinter.SelectedIndex = -1) And (Me.cboPrinter.Items.Count > 0) Then
                     Me.cboPrinter.SelectedIndex = 0
@@ -1383,7 +1383,7 @@ Partial Public Class BarcodePrintForm
 
                 .Columns(0).Label = "商品ｺｰﾄﾞ" : .Columns(0).Width = 120
                 .Columns(1).Label = "品名" : .Columns(1).Width = 280
-                .Columns(2).Label = AppSession.gstrKIKAKU_TITLE : .Columns(2).Width = 280
+                .Columns(2).Label = FK01.gstrKIKAKU_TITLE : .Columns(2).Width = 280
                 .Columns(3).Label = "初回登録日時" : .Columns(3).Width = 150
 
                 ' The columns are made visible again because ShowData_Nini hides every column
@@ -1791,11 +1791,11 @@ Partial Public Class BarcodePrintForm
 
 
             'レポートデザインファイル存在チェック
-            If IniFile.Com05_CheckFileExist(AppSession.gstrRepDirNm & m_LeyoutFileNm, False) <> 0 Then   'パラメータチェック
+            If Com05.Com05_CheckFileExist(FK01.gstrRepDirNm & m_LeyoutFileNm, False) <> 0 Then   'パラメータチェック
                 ' The layout constants start with a backslash, so gstrRepDirNm is joined without
                 ' adding a separator.
                 strErrMsg = "デザインファイルがありません" & vbCrLf & _
-                "(" & AppSession.gstrRepDirNm & m_LeyoutFileNm & ")"
+                "(" & FK01.gstrRepDirNm & m_LeyoutFileNm & ")"
                 Exit Sub
             End If
 
@@ -1805,7 +1805,7 @@ Partial Public Class BarcodePrintForm
             ' This changes the default printer, not just this job's printer. The Finally restores
             ' gstrDefaultPrinterNm on every exit path, including the checks above that run before
             ' this line.
-            AppSession.FK01_SetDefaultPrinter(strPrinterNm)
+            FK01.FK01_SetDefaultPrinter(strPrinterNm)
 
             '選択行を印刷用データ格納テーブルに格納
             m_dtPrintOn = m_dtMastar.Clone()
@@ -1832,28 +1832,28 @@ Partial Public Class BarcodePrintForm
             If radTaisyo_Hin.Checked = True Then
                 ' The search conditions are logged when printing, using the current contents of
                 ' the input boxes.
-                AppSession.FK01_WriteOpeLog("検索", "対象:商品, " & _
+                FK01.FK01_WriteOpeLog("検索", "対象:商品, " & _
                 "商品コード: " & txtHinCdFr.Text & " ～ " & txtHinCdTo.Text & ", " & _
                 "仕入先コード: " & txtSirskCd.Text & ", " & _
                 "登録日: " & txtTrkYmdFr.Text & " ～ " & txtTrkYmdTo.Text)
 
             ElseIf radTaisyo_Toksk.Checked = True Then
-                AppSession.FK01_WriteOpeLog("検索", "対象:得意先, " & _
+                FK01.FK01_WriteOpeLog("検索", "対象:得意先, " & _
                 "得意先コード: " & txtTok_TokskCdFr.Text & " ～ " & txtTok_TokskCdTo.Text & ", " & _
                 "得意先分類: " & txtTok_TokskBnrCd.Text & ", " & _
                 "登録日: " & txtTok_TrkYmdFr.Text & " ～ " & txtTok_TrkYmdTo.Text)
 
             ElseIf radTaisyo_Sirsk.Checked = True Then
-                AppSession.FK01_WriteOpeLog("検索", "対象:仕入先, " & _
+                FK01.FK01_WriteOpeLog("検索", "対象:仕入先, " & _
                 "仕入先コード: " & txtSir_SirskCdFr.Text & " ～ " & txtSir_SirskCdTo.Text & ", " & _
                 "仕入先分類: " & txtSir_SirskBnrCd.Text & ", " & _
                 "登録日: " & txtSir_TrkYmdFr.Text & " ～ " & txtSir_TrkYmdTo.Text)
 
             ElseIf radTaisyo_Nini.Checked = True Then
                 If radNini_Houhou_File.Checked = True Then
-                    AppSession.FK01_WriteOpeLog("検索", "対象:任意, 方法:ファイルから読み込み")
+                    FK01.FK01_WriteOpeLog("検索", "対象:任意, 方法:ファイルから読み込み")
                 Else
-                    AppSession.FK01_WriteOpeLog("検索", "対象:任意, 方法:指定, " & "コード指定: " & _
+                    FK01.FK01_WriteOpeLog("検索", "対象:任意, 方法:指定, " & "コード指定: " & _
                                      If(radNini_Renban.Checked = True _
                                              , "連番," & txtNini_RenbanCdFr.Text & " ～ " & txtNini_RenbanCdTo.Text _
                                              , "指定文字"))
@@ -1879,14 +1879,14 @@ Partial Public Class BarcodePrintForm
             strErrMsg = ex.Message + vbCrLf + vbCrLf + st.GetMethod().ReflectedType.ToString() + vbCrLf + st.GetMethod().Name
         Finally
 
-            AppSession.FK01_SetDefaultPrinter(AppSession.gstrDefaultPrinterNm)
+            FK01.FK01_SetDefaultPrinter(FK01.gstrDefaultPrinterNm)
 
             ' Errors while closing the progress form are swallowed, so the form is still
             ' re-enabled and the message still appears.
             Try
                 If m_frmSyori IsNot Nothing Then
                     ' This form is brought to the front before the progress form closes.
-                    AppSession.FK01_FncToTopGamen(Me.Handle, "")
+                    FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
@@ -2255,7 +2255,7 @@ Partial Public Class BarcodePrintForm
         WriteIni = -255
         Try
             '前回使用したプリンター名の書込み
-            Call Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", cboPrinter.SelectedItem.Text)
+            Call Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", cboPrinter.SelectedItem.Text)
 
             WriteIni = 0
             Exit Function
@@ -2482,8 +2482,8 @@ Partial Public Class BarcodePrintForm
 
             Case radNini_Houhou_File.Checked
                 pnlNini_Sitei.Enabled = False
-                radNini_Renban.BackColor = ControlDefaults.lockedBackColor
-                radNini_NotRenban.BackColor = ControlDefaults.lockedBackColor
+                radNini_Renban.BackColor = CtlDef.lockedBackColor
+                radNini_NotRenban.BackColor = CtlDef.lockedBackColor
 
                 txtNini_FilePath.Enabled = True
                 btnNini_Sansyo.Enabled = True

@@ -57,14 +57,14 @@ Module MDL_LG81_Main
                 Application.SetCompatibleTextRenderingDefault(False)
 
                 '初期処理
-                AppSession.gstrPgID = C_PG_ID
+                FK01.gstrPgID = C_PG_ID
                 ' Exit Sub still runs Finally, which shows any error text and releases the mutex.
-                If AppSession.FK01_Initialize(True, strErrMsg) <> 0 Then
+                If FK01.FK01_Initialize(True, strErrMsg) <> 0 Then
                     Exit Sub
                 End If
 
                 '操作ログ
-                AppSession.FK01_WriteOpeLog("起動", "")
+                FK01.FK01_WriteOpeLog("起動", "")
 
                 'オープニング
                 Using dlg As New BarcodePrintForm()
@@ -75,7 +75,7 @@ Module MDL_LG81_Main
                 End Using
 
                 'アプリケーション終了処理
-                AppSession.FK01_Finalize()
+                FK01.FK01_Finalize()
             End If
 
 

@@ -243,14 +243,14 @@ Module MasterDataQueries
             ' Every optional condition above ends in "AND", so this fixed company condition must
             ' stay last and unconditional. It closes the chain and keeps the WHERE clause valid
             ' even when no filter is set.
-            strSQL.AppendLine(" KAISYA_CD = '" & AppSession.gstrKaiCd & "' ")
+            strSQL.AppendLine(" KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
             strSQL.AppendLine(" ORDER BY ")
             strSQL.AppendLine(" HIN_CD ASC ")
 
             ' A negative adapter result counts as failure. The method then leaves with -255 and a
             ' fixed message.
-            If AppSession.gcnnMain.ExecuteAdapter(strSQL.ToString, PO_ds, "Hin") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(strSQL.ToString, PO_ds, "Hin") < 0 Then
                 PO_ErrMsg = "商品マスタの読み込みに失敗しました"
                 Exit Function
             End If
@@ -337,12 +337,12 @@ Module MasterDataQueries
 
             ' This must stay last and unconditional because each preceding condition ends in
             ' "AND".
-            strSQL.AppendLine(" KAISYA_CD = '" & AppSession.gstrKaiCd & "' ")
+            strSQL.AppendLine(" KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
             strSQL.AppendLine(" ORDER BY ")
             strSQL.AppendLine(" TOKSK_CD ASC ")
 
-            If AppSession.gcnnMain.ExecuteAdapter(strSQL.ToString, PO_ds, "Toksk") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(strSQL.ToString, PO_ds, "Toksk") < 0 Then
                 PO_ErrMsg = "得意先マスタの読み込みに失敗しました"
                 Exit Function
             End If
@@ -426,12 +426,12 @@ Module MasterDataQueries
 
             ' This must stay last and unconditional because each preceding condition ends in
             ' "AND".
-            strSQL.AppendLine(" KAISYA_CD = '" & AppSession.gstrKaiCd & "' ")
+            strSQL.AppendLine(" KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
             strSQL.AppendLine(" ORDER BY ")
             strSQL.AppendLine(" SIRSK_CD ASC ")
 
-            If AppSession.gcnnMain.ExecuteAdapter(strSQL.ToString, PO_ds, "Sirsk") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(strSQL.ToString, PO_ds, "Sirsk") < 0 Then
                 PO_ErrMsg = "仕入先マスタの読み込みに失敗しました"
                 Exit Function
             End If

@@ -41,7 +41,7 @@ Module MDL_C22_003_Htu
     ''' </summary>
     Public Function MakeKoumokuList_Htu(ByRef PO_ErrMsg As String) As Integer
         Dim rtn As Integer = -255
-        Dim OneKmk As KoumokuLabel = Nothing
+        Dim OneKmk As MDL_C22_001.KoumokuDef = Nothing
 
         Try
             PO_ErrMsg = ""
@@ -53,7 +53,7 @@ Module MDL_C22_003_Htu
             ' than read from the file.
             Do
                 labelIdx += 1
-                OneKmk = New KoumokuLabel
+                OneKmk = New MDL_C22_001.KoumokuDef
                 OneKmk.Initialize()
                 OneKmk.isKoumokuType = 3
                 OneKmk.labelPoint = New Point
@@ -91,7 +91,7 @@ Module MDL_C22_003_Htu
             labelIdx = -1
             Do
                 labelIdx += 1
-                OneKmk = New KoumokuLabel
+                OneKmk = New MDL_C22_001.KoumokuDef
                 OneKmk.Initialize()
                 OneKmk.isKoumokuType = 0
 
@@ -160,7 +160,7 @@ Module MDL_C22_003_Htu
             labelIdx = -1
             Do
                 labelIdx += 1
-                OneKmk = New KoumokuLabel
+                OneKmk = New MDL_C22_001.KoumokuDef
                 OneKmk.Initialize()
                 OneKmk.isKoumokuType = 1
                 ' X is labelIdx divided by 7, rounded down, and Y is labelIdx Mod 7; for example,
@@ -286,7 +286,7 @@ Module MDL_C22_003_Htu
             labelIdx = -1
             Do
                 labelIdx += 1
-                OneKmk = New KoumokuLabel
+                OneKmk = New MDL_C22_001.KoumokuDef
                 OneKmk.Initialize()
                 OneKmk.isKoumokuType = 2
                 ' Six rows per grid column; for example, 13 gives (2, 1) and 14 gives (2, 2).

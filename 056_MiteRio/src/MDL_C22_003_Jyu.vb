@@ -31,7 +31,7 @@ Partial Module MDL_C22_003_Jyu
     Public Function MakeKoumokuList_Jyu(ByRef PO_ErrMsg As String) As Integer
 
         Dim RtnCode As Integer = -255
-        Dim uOneData As New KoumokuLabel
+        Dim uOneData As New MDL_C22_001.KoumokuDef
 
         Try
 
@@ -46,7 +46,7 @@ Partial Module MDL_C22_003_Jyu
 
             '共通項目(ID=0)→親IDなし
             For kMei As Integer = 0 To 8
-                uOneData = New KoumokuLabel
+                uOneData = New MDL_C22_001.KoumokuDef
                 uOneData.Initialize()
                 ' Common columns are hidden and always selected, so they are imported without
                 ' being shown as choices.
@@ -89,7 +89,7 @@ Partial Module MDL_C22_003_Jyu
             ' 受注ヘッダー
             '受注ヘッダー(ID=1)→親IDなし
             For kMei As Integer = 0 To 8
-                uOneData = New KoumokuLabel
+                uOneData = New MDL_C22_001.KoumokuDef
                 uOneData.Initialize()
                 uOneData.isKoumokuType = 0
                 Select Case kMei
@@ -151,7 +151,7 @@ Partial Module MDL_C22_003_Jyu
 
             'ラベル表示項目
             For kMei As Integer = 0 To 42
-                uOneData = New KoumokuLabel
+                uOneData = New MDL_C22_001.KoumokuDef
                 uOneData.Initialize()
                 uOneData.isKoumokuType = 1
                 ' The grid position comes from the loop index, seven rows per column. For example,
@@ -299,7 +299,7 @@ Partial Module MDL_C22_003_Jyu
             ' 受注ヘッダー　品名１から
 
             For kMei As Integer = 0 To 35
-                uOneData = New KoumokuLabel
+                uOneData = New MDL_C22_001.KoumokuDef
                 uOneData.Initialize()
                 uOneData.isKoumokuType = 2
                 ' This uses six rows per column instead of seven. For example, kMei 15 gives (2,

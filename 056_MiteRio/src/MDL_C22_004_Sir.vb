@@ -46,7 +46,7 @@ Partial Module MDL_C22_004_Sir
     Public Function MakeKoumokuList_Sir(ByRef PO_ErrMsg As String) As Integer
         ' Returns 0 on success and -255 if an exception is thrown while building the list.
         MakeKoumokuList_Sir = -255
-        Dim wKoumoku As KoumokuLabel
+        Dim wKoumoku As MDL_C22_001.KoumokuDef
         wKoumoku = Nothing
         Try
 

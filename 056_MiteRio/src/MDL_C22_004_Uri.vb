@@ -22,7 +22,7 @@ Partial Module MDL_C22_004_Uri
     ''' </summary>
     Public Function MakeKoumokuList_Uri(ByRef PO_ErrMsg As String) As Integer
         Dim intRet As Integer = -255
-        Dim koumoku As KoumokuLabel = New KoumokuLabel()
+        Dim koumoku As MDL_C22_001.KoumokuDef = New MDL_C22_001.KoumokuDef()
 
         Try
             PO_ErrMsg = ""
@@ -35,7 +35,7 @@ Partial Module MDL_C22_004_Uri
             Dim mCount As Integer = -1
             Do
                 mCount = mCount + 1
-                koumoku = New KoumokuLabel()
+                koumoku = New MDL_C22_001.KoumokuDef()
                 koumoku.Initialize()
                 ' Head supplement items stay at the origin and hidden, but are always marked
                 ' selected.
@@ -84,7 +84,7 @@ NextExit:
             mCount = -1
             Do
                 mCount = mCount + 1
-                koumoku = New KoumokuLabel()
+                koumoku = New MDL_C22_001.KoumokuDef()
                 koumoku.Initialize()
                 koumoku.isKoumokuType = enmKoumokuType.Detail
                 Select Case mCount
@@ -160,7 +160,7 @@ NextExit2:
             mCount = -1
             Do
                 mCount = mCount + 1
-                koumoku = New KoumokuLabel()
+                koumoku = New MDL_C22_001.KoumokuDef()
                 koumoku.Initialize()
                 koumoku.isKoumokuType = enmKoumokuType.Hosoku
                 ' The grid position comes from the case number, not from how many items were
@@ -342,7 +342,7 @@ NextExit3:
             mCount = -1
             Do
                 mCount = mCount + 1
-                koumoku = New KoumokuLabel()
+                koumoku = New MDL_C22_001.KoumokuDef()
                 koumoku.Initialize()
                 koumoku.isKoumokuType = enmKoumokuType.DetailHosoku
                 ' Same layout as above with six rows per column. For example, 15 gives column 2,

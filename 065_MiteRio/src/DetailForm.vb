@@ -111,7 +111,7 @@ Public Class DetailForm
             If ErrCheck(strMsg) < 0 Then Exit Sub
 
             '処理：操作ログの書込
-            SystemCommon.FK01_WriteOpeLog("設定", "詳細設定の保存")
+            FK01.FK01_WriteOpeLog("設定", "詳細設定の保存")
 
             ' m_Joken is updated before the printer names and the F005_UNYO shared settings are
             ' written. If a later step throws, the in-memory conditions are already changed.
@@ -120,7 +120,7 @@ Public Class DetailForm
             For i As Integer = 0 To 1
                 '印刷先プリンター設定保存
                 If m_cboPrinter(i).SelectedItem IsNot Nothing Then
-                    FileCommon.Com05_IniSet(SystemCommon.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), MDL_DL01_Main.m_iniKeyPrinterNm(i), m_cboPrinter(i).SelectedItem.Text)
+                    Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), MDL_DL01_Main.m_iniKeyPrinterNm(i), m_cboPrinter(i).SelectedItem.Text)
                 End If
             Next
 
@@ -219,7 +219,7 @@ Public Class DetailForm
                 ' The ini section is this form's Name with "002" replaced by "001", so
                 ' "FRM_DL01_002" reads and writes the section "FRM_DL01_001". btnOk_Click builds
                 ' the same section name, so renaming the form moves the stored printers.
-                If FileCommon.Com05_IniGet(SystemCommon.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), MDL_DL01_Main.m_iniKeyPrinterNm(i), strbuf) = 0 And strbuf <> "" Then
+                If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), MDL_DL01_Main.m_iniKeyPrinterNm(i), strbuf) = 0 And strbuf <> "" Then
                     strTargetPrinter = Trim(strbuf)
                 End If
 
@@ -290,7 +290,7 @@ Public Class DetailForm
                 chkInjiHinCd.Checked = .InjiHinCd
                 chkInjiHinNm2.Checked = .InjiHinNm2
                 ' The designer caption is replaced at runtime by the system-wide title.
-                chkInjiHinNm2.Text = SystemCommon.gstrKIKAKU_TITLE
+                chkInjiHinNm2.Text = FK01.gstrKIKAKU_TITLE
                 chkInjiKubunKisai.Checked = .injiKubunKisai
                 chkInjiTaxInvoiceNo.Checked = .injiTaxInvoiceNo
                 chkWrOn_Mitumori_Sd.Checked = .WrOn_Mitumori_Sd
@@ -337,7 +337,7 @@ Public Class DetailForm
             End With
 
             ' When hidden, the checkbox keeps the loaded value, and SetJoken saves it unchanged.
-            If SystemCommon.gunyWEB_REPORT_OPTION = AppDefinitions.genmWebReportOption.Ari Then
+            If FK01.gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari Then
                 lblWebReport_Sd.Visible = True
                 chkWrOn_Mitumori_Sd.Visible = True
             Else

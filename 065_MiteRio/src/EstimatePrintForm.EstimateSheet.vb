@@ -77,7 +77,7 @@ Partial Public Class EstimatePrintForm
                 ' total is placed on it.
                 Call MakeNewPage(WW_PAGE_NO, DR(0))
                 '' 総合計
-                If CInt(DR(0)("TAX_PROC_FL")) <> AppDefinitions.genmTaxProcFl.DenUti Then
+                If CInt(DR(0)("TAX_PROC_FL")) <> FKDef.genmTaxProcFl.DenUti Then
                     .Cell("**御見積合計金額").Attr.Format = "\\#,##0"
                     .Cell("**御見積合計金額").Value = WW_TotalKIN + WW_TotalIKKATUZEI
                 Else
@@ -86,19 +86,19 @@ Partial Public Class EstimatePrintForm
                 End If
 
                 '' for WRUP社コード
-                m_WRUploadKin = If(CInt(DR(0)("TAX_PROC_FL")) <> AppDefinitions.genmTaxProcFl.DenUti, WW_TotalKIN + WW_TotalIKKATUZEI, WW_TotalKIN)
+                m_WRUploadKin = If(CInt(DR(0)("TAX_PROC_FL")) <> FKDef.genmTaxProcFl.DenUti, WW_TotalKIN + WW_TotalIKKATUZEI, WW_TotalKIN)
                 ' The upload amount set just above matches the printed total, so flag 2 uses KIN
                 ' alone.
                 m_WRUploadKaiNm = CStr(DR(0)("KAISYA_NM")).Trim()
 
 
-                ' Only rows whose LINE_NO is below SystemCommon.gunyTAX_LAST_LINE_NO are printed.
+                ' Only rows whose LINE_NO is below FK01.gunyTAX_LAST_LINE_NO are printed.
                 ' All other rows are skipped.
                 For i As Integer = 0 To DR.Length - 1
                     WR = DR(i)    '項目
 
                     'ヘッダーを出力する行がらみの処理(ページ~税)
-                    If CInt(WR("LINE_NO")) < SystemCommon.gunyTAX_LAST_LINE_NO Then
+                    If CInt(WR("LINE_NO")) < FK01.gunyTAX_LAST_LINE_NO Then
 
                         '一行当りの明細数を超えたときは、次の明細行を作成する
                         '----------------------------------------------------------
@@ -160,32 +160,32 @@ Partial Public Class EstimatePrintForm
                             If CDec(WR("SUR")) <> 0 Then
                                 Select Case MDL_DL01_Main.m_Joken.SurInjiDecZero
                                     Case (QuotationReportData.enmInjiDecimalZero.Zero)
-                                        .Cell("**明細_数量", 0, WW_LINE).Value = DateFormatCommon.ToCurrency(DateFormatCommon.ToEffectiveDigit_Zero(WR("SUR").ToString, SystemCommon.gKetaSUR_SYOSU_DISP))
+                                        .Cell("**明細_数量", 0, WW_LINE).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(WR("SUR").ToString, FK01.gKetaSUR_SYOSU_DISP))
                                     Case (QuotationReportData.enmInjiDecimalZero.Space)
-                                        .Cell("**明細_数量", 0, WW_LINE).Value = DateFormatCommon.ToCurrency(DateFormatCommon.ToEffectiveDigit(WR("SUR").ToString, SystemCommon.gKetaSUR_SYOSU_DISP))
+                                        .Cell("**明細_数量", 0, WW_LINE).Value = Com06.ToCurrency(Com06.ToEffectiveDigit(WR("SUR").ToString, FK01.gKetaSUR_SYOSU_DISP))
                                     Case Else
-                                        If SystemCommon.gKetaSUR_SYOSU_DISP = 0 Then
-                                            .Cell("**明細_数量", 0, WW_LINE).Value = DateFormatCommon.ToCurrency(DateFormatCommon.ToEffectiveDigit_Zero(WR("SUR").ToString, SystemCommon.gKetaSUR_SYOSU_DISP))
+                                        If FK01.gKetaSUR_SYOSU_DISP = 0 Then
+                                            .Cell("**明細_数量", 0, WW_LINE).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(WR("SUR").ToString, FK01.gKetaSUR_SYOSU_DISP))
                                         Else
                                             ' Trailing zeros and then the point are trimmed, so
                                             ' "1.50" becomes "1.5" and "2.00" becomes "2". With
                                             ' zero decimal digits this branch is avoided, because
                                             ' trimming would turn "100" into "1".
-                                            .Cell("**明細_数量", 0, WW_LINE).Value = DateFormatCommon.ToCurrency(DateFormatCommon.ToEffectiveDigit_Zero(WR("SUR").ToString, SystemCommon.gKetaSUR_SYOSU_DISP)).TrimEnd(CChar("0")).TrimEnd(CChar("."))
+                                            .Cell("**明細_数量", 0, WW_LINE).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(WR("SUR").ToString, FK01.gKetaSUR_SYOSU_DISP)).TrimEnd(CChar("0")).TrimEnd(CChar("."))
                                         End If
                                 End Select
                             End If
                             If CDec(WR("TANKA")) <> 0 Then
                                 Select Case MDL_DL01_Main.m_Joken.TankaInjiDecZero
                                     Case (QuotationReportData.enmInjiDecimalZero.Zero)
-                                        .Cell("**明細_単価", 0, WW_LINE).Value = DateFormatCommon.ToCurrency(DateFormatCommon.ToEffectiveDigit_Zero(WR("TANKA").ToString, SystemCommon.gKetaTANKA_SYOSU_DISP))
+                                        .Cell("**明細_単価", 0, WW_LINE).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(WR("TANKA").ToString, FK01.gKetaTANKA_SYOSU_DISP))
                                     Case (QuotationReportData.enmInjiDecimalZero.Space)
-                                        .Cell("**明細_単価", 0, WW_LINE).Value = DateFormatCommon.ToCurrency(DateFormatCommon.ToEffectiveDigit(WR("TANKA").ToString, SystemCommon.gKetaTANKA_SYOSU_DISP))
+                                        .Cell("**明細_単価", 0, WW_LINE).Value = Com06.ToCurrency(Com06.ToEffectiveDigit(WR("TANKA").ToString, FK01.gKetaTANKA_SYOSU_DISP))
                                     Case Else
-                                        If SystemCommon.gKetaTANKA_SYOSU_DISP = 0 Then
-                                            .Cell("**明細_単価", 0, WW_LINE).Value = DateFormatCommon.ToCurrency(DateFormatCommon.ToEffectiveDigit_Zero(WR("TANKA").ToString, SystemCommon.gKetaTANKA_SYOSU_DISP))
+                                        If FK01.gKetaTANKA_SYOSU_DISP = 0 Then
+                                            .Cell("**明細_単価", 0, WW_LINE).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(WR("TANKA").ToString, FK01.gKetaTANKA_SYOSU_DISP))
                                         Else
-                                            .Cell("**明細_単価", 0, WW_LINE).Value = DateFormatCommon.ToCurrency(DateFormatCommon.ToEffectiveDigit_Zero(WR("TANKA").ToString, SystemCommon.gKetaTANKA_SYOSU_DISP)).TrimEnd(CChar("0")).TrimEnd(CChar("."))
+                                            .Cell("**明細_単価", 0, WW_LINE).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(WR("TANKA").ToString, FK01.gKetaTANKA_SYOSU_DISP)).TrimEnd(CChar("0")).TrimEnd(CChar("."))
                                         End If
                                 End Select
                             End If
@@ -208,14 +208,14 @@ Partial Public Class EstimatePrintForm
                             If CDec(WR("TANKA")) <> 0 Then
                                 Select Case MDL_DL01_Main.m_Joken.TankaInjiDecZero
                                     Case (QuotationReportData.enmInjiDecimalZero.Zero)
-                                        .Cell("**明細_原価単価", 0, WW_LINE).Value = DateFormatCommon.ToCurrency(DateFormatCommon.ToEffectiveDigit_Zero(WR("GENTANKA").ToString, SystemCommon.gKetaTANKA_SYOSU_DISP))
+                                        .Cell("**明細_原価単価", 0, WW_LINE).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(WR("GENTANKA").ToString, FK01.gKetaTANKA_SYOSU_DISP))
                                     Case (QuotationReportData.enmInjiDecimalZero.Space)
-                                        .Cell("**明細_原価単価", 0, WW_LINE).Value = DateFormatCommon.ToCurrency(DateFormatCommon.ToEffectiveDigit(WR("GENTANKA").ToString, SystemCommon.gKetaTANKA_SYOSU_DISP))
+                                        .Cell("**明細_原価単価", 0, WW_LINE).Value = Com06.ToCurrency(Com06.ToEffectiveDigit(WR("GENTANKA").ToString, FK01.gKetaTANKA_SYOSU_DISP))
                                     Case Else
-                                        If SystemCommon.gKetaTANKA_SYOSU_DISP = 0 Then
-                                            .Cell("**明細_原価単価", 0, WW_LINE).Value = DateFormatCommon.ToCurrency(DateFormatCommon.ToEffectiveDigit_Zero(WR("GENTANKA").ToString, SystemCommon.gKetaTANKA_SYOSU_DISP))
+                                        If FK01.gKetaTANKA_SYOSU_DISP = 0 Then
+                                            .Cell("**明細_原価単価", 0, WW_LINE).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(WR("GENTANKA").ToString, FK01.gKetaTANKA_SYOSU_DISP))
                                         Else
-                                            .Cell("**明細_原価単価", 0, WW_LINE).Value = DateFormatCommon.ToCurrency(DateFormatCommon.ToEffectiveDigit_Zero(WR("GENTANKA").ToString, SystemCommon.gKetaTANKA_SYOSU_DISP)).TrimEnd(CChar("0")).TrimEnd(CChar("."))
+                                            .Cell("**明細_原価単価", 0, WW_LINE).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(WR("GENTANKA").ToString, FK01.gKetaTANKA_SYOSU_DISP)).TrimEnd(CChar("0")).TrimEnd(CChar("."))
                                         End If
                                 End Select
                             End If
@@ -252,10 +252,10 @@ Partial Public Class EstimatePrintForm
                     ' TAX_PROC_FL decides the summary layout, while the grand totals use the first
                     ' row's flag.
                     WW_KAZEI_KBN = 0
-                    Select Case CType(CInt(WR("TAX_PROC_FL")), AppDefinitions.genmTaxProcFl)
-                        Case (AppDefinitions.genmTaxProcFl.DenSoto),
-                             (AppDefinitions.genmTaxProcFl.DenMeisaiSoto),
-                             (AppDefinitions.genmTaxProcFl.DenUti)
+                    Select Case CType(CInt(WR("TAX_PROC_FL")), FKDef.genmTaxProcFl)
+                        Case (FKDef.genmTaxProcFl.DenSoto),
+                             (FKDef.genmTaxProcFl.DenMeisaiSoto),
+                             (FKDef.genmTaxProcFl.DenUti)
                             ' Only these three flags print a second, tax line for each rate. Every
                             ' other flag prints only the amount line.
                             WW_KAZEI_KBN = 1
@@ -310,8 +310,8 @@ Partial Public Class EstimatePrintForm
                                         ' The first line for each rate is labelled tax-included
                                         ' for DenUti and tax-excluded for every other flag. Both
                                         ' print Amount.
-                                        Select Case CType(CInt(WR("TAX_PROC_FL")), AppDefinitions.genmTaxProcFl)
-                                            Case (AppDefinitions.genmTaxProcFl.DenUti)
+                                        Select Case CType(CInt(WR("TAX_PROC_FL")), FKDef.genmTaxProcFl)
+                                            Case (FKDef.genmTaxProcFl.DenUti)
                                                 ''消費税等
                                                 .Cell("**明細_規格型番", 0, WW_LINE).Value = "税込金額 (" & WW_KAZEIRIT & ")"
                                                 .Cell("**明細_入力金額", 0, WW_LINE).Value = m_TotalByZeirit(i).Amount
@@ -323,13 +323,13 @@ Partial Public Class EstimatePrintForm
                                         End Select
                                     Else
 
-                                        Select Case CType(CInt(WR("TAX_PROC_FL")), AppDefinitions.genmTaxProcFl)
-                                            Case (AppDefinitions.genmTaxProcFl.DenSoto),
-                                                 (AppDefinitions.genmTaxProcFl.DenMeisaiSoto)
+                                        Select Case CType(CInt(WR("TAX_PROC_FL")), FKDef.genmTaxProcFl)
+                                            Case (FKDef.genmTaxProcFl.DenSoto),
+                                                 (FKDef.genmTaxProcFl.DenMeisaiSoto)
                                                 ''消費税等
                                                 .Cell("**明細_規格型番", 0, WW_LINE).Value = "消費税   (" & WW_KAZEIRIT & ")"
                                                 .Cell("**明細_入力金額", 0, WW_LINE).Value = m_TotalByZeirit(i).Tax
-                                            Case (AppDefinitions.genmTaxProcFl.DenUti)
+                                            Case (FKDef.genmTaxProcFl.DenUti)
                                                 ''消費税等
                                                 .Cell("**明細_規格型番", 0, WW_LINE).Value = "内消費税 (" & WW_KAZEIRIT & ")"
                                                 .Cell("**明細_入力金額", 0, WW_LINE).Value = m_TotalByZeirit(i).Tax
@@ -345,7 +345,7 @@ Partial Public Class EstimatePrintForm
                 End If
 
                 '' 総合計
-                If CInt(DR(0)("TAX_PROC_FL")) <> AppDefinitions.genmTaxProcFl.DenUti Then
+                If CInt(DR(0)("TAX_PROC_FL")) <> FKDef.genmTaxProcFl.DenUti Then
                     .Cell("**合計").Attr.Format = "\\#,##0"
                     .Cell("**合計").Value = WW_TotalKIN + WW_TotalIKKATUZEI
                 Else
@@ -353,7 +353,7 @@ Partial Public Class EstimatePrintForm
                     .Cell("**合計").Value = WW_TotalKIN
                 End If
 
-                If CInt(DR(0)("TAX_PROC_FL")) <> AppDefinitions.genmTaxProcFl.DenUti Then
+                If CInt(DR(0)("TAX_PROC_FL")) <> FKDef.genmTaxProcFl.DenUti Then
                     ' With flag 2, the tax-excluded cell shows KIN, and the tax is shown in
                     ' parentheses as included tax.
                     .Cell("**税抜合計金額").Value = WW_TotalZEIOFF.ToString("\\#,##0")
@@ -372,7 +372,7 @@ Partial Public Class EstimatePrintForm
                     ' The margin is gross profit over the tax-excluded total. For example, 10,000
                     ' and a cost of 7,000 give 30.00%. With a zero total the cell stays blank,
                     ' which avoids dividing by zero.
-                    w_per = DecimalRounder.COM07_RoundDecimal((WW_TotalZEIOFF - WW_TotalGEN_ZEIOFF) / WW_TotalZEIOFF * 100, 2, DecimalRounder.Com07_RoundKbn.UpDown, False)
+                    w_per = Com07.COM07_RoundDecimal((WW_TotalZEIOFF - WW_TotalGEN_ZEIOFF) / WW_TotalZEIOFF * 100, 2, Com07.Com07_RoundKbn.UpDown, False)
                     .Cell("**粗利率").Value = CDec(w_per).ToString("#,##0.00") & "%"
                 End If
 

@@ -43,23 +43,23 @@ Partial Public Class EstimatePrintForm
             ' empty. Maximized ignores the saved bounds, and minimized restores nothing. A
             ' non-numeric size makes CInt throw, which the Catch reports before setting
             ' DialogResult to Abort.
-            If FileCommon.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "WindowState", strValue) = 0 And strValue <> "" Then
+            If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "WindowState", strValue) = 0 And strValue <> "" Then
                 If strValue = CStr(FormWindowState.Maximized) Then
                     Me.WindowState = FormWindowState.Maximized
                 ElseIf strValue <> CStr(FormWindowState.Minimized) Then
-                    If FileCommon.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", strValue) = 0 And strValue <> "" Then
+                    If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", strValue) = 0 And strValue <> "" Then
                         Me.Width = CInt(strValue)
                     End If
 
-                    If FileCommon.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", strValue) = 0 And strValue <> "" Then
+                    If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", strValue) = 0 And strValue <> "" Then
                         Me.Height = CInt(strValue)
                     End If
 
-                    If FileCommon.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenTop", strValue) = 0 And strValue <> "" Then
+                    If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenTop", strValue) = 0 And strValue <> "" Then
                         Me.Top = CInt(strValue)
                     End If
 
-                    If FileCommon.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", strValue) = 0 And strValue <> "" Then
+                    If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", strValue) = 0 And strValue <> "" Then
                         Me.Left = CInt(strValue)
                     End If
                 End If
@@ -67,7 +67,7 @@ Partial Public Class EstimatePrintForm
 
             ' Preview is off only when the stored value is exactly "0". A missing key or a failed
             ' read leaves it on.
-            If FileCommon.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "Preview", strValue) = 0 And strValue = "0" Then
+            If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "Preview", strValue) = 0 And strValue = "0" Then
                 chkPreview.Checked = False
             Else
                 chkPreview.Checked = True
@@ -261,16 +261,16 @@ Partial Public Class EstimatePrintForm
 
         ' A minimized state is saved as is. On the next open, the constructor then skips the saved
         ' size and position, so the minimized bounds are never restored.
-        FileCommon.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
-        FileCommon.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-        FileCommon.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
-        FileCommon.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-        FileCommon.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
+        Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+        Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+        Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+        Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
 
         If chkPreview.Checked Then
-            FileCommon.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Preview", "1")
+            Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Preview", "1")
         Else
-            FileCommon.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Preview", "0")
+            Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Preview", "0")
         End If
 
 

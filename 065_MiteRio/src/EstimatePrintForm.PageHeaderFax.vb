@@ -1,6 +1,6 @@
 Imports MiteRio.MDL_DL01_Main
-Imports DateFormatCommon
-Imports AppDefinitions
+Imports MiteRio.Com06
+Imports MiteRio.FKDef
 Imports AdvanceSoftware.VBReport
 Imports FarPoint.Win.Spread
 Imports System.IO
@@ -177,7 +177,7 @@ Partial Public Class EstimatePrintForm
 
 
             .Cell("**先方注文NO").Value = CStr(PI_dr("TOKSK_TNO")).Trim            'T見積ヘッダー
-            .Cell("**明細ヘッダ_規格型番").Value = SystemCommon.gstrKIKAKU_TITLE
+            .Cell("**明細ヘッダ_規格型番").Value = FK01.gstrKIKAKU_TITLE
 
         End With
 
@@ -197,7 +197,7 @@ Partial Public Class EstimatePrintForm
             PO_ErrMsg = ""
 
             '画面インスタンス生成
-            m_frmSyori = New ProgressForm(Me, True, {"データ出力中　　" & m_nowDocNm})
+            m_frmSyori = New FRM_COM09_001(Me, True, {"データ出力中　　" & m_nowDocNm})
 
             ' In list mode one FAX page is printed per row of m_dtPrintOn; otherwise a single
             ' page is printed for one quote.
@@ -207,7 +207,7 @@ Partial Public Class EstimatePrintForm
 
                 With Me.XlsxReport1
                     '帳票名称
-                    .FileName = SystemCommon.gstrXlsDirNm & "\" & m_ExcelTemplateNm
+                    .FileName = FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm
 
                     'VBReportの初期化と起動
                     .Report.Start(ReportMode.Create, m_nowDocNm)
@@ -285,7 +285,7 @@ Partial Public Class EstimatePrintForm
 
                 With Me.XlsxReport1
                     '帳票名称
-                    .FileName = SystemCommon.gstrXlsDirNm & "\" & m_ExcelTemplateNm
+                    .FileName = FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm
 
                     'VBReportの初期化と起動
                     .Report.Start(ReportMode.Create, m_nowDocNm)
@@ -353,7 +353,7 @@ Partial Public Class EstimatePrintForm
                     ' The call to bring a screen forward happens only in list mode;
                     ' single-quote mode skips it.
                     Dim hwnd As IntPtr = Me.Handle
-                    SystemCommon.FK01_FncToTopGamen(hwnd, PO_ErrMsg)
+                    FK01.FK01_FncToTopGamen(hwnd, PO_ErrMsg)
                 End If
                 m_frmSyori.Close()
                 m_frmSyori = Nothing

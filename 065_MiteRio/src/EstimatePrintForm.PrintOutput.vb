@@ -80,7 +80,7 @@ Partial Public Class EstimatePrintForm
             Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
             'Excelデザインファイルの指定
-            If FileCommon.Com05_CheckFileExist(gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
+            If Com05.Com05_CheckFileExist(gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
                 VS_ErrMsg = "デザインファイルがありません" & vbNewLine & "(" & gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
                 Exit Sub
             End If
@@ -287,7 +287,7 @@ Partial Public Class EstimatePrintForm
             PO_ErrMsg = ""
 
             'データ出力中画面生成（ｷｬﾝｾﾙﾎﾞﾀﾝなし）
-            m_frmSyori = New ProgressForm(Me, True, New String() {("データ出力中　　" & m_nowDocNm)})
+            m_frmSyori = New FRM_COM09_001(Me, True, New String() {("データ出力中　　" & m_nowDocNm)})
             If m_sokuden = False Then
                 m_frmSyori.SetBarValue(m_dtPrintOn.Rows.Count, 0, 0)
 

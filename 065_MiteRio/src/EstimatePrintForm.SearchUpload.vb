@@ -145,7 +145,7 @@ Partial Public Class EstimatePrintForm
 
             'プログレスバーをインスタンス化
             If m_frmSyori Is Nothing Then
-                m_frmSyori = New ProgressForm(Me, True _
+                m_frmSyori = New FRM_COM09_001(Me, True _
                     , New String() {"データ取得中", "データ表示中"})
                 m_frmSyori.SetBarValue(1, 0, 0)
             End If
@@ -159,7 +159,7 @@ Partial Public Class EstimatePrintForm
             ' With the web report option on and the link box checked, only rows whose WR_USER_NAME
             ' is found in the web report database stay in the list. The original rows are copied
             ' first because m_dtDenpyo is emptied and then refilled from that copy.
-            If gunyWEB_REPORT_OPTION = AppDefinitions.genmWebReportOption.Ari AndAlso chkWRRenkei.Checked Then
+            If gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari AndAlso chkWRRenkei.Checked Then
                 Dim dtDenpyoOri As DataTable = m_dtDenpyo.Copy
                 Dim i As Integer
                 '------------------------------------------------------------
@@ -409,12 +409,12 @@ Partial Public Class EstimatePrintForm
                 For i = 0 To m_dtDenpyo.Rows.Count - 1
                     With m_dtDenpyo.Rows(i)
                         '見積書データ連携情報を表示
-                        spdBody_Sheet1.Cells(i, 0).Text = DateFormatCommon.Com06_DayFmt(.Item("DEN_YMD").ToString())
+                        spdBody_Sheet1.Cells(i, 0).Text = Com06.Com06_DayFmt(.Item("DEN_YMD").ToString())
                         spdBody_Sheet1.Cells(i, 1).Text = .Item("MIT_NO").ToString
                         spdBody_Sheet1.Cells(i, 2).Text = .Item("TOKSK_NM1").ToString()
                         spdBody_Sheet1.Cells(i, 3).Text = .Item("NOUNYU_NM1").ToString()
-                        spdBody_Sheet1.Cells(i, 4).Text = DateFormatCommon.Com06_DayFmt(.Item("START_YMD").ToString())
-                        spdBody_Sheet1.Cells(i, 5).Text = DateFormatCommon.Com06_DayFmt(.Item("END_YMD").ToString())
+                        spdBody_Sheet1.Cells(i, 4).Text = Com06.Com06_DayFmt(.Item("START_YMD").ToString())
+                        spdBody_Sheet1.Cells(i, 5).Text = Com06.Com06_DayFmt(.Item("END_YMD").ToString())
                         spdBody_Sheet1.Cells(i, 6).Text = .Item("TAN_RM").ToString()
                         spdBody_Sheet1.Cells(i, 7).Text = .Item("INPMAN_RM").ToString()
                     End With
@@ -484,7 +484,7 @@ Partial Public Class EstimatePrintForm
                     SyoriBtnChg(SyoriBtnIdxCom.F6, SyoriBtnState.OutOfUse)   '全選択(共通) 21.01.07
                     ' Upload is available only when the web report option is on. Detail is the
                     ' only other key enabled in display mode.
-                    If gunyWEB_REPORT_OPTION = AppDefinitions.genmWebReportOption.Ari Then
+                    If gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari Then
                         SyoriBtnChg(SyoriBtnIdxCom.F7, SyoriBtnState.CanUse)   'ｱｯﾌﾟﾛｰﾄﾞ
                     Else
                         SyoriBtnChg(SyoriBtnIdxCom.F7, SyoriBtnState.OutOfUse)   'ｱｯﾌﾟﾛｰﾄﾞ 'OutOfUse→呼出し時CanUse
@@ -558,7 +558,7 @@ Partial Public Class EstimatePrintForm
 
             ' The design template must exist before anything is uploaded. Exit Sub still passes
             ' through Finally, so the message is shown and the form is re-enabled.
-            If FileCommon.Com05_CheckFileExist(gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
+            If Com05.Com05_CheckFileExist(gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
                 strErrMsg = "デザインファイルがありません" & ControlChars.CrLf & _
                         "(" & gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
                 Exit Sub

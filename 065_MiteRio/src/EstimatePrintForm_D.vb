@@ -82,7 +82,7 @@ Partial Public Class EstimatePrintForm
 
         Try
             wstrBuf = ""
-            Call Com05_IniGet(SystemCommon.gstrMyPgIniFullPath, Me.Name, "SortTokskCd", wstrBuf)
+            Call Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "SortTokskCd", wstrBuf)
             If wstrBuf = "1" Then
                 m_Joken.SortTokskCd = True
             Else
@@ -90,7 +90,7 @@ Partial Public Class EstimatePrintForm
             End If
 
             wstrBuf = ""
-            Call Com05_IniGet(SystemCommon.gstrMyPgIniFullPath, Me.Name, "SokudenPreviewOn", wstrBuf)
+            Call Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "SokudenPreviewOn", wstrBuf)
             ' A missing key leaves wstrBuf empty, so preview defaults to on. SortTokskCd defaults
             ' to off unless the value is "1".
             If wstrBuf = "0" Then
@@ -99,7 +99,7 @@ Partial Public Class EstimatePrintForm
                 m_Joken.SokudenPreviewOn = True
             End If
             For i As Integer = 0 To 2
-                Call Com05_IniGet(SystemCommon.gstrMyPgIniFullPath, Me.Name, m_iniKeyInsatuOn(i), wstrBuf)
+                Call Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, m_iniKeyInsatuOn(i), wstrBuf)
                 ' Only "0" clears the checkbox. Any other value checks it.
                 If wstrBuf.Trim = "0" Then
                     m_chkInsatuOn(i).Checked = False
@@ -133,20 +133,20 @@ Partial Public Class EstimatePrintForm
         Try
             ' Writes "1"/"0", the values ReadIni parses.
             If m_Joken.SortTokskCd Then
-                Call Com05_IniSet(SystemCommon.gstrMyPgIniFullPath, Me.Name, "SortTokskCd", "1")
+                Call Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "SortTokskCd", "1")
             Else
-                Call Com05_IniSet(SystemCommon.gstrMyPgIniFullPath, Me.Name, "SortTokskCd", "0")
+                Call Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "SortTokskCd", "0")
             End If
             If m_Joken.SokudenPreviewOn Then
-                Call Com05_IniSet(SystemCommon.gstrMyPgIniFullPath, Me.Name, "SokudenPreviewOn", "1")
+                Call Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "SokudenPreviewOn", "1")
             Else
-                Call Com05_IniSet(SystemCommon.gstrMyPgIniFullPath, Me.Name, "SokudenPreviewOn", "0")
+                Call Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "SokudenPreviewOn", "0")
             End If
             For i As Integer = 0 To 2
                 If m_chkInsatuOn(i).Checked Then
-                    Call Com05_IniSet(SystemCommon.gstrMyPgIniFullPath, Me.Name, m_iniKeyInsatuOn(i), "1")
+                    Call Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, m_iniKeyInsatuOn(i), "1")
                 Else
-                    Call Com05_IniSet(SystemCommon.gstrMyPgIniFullPath, Me.Name, m_iniKeyInsatuOn(i), "0")
+                    Call Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, m_iniKeyInsatuOn(i), "0")
                 End If
             Next
             intRtn = 0
@@ -303,7 +303,7 @@ Partial Public Class EstimatePrintForm
 
 
             'インスタンス生成(ProgressBar出し分け、ステータス文字変更可)
-            m_frmSyori = New ProgressForm(Me, True, {"アップロード中　　" & m_nowDocNm})
+            m_frmSyori = New FRM_COM09_001(Me, True, {"アップロード中　　" & m_nowDocNm})
 
             'ProgressBar設定
             m_frmSyori.SetBarValue(m_dtPrintOn.Rows.Count, 0, 0)
@@ -311,7 +311,7 @@ Partial Public Class EstimatePrintForm
 
             With XlsxReport1
                 '帳票オブジェクトにExcelファイル設定
-                .FileName = SystemCommon.gstrXlsDirNm & "\" & m_ExcelTemplateNm
+                .FileName = FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm
 
                 ' Str puts a leading space before positive numbers. The tick value makes each
                 ' report name from this run distinct.
@@ -361,7 +361,7 @@ Partial Public Class EstimatePrintForm
                                     blnSkip = True
                                 Else
                                     '**チョボ履歴**
-                                    intResult = ChoboRecordCheck("tk", wrTokskKey, m_PgTableInfo.PG_ID, CStr(wRows(i)("MDATA_NO")), m_PgTableInfo.PG_NM, SystemCommon.gstrInpMan, PO_ErrMsg, 0)
+                                    intResult = ChoboRecordCheck("tk", wrTokskKey, m_PgTableInfo.PG_ID, CStr(wRows(i)("MDATA_NO")), m_PgTableInfo.PG_NM, FK01.gstrInpMan, PO_ErrMsg, 0)
                                     If intResult <> 0 Then
                                         wrFlNo = 1
                                         blnSkip = True
@@ -414,7 +414,7 @@ Partial Public Class EstimatePrintForm
                                 wrFLCtrl.PgId = m_PgTableInfo.PG_ID
                                 wrFLCtrl.PgNm = m_PgTableInfo.PG_NM
                                 wrFLCtrl.GokeiKin = m_WRUploadKin
-                                wrFLCtrl.Inpman = SystemCommon.gstrInpMan
+                                wrFLCtrl.Inpman = FK01.gstrInpMan
 
                                 intResult = WRUploadProcess(wrFLCtrl, 0, wrTokskKey, PO_ErrMsg, 0)
                                 If intResult <> 0 Then

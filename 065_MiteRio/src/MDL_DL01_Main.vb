@@ -28,7 +28,7 @@ Module MDL_DL01_Main
     Private m_mutex As Mutex
 
     Public m_Joken As QuotationReportData.Joken
-    Public m_frmSyori As ProgressForm = Nothing
+    Public m_frmSyori As FRM_COM09_001 = Nothing
 
     Public m_dtDenpyo As DataTable
     Public m_dtPrintOn As DataTable
@@ -69,17 +69,17 @@ Module MDL_DL01_Main
             Application.SetCompatibleTextRenderingDefault(False)
 
             'プログラムIDの設定
-            SystemCommon.gstrPgID = C_PG_ID
+            FK01.gstrPgID = C_PG_ID
 
             '初期処理
-            If (SystemCommon.FK01_Initialize(True, errMessage) <> 0) Then
+            If (FK01.FK01_Initialize(True, errMessage) <> 0) Then
                 ' Finally still runs here, so the mutex is released and any text in errMessage is
                 ' shown.
                 Exit Sub
             End If
 
             '操作ログ
-            SystemCommon.FK01_WriteOpeLog("起動", "")
+            FK01.FK01_WriteOpeLog("起動", "")
 
             Using Form As New EstimatePrintForm
                 If Form.DialogResult <> DialogResult.Abort Then
@@ -89,7 +89,7 @@ Module MDL_DL01_Main
             End Using
 
             '終了時処理
-            SystemCommon.FK01_Finalize()
+            FK01.FK01_Finalize()
         Catch ex As Exception
             ' Frame 0 of a new trace is Main itself, not where the exception was thrown.
             Dim st As StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)

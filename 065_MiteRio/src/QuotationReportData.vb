@@ -116,7 +116,7 @@ Module QuotationReportData
             NounyuNm_Like = ""
             ' The office filter starts with the login office only when the system setting asks for
             ' it. Otherwise it starts empty.
-            If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then
+            If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                 JigyouCd = gstrInpJigyou
             Else
                 JigyouCd = ""

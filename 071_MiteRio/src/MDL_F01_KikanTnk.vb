@@ -19,15 +19,15 @@ Module MDL_F01_KikanTnk
   End Enum
 
   Private m_clsKikanTnk As CLS_M61_KikanTnk
-  Private m_clsHin As ProductRepository
+  Private m_clsHin As CLS_M52_Hin
 
-  Private m_clsKazei As TaxClassMaster = Nothing
+  Private m_clsKazei As CLS_M01_Kazei = Nothing
   Private m_zeiritA2 As Integer
   Private m_existMyRec As Boolean
   Private m_existIdNuki As Boolean
   Private m_existIdKomi As Boolean
 
-  Private m_lstHin As New List(Of ProductRepository.gtypHin)
+  Private m_lstHin As New List(Of CLS_M52_Hin.gtypHin)
   Private m_hinCdList As New List(Of String)                               '商品コードリスト
 
 #Region "単価インポート"
@@ -219,7 +219,7 @@ Module MDL_F01_KikanTnk
         Exit Try
       End If
 
-      m_clsHin = New ProductRepository(gcnnMain)
+      m_clsHin = New CLS_M52_Hin(gcnnMain)
 
       If m_clsHin.GetHin(m_lstHin, PO_ErrMsg) < 0 Then
         Exit Try
@@ -233,7 +233,7 @@ Module MDL_F01_KikanTnk
       End If
 
       '消費税率取得
-      m_clsKazei = New TaxClassMaster(gcnnMain)
+      m_clsKazei = New CLS_M01_Kazei(gcnnMain)
       m_zeiritA2 = 0
 
       ' The date is formatted with the invariant culture so the key is always a Gregorian yyyyMMdd
@@ -415,12 +415,12 @@ Module MDL_F01_KikanTnk
 
             nowName = "登録区分" & " (" & CStr(nowIndex + 1) & "列目) "
 
-            If val <> CInt(Definitions.genmKikanTnkFl.Rit).ToString And val <> CInt(Definitions.genmKikanTnkFl.Tnk).ToString Then        '　0:掛率  1:単価 以外
-              PO_ErrMsg = nowName & "に " & CInt(Definitions.genmKikanTnkFl.Rit).ToString & "," & CInt(Definitions.genmKikanTnkFl.Tnk).ToString & " 以外の値が指定されています" & "     値 = " & val
+            If val <> CInt(FKDef.genmKikanTnkFl.Rit).ToString And val <> CInt(FKDef.genmKikanTnkFl.Tnk).ToString Then        '　0:掛率  1:単価 以外
+              PO_ErrMsg = nowName & "に " & CInt(FKDef.genmKikanTnkFl.Rit).ToString & "," & CInt(FKDef.genmKikanTnkFl.Tnk).ToString & " 以外の値が指定されています" & "     値 = " & val
               Exit Try
             End If
 
-            udtKikanTnk.KIKAN_TNK_FL = CType(CInt(val), Definitions.genmKikanTnkFl)
+            udtKikanTnk.KIKAN_TNK_FL = CType(CInt(val), FKDef.genmKikanTnkFl)
 
             '商品コードについてループする全てのレコードで、期間単価区分を一緒にする
             For iKoumoku As Integer = 0 To PO_List.Count - 1
@@ -440,7 +440,7 @@ Module MDL_F01_KikanTnk
             val = val.Replace("'", "’")
 
             'サイズチェック・デコーダー
-            val = CommonStringUtils.Com06_StrCut(val, 8, "L", False)                   'DBは8ﾊﾞｲﾄのため8ﾊﾞｲトまで(全角4文字まで)
+            val = Com06.Com06_StrCut(val, 8, "L", False)                   'DBは8ﾊﾞｲﾄのため8ﾊﾞｲトまで(全角4文字まで)
 
             'クラスにセット
             udtKikanTnk.KIKAN_NM = val
@@ -486,7 +486,7 @@ Module MDL_F01_KikanTnk
 
           Case ImportColumn.KAKERIT                   '掛率
 
-            If udtKikanTnk.KIKAN_TNK_FL = Definitions.genmKikanTnkFl.Rit Then
+            If udtKikanTnk.KIKAN_TNK_FL = FKDef.genmKikanTnkFl.Rit Then
 
               nowName = "期間掛率" & " (" & CStr(nowIndex + 1) & "列目) "
 
@@ -510,7 +510,7 @@ Module MDL_F01_KikanTnk
 
           Case ImportColumn.NetPrice                  '期間単価(税抜)
 
-            If udtKikanTnk.KIKAN_TNK_FL = Definitions.genmKikanTnkFl.Tnk Then
+            If udtKikanTnk.KIKAN_TNK_FL = FKDef.genmKikanTnkFl.Tnk Then
 
               nowName = "期間単価(税抜)" & " (" & CStr(nowIndex + 1) & "列目) "
 
@@ -533,7 +533,7 @@ Module MDL_F01_KikanTnk
 
           Case ImportColumn.TNK_KOMI                  '期間単価(税込)
 
-            If udtKikanTnk.KIKAN_TNK_FL = Definitions.genmKikanTnkFl.Tnk Then
+            If udtKikanTnk.KIKAN_TNK_FL = FKDef.genmKikanTnkFl.Tnk Then
 
               nowName = "期間単価(税込)" & " (" & CStr(nowIndex + 1) & "列目) "
 

@@ -1,8 +1,8 @@
 Module MDL_F01_KouseiHin
     Private m_clsKousei As CLS_M59_KouseiHin
-    Private m_clsHin As ProductRepository
+    Private m_clsHin As CLS_M52_Hin
 
-    Private m_lstHin As New List(Of ProductRepository.gtypHin)
+    Private m_lstHin As New List(Of CLS_M52_Hin.gtypHin)
 
     Private m_existMyRec As Boolean
 
@@ -81,7 +81,7 @@ Module MDL_F01_KouseiHin
             m_frmSyori.SetBarValue(arrLine.Length, 0, 0)
 
             'トランザクション開始
-            If Not AppCore.gcnnMain.BeginTrans = 0 Then
+            If Not FK01.gcnnMain.BeginTrans = 0 Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 GoTo PROC_EXIT
             End If
@@ -187,7 +187,7 @@ Module MDL_F01_KouseiHin
                 GoTo PROC_EXIT
             End If
 
-            AppCore.gcnnMain.Commit()
+            FK01.gcnnMain.Commit()
 
             bTrn = False
             rtn = 0
@@ -206,7 +206,7 @@ PROC_EXIT:
             ' and exceptions. bTrn is cleared after Commit, so a committed import is never rolled
             ' back.
             If (Not rtn = 0) And bTrn Then 'ロールバック
-                AppCore.gcnnMain.RollBack()
+                FK01.gcnnMain.RollBack()
                 bTrn = False
             End If
 
@@ -244,7 +244,7 @@ PROC_EXIT:
             PO_ErrMsg = ""
             m_frmSyori.SetBarValue(4, 0, 0)
 
-            m_clsKousei = New CLS_M59_KouseiHin(AppCore.gcnnMain)
+            m_clsKousei = New CLS_M59_KouseiHin(FK01.gcnnMain)
             m_frmSyori.CountUp(1)
             System.Windows.Forms.Application.DoEvents()
 
@@ -254,7 +254,7 @@ PROC_EXIT:
                 GoTo PROC_EXIT
             End If
 
-            m_clsHin = New ProductRepository(AppCore.gcnnMain)
+            m_clsHin = New CLS_M52_Hin(FK01.gcnnMain)
             If m_clsHin.GetHin(m_lstHin, PO_ErrMsg) < 0 Then
                 'データ取得　エラー
                 GoTo PROC_EXIT
@@ -385,7 +385,7 @@ PROC_EXIT:
                         End If
 
                         PO_Struct.KANSEIHIN_CD = strCheckItem
-                        PO_Struct.KOUSEIHIN_FL = Definitions.genmKouseiHinFl.SetHin
+                        PO_Struct.KOUSEIHIN_FL = FKDef.genmKouseiHinFl.SetHin
 
                         m_existMyRec = False
 
@@ -431,7 +431,7 @@ PROC_EXIT:
             ' Both checks apply only when the search returns 0. A stock-managed or overhead
             ' product cannot be a set.
             If rtn = 0 Then
-                If FK02.gusrFK02_Hin.ZAIKO_YOUHI = Definitions.genmZaikoYouhi.Need Then
+                If FK02.gusrFK02_Hin.ZAIKO_YOUHI = FKDef.genmZaikoYouhi.Need Then
                     PO_ErrMsg = "商品コード [ " & PO_Struct.KANSEIHIN_CD.Trim & " ] は在庫管理「必要」のためセット品に指定できません"
                     GoTo PROC_EXIT
                 ElseIf FK02.gusrFK02_Hin.SYOKEIHI_FL = 1 Then
@@ -444,13 +444,13 @@ PROC_EXIT:
             ' call is separate, so the two times can differ slightly.
             If m_existMyRec Then
                 '更新時
-                PO_Struct.MNT_YMD = AppCore.gcnnMain.GetSvrTime(False)
-                PO_Struct.INPMAN = AppCore.gstrInpMan
+                PO_Struct.MNT_YMD = FK01.gcnnMain.GetSvrTime(False)
+                PO_Struct.INPMAN = FK01.gstrInpMan
             Else
                 '新規時
-                PO_Struct.MNT_YMD = AppCore.gcnnMain.GetSvrTime(False)
-                PO_Struct.TRK_YMD = AppCore.gcnnMain.GetSvrTime(False)
-                PO_Struct.INPMAN = AppCore.gstrInpMan
+                PO_Struct.MNT_YMD = FK01.gcnnMain.GetSvrTime(False)
+                PO_Struct.TRK_YMD = FK01.gcnnMain.GetSvrTime(False)
+                PO_Struct.INPMAN = FK01.gstrInpMan
             End If
 
 
@@ -605,7 +605,7 @@ PROC_EXIT:
             ' Together with the KouseiHinChk test on the header, this keeps stored sets one level
             ' deep.
             If Not rtn = 15 Then
-                If usrCalKousei.KOUSEIHIN_FL = Definitions.genmKouseiHinFl.SetHin Then
+                If usrCalKousei.KOUSEIHIN_FL = FKDef.genmKouseiHinFl.SetHin Then
                     PO_ErrMsg = "既にセット品として登録しているため構成商品に指定できません。" & "商品コード [ " & usrKouseiBd.HIN_CD & " ] "
                     GoTo PROC_EXIT
                 End If
@@ -650,7 +650,7 @@ PROC_EXIT:
 
         Dim ds As DataSet = Nothing
         Dim strSql As String
-        Dim rtn As CommonDefinitions.Com01Err
+        Dim rtn As Com01Def.Com01Err
 
         KouseiHinChk = -255
 
@@ -667,12 +667,12 @@ PROC_EXIT:
             strSql &= " M60_KOUSEI_HIN_B AS B "
             strSql &= "WHERE "
             strSql &= " B.HIN_CD = '" & Replace(PI_HinCd, "'", "''") & "' AND "
-            strSql &= " B.KAISYA_CD = '" & Replace(AppCore.gstrKaiCd, "'", "''") & "' "
+            strSql &= " B.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
             strSql &= "ORDER BY B.KANSEIHIN_CD ASC "
 
             ds = New DataSet
-            rtn = AppCore.gcnnMain.ExecuteAdapter(strSql, ds, "")
+            rtn = FK01.gcnnMain.ExecuteAdapter(strSql, ds, "")
 
             If rtn < 0 Then
                 'データの取得に失敗しました。　
@@ -680,7 +680,7 @@ PROC_EXIT:
                 GoTo PROC_EXIT
             End If
 
-            If rtn = CommonDefinitions.Com01Err.Inv Then
+            If rtn = Com01Def.Com01Err.Inv Then
                 '対象データなし
                 KouseiHinChk = 15
 

@@ -16,10 +16,10 @@ Module MDL_F01_Sirsk
     ''' reads any supplier.
     ''' </summary>
     Dim m_clsSirsk As CLS_M42_Sirsk
-    Dim m_clsJigyou As BusinessOfficeRepository
-    Dim m_clsKaisyu As CollectionMethodRepository
-    Dim m_clsKoza As AccountRepository
-    Dim m_clsTiku As RegionRepository
+    Dim m_clsJigyou As CLS_M20_Jigyou
+    Dim m_clsKaisyu As CLS_M23_Kaisyu
+    Dim m_clsKoza As CLS_M24_Koza
+    Dim m_clsTiku As CLS_M27_Tiku
     Dim m_clsTanto As CLS_M29_Tanto
     Dim m_clsToksk As CLS_M32_Toksk
     Dim m_clsSirskBnr As CLS_M41_SirskBnr
@@ -38,12 +38,12 @@ Module MDL_F01_Sirsk
 
 #Region "PrivateDec"
     'マスタ内容保持用
-    Dim m_lstJigyou As List(Of BusinessOfficeRepository.gtypJigyou) = New List(Of BusinessOfficeRepository.gtypJigyou)
-    Dim m_lstKaisyu As List(Of CollectionMethodRepository.gtypKaisyu) = New List(Of CollectionMethodRepository.gtypKaisyu)
-    Dim m_lstKoza As List(Of AccountRepository.gtypKoza) = New List(Of AccountRepository.gtypKoza)
-    Dim m_lstTiku As List(Of MasterDefinitions.gtypBnr) = New List(Of MasterDefinitions.gtypBnr)
+    Dim m_lstJigyou As List(Of CLS_M20_Jigyou.gtypJigyou) = New List(Of CLS_M20_Jigyou.gtypJigyou)
+    Dim m_lstKaisyu As List(Of CLS_M23_Kaisyu.gtypKaisyu) = New List(Of CLS_M23_Kaisyu.gtypKaisyu)
+    Dim m_lstKoza As List(Of CLS_M24_Koza.gtypKoza) = New List(Of CLS_M24_Koza.gtypKoza)
+    Dim m_lstTiku As List(Of MstDef.gtypBnr) = New List(Of MstDef.gtypBnr)
     Dim m_lstTanto As List(Of CLS_M29_Tanto.gtypTanto) = New List(Of CLS_M29_Tanto.gtypTanto)
-    Dim m_lstSirskBnr As List(Of MasterDefinitions.gtypBnr) = New List(Of MasterDefinitions.gtypBnr)
+    Dim m_lstSirskBnr As List(Of MstDef.gtypBnr) = New List(Of MstDef.gtypBnr)
     Dim m_lstToksk As List(Of CLS_M32_Toksk.gtypToksk) = New List(Of CLS_M32_Toksk.gtypToksk)
 
     Dim m_defaultKaisyuCd As String = ""        '回収・決済方法が１つしかない場合、そのコードいれる
@@ -214,7 +214,7 @@ Module MDL_F01_Sirsk
                 End If
 
                 '詳細登録前チェック(登録はできるが警告メッセージを表示するケースに対応)
-                Dim lstErr As List(Of MasterDefinitions.gtypMstErrCheck) = m_clsSirsk.FncErrCheck(typSirsk, PO_ErrMsg)
+                Dim lstErr As List(Of MstDef.gtypMstErrCheck) = m_clsSirsk.FncErrCheck(typSirsk, PO_ErrMsg)
 
                 If lstErr.Count <> 0 Then       '警告先行表示
                     PO_ErrMsg = CType(i + 1, String) & "行目" & vbCrLf & "登録前チェックでエラー"
@@ -289,7 +289,7 @@ Module MDL_F01_Sirsk
                 Exit Try
             End If
 
-            m_clsKaisyu = New CollectionMethodRepository(gcnnMain)
+            m_clsKaisyu = New CLS_M23_Kaisyu(gcnnMain)
             Rtn_Func = m_clsKaisyu.GetKaisyu(m_lstKaisyu, PO_ErrMsg, "", 0)
             If Rtn_Func < 0 Then Exit Try
             ' A return of 15 means the master has no entries, which blocks the import before any
@@ -376,13 +376,13 @@ Module MDL_F01_Sirsk
                 If m_arrID(i) = MyId.YAYOI_HJO Then m_existIdYayoiHjo = True
                 Select Case m_arrID(i)
                     Case MyId.TIKU_CD
-                        m_clsTiku = New RegionRepository(gcnnMain)
+                        m_clsTiku = New CLS_M27_Tiku(gcnnMain)
                         If m_clsTiku.GetTiku(m_lstTiku, PO_ErrMsg) < 0 Then Exit Try
                     Case MyId.JIGYOU_CD
-                        m_clsJigyou = New BusinessOfficeRepository(gcnnMain)
+                        m_clsJigyou = New CLS_M20_Jigyou(gcnnMain)
                         If m_clsJigyou.GetJigyou(m_lstJigyou, PO_ErrMsg) < 0 Then Exit Try
                     Case MyId.KOZA_CD
-                        m_clsKoza = New AccountRepository(gcnnMain)
+                        m_clsKoza = New CLS_M24_Koza(gcnnMain)
                         If m_clsKoza.GetKoza(m_lstKoza, PO_ErrMsg) < 0 Then Exit Try
                     Case MyId.SOUSAI_TOKSK_CD
                         m_clsToksk = New CLS_M32_Toksk(gcnnMain)
@@ -512,7 +512,7 @@ Module MDL_F01_Sirsk
                             Exit Try
                         End If
                         '半角英数子用
-                        If Not CommonStringUtils.Com06_IsCdVal(strData) Then
+                        If Not Com06.Com06_IsCdVal(strData) Then
                             PO_ErrMsg = errFieldName & "に a～z、A～Z、0～9および、半角記号（+ - $ % \ , .）" _
                                         & "以外の文字が入っています     値 = " & strData
                             Exit Try
@@ -541,7 +541,7 @@ Module MDL_F01_Sirsk
                             Case 0
                                 m_existMyRec = True
                                 '既存レコード取得
-                                Rtn_Func = m_clsSirsk.GetOneSirsk(PO_Struct.CD, PO_ErrMsg, MasterDefinitions.defFindSiyoKbn.All)
+                                Rtn_Func = m_clsSirsk.GetOneSirsk(PO_Struct.CD, PO_ErrMsg, MstDef.defFindSiyoKbn.All)
                                 If Rtn_Func < 0 Then Exit Try
 
                                 '既存データ取得
@@ -560,7 +560,7 @@ Module MDL_F01_Sirsk
                         'シングルコーテーションだけをチェック
                         strData = strData.Replace("'", "’")
                         '文字数カット
-                        strData = CommonStringUtils.Com06_StrCut(strData, 100, "L", False)
+                        strData = Com06.Com06_StrCut(strData, 100, "L", False)
                         PO_Struct.KM = strData
 
                     Case MyId.SIRSK_NM1
@@ -576,7 +576,7 @@ Module MDL_F01_Sirsk
                         strData = strData.Replace("'", "’")
 
                         '文字数カット
-                        strData = CommonStringUtils.Com06_StrCut(strData, 100, "L", False)
+                        strData = Com06.Com06_StrCut(strData, 100, "L", False)
 
                         PO_Struct.NM1 = strData
                         ' The short name is taken from 仕入先名１, cut to 20, only when the SIRSK_RM
@@ -585,14 +585,14 @@ Module MDL_F01_Sirsk
                         If m_existIdRm = False And (PO_Struct.RM.Trim = "(名称なし)" Or PO_Struct.RM.Trim = "") Then
                             '指定されていなかった場合
                             ''interface要素の略名に変な文字が入っていると即エラーになるので名称１から入れる
-                            PO_Struct.RM = CommonStringUtils.Com06_StrCut(strData, 20, "L", False)
+                            PO_Struct.RM = Com06.Com06_StrCut(strData, 20, "L", False)
                         End If
                         ' A 弥生補助 derived here from 仕入先名１ is not passed through FncCheckYayoiHjo.
                         ' That duplicate check runs only for an explicit YAYOI_HJO column.
                         If m_existIdYayoiHjo = False And PO_Struct.YAYOI_HJO.Trim = "" And gunyKAIKEI_SOFT = genmKaikeiSoft.Yayoi Then
                             '指定されていなかった　かつ　会計ソフトが弥生の時
                             ''弥生補助に強制的に名称１から入れる
-                            PO_Struct.YAYOI_HJO = CommonStringUtils.Com06_StrCut(strData, 24, "L", False)
+                            PO_Struct.YAYOI_HJO = Com06.Com06_StrCut(strData, 24, "L", False)
                         End If
 
                     Case MyId.SIRSK_NM2
@@ -600,7 +600,7 @@ Module MDL_F01_Sirsk
                         'シングルコーテーションだけをチェック
                         strData = strData.Replace("'", "’")
                         '文字数カット
-                        strData = CommonStringUtils.Com06_StrCut(strData, 100, "L", False)
+                        strData = Com06.Com06_StrCut(strData, 100, "L", False)
                         PO_Struct.NM2 = strData
 
                     Case MyId.KEISYO_NM
@@ -608,7 +608,7 @@ Module MDL_F01_Sirsk
                         'シングルコーテーションだけをチェック
                         strData = strData.Replace("'", "’")
                         '文字数カット
-                        strData = CommonStringUtils.Com06_StrCut(strData, 4, "L", False)
+                        strData = Com06.Com06_StrCut(strData, 4, "L", False)
                         PO_Struct.KEISYO_NM = strData
 
                     Case MyId.SIRSK_RM
@@ -621,7 +621,7 @@ Module MDL_F01_Sirsk
                         'シングルコーテーションだけをチェック
                         strData = strData.Replace("'", "’")
                         '文字数カット
-                        strData = CommonStringUtils.Com06_StrCut(strData, 20, "L", False)
+                        strData = Com06.Com06_StrCut(strData, 20, "L", False)
                         PO_Struct.RM = strData
 
                     Case MyId.YAYOI_HJO
@@ -629,7 +629,7 @@ Module MDL_F01_Sirsk
                         'シングルコーテーションだけをチェック
                         strData = strData.Replace("'", "’")
                         '文字数カット
-                        strData = CommonStringUtils.Com06_StrCut(strData, 24, "L", False)
+                        strData = Com06.Com06_StrCut(strData, 24, "L", False)
                         'このタイミングで既存レコードが無い場合などの補助の重複チェック
                         '不要の場合は""を返してくる
                         Dim strErrFind As String = ""
@@ -675,7 +675,7 @@ Module MDL_F01_Sirsk
                             Exit Try
                         End If
                         '文字数カット
-                        strData = CommonStringUtils.Com06_StrCut(strData, 13, "L", False)
+                        strData = Com06.Com06_StrCut(strData, 13, "L", False)
                         PO_Struct.BUGYO_TORISK = strData
                         'このタイミングで既存レコードが無い場合などの補助の重複チェック
                         '不要の場合は""を返してくる
@@ -713,7 +713,7 @@ Module MDL_F01_Sirsk
                             PO_ErrMsg = errFieldName & "に半角の「'(ｼﾝｸﾞﾙｸｫｰﾃｰｼｮﾝ）」が入っています     値 = " & strData
                             Exit Try
                         End If
-                        strData = CommonStringUtils.Com06_StrCut(strData, 4, "L", False)
+                        strData = Com06.Com06_StrCut(strData, 4, "L", False)
                         PO_Struct.DAIJIN_HJO = strData
                         'このタイミングで既存レコードが無い場合などの補助の重複チェック
                         '不要の場合は""を返してくる
@@ -764,7 +764,7 @@ Module MDL_F01_Sirsk
                     Case MyId.POST_NO
                         strData = strData.Replace("'", "’")
                         '文字数カット
-                        strData = CommonStringUtils.Com06_StrCut(strData, 8, "L", False)
+                        strData = Com06.Com06_StrCut(strData, 8, "L", False)
                         PO_Struct.POST_NO = strData
 
                     Case MyId.ADR1
@@ -772,36 +772,36 @@ Module MDL_F01_Sirsk
                         'シングルコーテーションだけをチェック
                         strData = strData.Replace("'", "’")
                         '文字数カット
-                        strData = CommonStringUtils.Com06_StrCut(strData, 100, "L", False)
+                        strData = Com06.Com06_StrCut(strData, 100, "L", False)
                         PO_Struct.ADR1 = strData
                     Case MyId.ADR2
                         strData = strData.Replace("'", "’")
                         '文字数カット
-                        strData = CommonStringUtils.Com06_StrCut(strData, 100, "L", False)
+                        strData = Com06.Com06_StrCut(strData, 100, "L", False)
                         PO_Struct.ADR2 = strData
 
                     Case MyId.TELNO
                         strData = strData.Replace("'", "’")
                         '文字数カット
-                        strData = CommonStringUtils.Com06_StrCut(strData, 15, "L", False)
+                        strData = Com06.Com06_StrCut(strData, 15, "L", False)
                         PO_Struct.TELNO = strData
 
                     Case MyId.FAXNO
                         strData = strData.Replace("'", "’")
                         '文字数カット
-                        strData = CommonStringUtils.Com06_StrCut(strData, 15, "L", False)
+                        strData = Com06.Com06_StrCut(strData, 15, "L", False)
                         PO_Struct.FAXNO = strData
 
                     Case MyId.MAIL
                         strData = strData.Replace("'", "’")
                         '文字数カット
-                        strData = CommonStringUtils.Com06_StrCut(strData, 50, "L", False)
+                        strData = Com06.Com06_StrCut(strData, 50, "L", False)
                         PO_Struct.MAIL = strData
 
                     Case MyId.URL
                         strData = strData.Replace("'", "’")
                         '文字数カット
-                        strData = CommonStringUtils.Com06_StrCut(strData, 50, "L", False)
+                        strData = Com06.Com06_StrCut(strData, 50, "L", False)
                         PO_Struct.URL = strData
 
                     Case MyId.SIME_TYPE
@@ -924,7 +924,7 @@ Module MDL_F01_Sirsk
                             PO_ErrMsg = errFieldName & "に半角の「'(ｼﾝｸﾞﾙｸｫｰﾃｰｼｮﾝ）」が入っています     値 = " & strData
                             Exit Try
                         End If
-                        strData = CommonStringUtils.Com06_StrCut(strData, 1, "L", False)
+                        strData = Com06.Com06_StrCut(strData, 1, "L", False)
                         PO_Struct.SIRSK_KBN1 = strData
 
                     Case MyId.SIRSK_KBN2
@@ -937,7 +937,7 @@ Module MDL_F01_Sirsk
                             PO_ErrMsg = errFieldName & "に半角の「'(ｼﾝｸﾞﾙｸｫｰﾃｰｼｮﾝ）」が入っています     値 = " & strData
                             Exit Try
                         End If
-                        strData = CommonStringUtils.Com06_StrCut(strData, 1, "L", False)
+                        strData = Com06.Com06_StrCut(strData, 1, "L", False)
                         PO_Struct.SIRSK_KBN2 = strData
 
                     Case MyId.SIRSK_KBN3
@@ -950,7 +950,7 @@ Module MDL_F01_Sirsk
                             PO_ErrMsg = errFieldName & "に半角の「'(ｼﾝｸﾞﾙｸｫｰﾃｰｼｮﾝ）」が入っています     値 = " & strData
                             Exit Try
                         End If
-                        strData = CommonStringUtils.Com06_StrCut(strData, 1, "L", False)
+                        strData = Com06.Com06_StrCut(strData, 1, "L", False)
                         PO_Struct.SIRSK_KBN3 = strData
 
                     Case MyId.SIRSK_KBN4
@@ -963,7 +963,7 @@ Module MDL_F01_Sirsk
                             PO_ErrMsg = errFieldName & "に半角の「'(ｼﾝｸﾞﾙｸｫｰﾃｰｼｮﾝ）」が入っています     値 = " & strData
                             Exit Try
                         End If
-                        strData = CommonStringUtils.Com06_StrCut(strData, 1, "L", False)
+                        strData = Com06.Com06_StrCut(strData, 1, "L", False)
                         PO_Struct.SIRSK_KBN4 = strData
 
                     Case MyId.SIRSK_KBN5
@@ -976,7 +976,7 @@ Module MDL_F01_Sirsk
                             PO_ErrMsg = errFieldName & "に半角の「'(ｼﾝｸﾞﾙｸｫｰﾃｰｼｮﾝ）」が入っています     値 = " & strData
                             Exit Try
                         End If
-                        strData = CommonStringUtils.Com06_StrCut(strData, 1, "L", False)
+                        strData = Com06.Com06_StrCut(strData, 1, "L", False)
                         PO_Struct.SIRSK_KBN5 = strData
 
                     Case MyId.KNG_HSU_FL
@@ -1174,7 +1174,7 @@ Module MDL_F01_Sirsk
                         'シングルコーテーションだけをチェック
                         strData = strData.Replace("'", "’")
                         '文字数カット
-                        strData = CommonStringUtils.Com06_StrCut(strData, 40, "L", False)
+                        strData = Com06.Com06_StrCut(strData, 40, "L", False)
                         PO_Struct.BIKOU = strData
 
                     Case MyId.BIKOU2
@@ -1182,7 +1182,7 @@ Module MDL_F01_Sirsk
                         'シングルコーテーションだけをチェック
                         strData = strData.Replace("'", "’")
                         '文字数カット
-                        strData = CommonStringUtils.Com06_StrCut(strData, 40, "L", False)
+                        strData = Com06.Com06_StrCut(strData, 40, "L", False)
                         PO_Struct.BIKOU2 = strData
 
                     Case MyId.BIKOU3
@@ -1190,7 +1190,7 @@ Module MDL_F01_Sirsk
                         'シングルコーテーションだけをチェック
                         strData = strData.Replace("'", "’")
                         '文字数カット
-                        strData = CommonStringUtils.Com06_StrCut(strData, 40, "L", False)
+                        strData = Com06.Com06_StrCut(strData, 40, "L", False)
                         PO_Struct.BIKOU3 = strData
 
                     Case MyId.SIYO_KBN
@@ -1222,15 +1222,15 @@ Module MDL_F01_Sirsk
                         PO_Struct.FB_BANK_CD = strData
 
                     Case MyId.FB_BANK_NM
-                        strData = CommonStringUtils.Com06_StrCut(strData, 30, "L", False)
+                        strData = Com06.Com06_StrCut(strData, 30, "L", False)
                         PO_Struct.FB_BANK_NM = strData
 
                     Case MyId.FB_BANK_KN
-                        If Not CommonStringUtils.Com06_IsZenginString(strData) Then
+                        If Not Com06.Com06_IsZenginString(strData) Then
                             PO_ErrMsg = "FB銀行カナ (" & CType(i + 1, String) & "列目) に半角カナ以外の値が指定されています     値 = " & strData
                             Exit Try
                         End If
-                        strData = CommonStringUtils.Com06_StrCut(strData, 15, "L", False)
+                        strData = Com06.Com06_StrCut(strData, 15, "L", False)
                         PO_Struct.FB_BANK_KN = strData
 
                     Case MyId.FB_SITEN_CD
@@ -1247,15 +1247,15 @@ Module MDL_F01_Sirsk
                         PO_Struct.FB_SITEN_CD = strData
 
                     Case MyId.FB_SITEN_NM
-                        strData = CommonStringUtils.Com06_StrCut(strData, 30, "L", False)
+                        strData = Com06.Com06_StrCut(strData, 30, "L", False)
                         PO_Struct.FB_SITEN_NM = strData
 
                     Case MyId.FB_SITEN_KN
-                        If Not CommonStringUtils.Com06_IsZenginString(strData) Then
+                        If Not Com06.Com06_IsZenginString(strData) Then
                             PO_ErrMsg = "FB銀行支店カナ (" & CType(i + 1, String) & "列目) に半角カナ以外の値が指定されています     値 = " & strData
                             Exit Try
                         End If
-                        strData = CommonStringUtils.Com06_StrCut(strData, 15, "L", False)
+                        strData = Com06.Com06_StrCut(strData, 15, "L", False)
                         PO_Struct.FB_SITEN_KN = strData
 
                     Case MyId.FB_KOZA_NO
@@ -1279,11 +1279,11 @@ Module MDL_F01_Sirsk
                         PO_Struct.FB_KOZA_SYU = CType(strData, genmKozaSyu)
 
                     Case MyId.FB_KOZA_KN
-                        If Not CommonStringUtils.Com06_IsZenginString(strData) Then
+                        If Not Com06.Com06_IsZenginString(strData) Then
                             PO_ErrMsg = "FB口座名義カナ (" & CType(i + 1, String) & "列目) に半角カナ以外の値が指定されています     値 = " & strData
                             Exit Try
                         End If
-                        strData = CommonStringUtils.Com06_StrCut(strData, 30, "L", False)
+                        strData = Com06.Com06_StrCut(strData, 30, "L", False)
                         PO_Struct.FB_KOZA_KN = strData
 
                     Case MyId.FB_TAKO_FL

@@ -1,10 +1,10 @@
 Option Strict On
 Option Explicit On
 
-Imports AppCore
+Imports MiteRio.FK01
 Imports MiteRio.FK02
-Imports CommonStringUtils
-Imports Definitions
+Imports MiteRio.Com06
+Imports MiteRio.FKDef
 
 Module MDL_F01_Toksk
 
@@ -14,21 +14,21 @@ Module MDL_F01_Toksk
 
     'テーブルアクセスクラス定義
     Private m_clsToksk As CLS_M32_Toksk = Nothing
-    Private m_clsJigyou As BusinessOfficeRepository = Nothing
-    Private m_clsKaisyu As CollectionMethodRepository = Nothing
-    Private m_clsKoza As AccountRepository = Nothing
-    Private m_clsTiku As RegionRepository = Nothing
+    Private m_clsJigyou As CLS_M20_Jigyou = Nothing
+    Private m_clsKaisyu As CLS_M23_Kaisyu = Nothing
+    Private m_clsKoza As CLS_M24_Koza = Nothing
+    Private m_clsTiku As CLS_M27_Tiku = Nothing
     Private m_clsTanto As CLS_M29_Tanto = Nothing
     Private m_clsTokskBnr As CLS_M31_TokskBnr = Nothing
     Private m_clsSirsk As CLS_M42_Sirsk = Nothing
 
     'マスタデータ受け皿
-    Private m_lstJigyou As New List(Of BusinessOfficeRepository.gtypJigyou)
-    Private m_lstKaisyu As New List(Of CollectionMethodRepository.gtypKaisyu)
-    Private m_lstKoza As New List(Of AccountRepository.gtypKoza)
-    Private m_lstTiku As New List(Of MasterDefinitions.gtypBnr)
+    Private m_lstJigyou As New List(Of CLS_M20_Jigyou.gtypJigyou)
+    Private m_lstKaisyu As New List(Of CLS_M23_Kaisyu.gtypKaisyu)
+    Private m_lstKoza As New List(Of CLS_M24_Koza.gtypKoza)
+    Private m_lstTiku As New List(Of MstDef.gtypBnr)
     Private m_lstTanto As New List(Of CLS_M29_Tanto.gtypTanto)
-    Private m_lstTokskBnr As New List(Of MasterDefinitions.gtypBnr)
+    Private m_lstTokskBnr As New List(Of MstDef.gtypBnr)
     Private m_lstSirsk As New List(Of CLS_M42_Sirsk.gtypSirsk)
 
     ''' <summary>
@@ -246,7 +246,7 @@ Module MDL_F01_Toksk
 
                 ' FncErrCheck runs on the assembled record after the column checks. Any listed
                 ' error stops the import, and all messages are shown as bullets.
-                Dim errstruct As List(Of MasterDefinitions.gtypMstErrCheck) = m_clsToksk.FncErrCheck(udtRecord, PO_ErrMsg)
+                Dim errstruct As List(Of MstDef.gtypMstErrCheck) = m_clsToksk.FncErrCheck(udtRecord, PO_ErrMsg)
                 If errstruct.Count <> 0 Then
                     PO_ErrMsg = (ii + 1).ToString & "行目" & vbCrLf & _
                         "登録前チェックでエラー"
@@ -332,7 +332,7 @@ Import_Toksk_Exit:
                 GoTo SetJigyou_Exit
             End If
 
-            m_clsKaisyu = New CollectionMethodRepository(gcnnMain)
+            m_clsKaisyu = New CLS_M23_Kaisyu(gcnnMain)
             ' The empty code argument loads every collection method. The auto-debit check passes a
             ' code instead.
             rtn = m_clsKaisyu.GetKaisyu(m_lstKaisyu, PO_ErrMsg, "", 0D)
@@ -448,7 +448,7 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.RegionCode
                         '地区コード
-                        m_clsTiku = New RegionRepository(gcnnMain)
+                        m_clsTiku = New CLS_M27_Tiku(gcnnMain)
 
                         rtn = m_clsTiku.GetTiku(m_lstTiku, PO_ErrMsg)
                         If rtn < 0 Then
@@ -457,7 +457,7 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.OfficeCode
                         '事業所コード
-                        m_clsJigyou = New BusinessOfficeRepository(gcnnMain)
+                        m_clsJigyou = New CLS_M20_Jigyou(gcnnMain)
 
                         rtn = m_clsJigyou.GetJigyou(m_lstJigyou, PO_ErrMsg)
                         If rtn < 0 Then
@@ -466,7 +466,7 @@ SetJigyou_Exit:
 
                     Case ImportColumnId.AccountCode
                         '口座コード
-                        m_clsKoza = New AccountRepository(gcnnMain)
+                        m_clsKoza = New CLS_M24_Koza(gcnnMain)
                         rtn = m_clsKoza.GetKoza(m_lstKoza, PO_ErrMsg)
                         If rtn < 0 Then
                             GoTo SetJigyou_Exit
@@ -670,7 +670,7 @@ SetJigyou_Exit:
                         rtn = m_clsToksk.FncLockMyRec(PO_Struct.CD, PO_ErrMsg, -1)
                         If rtn = 0 Then
                             m_existMyRec = True
-                            rtn = m_clsToksk.GetOneToksk(PO_Struct.CD, PO_ErrMsg, MasterDefinitions.defFindSiyoKbn.All)
+                            rtn = m_clsToksk.GetOneToksk(PO_Struct.CD, PO_ErrMsg, MstDef.defFindSiyoKbn.All)
                             If rtn < 0 Then
                                 GoTo CheckDataLine_Exit
                             End If
@@ -2000,7 +2000,7 @@ SetJigyou_Exit:
                             Continue For
 
                     End Select
-                    Dim lstWrkKaisyu As New List(Of CollectionMethodRepository.gtypKaisyu)
+                    Dim lstWrkKaisyu As New List(Of CLS_M23_Kaisyu.gtypKaisyu)
                     ' The code is fetched into a local list, not searched in m_lstKaisyu. Any
                     ' non-zero return ends the line, not only a negative one.
                     rtn = m_clsKaisyu.GetKaisyu(lstWrkKaisyu, "", checkKaisyu, 0D)

@@ -21,10 +21,10 @@ Module MDL_F01_TokskTnk
 #Region "共通処理用変数"
     Private m_clsTokskTnk As CLS_M54_TokskTnk = Nothing
     Private m_clsToksk As CLS_M32_Toksk = Nothing
-    Private m_clsHin As ProductRepository = Nothing
-    Private m_clsKazei As TaxClassMaster = Nothing
+    Private m_clsHin As CLS_M52_Hin = Nothing
+    Private m_clsKazei As CLS_M01_Kazei = Nothing
     Private m_lstToksk As New List(Of CLS_M32_Toksk.gtypToksk)
-    Private m_lstHin As New List(Of ProductRepository.gtypHin)
+    Private m_lstHin As New List(Of CLS_M52_Hin.gtypHin)
     Private m_zeiritA2 As Integer
     Private m_existMyRec As Boolean
     Private m_existIdNuki As Boolean
@@ -215,7 +215,7 @@ Module MDL_F01_TokskTnk
             '------------------------------------------------------------
             '商品マスタ取得
             '------------------------------------------------------------
-            m_clsHin = New ProductRepository(gcnnMain)
+            m_clsHin = New CLS_M52_Hin(gcnnMain)
             If m_clsHin.GetHin(m_lstHin, PO_ErrMsg) < 0 Then
                 Exit Try
             End If
@@ -229,7 +229,7 @@ Module MDL_F01_TokskTnk
             '------------------------------------------------------------
             '税率取得(商品課税区分ごと)
             '------------------------------------------------------------
-            m_clsKazei = New TaxClassMaster(gcnnMain)
+            m_clsKazei = New CLS_M01_Kazei(gcnnMain)
             m_zeiritA2 = 0
             ' The A2 rate is read once for today's date and then reused for every row of the file.
             If m_clsKazei.GetZeirit("A2", Now.ToString("yyyyMMdd", DateTimeFormatInfo.InvariantInfo), m_zeiritA2, PO_ErrMsg) <> 0 Then

@@ -112,24 +112,24 @@ Module ProductImporter
     ''' Created fresh on each import, bound to the main connection, so their work joins the import
     ''' transaction.
     ''' </summary>
-    Private m_clsHin As ProductRepository = Nothing
-    Private m_clsJigyou As BusinessOfficeRepository = Nothing
-    Private m_clsHinBnr As ProductClassMaster = Nothing
-    Private m_clsHinSyu As ProductTypeMaster = Nothing
-    Private m_clsKazei As TaxClassMaster = Nothing
+    Private m_clsHin As CLS_M52_Hin = Nothing
+    Private m_clsJigyou As CLS_M20_Jigyou = Nothing
+    Private m_clsHinBnr As CLS_M51_HinBnr = Nothing
+    Private m_clsHinSyu As CLS_M62_HinSyu = Nothing
+    Private m_clsKazei As CLS_M01_Kazei = Nothing
     Private m_clsToksk As CLS_M32_Toksk = Nothing
     Private m_clsSirsk As CLS_M42_Sirsk = Nothing
 
 #Region "マスタ取得用"
 
     '事業所レコードセット
-    Private m_lstJigyou As New List(Of BusinessOfficeRepository.gtypJigyou)
+    Private m_lstJigyou As New List(Of CLS_M20_Jigyou.gtypJigyou)
     '品分１レコードセット
-    Private m_lstHinBnr1 As New List(Of MasterDefinitions.gtypBnr)
+    Private m_lstHinBnr1 As New List(Of MstDef.gtypBnr)
     '商品種別レコードセット
-    Private m_lstHinSyu As New List(Of ProductTypeMaster.gtypHinSyu)
+    Private m_lstHinSyu As New List(Of CLS_M62_HinSyu.gtypHinSyu)
     '課税区分レコードセット
-    Private m_lstKazei As New List(Of TaxClassMaster.gtypKazeiHd)
+    Private m_lstKazei As New List(Of CLS_M01_Kazei.gtypKazeiHd)
     '得意先情報
     Private m_lstToksk As New List(Of CLS_M32_Toksk.gtypToksk)
     '仕入先情報
@@ -182,14 +182,14 @@ Module ProductImporter
 
             'メニュー画面の権限設定をセット
             '   KengenInpManLevel → 該当プログラムの権限レベルが設定される
-            If AppCore.FK01_GetKengen(C_PG_ID, AppCore.gstrInpMan, KengenInpManLevel, PO_ErrMsg) _
+            If FK01.FK01_GetKengen(C_PG_ID, FK01.gstrInpMan, KengenInpManLevel, PO_ErrMsg) _
                 < 0 Then
                 Exit Try
             End If
 
             '追加可、変更可の権限が無い場合は処理を抜ける
-            If Not (AppCore.FK01_Kengen_CanAdd(KengenInpManLevel) _
-                    And AppCore.FK01_Kengen_CanEdit(KengenInpManLevel)) Then
+            If Not (FK01.FK01_Kengen_CanAdd(KengenInpManLevel) _
+                    And FK01.FK01_Kengen_CanEdit(KengenInpManLevel)) Then
                 ' Both add and edit rights are required because one file can insert new products
                 ' and update stored ones in the same run.
                 PO_ErrMsg = "商品登録の追加、変更権限がありません"
@@ -245,7 +245,7 @@ Module ProductImporter
             m_frmSyori.SetBarValue(FileContents.Length, Nothing, Nothing)
 
             '------トランザクション開始------
-            If AppCore.gcnnMain.BeginTrans <> 0 Then
+            If FK01.gcnnMain.BeginTrans <> 0 Then
                 ' Masters are loaded before the transaction starts. Checks against them see the
                 ' data as it was before the import, not rows inserted earlier in the same file.
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
@@ -262,7 +262,7 @@ Module ProductImporter
                 ' header line and starts at the second line of the file. Every row is checked and
                 ' written inside one transaction. The first failing row stops the run and rolls
                 ' back all rows before it.
-                Dim TyoDatas As ProductRepository.gtypHin = Nothing
+                Dim TyoDatas As CLS_M52_Hin.gtypHin = Nothing
 
                 'データ行をチェックする
                 If CheckDataLine(FileContents(LineCnt), TyoDatas, PO_ErrMsg) <> 0 Then
@@ -292,7 +292,7 @@ Module ProductImporter
             Next
 
             '-----トランザクション終了処理------
-            AppCore.gcnnMain.Commit()
+            FK01.gcnnMain.Commit()
             ' InTrnMode is cleared only after Commit returns. If Commit throws, the Finally block
             ' still rolls back.
             InTrnMode = False
@@ -310,7 +310,7 @@ Module ProductImporter
             ' This one place handles rollback for every exit path: a validation error, a cancel
             ' and an exception. RtnCode becomes 0 only after a successful commit.
             If (RtnCode <> 0) And (InTrnMode = True) Then
-                AppCore.gcnnMain.RollBack()
+                FK01.gcnnMain.RollBack()
                 InTrnMode = False
             End If
         End Try
@@ -333,7 +333,7 @@ Module ProductImporter
             m_frmSyori.SetBarValue(6, Nothing, Nothing)
 
             '商品マスタインスタンス取得
-            m_clsHin = New ProductRepository(AppCore.gcnnMain)
+            m_clsHin = New CLS_M52_Hin(FK01.gcnnMain)
 
             '商品マスタは一覧にしない（1項目ずつ使いたい為）
 
@@ -347,7 +347,7 @@ Module ProductImporter
             End If
 
             '品分マスタ
-            m_clsHinBnr = New ProductClassMaster(AppCore.gcnnMain)
+            m_clsHinBnr = New CLS_M51_HinBnr(FK01.gcnnMain)
 
             '商品分類１のレコードセット（系列）
             FuncRtn = m_clsHinBnr.GetHinBnr("1", m_lstHinBnr1, PO_ErrMsg, "", "")
@@ -360,7 +360,7 @@ Module ProductImporter
             ' A return of 15 is reported as no class 1 being registered. Products cannot be saved
             ' without a class 1, so the import stops here.
             If FuncRtn = 15 Then
-                PO_ErrMsg = AppCore.gstrHIN_BNR1 & "が１つも登録されていないので商品登録はできません"
+                PO_ErrMsg = FK01.gstrHIN_BNR1 & "が１つも登録されていないので商品登録はできません"
                 Exit Try
             End If
 
@@ -375,7 +375,7 @@ Module ProductImporter
 
 
             '課税区分マスタ
-            m_clsKazei = New TaxClassMaster(AppCore.gcnnMain)
+            m_clsKazei = New CLS_M01_Kazei(FK01.gcnnMain)
 
             '課税区分レコードセット
             FuncRtn = m_clsKazei.GetMstLst(m_lstKazei, False, PO_ErrMsg, True)
@@ -486,7 +486,7 @@ Module ProductImporter
                     Case ImportItemId.JIGYOU_CD
 
                         '事業所マスタ用クラスインスタンス取得
-                        m_clsJigyou = New BusinessOfficeRepository(AppCore.gcnnMain)
+                        m_clsJigyou = New CLS_M20_Jigyou(FK01.gcnnMain)
 
                         '事業所レコードセット
                         If m_clsJigyou.GetJigyou(m_lstJigyou, PO_ErrMsg) < 0 Then
@@ -496,7 +496,7 @@ Module ProductImporter
                     Case ImportItemId.HIN_SYU_CD
 
                         '商品種別マスタ用クラスインスタンス取得
-                        m_clsHinSyu = New ProductTypeMaster(AppCore.gcnnMain)
+                        m_clsHinSyu = New CLS_M62_HinSyu(FK01.gcnnMain)
 
                         '商品種別レコードセット
                         If m_clsHinSyu.GetHinSyu(m_lstHinSyu, PO_ErrMsg) < 0 Then
@@ -506,7 +506,7 @@ Module ProductImporter
                     Case ImportItemId.TOKSK_CD
 
                         '得意先マスタ用クラスインスタンス取得
-                        m_clsToksk = New CLS_M32_Toksk(AppCore.gcnnMain)
+                        m_clsToksk = New CLS_M32_Toksk(FK01.gcnnMain)
 
                         '得意先レコードセット
                         If m_clsToksk.GetToksk(m_lstToksk, PO_ErrMsg) < 0 Then
@@ -516,7 +516,7 @@ Module ProductImporter
                     Case ImportItemId.SIRSK_CD
 
                         '仕入先マスタ用クラスインスタンス取得
-                        m_clsSirsk = New CLS_M42_Sirsk(AppCore.gcnnMain)
+                        m_clsSirsk = New CLS_M42_Sirsk(FK01.gcnnMain)
 
                         '仕入先レコードセット
                         If m_clsSirsk.GetSirsk(m_lstSirsk, PO_ErrMsg) < 0 Then
@@ -550,7 +550,7 @@ Module ProductImporter
     ''' <param name="PO_ErrMsg" >処理内でエラーが発生した際に全容を返すメッセージ</param>
     ''' <returns>0で処理成功</returns>
     Private Function CheckDataLine(ByVal PI_Line As String,
-                                   ByRef PO_Struct As ProductRepository.gtypHin,
+                                   ByRef PO_Struct As CLS_M52_Hin.gtypHin,
                                    ByRef PO_ErrMsg As String) As Integer
         ' Builds one product record from one file line and checks every selected column against
         ' the rules and the loaded masters. Returns 0 on success. Otherwise it returns -255 with a
@@ -695,7 +695,7 @@ Module ProductImporter
 
                         ' Com06_IsCdVal is the final character check after the listed symbols. The
                         ' message states the allowed set.
-                        If CommonStringUtils.Com06_IsCdVal(StrVal) = False Then
+                        If Com06.Com06_IsCdVal(StrVal) = False Then
                             PO_ErrMsg = strErrLead & "に a～z、A～Z、0～9および、半角記号（+ - $ % \ , .）以外の文字が入っています" &
                                         "     値 = " & StrVal
                             Exit Try
@@ -726,7 +726,7 @@ Module ProductImporter
                                         PO_Struct.CD,
                                         PO_Struct,
                                         PO_ErrMsg,
-                                        MasterDefinitions.defFindSiyoKbn.All)
+                                        MstDef.defFindSiyoKbn.All)
                             ' A failed read of the stored record stops the row. The message from
                             ' GetOneHin is kept.
                             If rtn < 0 Then
@@ -750,7 +750,7 @@ Module ProductImporter
 
                         ' Over-long values are cut, not rejected, so no error is reported when a
                         ' name is shortened.
-                        StrVal = CommonStringUtils.Com06_StrCut(StrVal,
+                        StrVal = Com06.Com06_StrCut(StrVal,
                                               40,
                                               "L",
                                               False)
@@ -766,7 +766,7 @@ Module ProductImporter
 
                         StrVal = StrVal.Replace("'", "’")
 
-                        StrVal = CommonStringUtils.Com06_StrCut(StrVal,
+                        StrVal = Com06.Com06_StrCut(StrVal,
                                               40,
                                               "L",
                                               False)
@@ -780,7 +780,7 @@ Module ProductImporter
                         ' the saved short name is kept even when the name changes.
                         If (m_existIdRm = False) Then
                             If PO_Struct.RM.Trim = "(名称なし)" Or PO_Struct.RM.Trim = "" Then
-                                PO_Struct.RM = CommonStringUtils.Com06_StrCut(StrVal,
+                                PO_Struct.RM = Com06.Com06_StrCut(StrVal,
                                                               20,
                                                               "L",
                                                               False)
@@ -791,7 +791,7 @@ Module ProductImporter
                     Case ImportItemId.HIN_NM2
                         StrVal = StrVal.Replace("'", "’")
 
-                        StrVal = CommonStringUtils.Com06_StrCut(StrVal,
+                        StrVal = Com06.Com06_StrCut(StrVal,
                                               40,
                                               "L",
                                               False)
@@ -809,7 +809,7 @@ Module ProductImporter
 
                         StrVal = StrVal.Replace("'", "’")
 
-                        StrVal = CommonStringUtils.Com06_StrCut(StrVal,
+                        StrVal = Com06.Com06_StrCut(StrVal,
                                               20,
                                               "L",
                                               False)
@@ -972,9 +972,9 @@ Module ProductImporter
                         ' The file holds the words 不要 or 必要, not numbers. They map onto the enum
                         ' here.
                         If StrVal = "必要" Then
-                            PO_Struct.ZAIKO_YOUHI = Definitions.genmZaikoYouhi.Need
+                            PO_Struct.ZAIKO_YOUHI = FKDef.genmZaikoYouhi.Need
                         Else
-                            PO_Struct.ZAIKO_YOUHI = Definitions.genmZaikoYouhi.NotNeed
+                            PO_Struct.ZAIKO_YOUHI = FKDef.genmZaikoYouhi.NotNeed
                         End If
                     Case ImportItemId.TUISEKI_FL
                         '必須 1or0
@@ -991,14 +991,14 @@ Module ProductImporter
                             Exit Try
                         End If
                         If StrVal = "必要" Then
-                            PO_Struct.KAKERITU_YOUHI = Definitions.genmKakerituYouhi.Need
+                            PO_Struct.KAKERITU_YOUHI = FKDef.genmKakerituYouhi.Need
                         Else
-                            PO_Struct.KAKERITU_YOUHI = Definitions.genmKakerituYouhi.NotNeed
+                            PO_Struct.KAKERITU_YOUHI = FKDef.genmKakerituYouhi.NotNeed
                         End If
                     Case ImportItemId.SYUTOKU_YMD
                         '任意 未入力許可
                         If StrVal <> "" Then
-                            If CommonStringUtils.Com06_CheckYmd(StrVal) <> 0 Then
+                            If Com06.Com06_CheckYmd(StrVal) <> 0 Then
                                 PO_ErrMsg = "取得日 (" & (arrCnt + 1).ToString & "列目)  が正しい日付ではありません" & "     値 = " & StrVal
                                 Exit Try
                             End If
@@ -1081,7 +1081,7 @@ Module ProductImporter
 
                         ' Only the first character is kept, and it must be single-byte. "AB" is
                         ' stored as "A" without an error.
-                        StrVal = CommonStringUtils.Com06_StrCut(StrVal, 1, "L", False)
+                        StrVal = Com06.Com06_StrCut(StrVal, 1, "L", False)
 
                         PO_Struct.HIN_KBN1 = StrVal
                     Case ImportItemId.HIN_KBN2
@@ -1101,7 +1101,7 @@ Module ProductImporter
                             Exit Try
                         End If
 
-                        StrVal = CommonStringUtils.Com06_StrCut(StrVal, 1, "L", False)
+                        StrVal = Com06.Com06_StrCut(StrVal, 1, "L", False)
                         PO_Struct.HIN_KBN2 = StrVal
                     Case ImportItemId.HIN_KBN3
                         '任意 未入力許可
@@ -1119,7 +1119,7 @@ Module ProductImporter
                             Exit Try
                         End If
 
-                        StrVal = CommonStringUtils.Com06_StrCut(StrVal, 1, "L", False)
+                        StrVal = Com06.Com06_StrCut(StrVal, 1, "L", False)
                         PO_Struct.HIN_KBN3 = StrVal
                     Case ImportItemId.HIN_KBN4
                         '任意 未入力許可
@@ -1137,7 +1137,7 @@ Module ProductImporter
                             Exit Try
                         End If
 
-                        StrVal = CommonStringUtils.Com06_StrCut(StrVal, 1, "L", False)
+                        StrVal = Com06.Com06_StrCut(StrVal, 1, "L", False)
                         PO_Struct.HIN_KBN4 = StrVal
                     Case ImportItemId.HIN_KBN5
                         '任意 未入力許可
@@ -1155,7 +1155,7 @@ Module ProductImporter
                             Exit Try
                         End If
 
-                        StrVal = CommonStringUtils.Com06_StrCut(StrVal, 1, "L", False)
+                        StrVal = Com06.Com06_StrCut(StrVal, 1, "L", False)
                         PO_Struct.HIN_KBN5 = StrVal
 
                     Case ImportItemId.KAZEI_URICD
@@ -1210,11 +1210,11 @@ Module ProductImporter
                     Case ImportItemId.TANA_HOU
                         '必須
 
-                        If StrVal <> CStr(Definitions.genmTanaHou.LastSir) Then
+                        If StrVal <> CStr(FKDef.genmTanaHou.LastSir) Then
                             ' The file must hold the numeric value of one of the two enum members,
                             ' the same digits as the tooltip. The member name is not accepted.
-                            If StrVal <> CStr(Definitions.genmTanaHou.ZaikoTnk) Then
-                                PO_ErrMsg = "棚卸評価法  (" & (arrCnt + 1).ToString & "列目)  に " & Definitions.genmTanaHou.LastSir & ", " & Definitions.genmTanaHou.ZaikoTnk & " 以外の値が指定されています" _
+                            If StrVal <> CStr(FKDef.genmTanaHou.ZaikoTnk) Then
+                                PO_ErrMsg = "棚卸評価法  (" & (arrCnt + 1).ToString & "列目)  に " & FKDef.genmTanaHou.LastSir & ", " & FKDef.genmTanaHou.ZaikoTnk & " 以外の値が指定されています" _
                                                         & "     値 = " & StrVal
                                 Exit Try
                             End If
@@ -1225,10 +1225,10 @@ Module ProductImporter
 
                     Case ImportItemId.GENKA_HOU
                         '必須
-                        If StrVal <> CStr(Definitions.genmGenkaHou.StandardCost) Then
-                            If StrVal <> CStr(Definitions.genmGenkaHou.LastSir) Then
+                        If StrVal <> CStr(FKDef.genmGenkaHou.StandardCost) Then
+                            If StrVal <> CStr(FKDef.genmGenkaHou.LastSir) Then
 
-                                PO_ErrMsg = "販売原価計算法  (" & (arrCnt + 1).ToString & "列目)  に " & Definitions.genmGenkaHou.StandardCost & ", " & Definitions.genmGenkaHou.LastSir & ",  以外の値が指定されています" _
+                                PO_ErrMsg = "販売原価計算法  (" & (arrCnt + 1).ToString & "列目)  に " & FKDef.genmGenkaHou.StandardCost & ", " & FKDef.genmGenkaHou.LastSir & ",  以外の値が指定されています" _
                                                         & "     値 = " & StrVal
                                 Exit Try
                             End If
@@ -1466,7 +1466,7 @@ Module ProductImporter
 
                         ' Apostrophes are replaced before the 4-byte cut. One ’ uses 2 of the 4
                         ' bytes.
-                        StrVal = CommonStringUtils.Com06_StrCut(StrVal, 4, "L", False)
+                        StrVal = Com06.Com06_StrCut(StrVal, 4, "L", False)
                         PO_Struct.TANI_NM = StrVal
                     Case ImportItemId.TOKSK_CD
                         '任意 未入力許可
@@ -1559,10 +1559,10 @@ Module ProductImporter
                         PO_Struct.TANI_JUR = CDec(StrVal)
                     Case ImportItemId.KNG_HSU_FL
                         '必須
-                        If StrVal <> CStr(Definitions.genmKngHsuFl.Down) Then
-                            If StrVal <> CStr(Definitions.genmKngHsuFl.Up) Then
-                                If StrVal <> CStr(Definitions.genmKngHsuFl.UpDown) Then
-                                    PO_ErrMsg = "金額端数区分  (" & (arrCnt + 1).ToString & "列目)  に " & Definitions.genmKngHsuFl.Down & ", " & Definitions.genmKngHsuFl.Up & ", " & Definitions.genmKngHsuFl.UpDown & " 以外の値が指定されています" & "     値 = " & StrVal
+                        If StrVal <> CStr(FKDef.genmKngHsuFl.Down) Then
+                            If StrVal <> CStr(FKDef.genmKngHsuFl.Up) Then
+                                If StrVal <> CStr(FKDef.genmKngHsuFl.UpDown) Then
+                                    PO_ErrMsg = "金額端数区分  (" & (arrCnt + 1).ToString & "列目)  に " & FKDef.genmKngHsuFl.Down & ", " & FKDef.genmKngHsuFl.Up & ", " & FKDef.genmKngHsuFl.UpDown & " 以外の値が指定されています" & "     値 = " & StrVal
                                     Exit Try
 
                                 End If
@@ -1577,17 +1577,17 @@ Module ProductImporter
                         StrVal = StrVal.Replace("'", "’")
 
                         ' Path text is cut at 500 bytes after apostrophe replacement.
-                        StrVal = CommonStringUtils.Com06_StrCut(StrVal, 500, "L", False)
+                        StrVal = Com06.Com06_StrCut(StrVal, 500, "L", False)
 
                         PO_Struct.GAZO_PATH = StrVal
 
                     Case ImportItemId.HAN_BNR_FL
                         '必須
-                        If StrVal <> CStr(Definitions.genmHanBnrFl.Hanbai) And
-                           StrVal <> CStr(Definitions.genmHanBnrFl.Syuri) And
-                           StrVal <> CStr(Definitions.genmHanBnrFl.Setuei) And
-                           StrVal <> CStr(Definitions.genmHanBnrFl.Untin) And
-                           StrVal <> CStr(Definitions.genmHanBnrFl.Rental) Then
+                        If StrVal <> CStr(FKDef.genmHanBnrFl.Hanbai) And
+                           StrVal <> CStr(FKDef.genmHanBnrFl.Syuri) And
+                           StrVal <> CStr(FKDef.genmHanBnrFl.Setuei) And
+                           StrVal <> CStr(FKDef.genmHanBnrFl.Untin) And
+                           StrVal <> CStr(FKDef.genmHanBnrFl.Rental) Then
 
                             ' The value must equal the numeric text of one of the five sales
                             ' classes shown in the tooltip.
@@ -1605,16 +1605,16 @@ Module ProductImporter
                         StrVal = StrVal.Replace("'", "’")
 
 
-                        StrVal = CommonStringUtils.Com06_StrCut(StrVal, 500, "L", False)
+                        StrVal = Com06.Com06_StrCut(StrVal, 500, "L", False)
 
                         PO_Struct.COMMENT = StrVal
 
                     Case ImportItemId.SIYO_KBN
                         ' Only the numeric values of the two usage members are accepted.
-                        If StrVal <> CStr(Definitions.genmSiyoKbn.SiyoOff) And
-                           StrVal <> CStr(Definitions.genmSiyoKbn.SiyoOn) Then
+                        If StrVal <> CStr(FKDef.genmSiyoKbn.SiyoOff) And
+                           StrVal <> CStr(FKDef.genmSiyoKbn.SiyoOn) Then
 
-                            PO_ErrMsg = "使用区分  (" & (arrCnt + 1).ToString & "列目)  に " & Definitions.genmSiyoKbn.SiyoOff & ", " & Definitions.genmSiyoKbn.SiyoOn & " 以外の値が指定されています" &
+                            PO_ErrMsg = "使用区分  (" & (arrCnt + 1).ToString & "列目)  に " & FKDef.genmSiyoKbn.SiyoOff & ", " & FKDef.genmSiyoKbn.SiyoOn & " 以外の値が指定されています" &
                                         "     値 = " & StrVal
                             Exit Try
 
@@ -1625,21 +1625,21 @@ Module ProductImporter
 
                     Case ImportItemId.BIKOU
                         '任意 未入力許可
-                        StrVal = CommonStringUtils.Com06_StrCut(StrVal, 40, "L", False)
+                        StrVal = Com06.Com06_StrCut(StrVal, 40, "L", False)
 
                         PO_Struct.BIKOU = StrVal
 
 
                     Case ImportItemId.BIKOU2
                         '任意 未入力許可
-                        StrVal = CommonStringUtils.Com06_StrCut(StrVal, 40, "L", False)
+                        StrVal = Com06.Com06_StrCut(StrVal, 40, "L", False)
 
                         PO_Struct.BIKOU2 = StrVal
 
 
                     Case ImportItemId.BIKOU3
                         '任意 未入力許可
-                        StrVal = CommonStringUtils.Com06_StrCut(StrVal, 40, "L", False)
+                        StrVal = Com06.Com06_StrCut(StrVal, 40, "L", False)
 
                         PO_Struct.BIKOU3 = StrVal
 
@@ -1670,8 +1670,8 @@ Module ProductImporter
 
                     Dim BnrNm As String = FK02.gusrFK02_HinBnr.BNR_NM
 
-                    PO_ErrMsg = AppCore.gstrHIN_BNR2 & " [" & PO_Struct.HIN_BNR_CD2 & "] は " _
-                                    & AppCore.gstrHIN_BNR1 & " [" & PO_Struct.HIN_BNR_CD1 & " " & BnrNm & "] に属していません"
+                    PO_ErrMsg = FK01.gstrHIN_BNR2 & " [" & PO_Struct.HIN_BNR_CD2 & "] は " _
+                                    & FK01.gstrHIN_BNR1 & " [" & PO_Struct.HIN_BNR_CD1 & " " & BnrNm & "] に属していません"
 
                     Exit Try
 
@@ -1692,9 +1692,9 @@ Module ProductImporter
                     ' before the class 2 lookup runs.
                     FK02.FK02_Search_HinBnr2(PO_Struct.HIN_BNR_CD1, PO_Struct.HIN_BNR_CD2, False)
                     Dim BnrNm2 As String = FK02.gusrFK02_HinBnr.BNR_NM
-                    PO_ErrMsg = AppCore.gstrHIN_BNR3 & " [" & PO_Struct.HIN_BNR_CD3 & "] は " & vbCrLf _
-                                    & AppCore.gstrHIN_BNR1 & " [" & PO_Struct.HIN_BNR_CD1 & " " & BnrNm1 & "]" _
-                                    & " " & AppCore.gstrHIN_BNR2 & " [" & PO_Struct.HIN_BNR_CD2 & " " & BnrNm2 & "] に属していません"
+                    PO_ErrMsg = FK01.gstrHIN_BNR3 & " [" & PO_Struct.HIN_BNR_CD3 & "] は " & vbCrLf _
+                                    & FK01.gstrHIN_BNR1 & " [" & PO_Struct.HIN_BNR_CD1 & " " & BnrNm1 & "]" _
+                                    & " " & FK01.gstrHIN_BNR2 & " [" & PO_Struct.HIN_BNR_CD2 & " " & BnrNm2 & "] に属していません"
 
                     Exit Try
 
@@ -1706,7 +1706,7 @@ Module ProductImporter
             ' Without the unpaid option, or for a normal product (flag 0), all account and
             ' auxiliary fields of both accounting programs are cleared. This happens whatever the
             ' file held for them.
-            If AppCore.gunyMIHARAI_OPTION <> Definitions.genmMiharaiOption.Ari OrElse PO_Struct.SYOKEIHI_FL = 0 Then
+            If FK01.gunyMIHARAI_OPTION <> FKDef.genmMiharaiOption.Ari OrElse PO_Struct.SYOKEIHI_FL = 0 Then
                 '諸経費使用なしの場合または諸経費商品ではない場合には、借方科目・補助を全て初期化する
                 'Fk05_ONdatabase.奉行に対応している場合
                 PO_Struct.BUGYO_KARI_KMK = ""
@@ -1716,7 +1716,7 @@ Module ProductImporter
                 PO_Struct.YAYOI_KARI_KMK = ""
                 PO_Struct.YAYOI_KARI_HJO_FL = 0
                 PO_Struct.YAYOI_KARI_HJO = ""
-            ElseIf AppCore.gunyMIHARAI_OPTION = Definitions.genmMiharaiOption.Ari Then
+            ElseIf FK01.gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
 
                 ' For an expense product, the debit account of the selected accounting program is
                 ' required. The other program's account is not checked.
@@ -1725,12 +1725,12 @@ Module ProductImporter
                     '諸経費使用が指定されている上で諸経費商品として規定する場合
                     '借方科目の指定が必須
                     'Fk05_ONdatabase.奉行に対応している場合
-                    If AppCore.gunyKAIKEI_SOFT = Definitions.genmKaikeiSoft.Bugyo_i AndAlso PO_Struct.BUGYO_KARI_KMK.Trim = "" Then
+                    If FK01.gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Bugyo_i AndAlso PO_Struct.BUGYO_KARI_KMK.Trim = "" Then
                         PO_ErrMsg = "諸経費商品（諸経費区分＝１）の場合、借方科目を必ず指定してください"
                         Exit Try
                     End If
                     '以下Fk05_ONdatabase.弥生に対応している場合
-                    If AppCore.gunyKAIKEI_SOFT = Definitions.genmKaikeiSoft.Yayoi AndAlso PO_Struct.YAYOI_KARI_KMK.Trim = "" Then
+                    If FK01.gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Yayoi AndAlso PO_Struct.YAYOI_KARI_KMK.Trim = "" Then
                         PO_ErrMsg = "諸経費商品（諸経費区分＝１）の場合、借方科目を必ず指定してください"
                         Exit Try
                     End If
@@ -1742,17 +1742,17 @@ Module ProductImporter
                 '借方補助使用ﾌﾗｸﾞは、選択されている会計ソフトの補助使用フラグで
                 'もう一方の会計ソフトの補助使用フラグを上書きする。
 
-                If AppCore.gunyKAIKEI_SOFT = Definitions.genmKaikeiSoft.Bugyo_i Then
+                If FK01.gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Bugyo_i Then
                     '『Fk05_ONdatabase.弥生』の補助使用フラグに、『Fk05_ONdatabase.奉行』の補助使用フラグを上書き
                     PO_Struct.YAYOI_KARI_HJO_FL = PO_Struct.BUGYO_KARI_HJO_FL
-                ElseIf AppCore.gunyKAIKEI_SOFT = Definitions.genmKaikeiSoft.Yayoi Then
+                ElseIf FK01.gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Yayoi Then
                     '『Fk05_ONdatabase.奉行』の補助使用フラグに、『Fk05_ONdatabase.弥生』の補助使用フラグを上書き
                     PO_Struct.BUGYO_KARI_HJO_FL = PO_Struct.YAYOI_KARI_HJO_FL
                 End If
 
                 '補助使用ﾌﾗｸﾞが1の場合は補助科目の設定を必須にする
-                If ((AppCore.gunyKAIKEI_SOFT = Definitions.genmKaikeiSoft.Bugyo_i) AndAlso (PO_Struct.BUGYO_KARI_HJO_FL = 1 AndAlso PO_Struct.BUGYO_KARI_HJO.Trim = "")) OrElse
-                    ((AppCore.gunyKAIKEI_SOFT = Definitions.genmKaikeiSoft.Yayoi) AndAlso (PO_Struct.YAYOI_KARI_HJO_FL = 1 AndAlso PO_Struct.YAYOI_KARI_HJO.Trim = "")) Then
+                If ((FK01.gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Bugyo_i) AndAlso (PO_Struct.BUGYO_KARI_HJO_FL = 1 AndAlso PO_Struct.BUGYO_KARI_HJO.Trim = "")) OrElse
+                    ((FK01.gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Yayoi) AndAlso (PO_Struct.YAYOI_KARI_HJO_FL = 1 AndAlso PO_Struct.YAYOI_KARI_HJO.Trim = "")) Then
                     ' The auxiliary flag of the selected program was copied over the other one
                     ' just above. So both flags agree before this check, and the check reads only
                     ' the selected program's pair.
@@ -1761,8 +1761,8 @@ Module ProductImporter
                 End If
 
                 '補助使用ﾌﾗｸﾞが0の場合は補助科目を未設定に変更
-                If ((AppCore.gunyKAIKEI_SOFT = Definitions.genmKaikeiSoft.Bugyo_i) AndAlso (PO_Struct.BUGYO_KARI_HJO_FL = 0)) OrElse
-                    ((AppCore.gunyKAIKEI_SOFT = Definitions.genmKaikeiSoft.Yayoi) AndAlso (PO_Struct.YAYOI_KARI_HJO_FL = 0)) Then
+                If ((FK01.gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Bugyo_i) AndAlso (PO_Struct.BUGYO_KARI_HJO_FL = 0)) OrElse
+                    ((FK01.gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Yayoi) AndAlso (PO_Struct.YAYOI_KARI_HJO_FL = 0)) Then
                     ' With flag 0, the auxiliary codes of both programs are cleared, even one the
                     ' file supplied.
                     PO_Struct.BUGYO_KARI_HJO = ""
@@ -1777,12 +1777,12 @@ Module ProductImporter
             ' A stored product keeps the registration date loaded by GetOneHin; only the
             ' maintenance date moves. A new product gets both dates from the server clock.
             If m_existMyRec = True Then
-                PO_Struct.MNT_YMD = AppCore.gcnnMain.GetSvrTime(False)
-                PO_Struct.INPMAN = AppCore.gstrInpMan
+                PO_Struct.MNT_YMD = FK01.gcnnMain.GetSvrTime(False)
+                PO_Struct.INPMAN = FK01.gstrInpMan
             Else
-                PO_Struct.MNT_YMD = AppCore.gcnnMain.GetSvrTime(False)
-                PO_Struct.TRK_YMD = AppCore.gcnnMain.GetSvrTime(False)
-                PO_Struct.INPMAN = AppCore.gstrInpMan
+                PO_Struct.MNT_YMD = FK01.gcnnMain.GetSvrTime(False)
+                PO_Struct.TRK_YMD = FK01.gcnnMain.GetSvrTime(False)
+                PO_Struct.INPMAN = FK01.gstrInpMan
             End If
 
             RtnCode = 0
@@ -1805,7 +1805,7 @@ Module ProductImporter
     ''' <param name="PI_Struct">商品マスタ(1行）</param>
     ''' <param name="PO_ErrMsg">処理内でエラーが発生した際に全容を返すメッセージ</param>
     ''' <returns>0で処理成功</returns>
-    Private Function Kousin(ByRef PI_Struct As ProductRepository.gtypHin,
+    Private Function Kousin(ByRef PI_Struct As CLS_M52_Hin.gtypHin,
                                    ByRef PO_ErrMsg As String) As Integer
         ' Writes one checked row inside the caller's transaction. It inserts or updates based on
         ' m_existMyRec from the CheckDataLine call for the same row. Insert and update counters
@@ -1896,7 +1896,7 @@ Module ProductImporter
 
                     Case ImportItemId.HIN_NM2
                         'キーではない
-                        lvwItem.Text = AppCore.gstrKIKAKU_TITLE
+                        lvwItem.Text = FK01.gstrKIKAKU_TITLE
                         lvwItem.ToolTipText = vbCrLf &
                                                40 & " ﾊﾞｲﾄまで"
 
@@ -1923,7 +1923,7 @@ Module ProductImporter
                     Case ImportItemId.SYOKEIHI_FL
                         ' The expense flag is only offered with the unpaid option. Without that
                         ' option, CheckDataLine clears the related account fields anyway.
-                        If AppCore.gunyMIHARAI_OPTION <> Definitions.genmMiharaiOption.Ari Then
+                        If FK01.gunyMIHARAI_OPTION <> FKDef.genmMiharaiOption.Ari Then
                             Continue For
                         End If
 
@@ -1939,8 +1939,8 @@ Module ProductImporter
 
                         ' Bugyo fields are offered only when both the unpaid option is on and
                         ' Bugyo is the selected accounting program.
-                        If AppCore.gunyMIHARAI_OPTION <> Definitions.genmMiharaiOption.Ari _
-                            OrElse AppCore.gunyKAIKEI_SOFT <> Definitions.genmKaikeiSoft.Bugyo_i Then
+                        If FK01.gunyMIHARAI_OPTION <> FKDef.genmMiharaiOption.Ari _
+                            OrElse FK01.gunyKAIKEI_SOFT <> FKDef.genmKaikeiSoft.Bugyo_i Then
                             Continue For
                         End If
 
@@ -1973,8 +1973,8 @@ Module ProductImporter
                          ImportItemId.YAYOI_KARI_HJO_FL,
                          ImportItemId.YAYOI_KARI_HJO
 
-                        If AppCore.gunyMIHARAI_OPTION <> Definitions.genmMiharaiOption.Ari _
-                            OrElse AppCore.gunyKAIKEI_SOFT <> Definitions.genmKaikeiSoft.Yayoi Then
+                        If FK01.gunyMIHARAI_OPTION <> FKDef.genmMiharaiOption.Ari _
+                            OrElse FK01.gunyKAIKEI_SOFT <> FKDef.genmKaikeiSoft.Yayoi Then
                             Continue For
                         End If
 
@@ -2015,7 +2015,7 @@ Module ProductImporter
                     Case ImportItemId.TUISEKI_FL
                         'キーではない
 
-                        If (AppCore.gunyHANDY_OPTION <> Definitions.genmHandyOption.Ari) Then
+                        If (FK01.gunyHANDY_OPTION <> FKDef.genmHandyOption.Ari) Then
                             'ハンディオプションが未選択の場合
                             Continue For
                         End If

@@ -5,7 +5,7 @@ Imports FarPoint.Win.Spread.Model
 Imports MiteRio.RentalReport
 
 Public Class DailyStockInquiryForm
-    Inherits BaseProcessingForm
+    Inherits FRM_COM01_001
 
     '-------------------------------------------------------------------------------
     '   定数定義
@@ -116,39 +116,39 @@ Public Class DailyStockInquiryForm
             ' (minimized) restores nothing so the designer size and position stay, and any other
             ' value restores the saved size and position. A non-numeric size or position throws on
             ' the implicit conversion and ends in the Catch below.
-            If IniFileHelper.Com05_IniGet(SessionContext.gstrMyPgIniFullPath, Me.Name, "WindowState", strValue) = 0 And strValue <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strValue) = 0 And strValue <> "" Then
                 If strValue = "2" Then
                     Me.WindowState = FormWindowState.Maximized
                 ElseIf strValue = "1" Then
                 Else
-                    If IniFileHelper.Com05_IniGet(SessionContext.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strValue) = 0 And strValue <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strValue) = 0 And strValue <> "" Then
                         Me.Width = strValue
                     End If
-                    If IniFileHelper.Com05_IniGet(SessionContext.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strValue) = 0 And strValue <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strValue) = 0 And strValue <> "" Then
                         Me.Height = strValue
                     End If
-                    If IniFileHelper.Com05_IniGet(SessionContext.gstrMyPgIniFullPath, Me.Name, "GamenTop", strValue) = 0 And strValue <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strValue) = 0 And strValue <> "" Then
                         Me.Top = strValue
                     End If
-                    If IniFileHelper.Com05_IniGet(SessionContext.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strValue) = 0 And strValue <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strValue) = 0 And strValue <> "" Then
                         Me.Left = strValue
                     End If
                 End If
             End If
             ''発注残含む
-            If IniFileHelper.Com05_IniGet(SessionContext.gstrMyPgIniFullPath, Me.Name, "chkHtuData", strValue) = 0 And strValue = "0" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "chkHtuData", strValue) = 0 And strValue = "0" Then
                 Me.chkHtuData.Checked = False
             Else
                 Me.chkHtuData.Checked = True
             End If
             ''予定在庫を計算するときに、返却予定日を考慮する
-            If IniFileHelper.Com05_IniGet(SessionContext.gstrMyPgIniFullPath, Me.Name, "chkHenYmd", strValue) = 0 And strValue = "0" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "chkHenYmd", strValue) = 0 And strValue = "0" Then
                 Me.ConsiderReturnDateCheck.Checked = False
             Else
                 Me.ConsiderReturnDateCheck.Checked = True
             End If
             '------------------------------------------------------------
-            Me.m_ExcelTemplateNm = "FkHb_ListFmt" & SessionContext.gstrPgID & "_日別在庫照会.xlsx"
+            Me.m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_日別在庫照会.xlsx"
 
             '-------------------------------------------------------------------------------
             '   ローカル変数の初期化
@@ -176,26 +176,26 @@ Public Class DailyStockInquiryForm
             '拡張子（INP画面）呼び出
             '------------------------------------------------------------
             '権限を取得する
-            If SessionContext.FK01_GetKengen(C_HIN_YOTEI_PGID, SessionContext.gstrInpMan, m_nKyokaKbn_HinYotei, strErrMsg) <> 0 Then
+            If FK01.FK01_GetKengen(C_HIN_YOTEI_PGID, FK01.gstrInpMan, m_nKyokaKbn_HinYotei, strErrMsg) <> 0 Then
                 ' On failure the rest of the setup is skipped. A message returned in strErrMsg
                 ' is shown by Finally, which also sets DialogResult to Abort.
                 Exit Sub
             End If
 
-            IniFileHelper.Com05_PathBuild(SessionContext.gstrExeDirNm, C_HIN_YOTEI_EXENAME, m_exePath_HinYotei)
+            Com05.Com05_PathBuild(FK01.gstrExeDirNm, C_HIN_YOTEI_EXENAME, m_exePath_HinYotei)
             '------------------------------------------------------------
             ''ラベル設定
             '/*--------------------------------------------------------------*/
 
-            Me.lblHinBnrTitle1.Text = SessionContext.gstrHIN_BNR1
-            Me.lblHinBnrTitle2.Text = SessionContext.gstrHIN_BNR2
-            Me.lblHinBnrTitle3.Text = SessionContext.gstrHIN_BNR3
+            Me.lblHinBnrTitle1.Text = FK01.gstrHIN_BNR1
+            Me.lblHinBnrTitle2.Text = FK01.gstrHIN_BNR2
+            Me.lblHinBnrTitle3.Text = FK01.gstrHIN_BNR3
 
-            Me.ItemKind1NameLabel.Text = SessionContext.gstrHIN_KBN1
-            Me.ItemKind2NameLabel.Text = SessionContext.gstrHIN_KBN2
-            Me.ItemKind3NameLabel.Text = SessionContext.gstrHIN_KBN3
-            Me.ItemKind4NameLabel.Text = SessionContext.gstrHIN_KBN4
-            Me.ItemKind5NameLabel.Text = SessionContext.gstrHIN_KBN5
+            Me.ItemKind1NameLabel.Text = FK01.gstrHIN_KBN1
+            Me.ItemKind2NameLabel.Text = FK01.gstrHIN_KBN2
+            Me.ItemKind3NameLabel.Text = FK01.gstrHIN_KBN3
+            Me.ItemKind4NameLabel.Text = FK01.gstrHIN_KBN4
+            Me.ItemKind5NameLabel.Text = FK01.gstrHIN_KBN5
             '/*--------------------------------------------------------------*/
             Me.txtKikanFr.Text = Now.ToString("yyyyMMdd")
             Me.txtKikanTo.Text = Now.AddMonths(1).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
@@ -264,7 +264,7 @@ Public Class DailyStockInquiryForm
             '-------------------------------------------------------------------------------
             '   画面更新処理
             '-------------------------------------------------------------------------------
-            If SessionContext.FK01_UpdateActivePG(SessionContext.gstrPgID, Me.Handle, strErrMsg) < 0 Then
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strErrMsg) < 0 Then
 
                 ' A negative result leaves Load early. The switch to InitErr happens only when a
                 ' message came back.
@@ -275,7 +275,7 @@ Public Class DailyStockInquiryForm
             '-------------------------------------------------------------------------------
             '   ショートカットキー設定
             '-------------------------------------------------------------------------------
-            Call ControlHelper.SetShortcuts(Me, Me.GcShortcut1, Nothing, True)
+            Call CtlDef.SetShortcuts(Me, Me.GcShortcut1, Nothing, True)
 
             ' Init runs again once the form is loaded, so the search panel, the disabled function
             ' keys and the focus on txtHinCd all hold after Load.
@@ -307,25 +307,25 @@ Public Class DailyStockInquiryForm
     '================================================================================
     Private Sub DailyStockInquiryForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
 
-        SessionContext.FK01_WriteOpeLog("終了", "")
+        FK01.FK01_WriteOpeLog("終了", "")
         ' WindowState is written as its enum number, which is the form the constructor reads back.
         ' Size and position are written in every state, but they are read back only when the saved
         ' state is neither 1 nor 2.
-        IniFileHelper.Com05_IniSet(SessionContext.gstrMyPgIniFullPath, Me.Name, "WindowState", WindowState)
-        IniFileHelper.Com05_IniSet(SessionContext.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Width)
-        IniFileHelper.Com05_IniSet(SessionContext.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Height)
-        IniFileHelper.Com05_IniSet(SessionContext.gstrMyPgIniFullPath, Me.Name, "GamenTop", Top)
-        IniFileHelper.Com05_IniSet(SessionContext.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Left)
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", WindowState)
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Width)
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Height)
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", Top)
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Left)
 
         If Me.chkHtuData.Checked Then
-            IniFileHelper.Com05_IniSet(SessionContext.gstrMyPgIniFullPath, Me.Name, "chkHtuData", "1")
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "chkHtuData", "1")
         Else
-            IniFileHelper.Com05_IniSet(SessionContext.gstrMyPgIniFullPath, Me.Name, "chkHtuData", "0")
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "chkHtuData", "0")
         End If
         If Me.ConsiderReturnDateCheck.Checked Then
-            IniFileHelper.Com05_IniSet(SessionContext.gstrMyPgIniFullPath, Me.Name, "chkHenYmd", "1")
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "chkHenYmd", "1")
         Else
-            IniFileHelper.Com05_IniSet(SessionContext.gstrMyPgIniFullPath, Me.Name, "chkHenYmd", "0")
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "chkHenYmd", "0")
         End If
     End Sub
     '================================================================================
@@ -334,7 +334,7 @@ Public Class DailyStockInquiryForm
     Private Sub DailyStockInquiryForm_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
         ' F1 runs the search only when no drop-down is open and the form is enabled. The search
         ' disables the form while it runs.
-        If Not ControlHelper.GetCustomControlIsDroppedDown(Me.ActiveControl) AndAlso Me.Enabled = True Then
+        If Not CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) AndAlso Me.Enabled = True Then
 
             Select Case e.KeyCode
                 Case Keys.F1
@@ -423,7 +423,7 @@ Public Class DailyStockInquiryForm
             ''数値用（数量１）
             nFncRtn = SpdComm.AddNamedStyle_Currency(spdMain, _
                                                     C_STYLENAME_SUR, _
-                                                    SessionContext.gKetaSUR_SYOSU_DISP, _
+                                                    FK01.gKetaSUR_SYOSU_DISP, _
                                                     -9999999.0, 9999999.0, _
                                                     True, _
                                                     strErrMsg, _
@@ -490,7 +490,7 @@ Public Class DailyStockInquiryForm
                 ' FncErrCheck has already shown any validation message here.
                 Exit Sub
             End If
-            SessionContext.FK01_WriteOpeLog("検索", _
+            FK01.FK01_WriteOpeLog("検索", _
                                   "期間: " & txtKikanFr.Text & "から, " &
                                   "商品コード: " & txtHinCd.Text.Trim & ", " &
                                   "倉庫コード: " & txtSoukoCd.Text.Trim)
@@ -501,7 +501,7 @@ Public Class DailyStockInquiryForm
             '   進捗表示画面設定
             '------------------------------------------------------------
 
-            MDL_LG04_Main.m_frmSyori = New ProcessingForm(Me, True, New String() {"対象商品取得中",
+            MDL_LG04_Main.m_frmSyori = New FRM_COM09_001(Me, True, New String() {"対象商品取得中",
                                                                    "データ取得中",
                                                                    "データ表示中"})
             MDL_LG04_Main.m_frmSyori.SetBarValue(1, 0, 0)
@@ -536,7 +536,7 @@ Public Class DailyStockInquiryForm
             spdMain.ActiveSheet.SetActiveCell(0, 0)
             spdMain.ShowActiveCell(VerticalPosition.Nearest, HorizontalPosition.Nearest)
 
-            SessionContext.FK01_FncToTopGamen(Me.Handle, strErrMsg)
+            FK01.FK01_FncToTopGamen(Me.Handle, strErrMsg)
 
             '------------------------------------------------------------
             MDL_LG04_Main.m_frmSyori.Close()
@@ -568,7 +568,7 @@ Public Class DailyStockInquiryForm
                 ' because the normal path has already closed it and set it to Nothing. Errors
                 ' while closing are ignored so the form is always re-enabled.
                 If Not MDL_LG04_Main.m_frmSyori Is Nothing Then
-                    SessionContext.FK01_FncToTopGamen(Me.Handle, "")
+                    FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                     MDL_LG04_Main.m_frmSyori.Close()
                     MDL_LG04_Main.m_frmSyori = Nothing
@@ -700,21 +700,21 @@ Public Class DailyStockInquiryForm
             ' month is 20240229 and 2024/02/29 plus one year is 20250228.
             Select Case True
                 Case radKikan3Month.Checked
-                    MDL_LG04_Main.m_Joken.SetKikanTo(DateConverter.Com06_ToDate(txtKikanFr.Text, DateConverter.DATESTR_TYPE.YMD).AddMonths(3).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo))
+                    MDL_LG04_Main.m_Joken.SetKikanTo(Com06.Com06_ToDate(txtKikanFr.Text, Com06.DATESTR_TYPE.YMD).AddMonths(3).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo))
                 Case radKikanHalfYear.Checked
-                    MDL_LG04_Main.m_Joken.SetKikanTo(DateConverter.Com06_ToDate(txtKikanFr.Text, DateConverter.DATESTR_TYPE.YMD).AddMonths(6).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo))
+                    MDL_LG04_Main.m_Joken.SetKikanTo(Com06.Com06_ToDate(txtKikanFr.Text, Com06.DATESTR_TYPE.YMD).AddMonths(6).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo))
                 Case radKikan1Year.Checked
-                    MDL_LG04_Main.m_Joken.SetKikanTo(DateConverter.Com06_ToDate(txtKikanFr.Text, DateConverter.DATESTR_TYPE.YMD).AddYears(1).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo))
+                    MDL_LG04_Main.m_Joken.SetKikanTo(Com06.Com06_ToDate(txtKikanFr.Text, Com06.DATESTR_TYPE.YMD).AddYears(1).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo))
                 Case radKikanSitei.Checked
                     ' For 指定 the stored end is the typed end date plus one day, which lines it up
                     ' with the preset periods that add N to the start. From 2024/04/01, 1週間 gives
                     ' 20240408, and 指定 ending 2024/04/07 also gives 20240408.
-                    MDL_LG04_Main.m_Joken.SetKikanTo(DateConverter.Com06_ToDate(txtKikanTo.Text, DateConverter.DATESTR_TYPE.YMD).AddDays(1).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo))
+                    MDL_LG04_Main.m_Joken.SetKikanTo(Com06.Com06_ToDate(txtKikanTo.Text, Com06.DATESTR_TYPE.YMD).AddDays(1).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo))
                 Case radKikan1Month.Checked
-                    MDL_LG04_Main.m_Joken.SetKikanTo(DateConverter.Com06_ToDate(txtKikanFr.Text, DateConverter.DATESTR_TYPE.YMD).AddMonths(1).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo))
+                    MDL_LG04_Main.m_Joken.SetKikanTo(Com06.Com06_ToDate(txtKikanFr.Text, Com06.DATESTR_TYPE.YMD).AddMonths(1).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo))
                 ' Case Else is the 1週間 choice, the only radio not tested above.
                 Case Else
-                    MDL_LG04_Main.m_Joken.SetKikanTo(DateConverter.Com06_ToDate(txtKikanFr.Text, DateConverter.DATESTR_TYPE.YMD).AddDays(7).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo))
+                    MDL_LG04_Main.m_Joken.SetKikanTo(Com06.Com06_ToDate(txtKikanFr.Text, Com06.DATESTR_TYPE.YMD).AddDays(7).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo))
             End Select
             ' Codes are trimmed. The one-byte HinKbn values are passed as typed.
             MDL_LG04_Main.m_Joken.HinCd = Trim(txtHinCd.Text)
@@ -1031,9 +1031,9 @@ Public Class DailyStockInquiryForm
             If PI_Data.KOUSEI_SUR = 0 Then
                 Me.m_sht.Cells(xRow, conColBaseHin + 3).Value = ""
             Else
-                Me.m_sht.Cells(xRow, conColBaseHin + 3).Value = PI_Data.KOUSEI_SUR.ToString(SessionContext.gstrFmtSurSyosuDisp)
+                Me.m_sht.Cells(xRow, conColBaseHin + 3).Value = PI_Data.KOUSEI_SUR.ToString(FK01.gstrFmtSurSyosuDisp)
             End If
-            Me.m_sht.Cells(xRow, conColBaseHin + 4).Value = PI_Data.START_SUR.ToString(SessionContext.gstrFmtSurSyosuDisp)
+            Me.m_sht.Cells(xRow, conColBaseHin + 4).Value = PI_Data.START_SUR.ToString(FK01.gstrFmtSurSyosuDisp)
             If PI_Data.KOUSEI_SUR < 0 Then
                 Me.m_sht.Cells(xRow, conColBaseHin + 3).ForeColor = Color.Red
             End If
@@ -1044,7 +1044,7 @@ Public Class DailyStockInquiryForm
             For i = xColStart To xColEnd
                 ' Day offsets start at 0 in column 7. KASI_SUR and EIGYO_SUR must hold at least
                 ' m_kikanList.Count entries.
-                Me.m_sht.Cells(xRow, i).Value = PI_Data.KASI_SUR(i - xColStart).ToString(SessionContext.gstrFmtSurSyosuDisp)
+                Me.m_sht.Cells(xRow, i).Value = PI_Data.KASI_SUR(i - xColStart).ToString(FK01.gstrFmtSurSyosuDisp)
 
                 If PI_Data.SET_OYAKO_FL = 1 Then
                     Dim eigyoSur As String = ""
@@ -1067,9 +1067,9 @@ Public Class DailyStockInquiryForm
                     If eigyoSur = "" Then
                         eigyoSur = "0"
                     End If
-                    Me.m_sht.Cells(xRow + 1, i).Value = CDec(eigyoSur).ToString(SessionContext.gstrFmtSurSyosuDisp)
+                    Me.m_sht.Cells(xRow + 1, i).Value = CDec(eigyoSur).ToString(FK01.gstrFmtSurSyosuDisp)
                 Else
-                    Me.m_sht.Cells(xRow + 1, i).Value = PI_Data.EIGYO_SUR(i - xColStart).ToString(SessionContext.gstrFmtSurSyosuDisp)
+                    Me.m_sht.Cells(xRow + 1, i).Value = PI_Data.EIGYO_SUR(i - xColStart).ToString(FK01.gstrFmtSurSyosuDisp)
                 End If
 
                 ' The sign test parses the formatted text back with CDec.
@@ -1234,7 +1234,7 @@ Public Class DailyStockInquiryForm
             'ﾀﾞﾌﾞﾙｸﾘｯｸされた行の商品をセット
             '----
             ''------------------------------------------------------------------
-            If SessionContext.FK01_Kengen_CanUse(m_nKyokaKbn_HinYotei) = False Then
+            If FK01.FK01_Kengen_CanUse(m_nKyokaKbn_HinYotei) = False Then
                 ' Without LG01 permission the double-click does nothing and shows no message.
                 Exit Sub
             End If
@@ -1285,10 +1285,10 @@ Public Class DailyStockInquiryForm
             ' "0" flags add no empty arguments, because the command line is split on runs of
             ' whitespace. HtuData and HenYmd go in as their numeric enum values. txtKikanTo's text
             ' is passed even when 指定 is not chosen.
-            HIN_PG_ARGS = SessionContext.gstrKaiCd & " " &
-                        SessionContext.gstrInpMan & " " &
-                        SessionContext.gstrTanmatu & " " &
-                        SessionContext.gstrTanmatuName & " " &
+            HIN_PG_ARGS = FK01.gstrKaiCd & " " &
+                        FK01.gstrInpMan & " " &
+                        FK01.gstrTanmatu & " " &
+                        FK01.gstrTanmatuName & " " &
                         "0" & "  " & 'ウィンドウモード （別ウィンドウ）
                         SourceCd.Trim & " " &   '読み取り部品コード
                         strSoukoCd & " " &   '倉庫コード
@@ -1299,7 +1299,7 @@ Public Class DailyStockInquiryForm
                         typAryKikan & " " &    '期間  1WEEK,1MONTH,3MONTH,HALF,1YEAR,SITEI
                         txtKikanTo.Text.Trim        '期間指定の時の終了日
 
-            nLngRtn = SessionContext.FK01_FncCheckHyojiPG(strPG_ID, lngPgHandle, strErrMsg)
+            nLngRtn = FK01.FK01_FncCheckHyojiPG(strPG_ID, lngPgHandle, strErrMsg)
 
             '他の端末操作、または読み込みエラー
             If nLngRtn < 0 Then
@@ -1324,7 +1324,7 @@ Public Class DailyStockInquiryForm
             ' LG01 is registered for this terminal before it is started. A positive result means
             ' another terminal has it registered, and strErrMsg is replaced with a message
             ' naming both programs.
-            nLngRtn = SessionContext.FK01_FncEntry_PGID(strPG_ID, strBefPgId, strBefMsg, strErrMsg, False)
+            nLngRtn = FK01.FK01_FncEntry_PGID(strPG_ID, strBefPgId, strBefMsg, strErrMsg, False)
 
             '他の端末操作、または読み込みエラー
             If nLngRtn <> 0 Then
@@ -1421,7 +1421,7 @@ Public Class DailyStockInquiryForm
         '结果数据集
         Dim dsFind As DataSet = Nothing
 
-        Dim nLngRtn As ComResultDefinitions.Com01Err
+        Dim nLngRtn As Com01Def.Com01Err
         Dim strSQL As String
 
         Try
@@ -1450,12 +1450,12 @@ Public Class DailyStockInquiryForm
             strSQL = strSQL & "   HWND <> 0 AND "
             ' Single quotes are doubled so each value stays inside its SQL string literal.
             strSQL = strSQL & "   PG_ID = '" & Replace(PI_PgId, "'", "''") & "' AND "
-            strSQL = strSQL & "   TANID = '" & Replace(SessionContext.gstrTanmatu, "'", "''") & "' AND "
-            strSQL = strSQL & "   KAISYA_CD = '" & Replace(SessionContext.gstrKaiCd, "'", "''") & "' "
+            strSQL = strSQL & "   TANID = '" & Replace(FK01.gstrTanmatu, "'", "''") & "' AND "
+            strSQL = strSQL & "   KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
             dsFind = New DataSet
 
-            nLngRtn = SessionContext.gcnnMain.ExecuteAdapter(strSQL, dsFind, "")
+            nLngRtn = FK01.gcnnMain.ExecuteAdapter(strSQL, dsFind, "")
 
             If nLngRtn < 0 Then
 
@@ -1466,7 +1466,7 @@ Public Class DailyStockInquiryForm
             End If
 
             ''キーデータがない場合
-            If nLngRtn = ComResultDefinitions.Com01Err.Inv Then
+            If nLngRtn = Com01Def.Com01Err.Inv Then
 
                 nFncRtn = 15
 
@@ -1525,22 +1525,22 @@ Public Class DailyStockInquiryForm
 
             ' The path ExcelOut saved last time seeds the dialog. When that path cannot be split,
             ' the temp directory and the default name are given as the dialog's folder and file.
-            If IniFileHelper.Com05_IniGet(SessionContext.gstrMyPgIniFullPath, Me.Name, "XlsPath", strXlsIniValue) = 0 And strXlsIniValue <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "XlsPath", strXlsIniValue) = 0 And strXlsIniValue <> "" Then
                 ''イニファイルから読み込んだパス
                 strSaveNm = strXlsIniValue
-                If IniFileHelper.Com05_PathSeparate(strSaveNm, strXlsDir, strXlsFile) < 0 Then
+                If Com05.Com05_PathSeparate(strSaveNm, strXlsDir, strXlsFile) < 0 Then
 
-                    strXlsDir = SessionContext.gstrMyTmpDirNm
+                    strXlsDir = FK01.gstrMyTmpDirNm
                     strXlsFile = "日別在庫照会.xlsx"
 
                 End If
 
             Else
                 '仮で '文書ディレクトリ\日別在庫照会.xlsx'をセット
-                strSaveNm = SessionContext.gstrMyTmpDirNm & "\" & "日別在庫照会.xlsx"
+                strSaveNm = FK01.gstrMyTmpDirNm & "\" & "日別在庫照会.xlsx"
             End If
 
-            ret = FileDialogHelper.COM08_ShowOpenFileDialog("保存先のファイルを指定してください", strXlsFile, strXlsDir, strSaveNm, strErrMsg)
+            ret = Com08.COM08_ShowOpenFileDialog("保存先のファイルを指定してください", strXlsFile, strXlsDir, strSaveNm, strErrMsg)
 
             ' A negative result, from cancelling or a failure, leaves before the form is disabled.
             If ret < 0 Then
@@ -1552,23 +1552,23 @@ Public Class DailyStockInquiryForm
             Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
             ' The template is checked before anything is logged or the progress form opens.
-            If IniFileHelper.Com05_CheckFileExist(SessionContext.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
+            If Com05.Com05_CheckFileExist(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
                 strErrMsg = "デザインファイルがありません" & vbNewLine & _
-                    "(" & SessionContext.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
+                    "(" & FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
                 Exit Try
             End If
 
 
             'データ作成開始
             '-----------------------------------------------------------
-            SessionContext.FK01_WriteOpeLog("エクセル", _
+            FK01.FK01_WriteOpeLog("エクセル", _
                                   "期間: " & txtKikanFr.Text & "から, " &
                                   "商品コード: " & txtHinCd.Text.Trim & ", " &
                                   "倉庫コード: " & txtSoukoCd.Text.Trim)
 
             ' On success ExcelOut closes this progress form itself. Finally closes it on every
             ' other path.
-            MDL_LG04_Main.m_frmSyori = New ProcessingForm(Me, True, New String() {"データ出力中"})
+            MDL_LG04_Main.m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ出力中"})
             MDL_LG04_Main.m_frmSyori.SetBarValue(1, 0, 0)
 
             ' Excel出力処理
@@ -1586,7 +1586,7 @@ Public Class DailyStockInquiryForm
             '----------------------------------------------------------------------
             Try
                 If Not MDL_LG04_Main.m_frmSyori Is Nothing Then
-                    SessionContext.FK01_FncToTopGamen(Me.Handle, "")
+                    FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                     MDL_LG04_Main.m_frmSyori.Close()
                     MDL_LG04_Main.m_frmSyori = Nothing
@@ -1635,7 +1635,7 @@ Public Class DailyStockInquiryForm
                 ''整列する
                 Me.m_xlsOutRowCount = 0
 
-                .FileName = SessionContext.gstrXlsDirNm & "\" & m_ExcelTemplateNm
+                .FileName = FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm
 
                 'EXCEL出力開始
                 .Report.Start(AdvanceSoftware.VBReport.ReportMode.Full, C_XLS_SHEET_NM)
@@ -1646,12 +1646,12 @@ Public Class DailyStockInquiryForm
                 .Page.Repeat(1)
 
                 '管理番号タイトル
-                .Cell("**管理番号タイトル", KOUMOKU_TITLE1, KOUMOKU_COL).Value = SessionContext.gstrKIKAKU_TITLE
+                .Cell("**管理番号タイトル", KOUMOKU_TITLE1, KOUMOKU_COL).Value = FK01.gstrKIKAKU_TITLE
                 ''会社コード
-                .Cell("**会社コード", KOUMOKU_TITLE1, KOUMOKU_COL).Value = SessionContext.gstrKaiCd
+                .Cell("**会社コード", KOUMOKU_TITLE1, KOUMOKU_COL).Value = FK01.gstrKaiCd
                 ''会社略名
-                .Cell("**会社略名", KOUMOKU_TITLE1, KOUMOKU_COL).Value = SessionContext.gstrKaiRyk
-                .Cell("**期間", KOUMOKU_TITLE1, KOUMOKU_COL).Value = "期間：" & DateConverter.Com06_DayFmt(MDL_LG04_Main.m_Joken.KikanFr) & "～" & DateConverter.Com06_DayFmt(MDL_LG04_Main.m_Joken.KikanTo)
+                .Cell("**会社略名", KOUMOKU_TITLE1, KOUMOKU_COL).Value = FK01.gstrKaiRyk
+                .Cell("**期間", KOUMOKU_TITLE1, KOUMOKU_COL).Value = "期間：" & Com06.Com06_DayFmt(MDL_LG04_Main.m_Joken.KikanFr) & "～" & Com06.Com06_DayFmt(MDL_LG04_Main.m_Joken.KikanTo)
 
                 Dim strHINMEI_JYOKEN As String = ""
                 Dim setHin As Integer = MDL_LG04_Main.m_Joken.SetHin
@@ -1673,7 +1673,7 @@ Public Class DailyStockInquiryForm
                     If strHINMEI_JYOKEN.Trim <> "" Then
                         strHINMEI_JYOKEN = strHINMEI_JYOKEN & ","
                     End If
-                    strHINMEI_JYOKEN = strHINMEI_JYOKEN & SessionContext.gstrHIN_BNR1 & "：" & txtHinBnrCd1.Text & " " & HIN_BNR_NM1 & " "
+                    strHINMEI_JYOKEN = strHINMEI_JYOKEN & FK01.gstrHIN_BNR1 & "：" & txtHinBnrCd1.Text & " " & HIN_BNR_NM1 & " "
                 End If
 
                 HIN_BNR_CD2 = MDL_LG04_Main.m_Joken.HinBnrCd2
@@ -1682,7 +1682,7 @@ Public Class DailyStockInquiryForm
                     If strHINMEI_JYOKEN.Trim <> "" Then
                         strHINMEI_JYOKEN = strHINMEI_JYOKEN & ","
                     End If
-                    strHINMEI_JYOKEN = strHINMEI_JYOKEN & SessionContext.gstrHIN_BNR2 & "：" & txtHinBnrCd2.Text & " " & HIN_BNR_NM2 & " "
+                    strHINMEI_JYOKEN = strHINMEI_JYOKEN & FK01.gstrHIN_BNR2 & "：" & txtHinBnrCd2.Text & " " & HIN_BNR_NM2 & " "
                 End If
 
                 HIN_BNR_CD3 = MDL_LG04_Main.m_Joken.HinBnrCd3
@@ -1691,42 +1691,42 @@ Public Class DailyStockInquiryForm
                     If strHINMEI_JYOKEN.Trim <> "" Then
                         strHINMEI_JYOKEN = strHINMEI_JYOKEN & ","
                     End If
-                    strHINMEI_JYOKEN = strHINMEI_JYOKEN & SessionContext.gstrHIN_BNR3 & "：" & txtHinBnrCd3.Text & " " & HIN_BNR_NM3 & " "
+                    strHINMEI_JYOKEN = strHINMEI_JYOKEN & FK01.gstrHIN_BNR3 & "：" & txtHinBnrCd3.Text & " " & HIN_BNR_NM3 & " "
                 End If
 
                 If MDL_LG04_Main.m_Joken.HinKbn1 <> "" Then
                     If strHINMEI_JYOKEN.Trim <> "" Then
                         strHINMEI_JYOKEN = strHINMEI_JYOKEN & ","
                     End If
-                    strHINMEI_JYOKEN = strHINMEI_JYOKEN & SessionContext.gstrHIN_KBN1 & ":" & txtHinKbn1.Text & " "
+                    strHINMEI_JYOKEN = strHINMEI_JYOKEN & FK01.gstrHIN_KBN1 & ":" & txtHinKbn1.Text & " "
                 End If
 
                 If MDL_LG04_Main.m_Joken.HinKbn2 <> "" Then
                     If strHINMEI_JYOKEN.Trim <> "" Then
                         strHINMEI_JYOKEN = strHINMEI_JYOKEN & ","
                     End If
-                    strHINMEI_JYOKEN = strHINMEI_JYOKEN & SessionContext.gstrHIN_KBN2 & ":" & txtHinKbn2.Text & " "
+                    strHINMEI_JYOKEN = strHINMEI_JYOKEN & FK01.gstrHIN_KBN2 & ":" & txtHinKbn2.Text & " "
                 End If
 
                 If MDL_LG04_Main.m_Joken.HinKbn3 <> "" Then
                     If strHINMEI_JYOKEN.Trim <> "" Then
                         strHINMEI_JYOKEN = strHINMEI_JYOKEN & ","
                     End If
-                    strHINMEI_JYOKEN = strHINMEI_JYOKEN & SessionContext.gstrHIN_KBN3 & ":" & txtHinKbn3.Text & " "
+                    strHINMEI_JYOKEN = strHINMEI_JYOKEN & FK01.gstrHIN_KBN3 & ":" & txtHinKbn3.Text & " "
                 End If
 
                 If MDL_LG04_Main.m_Joken.HinKbn4 <> "" Then
                     If strHINMEI_JYOKEN.Trim <> "" Then
                         strHINMEI_JYOKEN = strHINMEI_JYOKEN & ","
                     End If
-                    strHINMEI_JYOKEN = strHINMEI_JYOKEN & SessionContext.gstrHIN_KBN4 & ":" & txtHinKbn4.Text & " "
+                    strHINMEI_JYOKEN = strHINMEI_JYOKEN & FK01.gstrHIN_KBN4 & ":" & txtHinKbn4.Text & " "
                 End If
 
                 If MDL_LG04_Main.m_Joken.HinKbn5 <> "" Then
                     If strHINMEI_JYOKEN.Trim <> "" Then
                         strHINMEI_JYOKEN = strHINMEI_JYOKEN & ","
                     End If
-                    strHINMEI_JYOKEN = strHINMEI_JYOKEN & SessionContext.gstrHIN_KBN5 & ":" & txtHinKbn5.Text & " "
+                    strHINMEI_JYOKEN = strHINMEI_JYOKEN & FK01.gstrHIN_KBN5 & ":" & txtHinKbn5.Text & " "
                 End If
                 ' For a code filter only, the text reads "商品：<code> <name>,発注残データ：含む ,返却予定日：考慮する
                 ' ".
@@ -1826,7 +1826,7 @@ Public Class DailyStockInquiryForm
                 '------------------------------------------------------------
                 ' 　進捗表示クローズ（くるくる表示）
                 '------------------------------------------------------------
-                SessionContext.FK01_FncToTopGamen(Me.Handle, strErrMsg)
+                FK01.FK01_FncToTopGamen(Me.Handle, strErrMsg)
 
                 MDL_LG04_Main.m_frmSyori.Close()
                 MDL_LG04_Main.m_frmSyori = Nothing
@@ -1838,13 +1838,13 @@ Public Class DailyStockInquiryForm
                 frmPre.ExcelOutDirect()
 
                 '''' INIファイルにExcel出力パス書き込み
-                IniFileHelper.Com05_IniSet(SessionContext.gstrMyPgIniFullPath, Me.Name, "XlsPath", PI_FilePath)
+                Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "XlsPath", PI_FilePath)
                 frmPre.Dispose()
 
             End With
 
             ''開く
-            If IniFileHelper.Com05_CheckFileExist(PI_FilePath, False) = 0 Then
+            If Com05.Com05_CheckFileExist(PI_FilePath, False) = 0 Then
                 Process.Start(PI_FilePath)
             End If
 
@@ -1912,16 +1912,16 @@ Public Class DailyStockInquiryForm
                 If PI_Data.KOUSEI_SUR = 0 Then
                     .Cell("**構成数", KOUMOKU_COL, mFirstRowSet).Value = ""
                 Else
-                    .Cell("**構成数", KOUMOKU_COL, mFirstRowSet).Value = PI_Data.KOUSEI_SUR.ToString(SessionContext.gstrFmtSurSyosuDisp)
+                    .Cell("**構成数", KOUMOKU_COL, mFirstRowSet).Value = PI_Data.KOUSEI_SUR.ToString(FK01.gstrFmtSurSyosuDisp)
                 End If
 
                 .Cell("**構成数", KOUMOKU_COL, mFirstRowSet).Attr.HorizontalAlignment = AdvanceSoftware.VBReport.HorizontalAlignment.Right
-                .Cell("**開始数", KOUMOKU_COL, mFirstRowSet).Value = PI_Data.START_SUR.ToString(SessionContext.gstrFmtSurSyosuDisp)
+                .Cell("**開始数", KOUMOKU_COL, mFirstRowSet).Value = PI_Data.START_SUR.ToString(FK01.gstrFmtSurSyosuDisp)
                 .Cell("**開始数", KOUMOKU_COL, mFirstRowSet).Attr.HorizontalAlignment = AdvanceSoftware.VBReport.HorizontalAlignment.Right
-                If PI_Data.KOUSEI_SUR.ToString(SessionContext.gstrFmtSurSyosuDisp).Trim <> "" AndAlso PI_Data.KOUSEI_SUR < 0 Then
+                If PI_Data.KOUSEI_SUR.ToString(FK01.gstrFmtSurSyosuDisp).Trim <> "" AndAlso PI_Data.KOUSEI_SUR < 0 Then
                     .Cell("**構成数", KOUMOKU_COL, mFirstRowSet).Attr.FontColor = System.Drawing.Color.Red
                 End If
-                If PI_Data.START_SUR.ToString(SessionContext.gstrFmtSurSyosuDisp).Trim <> "" AndAlso PI_Data.START_SUR < 0 Then
+                If PI_Data.START_SUR.ToString(FK01.gstrFmtSurSyosuDisp).Trim <> "" AndAlso PI_Data.START_SUR < 0 Then
                     .Cell("**開始数", KOUMOKU_COL, mFirstRowSet).Attr.FontColor = System.Drawing.Color.Red
                 End If
                 ' The first record uses Excel rows 9 and 10. The third record, at offset 4, uses
@@ -1930,7 +1930,7 @@ Public Class DailyStockInquiryForm
                 Dim strRow2 As String = CStr(10 + mFirstRowSet)
                 .Cell("B" & strRow1 & ":F" & strRow1).Attr.FontName = "ＭＳ ゴシック"
                 .Cell("B" & strRow1 & ":F" & strRow1).Attr.FontPoint = 10
-                .Cell("G9", RentalReport.m_kikanList.Count, 1).Attr.Format = SessionContext.gstrFmtSurSyosuDisp
+                .Cell("G9", RentalReport.m_kikanList.Count, 1).Attr.Format = FK01.gstrFmtSurSyosuDisp
                 .Cell("G9", RentalReport.m_kikanList.Count, 1).Attr.FontName = "ＭＳ ゴシック"
                 .Cell("G9", RentalReport.m_kikanList.Count, 1).Attr.FontPoint = 10
 
@@ -1945,7 +1945,7 @@ Public Class DailyStockInquiryForm
 
                 For i = 0 To RentalReport.m_kikanList.Count - 1
                     ''■貸出数編集
-                    .Cell("**貸出数", i, mFirstRowSet).Value = PI_Data.KASI_SUR(i).ToString(SessionContext.gstrFmtSurSyosuDisp)
+                    .Cell("**貸出数", i, mFirstRowSet).Value = PI_Data.KASI_SUR(i).ToString(FK01.gstrFmtSurSyosuDisp)
                     .Cell("**貸出数", i, mFirstRowSet).Attr.HorizontalAlignment = AdvanceSoftware.VBReport.HorizontalAlignment.Center
 
                     ''■予定在庫数編集
@@ -1970,15 +1970,15 @@ Public Class DailyStockInquiryForm
                         If eigyoSur = "" Then
                             eigyoSur = "0"
                         End If
-                        .Cell("**予定在庫数", i, mFirstRowSet).Value = CDec(eigyoSur).ToString(SessionContext.gstrFmtSurSyosuDisp)
-                        If CDec(eigyoSur).ToString(SessionContext.gstrFmtSurSyosuDisp).Trim <> "" Then
+                        .Cell("**予定在庫数", i, mFirstRowSet).Value = CDec(eigyoSur).ToString(FK01.gstrFmtSurSyosuDisp)
+                        If CDec(eigyoSur).ToString(FK01.gstrFmtSurSyosuDisp).Trim <> "" Then
                             decHinSur = CDec(eigyoSur)
                         End If
                     Else
-                        .Cell("**予定在庫数", i, mFirstRowSet).Value = PI_Data.EIGYO_SUR(i).ToString(SessionContext.gstrFmtSurSyosuDisp)
+                        .Cell("**予定在庫数", i, mFirstRowSet).Value = PI_Data.EIGYO_SUR(i).ToString(FK01.gstrFmtSurSyosuDisp)
                         ' decHinSur stays 0 when the formatted text is blank, so such a day is
                         ' never shown in red.
-                        If PI_Data.EIGYO_SUR(i).ToString(SessionContext.gstrFmtSurSyosuDisp).Trim <> "" Then
+                        If PI_Data.EIGYO_SUR(i).ToString(FK01.gstrFmtSurSyosuDisp).Trim <> "" Then
                             decHinSur = PI_Data.EIGYO_SUR(i)
                         End If
                     End If
@@ -2004,7 +2004,7 @@ Public Class DailyStockInquiryForm
                         .Cell("**予定在庫数", i, mFirstRowSet).Attr.FontColor = System.Drawing.Color.Red
                     End If
                     ' The formatted text must be non-blank before a negative rental turns red.
-                    If PI_Data.KASI_SUR(i).ToString(SessionContext.gstrFmtSurSyosuDisp).Trim <> "" AndAlso PI_Data.KASI_SUR(i) < 0 Then
+                    If PI_Data.KASI_SUR(i).ToString(FK01.gstrFmtSurSyosuDisp).Trim <> "" AndAlso PI_Data.KASI_SUR(i) < 0 Then
                         .Cell("**貸出数", i, mFirstRowSet).Attr.FontColor = System.Drawing.Color.Red
                     End If
 
@@ -2041,7 +2041,7 @@ Public Class DailyStockInquiryForm
 
 
     Private Sub XlsxReport1_Error(sender As Object, e As AdvanceSoftware.VBReport.ReportErrorEventArgs) Handles XlsxReport1.Error
-        ReportErrorHelper.Com02_JudgeVBReportError(Me.XlsxReport1, e)
+        Com02.Com02_JudgeVBReportError(Me.XlsxReport1, e)
     End Sub
 #End Region
 

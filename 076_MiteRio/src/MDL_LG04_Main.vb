@@ -15,7 +15,7 @@ Module MDL_LG04_Main
 
   Public m_Joken As New RentalReport.Joken ' 検索条件
 
-  Public m_frmSyori As ProcessingForm = Nothing
+  Public m_frmSyori As FRM_COM09_001 = Nothing
 
   Public m_colorHin As Drawing.Color = Drawing.Color.LightYellow : Public m_colorSet As Drawing.Color = Drawing.Color.LightSkyBlue
   Public m_colorKosei As Drawing.Color = Drawing.Color.LightCyan : Public m_colorErr As Drawing.Color = Drawing.Color.LightGray
@@ -47,11 +47,11 @@ Module MDL_LG04_Main
       Application.EnableVisualStyles()
       'テキストの描画方法を既定の方法に設定する
       Application.SetCompatibleTextRenderingDefault(False)
-      SessionContext.gstrPgID = ProgramId
+      FK01.gstrPgID = ProgramId
       ' A nonzero result returns through Finally, which shows any message in strMsg and skips
       ' FK01_Finalize.
-      If SessionContext.FK01_Initialize(True, strMsg) <> 0 Then Return
-      SessionContext.FK01_WriteOpeLog("起動", "")
+      If FK01.FK01_Initialize(True, strMsg) <> 0 Then Return
+      FK01.FK01_WriteOpeLog("起動", "")
 
       Using Frm1 As New DailyStockInquiryForm()
         '入力チェックで中止の場合には実行しない
@@ -60,7 +60,7 @@ Module MDL_LG04_Main
         End If
       End Using
 
-      SessionContext.FK01_Finalize()
+      FK01.FK01_Finalize()
       Return
 
     Catch ex As Exception

@@ -425,7 +425,7 @@ Module RentalReport
     Public Function GetTaisyoHinCd(ByRef PO_ErrMsg As String) As Integer
 
         Dim W_sql As New StringBuilder
-        Dim W_ERR_Mj As ComResultDefinitions.Com01Err
+        Dim W_ERR_Mj As Com01Def.Com01Err
         Dim W_ds_First As DataSet = Nothing
         Dim W_ds_Second As DataSet = Nothing
 
@@ -663,8 +663,8 @@ Module RentalReport
             W_ds_First = New DataSet
 
             W_ERR_Mj = gcnnMain.ExecuteAdapter(W_sql.ToString, W_ds_First, "")
-            If W_ERR_Mj <> ComResultDefinitions.Com01Err.Ok Then
-                If W_ERR_Mj = ComResultDefinitions.Com01Err.Inv Then
+            If W_ERR_Mj <> Com01Def.Com01Err.Ok Then
+                If W_ERR_Mj = Com01Def.Com01Err.Inv Then
                     GetTaisyoHinCd = 15
                     Exit Function
                 End If
@@ -741,10 +741,10 @@ Module RentalReport
                     ' Inv leaves the parent without component lines. Any other non-Ok result
                     ' stops the whole search.
                     Select Case (W_ERR_Mj)
-                        Case ComResultDefinitions.Com01Err.Ok
+                        Case Com01Def.Com01Err.Ok
                             'Ok
 
-                        Case ComResultDefinitions.Com01Err.Inv
+                        Case Com01Def.Com01Err.Inv
                             'なし
 
                         Case Else
@@ -1099,7 +1099,7 @@ Module RentalReport
 
 
             ' Only results below Ok count as failure here.
-            If gcnnMain.ExecuteAdapter(W_sql.ToString, m_ds_Ks, C_TABLE_KASI) < ComResultDefinitions.Com01Err.Ok Then
+            If gcnnMain.ExecuteAdapter(W_sql.ToString, m_ds_Ks, C_TABLE_KASI) < Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "貸出用データの読み込みに失敗しました"
                 Exit Function
             End If
@@ -1490,7 +1490,7 @@ Module RentalReport
             W_sql.AppendLine("ORDER BY DATA_ALL.HIN_CD, DATA_ALL.HAIT_YMD ASC, DATA_ALL.END_YMD ASC ")
 
 
-            If gcnnMain.ExecuteAdapter(W_sql.ToString, m_ds_Ig, C_TABLE_KASI_IGAI) < ComResultDefinitions.Com01Err.Ok Then
+            If gcnnMain.ExecuteAdapter(W_sql.ToString, m_ds_Ig, C_TABLE_KASI_IGAI) < Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "貸出以外用データの読み込みに失敗しました"
                 Exit Function
             End If
@@ -1691,7 +1691,7 @@ Module RentalReport
                     End If
 
                     '開始在庫セット
-                    If SetKaisiSur(m_TaisyoHinCd(L).HIN_CD, PO_ErrMsg) < ComResultDefinitions.Com01Err.Ok Then
+                    If SetKaisiSur(m_TaisyoHinCd(L).HIN_CD, PO_ErrMsg) < Com01Def.Com01Err.Ok Then
                         Exit Function
                     End If
 
@@ -1822,7 +1822,7 @@ NextLoop:
                                      ByRef PO_Sur As Decimal, ByRef PO_ErrMsg As String) As Integer
 
         Dim W_SQL As String = ""
-        Dim W_ERR_Mj As ComResultDefinitions.Com01Err
+        Dim W_ERR_Mj As Com01Def.Com01Err
         Dim W_ds As DataSet = Nothing
 
         FncGetRuikeiSum = -255
@@ -1839,14 +1839,14 @@ NextLoop:
             W_SQL &= " SHR.SOUKO_CD = '" & SqlEsc(Trim(PI_SoukoCd)) & "' AND "
             W_SQL &= " SHR.HIN_CD = '" & SqlEsc(Trim(PI_HinCd)) & "' AND "
             If Trim(PI_DenYmd_Fr) <> "" Then
-                If gunyZAIKO_KJN = StockBasis.HaitYmd Then
+                If gunyZAIKO_KJN = FKDef.genmZaikoKjn.HaitYmd Then
                     W_SQL &= " SHR.INOUT_YMD > '" & SqlEsc(PI_DenYmd_Fr) & "' AND "
                 Else
                     W_SQL &= " SHR.DEN_YMD > '" & SqlEsc(PI_DenYmd_Fr) & "' AND "
                 End If
             End If
             If Trim(PI_DenYmd_To) <> "" Then
-                If gunyZAIKO_KJN = StockBasis.HaitYmd Then
+                If gunyZAIKO_KJN = FKDef.genmZaikoKjn.HaitYmd Then
                     W_SQL &= " SHR.INOUT_YMD <= '" & SqlEsc(PI_DenYmd_To) & "' AND "
                 Else
                     W_SQL &= " SHR.DEN_YMD <= '" & SqlEsc(PI_DenYmd_To) & "' AND "
@@ -1856,8 +1856,8 @@ NextLoop:
 
             W_ds = New DataSet
             W_ERR_Mj = gcnnMain.ExecuteAdapter(W_SQL, W_ds, "")
-            If W_ERR_Mj <> ComResultDefinitions.Com01Err.Ok Then
-                If W_ERR_Mj = ComResultDefinitions.Com01Err.Inv Then
+            If W_ERR_Mj <> Com01Def.Com01Err.Ok Then
+                If W_ERR_Mj = Com01Def.Com01Err.Inv Then
                     '倉庫商品別累計ー対象無し
                     FncGetRuikeiSum = 0
                     Exit Function
@@ -1964,7 +1964,7 @@ NextLoop:
             End Try
 
             m_ds_k = New DataSet
-            If gcnnMain.ExecuteAdapter(W_sql.ToString, m_ds_k, C_TABLE_KAISI_ZAN) < ComResultDefinitions.Com01Err.Ok Then
+            If gcnnMain.ExecuteAdapter(W_sql.ToString, m_ds_k, C_TABLE_KAISI_ZAN) < Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "開始残高データの読み込みに失敗しました"
                 Exit Function
             End If
@@ -2047,7 +2047,7 @@ NextLoop:
     Public Function GetKaisi_SoukoHin(ByVal PI_HinCd As String, ByRef PO_Sur As Decimal, ByRef PO_ErrMsg As String) As Integer
 
         Dim W_sql As New StringBuilder
-        Dim W_ERR_Mj As ComResultDefinitions.Com01Err
+        Dim W_ERR_Mj As Com01Def.Com01Err
         Dim W_ds_First As DataSet = Nothing
         GetKaisi_SoukoHin = -255
 
@@ -2073,11 +2073,11 @@ NextLoop:
             W_ds_First = New DataSet
             W_ERR_Mj = gcnnMain.ExecuteAdapter(W_sql.ToString, W_ds_First, "")
 
-            If W_ERR_Mj < ComResultDefinitions.Com01Err.Ok Then
+            If W_ERR_Mj < Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "倉庫別商品累計の読み込みに失敗しました（開始残取得）"
                 Exit Function
 
-            ElseIf W_ERR_Mj <> ComResultDefinitions.Com01Err.Inv Then
+            ElseIf W_ERR_Mj <> Com01Def.Com01Err.Inv Then
                 PO_Sur = CDec(W_ds_First.Tables(0).Rows(0).Item("SUR"))
             End If
             GetKaisi_SoukoHin = 0
@@ -2103,7 +2103,7 @@ NextLoop:
     Public Function GetKaisi_JyuZan(ByVal PI_HinCd As String, ByRef PO_ErrMsg As String) As Integer
 
         Dim W_sql As New StringBuilder
-        Dim W_ERR_Mj As ComResultDefinitions.Com01Err
+        Dim W_ERR_Mj As Com01Def.Com01Err
         Dim W_ds_First As DataSet = Nothing
         GetKaisi_JyuZan = -255
 
@@ -2144,14 +2144,14 @@ NextLoop:
             W_ds_First = New DataSet
             W_ERR_Mj = gcnnMain.ExecuteAdapter(W_sql.ToString, W_ds_First, "")
 
-            If W_ERR_Mj < ComResultDefinitions.Com01Err.Ok Then
+            If W_ERR_Mj < Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "受注残データの読み込みに失敗しました（開始残取得）"
                 Exit Function
             End If
             ' A reset is needed because m_zanJyu is a module field and Inv skips the
             ' assignment below.
             m_zanJyu = 0
-            If W_ERR_Mj <> ComResultDefinitions.Com01Err.Inv Then
+            If W_ERR_Mj <> Com01Def.Com01Err.Inv Then
                 m_zanJyu = CDec(W_ds_First.Tables(0).Rows(0).Item("SUR"))
             End If
 
@@ -2173,7 +2173,7 @@ NextLoop:
     End Function
     Public Function GetKaisi_HtuZan(ByVal PI_HinCd As String, ByRef PO_ErrMsg As String) As Integer
         Dim W_sql As New StringBuilder
-        Dim W_ERR_Mj As ComResultDefinitions.Com01Err
+        Dim W_ERR_Mj As Com01Def.Com01Err
         Dim W_ds_First As DataSet = Nothing
         GetKaisi_HtuZan = -255
 
@@ -2221,12 +2221,12 @@ NextLoop:
             W_ds_First = New DataSet
             W_ERR_Mj = gcnnMain.ExecuteAdapter(W_sql.ToString, W_ds_First, "")
 
-            If W_ERR_Mj < ComResultDefinitions.Com01Err.Ok Then
+            If W_ERR_Mj < Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "発注残データの読み込みに失敗しました（開始残取得）"
                 Exit Function
             End If
             m_zanHtu = 0
-            If W_ERR_Mj <> ComResultDefinitions.Com01Err.Inv Then
+            If W_ERR_Mj <> Com01Def.Com01Err.Inv Then
                 m_zanHtu = CDec(W_ds_First.Tables(0).Rows(0).Item("SUR"))
             End If
 
@@ -2272,9 +2272,9 @@ NextLoop:
 
             W_ds_First = New DataSet
             Select Case (gcnnMain.ExecuteAdapter(W_sql.ToString, W_ds_First, ""))
-                Case ComResultDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
 
-                Case ComResultDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     ' Inv skips the read and still returns 0, leaving PO_MAX_ST_KAZN_YMD
                     ' empty.
                     GoTo Loop_M53_End

@@ -20,17 +20,17 @@ Module MDL_M52_Main
     ''--------------------------------------------------------------------------------
     '''<summary>スレッド内グローバル変数</summary>
     ''--------------------------------------------------------------------------------
-    Public m_listKngHsuFl As New List(Of MasterDefinitions.gtypValList)
-    Public m_listKakerituYouhi As New List(Of MasterDefinitions.gtypValList)
-    Public m_listZaikoYouhi As New List(Of MasterDefinitions.gtypValList)
-    Public m_listTanaHou As New List(Of MasterDefinitions.gtypValList)
-    Public m_listGenkaHou As New List(Of MasterDefinitions.gtypValList)
-    Public m_listHanBnrFl As New List(Of MasterDefinitions.gtypValList)
-    Public m_listTuisekiFl As New List(Of MasterDefinitions.gtypValList)
-    Public m_listKazeiUri As New List(Of MasterDefinitions.gtypValList)
-    Public m_listKazeiSir As New List(Of MasterDefinitions.gtypValList)
-    Public m_listHinSyu As New List(Of MasterDefinitions.gtypValList)
-    Public m_listSiyoKbn As New List(Of MasterDefinitions.gtypValList)
+    Public m_listKngHsuFl As New List(Of MstDef.gtypValList)
+    Public m_listKakerituYouhi As New List(Of MstDef.gtypValList)
+    Public m_listZaikoYouhi As New List(Of MstDef.gtypValList)
+    Public m_listTanaHou As New List(Of MstDef.gtypValList)
+    Public m_listGenkaHou As New List(Of MstDef.gtypValList)
+    Public m_listHanBnrFl As New List(Of MstDef.gtypValList)
+    Public m_listTuisekiFl As New List(Of MstDef.gtypValList)
+    Public m_listKazeiUri As New List(Of MstDef.gtypValList)
+    Public m_listKazeiSir As New List(Of MstDef.gtypValList)
+    Public m_listHinSyu As New List(Of MstDef.gtypValList)
+    Public m_listSiyoKbn As New List(Of MstDef.gtypValList)
 
 
     Public m_kengenHyj As Boolean       '一覧表示

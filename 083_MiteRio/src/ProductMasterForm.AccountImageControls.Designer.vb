@@ -1,5 +1,5 @@
 Partial Class ProductMasterForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Friend WithEvents txtMessonTnkKomi As Ctl_GcColorNum
     Friend WithEvents Label51 As System.Windows.Forms.Label

@@ -7,13 +7,13 @@ Imports FarPoint.Win.Spread.CellType
 
 Partial Public Class ProductMasterForm
 
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Private Sub MakeSentakuList()
 
         '選択肢を作る----------------------------------------------------------------------------------------
 
-        Dim PL_ValList As MasterDefinitions.gtypValList
+        Dim PL_ValList As MstDef.gtypValList
         Dim PL_Idx As Integer
 
         Dim PL_listKazei As New List(Of CLS_M01_Kazei.gtypKazeiHd)
@@ -163,7 +163,7 @@ Partial Public Class ProductMasterForm
     End Sub
 
 
-    Private Sub SetComboItem(ByRef PI_List As List(Of MasterDefinitions.gtypValList), ByRef PO_Cbo As Ctl_GcColorCombo)
+    Private Sub SetComboItem(ByRef PI_List As List(Of MstDef.gtypValList), ByRef PO_Cbo As Ctl_GcColorCombo)
         Dim PL_Idx As Integer
 
         ' Existing items are removed, then each entry is added with nm as text and value as data,

@@ -1,5 +1,5 @@
 Partial Class ProductMasterForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Friend WithEvents txtHinBnrCd3 As Ctl_GcCdBox
     Friend WithEvents lblHinBnrNm3 As Label

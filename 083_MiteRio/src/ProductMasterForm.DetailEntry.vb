@@ -1,7 +1,7 @@
 Imports GrapeCity.Win.Editors
 
 Partial Public Class ProductMasterForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Private Sub KobetuInitContorl()
         Dim hinData As New CLS_M52_Hin.gtypHin
@@ -11,7 +11,7 @@ Partial Public Class ProductMasterForm
         ' lblMode.Text also serves as the mode flag. The ModifiedChanged and CheckedChanged
         ' handlers act only when it reads 修正, so resetting it to 新規 turns off edit-change tracking
         ' for a new product.
-        lblMode.BackColor = AppGlobals.gcolorModeNew
+        lblMode.BackColor = FK01.gcolorModeNew
         lblMode.Visible = False
 
 
@@ -40,7 +40,7 @@ Partial Public Class ProductMasterForm
         txtHinBnrCd1.CdCheck()
 
         ''見計らい付の設定がある場合のみ表示
-        If AppGlobals.gunyMIHARAI_OPTION = AppDefinitions.genmMiharaiOption.Ari Then
+        If FK01.gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
             ''消費税フラグ
             lblSyokeihiTitle.Visible = True
             ExpenseFlagCheck.Visible = True
@@ -55,12 +55,12 @@ Partial Public Class ProductMasterForm
         End If
 
         ''見計らい付き＆弥生会計の場合
-        If AppGlobals.gunyMIHARAI_OPTION = AppDefinitions.genmMiharaiOption.Ari AndAlso _
-            (AppGlobals.gunyKAIKEI_SOFT = AppDefinitions.genmKaikeiSoft.Yayoi OrElse AppGlobals.gunyKAIKEI_SOFT = AppDefinitions.genmKaikeiSoft.Daijin OrElse AppGlobals.gunyKAIKEI_SOFT = AppDefinitions.genmKaikeiSoft.Bugyo_i) Then
+        If FK01.gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari AndAlso _
+            (FK01.gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Yayoi OrElse FK01.gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Daijin OrElse FK01.gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Bugyo_i) Then
             ''借方_勘定科目情報を表示
             pnlKobetu4_Kamoku.Visible = True
-            Select Case AppGlobals.gunyKAIKEI_SOFT
-                Case AppDefinitions.genmKaikeiSoft.Yayoi   ''弥生会計
+            Select Case FK01.gunyKAIKEI_SOFT
+                Case FKDef.genmKaikeiSoft.Yayoi   ''弥生会計
                     Me.DeptDebitAccount.Visible = False
                     Me.DeptDebitSubsidiary.Visible = False
                     Me.txtDaijinKariKmk.Visible = False
@@ -70,14 +70,14 @@ Partial Public Class ProductMasterForm
                     ''奉行側より座標が下なので移動
                     Me.YayoiDebitAccount.Top = Me.DeptDebitAccount.Top
                     Me.YayoiDebitSubsidiary.Top = Me.DeptDebitSubsidiary.Top
-                Case AppDefinitions.genmKaikeiSoft.Bugyo_i ''奉行iーシリーズ
+                Case FKDef.genmKaikeiSoft.Bugyo_i ''奉行iーシリーズ
                     Me.DeptDebitAccount.Visible = True
                     Me.DeptDebitSubsidiary.Visible = True
                     Me.txtDaijinKariKmk.Visible = False
                     Me.ExecDebitSubsidiary.Visible = False
                     Me.YayoiDebitAccount.Visible = False
                     Me.YayoiDebitSubsidiary.Visible = False
-                Case AppDefinitions.genmKaikeiSoft.Daijin  ''大臣
+                Case FKDef.genmKaikeiSoft.Daijin  ''大臣
                     Me.DeptDebitAccount.Visible = False
                     Me.DeptDebitSubsidiary.Visible = False
                     Me.txtDaijinKariKmk.Visible = True
@@ -100,10 +100,10 @@ Partial Public Class ProductMasterForm
         picHinGazo.ImageLocation = ""
 
         ''事業セット（1:操作をしている事業を自動設定/2:0:初期表示時に空にする）
-        If AppGlobals.gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then  '1:操作している事業をセット
+        If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then  '1:操作している事業をセット
             ' With other settings, the business combo keeps the index 0 left by
             ' ClearControlOnContainer.
-            ComboBoxHelper.FK04_GetComboSelectIndex(Me.BusinessCombo, AppGlobals.gstrInpJigyou)
+            FK04.FK04_GetComboSelectIndex(Me.BusinessCombo, FK01.gstrInpJigyou)
         End If
 
         ''汎用分類区分
@@ -118,7 +118,7 @@ Partial Public Class ProductMasterForm
 
         ' The tracking-flag row is shown only with the handy option. Its default of 0 is set
         ' either way.
-        If AppGlobals.gunyHANDY_OPTION = AppDefinitions.genmHandyOption.Ari Then
+        If FK01.gunyHANDY_OPTION = FKDef.genmHandyOption.Ari Then
             Me.lblKobettu_TuisekiFl.Visible = True
             Me.cboTuisekiFl.Visible = True
         Else
@@ -127,16 +127,16 @@ Partial Public Class ProductMasterForm
         End If
 
         ''課税売上区分
-        ComboBoxHelper.FK04_GetComboSelectIndex(Me.cboKazeiUricd, AppGlobals.gunyKAZEI_URI_CD)
+        FK04.FK04_GetComboSelectIndex(Me.cboKazeiUricd, FK01.gunyKAZEI_URI_CD)
 
         ''課税仕入区分
-        ComboBoxHelper.FK04_GetComboSelectIndex(Me.cboKazeiSircd, AppGlobals.gunyKAZEI_SIR_CD)
+        FK04.FK04_GetComboSelectIndex(Me.cboKazeiSircd, FK01.gunyKAZEI_SIR_CD)
 
         ''原価方法
-        ComboBoxHelper.FK04_GetComboSelectIndex(Me.cboGenkaHou, CStr(AppGlobals.gunyGENKA_HOU))
+        FK04.FK04_GetComboSelectIndex(Me.cboGenkaHou, CStr(FK01.gunyGENKA_HOU))
 
         ''棚卸方法
-        ComboBoxHelper.FK04_GetComboSelectIndex(Me.cboTanaHou, CStr(AppGlobals.gunyTANA_HOU))
+        FK04.FK04_GetComboSelectIndex(Me.cboTanaHou, CStr(FK01.gunyTANA_HOU))
 
         ''掛率要否
         cboKakerituYouhi.SelectedIndex = GetValListIdx(m_listKakerituYouhi, CStr(1))
@@ -164,13 +164,13 @@ Partial Public Class ProductMasterForm
         Me.cboTaniNm.Text = Trim(hinData.TANI_NM)
 
         ''月末在庫管理法
-        ComboBoxHelper.FK04_GetComboSelectIndex(Me.cboKngHsuFl, CStr(hinData.KNG_HSU_FL))
+        FK04.FK04_GetComboSelectIndex(Me.cboKngHsuFl, CStr(hinData.KNG_HSU_FL))
 
         ''棚卸方法
-        ComboBoxHelper.FK04_GetComboSelectIndex(Me.cboTanaHou, CStr(hinData.TANA_HOU))
+        FK04.FK04_GetComboSelectIndex(Me.cboTanaHou, CStr(hinData.TANA_HOU))
 
         ''原価方法
-        ComboBoxHelper.FK04_GetComboSelectIndex(Me.cboGenkaHou, CStr(hinData.GENKA_HOU))
+        FK04.FK04_GetComboSelectIndex(Me.cboGenkaHou, CStr(hinData.GENKA_HOU))
 
     End Sub
 
@@ -362,7 +362,7 @@ Partial Public Class ProductMasterForm
 
             ''ラベルを修正に変更
             lblMode.Text = "修正"
-            lblMode.BackColor = AppGlobals.gcolorModeEdt
+            lblMode.BackColor = FK01.gcolorModeEdt
             lblMode.Visible = True
 
             Dim typKobetu As New CLS_M52_Hin.gtypHin
@@ -379,10 +379,10 @@ Partial Public Class ProductMasterForm
             txtRm.Text = Trim(typKobetu.RM)
 
             ''商品種別(マスタで引かせる必要あり)
-            ComboBoxHelper.FK04_GetComboSelectIndex(cboHinSyuCd, typKobetu.HIN_SYU_CD)
+            FK04.FK04_GetComboSelectIndex(cboHinSyuCd, typKobetu.HIN_SYU_CD)
 
             ''使用区分 0:使用／1:廃盤 ラジオボタン表現
-            If typKobetu.SIYO_KBN = AppDefinitions.genmSiyoKbn.SiyoOn Then
+            If typKobetu.SIYO_KBN = FKDef.genmSiyoKbn.SiyoOn Then
                 InUseOnRadio.Checked = True
             Else
                 radSiyoOff.Checked = True
@@ -395,7 +395,7 @@ Partial Public Class ProductMasterForm
             txtHinBnrCd3.Text = typKobetu.HIN_BNR_CD3
             lblHinBnrNm3.Text = typKobetu.HIN_BNR_NM3
 
-            If AppGlobals.gunyMIHARAI_OPTION = AppDefinitions.genmMiharaiOption.Ari Then
+            If FK01.gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
                 ''消費済フラッグ
                 If typKobetu.SYOKEIHI_FL = 1 Then
                     Me.ExpenseFlagCheck.Checked = True
@@ -421,7 +421,7 @@ Partial Public Class ProductMasterForm
                 ' re-enables it for the next product.
                 If typKobetu.denCount > 0 Then
                     ExpenseFlagCheck.Enabled = False
-                    ExpenseFlagCheck.BackColor = ControlDefaults.lockedBackColor
+                    ExpenseFlagCheck.BackColor = CtlDef.lockedBackColor
                 End If
             End If
 
@@ -437,10 +437,10 @@ Partial Public Class ProductMasterForm
             Else
                 ''ファイルが存在しなければ何もしない･･･2019/11/18時点
                 Dim wkPath As String
-                wkPath = CommonFileUtil.ConvertFilePath(AppGlobals.gstrHIN_GAZO_DIR) & typKobetu.GAZO_PATH
+                wkPath = Com05.ConvertFilePath(FK01.gstrHIN_GAZO_DIR) & typKobetu.GAZO_PATH
                 ' 0 means the file exists. If it is missing, ImageLocation keeps the empty value
                 ' set by KobetuInitContorl.
-                If CommonFileUtil.Com05_CheckFileExist(wkPath, False) = 0 Then
+                If Com05.Com05_CheckFileExist(wkPath, False) = 0 Then
                     picHinGazo.ImageLocation = "file:///" & wkPath.Replace("\", "/")
                 End If
             End If
@@ -456,35 +456,35 @@ Partial Public Class ProductMasterForm
             txtHinKbn5.Text = typKobetu.HIN_KBN5
 
             ''事業コード
-            ComboBoxHelper.FK04_GetComboSelectIndex(Me.BusinessCombo, typKobetu.JIGYOU_CD)
+            FK04.FK04_GetComboSelectIndex(Me.BusinessCombo, typKobetu.JIGYOU_CD)
 
             ''汎用分類
-            ComboBoxHelper.FK04_GetComboSelectIndex(Me.cboHanBnrFl, CStr(typKobetu.HAN_BNR_FL))
+            FK04.FK04_GetComboSelectIndex(Me.cboHanBnrFl, CStr(typKobetu.HAN_BNR_FL))
 
             ''在庫要否
-            ComboBoxHelper.FK04_GetComboSelectIndex(Me.cboZaikoYouhi, CStr(typKobetu.ZAIKO_YOUHI))
+            FK04.FK04_GetComboSelectIndex(Me.cboZaikoYouhi, CStr(typKobetu.ZAIKO_YOUHI))
 
             ''追跡フラグ
             Me.lblTuisekiFl_Mae.Text = CStr(typKobetu.TUISEKI_FL)
-            ComboBoxHelper.FK04_GetComboSelectIndex(Me.cboTuisekiFl, CStr(typKobetu.TUISEKI_FL))
+            FK04.FK04_GetComboSelectIndex(Me.cboTuisekiFl, CStr(typKobetu.TUISEKI_FL))
 
             ''月末在庫管理法
-            ComboBoxHelper.FK04_GetComboSelectIndex(Me.cboKngHsuFl, CStr(typKobetu.KNG_HSU_FL))
+            FK04.FK04_GetComboSelectIndex(Me.cboKngHsuFl, CStr(typKobetu.KNG_HSU_FL))
 
             ''掛率要否
-            ComboBoxHelper.FK04_GetComboSelectIndex(Me.cboKakerituYouhi, CStr(typKobetu.KAKERITU_YOUHI))
+            FK04.FK04_GetComboSelectIndex(Me.cboKakerituYouhi, CStr(typKobetu.KAKERITU_YOUHI))
 
             ''原価方法
-            ComboBoxHelper.FK04_GetComboSelectIndex(Me.cboGenkaHou, CStr(typKobetu.GENKA_HOU))
+            FK04.FK04_GetComboSelectIndex(Me.cboGenkaHou, CStr(typKobetu.GENKA_HOU))
 
             ''棚卸方法
-            ComboBoxHelper.FK04_GetComboSelectIndex(Me.cboTanaHou, CStr(typKobetu.TANA_HOU))
+            FK04.FK04_GetComboSelectIndex(Me.cboTanaHou, CStr(typKobetu.TANA_HOU))
 
             ''課税売上区分
-            ComboBoxHelper.FK04_GetComboSelectIndex(Me.cboKazeiUricd, typKobetu.KAZEI_URICD)
+            FK04.FK04_GetComboSelectIndex(Me.cboKazeiUricd, typKobetu.KAZEI_URICD)
 
             ''課税仕入区分
-            ComboBoxHelper.FK04_GetComboSelectIndex(Me.cboKazeiSircd, typKobetu.KAZEI_SIRCD)
+            FK04.FK04_GetComboSelectIndex(Me.cboKazeiSircd, typKobetu.KAZEI_SIRCD)
 
             ''飛利水量
             txtHiriSur.Value = typKobetu.HIRI_SUR
@@ -565,7 +565,7 @@ Partial Public Class ProductMasterForm
             ''削除
             typKobetu = Nothing
 
-            AppGlobals.FK01_WriteOpeLog("個別表示", "商品コード: " & txtCd.Text)
+            FK01.FK01_WriteOpeLog("個別表示", "商品コード: " & txtCd.Text)
 
             ''---------------------------------------
             '' 編集開始前後チェック処理用の共通変数
@@ -795,7 +795,7 @@ Partial Public Class ProductMasterForm
             ''異常終了なら
             If e.Error IsNot Nothing OrElse CInt(e.Result) = -255 Then
                 ' If this call fills strErrMsg, the Finally block shows it.
-                AppGlobals.FK01_FncToTopGamenEx(Me.Handle, strErrMsg)
+                FK01.FK01_FncToTopGamenEx(Me.Handle, strErrMsg)
                 If e.Error IsNot Nothing Then
                     strErrMsg = e.Error.Message & ControlChars.CrLf & strErrMsg
                 End If

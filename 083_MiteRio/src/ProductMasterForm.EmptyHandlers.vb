@@ -1,5 +1,5 @@
 Partial Public Class ProductMasterForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' Raised only for controls added straight to this form's Controls collection; controls placed

@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Partial Public Class ProductMasterForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "コンスト・メンバ定義"
 

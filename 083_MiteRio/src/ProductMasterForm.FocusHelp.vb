@@ -3,7 +3,7 @@ Option Explicit On
 Imports GrapeCity.Win.Editors
 
 Partial Public Class ProductMasterForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "コントロールイベント"
 

@@ -2,7 +2,7 @@ Imports FarPoint.Win.Spread
 Imports GrapeCity.Win.Editors
 
 Partial Public Class ProductMasterForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     ''一覧の選択行・列をおぼえておく
 
@@ -342,10 +342,10 @@ Partial Public Class ProductMasterForm
             End If
 
             ''↓このショートカットは一覧・個別の入力項目を対象外にする
-            ControlDefaults.SetShortcuts(Me, GcShortcut1, New String() {"txtItiranCd", "txtItiranDate", "txtItiranKm", "txtItiranMstCd", "txtItiranNum", "txtItiranStr", "cboItiranCombo", "cboItiranTaniNm", "txtItiranMultiLine", "txtCd", "txtZaikoTnkNuki", "txtItiranBugyoKmk", "txtItiranBugyoHjo", "txtItiranDaijinKmk", "txtItiranDaijinHjo", "txtItiranYayoiHjo", "txtItiranHinBnr1", "txtItiranHinBnr2", "txtItiranHinBnr3"}, True)
+            CtlDef.SetShortcuts(Me, GcShortcut1, New String() {"txtItiranCd", "txtItiranDate", "txtItiranKm", "txtItiranMstCd", "txtItiranNum", "txtItiranStr", "cboItiranCombo", "cboItiranTaniNm", "txtItiranMultiLine", "txtCd", "txtZaikoTnkNuki", "txtItiranBugyoKmk", "txtItiranBugyoHjo", "txtItiranDaijinKmk", "txtItiranDaijinHjo", "txtItiranYayoiHjo", "txtItiranHinBnr1", "txtItiranHinBnr2", "txtItiranHinBnr3"}, True)
 
             ''画面項目：画面表示条件復元
-            If CommonFileUtil.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "WindowState", strWk) = 0 _
+            If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "WindowState", strWk) = 0 _
                 And strWk <> "" Then
                 ' WindowState is saved as the enum's integer, and CStr on the enum gives the same
                 ' digits, e.g. Maximized is 2.
@@ -360,24 +360,24 @@ Partial Public Class ProductMasterForm
                     '↑Maximum以外なので通常の大きさに戻っている状態
 
                     ''ウィンドウの大きさを復元する
-                    If CommonFileUtil.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWk) = 0 _
+                    If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWk) = 0 _
                         And strWk <> "" Then
                         ' A non-numeric saved value makes CInt throw; the Catch shows the message
                         ' and the start view is never chosen.
                         Me.Width = CInt(strWk)
                     End If
 
-                    If CommonFileUtil.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWk) = 0 _
+                    If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWk) = 0 _
                         And strWk <> "" Then
                         Me.Height = CInt(strWk)
                     End If
 
-                    If CommonFileUtil.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenTop", strWk) = 0 _
+                    If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenTop", strWk) = 0 _
                         And strWk <> "" Then
                         Me.Top = CInt(strWk)
                     End If
 
-                    If CommonFileUtil.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWk) = 0 _
+                    If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWk) = 0 _
                         And strWk <> "" Then
                         Me.Left = CInt(strWk)
                     End If
@@ -391,7 +391,7 @@ Partial Public Class ProductMasterForm
                 If ShowKobetuPanel(gstrAddParam(2)) < 0 Then
                     Exit Sub
                 End If
-            ElseIf CommonFileUtil.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "SyokiGamen", strWk) = 0 _
+            ElseIf Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "SyokiGamen", strWk) = 0 _
                And strWk <> "" AndAlso strWk = CStr(enmTaisyo.Itiran) Then
                 If ShowItiranPanel() < 0 Then
                     Exit Sub
@@ -466,7 +466,7 @@ Partial Public Class ProductMasterForm
 
     Private Sub ProductMasterForm_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         ' While a custom control's dropdown is open, F1 and Enter are left to that control.
-        If ControlDefaults.GetCustomControlIsDroppedDown(Me.ActiveControl) Then
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) Then
             Exit Sub
         End If
         If Me.Enabled = True Then

@@ -12,7 +12,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 
 Partial Public Class ProductMasterForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Private Sub bgWorkerHyoji_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgWorkerHyoji.RunWorkerCompleted
         Dim strMsg As String
@@ -91,24 +91,24 @@ Partial Public Class ProductMasterForm
                         .Cells(i, 27).Text = CStr(m_hinData(i).HAN_BNR_FL)
                         ' Coded fields take two columns: the raw value, then its display name from
                         ' the matching value list.
-                        .Cells(i, 28).Text = MasterDefinitions.GetValListNm(m_listHanBnrFl, m_hinData(i).HAN_BNR_FL)
+                        .Cells(i, 28).Text = MstDef.GetValListNm(m_listHanBnrFl, m_hinData(i).HAN_BNR_FL)
                         .Cells(i, 29).Text = CStr(m_hinData(i).ZAIKO_YOUHI)
-                        .Cells(i, 30).Text = MasterDefinitions.GetValListNm(m_listZaikoYouhi, m_hinData(i).ZAIKO_YOUHI)
+                        .Cells(i, 30).Text = MstDef.GetValListNm(m_listZaikoYouhi, m_hinData(i).ZAIKO_YOUHI)
                         .Cells(i, 31).Text = CStr(m_hinData(i).TUISEKI_FL)
                         .Cells(i, 32).Text = CStr(m_hinData(i).TUISEKI_FL)
-                        .Cells(i, 33).Text = MasterDefinitions.GetValListNm(m_listTuisekiFl, m_hinData(i).TUISEKI_FL)
+                        .Cells(i, 33).Text = MstDef.GetValListNm(m_listTuisekiFl, m_hinData(i).TUISEKI_FL)
                         .Cells(i, 42).Text = Trim(m_hinData(i).KAZEI_URICD)
                         .Cells(i, 43).Text = Trim(m_hinData(i).KAZEI_URIRM)
                         .Cells(i, 44).Text = Trim(m_hinData(i).KAZEI_SIRCD)
                         .Cells(i, 45).Text = Trim(m_hinData(i).KAZEI_SIRRM)
                         .Cells(i, 34).Text = CStr(m_hinData(i).KNG_HSU_FL)
-                        .Cells(i, 35).Text = MasterDefinitions.GetValListNm(m_listKngHsuFl, m_hinData(i).KNG_HSU_FL)
+                        .Cells(i, 35).Text = MstDef.GetValListNm(m_listKngHsuFl, m_hinData(i).KNG_HSU_FL)
                         .Cells(i, 36).Text = CStr(m_hinData(i).KAKERITU_YOUHI)
-                        .Cells(i, 37).Text = MasterDefinitions.GetValListNm(m_listKakerituYouhi, m_hinData(i).KAKERITU_YOUHI)
+                        .Cells(i, 37).Text = MstDef.GetValListNm(m_listKakerituYouhi, m_hinData(i).KAKERITU_YOUHI)
                         .Cells(i, 38).Text = CStr(m_hinData(i).GENKA_HOU)
-                        .Cells(i, 39).Text = MasterDefinitions.GetValListNm(m_listGenkaHou, m_hinData(i).GENKA_HOU)
+                        .Cells(i, 39).Text = MstDef.GetValListNm(m_listGenkaHou, m_hinData(i).GENKA_HOU)
                         .Cells(i, 40).Text = CStr(m_hinData(i).TANA_HOU)
-                        .Cells(i, 41).Text = MasterDefinitions.GetValListNm(m_listTanaHou, m_hinData(i).TANA_HOU)
+                        .Cells(i, 41).Text = MstDef.GetValListNm(m_listTanaHou, m_hinData(i).TANA_HOU)
                         .Cells(i, 48).Value = m_hinData(i).SYOKEIHI_FL
                         .Cells(i, 49).Text = Trim(m_hinData(i).BUGYO_KARI_KMK)
                         .Cells(i, 50).Text = Trim(m_hinData(i).DAIJIN_KARI_KMK)
@@ -161,7 +161,7 @@ Partial Public Class ProductMasterForm
                         .Cells(i, 95).Text = Trim(m_hinData(i).BIKOU2)
                         .Cells(i, 96).Text = Trim(m_hinData(i).BIKOU3)
                         .Cells(i, 92).Text = CStr(m_hinData(i).SIYO_KBN)
-                        .Cells(i, 93).Text = MasterDefinitions.GetValListNm(m_listSiyoKbn, m_hinData(i).SIYO_KBN)
+                        .Cells(i, 93).Text = MstDef.GetValListNm(m_listSiyoKbn, m_hinData(i).SIYO_KBN)
                         .Cells(i, 97).Text = m_hinData(i).TRK_YMD
                         .Cells(i, 98).Text = m_hinData(i).MNT_YMD
                         .Cells(i, 99).Text = m_hinData(i).INPMAN
@@ -507,7 +507,7 @@ Partial Public Class ProductMasterForm
                         End If
 
                         '背景色設定
-                        .RowHeader.Rows(newRow).BackColor = AppGlobals.gcolorChangeRow
+                        .RowHeader.Rows(newRow).BackColor = FK01.gcolorChangeRow
 
                         spdMaster.ActiveSheet.SetActiveCell(newRow, 5)
                         spdMaster.ShowActiveCell(VerticalPosition.Top, HorizontalPosition.Left)
@@ -543,7 +543,7 @@ Partial Public Class ProductMasterForm
 
                     '登録モードに変更
                     lblMode.Text = "新規"
-                    lblMode.BackColor = AppGlobals.gcolorModeNew
+                    lblMode.BackColor = FK01.gcolorModeNew
 
                     '新規行の商品コード設定
                     txtCd.Text = frmNewHin.txtNewHinCd.Text

@@ -1,5 +1,5 @@
 Partial Public Class ProductMasterForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "Windows フォーム デザイナで生成されたコード "
 #End Region
@@ -454,9 +454,9 @@ Partial Public Class ProductMasterForm
                         .Cells(m_curRow, m_curCol).Text = Replace(.Cells(m_curRow, m_curCol).Text.Trim, "/", "")
                         If Trim(.Cells(m_curRow, m_curCol).Text) <> Trim(m_curEditor.Text) Then
                             wChgFlg = True
-                            .Cells(m_curRow, m_curCol).Text = CommonDateUtil.Com06_DayFmt(Trim(m_curEditor.Text))
+                            .Cells(m_curRow, m_curCol).Text = Com06.Com06_DayFmt(Trim(m_curEditor.Text))
                         Else
-                            .Cells(m_curRow, m_curCol).Text = CommonDateUtil.Com06_DayFmt(.Cells(m_curRow, m_curCol).Text)
+                            .Cells(m_curRow, m_curCol).Text = Com06.Com06_DayFmt(.Cells(m_curRow, m_curCol).Text)
                         End If
 
                     Case Else

@@ -3,7 +3,7 @@ Imports System.ComponentModel
 Imports GrapeCity.Win.Editors
 
 Partial Public Class ProductMasterForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "メンバー定数／変数"
 
@@ -15,7 +15,7 @@ Partial Public Class ProductMasterForm
         Dim WW_ERR_MES As String = ""
 
         Dim I As Integer
-        Dim WW_List As List(Of MasterDefinitions.gtypValList) = Nothing
+        Dim WW_List As List(Of MstDef.gtypValList) = Nothing
 
         Try
 
@@ -452,11 +452,11 @@ Partial Public Class ProductMasterForm
 
                 '在庫要否条件
                 If chkFindZaikoYou.Checked And chkFindZaikoHi.Checked Then
-                    .ZaikoYouhi = ProductService.enmFindZaikoYouhi.All
+                    .ZaikoYouhi = CLS_M52_Hin.enmFindZaikoYouhi.All
                 ElseIf chkFindZaikoYou.Checked Then
-                    .ZaikoYouhi = ProductService.enmFindZaikoYouhi.Need
+                    .ZaikoYouhi = CLS_M52_Hin.enmFindZaikoYouhi.Need
                 ElseIf chkFindZaikoHi.Checked Then
-                    .ZaikoYouhi = ProductService.enmFindZaikoYouhi.NotNeed
+                    .ZaikoYouhi = CLS_M52_Hin.enmFindZaikoYouhi.NotNeed
                 End If
 
                 '使用期間条件

@@ -2,7 +2,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.Model
 
 Partial Public Class ProductMasterForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '定数
 
@@ -187,7 +187,7 @@ Partial Public Class ProductMasterForm
                         .Label = "追跡番号使用"
                         .Width = 95
                         ' 追跡番号使用 is shown only when the handy option is enabled.
-                        If gunyHANDY_OPTION = AppDefinitions.genmHandyOption.Ari Then
+                        If gunyHANDY_OPTION = FKDef.genmHandyOption.Ari Then
                             .Visible = True
                         Else
                             .Visible = False
@@ -268,27 +268,27 @@ Partial Public Class ProductMasterForm
                     ' 54, 55) are alternatives per accounting package. Bugyo_i keeps 49/53, Yayoi
                     ' keeps 51/55 and Daijin keeps 50/54, while 48 and 52 stay visible for all
                     ' three.
-                    If gunyMIHARAI_OPTION = AppDefinitions.genmMiharaiOption.Ari Then
-                        If gunyKAIKEI_SOFT = AppDefinitions.genmKaikeiSoft.Yayoi OrElse _
-                            gunyKAIKEI_SOFT = AppDefinitions.genmKaikeiSoft.Daijin OrElse _
-                            gunyKAIKEI_SOFT = AppDefinitions.genmKaikeiSoft.Bugyo_i Then
+                    If gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
+                        If gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Yayoi OrElse _
+                            gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Daijin OrElse _
+                            gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Bugyo_i Then
 
                             .Columns(48).Visible = True
                             Select Case gunyKAIKEI_SOFT
-                                Case AppDefinitions.genmKaikeiSoft.Bugyo_i
+                                Case FKDef.genmKaikeiSoft.Bugyo_i
 
                                     .Columns(51).Visible = False
                                     .Columns(55).Visible = False
                                     .Columns(50).Visible = False
                                     .Columns(54).Visible = False
 
-                                Case AppDefinitions.genmKaikeiSoft.Yayoi
+                                Case FKDef.genmKaikeiSoft.Yayoi
                                     .Columns(49).Visible = False
                                     .Columns(53).Visible = False
                                     .Columns(50).Visible = False
                                     .Columns(54).Visible = False
 
-                                Case AppDefinitions.genmKaikeiSoft.Daijin
+                                Case FKDef.genmKaikeiSoft.Daijin
                                     .Columns(51).Visible = False
                                     .Columns(55).Visible = False
                                     .Columns(49).Visible = False

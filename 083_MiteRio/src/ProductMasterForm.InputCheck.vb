@@ -1,9 +1,9 @@
 Option Strict On
 Imports MiteRio.MDL_M52_Main
 Imports GrapeCity.Win.Editors
-Imports AppDefinitions
+Imports MiteRio.FKDef
 Partial Public Class ProductMasterForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' 一覧登録 - 登録前チェック処理
@@ -61,7 +61,7 @@ Partial Public Class ProductMasterForm
 
                             'コードの重複チェック
                             _productData.m_Joken.Initialize()
-                            _productData.m_Joken.SiyoKbn = MasterDefinitions.defFindSiyoKbn.All
+                            _productData.m_Joken.SiyoKbn = MstDef.defFindSiyoKbn.All
                             _productData.m_Joken.Cd1 = .Cells.Item(i, m_cdCol).Text
                             _productData.m_Joken.Cd2 = .Cells.Item(i, m_cdCol).Text
                             ' Cd1 and Cd2 hold the same code, so the search covers only that code,
@@ -161,7 +161,7 @@ Partial Public Class ProductMasterForm
 
                         '品番チェック
                         If .Cells.Item(i, 10).Text = "" Then
-                            strMsg = AppGlobals.gstrHIN_BNR1 & "を入力して下さい。"
+                            strMsg = FK01.gstrHIN_BNR1 & "を入力して下さい。"
                             intErrRow = i
                             intErrCol = 10
                             GoTo PROC_EXIT
@@ -210,7 +210,7 @@ Partial Public Class ProductMasterForm
                         If intRet < 0 Then
                             GoTo PROC_EXIT
                         End If
-                        If oneKazei.SIYO_KBN <> AppDefinitions.genmSiyoKbn.SiyoOn Then
+                        If oneKazei.SIYO_KBN <> FKDef.genmSiyoKbn.SiyoOn Then
                             If MessageBox.Show("「使用しない」課税区分（売上）が指定されています。登録を続行してもよろしいですか？", _
                                                "商品登録", MessageBoxButtons.YesNo, _
                                                MessageBoxIcon.Question) <> DialogResult.Yes Then
@@ -223,7 +223,7 @@ Partial Public Class ProductMasterForm
                         If intRet < 0 Then
                             GoTo PROC_EXIT
                         End If
-                        If oneKazei.SIYO_KBN <> AppDefinitions.genmSiyoKbn.SiyoOn Then
+                        If oneKazei.SIYO_KBN <> FKDef.genmSiyoKbn.SiyoOn Then
                             If MessageBox.Show("「使用しない」課税区分（仕入）が指定されています。登録を続行してもよろしいですか？", _
                                                "商品登録", MessageBoxButtons.YesNo, _
                                                MessageBoxIcon.Question) <> DialogResult.Yes Then
@@ -237,22 +237,22 @@ Partial Public Class ProductMasterForm
                         '勘定科目のチェック
                         Dim intSyokeihiFl As Integer = CInt(IIf(CBool(.Cells.Item(i, 48).Value) = True, 1, 0))
                         If intSyokeihiFl = 1 Then
-                            Select Case AppGlobals.gunyKAIKEI_SOFT
-                                Case AppDefinitions.genmKaikeiSoft.Bugyo_i
+                            Select Case FK01.gunyKAIKEI_SOFT
+                                Case FKDef.genmKaikeiSoft.Bugyo_i
                                     If .Cells.Item(i, 49).Text.Trim = "" Then
                                         strMsg = "借方科目を指定してください"
                                         intErrRow = i
                                         intErrCol = 49
                                         GoTo PROC_EXIT
                                     End If
-                                Case AppDefinitions.genmKaikeiSoft.Daijin
+                                Case FKDef.genmKaikeiSoft.Daijin
                                     If .Cells.Item(i, 50).Text.Trim = "" Then
                                         strMsg = "借方科目を指定してください"
                                         intErrRow = i
                                         intErrCol = 50
                                         GoTo PROC_EXIT
                                     End If
-                                Case AppDefinitions.genmKaikeiSoft.Yayoi
+                                Case FKDef.genmKaikeiSoft.Yayoi
                                     If .Cells.Item(i, 51).Text.Trim = "" Then
                                         strMsg = "借方科目を指定してください"
                                         intErrRow = i
@@ -265,22 +265,22 @@ Partial Public Class ProductMasterForm
                         ' 55 follow the same package order as columns 49 to 51.
                         Dim intKariHjoFl As Integer = CInt(IIf(CBool(.Cells.Item(i, 52).Value) = True, 1, 0))
                         If intKariHjoFl = 1 Then
-                            Select Case AppGlobals.gunyKAIKEI_SOFT
-                                Case AppDefinitions.genmKaikeiSoft.Bugyo_i
+                            Select Case FK01.gunyKAIKEI_SOFT
+                                Case FKDef.genmKaikeiSoft.Bugyo_i
                                     If .Cells.Item(i, 53).Text.Trim = "" Then
                                         strMsg = "補助科目を指定してください"
                                         intErrRow = i
                                         intErrCol = 53
                                         GoTo PROC_EXIT
                                     End If
-                                Case AppDefinitions.genmKaikeiSoft.Daijin
+                                Case FKDef.genmKaikeiSoft.Daijin
                                     If .Cells.Item(i, 54).Text.Trim = "" Then
                                         strMsg = "補助科目を指定してください"
                                         intErrRow = i
                                         intErrCol = 54
                                         GoTo PROC_EXIT
                                     End If
-                                Case AppDefinitions.genmKaikeiSoft.Yayoi
+                                Case FKDef.genmKaikeiSoft.Yayoi
                                     If .Cells.Item(i, 55).Text.Trim = "" Then
                                         strMsg = "補助科目を指定してください"
                                         intErrRow = i
@@ -407,7 +407,7 @@ PROC_EXIT:
 
             '04、品番チェック
             If txtHinBnrCd1.Text = "" Then
-                strMsg = AppGlobals.gstrHIN_BNR1 & "を入力して下さい。"
+                strMsg = FK01.gstrHIN_BNR1 & "を入力して下さい。"
                 Me.ActiveControl = txtHinBnrCd1
                 GoTo PROC_EXIT
             End If
@@ -483,20 +483,20 @@ PROC_EXIT:
             '2019/05/22 勘定奉行i 対応 追加 ------------------------->>>
             '勘定科目のチェック
             If ExpenseFlagCheck.Checked = True Then
-                Select Case AppGlobals.gunyKAIKEI_SOFT
-                    Case AppDefinitions.genmKaikeiSoft.Bugyo_i
+                Select Case FK01.gunyKAIKEI_SOFT
+                    Case FKDef.genmKaikeiSoft.Bugyo_i
                         If DeptDebitAccount.Text.Trim = "" Then
                             strMsg = "借方科目を指定してください"
                             Me.ActiveControl = DeptDebitAccount
                             GoTo PROC_EXIT
                         End If
-                    Case AppDefinitions.genmKaikeiSoft.Daijin
+                    Case FKDef.genmKaikeiSoft.Daijin
                         If txtDaijinKariKmk.Text.Trim = "" Then
                             strMsg = "借方科目を指定してください"
                             Me.ActiveControl = txtDaijinKariKmk
                             GoTo PROC_EXIT
                         End If
-                    Case AppDefinitions.genmKaikeiSoft.Yayoi
+                    Case FKDef.genmKaikeiSoft.Yayoi
                         If YayoiDebitAccount.Text.Trim = "" Then
                             strMsg = "借方科目を指定してください"
                             Me.ActiveControl = YayoiDebitAccount
@@ -506,20 +506,20 @@ PROC_EXIT:
             End If
 
             If chkKariHjoFl.Checked = True Then
-                Select Case AppGlobals.gunyKAIKEI_SOFT
-                    Case AppDefinitions.genmKaikeiSoft.Bugyo_i
+                Select Case FK01.gunyKAIKEI_SOFT
+                    Case FKDef.genmKaikeiSoft.Bugyo_i
                         If DeptDebitSubsidiary.Text.Trim = "" Then
                             strMsg = "補助科目を指定してください"
                             Me.ActiveControl = DeptDebitSubsidiary
                             GoTo PROC_EXIT
                         End If
-                    Case AppDefinitions.genmKaikeiSoft.Daijin
+                    Case FKDef.genmKaikeiSoft.Daijin
                         If ExecDebitSubsidiary.Text.Trim = "" Then
                             strMsg = "補助科目を指定してください"
                             Me.ActiveControl = ExecDebitSubsidiary
                             GoTo PROC_EXIT
                         End If
-                    Case AppDefinitions.genmKaikeiSoft.Yayoi
+                    Case FKDef.genmKaikeiSoft.Yayoi
                         If YayoiDebitSubsidiary.Text.Trim = "" Then
                             strMsg = "補助科目を指定してください"
                             Me.ActiveControl = YayoiDebitSubsidiary

@@ -1,5 +1,5 @@
 Partial Class ProductMasterForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Friend WithEvents Label4 As Label
     Friend WithEvents Label43 As Label

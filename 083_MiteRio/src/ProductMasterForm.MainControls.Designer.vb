@@ -1,5 +1,5 @@
 Partial Class ProductMasterForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Friend WithEvents pnlItiran As Panel
     Friend WithEvents pnlKobetu As Panel

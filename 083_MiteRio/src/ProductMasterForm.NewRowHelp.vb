@@ -5,7 +5,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 
 Partial Public Class ProductMasterForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数定義"
 #End Region
@@ -66,7 +66,7 @@ Partial Public Class ProductMasterForm
                 ' resolved from the same code string written to the cell, so the two columns
                 ' always match.
                 .Cells(rowMeisai, 8).Text = strNulChar
-                .Cells(rowMeisai, 9).Text = MasterDefinitions.GetValListNm(m_listHinSyu, strNulChar)
+                .Cells(rowMeisai, 9).Text = MstDef.GetValListNm(m_listHinSyu, strNulChar)
                 '商品分類１
                 strNulChar = m_DefaultHinBnrCd1
                 .Cells(rowMeisai, 10).Text = strNulChar
@@ -83,43 +83,43 @@ Partial Public Class ProductMasterForm
                 '販売分類
                 strNulChar = "4"
                 .Cells(rowMeisai, 27).Text = strNulChar
-                .Cells(rowMeisai, 28).Text = MasterDefinitions.GetValListNm(m_listHanBnrFl, strNulChar)
+                .Cells(rowMeisai, 28).Text = MstDef.GetValListNm(m_listHanBnrFl, strNulChar)
                 '在庫管理要否
                 strNulChar = CType(1, String)
                 .Cells(rowMeisai, 29).Text = strNulChar
-                .Cells(rowMeisai, 30).Text = MasterDefinitions.GetValListNm(m_listZaikoYouhi, strNulChar)
+                .Cells(rowMeisai, 30).Text = MstDef.GetValListNm(m_listZaikoYouhi, strNulChar)
                 '追跡可否
                 .Cells(rowMeisai, 31).Text = ""
                 strNulChar = CType(0, String)
                 .Cells(rowMeisai, 32).Text = strNulChar
-                .Cells(rowMeisai, 33).Text = MasterDefinitions.GetValListNm(m_listTuisekiFl, strNulChar)
+                .Cells(rowMeisai, 33).Text = MstDef.GetValListNm(m_listTuisekiFl, strNulChar)
                 '単位重量
                 .Cells(rowMeisai, 17).Value = 0
 
                 '金額端数区分
                 strNulChar = CType(0, String)
                 .Cells(rowMeisai, 34).Text = strNulChar
-                .Cells(rowMeisai, 35).Text = MasterDefinitions.GetValListNm(m_listKngHsuFl, strNulChar)
+                .Cells(rowMeisai, 35).Text = MstDef.GetValListNm(m_listKngHsuFl, strNulChar)
                 '掛率使用要否
                 strNulChar = CType(1, String)
                 .Cells(rowMeisai, 36).Text = strNulChar
-                .Cells(rowMeisai, 37).Text = MasterDefinitions.GetValListNm(m_listKakerituYouhi, strNulChar)
+                .Cells(rowMeisai, 37).Text = MstDef.GetValListNm(m_listKakerituYouhi, strNulChar)
                 '販売原価計算法
-                strNulChar = CType(AppGlobals.gunyGENKA_HOU, String)
+                strNulChar = CType(FK01.gunyGENKA_HOU, String)
                 .Cells(rowMeisai, 38).Text = strNulChar
-                .Cells(rowMeisai, 39).Text = MasterDefinitions.GetValListNm(m_listGenkaHou, strNulChar)
+                .Cells(rowMeisai, 39).Text = MstDef.GetValListNm(m_listGenkaHou, strNulChar)
                 '棚卸評価法
-                strNulChar = CType(AppGlobals.gunyTANA_HOU, String)
+                strNulChar = CType(FK01.gunyTANA_HOU, String)
                 .Cells(rowMeisai, 40).Text = strNulChar
-                .Cells(rowMeisai, 41).Text = MasterDefinitions.GetValListNm(m_listTanaHou, strNulChar)
+                .Cells(rowMeisai, 41).Text = MstDef.GetValListNm(m_listTanaHou, strNulChar)
                 '課税区分（売上）
-                strNulChar = AppGlobals.gunyKAZEI_URI_CD
+                strNulChar = FK01.gunyKAZEI_URI_CD
                 .Cells(rowMeisai, 42).Text = strNulChar
-                .Cells(rowMeisai, 43).Text = MasterDefinitions.GetValListNm(m_listKazeiUri, strNulChar)
+                .Cells(rowMeisai, 43).Text = MstDef.GetValListNm(m_listKazeiUri, strNulChar)
                 '課税区分（仕入）
-                strNulChar = AppGlobals.gunyKAZEI_SIR_CD
+                strNulChar = FK01.gunyKAZEI_SIR_CD
                 .Cells(rowMeisai, 44).Text = strNulChar
-                .Cells(rowMeisai, 45).Text = MasterDefinitions.GetValListNm(m_listKazeiSir, strNulChar)
+                .Cells(rowMeisai, 45).Text = MstDef.GetValListNm(m_listKazeiSir, strNulChar)
 
                 '標準入数
                 .Cells(rowMeisai, 46).Value = 0
@@ -188,7 +188,7 @@ Partial Public Class ProductMasterForm
                 '使用区分
                 strNulChar = CType(1, String)
                 .Cells(rowMeisai, 92).Text = strNulChar
-                .Cells(rowMeisai, 93).Text = MasterDefinitions.GetValListNm(m_listSiyoKbn, strNulChar)
+                .Cells(rowMeisai, 93).Text = MstDef.GetValListNm(m_listSiyoKbn, strNulChar)
 
                 ' These writes come after the defaults above, so the record's values win for
                 ' columns 34-35 and 38-41, and the earlier settings there are overwritten.
@@ -197,11 +197,11 @@ Partial Public Class ProductMasterForm
                 .Cells(rowMeisai, 34).Text = CType(typHin.KNG_HSU_FL, String)
                 ' This overload is passed the flag as an Integer, while the earlier calls pass the
                 ' code string.
-                .Cells(rowMeisai, 35).Text = MasterDefinitions.GetValListNm(m_listKngHsuFl, CInt(typHin.KNG_HSU_FL))
+                .Cells(rowMeisai, 35).Text = MstDef.GetValListNm(m_listKngHsuFl, CInt(typHin.KNG_HSU_FL))
                 .Cells(rowMeisai, 40).Text = CType(typHin.TANA_HOU, String)
-                .Cells(rowMeisai, 41).Text = MasterDefinitions.GetValListNm(m_listTanaHou, CInt(typHin.TANA_HOU))
+                .Cells(rowMeisai, 41).Text = MstDef.GetValListNm(m_listTanaHou, CInt(typHin.TANA_HOU))
                 .Cells(rowMeisai, 38).Text = CType(typHin.GENKA_HOU, String)
-                .Cells(rowMeisai, 39).Text = MasterDefinitions.GetValListNm(m_listGenkaHou, CInt(typHin.GENKA_HOU))
+                .Cells(rowMeisai, 39).Text = MstDef.GetValListNm(m_listGenkaHou, CInt(typHin.GENKA_HOU))
 
                 ' Runs after every default value is in place. On a negative result the function
                 ' exits with -255, and any message left in msErr is shown by the Finally block.

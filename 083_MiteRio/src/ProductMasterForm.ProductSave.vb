@@ -4,7 +4,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports System.Drawing.Printing
 
 Partial Public Class ProductMasterForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "更新処理"
 
@@ -42,7 +42,7 @@ Partial Public Class ProductMasterForm
                             If .Cells(lngRow, m_trkCol).Text = "" Then
 
                                 If Not CBool(.Cells(lngRow, m_delCol).Value) Then
-                                    typHin.KousinSiji = MasterDefinitions.defKousin.Add
+                                    typHin.KousinSiji = MstDef.defKousin.Add
                                 End If
 
                             Else
@@ -51,14 +51,14 @@ Partial Public Class ProductMasterForm
                                 ' row that is both changed and ticked is only deleted.
                                 If CBool(.Cells(lngRow, m_delCol).Value) Then
 
-                                    typHin.KousinSiji = MasterDefinitions.defKousin.Del
+                                    typHin.KousinSiji = MstDef.defKousin.Del
 
                                 Else
 
                                     ' A stored row whose change flag is not 1 and which is not
                                     ' ticked for deletion is left out of the write.
                                     If CInt(.Cells(lngRow, m_chgCol).Value) = 1 Then
-                                        typHin.KousinSiji = MasterDefinitions.defKousin.Upd
+                                        typHin.KousinSiji = MstDef.defKousin.Upd
                                     End If
 
                                 End If
@@ -71,7 +71,7 @@ Partial Public Class ProductMasterForm
 
                                 ' Delete records carry only the product code, matching FncDelete,
                                 ' which is given only typHin.CD.
-                                If typHin.KousinSiji = MasterDefinitions.defKousin.Add Or typHin.KousinSiji = MasterDefinitions.defKousin.Upd Then
+                                If typHin.KousinSiji = MstDef.defKousin.Add Or typHin.KousinSiji = MstDef.defKousin.Upd Then
                                     '商品名（一覧セル）
                                     typHin.NM1 = .Cells(lngRow, 4).Text             '商品名１
                                     typHin.NM2 = .Cells(lngRow, 5).Text             '商品名２
@@ -171,23 +171,23 @@ Partial Public Class ProductMasterForm
                                     typHin.SIYO_KBN = .Cells(lngRow, 92).Value
                                     ' The input user always comes from the logged-in user, never
                                     ' from the grid.
-                                    typHin.INPMAN = AppGlobals.gstrInpMan
+                                    typHin.INPMAN = FK01.gstrInpMan
                                     ' The counter read with the row is passed unchanged to the
                                     ' write.
                                     typHin.CNTER = .Cells(lngRow, 100).Value
                                 End If
 
                                 Select Case typHin.KousinSiji
-                                    Case MasterDefinitions.defKousin.Del
+                                    Case MstDef.defKousin.Del
                                         ' The operation log is written while rows are still being
                                         ' collected, before any database work. An entry therefore
                                         ' stays in the log even when the write later fails and is
                                         ' rolled back.
-                                        AppGlobals.FK01_WriteOpeLog("登録", "削除, 商品コード: " & typHin.CD)
-                                    Case MasterDefinitions.defKousin.Upd
-                                        AppGlobals.FK01_WriteOpeLog("登録", "更新, 商品コード: " & typHin.CD)
-                                    Case MasterDefinitions.defKousin.Add
-                                        AppGlobals.FK01_WriteOpeLog("登録", "追加, 商品コード: " & typHin.CD)
+                                        FK01.FK01_WriteOpeLog("登録", "削除, 商品コード: " & typHin.CD)
+                                    Case MstDef.defKousin.Upd
+                                        FK01.FK01_WriteOpeLog("登録", "更新, 商品コード: " & typHin.CD)
+                                    Case MstDef.defKousin.Add
+                                        FK01.FK01_WriteOpeLog("登録", "追加, 商品コード: " & typHin.CD)
                                 End Select
 
                                 typWriteData.Add(typHin)
@@ -204,9 +204,9 @@ Partial Public Class ProductMasterForm
                     ' Only the mode text 新規 means a new record; any other text saves as an update.
                     ' The detail screen never produces a delete.
                     If lblMode.Text = "新規" Then
-                        typHin.KousinSiji = MasterDefinitions.defKousin.Add
+                        typHin.KousinSiji = MstDef.defKousin.Add
                     Else
-                        typHin.KousinSiji = MasterDefinitions.defKousin.Upd
+                        typHin.KousinSiji = MstDef.defKousin.Upd
                     End If
 
                     typHin.CD = txtCd.Text
@@ -313,22 +313,22 @@ Partial Public Class ProductMasterForm
                     ' When the in-use radio button is not checked, the product is saved as not in
                     ' use.
                     If InUseOnRadio.Checked = True Then
-                        typHin.SIYO_KBN = AppDefinitions.genmSiyoKbn.SiyoOn      '使用区分
+                        typHin.SIYO_KBN = FKDef.genmSiyoKbn.SiyoOn      '使用区分
                     Else
-                        typHin.SIYO_KBN = AppDefinitions.genmSiyoKbn.SiyoOff     '使用区分
+                        typHin.SIYO_KBN = FKDef.genmSiyoKbn.SiyoOff     '使用区分
                     End If
 
-                    typHin.INPMAN = AppGlobals.gstrInpMan 'ログインユーザー
+                    typHin.INPMAN = FK01.gstrInpMan 'ログインユーザー
                     ' The label shows the counter with a 回 suffix, which is removed before
                     ' conversion, so "3回" gives 3. Text that is still not numeric makes CInt
                     ' throw, and the Catch block reports it.
                     typHin.CNTER = CInt(Replace(lblCnter.Text, "回", ""))
 
                     Select Case typHin.KousinSiji
-                        Case MasterDefinitions.defKousin.Add
-                            AppGlobals.FK01_WriteOpeLog("追加", "商品コード: " & typHin.CD)
-                        Case MasterDefinitions.defKousin.Upd
-                            AppGlobals.FK01_WriteOpeLog("修正", "商品コード: " & typHin.CD)
+                        Case MstDef.defKousin.Add
+                            FK01.FK01_WriteOpeLog("追加", "商品コード: " & typHin.CD)
+                        Case MstDef.defKousin.Upd
+                            FK01.FK01_WriteOpeLog("修正", "商品コード: " & typHin.CD)
                     End Select
 
                     typWriteData.Add(typHin)
@@ -413,7 +413,7 @@ Partial Public Class ProductMasterForm
 
                 Select Case typHin.KousinSiji
 
-                    Case MasterDefinitions.defKousin.Del
+                    Case MstDef.defKousin.Del
 
                         ' Records are written in list order, which is grid row order. The first
                         ' nonzero result leaves the loop with the result still -255, and Finally
@@ -421,12 +421,12 @@ Partial Public Class ProductMasterForm
                         i = _productData.FncDelete(typHin.CD, False, PO_ErrMsg)
                         If i <> 0 Then Exit Function
 
-                    Case MasterDefinitions.defKousin.Add
+                    Case MstDef.defKousin.Add
 
                         i = _productData.FncInsert(typHin, False, PO_ErrMsg)
                         If i <> 0 Then Exit Function
 
-                    Case MasterDefinitions.defKousin.Upd
+                    Case MstDef.defKousin.Upd
 
                         i = _productData.FncUpdate(typHin, False, PO_ErrMsg)
                         If i <> 0 Then Exit Function

@@ -4,7 +4,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports GrapeCity.Win.Editors
 
 Partial Public Class ProductMasterForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Private Function SetSpdCellLock_ByVal(ByVal PI_FirstRow As Integer, _
                                 ByVal PI_LastRow As Integer, _

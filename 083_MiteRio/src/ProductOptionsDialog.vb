@@ -40,12 +40,12 @@ Public Class ProductOptionsDialog
         Dim strValue As String = ""
 
         Try
-            Call ControlDefaults.SetShortcuts(Me, GcShortcut1, Nothing, True)
+            Call CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
             ' Assigned on every load, so a value put in this public field before the form is shown
             ' is overwritten. Each program id and name pair gets its own template file in
             ' gstrXlsDirNm.
-            m_ExcelTemplateNm = "FkHb_ListFmt" & AppGlobals.gstrPgID & "_" & AppGlobals.gstrPgNm & ".xlsx"
+            m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
 
             ' GetTypeFromProgID returns Nothing when the Excel ProgID is not registered; only that
             ' presence is tested here.
@@ -71,7 +71,7 @@ Public Class ProductOptionsDialog
             chkSiyoKbn.Checked = True
 
             'シート名
-            If CommonFileUtil.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "SheetName", strValue) = 0 Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "SheetName", strValue) = 0 Then
                 ' The ini section is Me.Name, which the designer sets to "FRM_M52_002", not the
                 ' class name; renaming the form moves the settings to a new section. Any stored
                 ' sheet name is taken as is, including an empty one.
@@ -82,7 +82,7 @@ Public Class ProductOptionsDialog
             txtDesignSheetNm.Text = m_DesignSheetNm
 
             '開始行
-            If CommonFileUtil.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "StartRow", strValue) = 0 _
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "StartRow", strValue) = 0 _
                     And IsNumeric(strValue) Then
                 ' IsNumeric accepts text such as "6.5", which the implicit conversion rounds to 6.
                 ' A value beyond Integer range throws, and the Catch then skips the remaining
@@ -94,7 +94,7 @@ Public Class ProductOptionsDialog
             txtDesignStartRow.Value = m_DesignStartRow
 
             'データ行数
-            If CommonFileUtil.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "ItemRow", strValue) = 0 _
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ItemRow", strValue) = 0 _
                     And IsNumeric(strValue) Then
                 m_DesignItemRow = strValue
             Else
@@ -103,7 +103,7 @@ Public Class ProductOptionsDialog
             txtDesignItemRow.Value = m_DesignItemRow
 
             'ページ行数
-            If CommonFileUtil.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "PageRow", strValue) = 0 _
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "PageRow", strValue) = 0 _
                     And IsNumeric(strValue) Then
                 m_DesignPageRow = strValue
             Else
@@ -147,12 +147,12 @@ Public Class ProductOptionsDialog
     End Sub
 
     Private Sub btnPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPreview.Click
-        AppGlobals.FK01_WriteOpeLog("プレビュー", "商品コード: " & txtCd1.Text & " ～ " & txtCd2.Text)
+        FK01.FK01_WriteOpeLog("プレビュー", "商品コード: " & txtCd1.Text & " ～ " & txtCd2.Text)
         ReportPrint(True)
     End Sub
 
     Private Sub btnPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrint.Click
-        AppGlobals.FK01_WriteOpeLog("印刷", "商品コード: " & txtCd1.Text & " ～ " & txtCd2.Text)
+        FK01.FK01_WriteOpeLog("印刷", "商品コード: " & txtCd1.Text & " ～ " & txtCd2.Text)
         ReportPrint(False)
     End Sub
 
@@ -167,11 +167,11 @@ Public Class ProductOptionsDialog
 
         Try
             'テンプレート存在確認
-            If CommonFileUtil.Com05_CheckFileExist(AppGlobals.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
+            If Com05.Com05_CheckFileExist(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
                 ' The template check comes before the progress form is created, so nothing needs
                 ' closing on this path.
                 strCaption = "デザインファイルがありません" & vbCrLf &
-                        "(" & AppGlobals.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
+                        "(" & FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
                 Exit Sub
             End If
 
@@ -212,7 +212,7 @@ Public Class ProductOptionsDialog
 
             With XlsxReport1
                 m_frmSyori.SetBarValue(lisHin.Count, 0, 0)
-                .FileName = AppGlobals.gstrXlsDirNm & "\" & m_ExcelTemplateNm
+                .FileName = FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm
                 .Report.Start(ReportMode.Speed, "商品登録")
                 .Report.File()
                 ' Opens the sheet named by the current setting, so that name must match a sheet in
@@ -250,47 +250,47 @@ Public Class ProductOptionsDialog
                     ' Formats are set for every record because each record's cells sit at a new
                     ' offset from the "**" marker cells. The marker names must match the template
                     ' exactly, with column offset 0 and row offset intTitleIdx.
-                    .Cell("**[販売]標準原価単価税抜", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**[販売]標準仕入単価税抜", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**[販売]標準仕入単価税込", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**[販売]標準売上単価税抜", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**[販売]標準売上単価税込", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**[販売]売上単価１税抜", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**[販売]売上単価１税込", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**[販売]売上単価２税抜", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**[販売]売上単価２税込", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**[販売]売上単価３税抜", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**[販売]売上単価３税込", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**[販売]売上単価４税抜", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**[販売]売上単価４税込", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**[販売]最終仕入単価税抜", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**[販売]最終仕入単価税込", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**[販売]最終売上単価税抜", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**[販売]最終売上単価税込", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
+                    .Cell("**[販売]標準原価単価税抜", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**[販売]標準仕入単価税抜", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**[販売]標準仕入単価税込", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**[販売]標準売上単価税抜", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**[販売]標準売上単価税込", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**[販売]売上単価１税抜", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**[販売]売上単価１税込", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**[販売]売上単価２税抜", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**[販売]売上単価２税込", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**[販売]売上単価３税抜", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**[販売]売上単価３税込", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**[販売]売上単価４税抜", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**[販売]売上単価４税込", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**[販売]最終仕入単価税抜", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**[販売]最終仕入単価税込", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**[販売]最終売上単価税抜", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**[販売]最終売上単価税込", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
 
-                    .Cell("**[ﾚﾝﾀﾙ]標準原価単価税抜", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**[ﾚﾝﾀﾙ]標準仕入単価税抜", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**[ﾚﾝﾀﾙ]標準仕入単価税込", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**[ﾚﾝﾀﾙ]標準売上単価税抜", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**[ﾚﾝﾀﾙ]標準売上単価税込", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**[ﾚﾝﾀﾙ]売上単価１税抜", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**[ﾚﾝﾀﾙ]売上単価１税込", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**[ﾚﾝﾀﾙ]売上単価２税抜", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**[ﾚﾝﾀﾙ]売上単価２税込", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**[ﾚﾝﾀﾙ]売上単価３税抜", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**[ﾚﾝﾀﾙ]売上単価３税込", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**[ﾚﾝﾀﾙ]売上単価４税抜", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**[ﾚﾝﾀﾙ]売上単価４税込", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**[ﾚﾝﾀﾙ]最終仕入単価税抜", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**[ﾚﾝﾀﾙ]最終仕入単価税込", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**[ﾚﾝﾀﾙ]最終売上単価税抜", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**[ﾚﾝﾀﾙ]最終売上単価税込", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
+                    .Cell("**[ﾚﾝﾀﾙ]標準原価単価税抜", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**[ﾚﾝﾀﾙ]標準仕入単価税抜", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**[ﾚﾝﾀﾙ]標準仕入単価税込", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**[ﾚﾝﾀﾙ]標準売上単価税抜", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**[ﾚﾝﾀﾙ]標準売上単価税込", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**[ﾚﾝﾀﾙ]売上単価１税抜", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**[ﾚﾝﾀﾙ]売上単価１税込", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**[ﾚﾝﾀﾙ]売上単価２税抜", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**[ﾚﾝﾀﾙ]売上単価２税込", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**[ﾚﾝﾀﾙ]売上単価３税抜", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**[ﾚﾝﾀﾙ]売上単価３税込", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**[ﾚﾝﾀﾙ]売上単価４税抜", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**[ﾚﾝﾀﾙ]売上単価４税込", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**[ﾚﾝﾀﾙ]最終仕入単価税抜", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**[ﾚﾝﾀﾙ]最終仕入単価税込", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**[ﾚﾝﾀﾙ]最終売上単価税抜", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**[ﾚﾝﾀﾙ]最終売上単価税込", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
 
-                    .Cell("**滅損単価税抜", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**滅損単価税込", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
-                    .Cell("**在庫単価税抜", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtTankaSyosuDisp
+                    .Cell("**滅損単価税抜", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**滅損単価税込", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**在庫単価税抜", 0, intTitleIdx).Attr.Format = FK01.gstrFmtTankaSyosuDisp
 
-                    .Cell("**単位重量", 0, intTitleIdx).Attr.Format = AppGlobals.gstrFmtJurSyosuDisp
+                    .Cell("**単位重量", 0, intTitleIdx).Attr.Format = FK01.gstrFmtJurSyosuDisp
                     .Cell("**標準入数", 0, intTitleIdx).Attr.Format = "#,##0"
                     .Cell("**取得価格", 0, intTitleIdx).Attr.Format = "#,##0"
 
@@ -310,18 +310,18 @@ Public Class ProductOptionsDialog
                     ' The three accounting cells are filled only with the deferred-payment option,
                     ' from the field set of the configured accounting software; any other software
                     ' value leaves them empty.
-                    If AppGlobals.gunyMIHARAI_OPTION = AppDefinitions.genmMiharaiOption.Ari Then
+                    If FK01.gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
                         .Cell("**諸経費区分", 0, intTitleIdx).Value = lisHin(intIdx).SYOKEIHI_FL
-                        Select Case AppGlobals.gunyKAIKEI_SOFT
-                            Case AppDefinitions.genmKaikeiSoft.Bugyo_i
+                        Select Case FK01.gunyKAIKEI_SOFT
+                            Case FKDef.genmKaikeiSoft.Bugyo_i
                                 .Cell("**借方科目", 0, intTitleIdx).Value = lisHin(intIdx).BUGYO_KARI_KMK
                                 .Cell("**借方補助使用", 0, intTitleIdx).Value = lisHin(intIdx).BUGYO_KARI_HJO_FL
                                 .Cell("**借方補助", 0, intTitleIdx).Value = lisHin(intIdx).BUGYO_KARI_HJO
-                            Case AppDefinitions.genmKaikeiSoft.Daijin
+                            Case FKDef.genmKaikeiSoft.Daijin
                                 .Cell("**借方科目", 0, intTitleIdx).Value = lisHin(intIdx).DAIJIN_KARI_KMK
                                 .Cell("**借方補助使用", 0, intTitleIdx).Value = lisHin(intIdx).DAIJIN_KARI_HJO_FL
                                 .Cell("**借方補助", 0, intTitleIdx).Value = lisHin(intIdx).DAIJIN_KARI_HJO
-                            Case AppDefinitions.genmKaikeiSoft.Yayoi
+                            Case FKDef.genmKaikeiSoft.Yayoi
                                 .Cell("**借方科目", 0, intTitleIdx).Value = lisHin(intIdx).YAYOI_KARI_KMK
                                 .Cell("**借方補助使用", 0, intTitleIdx).Value = lisHin(intIdx).YAYOI_KARI_HJO_FL
                                 .Cell("**借方補助", 0, intTitleIdx).Value = lisHin(intIdx).YAYOI_KARI_HJO
@@ -330,14 +330,14 @@ Public Class ProductOptionsDialog
 
                     ' Code values are turned into display names through the same value lists the
                     ' file exports use.
-                    .Cell("**販売分類", 0, intTitleIdx).Value = MasterDefinitions.GetValListNm(m_listHanBnrFl, lisHin(intIdx).HAN_BNR_FL)
-                    .Cell("**在庫管理要否", 0, intTitleIdx).Value = MasterDefinitions.GetValListNm(m_listZaikoYouhi, lisHin(intIdx).ZAIKO_YOUHI)
+                    .Cell("**販売分類", 0, intTitleIdx).Value = MstDef.GetValListNm(m_listHanBnrFl, lisHin(intIdx).HAN_BNR_FL)
+                    .Cell("**在庫管理要否", 0, intTitleIdx).Value = MstDef.GetValListNm(m_listZaikoYouhi, lisHin(intIdx).ZAIKO_YOUHI)
 
-                    .Cell("**追跡番号使用", 0, intTitleIdx).Value = MasterDefinitions.GetValListNm(m_listTuisekiFl, lisHin(intIdx).TUISEKI_FL)
+                    .Cell("**追跡番号使用", 0, intTitleIdx).Value = MstDef.GetValListNm(m_listTuisekiFl, lisHin(intIdx).TUISEKI_FL)
 
-                    .Cell("**掛率使用要否", 0, intTitleIdx).Value = MasterDefinitions.GetValListNm(m_listKakerituYouhi, lisHin(intIdx).KAKERITU_YOUHI)
+                    .Cell("**掛率使用要否", 0, intTitleIdx).Value = MstDef.GetValListNm(m_listKakerituYouhi, lisHin(intIdx).KAKERITU_YOUHI)
 
-                    .Cell("**取得日", 0, intTitleIdx).Value = CommonDateUtil.Com06_DayFmt(lisHin(intIdx).SYUTOKU_YMD)
+                    .Cell("**取得日", 0, intTitleIdx).Value = Com06.Com06_DayFmt(lisHin(intIdx).SYUTOKU_YMD)
                     .Cell("**取得価格", 0, intTitleIdx).Value = lisHin(intIdx).SYUTOKU_KIN
                     .Cell("**耐用年数", 0, intTitleIdx).Value = lisHin(intIdx).TAIYO_NENSU
                     .Cell("**商品種別", 0, intTitleIdx).Value = lisHin(intIdx).HIN_SYU_RM
@@ -350,8 +350,8 @@ Public Class ProductOptionsDialog
                     .Cell("**課税区分売上", 0, intTitleIdx).Value = lisHin(intIdx).KAZEI_URIRM
                     .Cell("**課税区分仕入", 0, intTitleIdx).Value = lisHin(intIdx).KAZEI_SIRRM
 
-                    .Cell("**棚卸評価法", 0, intTitleIdx).Value = MasterDefinitions.GetValListNm(m_listTanaHou, lisHin(intIdx).TANA_HOU)
-                    .Cell("**販売原価計算法", 0, intTitleIdx).Value = MasterDefinitions.GetValListNm(m_listGenkaHou, lisHin(intIdx).GENKA_HOU)
+                    .Cell("**棚卸評価法", 0, intTitleIdx).Value = MstDef.GetValListNm(m_listTanaHou, lisHin(intIdx).TANA_HOU)
+                    .Cell("**販売原価計算法", 0, intTitleIdx).Value = MstDef.GetValListNm(m_listGenkaHou, lisHin(intIdx).GENKA_HOU)
 
 
                     .Cell("**[販売]標準原価単価税抜", 0, intTitleIdx).Value = lisHin(intIdx).HGEN_TNK_NUKI
@@ -404,11 +404,11 @@ Public Class ProductOptionsDialog
                     .Cell("**リードタイム", 0, intTitleIdx).Value = lisHin(intIdx).LEAD_TIME
                     .Cell("**標準入数", 0, intTitleIdx).Value = lisHin(intIdx).HIRI_SUR
                     .Cell("**単位重量", 0, intTitleIdx).Value = lisHin(intIdx).TANI_JUR
-                    .Cell("**金額端数区分", 0, intTitleIdx).Value = MasterDefinitions.GetValListNm(m_listKngHsuFl, lisHin(intIdx).KNG_HSU_FL)
+                    .Cell("**金額端数区分", 0, intTitleIdx).Value = MstDef.GetValListNm(m_listKngHsuFl, lisHin(intIdx).KNG_HSU_FL)
                     .Cell("**画像パス", 0, intTitleIdx).Value = lisHin(intIdx).GAZO_PATH
                     .Cell("**コメント", 0, intTitleIdx).Value = lisHin(intIdx).COMMENT
                     ' Only SiyoOn prints "使用する"; every other value prints "使用しない".
-                    If lisHin(intIdx).SIYO_KBN = AppDefinitions.genmSiyoKbn.SiyoOn Then
+                    If lisHin(intIdx).SIYO_KBN = FKDef.genmSiyoKbn.SiyoOn Then
                         .Cell("**使用区分", 0, intTitleIdx).Value = "使用する"
                     Else
                         .Cell("**使用区分", 0, intTitleIdx).Value = "使用しない"
@@ -436,7 +436,7 @@ Public Class ProductOptionsDialog
                 .Report.End()
                 ' One document serves both modes: PI_IsPreview chooses between a modal preview and
                 ' direct printing, and the preview form is disposed either way.
-                Dim frmPrv As New FRM_COM01_Preview("商品登録", AppGlobals.gstrMyTmpDirNm & "\商品登録", "", True)
+                Dim frmPrv As New FRM_COM01_Preview("商品登録", FK01.gstrMyTmpDirNm & "\商品登録", "", True)
                 frmPrv.SetDocument(XlsxReport1.GetDocument("商品登録"))
                 If PI_IsPreview Then
                     frmPrv.ShowDialog(Me)
@@ -493,7 +493,7 @@ Public Class ProductOptionsDialog
             ' When unchecked, SiyoKbn keeps its Initialize value; only a check adds the in-use
             ' filter.
             If chkSiyoKbn.Checked Then
-                .m_Joken.SiyoKbn = MasterDefinitions.defFindSiyoKbn.SiyoOn
+                .m_Joken.SiyoKbn = MstDef.defFindSiyoKbn.SiyoOn
             End If
 
         End With
@@ -514,7 +514,7 @@ Public Class ProductOptionsDialog
 
     'デザインxlsファイルを表示
     Private Sub btnDesignXls_Click(sender As Object, e As EventArgs) Handles btnDesignXls.Click
-        System.Diagnostics.Process.Start(AppGlobals.gstrXlsDirNm & "\" & m_ExcelTemplateNm)
+        System.Diagnostics.Process.Start(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm)
     End Sub
 
     '出荷時設定に戻す
@@ -538,10 +538,10 @@ Public Class ProductOptionsDialog
         m_DesignPageRow = txtDesignPageRow.Value
 
         ' Same section (Me.Name) and keys that Load reads.
-        CommonFileUtil.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "SheetName", m_DesignSheetNm)
-        CommonFileUtil.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "StartRow", m_DesignStartRow)
-        CommonFileUtil.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "ItemRow", m_DesignItemRow)
-        CommonFileUtil.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "PageRow", m_DesignPageRow)
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "SheetName", m_DesignSheetNm)
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "StartRow", m_DesignStartRow)
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "ItemRow", m_DesignItemRow)
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "PageRow", m_DesignPageRow)
 
     End Sub
 
@@ -553,18 +553,18 @@ Public Class ProductOptionsDialog
         Try
 
             'テンプレート存在確認
-            If CommonFileUtil.Com05_CheckFileExist(AppGlobals.gstrXlsDirNm & C_LST_FMT_FILENM, False) <> 0 Then
+            If Com05.Com05_CheckFileExist(FK01.gstrXlsDirNm & C_LST_FMT_FILENM, False) <> 0 Then
                 strCaption = "テンプレートファイルがありません" & vbCrLf &
-                        "(" & AppGlobals.gstrXlsDirNm & "\FkHb_ListFmtMst.xlsm" & ")"
+                        "(" & FK01.gstrXlsDirNm & "\FkHb_ListFmtMst.xlsm" & ")"
                 Exit Sub
             End If
 
             ' Both buttons share this handler and are told apart by control name; any other sender
             ' added to Handles would take the text branch.
             If CType(sender, Control).Name = "btnExcel" Then
-                frm = New FRM_FK09_001(MasterDefinitions.defMstOutListType.Excel, "商品")
+                frm = New FRM_FK09_001(MstDef.defMstOutListType.Excel, "商品")
             Else
-                frm = New FRM_FK09_001(MasterDefinitions.defMstOutListType.Text, "商品")
+                frm = New FRM_FK09_001(MstDef.defMstOutListType.Text, "商品")
             End If
 
             Call CreateKoumokuList(frm.m_List)
@@ -589,8 +589,8 @@ Public Class ProductOptionsDialog
             End Try
 
             If CType(sender, Control).Name = "btnExcel" Then
-                AppGlobals.FK01_WriteOpeLog("エクセル", "商品コード: " & txtCd1.Text & " ～ " & txtCd2.Text)
-                Dim strFmtTxtFileNm As String = AppGlobals.gstrMyTmpDirNm & C_WK_TXTFILE_NM
+                FK01.FK01_WriteOpeLog("エクセル", "商品コード: " & txtCd1.Text & " ～ " & txtCd2.Text)
+                Dim strFmtTxtFileNm As String = FK01.gstrMyTmpDirNm & C_WK_TXTFILE_NM
 
                 ' For Excel output the data is first written to tab-separated work files in the
                 ' temp folder. The template macro is then given the output file name and the
@@ -602,7 +602,7 @@ Public Class ProductOptionsDialog
                 End If
 
                 'テンプレートシートマクロ実行
-                If Com08.COM08_RunMacro(AppGlobals.gstrXlsDirNm, C_LST_FMT_FILENM,
+                If Com08.COM08_RunMacro(FK01.gstrXlsDirNm, C_LST_FMT_FILENM,
                                         C_LST_EXP_MACRO_NM, frm.m_FileName, strCaption,
                                         strFmtTxtFileNm) <> 0 Then
                     ' A non-zero macro result ends here with the message in strCaption, if any;
@@ -610,7 +610,7 @@ Public Class ProductOptionsDialog
                     Exit Sub
                 End If
             Else
-                AppGlobals.FK01_WriteOpeLog("テキスト", "商品コード: " & txtCd1.Text & " ～ " & txtCd2.Text)
+                FK01.FK01_WriteOpeLog("テキスト", "商品コード: " & txtCd1.Text & " ～ " & txtCd2.Text)
                 intRet = MakeTxt(frm.m_SelCol, frm.m_FileName, frm.m_ColTitle,
                                  frm.m_Kugiri, frm.m_Kakomi, strCaption)
                 If intRet < 0 Then
@@ -643,8 +643,8 @@ Public Class ProductOptionsDialog
     ''' deferred-payment option, the accounting software and the handy option are added only when
     ''' those settings are on, so the list length varies by installation.
     ''' </summary>
-    Private Sub CreateKoumokuList(ByRef PO_KoumokuList As List(Of MasterDefinitions.gtypMstListKoumoku))
-        Dim typKoumoku As MasterDefinitions.gtypMstListKoumoku
+    Private Sub CreateKoumokuList(ByRef PO_KoumokuList As List(Of MstDef.gtypMstListKoumoku))
+        Dim typKoumoku As MstDef.gtypMstListKoumoku
 
         With PO_KoumokuList
             .Clear()
@@ -654,35 +654,35 @@ Public Class ProductOptionsDialog
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "商品コード"
             typKoumoku.SqlColNm = "HIN_CD"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "品名"
             typKoumoku.SqlColNm = "HIN_NM"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "カナ"
             typKoumoku.SqlColNm = "HIN_KM"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "商品略名"
             typKoumoku.SqlColNm = "HIN_RM"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
-            typKoumoku.JpnColNm = "規格・型番(" & AppGlobals.gstrKIKAKU_TITLE & ")"
+            typKoumoku.JpnColNm = "規格・型番(" & FK01.gstrKIKAKU_TITLE & ")"
             typKoumoku.SqlColNm = "HIN_NM2"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
@@ -690,127 +690,127 @@ Public Class ProductOptionsDialog
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "商品種別名"
             typKoumoku.SqlColNm = "HIN_SYU_RM"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
-            typKoumoku.JpnColNm = "商品分類１(" & AppGlobals.gstrHIN_BNR1 & ")コード"
+            typKoumoku.JpnColNm = "商品分類１(" & FK01.gstrHIN_BNR1 & ")コード"
             typKoumoku.SqlColNm = "HIN_BNR_CD1"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
-            typKoumoku.JpnColNm = "商品分類１(" & AppGlobals.gstrHIN_BNR1 & ")名"
+            typKoumoku.JpnColNm = "商品分類１(" & FK01.gstrHIN_BNR1 & ")名"
             typKoumoku.SqlColNm = "HIN_BNR_NM1"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
-            typKoumoku.JpnColNm = "商品分類２(" & AppGlobals.gstrHIN_BNR2 & ")コード"
+            typKoumoku.JpnColNm = "商品分類２(" & FK01.gstrHIN_BNR2 & ")コード"
             typKoumoku.SqlColNm = "HIN_BNR_CD2"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
-            typKoumoku.JpnColNm = "商品分類２(" & AppGlobals.gstrHIN_BNR2 & ")名"
+            typKoumoku.JpnColNm = "商品分類２(" & FK01.gstrHIN_BNR2 & ")名"
             typKoumoku.SqlColNm = "HIN_BNR_NM2"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
-            typKoumoku.JpnColNm = "商品分類３(" & AppGlobals.gstrHIN_BNR3 & ")コード"
+            typKoumoku.JpnColNm = "商品分類３(" & FK01.gstrHIN_BNR3 & ")コード"
             typKoumoku.SqlColNm = "HIN_BNR_CD3"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
-            typKoumoku.JpnColNm = "商品分類３(" & AppGlobals.gstrHIN_BNR3 & ")名"
+            typKoumoku.JpnColNm = "商品分類３(" & FK01.gstrHIN_BNR3 & ")名"
             typKoumoku.SqlColNm = "HIN_BNR_NM3"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             '後払いオプションがある場合
-            If AppGlobals.gunyMIHARAI_OPTION = AppDefinitions.genmMiharaiOption.Ari Then
+            If FK01.gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
                 ' Present only with the deferred-payment option. Which accounting columns follow
                 ' depends on the configured software, and a software value not listed adds none.
                 typKoumoku.Initialize()
                 typKoumoku.JpnColNm = "諸経費区分"
                 typKoumoku.SqlColNm = "SYOKEIHI_FL"
-                typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+                typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
                 typKoumoku.checked = False
                 .Add(typKoumoku)
 
-                Select Case AppGlobals.gunyKAIKEI_SOFT
-                    Case AppDefinitions.genmKaikeiSoft.Bugyo_i
+                Select Case FK01.gunyKAIKEI_SOFT
+                    Case FKDef.genmKaikeiSoft.Bugyo_i
                         typKoumoku.Initialize()
                         typKoumoku.JpnColNm = "借方科目"
                         typKoumoku.SqlColNm = "BUGYO_KARI_KMK"
-                        typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                        typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
                         typKoumoku.checked = False
                         .Add(typKoumoku)
 
                         typKoumoku.Initialize()
                         typKoumoku.JpnColNm = "借方補助使用"
                         typKoumoku.SqlColNm = "BUGYO_KARI_HJO_FL"
-                        typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+                        typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
                         typKoumoku.checked = False
                         .Add(typKoumoku)
 
                         typKoumoku.Initialize()
                         typKoumoku.JpnColNm = "借方補助"
                         typKoumoku.SqlColNm = "BUGYO_KARI_HJO"
-                        typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                        typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
                         typKoumoku.checked = False
                         .Add(typKoumoku)
 
-                    Case AppDefinitions.genmKaikeiSoft.Daijin
+                    Case FKDef.genmKaikeiSoft.Daijin
                         typKoumoku.Initialize()
                         typKoumoku.JpnColNm = "借方科目"
                         typKoumoku.SqlColNm = "DAIJIN_KARI_KMK"
-                        typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                        typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
                         typKoumoku.checked = False
                         .Add(typKoumoku)
 
                         typKoumoku.Initialize()
                         typKoumoku.JpnColNm = "借方補助使用"
                         typKoumoku.SqlColNm = "DAIJIN_KARI_HJO_FL"
-                        typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+                        typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
                         typKoumoku.checked = False
                         .Add(typKoumoku)
 
                         typKoumoku.Initialize()
                         typKoumoku.JpnColNm = "借方補助"
                         typKoumoku.SqlColNm = "DAIJIN_KARI_HJO"
-                        typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                        typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
                         typKoumoku.checked = False
                         .Add(typKoumoku)
 
-                    Case AppDefinitions.genmKaikeiSoft.Yayoi
+                    Case FKDef.genmKaikeiSoft.Yayoi
                         typKoumoku.Initialize()
                         typKoumoku.JpnColNm = "借方科目"
                         typKoumoku.SqlColNm = "YAYOI_KARI_KMK"
-                        typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                        typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
                         typKoumoku.checked = False
                         .Add(typKoumoku)
 
                         typKoumoku.Initialize()
                         typKoumoku.JpnColNm = "借方補助使用"
                         typKoumoku.SqlColNm = "YAYOI_KARI_HJO_FL"
-                        typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+                        typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
                         typKoumoku.checked = False
                         .Add(typKoumoku)
 
                         typKoumoku.Initialize()
                         typKoumoku.JpnColNm = "借方補助"
                         typKoumoku.SqlColNm = "YAYOI_KARI_HJO"
-                        typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                        typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
                         typKoumoku.checked = False
                         .Add(typKoumoku)
 
@@ -820,25 +820,25 @@ Public Class ProductOptionsDialog
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "単位"
             typKoumoku.SqlColNm = "TANI_NM"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "単位重量"
             typKoumoku.SqlColNm = "TANI_JUR"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             ' The digit count goes into the format file's fifth line, and FormatStr is applied
             ' when the value is written.
-            typKoumoku.SyosuKeta = AppGlobals.gKetaJUR_SYOSU_DISP
-            typKoumoku.FormatStr = AppGlobals.gstrFmtJurSyosuDisp
+            typKoumoku.SyosuKeta = FK01.gKetaJUR_SYOSU_DISP
+            typKoumoku.FormatStr = FK01.gstrFmtJurSyosuDisp
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "画像パス"
             typKoumoku.SqlColNm = "GAZO_PATH"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
@@ -846,56 +846,56 @@ Public Class ProductOptionsDialog
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "コメント"
             typKoumoku.SqlColNm = "COMMENT"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "商品区分１"
             typKoumoku.SqlColNm = "HIN_KBN1"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "商品区分２"
             typKoumoku.SqlColNm = "HIN_KBN2"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "商品区分３"
             typKoumoku.SqlColNm = "HIN_KBN3"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "商品区分４"
             typKoumoku.SqlColNm = "HIN_KBN4"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "商品区分５"
             typKoumoku.SqlColNm = "HIN_KBN5"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "事業所コード"
             typKoumoku.SqlColNm = "JIGYOU_CD"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "事業所略名"
             typKoumoku.SqlColNm = "JIGYOU_RM"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
@@ -905,23 +905,23 @@ Public Class ProductOptionsDialog
             ' changing one of these captions stops its translation.
             typKoumoku.JpnColNm = "販売分類"
             typKoumoku.SqlColNm = "HAN_BNR_FL"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "在庫管理要否"
             typKoumoku.SqlColNm = "ZAIKO_YOUHI"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             ' Present only with the handy option; without it this column is never offered.
-            If AppGlobals.gunyHANDY_OPTION = AppDefinitions.genmHandyOption.Ari Then
+            If FK01.gunyHANDY_OPTION = FKDef.genmHandyOption.Ari Then
                 typKoumoku.Initialize()
                 typKoumoku.JpnColNm = "追跡番号使用"
                 typKoumoku.SqlColNm = "TUISEKI_FL"
-                typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
                 typKoumoku.checked = False
                 .Add(typKoumoku)
             End If
@@ -929,49 +929,49 @@ Public Class ProductOptionsDialog
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "金額端数区分"
             typKoumoku.SqlColNm = "KNG_HSU_FL"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "掛率使用要否"
             typKoumoku.SqlColNm = "KAKERITU_YOUHI"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "販売原価計算法"
             typKoumoku.SqlColNm = "GENKA_HOU"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "棚卸評価法"
             typKoumoku.SqlColNm = "TANA_HOU"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "課税区分売上"
             typKoumoku.SqlColNm = "KAZEI_URIRM"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "課税区分仕入"
             typKoumoku.SqlColNm = "KAZEI_SIRRM"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "標準入数"
             typKoumoku.SqlColNm = "HIRI_SUR"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             typKoumoku.SyosuKeta = 0
             typKoumoku.FormatStr = "#,##0"
             typKoumoku.checked = False
@@ -980,49 +980,49 @@ Public Class ProductOptionsDialog
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "リードタイム"
             typKoumoku.SqlColNm = "LEAD_TIME"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "得意先コード"
             typKoumoku.SqlColNm = "TOKSK_CD"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "得意先略名"
             typKoumoku.SqlColNm = "TOKSK_RM"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "仕入先コード"
             typKoumoku.SqlColNm = "SIRSK_CD"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "仕入先略名"
             typKoumoku.SqlColNm = "SIRSK_RM"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "取得日"
             typKoumoku.SqlColNm = "SYUTOKU_YMD"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "取得価格"
             typKoumoku.SqlColNm = "SYUTOKU_KIN"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             typKoumoku.SyosuKeta = 0
             typKoumoku.FormatStr = "#,##0"
             typKoumoku.checked = False
@@ -1031,7 +1031,7 @@ Public Class ProductOptionsDialog
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "耐用年数"
             typKoumoku.SqlColNm = "TAIYO_NENSU"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             typKoumoku.SyosuKeta = 0
             typKoumoku.FormatStr = "#,##0"
             typKoumoku.checked = False
@@ -1040,99 +1040,99 @@ Public Class ProductOptionsDialog
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "[販売]標準原価単価税抜"
             typKoumoku.SqlColNm = "HGEN_TNK_NUKI"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
-            typKoumoku.SyosuKeta = AppGlobals.gKetaTANKA_SYOSU_DISP
-            typKoumoku.FormatStr = AppGlobals.gstrFmtTankaSyosuDisp
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
+            typKoumoku.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
+            typKoumoku.FormatStr = FK01.gstrFmtTankaSyosuDisp
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "[販売]標準売上単価税抜"
             typKoumoku.SqlColNm = "HURI_TNK_NUKI"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
-            typKoumoku.SyosuKeta = AppGlobals.gKetaTANKA_SYOSU_DISP
-            typKoumoku.FormatStr = AppGlobals.gstrFmtTankaSyosuDisp
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
+            typKoumoku.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
+            typKoumoku.FormatStr = FK01.gstrFmtTankaSyosuDisp
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "[販売]標準売上単価税込"
             typKoumoku.SqlColNm = "HURI_TNK_KOMI"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
-            typKoumoku.SyosuKeta = AppGlobals.gKetaTANKA_SYOSU_DISP
-            typKoumoku.FormatStr = AppGlobals.gstrFmtTankaSyosuDisp
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
+            typKoumoku.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
+            typKoumoku.FormatStr = FK01.gstrFmtTankaSyosuDisp
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "[販売]売上単価１税抜"
             typKoumoku.SqlColNm = "URI_TNK1_NUKI"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
-            typKoumoku.SyosuKeta = AppGlobals.gKetaTANKA_SYOSU_DISP
-            typKoumoku.FormatStr = AppGlobals.gstrFmtTankaSyosuDisp
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
+            typKoumoku.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
+            typKoumoku.FormatStr = FK01.gstrFmtTankaSyosuDisp
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "[販売]売上単価１税込"
             typKoumoku.SqlColNm = "URI_TNK1_KOMI"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
-            typKoumoku.SyosuKeta = AppGlobals.gKetaTANKA_SYOSU_DISP
-            typKoumoku.FormatStr = AppGlobals.gstrFmtTankaSyosuDisp
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
+            typKoumoku.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
+            typKoumoku.FormatStr = FK01.gstrFmtTankaSyosuDisp
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "[販売]売上単価２税抜"
             typKoumoku.SqlColNm = "URI_TNK2_NUKI"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
-            typKoumoku.SyosuKeta = AppGlobals.gKetaTANKA_SYOSU_DISP
-            typKoumoku.FormatStr = AppGlobals.gstrFmtTankaSyosuDisp
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
+            typKoumoku.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
+            typKoumoku.FormatStr = FK01.gstrFmtTankaSyosuDisp
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "[販売]売上単価２税込"
             typKoumoku.SqlColNm = "URI_TNK2_KOMI"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
-            typKoumoku.SyosuKeta = AppGlobals.gKetaTANKA_SYOSU_DISP
-            typKoumoku.FormatStr = AppGlobals.gstrFmtTankaSyosuDisp
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
+            typKoumoku.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
+            typKoumoku.FormatStr = FK01.gstrFmtTankaSyosuDisp
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "[販売]売上単価３税抜"
             typKoumoku.SqlColNm = "URI_TNK3_NUKI"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
-            typKoumoku.SyosuKeta = AppGlobals.gKetaTANKA_SYOSU_DISP
-            typKoumoku.FormatStr = AppGlobals.gstrFmtTankaSyosuDisp
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
+            typKoumoku.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
+            typKoumoku.FormatStr = FK01.gstrFmtTankaSyosuDisp
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "[販売]売上単価３税込"
             typKoumoku.SqlColNm = "URI_TNK3_KOMI"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
-            typKoumoku.SyosuKeta = AppGlobals.gKetaTANKA_SYOSU_DISP
-            typKoumoku.FormatStr = AppGlobals.gstrFmtTankaSyosuDisp
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
+            typKoumoku.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
+            typKoumoku.FormatStr = FK01.gstrFmtTankaSyosuDisp
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "[販売]売上単価４税抜"
             typKoumoku.SqlColNm = "URI_TNK4_NUKI"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
-            typKoumoku.SyosuKeta = AppGlobals.gKetaTANKA_SYOSU_DISP
-            typKoumoku.FormatStr = AppGlobals.gstrFmtTankaSyosuDisp
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
+            typKoumoku.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
+            typKoumoku.FormatStr = FK01.gstrFmtTankaSyosuDisp
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "[販売]売上単価４税込"
             typKoumoku.SqlColNm = "URI_TNK4_KOMI"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
-            typKoumoku.SyosuKeta = AppGlobals.gKetaTANKA_SYOSU_DISP
-            typKoumoku.FormatStr = AppGlobals.gstrFmtTankaSyosuDisp
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
+            typKoumoku.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
+            typKoumoku.FormatStr = FK01.gstrFmtTankaSyosuDisp
             typKoumoku.checked = False
             .Add(typKoumoku)
 
@@ -1140,135 +1140,135 @@ Public Class ProductOptionsDialog
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "[販売]標準仕入単価税抜"
             typKoumoku.SqlColNm = "HSIR_TNK_NUKI"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
-            typKoumoku.SyosuKeta = AppGlobals.gKetaTANKA_SYOSU_DISP
-            typKoumoku.FormatStr = AppGlobals.gstrFmtTankaSyosuDisp
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
+            typKoumoku.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
+            typKoumoku.FormatStr = FK01.gstrFmtTankaSyosuDisp
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "[販売]標準仕入単価税込"
             typKoumoku.SqlColNm = "HSIR_TNK_KOMI"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
-            typKoumoku.SyosuKeta = AppGlobals.gKetaTANKA_SYOSU_DISP
-            typKoumoku.FormatStr = AppGlobals.gstrFmtTankaSyosuDisp
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
+            typKoumoku.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
+            typKoumoku.FormatStr = FK01.gstrFmtTankaSyosuDisp
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "[ﾚﾝﾀﾙ]標準原価単価税抜"
             typKoumoku.SqlColNm = "HGEN_TNK_NUKI_RENT"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
-            typKoumoku.SyosuKeta = AppGlobals.gKetaTANKA_SYOSU_DISP
-            typKoumoku.FormatStr = AppGlobals.gstrFmtTankaSyosuDisp
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
+            typKoumoku.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
+            typKoumoku.FormatStr = FK01.gstrFmtTankaSyosuDisp
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "[ﾚﾝﾀﾙ]標準売上単価税抜"
             typKoumoku.SqlColNm = "HURI_TNK_NUKI_RENT"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
-            typKoumoku.SyosuKeta = AppGlobals.gKetaTANKA_SYOSU_DISP
-            typKoumoku.FormatStr = AppGlobals.gstrFmtTankaSyosuDisp
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
+            typKoumoku.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
+            typKoumoku.FormatStr = FK01.gstrFmtTankaSyosuDisp
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "[ﾚﾝﾀﾙ]標準売上単価税込"
             typKoumoku.SqlColNm = "HURI_TNK_KOMI_RENT"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
-            typKoumoku.SyosuKeta = AppGlobals.gKetaTANKA_SYOSU_DISP
-            typKoumoku.FormatStr = AppGlobals.gstrFmtTankaSyosuDisp
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
+            typKoumoku.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
+            typKoumoku.FormatStr = FK01.gstrFmtTankaSyosuDisp
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "[ﾚﾝﾀﾙ]売上単価１税抜"
             typKoumoku.SqlColNm = "URI_TNK1_NUKI_RENT"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
-            typKoumoku.SyosuKeta = AppGlobals.gKetaTANKA_SYOSU_DISP
-            typKoumoku.FormatStr = AppGlobals.gstrFmtTankaSyosuDisp
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
+            typKoumoku.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
+            typKoumoku.FormatStr = FK01.gstrFmtTankaSyosuDisp
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "[ﾚﾝﾀﾙ]売上単価１税込"
             typKoumoku.SqlColNm = "URI_TNK1_KOMI_RENT"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
-            typKoumoku.SyosuKeta = AppGlobals.gKetaTANKA_SYOSU_DISP
-            typKoumoku.FormatStr = AppGlobals.gstrFmtTankaSyosuDisp
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
+            typKoumoku.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
+            typKoumoku.FormatStr = FK01.gstrFmtTankaSyosuDisp
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "[ﾚﾝﾀﾙ]売上単価２税抜"
             typKoumoku.SqlColNm = "URI_TNK2_NUKI_RENT"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
-            typKoumoku.SyosuKeta = AppGlobals.gKetaTANKA_SYOSU_DISP
-            typKoumoku.FormatStr = AppGlobals.gstrFmtTankaSyosuDisp
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
+            typKoumoku.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
+            typKoumoku.FormatStr = FK01.gstrFmtTankaSyosuDisp
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "[ﾚﾝﾀﾙ]売上単価２税込"
             typKoumoku.SqlColNm = "URI_TNK2_KOMI_RENT"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
-            typKoumoku.SyosuKeta = AppGlobals.gKetaTANKA_SYOSU_DISP
-            typKoumoku.FormatStr = AppGlobals.gstrFmtTankaSyosuDisp
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
+            typKoumoku.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
+            typKoumoku.FormatStr = FK01.gstrFmtTankaSyosuDisp
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "[ﾚﾝﾀﾙ]売上単価３税抜"
             typKoumoku.SqlColNm = "URI_TNK3_NUKI_RENT"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
-            typKoumoku.SyosuKeta = AppGlobals.gKetaTANKA_SYOSU_DISP
-            typKoumoku.FormatStr = AppGlobals.gstrFmtTankaSyosuDisp
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
+            typKoumoku.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
+            typKoumoku.FormatStr = FK01.gstrFmtTankaSyosuDisp
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "[ﾚﾝﾀﾙ]売上単価３税込"
             typKoumoku.SqlColNm = "URI_TNK3_KOMI_RENT"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
-            typKoumoku.SyosuKeta = AppGlobals.gKetaTANKA_SYOSU_DISP
-            typKoumoku.FormatStr = AppGlobals.gstrFmtTankaSyosuDisp
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
+            typKoumoku.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
+            typKoumoku.FormatStr = FK01.gstrFmtTankaSyosuDisp
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "[ﾚﾝﾀﾙ]売上単価４税抜"
             typKoumoku.SqlColNm = "URI_TNK4_NUKI_RENT"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
-            typKoumoku.SyosuKeta = AppGlobals.gKetaTANKA_SYOSU_DISP
-            typKoumoku.FormatStr = AppGlobals.gstrFmtTankaSyosuDisp
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
+            typKoumoku.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
+            typKoumoku.FormatStr = FK01.gstrFmtTankaSyosuDisp
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "[ﾚﾝﾀﾙ]売上単価４税込"
             typKoumoku.SqlColNm = "URI_TNK4_KOMI_RENT"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
-            typKoumoku.SyosuKeta = AppGlobals.gKetaTANKA_SYOSU_DISP
-            typKoumoku.FormatStr = AppGlobals.gstrFmtTankaSyosuDisp
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
+            typKoumoku.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
+            typKoumoku.FormatStr = FK01.gstrFmtTankaSyosuDisp
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "[ﾚﾝﾀﾙ]標準仕入単価税抜"
             typKoumoku.SqlColNm = "HSIR_TNK_NUKI_RENT"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
-            typKoumoku.SyosuKeta = AppGlobals.gKetaTANKA_SYOSU_DISP
-            typKoumoku.FormatStr = AppGlobals.gstrFmtTankaSyosuDisp
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
+            typKoumoku.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
+            typKoumoku.FormatStr = FK01.gstrFmtTankaSyosuDisp
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "[ﾚﾝﾀﾙ]標準仕入単価税込"
             typKoumoku.SqlColNm = "HSIR_TNK_KOMI_RENT"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
-            typKoumoku.SyosuKeta = AppGlobals.gKetaTANKA_SYOSU_DISP
-            typKoumoku.FormatStr = AppGlobals.gstrFmtTankaSyosuDisp
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
+            typKoumoku.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
+            typKoumoku.FormatStr = FK01.gstrFmtTankaSyosuDisp
             typKoumoku.checked = False
             .Add(typKoumoku)
 
@@ -1276,90 +1276,90 @@ Public Class ProductOptionsDialog
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "滅損単価税抜"
             typKoumoku.SqlColNm = "MESSON_TNK_NUKI"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
-            typKoumoku.SyosuKeta = AppGlobals.gKetaTANKA_SYOSU_DISP
-            typKoumoku.FormatStr = AppGlobals.gstrFmtTankaSyosuDisp
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
+            typKoumoku.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
+            typKoumoku.FormatStr = FK01.gstrFmtTankaSyosuDisp
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "滅損単価税込"
             typKoumoku.SqlColNm = "MESSON_TNK_KOMI"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
-            typKoumoku.SyosuKeta = AppGlobals.gKetaTANKA_SYOSU_DISP
-            typKoumoku.FormatStr = AppGlobals.gstrFmtTankaSyosuDisp
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
+            typKoumoku.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
+            typKoumoku.FormatStr = FK01.gstrFmtTankaSyosuDisp
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "在庫単価税抜"
             typKoumoku.SqlColNm = "ZAIKO_TNK_NUKI"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
-            typKoumoku.SyosuKeta = AppGlobals.gKetaTANKA_SYOSU_DISP
-            typKoumoku.FormatStr = AppGlobals.gstrFmtTankaSyosuDisp
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
+            typKoumoku.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
+            typKoumoku.FormatStr = FK01.gstrFmtTankaSyosuDisp
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "使用区分"
             typKoumoku.SqlColNm = "SIYO_KBN"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "備考"
             typKoumoku.SqlColNm = "BIKOU"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "備考2"
             typKoumoku.SqlColNm = "BIKOU2"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "備考3"
             typKoumoku.SqlColNm = "BIKOU3"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "登録日時"
             typKoumoku.SqlColNm = "TRK_YMD"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "更新日時"
             typKoumoku.SqlColNm = "MNT_YMD"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "入力担当者コード"
             typKoumoku.SqlColNm = "INPMAN"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "入力担当者略名"
             typKoumoku.SqlColNm = "INPMAN_RM"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             typKoumoku.checked = False
             .Add(typKoumoku)
 
             typKoumoku.Initialize()
             typKoumoku.JpnColNm = "更新回数"
             typKoumoku.SqlColNm = "CNTER"
-            typKoumoku.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            typKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             typKoumoku.checked = False
             .Add(typKoumoku)
 
@@ -1374,7 +1374,7 @@ Public Class ProductOptionsDialog
     ''' written here; its name only goes into the format file. Returns 0 on success and -255
     ''' otherwise, with the reason in PO_ErrMsg.
     ''' </summary>
-    Private Function MakeExcelWkTxt(ByRef PI_OutList As List(Of MasterDefinitions.gtypMstListKoumoku), _
+    Private Function MakeExcelWkTxt(ByRef PI_OutList As List(Of MstDef.gtypMstListKoumoku), _
             ByRef PI_FmtTxtFileNm As String, ByRef PI_FileNm As String, ByRef PO_ErrMsg As String) As Integer
         Dim intRecCnt As Integer
         Dim dsFind As DataSet = Nothing
@@ -1420,7 +1420,7 @@ Public Class ProductOptionsDialog
             '-----------------
             Using objWrite As New IO.StreamWriter(PI_FmtTxtFileNm, False, System.Text.Encoding.GetEncoding("shift_jis"))
 
-                objWrite.WriteLine(AppGlobals.gstrMyTmpDirNm & C_WK_EXP_TXTFILE_NM)
+                objWrite.WriteLine(FK01.gstrMyTmpDirNm & C_WK_EXP_TXTFILE_NM)
                 objWrite.WriteLine(PI_FileNm)
                 objWrite.WriteLine(PI_OutList.Count)
 
@@ -1451,7 +1451,7 @@ Public Class ProductOptionsDialog
             '-----------------
             'データTXT
             '-----------------
-            Using objWrite As New IO.StreamWriter(AppGlobals.gstrMyTmpDirNm & C_WK_EXP_TXTFILE_NM, False, System.Text.Encoding.GetEncoding("shift_jis"))
+            Using objWrite As New IO.StreamWriter(FK01.gstrMyTmpDirNm & C_WK_EXP_TXTFILE_NM, False, System.Text.Encoding.GetEncoding("shift_jis"))
 
                 '見出し
                 Dim intIdx As Integer
@@ -1485,19 +1485,19 @@ Public Class ProductOptionsDialog
                         ' no longer matches falls through to Case Else and exports the raw code.
                         Select Case PI_OutList(intIdx).JpnColNm
                             Case "金額端数区分"
-                                strLine &= MasterDefinitions.GetValListNm(m_listKngHsuFl, dt.Rows(intRow).Item(strColNm))
+                                strLine &= MstDef.GetValListNm(m_listKngHsuFl, dt.Rows(intRow).Item(strColNm))
                             Case "掛率使用要否"
-                                strLine &= MasterDefinitions.GetValListNm(m_listKakerituYouhi, dt.Rows(intRow).Item(strColNm))
+                                strLine &= MstDef.GetValListNm(m_listKakerituYouhi, dt.Rows(intRow).Item(strColNm))
                             Case "販売分類"
-                                strLine &= MasterDefinitions.GetValListNm(m_listHanBnrFl, dt.Rows(intRow).Item(strColNm))
+                                strLine &= MstDef.GetValListNm(m_listHanBnrFl, dt.Rows(intRow).Item(strColNm))
                             Case "在庫管理要否"
-                                strLine &= MasterDefinitions.GetValListNm(m_listZaikoYouhi, dt.Rows(intRow).Item(strColNm))
+                                strLine &= MstDef.GetValListNm(m_listZaikoYouhi, dt.Rows(intRow).Item(strColNm))
                             Case "追跡番号使用"
-                                strLine &= MasterDefinitions.GetValListNm(m_listTuisekiFl, dt.Rows(intRow).Item(strColNm))
+                                strLine &= MstDef.GetValListNm(m_listTuisekiFl, dt.Rows(intRow).Item(strColNm))
                             Case "棚卸評価法"
-                                strLine &= MasterDefinitions.GetValListNm(m_listTanaHou, dt.Rows(intRow).Item(strColNm))
+                                strLine &= MstDef.GetValListNm(m_listTanaHou, dt.Rows(intRow).Item(strColNm))
                             Case "販売原価計算法"
-                                strLine &= MasterDefinitions.GetValListNm(m_listGenkaHou, dt.Rows(intRow).Item(strColNm))
+                                strLine &= MstDef.GetValListNm(m_listGenkaHou, dt.Rows(intRow).Item(strColNm))
                             Case "使用区分"
                                 If CInt(dt.Rows(intRow).Item(strColNm)) = 1 Then
                                     strLine &= "使用する"
@@ -1510,7 +1510,7 @@ Public Class ProductOptionsDialog
                                 ' "0". xlGeneral columns without one, such as LEAD_TIME or
                                 ' TRK_YMD, take the raw branch, where a null becomes an empty
                                 ' field.
-                                If PI_OutList(intIdx).XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral _
+                                If PI_OutList(intIdx).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral _
                                         And PI_OutList(intIdx).FormatStr <> "" Then
                                     If Not dt.Rows(intRow).IsNull(strColNm) Then
                                         strLine &= Format(dt.Rows(intRow).Item(strColNm), PI_OutList(intIdx).FormatStr)
@@ -1583,7 +1583,7 @@ Public Class ProductOptionsDialog
     ''' overwriting any content. Returns 0 on success and -255 on error, no data or cancel, with the
     ''' reason in PO_ErrMsg.
     ''' </summary>
-    Private Function MakeTxt(ByRef PI_OutList As List(Of MasterDefinitions.gtypMstListKoumoku), _
+    Private Function MakeTxt(ByRef PI_OutList As List(Of MstDef.gtypMstListKoumoku), _
             ByRef PI_FileNm As String, ByRef PI_ColTitle As Boolean, ByRef PI_Kugiri As String, ByRef PI_Kakomi As String, _
             ByRef PO_ErrMsg As String) As Integer
         Dim intRecCnt As Integer
@@ -1650,19 +1650,19 @@ Public Class ProductOptionsDialog
 
                         Select Case PI_OutList(intIdx).JpnColNm
                             Case "金額端数区分"
-                                strLine &= MasterDefinitions.GetValListNm(m_listKngHsuFl, dt.Rows(intRow).Item(strColNm))
+                                strLine &= MstDef.GetValListNm(m_listKngHsuFl, dt.Rows(intRow).Item(strColNm))
                             Case "掛率使用要否"
-                                strLine &= MasterDefinitions.GetValListNm(m_listKakerituYouhi, dt.Rows(intRow).Item(strColNm))
+                                strLine &= MstDef.GetValListNm(m_listKakerituYouhi, dt.Rows(intRow).Item(strColNm))
                             Case "販売分類"
-                                strLine &= MasterDefinitions.GetValListNm(m_listHanBnrFl, dt.Rows(intRow).Item(strColNm))
+                                strLine &= MstDef.GetValListNm(m_listHanBnrFl, dt.Rows(intRow).Item(strColNm))
                             Case "在庫管理要否"
-                                strLine &= MasterDefinitions.GetValListNm(m_listZaikoYouhi, dt.Rows(intRow).Item(strColNm))
+                                strLine &= MstDef.GetValListNm(m_listZaikoYouhi, dt.Rows(intRow).Item(strColNm))
                             Case "追跡番号使用"
-                                strLine &= MasterDefinitions.GetValListNm(m_listTuisekiFl, dt.Rows(intRow).Item(strColNm))
+                                strLine &= MstDef.GetValListNm(m_listTuisekiFl, dt.Rows(intRow).Item(strColNm))
                             Case "棚卸評価法"
-                                strLine &= MasterDefinitions.GetValListNm(m_listTanaHou, dt.Rows(intRow).Item(strColNm))
+                                strLine &= MstDef.GetValListNm(m_listTanaHou, dt.Rows(intRow).Item(strColNm))
                             Case "販売原価計算法"
-                                strLine &= MasterDefinitions.GetValListNm(m_listGenkaHou, dt.Rows(intRow).Item(strColNm))
+                                strLine &= MstDef.GetValListNm(m_listGenkaHou, dt.Rows(intRow).Item(strColNm))
                             Case "使用区分"
                                 If CInt(dt.Rows(intRow).Item(strColNm)) = 1 Then
                                     strLine &= "使用する"
@@ -1674,7 +1674,7 @@ Public Class ProductOptionsDialog
                                 ' Format here, including those with no FormatStr. A null LEAD_TIME
                                 ' or TRK_YMD therefore comes out as "0", and these values are
                                 ' never wrapped in PI_Kakomi.
-                                If PI_OutList(intIdx).XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral Then
+                                If PI_OutList(intIdx).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral Then
                                     If Not dt.Rows(intRow).IsNull(strColNm) Then
                                         strLine &= Format(dt.Rows(intRow).Item(strColNm), PI_OutList(intIdx).FormatStr)
                                     Else

@@ -34,7 +34,7 @@ Module RentalCountQuery
             sql.Append(" INNER JOIN D12_URI_BD AS B ON ")
             ' The company code is matched on the body here and on the header below, so both rows
             ' must belong to the current company.
-            sql.Append(" B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' ")
+            sql.Append(" B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
 
             sql.Append("WHERE ")
             sql.Append(" B.HIN_SYU_CD = '001' AND ")
@@ -49,13 +49,13 @@ Module RentalCountQuery
             If PI_KikanTo <> "" Then
                 sql.Append(" H.DEN_YMD <= '" & Replace(PI_KikanTo, "'", "''") & "' AND ")
             End If
-            sql.Append(" H.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "'")
+            sql.Append(" H.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "'")
 
             sql.Append(" GROUP BY LEFT(H.DEN_YMD,6) ")
             sql.Append(" ORDER BY LEFT(H.DEN_YMD,6) ")
 
             ds = New DataSet
-            If AppGlobals.gcnnMain.ExecuteAdapter(sql.ToString(), ds, "") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(sql.ToString(), ds, "") < 0 Then
                 PO_ErrMsg = "貸出回数の取得に失敗しました"
                 Exit Try
             End If

@@ -16,7 +16,7 @@ Public Class TurnoverRateForm
     End Sub
 
     Private Sub FRM_M52_005_Load(sender As Object, e As EventArgs) Handles Me.Load
-        ControlDefaults.SetShortcuts(Me, GcShortcut1, Nothing, True)
+        CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
     End Sub
 
     Private Sub FRM_M52_005_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
@@ -54,7 +54,7 @@ Public Class TurnoverRateForm
             If Me.FncErrCheck() < 0 Then Exit Sub
 
             ' Logged before the query runs, so failed queries are logged too.
-            AppGlobals.FK01_WriteOpeLog("表示", "貸出回数の表示, 商品コード: " & txtHinCd.Text & ", 期間: " & txtKikanFr.Text & " ～ " & txtKikanTo.Text)
+            FK01.FK01_WriteOpeLog("表示", "貸出回数の表示, 商品コード: " & txtHinCd.Text & ", 期間: " & txtKikanFr.Text & " ～ " & txtKikanTo.Text)
 
             If RentalCountQuery.GetKasidasiKaisu(txtHinCd.Text, txtKikanFr.Text.Trim, txtKikanTo.Text.Trim, KasidasiKaisu, Lst, MsgString) < 0 Then
                 Exit Sub
