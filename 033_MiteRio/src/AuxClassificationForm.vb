@@ -1,6 +1,6 @@
 
 Imports GrapeCity.Win.Editors
-Imports MasterDefinitions
+Imports MiteRio.MstDef
 Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.Model
 Imports System.Drawing
@@ -8,7 +8,7 @@ Imports System.Windows.Forms
 Imports FarPoint.Win
 Imports FarPoint.CalcEngine
 Imports FarPoint.Win.Spread.CellType
-Imports CommonFunctions
+Imports MiteRio.FK01
 Imports System.IO
 Imports GrapeCity.Win.Editors.Fields
 Imports GrapeCity.Win.Editors.Fields.Events
@@ -78,21 +78,21 @@ Partial Public Class AuxClassificationForm
             pnl1.Visible = False
             ' Rights are read once here into module-level flags, which SetSpdCellLock uses for
             ' cell locking.
-            MDL_M21_Main.m_kengenHyj = CommonFunctions.FK01_Kengen_CanSyokai(-1)
-            MDL_M21_Main.m_kengenAdd = CommonFunctions.FK01_Kengen_CanAdd(-1)
-            MDL_M21_Main.m_kengenEdt = CommonFunctions.FK01_Kengen_CanEdit(-1)
-            MDL_M21_Main.m_kengenDel = CommonFunctions.FK01_Kengen_CanDelete(-1)
+            MDL_M21_Main.m_kengenHyj = FK01.FK01_Kengen_CanSyokai(-1)
+            MDL_M21_Main.m_kengenAdd = FK01.FK01_Kengen_CanAdd(-1)
+            MDL_M21_Main.m_kengenEdt = FK01.FK01_Kengen_CanEdit(-1)
+            MDL_M21_Main.m_kengenDel = FK01.FK01_Kengen_CanDelete(-1)
             pnl1.SendToBack()
             pnlSetumei.SendToBack()
             pnlFoot.SendToBack()
             pnlTitle.SendToBack()
-            ItemBannerRadio1.Text = CommonFunctions.gstrHIN_BNR1
-            ItemBannerRadio2.Text = CommonFunctions.gstrHIN_BNR2
-            ItemBannerRadio3.Text = CommonFunctions.gstrHIN_BNR3
-            lblHinBnr1Title.Text = CommonFunctions.gstrHIN_BNR1
+            ItemBannerRadio1.Text = FK01.gstrHIN_BNR1
+            ItemBannerRadio2.Text = FK01.gstrHIN_BNR2
+            ItemBannerRadio3.Text = FK01.gstrHIN_BNR3
+            lblHinBnr1Title.Text = FK01.gstrHIN_BNR1
             txtHinBnrCd1.Text = ""
             ItemBanner1NameLabel.Text = ""
-            lblHinBnr2Title.Text = CommonFunctions.gstrHIN_BNR2
+            lblHinBnr2Title.Text = FK01.gstrHIN_BNR2
             txtHinBnrCd2.Text = ""
             ItemBanner2NameLabel.Text = ""
             txtHinBnrCd1.ReadOnly = False
@@ -110,16 +110,16 @@ Partial Public Class AuxClassificationForm
             If SetSpdDefine() <> 0 Then
                 Exit Sub
             End If
-            _deliveryReturnManager = New CLS_M31_TokskBnr(CommonFunctions.gcnnMain)
-            _supplierCategory = New CLS_M41_SirskBnr(CommonFunctions.gcnnMain)
-            _itemClassManager = New CLS_M51_HinBnr(CommonFunctions.gcnnMain)
-            _distribution = New CLS_M37_Haihen(CommonFunctions.gcnnMain)
-            _warehouseCategory = New CLS_M49_SoukoBnr(CommonFunctions.gcnnMain)
-            _region = New CLS_M27_Tiku(CommonFunctions.gcnnMain)
-            m_clsTani = New CLS_M21_Tani(CommonFunctions.gcnnMain)
-            m_clsKeisyo = New CLS_M22_Keisyo(CommonFunctions.gcnnMain)
-            m_clsSiharai = New CLS_M70_Siharai(CommonFunctions.gcnnMain)
-            m_clsMokuteki = New CLS_M71_Mokuteki(CommonFunctions.gcnnMain)
+            _deliveryReturnManager = New CLS_M31_TokskBnr(FK01.gcnnMain)
+            _supplierCategory = New CLS_M41_SirskBnr(FK01.gcnnMain)
+            _itemClassManager = New CLS_M51_HinBnr(FK01.gcnnMain)
+            _distribution = New CLS_M37_Haihen(FK01.gcnnMain)
+            _warehouseCategory = New CLS_M49_SoukoBnr(FK01.gcnnMain)
+            _region = New CLS_M27_Tiku(FK01.gcnnMain)
+            m_clsTani = New CLS_M21_Tani(FK01.gcnnMain)
+            m_clsKeisyo = New CLS_M22_Keisyo(FK01.gcnnMain)
+            m_clsSiharai = New CLS_M70_Siharai(FK01.gcnnMain)
+            m_clsMokuteki = New CLS_M71_Mokuteki(FK01.gcnnMain)
             m_bnrData = New List(Of MstDef.gtypBnr)
             ' Fills all 15 slots of m_bnrRad (upper bound 14). Another category radio would need
             ' the bound raised too.
@@ -156,21 +156,21 @@ Partial Public Class AuxClassificationForm
         Dim iniValue As String = ""
         Try
             ' A negative result ends Load before the window size is restored or any list is shown.
-            If CommonFunctions.FK01_UpdateActivePG(CommonFunctions.gstrPgID, Me.Handle, errMsg) < 0 Then
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, errMsg) < 0 Then
                 Exit Sub
             End If
             CtlDef.SetShortcuts(Me, GcShortcut1, New String() {"txtItiranCd", "txtItiranTanCd", "txtItiranNm", "txtHinBnrCd1", "txtHinBnrCd2"}, True)
             ' The value is the FormWindowState integer written in FormClosing. "2" maximizes, "0"
             ' restores the saved width and height, and "1" restores nothing, so the window never
             ' reopens minimized. A non-numeric value makes CInt throw, and the Catch reports it.
-            If Com05.Com05_IniGet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "WindowState", iniValue) = 0 And iniValue <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", iniValue) = 0 And iniValue <> "" Then
                 If CInt(iniValue) = FormWindowState.Maximized Then
                     WindowState = FormWindowState.Maximized
                 ElseIf iniValue <> CStr(FormWindowState.Minimized) Then
-                    If Com05.Com05_IniGet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenWidth", iniValue) = 0 And iniValue <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", iniValue) = 0 And iniValue <> "" Then
                         Me.Width = CInt(iniValue)
                     End If
-                    If Com05.Com05_IniGet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenHeight", iniValue) = 0 And iniValue <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", iniValue) = 0 And iniValue <> "" Then
                         Me.Height = CInt(iniValue)
                     End If
                 End If
@@ -201,11 +201,11 @@ Partial Public Class AuxClassificationForm
             ShowEditor(m_curRow, m_curCol)
             Exit Sub
         End If
-        CommonFunctions.FK01_WriteOpeLog("終了", "")
+        FK01.FK01_WriteOpeLog("終了", "")
         ' These are saved only when closing goes ahead. Load reads the same keys back with CInt.
-        Com05.Com05_IniSet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CInt(WindowState)))
-        Com05.Com05_IniSet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-        Com05.Com05_IniSet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CInt(WindowState)))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
     End Sub
 
     Private Function SetSpdDefine() As Integer
@@ -435,7 +435,7 @@ Partial Public Class AuxClassificationForm
                 If m_bnrRad(ii) Is objRad Then
                     m_bnrRad(ii).BackColor = Me.m_colorSelected
                 Else
-                    m_bnrRad(ii).BackColor = CommonFunctions.gcolorButtonBack
+                    m_bnrRad(ii).BackColor = FK01.gcolorButtonBack
                 End If
             Next
 
@@ -448,14 +448,14 @@ Partial Public Class AuxClassificationForm
                 Case "仕入先分類"
                     FncShowItiran_State(enmTaisyo.SkBnr)
                     FncShowItiran(enmTaisyo.SkBnr)
-                Case CommonFunctions.gstrHIN_BNR1
+                Case FK01.gstrHIN_BNR1
                     FncShowItiran_State(enmTaisyo.HnBnr1)
                     FncShowItiran(enmTaisyo.HnBnr1)
                 ' Item classifications 2 and 3 do not load a list here. The grid stays hidden
                 ' until the parent classification codes are entered.
-                Case CommonFunctions.gstrHIN_BNR2
+                Case FK01.gstrHIN_BNR2
                     FncShowItiran_State(enmTaisyo.HnBnr2)
-                Case CommonFunctions.gstrHIN_BNR3
+                Case FK01.gstrHIN_BNR3
                     FncShowItiran_State(enmTaisyo.HnBnr3)
                 Case "配達区分"
                     FncShowItiran_State(enmTaisyo.Haitatu)
@@ -658,16 +658,16 @@ Partial Public Class AuxClassificationForm
                     iRtn = _itemClassManager.GetHinBnr("3", m_bnrData, Trim(txtHinBnrCd1.Text), Trim(txtHinBnrCd2.Text), strErrMsg)
                     If iRtn < 0 Then Exit Sub
                 Case enmTaisyo.Haitatu
-                    iRtn = _distribution.GetHaihen(CommonDefinitions.genmHaihenFl.UriHaitatu, m_bnrData, strErrMsg)
+                    iRtn = _distribution.GetHaihen(FKDef.genmHaihenFl.UriHaitatu, m_bnrData, strErrMsg)
                     If iRtn < 0 Then Exit Sub
                 Case enmTaisyo.Henkyaku
-                    iRtn = _distribution.GetHaihen(CommonDefinitions.genmHaihenFl.UriHenkyaku, m_bnrData, strErrMsg)
+                    iRtn = _distribution.GetHaihen(FKDef.genmHaihenFl.UriHenkyaku, m_bnrData, strErrMsg)
                     If iRtn < 0 Then Exit Sub
                 Case enmTaisyo.HaitatuSir
-                    iRtn = _distribution.GetHaihen(CommonDefinitions.genmHaihenFl.SirHaitatu, m_bnrData, strErrMsg)
+                    iRtn = _distribution.GetHaihen(FKDef.genmHaihenFl.SirHaitatu, m_bnrData, strErrMsg)
                     If iRtn < 0 Then Exit Sub
                 Case enmTaisyo.HenkyakuSir
-                    iRtn = _distribution.GetHaihen(CommonDefinitions.genmHaihenFl.SirHenkyaku, m_bnrData, strErrMsg)
+                    iRtn = _distribution.GetHaihen(FKDef.genmHaihenFl.SirHenkyaku, m_bnrData, strErrMsg)
                     If iRtn < 0 Then Exit Sub
                 Case enmTaisyo.SoBnr
                     iRtn = _warehouseCategory.GetSoukoBnr(m_bnrData, strErrMsg)
@@ -715,7 +715,7 @@ Partial Public Class AuxClassificationForm
             If CInt(e.Result) < 0 Then
                 'エラー時制御
                 SubChangeMode(MyMode.InitErr)
-                CommonFunctions.FK01_FncToTopGamenEx(Me.Handle, strErrMsg)
+                FK01.FK01_FncToTopGamenEx(Me.Handle, strErrMsg)
 
             Else
 
@@ -1169,7 +1169,7 @@ Partial Public Class AuxClassificationForm
                 ' A "1" in the change column flags the row, and the row header is coloured to
                 ' match.
                 _sheet.Cells.Item(m_curRow, m_chgCol).Value = "1"
-                _sheet.RowHeader.Rows(m_curRow).BackColor = CommonFunctions.gcolorChangeRow
+                _sheet.RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow
                 ' Editing the last row appends a blank row, so the grid always ends with an empty
                 ' row for new entries. If adding fails, the row stays marked as changed but the
                 ' change mode is not switched.
@@ -1197,7 +1197,7 @@ Partial Public Class AuxClassificationForm
             If CBool(_sheet.Cells.Item(lintLineNo, m_delCol).Value) Then
                 SpdComm.SetCellState(_sheet, lintLineNo, m_delCol + 1, lintLineNo, _sheet.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
                 _sheet.Cells(lintLineNo, m_delCol + 1, lintLineNo, _sheet.ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
-                _sheet.RowHeader.Rows(m_curRow).BackColor = CommonFunctions.gcolorChangeRow
+                _sheet.RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow
             ElseIf _sheet.Cells(lintLineNo, m_trkCol).Text = "" Then
                 SpdComm.SetCellState(_sheet, lintLineNo, m_delCol + 1, lintLineNo, _sheet.ColumnCount - 1, SpdComm.genmCellState.Editable_NoSkip)
                 ' On a new row, the columns from 5 (Tiku) or from the registration column (other
@@ -1820,8 +1820,8 @@ PROC_EXIT:
         Dim strErrMsg As String = ""
         Try
             'テンプレートファイルの存在をチェック
-            If Com05_CheckFileExist(CommonFunctions.gstrXlsDirNm & C_LST_FMT_FILENM, False) <> 0 Then
-                strErrMsg = "テンプレートファイルがありません" & vbCrLf & "(" & CommonFunctions.gstrXlsDirNm & "\FkHb_ListFmtMst.xlsm)"
+            If Com05_CheckFileExist(FK01.gstrXlsDirNm & C_LST_FMT_FILENM, False) <> 0 Then
+                strErrMsg = "テンプレートファイルがありません" & vbCrLf & "(" & FK01.gstrXlsDirNm & "\FkHb_ListFmtMst.xlsm)"
                 Exit Sub
             End If
             Dim objSfd As New SaveFileDialog
@@ -1902,7 +1902,7 @@ PROC_EXIT:
             If objSfd.ShowDialog() = DialogResult.OK Then
                 ' The chosen path is stored before writing, so it is remembered even if the export
                 ' fails.
-                Com05_IniSet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "XlsPath", objSfd.FileName)
+                Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "XlsPath", objSfd.FileName)
                 Try
                     ' Any existing file is deleted first. File.Delete does not throw when the file
                     ' is absent, so only a locked or protected file stops the export.
@@ -2191,13 +2191,13 @@ PROC_EXIT:
             ' label.
             If m_curTaisyo = enmTaisyo.HnBnr1 Then
 
-                strHinBnrKbnNm = CommonFunctions.gstrHIN_BNR1
+                strHinBnrKbnNm = FK01.gstrHIN_BNR1
             ElseIf m_curTaisyo = enmTaisyo.HnBnr2 Then
 
-                strHinBnrKbnNm = CommonFunctions.gstrHIN_BNR2
+                strHinBnrKbnNm = FK01.gstrHIN_BNR2
             Else
 
-                strHinBnrKbnNm = CommonFunctions.gstrHIN_BNR3
+                strHinBnrKbnNm = FK01.gstrHIN_BNR3
             End If
 
 
@@ -3508,15 +3508,15 @@ ExitErrCheck:
                     Case defKousin.Del
                         ' The log call comes before the write, so it runs even when the write then
                         ' fails and is rolled back.
-                        CommonFunctions.FK01_WriteOpeLog("登録", "削除, " & "対象分類マスタ名: " & BannerRadioTk.Text & ", " & "コード：" & row.CD)
+                        FK01.FK01_WriteOpeLog("登録", "削除, " & "対象分類マスタ名: " & BannerRadioTk.Text & ", " & "コード：" & row.CD)
                         If _deliveryReturnManager.FncDelete(row.CD, False, PO_ErrMsg) <> Com01Def.Com01Err.Ok Then Exit Function
 
                     Case defKousin.Add
-                        CommonFunctions.FK01_WriteOpeLog("登録", "追加, " & "対象分類マスタ名: " & BannerRadioTk.Text & ", " & "コード：" & row.CD)
+                        FK01.FK01_WriteOpeLog("登録", "追加, " & "対象分類マスタ名: " & BannerRadioTk.Text & ", " & "コード：" & row.CD)
                         If _deliveryReturnManager.FncInsert(row, False, PO_ErrMsg) <> Com01Def.Com01Err.Ok Then Exit Function
 
                     Case defKousin.Upd
-                        CommonFunctions.FK01_WriteOpeLog("登録", "更新, " & "対象分類マスタ名: " & BannerRadioTk.Text & ", " & "コード：" & row.CD)
+                        FK01.FK01_WriteOpeLog("登録", "更新, " & "対象分類マスタ名: " & BannerRadioTk.Text & ", " & "コード：" & row.CD)
                         If _deliveryReturnManager.FncUpdate(row, False, PO_ErrMsg) <> Com01Def.Com01Err.Ok Then Exit Function
 
                 End Select
@@ -3662,15 +3662,15 @@ ExitErrCheck:
             For Each row As MstDef.gtypBnr In PI_WriteData
                 Select Case row.KousinSiji
                     Case defKousin.Del
-                        CommonFunctions.FK01_WriteOpeLog("登録", "削除, " & "対象分類マスタ名: " & BannerRadioSk.Text & ", " & "コード：" & row.CD)
+                        FK01.FK01_WriteOpeLog("登録", "削除, " & "対象分類マスタ名: " & BannerRadioSk.Text & ", " & "コード：" & row.CD)
                         If _supplierCategory.FncDelete(row.CD, False, PO_ErrMsg) <> Com01Def.Com01Err.Ok Then Exit Function
 
                     Case defKousin.Add
-                        CommonFunctions.FK01_WriteOpeLog("登録", "追加, " & "対象分類マスタ名: " & BannerRadioSk.Text & ", " & "コード：" & row.CD)
+                        FK01.FK01_WriteOpeLog("登録", "追加, " & "対象分類マスタ名: " & BannerRadioSk.Text & ", " & "コード：" & row.CD)
                         If _supplierCategory.FncInsert(row, False, PO_ErrMsg) <> Com01Def.Com01Err.Ok Then Exit Function
 
                     Case defKousin.Upd
-                        CommonFunctions.FK01_WriteOpeLog("登録", "更新, " & "対象分類マスタ名: " & BannerRadioSk.Text & ", " & "コード：" & row.CD)
+                        FK01.FK01_WriteOpeLog("登録", "更新, " & "対象分類マスタ名: " & BannerRadioSk.Text & ", " & "コード：" & row.CD)
                         If _supplierCategory.FncUpdate(row, False, PO_ErrMsg) <> Com01Def.Com01Err.Ok Then Exit Function
 
                 End Select
@@ -3827,17 +3827,17 @@ ExitErrCheck:
             For Each row As MstDef.gtypBnr In PI_WriteData
                 Select Case row.KousinSiji
                     Case defKousin.Del
-                        CommonFunctions.FK01_WriteOpeLog("登録", "削除, " & "対象分類マスタ名: " & Msg & ", " & "コード：" & row.CD)
+                        FK01.FK01_WriteOpeLog("登録", "削除, " & "対象分類マスタ名: " & Msg & ", " & "コード：" & row.CD)
                         ' Both code text boxes are trimmed and read at write time, so every row in
                         ' this save uses the same pair of values.
                         If _itemClassManager.FncDelete(PI_Kbn, row.CD, Trim(txtHinBnrCd1.Text), Trim(txtHinBnrCd2.Text), False, PO_ErrMsg) <> Com01Def.Com01Err.Ok Then Exit Function
 
                     Case defKousin.Add
-                        CommonFunctions.FK01_WriteOpeLog("登録", "追加, " & "対象分類マスタ名: " & Msg & ", " & "コード：" & row.CD)
+                        FK01.FK01_WriteOpeLog("登録", "追加, " & "対象分類マスタ名: " & Msg & ", " & "コード：" & row.CD)
                         If _itemClassManager.FncInsert(row, Trim(txtHinBnrCd1.Text), Trim(txtHinBnrCd2.Text), False, PO_ErrMsg) <> Com01Def.Com01Err.Ok Then Exit Function
 
                     Case defKousin.Upd
-                        CommonFunctions.FK01_WriteOpeLog("登録", "更新, " & "対象分類マスタ名: " & Msg & ", " & "コード：" & row.CD)
+                        FK01.FK01_WriteOpeLog("登録", "更新, " & "対象分類マスタ名: " & Msg & ", " & "コード：" & row.CD)
                         If _itemClassManager.FncUpdate(row, Trim(txtHinBnrCd1.Text), Trim(txtHinBnrCd2.Text), False, PO_ErrMsg) <> Com01Def.Com01Err.Ok Then Exit Function
 
                 End Select
@@ -4004,19 +4004,19 @@ ExitErrCheck:
                         '----- コントロールログ出力
                         Select Case m_curTaisyo
                             Case enmTaisyo.Haitatu
-                                CommonFunctions.FK01_WriteOpeLog("登録", "削除, " & _
+                                FK01.FK01_WriteOpeLog("登録", "削除, " & _
                                                       "対象分類マスタ名: " & Me.radHaitatu.Text & ", " & _
                                                       "コード：" & ThisRecord.CD)
                             Case enmTaisyo.Henkyaku
-                                CommonFunctions.FK01_WriteOpeLog("登録", "削除, " & _
+                                FK01.FK01_WriteOpeLog("登録", "削除, " & _
                                                       "対象分類マスタ名: " & Me.ReturnRadio.Text & ", " & _
                                                       "コード：" & ThisRecord.CD)
                             Case enmTaisyo.HaitatuSir
-                                CommonFunctions.FK01_WriteOpeLog("登録", "削除, " & _
+                                FK01.FK01_WriteOpeLog("登録", "削除, " & _
                                                       "対象分類マスタ名: " & Me.radHaitatuSir.Text & ", " & _
                                                       "コード：" & ThisRecord.CD)
                             Case enmTaisyo.HenkyakuSir
-                                CommonFunctions.FK01_WriteOpeLog("登録", "削除, " & _
+                                FK01.FK01_WriteOpeLog("登録", "削除, " & _
                                                       "対象分類マスタ名: " & Me.ReturnSirRadio.Text & ", " & _
                                                       "コード：" & ThisRecord.CD)
                         End Select
@@ -4033,19 +4033,19 @@ ExitErrCheck:
                         '----- コントロールログ出力
                         Select Case m_curTaisyo
                             Case enmTaisyo.Haitatu
-                                CommonFunctions.FK01_WriteOpeLog("登録", "追加, " & _
+                                FK01.FK01_WriteOpeLog("登録", "追加, " & _
                                                       "対象分類マスタ名: " & Me.radHaitatu.Text & ", " & _
                                                       "コード：" & ThisRecord.CD)
                             Case enmTaisyo.Henkyaku
-                                CommonFunctions.FK01_WriteOpeLog("登録", "追加, " & _
+                                FK01.FK01_WriteOpeLog("登録", "追加, " & _
                                                       "対象分類マスタ名: " & Me.ReturnRadio.Text & ", " & _
                                                       "コード：" & ThisRecord.CD)
                             Case enmTaisyo.HaitatuSir
-                                CommonFunctions.FK01_WriteOpeLog("登録", "追加, " & _
+                                FK01.FK01_WriteOpeLog("登録", "追加, " & _
                                                       "対象分類マスタ名: " & Me.radHaitatuSir.Text & ", " & _
                                                       "コード：" & ThisRecord.CD)
                             Case enmTaisyo.HenkyakuSir
-                                CommonFunctions.FK01_WriteOpeLog("登録", "追加, " & _
+                                FK01.FK01_WriteOpeLog("登録", "追加, " & _
                                                       "対象分類マスタ名: " & Me.ReturnSirRadio.Text & ", " & _
                                                       "コード：" & ThisRecord.CD)
                         End Select
@@ -4057,19 +4057,19 @@ ExitErrCheck:
                         '----- コントロールログ出力
                         Select Case m_curTaisyo
                             Case enmTaisyo.Haitatu
-                                CommonFunctions.FK01_WriteOpeLog("登録", "更新, " & _
+                                FK01.FK01_WriteOpeLog("登録", "更新, " & _
                                                       "対象分類マスタ名: " & Me.radHaitatu.Text & ", " & _
                                                       "コード：" & ThisRecord.CD)
                             Case enmTaisyo.Henkyaku
-                                CommonFunctions.FK01_WriteOpeLog("登録", "更新, " & _
+                                FK01.FK01_WriteOpeLog("登録", "更新, " & _
                                                       "対象分類マスタ名: " & Me.ReturnRadio.Text & ", " & _
                                                       "コード：" & ThisRecord.CD)
                             Case enmTaisyo.HaitatuSir
-                                CommonFunctions.FK01_WriteOpeLog("登録", "更新, " & _
+                                FK01.FK01_WriteOpeLog("登録", "更新, " & _
                                                       "対象分類マスタ名: " & Me.radHaitatuSir.Text & ", " & _
                                                       "コード：" & ThisRecord.CD)
                             Case enmTaisyo.HenkyakuSir
-                                CommonFunctions.FK01_WriteOpeLog("登録", "更新, " & _
+                                FK01.FK01_WriteOpeLog("登録", "更新, " & _
                                                       "対象分類マスタ名: " & Me.ReturnSirRadio.Text & ", " & _
                                                       "コード：" & ThisRecord.CD)
                         End Select
@@ -4247,21 +4247,21 @@ ExitErrCheck:
                     ' fails or the batch is rolled back.
                     Case defKousin.Del
                         '----- コントロールログ出力
-                        CommonFunctions.FK01_WriteOpeLog("登録", "削除, " & _
+                        FK01.FK01_WriteOpeLog("登録", "削除, " & _
                                               "対象分類マスタ名: " & Me.BannerRadioSo.Text & ", " & _
                                               "コード：" & ThisRecord.CD)
                         ExecRtn = _warehouseCategory.FncDelete(ThisRecord.CD, False, PO_ErrMsg)
                         If ExecRtn <> Com01Def.Com01Err.Ok Then Exit Try
                     Case defKousin.Add
                         '----- コントロールログ出力
-                        CommonFunctions.FK01_WriteOpeLog("登録", "追加, " & _
+                        FK01.FK01_WriteOpeLog("登録", "追加, " & _
                                               "対象分類マスタ名: " & Me.BannerRadioSo.Text & ", " & _
                                               "コード：" & ThisRecord.CD)
                         ExecRtn = _warehouseCategory.FncInsert(ThisRecord, False, PO_ErrMsg)
                         If ExecRtn <> Com01Def.Com01Err.Ok Then Exit Try
                     Case defKousin.Upd
                         '----- コントロールログ出力
-                        CommonFunctions.FK01_WriteOpeLog("登録", "更新, " & _
+                        FK01.FK01_WriteOpeLog("登録", "更新, " & _
                                               "対象分類マスタ名: " & Me.BannerRadioSo.Text & ", " & _
                                               "コード：" & ThisRecord.CD)
                         ExecRtn = _warehouseCategory.FncUpdate(ThisRecord, False, PO_ErrMsg)
@@ -4412,21 +4412,21 @@ ExitErrCheck:
                 Select Case ThisRecord.KousinSiji
                     Case defKousin.Del
                         '----- コントロールログ出力
-                        CommonFunctions.FK01_WriteOpeLog("登録", "削除, " & _
+                        FK01.FK01_WriteOpeLog("登録", "削除, " & _
                                               "対象分類マスタ名: " & Me.DeliveryRadio.Text & ", " & _
                                               "コード：" & ThisRecord.CD)
                         ExecRtn = _region.FncDelete(ThisRecord.CD, False, PO_ErrMsg)
                         If ExecRtn <> Com01Def.Com01Err.Ok Then Exit Try
                     Case defKousin.Add
                         '----- コントロールログ出力
-                        CommonFunctions.FK01_WriteOpeLog("登録", "追加, " & _
+                        FK01.FK01_WriteOpeLog("登録", "追加, " & _
                                               "対象分類マスタ名: " & Me.DeliveryRadio.Text & ", " & _
                                               "コード：" & ThisRecord.CD)
                         ExecRtn = _region.FncInsert(ThisRecord, False, PO_ErrMsg)
                         If ExecRtn <> Com01Def.Com01Err.Ok Then Exit Try
                     Case defKousin.Upd
                         '----- コントロールログ出力
-                        CommonFunctions.FK01_WriteOpeLog("登録", "更新, " & _
+                        FK01.FK01_WriteOpeLog("登録", "更新, " & _
                                               "対象分類マスタ名: " & Me.DeliveryRadio.Text & ", " & _
                                               "コード：" & ThisRecord.CD)
                         ExecRtn = _region.FncUpdate(ThisRecord, False, PO_ErrMsg)
@@ -4573,21 +4573,21 @@ ExitErrCheck:
                 Select Case ThisRecord.KousinSiji
                     Case defKousin.Del
                         '----- コントロールログ出力
-                        CommonFunctions.FK01_WriteOpeLog("登録", "削除, " & _
+                        FK01.FK01_WriteOpeLog("登録", "削除, " & _
                                               "対象分類マスタ名: " & Me.radTani.Text & ", " & _
                                               "コード：" & ThisRecord.CD)
                         ExecRtn = m_clsTani.FncDelete(ThisRecord.CD, False, PO_ErrMsg)
                         If ExecRtn <> Com01Def.Com01Err.Ok Then Exit Try
                     Case defKousin.Add
                         '----- コントロールログ出力
-                        CommonFunctions.FK01_WriteOpeLog("登録", "追加, " & _
+                        FK01.FK01_WriteOpeLog("登録", "追加, " & _
                                               "対象分類マスタ名: " & Me.radTani.Text & ", " & _
                                               "コード：" & ThisRecord.CD)
                         ExecRtn = m_clsTani.FncInsert(ThisRecord, False, PO_ErrMsg)
                         If ExecRtn <> Com01Def.Com01Err.Ok Then Exit Try
                     Case defKousin.Upd
                         '----- コントロールログ出力
-                        CommonFunctions.FK01_WriteOpeLog("登録", "更新, " & _
+                        FK01.FK01_WriteOpeLog("登録", "更新, " & _
                                               "対象分類マスタ名: " & Me.radTani.Text & ", " & _
                                               "コード：" & ThisRecord.CD)
                         ExecRtn = m_clsTani.FncUpdate(ThisRecord, False, PO_ErrMsg)
@@ -4733,21 +4733,21 @@ ExitErrCheck:
                 Select Case ThisRecord.KousinSiji
                     Case defKousin.Del
                         '----- コントロールログ出力
-                        CommonFunctions.FK01_WriteOpeLog("登録", "削除, " & _
+                        FK01.FK01_WriteOpeLog("登録", "削除, " & _
                                               "対象分類マスタ名: " & Me.radKeisyo.Text & ", " & _
                                               "コード：" & ThisRecord.CD)
                         ExecRtn = m_clsKeisyo.FncDelete(ThisRecord.CD, False, PO_ErrMsg)
                         If ExecRtn <> Com01Def.Com01Err.Ok Then Exit Try
                     Case defKousin.Add
                         '----- コントロールログ出力
-                        CommonFunctions.FK01_WriteOpeLog("登録", "追加, " & _
+                        FK01.FK01_WriteOpeLog("登録", "追加, " & _
                                               "対象分類マスタ名: " & Me.radKeisyo.Text & ", " & _
                                               "コード：" & ThisRecord.CD)
                         ExecRtn = m_clsKeisyo.FncInsert(ThisRecord, False, PO_ErrMsg)
                         If ExecRtn <> Com01Def.Com01Err.Ok Then Exit Try
                     Case defKousin.Upd
                         '----- コントロールログ出力
-                        CommonFunctions.FK01_WriteOpeLog("登録", "更新, " & _
+                        FK01.FK01_WriteOpeLog("登録", "更新, " & _
                                               "対象分類マスタ名: " & Me.radKeisyo.Text & ", " & _
                                               "コード：" & ThisRecord.CD)
                         ExecRtn = m_clsKeisyo.FncUpdate(ThisRecord, False, PO_ErrMsg)
@@ -4917,7 +4917,7 @@ ExitErrCheck:
                     Case defKousin.Del
                         ' The log call comes before the write, so it runs whether or not the write
                         ' then succeeds.
-                        CommonFunctions.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & radSiharai.Text & ", コード：" & typWrite.CD)
+                        FK01.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & radSiharai.Text & ", コード：" & typWrite.CD)
                         intRet = m_clsSiharai.FncDelete(typWrite.CD, False, PO_ErrMsg)
                         ' A failed write stops the batch with any message from FncDelete left in
                         ' PO_ErrMsg. Later rows are not attempted.
@@ -4925,13 +4925,13 @@ ExitErrCheck:
                             Exit Function
                         End If
                     Case defKousin.Add
-                        CommonFunctions.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & radSiharai.Text & ", コード：" & typWrite.CD)
+                        FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & radSiharai.Text & ", コード：" & typWrite.CD)
                         intRet = m_clsSiharai.FncInsert(typWrite, False, PO_ErrMsg)
                         If intRet <> 0 Then
                             Exit Function
                         End If
                     Case defKousin.Upd
-                        CommonFunctions.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & radSiharai.Text & ", コード：" & typWrite.CD)
+                        FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & radSiharai.Text & ", コード：" & typWrite.CD)
                         intRet = m_clsSiharai.FncUpdate(typWrite, False, PO_ErrMsg)
                         If intRet <> 0 Then
                             Exit Function
@@ -5113,19 +5113,19 @@ ExitErrCheck:
                 Select Case typWrite.KousinSiji
 
                     Case defKousin.Del
-                        CommonFunctions.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & radMokuteki.Text & ", コード：" & typWrite.CD)
+                        FK01.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & radMokuteki.Text & ", コード：" & typWrite.CD)
                         intRet = m_clsMokuteki.FncDelete(typWrite.CD, False, PO_ErrMsg)
                         If intRet <> 0 Then
                             Exit Function
                         End If
                     Case defKousin.Add
-                        CommonFunctions.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & radMokuteki.Text & ", コード：" & typWrite.CD)
+                        FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & radMokuteki.Text & ", コード：" & typWrite.CD)
                         intRet = m_clsMokuteki.FncInsert(typWrite, False, PO_ErrMsg)
                         If intRet <> 0 Then
                             Exit Function
                         End If
                     Case defKousin.Upd
-                        CommonFunctions.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & radMokuteki.Text & ", コード：" & typWrite.CD)
+                        FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & radMokuteki.Text & ", コード：" & typWrite.CD)
                         intRet = m_clsMokuteki.FncUpdate(typWrite, False, PO_ErrMsg)
                         If intRet <> 0 Then
                             Exit Function
@@ -5257,7 +5257,7 @@ ExitErrCheck:
             ' Only exactly -255 counts as failure. Any other value, including another negative
             ' one, reloads the list for m_curTaisyo.
             If CInt(e.Result) = -255 Then
-                CommonFunctions.FK01_FncToTopGamenEx(Me.Handle, strErrMsg)
+                FK01.FK01_FncToTopGamenEx(Me.Handle, strErrMsg)
             Else
                 Call FncShowItiran(m_curTaisyo)
             End If
@@ -5720,7 +5720,7 @@ ExitErrCheck:
     ''' Exports the master selected by m_curTaisyo to PI_FileNm and opens it. Returns 0 on success
     ''' and -255 on failure or no data, with the reason in PO_ErrMsg.
     ''' </summary>
-    Private Function MakeExcel_Direct(ByRef PI_OutList As List(Of MasterDefinitions.gtypMstListKoumoku),
+    Private Function MakeExcel_Direct(ByRef PI_OutList As List(Of MstDef.gtypMstListKoumoku),
                                        ByRef PI_FileNm As String,
                                        ByRef PO_ErrMsg As String
                                        ) As Integer
@@ -5744,13 +5744,13 @@ ExitErrCheck:
                     intRtn = _supplierCategory.GetSirskBnr(dsList, strSelect, PO_ErrMsg)
                 Case enmTaisyo.HnBnr1
                 Case enmTaisyo.Haitatu
-                    intRtn = _distribution.GetHaihen(CommonDefinitions.genmHaihenFl.UriHaitatu, dsList, strSelect, PO_ErrMsg)
+                    intRtn = _distribution.GetHaihen(FKDef.genmHaihenFl.UriHaitatu, dsList, strSelect, PO_ErrMsg)
                 Case enmTaisyo.Henkyaku
-                    intRtn = _distribution.GetHaihen(CommonDefinitions.genmHaihenFl.UriHenkyaku, dsList, strSelect, PO_ErrMsg)
+                    intRtn = _distribution.GetHaihen(FKDef.genmHaihenFl.UriHenkyaku, dsList, strSelect, PO_ErrMsg)
                 Case enmTaisyo.HaitatuSir
-                    intRtn = _distribution.GetHaihen(CommonDefinitions.genmHaihenFl.SirHaitatu, dsList, strSelect, PO_ErrMsg)
+                    intRtn = _distribution.GetHaihen(FKDef.genmHaihenFl.SirHaitatu, dsList, strSelect, PO_ErrMsg)
                 Case enmTaisyo.HenkyakuSir
-                    intRtn = _distribution.GetHaihen(CommonDefinitions.genmHaihenFl.SirHenkyaku, dsList, strSelect, PO_ErrMsg)
+                    intRtn = _distribution.GetHaihen(FKDef.genmHaihenFl.SirHenkyaku, dsList, strSelect, PO_ErrMsg)
                 Case enmTaisyo.SoBnr
                     intRtn = _warehouseCategory.GetSoukoBnr(dsList, strSelect, PO_ErrMsg)
                 Case enmTaisyo.Tiku
@@ -5795,7 +5795,7 @@ ExitErrCheck:
                 sheet.Cells(intRow, i + 1).Value = PI_OutList(i).JpnColNm
                 sheet.Column(i + 1).Style.Font.Name = "Meiryo UI"
 
-                If PI_OutList(i).XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral _
+                If PI_OutList(i).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral _
                     AndAlso PI_OutList(i).FormatStr <> "" Then
 
                     sheet.Column(i + 1).Style.Numberformat.Format = PI_OutList(i).FormatStr
@@ -5820,7 +5820,7 @@ ExitErrCheck:
                     sqlColNm = PI_OutList(c).SqlColNm
                     JpnColNm = PI_OutList(c).JpnColNm
 
-                    If PI_OutList(c).XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral _
+                    If PI_OutList(c).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral _
                         And PI_OutList(c).FormatStr <> "" Then
 
                         If Not row.IsNull(sqlColNm) Then
@@ -5879,7 +5879,7 @@ ExitErrCheck:
     ''' Exports the three-level item classification as one sheet, with each level-1 row followed by
     ''' its descendants. The return value and PO_ErrMsg follow the same rules as MakeExcel_Direct.
     ''' </summary>
-    Private Function MakeExcel_Direct_HinBnr(ByRef PI_OutList As List(Of MasterDefinitions.gtypMstListKoumoku),
+    Private Function MakeExcel_Direct_HinBnr(ByRef PI_OutList As List(Of MstDef.gtypMstListKoumoku),
                                   ByRef PI_FileNm As String,
                                   ByRef PO_ErrMsg As String
                                   ) As Integer
@@ -5931,7 +5931,7 @@ ExitErrCheck:
                 sheet.Cells(intRow, c + 1).Value = PI_OutList(c).JpnColNm
                 sheet.Column(c + 1).Style.Font.Name = "Meiryo UI"
 
-                If PI_OutList(c).XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral _
+                If PI_OutList(c).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral _
                     AndAlso PI_OutList(c).FormatStr <> "" Then
                     sheet.Column(c + 1).Style.Numberformat.Format = PI_OutList(c).FormatStr
                 Else
@@ -5956,7 +5956,7 @@ ExitErrCheck:
                     sqlColNm = PI_OutList(c).SqlColNm
                     JpnColNm = PI_OutList(c).JpnColNm
 
-                    If PI_OutList(c).XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral _
+                    If PI_OutList(c).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral _
                         And PI_OutList(c).FormatStr <> "" Then
 
                         If Not row.IsNull(sqlColNm) Then
@@ -5987,14 +5987,14 @@ ExitErrCheck:
                         ' configured classification label. If that header wording changes, the
                         ' parent and own codes fall through to the generic path and are read from
                         ' sqlColNm instead.
-                        If JpnColNm = "商品分類１(" & CommonFunctions.gstrHIN_BNR1 & ")コード" Then
+                        If JpnColNm = "商品分類１(" & FK01.gstrHIN_BNR1 & ")コード" Then
                             ' For level-2 rows, the level-1 code column takes the parent code and
                             ' the level-2 code column takes the row's own code.
                             sheet.Cells(intRow, c + 1).Value = CType(rowBnr1(r1).Item("HIN_BNR_CD1"), String)
-                        ElseIf JpnColNm = "商品分類２(" & CommonFunctions.gstrHIN_BNR2 & ")コード" Then
+                        ElseIf JpnColNm = "商品分類２(" & FK01.gstrHIN_BNR2 & ")コード" Then
                             sheet.Cells(intRow, c + 1).Value = CType(rowBnr1(r1).Item("HIN_BNR_CD"), String)
                         Else
-                            If PI_OutList(c).XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral _
+                            If PI_OutList(c).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral _
                                 And PI_OutList(c).FormatStr <> "" Then
 
                                 If Not rowBnr1(r1).IsNull(sqlColNm) Then
@@ -6024,14 +6024,14 @@ ExitErrCheck:
 
                             ' For level-3 rows, each of the three code columns takes the matching
                             ' code from the row.
-                            If JpnColNm = "商品分類１(" & CommonFunctions.gstrHIN_BNR1 & ")コード" Then
+                            If JpnColNm = "商品分類１(" & FK01.gstrHIN_BNR1 & ")コード" Then
                                 sheet.Cells(intRow, c + 1).Value = CType(rowBnr2(r2).Item("HIN_BNR_CD1"), String)
-                            ElseIf JpnColNm = "商品分類２(" & CommonFunctions.gstrHIN_BNR2 & ")コード" Then
+                            ElseIf JpnColNm = "商品分類２(" & FK01.gstrHIN_BNR2 & ")コード" Then
                                 sheet.Cells(intRow, c + 1).Value = CType(rowBnr2(r2).Item("HIN_BNR_CD2"), String)
-                            ElseIf JpnColNm = "商品分類３(" & CommonFunctions.gstrHIN_BNR3 & ")コード" Then
+                            ElseIf JpnColNm = "商品分類３(" & FK01.gstrHIN_BNR3 & ")コード" Then
                                 sheet.Cells(intRow, c + 1).Value = CType(rowBnr2(r2).Item("HIN_BNR_CD"), String)
                             Else
-                                If PI_OutList(c).XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral _
+                                If PI_OutList(c).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral _
                                     And PI_OutList(c).FormatStr <> "" Then
 
                                     If Not rowBnr2(r2).IsNull(sqlColNm) Then

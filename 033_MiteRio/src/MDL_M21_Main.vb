@@ -56,14 +56,14 @@ Module MDL_M21_Main
             gstrPgID = C_PG_ID
 
             'FK初期処理
-            If CommonFunctions.FK01_Initialize(True, gmsgTitle) <> 0 Then
+            If FK01.FK01_Initialize(True, gmsgTitle) <> 0 Then
                 ' Exit Sub still runs Finally, so any message left in gmsgTitle is shown and the
                 ' mutex is released.
                 Exit Sub
             End If
 
             'ログ出力
-            CommonFunctions.FK01_WriteOpeLog("起動", "")
+            FK01.FK01_WriteOpeLog("起動", "")
 
             'フォームの起動
             Dim objForm As New AuxClassificationForm
@@ -76,7 +76,7 @@ Module MDL_M21_Main
             End If
 
             'FK終了処理
-            CommonFunctions.FK01_Finalize()
+            FK01.FK01_Finalize()
 
         Catch ex As Exception
             ' Frame 0 of a new StackTrace is Main itself, not the frame that threw.

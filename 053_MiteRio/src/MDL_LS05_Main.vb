@@ -7,7 +7,7 @@ Module MDL_LS05_Main
     Public Const ProgramId As String = "LS05"
 
     Public m_Joken As ReturnListDataAccess.Joken
-    Public m_frmSyori As ProcessDialog = Nothing
+    Public m_frmSyori As FRM_COM09_001 = Nothing
     Public m_colorMeiKo As Color = Color.LightYellow
     Public m_colorMeiHenNashi As Color = Color.LightGray
     Public m_colorKeikoku As Color = Color.Red

@@ -110,40 +110,40 @@ Module ReturnListDataAccess
             sbSqlString.AppendLine(" D31_SIR_HD AS H ")
 
             sbSqlString.AppendLine("INNER JOIN D32_SIR_BD AS B ON ")
-            sbSqlString.AppendLine(" B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = " & "'" & SqlText(AppFramework.gstrKaiCd) & "' ")
+            sbSqlString.AppendLine(" B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = " & "'" & SqlText(FK01.gstrKaiCd) & "' ")
             ' One row per return record. A line with three returns appears three times with the
             ' same status and HENK_ZAN. A line with none appears once with HENK_YMD '' and
             ' HENK_SUR 0.
             sbSqlString.AppendLine("LEFT JOIN D33_SIR_HENKYAK AS HEN ON ")
-            sbSqlString.AppendLine(" HEN.DATA_NO = B.DATA_NO AND HEN.MEI_SEQ = B.MEI_SEQ AND HEN.KAISYA_CD = " & "'" & SqlText(AppFramework.gstrKaiCd) & "' ")
+            sbSqlString.AppendLine(" HEN.DATA_NO = B.DATA_NO AND HEN.MEI_SEQ = B.MEI_SEQ AND HEN.KAISYA_CD = " & "'" & SqlText(FK01.gstrKaiCd) & "' ")
 
             ' Inner joins drop lines whose supplier or product is absent from the master for this
             ' company.
             sbSqlString.AppendLine("INNER JOIN M42_SIRSK AS SK ON ")
-            sbSqlString.AppendLine(" SK.SIRSK_CD = H.SIRSK_CD AND SK.KAISYA_CD = " & "'" & SqlText(AppFramework.gstrKaiCd) & "' ")
+            sbSqlString.AppendLine(" SK.SIRSK_CD = H.SIRSK_CD AND SK.KAISYA_CD = " & "'" & SqlText(FK01.gstrKaiCd) & "' ")
             sbSqlString.AppendLine("INNER JOIN M52_HIN AS HN ON ")
-            sbSqlString.AppendLine(" HN.HIN_CD = B.HIN_CD AND HN.KAISYA_CD = " & "'" & SqlText(AppFramework.gstrKaiCd) & "' ")
+            sbSqlString.AppendLine(" HN.HIN_CD = B.HIN_CD AND HN.KAISYA_CD = " & "'" & SqlText(FK01.gstrKaiCd) & "' ")
 
             sbSqlString.AppendLine("LEFT JOIN M20_JIGYOUSYO AS M20 ON ")
-            sbSqlString.AppendLine(" M20.JIGYOU_CD = H.JIGYOU_CD AND M20.KAISYA_CD = " & "'" & SqlText(AppFramework.gstrKaiCd) & "' ")
+            sbSqlString.AppendLine(" M20.JIGYOU_CD = H.JIGYOU_CD AND M20.KAISYA_CD = " & "'" & SqlText(FK01.gstrKaiCd) & "' ")
             sbSqlString.AppendLine("LEFT JOIN M50_SOUKO AS M50 ON ")
-            sbSqlString.AppendLine(" M50.SOUKO_CD = B.SOUKO_CD AND M50.KAISYA_CD = " & "'" & SqlText(AppFramework.gstrKaiCd) & "' ")
+            sbSqlString.AppendLine(" M50.SOUKO_CD = B.SOUKO_CD AND M50.KAISYA_CD = " & "'" & SqlText(FK01.gstrKaiCd) & "' ")
 
             ' The same table is joined twice and told apart only by HAIHEN_FL.
             sbSqlString.AppendLine("LEFT JOIN M37_HAIHEN AS HAIKBN ON ")
-            sbSqlString.AppendLine(" HAIKBN.HAIHEN_FL = 2 AND HAIKBN.HAIHEN_CD = H.HAIT_KBN AND HAIKBN.KAISYA_CD = " & "'" & SqlText(AppFramework.gstrKaiCd) & "' ")
+            sbSqlString.AppendLine(" HAIKBN.HAIHEN_FL = 2 AND HAIKBN.HAIHEN_CD = H.HAIT_KBN AND HAIKBN.KAISYA_CD = " & "'" & SqlText(FK01.gstrKaiCd) & "' ")
             sbSqlString.AppendLine("LEFT JOIN M37_HAIHEN AS HENKBN ON ")
-            sbSqlString.AppendLine(" HENKBN.HAIHEN_FL = 3 AND HENKBN.HAIHEN_CD = H.HENK_KBN AND HENKBN.KAISYA_CD = " & "'" & SqlText(AppFramework.gstrKaiCd) & "' ")
+            sbSqlString.AppendLine(" HENKBN.HAIHEN_FL = 3 AND HENKBN.HAIHEN_CD = H.HENK_KBN AND HENKBN.KAISYA_CD = " & "'" & SqlText(FK01.gstrKaiCd) & "' ")
 
             sbSqlString.AppendLine(" LEFT JOIN M62_HIN_SYU AS HNS ON ")
-            sbSqlString.AppendLine("  B.HIN_SYU_CD = HNS.HIN_SYU_CD AND HNS.KAISYA_CD = " & "'" & SqlText(AppFramework.gstrKaiCd) & "' ")
+            sbSqlString.AppendLine("  B.HIN_SYU_CD = HNS.HIN_SYU_CD AND HNS.KAISYA_CD = " & "'" & SqlText(FK01.gstrKaiCd) & "' ")
 
             sbSqlString.AppendLine("LEFT JOIN ")
             ' Summed apart from HEN so status and remainder count every return of the line,
             ' unaffected by the extra rows HEN produces.
             sbSqlString.AppendLine(" (SELECT DATA_NO, MEI_SEQ, SUM(HENK_SUR) AS SUR ")
             sbSqlString.AppendLine("  FROM D33_SIR_HENKYAK ")
-            sbSqlString.AppendLine("  WHERE KAISYA_CD = " & "'" & SqlText(AppFramework.gstrKaiCd) & "' ")
+            sbSqlString.AppendLine("  WHERE KAISYA_CD = " & "'" & SqlText(FK01.gstrKaiCd) & "' ")
             sbSqlString.AppendLine("  GROUP BY DATA_NO, MEI_SEQ ")
             sbSqlString.AppendLine(" ) AS HENSUM ON ")
             sbSqlString.AppendLine(" HENSUM.DATA_NO = B.DATA_NO AND HENSUM.MEI_SEQ = B.MEI_SEQ ")
@@ -157,14 +157,14 @@ Module ReturnListDataAccess
             ' Must follow an AND and precede the company condition.
             sbSqlString.Append(m_JokenSql)
 
-            sbSqlString.AppendLine(" H.KAISYA_CD = " & "'" & SqlText(AppFramework.gstrKaiCd) & "' ")
+            sbSqlString.AppendLine(" H.KAISYA_CD = " & "'" & SqlText(FK01.gstrKaiCd) & "' ")
 
             sbSqlString.Append(" ORDER BY ")
 
             sbSqlString.Append(" H.DEN_NO, B.LINE_NO, HEN.HENK_YMD ")
 
             ' On failure the message is fixed and the return stays -255.
-            If AppFramework.gcnnMain.ExecuteAdapter(sbSqlString.ToString, PO_ds, "") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(sbSqlString.ToString, PO_ds, "") < 0 Then
                 PO_ErrMsg = "仕データおよび仕入返却データの読み込みに失敗しました"
                 Return intRtn
             End If

@@ -32,7 +32,7 @@ Public Class SupplierReturnDetailForm
             ' The section is the form name with 002 replaced by 001, so FRM_LS05_002 reads
             ' FRM_LS05_001. btnOk_Click writes the same section and key, so both must change
             ' together.
-            If Com05.Com05_IniGet(AppFramework.gstrMyPgIniFullPath, Replace(Name, "002", "001"), "ZenkaiPrinterName", strPrinter_Ini) = 0 And strPrinter_Ini <> "" Then strPrinter_Set = Trim(strPrinter_Ini)
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Replace(Name, "002", "001"), "ZenkaiPrinterName", strPrinter_Ini) = 0 And strPrinter_Ini <> "" Then strPrinter_Set = Trim(strPrinter_Ini)
             strWP = Com02.Com02_CheckWanPrinter(strPrinter_Set, "", False)
 
             Dim mstrPrinters() As String = FK04.FK04_GetPrinter(strPrtName)
@@ -113,7 +113,7 @@ Public Class SupplierReturnDetailForm
 
             ' This runs only after both checks pass. The next opening reads this name back and
             ' preselects it.
-            Call Com05.Com05_IniSet(AppFramework.gstrMyPgIniFullPath, Replace(Name, "002", "001"), "ZenkaiPrinterName", Me.cboPrinter.SelectedItem.Text)
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Name, "002", "001"), "ZenkaiPrinterName", Me.cboPrinter.SelectedItem.Text)
 
             Me.DialogResult = Windows.Forms.DialogResult.OK
 

@@ -511,7 +511,7 @@ Public Class SupplierReturnListForm
 
             ' There are two progress steps, fetch and display. The dialog is closed below on
             ' success, otherwise in the Finally.
-            m_frmSyori = New ProcessDialog(Me, True, {"データ取得中", "データ表示中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ表示中"})
             m_frmSyori.SetBarValue(1, 0, 0)
 
             If GetHenkItiranData() < 0 Then
@@ -1330,7 +1330,7 @@ Public Class SupplierReturnListForm
                 Exit Try
             End If
 
-            m_frmSyori = New ProcessDialog(Me, True, {"データ出力中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, {"データ出力中"})
             m_frmSyori.SetBarValue(1, 0, 0)
 
             ' Status, dates and slip number come from m_Joken, which was set at the last search.
@@ -1759,14 +1759,14 @@ Public Class SupplierReturnListForm
             Dim txtDenNo As Ctl_GcColorText = CType(sender, Ctl_GcColorText)
             If txtDenNo.ReadOnly Then Exit Sub
 
-            Dim lstData As New List(Of SupplierSlipSearch.gtypFK03Sir)
+            Dim lstData As New List(Of FK03Sir.gtypFK03Sir)
             Dim intRtn As Integer
 
             Select Case e.KeyCode
 
                 Case Keys.Space, Keys.F4
                     e.Handled = True
-                    intRtn = SupplierSlipSearch.ShowSansyo(Me, lstData, SupplierSlipSearch.genmFK03InitialCond_KeijoFl.Any, False, False, SupplierSlipSearch.genmFK03SirInitialCond_LogData.OutOfUse)
+                    intRtn = FK03Sir.ShowSansyo(Me, lstData, FK03Sir.genmFK03InitialCond_KeijoFl.Any, False, False, FK03Sir.genmFK03SirInitialCond_LogData.OutOfUse)
                     If intRtn = 0 Then
                         txtDenNo.Text = lstData(0).DEN_NO
                     End If

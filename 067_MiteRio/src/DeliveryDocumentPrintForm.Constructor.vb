@@ -37,25 +37,25 @@ Partial Public Class DeliveryDocumentPrintForm
             pnl1.Dock = DockStyle.Fill
 
             '画面サイズ・位置の復元
-            If FileUtility.Com05_IniGet(AppSettings.gstrMyPgIniFullPath, Me.Name, "WindowState", strValue) = 0 And strValue <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strValue) = 0 And strValue <> "" Then
                 ' The state is stored as the enum's number, so "2" (Maximized) restores only the
                 ' state, and "1" (Minimized) is skipped so the form never opens minimized. Saved
                 ' size and position are applied only for any other value.
                 If strValue = CStr(FormWindowState.Maximized) Then
                     WindowState = FormWindowState.Maximized
                 ElseIf strValue <> CStr(FormWindowState.Minimized) Then
-                    If FileUtility.Com05_IniGet(AppSettings.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strValue) = 0 And strValue <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strValue) = 0 And strValue <> "" Then
                         ' A non-numeric saved value makes CInt throw. The Catch below then reports
                         ' it and the form is aborted.
                         Me.Width = CInt(strValue)
                     End If
-                    If FileUtility.Com05_IniGet(AppSettings.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strValue) = 0 And strValue <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strValue) = 0 And strValue <> "" Then
                         Me.Height = CInt(strValue)
                     End If
-                    If FileUtility.Com05_IniGet(AppSettings.gstrMyPgIniFullPath, Me.Name, "GamenTop", strValue) = 0 And strValue <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strValue) = 0 And strValue <> "" Then
                         Me.Top = CInt(strValue)
                     End If
-                    If FileUtility.Com05_IniGet(AppSettings.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strValue) = 0 And strValue <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strValue) = 0 And strValue <> "" Then
                         Me.Left = CInt(strValue)
                     End If
                 End If
@@ -65,13 +65,13 @@ Partial Public Class DeliveryDocumentPrintForm
             chkPreview.Checked = True
             ' The return code is ignored here. Preview stays on unless the saved value is exactly
             ' "0".
-            FileUtility.Com05_IniGet(AppSettings.gstrMyPgIniFullPath, Me.Name, "Preview", strValue)
+            Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", strValue)
             If strValue = "0" Then
                 chkPreview.Checked = False
             End If
 
             ' For example, a program ID "A1" and name "B" give "FkHb_ListFmtA1_B.xlsx".
-            m_ExcelTemplateNm = "FkHb_ListFmt" & AppSettings.gstrPgID & "_" & AppSettings.gstrPgNm & ".xlsx"
+            m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
 
             ' The array bound of 5 gives exactly these six slots, and the index order fixes which
             ' check box each slot holds.
@@ -118,14 +118,14 @@ Partial Public Class DeliveryDocumentPrintForm
             lblTokskNm.Text = ""
 
             '事業所コンボ
-            PrinterHelper.FK04_SetCombo_Jigyou(True, strErrMsg, New Object() {cboJigyou})
+            FK04.FK04_SetCombo_Jigyou(True, strErrMsg, New Object() {cboJigyou})
             ' An Object local is passed instead of the control. With Option Strict On, a ByRef
             ' Object parameter cannot take a typed variable.
             Dim objCombo As Object = cboJigyou
-            PrinterHelper.FK04_GetComboSelectIndex(objCombo, MDL_DL11_Main.m_Joken.JigyouCd, True, -1, 0)
+            FK04.FK04_GetComboSelectIndex(objCombo, MDL_DL11_Main.m_Joken.JigyouCd, True, -1, 0)
 
             'Webレポート連携
-            If AppSettings.gunyWEB_REPORT_OPTION = ConstantDefinitions.genmWebReportOption.Ari Then
+            If FK01.gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari Then
                 chkWRRenkei.Visible = True
                 chkWRRenkei.Enabled = True
                 chkWRRenkei.Checked = False

@@ -234,7 +234,7 @@ Partial Class DeliveryDocumentPrintForm
         Me.txtTokskCd.orgNeedKeyDownSansyo = True
         Me.txtTokskCd.orgNeedValidCheck = True
         Me.txtTokskCd.orgNeedZaikoYou = False
-        Me.txtTokskCd.orgSiyoFlg = UsageCodes.FK02Siyokbn.SiyoOn
+        Me.txtTokskCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoOn
         Me.txtTokskCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Toksk
         Me.txtTokskCd.Size = New System.Drawing.Size(127, 19)
         Me.txtTokskCd.TabIndex = 8

@@ -23,7 +23,7 @@ Partial Public Class DeliveryDocumentPrintForm
                 Exit Try
             End If
 
-            Call ControlDefinitions.SetShortcuts(Me, GcShortcut1, Nothing, True)
+            Call CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
             ' Direct-issue mode needs at least four parameters, so the length check must come
             ' first or index 3 would throw. The form then stays hidden, searches, optionally
@@ -142,7 +142,7 @@ Partial Public Class DeliveryDocumentPrintForm
         ' Ignore F1 while a dropdown is open, so the key goes to that dropdown. Also ignore it
         ' while the form is disabled, which blocks a second search from starting during one
         ' already running.
-        If ControlDefinitions.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then Exit Sub
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then Exit Sub
         If Me.Enabled = False Then Exit Sub
 
         Select Case e.KeyCode
@@ -304,7 +304,7 @@ Partial Public Class DeliveryDocumentPrintForm
             ' Progress updates below only run while m_frmSyori is set. Every call on it is guarded
             ' by the same Nothing check.
             If m_frmSyori Is Nothing Then
-                m_frmSyori = New ProgressForm(Me, True, _
+                m_frmSyori = New FRM_COM09_001(Me, True, _
                                                        {"データ取得中", _
                                                         "データ表示中"})
                 m_frmSyori.SetBarValue(1, 0, 0)  '明細処理Bar0 合計処理Bar0

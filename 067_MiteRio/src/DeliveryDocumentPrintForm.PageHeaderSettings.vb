@@ -80,7 +80,7 @@ Partial Public Class DeliveryDocumentPrintForm
 
             'QRコード
             'バーコードクラス
-            If AppSettings.gunyHANDY_OPTION = genmHandyOption.Ari AndAlso sheetNm = C_XLS_SHEET_NM_SEI Then
+            If FK01.gunyHANDY_OPTION = genmHandyOption.Ari AndAlso sheetNm = C_XLS_SHEET_NM_SEI Then
                 ' The QR code is only drawn on the delivery note sheet, and only when the handheld
                 ' option is on. The file copy, invoice and receipt never carry one.
                 objBarCode = New AdvanceSoftware.VBReport.BarCode.BarCode
@@ -231,7 +231,7 @@ Partial Public Class DeliveryDocumentPrintForm
 
             .Cell("**先方注文NO").Value = CStr(PI_dr("TOKSK_TNO")).Trim               '先方注文番号を出力
 
-            .Cell("**明細ヘッダ_規格型番").Value = AppSettings.gstrKIKAKU_TITLE
+            .Cell("**明細ヘッダ_規格型番").Value = FK01.gstrKIKAKU_TITLE
 
             ' TAX_PROC_FL values 0 and 9 give the tax-excluded labels. Every other value gives the
             ' tax-included ones.
@@ -357,7 +357,7 @@ Partial Public Class DeliveryDocumentPrintForm
             '得意先コード順設定
             '---------------------
             sTmp = ""
-            Call Com05_IniGet(AppSettings.gstrMyPgIniFullPath, Me.Name, "SortTokskCd", sTmp)
+            Call Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "SortTokskCd", sTmp)
             ' Only "1" sorts by customer code first. Any other value sorts by date and slip number.
             If sTmp = "1" Then
                 '得意先コードを先頭の並び順にする
@@ -369,7 +369,7 @@ Partial Public Class DeliveryDocumentPrintForm
 
             '速伝プレビュー
             sTmp = ""
-            Call Com05_IniGet(AppSettings.gstrMyPgIniFullPath, Me.Name, "SokudenPreviewOn", sTmp)
+            Call Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "SokudenPreviewOn", sTmp)
             ' Preview is on unless the key is exactly "0".
             If sTmp = "0" Then
                 m_Joken.SokudenPreviewOn = False
@@ -381,7 +381,7 @@ Partial Public Class DeliveryDocumentPrintForm
             ' than "0" or "1" checks the first two boxes and unchecks the rest.
             For I As Integer = 0 To 5
 
-                Call Com05_IniGet(AppSettings.gstrMyPgIniFullPath, Me.Name, m_iniKeyInsatuOn(I), sTmp)
+                Call Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, m_iniKeyInsatuOn(I), sTmp)
                 If sTmp.Trim = "0" Then
                     m_chkInsatuOn(I).Checked = False
                 ElseIf sTmp.Trim = "1" Then
@@ -432,23 +432,23 @@ Partial Public Class DeliveryDocumentPrintForm
             '---------------------
             If m_Joken.SortTokskCd Then
                 ' Writes the same "1"/"0" values that ReadIni reads back.
-                Call Com05_IniSet(AppSettings.gstrMyPgIniFullPath, Me.Name, "SortTokskCd", "1")
+                Call Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "SortTokskCd", "1")
             Else
-                Call Com05_IniSet(AppSettings.gstrMyPgIniFullPath, Me.Name, "SortTokskCd", "0")
+                Call Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "SortTokskCd", "0")
             End If
 
             '速伝プレビュー
             If m_Joken.SokudenPreviewOn Then
-                Call Com05_IniSet(AppSettings.gstrMyPgIniFullPath, Me.Name, "SokudenPreviewOn", "1")
+                Call Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "SokudenPreviewOn", "1")
             Else
-                Call Com05_IniSet(AppSettings.gstrMyPgIniFullPath, Me.Name, "SokudenPreviewOn", "0")
+                Call Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "SokudenPreviewOn", "0")
             End If
 
             For I As Integer = 0 To 5
                 If m_chkInsatuOn(I).Checked Then
-                    Call Com05_IniSet(AppSettings.gstrMyPgIniFullPath, Me.Name, m_iniKeyInsatuOn(I), "1")
+                    Call Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, m_iniKeyInsatuOn(I), "1")
                 Else
-                    Call Com05_IniSet(AppSettings.gstrMyPgIniFullPath, Me.Name, m_iniKeyInsatuOn(I), "0")
+                    Call Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, m_iniKeyInsatuOn(I), "0")
                 End If
             Next
 

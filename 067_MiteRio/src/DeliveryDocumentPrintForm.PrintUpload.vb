@@ -52,7 +52,7 @@ Partial Public Class DeliveryDocumentPrintForm
                     Me.SyoriBtnChg(SyoriBtnIdxCom.F5, SyoriBtnState.OutOfUse)
                     Me.SyoriBtnChg(SyoriBtnIdxCom.F6, SyoriBtnState.OutOfUse)
                     ' Upload (F7) is offered only when the web report option is Ari.
-                    If AppSettings.gunyWEB_REPORT_OPTION = ConstantDefinitions.genmWebReportOption.Ari Then
+                    If FK01.gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari Then
                         Me.SyoriBtnChg(SyoriBtnIdxCom.F7, SyoriBtnState.CanUse)
                     Else
                         Me.SyoriBtnChg(SyoriBtnIdxCom.F7, SyoriBtnState.OutOfUse)
@@ -138,15 +138,15 @@ Partial Public Class DeliveryDocumentPrintForm
             Me.Cursor = Cursors.WaitCursor
 
             'EXCELデザインファイルの存在チェック
-            If FileUtility.Com05_CheckFileExist(AppSettings.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
+            If Com05.Com05_CheckFileExist(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
                 strErrMsg = "デザインファイルがありません" & vbCrLf _
-                            & "(" & AppSettings.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
+                            & "(" & FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
                 Exit Try
             End If
 
             ' The temp folder is emptied, or created, before each upload, so only files from this
             ' run are in it.
-            strDataDir = AppSettings.gstrMyTmpDirNm & "\WRUploadTemp"
+            strDataDir = FK01.gstrMyTmpDirNm & "\WRUploadTemp"
             If Directory.Exists(strDataDir) Then
                 strFiles = Directory.GetFiles(strDataDir)
                 For Each strFile In strFiles
@@ -257,7 +257,7 @@ Partial Public Class DeliveryDocumentPrintForm
             Next
 
             'FK31専用の画面でシュミレーションする
-            Dim frmWk31 As New PrintOptionForm(PrintOptionForm.genmFK31_target.Nouhin)
+            Dim frmWk31 As New FRM_FK31_001(FRM_FK31_001.genmFK31_target.Nouhin)
             '選択した伝票を渡す
             frmWk31.m_FK31_dt = m_dtPrintOn
             iAnswer = frmWk31.ShowDialog(Me)
@@ -349,9 +349,9 @@ Partial Public Class DeliveryDocumentPrintForm
             Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
             'EXCELデザインファイルの存在チェック
-            If FileUtility.Com05_CheckFileExist(AppSettings.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
+            If Com05.Com05_CheckFileExist(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
                 strErrMsg = "デザインファイルがありません" & vbCrLf _
-                            & "(" & AppSettings.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
+                            & "(" & FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
                 Exit Try
             End If
 
@@ -391,7 +391,7 @@ Partial Public Class DeliveryDocumentPrintForm
                     'プレビュー
                     Dim pv As FRM_COM01_Preview
                     ' The preview's temp path is the temp folder plus the document name.
-                    pv = New FRM_COM01_Preview(m_nowDocNm, AppSettings.gstrMyTmpDirNm & "\" & m_nowDocNm, strPrinterNm(i), False)
+                    pv = New FRM_COM01_Preview(m_nowDocNm, FK01.gstrMyTmpDirNm & "\" & m_nowDocNm, strPrinterNm(i), False)
                     Try
                         pv.SetDocument(XlsxReport1.GetDocument(m_nowDocNm))
                         If chkPreview.Checked = True Then
@@ -427,7 +427,7 @@ Partial Public Class DeliveryDocumentPrintForm
         Finally
             ' Runs on every exit path, so a failure after FK01_SetDefaultPrinter does not leave
             ' another document's printer as the default.
-            FK01_SetDefaultPrinter(AppSettings.gstrDefaultPrinterNm)
+            FK01_SetDefaultPrinter(FK01.gstrDefaultPrinterNm)
 
             Try
                 If m_frmSyori IsNot Nothing Then
@@ -479,12 +479,12 @@ Partial Public Class DeliveryDocumentPrintForm
                     strOziPrinterNm = ""
 
                     'iniファイルから前回使用時のプリンタ名を取得する
-                    FileUtility.Com05_IniGet(AppSettings.gstrMyPgIniFullPath, Me.Name, m_iniKeyPrinterNm(intCntN), strOziPrinterNm)
+                    Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, m_iniKeyPrinterNm(intCntN), strOziPrinterNm)
 
                     strMsg = ""
 
                     'プリンターの存在をチェックする(強制印刷プリンター優先のチェック)
-                    strMsg = PrinterUtility.Com02_CheckWanPrinter(strOziPrinterNm, defaultPrinterNm, isWanPrinter)
+                    strMsg = Com02.Com02_CheckWanPrinter(strOziPrinterNm, defaultPrinterNm, isWanPrinter)
 
                     ' An empty result means the check passed. The printer used is then the one
                     ' returned in defaultPrinterNm.
@@ -536,7 +536,7 @@ Partial Public Class DeliveryDocumentPrintForm
         Try
             PO_ErrMsg = ""
 
-            m_frmSyori = New ProgressForm(Me, True, "データ出力中　　" & m_nowDocNm)
+            m_frmSyori = New FRM_COM09_001(Me, True, "データ出力中　　" & m_nowDocNm)
 
             If m_sokuden = False Then
                 m_frmSyori.SetBarValue(m_dtPrintOn.Rows.Count, 0, 0)
@@ -546,7 +546,7 @@ Partial Public Class DeliveryDocumentPrintForm
             End If
 
             With XlsxReport1
-                .FileName = AppSettings.gstrXlsDirNm & "\" & m_ExcelTemplateNm
+                .FileName = FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm
 
                 .Report.Start(AdvanceSoftware.VBReport.ReportMode.Print, m_nowDocNm)
                 .Report.File()

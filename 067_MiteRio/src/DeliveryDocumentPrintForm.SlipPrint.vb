@@ -145,18 +145,18 @@ Partial Public Class DeliveryDocumentPrintForm
                             If CType(mRow("SUR"), Decimal) <> 0 Then
                                 Select Case m_Joken.SurInjiDecZero
                                     Case enmInjiDecimalZero.Zero
-                                        .Cell("**明細_売上数量", 0, lineCnt).Value = NumberFormatter.ToCurrency(NumberFormatter.ToEffectiveDigit_Zero(mRow("SUR").ToString, gKetaSUR_SYOSU_DISP))
+                                        .Cell("**明細_売上数量", 0, lineCnt).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(mRow("SUR").ToString, gKetaSUR_SYOSU_DISP))
                                     Case enmInjiDecimalZero.Space
-                                        .Cell("**明細_売上数量", 0, lineCnt).Value = NumberFormatter.ToCurrency(NumberFormatter.ToEffectiveDigit(mRow("SUR").ToString, gKetaSUR_SYOSU_DISP))
+                                        .Cell("**明細_売上数量", 0, lineCnt).Value = Com06.ToCurrency(Com06.ToEffectiveDigit(mRow("SUR").ToString, gKetaSUR_SYOSU_DISP))
                                     Case Else
                                         If gKetaSUR_SYOSU_DISP = 0 Then
-                                            .Cell("**明細_売上数量", 0, lineCnt).Value = NumberFormatter.ToCurrency(NumberFormatter.ToEffectiveDigit_Zero(mRow("SUR").ToString, gKetaSUR_SYOSU_DISP))
+                                            .Cell("**明細_売上数量", 0, lineCnt).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(mRow("SUR").ToString, gKetaSUR_SYOSU_DISP))
                                         Else
                                             ' Trailing zeros and then a bare point are cut:
                                             ' "12.50" gives "12.5" and "3.00" gives "3". With no
                                             ' decimals this would turn "100" into "1", hence the
                                             ' branch above.
-                                            .Cell("**明細_売上数量", 0, lineCnt).Value = NumberFormatter.ToCurrency(NumberFormatter.ToEffectiveDigit_Zero(mRow("SUR").ToString, gKetaSUR_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
+                                            .Cell("**明細_売上数量", 0, lineCnt).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(mRow("SUR").ToString, gKetaSUR_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
                                         End If
 
                                 End Select
@@ -167,14 +167,14 @@ Partial Public Class DeliveryDocumentPrintForm
                                 If CType(mRow("TANKA"), Decimal) <> 0 Then
                                     Select Case m_Joken.TankaInjiDecZero
                                         Case enmInjiDecimalZero.Zero
-                                            .Cell("**明細_売上単価", 0, lineCnt).Value = NumberFormatter.ToCurrency(NumberFormatter.ToEffectiveDigit_Zero(mRow("TANKA").ToString, gKetaTANKA_SYOSU_DISP))
+                                            .Cell("**明細_売上単価", 0, lineCnt).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(mRow("TANKA").ToString, gKetaTANKA_SYOSU_DISP))
                                         Case enmInjiDecimalZero.Space
-                                            .Cell("**明細_売上単価", 0, lineCnt).Value = NumberFormatter.ToCurrency(NumberFormatter.ToEffectiveDigit(mRow("TANKA").ToString, gKetaTANKA_SYOSU_DISP))
+                                            .Cell("**明細_売上単価", 0, lineCnt).Value = Com06.ToCurrency(Com06.ToEffectiveDigit(mRow("TANKA").ToString, gKetaTANKA_SYOSU_DISP))
                                         Case Else
                                             If gKetaTANKA_SYOSU_DISP = 0 Then
-                                                .Cell("**明細_売上単価", 0, lineCnt).Value = NumberFormatter.ToCurrency(NumberFormatter.ToEffectiveDigit_Zero(mRow("TANKA").ToString, gKetaTANKA_SYOSU_DISP))
+                                                .Cell("**明細_売上単価", 0, lineCnt).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(mRow("TANKA").ToString, gKetaTANKA_SYOSU_DISP))
                                             Else
-                                                .Cell("**明細_売上単価", 0, lineCnt).Value = NumberFormatter.ToCurrency(NumberFormatter.ToEffectiveDigit_Zero(mRow("TANKA").ToString, gKetaTANKA_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
+                                                .Cell("**明細_売上単価", 0, lineCnt).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(mRow("TANKA").ToString, gKetaTANKA_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
                                             End If
                                     End Select
                                 End If
@@ -196,14 +196,14 @@ Partial Public Class DeliveryDocumentPrintForm
                                 If CType(mRow("TANKA"), Decimal) <> 0 Then
                                     Select Case M_Joken.TankaInjiDecZero
                                         Case enmInjiDecimalZero.Zero
-                                            .Cell("**明細_原価単価", 0, lineCnt).Value = NumberFormatter.ToCurrency(NumberFormatter.ToEffectiveDigit_Zero(mRow("GENTANKA").ToString, gKetaTANKA_SYOSU_DISP))
+                                            .Cell("**明細_原価単価", 0, lineCnt).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(mRow("GENTANKA").ToString, gKetaTANKA_SYOSU_DISP))
                                         Case enmInjiDecimalZero.Space
-                                            .Cell("**明細_原価単価", 0, lineCnt).Value = NumberFormatter.ToCurrency(NumberFormatter.ToEffectiveDigit(mRow("GENTANKA").ToString, gKetaTANKA_SYOSU_DISP))
+                                            .Cell("**明細_原価単価", 0, lineCnt).Value = Com06.ToCurrency(Com06.ToEffectiveDigit(mRow("GENTANKA").ToString, gKetaTANKA_SYOSU_DISP))
                                         Case Else
                                             If gKetaTANKA_SYOSU_DISP = 0 Then
-                                                .Cell("**明細_原価単価", 0, lineCnt).Value = NumberFormatter.ToCurrency(NumberFormatter.ToEffectiveDigit_Zero(mRow("GENTANKA").ToString, gKetaTANKA_SYOSU_DISP))
+                                                .Cell("**明細_原価単価", 0, lineCnt).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(mRow("GENTANKA").ToString, gKetaTANKA_SYOSU_DISP))
                                             Else
-                                                .Cell("**明細_原価単価", 0, lineCnt).Value = NumberFormatter.ToCurrency(NumberFormatter.ToEffectiveDigit_Zero(mRow("GENTANKA").ToString, gKetaTANKA_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
+                                                .Cell("**明細_原価単価", 0, lineCnt).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(mRow("GENTANKA").ToString, gKetaTANKA_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
                                             End If
                                     End Select
                                 End If
@@ -352,7 +352,7 @@ Partial Public Class DeliveryDocumentPrintForm
                     ' Guards against division by zero; with no tax-excluded sales the rate cell
                     ' stays empty.
                     If vTotalKin <> 0 Then
-                        .Cell("**粗利率").Value = CType(RoundingHelper.COM07_RoundDecimal(((vTotalKin - vGenTot) / vTotalKin) * 100, 2, RoundingHelper.Com07_RoundKbn.UpDown, False), Decimal).ToString("#,##0.00") & "%"
+                        .Cell("**粗利率").Value = CType(Com07.COM07_RoundDecimal(((vTotalKin - vGenTot) / vTotalKin) * 100, 2, Com07.Com07_RoundKbn.UpDown, False), Decimal).ToString("#,##0.00") & "%"
                     End If
                 End If
                 .Page.End()

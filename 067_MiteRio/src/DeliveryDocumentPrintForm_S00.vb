@@ -126,7 +126,7 @@ Partial Public Class DeliveryDocumentPrintForm
                 m_PgTableInfo.PG_NM = m_nowDocNm
 
                 '処理中フォームの編集／表示
-                m_frmSyori = New ProgressForm(Me, True, New String() {"アップロード中　　" & m_nowDocNm})
+                m_frmSyori = New FRM_COM09_001(Me, True, New String() {"アップロード中　　" & m_nowDocNm})
                 ' The bar is sized to the full row count. Each document type gets a new form, so
                 ' the count starts over for every type.
                 m_frmSyori.SetBarValue(m_dtPrintOn.Rows.Count, 0, 0)

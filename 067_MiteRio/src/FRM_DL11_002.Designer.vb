@@ -325,7 +325,7 @@ Partial Class FRM_DL11_002
         Me.txtTantoCd.orgNeedKeyDownSansyo = True
         Me.txtTantoCd.orgNeedValidCheck = True
         Me.txtTantoCd.orgNeedZaikoYou = False
-        Me.txtTantoCd.orgSiyoFlg = UsageCodes.FK02Siyokbn.SiyoOn
+        Me.txtTantoCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoOn
         Me.txtTantoCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Tanto
         Me.txtTantoCd.Size = New System.Drawing.Size(56, 19)
         Me.txtTantoCd.TabIndex = 9
@@ -401,7 +401,7 @@ Partial Class FRM_DL11_002
         Me.txtNonyuCd.orgNeedKeyDownSansyo = True
         Me.txtNonyuCd.orgNeedValidCheck = True
         Me.txtNonyuCd.orgNeedZaikoYou = False
-        Me.txtNonyuCd.orgSiyoFlg = UsageCodes.FK02Siyokbn.SiyoOn
+        Me.txtNonyuCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoOn
         Me.txtNonyuCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Nounyu
         Me.txtNonyuCd.Size = New System.Drawing.Size(127, 19)
         Me.txtNonyuCd.TabIndex = 5
@@ -442,7 +442,7 @@ Partial Class FRM_DL11_002
         Me.txtHinCd.orgNeedKeyDownSansyo = True
         Me.txtHinCd.orgNeedValidCheck = True
         Me.txtHinCd.orgNeedZaikoYou = False
-        Me.txtHinCd.orgSiyoFlg = UsageCodes.FK02Siyokbn.SiyoOn
+        Me.txtHinCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoOn
         Me.txtHinCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCd.Size = New System.Drawing.Size(127, 19)
         Me.txtHinCd.TabIndex = 12
@@ -551,7 +551,7 @@ Partial Class FRM_DL11_002
         Me.txtBukaCd.orgNeedKeyDownSansyo = True
         Me.txtBukaCd.orgNeedValidCheck = True
         Me.txtBukaCd.orgNeedZaikoYou = False
-        Me.txtBukaCd.orgSiyoFlg = UsageCodes.FK02Siyokbn.SiyoOn
+        Me.txtBukaCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoOn
         Me.txtBukaCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Buka
         Me.txtBukaCd.Size = New System.Drawing.Size(56, 19)
         Me.txtBukaCd.TabIndex = 8
@@ -757,7 +757,7 @@ Partial Class FRM_DL11_002
         Me.txtInpman.orgNeedKeyDownSansyo = True
         Me.txtInpman.orgNeedValidCheck = True
         Me.txtInpman.orgNeedZaikoYou = False
-        Me.txtInpman.orgSiyoFlg = UsageCodes.FK02Siyokbn.SiyoOn
+        Me.txtInpman.orgSiyoFlg = FK02.FK02Siyokbn.SiyoOn
         Me.txtInpman.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Tanto
         Me.txtInpman.Size = New System.Drawing.Size(56, 19)
         Me.txtInpman.TabIndex = 17

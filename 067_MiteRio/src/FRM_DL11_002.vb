@@ -23,7 +23,7 @@ Public Class FRM_DL11_002
         Dim strErrMsg As String = ""
 
         Try
-            ControlDefinitions.SetShortcuts(Me, GcShortcut1, Nothing, True)
+            CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
             m_cboPrinter(0) = cboPrinter_Sei
             m_cboPrinter(1) = cboPrinter_Hikae
@@ -68,7 +68,7 @@ Public Class FRM_DL11_002
     Private Sub FRM_DL11_002_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         ' KeyPreview is on, so the form sees keys before its controls. While a drop-down is open,
         ' Esc and F5 are left to the drop-down.
-        If ControlDefinitions.GetCustomControlIsDroppedDown(Me.ActiveControl) Then      'ドロップダウン中は関与しない
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) Then      'ドロップダウン中は関与しない
             Return
         End If
         ' A disabled form ignores the shortcuts.
@@ -110,14 +110,14 @@ Public Class FRM_DL11_002
                 Exit Try
             End If
 
-            AppSettings.FK01_WriteOpeLog("設定", "詳細設定の保存")
+            FK01.FK01_WriteOpeLog("設定", "詳細設定の保存")
 
             '入力されたプリンタをINIファイルに書き出す
             For idx As Integer = 0 To 6 - 1
                 ' Index idx must match between m_cboPrinter and m_iniKeyPrinterNm. If no item is
                 ' selected, the printer stored before is kept.
                 If m_cboPrinter(idx).SelectedItem IsNot Nothing Then
-                    FileUtility.Com05_IniSet(AppSettings.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001", 1), MDL_DL11_Main.m_iniKeyPrinterNm(idx), m_cboPrinter(idx).SelectedItem.Text)
+                    Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001", 1), MDL_DL11_Main.m_iniKeyPrinterNm(idx), m_cboPrinter(idx).SelectedItem.Text)
                 End If
             Next
 
@@ -218,14 +218,14 @@ Public Class FRM_DL11_002
                 ' The section name is the form name with "002" changed to "001" (for example
                 ' "FRM_DL11_002" becomes "FRM_DL11_001"). btnOk_Click writes to the same section
                 ' and keys, so both places must change together.
-                If FileUtility.Com05_IniGet(AppSettings.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001", 1), MDL_DL11_Main.m_iniKeyPrinterNm(idx), strIniRet) = 0 And strIniRet <> "" Then
+                If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001", 1), MDL_DL11_Main.m_iniKeyPrinterNm(idx), strIniRet) = 0 And strIniRet <> "" Then
                     sBackupIniprint_name = Trim(strIniRet)
                 End If
 
-                Dim sWan As String = PrinterUtility.Com02_CheckWanPrinter(sBackupIniprint_name, "", False)    '一太郎用プリンタで、現在のPCにインストールされている一太郎用プリンター名（インストールされていない場合は、"" を返す）
+                Dim sWan As String = Com02.Com02_CheckWanPrinter(sBackupIniprint_name, "", False)    '一太郎用プリンタで、現在のPCにインストールされている一太郎用プリンター名（インストールされていない場合は、"" を返す）
 
                 'インストール済みの一覧を、プリンタコンボボックスに追加
-                Dim aryPrinter As String() = PrinterHelper.FK04_GetPrinter(sGetPrinterNm)
+                Dim aryPrinter As String() = FK04.FK04_GetPrinter(sGetPrinterNm)
                 ' The installed list is fetched again for each of the six combos, so every combo
                 ' lists the same printers.
                 For i As Integer = 0 To aryPrinter.Length - 1 '追加
@@ -235,9 +235,9 @@ Public Class FRM_DL11_002
                 ' A saved printer is used only when Com02_CheckWanPrinter reports it installed.
                 ' Otherwise the name in sGetPrinterNm is tried.
                 If sWan <> "" Then
-                    PrinterHelper.FK04_GetComboSelectIndex(cbo, sWan, True, 0, 1)     '前回設定した一太郎用プリンタがインストールされている場合は、それを選択
+                    FK04.FK04_GetComboSelectIndex(cbo, sWan, True, 0, 1)     '前回設定した一太郎用プリンタがインストールされている場合は、それを選択
                 Else
-                    PrinterHelper.FK04_GetComboSelectIndex(cbo, sGetPrinterNm, True, 0, 1)    'プリンタ一覧取得時に得たプリンタ名を選択
+                    FK04.FK04_GetComboSelectIndex(cbo, sGetPrinterNm, True, 0, 1)    'プリンタ一覧取得時に得たプリンタ名を選択
                     ' The fall back to the first item applies only in this branch. With an empty
                     ' printer list the index stays -1.
                     If cbo.SelectedIndex = -1 And cbo.Items.Count > 0 Then
@@ -298,7 +298,7 @@ Public Class FRM_DL11_002
                 'chkInjiHinNm2
                 chkInjiHinNm2.Checked = .InjiHinNm2
                 ' The caption from the designer is replaced at run time by gstrKIKAKU_TITLE.
-                chkInjiHinNm2.Text = AppSettings.gstrKIKAKU_TITLE
+                chkInjiHinNm2.Text = FK01.gstrKIKAKU_TITLE
 
                 'chkInjiKubunKisai
                 chkInjiKubunKisai.Checked = .injiKubunKisai
@@ -368,7 +368,7 @@ Public Class FRM_DL11_002
 
 
                 'WebReport 対象にする行を条件に応じて隠す
-                If AppSettings.gunyWEB_REPORT_OPTION = ConstantDefinitions.genmWebReportOption.Ari Then
+                If FK01.gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari Then
                     lblWebReport.Visible = True
                     chkWrOn_Sei.Visible = True
                     chkWrOn_Hikae.Visible = True

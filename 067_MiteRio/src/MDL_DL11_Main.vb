@@ -17,7 +17,7 @@ Module MDL_DL11_Main
 
     Public m_Joken As New SlipPrintQuery.Joken
 
-    Public m_frmSyori As ProgressForm = Nothing
+    Public m_frmSyori As FRM_COM09_001 = Nothing
 
     Private m_mutex As Threading.Mutex
     ''' <summary>
@@ -71,16 +71,16 @@ Module MDL_DL11_Main
                 ' This must run before any window is created.
                 Application.SetCompatibleTextRenderingDefault(False)
 
-                AppSettings.gstrPgID = C_PG_ID
+                FK01.gstrPgID = C_PG_ID
 
                 '初期処理
-                If AppSettings.FK01_Initialize(True, strErrMsg) <> 0 Then
+                If FK01.FK01_Initialize(True, strErrMsg) <> 0 Then
                     ' Finally still runs here, so strErrMsg is shown and the mutex is released,
                     ' but FK01_Finalize is skipped.
                     Return
                 End If
 
-                AppSettings.FK01_WriteOpeLog("起動", "")
+                FK01.FK01_WriteOpeLog("起動", "")
 
                 Using frmMenu As DeliveryDocumentPrintForm = New DeliveryDocumentPrintForm()
                     '初期処理でエラーの場合は画面を表示しない
@@ -90,7 +90,7 @@ Module MDL_DL11_Main
                 End Using
 
                 '終了処理
-                AppSettings.FK01_Finalize()
+                FK01.FK01_Finalize()
             End If
 
         Catch ex As Exception

@@ -128,7 +128,7 @@ Module DeliveryData
             sql.AppendLine(" ELSE 0 END AS HAISO_SORT_NO, ")
             ' This setting only affects lines that have no D91 row yet. Once a row is saved, its
             ' stored time is always shown.
-            If AppCommon.gunyHAISO_SET_DEFAULT_TIME = FKDef.genmHaisoDefaultTime.None Then
+            If FK01.gunyHAISO_SET_DEFAULT_TIME = FKDef.genmHaisoDefaultTime.None Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) = 0 THEN '' ")
                 sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(D91.HAISO_TIME,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TIME, ")
@@ -141,11 +141,11 @@ Module DeliveryData
             ' Default driver for lines without a D91 row: none, the slip's TAN_CD (FromDenpyo), or
             ' otherwise the district's staff member from M27_TIKU, falling back to the customer's
             ' EIG_TNT_CD when the district has none.
-            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
+            If FK01.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) = 0 THEN '' ")
                 sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(D91.HAISO_TAN_CD,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_CD, ")
-            ElseIf AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.FromDenpyo Then
+            ElseIf FK01.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.FromDenpyo Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) = 0 THEN H.TAN_CD ")
                 sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(D91.HAISO_TAN_CD,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_CD, ")
@@ -158,13 +158,13 @@ Module DeliveryData
 
             ' The name column must follow the same setting and the same fallback order as
             ' HAISO_TAN_CD above, or the shown name will not belong to the shown code.
-            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
+            If FK01.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) = 0 THEN '' ")
                 ' The stored driver's name comes through HAI_TN, which is joined on
                 ' D91.HAISO_TAN_CD and not on the slip's staff member.
                 sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(HAI_TN.TAN_NM,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_RM, ")
-            ElseIf AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.FromDenpyo Then
+            ElseIf FK01.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.FromDenpyo Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) = 0 THEN ISNULL(DEN_TN.TAN_NM,'')  ")
                 sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(HAI_TN.TAN_NM,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_RM, ")
@@ -232,34 +232,34 @@ Module DeliveryData
             sql.AppendLine(" (B.DENKU_CD = '410' OR ")
             sql.AppendLine("  B.DENKU_CD = '420' OR ")
             sql.AppendLine("  B.DENKU_CD = '491') AND ")
-            sql.AppendLine("  B.JDATA_NO = H.JDATA_NO AND B.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  B.JDATA_NO = H.JDATA_NO AND B.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS DEN_TN ON ")
-            sql.AppendLine("  DEN_TN.TAN_CD = H.TAN_CD AND DEN_TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  DEN_TN.TAN_CD = H.TAN_CD AND DEN_TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN D91_HAISO AS D91 ON ")
             sql.AppendLine("  D91.DEN_BNR_CD = '4' AND ")
             sql.AppendLine("  D91.OUT_IN_KBN = 0 AND ")
-            sql.AppendLine("  D91.DATA_NO = H.JDATA_NO AND D91.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  D91.DATA_NO = H.JDATA_NO AND D91.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M37_HAIHEN AS M37 ON ")
             sql.AppendLine("  M37.HAIHEN_FL = '0' AND ")
-            sql.AppendLine("  M37.HAIHEN_CD = H.HAIT_KBN AND M37.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  M37.HAIHEN_CD = H.HAIT_KBN AND M37.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS HAI_TN ON ")
-            sql.AppendLine("  HAI_TN.TAN_CD = D91.HAISO_TAN_CD AND HAI_TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  HAI_TN.TAN_CD = D91.HAISO_TAN_CD AND HAI_TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M27_TIKU AS M27 ON ")
-            sql.AppendLine("  M27.TIKU_CD = H.TIKU_CD AND M27.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  M27.TIKU_CD = H.TIKU_CD AND M27.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS TIK_TN ON ")
-            sql.AppendLine("  TIK_TN.TAN_CD = M27.TAN_CD AND TIK_TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  TIK_TN.TAN_CD = M27.TAN_CD AND TIK_TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M32_TOKSK AS TK ON ")
-            sql.AppendLine("  TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS TOK_TN ON ")
-            sql.AppendLine("  TOK_TN.TAN_CD = TK.EIG_TNT_CD AND TOK_TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  TOK_TN.TAN_CD = TK.EIG_TNT_CD AND TOK_TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M50_SOUKO AS M50 ON ")
-            sql.AppendLine("  M50.SOUKO_CD = B.SOUKO_CD AND M50.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  M50.SOUKO_CD = B.SOUKO_CD AND M50.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M62_HIN_SYU AS M62 ON ")
-            sql.AppendLine("  M62.HIN_SYU_CD = B.HIN_SYU_CD AND M62.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  M62.HIN_SYU_CD = B.HIN_SYU_CD AND M62.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN (")
             ' Shipped quantities are summed per order line before the join, so each body line
             ' matches at most one row and is not repeated once per shipment.
-            sql.AppendLine("  SELECT JDATA_NO, JMEI_SEQ, SUM(URI_SUR) AS URI_SUR FROM D08_JYU_SYUKKA WHERE KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  SELECT JDATA_NO, JMEI_SEQ, SUM(URI_SUR) AS URI_SUR FROM D08_JYU_SYUKKA WHERE KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine("  GROUP BY JDATA_NO, JMEI_SEQ")
             sql.AppendLine("  ) AS SYUKKA ON ")
             sql.AppendLine("  SYUKKA.JDATA_NO = B.JDATA_NO AND SYUKKA.JMEI_SEQ = B.JMEI_SEQ ")
@@ -278,7 +278,7 @@ Module DeliveryData
                     ' changes.
                     sql.AppendLine(" H.KAISYA_CD = 'ZZZZZ' AND ")
                 End If
-                sql.AppendLine(" H.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+                sql.AppendLine(" H.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             End With
             ' UNION, not UNION ALL, removes rows that are identical in every column across
             ' branches. Rows from different branches always differ in DEN_BNR_CD or OUT_IN_KBN.
@@ -314,7 +314,7 @@ Module DeliveryData
             sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(D91.HAISO_SORT_NO, 1) ")
             sql.AppendLine(" ELSE 0 END AS HAISO_SORT_NO, ")
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TIME = FKDef.genmHaisoDefaultTime.None Then
+            If FK01.gunyHAISO_SET_DEFAULT_TIME = FKDef.genmHaisoDefaultTime.None Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) = 0 THEN '' ")
                 sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(D91.HAISO_TIME,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TIME, ")
@@ -324,11 +324,11 @@ Module DeliveryData
                 sql.AppendLine(" ELSE '' END AS HAISO_TIME, ")
             End If
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
+            If FK01.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) = 0 THEN '' ")
                 sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(D91.HAISO_TAN_CD,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_CD, ")
-            ElseIf AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.FromDenpyo Then
+            ElseIf FK01.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.FromDenpyo Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) = 0 THEN H.TAN_CD ")
                 sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(D91.HAISO_TAN_CD,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_CD, ")
@@ -339,11 +339,11 @@ Module DeliveryData
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_CD, ")
             End If
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
+            If FK01.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) = 0 THEN '' ")
                 sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(HAI_TN.TAN_NM,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_RM, ")
-            ElseIf AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.FromDenpyo Then
+            ElseIf FK01.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.FromDenpyo Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) = 0 THEN ISNULL(DEN_TN.TAN_NM,'')  ")
                 sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(HAI_TN.TAN_NM,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_RM, ")
@@ -396,32 +396,32 @@ Module DeliveryData
             sql.AppendLine("  B.NYUUKA_FL <> 1 AND ")
             sql.AppendLine(" (B.DENKU_CD = '010' OR ")
             sql.AppendLine("  B.DENKU_CD = '020') AND ")
-            sql.AppendLine("  B.HDATA_NO = H.HDATA_NO AND B.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  B.HDATA_NO = H.HDATA_NO AND B.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS DEN_TN ON ")
-            sql.AppendLine("  DEN_TN.TAN_CD = H.TAN_CD AND DEN_TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  DEN_TN.TAN_CD = H.TAN_CD AND DEN_TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN D91_HAISO AS D91 ON ")
             sql.AppendLine("  D91.DEN_BNR_CD = '0' AND ")
             sql.AppendLine("  D91.OUT_IN_KBN = 1 AND ")
-            sql.AppendLine("  D91.DATA_NO = H.HDATA_NO AND D91.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  D91.DATA_NO = H.HDATA_NO AND D91.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M37_HAIHEN AS M37 ON ")
             sql.AppendLine("  M37.HAIHEN_FL = '2' AND ")
-            sql.AppendLine("  M37.HAIHEN_CD = H.HAIT_KBN AND M37.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  M37.HAIHEN_CD = H.HAIT_KBN AND M37.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS HAI_TN ON ")
-            sql.AppendLine("  HAI_TN.TAN_CD = D91.HAISO_TAN_CD AND HAI_TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  HAI_TN.TAN_CD = D91.HAISO_TAN_CD AND HAI_TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M27_TIKU AS M27 ON ")
-            sql.AppendLine("  M27.TIKU_CD = H.TIKU_CD AND M27.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  M27.TIKU_CD = H.TIKU_CD AND M27.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS TIK_TN ON ")
-            sql.AppendLine("  TIK_TN.TAN_CD = M27.TAN_CD AND TIK_TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  TIK_TN.TAN_CD = M27.TAN_CD AND TIK_TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M42_SIRSK AS SK ON ")
-            sql.AppendLine("  SK.SIRSK_CD = H.SIRSK_CD AND SK.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  SK.SIRSK_CD = H.SIRSK_CD AND SK.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS TOK_TN ON ")
-            sql.AppendLine("  TOK_TN.TAN_CD = SK.EIG_TNT_CD AND TOK_TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  TOK_TN.TAN_CD = SK.EIG_TNT_CD AND TOK_TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M50_SOUKO AS M50 ON ")
-            sql.AppendLine("  M50.SOUKO_CD = B.SOUKO_CD AND M50.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  M50.SOUKO_CD = B.SOUKO_CD AND M50.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M62_HIN_SYU AS M62 ON ")
-            sql.AppendLine("  M62.HIN_SYU_CD = B.HIN_SYU_CD AND M62.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  M62.HIN_SYU_CD = B.HIN_SYU_CD AND M62.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN (")
-            sql.AppendLine("  SELECT HDATA_NO, HMEI_SEQ, SUM(SIR_SUR) AS SIR_SUR FROM D23_HTU_NYUUKA WHERE KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  SELECT HDATA_NO, HMEI_SEQ, SUM(SIR_SUR) AS SIR_SUR FROM D23_HTU_NYUUKA WHERE KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine("  GROUP BY HDATA_NO, HMEI_SEQ")
             sql.AppendLine("  ) AS NYUUKA ON ")
             sql.AppendLine("  NYUUKA.HDATA_NO = B.HDATA_NO AND NYUUKA.HMEI_SEQ = B.HMEI_SEQ ")
@@ -438,7 +438,7 @@ Module DeliveryData
                 If Not .chkGetIn Then
                     sql.AppendLine(" H.KAISYA_CD = 'ZZZZZ' AND ")
                 End If
-                sql.AppendLine(" H.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+                sql.AppendLine(" H.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             End With
             sql.AppendLine("UNION ")
 
@@ -479,7 +479,7 @@ Module DeliveryData
             sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN 1 ELSE ISNULL(D91_JYU.HAISO_SORT_NO, 1)  END) ")
             sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(D91_URI.HAISO_SORT_NO, 1) ")
             sql.AppendLine(" ELSE 0 END AS HAISO_SORT_NO, ")
-            If AppCommon.gunyHAISO_SET_DEFAULT_TIME = FKDef.genmHaisoDefaultTime.None Then
+            If FK01.gunyHAISO_SET_DEFAULT_TIME = FKDef.genmHaisoDefaultTime.None Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) = 0 THEN ")
                 sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN '' ELSE ISNULL(D91_JYU.HAISO_TIME,'') END) ")
                 sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(D91_URI.HAISO_TIME,'') ")
@@ -491,12 +491,12 @@ Module DeliveryData
                 sql.AppendLine(" ELSE '' END AS HAISO_TIME, ")
             End If
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
+            If FK01.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) = 0 THEN ")
                 sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN '' ELSE ISNULL(D91_JYU.HAISO_TAN_CD,'') END) ")
                 sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(D91_URI.HAISO_TAN_CD,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_CD, ")
-            ElseIf AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.FromDenpyo Then
+            ElseIf FK01.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.FromDenpyo Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) = 0 THEN ")
                 sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN H.TAN_CD ELSE ISNULL(D91_JYU.HAISO_TAN_CD,'') END) ")
                 sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(D91_URI.HAISO_TAN_CD,'') ")
@@ -509,14 +509,14 @@ Module DeliveryData
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_CD, ")
             End If
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
+            If FK01.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) = 0 THEN ")
                 sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN '' ELSE ISNULL(HAI_TN_JYU.TAN_NM,'') END) ")
                 ' HAI_TN is joined on the sale's own D91 row and HAI_TN_JYU on the order's row.
                 ' Each name must come from the same D91 row as the code it is shown with.
                 sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(HAI_TN.TAN_NM,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_RM, ")
-            ElseIf AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.FromDenpyo Then
+            ElseIf FK01.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.FromDenpyo Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) = 0 THEN ")
                 sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN ISNULL(DEN_TN.TAN_NM,'') ELSE ISNULL(HAI_TN_JYU.TAN_NM,'')  END) ")
                 sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(HAI_TN.TAN_NM,'') ")
@@ -578,39 +578,39 @@ Module DeliveryData
             sql.AppendLine(" (B.DENKU_CD = '510' OR ")
             sql.AppendLine("  B.DENKU_CD = '520' OR ")
             sql.AppendLine("  B.DENKU_CD = '591') AND ")
-            sql.AppendLine("  B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS DEN_TN ON ")
-            sql.AppendLine("  DEN_TN.TAN_CD = H.TAN_CD AND DEN_TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  DEN_TN.TAN_CD = H.TAN_CD AND DEN_TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN D91_HAISO AS D91_URI ON ")
             sql.AppendLine("  D91_URI.DEN_BNR_CD = '5' AND ")
             sql.AppendLine("  D91_URI.OUT_IN_KBN = 0 AND ")
-            sql.AppendLine("  D91_URI.DATA_NO = H.DATA_NO AND D91_URI.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  D91_URI.DATA_NO = H.DATA_NO AND D91_URI.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M37_HAIHEN AS M37 ON ")
             sql.AppendLine("  M37.HAIHEN_FL = '0' AND ")
-            sql.AppendLine("  M37.HAIHEN_CD = H.HAIT_KBN AND M37.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  M37.HAIHEN_CD = H.HAIT_KBN AND M37.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS HAI_TN ON ")
-            sql.AppendLine("  HAI_TN.TAN_CD = D91_URI.HAISO_TAN_CD AND HAI_TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  HAI_TN.TAN_CD = D91_URI.HAISO_TAN_CD AND HAI_TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             ' The order's D91 row is found through the sale header's JDATA_NO with the same
             ' OUT_IN_KBN. A sale with no source order finds nothing and falls back to its header
             ' values.
             sql.AppendLine(" LEFT JOIN D91_HAISO AS D91_JYU ON ")
             sql.AppendLine("  D91_JYU.DEN_BNR_CD = '4' AND ")
             sql.AppendLine("  D91_JYU.OUT_IN_KBN = 0 AND ")
-            sql.AppendLine("  D91_JYU.DATA_NO = H.JDATA_NO AND D91_JYU.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  D91_JYU.DATA_NO = H.JDATA_NO AND D91_JYU.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS HAI_TN_JYU ON ")
-            sql.AppendLine("  HAI_TN_JYU.TAN_CD = D91_JYU.HAISO_TAN_CD AND HAI_TN_JYU.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  HAI_TN_JYU.TAN_CD = D91_JYU.HAISO_TAN_CD AND HAI_TN_JYU.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M27_TIKU AS M27 ON ")
-            sql.AppendLine("  M27.TIKU_CD = H.TIKU_CD AND M27.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  M27.TIKU_CD = H.TIKU_CD AND M27.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS TIK_TN ON ")
-            sql.AppendLine("  TIK_TN.TAN_CD = M27.TAN_CD AND TIK_TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  TIK_TN.TAN_CD = M27.TAN_CD AND TIK_TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M32_TOKSK AS TK ON ")
-            sql.AppendLine("  TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS TOK_TN ON ")
-            sql.AppendLine("  TOK_TN.TAN_CD = TK.EIG_TNT_CD AND TOK_TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  TOK_TN.TAN_CD = TK.EIG_TNT_CD AND TOK_TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M50_SOUKO AS M50 ON ")
-            sql.AppendLine("  M50.SOUKO_CD = B.SOUKO_CD AND M50.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  M50.SOUKO_CD = B.SOUKO_CD AND M50.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M62_HIN_SYU AS M62 ON ")
-            sql.AppendLine("  M62.HIN_SYU_CD = B.HIN_SYU_CD AND M62.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  M62.HIN_SYU_CD = B.HIN_SYU_CD AND M62.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine("WHERE ")
             With m_Joken
                 If .JigyouCd <> "" Then
@@ -622,7 +622,7 @@ Module DeliveryData
                 If Not .chkGetOut Then
                     sql.AppendLine(" H.KAISYA_CD = 'ZZZZZ' AND ")
                 End If
-                sql.AppendLine(" H.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+                sql.AppendLine(" H.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             End With
             sql.AppendLine("UNION ")
 
@@ -656,7 +656,7 @@ Module DeliveryData
             sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN 1 ELSE ISNULL(D91_JYU.HAISO_SORT_NO, 1)  END) ")
             sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(D91_URI.HAISO_SORT_NO, 1) ")
             sql.AppendLine(" ELSE 0 END AS HAISO_SORT_NO, ")
-            If AppCommon.gunyHAISO_SET_DEFAULT_TIME = FKDef.genmHaisoDefaultTime.None Then
+            If FK01.gunyHAISO_SET_DEFAULT_TIME = FKDef.genmHaisoDefaultTime.None Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) = 0 THEN ")
                 sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN '' ELSE ISNULL(D91_JYU.HAISO_TIME,'') END) ")
                 sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(D91_URI.HAISO_TIME,'') ")
@@ -668,12 +668,12 @@ Module DeliveryData
                 sql.AppendLine(" ELSE '' END AS HAISO_TIME, ")
             End If
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
+            If FK01.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) = 0 THEN ")
                 sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN '' ELSE ISNULL(D91_JYU.HAISO_TAN_CD,'') END) ")
                 sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(D91_URI.HAISO_TAN_CD,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_CD, ")
-            ElseIf AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.FromDenpyo Then
+            ElseIf FK01.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.FromDenpyo Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) = 0 THEN ")
                 sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN H.TAN_CD ELSE ISNULL(D91_JYU.HAISO_TAN_CD,'') END) ")
                 sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(D91_URI.HAISO_TAN_CD,'') ")
@@ -686,12 +686,12 @@ Module DeliveryData
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_CD, ")
             End If
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
+            If FK01.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) = 0 THEN ")
                 sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN '' ELSE ISNULL(HAI_TN_JYU.TAN_NM,'') END) ")
                 sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(HAI_TN.TAN_NM,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_RM, ")
-            ElseIf AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.FromDenpyo Then
+            ElseIf FK01.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.FromDenpyo Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) = 0 THEN ")
                 sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN ISNULL(DEN_TN.TAN_NM,'') ELSE ISNULL(HAI_TN_JYU.TAN_NM,'')  END) ")
                 sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(HAI_TN.TAN_NM,'') ")
@@ -739,40 +739,40 @@ Module DeliveryData
             sql.AppendLine(" INNER JOIN D32_SIR_BD AS B ON ")
             sql.AppendLine(" (B.DENKU_CD = '110' OR ")
             sql.AppendLine("  B.DENKU_CD = '120') AND ")
-            sql.AppendLine("  B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS DEN_TN ON ")
-            sql.AppendLine("  DEN_TN.TAN_CD = H.TAN_CD AND DEN_TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  DEN_TN.TAN_CD = H.TAN_CD AND DEN_TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             ' For a purchase, D91_URI is the purchase's own row under DEN_BNR_CD '1', and D91_JYU
             ' below is the purchase order's row, found through H.HDATA_NO.
             sql.AppendLine(" LEFT JOIN D91_HAISO AS D91_URI ON ")
             sql.AppendLine("  D91_URI.DEN_BNR_CD = '1' AND ")
             sql.AppendLine("  D91_URI.OUT_IN_KBN = 1 AND ")
-            sql.AppendLine("  D91_URI.DATA_NO = H.DATA_NO AND D91_URI.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  D91_URI.DATA_NO = H.DATA_NO AND D91_URI.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M37_HAIHEN AS M37 ON ")
             sql.AppendLine("  M37.HAIHEN_FL = '2' AND ")
-            sql.AppendLine("  M37.HAIHEN_CD = H.HAIT_KBN AND M37.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  M37.HAIHEN_CD = H.HAIT_KBN AND M37.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS HAI_TN ON ")
-            sql.AppendLine("  HAI_TN.TAN_CD = D91_URI.HAISO_TAN_CD AND HAI_TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  HAI_TN.TAN_CD = D91_URI.HAISO_TAN_CD AND HAI_TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             ' The purchase inherits from the purchase order's D91 row in the same way a sale
             ' inherits from its order.
             sql.AppendLine(" LEFT JOIN D91_HAISO AS D91_JYU ON ")
             sql.AppendLine("  D91_JYU.DEN_BNR_CD = '0' AND ")
             sql.AppendLine("  D91_JYU.OUT_IN_KBN = 1 AND ")
-            sql.AppendLine("  D91_JYU.DATA_NO = H.HDATA_NO AND D91_JYU.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  D91_JYU.DATA_NO = H.HDATA_NO AND D91_JYU.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS HAI_TN_JYU ON ")
-            sql.AppendLine("  HAI_TN_JYU.TAN_CD = D91_JYU.HAISO_TAN_CD AND HAI_TN_JYU.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  HAI_TN_JYU.TAN_CD = D91_JYU.HAISO_TAN_CD AND HAI_TN_JYU.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M27_TIKU AS M27 ON ")
-            sql.AppendLine("  M27.TIKU_CD = H.TIKU_CD AND M27.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  M27.TIKU_CD = H.TIKU_CD AND M27.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS TIK_TN ON ")
-            sql.AppendLine("  TIK_TN.TAN_CD = M27.TAN_CD AND TIK_TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  TIK_TN.TAN_CD = M27.TAN_CD AND TIK_TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M42_SIRSK AS SK ON ")
-            sql.AppendLine("  SK.SIRSK_CD = H.SIRSK_CD AND SK.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  SK.SIRSK_CD = H.SIRSK_CD AND SK.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS TOK_TN ON ")
-            sql.AppendLine("  TOK_TN.TAN_CD = SK.EIG_TNT_CD AND TOK_TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  TOK_TN.TAN_CD = SK.EIG_TNT_CD AND TOK_TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M50_SOUKO AS M50 ON ")
-            sql.AppendLine("  M50.SOUKO_CD = B.SOUKO_CD AND M50.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  M50.SOUKO_CD = B.SOUKO_CD AND M50.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M62_HIN_SYU AS M62 ON ")
-            sql.AppendLine("  M62.HIN_SYU_CD = B.HIN_SYU_CD AND M62.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  M62.HIN_SYU_CD = B.HIN_SYU_CD AND M62.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine("WHERE ")
             With m_Joken
                 If .JigyouCd <> "" Then
@@ -784,7 +784,7 @@ Module DeliveryData
                 If Not .chkGetIn Then
                     sql.AppendLine(" H.KAISYA_CD = 'ZZZZZ' AND ")
                 End If
-                sql.AppendLine(" H.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+                sql.AppendLine(" H.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             End With
             sql.AppendLine("UNION ")
 
@@ -818,7 +818,7 @@ Module DeliveryData
             sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(D91.HAISO_SORT_NO, 1) ")
             sql.AppendLine(" ELSE 0 END AS HAISO_SORT_NO, ")
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TIME = FKDef.genmHaisoDefaultTime.None Then
+            If FK01.gunyHAISO_SET_DEFAULT_TIME = FKDef.genmHaisoDefaultTime.None Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) = 0 THEN '' ")
                 sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(D91.HAISO_TIME,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TIME, ")
@@ -829,11 +829,11 @@ Module DeliveryData
                 sql.AppendLine(" ELSE '' END AS HAISO_TIME, ")
             End If
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
+            If FK01.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) = 0 THEN '' ")
                 sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(D91.HAISO_TAN_CD,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_CD, ")
-            ElseIf AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.FromDenpyo Then
+            ElseIf FK01.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.FromDenpyo Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) = 0 THEN H.TAN_CD ")
                 sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(D91.HAISO_TAN_CD,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_CD, ")
@@ -844,11 +844,11 @@ Module DeliveryData
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_CD, ")
             End If
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
+            If FK01.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) = 0 THEN '' ")
                 sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(HAI_TN.TAN_NM,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_RM, ")
-            ElseIf AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.FromDenpyo Then
+            ElseIf FK01.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.FromDenpyo Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) = 0 THEN ISNULL(DEN_TN.TAN_NM,'')  ")
                 sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(HAI_TN.TAN_NM,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_RM, ")
@@ -907,37 +907,37 @@ Module DeliveryData
             sql.AppendLine(" (B.DENKU_CD = '410' OR ")
             sql.AppendLine("  B.DENKU_CD = '420' OR ")
             sql.AppendLine("  B.DENKU_CD = '491') AND ")
-            sql.AppendLine("  B.JDATA_NO = H.JDATA_NO AND B.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  B.JDATA_NO = H.JDATA_NO AND B.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS DEN_TN ON ")
-            sql.AppendLine("  DEN_TN.TAN_CD = H.TAN_CD AND DEN_TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  DEN_TN.TAN_CD = H.TAN_CD AND DEN_TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN D91_HAISO AS D91 ON ")
             sql.AppendLine("  D91.DEN_BNR_CD = '4' AND ")
             ' OUT_IN_KBN 1 keeps the incoming D91 row of an order separate from its outgoing row,
             ' which is joined with OUT_IN_KBN 0.
             sql.AppendLine("  D91.OUT_IN_KBN = 1 AND ")
-            sql.AppendLine("  D91.DATA_NO = H.JDATA_NO AND D91.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  D91.DATA_NO = H.JDATA_NO AND D91.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M37_HAIHEN AS M37 ON ")
             ' Each branch reads the HAIHEN_NM name from the M37_HAIHEN set with its own HAIHEN_FL:
             ' '0' in the outgoing branches, '1' in the incoming order and sale branches, '2' in
             ' the purchase order and purchase pickup branches, and '3' in the return branches.
             sql.AppendLine("  M37.HAIHEN_FL = '1' AND ")
-            sql.AppendLine("  M37.HAIHEN_CD = H.HAIT_KBN AND M37.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  M37.HAIHEN_CD = H.HAIT_KBN AND M37.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS HAI_TN ON ")
-            sql.AppendLine("  HAI_TN.TAN_CD = D91.HAISO_TAN_CD AND HAI_TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  HAI_TN.TAN_CD = D91.HAISO_TAN_CD AND HAI_TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M27_TIKU AS M27 ON ")
-            sql.AppendLine("  M27.TIKU_CD = H.TIKU_CD AND M27.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  M27.TIKU_CD = H.TIKU_CD AND M27.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS TIK_TN ON ")
-            sql.AppendLine("  TIK_TN.TAN_CD = M27.TAN_CD AND TIK_TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  TIK_TN.TAN_CD = M27.TAN_CD AND TIK_TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M32_TOKSK AS TK ON ")
-            sql.AppendLine("  TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS TOK_TN ON ")
-            sql.AppendLine("  TOK_TN.TAN_CD = TK.EIG_TNT_CD AND TOK_TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  TOK_TN.TAN_CD = TK.EIG_TNT_CD AND TOK_TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M50_SOUKO AS M50 ON ")
-            sql.AppendLine("  M50.SOUKO_CD = B.SOUKO_CD AND M50.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  M50.SOUKO_CD = B.SOUKO_CD AND M50.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M62_HIN_SYU AS M62 ON ")
-            sql.AppendLine("  M62.HIN_SYU_CD = B.HIN_SYU_CD AND M62.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  M62.HIN_SYU_CD = B.HIN_SYU_CD AND M62.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN (")
-            sql.AppendLine("  SELECT JDATA_NO, JMEI_SEQ, SUM(URI_SUR) AS URI_SUR FROM D08_JYU_SYUKKA WHERE KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  SELECT JDATA_NO, JMEI_SEQ, SUM(URI_SUR) AS URI_SUR FROM D08_JYU_SYUKKA WHERE KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine("  GROUP BY JDATA_NO, JMEI_SEQ")
             sql.AppendLine("  ) AS SYUKKA ON ")
             sql.AppendLine("  SYUKKA.JDATA_NO = B.JDATA_NO AND SYUKKA.JMEI_SEQ = B.JMEI_SEQ ")
@@ -957,7 +957,7 @@ Module DeliveryData
                 If Not .chkGetIn Then
                     sql.AppendLine(" H.KAISYA_CD = 'ZZZZZ' AND ")
                 End If
-                sql.AppendLine(" H.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+                sql.AppendLine(" H.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             End With
             sql.AppendLine("UNION ")
 
@@ -991,7 +991,7 @@ Module DeliveryData
             sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN 1 ELSE ISNULL(D91_JYU.HAISO_SORT_NO, 1)  END) ")
             sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(D91_URI.HAISO_SORT_NO, 1) ")
             sql.AppendLine(" ELSE 0 END AS HAISO_SORT_NO, ")
-            If AppCommon.gunyHAISO_SET_DEFAULT_TIME = FKDef.genmHaisoDefaultTime.None Then
+            If FK01.gunyHAISO_SET_DEFAULT_TIME = FKDef.genmHaisoDefaultTime.None Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) = 0 THEN ")
                 sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN '' ELSE ISNULL(D91_JYU.HAISO_TIME,'') END) ")
                 sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(D91_URI.HAISO_TIME,'') ")
@@ -1003,12 +1003,12 @@ Module DeliveryData
                 sql.AppendLine(" ELSE '' END AS HAISO_TIME, ")
             End If
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
+            If FK01.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) = 0 THEN ")
                 sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN '' ELSE ISNULL(D91_JYU.HAISO_TAN_CD,'') END) ")
                 sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(D91_URI.HAISO_TAN_CD,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_CD, ")
-            ElseIf AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.FromDenpyo Then
+            ElseIf FK01.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.FromDenpyo Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) = 0 THEN ")
                 sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN H.TAN_CD ELSE ISNULL(D91_JYU.HAISO_TAN_CD,'') END) ")
                 sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(D91_URI.HAISO_TAN_CD,'') ")
@@ -1021,12 +1021,12 @@ Module DeliveryData
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_CD, ")
             End If
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
+            If FK01.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) = 0 THEN ")
                 sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN '' ELSE ISNULL(HAI_TN_JYU.TAN_NM,'') END) ")
                 sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(HAI_TN.TAN_NM,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_RM, ")
-            ElseIf AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.FromDenpyo Then
+            ElseIf FK01.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.FromDenpyo Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) = 0 THEN ")
                 sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN ISNULL(DEN_TN.TAN_NM,'') ELSE ISNULL(HAI_TN_JYU.TAN_NM,'')  END) ")
                 sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(HAI_TN.TAN_NM,'') ")
@@ -1089,41 +1089,41 @@ Module DeliveryData
             sql.AppendLine(" (B.DENKU_CD = '510' OR ")
             sql.AppendLine("  B.DENKU_CD = '520' OR ")
             sql.AppendLine("  B.DENKU_CD = '591') AND ")
-            sql.AppendLine("  B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS DEN_TN ON ")
-            sql.AppendLine("  DEN_TN.TAN_CD = H.TAN_CD AND DEN_TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  DEN_TN.TAN_CD = H.TAN_CD AND DEN_TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN D91_HAISO AS D91_URI ON ")
             sql.AppendLine("  D91_URI.DEN_BNR_CD = '5' AND ")
             sql.AppendLine("  D91_URI.OUT_IN_KBN = 1 AND ")
-            sql.AppendLine("  D91_URI.DATA_NO = H.DATA_NO AND D91_URI.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  D91_URI.DATA_NO = H.DATA_NO AND D91_URI.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M37_HAIHEN AS M37 ON ")
             sql.AppendLine("  M37.HAIHEN_FL = '1' AND ")
-            sql.AppendLine("  M37.HAIHEN_CD = H.HAIT_KBN AND M37.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  M37.HAIHEN_CD = H.HAIT_KBN AND M37.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS HAI_TN ON ")
-            sql.AppendLine("  HAI_TN.TAN_CD = D91_URI.HAISO_TAN_CD AND HAI_TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  HAI_TN.TAN_CD = D91_URI.HAISO_TAN_CD AND HAI_TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN D91_HAISO AS D91_JYU ON ")
             sql.AppendLine("  D91_JYU.DEN_BNR_CD = '4' AND ")
             ' The incoming sale inherits from the order's incoming D91 row (OUT_IN_KBN 1), not
             ' from its outgoing one.
             sql.AppendLine("  D91_JYU.OUT_IN_KBN = 1 AND ")
-            sql.AppendLine("  D91_JYU.DATA_NO = H.JDATA_NO AND D91_JYU.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  D91_JYU.DATA_NO = H.JDATA_NO AND D91_JYU.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS HAI_TN_JYU ON ")
-            sql.AppendLine("  HAI_TN_JYU.TAN_CD = D91_JYU.HAISO_TAN_CD AND HAI_TN_JYU.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  HAI_TN_JYU.TAN_CD = D91_JYU.HAISO_TAN_CD AND HAI_TN_JYU.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M27_TIKU AS M27 ON ")
-            sql.AppendLine("  M27.TIKU_CD = H.TIKU_CD AND M27.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  M27.TIKU_CD = H.TIKU_CD AND M27.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS TIK_TN ON ")
-            sql.AppendLine("  TIK_TN.TAN_CD = M27.TAN_CD AND TIK_TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  TIK_TN.TAN_CD = M27.TAN_CD AND TIK_TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M32_TOKSK AS TK ON ")
-            sql.AppendLine("  TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS TOK_TN ON ")
-            sql.AppendLine("  TOK_TN.TAN_CD = TK.EIG_TNT_CD AND TOK_TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  TOK_TN.TAN_CD = TK.EIG_TNT_CD AND TOK_TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M50_SOUKO AS M50 ON ")
-            sql.AppendLine("  M50.SOUKO_CD = B.SOUKO_CD AND M50.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  M50.SOUKO_CD = B.SOUKO_CD AND M50.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M62_HIN_SYU AS M62 ON ")
-            sql.AppendLine("  M62.HIN_SYU_CD = B.HIN_SYU_CD AND M62.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  M62.HIN_SYU_CD = B.HIN_SYU_CD AND M62.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN (")
             sql.AppendLine("  SELECT DATA_NO, MEI_SEQ, SUM(HENK_SUR) AS HENK_SUR FROM D13_URI_HENKYAK ")
-            sql.AppendLine("  WHERE KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  WHERE KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine("  GROUP BY DATA_NO, MEI_SEQ")
             sql.AppendLine("  ) AS HENK ON ")
             sql.AppendLine("  HENK.DATA_NO = B.DATA_NO AND HENK.MEI_SEQ = B.MEI_SEQ ")
@@ -1140,7 +1140,7 @@ Module DeliveryData
                 If Not .chkGetIn Then
                     sql.AppendLine(" H.KAISYA_CD = 'ZZZZZ' AND ")
                 End If
-                sql.AppendLine(" H.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+                sql.AppendLine(" H.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             End With
             sql.AppendLine("UNION ")
 
@@ -1175,7 +1175,7 @@ Module DeliveryData
             sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(D91.HAISO_SORT_NO, 1) ")
             sql.AppendLine(" ELSE 0 END AS HAISO_SORT_NO, ")
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TIME = FKDef.genmHaisoDefaultTime.None Then
+            If FK01.gunyHAISO_SET_DEFAULT_TIME = FKDef.genmHaisoDefaultTime.None Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) = 0 THEN '' ")
                 sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(D91.HAISO_TIME,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TIME, ")
@@ -1186,11 +1186,11 @@ Module DeliveryData
                 sql.AppendLine(" ELSE '' END AS HAISO_TIME, ")
             End If
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
+            If FK01.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) = 0 THEN '' ")
                 sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(D91.HAISO_TAN_CD,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_CD, ")
-            ElseIf AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.FromDenpyo Then
+            ElseIf FK01.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.FromDenpyo Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) = 0 THEN H.TAN_CD ")
                 sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(D91.HAISO_TAN_CD,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_CD, ")
@@ -1201,11 +1201,11 @@ Module DeliveryData
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_CD, ")
             End If
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
+            If FK01.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) = 0 THEN '' ")
                 sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(HAI_TN.TAN_NM,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_RM, ")
-            ElseIf AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.FromDenpyo Then
+            ElseIf FK01.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.FromDenpyo Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) = 0 THEN ISNULL(DEN_TN.TAN_NM,'')  ")
                 sql.AppendLine("      WHEN H.HAIT_KBN = '2000' AND ISNULL(D91.DATA_NO, 0) <> 0 THEN ISNULL(HAI_TN.TAN_NM,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_RM, ")
@@ -1250,34 +1250,34 @@ Module DeliveryData
             sql.AppendLine("  B.NYUUKA_FL <> 1 AND ")
             sql.AppendLine(" (B.DENKU_CD = '010' OR ")
             sql.AppendLine("  B.DENKU_CD = '020') AND ")
-            sql.AppendLine("  B.HDATA_NO = H.HDATA_NO AND B.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  B.HDATA_NO = H.HDATA_NO AND B.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS DEN_TN ON ")
-            sql.AppendLine("  DEN_TN.TAN_CD = H.TAN_CD AND DEN_TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  DEN_TN.TAN_CD = H.TAN_CD AND DEN_TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN D91_HAISO AS D91 ON ")
             sql.AppendLine("  D91.DEN_BNR_CD = '0' AND ")
             ' OUT_IN_KBN 0 separates this D91 row from the pickup row (OUT_IN_KBN 1) of the same
             ' purchase order.
             sql.AppendLine("  D91.OUT_IN_KBN = 0 AND ")
-            sql.AppendLine("  D91.DATA_NO = H.HDATA_NO AND D91.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  D91.DATA_NO = H.HDATA_NO AND D91.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M37_HAIHEN AS M37 ON ")
             sql.AppendLine("  M37.HAIHEN_FL = '3' AND ")
-            sql.AppendLine("  M37.HAIHEN_CD = H.HAIT_KBN AND M37.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  M37.HAIHEN_CD = H.HAIT_KBN AND M37.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS HAI_TN ON ")
-            sql.AppendLine("  HAI_TN.TAN_CD = D91.HAISO_TAN_CD AND HAI_TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  HAI_TN.TAN_CD = D91.HAISO_TAN_CD AND HAI_TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M27_TIKU AS M27 ON ")
-            sql.AppendLine("  M27.TIKU_CD = H.TIKU_CD AND M27.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  M27.TIKU_CD = H.TIKU_CD AND M27.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS TIK_TN ON ")
-            sql.AppendLine("  TIK_TN.TAN_CD = M27.TAN_CD AND TIK_TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  TIK_TN.TAN_CD = M27.TAN_CD AND TIK_TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M42_SIRSK AS SK ON ")
-            sql.AppendLine("  SK.SIRSK_CD = H.SIRSK_CD AND SK.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  SK.SIRSK_CD = H.SIRSK_CD AND SK.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS TOK_TN ON ")
-            sql.AppendLine("  TOK_TN.TAN_CD = SK.EIG_TNT_CD AND TOK_TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  TOK_TN.TAN_CD = SK.EIG_TNT_CD AND TOK_TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M50_SOUKO AS M50 ON ")
-            sql.AppendLine("  M50.SOUKO_CD = B.SOUKO_CD AND M50.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  M50.SOUKO_CD = B.SOUKO_CD AND M50.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M62_HIN_SYU AS M62 ON ")
-            sql.AppendLine("  M62.HIN_SYU_CD = B.HIN_SYU_CD AND M62.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  M62.HIN_SYU_CD = B.HIN_SYU_CD AND M62.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN (")
-            sql.AppendLine("  SELECT HDATA_NO, HMEI_SEQ, SUM(SIR_SUR) AS SIR_SUR FROM D23_HTU_NYUUKA WHERE KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  SELECT HDATA_NO, HMEI_SEQ, SUM(SIR_SUR) AS SIR_SUR FROM D23_HTU_NYUUKA WHERE KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine("  GROUP BY HDATA_NO, HMEI_SEQ")
             sql.AppendLine("  ) AS NYUUKA ON ")
             sql.AppendLine("  NYUUKA.HDATA_NO = B.HDATA_NO AND NYUUKA.HMEI_SEQ = B.HMEI_SEQ ")
@@ -1295,7 +1295,7 @@ Module DeliveryData
                 If Not .chkGetOut Then
                     sql.AppendLine(" H.KAISYA_CD = 'ZZZZZ' AND ")
                 End If
-                sql.AppendLine(" H.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+                sql.AppendLine(" H.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             End With
             sql.AppendLine("UNION ")
 
@@ -1330,7 +1330,7 @@ Module DeliveryData
             sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN 1 ELSE ISNULL(D91_JYU.HAISO_SORT_NO, 1)  END) ")
             sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(D91_URI.HAISO_SORT_NO, 1) ")
             sql.AppendLine(" ELSE 0 END AS HAISO_SORT_NO, ")
-            If AppCommon.gunyHAISO_SET_DEFAULT_TIME = FKDef.genmHaisoDefaultTime.None Then
+            If FK01.gunyHAISO_SET_DEFAULT_TIME = FKDef.genmHaisoDefaultTime.None Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) = 0 THEN ")
                 sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN '' ELSE ISNULL(D91_JYU.HAISO_TIME,'') END) ")
                 sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(D91_URI.HAISO_TIME,'') ")
@@ -1342,12 +1342,12 @@ Module DeliveryData
                 sql.AppendLine(" ELSE '' END AS HAISO_TIME, ")
             End If
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
+            If FK01.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) = 0 THEN ")
                 sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN '' ELSE ISNULL(D91_JYU.HAISO_TAN_CD,'') END) ")
                 sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(D91_URI.HAISO_TAN_CD,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_CD, ")
-            ElseIf AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.FromDenpyo Then
+            ElseIf FK01.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.FromDenpyo Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) = 0 THEN ")
                 sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN H.TAN_CD ELSE ISNULL(D91_JYU.HAISO_TAN_CD,'') END) ")
                 sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(D91_URI.HAISO_TAN_CD,'') ")
@@ -1360,12 +1360,12 @@ Module DeliveryData
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_CD, ")
             End If
 
-            If AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
+            If FK01.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.Nasi Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) = 0 THEN ")
                 sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN '' ELSE ISNULL(HAI_TN_JYU.TAN_NM,'') END) ")
                 sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(HAI_TN.TAN_NM,'') ")
                 sql.AppendLine(" ELSE '' END AS HAISO_TAN_RM, ")
-            ElseIf AppCommon.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.FromDenpyo Then
+            ElseIf FK01.gunyHAISO_SET_DEFAULT_TANTO = FKDef.genmHaisoDefaultTanto.FromDenpyo Then
                 sql.AppendLine(" CASE WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) = 0 THEN ")
                 sql.AppendLine("    (CASE WHEN ISNULL(D91_JYU.DATA_NO, 0) = 0 THEN ISNULL(DEN_TN.TAN_NM,'') ELSE ISNULL(HAI_TN_JYU.TAN_NM,'')  END) ")
                 sql.AppendLine(" WHEN H.HAIT_KBN = '2000' AND ISNULL(D91_URI.DATA_NO, 0) <> 0 THEN ISNULL(HAI_TN.TAN_NM,'') ")
@@ -1413,42 +1413,42 @@ Module DeliveryData
             sql.AppendLine(" INNER JOIN D32_SIR_BD AS B ON ")
             sql.AppendLine(" (B.DENKU_CD = '110' OR ")
             sql.AppendLine("  B.DENKU_CD = '120') AND ")
-            sql.AppendLine("  B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS DEN_TN ON ")
-            sql.AppendLine("  DEN_TN.TAN_CD = H.TAN_CD AND DEN_TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  DEN_TN.TAN_CD = H.TAN_CD AND DEN_TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN D91_HAISO AS D91_URI ON ")
             sql.AppendLine("  D91_URI.DEN_BNR_CD = '1' AND ")
             sql.AppendLine("  D91_URI.OUT_IN_KBN = 0 AND ")
-            sql.AppendLine("  D91_URI.DATA_NO = H.DATA_NO AND D91_URI.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  D91_URI.DATA_NO = H.DATA_NO AND D91_URI.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M37_HAIHEN AS M37 ON ")
             sql.AppendLine("  M37.HAIHEN_FL = '3' AND ")
-            sql.AppendLine("  M37.HAIHEN_CD = H.HAIT_KBN AND M37.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  M37.HAIHEN_CD = H.HAIT_KBN AND M37.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS HAI_TN ON ")
-            sql.AppendLine("  HAI_TN.TAN_CD = D91_URI.HAISO_TAN_CD AND HAI_TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  HAI_TN.TAN_CD = D91_URI.HAISO_TAN_CD AND HAI_TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN D91_HAISO AS D91_JYU ON ")
             sql.AppendLine("  D91_JYU.DEN_BNR_CD = '0' AND ")
             ' The purchase order's return row (OUT_IN_KBN 0) is the one inherited here.
             sql.AppendLine("  D91_JYU.OUT_IN_KBN = 0 AND ")
-            sql.AppendLine("  D91_JYU.DATA_NO = H.HDATA_NO AND D91_JYU.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  D91_JYU.DATA_NO = H.HDATA_NO AND D91_JYU.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS HAI_TN_JYU ON ")
-            sql.AppendLine("  HAI_TN_JYU.TAN_CD = D91_JYU.HAISO_TAN_CD AND HAI_TN_JYU.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  HAI_TN_JYU.TAN_CD = D91_JYU.HAISO_TAN_CD AND HAI_TN_JYU.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M27_TIKU AS M27 ON ")
-            sql.AppendLine("  M27.TIKU_CD = H.TIKU_CD AND M27.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  M27.TIKU_CD = H.TIKU_CD AND M27.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS TIK_TN ON ")
-            sql.AppendLine("  TIK_TN.TAN_CD = M27.TAN_CD AND TIK_TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  TIK_TN.TAN_CD = M27.TAN_CD AND TIK_TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M42_SIRSK AS SK ON ")
-            sql.AppendLine("  SK.SIRSK_CD = H.SIRSK_CD AND SK.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  SK.SIRSK_CD = H.SIRSK_CD AND SK.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M29_TANTO AS TOK_TN ON ")
-            sql.AppendLine("  TOK_TN.TAN_CD = SK.EIG_TNT_CD AND TOK_TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  TOK_TN.TAN_CD = SK.EIG_TNT_CD AND TOK_TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M50_SOUKO AS M50 ON ")
-            sql.AppendLine("  M50.SOUKO_CD = B.SOUKO_CD AND M50.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  M50.SOUKO_CD = B.SOUKO_CD AND M50.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN M62_HIN_SYU AS M62 ON ")
-            sql.AppendLine("  M62.HIN_SYU_CD = B.HIN_SYU_CD AND M62.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  M62.HIN_SYU_CD = B.HIN_SYU_CD AND M62.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine(" LEFT JOIN (")
             ' Returned purchase quantities are subtracted. For example, 8 bought and 3 returned
             ' gives 5.
             sql.AppendLine("  SELECT DATA_NO, MEI_SEQ, SUM(HENK_SUR) AS HENK_SUR FROM D33_SIR_HENKYAK ")
-            sql.AppendLine("  WHERE KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine("  WHERE KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             sql.AppendLine("  GROUP BY DATA_NO, MEI_SEQ")
             sql.AppendLine("  ) AS HENK ON ")
             sql.AppendLine("  HENK.DATA_NO = B.DATA_NO AND HENK.MEI_SEQ = B.MEI_SEQ ")
@@ -1467,7 +1467,7 @@ Module DeliveryData
                 If Not .chkGetOut Then
                     sql.AppendLine(" H.KAISYA_CD = 'ZZZZZ' AND ")
                 End If
-                sql.AppendLine(" H.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+                sql.AppendLine(" H.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             End With
             ' Every branch must produce the same columns in the same order, because the outer
             ' WHERE and the sort use them by name.
@@ -1515,10 +1515,10 @@ Module DeliveryData
 
             ' The outer query ends with the company condition, so every optional filter above can
             ' end with AND.
-            sql.AppendLine(" DATA.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            sql.AppendLine(" DATA.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
             '# 検索実行
-            If AppCommon.gcnnMain.ExecuteAdapter(sql.ToString(), Deliveries, "Moto") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(sql.ToString(), Deliveries, "Moto") < 0 Then
                 ' On a load error, PO_ErrMsg carries this fixed text instead of the exception
                 ' text.
                 PO_ErrMsg = "データの読み込みに失敗しました"
@@ -1544,7 +1544,7 @@ Module DeliveryData
         ' inserted and all other lines are updated. Returns Ret_Normal only after Commit;
         ' otherwise returns Ret_Err with PO_ErrMsg set.
         Dim sql As New System.Text.StringBuilder
-        Dim Rtn As CommonDefs.Com01Err
+        Dim Rtn As Com01Def.Com01Err
         Dim RtnChk As Integer
         Dim RtnInt As Integer = Com01Rtn.C_ERROR
 
@@ -1554,10 +1554,10 @@ Module DeliveryData
             PO_ErrMsg = ""
 
             '# トランザクション開始
-            Rtn = AppCommon.gcnnMain.BeginTrans
+            Rtn = FK01.gcnnMain.BeginTrans
             ' If the transaction cannot be started, nothing is written and blnTrn stays False, so
             ' no rollback is attempted.
-            If Rtn <> CommonDefs.Com01Err.Ok Then
+            If Rtn <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -1599,7 +1599,7 @@ Module DeliveryData
                     sql.AppendLine(" INPMAN ")
                     sql.AppendLine(") VALUES (")
                     '更新ヘッダー情報
-                    sql.AppendLine(" '" & AppCommon.gstrKaiCd & "',")
+                    sql.AppendLine(" '" & FK01.gstrKaiCd & "',")
                     ' DEN_BNR_CD is an Integer in DeliveryRow but is written as a quoted string,
                     ' matching the '0', '1', '4', '5' literals the query compares against.
                     sql.AppendLine(" '" & PI_List(i).DEN_BNR_CD & "',")
@@ -1618,27 +1618,27 @@ Module DeliveryData
                     sql.AppendLine(" N'" & Replace(PI_List(i).HAISO_MEMO2, "'", "''") & "',")
                     ' TRK_YMD and MNT_YMD take the server's time, not the client's. Each column
                     ' calls GetSvrTime separately.
-                    sql.AppendLine(" '" & AppCommon.gcnnMain.GetSvrTime(False) & "', ")
-                    sql.AppendLine(" '" & AppCommon.gcnnMain.GetSvrTime(False) & "', ")
-                    sql.AppendLine(" '" & AppCommon.gstrInpMan & "' ")
+                    sql.AppendLine(" '" & FK01.gcnnMain.GetSvrTime(False) & "', ")
+                    sql.AppendLine(" '" & FK01.gcnnMain.GetSvrTime(False) & "', ")
+                    sql.AppendLine(" '" & FK01.gstrInpMan & "' ")
 
                     sql.AppendLine(") ")
 
                     '# 更新SQL実行
-                    Rtn = AppCommon.gcnnMain.RunSql(sql.ToString, 0)
+                    Rtn = FK01.gcnnMain.RunSql(sql.ToString, 0)
 
                     '# 実行結果確認
-                    If Rtn = CommonDefs.Com01Err.PrKeyErr Then
+                    If Rtn = Com01Def.Com01Err.PrKeyErr Then
                         ' PrKeyErr means a row with the same key was inserted after the existence
                         ' check passed, by this or another terminal.
                         PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf & _
                                     "(" & PI_List(i).MESSAGE & ")"
                         Exit Try
-                    ElseIf Rtn = CommonDefs.Com01Err.LockErr Then
+                    ElseIf Rtn = Com01Def.Com01Err.LockErr Then
                         PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & _
                                     "(" & PI_List(i).MESSAGE & ")"
                         Exit Try
-                    ElseIf Rtn <> CommonDefs.Com01Err.Ok Then
+                    ElseIf Rtn <> Com01Def.Com01Err.Ok Then
                         PO_ErrMsg = "配送データの追加に失敗しました。" & vbCrLf & _
                                     "(" & PI_List(i).MESSAGE & ")"
                         Exit Try
@@ -1671,21 +1671,21 @@ Module DeliveryData
                     sql.AppendLine(" HAISO_TAN_CD = '" & Replace(PI_List(i).HAISO_TAN_CD, "'", "''") & "', ")
                     sql.AppendLine(" HAISO_MEMO1 = N'" & Replace(PI_List(i).HAISO_MEMO1, "'", "''") & "', ")
                     sql.AppendLine(" HAISO_MEMO2 = N'" & Replace(PI_List(i).HAISO_MEMO2, "'", "''") & "', ")
-                    sql.AppendLine(" MNT_YMD = '" & AppCommon.gcnnMain.GetSvrTime(False) & "',")
-                    sql.AppendLine(" INPMAN = '" & AppCommon.gstrInpMan & "' ")
+                    sql.AppendLine(" MNT_YMD = '" & FK01.gcnnMain.GetSvrTime(False) & "',")
+                    sql.AppendLine(" INPMAN = '" & FK01.gstrInpMan & "' ")
                     sql.AppendLine("WHERE ")
                     ' The row is matched on the same four key columns as the existence check, the
                     ' lock and the query's D91 joins.
                     sql.AppendLine(" DEN_BNR_CD = '" & PI_List(i).DEN_BNR_CD & "' AND")
                     sql.AppendLine(" DATA_NO = " & PI_List(i).DATA_NO & " AND")
                     sql.AppendLine(" OUT_IN_KBN = " & PI_List(i).OUT_IN_KBN & " AND")
-                    sql.AppendLine(" KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+                    sql.AppendLine(" KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
                     '# 更新SQL実行
-                    Rtn = AppCommon.gcnnMain.RunSql(sql.ToString, 0)
+                    Rtn = FK01.gcnnMain.RunSql(sql.ToString, 0)
 
                     '# 実行結果確認
-                    If Rtn < CommonDefs.Com01Err.Ok Then
+                    If Rtn < Com01Def.Com01Err.Ok Then
                         PO_ErrMsg = "配送データの更新に失敗しました"
                         Exit Try
                     End If
@@ -1693,7 +1693,7 @@ Module DeliveryData
             Next
 
             '# コミット
-            AppCommon.gcnnMain.Commit()
+            FK01.gcnnMain.Commit()
             ' This is cleared only after Commit returns. If Commit throws, the flag is still True
             ' and the Finally block rolls back.
             blnTrn = False
@@ -1712,7 +1712,7 @@ Module DeliveryData
             ' by Commit.
             If RtnInt <> Com01Rtn.C_NORMAL And blnTrn Then
                 '# ロールバック
-                AppCommon.gcnnMain.RollBack()
+                FK01.gcnnMain.RollBack()
                 blnTrn = False
             End If
         End Try
@@ -1726,7 +1726,7 @@ Module DeliveryData
         ' Reads the D91_HAISO row keyed by DEN_BNR_CD, DATA_NO, OUT_IN_KBN and the company code.
         ' The DataSet is always disposed in Finally.
         Dim RtnInt As Integer = Com01Rtn.C_ERROR
-        Dim Rtn As CommonDefs.Com01Err
+        Dim Rtn As Com01Def.Com01Err
         Dim strSql As String
         Dim ds As DataSet = Nothing
 
@@ -1743,20 +1743,20 @@ Module DeliveryData
             strSql += " D91.DEN_BNR_CD = '" & PI_List.DEN_BNR_CD & "' AND"
             strSql += " D91.DATA_NO = " & PI_List.DATA_NO & " AND"
             strSql += " D91.OUT_IN_KBN = " & PI_List.OUT_IN_KBN & " AND"
-            strSql += " D91.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' "
+            strSql += " D91.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             ds = New DataSet
-            Rtn = AppCommon.gcnnMain.ExecuteAdapter(strSql, ds, "")
+            Rtn = FK01.gcnnMain.ExecuteAdapter(strSql, ds, "")
 
             ' Result mapping: Ok with at least one row gives Ret_Normal. Inv gives Ret_NoData. Ok
             ' with no rows, any other error and an exception all leave Ret_Err.
             Select Case Rtn
-                Case CommonDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     If ds.Tables(0).Rows.Count > 0 Then
                         RtnInt = Com01Rtn.C_NORMAL
                         Exit Try
                     End If
-                Case CommonDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     RtnInt = Com01Rtn.C_ERROR_NOTFOUND
             End Select
 
@@ -1785,7 +1785,7 @@ Module DeliveryData
         ' Called only from Kosin_D91_HAISO, inside its transaction, so the lock taken by WITH
         ' (UPDLOCK) lasts until that transaction commits or rolls back. The row is matched on the
         ' same four key columns as the UPDATE.
-        Dim Rtn As CommonDefs.Com01Err
+        Dim Rtn As Com01Def.Com01Err
         Dim sql As New System.Text.StringBuilder
         Dim RtnInt As Integer = Com01Rtn.C_ERROR
         Dim DS As DataSet = Nothing
@@ -1799,17 +1799,17 @@ Module DeliveryData
             sql.AppendLine("D91.DEN_BNR_CD = '" & PI_List.DEN_BNR_CD & "' AND ")
             sql.AppendLine("D91.DATA_NO = " & PI_List.DATA_NO & " AND ")
             sql.AppendLine("D91.OUT_IN_KBN = " & PI_List.OUT_IN_KBN & " AND ")
-            sql.AppendLine("D91.KAISYA_CD = '" & AppCommon.gstrKaiCd & "'  ")
+            sql.AppendLine("D91.KAISYA_CD = '" & FK01.gstrKaiCd & "'  ")
 
             DS = New DataSet
-            Rtn = AppCommon.gcnnMain.ExecuteAdapter(sql.ToString, DS, "")
+            Rtn = FK01.gcnnMain.ExecuteAdapter(sql.ToString, DS, "")
 
-            If Rtn = CommonDefs.Com01Err.LockErr Then
+            If Rtn = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の処理で処理中のためロックできません"
-            ElseIf Rtn <> CommonDefs.Com01Err.Ok Then
+            ElseIf Rtn <> Com01Def.Com01Err.Ok Then
                 ' Inv, meaning no row was found, counts as success even though no lock is held.
                 ' Only LockErr and other errors stop the save.
-                If Rtn = CommonDefs.Com01Err.Inv Then
+                If Rtn = Com01Def.Com01Err.Inv Then
                     RtnInt = Com01Rtn.C_NORMAL
                 Else
                     PO_ErrMsg = "ロックに失敗しました。"
@@ -1882,8 +1882,8 @@ Module DeliveryData
             kikanFr = ""
             kikanTo = ""
             '事業所CD
-            If AppCommon.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
-                JigyouCd = AppCommon.gstrInpJigyou
+            If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
+                JigyouCd = FK01.gstrInpJigyou
             Else
                 JigyouCd = ""
             End If

@@ -1,5 +1,5 @@
 Partial Class DeliveryListForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
     Friend WithEvents Label1 As Label
     Friend WithEvents Label4 As Label

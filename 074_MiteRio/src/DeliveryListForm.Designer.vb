@@ -1,5 +1,5 @@
 Partial Class DeliveryListForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
     'メモ: 以下のプロシージャは Windows フォーム デザイナーで必要です。
     'Windows フォーム デザイナーを使用して変更できます。  

@@ -3,7 +3,7 @@ Imports FarPoint.Win.Spread.CellType
 
 
 Partial Public Class DeliveryListForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 #Region "定数定義"
     '------------------------------------------------------------------------------
     '   定数定義
@@ -210,16 +210,16 @@ Partial Public Class DeliveryListForm
             End Select
 
             ' 権限チェック
-            rtn = AppCommon.FK01_GetKengen(strStartPGID, AppCommon.gstrInpMan, prog, strMSG)
+            rtn = FK01.FK01_GetKengen(strStartPGID, FK01.gstrInpMan, prog, strMSG)
             ' On failure FK01_GetKengen leaves its reason in strMSG, which Finally shows.
             If rtn <> C_NORMAL Then Exit Sub
 
             ' EXE実行パスの取得
             strPath = ""
-            Call Com05.Com05_PathBuild(AppCommon.gstrExeDirNm, strJyutyuPath, strPath)
+            Call Com05.Com05_PathBuild(FK01.gstrExeDirNm, strJyutyuPath, strPath)
 
             '----- 権限が書き込み可能か照会可能かをチェック
-            If Not (AppCommon.FK01_Kengen_CanEdit(prog) Or AppCommon.FK01_Kengen_CanSyokai(prog)) Then Exit Sub
+            If Not (FK01.FK01_Kengen_CanEdit(prog) Or FK01.FK01_Kengen_CanSyokai(prog)) Then Exit Sub
 
             '----- 起動用パラメータを設定
             ' コマンドライン引数
@@ -234,12 +234,12 @@ Partial Public Class DeliveryListForm
             Dim strPrm As String
             ' Arguments are joined with single spaces, so a value that contains a space shifts
             ' the positions the launched program reads. "0" requests correction mode.
-            strPrm = AppCommon.gstrKaiCd & " " & AppCommon.gstrInpMan & " " & AppCommon.gstrTanmatu & " " & _
-                     AppCommon.gstrTanmatuName & " " & "0 即時修正 " & pstrDenpyouNo
+            strPrm = FK01.gstrKaiCd & " " & FK01.gstrInpMan & " " & FK01.gstrTanmatu & " " & _
+                     FK01.gstrTanmatuName & " " & "0 即時修正 " & pstrDenpyouNo
 
             ' プログラム起動
             Dim hWnd As IntPtr
-            rtn = AppCommon.FK01_FncCheckHyojiPG(strStartPGID, hWnd, strMSG)
+            rtn = FK01.FK01_FncCheckHyojiPG(strStartPGID, hWnd, strMSG)
             If rtn < C_NORMAL Then
                 Exit Sub
             End If
@@ -252,7 +252,7 @@ Partial Public Class DeliveryListForm
             '変数初期化
             Dim errFActiveTaskName As String = ""
             Dim errStartPGID As String = ""
-            rtn = AppCommon.FK01_FncEntry_PGID(strStartPGID, errFActiveTaskName, errStartPGID, strMSG, False)
+            rtn = FK01.FK01_FncEntry_PGID(strStartPGID, errFActiveTaskName, errStartPGID, strMSG, False)
             If rtn <> C_NORMAL Then
                 ' A positive return means another terminal holds the program. A negative one
                 ' keeps the message from the call.
@@ -665,7 +665,7 @@ Partial Public Class DeliveryListForm
                     ' and F5 is enabled.
                     .Cells(m_curRow, 0).Value = "1"
                     .RowHeader.Rows(m_curRow).BackColor = gcolorChangeRow
-                    Call SyoriBtnChg(CommonBaseForm.SyoriBtnIdxCom.F5, CommonBaseForm.SyoriBtnState.CanUse)
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, FRM_COM01_001.SyoriBtnState.CanUse)
                 End If
 
             End With

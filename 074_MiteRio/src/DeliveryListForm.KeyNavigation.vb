@@ -4,7 +4,7 @@ Imports GrapeCity.Win.Editors
 Imports GrapeCity.Spreadsheet
 
 Partial Public Class DeliveryListForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
     Private Enum MyMode
 
@@ -68,7 +68,7 @@ Partial Public Class DeliveryListForm
         Try
             ' While a drop-down list is open, the keys are left to the list and nothing is handled
             ' here.
-            If ControlDefs.GetCustomControlIsDroppedDown(sender) = True Then
+            If CtlDef.GetCustomControlIsDroppedDown(sender) = True Then
                 Exit Try
             End If
 
@@ -327,11 +327,11 @@ Partial Public Class DeliveryListForm
         Dim intRowCnt As Integer
         Dim I As Integer
         Dim strSQL As String
-        Dim FncRtn As CommonDefs.Com01Err
+        Dim FncRtn As Com01Def.Com01Err
         Dim cbo As Ctl_GcColorCombo
         Dim UBound_PO_CboBox As Integer
 
-        Dim ComNO As Integer = CommonDefs.Com01Err.Ers
+        Dim ComNO As Integer = Com01Def.Com01Err.Ers
 
         Try
             PO_ErrMsg = ""
@@ -367,8 +367,8 @@ Partial Public Class DeliveryListForm
             If FncRtn < 0 Then
                 PO_ErrMsg = "担当者マスタの読み込みに失敗しました。"
                 Exit Try
-            ElseIf FncRtn = CommonDefs.Com01Err.Inv Then
-                ComNO = CommonDefs.Com01Err.Inv
+            ElseIf FncRtn = Com01Def.Com01Err.Inv Then
+                ComNO = Com01Def.Com01Err.Inv
                 PO_ErrMsg = "担当者マスタにデータが登録されていません。"
                 Exit Try
             End If
@@ -387,7 +387,7 @@ Partial Public Class DeliveryListForm
                 cbo.SelectedIndex = 0
 
             Next
-            ComNO = CommonDefs.Com01Err.Ok
+            ComNO = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim st As New System.Diagnostics.StackTrace()

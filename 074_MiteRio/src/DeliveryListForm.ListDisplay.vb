@@ -3,7 +3,7 @@ Option Explicit On
 Imports FarPoint.Win.Spread
 
 Partial Public Class DeliveryListForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
 #Region "定数定義"
 

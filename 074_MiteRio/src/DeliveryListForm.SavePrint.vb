@@ -1,5 +1,5 @@
 Partial Public Class DeliveryListForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
 #Disable Warning BC42105 ' 関数はすべてのコード パスの値を返すわけではありません
 
@@ -18,7 +18,7 @@ Partial Public Class DeliveryListForm
         '戻値：0 ...... 該当あり
         '     ：15 ..... 該当なし
 
-        Dim Com01 As CommonDefs.Com01Err
+        Dim Com01 As Com01Def.Com01Err
         Dim strSQL As String
         Dim DS_Handle As DataSet = Nothing
         Dim intRtn As Integer = C_ERROR
@@ -53,7 +53,7 @@ Partial Public Class DeliveryListForm
 
             ' Inv means no matching row. This returns 15, and no message is shown because
             ' PO_ErrMsg stays empty.
-            If Com01 = CommonDefs.Com01Err.Inv Then     '該当なし
+            If Com01 = Com01Def.Com01Err.Inv Then     '該当なし
                 intRtn = C_ERROR_NOTFOUND
                 Exit Try
             End If
@@ -711,7 +711,7 @@ Partial Public Class DeliveryListForm
                     .Cell("**品名", 0, lngRecCount).Value = CStr(dtrRow("HIN_NM1"))
                     .Cell("**型番・規格", 0, lngRecCount).Value = CStr(dtrRow("KIKAKU"))
                     .Cell("**品名１＋２", 0, lngRecCount).Value = CStr(dtrRow("HIN_NM1")) & " " & CStr(dtrRow("KIKAKU"))
-                    .Cell("**数量", 0, lngRecCount).Attr.Format = AppCommon.gstrFmtSurSyosuDisp
+                    .Cell("**数量", 0, lngRecCount).Attr.Format = FK01.gstrFmtSurSyosuDisp
                     .Cell("**数量", 0, lngRecCount).Attr.HorizontalAlignment = AdvanceSoftware.VBReport.HorizontalAlignment.Right
                     .Cell("**数量", 0, lngRecCount).Value = CDec(dtrRow("SUR"))
                     .Cell("**倉庫略名", 0, lngRecCount).Value = CStr(dtrRow("SOUKO_RM"))

@@ -7,7 +7,7 @@ Imports GrapeCity.Win.Editors
 Imports VBReportPaperManger
 
 Partial Public Class DeliveryListForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
     Private m_SpdMouseDownFlg As Boolean = False     'クリックにてセル編集できた時にはDOWNイベント後にENTERイベントがくるため
     Private m_SumiBackColor As Color = Color.LightGray
@@ -33,26 +33,26 @@ Partial Public Class DeliveryListForm
             pnl1.Dock = DockStyle.Fill
 
             '前回起動時のサイズを復元する
-            If Com05.Com05_IniGet(AppCommon.gstrMyPgIniFullPath, Me.Name, "WindowState", strIniValue) = 0 And strIniValue <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strIniValue) = 0 And strIniValue <> "" Then
                 ' The state is stored as the enum's number (for example Maximized is "2"), as
                 ' FormClosing writes it with CStr. If the form was last closed minimized, the
                 ' saved size and position are skipped and the designer bounds are used.
                 If strIniValue = CStr(FormWindowState.Maximized) Then
                     Me.WindowState = FormWindowState.Maximized
                 ElseIf strIniValue <> CStr(FormWindowState.Minimized) Then
-                    If Com05.Com05_IniGet(AppCommon.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strIniValue) = 0 And strIniValue <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strIniValue) = 0 And strIniValue <> "" Then
                         ' CInt throws on a non-numeric stored value. The Catch turns that into a
                         ' message and the Abort result, so a damaged ini entry stops the form from
                         ' opening.
                         Me.Width = CInt(strIniValue)
                     End If
-                    If Com05.Com05_IniGet(AppCommon.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strIniValue) = 0 And strIniValue <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strIniValue) = 0 And strIniValue <> "" Then
                         Me.Height = CInt(strIniValue)
                     End If
-                    If Com05.Com05_IniGet(AppCommon.gstrMyPgIniFullPath, Me.Name, "GamenTop", strIniValue) = 0 And strIniValue <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strIniValue) = 0 And strIniValue <> "" Then
                         Me.Top = CInt(strIniValue)
                     End If
-                    If Com05.Com05_IniGet(AppCommon.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strIniValue) = 0 And strIniValue <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strIniValue) = 0 And strIniValue <> "" Then
                         Me.Left = CInt(strIniValue)
                     End If
                 End If
@@ -65,38 +65,38 @@ Partial Public Class DeliveryListForm
             Call ReadIni()
 
             '汎用チェックボックスの値を復元
-            If Com05.Com05_IniGet(AppCommon.gstrMyPgIniFullPath, Me.Name, "GetOut", strIniValue) = 0 And strIniValue = "0" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GetOut", strIniValue) = 0 And strIniValue = "0" Then
                 chkGetOut.Checked = False
             Else
                 chkGetOut.Checked = True
             End If
             ' Like GetOut above, GetIn, NoHaiYmdPri and Preview stay checked unless the stored
             ' value is exactly "0". A missing key or a failed read leaves them checked.
-            If Com05.Com05_IniGet(AppCommon.gstrMyPgIniFullPath, Me.Name, "GetIn", strIniValue) = 0 And strIniValue = "0" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GetIn", strIniValue) = 0 And strIniValue = "0" Then
                 chkGetIn.Checked = False
             Else
                 chkGetIn.Checked = True
             End If
             ' GetHaisoOnly works the other way: it is unchecked unless the stored value is exactly
             ' "1".
-            If Com05.Com05_IniGet(AppCommon.gstrMyPgIniFullPath, Me.Name, "GetHaisoOnly", strIniValue) = 0 And strIniValue = "1" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GetHaisoOnly", strIniValue) = 0 And strIniValue = "1" Then
                 chkGetHaisoOnly.Checked = True
             Else
                 chkGetHaisoOnly.Checked = False
             End If
-            If Com05.Com05_IniGet(AppCommon.gstrMyPgIniFullPath, Me.Name, "NoHaiYmdPri", strIniValue) = 0 And strIniValue = "0" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "NoHaiYmdPri", strIniValue) = 0 And strIniValue = "0" Then
                 chkNoHaiYmdPri.Checked = False
             Else
                 chkNoHaiYmdPri.Checked = True
             End If
-            If Com05.Com05_IniGet(AppCommon.gstrMyPgIniFullPath, Me.Name, "Preview", strIniValue) = 0 And strIniValue = "0" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", strIniValue) = 0 And strIniValue = "0" Then
                 chkPreview.Checked = False
             Else
                 chkPreview.Checked = True
             End If
             ' Any successfully read value other than "0", an empty one included, selects
             ' rdoHaiTanBetu. Only a failed read falls back to rdoHaiNoBetu.
-            If Com05.Com05_IniGet(AppCommon.gstrMyPgIniFullPath, Me.Name, "KaiPage", strIniValue) = 0 Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "KaiPage", strIniValue) = 0 Then
                 If strIniValue = "0" Then
                     rdoHaiNoBetu.Checked = True
                 Else
@@ -108,7 +108,7 @@ Partial Public Class DeliveryListForm
 
             ' On a failed read chkHaiso defaults to True and chkSyaryo to False. These flags live
             ' only in m_Joken and FormClosing writes them back from there.
-            If Com05.Com05_IniGet(AppCommon.gstrMyPgIniFullPath, Me.Name, "chkHaiso", strIniValue) = 0 Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "chkHaiso", strIniValue) = 0 Then
                 If strIniValue = "0" Then
                     m_Joken.chkHaiso = False
                 Else
@@ -117,7 +117,7 @@ Partial Public Class DeliveryListForm
             Else
                 m_Joken.chkHaiso = True
             End If
-            If Com05.Com05_IniGet(AppCommon.gstrMyPgIniFullPath, Me.Name, "chkSyaryo", strIniValue) = 0 Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "chkSyaryo", strIniValue) = 0 Then
                 If strIniValue = "0" Then
                     m_Joken.chkSyaryo = False
                 Else
@@ -128,7 +128,7 @@ Partial Public Class DeliveryListForm
             End If
 
             'Excelテンプレート名
-            m_ExcelTemplateNm = "FkHb_ListFmt" & AppCommon.gstrPgID & "_" & AppCommon.gstrPgNm & ".xlsx"
+            m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
 
             ' SendToBack moves a control to the back of the z-order, and docking lays out controls
             ' from the back first. pnlTitle, sent back last, therefore claims its edge before
@@ -149,19 +149,19 @@ Partial Public Class DeliveryListForm
             Panel2.Visible = False
 
             '権限取得
-            If AppCommon.FK01_GetKengen(C_JYU_PGID, AppCommon.gstrInpMan, m_nKyokaKbn_Jyu, strErrFncNm) <> 0 Then
+            If FK01.FK01_GetKengen(C_JYU_PGID, FK01.gstrInpMan, m_nKyokaKbn_Jyu, strErrFncNm) <> 0 Then
                 ' If any of the four permission reads fails, construction stops here. Any text the
                 ' call left in strErrFncNm is shown in Finally and the dialog result becomes
                 ' Abort.
                 Exit Sub
             End If
-            If AppCommon.FK01_GetKengen(C_URI_PGID, AppCommon.gstrInpMan, m_nKyokaKbn_Uri, strErrFncNm) <> 0 Then
+            If FK01.FK01_GetKengen(C_URI_PGID, FK01.gstrInpMan, m_nKyokaKbn_Uri, strErrFncNm) <> 0 Then
                 Exit Sub
             End If
-            If AppCommon.FK01_GetKengen(C_HTU_PGID, AppCommon.gstrInpMan, m_nKyokaKbn_Htu, strErrFncNm) <> 0 Then
+            If FK01.FK01_GetKengen(C_HTU_PGID, FK01.gstrInpMan, m_nKyokaKbn_Htu, strErrFncNm) <> 0 Then
                 Exit Sub
             End If
-            If AppCommon.FK01_GetKengen(C_SIR_PGID, AppCommon.gstrInpMan, m_nKyokaKbn_Sir, strErrFncNm) <> 0 Then
+            If FK01.FK01_GetKengen(C_SIR_PGID, FK01.gstrInpMan, m_nKyokaKbn_Sir, strErrFncNm) <> 0 Then
                 Exit Sub
             End If
 
@@ -233,11 +233,11 @@ Partial Public Class DeliveryListForm
 
             ' A negative return leaves the form without Init mode. Finally switches to InitErr
             ' only if a message was produced.
-            If AppCommon.FK01_UpdateActivePG(AppCommon.gstrPgID, Me.Handle, strErrFncNm) < 0 Then
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strErrFncNm) < 0 Then
                 Exit Sub
             End If
 
-            Call ControlDefs.SetShortcuts(Me, Me.GcShortcut1, New String() { _
+            Call CtlDef.SetShortcuts(Me, Me.GcShortcut1, New String() { _
                                                                  "txtItiranTime", _
                                                                  "cboItiranHaisoTanto", _
                                                                  "txtItiranMemo1", _
@@ -271,63 +271,63 @@ Partial Public Class DeliveryListForm
     '----------------------------------------------------------------
     Private Sub FRM_LG02_001_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         'ログの書き込み
-        Call AppCommon.FK01_WriteOpeLog("終了", "")
+        Call FK01.FK01_WriteOpeLog("終了", "")
 
         '前回起動時のサイズを保存する
-        Call Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
         ' Size and position are saved in every window state. The constructor reads them back only
         ' when the saved state is neither maximized nor minimized.
-        Call Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-        Call Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
-        Call Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-        Call Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
         '汎用チェックボックスの値を保存
         '引・入未出返
         If Me.chkGetOut.Checked = True Then
             ' "1"/"0" here must match the exact-string tests in the constructor. Writing anything
             ' else would flip the default for that box.
-            Call Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, Me.Name, "GetOut", "1")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GetOut", "1")
         Else
-            Call Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, Me.Name, "GetOut", "0")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GetOut", "0")
         End If
         If Me.chkGetIn.Checked = True Then
-            Call Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, Me.Name, "GetIn", "1")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GetIn", "1")
         Else
-            Call Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, Me.Name, "GetIn", "0")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GetIn", "0")
         End If
         If Me.chkGetHaisoOnly.Checked = True Then
-            Call Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, Me.Name, "GetHaisoOnly", "1")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GetHaisoOnly", "1")
         Else
-            Call Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, Me.Name, "GetHaisoOnly", "0")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GetHaisoOnly", "0")
         End If
         If Me.chkNoHaiYmdPri.Checked = True Then
-            Call Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, Me.Name, "NoHaiYmdPri", "1")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "NoHaiYmdPri", "1")
         Else
-            Call Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, Me.Name, "NoHaiYmdPri", "0")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "NoHaiYmdPri", "0")
         End If
         If Me.chkPreview.Checked = True Then
-            Call Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
         Else
-            Call Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
         End If
         If rdoHaiNoBetu.Checked Then
             ' KaiPage "0" means rdoHaiNoBetu. Any other value restores rdoHaiTanBetu.
-            Call Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, Me.Name, "KaiPage", "0")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "KaiPage", "0")
         Else
-            Call Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, Me.Name, "KaiPage", "1")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "KaiPage", "1")
         End If
 
         ' The two flags are saved from m_Joken, not from controls, mirroring how the constructor
         ' restores them.
         If m_Joken.chkHaiso = True Then
-            Call Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, Me.Name, "chkHaiso", "1")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "chkHaiso", "1")
         Else
-            Call Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, Me.Name, "chkHaiso", "0")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "chkHaiso", "0")
         End If
         If m_Joken.chkSyaryo = True Then
-            Call Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, Me.Name, "chkSyaryo", "1")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "chkSyaryo", "1")
         Else
-            Call Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, Me.Name, "chkSyaryo", "0")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "chkSyaryo", "0")
         End If
 
         '検索テキストの設定
@@ -337,7 +337,7 @@ Partial Public Class DeliveryListForm
     Private Sub FRM_LG02_001_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         ' In release builds, keys go to an open drop-down instead of triggering F1. DEBUG builds
         ' continue into the key handling.
-        If ControlDefs.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then
 #If DEBUG Then
 #Else
             Exit Sub
@@ -635,7 +635,7 @@ Partial Public Class DeliveryListForm
 
             ' Register stays unusable from here on, also when validation or the read fails, until
             ' a later mode change enables it.
-            Call SyoriBtnChg(CommonBaseForm.SyoriBtnIdxCom.F5, CommonBaseForm.SyoriBtnState.OutOfUse) '登録ボタン
+            Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, FRM_COM01_001.SyoriBtnState.OutOfUse) '登録ボタン
 
             '入力チェック
             Dim iRet0 As Integer
@@ -647,7 +647,7 @@ Partial Public Class DeliveryListForm
             End If
 
             '操作のログの書き込み
-            Call AppCommon.FK01_WriteOpeLog("表示", "期間: " & Me.txtKikanFr.Text.Trim & "～" & Me.txtKikanTo.Text.Trim)
+            Call FK01.FK01_WriteOpeLog("表示", "期間: " & Me.txtKikanFr.Text.Trim & "～" & Me.txtKikanTo.Text.Trim)
 
             '検索結果リセット(データ再表示なので一旦非表示@バインド時一時的に表示されるため)
             Panel2.Visible = False
@@ -675,7 +675,7 @@ Partial Public Class DeliveryListForm
                 Exit Try
             End If
 
-            Call AppCommon.FK01_FncToTopGamen(Me.Handle, strErrFncNm)
+            Call FK01.FK01_FncToTopGamen(Me.Handle, strErrFncNm)
 
             m_frmSyori.Close()
             m_frmSyori = Nothing
@@ -694,7 +694,7 @@ Partial Public Class DeliveryListForm
                 ' On an early exit the progress form is still open. It is closed here, and errors
                 ' while closing are ignored so the form is still re-enabled below.
                 If m_frmSyori Is Nothing = False Then
-                    Call AppCommon.FK01_FncToTopGamen(Me.Handle, "")
+                    Call FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                     m_frmSyori.Close()
                     m_frmSyori = Nothing

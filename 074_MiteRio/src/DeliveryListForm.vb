@@ -5,7 +5,7 @@ Imports FarPoint.Win.Spread.CellType
 
 <Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class DeliveryListForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _

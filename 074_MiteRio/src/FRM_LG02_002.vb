@@ -17,7 +17,7 @@ Public Class FRM_LG02_002
         Try
 
             ' ショートカットキー設定
-            ControlDefs.SetShortcuts(Me, GcShortcut1, Nothing, True)
+            CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
             '初期化
             If InitControl(strMsg) < 0 Then
@@ -40,7 +40,7 @@ Public Class FRM_LG02_002
                 ' The section name swaps "002" for "001", so FRM_LG02_002 reads from
                 ' FRM_LG02_001's section and shares the printers saved for the report screen. Keys
                 ' are ZenkaiPrinterName0 and ZenkaiPrinterName1.
-                If Com05.Com05_IniGet(AppCommon.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName" & Idx, iniValue) = 0 And iniValue <> "" Then
+                If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName" & Idx, iniValue) = 0 And iniValue <> "" Then
                     zenkaiPrinterName = Trim(iniValue)
                 End If
 
@@ -91,7 +91,7 @@ Public Class FRM_LG02_002
     Private Sub FRM_LG02_002_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
 
         ' Keys are left to an open dropdown, so Esc closes the list rather than the dialog.
-        If ControlDefs.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then Exit Sub
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then Exit Sub
 
         If Me.Enabled = False Then Exit Sub
 
@@ -140,7 +140,7 @@ Public Class FRM_LG02_002
             For Idx As Integer = 0 To 1 'プリンタコンボボックス分繰り返し
 
                 ' These are the same keys read in New, so the next open preselects these printers.
-                Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName" & Idx, Me.m_printerCombo(Idx).SelectedItem.Text)
+                Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName" & Idx, Me.m_printerCombo(Idx).SelectedItem.Text)
 
             Next Idx
 

@@ -63,15 +63,15 @@ Module MDL_LG02_Main
                 System.Windows.Forms.Application.SetCompatibleTextRenderingDefault(False)
 
                 '初期処理
-                AppCommon.gstrPgID = C_PG_ID
+                FK01.gstrPgID = C_PG_ID
                 ' On failure, Exit Try skips the log, the window and FK01_Finalize. The ErrMsg
                 ' filled here is shown in Finally, and the mutex is still released.
-                If AppCommon.FK01_Initialize(True, ErrMsg) <> Com01Rtn.C_NORMAL Then
+                If FK01.FK01_Initialize(True, ErrMsg) <> Com01Rtn.C_NORMAL Then
                     '戻る
                     Exit Try
                 End If
 
-                AppCommon.FK01_WriteOpeLog("起動", "")
+                FK01.FK01_WriteOpeLog("起動", "")
 
                 'FormDispose用using
                 Using Frm As New DeliveryListForm()
@@ -86,7 +86,7 @@ Module MDL_LG02_Main
                 End Using
 
                 '終了処理
-                AppCommon.FK01_Finalize()
+                FK01.FK01_Finalize()
 
             End If
 

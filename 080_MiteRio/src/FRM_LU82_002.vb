@@ -79,7 +79,7 @@ Public Class FRM_LU82_002
 
         Try
             ' The log entry is written before saving, so it is recorded even when the save fails.
-            Call ApplicationSession.FK01_WriteOpeLog("設定", "詳細設定の保存")
+            Call FK01.FK01_WriteOpeLog("設定", "詳細設定の保存")
             If SetJoken(StrErr) < 0 Then
                 ' Finally still shows the message and the dialog stays open.
                 Exit Sub

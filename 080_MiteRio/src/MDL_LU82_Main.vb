@@ -27,7 +27,7 @@ Module MDL_LU82_Main
     '-------------------------------------------------------------------------------
     Private m_mutex As Mutex
 
-    Public m_frmSyori As ProgressForm
+    Public m_frmSyori As FRM_COM09_001
 
     '-------------------------------------------------------------------------------
     '   Main処理

@@ -542,7 +542,7 @@ Exit_Function:
             End If
 
             '進捗画面表示
-            m_frmSyori = New ProgressForm(Me, True, New String() {"データ取得中", "データ出力中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ出力中"})
             m_frmSyori.SetBarValue(1, 0, 0)
 
             'データを取得します。
