@@ -13,7 +13,7 @@ public partial class FRM_FK03_NSK : System.Windows.Forms.Form
 private int MakeSqlRead(ref string PO_Sql, ref string PO_ErrMsg)
 {
     var w_sb = new System.Text.StringBuilder();
-    int MakeSqlRead = -255;
+    int w_Ret = -255;
     string w_Mae_Sql;
     string w_Ato_Sql;
     string w_Log_Where_Sql;
@@ -467,18 +467,17 @@ private int MakeSqlRead(ref string PO_Sql, ref string PO_ErrMsg)
         }
 
         PO_Sql = w_sb.ToString();
-        MakeSqlRead = 0;
+        w_Ret = 0;
     }
     catch (Exception ex)
     {
         ProjectData.SetProjectError(ex);
-        var w_ex = ex;
-        var Trace = new System.Diagnostics.StackTrace();
-        var w_st = Trace.GetFrame(0);
-        PO_ErrMsg = w_ex.Message + "\r\n\r\n" + w_st.GetMethod().ReflectedType.ToString() + "\r\n" + w_st.GetMethod().Name;
+        var w_Trace = new System.Diagnostics.StackTrace();
+        var w_st = w_Trace.GetFrame(0);
+        PO_ErrMsg = ex.Message + "\r\n\r\n" + w_st.GetMethod().ReflectedType.ToString() + "\r\n" + w_st.GetMethod().Name;
         ProjectData.ClearProjectError();
     }
-    return MakeSqlRead;
+    return w_Ret;
 }
 
 private static string EscapeSqlText(string value)
