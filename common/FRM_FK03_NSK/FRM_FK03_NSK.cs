@@ -1,5 +1,5 @@
 // 入出庫参照, the in/out slip look-up that FK03Nsk.ShowSansyo opens (DR41, D41): the first commit
-// holds its search SQL (MakeSqlRead in FRM_FK03_NSK.designer.cs); this code-behind declares the
+// holds its search SQL (MakeSqlRead in FRM_FK03_NSK.SearchSql.cs); this code-behind declares the
 // controls that it reads, in their plainest form, runs the search and lists the slips (with the
 // deleted ones from the log, marked ■, when 削除伝票 含める); 選択 hands the DATA_NOs of the picked
 // rows back (SelDataNoLst), which FK03Nsk reads after ShowDialog.
