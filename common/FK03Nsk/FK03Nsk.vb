@@ -78,8 +78,8 @@ Public Module FK03Nsk
                 lw_rtn = 100
             End If
         Catch ex As Exception
-            Dim st1 As StackFrame = New StackTrace().GetFrame(0)
-            lw_ErrMsg = ex.Message & vbNewLine & vbNewLine & st1.GetMethod().ReflectedType.ToString & vbNewLine & st1.GetMethod.Name
+            Dim stFrame As StackFrame = New StackTrace().GetFrame(0)
+            lw_ErrMsg = ex.Message & vbNewLine & vbNewLine & stFrame.GetMethod().ReflectedType.ToString & vbNewLine & stFrame.GetMethod.Name
         Finally
             If lw_rtn < 0 AndAlso m_SansyoForm IsNot Nothing Then
                 m_SansyoForm.Dispose()
