@@ -403,7 +403,7 @@ Public Module SpdComm
     ''' <param name="PI_AddNo">True: PI_No を付けた名前から確かめる</param>
     ''' <param name="PI_No">付ける番号</param>
     Public Function CheckSameSheetNm(ByVal PI_Spd As FpSpread, ByVal PI_SheetNm As String, Optional ByVal PI_AddNo As Boolean = False, Optional ByVal PI_No As Integer = 0) As String
-        Dim baseNm As String = Convert.ToString(PI_SheetNm)
+        Dim baseNm As String = PI_SheetNm
         For Each ch As Char In "\/?*[]:"
             baseNm = baseNm.Replace(ch, "_"c)
         Next
