@@ -40,8 +40,8 @@ Public Class CLS_M62_HinSyu
         Public KousinSiji As MstDef.defKousin       '更新指示
         Public Sub Initialize()
             CD = "" : NM = "" : RM = ""
-            HIN_SYU_BNR = CType(0, FKDef.genmHinSyuBnr)
-            SIYO_KBN = CType(1, FKDef.genmHinSyuSiyo)
+            HIN_SYU_BNR = FKDef.genmHinSyuBnr.Hanbai
+            SIYO_KBN = FKDef.genmHinSyuSiyo.SiyoOn
             JUNJO = 0
             YAYOI_KASI_KMK = "" : YAYOI_KASI_HJO = "" : DAIJIN_KASI_KMK = "" : DAIJIN_KASI_HJO = ""
             BUGYO_KASI_KMK = "" : BUGYO_KASI_HJO = ""
