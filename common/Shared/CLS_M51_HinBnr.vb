@@ -362,7 +362,7 @@ EndRoutine:
 		Dim strSQL As String = ""
 		Dim intRtn As Integer = -255
 		Dim sw_BeginTran As Boolean = False     'BeginTransしているかどうか
-		Dim c As Com01Def.Com01Err              '使用しているメソッドの戻り値
+		Dim cErr As Com01Def.Com01Err              '使用しているメソッドの戻り値
 		
 		Try
 			PO_ErrMsg = ""
@@ -371,8 +371,8 @@ EndRoutine:
 			If PI_CanCommit = True Then
 				' With PI_CanCommit False the caller owns the transaction. No begin, commit or
 				' rollback happens here.
-				c = m_Com01.BeginTrans()
-				If c <> Com01Def.Com01Err.Ok Then
+				cErr = m_Com01.BeginTrans()
+				If cErr <> Com01Def.Com01Err.Ok Then
 					PO_ErrMsg = "トランザクションの開始に失敗しました。"
 					GoTo EndRoutine
 				End If
@@ -417,8 +417,8 @@ EndRoutine:
 			
 			'Insert実行
 			'UPGRADE_WARNING: オブジェクト m_Com01.RunSql のデフォルト メンバーを解決できませんでした。
-			c = m_Com01.RunSql(strSQL, 0)
-			Select Case c
+			cErr = m_Com01.RunSql(strSQL, 0)
+			Select Case cErr
 				Case Com01Def.Com01Err.PrKeyErr
 					'他の端末または他の処理で同じ主キーをもつデータが登録されたため作成できませんでした。
 					PO_ErrMsg = "他の端末または他の処理で同じ主キーをもつデータが登録されたため登録できませんでした。"
@@ -484,19 +484,19 @@ EndRoutine:
 		'
 		'備考
 		'--------------------------------------------------------------------------
-		Dim r As Integer
+		Dim intUpdCnt As Integer
 		Dim strSQL As String = ""
 		Dim intRtn As Integer = -255
 		Dim ret As Integer
 		Dim sw_BeginTran As Boolean = False		'BeginTransしているかどうか
-		Dim c As Com01Def.Com01Err				'使用しているメソッドの戻り値
+		Dim cErr As Com01Def.Com01Err				'使用しているメソッドの戻り値
 		
 		Try
 			PO_ErrMsg = ""
 			
 			If PI_CanCommit = True Then
-				c = m_Com01.BeginTrans()
-				If c <> Com01Def.Com01Err.Ok Then
+				cErr = m_Com01.BeginTrans()
+				If cErr <> Com01Def.Com01Err.Ok Then
 					PO_ErrMsg = "トランザクションの開始に失敗しました。"
 					GoTo EndRoutine
 				End If
@@ -533,8 +533,8 @@ EndRoutine:
 			
 			'UPDATE実行
 			'UPGRADE_WARNING: オブジェクト m_Com01.RunSql のデフォルト メンバーを解決できませんでした。
-			c = m_Com01.RunSql(strSQL, r)
-			Select Case c
+			cErr = m_Com01.RunSql(strSQL, intUpdCnt)
+			Select Case cErr
 				Case Com01Def.Com01Err.LockErr
 					'他の端末または他の処理で処理中であるため更新できませんでした。
 					PO_ErrMsg = "他の端末または他の処理で処理中のため、更新処理ができませんでした。"
@@ -542,11 +542,11 @@ EndRoutine:
 					intRtn = -115
 					GoTo EndRoutine
 			End Select
-			If c <> Com01Def.Com01Err.Ok Then
+			If cErr <> Com01Def.Com01Err.Ok Then
 				PO_ErrMsg = "商品分類マスタの更新に失敗しました。"
 				PO_ErrMsg = PO_ErrMsg & "(商品分類マスタ　商品分類区分[" & PI_UpdStruct.KBN & "]、商品分類コード[" & PI_UpdStruct.CD & "])"
 				GoTo EndRoutine
-			ElseIf r <> 1 Then
+			ElseIf intUpdCnt <> 1 Then
 				PO_ErrMsg = "更新データがありませんでした。"
 				PO_ErrMsg = PO_ErrMsg & "(商品分類マスタ　商品分類区分[" & PI_UpdStruct.KBN & "]、商品分類コード[" & PI_UpdStruct.CD & "])"
 				GoTo EndRoutine
@@ -592,7 +592,7 @@ EndRoutine:
 		Dim strSQL As String = ""
 		Dim intRtn As Integer = -255
 		Dim sw_BeginTran As Boolean = False		'BeginTransしているかどうか
-		Dim c As Com01Def.Com01Err
+		Dim cErr As Com01Def.Com01Err
 		Dim ret As Integer
 		
 		Try
@@ -611,8 +611,8 @@ EndRoutine:
 			
 			'処理開始
 			If PI_CanCommit = True Then
-				c = m_Com01.BeginTrans()
-				If c <> Com01Def.Com01Err.Ok Then
+				cErr = m_Com01.BeginTrans()
+				If cErr <> Com01Def.Com01Err.Ok Then
 					PO_ErrMsg = "トランザクションの開始に失敗しました。"
 					GoTo EndRoutine
 				End If
@@ -640,13 +640,13 @@ EndRoutine:
 			
 			'Delete実行
 			'UPGRADE_WARNING: オブジェクト m_Com01.RunSql のデフォルト メンバーを解決できませんでした。
-			c = m_Com01.RunSql(strSQL, 0)
-			If c = Com01Def.Com01Err.LockErr Then
+			cErr = m_Com01.RunSql(strSQL, 0)
+			If cErr = Com01Def.Com01Err.LockErr Then
 				PO_ErrMsg = "他の端末または他の処理で処理中のため、更新処理ができませんでした。"
 				PO_ErrMsg = PO_ErrMsg & "(商品分類マスタ　商品分類区分[" & PI_Kbn & "]、商品分類コード[" & PI_Cd & "])"
 				intRtn = -115
 				GoTo EndRoutine
-			ElseIf c <> Com01Def.Com01Err.Ok Then
+			ElseIf cErr <> Com01Def.Com01Err.Ok Then
 				PO_ErrMsg = "商品分類マスタの更新に失敗しました。"
 				PO_ErrMsg = PO_ErrMsg & "(商品分類マスタ　商品分類区分[" & PI_Kbn & "]、商品分類コード[" & PI_Cd & "])"
 				GoTo EndRoutine
@@ -684,7 +684,7 @@ EndRoutine:
 	''' <returns>0<  : エラー</returns>
 	''' <remarks>このメソッドでトランザクションの開始は行いません</remarks>
 	Public Function FncLockMyRec(ByVal PI_Kbn As String, ByVal PI_Cd As String, ByVal PI_HinBnrCd1 As String, ByVal PI_HinBnrCd2 As String, ByRef PO_ErrMsg As String, Optional ByVal PI_OldCnter As Integer = -1) As Integer
-		Dim c As Com01Def.Com01Err
+		Dim cErr As Com01Def.Com01Err
 		Dim strSQL As String = ""
 		Dim ds As DataSet = Nothing
 		Dim intRtn As Integer = -255
@@ -708,8 +708,8 @@ EndRoutine:
 			
 			'select実行
 			'UPGRADE_WARNING: オブジェクト m_Com01.ExecuteAdapter のデフォルト メンバーを解決できませんでした。
-			c = m_Com01.ExecuteAdapter(strSQL, ds, "")
-			Select Case c
+			cErr = m_Com01.ExecuteAdapter(strSQL, ds, "")
+			Select Case cErr
 				Case Com01Def.Com01Err.LockErr
 					PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません。"
 					PO_ErrMsg = PO_ErrMsg & "(商品分類マスタ　商品分類区分[" & PI_Kbn & "]、商品分類コード[" & PI_Cd & "])"
@@ -773,7 +773,7 @@ EndRoutine:
 	Public Function FncDeleteCheck(ByVal PI_DelKbn As String, ByVal PI_HinBnrCd1 As String, ByVal PI_HinBnrCd2 As String, ByVal PI_DelCd As String, ByRef PO_ErrMsg As String) As Integer
 		' Returns 0 when nothing refers to the code. A reference found returns 15 and a failed
 		' query leaves the result at -255, with a message naming the referring table or screen.
-		Dim c As Com01Def.Com01Err
+		Dim cErr As Com01Def.Com01Err
 		Dim strSQL As String = ""
 		Dim ds As DataSet = Nothing
 		Dim intRtn As Integer = -255
@@ -876,10 +876,10 @@ EndRoutine:
 				strSQL = strSQL & " AND KAISYA_CD = '" & FncSqlStr(gstrKaiCd) & "' "
 				ds = New DataSet
 				'UPGRADE_WARNING: オブジェクト m_Com01.ExecuteAdapter のデフォルト メンバーを解決できませんでした。
-				c = m_Com01.ExecuteAdapter(strSQL, ds, "")
+				cErr = m_Com01.ExecuteAdapter(strSQL, ds, "")
 				' Any returned row means the code is in use, and the loop stops at the first
 				' table that refers to it.
-				If c = Com01Def.Com01Err.Ok Then
+				If cErr = Com01Def.Com01Err.Ok Then
 					'取得できた場合は、使用されているということなのでエラー扱い（呼び出し元でInv扱い）
 					If PI_DelKbn = "1" Then
 						PO_ErrMsg = "この" & gstrHIN_BNR1 & "は" & strDispNm & "で使用されているため削除できません(" & gstrHIN_BNR1 & "コード[" & PI_DelCd & "])"
@@ -890,7 +890,7 @@ EndRoutine:
 					End If
 					intRtn = 15
 					GoTo EndRoutine
-				ElseIf c <> Com01Def.Com01Err.Inv Then
+				ElseIf cErr <> Com01Def.Com01Err.Inv Then
 					If PI_DelKbn = "1" Then
 						PO_ErrMsg = strDispNm & "での使用チェックに失敗しました(" & gstrHIN_BNR1 & "商品分類コード[" & PI_DelCd & "])"
 					ElseIf PI_DelKbn = "2" Then
