@@ -12,7 +12,6 @@ Public Class CLS_M51_HinBnr
 	Const C_CLASS_NAME As String = "CLS_M51_HinBnr"
 	
 	'共通モジュールクラス
-	'UPGRADE_NOTE: オブジェクト m_Com01 をクリーンアップ解除すると既定のインスタンスが作成される場合があります。詳細については、'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6BA9B8D2-2A32-4B6E-8D36-44949974A5B4"' をクリックしてください。
 	Public m_Com01 As Com01
 	
 	
@@ -64,13 +63,11 @@ Public Class CLS_M51_HinBnr
 		
 		Try
 			PO_ErrMsg = ""
-'UPGRADE_WARNING: オブジェクト PO_DataList の既定プロパティを解決できませんでした。
 			If (PO_DataList Is Nothing) Then
 				PO_ErrMsg = "商品分類データを設定するリストがNothingです"
 				GoTo EndRoutine
 			End If
 			'リスト初期化
-'UPGRADE_WARNING: オブジェクト PO_DataList.Clear の既定プロパティを解決できませんでした。
 			PO_DataList.Clear()
 			
 			'select文生成
@@ -80,7 +77,6 @@ Public Class CLS_M51_HinBnr
 			'データセット生成
 			ds = New DataSet
 			'select実行
-			'UPGRADE_WARNING: オブジェクト m_Com01.ExecuteAdapter のデフォルト メンバーを解決できませんでした。
 			Select Case m_Com01.ExecuteAdapter(sql, ds, "")
 				' Negative adapter results are errors. Inv means the query ran and found no
 				' rows.
@@ -175,7 +171,6 @@ EndRoutine:
 		
 		Try
 			PO_ErrMsg = ""
-'UPGRADE_WARNING: オブジェクト PO_Ds の既定プロパティを解決できませんでした。
 			If (PO_Ds Is Nothing) Then
 				PO_ErrMsg = "商品分類データを設定するDataSetがNothingです"
 				GoTo EndRoutine
@@ -185,7 +180,6 @@ EndRoutine:
 			sql = FncMakeSqlRead(PI_Kbn, "", PI_HinBnrCd1, PI_HinBnrCd2)
 			
 			'select実行
-			'UPGRADE_WARNING: オブジェクト m_Com01.ExecuteAdapter のデフォルト メンバーを解決できませんでした。
 			Select Case m_Com01.ExecuteAdapter(sql, PO_Ds, PI_TableNm)
 				Case Is < 0
 					PO_ErrMsg = "商品分類マスタの読み込みに失敗しました。"
@@ -297,7 +291,6 @@ EndRoutine:
 			ds = New DataSet
 			
 			' select実行
-			'UPGRADE_WARNING: オブジェクト m_Com01.ExecuteAdapter のデフォルト メンバーを解決できませんでした。
 			Select Case m_Com01.ExecuteAdapter(strSQL, ds, "")
 				Case Is < 0
 					PO_ErrMsg = "商品分類マスタの読み込みに失敗しました。"
@@ -416,7 +409,6 @@ EndRoutine:
 			strSQL = strSQL & ") "
 			
 			'Insert実行
-			'UPGRADE_WARNING: オブジェクト m_Com01.RunSql のデフォルト メンバーを解決できませんでした。
 			cErr = m_Com01.RunSql(strSQL, 0)
 			Select Case cErr
 				Case Com01Def.Com01Err.PrKeyErr
@@ -532,7 +524,6 @@ EndRoutine:
 			strSQL = strSQL & " KAISYA_CD = '" & FncSqlStr(gstrKaiCd) & "' "
 			
 			'UPDATE実行
-			'UPGRADE_WARNING: オブジェクト m_Com01.RunSql のデフォルト メンバーを解決できませんでした。
 			cErr = m_Com01.RunSql(strSQL, intUpdCnt)
 			Select Case cErr
 				Case Com01Def.Com01Err.LockErr
@@ -639,7 +630,6 @@ EndRoutine:
 			strSQL = strSQL & " KAISYA_CD = '" & FncSqlStr(gstrKaiCd) & "' "
 			
 			'Delete実行
-			'UPGRADE_WARNING: オブジェクト m_Com01.RunSql のデフォルト メンバーを解決できませんでした。
 			cErr = m_Com01.RunSql(strSQL, 0)
 			If cErr = Com01Def.Com01Err.LockErr Then
 				PO_ErrMsg = "他の端末または他の処理で処理中のため、更新処理ができませんでした。"
@@ -707,7 +697,6 @@ EndRoutine:
 			ds = New DataSet
 			
 			'select実行
-			'UPGRADE_WARNING: オブジェクト m_Com01.ExecuteAdapter のデフォルト メンバーを解決できませんでした。
 			cErr = m_Com01.ExecuteAdapter(strSQL, ds, "")
 			Select Case cErr
 				Case Com01Def.Com01Err.LockErr
@@ -875,7 +864,6 @@ EndRoutine:
 				End If
 				strSQL = strSQL & " AND KAISYA_CD = '" & FncSqlStr(gstrKaiCd) & "' "
 				ds = New DataSet
-				'UPGRADE_WARNING: オブジェクト m_Com01.ExecuteAdapter のデフォルト メンバーを解決できませんでした。
 				cErr = m_Com01.ExecuteAdapter(strSQL, ds, "")
 				' Any returned row means the code is in use, and the loop stops at the first
 				' table that refers to it.
