@@ -119,7 +119,7 @@ Public Class CLS_M52_Hin
             Dim msg As String
             Dim st As Diagnostics.StackFrame
             st = New Diagnostics.StackTrace().GetFrame(0)
-            msg = ex.Message.ToString & vbCrLf & vbCrLf _
+            msg = ex.Message & vbCrLf & vbCrLf _
                 & st.GetMethod.ReflectedType.ToString & vbCrLf _
                 & st.GetMethod.Name
             PO_ErrMsg = msg
@@ -305,7 +305,7 @@ Public Class CLS_M52_Hin
             Dim msg As String
             Dim st As Diagnostics.StackFrame
             st = New Diagnostics.StackTrace().GetFrame(0)
-            msg = ex.Message.ToString & vbCrLf & vbCrLf _
+            msg = ex.Message & vbCrLf & vbCrLf _
                 & st.GetMethod.ReflectedType.ToString & vbCrLf _
                 & st.GetMethod.Name
             PO_ErrMsg = msg
@@ -693,7 +693,7 @@ Public Class CLS_M52_Hin
             Dim msg As String
             Dim st As Diagnostics.StackFrame
             st = New Diagnostics.StackTrace().GetFrame(0)
-            msg = ex.Message.ToString & vbCrLf & vbCrLf _
+            msg = ex.Message & vbCrLf & vbCrLf _
                 & st.GetMethod.ReflectedType.ToString & vbCrLf _
                 & st.GetMethod.Name
             PO_ErrMsg = msg
@@ -790,7 +790,7 @@ Public Class CLS_M52_Hin
             Dim msg As String
             Dim st As Diagnostics.StackFrame
             st = New Diagnostics.StackTrace().GetFrame(0)
-            msg = ex.Message.ToString & vbCrLf & vbCrLf _
+            msg = ex.Message & vbCrLf & vbCrLf _
                 & st.GetMethod.ReflectedType.ToString & vbCrLf _
                 & st.GetMethod.Name
             PO_ErrMsg = msg
@@ -1094,7 +1094,7 @@ Public Class CLS_M52_Hin
             Dim msg As String
             Dim st As Diagnostics.StackFrame
             st = New Diagnostics.StackTrace().GetFrame(0)
-            msg = ex.Message.ToString & vbCrLf & vbCrLf _
+            msg = ex.Message & vbCrLf & vbCrLf _
                 & st.GetMethod.ReflectedType.ToString & vbCrLf _
                 & st.GetMethod.Name
             PO_ErrMsg = msg
@@ -1309,7 +1309,7 @@ Public Class CLS_M52_Hin
             Dim msg As String
             Dim st As Diagnostics.StackFrame
             st = New Diagnostics.StackTrace().GetFrame(0)
-            msg = ex.Message.ToString & vbCrLf & vbCrLf _
+            msg = ex.Message & vbCrLf & vbCrLf _
                 & st.GetMethod.ReflectedType.ToString & vbCrLf _
                 & st.GetMethod.Name
             PO_ErrMsg = msg
@@ -1428,7 +1428,7 @@ Public Class CLS_M52_Hin
             Dim msg As String
             Dim st As Diagnostics.StackFrame
             st = New Diagnostics.StackTrace().GetFrame(0)
-            msg = ex.Message.ToString & vbCrLf & vbCrLf _
+            msg = ex.Message & vbCrLf & vbCrLf _
                 & st.GetMethod.ReflectedType.ToString & vbCrLf _
                 & st.GetMethod.Name
             PO_ErrMsg = msg
@@ -1519,7 +1519,7 @@ Public Class CLS_M52_Hin
             Dim msg As String
             Dim st As Diagnostics.StackFrame
             st = New Diagnostics.StackTrace().GetFrame(0)
-            msg = ex.Message.ToString & vbCrLf & vbCrLf _
+            msg = ex.Message & vbCrLf & vbCrLf _
                 & st.GetMethod.ReflectedType.ToString & vbCrLf _
                 & st.GetMethod.Name
             PO_ErrMsg = msg
@@ -1619,7 +1619,7 @@ Public Class CLS_M52_Hin
             Dim msg As String
             Dim st As Diagnostics.StackFrame
             st = New Diagnostics.StackTrace().GetFrame(0)
-            msg = ex.Message.ToString & vbCrLf & vbCrLf _
+            msg = ex.Message & vbCrLf & vbCrLf _
                 & st.GetMethod.ReflectedType.ToString & vbCrLf _
                 & st.GetMethod.Name
             PO_ErrMsg = msg
@@ -1735,7 +1735,7 @@ Public Class CLS_M52_Hin
             Dim msg As String
             Dim st As Diagnostics.StackFrame
             st = New Diagnostics.StackTrace().GetFrame(0)
-            msg = ex.Message.ToString & vbCrLf & vbCrLf _
+            msg = ex.Message & vbCrLf & vbCrLf _
                 & st.GetMethod.ReflectedType.ToString & vbCrLf _
                 & st.GetMethod.Name
             PO_ErrMsg = msg
@@ -1870,7 +1870,7 @@ Public Class CLS_M52_Hin
             Dim msg As String
             Dim st As Diagnostics.StackFrame
             st = New Diagnostics.StackTrace().GetFrame(0)
-            msg = ex.Message.ToString & vbCrLf & vbCrLf _
+            msg = ex.Message & vbCrLf & vbCrLf _
                 & st.GetMethod.ReflectedType.ToString & vbCrLf _
                 & st.GetMethod.Name
             PO_ErrMsg = msg
@@ -2142,7 +2142,7 @@ Public Class CLS_M52_Hin
             Dim msg As String
             Dim st As Diagnostics.StackFrame
             st = New Diagnostics.StackTrace().GetFrame(0)
-            msg = ex.Message.ToString & vbCrLf & vbCrLf _
+            msg = ex.Message & vbCrLf & vbCrLf _
                 & st.GetMethod.ReflectedType.ToString & vbCrLf _
                 & st.GetMethod.Name
             PO_ErrMsg = msg
@@ -2225,7 +2225,7 @@ Public Class CLS_M52_Hin
             Dim msg As String
             Dim st As Diagnostics.StackFrame
             st = New Diagnostics.StackTrace().GetFrame(0)
-            msg = ex.Message.ToString & vbCrLf & vbCrLf _
+            msg = ex.Message & vbCrLf & vbCrLf _
                 & st.GetMethod.ReflectedType.ToString & vbCrLf _
                 & st.GetMethod.Name
             PO_ErrMsg = msg
@@ -2293,7 +2293,7 @@ Public Class CLS_M52_Hin
             Dim msg As String
             Dim st As Diagnostics.StackFrame
             st = New Diagnostics.StackTrace().GetFrame(0)
-            msg = ex.Message.ToString & vbCrLf & vbCrLf _
+            msg = ex.Message & vbCrLf & vbCrLf _
                 & st.GetMethod.ReflectedType.ToString & vbCrLf _
                 & st.GetMethod.Name
             PO_ErrMsg = msg
@@ -2484,7 +2484,7 @@ Public Class CLS_M52_Hin
             Dim msg As String
             Dim st As Diagnostics.StackFrame
             st = New Diagnostics.StackTrace().GetFrame(0)
-            msg = ex.Message.ToString & vbCrLf & vbCrLf _
+            msg = ex.Message & vbCrLf & vbCrLf _
                 & st.GetMethod.ReflectedType.ToString & vbCrLf _
                 & st.GetMethod.Name
             PO_ErrMsg = msg
@@ -2574,7 +2574,7 @@ Public Class CLS_M52_Hin
             Dim msg As String
             Dim st As Diagnostics.StackFrame
             st = New Diagnostics.StackTrace().GetFrame(0)
-            msg = ex.Message.ToString & vbCrLf & vbCrLf _
+            msg = ex.Message & vbCrLf & vbCrLf _
                 & st.GetMethod.ReflectedType.ToString & vbCrLf _
                 & st.GetMethod.Name
             PO_ErrMsg = msg
@@ -2682,7 +2682,7 @@ Public Class CLS_M52_Hin
             Dim msg As String
             Dim st As Diagnostics.StackFrame
             st = New Diagnostics.StackTrace().GetFrame(0)
-            msg = ex.Message.ToString & vbCrLf & vbCrLf _
+            msg = ex.Message & vbCrLf & vbCrLf _
                 & st.GetMethod.ReflectedType.ToString & vbCrLf _
                 & st.GetMethod.Name
             PO_ErrMsg = msg
@@ -2795,7 +2795,7 @@ Public Class CLS_M52_Hin
             Dim msg As String
             Dim st As Diagnostics.StackFrame
             st = New Diagnostics.StackTrace().GetFrame(0)
-            msg = ex.Message.ToString & vbCrLf & vbCrLf _
+            msg = ex.Message & vbCrLf & vbCrLf _
                 & st.GetMethod.ReflectedType.ToString & vbCrLf _
                 & st.GetMethod.Name
             PO_ErrMsg = msg
@@ -2847,7 +2847,7 @@ Public Class CLS_M52_Hin
             Dim msg As String
             Dim st As Diagnostics.StackFrame
             st = New Diagnostics.StackTrace().GetFrame(0)
-            msg = ex.Message.ToString & vbCrLf & vbCrLf _
+            msg = ex.Message & vbCrLf & vbCrLf _
                 & st.GetMethod.ReflectedType.ToString & vbCrLf _
                 & st.GetMethod.Name
             PO_ErrMsg = msg
@@ -2905,7 +2905,7 @@ Public Class CLS_M52_Hin
             Dim msg As String
             Dim st As Diagnostics.StackFrame
             st = New Diagnostics.StackTrace().GetFrame(0)
-            msg = ex.Message.ToString & vbCrLf & vbCrLf _
+            msg = ex.Message & vbCrLf & vbCrLf _
                 & st.GetMethod.ReflectedType.ToString & vbCrLf _
                 & st.GetMethod.Name
             PO_ErrMsg = msg
@@ -2988,7 +2988,7 @@ Public Class CLS_M52_Hin
             Dim msg As String
             Dim st As Diagnostics.StackFrame
             st = New Diagnostics.StackTrace().GetFrame(0)
-            msg = ex.Message.ToString & vbCrLf & vbCrLf _
+            msg = ex.Message & vbCrLf & vbCrLf _
                 & st.GetMethod.ReflectedType.ToString & vbCrLf _
                 & st.GetMethod.Name
             PO_ErrMsg = msg
@@ -3053,7 +3053,7 @@ Public Class CLS_M52_Hin
             Dim msg As String
             Dim st As Diagnostics.StackFrame
             st = New Diagnostics.StackTrace().GetFrame(0)
-            msg = ex.Message.ToString & vbCrLf & vbCrLf _
+            msg = ex.Message & vbCrLf & vbCrLf _
                 & st.GetMethod.ReflectedType.ToString & vbCrLf _
                 & st.GetMethod.Name
             PO_ErrMsg = msg
