@@ -220,8 +220,8 @@ Public Class CLS_M54_TokskTnk
     End Function
     'テーブル⇒PKGW_STRUCT
     Private Sub SetToStruct(ByRef PI_DataRow As DataRow, ByRef PO_Struct As gtypTokskTnk)
-        Dim PW_TAX_RATE_TOKSK As Integer
-        Dim PW_TAX_RATE_TOKSK_RENT As Integer   'レンタル用
+        Dim PW_KAKE_RATE_TOKSK As Integer
+        Dim PW_KAKE_RATE_TOKSK_RENT As Integer   'レンタル用
         Dim PW_KETA As Integer
 
         ' Initialize first, so no field carries over from the previous row when the same variable
@@ -246,41 +246,41 @@ Public Class CLS_M54_TokskTnk
             ' They default to 0, and a rate of 0 makes every derived price 0. False uses 100,
             ' which leaves the product master price unchanged.
             If m_Joken.UseKakeRate Then
-                PW_TAX_RATE_TOKSK = m_tokTKA_KAKE_RATE
-                PW_TAX_RATE_TOKSK_RENT = Me.m_tokTKA_KAKE_RATE_RENT 'レンタル用
+                PW_KAKE_RATE_TOKSK = m_tokTKA_KAKE_RATE
+                PW_KAKE_RATE_TOKSK_RENT = Me.m_tokTKA_KAKE_RATE_RENT 'レンタル用
             Else
-                PW_TAX_RATE_TOKSK = 100                                        '得意先掛率計算(log.20090820)
-                PW_TAX_RATE_TOKSK_RENT = 100                                    'レンタル用
+                PW_KAKE_RATE_TOKSK = 100                                        '得意先掛率計算(log.20090820)
+                PW_KAKE_RATE_TOKSK_RENT = 100                                    'レンタル用
             End If
 
             ' The rate is a percentage applied in Decimal before rounding. For example, 1200 at
             ' rate 80 gives 1200 * 80 / 100 = 960, and at rate 100 stays 1200. The customer's own
             ' prices, URI_TNK_*, are copied as read, with no rate and no rounding.
-            PO_Struct.HURI_TNK_NUKI = CDec(.Item("HURI_TNK_NUKI")) * PW_TAX_RATE_TOKSK / 100  '標準売上単価・税抜
-            PO_Struct.HURI_TNK_KOMI = CDec(.Item("HURI_TNK_KOMI")) * PW_TAX_RATE_TOKSK / 100    '標準売上単価・税込
+            PO_Struct.HURI_TNK_NUKI = CDec(.Item("HURI_TNK_NUKI")) * PW_KAKE_RATE_TOKSK / 100  '標準売上単価・税抜
+            PO_Struct.HURI_TNK_KOMI = CDec(.Item("HURI_TNK_KOMI")) * PW_KAKE_RATE_TOKSK / 100    '標準売上単価・税込
 
             ' m_tokTKA_SYURUI chooses which product master price becomes HANB_TNK_*. The standard
             ' price and sale prices 1 to 4 are each taken with the same rate.
             Select Case m_tokTKA_SYURUI
                 Case FKDef.genmTokskTkaSyurui.HyojunUri
-                    PO_Struct.HANB_TNK_NUKI = CDec(.Item("HURI_TNK_NUKI")) * PW_TAX_RATE_TOKSK / 100  '標準売上単価・税抜で設定
-                    PO_Struct.HANB_TNK_KOMI = CDec(.Item("HURI_TNK_KOMI")) * PW_TAX_RATE_TOKSK / 100    '標準売上単価・税込で設定
+                    PO_Struct.HANB_TNK_NUKI = CDec(.Item("HURI_TNK_NUKI")) * PW_KAKE_RATE_TOKSK / 100  '標準売上単価・税抜で設定
+                    PO_Struct.HANB_TNK_KOMI = CDec(.Item("HURI_TNK_KOMI")) * PW_KAKE_RATE_TOKSK / 100    '標準売上単価・税込で設定
 
                 Case FKDef.genmTokskTkaSyurui.UriTka1
-                    PO_Struct.HANB_TNK_NUKI = CDec(.Item("URI_TNK1_NUKI")) * PW_TAX_RATE_TOKSK / 100  '売上単価１・税抜で設定
-                    PO_Struct.HANB_TNK_KOMI = CDec(.Item("URI_TNK1_KOMI")) * PW_TAX_RATE_TOKSK / 100    '売上単価１・税込で設定
+                    PO_Struct.HANB_TNK_NUKI = CDec(.Item("URI_TNK1_NUKI")) * PW_KAKE_RATE_TOKSK / 100  '売上単価１・税抜で設定
+                    PO_Struct.HANB_TNK_KOMI = CDec(.Item("URI_TNK1_KOMI")) * PW_KAKE_RATE_TOKSK / 100    '売上単価１・税込で設定
 
                 Case FKDef.genmTokskTkaSyurui.UriTka2
-                    PO_Struct.HANB_TNK_NUKI = CDec(.Item("URI_TNK2_NUKI")) * PW_TAX_RATE_TOKSK / 100  '売上単価２・税抜で設定
-                    PO_Struct.HANB_TNK_KOMI = CDec(.Item("URI_TNK2_KOMI")) * PW_TAX_RATE_TOKSK / 100    '売上単価２・税込で設定
+                    PO_Struct.HANB_TNK_NUKI = CDec(.Item("URI_TNK2_NUKI")) * PW_KAKE_RATE_TOKSK / 100  '売上単価２・税抜で設定
+                    PO_Struct.HANB_TNK_KOMI = CDec(.Item("URI_TNK2_KOMI")) * PW_KAKE_RATE_TOKSK / 100    '売上単価２・税込で設定
 
                 Case FKDef.genmTokskTkaSyurui.UriTka3
-                    PO_Struct.HANB_TNK_NUKI = CDec(.Item("URI_TNK3_NUKI")) * PW_TAX_RATE_TOKSK / 100  '売上単価３・税抜で設定
-                    PO_Struct.HANB_TNK_KOMI = CDec(.Item("URI_TNK3_KOMI")) * PW_TAX_RATE_TOKSK / 100    '売上単価３・税込で設定
+                    PO_Struct.HANB_TNK_NUKI = CDec(.Item("URI_TNK3_NUKI")) * PW_KAKE_RATE_TOKSK / 100  '売上単価３・税抜で設定
+                    PO_Struct.HANB_TNK_KOMI = CDec(.Item("URI_TNK3_KOMI")) * PW_KAKE_RATE_TOKSK / 100    '売上単価３・税込で設定
 
                 Case FKDef.genmTokskTkaSyurui.UriTka4
-                    PO_Struct.HANB_TNK_NUKI = CDec(.Item("URI_TNK4_NUKI")) * PW_TAX_RATE_TOKSK / 100  '売上単価４・税抜で設定
-                    PO_Struct.HANB_TNK_KOMI = CDec(.Item("URI_TNK4_KOMI")) * PW_TAX_RATE_TOKSK / 100    '売上単価４・税込で設定
+                    PO_Struct.HANB_TNK_NUKI = CDec(.Item("URI_TNK4_NUKI")) * PW_KAKE_RATE_TOKSK / 100  '売上単価４・税抜で設定
+                    PO_Struct.HANB_TNK_KOMI = CDec(.Item("URI_TNK4_KOMI")) * PW_KAKE_RATE_TOKSK / 100    '売上単価４・税込で設定
 
                 ' Any other price type leaves the sale price at 0 rather than falling back to the
                 ' standard price.
@@ -290,31 +290,31 @@ Public Class CLS_M54_TokskTnk
             End Select
 
             'レンタル
-            PO_Struct.HURI_TNK_NUKI_RENT = CDec(.Item("HURI_TNK_NUKI_RENT")) * PW_TAX_RATE_TOKSK_RENT / 100  '標準売上単価・税抜
-            PO_Struct.HURI_TNK_KOMI_RENT = CDec(.Item("HURI_TNK_KOMI_RENT")) * PW_TAX_RATE_TOKSK_RENT / 100  '標準売上単価・税込
+            PO_Struct.HURI_TNK_NUKI_RENT = CDec(.Item("HURI_TNK_NUKI_RENT")) * PW_KAKE_RATE_TOKSK_RENT / 100  '標準売上単価・税抜
+            PO_Struct.HURI_TNK_KOMI_RENT = CDec(.Item("HURI_TNK_KOMI_RENT")) * PW_KAKE_RATE_TOKSK_RENT / 100  '標準売上単価・税込
 
             ' Rental prices use their own rate and price type fields. They still share the sale
             ' rounding flag m_tokKNG_HSU_FL.
             Select Case Me.m_tokTKA_SYURUI_RENT
                 Case FKDef.genmTokskTkaSyurui.HyojunUri
-                    PO_Struct.HANB_TNK_NUKI_RENT = CDec(.Item("HURI_TNK_NUKI_RENT")) * PW_TAX_RATE_TOKSK_RENT / 100  '標準売上単価・レンタル・税抜で設定
-                    PO_Struct.HANB_TNK_KOMI_RENT = CDec(.Item("HURI_TNK_KOMI_RENT")) * PW_TAX_RATE_TOKSK_RENT / 100  '標準売上単価・レンタル・税込で設定
+                    PO_Struct.HANB_TNK_NUKI_RENT = CDec(.Item("HURI_TNK_NUKI_RENT")) * PW_KAKE_RATE_TOKSK_RENT / 100  '標準売上単価・レンタル・税抜で設定
+                    PO_Struct.HANB_TNK_KOMI_RENT = CDec(.Item("HURI_TNK_KOMI_RENT")) * PW_KAKE_RATE_TOKSK_RENT / 100  '標準売上単価・レンタル・税込で設定
 
                 Case FKDef.genmTokskTkaSyurui.UriTka1
-                    PO_Struct.HANB_TNK_NUKI_RENT = CDec(.Item("URI_TNK1_NUKI_RENT")) * PW_TAX_RATE_TOKSK_RENT / 100   '売上単価１・レンタル・税抜で設定
-                    PO_Struct.HANB_TNK_KOMI_RENT = CDec(.Item("URI_TNK1_KOMI_RENT")) * PW_TAX_RATE_TOKSK_RENT / 100   '売上単価１・レンタル・税込で設定
+                    PO_Struct.HANB_TNK_NUKI_RENT = CDec(.Item("URI_TNK1_NUKI_RENT")) * PW_KAKE_RATE_TOKSK_RENT / 100   '売上単価１・レンタル・税抜で設定
+                    PO_Struct.HANB_TNK_KOMI_RENT = CDec(.Item("URI_TNK1_KOMI_RENT")) * PW_KAKE_RATE_TOKSK_RENT / 100   '売上単価１・レンタル・税込で設定
 
                 Case FKDef.genmTokskTkaSyurui.UriTka2
-                    PO_Struct.HANB_TNK_NUKI_RENT = CDec(.Item("URI_TNK2_NUKI_RENT")) * PW_TAX_RATE_TOKSK_RENT / 100   '売上単価２・レンタル・税抜で設定
-                    PO_Struct.HANB_TNK_KOMI_RENT = CDec(.Item("URI_TNK2_KOMI_RENT")) * PW_TAX_RATE_TOKSK_RENT / 100   '売上単価２・レンタル・税込で設定
+                    PO_Struct.HANB_TNK_NUKI_RENT = CDec(.Item("URI_TNK2_NUKI_RENT")) * PW_KAKE_RATE_TOKSK_RENT / 100   '売上単価２・レンタル・税抜で設定
+                    PO_Struct.HANB_TNK_KOMI_RENT = CDec(.Item("URI_TNK2_KOMI_RENT")) * PW_KAKE_RATE_TOKSK_RENT / 100   '売上単価２・レンタル・税込で設定
 
                 Case FKDef.genmTokskTkaSyurui.UriTka3
-                    PO_Struct.HANB_TNK_NUKI_RENT = CDec(.Item("URI_TNK3_NUKI_RENT")) * PW_TAX_RATE_TOKSK_RENT / 100   '売上単価３・レンタル・税抜で設定
-                    PO_Struct.HANB_TNK_KOMI_RENT = CDec(.Item("URI_TNK3_KOMI_RENT")) * PW_TAX_RATE_TOKSK_RENT / 100   '売上単価３・レンタル・税込で設定
+                    PO_Struct.HANB_TNK_NUKI_RENT = CDec(.Item("URI_TNK3_NUKI_RENT")) * PW_KAKE_RATE_TOKSK_RENT / 100   '売上単価３・レンタル・税抜で設定
+                    PO_Struct.HANB_TNK_KOMI_RENT = CDec(.Item("URI_TNK3_KOMI_RENT")) * PW_KAKE_RATE_TOKSK_RENT / 100   '売上単価３・レンタル・税込で設定
 
                 Case FKDef.genmTokskTkaSyurui.UriTka4
-                    PO_Struct.HANB_TNK_NUKI_RENT = CDec(.Item("URI_TNK4_NUKI_RENT")) * PW_TAX_RATE_TOKSK_RENT / 100   '売上単価４・レンタル・税抜で設定
-                    PO_Struct.HANB_TNK_KOMI_RENT = CDec(.Item("URI_TNK4_KOMI_RENT")) * PW_TAX_RATE_TOKSK_RENT / 100   '売上単価４・レンタル・税込で設定
+                    PO_Struct.HANB_TNK_NUKI_RENT = CDec(.Item("URI_TNK4_NUKI_RENT")) * PW_KAKE_RATE_TOKSK_RENT / 100   '売上単価４・レンタル・税抜で設定
+                    PO_Struct.HANB_TNK_KOMI_RENT = CDec(.Item("URI_TNK4_KOMI_RENT")) * PW_KAKE_RATE_TOKSK_RENT / 100   '売上単価４・レンタル・税込で設定
 
                 Case Else
                     PO_Struct.HANB_TNK_NUKI_RENT = 0

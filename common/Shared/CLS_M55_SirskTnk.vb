@@ -205,7 +205,7 @@ Public Class CLS_M55_SirskTnk
     ' 履歴      : 
     '---------------------------------------------------------------------
     Private Sub SetToStruct(ByRef PI_DataRow As DataRow, ByRef PO_Struct As gtypSirskTnk)
-        Dim CmpKetas As Integer
+        Dim wkKakeRate As Integer
 
         'Dataset内のデータをStructureにセットするプロシージャ
 
@@ -228,27 +228,27 @@ Public Class CLS_M55_SirskTnk
                 ' m_sirTKA_KAKE_RATE must be set before reading, because Initialize leaves
                 ' UseKakeRate True. If the field is left at its Integer default of 0, every scaled
                 ' price becomes 0.
-                CmpKetas = m_sirTKA_KAKE_RATE
+                wkKakeRate = m_sirTKA_KAKE_RATE
             Else
-                CmpKetas = 100
+                wkKakeRate = 100
             End If
 
             ' The markup rate is a percentage applied in Decimal before rounding. For example, a
             ' stored 1000 with rate 80 gives 1000 * 80 / 100 = 800. When UseKakeRate is False the
             ' factor is 100, so the value is unchanged.
-            PO_Struct.HSIR_TNK_NUKI = CDec(.Item("HSIR_TNK_NUKI")) * CmpKetas / 100
-            PO_Struct.HSIR_TNK_KOMI = CDec(.Item("HSIR_TNK_KOMI")) * CmpKetas / 100
+            PO_Struct.HSIR_TNK_NUKI = CDec(.Item("HSIR_TNK_NUKI")) * wkKakeRate / 100
+            PO_Struct.HSIR_TNK_KOMI = CDec(.Item("HSIR_TNK_KOMI")) * wkKakeRate / 100
 
             ' 単価種類から値を決定
             Select Case m_sirTKA_SYURUI
                 Case FKDef.genmSirskTkaSyurui.HyojunUri
-                    PO_Struct.HANB_TNK_NUKI = CDec(.Item("HURI_TNK_NUKI")) * CmpKetas / 100
-                    PO_Struct.HANB_TNK_KOMI = CDec(.Item("HURI_TNK_KOMI")) * CmpKetas / 100
+                    PO_Struct.HANB_TNK_NUKI = CDec(.Item("HURI_TNK_NUKI")) * wkKakeRate / 100
+                    PO_Struct.HANB_TNK_KOMI = CDec(.Item("HURI_TNK_KOMI")) * wkKakeRate / 100
                 Case FKDef.genmSirskTkaSyurui.HyojunSir
-                    PO_Struct.HANB_TNK_NUKI = CDec(.Item("HSIR_TNK_NUKI")) * CmpKetas / 100
-                    PO_Struct.HANB_TNK_KOMI = CDec(.Item("HSIR_TNK_KOMI")) * CmpKetas / 100
+                    PO_Struct.HANB_TNK_NUKI = CDec(.Item("HSIR_TNK_NUKI")) * wkKakeRate / 100
+                    PO_Struct.HANB_TNK_KOMI = CDec(.Item("HSIR_TNK_KOMI")) * wkKakeRate / 100
                 Case FKDef.genmSirskTkaSyurui.HyojunGenka
-                    PO_Struct.HANB_TNK_NUKI = CDec(.Item("HGEN_TNK_NUKI")) * CmpKetas / 100
+                    PO_Struct.HANB_TNK_NUKI = CDec(.Item("HGEN_TNK_NUKI")) * wkKakeRate / 100
                     ' Only a tax-excluded column is selected for this price type, so the
                     ' tax-included value is always 0 here.
                     PO_Struct.HANB_TNK_KOMI = 0
