@@ -340,17 +340,17 @@ Public Class CLS_M54_TokskTnk
         PW_KETA = FK01.gKetaTANKA_SYOSU_DISP
 
         '単価の端数処理
-        PO_Struct.HURI_TNK_NUKI = CDec(FK01.FK01_RoundDecimal(CDbl(PO_Struct.HURI_TNK_NUKI), PW_KETA, Me.m_tokKNG_HSU_FL))
+        PO_Struct.HURI_TNK_NUKI = FK01.FK01_RoundDecimal(CDbl(PO_Struct.HURI_TNK_NUKI), PW_KETA, Me.m_tokKNG_HSU_FL)
         ' Rounding runs only after every rate product has been taken, so each price is rounded
         ' once. All eight derived prices use the display digit count and the customer's rounding
         ' flag.
-        PO_Struct.HURI_TNK_KOMI = CDec(FK01.FK01_RoundDecimal(CDbl(PO_Struct.HURI_TNK_KOMI), PW_KETA, Me.m_tokKNG_HSU_FL))
-        PO_Struct.HANB_TNK_NUKI = CDec(FK01.FK01_RoundDecimal(CDbl(PO_Struct.HANB_TNK_NUKI), PW_KETA, Me.m_tokKNG_HSU_FL))
-        PO_Struct.HANB_TNK_KOMI = CDec(FK01.FK01_RoundDecimal(CDbl(PO_Struct.HANB_TNK_KOMI), PW_KETA, Me.m_tokKNG_HSU_FL))
-        PO_Struct.HURI_TNK_NUKI_RENT = CDec(FK01.FK01_RoundDecimal(CDbl(PO_Struct.HURI_TNK_NUKI_RENT), PW_KETA, Me.m_tokKNG_HSU_FL))
-        PO_Struct.HURI_TNK_KOMI_RENT = CDec(FK01.FK01_RoundDecimal(CDbl(PO_Struct.HURI_TNK_KOMI_RENT), PW_KETA, Me.m_tokKNG_HSU_FL))
-        PO_Struct.HANB_TNK_NUKI_RENT = CDec(FK01.FK01_RoundDecimal(CDbl(PO_Struct.HANB_TNK_NUKI_RENT), PW_KETA, Me.m_tokKNG_HSU_FL))
-        PO_Struct.HANB_TNK_KOMI_RENT = CDec(FK01.FK01_RoundDecimal(CDbl(PO_Struct.HANB_TNK_KOMI_RENT), PW_KETA, Me.m_tokKNG_HSU_FL))
+        PO_Struct.HURI_TNK_KOMI = FK01.FK01_RoundDecimal(CDbl(PO_Struct.HURI_TNK_KOMI), PW_KETA, Me.m_tokKNG_HSU_FL)
+        PO_Struct.HANB_TNK_NUKI = FK01.FK01_RoundDecimal(CDbl(PO_Struct.HANB_TNK_NUKI), PW_KETA, Me.m_tokKNG_HSU_FL)
+        PO_Struct.HANB_TNK_KOMI = FK01.FK01_RoundDecimal(CDbl(PO_Struct.HANB_TNK_KOMI), PW_KETA, Me.m_tokKNG_HSU_FL)
+        PO_Struct.HURI_TNK_NUKI_RENT = FK01.FK01_RoundDecimal(CDbl(PO_Struct.HURI_TNK_NUKI_RENT), PW_KETA, Me.m_tokKNG_HSU_FL)
+        PO_Struct.HURI_TNK_KOMI_RENT = FK01.FK01_RoundDecimal(CDbl(PO_Struct.HURI_TNK_KOMI_RENT), PW_KETA, Me.m_tokKNG_HSU_FL)
+        PO_Struct.HANB_TNK_NUKI_RENT = FK01.FK01_RoundDecimal(CDbl(PO_Struct.HANB_TNK_NUKI_RENT), PW_KETA, Me.m_tokKNG_HSU_FL)
+        PO_Struct.HANB_TNK_KOMI_RENT = FK01.FK01_RoundDecimal(CDbl(PO_Struct.HANB_TNK_KOMI_RENT), PW_KETA, Me.m_tokKNG_HSU_FL)
 
     End Sub
 
