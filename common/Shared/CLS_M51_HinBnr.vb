@@ -12,7 +12,6 @@ Public Class CLS_M51_HinBnr
 	Const C_CLASS_NAME As String = "CLS_M51_HinBnr"
 	
 	'共通モジュールクラス
-	'UPGRADE_NOTE: オブジェクト m_Com01 をクリーンアップ解除すると既定のインスタンスが作成される場合があります。詳細については、'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6BA9B8D2-2A32-4B6E-8D36-44949974A5B4"' をクリックしてください。
 	Public m_Com01 As Com01
 	
 	
@@ -64,13 +63,11 @@ Public Class CLS_M51_HinBnr
 		
 		Try
 			PO_ErrMsg = ""
-'UPGRADE_WARNING: オブジェクト PO_DataList の既定プロパティを解決できませんでした。
 			If (PO_DataList Is Nothing) Then
 				PO_ErrMsg = "商品分類データを設定するリストがNothingです"
 				GoTo EndRoutine
 			End If
 			'リスト初期化
-'UPGRADE_WARNING: オブジェクト PO_DataList.Clear の既定プロパティを解決できませんでした。
 			PO_DataList.Clear()
 			
 			'select文生成
@@ -80,7 +77,6 @@ Public Class CLS_M51_HinBnr
 			'データセット生成
 			ds = New DataSet
 			'select実行
-			'UPGRADE_WARNING: オブジェクト m_Com01.ExecuteAdapter のデフォルト メンバーを解決できませんでした。
 			Select Case m_Com01.ExecuteAdapter(sql, ds, "")
 				' Negative adapter results are errors. Inv means the query ran and found no
 				' rows.
@@ -175,7 +171,6 @@ EndRoutine:
 		
 		Try
 			PO_ErrMsg = ""
-'UPGRADE_WARNING: オブジェクト PO_Ds の既定プロパティを解決できませんでした。
 			If (PO_Ds Is Nothing) Then
 				PO_ErrMsg = "商品分類データを設定するDataSetがNothingです"
 				GoTo EndRoutine
@@ -185,7 +180,6 @@ EndRoutine:
 			sql = FncMakeSqlRead(PI_Kbn, "", PI_HinBnrCd1, PI_HinBnrCd2)
 			
 			'select実行
-			'UPGRADE_WARNING: オブジェクト m_Com01.ExecuteAdapter のデフォルト メンバーを解決できませんでした。
 			Select Case m_Com01.ExecuteAdapter(sql, PO_Ds, PI_TableNm)
 				Case Is < 0
 					PO_ErrMsg = "商品分類マスタの読み込みに失敗しました。"
@@ -297,7 +291,6 @@ EndRoutine:
 			ds = New DataSet
 			
 			' select実行
-			'UPGRADE_WARNING: オブジェクト m_Com01.ExecuteAdapter のデフォルト メンバーを解決できませんでした。
 			Select Case m_Com01.ExecuteAdapter(strSQL, ds, "")
 				Case Is < 0
 					PO_ErrMsg = "商品分類マスタの読み込みに失敗しました。"
@@ -362,7 +355,7 @@ EndRoutine:
 		Dim strSQL As String = ""
 		Dim intRtn As Integer = -255
 		Dim sw_BeginTran As Boolean = False     'BeginTransしているかどうか
-		Dim c As Com01Def.Com01Err              '使用しているメソッドの戻り値
+		Dim cErr As Com01Def.Com01Err              '使用しているメソッドの戻り値
 		
 		Try
 			PO_ErrMsg = ""
@@ -371,8 +364,8 @@ EndRoutine:
 			If PI_CanCommit = True Then
 				' With PI_CanCommit False the caller owns the transaction. No begin, commit or
 				' rollback happens here.
-				c = m_Com01.BeginTrans()
-				If c <> Com01Def.Com01Err.Ok Then
+				cErr = m_Com01.BeginTrans()
+				If cErr <> Com01Def.Com01Err.Ok Then
 					PO_ErrMsg = "トランザクションの開始に失敗しました。"
 					GoTo EndRoutine
 				End If
@@ -416,9 +409,8 @@ EndRoutine:
 			strSQL = strSQL & ") "
 			
 			'Insert実行
-			'UPGRADE_WARNING: オブジェクト m_Com01.RunSql のデフォルト メンバーを解決できませんでした。
-			c = m_Com01.RunSql(strSQL, 0)
-			Select Case c
+			cErr = m_Com01.RunSql(strSQL, 0)
+			Select Case cErr
 				Case Com01Def.Com01Err.PrKeyErr
 					'他の端末または他の処理で同じ主キーをもつデータが登録されたため作成できませんでした。
 					PO_ErrMsg = "他の端末または他の処理で同じ主キーをもつデータが登録されたため登録できませんでした。"
@@ -484,19 +476,19 @@ EndRoutine:
 		'
 		'備考
 		'--------------------------------------------------------------------------
-		Dim r As Integer
+		Dim intUpdCnt As Integer
 		Dim strSQL As String = ""
 		Dim intRtn As Integer = -255
 		Dim ret As Integer
 		Dim sw_BeginTran As Boolean = False		'BeginTransしているかどうか
-		Dim c As Com01Def.Com01Err				'使用しているメソッドの戻り値
+		Dim cErr As Com01Def.Com01Err				'使用しているメソッドの戻り値
 		
 		Try
 			PO_ErrMsg = ""
 			
 			If PI_CanCommit = True Then
-				c = m_Com01.BeginTrans()
-				If c <> Com01Def.Com01Err.Ok Then
+				cErr = m_Com01.BeginTrans()
+				If cErr <> Com01Def.Com01Err.Ok Then
 					PO_ErrMsg = "トランザクションの開始に失敗しました。"
 					GoTo EndRoutine
 				End If
@@ -532,9 +524,8 @@ EndRoutine:
 			strSQL = strSQL & " KAISYA_CD = '" & FncSqlStr(gstrKaiCd) & "' "
 			
 			'UPDATE実行
-			'UPGRADE_WARNING: オブジェクト m_Com01.RunSql のデフォルト メンバーを解決できませんでした。
-			c = m_Com01.RunSql(strSQL, r)
-			Select Case c
+			cErr = m_Com01.RunSql(strSQL, intUpdCnt)
+			Select Case cErr
 				Case Com01Def.Com01Err.LockErr
 					'他の端末または他の処理で処理中であるため更新できませんでした。
 					PO_ErrMsg = "他の端末または他の処理で処理中のため、更新処理ができませんでした。"
@@ -542,11 +533,11 @@ EndRoutine:
 					intRtn = -115
 					GoTo EndRoutine
 			End Select
-			If c <> Com01Def.Com01Err.Ok Then
+			If cErr <> Com01Def.Com01Err.Ok Then
 				PO_ErrMsg = "商品分類マスタの更新に失敗しました。"
 				PO_ErrMsg = PO_ErrMsg & "(商品分類マスタ　商品分類区分[" & PI_UpdStruct.KBN & "]、商品分類コード[" & PI_UpdStruct.CD & "])"
 				GoTo EndRoutine
-			ElseIf r <> 1 Then
+			ElseIf intUpdCnt <> 1 Then
 				PO_ErrMsg = "更新データがありませんでした。"
 				PO_ErrMsg = PO_ErrMsg & "(商品分類マスタ　商品分類区分[" & PI_UpdStruct.KBN & "]、商品分類コード[" & PI_UpdStruct.CD & "])"
 				GoTo EndRoutine
@@ -592,7 +583,7 @@ EndRoutine:
 		Dim strSQL As String = ""
 		Dim intRtn As Integer = -255
 		Dim sw_BeginTran As Boolean = False		'BeginTransしているかどうか
-		Dim c As Com01Def.Com01Err
+		Dim cErr As Com01Def.Com01Err
 		Dim ret As Integer
 		
 		Try
@@ -611,8 +602,8 @@ EndRoutine:
 			
 			'処理開始
 			If PI_CanCommit = True Then
-				c = m_Com01.BeginTrans()
-				If c <> Com01Def.Com01Err.Ok Then
+				cErr = m_Com01.BeginTrans()
+				If cErr <> Com01Def.Com01Err.Ok Then
 					PO_ErrMsg = "トランザクションの開始に失敗しました。"
 					GoTo EndRoutine
 				End If
@@ -639,14 +630,13 @@ EndRoutine:
 			strSQL = strSQL & " KAISYA_CD = '" & FncSqlStr(gstrKaiCd) & "' "
 			
 			'Delete実行
-			'UPGRADE_WARNING: オブジェクト m_Com01.RunSql のデフォルト メンバーを解決できませんでした。
-			c = m_Com01.RunSql(strSQL, 0)
-			If c = Com01Def.Com01Err.LockErr Then
+			cErr = m_Com01.RunSql(strSQL, 0)
+			If cErr = Com01Def.Com01Err.LockErr Then
 				PO_ErrMsg = "他の端末または他の処理で処理中のため、更新処理ができませんでした。"
 				PO_ErrMsg = PO_ErrMsg & "(商品分類マスタ　商品分類区分[" & PI_Kbn & "]、商品分類コード[" & PI_Cd & "])"
 				intRtn = -115
 				GoTo EndRoutine
-			ElseIf c <> Com01Def.Com01Err.Ok Then
+			ElseIf cErr <> Com01Def.Com01Err.Ok Then
 				PO_ErrMsg = "商品分類マスタの更新に失敗しました。"
 				PO_ErrMsg = PO_ErrMsg & "(商品分類マスタ　商品分類区分[" & PI_Kbn & "]、商品分類コード[" & PI_Cd & "])"
 				GoTo EndRoutine
@@ -684,7 +674,7 @@ EndRoutine:
 	''' <returns>0<  : エラー</returns>
 	''' <remarks>このメソッドでトランザクションの開始は行いません</remarks>
 	Public Function FncLockMyRec(ByVal PI_Kbn As String, ByVal PI_Cd As String, ByVal PI_HinBnrCd1 As String, ByVal PI_HinBnrCd2 As String, ByRef PO_ErrMsg As String, Optional ByVal PI_OldCnter As Integer = -1) As Integer
-		Dim c As Com01Def.Com01Err
+		Dim cErr As Com01Def.Com01Err
 		Dim strSQL As String = ""
 		Dim ds As DataSet = Nothing
 		Dim intRtn As Integer = -255
@@ -707,9 +697,8 @@ EndRoutine:
 			ds = New DataSet
 			
 			'select実行
-			'UPGRADE_WARNING: オブジェクト m_Com01.ExecuteAdapter のデフォルト メンバーを解決できませんでした。
-			c = m_Com01.ExecuteAdapter(strSQL, ds, "")
-			Select Case c
+			cErr = m_Com01.ExecuteAdapter(strSQL, ds, "")
+			Select Case cErr
 				Case Com01Def.Com01Err.LockErr
 					PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません。"
 					PO_ErrMsg = PO_ErrMsg & "(商品分類マスタ　商品分類区分[" & PI_Kbn & "]、商品分類コード[" & PI_Cd & "])"
@@ -773,7 +762,7 @@ EndRoutine:
 	Public Function FncDeleteCheck(ByVal PI_DelKbn As String, ByVal PI_HinBnrCd1 As String, ByVal PI_HinBnrCd2 As String, ByVal PI_DelCd As String, ByRef PO_ErrMsg As String) As Integer
 		' Returns 0 when nothing refers to the code. A reference found returns 15 and a failed
 		' query leaves the result at -255, with a message naming the referring table or screen.
-		Dim c As Com01Def.Com01Err
+		Dim cErr As Com01Def.Com01Err
 		Dim strSQL As String = ""
 		Dim ds As DataSet = Nothing
 		Dim intRtn As Integer = -255
@@ -875,11 +864,10 @@ EndRoutine:
 				End If
 				strSQL = strSQL & " AND KAISYA_CD = '" & FncSqlStr(gstrKaiCd) & "' "
 				ds = New DataSet
-				'UPGRADE_WARNING: オブジェクト m_Com01.ExecuteAdapter のデフォルト メンバーを解決できませんでした。
-				c = m_Com01.ExecuteAdapter(strSQL, ds, "")
+				cErr = m_Com01.ExecuteAdapter(strSQL, ds, "")
 				' Any returned row means the code is in use, and the loop stops at the first
 				' table that refers to it.
-				If c = Com01Def.Com01Err.Ok Then
+				If cErr = Com01Def.Com01Err.Ok Then
 					'取得できた場合は、使用されているということなのでエラー扱い（呼び出し元でInv扱い）
 					If PI_DelKbn = "1" Then
 						PO_ErrMsg = "この" & gstrHIN_BNR1 & "は" & strDispNm & "で使用されているため削除できません(" & gstrHIN_BNR1 & "コード[" & PI_DelCd & "])"
@@ -890,7 +878,7 @@ EndRoutine:
 					End If
 					intRtn = 15
 					GoTo EndRoutine
-				ElseIf c <> Com01Def.Com01Err.Inv Then
+				ElseIf cErr <> Com01Def.Com01Err.Inv Then
 					If PI_DelKbn = "1" Then
 						PO_ErrMsg = strDispNm & "での使用チェックに失敗しました(" & gstrHIN_BNR1 & "商品分類コード[" & PI_DelCd & "])"
 					ElseIf PI_DelKbn = "2" Then
