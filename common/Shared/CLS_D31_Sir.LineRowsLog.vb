@@ -512,7 +512,7 @@ Partial Public Class CLS_D31_Sir
             If PI_LogKbn = FKDef.genmLogKbn.Delete Then
                 If FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                     strSQL.AppendLine(" (CASE SH.TENSO_FL ")
-                    strSQL.AppendLine("   WHEN " & 1 & " THEN " & 2 & " ")
+                    strSQL.AppendLine("   WHEN " & FKDef.genmTensoFl.Sumi & " THEN " & FKDef.genmTensoFl.Henko & " ")
                     strSQL.AppendLine("   ELSE SH.TENSO_FL ")
                     strSQL.AppendLine("  END) AS TENSO_FL, ")
                 Else

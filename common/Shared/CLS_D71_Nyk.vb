@@ -1944,7 +1944,7 @@ Public Class CLS_D71_Nyk
             If PI_LogKbn = FKDef.genmLogKbn.Delete Then
                 If gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                     sb.AppendLine(" (CASE NH.TENSO_FL ")
-                    sb.AppendLine("   WHEN " & 1 & " THEN " & 2 & " ")
+                    sb.AppendLine("   WHEN " & FKDef.genmTensoFl.Sumi & " THEN " & FKDef.genmTensoFl.Henko & " ")
                     sb.AppendLine("   ELSE NH.TENSO_FL ")
                     sb.AppendLine("  END) AS TENSO_FL, ")
                 Else

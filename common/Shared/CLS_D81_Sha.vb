@@ -2113,7 +2113,7 @@ Public Class CLS_D81_Sha
             If PI_LogKbn = FKDef.genmLogKbn.Delete Then
                 If FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                     sb.AppendLine(" (CASE SH.TENSO_FL ")
-                    sb.AppendLine("   WHEN " & 1 & " THEN " & 2 & " ")
+                    sb.AppendLine("   WHEN " & FKDef.genmTensoFl.Sumi & " THEN " & FKDef.genmTensoFl.Henko & " ")
                     sb.AppendLine("   ELSE SH.TENSO_FL ")
                     sb.AppendLine("  END) AS TENSO_FL, ")
                 Else
