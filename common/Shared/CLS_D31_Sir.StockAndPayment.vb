@@ -68,8 +68,8 @@ Partial Public Class CLS_D31_Sir
             strSQL.AppendLine(" (SUM(D32.SUR) * C06.SUR_FUGO * C06.ZAIK_FUGO) AS SUR, ")
             ' A product type class of 101 posts a net amount of 0. A product type with no M62 row
             ' gives ISNULL 0, so it keeps the summed amount.
-            strSQL.AppendLine(" (CASE ISNULL(HNS.HIN_SYU_BNR," & CInt(0) & ") ")       '品種分類が101のとき税抜金額は０円に
-            strSQL.AppendLine("   WHEN " & CInt(101) & " THEN 0 ")
+            strSQL.AppendLine(" (CASE ISNULL(HNS.HIN_SYU_BNR," & 0 & ") ")       '品種分類が101のとき税抜金額は０円に
+            strSQL.AppendLine("   WHEN " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " THEN 0 ")
             strSQL.AppendLine("   ELSE (SUM(D32.RECALC_ZEIOFF) * C06.SUR_FUGO * C06.ZAIK_FUGO) ")
             strSQL.AppendLine("  END) AS ZEIOFF, ")
             ' The registration date and the maintenance date are both set to the processing date.
