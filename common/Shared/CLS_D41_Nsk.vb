@@ -140,8 +140,7 @@ Public Class CLS_D41_Nsk
             ' here; strings are immutable.
             temp = Me.MemberwiseClone()
             If temp Is Nothing Then
-                Dim g As New gtypNskHd
-                ret = g
+                ret = New gtypNskHd
             Else
                 ret = CType(temp, gtypNskHd)
             End If
@@ -149,14 +148,14 @@ Public Class CLS_D41_Nsk
             ' Clone is called on a structure, so assigning Bd below changes the instance Clone was
             ' called on. The caller's own variable is replaced with its own fresh list.
             Dim wSelfBd As New List(Of gtypNskBd)
-            Dim h As New List(Of gtypNskBd)
+            Dim wCloneBd As New List(Of gtypNskBd)
 
             For i As Integer = 0 To Bd.Count - 1
                 wSelfBd.Add(Bd(i).Clone)
-                h.Add(Bd(i).Clone)
+                wCloneBd.Add(Bd(i).Clone)
             Next
             Bd = wSelfBd
-            ret.Bd = h
+            ret.Bd = wCloneBd
 
             Return ret
 
@@ -280,8 +279,7 @@ Public Class CLS_D41_Nsk
 
             ret = Me.MemberwiseClone()
             If ret Is Nothing Then
-                Dim a As New gtypNskBd
-                Return a
+                Return New gtypNskBd
             Else
                 Return CType(ret, gtypNskBd)
             End If

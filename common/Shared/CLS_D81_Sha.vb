@@ -246,15 +246,15 @@ Public Class CLS_D81_Sha
         Function Clone() As gtypShaHd
             Dim rtn As gtypShaHd = MemberwiseClone()
             Dim NewBdList As List(Of gtypShaBd) = New List(Of gtypShaBd)()
-            Dim NewBdList2 As List(Of gtypShaBd) = New List(Of gtypShaBd)()
+            Dim CloneBdList As List(Of gtypShaBd) = New List(Of gtypShaBd)()
             Dim i As Integer
 
             For i = 0 To Me.Bd.Count - 1
                 NewBdList.Add(Me.Bd(i).Clone())
-                NewBdList2.Add(Me.Bd(i).Clone())
+                CloneBdList.Add(Me.Bd(i).Clone())
             Next i
             Me.Bd = NewBdList
-            rtn.Bd = NewBdList2
+            rtn.Bd = CloneBdList
 
             Return rtn
         End Function
