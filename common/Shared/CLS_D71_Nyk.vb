@@ -569,7 +569,7 @@ Public Class CLS_D71_Nyk
         InsertOneDenpyo = -255
 
         Dim lErr As Integer
-        Dim strSaiban As typSaiban
+        Dim wkSaiban As typSaiban
 
         Dim blnCommit As Boolean = False
 
@@ -609,20 +609,20 @@ Public Class CLS_D71_Nyk
             lErr = FK01_GetSaiban(True, _
                                     "6", _
                                     PI_HdStruct.DEN_YMD, _
-                                    strSaiban.SAIBANHOU, _
-                                    strSaiban.DATA_NO, _
-                                    strSaiban.DEN_NO, _
+                                    wkSaiban.SAIBANHOU, _
+                                    wkSaiban.DATA_NO, _
+                                    wkSaiban.DEN_NO, _
                                     PO_ErrMsg, _
-                                    strSaiban.MIN_NO, _
-                                    strSaiban.MAX_NO)
+                                    wkSaiban.MIN_NO, _
+                                    wkSaiban.MAX_NO)
             If lErr <> 0 Then
                 Exit Function
             End If
 
-            PI_HdStruct.DATA_NO = strSaiban.DATA_NO
+            PI_HdStruct.DATA_NO = wkSaiban.DATA_NO
 
-            If strSaiban.SAIBANHOU <> FKDef.genmSaibanHou.Nyuryoku Then
-                PI_HdStruct.DEN_NO = strSaiban.DEN_NO
+            If wkSaiban.SAIBANHOU <> FKDef.genmSaibanHou.Nyuryoku Then
+                PI_HdStruct.DEN_NO = wkSaiban.DEN_NO
             End If
 
 
@@ -730,13 +730,13 @@ Public Class CLS_D71_Nyk
             End If
 
             '警告メッセージ
-            If strSaiban.MAX_NO <> 0 AndAlso _
-                strSaiban.MAX_NO - strSaiban.DATA_NO < 50000 Then
+            If wkSaiban.MAX_NO <> 0 AndAlso _
+                wkSaiban.MAX_NO - wkSaiban.DATA_NO < 50000 Then
 
                 PO_SaiWrnMsg = "*** 警告 ***" & vbCrLf & _
                                 vbCrLf & _
                                 "伝票分類＝入金のデータNoが、" & vbCrLf & _
-                                "あと " & Format((strSaiban.MAX_NO - strSaiban.DATA_NO), "#,##0") & " 件で採番範囲の上限に達します。" & vbCrLf & _
+                                "あと " & Format((wkSaiban.MAX_NO - wkSaiban.DATA_NO), "#,##0") & " 件で採番範囲の上限に達します。" & vbCrLf & _
                                 vbCrLf & _
                                 "システム担当者に連絡して下さい。"
 
