@@ -1228,23 +1228,23 @@ Public Class CLS_D71_Nyk
                     '締め後しか変更できない入金日ではないかチェック
                     Dim wkDr As DataRow = DsIn.Tables(0).Rows(0)
 
-                    If CInt(wkDr("SIME_TYPE")) = 2 Then
+                    If CInt(wkDr("SIME_TYPE")) = FKDef.genmSimeType.Tudo Then
                         '先払いは毎回可能
                     Else
 
-                        Dim strWk1 As String '請求確定年月日
-                        Dim strWk2 As String '締日
+                        Dim strSeiqYmd As String '請求確定年月日
+                        Dim strDenSimeYmd As String '締日
 
-                        strWk1 = Com06_99toDD(CStr(wkDr("SEIQ_KAKUTEI_YMD")).Trim)
-                        strWk2 = Com06_99toDD(PI_DenSimeYmd)
+                        strSeiqYmd = Com06_99toDD(CStr(wkDr("SEIQ_KAKUTEI_YMD")).Trim)
+                        strDenSimeYmd = Com06_99toDD(PI_DenSimeYmd)
 
-                        If strWk1 = "" OrElse strWk1 < strWk2 Then
+                        If strSeiqYmd = "" OrElse strSeiqYmd < strDenSimeYmd Then
                             '請求未確定
                         Else
                             Lock_M32_TOKSK = -200
                             PO_ErrMsg = CStr(wkDr("TOKSK_RM")).Trim & " [" & PI_TokskCd & "]　は " & _
-                                        Com06_DayFmt(strWk1) & " で請求確定済みです。" & vbCrLf & _
-                                        "請求締切日が " & Com06_DayFmt(strWk2) & " の伝票は登録できません"
+                                        Com06_DayFmt(strSeiqYmd) & " で請求確定済みです。" & vbCrLf & _
+                                        "請求締切日が " & Com06_DayFmt(strDenSimeYmd) & " の伝票は登録できません"
                             Exit Try
                         End If
 
