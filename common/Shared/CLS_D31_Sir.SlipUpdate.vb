@@ -195,7 +195,7 @@ Partial Public Class CLS_D31_Sir
                 Select Case status
                     ' A -150 from an order-header lock is returned to the caller, as from the
                     ' M42 and D31 locks below.
-                    Case -150, STS_LOCKED
+                    Case RTN_INVDATA_ERR, STS_LOCKED
                         UpdateOneDenpyo = status : Exit Function
                     Case STS_OK
                         '更新
@@ -217,7 +217,7 @@ Partial Public Class CLS_D31_Sir
             ' The supplier lock uses CNTER_Sir and the slip lock uses CNTER, both taken from the
             ' structure the caller filled.
             Select Case status
-                Case -150, STS_LOCKED
+                Case RTN_INVDATA_ERR, STS_LOCKED
                     UpdateOneDenpyo = status : Exit Function
                 Case STS_OK
                 Case Else
@@ -230,7 +230,7 @@ Partial Public Class CLS_D31_Sir
             'ロック
             status = Lock_D31_SIR_HD(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PO_ErrMsg, PI_HdStruct.CNTER)
             Select Case status
-                Case -150, STS_LOCKED
+                Case RTN_INVDATA_ERR, STS_LOCKED
                     UpdateOneDenpyo = status : Exit Function
                 Case STS_OK
                 Case Else
@@ -682,7 +682,7 @@ Partial Public Class CLS_D31_Sir
                 ' is taken.
                 status = Lock_M42_SIRSK(PI_HdStruct.KAISYA_CD, PI_HdStruct.SIRSK_CD, PO_ErrMsg, PI_HdStruct.CNTER_Sir)
                 Select Case status
-                    Case -150, STS_LOCKED
+                    Case RTN_INVDATA_ERR, STS_LOCKED
                         UpdateOneDenpyo_IkkatuZei = status : Exit Function
                     Case STS_OK
                     Case Else
@@ -696,7 +696,7 @@ Partial Public Class CLS_D31_Sir
             'ロック
             status = Lock_D31_SIR_HD(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PO_ErrMsg, PI_HdStruct.CNTER)
             Select Case status
-                Case -150, STS_LOCKED
+                Case RTN_INVDATA_ERR, STS_LOCKED
                     UpdateOneDenpyo_IkkatuZei = status : Exit Function
                 Case STS_OK
                 Case Else
