@@ -426,7 +426,7 @@ Public Class CLS_D41_Nsk
 
                 '伝票区分マスタに該当のＩＤが存在しない場合
                 If WW_RtnSts = Com01Def.Com01Err.Inv Then
-                    WW_RtnCd = 15
+                    WW_RtnCd = Com01Def.Com01Err.Inv
                     PO_ErrMsg = "伝区マスタに伝区コード＝'" & PI_DenkuCd & "'のレコードがありません。"
                 Else
                     PO_ErrMsg = "伝区マスタの読み込みに失敗しました。"
@@ -519,7 +519,7 @@ Public Class CLS_D41_Nsk
                 '該当なしの場合
                 If WW_RtnSts = Com01Def.Com01Err.Inv Then
                     ' Inv is handled as no matching slip. It returns 15 with PO_ErrMsg left empty.
-                    WW_RtnCd = 15
+                    WW_RtnCd = Com01Def.Com01Err.Inv
                     Exit Try
                 End If
 
@@ -614,7 +614,7 @@ Public Class CLS_D41_Nsk
 
                 '該当なしの場合
                 If WW_RtnSts = Com01Def.Com01Err.Inv Then
-                    WW_RtnCd = 15
+                    WW_RtnCd = Com01Def.Com01Err.Inv
                     Exit Try
                 End If
 

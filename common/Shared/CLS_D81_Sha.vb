@@ -331,7 +331,7 @@ Public Class CLS_D81_Sha
 
             If ComRtn <> Com01Def.Com01Err.Ok Then
                 If ComRtn = Com01Def.Com01Err.Inv Then
-                    rtn = 15
+                    rtn = Com01Def.Com01Err.Inv
                 Else
                     PO_ErrMsg = "支払データの読み込みに失敗しました。"
                 End If
@@ -406,7 +406,7 @@ Public Class CLS_D81_Sha
 
             If ComRtn <> Com01Def.Com01Err.Ok Then
                 If ComRtn = Com01Def.Com01Err.Inv Then
-                    rtn = 15
+                    rtn = Com01Def.Com01Err.Inv
                 Else
                     PO_ErrMsg = "支払データの読み込みに失敗しました。"
                 End If
