@@ -566,8 +566,7 @@ Partial Public Class CLS_D31_Sir
             sSQL = sSQL & " DK.MHAR_FUGO, " '符号
             sSQL = sSQL & " SH.KEIJO_FL " '経上フラグ
 
-            ' sSQL is already a String here, so ToString returns it unchanged.
-            Select Case m_Com01.RunSql(sSQL.ToString, 0)
+            Select Case m_Com01.RunSql(sSQL, 0)
                 Case Com01Def.Com01Err.PrKeyErr
                     PO_ErrMsg = "既に同じ主キーをもつデータが登録されているため、" &
                                 "登録できませんでした。" &
