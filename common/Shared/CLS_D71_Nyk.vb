@@ -569,7 +569,7 @@ Public Class CLS_D71_Nyk
         InsertOneDenpyo = -255
 
         Dim lErr As Integer
-        Dim strSaiban As typSaiban
+        Dim wkSaiban As typSaiban
 
         Dim blnCommit As Boolean = False
 
@@ -609,20 +609,20 @@ Public Class CLS_D71_Nyk
             lErr = FK01_GetSaiban(True, _
                                     "6", _
                                     PI_HdStruct.DEN_YMD, _
-                                    strSaiban.SAIBANHOU, _
-                                    strSaiban.DATA_NO, _
-                                    strSaiban.DEN_NO, _
+                                    wkSaiban.SAIBANHOU, _
+                                    wkSaiban.DATA_NO, _
+                                    wkSaiban.DEN_NO, _
                                     PO_ErrMsg, _
-                                    strSaiban.MIN_NO, _
-                                    strSaiban.MAX_NO)
+                                    wkSaiban.MIN_NO, _
+                                    wkSaiban.MAX_NO)
             If lErr <> 0 Then
                 Exit Function
             End If
 
-            PI_HdStruct.DATA_NO = strSaiban.DATA_NO
+            PI_HdStruct.DATA_NO = wkSaiban.DATA_NO
 
-            If strSaiban.SAIBANHOU <> FKDef.genmSaibanHou.Nyuryoku Then
-                PI_HdStruct.DEN_NO = strSaiban.DEN_NO
+            If wkSaiban.SAIBANHOU <> FKDef.genmSaibanHou.Nyuryoku Then
+                PI_HdStruct.DEN_NO = wkSaiban.DEN_NO
             End If
 
 
@@ -730,13 +730,13 @@ Public Class CLS_D71_Nyk
             End If
 
             '警告メッセージ
-            If strSaiban.MAX_NO <> 0 AndAlso _
-                strSaiban.MAX_NO - strSaiban.DATA_NO < 50000 Then
+            If wkSaiban.MAX_NO <> 0 AndAlso _
+                wkSaiban.MAX_NO - wkSaiban.DATA_NO < 50000 Then
 
                 PO_SaiWrnMsg = "*** 警告 ***" & vbCrLf & _
                                 vbCrLf & _
                                 "伝票分類＝入金のデータNoが、" & vbCrLf & _
-                                "あと " & Format((strSaiban.MAX_NO - strSaiban.DATA_NO), "#,##0") & " 件で採番範囲の上限に達します。" & vbCrLf & _
+                                "あと " & Format((wkSaiban.MAX_NO - wkSaiban.DATA_NO), "#,##0") & " 件で採番範囲の上限に達します。" & vbCrLf & _
                                 vbCrLf & _
                                 "システム担当者に連絡して下さい。"
 
@@ -1228,23 +1228,23 @@ Public Class CLS_D71_Nyk
                     '締め後しか変更できない入金日ではないかチェック
                     Dim wkDr As DataRow = DsIn.Tables(0).Rows(0)
 
-                    If CInt(wkDr("SIME_TYPE")) = 2 Then
+                    If CInt(wkDr("SIME_TYPE")) = FKDef.genmSimeType.Tudo Then
                         '先払いは毎回可能
                     Else
 
-                        Dim strWk1 As String '請求確定年月日
-                        Dim strWk2 As String '締日
+                        Dim strSeiqYmd As String '請求確定年月日
+                        Dim strDenSimeYmd As String '締日
 
-                        strWk1 = Com06_99toDD(CStr(wkDr("SEIQ_KAKUTEI_YMD")).Trim)
-                        strWk2 = Com06_99toDD(PI_DenSimeYmd)
+                        strSeiqYmd = Com06_99toDD(CStr(wkDr("SEIQ_KAKUTEI_YMD")).Trim)
+                        strDenSimeYmd = Com06_99toDD(PI_DenSimeYmd)
 
-                        If strWk1 = "" OrElse strWk1 < strWk2 Then
+                        If strSeiqYmd = "" OrElse strSeiqYmd < strDenSimeYmd Then
                             '請求未確定
                         Else
                             Lock_M32_TOKSK = -200
                             PO_ErrMsg = CStr(wkDr("TOKSK_RM")).Trim & " [" & PI_TokskCd & "]　は " & _
-                                        Com06_DayFmt(strWk1) & " で請求確定済みです。" & vbCrLf & _
-                                        "請求締切日が " & Com06_DayFmt(strWk2) & " の伝票は登録できません"
+                                        Com06_DayFmt(strSeiqYmd) & " で請求確定済みです。" & vbCrLf & _
+                                        "請求締切日が " & Com06_DayFmt(strDenSimeYmd) & " の伝票は登録できません"
                             Exit Try
                         End If
 
@@ -1944,7 +1944,7 @@ Public Class CLS_D71_Nyk
             If PI_LogKbn = FKDef.genmLogKbn.Delete Then
                 If gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                     sb.AppendLine(" (CASE NH.TENSO_FL ")
-                    sb.AppendLine("   WHEN " & 1 & " THEN " & 2 & " ")
+                    sb.AppendLine("   WHEN " & FKDef.genmTensoFl.Sumi & " THEN " & FKDef.genmTensoFl.Henko & " ")
                     sb.AppendLine("   ELSE NH.TENSO_FL ")
                     sb.AppendLine("  END) AS TENSO_FL, ")
                 Else

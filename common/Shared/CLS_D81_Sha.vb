@@ -246,15 +246,15 @@ Public Class CLS_D81_Sha
         Function Clone() As gtypShaHd
             Dim rtn As gtypShaHd = MemberwiseClone()
             Dim NewBdList As List(Of gtypShaBd) = New List(Of gtypShaBd)()
-            Dim NewBdList2 As List(Of gtypShaBd) = New List(Of gtypShaBd)()
+            Dim CloneBdList As List(Of gtypShaBd) = New List(Of gtypShaBd)()
             Dim i As Integer
 
             For i = 0 To Me.Bd.Count - 1
                 NewBdList.Add(Me.Bd(i).Clone())
-                NewBdList2.Add(Me.Bd(i).Clone())
+                CloneBdList.Add(Me.Bd(i).Clone())
             Next i
             Me.Bd = NewBdList
-            rtn.Bd = NewBdList2
+            rtn.Bd = CloneBdList
 
             Return rtn
         End Function
@@ -331,7 +331,7 @@ Public Class CLS_D81_Sha
 
             If ComRtn <> Com01Def.Com01Err.Ok Then
                 If ComRtn = Com01Def.Com01Err.Inv Then
-                    rtn = 15
+                    rtn = Com01Def.Com01Err.Inv
                 Else
                     PO_ErrMsg = "支払データの読み込みに失敗しました。"
                 End If
@@ -406,7 +406,7 @@ Public Class CLS_D81_Sha
 
             If ComRtn <> Com01Def.Com01Err.Ok Then
                 If ComRtn = Com01Def.Com01Err.Inv Then
-                    rtn = 15
+                    rtn = Com01Def.Com01Err.Inv
                 Else
                     PO_ErrMsg = "支払データの読み込みに失敗しました。"
                 End If
@@ -2113,7 +2113,7 @@ Public Class CLS_D81_Sha
             If PI_LogKbn = FKDef.genmLogKbn.Delete Then
                 If FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                     sb.AppendLine(" (CASE SH.TENSO_FL ")
-                    sb.AppendLine("   WHEN " & 1 & " THEN " & 2 & " ")
+                    sb.AppendLine("   WHEN " & FKDef.genmTensoFl.Sumi & " THEN " & FKDef.genmTensoFl.Henko & " ")
                     sb.AppendLine("   ELSE SH.TENSO_FL ")
                     sb.AppendLine("  END) AS TENSO_FL, ")
                 Else
