@@ -140,7 +140,7 @@ Partial Public Class CLS_D11_Uri
                                 vbCrLf & "(売上データヘッダ　データNo[" & PI_HdStruct.DATA_NO & "])"
                     Exit Try
 
-                Case 0
+                Case Com01Def.Com01Err.Ok
                     ' A statement that runs but matches no row is reported as a failure here.
                     ' Delete_D11_URI_HD does the opposite and treats zero rows as success.
                     If iRecCnt = 0 Then
@@ -200,7 +200,7 @@ Partial Public Class CLS_D11_Uri
 
                 ' Zero deleted rows still counts as success here, so deleting an already missing
                 ' header is not an error.
-                Case 0
+                Case Com01Def.Com01Err.Ok
                     '正常更新
                     iRtn = 0
 
@@ -366,7 +366,7 @@ Partial Public Class CLS_D11_Uri
                                 vbCrLf & "(売上データボディ　データNo[" & PI_DataNo & "]　明細SEQ[" & PI_BdStruct.MEI_SEQ & "])"
                     Exit Try
 
-                Case 0
+                Case Com01Def.Com01Err.Ok
                     '正常追加
                     iRtn = 0
 

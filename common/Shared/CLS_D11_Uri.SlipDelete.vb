@@ -98,7 +98,7 @@ Partial Public Class CLS_D11_Uri
                 ' When PI_CanCommit is False, the caller owns the transaction. Nothing is
                 ' committed or rolled back here, and the caller must roll back itself on a nonzero
                 ' return.
-                If m_Com01.BeginTrans() <> 0 Then
+                If m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     GoTo PROC_EXIT
                 End If
@@ -450,7 +450,7 @@ PROC_EXIT:
 
                 ' No order list is built and no order header is locked on this path. Orders,
                 ' shipments, stock, returns, tracking and delivery records are left untouched.
-                If m_Com01.BeginTrans() <> 0 Then
+                If m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     GoTo PROC_EXIT
                 End If

@@ -67,7 +67,7 @@ Partial Public Class CLS_D11_Uri
             ' on a nonzero result.
             If PI_CanCommit Then
                 'トランザクションを開始する
-                If m_Com01.BeginTrans <> 0 Then
+                If m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     GoTo PROC_END
                 End If
@@ -271,7 +271,7 @@ PROC_END:
 
             'トランザクションを開始する
             If PI_CanCommit Then
-                If m_Com01.BeginTrans <> 0 Then
+                If m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     GoTo PROC_END
                 End If
@@ -605,7 +605,7 @@ PROC_END:
 
             'トランザクションを開始する
             If PI_CanCommit Then
-                If m_Com01.BeginTrans <> 0 Then
+                If m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     GoTo PROC_END
                 End If

@@ -117,7 +117,7 @@ Partial Public Class CLS_D11_Uri
                 '----------------------------------------------
                 '   トランザクション開始
                 '----------------------------------------------
-                If m_Com01.BeginTrans <> 0 Then
+                If m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     GoTo RTN
                 End If
@@ -700,7 +700,7 @@ RTN:
                 '----------------------------------------------
                 '   トランザクション開始
                 '----------------------------------------------
-                If m_Com01.BeginTrans <> 0 Then
+                If m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     GoTo RTN
                 End If
