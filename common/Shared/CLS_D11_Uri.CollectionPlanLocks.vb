@@ -45,7 +45,7 @@ Partial Public Class CLS_D11_Uri
         Dim l_decUriKinZan As Decimal
         ' This is True only between a successful BeginTrans and Commit, and Finally uses it to
         ' decide whether to roll back.
-        Dim intTransLv As Boolean = False
+        Dim l_blnTranStart As Boolean = False
 
         Try
 
@@ -139,7 +139,7 @@ Partial Public Class CLS_D11_Uri
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     GoTo ExitPath
                 End If
-                intTransLv = True
+                l_blnTranStart = True
             End If
 
             '対象削除処理
@@ -174,7 +174,7 @@ Partial Public Class CLS_D11_Uri
             'トランザクション終了
             If PI_CanCommit Then
                 m_Com01.Commit()
-                intTransLv = False
+                l_blnTranStart = False
             End If
 
             InsertKaisyuYoteiDataToDB = 0
@@ -188,13 +188,13 @@ Partial Public Class CLS_D11_Uri
                         stack0.GetMethod().Name
         Finally
             ' GoTo ExitPath leaves the Try block and Finally still runs on that exit, so any
-            ' failure after BeginTrans rolls back here; after Commit intTransLv is False and
+            ' failure after BeginTrans rolls back here; after Commit l_blnTranStart is False and
             ' nothing is undone.
             If PI_CanCommit Then
-                If intTransLv Then
+                If l_blnTranStart Then
                     'トランザクションをロールバックします
                     m_Com01.RollBack()
-                    intTransLv = False
+                    l_blnTranStart = False
                 End If
             End If
         End Try
@@ -233,7 +233,7 @@ ExitPath:
         Dim typKaisyuYotei As typKaisyuYotei
         Dim l_lstKaisyuYotei As New List(Of typKaisyuYotei)
         typKaisyuYotei = New typKaisyuYotei
-        Dim intTransLv As Boolean = False
+        Dim l_blnTranStart As Boolean = False
 
         Try
 
@@ -276,7 +276,7 @@ ExitPath:
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     GoTo ExitPath
                 End If
-                intTransLv = True
+                l_blnTranStart = True
             End If
 
             '対象削除処理
@@ -306,7 +306,7 @@ ExitPath:
             'トランザクション終了
             If PI_CanCommit Then
                 m_Com01.Commit()
-                intTransLv = False
+                l_blnTranStart = False
             End If
 
             InsertKaisyuYoteiDataToDB_Custom = 0
@@ -320,10 +320,10 @@ ExitPath:
             ' As in InsertKaisyuYoteiDataToDB, Finally rolls back any transaction begun here when
             ' the method leaves early.
             If PI_CanCommit Then
-                If intTransLv Then
+                If l_blnTranStart Then
                     'トランザクションをロールバックします
                     m_Com01.RollBack()
-                    intTransLv = False
+                    l_blnTranStart = False
                 End If
             End If
         End Try

@@ -159,10 +159,10 @@ Partial Public Class CLS_D11_Uri
         Catch ex As Exception
             ' Frame 0 is the method that builds this frame, so the message names this class and
             ' function.
-            Dim No4thStack As StackFrame = (New StackTrace).GetFrame(0)
+            Dim thisMethod As StackFrame = (New StackTrace).GetFrame(0)
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf &
-                        No4thStack.GetMethod.ReflectedType.ToString & vbCrLf &
-                        No4thStack.GetMethod.Name
+                        thisMethod.GetMethod.ReflectedType.ToString & vbCrLf &
+                        thisMethod.GetMethod.Name
         End Try
 
         Return iRtn
@@ -212,10 +212,10 @@ Partial Public Class CLS_D11_Uri
 
 
         Catch ex As Exception
-            Dim No4thStack As StackFrame = (New StackTrace).GetFrame(0)
+            Dim thisMethod As StackFrame = (New StackTrace).GetFrame(0)
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf &
-                        No4thStack.GetMethod.ReflectedType.ToString & vbCrLf &
-                        No4thStack.GetMethod.Name
+                        thisMethod.GetMethod.ReflectedType.ToString & vbCrLf &
+                        thisMethod.GetMethod.Name
         End Try
         Return iRtn
     End Function
@@ -378,10 +378,10 @@ Partial Public Class CLS_D11_Uri
 
 
         Catch ex As Exception
-            Dim No4thStack As StackFrame = (New StackTrace).GetFrame(0)
+            Dim thisMethod As StackFrame = (New StackTrace).GetFrame(0)
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf &
-                        No4thStack.GetMethod.ReflectedType.ToString & vbCrLf &
-                        No4thStack.GetMethod.Name
+                        thisMethod.GetMethod.ReflectedType.ToString & vbCrLf &
+                        thisMethod.GetMethod.Name
         End Try
 
         Return iRtn
