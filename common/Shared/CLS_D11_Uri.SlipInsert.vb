@@ -41,7 +41,7 @@ Partial Public Class CLS_D11_Uri
         ' and -100 from Upd or Del are passed through; an Add failure always returns -255, even
         ' when the insert itself returned -100.
         Dim RtnVal As Integer = -255
-        Dim StartLp As Integer
+        Dim iRet As Integer
         Dim CommitFl As Boolean = False
         Dim i As Integer
         Dim wUpdType As enmKouSiji
@@ -87,21 +87,21 @@ Partial Public Class CLS_D11_Uri
                         ' InsertOneDenpyo_IkkatuZei each reject the other kind.
                         If PI_HdList(i).DEN_NO = 999999999 Then
                             '一括消費税データの登録
-                            StartLp = InsertOneDenpyo_IkkatuZei(PI_HdList(i), _
+                            iRet = InsertOneDenpyo_IkkatuZei(PI_HdList(i), _
                                                                 PI_MntYmd, _
                                                                 False, _
                                                                 PO_ErrMsg, PO_SaiWrnMsg, True)
-                            If StartLp <> 0 Then
+                            If iRet <> 0 Then
                                 'RollBackは呼び出し元で行うこと
                                 GoTo PROC_END
                             End If
                         Else
                             '通常データ登録
-                            StartLp = InsertOneDenpyo(PI_HdList(i), _
+                            iRet = InsertOneDenpyo(PI_HdList(i), _
                                                       PI_MntYmd, _
                                                       False, _
                                                       PO_ErrMsg, PO_SaiWrnMsg, PI_AutoUpdate_JyuSyukkaFl)
-                            If StartLp <> 0 Then
+                            If iRet <> 0 Then
                                 'RollBackは呼び出し元で行うこと
                                 GoTo PROC_END
                             End If
@@ -110,19 +110,19 @@ Partial Public Class CLS_D11_Uri
                     Case enmKouSiji.Upd
                         If PI_HdList(i).DEN_NO = 999999999 Then
                             '一括消費税データの更新
-                            StartLp = UpdateOneDenpyo_IkkatuZei(PI_HdList(i), _
+                            iRet = UpdateOneDenpyo_IkkatuZei(PI_HdList(i), _
                                                                 PI_MntYmd, _
                                                                 False, PO_ErrMsg, True)
                         Else
                             '通常データ更新
-                            StartLp = UpdateOneDenpyo(PI_HdList(i), _
+                            iRet = UpdateOneDenpyo(PI_HdList(i), _
                                                       PI_MntYmd, _
                                                       False, PO_ErrMsg, PI_AutoUpdate_JyuSyukkaFl)
                         End If
-                        If StartLp = -150 OrElse StartLp = -100 Then
-                            RtnVal = StartLp     '排他 or 対象データ無し
+                        If iRet = -150 OrElse iRet = -100 Then
+                            RtnVal = iRet     '排他 or 対象データ無し
                             GoTo PROC_END
-                        ElseIf StartLp <> 0 Then
+                        ElseIf iRet <> 0 Then
                             'その他エラー
                             'RollBackは呼び出し元で行うこと
                             GoTo PROC_END
@@ -130,18 +130,18 @@ Partial Public Class CLS_D11_Uri
 
                     Case enmKouSiji.Del
                         If PI_HdList(i).DEN_NO = 999999999 Then
-                            StartLp = DeleteOneDenpyo_IkkatuZei(PI_HdList(i), _
+                            iRet = DeleteOneDenpyo_IkkatuZei(PI_HdList(i), _
                                                                 PI_MntYmd, _
                                                                 False, PO_ErrMsg, True)
                         Else
-                            StartLp = DeleteOneDenpyo(PI_HdList(i), _
+                            iRet = DeleteOneDenpyo(PI_HdList(i), _
                                                       PI_MntYmd, _
                                                       False, PO_ErrMsg, PI_AutoUpdate_JyuSyukkaFl)
                         End If
-                        If StartLp = -150 OrElse StartLp = -100 Then
-                            RtnVal = StartLp     '排他 or 対象データ無し
+                        If iRet = -150 OrElse iRet = -100 Then
+                            RtnVal = iRet     '排他 or 対象データ無し
                             GoTo PROC_END
-                        ElseIf StartLp <> 0 Then
+                        ElseIf iRet <> 0 Then
                             'その他エラー
                             'RollBackは呼び出し元で行うこと
                             GoTo PROC_END
@@ -203,8 +203,8 @@ PROC_END:
         Dim RtnVal As Integer = -255
         Dim CommitFl As Boolean = False
         Dim SaiTyp As FK01.typSaiban = Nothing
-        Dim StartLp As Integer
-        Dim ShData As Integer
+        Dim iRet As Integer
+        Dim SyukkaNoMax As Integer
         Dim i As Integer
         Dim wUpdType As enmKouSiji
         Dim Jyu As New List(Of typJyuUpd)    '受注更新用項目
@@ -244,11 +244,11 @@ PROC_END:
             End If
 
             '更新候補の受注データ項目をリストアップする
-            StartLp = MakeJyuUpdList(enmKouSiji.Add, PI_HdStruct, Jyu, PO_ErrMsg)
+            iRet = MakeJyuUpdList(enmKouSiji.Add, PI_HdStruct, Jyu, PO_ErrMsg)
             ' The order list is built before the transaction begins. -100 is returned as is, and
             ' any other failure as -255.
-            If StartLp <> 0 Then
-                If StartLp = -100 Then
+            If iRet <> 0 Then
+                If iRet = -100 Then
                     '対象データ無し
                     RtnVal = -100
                 End If
@@ -279,13 +279,13 @@ PROC_END:
             End If
 
             '採番と採番データの更新
-            StartLp = FK01_GetSaiban(True, "5", _
+            iRet = FK01_GetSaiban(True, "5", _
                                      PI_HdStruct.DEN_YMD, _
                                      SaiTyp.SAIBANHOU, SaiTyp.DATA_NO, SaiTyp.DEN_NO, PO_ErrMsg, _
                                      SaiTyp.MIN_NO, SaiTyp.MAX_NO)
             ' Numbering runs after BeginTrans, so the counter update belongs to the same
             ' transaction as the slip rows.
-            If StartLp <> 0 Then
+            If iRet <> 0 Then
                 GoTo PROC_END
             End If
             ' DATA_NO always comes from numbering. DEN_NO keeps the caller's value only when the
@@ -300,17 +300,17 @@ PROC_END:
             ' conflict (-150) or a missing row (-100) goes back to the caller.
             For i = 0 To Jyu.Count - 1
                 '受注ヘッダーロック、更新
-                StartLp = Lock_D06_JYU_HD(PI_HdStruct.KAISYA_CD, Jyu(i).JDATA_NO, PO_ErrMsg, Jyu(i).CNTER)
-                If StartLp = -150 OrElse StartLp = -100 Then
-                    RtnVal = StartLp     '排他 or 対象データ無し
+                iRet = Lock_D06_JYU_HD(PI_HdStruct.KAISYA_CD, Jyu(i).JDATA_NO, PO_ErrMsg, Jyu(i).CNTER)
+                If iRet = -150 OrElse iRet = -100 Then
+                    RtnVal = iRet     '排他 or 対象データ無し
                     GoTo PROC_END
-                ElseIf StartLp <> 0 Then
+                ElseIf iRet <> 0 Then
                     'その他エラー
                     'RollBackは呼び出し元で行うこと
                     GoTo PROC_END
                 End If
-                StartLp = Update_D06_JYU_HD(PI_HdStruct.KAISYA_CD, Jyu(i).JDATA_NO, PO_ErrMsg)
-                If StartLp <> 0 Then
+                iRet = Update_D06_JYU_HD(PI_HdStruct.KAISYA_CD, Jyu(i).JDATA_NO, PO_ErrMsg)
+                If iRet <> 0 Then
                     'RollBackは呼び出し元で行うこと
                     GoTo PROC_END
                 End If
@@ -323,35 +323,35 @@ PROC_END:
                PI_HdStruct.SIME_TYPE = 0 Then
                 '計上済の場合で、請求データの場合は、すでにロックされているはずの
                 '締めマスタをもう一度ロックする。
-                StartLp = Lock_M32_TOKSK(PI_HdStruct.KAISYA_CD, PI_HdStruct.TOKSK_CD, True, PO_ErrMsg, _
+                iRet = Lock_M32_TOKSK(PI_HdStruct.KAISYA_CD, PI_HdStruct.TOKSK_CD, True, PO_ErrMsg, _
                          PI_HdStruct.CNTER_Tok, PI_HdStruct.SIME_YMD)
             Else
-                StartLp = Lock_M32_TOKSK(PI_HdStruct.KAISYA_CD, PI_HdStruct.TOKSK_CD, True, PO_ErrMsg, PI_HdStruct.CNTER_Tok, "")
+                iRet = Lock_M32_TOKSK(PI_HdStruct.KAISYA_CD, PI_HdStruct.TOKSK_CD, True, PO_ErrMsg, PI_HdStruct.CNTER_Tok, "")
             End If
             ' The two lock calls differ only in the date passed: SIME_YMD when the slip is posted
             ' (Sumi) and SIME_TYPE is 0, otherwise an empty string.
-            If StartLp = -150 OrElse StartLp = -100 Then
-                RtnVal = StartLp     '排他 or 対象データ無し
+            If iRet = -150 OrElse iRet = -100 Then
+                RtnVal = iRet     '排他 or 対象データ無し
                 GoTo PROC_END
-            ElseIf StartLp <> 0 Then
+            ElseIf iRet <> 0 Then
                 'その他エラー
                 GoTo PROC_END
             End If
 
             '請求データ更新
             '（請求日・締め日時等の反映を行う）
-            StartLp = Update_M32_TOKSK_SimegoOnly(PI_HdStruct.SEQSK_CD, PI_HdStruct.SIME_YMD, PI_MntYmd, PO_ErrMsg)
+            iRet = Update_M32_TOKSK_SimegoOnly(PI_HdStruct.SEQSK_CD, PI_HdStruct.SIME_YMD, PI_MntYmd, PO_ErrMsg)
             ' The update above is keyed by SEQSK_CD, not by the TOKSK_CD locked before it.
-            If StartLp <> 0 Then
+            If iRet <> 0 Then
                 'RollBackは呼び出し元で行うこと
                 GoTo PROC_END
             End If
 
             'ヘッダー登録
-            StartLp = Insert_D11_URI_HD(PI_HdStruct, PI_MntYmd, PO_ErrMsg)
+            iRet = Insert_D11_URI_HD(PI_HdStruct, PI_MntYmd, PO_ErrMsg)
             ' The header insert above must come first, because every body row, shipment and
             ' posting record below is keyed by the DATA_NO it holds.
-            If StartLp <> 0 Then
+            If iRet <> 0 Then
                 'RollBackは呼び出し元で行うこと
                 GoTo PROC_END
             End If
@@ -366,9 +366,9 @@ PROC_END:
                 ' skipped here.
                 If wUpdType = enmKouSiji.Add Then
                     'ヘッダーのデータNoを設定する
-                    StartLp = Insert_D12_URI_BD(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, _
+                    iRet = Insert_D12_URI_BD(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, _
                                                 PI_HdStruct, PI_HdStruct.Bd(i), PI_MntYmd, PO_ErrMsg)
-                    If StartLp <> 0 Then
+                    If iRet <> 0 Then
                         'RollBackは呼び出し元で行うこと
                         GoTo PROC_END
                     End If
@@ -379,27 +379,27 @@ PROC_END:
                         ' A JMEI_SEQ of 0 or less means the line has no order line, so no order
                         ' body or shipment is touched.
                         With PI_HdStruct.Bd(i)
-                            ' ShData receives the highest shipment number for this order line, and
+                            ' SyukkaNoMax receives the highest shipment number for this order line, and
                             ' the new shipment takes the next one; for example 3 becomes 4.
-                            StartLp = GetSyukkaNoMax(PI_HdStruct.KAISYA_CD, .JDATA_NO, .JMEI_SEQ, ShData, 0, PO_ErrMsg)
+                            iRet = GetSyukkaNoMax(PI_HdStruct.KAISYA_CD, .JDATA_NO, .JMEI_SEQ, SyukkaNoMax, 0, PO_ErrMsg)
 
-                            If StartLp <> 0 Then
+                            If iRet <> 0 Then
                                 'RollBackは呼び出し元で行うこと
                                 GoTo PROC_END
                             End If
                             ' When the flag is False the order body is left unchanged, but the
                             ' shipment row is still inserted.
                             If PI_AutoUpdate_JyuSyukkaFl Then
-                                StartLp = Update_D07_JYU_BD(PI_HdStruct.KAISYA_CD, .JDATA_NO, .JMEI_SEQ, .SYUKKA_FL, PI_MntYmd, PO_ErrMsg)
-                                If StartLp <> 0 Then
+                                iRet = Update_D07_JYU_BD(PI_HdStruct.KAISYA_CD, .JDATA_NO, .JMEI_SEQ, .SYUKKA_FL, PI_MntYmd, PO_ErrMsg)
+                                If iRet <> 0 Then
                                     'RollBackは呼び出し元で行うこと
                                     GoTo PROC_END
                                 End If
                             End If
-                            StartLp = Insert_D08_JYU_SYUKKA(PI_HdStruct.KAISYA_CD, .JDATA_NO, .JYU_NO, .JMEI_SEQ, _
-                                                            ShData + 1, PI_HdStruct.DATA_NO, _
+                            iRet = Insert_D08_JYU_SYUKKA(PI_HdStruct.KAISYA_CD, .JDATA_NO, .JYU_NO, .JMEI_SEQ, _
+                                                            SyukkaNoMax + 1, PI_HdStruct.DATA_NO, _
                                                             .MEI_SEQ, .SUR, .KIN, PI_MntYmd, PO_ErrMsg)
-                            If StartLp <> 0 Then
+                            If iRet <> 0 Then
                                 'RollBackは呼び出し元で行うこと
                                 GoTo PROC_END
                             End If
@@ -410,29 +410,29 @@ PROC_END:
 
             ' The receipt, billing, pre-receipt and stock postings are made once per slip, after
             ' all body rows exist.
-            StartLp = Insert_R11_URINYUKN(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, _
+            iRet = Insert_R11_URINYUKN(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, _
                                             PI_MntYmd, PO_ErrMsg)
-            If StartLp <> 0 Then
+            If iRet <> 0 Then
                 'RollBackは呼び出し元で行うこと
                 GoTo PROC_END
             End If
 
-            StartLp = Insert_R12_SEIQ(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, _
+            iRet = Insert_R12_SEIQ(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, _
                                         PI_MntYmd, PO_ErrMsg)
-            If StartLp <> 0 Then
+            If iRet <> 0 Then
                 'RollBackは呼び出し元で行うこと
                 GoTo PROC_END
             End If
 
-            StartLp = Insert_R14_URINYUKNMAE(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, _
+            iRet = Insert_R14_URINYUKNMAE(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, _
                                         PI_MntYmd, PO_ErrMsg)
-            If StartLp <> 0 Then
+            If iRet <> 0 Then
                 'RollBackは呼び出し元で行うこと
                 GoTo PROC_END
             End If
 
-            StartLp = Insert_R31_SOUKO_HIN_Uri(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PI_MntYmd, PO_ErrMsg)
-            If StartLp <> 0 Then
+            iRet = Insert_R31_SOUKO_HIN_Uri(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PI_MntYmd, PO_ErrMsg)
+            If iRet <> 0 Then
                 'RollBackは呼び出し元で行うこと
                 GoTo PROC_END
             End If
@@ -440,16 +440,16 @@ PROC_END:
             ' Only ReMake and ReMake_Custum build expected-collection data, and the custom form
             ' also takes KAISYU_YMD. Any other setting skips this step.
             If PI_HdStruct.AutoMake_KaisyuYoteiData = enmAutoMakeKaisyuYotei.ReMake Then
-                StartLp = InsertKaisyuYoteiDataToDB(PI_HdStruct.KAISYA_CD, PI_HdStruct.SEQSK_CD, PI_HdStruct.SIME_YMD, PI_HdStruct.GokeiKin_for_KaisyuYoteiData, PI_HdStruct.KaisyuMstRec, PI_MntYmd, _
+                iRet = InsertKaisyuYoteiDataToDB(PI_HdStruct.KAISYA_CD, PI_HdStruct.SEQSK_CD, PI_HdStruct.SIME_YMD, PI_HdStruct.GokeiKin_for_KaisyuYoteiData, PI_HdStruct.KaisyuMstRec, PI_MntYmd, _
                                                     False, PO_ErrMsg, PI_HdStruct.DATA_NO, 0D)
-                If StartLp <> 0 Then
+                If iRet <> 0 Then
                     'RollBackは呼び出し元で行うこと
                     GoTo PROC_END
                 End If
             ElseIf PI_HdStruct.AutoMake_KaisyuYoteiData = enmAutoMakeKaisyuYotei.ReMake_Custum Then
-                StartLp = InsertKaisyuYoteiDataToDB_Custom(PI_HdStruct.KAISYA_CD, PI_HdStruct.SEQSK_CD, PI_HdStruct.SIME_YMD, PI_HdStruct.KAISYU_YMD, PI_HdStruct.GokeiKin_for_KaisyuYoteiData, PI_HdStruct.KaisyuMstRec, PI_MntYmd, _
+                iRet = InsertKaisyuYoteiDataToDB_Custom(PI_HdStruct.KAISYA_CD, PI_HdStruct.SEQSK_CD, PI_HdStruct.SIME_YMD, PI_HdStruct.KAISYU_YMD, PI_HdStruct.GokeiKin_for_KaisyuYoteiData, PI_HdStruct.KaisyuMstRec, PI_MntYmd, _
                                                     False, PO_ErrMsg, PI_HdStruct.DATA_NO)
-                If StartLp <> 0 Then
+                If iRet <> 0 Then
                     'RollBackは呼び出し元で行うこと
                     GoTo PROC_END
                 End If
@@ -458,8 +458,8 @@ PROC_END:
             ' A blank NOUNYU_CD skips the delivery destination update.
             If Trim(PI_HdStruct.NOUNYU_CD) <> "" Then
                 '納品確認データがある時、M33更新
-                StartLp = Update_M33_NOUNYUSAKI(PI_HdStruct.KAISYA_CD, PI_HdStruct.NOUNYU_CD, PI_MntYmd, PO_ErrMsg)
-                If StartLp <> 0 Then
+                iRet = Update_M33_NOUNYUSAKI(PI_HdStruct.KAISYA_CD, PI_HdStruct.NOUNYU_CD, PI_MntYmd, PO_ErrMsg)
+                If iRet <> 0 Then
                     'RollBackは呼び出し元で行うこと
                     GoTo PROC_END
                 End If
@@ -468,21 +468,21 @@ PROC_END:
             ' History is written only when gunyRIREKI_KBN is Yes. It comes last because these
             ' calls receive only the company code and DATA_NO.
             If FK01.gunyRIREKI_KBN = FKDef.genmRirekiKbn.Yes Then
-                StartLp = Insert_DR11_URI_HD_LOG(PI_HdStruct.KAISYA_CD, _
+                iRet = Insert_DR11_URI_HD_LOG(PI_HdStruct.KAISYA_CD, _
                                                  PI_HdStruct.DATA_NO, _
                                                  FKDef.genmLogKbn.Insert, _
                                                  PI_MntYmd, _
                                                  PO_ErrMsg)
-                If StartLp <> 0 Then
+                If iRet <> 0 Then
                     'RollBackは呼び出し元で行うこと
                     GoTo PROC_END
                 End If
-                StartLp = Insert_DR12_URI_BD_LOG_All(PI_HdStruct.KAISYA_CD, _
+                iRet = Insert_DR12_URI_BD_LOG_All(PI_HdStruct.KAISYA_CD, _
                                                      PI_HdStruct.DATA_NO, _
                                                      FKDef.genmLogKbn.Insert, _
                                                      PI_MntYmd, _
                                                      PO_ErrMsg)
-                If StartLp <> 0 Then
+                If iRet <> 0 Then
                     'RollBackは呼び出し元で行うこと
                     GoTo PROC_END
                 End If
@@ -561,7 +561,7 @@ PROC_END:
         Dim RtnVal As Integer = -255
         Dim CommitFl As Boolean = False
         Dim SaiTyp As FK01.typSaiban = Nothing
-        Dim StartLp As Integer
+        Dim iRet As Integer
         Dim i As Integer
 
         Try
@@ -613,14 +613,14 @@ PROC_END:
             End If
 
             '採番と採番データの更新
-            StartLp = FK01_GetSaiban(True, "5", _
+            iRet = FK01_GetSaiban(True, "5", _
                                      PI_HdStruct.DEN_YMD, _
                                      SaiTyp.SAIBANHOU, SaiTyp.DATA_NO, SaiTyp.DEN_NO, PO_ErrMsg, _
                                      SaiTyp.MIN_NO, SaiTyp.MAX_NO)
             ' Numbering works as for a normal slip, so the lump-sum slip also uses up a DATA_NO
             ' from the sales range. Its DEN_NO stays 999999999 because it is never overwritten
             ' here.
-            If StartLp <> 0 Then
+            If iRet <> 0 Then
                 GoTo PROC_END
             End If
 
@@ -634,25 +634,25 @@ PROC_END:
                PI_HdStruct.SIME_TYPE = 0 Then
                 '計上済の場合で、請求データの場合は、すでにロックされているはずの
                 '締めマスタをもう一度ロックする。
-                StartLp = Lock_M32_TOKSK(PI_HdStruct.KAISYA_CD, PI_HdStruct.TOKSK_CD, _
+                iRet = Lock_M32_TOKSK(PI_HdStruct.KAISYA_CD, PI_HdStruct.TOKSK_CD, _
                                          PI_NeedTokskLock, PO_ErrMsg, PI_HdStruct.CNTER_Tok, PI_HdStruct.SIME_YMD)
             Else
                 ' Both lock calls pass PI_NeedTokskLock rather than the fixed True used by
                 ' InsertOneDenpyo; WriteFromList passes True.
-                StartLp = Lock_M32_TOKSK(PI_HdStruct.KAISYA_CD, PI_HdStruct.TOKSK_CD, _
+                iRet = Lock_M32_TOKSK(PI_HdStruct.KAISYA_CD, PI_HdStruct.TOKSK_CD, _
                                          PI_NeedTokskLock, PO_ErrMsg, PI_HdStruct.CNTER_Tok, "")
             End If
-            If StartLp = -150 OrElse StartLp = -100 Then
-                RtnVal = StartLp     '排他 or 対象データ無し
+            If iRet = -150 OrElse iRet = -100 Then
+                RtnVal = iRet     '排他 or 対象データ無し
                 GoTo PROC_END
-            ElseIf StartLp <> 0 Then
+            ElseIf iRet <> 0 Then
                 'その他エラー
                 GoTo PROC_END
             End If
 
             'ヘッダー登録
-            StartLp = Insert_D11_URI_HD(PI_HdStruct, PI_MntYmd, PO_ErrMsg)
-            If StartLp <> 0 Then
+            iRet = Insert_D11_URI_HD(PI_HdStruct, PI_MntYmd, PO_ErrMsg)
+            If iRet <> 0 Then
                 'RollBackは呼び出し元で行うこと
                 GoTo PROC_END
             End If
@@ -662,56 +662,56 @@ PROC_END:
                 For i = 0 To PI_HdStruct.Bd.Count - 1
 
                     'ヘッダーのデータNoを設定する
-                    StartLp = Insert_D12_URI_BD(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, _
+                    iRet = Insert_D12_URI_BD(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, _
                                                 PI_HdStruct, PI_HdStruct.Bd(i), PI_MntYmd, PO_ErrMsg)
-                    If StartLp <> 0 Then
+                    If iRet <> 0 Then
                         'RollBackは呼び出し元で行うこと
                         GoTo PROC_END
                     End If
                 Next
             End If
-            If StartLp <> 0 Then
+            If iRet <> 0 Then
                 'RollBackは呼び出し元で行うこと
                 GoTo PROC_END
             End If
 
             ' Unlike InsertOneDenpyo, no stock posting follows the receipt, billing and
             ' pre-receipt postings.
-            StartLp = Insert_R11_URINYUKN(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, _
+            iRet = Insert_R11_URINYUKN(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, _
                                             PI_MntYmd, PO_ErrMsg)
-            If StartLp <> 0 Then
+            If iRet <> 0 Then
                 'RollBackは呼び出し元で行うこと
                 GoTo PROC_END
             End If
 
-            StartLp = Insert_R12_SEIQ(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, _
+            iRet = Insert_R12_SEIQ(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, _
                                         PI_MntYmd, PO_ErrMsg)
-            If StartLp <> 0 Then
+            If iRet <> 0 Then
                 'RollBackは呼び出し元で行うこと
                 GoTo PROC_END
             End If
 
-            StartLp = Insert_R14_URINYUKNMAE(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, _
+            iRet = Insert_R14_URINYUKNMAE(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, _
                                              PI_MntYmd, PO_ErrMsg)
-            If StartLp <> 0 Then
+            If iRet <> 0 Then
                 'RollBackは呼び出し元で行うこと
                 GoTo PROC_END
             End If
 
             If PI_HdStruct.AutoMake_KaisyuYoteiData = enmAutoMakeKaisyuYotei.ReMake Then
-                StartLp = InsertKaisyuYoteiDataToDB(PI_HdStruct.KAISYA_CD, _
+                iRet = InsertKaisyuYoteiDataToDB(PI_HdStruct.KAISYA_CD, _
                                                     PI_HdStruct.SEQSK_CD, _
                                                     PI_HdStruct.SIME_YMD, _
                                                     PI_HdStruct.GokeiKin_for_KaisyuYoteiData, _
                                                     PI_HdStruct.KaisyuMstRec, _
                                                     PI_MntYmd, False, PO_ErrMsg, _
                                                     PI_HdStruct.DATA_NO, 0D)
-                If StartLp <> 0 Then
+                If iRet <> 0 Then
                     'RollBackは呼び出し元で行うこと
                     GoTo PROC_END
                 End If
             ElseIf PI_HdStruct.AutoMake_KaisyuYoteiData = enmAutoMakeKaisyuYotei.ReMake_Custum Then
-                StartLp = InsertKaisyuYoteiDataToDB_Custom(PI_HdStruct.KAISYA_CD,
+                iRet = InsertKaisyuYoteiDataToDB_Custom(PI_HdStruct.KAISYA_CD,
                                                            PI_HdStruct.SEQSK_CD,
                                                            PI_HdStruct.SIME_YMD,
                                                            PI_HdStruct.KAISYU_YMD,
@@ -719,28 +719,28 @@ PROC_END:
                                                            PI_HdStruct.KaisyuMstRec,
                                                            PI_MntYmd, False, PO_ErrMsg, _
                                                            PI_HdStruct.DATA_NO)
-                If StartLp <> 0 Then
+                If iRet <> 0 Then
                     'RollBackは呼び出し元で行うこと
                     GoTo PROC_END
                 End If
             End If
 
             If FK01.gunyRIREKI_KBN = FKDef.genmRirekiKbn.Yes Then
-                StartLp = Insert_DR11_URI_HD_LOG(PI_HdStruct.KAISYA_CD, _
+                iRet = Insert_DR11_URI_HD_LOG(PI_HdStruct.KAISYA_CD, _
                                                  PI_HdStruct.DATA_NO, _
                                                  FKDef.genmLogKbn.Insert, _
                                                  PI_MntYmd, _
                                                  PO_ErrMsg)
-                If StartLp <> 0 Then
+                If iRet <> 0 Then
                     'RollBackは呼び出し元で行うこと
                     GoTo PROC_END
                 End If
-                StartLp = Insert_DR12_URI_BD_LOG_All(PI_HdStruct.KAISYA_CD, _
+                iRet = Insert_DR12_URI_BD_LOG_All(PI_HdStruct.KAISYA_CD, _
                                                      PI_HdStruct.DATA_NO, _
                                                      FKDef.genmLogKbn.Insert, _
                                                      PI_MntYmd, _
                                                      PO_ErrMsg)
-                If StartLp <> 0 Then
+                If iRet <> 0 Then
                     'RollBackは呼び出し元で行うこと
                     GoTo PROC_END
                 End If
