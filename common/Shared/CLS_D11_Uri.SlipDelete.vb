@@ -632,7 +632,7 @@ PROC_EXIT:
         ' -255 unless the list is fully built (0) or a counter mismatch is found (-100).
         Dim iRet As Integer = -255
 
-        Dim typtmp As New typJyuUpd
+        Dim wkJyuUpd As New typJyuUpd
 
         Try
 
@@ -647,10 +647,10 @@ PROC_EXIT:
             If PI_HdStruct.JDATA_NO <> 0 And Trim(PI_HdStruct.JYU_NO) <> "" Then
                 ' The header's JDATA_NO and JYU_NO must be both set or both blank. Both blank adds
                 ' no entry; exactly one set returns -255.
-                typtmp.Initialize()
-                typtmp.JDATA_NO = PI_HdStruct.JDATA_NO
-                typtmp.CNTER = PI_HdStruct.CNTER_Jyu
-                PO_JyuUpdList.Add(typtmp)
+                wkJyuUpd.Initialize()
+                wkJyuUpd.JDATA_NO = PI_HdStruct.JDATA_NO
+                wkJyuUpd.CNTER = PI_HdStruct.CNTER_Jyu
+                PO_JyuUpdList.Add(wkJyuUpd)
             ElseIf PI_HdStruct.JDATA_NO = 0 And Trim(PI_HdStruct.JYU_NO) = "" Then
             Else
                 PO_ErrMsg = "売上ヘッダ更新用構造体の設定に矛盾があります。" & vbNewLine & _
@@ -689,8 +689,8 @@ PROC_EXIT:
                         '基本の受注NO、明細SEQが同一のSEQを排除
                         If PI_HdStruct.Bd(uri_bd_index).JDATA_NO <> 0 And Trim(PI_HdStruct.Bd(uri_bd_index).JYU_NO) <> "" Then
 
-                            Dim itemp1 As Integer = -1
-                            Dim itemp2 As Integer = -1
+                            Dim iJyuIdx As Integer = -1
+                            Dim iMeiSeqIdx As Integer = -1
 
                             ' There is one entry per JDATA_NO, and the first counter seen is kept,
                             ' so the header's CNTER_Jyu is the reference. For example, a header on
@@ -698,19 +698,19 @@ PROC_EXIT:
                             ' CNTER_Jyu 4 give -100, because the two reads of that order disagree.
                             For iLoop As Integer = 0 To PO_JyuUpdList.Count - 1
                                 If PO_JyuUpdList(iLoop).JDATA_NO = PI_HdStruct.Bd(uri_bd_index).JDATA_NO Then
-                                    itemp1 = iLoop
+                                    iJyuIdx = iLoop
                                     Exit For
                                 End If
                             Next
 
-                            If itemp1 = -1 Then
-                                typtmp.Initialize()
-                                typtmp.JDATA_NO = PI_HdStruct.Bd(uri_bd_index).JDATA_NO
-                                typtmp.CNTER = PI_HdStruct.Bd(uri_bd_index).CNTER_Jyu
-                                PO_JyuUpdList.Add(typtmp)
-                                itemp1 = PO_JyuUpdList.Count - 1
+                            If iJyuIdx = -1 Then
+                                wkJyuUpd.Initialize()
+                                wkJyuUpd.JDATA_NO = PI_HdStruct.Bd(uri_bd_index).JDATA_NO
+                                wkJyuUpd.CNTER = PI_HdStruct.Bd(uri_bd_index).CNTER_Jyu
+                                PO_JyuUpdList.Add(wkJyuUpd)
+                                iJyuIdx = PO_JyuUpdList.Count - 1
                             Else
-                                If PO_JyuUpdList(itemp1).CNTER <> PI_HdStruct.Bd(uri_bd_index).CNTER_Jyu Then
+                                If PO_JyuUpdList(iJyuIdx).CNTER <> PI_HdStruct.Bd(uri_bd_index).CNTER_Jyu Then
                                     iRet = -100
                                     PO_ErrMsg = "対象の受注データに対して、他処理から更新処理が行われています。" & vbNewLine & _
                                                 "(受注データヘッダ　データNo[" & PI_HdStruct.Bd(uri_bd_index).JDATA_NO & "])"
@@ -720,16 +720,16 @@ PROC_EXIT:
 
                             ' A JMEI_SEQ may appear only once per order. A second line with the
                             ' same JDATA_NO and JMEI_SEQ returns -255 with iRet unchanged.
-                            For iLoop As Integer = 0 To PO_JyuUpdList(itemp1).JMEI_SEQ.Count - 1
-                                If PO_JyuUpdList(itemp1).JMEI_SEQ(iLoop) = PI_HdStruct.Bd(uri_bd_index).JMEI_SEQ Then
-                                    itemp2 = iLoop
+                            For iLoop As Integer = 0 To PO_JyuUpdList(iJyuIdx).JMEI_SEQ.Count - 1
+                                If PO_JyuUpdList(iJyuIdx).JMEI_SEQ(iLoop) = PI_HdStruct.Bd(uri_bd_index).JMEI_SEQ Then
+                                    iMeiSeqIdx = iLoop
                                     Exit For
                                 End If
                             Next
 
-                            If itemp2 = -1 Then
-                                PO_JyuUpdList(itemp1).JMEI_SEQ.Add(PI_HdStruct.Bd(uri_bd_index).JMEI_SEQ)
-                                itemp2 = PO_JyuUpdList(itemp1).JMEI_SEQ.Count - 1
+                            If iMeiSeqIdx = -1 Then
+                                PO_JyuUpdList(iJyuIdx).JMEI_SEQ.Add(PI_HdStruct.Bd(uri_bd_index).JMEI_SEQ)
+                                iMeiSeqIdx = PO_JyuUpdList(iJyuIdx).JMEI_SEQ.Count - 1
                             Else
                                 PO_ErrMsg = "売上ボディ更新用構造体の設定に矛盾があります。" & vbNewLine & _
                                             "更新指示がSkipでない行で同一の受注明細SEQを設定している行が複数あります。" & vbNewLine & _
