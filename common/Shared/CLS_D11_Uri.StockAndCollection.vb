@@ -178,7 +178,7 @@ Partial Public Class CLS_D11_Uri
                                "(倉庫商品累計(売上データ分)" & "　" & "売上データNo[" & PI_DataNo & "])"
                 ' PrKeyErr and LockErr must stay above this case, since any nonzero code would
                 ' otherwise land here. Only a zero code reaches Case Else and sets Ret to 0.
-                Case Is <> 0     'それ以外のエラー
+                Case Is <> Com01Def.Com01Err.Ok     'それ以外のエラー
                     PO_ErrMsg = "倉庫商品累計の追加に失敗しました。" & vbCrLf & _
                                "(倉庫商品累計(売上データ分)" & "　" & "売上データNo[" & PI_DataNo & "])"
                 Case Else
@@ -304,7 +304,7 @@ Partial Public Class CLS_D11_Uri
                 Case Com01Def.Com01Err.LockErr      'ロックエラー
                     PO_ErrMsg = "他で処理中のため、追加処理ができませんでした。" & vbCrLf & _
                                "(倉庫商品累計(返却データ分)" & "　" & "返却データNo[" & PI_HenkDataNo & "])"
-                Case Is <> 0     'それ以外のエラー
+                Case Is <> Com01Def.Com01Err.Ok     'それ以外のエラー
                     PO_ErrMsg = "倉庫商品累計の追加に失敗しました。" & vbCrLf & _
                                "(倉庫商品累計(返却データ分)" & "　" & "返却データNo[" & PI_HenkDataNo & "])"
                 Case Else
@@ -352,7 +352,7 @@ Partial Public Class CLS_D11_Uri
                 Case Com01Def.Com01Err.LockErr      'ロックエラー
                     PO_ErrMsg = "他で処理中のため、更新処理ができませんでした。"
                     PO_ErrMsg = PO_ErrMsg & vbCrLf & "(倉庫商品累計(売上データ分)" & "　" & "売上データNo[" & PI_DataNo & "])"
-                Case Is <> 0     'それ以外のエラー
+                Case Is <> Com01Def.Com01Err.Ok     'それ以外のエラー
                     PO_ErrMsg = "倉庫商品累計の更新に失敗しました。"
                     PO_ErrMsg = PO_ErrMsg & vbCrLf & "(倉庫商品累計(売上データ分)" & "　" & "売上データNo[" & PI_DataNo & "])"
                 Case Else
@@ -408,7 +408,7 @@ Partial Public Class CLS_D11_Uri
                 Case Com01Def.Com01Err.LockErr      'ロックエラー
                     PO_ErrMsg = "他で処理中のため、更新処理ができませんでした。"
                     PO_ErrMsg = PO_ErrMsg & vbCrLf & "(倉庫商品累計(返却データ分)" & "　" & "売上データNo[" & PI_HenkDataNo & "])"
-                Case Is <> 0     'それ以外のエラー
+                Case Is <> Com01Def.Com01Err.Ok     'それ以外のエラー
                     PO_ErrMsg = "倉庫商品累計の更新に失敗しました。"
                     PO_ErrMsg = PO_ErrMsg & vbCrLf & "(倉庫商品累計(返却データ分)" & "　" & "売上データNo[" & PI_HenkDataNo & "])"
                 Case Else
@@ -443,7 +443,7 @@ Partial Public Class CLS_D11_Uri
         Try
 
             PO_ErrMsg = ""
-            Dim DB As Com01Def.Com01Err
+            Dim ErrCode As Com01Def.Com01Err
             Dim SqlStr As String = ""
 
             '回収予定データ追加用のSQL文を作る
@@ -477,8 +477,8 @@ Partial Public Class CLS_D11_Uri
             SqlStr = SqlStr & " '" & ToSqlLiteralText(FK01.gstrInpMan) & "' "
             SqlStr = SqlStr & ")"
 
-            DB = m_Com01.RunSql(SqlStr, 0)
-            Select Case DB
+            ErrCode = m_Com01.RunSql(SqlStr, 0)
+            Select Case ErrCode
                 ' The message lists billing code, sales number, closing date and collection date
                 ' so the conflicting entry can be found.
                 Case Com01Def.Com01Err.PrKeyErr  'uni制約重複エラー
@@ -494,7 +494,7 @@ Partial Public Class CLS_D11_Uri
                                 "売上データNo[" & PI_Struct.DATA_NO & "]" & "　" & _
                                 "請求締日[" & PI_Struct.SIME_YMD & "]" & "　" & _
                                 "回収予定日[" & PI_Struct.KAISYU_YMD & "])"
-                Case Is <> 0
+                Case Is <> Com01Def.Com01Err.Ok
                     PO_ErrMsg = "回収予定データの追加に失敗しました。" & vbCrLf & _
                                 "(回収予定データ" & "　" & "請求先コード[" & PI_Struct.SEQSK_CD & "]" & "　" & _
                                 "売上データNo[" & PI_Struct.DATA_NO & "]" & "　" & _
@@ -535,7 +535,7 @@ Partial Public Class CLS_D11_Uri
 
             PO_ErrMsg = ""
 
-            Dim DB As Com01Def.Com01Err
+            Dim ErrCode As Com01Def.Com01Err
 
             '回収予定データのうち、該当する請求先、請求締日をDataNoが0の削除対象とする
             SqlStr = ""
@@ -553,14 +553,14 @@ Partial Public Class CLS_D11_Uri
 
 
             '回収予定データの削除。
-            DB = m_Com01.RunSql(SqlStr, 0)
-            Select Case DB
+            ErrCode = m_Com01.RunSql(SqlStr, 0)
+            Select Case ErrCode
                 Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他で処理中のため、更新処理ができませんでした。" & vbCrLf & _
                                 "(回収予定データ" & "　" & _
                                 "請求先コード[" & PI_SeqskCd & "]" & "　" & _
                                 "請求締日[" & PI_SimeYmd & "])"
-                Case Is <> 0
+                Case Is <> Com01Def.Com01Err.Ok
                     PO_ErrMsg = "回収予定データの更新に失敗しました。" & vbCrLf & _
                                 "(回収予定データ" & "　" & _
                                 "請求先コード[" & PI_SeqskCd & "]" & "　" & _
@@ -595,7 +595,7 @@ Partial Public Class CLS_D11_Uri
         Try
 
             PO_ErrMsg = ""
-            Dim DB As Com01Def.Com01Err
+            Dim ErrCode As Com01Def.Com01Err
 
 
             SqlStr = ""
@@ -606,11 +606,11 @@ Partial Public Class CLS_D11_Uri
             SqlStr = SqlStr & " DATA_NO = " & PI_DataNo & " AND "
             SqlStr = SqlStr & " KAISYA_CD = '" & ToSqlLiteralText(PI_KaisyaCd) & "' "
 
-            DB = m_Com01.RunSql(SqlStr, 0)
-            Select Case DB
+            ErrCode = m_Com01.RunSql(SqlStr, 0)
+            Select Case ErrCode
                 Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他で処理中のため、更新処理ができませんでした。" & vbCrLf & "(回収予定データ" & "　" & "売上データNo[" & PI_DataNo & "])"
-                Case Is <> 0
+                Case Is <> Com01Def.Com01Err.Ok
                     PO_ErrMsg = "回収予定データの更新に失敗しました。" & vbCrLf & "(回収予定データ" & "　" & "売上データNo[" & PI_DataNo & "])"
                 Case Else
                     Ret = 0
@@ -646,7 +646,7 @@ Partial Public Class CLS_D11_Uri
         Try
 
             PO_ErrMsg = ""
-            Dim DB As Com01Def.Com01Err
+            Dim ErrCode As Com01Def.Com01Err
 
             SqlStr = ""                                                 'REVL 2023/09/13
             SqlStr = SqlStr & "DELETE FROM R13_KAISYU_YOTEI "           'REVL 2023/09/13
@@ -661,14 +661,14 @@ Partial Public Class CLS_D11_Uri
             SqlStr = SqlStr & " KAISYA_CD = '" & ToSqlLiteralText(PI_KaisyaCd) & "' "      'REVL 2023/09/13
 
 
-            DB = m_Com01.RunSql(SqlStr, 0)
-            Select Case DB
+            ErrCode = m_Com01.RunSql(SqlStr, 0)
+            Select Case ErrCode
                 Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他で処理中のため、更新処理ができませんでした。" & vbCrLf & _
                                 "(回収予定データ" & "　" & _
                                 "請求先コード[" & PI_SeqskCd & "]" & "　" & _
                                 "請求締日[" & PI_SimeYmd & "])"
-                Case Is <> 0
+                Case Is <> Com01Def.Com01Err.Ok
                     PO_ErrMsg = "回収予定データの更新に失敗しました。" & vbCrLf & _
                                 "(回収予定データ" & "　" & _
                                 "請求先コード[" & PI_SeqskCd & "]" & "　" & _
