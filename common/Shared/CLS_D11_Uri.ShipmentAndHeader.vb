@@ -78,7 +78,7 @@ Partial Public Class CLS_D11_Uri
 
             Select Case m_Com01.RunSql(W_Sql, 0)
                 ' Select Case takes the first Case that matches, so the specific error codes must
-                ' stay above Case <> 0. If moved below it, they would get the generic failure
+                ' stay above Case <> Com01Err.Ok. If moved below it, they would get the generic failure
                 ' message. A result of 0 matches no Case and falls through to success.
                 Case Com01Def.Com01Err.PrKeyErr
                     PO_ErrMsg = "既に同じ主キーをもつデータが登録されているため、登録できませんでした。" & vbNewLine _
@@ -88,7 +88,7 @@ Partial Public Class CLS_D11_Uri
                     PO_ErrMsg = "他で処理中のため、追加処理ができませんでした。" & vbNewLine _
                               & "(受注出荷履歴　データNo[" & PI_JDataNo & "]　受注明細SEQ[" & PI_JMeiSeq & "]　出荷No[" & PI_SyukkaNo & "])"
                     Exit Try
-                Case <> 0
+                Case <> Com01Def.Com01Err.Ok
                     PO_ErrMsg = "受注出荷履歴の追加に失敗しました。" & vbNewLine _
                               & "(受注出荷履歴　データNo[" & PI_JDataNo & "]　受注明細SEQ[" & PI_JMeiSeq & "]　出荷No[" & PI_SyukkaNo & "])"
                     Exit Try
@@ -148,7 +148,7 @@ Partial Public Class CLS_D11_Uri
                     PO_ErrMsg = "他で処理中のため、更新処理ができませんでした。" & vbNewLine _
                               & "(受注出荷履歴　売上データNo[" & PI_UriDataNo & "]　売上明細SEQ[" & PI_UriMeiSeq & "])"
                     Exit Try
-                Case <> 0
+                Case <> Com01Def.Com01Err.Ok
                     PO_ErrMsg = "受注出荷履歴の更新に失敗しました。" & vbNewLine _
                               & "(受注出荷履歴　売上データNo[" & PI_UriDataNo & "]　売上明細SEQ[" & PI_UriMeiSeq & "])"
                     Exit Try
@@ -212,7 +212,7 @@ Partial Public Class CLS_D11_Uri
                         PO_ErrMsg &= vbNewLine & "(受注出荷履歴　売上データNo[" & PI_UriDataNo & "]　売上明細SEQ[全て])"
                     End If
                     Exit Try
-                Case <> 0
+                Case <> Com01Def.Com01Err.Ok
                     PO_ErrMsg = "受注出荷履歴の更新に失敗しました。"
                     If PI_UriMeiSeq <> -1 Then
                         PO_ErrMsg &= vbNewLine & "(受注出荷履歴　売上データNo[" & PI_UriDataNo & "]　売上明細SEQ[" & PI_UriMeiSeq & "])"
@@ -451,7 +451,7 @@ Partial Public Class CLS_D11_Uri
                     PO_ErrMsg = "他で処理中のため、追加処理ができませんでした。" & vbNewLine _
                                & "(売上データヘッダ　データNo[" & PI_HdStruct.DATA_NO & "])"
                     Exit Try
-                Case <> 0
+                Case <> Com01Def.Com01Err.Ok
                     PO_ErrMsg = "売上データヘッダの追加に失敗しました。" & vbNewLine _
                                & "(売上データヘッダ　データNo[" & PI_HdStruct.DATA_NO & "])"
                     Exit Try
