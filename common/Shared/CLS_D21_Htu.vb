@@ -1280,7 +1280,7 @@ Public Class CLS_D21_Htu
 
         Dim retc As Integer
         Dim bolLocalTrance As Boolean
-        Dim stSaiban As New FK01.typSaiban  'ITFTC25
+        Dim stSaiban As New FK01.typSaiban
 
         InsertOneDenpyo = -255
 
@@ -2806,7 +2806,7 @@ Public Class CLS_D21_Htu
             SqlStr.AppendLine(" JYU_NO = '" & SqlEsc(PI_BdStruct.JYU_NO.Trim.PadLeft(9)) & "', ")
             SqlStr.AppendLine(" JMEI_SEQ = " & CStr(PI_BdStruct.JMEI_SEQ) & ", ")
             SqlStr.AppendLine(" NYUUKA_FL = " & CStr(PI_BdStruct.NYUUKA_FL) & ", ")  '20200602
-            SqlStr.AppendLine(" SOUKO_CD = '" & SqlEsc(PI_BdStruct.SOUKO_CD) & "', ")   'ITFTC25
+            SqlStr.AppendLine(" SOUKO_CD = '" & SqlEsc(PI_BdStruct.SOUKO_CD) & "', ")
             SqlStr.AppendLine(" HIN_CD = '" & SqlEsc(PI_BdStruct.HIN_CD) & "', ")
             SqlStr.AppendLine(" HIN_NM1 = N'" & SqlEsc(PI_BdStruct.HIN_NM1) & "', ")
             SqlStr.AppendLine(" KIKAKU = N'" & SqlEsc(PI_BdStruct.KIKAKU) & "', ")
