@@ -1163,7 +1163,7 @@ Public Class CLS_D21_Htu
 
 
         Dim retc As Integer
-        Dim bolLocalTrance As Boolean
+        Dim bolLocalTran As Boolean
 
         WriteFromList = -255
 
@@ -1175,13 +1175,13 @@ Public Class CLS_D21_Htu
             If PI_HdList.Count = 0 Then WriteFromList = 0 : Exit Try
 
             'トランザクションを開始する
-            bolLocalTrance = False
+            bolLocalTran = False
             If PI_CanCommit Then
                 If m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
-                bolLocalTrance = True
+                bolLocalTran = True
             End If
 
             For i As Integer = 0 To PI_HdList.Count - 1
@@ -1225,7 +1225,7 @@ Public Class CLS_D21_Htu
             'コミット
             If PI_CanCommit Then
                 m_Com01.Commit()
-                bolLocalTrance = False
+                bolLocalTran = False
             End If
 
             WriteFromList = 0
@@ -1238,10 +1238,10 @@ Public Class CLS_D21_Htu
         Finally
 
             If PI_CanCommit Then
-                If bolLocalTrance Then
+                If bolLocalTran Then
                     'トランザクション中にエラーが出ていた場合はロールバック
                     m_Com01.RollBack()
-                    bolLocalTrance = False
+                    bolLocalTran = False
                 End If
             End If
 
@@ -1279,7 +1279,7 @@ Public Class CLS_D21_Htu
                                     ByRef PO_SaiWrnMsg As String) As Integer
 
         Dim retc As Integer
-        Dim bolLocalTrance As Boolean
+        Dim bolLocalTran As Boolean
         Dim stSaiban As New FK01.typSaiban
 
         InsertOneDenpyo = -255
@@ -1360,13 +1360,13 @@ Public Class CLS_D21_Htu
 
             '==トランザクション開始==================================================
 
-            bolLocalTrance = False
+            bolLocalTran = False
             If PI_CanCommit Then
                 If m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
-                bolLocalTrance = True
+                bolLocalTran = True
             End If
 
             '==採番==================================================================
@@ -1471,7 +1471,7 @@ Public Class CLS_D21_Htu
             'コミット
             If PI_CanCommit Then
                 m_Com01.Commit()
-                bolLocalTrance = False
+                bolLocalTran = False
             End If
 
 
@@ -1498,10 +1498,10 @@ Public Class CLS_D21_Htu
         Finally
 
             If PI_CanCommit Then
-                If bolLocalTrance Then
+                If bolLocalTran Then
                     'トランザクション中にエラーが出ていた場合はロールバック
                     m_Com01.RollBack()
-                    bolLocalTrance = False
+                    bolLocalTran = False
                 End If
             End If
 
@@ -1537,7 +1537,7 @@ Public Class CLS_D21_Htu
                                     ByRef PO_ErrMsg As String) As Integer
 
         Dim retc As Integer
-        Dim bolLocalTrace As Boolean
+        Dim bolLocalTran As Boolean
 
         UpdateOneDenpyo = -255
 
@@ -1617,13 +1617,13 @@ Public Class CLS_D21_Htu
 
             '==トランザクション開始==================================================
 
-            bolLocalTrace = False
+            bolLocalTran = False
             If PI_CanCommit Then
                 If m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
-                bolLocalTrace = True
+                bolLocalTran = True
             End If
 
             '==ロック==================================================
@@ -1696,7 +1696,7 @@ Public Class CLS_D21_Htu
             'コミット
             If PI_CanCommit Then
                 m_Com01.Commit()
-                bolLocalTrace = False
+                bolLocalTran = False
             End If
 
             UpdateOneDenpyo = 0
@@ -1709,10 +1709,10 @@ Public Class CLS_D21_Htu
         Finally
 
             If PI_CanCommit Then
-                If bolLocalTrace Then
+                If bolLocalTran Then
                     'トランザクション中にエラーが出ていた場合はロールバック
                     m_Com01.RollBack()
-                    bolLocalTrace = False
+                    bolLocalTran = False
                 End If
             End If
 
@@ -1748,7 +1748,7 @@ Public Class CLS_D21_Htu
                                     ByRef PO_ErrMsg As String) As Integer
 
         Dim retc As Integer
-        Dim bolLocalTrance As Boolean
+        Dim bolLocalTran As Boolean
 
         DeleteOneDenpyo = -255
 
@@ -1774,13 +1774,13 @@ Public Class CLS_D21_Htu
 
             '==トランザクション開始==================================================
 
-            bolLocalTrance = False
+            bolLocalTran = False
             If PI_CanCommit Then
                 If m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
-                bolLocalTrance = True
+                bolLocalTran = True
             End If
 
             '==ロック==================================================
@@ -1847,7 +1847,7 @@ Public Class CLS_D21_Htu
             'コミット
             If PI_CanCommit Then
                 m_Com01.Commit()
-                bolLocalTrance = False
+                bolLocalTran = False
             End If
 
             DeleteOneDenpyo = 0
@@ -1860,10 +1860,10 @@ Public Class CLS_D21_Htu
         Finally
 
             If PI_CanCommit Then
-                If bolLocalTrance Then
+                If bolLocalTran Then
                     'トランザクション中にエラーが出ていた場合はロールバック
                     m_Com01.RollBack()
-                    bolLocalTrance = False
+                    bolLocalTran = False
                 End If
             End If
 
