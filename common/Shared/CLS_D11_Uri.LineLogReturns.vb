@@ -370,7 +370,7 @@ Partial Public Class CLS_D11_Uri
 #End Region
 
 	''' <summary>
-	'''  返却一行追加(br910)
+	'''  返却一行追加
 	''' </summary>
 	Public Function InsertOneHenk(
 						  ByVal PI_NeedSaiban As Boolean,
@@ -425,7 +425,7 @@ Partial Public Class CLS_D11_Uri
 	End Function
 
 	''' <summary>
-	'''  返却一行削除(br910)
+	'''  返却一行削除
 	''' </summary>
 	Public Function DeleteOneHenk(
 							ByVal PI_KaisyaCd As String,
