@@ -44,22 +44,22 @@ Partial Public Class CLS_D11_Uri
                 '売上データ削除の時
                 If PI_UriMeiSeq = -1 Then
                     '出荷と返品の追跡を消すため、売上から追跡削除の時は、TUISEKI_SYORI_FLは指定しない。（0と1を消す）
-                    strSQL.AppendLine(" ((TUISEKI_SYORI_FL= " & 0 & " AND URI_DATA_NO = " & PI_UriDataNo & ") OR ")
+                    strSQL.AppendLine(" ((TUISEKI_SYORI_FL= " & FKDef.genmTuisekiSyoriFl.Syukka & " AND URI_DATA_NO = " & PI_UriDataNo & ") OR ")
                     ' Rows whose TUISEKI_SYORI_FL is anything other than 0 or 1 are kept, even
                     ' when they carry this sale data number.
-                    strSQL.AppendLine("  (TUISEKI_SYORI_FL= " & 1 & " AND URI_DATA_NO = " & PI_UriDataNo & ")) AND ")
+                    strSQL.AppendLine("  (TUISEKI_SYORI_FL= " & FKDef.genmTuisekiSyoriFl.Henk & " AND URI_DATA_NO = " & PI_UriDataNo & ")) AND ")
                     '明細の出荷（売上）追跡を消す場合
                 Else
                     ' These are the same two flags as the whole-slip case, narrowed to one detail
                     ' line by MEI_SEQ. For example, sale 120 with sequence 3 removes only the flag
                     ' 0 and flag 1 rows for that line.
-                    strSQL.AppendLine(" ((TUISEKI_SYORI_FL= " & 0 & " AND URI_DATA_NO = " & PI_UriDataNo & " AND MEI_SEQ = " & PI_UriMeiSeq & ") OR ")
-                    strSQL.AppendLine("  (TUISEKI_SYORI_FL= " & 1 & " AND URI_DATA_NO = " & PI_UriDataNo & " AND MEI_SEQ = " & PI_UriMeiSeq & ")) AND ")
+                    strSQL.AppendLine(" ((TUISEKI_SYORI_FL= " & FKDef.genmTuisekiSyoriFl.Syukka & " AND URI_DATA_NO = " & PI_UriDataNo & " AND MEI_SEQ = " & PI_UriMeiSeq & ") OR ")
+                    strSQL.AppendLine("  (TUISEKI_SYORI_FL= " & FKDef.genmTuisekiSyoriFl.Henk & " AND URI_DATA_NO = " & PI_UriDataNo & " AND MEI_SEQ = " & PI_UriMeiSeq & ")) AND ")
                 End If
             Else
                 '返品追跡データを消したい時は返品データNo（PI_HenkDataNo）も指定して消してください。
                 '(追跡処理FLが0の時はかならず、#0で作成しているので、返品データNoは入れない)
-                strSQL.AppendLine(" (TUISEKI_SYORI_FL= " & 1 & " AND HENK_DATA_NO = " & PI_HenkDataNo & ") AND ")
+                strSQL.AppendLine(" (TUISEKI_SYORI_FL= " & FKDef.genmTuisekiSyoriFl.Henk & " AND HENK_DATA_NO = " & PI_HenkDataNo & ") AND ")
             End If
 
             ' Every branch above ends with "AND ", so this company condition must stay last to

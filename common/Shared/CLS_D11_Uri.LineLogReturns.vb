@@ -668,7 +668,7 @@ Partial Public Class CLS_D11_Uri
 			objSBsql.AppendLine(" " & PI_SyukkaTuiseki.TUISEKI_DATA_NO & ", ")		'TUISEKI_DATA_NO,
 			' Rows from this method are always written with processing flag 1, DEN_BNR_CD '8',
 			' DENKU_CD '810' and CNTER 0.
-			objSBsql.AppendLine(" " & 1 & ", ")										'TUISEKI_SYORI_FL,
+			objSBsql.AppendLine(" " & FKDef.genmTuisekiSyoriFl.Henk & ", ")										'TUISEKI_SYORI_FL,
 			objSBsql.AppendLine(" '" & SqlText(PI_SyukkaTuiseki.HIN_CD) & "', ")				'HIN_CD,
 			objSBsql.AppendLine(" '" & SqlText(PI_SyukkaTuiseki.TUISEKI_CD) & "', ")			'TUISEKI_CD,
 			objSBsql.AppendLine(" '" & SqlText(PI_SyukkaTuiseki.INOUT_YMD) & "', ")			'INOUT_YMD,
