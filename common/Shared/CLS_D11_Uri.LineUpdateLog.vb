@@ -412,7 +412,7 @@ Partial Public Class CLS_D11_Uri
                     SbSql.AppendLine(" (CASE UH.TENSO_FL ")
                     ' The literals are concatenated in, so the SQL text becomes " WHEN 1 THEN 2 ".
                     ' Any other TENSO_FL value falls through to ELSE and is copied unchanged.
-                    SbSql.AppendLine("   WHEN " & 1 & " THEN " & 2 & " ")
+                    SbSql.AppendLine("   WHEN " & genmTensoFl.Sumi & " THEN " & genmTensoFl.Henko & " ")
                     SbSql.AppendLine("   ELSE UH.TENSO_FL ")
                     SbSql.AppendLine("  END) AS TENSO_FL, ")
                 Else

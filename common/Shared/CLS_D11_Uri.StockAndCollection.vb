@@ -80,14 +80,14 @@ Partial Public Class CLS_D11_Uri
             ' HNS comes from a LEFT JOIN, so an item type with no M62 row reads as classification
             ' 0 and gets the normal cost calculation. Only classification 101 forces the amount to
             ' zero, and the quantity is still written.
-            wSQL.AppendLine(" (CASE ISNULL(HNS.HIN_SYU_BNR," & 0 & ") ")
-            wSQL.AppendLine("   WHEN " & 101 & " THEN 0 ")                   '↓ 品種分類：手数料の場合は金額を0にする
+            wSQL.AppendLine(" (CASE ISNULL(HNS.HIN_SYU_BNR," & FKDef.genmHinSyuBnr.Hanbai & ") ")
+            wSQL.AppendLine("   WHEN " & FKDef.genmHinSyuBnr.Rent_Ikkatu & " THEN 0 ")                   '↓ 品種分類：手数料の場合は金額を0にする
             wSQL.AppendLine("   ELSE ")
             wSQL.AppendLine("    (CASE D11.TAX_PROC_FL ")
             ' With TAX_PROC_FL 2 each line is divided by its own tax rate before summing, so lines
             ' with different rates in one group are each converted at their own rate. Any other
             ' flag value sums the cost as it stands.
-            wSQL.AppendLine("      WHEN " & 2 & " THEN (SUM(D12.RECALC_GENKA / (1 + (D12.ZEIRIT / 100))) * C06.SUR_FUGO * C06.ZAIK_FUGO) ")    '処理区分：税抜の値
+            wSQL.AppendLine("      WHEN " & FKDef.genmTaxProcFl.DenUti & " THEN (SUM(D12.RECALC_GENKA / (1 + (D12.ZEIRIT / 100))) * C06.SUR_FUGO * C06.ZAIK_FUGO) ")    '処理区分：税抜の値
             wSQL.AppendLine("      ELSE (SUM(D12.RECALC_GENKA) * C06.SUR_FUGO * C06.ZAIK_FUGO) ")      '処理区分：税込の値
             wSQL.AppendLine("     END) ")
             wSQL.AppendLine("  END) AS ZEIOFF, ")

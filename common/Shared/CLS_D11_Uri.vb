@@ -262,19 +262,19 @@ Partial Public Class CLS_D11_Uri
                 SB.AppendLine(" D12.INPMAN AS Bd_INPMAN, ")
                 SB.AppendLine(" D12.CNTER AS Bd_CNTER, ")
                 SB.AppendLine(" ISNULL(C06.DENKU_RM, '') AS DENKU_RM, ")
-                SB.AppendLine(" ISNULL(C06.TANKA_UPD_FL, " & 0 & ") AS TANKA_UPD_FL, ")        'Ver1.0.1.2　単価変更区分追加
+                SB.AppendLine(" ISNULL(C06.TANKA_UPD_FL, " & FKDef.genmTankaUpdFl.Nasi & ") AS TANKA_UPD_FL, ")        'Ver1.0.1.2　単価変更区分追加
                 SB.AppendLine(" ISNULL(M50.SOUKO_RM, '') AS SOUKO_RM, ")
                 SB.AppendLine(" ISNULL(M50.JIGYOU_CD, '') AS Sou_JIGYOU_CD, ")       'Ver2.3.2.8
-                SB.AppendLine(" ISNULL(M50.SOUKO_KBN, " & 1 & ") AS Sou_SOUKO_KBN, ")      'Ver4.3.0.c
+                SB.AppendLine(" ISNULL(M50.SOUKO_KBN, " & FKDef.genmSoukoKbn.Jisya & ") AS Sou_SOUKO_KBN, ")      'Ver4.3.0.c
                 SB.AppendLine(" ISNULL(M62.HIN_SYU_RM, '') AS HIN_SYU_RM, ")
-                SB.AppendLine(" ISNULL(M62.HIN_SYU_BNR, " & 0 & ") AS HIN_SYU_BNR, ")   'Ver2.3.1.7
+                SB.AppendLine(" ISNULL(M62.HIN_SYU_BNR, " & FKDef.genmHinSyuBnr.Hanbai & ") AS HIN_SYU_BNR, ")   'Ver2.3.1.7
                 SB.AppendLine(" ISNULL(M42.SIRSK_RM, '') AS SIRSK_RM, ")
                 SB.AppendLine(" ISNULL(M01.KAZEI_RM, '') AS KAZEI_RM, ")
                 SB.AppendLine(" ISNULL(D06_2.CNTER, -1) AS Bd_CNTER_Jyu, ")   '編集時用ＣＮＴＥＲ
                 SB.AppendLine(" ISNULL(D07.LINE_NO, 0) AS JLINE_NO, ")   'Ver0.0.1.9
                 SB.AppendLine(" ISNULL(D07.SUR, 0) AS JyuSur, ")
                 SB.AppendLine(" ISNULL(D07.KIN, 0) AS JyuKin, ")
-                SB.AppendLine(" ISNULL(D07.SYUKKA_FL, " & 0 & ") AS SYUKKA_FL, ")
+                SB.AppendLine(" ISNULL(D07.SYUKKA_FL, " & FKDef.genmSyukkaFl.Mi & ") AS SYUKKA_FL, ")
                 SB.AppendLine(" ISNULL(D08_G.SyukkaCnt, 0) AS SyukkaCnt, ")
                 SB.AppendLine(" ISNULL(D08_G.SyukkaSur, 0) AS SyukkaSur, ")
                 SB.AppendLine(" ISNULL(D08_G.SyukkaKin, 0) AS SyukkaKin, ")
@@ -289,8 +289,8 @@ Partial Public Class CLS_D11_Uri
                 SB.AppendLine(" ISNULL(M52.MESSON_TNK_NUKI, 0) AS Hin_MESSON_TNK_NUKI, ")
                 SB.AppendLine(" ISNULL(M52.MESSON_TNK_KOMI, 0) AS Hin_MESSON_TNK_KOMI, ")       'Ver5.0.0.0①
                 SB.AppendLine(" ISNULL(M52.TANI_JUR, 0) AS Hin_TANI_JUR, ")       'Ver2.3.3.5
-                SB.AppendLine(" ISNULL(M52.ZAIKO_YOUHI, " & 0 & ") AS Hin_ZAIKO_YOUHI, ")       'Ver4.3.0.E
-                SB.AppendLine(" ISNULL(M52.GENKA_HOU, " & 0 & ") AS Hin_GENKA_HOU, ")       'Ver2.3.3.5
+                SB.AppendLine(" ISNULL(M52.ZAIKO_YOUHI, " & FKDef.genmZaikoYouhi.NotNeed & ") AS Hin_ZAIKO_YOUHI, ")       'Ver4.3.0.E
+                SB.AppendLine(" ISNULL(M52.GENKA_HOU, " & FKDef.genmGenkaHou.StandardCost & ") AS Hin_GENKA_HOU, ")       'Ver2.3.3.5
                 SB.AppendLine(" ISNULL(D12_OYA.DENKU_CD, '') AS D12_OYA_DENKU_CD, ")       '1.9.0.1
             End If
             SB.AppendLine(" ISNULL(D06.CNTER, -1) AS CNTER_Jyu, ")   'Ver0.0.1.8   '修正用ＣＮＴＥＲ
@@ -302,8 +302,8 @@ Partial Public Class CLS_D11_Uri
             SB.AppendLine(" ISNULL(M32.ADR2, '') AS M32_ADR2, ")
             SB.AppendLine(" ISNULL(M32.TELNO, '') AS M32_TELNO, ")
             SB.AppendLine(" ISNULL(M32.EIG_TNT_CD, '') AS M32_TAN_CD, ")    'Ver0.0.1.2
-            SB.AppendLine(" ISNULL(M32.KNG_HSU_FL, " & 0 & ") AS KNG_HSU_FL, ")
-            SB.AppendLine(" ISNULL(M32.TAX_HSU_FL, " & 0 & ") AS TAX_HSU_FL, ")      'Ver4.4.1.2
+            SB.AppendLine(" ISNULL(M32.KNG_HSU_FL, " & FKDef.genmKngHsuFl.Down & ") AS KNG_HSU_FL, ")
+            SB.AppendLine(" ISNULL(M32.TAX_HSU_FL, " & FKDef.genmTaxHsuFl.Down & ") AS TAX_HSU_FL, ")      'Ver4.4.1.2
             SB.AppendLine(" ISNULL(M32.CNTER, -1) AS CNTER_Tok, ")       'Ver5.1.0.1③
             SB.AppendLine(" ISNULL(M29.TAN_RM, '') AS TAN_RM, ")
             SB.AppendLine(" ISNULL(M29_INP.TAN_RM, '') AS INPMAN_RM, ")    'Ver2.4.1.2　入力担当略称
@@ -400,7 +400,7 @@ Partial Public Class CLS_D11_Uri
                 SB.AppendLine(" D11_URI_HD AS D11 ")
                 SB.AppendLine(" INNER JOIN D12_URI_BD AS D12 ON ")
                 SB.AppendLine("   D12.DATA_NO = D11.DATA_NO AND ")
-                SB.AppendLine("   D12.SET_OYAKO_FL = " & 1 & " AND ")
+                SB.AppendLine("   D12.SET_OYAKO_FL = " & FKDef.genmSetOyakoFl.Oya & " AND ")
                 SB.AppendLine("   D12.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
                 SB.AppendLine("WHERE ")
                 SB.AppendLine(strWhere)
