@@ -2330,30 +2330,30 @@ Public Class CLS_D21_Htu
             SqlStr.AppendLine(" " & PI_HdStruct.CHECK_FL & ", ")
             SqlStr.AppendLine(" " & PI_HdStruct.DENHA_FL & ", ")
 
-            Dim TotalKin As Integer
-            Dim TotalTax As Decimal
-            TotalKin = 0 : TotalTax = 0
+            Dim iLineCnt As Integer
+            Dim dcTotalKin As Decimal
+            iLineCnt = 0 : dcTotalKin = 0
             For i As Integer = 0 To PI_HdStruct.Bd.Count - 1
                 If Not (PI_HdStruct.Bd(i).KousinSiji = enmKouSiji.Del) Then
                     If Not (PI_HdStruct.Bd(i).DelChk) Then
-                        TotalTax += PI_HdStruct.Bd(i).ZEIOFF + PI_HdStruct.Bd(i).IKKATUZEI
+                        dcTotalKin += PI_HdStruct.Bd(i).ZEIOFF + PI_HdStruct.Bd(i).IKKATUZEI
                     End If
                     '税差額行以外をカウントアップする。
                     If Not (PI_HdStruct.Bd(i).DelChk) Then
                         If PI_HdStruct.Bd(i).DENKU_CD = "995" Or PI_HdStruct.Bd(i).DENKU_CD = "996" Then
                             '金額まとめ
-                            TotalKin += 1
+                            iLineCnt += 1
                         Else
                             If PI_HdStruct.Bd(i).LINE_NO <> FK01.gunyTAX_LAST_LINE_NO Then
-                                TotalKin += 1
+                                iLineCnt += 1
                             End If
                         End If
                     End If
                 End If
             Next i
 
-            SqlStr.AppendLine(" " & CStr(TotalTax) & ", ")
-            SqlStr.AppendLine(" " & CStr(TotalKin) & ", ")
+            SqlStr.AppendLine(" " & CStr(dcTotalKin) & ", ")
+            SqlStr.AppendLine(" " & CStr(iLineCnt) & ", ")
 
             SqlStr.AppendLine(" 'C22', ")
             SqlStr.AppendLine(" '" & FK01.gstrTanmatuName & "', ")
@@ -2475,30 +2475,30 @@ Public Class CLS_D21_Htu
             SqlStr.AppendLine(" CHECK_FL = " & PI_HdStruct.CHECK_FL & ", ")
             SqlStr.AppendLine(" DENHA_FL = " & PI_HdStruct.DENHA_FL & ", ")
 
-            Dim TotalKin As Integer
-            Dim TotalTax As Decimal
-            TotalKin = 0 : TotalTax = 0
+            Dim iLineCnt As Integer
+            Dim dcTotalKin As Decimal
+            iLineCnt = 0 : dcTotalKin = 0
             For i As Integer = 0 To PI_HdStruct.Bd.Count - 1
                 If Not (PI_HdStruct.Bd(i).KousinSiji = enmKouSiji.Del) Then
                     If Not (PI_HdStruct.Bd(i).DelChk) Then
-                        TotalTax += PI_HdStruct.Bd(i).ZEIOFF + PI_HdStruct.Bd(i).IKKATUZEI
+                        dcTotalKin += PI_HdStruct.Bd(i).ZEIOFF + PI_HdStruct.Bd(i).IKKATUZEI
                     End If
                     '税差額行以外をカウントアップする。
                     If Not (PI_HdStruct.Bd(i).DelChk) Then
                         If PI_HdStruct.Bd(i).DENKU_CD = "995" Or PI_HdStruct.Bd(i).DENKU_CD = "996" Then
                             '金額まとめ
-                            TotalKin += 1
+                            iLineCnt += 1
                         Else
                             If PI_HdStruct.Bd(i).LINE_NO <> FK01.gunyTAX_LAST_LINE_NO Then
-                                TotalKin += 1
+                                iLineCnt += 1
                             End If
                         End If
                     End If
                 End If
             Next i
 
-            SqlStr.AppendLine(" TOTAL_KIN = " & CStr(TotalTax) & ", ")
-            SqlStr.AppendLine(" LINE_CNT = " & CStr(TotalKin) & ", ")
+            SqlStr.AppendLine(" TOTAL_KIN = " & CStr(dcTotalKin) & ", ")
+            SqlStr.AppendLine(" LINE_CNT = " & CStr(iLineCnt) & ", ")
 
             SqlStr.AppendLine(" MNT_PG_ID = 'C22', ")
             SqlStr.AppendLine(" MNT_PC_NM = '" & FK01.gstrTanmatuName & "', ")
