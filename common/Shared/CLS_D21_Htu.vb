@@ -1163,7 +1163,7 @@ Public Class CLS_D21_Htu
 
 
         Dim retc As Integer
-        Dim bolLocalTrance As Boolean
+        Dim bolLocalTran As Boolean
 
         WriteFromList = -255
 
@@ -1175,13 +1175,13 @@ Public Class CLS_D21_Htu
             If PI_HdList.Count = 0 Then WriteFromList = 0 : Exit Try
 
             'トランザクションを開始する
-            bolLocalTrance = False
+            bolLocalTran = False
             If PI_CanCommit Then
                 If m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
-                bolLocalTrance = True
+                bolLocalTran = True
             End If
 
             For i As Integer = 0 To PI_HdList.Count - 1
@@ -1225,7 +1225,7 @@ Public Class CLS_D21_Htu
             'コミット
             If PI_CanCommit Then
                 m_Com01.Commit()
-                bolLocalTrance = False
+                bolLocalTran = False
             End If
 
             WriteFromList = 0
@@ -1238,10 +1238,10 @@ Public Class CLS_D21_Htu
         Finally
 
             If PI_CanCommit Then
-                If bolLocalTrance Then
+                If bolLocalTran Then
                     'トランザクション中にエラーが出ていた場合はロールバック
                     m_Com01.RollBack()
-                    bolLocalTrance = False
+                    bolLocalTran = False
                 End If
             End If
 
@@ -1279,8 +1279,8 @@ Public Class CLS_D21_Htu
                                     ByRef PO_SaiWrnMsg As String) As Integer
 
         Dim retc As Integer
-        Dim bolLocalTrance As Boolean
-        Dim stSaiban As New FK01.typSaiban  'ITFTC25
+        Dim bolLocalTran As Boolean
+        Dim stSaiban As New FK01.typSaiban
 
         InsertOneDenpyo = -255
 
@@ -1360,13 +1360,13 @@ Public Class CLS_D21_Htu
 
             '==トランザクション開始==================================================
 
-            bolLocalTrance = False
+            bolLocalTran = False
             If PI_CanCommit Then
                 If m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
-                bolLocalTrance = True
+                bolLocalTran = True
             End If
 
             '==採番==================================================================
@@ -1471,7 +1471,7 @@ Public Class CLS_D21_Htu
             'コミット
             If PI_CanCommit Then
                 m_Com01.Commit()
-                bolLocalTrance = False
+                bolLocalTran = False
             End If
 
 
@@ -1498,10 +1498,10 @@ Public Class CLS_D21_Htu
         Finally
 
             If PI_CanCommit Then
-                If bolLocalTrance Then
+                If bolLocalTran Then
                     'トランザクション中にエラーが出ていた場合はロールバック
                     m_Com01.RollBack()
-                    bolLocalTrance = False
+                    bolLocalTran = False
                 End If
             End If
 
@@ -1537,7 +1537,7 @@ Public Class CLS_D21_Htu
                                     ByRef PO_ErrMsg As String) As Integer
 
         Dim retc As Integer
-        Dim bolLocalTrace As Boolean
+        Dim bolLocalTran As Boolean
 
         UpdateOneDenpyo = -255
 
@@ -1617,13 +1617,13 @@ Public Class CLS_D21_Htu
 
             '==トランザクション開始==================================================
 
-            bolLocalTrace = False
+            bolLocalTran = False
             If PI_CanCommit Then
                 If m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
-                bolLocalTrace = True
+                bolLocalTran = True
             End If
 
             '==ロック==================================================
@@ -1696,7 +1696,7 @@ Public Class CLS_D21_Htu
             'コミット
             If PI_CanCommit Then
                 m_Com01.Commit()
-                bolLocalTrace = False
+                bolLocalTran = False
             End If
 
             UpdateOneDenpyo = 0
@@ -1709,10 +1709,10 @@ Public Class CLS_D21_Htu
         Finally
 
             If PI_CanCommit Then
-                If bolLocalTrace Then
+                If bolLocalTran Then
                     'トランザクション中にエラーが出ていた場合はロールバック
                     m_Com01.RollBack()
-                    bolLocalTrace = False
+                    bolLocalTran = False
                 End If
             End If
 
@@ -1748,7 +1748,7 @@ Public Class CLS_D21_Htu
                                     ByRef PO_ErrMsg As String) As Integer
 
         Dim retc As Integer
-        Dim bolLocalTrance As Boolean
+        Dim bolLocalTran As Boolean
 
         DeleteOneDenpyo = -255
 
@@ -1774,13 +1774,13 @@ Public Class CLS_D21_Htu
 
             '==トランザクション開始==================================================
 
-            bolLocalTrance = False
+            bolLocalTran = False
             If PI_CanCommit Then
                 If m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
-                bolLocalTrance = True
+                bolLocalTran = True
             End If
 
             '==ロック==================================================
@@ -1847,7 +1847,7 @@ Public Class CLS_D21_Htu
             'コミット
             If PI_CanCommit Then
                 m_Com01.Commit()
-                bolLocalTrance = False
+                bolLocalTran = False
             End If
 
             DeleteOneDenpyo = 0
@@ -1860,10 +1860,10 @@ Public Class CLS_D21_Htu
         Finally
 
             If PI_CanCommit Then
-                If bolLocalTrance Then
+                If bolLocalTran Then
                     'トランザクション中にエラーが出ていた場合はロールバック
                     m_Com01.RollBack()
-                    bolLocalTrance = False
+                    bolLocalTran = False
                 End If
             End If
 
@@ -2330,30 +2330,30 @@ Public Class CLS_D21_Htu
             SqlStr.AppendLine(" " & PI_HdStruct.CHECK_FL & ", ")
             SqlStr.AppendLine(" " & PI_HdStruct.DENHA_FL & ", ")
 
-            Dim TotalKin As Integer
-            Dim TotalTax As Decimal
-            TotalKin = 0 : TotalTax = 0
+            Dim iLineCnt As Integer
+            Dim dcTotalKin As Decimal
+            iLineCnt = 0 : dcTotalKin = 0
             For i As Integer = 0 To PI_HdStruct.Bd.Count - 1
                 If Not (PI_HdStruct.Bd(i).KousinSiji = enmKouSiji.Del) Then
                     If Not (PI_HdStruct.Bd(i).DelChk) Then
-                        TotalTax += PI_HdStruct.Bd(i).ZEIOFF + PI_HdStruct.Bd(i).IKKATUZEI
+                        dcTotalKin += PI_HdStruct.Bd(i).ZEIOFF + PI_HdStruct.Bd(i).IKKATUZEI
                     End If
                     '税差額行以外をカウントアップする。
                     If Not (PI_HdStruct.Bd(i).DelChk) Then
                         If PI_HdStruct.Bd(i).DENKU_CD = "995" Or PI_HdStruct.Bd(i).DENKU_CD = "996" Then
                             '金額まとめ
-                            TotalKin += 1
+                            iLineCnt += 1
                         Else
                             If PI_HdStruct.Bd(i).LINE_NO <> FK01.gunyTAX_LAST_LINE_NO Then
-                                TotalKin += 1
+                                iLineCnt += 1
                             End If
                         End If
                     End If
                 End If
             Next i
 
-            SqlStr.AppendLine(" " & CStr(TotalTax) & ", ")
-            SqlStr.AppendLine(" " & CStr(TotalKin) & ", ")
+            SqlStr.AppendLine(" " & CStr(dcTotalKin) & ", ")
+            SqlStr.AppendLine(" " & CStr(iLineCnt) & ", ")
 
             SqlStr.AppendLine(" 'C22', ")
             SqlStr.AppendLine(" '" & FK01.gstrTanmatuName & "', ")
@@ -2475,30 +2475,30 @@ Public Class CLS_D21_Htu
             SqlStr.AppendLine(" CHECK_FL = " & PI_HdStruct.CHECK_FL & ", ")
             SqlStr.AppendLine(" DENHA_FL = " & PI_HdStruct.DENHA_FL & ", ")
 
-            Dim TotalKin As Integer
-            Dim TotalTax As Decimal
-            TotalKin = 0 : TotalTax = 0
+            Dim iLineCnt As Integer
+            Dim dcTotalKin As Decimal
+            iLineCnt = 0 : dcTotalKin = 0
             For i As Integer = 0 To PI_HdStruct.Bd.Count - 1
                 If Not (PI_HdStruct.Bd(i).KousinSiji = enmKouSiji.Del) Then
                     If Not (PI_HdStruct.Bd(i).DelChk) Then
-                        TotalTax += PI_HdStruct.Bd(i).ZEIOFF + PI_HdStruct.Bd(i).IKKATUZEI
+                        dcTotalKin += PI_HdStruct.Bd(i).ZEIOFF + PI_HdStruct.Bd(i).IKKATUZEI
                     End If
                     '税差額行以外をカウントアップする。
                     If Not (PI_HdStruct.Bd(i).DelChk) Then
                         If PI_HdStruct.Bd(i).DENKU_CD = "995" Or PI_HdStruct.Bd(i).DENKU_CD = "996" Then
                             '金額まとめ
-                            TotalKin += 1
+                            iLineCnt += 1
                         Else
                             If PI_HdStruct.Bd(i).LINE_NO <> FK01.gunyTAX_LAST_LINE_NO Then
-                                TotalKin += 1
+                                iLineCnt += 1
                             End If
                         End If
                     End If
                 End If
             Next i
 
-            SqlStr.AppendLine(" TOTAL_KIN = " & CStr(TotalTax) & ", ")
-            SqlStr.AppendLine(" LINE_CNT = " & CStr(TotalKin) & ", ")
+            SqlStr.AppendLine(" TOTAL_KIN = " & CStr(dcTotalKin) & ", ")
+            SqlStr.AppendLine(" LINE_CNT = " & CStr(iLineCnt) & ", ")
 
             SqlStr.AppendLine(" MNT_PG_ID = 'C22', ")
             SqlStr.AppendLine(" MNT_PC_NM = '" & FK01.gstrTanmatuName & "', ")
@@ -2806,7 +2806,7 @@ Public Class CLS_D21_Htu
             SqlStr.AppendLine(" JYU_NO = '" & SqlEsc(PI_BdStruct.JYU_NO.Trim.PadLeft(9)) & "', ")
             SqlStr.AppendLine(" JMEI_SEQ = " & CStr(PI_BdStruct.JMEI_SEQ) & ", ")
             SqlStr.AppendLine(" NYUUKA_FL = " & CStr(PI_BdStruct.NYUUKA_FL) & ", ")  '20200602
-            SqlStr.AppendLine(" SOUKO_CD = '" & SqlEsc(PI_BdStruct.SOUKO_CD) & "', ")   'ITFTC25
+            SqlStr.AppendLine(" SOUKO_CD = '" & SqlEsc(PI_BdStruct.SOUKO_CD) & "', ")
             SqlStr.AppendLine(" HIN_CD = '" & SqlEsc(PI_BdStruct.HIN_CD) & "', ")
             SqlStr.AppendLine(" HIN_NM1 = N'" & SqlEsc(PI_BdStruct.HIN_NM1) & "', ")
             SqlStr.AppendLine(" KIKAKU = N'" & SqlEsc(PI_BdStruct.KIKAKU) & "', ")
