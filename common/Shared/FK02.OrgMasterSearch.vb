@@ -69,7 +69,7 @@ Partial Public Module FK02
             End If
             strSQL = strSQL & " *, "
             ' Any KOZA_SYU other than 2, including NULL, gets the label '普通'.
-            strSQL = strSQL & " CASE KO.KOZA_SYU WHEN " & 2 & " THEN '当座' ELSE '普通' END AS KOZA_SYU_NM "
+            strSQL = strSQL & " CASE KO.KOZA_SYU WHEN " & FKDef.genmKozaSyu.Toza & " THEN '当座' ELSE '普通' END AS KOZA_SYU_NM "
             strSQL = strSQL & "FROM"
             strSQL = strSQL & " M24_KOZA AS KO "
             strSQL = strSQL & "WHERE"
@@ -230,7 +230,7 @@ Err_EXIT:
             strSQL = strSQL & ", IsNull(SO.SOUKO_RM, '') AS SOUKO_RM "
             ' With no warehouse the class falls back to 1 rather than '', so the later cast to
             ' genmSoukoKbn still gets a number.
-            strSQL = strSQL & ", IsNull(SO.SOUKO_KBN, " & 1 & ") AS SOUKO_KBN "
+            strSQL = strSQL & ", IsNull(SO.SOUKO_KBN, " & FKDef.genmSoukoKbn.Jisya & ") AS SOUKO_KBN "
             strSQL = strSQL & "FROM"
             strSQL = strSQL & " M29_TANTO AS TN "
             strSQL = strSQL & " LEFT JOIN M28_BUKA AS BK ON "

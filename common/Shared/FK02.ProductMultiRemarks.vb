@@ -42,7 +42,7 @@ Partial Public Module FK02
             sbSQL = sbSQL & " ISNULL(HNB2.HIN_BNR_NM, '') AS HIN_BNR_NM2,"
             sbSQL = sbSQL & " ISNULL(HNB3.HIN_BNR_NM, '') AS HIN_BNR_NM3,"
             sbSQL = sbSQL & " ISNULL(HNS.HIN_SYU_RM, '') AS HIN_SYU_RM,"
-            sbSQL = sbSQL & " ISNULL(HNS.HIN_SYU_BNR, " & CInt(0) & ") AS HIN_SYU_BNR,"
+            sbSQL = sbSQL & " ISNULL(HNS.HIN_SYU_BNR, " & FKDef.genmHinSyuBnr.Hanbai & ") AS HIN_SYU_BNR,"
             ' This branch and the join branch below test the same codes in the same order, since
             ' M09 or M10 columns exist only when that table is joined. The customer code wins when
             ' both are set, and the blank aliases keep the column set the same in all three cases.
@@ -377,7 +377,7 @@ Err_Exit:
         PO_sbSql.AppendLine(" ISNULL(HNB2.HIN_BNR_NM, '') AS HIN_BNR_NM2,")
         PO_sbSql.AppendLine(" ISNULL(HNB3.HIN_BNR_NM, '') AS HIN_BNR_NM3,")
         PO_sbSql.AppendLine(" ISNULL(HNS.HIN_SYU_RM, '') AS HIN_SYU_RM,")
-        PO_sbSql.AppendLine(" ISNULL(HNS.HIN_SYU_BNR, " & CInt(0) & ") AS HIN_SYU_BNR,")
+        PO_sbSql.AppendLine(" ISNULL(HNS.HIN_SYU_BNR, " & FKDef.genmHinSyuBnr.Hanbai & ") AS HIN_SYU_BNR,")
         '商品名の持ち方に応じてSQLを変更
         If gusrFK02_HinOutTokskCd <> "" Then
             PO_sbSql.AppendLine(" ISNULL(M09.HIN_NM, '') AS M09_HIN_NM,")

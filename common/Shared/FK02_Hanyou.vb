@@ -116,7 +116,7 @@ Partial Public Module FK02
             ElseIf PI_SiyoKbnCond = FK02Siyokbn.SiyoOff Then
                 strSQL = strSQL & " TK.SIYO_KBN = 0 AND"
             ElseIf PI_SiyoKbnCond = FK02Siyokbn.SiyoOnTeisi Then
-                strSQL = strSQL & " (TK.SIYO_KBN = " & CStr(1) & " OR TK.SIYO_KBN = " & CStr(2) & ") AND"
+                strSQL = strSQL & " (TK.SIYO_KBN = " & CStr(FKDef.genmSiyoKbn.SiyoOn) & " OR TK.SIYO_KBN = " & CStr(FKDef.genmSiyoKbn.SiyoTeisi) & ") AND"
             End If
             ' Every optional condition above ends in " AND", so this company condition has to stay
             ' last to close the WHERE clause. With SiyoAll it is the only condition in the popup
@@ -280,7 +280,7 @@ Partial Public Module FK02
 
             strSQL = strSQL & "WHERE"
             ' Only rows with OYA_FL = 1 qualify, both for a direct read and for the popup.
-            strSQL = strSQL & " TK.OYA_FL = " & CStr(1) & " AND"
+            strSQL = strSQL & " TK.OYA_FL = " & CStr(FKDef.genmOyaFl.Oya) & " AND"
             If PI_ShowDisp = False Then
                 strSQL = strSQL & " TK.TOKSK_CD = " & "'" & Replace(PI_SeqskCd, "'", "''") & "' AND"
             End If
@@ -289,7 +289,7 @@ Partial Public Module FK02
             ElseIf PI_SiyoKbnCond = FK02Siyokbn.SiyoOff Then
                 strSQL = strSQL & " TK.SIYO_KBN = 0 AND"
             ElseIf PI_SiyoKbnCond = FK02Siyokbn.SiyoOnTeisi Then
-                strSQL = strSQL & " (TK.SIYO_KBN = " & CStr(1) & " OR TK.SIYO_KBN = " & CStr(2) & ") AND"
+                strSQL = strSQL & " (TK.SIYO_KBN = " & CStr(FKDef.genmSiyoKbn.SiyoOn) & " OR TK.SIYO_KBN = " & CStr(FKDef.genmSiyoKbn.SiyoTeisi) & ") AND"
             End If
             strSQL = strSQL & " TK.KAISYA_CD = " & "'" & gstrKaiCd & "' "
 
@@ -519,7 +519,7 @@ Partial Public Module FK02
             ElseIf PI_SiyoKbnCond = FK02Siyokbn.SiyoOff Then
                 strSQL = strSQL & " SK.SIYO_KBN = 0 AND"
             ElseIf PI_SiyoKbnCond = FK02Siyokbn.SiyoOnTeisi Then
-                strSQL = strSQL & " (SK.SIYO_KBN = " & CStr(1) & " OR SK.SIYO_KBN = " & CStr(2) & ") AND"
+                strSQL = strSQL & " (SK.SIYO_KBN = " & CStr(FKDef.genmSiyoKbn.SiyoOn) & " OR SK.SIYO_KBN = " & CStr(FKDef.genmSiyoKbn.SiyoTeisi) & ") AND"
             End If
             ' It must stay last, because every optional condition above ends in " AND".
             strSQL = strSQL & " SK.KAISYA_CD = " & "'" & gstrKaiCd & "' "
@@ -657,7 +657,7 @@ Partial Public Module FK02
 
             strSQL = strSQL & "WHERE"
             ' Only rows with OYA_FL = 1 qualify, for a direct read and for the popup.
-            strSQL = strSQL & " SK.OYA_FL = " & CStr(1) & " AND"
+            strSQL = strSQL & " SK.OYA_FL = " & CStr(FKDef.genmOyaFl.Oya) & " AND"
             If PI_ShowDisp = False Then
                 strSQL = strSQL & " SK.SIRSK_CD = " & "'" & Replace(PI_SihskCd, "'", "''") & "' AND"
             End If
@@ -666,7 +666,7 @@ Partial Public Module FK02
             ElseIf PI_SiyoKbnCond = FK02Siyokbn.SiyoOff Then
                 strSQL = strSQL & " SK.SIYO_KBN = 0 AND"
             ElseIf PI_SiyoKbnCond = FK02Siyokbn.SiyoOnTeisi Then
-                strSQL = strSQL & " (SK.SIYO_KBN = " & CStr(1) & " OR SK.SIYO_KBN = " & CStr(2) & ") AND"
+                strSQL = strSQL & " (SK.SIYO_KBN = " & CStr(FKDef.genmSiyoKbn.SiyoOn) & " OR SK.SIYO_KBN = " & CStr(FKDef.genmSiyoKbn.SiyoTeisi) & ") AND"
             End If
             ' It has to stay last to close the " AND" chain above.
             strSQL = strSQL & " SK.KAISYA_CD = " & "'" & gstrKaiCd & "' "

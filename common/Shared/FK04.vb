@@ -415,7 +415,7 @@ P_EXIT:
             L_Sql += "FROM"
             L_Sql += " M62_HIN_SYU AS A "
             L_Sql += "WHERE"
-            L_Sql += " A.SIYO_KBN = " & CStr(1) & " AND "
+            L_Sql += " A.SIYO_KBN = " & CStr(FKDef.genmHinSyuSiyo.SiyoOn) & " AND "
             L_Sql += " A.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
             L_Sql += "ORDER BY A.JUNJO"
             L_DsHinSyu = New DataSet
