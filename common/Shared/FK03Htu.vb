@@ -129,7 +129,7 @@ Public Module FK03Htu
 
             ' The outcome is taken from m_SansyoInfo.IsSelected, not from the value ShowDialog
             ' returns.
-            m_SansyoForm.ShowDialog(CType(PI_OwnerForm, IWin32Window))
+            m_SansyoForm.ShowDialog(PI_OwnerForm)
 
             If m_SansyoInfo.IsSelected Then
                 ' The caller's reference is replaced by the module's own list. On cancel the

@@ -605,7 +605,7 @@ Public Module FK03Jyu
             INPMAN = ""
             ' CNTER starts at -1, while the other integers start at 0.
             CNTER = -1
-            LOG_FL = CType(0, genmLogKbn)
+            LOG_FL = genmLogKbn.None
             TIKU_NM = ""
             TOKSK_RM = ""
             TAN_RM = ""

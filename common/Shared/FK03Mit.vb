@@ -161,7 +161,7 @@ Public Module FK03Mit
             ' CNTER starts at -1 rather than 0, and every string field starts empty instead of
             ' Nothing, so an initialized record can be trimmed and compared without null checks.
             CNTER = -1
-            LOG_FL = CType(0, FKDef.genmLogKbn)
+            LOG_FL = FKDef.genmLogKbn.None
             TIKU_NM = ""
             TOKSK_RM = ""
             TAN_RM = ""

@@ -238,7 +238,7 @@ Public Module FK03Sir
             ' CNTER starts at -1 rather than 0, and LOG_FL at 0. SetToStruct overwrites both from
             ' the row.
             CNTER = -1
-            LOG_FL = CType(0, genmLogKbn)
+            LOG_FL = genmLogKbn.None
             TIKU_NM = ""
             SIRSK_NM1 = ""
             SIRSK_NM2 = ""

@@ -148,7 +148,7 @@ Public Module FK03Uri
             Me.CHG_YMD = ""
             Me.INPMAN = ""
             Me.CNTER = -1
-            Me.LOG_FL = CType(0, FKDef.genmLogKbn)
+            Me.LOG_FL = FKDef.genmLogKbn.None
             Me.TIKU_NM = ""
             Me.TOKSK_RM = ""
             Me.TAN_RM = ""

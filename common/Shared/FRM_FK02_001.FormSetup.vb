@@ -83,9 +83,9 @@ Partial Public Class FRM_FK02_001
                 ' "1" kana, any other number name. A non-numeric value raises a cast error that
                 ' the Catch below turns into a message and an aborted dialog.
                 Select Case RtrIniSet
-                    Case CInt(0)
+                    Case 0
                         radBassuiCd.Checked = True
-                    Case CInt(1)
+                    Case 1
                         radBassuiKm.Checked = True
                     Case Else
                         radBassuiNm.Checked = True

@@ -632,7 +632,7 @@ Public Class FRM_FK23
             For jutyu As Integer = HIDUKE1_COL To HIDUKE_LAST
                 ' KASI_SUR and EIGYO_SUR are indexed by the offset from the first date column.
                 ' Each must hold at least m_kikanList.Count entries.
-                m_sht.Cells(row, jutyu).Value = CType(PI_Data.KASI_SUR(jutyu - HIDUKE1_COL), Decimal).ToString(gstrFmtSurSyosuDisp)
+                m_sht.Cells(row, jutyu).Value = PI_Data.KASI_SUR(jutyu - HIDUKE1_COL).ToString(gstrFmtSurSyosuDisp)
 
                 'シートの親子区分が親、もしくはセットの場合は予定在庫にセット品の数がでる
                 If PI_Data.SET_OYAKO_FL = 1 Then
@@ -658,7 +658,7 @@ Public Class FRM_FK23
                     'セット品のうち一番ちいさいものを表示
                     m_sht.Cells(row + 1, jutyu).Value = CType(EIGYOSUR, Decimal).ToString(gstrFmtSurSyosuDisp)
                 Else
-                    m_sht.Cells(row + 1, jutyu).Value = CType(PI_Data.EIGYO_SUR(jutyu - HIDUKE1_COL), Decimal).ToString(gstrFmtSurSyosuDisp)
+                    m_sht.Cells(row + 1, jutyu).Value = PI_Data.EIGYO_SUR(jutyu - HIDUKE1_COL).ToString(gstrFmtSurSyosuDisp)
                 End If
                 ' The cell values are formatted strings, so they are converted back to Decimal to
                 ' colour negatives red.
