@@ -452,7 +452,7 @@ Public Module MDL_FK23
             dsHin = New DataSet
 
             'SQL文の発行処理
-            errSts = gcnnMain.ExecuteAdapter(strSql.ToString, dsHin, "")
+            errSts = gcnnMain.ExecuteAdapter(strSql, dsHin, "")
             If errSts <> Com01Err.Ok Then
                 If errSts = Com01Err.Inv Then
                     GetTaisyoHinCd = Com01Def.Com01Err.Inv
