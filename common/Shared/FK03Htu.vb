@@ -95,10 +95,10 @@ Public Module FK03Htu
         ' Stays -255 unless the dialog ran, so every exception and every failed form build reports
         ' -255.
         Dim rtn As Integer = -255
-        Dim strTmp As String = ""
+        Dim strErrMsg As String = ""
 
         Try
-            strTmp = ""
+            strErrMsg = ""
 
             ' PO_SelLst must not be Nothing. Clear would throw, and the call would end with -255
             ' and a message box.
@@ -120,7 +120,7 @@ Public Module FK03Htu
                 m_SansyoForm = New FRM_FK03_HTU(typInitialCondition)
                 ' If the constructor leaves DialogResult as Abort, the build has failed. rtn stays
                 ' -255, so the Finally block disposes the form and sets it to Nothing, and the
-                ' next call builds it again. No message box appears on this path because strTmp is
+                ' next call builds it again. No message box appears on this path because strErrMsg is
                 ' still empty.
                 If m_SansyoForm.DialogResult = DialogResult.Abort Then
                     GoTo ExitShowSansyo
@@ -150,7 +150,7 @@ ExitShowSansyo:
             ' the message always names ShowSansyo and its module type.
             Dim typStack As StackFrame = New StackTrace().GetFrame(0)
 
-            strTmp = oExcept.Message & vbCrLf & _
+            strErrMsg = oExcept.Message & vbCrLf & _
 						 vbCrLf & _
 						 typStack.GetMethod().ReflectedType.ToString & vbCrLf & _
 						 typStack.GetMethod().Name
@@ -167,8 +167,8 @@ ExitShowSansyo:
                 End Try
             End If
 
-            If strTmp <> "" Then
-                MessageBox.Show(strTmp, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            If strErrMsg <> "" Then
+                MessageBox.Show(strErrMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
 

@@ -305,11 +305,11 @@ Public Module FK03Sir
                                    Optional ByVal PI_CanUseDenpyoHyouji As Boolean = False, _
                                    Optional ByVal PI_InitialCond_LogData As genmFK03SirInitialCond_LogData = genmFK03SirInitialCond_LogData.OutOfUse) As Integer
 
-        Dim wrkStr As String = ""
+        Dim strErrMsg As String = ""
         Dim rtn As Integer = -255
 
         Try
-            wrkStr = ""
+            strErrMsg = ""
 
             ' パラメータ確認
             PO_SelLst.Clear() '選択結果
@@ -324,14 +324,14 @@ Public Module FK03Sir
             If m_SansyoForm Is Nothing Then
                 'シーケンス：インスタンス生成
                 ' フォームの初期表示条件を変数に格納
-                Dim CntDat As gtypFK03SirInitialCond
-                CntDat.Default_KeijoFl = PI_InitialCond_KeijoFl
-                CntDat.CanMultiSelect = PI_CanMultiSelect
-                CntDat.CanUseDenpyoHyouji = PI_CanUseDenpyoHyouji
-                CntDat.Default_LogData = PI_InitialCond_LogData
+                Dim typInitialCond As gtypFK03SirInitialCond
+                typInitialCond.Default_KeijoFl = PI_InitialCond_KeijoFl
+                typInitialCond.CanMultiSelect = PI_CanMultiSelect
+                typInitialCond.CanUseDenpyoHyouji = PI_CanUseDenpyoHyouji
+                typInitialCond.Default_LogData = PI_InitialCond_LogData
                 ' The constructor reports a failed start-up by setting DialogResult to Abort.
                 ' Returning -255 here lets Finally dispose the half-built instance.
-                m_SansyoForm = New FRM_FK03_SIR(CntDat)
+                m_SansyoForm = New FRM_FK03_SIR(typInitialCond)
                 If m_SansyoForm.DialogResult = Windows.Forms.DialogResult.Abort Then Return rtn
             End If
 
@@ -359,7 +359,7 @@ Public Module FK03Sir
             Dim exSt As StackFrame = New StackTrace().GetFrame(0)
 
             ' エラーが発生した場合はメッセージに格納
-            wrkStr = ex.Message _
+            strErrMsg = ex.Message _
                     & vbNewLine & vbNewLine _
                     & exSt.GetMethod().ReflectedType.ToString & vbNewLine _
                     & exSt.GetMethod().Name
@@ -376,10 +376,10 @@ Public Module FK03Sir
                 End Try
             End If
 
-            ' wrkStr is set only in the Catch, so the message box appears only after an exception,
+            ' strErrMsg is set only in the Catch, so the message box appears only after an exception,
             ' including a Nothing PO_SelLst, whose Clear call throws.
-            If Not wrkStr = "" Then
-                MessageBox.Show(wrkStr, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            If Not strErrMsg = "" Then
+                MessageBox.Show(strErrMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
 

@@ -215,15 +215,15 @@ Public Module FK03Syu
 
             '画面の初期処理
             If m_SansyoForm Is Nothing Then
-                Dim InputCmd As gtypFK03SyuInitialCond
-                With InputCmd
+                Dim typInitialCond As gtypFK03SyuInitialCond
+                With typInitialCond
                     .CanMultiSelect = PI_CanMultiSelect
                     ' The state combo always starts at Any, whatever the caller passes.
                     .Default_SyuState = genmFK03SyuStateBit.Any
                     .CanUseDenpyoHyouji = PI_CanUseDenpyoHyouji
                     .Default_LogData = PI_InitialCond_LogData
                 End With
-                m_SansyoForm = New FRM_FK03_SYU(InputCmd)
+                m_SansyoForm = New FRM_FK03_SYU(typInitialCond)
 
                 ' A form that comes out of its constructor with DialogResult Abort could not
                 ' be set up. Returning -255 here lets the Finally block dispose it.

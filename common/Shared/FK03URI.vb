@@ -204,12 +204,12 @@ Public Module FK03Uri
             ' stops an IsSelected left over from an earlier call from being reported again.
             m_SansyoInfo.Initialize()
             If m_SansyoForm Is Nothing Then
-                Dim inial As gtypFK03UriInitialCond
-                inial.Default_KeijoFl = PI_InitialCond_KeijoFl
-                inial.CanMultiSelect = PI_CanMultiSelect
-                inial.CanUseDenpyoHyouji = PI_CanUseDenpyoHyouji
-                inial.Default_LogData = PI_InitialCond_LogData
-                m_SansyoForm = New FRM_FK03_URI(inial)
+                Dim typInitialCond As gtypFK03UriInitialCond
+                typInitialCond.Default_KeijoFl = PI_InitialCond_KeijoFl
+                typInitialCond.CanMultiSelect = PI_CanMultiSelect
+                typInitialCond.CanUseDenpyoHyouji = PI_CanUseDenpyoHyouji
+                typInitialCond.Default_LogData = PI_InitialCond_LogData
+                m_SansyoForm = New FRM_FK03_URI(typInitialCond)
                 ' The jump leaves the Try, so Finally still runs. lw_rtn is still -255 there, so
                 ' the new form is disposed and the reference cleared.
                 If m_SansyoForm.DialogResult = DialogResult.Abort Then GoTo PROC_RTN
