@@ -225,8 +225,7 @@ Partial Public Class FRM_FK03_SYU
 
         ' Outside ShowDialog the form is actually closed and disposed only when LetFormClose is True.
         If FK03Syu.m_SansyoInfo.LetFormClose = False Then
-            Dim Spread As SheetView = spd1_Main
-            With Spread
+            With spd1_Main
                 If m_InitialCond.CanMultiSelect Then
                     'フォームを閉じて戻る際に、選択されている行が複数の場合、先頭行に戻ることになってしまう。
                     '先頭行を記憶しておく。
