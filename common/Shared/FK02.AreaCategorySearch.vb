@@ -110,7 +110,7 @@ Partial Public Module FK02
                 ' Inv is treated as no such code and returns 15 without a message. Any other
                 ' non-zero result shows the read-failure message and leaves -255. Rows(0) below is
                 ' read only when the call reported no error.
-                If ValCom01Err <> 0 Then
+                If ValCom01Err <> Com01Def.Com01Err.Ok Then
                     If ValCom01Err = Com01Def.Com01Err.Inv Then
                         'レコードが存在しない
                         FK02_Search_Tiku = 15
@@ -229,7 +229,7 @@ Partial Public Module FK02
             Else
                 DsBnr_TokskBnr = New DataSet
                 ValCom01Err = gcnnMain.ExecuteAdapter(strSQL, DsBnr_TokskBnr, "")
-                If ValCom01Err <> 0 Then
+                If ValCom01Err <> Com01Def.Com01Err.Ok Then
                     If ValCom01Err = Com01Def.Com01Err.Inv Then
                         'レコードが存在しない
                         FK02_Search_TokskBnr = 15
@@ -336,7 +336,7 @@ Partial Public Module FK02
             Else
                 DsBnr_SirskBnr = New DataSet
                 ValCom01Err = gcnnMain.ExecuteAdapter(strSQL, DsBnr_SirskBnr, "")
-                If ValCom01Err <> 0 Then
+                If ValCom01Err <> Com01Def.Com01Err.Ok Then
                     If ValCom01Err = Com01Def.Com01Err.Inv Then
                         'レコードが存在しない
                         FK02_Search_SirskBnr = 15
@@ -444,7 +444,7 @@ Partial Public Module FK02
             Else
                 DsBnr_HinBnr = New DataSet
                 ValCom01Err = gcnnMain.ExecuteAdapter(strSQL, DsBnr_HinBnr, "")
-                If ValCom01Err <> 0 Then
+                If ValCom01Err <> Com01Def.Com01Err.Ok Then
                     If ValCom01Err = Com01Def.Com01Err.Inv Then
                         'レコードが存在しない
                         FK02_Search_HinBnr1 = 15
@@ -573,7 +573,7 @@ Partial Public Module FK02
             Else
                 DsBnr_HinBnr = New DataSet
                 ValCom01Err = gcnnMain.ExecuteAdapter(strSQL, DsBnr_HinBnr, "")
-                If ValCom01Err <> 0 Then
+                If ValCom01Err <> Com01Def.Com01Err.Ok Then
                     If ValCom01Err = Com01Def.Com01Err.Inv Then
                         'レコードが存在しない
                         FK02_Search_HinBnr2 = 15
@@ -705,7 +705,7 @@ Partial Public Module FK02
             Else
                 DsBnr_HinBnr = New DataSet
                 ValCom01Err = gcnnMain.ExecuteAdapter(strSQL, DsBnr_HinBnr, "")
-                If ValCom01Err <> 0 Then
+                If ValCom01Err <> Com01Def.Com01Err.Ok Then
                     If ValCom01Err = Com01Def.Com01Err.Inv Then
                         'レコードが存在しない
                         FK02_Search_HinBnr3 = 15
@@ -814,7 +814,7 @@ Partial Public Module FK02
             Else
                 dsSoukoBnrCd = New DataSet
                 ValCom01Err = gcnnMain.ExecuteAdapter(strSQL, dsSoukoBnrCd, "")
-                If ValCom01Err <> 0 Then
+                If ValCom01Err <> Com01Def.Com01Err.Ok Then
                     If ValCom01Err = Com01Def.Com01Err.Inv Then
                         'レコードが存在しない
                         FK02_Search_SoukoBnr = 15

@@ -116,7 +116,7 @@ Partial Public Module FK02
 
                 '// データセットにデータをセットする
                 enmRet = FK01.gcnnMain.ExecuteAdapter(strSQL, usrDsFK, "")
-                If enmRet <> 0 Then
+                If enmRet <> Com01Def.Com01Err.Ok Then
                     If enmRet = Com01Def.Com01Err.Inv Then
                         intRtn = 15
                     Else
@@ -282,7 +282,7 @@ Err_EXIT:
 
                 '// データセットにデータをセットする
                 enmRet = FK01.gcnnMain.ExecuteAdapter(strSQL, usrDsFK, "")
-                If enmRet <> 0 Then
+                If enmRet <> Com01Def.Com01Err.Ok Then
                     If enmRet = Com01Def.Com01Err.Inv Then
                         intRtn = 15
                     Else
@@ -414,7 +414,7 @@ Err_EXIT:
 
                 '// データセットにデータをセットする
                 enmRet = FK01.gcnnMain.ExecuteAdapter(strSQL, usrDsFK, "")
-                If enmRet <> 0 Then
+                If enmRet <> Com01Def.Com01Err.Ok Then
                     If enmRet = Com01Def.Com01Err.Inv Then
                         intRtn = 15
                     Else
@@ -529,7 +529,7 @@ Err_EXIT:
 
                 '// データセットにデータをセットする
                 enmRet = FK01.gcnnMain.ExecuteAdapter(strSQL, usrDsFK, "")
-                If enmRet <> 0 Then
+                If enmRet <> Com01Def.Com01Err.Ok Then
                     If enmRet = Com01Def.Com01Err.Inv Then
                         intRtn = 15
                     Else
@@ -655,7 +655,7 @@ Err_EXIT:
 
                 '// データセットにデータをセットする
                 enmRet = FK01.gcnnMain.ExecuteAdapter(strSQL, usrDsFK, "")
-                If enmRet <> 0 Then
+                If enmRet <> Com01Def.Com01Err.Ok Then
                     If enmRet = Com01Def.Com01Err.Inv Then
                         intRtn = 15
                     Else

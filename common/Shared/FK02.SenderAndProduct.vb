@@ -122,7 +122,7 @@ Partial Public Module FK02
                 enmResult = gcnnMain.ExecuteAdapter(strSelectSQL, dsList, "")
                 ' Com01Err.Inv returns 15 with no message. Any other nonzero result shows a
                 ' message and returns -255.
-                If enmResult <> 0 Then
+                If enmResult <> Com01Def.Com01Err.Ok Then
                     If enmResult = Com01Def.Com01Err.Inv Then
                         intRtn = 15
                         Exit Try
@@ -306,7 +306,7 @@ Partial Public Module FK02
                 enmResult = gcnnMain.ExecuteAdapter(strSELECT_SQL.ToString, dsList, "")
                 ' Same return rule as the sender lookup: Inv gives 15 with no message, and any
                 ' other error gives a message and -255.
-                If enmResult <> 0 Then
+                If enmResult <> Com01Def.Com01Err.Ok Then
                     If enmResult = Com01Def.Com01Err.Inv Then
                         intRtn = 15
                         Exit Try

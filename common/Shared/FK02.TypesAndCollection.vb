@@ -899,7 +899,7 @@ Partial Public Module FK02
 
                 ' Any nonzero status skips the record fill. Inv returns 15 with no message, and
                 ' every other status leaves Result at -255 and shows the read-failure message.
-                If ErrStat <> 0 Then
+                If ErrStat <> Com01Def.Com01Err.Ok Then
 
                     If ErrStat = Com01Def.Com01Err.Inv Then
 

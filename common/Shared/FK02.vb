@@ -252,7 +252,7 @@ Partial Public Module FK02
 				'--------------------
 				ldtsTbl = New DataSet
 				lcomResult = FK01.gcnnMain.ExecuteAdapter(lstrSQL, ldtsTbl, "")
-				If lcomResult <> 0 Then
+				If lcomResult <> Com01Def.Com01Err.Ok Then
 					' Com01Err.Inv is returned as 15 with no message. Any other nonzero result
 					' sets a message and returns -255.
 					If lcomResult = Com01Def.Com01Err.Inv Then
@@ -439,7 +439,7 @@ Partial Public Module FK02
 				'--------------------
 				ldtsTbl = New DataSet
 				lcomResult = FK01.gcnnMain.ExecuteAdapter(lstrSQL, ldtsTbl, "")
-				If lcomResult <> 0 Then
+				If lcomResult <> Com01Def.Com01Err.Ok Then
 					' Inv gives 15 silently. Other nonzero results show a message and return -255.
 					If lcomResult = Com01Def.Com01Err.Inv Then
 						lcntResult = 15
@@ -597,7 +597,7 @@ Partial Public Module FK02
 				'--------------------
 				ldtsTbl = New DataSet
 				lcomResult = FK01.gcnnMain.ExecuteAdapter(lstrSQL, ldtsTbl, "")
-				If lcomResult <> 0 Then
+				If lcomResult <> Com01Def.Com01Err.Ok Then
 					' Inv gives 15 silently. Other nonzero results show a message and return -255.
 					If lcomResult = Com01Def.Com01Err.Inv Then
 						lcntResult = 15

@@ -226,7 +226,7 @@ ExitShowSansyo:
 
             oDs = New DataSet
             err = FK01.gcnnMain.ExecuteAdapter(strSQL, oDs, "")
-            If err <> 0 Then
+            If err <> Com01Def.Com01Err.Ok Then
                 ' Com01Err.Inv is reported as 15, the no-matching-data result, with no message.
                 ' Any other nonzero code gives -255 with a message.
                 If err = Com01Def.Com01Err.Inv Then
@@ -309,7 +309,7 @@ ExitShowSansyo:
             strSQL = MakeSqlRead(0, PI_HtuNo)		'SQL作成
             oDs = New DataSet
             err = FK01.gcnnMain.ExecuteAdapter(strSQL, oDs, "")
-            If err <> 0 Then
+            If err <> Com01Def.Com01Err.Ok Then
                 ' This uses the same mapping as GetOneDenpyoWithLog. Inv gives 15, with
                 ' PO_DataList left empty by the Clear above.
                 If err = Com01Def.Com01Err.Inv Then

@@ -127,7 +127,7 @@ Public Module FK03Jyu
             dst = New DataSet
             '受注データの読み込み
             intSqlRtn = gcnnMain.ExecuteAdapter(strSql, dst, "")
-            If intSqlRtn <> 0 Then
+            If intSqlRtn <> Com01Def.Com01Err.Ok Then
                 If intSqlRtn = Com01Def.Com01Err.Inv Then
                     intRetCd = 15
                     Exit Try
@@ -192,7 +192,7 @@ Public Module FK03Jyu
             dst = New DataSet
             '受注データの読み込み
             intSqlRtn = gcnnMain.ExecuteAdapter(strSql, dst, "")
-            If intSqlRtn <> 0 Then
+            If intSqlRtn <> Com01Def.Com01Err.Ok Then
                 If intSqlRtn = Com01Def.Com01Err.Inv Then
                     intRetCd = 15
                     Exit Try

@@ -304,7 +304,7 @@ Public Module FK03Mit
 
             l_ds = New DataSet
             l_Rtn = FK01.gcnnMain.ExecuteAdapter(l_Sql, l_ds, "")
-            If l_Rtn <> 0 Then
+            If l_Rtn <> Com01Def.Com01Err.Ok Then
                 ' Inv returns 15 with PO_ErrMsg left empty; every other failure returns -255 with
                 ' a message.
                 If l_Rtn = Com01Def.Com01Err.Inv Then
@@ -368,7 +368,7 @@ Public Module FK03Mit
             l_Sql = MakeSqlRead(0, PI_MitNo)
             l_ds = New DataSet
             l_Rtn = FK01.gcnnMain.ExecuteAdapter(l_Sql, l_ds, "")
-            If l_Rtn <> 0 Then
+            If l_Rtn <> Com01Def.Com01Err.Ok Then
                 If l_Rtn = Com01Def.Com01Err.Inv Then
                     l_iRtn = 15
                 Else

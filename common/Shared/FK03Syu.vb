@@ -310,7 +310,7 @@ Public Module FK03Syu
             objDS = New DataSet
             '全件読み込み
             rtn = gcnnMain.ExecuteAdapter(strsql, objDS, "")
-            If rtn <> 0 Then
+            If rtn <> Com01Def.Com01Err.Ok Then
                 ' Com01Err.Inv gives 15 with no message. Any other failure gives -255 with a
                 ' read-error message.
                 If rtn = Com01Def.Com01Err.Inv Then
@@ -390,7 +390,7 @@ Public Module FK03Syu
 
             '全件読み込み
             rtn = gcnnMain.ExecuteAdapter(strsql, objDS, "")
-            If rtn <> 0 Then
+            If rtn <> Com01Def.Com01Err.Ok Then
                 If rtn = Com01Def.Com01Err.Inv Then
                     RtnInt = 15
                     Return RtnInt

@@ -326,7 +326,7 @@ Partial Public Class FRM_FK03_SYU
 
             ds = New DataSet
             oErrRet = FK01.gcnnMain.ExecuteAdapter(strTextSQL, ds, "")
-            If oErrRet <> 0 Then
+            If oErrRet <> Com01Def.Com01Err.Ok Then
                 ' Com01Err.Inv maps to 15 (not launched), which the caller keeps polling on. Any
                 ' other non-zero code is a read error.
                 If oErrRet = Com01Def.Com01Err.Inv Then
