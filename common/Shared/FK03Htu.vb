@@ -753,7 +753,7 @@ ExitShowSansyo:
             CHG_YMD = ""
             INPMAN = ""
             CNTER = -1
-            LOG_FL = 0
+            LOG_FL = FKDef.genmLogKbn.None
             TIKU_NM = ""
             SIRSK_NM1 = ""
             SIRSK_NM2 = ""

@@ -131,7 +131,7 @@ Public Module FK03Syu
 
             HIN_JIGYOU_CD = ""
             HIN_ZAIKO_YOUHI = FKDef.genmZaikoYouhi.NotNeed
-            LOG_FL = 0
+            LOG_FL = FKDef.genmLogKbn.None
             TOKSK_NM1 = ""
             TOKSK_NM2 = ""
             TOKSK_RM = ""
