@@ -36,7 +36,7 @@ Partial Public Class FRM_FK02_001
             End If
 
             'SELECT項目
-            Q_Select = Q_Select & " SK.SIRSK_CD, SK.SIRSK_NM1, SK.SIRSK_NM2, SK.SIRSK_RM, SK.JIGYOU_CD, SK.EIG_TNT_CD, SK.SIRSK_SYUBETU, " 'fk1450 イニシャル設定に項目追加
+            Q_Select = Q_Select & " SK.SIRSK_CD, SK.SIRSK_NM1, SK.SIRSK_NM2, SK.SIRSK_RM, SK.JIGYOU_CD, SK.EIG_TNT_CD, SK.SIRSK_SYUBETU, " 'イニシャル設定に項目追加
             Q_Select = Q_Select & " SK.SIHSK_CD, SK.SIME_TYPE, SK.KAISYU_CD_TUDO, SK.SIME_YMD1, SK.KAISYU_CD1, "
             Q_Select = Q_Select & " SK.YAYOI_HJO, SK.BUGYO_TORISK, SK.BUGYO_HJO, SK.SOUSAI_TOKSK_CD, "
             Q_Select = Q_Select & " SK.TKA_SYURUI, SK.TKA_KAKE_RATE, SK.TKA_SYURUI_RENT, SK.TKA_KAKE_RATE_RENT, "
@@ -217,7 +217,7 @@ Partial Public Class FRM_FK02_001
             End If
 
             'SELECT項目
-            Q_Select = Q_Select & " SK.SIRSK_CD, SK.SIRSK_NM1, SK.SIRSK_NM2, SK.SIRSK_RM, SK.JIGYOU_CD, SK.EIG_TNT_CD, SK.SIRSK_SYUBETU, " 'fk1450 イニシャル設定に項目追加
+            Q_Select = Q_Select & " SK.SIRSK_CD, SK.SIRSK_NM1, SK.SIRSK_NM2, SK.SIRSK_RM, SK.JIGYOU_CD, SK.EIG_TNT_CD, SK.SIRSK_SYUBETU, " 'イニシャル設定に項目追加
             Q_Select = Q_Select & " SK.SIHSK_CD, SK.SIME_TYPE, SK.KAISYU_CD_TUDO, SK.SIME_YMD1, SK.KAISYU_CD1, "
             Q_Select = Q_Select & " SK.YAYOI_HJO, SK.BUGYO_TORISK, SK.BUGYO_HJO, SK.SOUSAI_TOKSK_CD, "
             Q_Select = Q_Select & " SK.TKA_SYURUI, SK.TKA_KAKE_RATE, SK.TKA_SYURUI_RENT, SK.TKA_KAKE_RATE_RENT, "
