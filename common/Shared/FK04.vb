@@ -83,7 +83,7 @@ Public Module FK04
                 Next L_Cnt2
                 ' Index 0 is the blank entry when PI_FirstBlank is True, otherwise the first row
                 ' in ORDER BY order.
-                CType(PO_CboBox(L_Cnt), Ctl_GcColorCombo).SelectedIndex = 0
+                L_Cbo.SelectedIndex = 0
             Next L_Cnt
 
             L_Ret = 0
@@ -176,7 +176,7 @@ P_EXIT:
                 For L_Cnt2 = 0 To L_DsDenku.Tables(0).Rows.Count - 1
                     L_Cbo.AddList(L_DsDenku.Tables(0).Rows(L_Cnt2)("DENKU_RM").ToString.Trim, L_DsDenku.Tables(0).Rows(L_Cnt2)("DENKU_CD").ToString.Trim)
                 Next L_Cnt2
-                CType(PO_CboBox(L_Cnt), Ctl_GcColorCombo).SelectedIndex = 0
+                L_Cbo.SelectedIndex = 0
             Next L_Cnt
 
             L_Ret = 0
@@ -268,7 +268,7 @@ P_EXIT:
                 For L_Cnt2 = 0 To L_DsDenku.Tables(0).Rows.Count - 1
                     L_Cbo.AddList(L_DsDenku.Tables(0).Rows(L_Cnt2)("DENKU_RM").ToString.Trim, L_DsDenku.Tables(0).Rows(L_Cnt2)("DENKU_CD").ToString.Trim)
                 Next L_Cnt2
-                CType(PO_CboBox(L_Cnt), Ctl_GcColorCombo).SelectedIndex = 0
+                L_Cbo.SelectedIndex = 0
             Next L_Cnt
 
             L_Ret = 0
@@ -352,7 +352,7 @@ P_EXIT:
                 For L_Cnt2 = 0 To L_DsJigyou.Tables(0).Rows.Count - 1
                     L_Cbo.AddList(L_DsJigyou.Tables(0).Rows(L_Cnt2)("JIGYOU_RM").ToString.Trim, L_DsJigyou.Tables(0).Rows(L_Cnt2)("JIGYOU_CD").ToString.Trim)
                 Next L_Cnt2
-                CType(PO_CboBox(L_Cnt), Ctl_GcColorCombo).SelectedIndex = 0
+                L_Cbo.SelectedIndex = 0
             Next L_Cnt
 
             L_Ret = 0
@@ -434,7 +434,7 @@ P_EXIT:
                 For L_Cnt2 = 0 To L_DsHinSyu.Tables(0).Rows.Count - 1
                     L_Cbo.AddList(L_DsHinSyu.Tables(0).Rows(L_Cnt2)("HIN_SYU_RM").ToString.Trim, L_DsHinSyu.Tables(0).Rows(L_Cnt2)("HIN_SYU_CD").ToString.Trim)
                 Next L_Cnt2
-                CType(PO_CboBox(L_Cnt), Ctl_GcColorCombo).SelectedIndex = 0
+                L_Cbo.SelectedIndex = 0
             Next L_Cnt
 
             L_Ret = 0
@@ -517,7 +517,7 @@ P_EXIT:
                 For L_Cnt2 = 0 To L_DsKazei.Tables(0).Rows.Count - 1
                     L_Cbo.AddList(L_DsKazei.Tables(0).Rows(L_Cnt2)("KAZEI_RM").ToString.Trim, L_DsKazei.Tables(0).Rows(L_Cnt2)("KAZEI").ToString.Trim)
                 Next L_Cnt2
-                CType(PO_CboBox(L_Cnt), Ctl_GcColorCombo).SelectedIndex = 0
+                L_Cbo.SelectedIndex = 0
             Next L_Cnt
 
             L_Ret = 0
@@ -598,7 +598,7 @@ P_EXIT:
                 For L_Cnt2 = 0 To L_DsKazei.Tables(0).Rows.Count - 1
                     L_Cbo.AddList(L_DsKazei.Tables(0).Rows(L_Cnt2)("KAZEI_RM").ToString.Trim, L_DsKazei.Tables(0).Rows(L_Cnt2)("KAZEI").ToString.Trim)
                 Next L_Cnt2
-                CType(PO_CboBox(L_Cnt), Ctl_GcColorCombo).SelectedIndex = 0
+                L_Cbo.SelectedIndex = 0
             Next L_Cnt
 
             L_Ret = 0
@@ -681,7 +681,7 @@ P_EXIT:
                 For L_Cnt2 = 0 To L_DsKazei.Tables(0).Rows.Count - 1
                     L_Cbo.AddList(L_DsKazei.Tables(0).Rows(L_Cnt2)("HAIHEN_NM").ToString.Trim, L_DsKazei.Tables(0).Rows(L_Cnt2)("HAIHEN_CD").ToString.Trim)
                 Next L_Cnt2
-                CType(PO_CboBox(L_Cnt), Ctl_GcColorCombo).SelectedIndex = 0
+                L_Cbo.SelectedIndex = 0
             Next L_Cnt
 
             L_Ret = 0
@@ -763,7 +763,7 @@ P_EXIT:
                 For L_Cnt2 = 0 To L_DsKazei.Tables(0).Rows.Count - 1
                     L_Cbo.AddList(L_DsKazei.Tables(0).Rows(L_Cnt2)("SIHARAI_NM").ToString.Trim, L_DsKazei.Tables(0).Rows(L_Cnt2)("SIHARAI_CD").ToString.Trim)
                 Next L_Cnt2
-                CType(PO_CboBox(L_Cnt), Ctl_GcColorCombo).SelectedIndex = 0
+                L_Cbo.SelectedIndex = 0
             Next L_Cnt
 
             L_Ret = 0
@@ -842,7 +842,7 @@ P_EXIT:
                 For L_Cnt2 = 0 To L_DsKazei.Tables(0).Rows.Count - 1
                     L_Cbo.AddList(L_DsKazei.Tables(0).Rows(L_Cnt2)("MOKUTEKI_NM").ToString.Trim, L_DsKazei.Tables(0).Rows(L_Cnt2)("MOKUTEKI_CD").ToString.Trim)
                 Next L_Cnt2
-                CType(PO_CboBox(L_Cnt), Ctl_GcColorCombo).SelectedIndex = 0
+                L_Cbo.SelectedIndex = 0
             Next L_Cnt
 
             L_Ret = 0
@@ -1012,7 +1012,7 @@ P_Exit:
                 For L_Cnt2 = 0 To L_DsKoza.Tables(0).Rows.Count - 1
                     L_Cbo.AddList(L_DsKoza.Tables(0).Rows(L_Cnt2)("KOZA_NM").ToString.Trim, L_DsKoza.Tables(0).Rows(L_Cnt2)("KOZA_CD").ToString.Trim)
                 Next L_Cnt2
-                CType(PO_CboBox(L_Cnt), Ctl_GcColorCombo).SelectedIndex = 0
+                L_Cbo.SelectedIndex = 0
             Next L_Cnt
 
             L_Ret = 0
@@ -1093,7 +1093,7 @@ P_EXIT:
                 For L_Cnt2 = 0 To L_DsKeisyo.Tables(0).Rows.Count - 1
                     L_Cbo.AddList(L_DsKeisyo.Tables(0).Rows(L_Cnt2)("KEISYO_NM").ToString.Trim, L_DsKeisyo.Tables(0).Rows(L_Cnt2)("KEISYO_CD").ToString.Trim)
                 Next L_Cnt2
-                CType(PO_CboBox(L_Cnt), Ctl_GcColorCombo).SelectedIndex = 0
+                L_Cbo.SelectedIndex = 0
             Next L_Cnt
 
             L_Ret = 0
@@ -1181,7 +1181,7 @@ P_EXIT:
                     End If
                 Next L_Cnt2
                 If L_Cbo.Items.Count > 0 Then
-                    CType(PO_CboBox(L_Cnt), Ctl_GcColorCombo).SelectedIndex = 0
+                    L_Cbo.SelectedIndex = 0
                 End If
             Next L_Cnt
 
