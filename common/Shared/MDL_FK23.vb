@@ -1192,7 +1192,7 @@ Public Module MDL_FK23
                 sbSql.AppendLine("  ) AS NYUUKA ON ")
                 sbSql.AppendLine("  NYUUKA.HDATA_NO = B.HDATA_NO AND NYUUKA.HMEI_SEQ = B.HMEI_SEQ ")
                 sbSql.AppendLine("WHERE ")
-                sbSql.AppendLine(" B.NYUUKA_FL <> " & CInt(FKDef.genmSyukkaFl.All) & " AND ")
+                sbSql.AppendLine(" B.NYUUKA_FL <> " & CInt(FKDef.genmNyuukaFl.All) & " AND ")
                 sbSql.AppendLine(" (B.DENKU_CD = '010' OR ")
                 sbSql.AppendLine("  B.DENKU_CD = '020') AND ")
                 sbSql.AppendLine(" B.HIN_CD = '" & hinCd & "' AND ")
@@ -2286,7 +2286,7 @@ Public Module MDL_FK23
                 ' company code other than 'ZZZZZ'. No rows then match, and m_zanHtu ends as 0.
                 sbSql.AppendLine(" H.KAISYA_CD = 'ZZZZZ' AND ")
             End If
-            sbSql.AppendLine(" B.NYUUKA_FL <> " & CInt(FKDef.genmSyukkaFl.All) & " AND ")
+            sbSql.AppendLine(" B.NYUUKA_FL <> " & CInt(FKDef.genmNyuukaFl.All) & " AND ")
             sbSql.AppendLine(" (B.DENKU_CD = '010' OR ")
             sbSql.AppendLine("  B.DENKU_CD = '020' OR ")
             sbSql.AppendLine("  B.DENKU_CD = '030') AND ")
