@@ -69,7 +69,7 @@ Partial Public Module FK02
             End If
             strSQL = strSQL & " *, "
             ' Any KOZA_SYU other than 2, including NULL, gets the label '普通'.
-            strSQL = strSQL & " CASE KO.KOZA_SYU WHEN " & 2 & " THEN '当座' ELSE '普通' END AS KOZA_SYU_NM "
+            strSQL = strSQL & " CASE KO.KOZA_SYU WHEN " & FKDef.genmKozaSyu.Toza & " THEN '当座' ELSE '普通' END AS KOZA_SYU_NM "
             strSQL = strSQL & "FROM"
             strSQL = strSQL & " M24_KOZA AS KO "
             strSQL = strSQL & "WHERE"
@@ -116,7 +116,7 @@ Partial Public Module FK02
 
                 '// データセットにデータをセットする
                 enmRet = FK01.gcnnMain.ExecuteAdapter(strSQL, usrDsFK, "")
-                If enmRet <> 0 Then
+                If enmRet <> Com01Def.Com01Err.Ok Then
                     If enmRet = Com01Def.Com01Err.Inv Then
                         intRtn = 15
                     Else
@@ -230,7 +230,7 @@ Err_EXIT:
             strSQL = strSQL & ", IsNull(SO.SOUKO_RM, '') AS SOUKO_RM "
             ' With no warehouse the class falls back to 1 rather than '', so the later cast to
             ' genmSoukoKbn still gets a number.
-            strSQL = strSQL & ", IsNull(SO.SOUKO_KBN, " & 1 & ") AS SOUKO_KBN "
+            strSQL = strSQL & ", IsNull(SO.SOUKO_KBN, " & FKDef.genmSoukoKbn.Jisya & ") AS SOUKO_KBN "
             strSQL = strSQL & "FROM"
             strSQL = strSQL & " M29_TANTO AS TN "
             strSQL = strSQL & " LEFT JOIN M28_BUKA AS BK ON "
@@ -282,7 +282,7 @@ Err_EXIT:
 
                 '// データセットにデータをセットする
                 enmRet = FK01.gcnnMain.ExecuteAdapter(strSQL, usrDsFK, "")
-                If enmRet <> 0 Then
+                If enmRet <> Com01Def.Com01Err.Ok Then
                     If enmRet = Com01Def.Com01Err.Inv Then
                         intRtn = 15
                     Else
@@ -414,7 +414,7 @@ Err_EXIT:
 
                 '// データセットにデータをセットする
                 enmRet = FK01.gcnnMain.ExecuteAdapter(strSQL, usrDsFK, "")
-                If enmRet <> 0 Then
+                If enmRet <> Com01Def.Com01Err.Ok Then
                     If enmRet = Com01Def.Com01Err.Inv Then
                         intRtn = 15
                     Else
@@ -529,7 +529,7 @@ Err_EXIT:
 
                 '// データセットにデータをセットする
                 enmRet = FK01.gcnnMain.ExecuteAdapter(strSQL, usrDsFK, "")
-                If enmRet <> 0 Then
+                If enmRet <> Com01Def.Com01Err.Ok Then
                     If enmRet = Com01Def.Com01Err.Inv Then
                         intRtn = 15
                     Else
@@ -655,7 +655,7 @@ Err_EXIT:
 
                 '// データセットにデータをセットする
                 enmRet = FK01.gcnnMain.ExecuteAdapter(strSQL, usrDsFK, "")
-                If enmRet <> 0 Then
+                If enmRet <> Com01Def.Com01Err.Ok Then
                     If enmRet = Com01Def.Com01Err.Inv Then
                         intRtn = 15
                     Else

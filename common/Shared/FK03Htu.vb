@@ -95,10 +95,10 @@ Public Module FK03Htu
         ' Stays -255 unless the dialog ran, so every exception and every failed form build reports
         ' -255.
         Dim rtn As Integer = -255
-        Dim strTmp As String = ""
+        Dim strErrMsg As String = ""
 
         Try
-            strTmp = ""
+            strErrMsg = ""
 
             ' PO_SelLst must not be Nothing. Clear would throw, and the call would end with -255
             ' and a message box.
@@ -120,7 +120,7 @@ Public Module FK03Htu
                 m_SansyoForm = New FRM_FK03_HTU(typInitialCondition)
                 ' If the constructor leaves DialogResult as Abort, the build has failed. rtn stays
                 ' -255, so the Finally block disposes the form and sets it to Nothing, and the
-                ' next call builds it again. No message box appears on this path because strTmp is
+                ' next call builds it again. No message box appears on this path because strErrMsg is
                 ' still empty.
                 If m_SansyoForm.DialogResult = DialogResult.Abort Then
                     GoTo ExitShowSansyo
@@ -129,7 +129,7 @@ Public Module FK03Htu
 
             ' The outcome is taken from m_SansyoInfo.IsSelected, not from the value ShowDialog
             ' returns.
-            m_SansyoForm.ShowDialog(CType(PI_OwnerForm, IWin32Window))
+            m_SansyoForm.ShowDialog(PI_OwnerForm)
 
             If m_SansyoInfo.IsSelected Then
                 ' The caller's reference is replaced by the module's own list. On cancel the
@@ -150,7 +150,7 @@ ExitShowSansyo:
             ' the message always names ShowSansyo and its module type.
             Dim typStack As StackFrame = New StackTrace().GetFrame(0)
 
-            strTmp = oExcept.Message & vbCrLf & _
+            strErrMsg = oExcept.Message & vbCrLf & _
 						 vbCrLf & _
 						 typStack.GetMethod().ReflectedType.ToString & vbCrLf & _
 						 typStack.GetMethod().Name
@@ -167,8 +167,8 @@ ExitShowSansyo:
                 End Try
             End If
 
-            If strTmp <> "" Then
-                MessageBox.Show(strTmp, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            If strErrMsg <> "" Then
+                MessageBox.Show(strErrMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
 
@@ -226,7 +226,7 @@ ExitShowSansyo:
 
             oDs = New DataSet
             err = FK01.gcnnMain.ExecuteAdapter(strSQL, oDs, "")
-            If err <> 0 Then
+            If err <> Com01Def.Com01Err.Ok Then
                 ' Com01Err.Inv is reported as 15, the no-matching-data result, with no message.
                 ' Any other nonzero code gives -255 with a message.
                 If err = Com01Def.Com01Err.Inv Then
@@ -309,7 +309,7 @@ ExitShowSansyo:
             strSQL = MakeSqlRead(0, PI_HtuNo)		'SQL作成
             oDs = New DataSet
             err = FK01.gcnnMain.ExecuteAdapter(strSQL, oDs, "")
-            If err <> 0 Then
+            If err <> Com01Def.Com01Err.Ok Then
                 ' This uses the same mapping as GetOneDenpyoWithLog. Inv gives 15, with
                 ' PO_DataList left empty by the Clear above.
                 If err = Com01Def.Com01Err.Inv Then
@@ -753,7 +753,7 @@ ExitShowSansyo:
             CHG_YMD = ""
             INPMAN = ""
             CNTER = -1
-            LOG_FL = 0
+            LOG_FL = FKDef.genmLogKbn.None
             TIKU_NM = ""
             SIRSK_NM1 = ""
             SIRSK_NM2 = ""

@@ -127,7 +127,7 @@ Public Module FK03Jyu
             dst = New DataSet
             '受注データの読み込み
             intSqlRtn = gcnnMain.ExecuteAdapter(strSql, dst, "")
-            If intSqlRtn <> 0 Then
+            If intSqlRtn <> Com01Def.Com01Err.Ok Then
                 If intSqlRtn = Com01Def.Com01Err.Inv Then
                     intRetCd = 15
                     Exit Try
@@ -192,7 +192,7 @@ Public Module FK03Jyu
             dst = New DataSet
             '受注データの読み込み
             intSqlRtn = gcnnMain.ExecuteAdapter(strSql, dst, "")
-            If intSqlRtn <> 0 Then
+            If intSqlRtn <> Com01Def.Com01Err.Ok Then
                 If intSqlRtn = Com01Def.Com01Err.Inv Then
                     intRetCd = 15
                     Exit Try
@@ -605,7 +605,7 @@ Public Module FK03Jyu
             INPMAN = ""
             ' CNTER starts at -1, while the other integers start at 0.
             CNTER = -1
-            LOG_FL = CType(0, genmLogKbn)
+            LOG_FL = genmLogKbn.None
             TIKU_NM = ""
             TOKSK_RM = ""
             TAN_RM = ""

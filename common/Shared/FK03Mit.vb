@@ -161,7 +161,7 @@ Public Module FK03Mit
             ' CNTER starts at -1 rather than 0, and every string field starts empty instead of
             ' Nothing, so an initialized record can be trimmed and compared without null checks.
             CNTER = -1
-            LOG_FL = CType(0, FKDef.genmLogKbn)
+            LOG_FL = FKDef.genmLogKbn.None
             TIKU_NM = ""
             TOKSK_RM = ""
             TAN_RM = ""
@@ -304,7 +304,7 @@ Public Module FK03Mit
 
             l_ds = New DataSet
             l_Rtn = FK01.gcnnMain.ExecuteAdapter(l_Sql, l_ds, "")
-            If l_Rtn <> 0 Then
+            If l_Rtn <> Com01Def.Com01Err.Ok Then
                 ' Inv returns 15 with PO_ErrMsg left empty; every other failure returns -255 with
                 ' a message.
                 If l_Rtn = Com01Def.Com01Err.Inv Then
@@ -368,7 +368,7 @@ Public Module FK03Mit
             l_Sql = MakeSqlRead(0, PI_MitNo)
             l_ds = New DataSet
             l_Rtn = FK01.gcnnMain.ExecuteAdapter(l_Sql, l_ds, "")
-            If l_Rtn <> 0 Then
+            If l_Rtn <> Com01Def.Com01Err.Ok Then
                 If l_Rtn = Com01Def.Com01Err.Inv Then
                     l_iRtn = 15
                 Else

@@ -131,7 +131,7 @@ Public Module FK03Syu
 
             HIN_JIGYOU_CD = ""
             HIN_ZAIKO_YOUHI = FKDef.genmZaikoYouhi.NotNeed
-            LOG_FL = 0
+            LOG_FL = FKDef.genmLogKbn.None
             TOKSK_NM1 = ""
             TOKSK_NM2 = ""
             TOKSK_RM = ""
@@ -215,15 +215,15 @@ Public Module FK03Syu
 
             '画面の初期処理
             If m_SansyoForm Is Nothing Then
-                Dim InputCmd As gtypFK03SyuInitialCond
-                With InputCmd
+                Dim typInitialCond As gtypFK03SyuInitialCond
+                With typInitialCond
                     .CanMultiSelect = PI_CanMultiSelect
                     ' The state combo always starts at Any, whatever the caller passes.
                     .Default_SyuState = genmFK03SyuStateBit.Any
                     .CanUseDenpyoHyouji = PI_CanUseDenpyoHyouji
                     .Default_LogData = PI_InitialCond_LogData
                 End With
-                m_SansyoForm = New FRM_FK03_SYU(InputCmd)
+                m_SansyoForm = New FRM_FK03_SYU(typInitialCond)
 
                 ' A form that comes out of its constructor with DialogResult Abort could not
                 ' be set up. Returning -255 here lets the Finally block dispose it.
@@ -310,7 +310,7 @@ Public Module FK03Syu
             objDS = New DataSet
             '全件読み込み
             rtn = gcnnMain.ExecuteAdapter(strsql, objDS, "")
-            If rtn <> 0 Then
+            If rtn <> Com01Def.Com01Err.Ok Then
                 ' Com01Err.Inv gives 15 with no message. Any other failure gives -255 with a
                 ' read-error message.
                 If rtn = Com01Def.Com01Err.Inv Then
@@ -390,7 +390,7 @@ Public Module FK03Syu
 
             '全件読み込み
             rtn = gcnnMain.ExecuteAdapter(strsql, objDS, "")
-            If rtn <> 0 Then
+            If rtn <> Com01Def.Com01Err.Ok Then
                 If rtn = Com01Def.Com01Err.Inv Then
                     RtnInt = 15
                     Return RtnInt
