@@ -13,14 +13,14 @@ namespace MiteRio
 		[STAThread]
 		public static void Main()
 		{
-			string strProcName = "";
+			string strErrMsg = "";
 			Mutex mutex = null;
 			bool flgMutex = false;
 			try
 			{
 				// 同一アプリケーション二重起動チェック
-				string strMsg = (AppDomain.CurrentDomain.BaseDirectory.TrimEnd('\\', '/') + typeof(MDL_D51_Main).Assembly.GetName().Name + ".exe").Replace("\\", "");
-				mutex = new Mutex(false, strMsg);
+				string strMutexNm = (AppDomain.CurrentDomain.BaseDirectory.TrimEnd('\\', '/') + typeof(MDL_D51_Main).Assembly.GetName().Name + ".exe").Replace("\\", "");
+				mutex = new Mutex(false, strMutexNm);
 				if (!mutex.WaitOne(0, false))
 				{
 					MessageBox.Show("このアプリケーションを複数起動することはできません", FRM_D51_001.C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
@@ -32,7 +32,7 @@ namespace MiteRio
 				Application.SetCompatibleTextRenderingDefault(false);
 
 				FK01.gstrPgID = C_PG_ID;
-				if (FK01.FK01_Initialize(true, ref strProcName) != 0) return;
+				if (FK01.FK01_Initialize(true, ref strErrMsg) != 0) return;
 				FK01.FK01_WriteOpeLog("起動", "");
 
 				using (FRM_D51_001 frm = new FRM_D51_001())
@@ -44,11 +44,11 @@ namespace MiteRio
 			}
 			catch (Exception ex)
 			{
-				strProcName = ex.Message + "\r\n\r\n" + new StackTrace().GetFrame(0).GetMethod().ToString();
+				strErrMsg = ex.Message + "\r\n\r\n" + new StackTrace().GetFrame(0).GetMethod().ToString();
 			}
 			finally
 			{
-				if (strProcName != "") MessageBox.Show(strProcName, FRM_D51_001.C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+				if (strErrMsg != "") MessageBox.Show(strErrMsg, FRM_D51_001.C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
 				if (flgMutex) mutex.ReleaseMutex();
 			}
 		}
