@@ -147,7 +147,7 @@ Partial Public Class DeliveryDocumentPrintForm
         Finally
             If strErrMsg <> "" Then
                 ' The sheet-name constant doubles as the message box caption.
-                MessageBox.Show(strErrMsg, C_XLS_SHEET_NM_SEI, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 DialogResult = DialogResult.Abort
             End If
         End Try

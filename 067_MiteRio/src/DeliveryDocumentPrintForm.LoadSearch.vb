@@ -59,7 +59,7 @@ Partial Public Class DeliveryDocumentPrintForm
 
                 If gunyWEB_REPORT_OPTION = genmWebReportOption.Ari Then
                     If MDL_FK30_WebReport.ConnectToWebReportDB(strErrMsg) <> 0 Then
-                        MessageBox.Show("WebReportデータベースに接続できません。" & vbCrLf & "アップロード処理はスキップします。", C_XLS_SHEET_NM_SEI, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                        MessageBox.Show("WebReportデータベースに接続できません。" & vbCrLf & "アップロード処理はスキップします。", C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     ElseIf m_dtDenpyo.Rows.Count > 0 AndAlso MDL_FK30_WebReport.GetWRUser(CStr(m_dtDenpyo.Rows(0)("WR_USER_NAME")).Trim(), strErrMsg) = 0 Then
                         ' The upload prompt appears only if at least one document kind has
                         ' WebReport output on for direct issue. Otherwise printing goes ahead
@@ -67,10 +67,10 @@ Partial Public Class DeliveryDocumentPrintForm
                         If m_Joken.WrOn_Sei_Sd Or m_Joken.WrOn_Hikae_Sd Or m_Joken.WrOn_Juryo_Sd Or m_Joken.WrOn_Seiq_Sd Or m_Joken.WrOn_NouhiinKari_Sd Or m_Joken.WrOn_JuryoKari_Sd Then
                             ' The default button is No, so pressing Enter does not start an
                             ' upload.
-                            If MessageBox.Show("電子帳簿「納品書」関連をアップロードしますか？", C_XLS_SHEET_NM_SEI, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = System.Windows.Forms.DialogResult.Yes Then
+                            If MessageBox.Show("電子帳簿「納品書」関連をアップロードしますか？", C_MSGBOX_TITLE, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = System.Windows.Forms.DialogResult.Yes Then
                                 Call SubF7Syori()
                             Else
-                                If MessageBox.Show("続けて印刷処理を行いますか？？", C_XLS_SHEET_NM_SEI, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = System.Windows.Forms.DialogResult.Yes Then
+                                If MessageBox.Show("続けて印刷処理を行いますか？？", C_MSGBOX_TITLE, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = System.Windows.Forms.DialogResult.Yes Then
                                     m_PriSkipFl = 0
                                 Else
                                     m_PriSkipFl = 1
@@ -105,7 +105,7 @@ Partial Public Class DeliveryDocumentPrintForm
             ' Finally handles both explicit errors and exceptions. An empty message means success.
             ' On any error the form drops to the error mode.
             If strErrMsg <> "" Then
-                MessageBox.Show(strErrMsg, C_XLS_SHEET_NM_SEI, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Call SubChangeMode(MyMode.InitErr)
             End If
         End Try
@@ -214,7 +214,7 @@ Partial Public Class DeliveryDocumentPrintForm
 
         Finally
             If strErrMsg <> "" Then
-                MessageBox.Show(strErrMsg, C_XLS_SHEET_NM_SEI, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
     End Function
@@ -248,7 +248,7 @@ Partial Public Class DeliveryDocumentPrintForm
 
         Finally
             If strMsg <> "" Then
-                MessageBox.Show(strMsg, C_XLS_SHEET_NM_SEI, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
 
             If frmDL11_002 IsNot Nothing Then
@@ -436,7 +436,7 @@ Partial Public Class DeliveryDocumentPrintForm
             Me.Cursor = Cursors.Default                 'カーソルを通常にする
 
             If strMsg <> "" Then
-                MessageBox.Show(strMsg, C_XLS_SHEET_NM_SEI, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
 
         End Try
@@ -470,7 +470,7 @@ Partial Public Class DeliveryDocumentPrintForm
                 ' the same fixed-width date format.
                 If txtDenYmdFr.Text > txtDenYmdTo.Text Then
                     Me.ActiveControl = txtDenYmdTo
-                    MessageBox.Show("売上日の範囲指定が不正です", C_XLS_SHEET_NM_SEI, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    MessageBox.Show("売上日の範囲指定が不正です", C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Exit Try
                 End If
             End If
@@ -478,7 +478,7 @@ Partial Public Class DeliveryDocumentPrintForm
             If Trim(txtChgYmdFr.Text) <> "" And Trim(txtChgYmdTo.Text) <> "" Then
                 If txtChgYmdFr.Text > txtChgYmdTo.Text Then
                     Me.ActiveControl = txtChgYmdTo
-                    MessageBox.Show("更新日の範囲指定が不正です", C_XLS_SHEET_NM_SEI, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    MessageBox.Show("更新日の範囲指定が不正です", C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Exit Try
                 End If
             End If
@@ -488,7 +488,7 @@ Partial Public Class DeliveryDocumentPrintForm
                 ' returns -255.
                 If CInt(txtDenNoFr.Text) > CInt(txtDenNoTo.Text) Then
                     Me.ActiveControl = txtDenNoTo
-                    MessageBox.Show("売上Noの範囲指定が不正です", C_XLS_SHEET_NM_SEI, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    MessageBox.Show("売上Noの範囲指定が不正です", C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Exit Try
                 End If
             End If
@@ -502,7 +502,7 @@ Partial Public Class DeliveryDocumentPrintForm
 
         Finally
             If strErrMsg <> "" Then
-                MessageBox.Show(strErrMsg, C_XLS_SHEET_NM_SEI, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
     End Function
@@ -604,7 +604,7 @@ Partial Public Class DeliveryDocumentPrintForm
 
         Finally
             If strErrMsg <> "" Then
-                MessageBox.Show(strErrMsg, C_XLS_SHEET_NM_SEI, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
     End Function
@@ -684,7 +684,7 @@ Partial Public Class DeliveryDocumentPrintForm
 
         Finally
             If strErrMsg <> "" Then
-                MessageBox.Show(strErrMsg, C_XLS_SHEET_NM_SEI, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
     End Function

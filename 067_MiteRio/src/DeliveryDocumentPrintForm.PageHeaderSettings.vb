@@ -318,7 +318,7 @@ Partial Public Class DeliveryDocumentPrintForm
 
         Finally
             If strErrMsg <> "" Then
-                MessageBox.Show(strErrMsg, C_XLS_SHEET_NM_SEI, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
 
@@ -406,7 +406,7 @@ Partial Public Class DeliveryDocumentPrintForm
 
         Finally
             If strErrMsg <> "" Then
-                MessageBox.Show(strErrMsg, C_XLS_SHEET_NM_SEI, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
 
@@ -464,7 +464,7 @@ Partial Public Class DeliveryDocumentPrintForm
 
         Finally
             If strErrMsg <> "" Then
-                MessageBox.Show(strErrMsg, C_XLS_SHEET_NM_SEI, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
 

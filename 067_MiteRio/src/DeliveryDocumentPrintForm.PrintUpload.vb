@@ -81,7 +81,7 @@ Partial Public Class DeliveryDocumentPrintForm
                 & sf.GetMethod.Name
         Finally
             If strErrMsg <> "" Then
-                MessageBox.Show(strErrMsg, C_XLS_SHEET_NM_SEI, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
     End Sub
@@ -191,14 +191,14 @@ Partial Public Class DeliveryDocumentPrintForm
                 If m_sokuden = True Then
                     ' No is the default button, so pressing Enter skips printing.
                     Dim iAnswer As Integer = MessageBox.Show("電子帳簿「納品書」関連をアップロードしました。" & vbCrLf _
-                                                 & "続けて印刷処理を行いますか？", C_XLS_SHEET_NM_SEI,
+                                                 & "続けて印刷処理を行いますか？", C_MSGBOX_TITLE,
                                                  MessageBoxButtons.YesNo, MessageBoxIcon.Question,
                                                  MessageBoxDefaultButton.Button2)
                     If iAnswer <> Windows.Forms.DialogResult.Yes Then
                         m_PriSkipFl = 1
                     End If
                 Else
-                    MessageBox.Show("電子帳簿「納品書」関連をアップロードしました", C_XLS_SHEET_NM_SEI,
+                    MessageBox.Show("電子帳簿「納品書」関連をアップロードしました", C_MSGBOX_TITLE,
                                                  MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
             End If
@@ -224,7 +224,7 @@ Partial Public Class DeliveryDocumentPrintForm
             Me.Cursor = System.Windows.Forms.Cursors.Default
 
             If strErrMsg <> "" Then
-                MessageBox.Show(strErrMsg, C_XLS_SHEET_NM_SEI, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
     End Sub
@@ -284,7 +284,7 @@ Partial Public Class DeliveryDocumentPrintForm
             Me.Cursor = System.Windows.Forms.Cursors.Default
 
             If strErrMsg <> "" Then
-                MessageBox.Show(strErrMsg, C_XLS_SHEET_NM_SEI, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
     End Sub
@@ -444,7 +444,7 @@ Partial Public Class DeliveryDocumentPrintForm
             Me.Cursor = System.Windows.Forms.Cursors.Default
 
             If strErrMsg <> "" Then
-                MessageBox.Show(strErrMsg, C_XLS_SHEET_NM_SEI, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
     End Sub
@@ -497,7 +497,7 @@ Partial Public Class DeliveryDocumentPrintForm
                         'プレビューでない場合に限り、プリンタ設定のチェックをする
                         If chkPreview.Checked = False And strMsg = "" Then
                             MessageBox.Show("使えるプリンタがありませんでした。印刷を中止します" & vbCrLf _
-                                & "プリンタを設定してください", C_XLS_SHEET_NM_SEI, MessageBoxButtons.OK)
+                                & "プリンタを設定してください", C_MSGBOX_TITLE, MessageBoxButtons.OK)
                             Return intRtn
                         End If
                     End If

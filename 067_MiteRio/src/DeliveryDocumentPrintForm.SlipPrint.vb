@@ -371,7 +371,7 @@ Partial Public Class DeliveryDocumentPrintForm
         Finally
             '終了処理
             If msg <> "" Then
-                MessageBox.Show(msg, C_XLS_SHEET_NM_SEI, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(msg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
 
