@@ -4,7 +4,6 @@ using System;
 using System.Collections;
 using System.Data;
 using System.Diagnostics;
-using System.Runtime.CompilerServices;
 using System.Text;
 using System.Windows.Forms;
 

@@ -4,7 +4,6 @@ using System.Globalization;
 using System.Windows.Forms;
 using Microsoft.VisualBasic;
 using Microsoft.VisualBasic.CompilerServices;
-using FarPoint.Win.Spread;
 using GrapeCity.Win.Editors;
 
 namespace MiteRio
