@@ -22,7 +22,6 @@ Partial Public Class AuxClassificationForm
 
     '--- 定数定義 ---
     Const C_WIDTH_NM_BNR As Integer = 95    '区分名称カラム幅
-    Const C_WIDTH_NM_TANI As Integer = 55   '単位名称カラム幅
     Const C_WIDTH_NM_HIN_BNR As Integer = 150   '品目分類名称カラム幅
     Private Const C_HEIGHT_PNL_HYOJI As Integer = 130
     Private Const C_HEIGHT_PNL_HIHYOJI As Integer = 95

@@ -700,7 +700,6 @@ Public Class FRM_FK23
             If Not FK01_Kengen_CanUse(m_nKyokaKbn_HinYotei) Then Exit Try
 
             Dim menuFuncId As String = C_HIN_YOTEI_PGID
-            Dim menuFuncExe As String = C_HIN_YOTEI_EXENAME
             Dim menuFuncNm As String = "商品予定表"
             Dim hinCd As String
             Dim soukoCd As String
