@@ -568,18 +568,14 @@ Partial Public Class FRM_FK02_001
 
             'ＳＱＬ分　降順＆昇順の判定
             If cboSortKey.SelectedIndex = 1 Then  'カナ
-                ' Unlike the other searches, index 0 sorts descending here, and any other index,
-                ' including -1 with nothing selected, sorts ascending.
-                If cboSortType.SelectedIndex = 0 Then '降順
+                If cboSortType.SelectedIndex = 1 Then '降順
                     Q_Sql_Full = Q_Sql_Full & "ORDER BY CS.CHOKUSO_KM DESC"
 
                 Else
                     Q_Sql_Full = Q_Sql_Full & "ORDER BY CS.CHOKUSO_KM ASC"
                 End If
             Else 'コード
-                ' The same applies to the code order: index 0 gives DESC on CHOKUSO_CD, and every
-                ' other index gives ASC.
-                If cboSortType.SelectedIndex = 0 Then '降順
+                If cboSortType.SelectedIndex = 1 Then '降順
                     Q_Sql_Full = Q_Sql_Full & "ORDER BY CS.CHOKUSO_CD DESC"
                 Else
                     Q_Sql_Full = Q_Sql_Full & "ORDER BY CS.CHOKUSO_CD ASC"

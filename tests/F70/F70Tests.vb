@@ -122,6 +122,32 @@ Namespace F70
         End Sub
 
         <Fact>
+        Public Sub DirectShipLookup_FirstSortTypeListsCodesAscending()
+            For Each cd As String In New String() {"T70D", "T70E"}
+                TestEnv.Exec("INSERT INTO M34_CHOKUSOSAKI (KAISYA_CD, SIRSK_CD, CHOKUSO_CD, CHOKUSO_NM1) VALUES (@p0, '', @p1, N'直送')", TestEnv.KaiCd, cd)
+            Next
+            Dim codes As New List(Of String)
+            Ui.Run(Sub()
+                       Using drv As New ModalDriver
+                           drv.When(Of FRM_FK02_001)(
+                               Sub(d)
+                                   Ui.Find(Of Ctl_GcColorCombo)(d, "cboSortType").SelectedIndex = 0
+                                   Ui.Find(Of Button)(d, "btnSearchF4").PerformClick()
+                                   Dim spd As FarPoint.Win.Spread.FpSpread = Ui.Find(Of FarPoint.Win.Spread.FpSpread)(d, "spdMain")
+                                   Ui.Pump(Function() spd.ActiveSheet.RowCount > 0, 10000, "the lookup's list")
+                                   For r As Integer = 0 To spd.ActiveSheet.RowCount - 1
+                                       codes.Add(spd.ActiveSheet.Cells(r, 0).Text.Trim())
+                                   Next
+                                   d.Close()
+                               End Sub)
+                           FK02.FK02_Search_Chokuso("", "", True)
+                           drv.Check()
+                       End Using
+                   End Sub)
+            Assert.True(codes.IndexOf("T70D") >= 0 AndAlso codes.IndexOf("T70D") < codes.IndexOf("T70E"), String.Join(" ", codes))
+        End Sub
+
+        <Fact>
         Public Sub F5_Mistakes_GiveTheirMessagesAndChangeNothing()
             TestEnv.Exec("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SEQSK_CD, OYA_FL, INPMAN) VALUES (@p0, 'T70C', N'既存', N'既存', 'T70C', 1, '9999')", TestEnv.KaiCd)
             Assert.Contains("旧コードと新コードが同じです", ChangeCustomer("T70A", "T70A"))
