@@ -1276,8 +1276,8 @@ Module MDL_LZ12_001
             ' Example: ST 10 and B 4 give START_ZAN_SUR 14. If neither matches, both count as 0
             ' and the result is 0.
             strSQL.AppendLine(" IsNull((IsNull(ST.SUR, 0) + IsNull(B.SUR, 0)),0) AS START_ZAN_SUR, ")
-            ' END_ZAN_SUR and RUI_SUR_TO both come from C alone; ST is not added to either.
-            strSQL.AppendLine(" IsNull(C.SUR, 0) AS END_ZAN_SUR, ")
+            ' END_ZAN_SUR adds ST as START_ZAN_SUR does; RUI_SUR_TO comes from C alone.
+            strSQL.AppendLine(" IsNull((IsNull(ST.SUR, 0) + IsNull(C.SUR, 0)),0) AS END_ZAN_SUR, ")
             strSQL.AppendLine(" IsNull(B.SUR, 0) AS RUI_SUR_FR, ")
             strSQL.AppendLine(" IsNull(C.SUR, 0) AS RUI_SUR_TO ")
             strSQL.AppendLine("FROM")

@@ -141,6 +141,30 @@ Namespace LZ12
         End Sub
 
         <Fact>
+        Public Sub DetailSettings_EndZeroLeftOut_KeepsAProductThatHoldsItsOpeningStock()
+            Ui.Run(Sub()
+                       Using s As New LZ12Screen
+                           ' R0003: the opening stock of 2 (F02's row) and, in the book stock, no movement.
+                           s.Search("R0003", "R0003")
+                           s.Driver.When(Of FRM_LZ12_002)(
+                               Sub(d)
+                                   Ui.Find(Of CheckBox)(d, "chkJogai_EndZan0").Checked = True
+                                   Dim cbo As Ctl_GcColorCombo = Ui.Find(Of Ctl_GcColorCombo)(d, "cboPrinter")
+                                   cbo.AddList("TestPrinter", "TestPrinter")
+                                   cbo.SelectedIndex = cbo.Items.Count - 1
+                                   Ui.PressKey(d, Keys.F5)
+                               End Sub)
+                           s.Ctl(Of Button)("btnSyosai").PerformClick()
+                           Ui.PumpFor(100)
+                           s.Driver.Check()
+                           Assert.True(s.Driver.ScriptsDone, s.Driver.AllMessages())
+                           Assert.Equal("本社倉庫_発電機2kVA", s.Sheet.SheetName)
+                           Assert.Equal(2D, CDec(s.Sheet.Cells(s.Sheet.RowCount - 1, 12).Value))
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub DoubleClick_OpensTheSlip_OnlyWhenItsProgramIsNotShown()
             Ui.Run(Sub()
                        Using s As New LZ12Screen
