@@ -1177,10 +1177,10 @@ Module UriReturnModule
                                             one_tuis.KAISYA_CD = g_UriHd(g_UriBd(iBd).HdIdx).KAISYA_CD
                                             one_tuis.TUISEKI_DATA_NO = 0
                                             one_tuis.TUISEKI_SYORI_FL = FKDef.genmTuisekiSyoriFl.Henk
-                                            one_tuis.HIN_CD = g_UriBd(iBd).HIN_CD
+                                            one_tuis.HIN_CD = g_KouseiHin(i).HIN_CD
                                             one_tuis.TUISEKI_CD = tuisekiCd
                                             one_tuis.INOUT_YMD = d_uri_henkyak.HENK_YMD
-                                            one_tuis.SOUKO_CD = g_UriBd(iBd).SOUKO_CD
+                                            one_tuis.SOUKO_CD = g_KouseiHin(i).SOUKO_CD
                                             one_tuis.DEN_BNR_CD = "8"
                                             one_tuis.DENKU_CD = "810"
                                             one_tuis.URI_DATA_NO = g_UriHd(g_UriBd(iBd).HdIdx).DATA_NO

@@ -176,6 +176,50 @@ Namespace D13
         End Sub
 
         <Fact>
+        Public Sub Components_AReturnedComponentsTrackingCodeIsSavedUnderTheComponentsItem()
+            ' The rental set of Components_ShowsTheSetsComponents; R0001 is a tracked item.
+            TestEnv.Exec("INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, START_YMD, HAIT_YMD, END_YMD, SEQSK_CD, TOKSK_CD, TOKSK_NM1, TAN_CD, JIGYOU_CD, INPMAN) VALUES (@p0, 450002, 450002, '20261201', '20261201', '20261201', '20261225', 'D13001', 'D13001', N'林工務店', '9999', '01', '9999')", TestEnv.KaiCd)
+            For Each r As Object() In New Object()() {New Object() {1, "R0002", 1, 0D}, New Object() {2, "R0001", 2, 1D}, New Object() {3, "R0003", 2, 1D}}
+                TestEnv.Exec("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_SYU_CD, SOUKO_CD, SUR, SET_OYAKO_FL, SET_MEI_SEQ, KOUSEI_SUR, MEI_START_YMD, MEI_END_YMD) VALUES (@p0, 450002, @p1, @p1, '510', @p2, '001', '0001', 1, @p3, 1, @p4, '20261201', '20261225')", TestEnv.KaiCd, r(0), r(1), r(2), r(3))
+            Next
+            Try
+                Ui.Run(Sub()
+                           Using frm As ReturnInputForm = Open(), drv As New ModalDriver
+                               Ui.Find(Of Ctl_GcColorDate)(frm, "txtMeiEndYmd_Fr").Value = #12/25/2026#
+                               Ui.Find(Of Ctl_GcColorDate)(frm, "txtMeiEndYmd_To").Value = #12/25/2026#
+                               Ui.Find(Of Ctl_GcColorText)(frm, "txtDenNo").Text = "450002"
+                               Ui.ClickControl(Ui.Find(Of Button)(frm, "btnSearch"))
+                               Ui.Find(Of Ctl_GcColorDate)(frm, "txtHenYmdSet").Value = #12/20/2026#
+                               Ui.ClickControl(Ui.Find(Of Button)(frm, "btnAllHenkyak"))
+                               drv.When(Of KouseiDetailForm)(Sub(f)
+                                                                 Dim sh As SheetView = Ui.Find(Of FpSpread)(f, "spd1").ActiveSheet
+                                                                 For r As Integer = 0 To sh.RowCount - 1
+                                                                     If CStr(sh.Cells(r, 0).Value) = "R0001" Then sh.Cells(r, 6).Value = "T1"
+                                                                 Next
+                                                                 Ui.ClickControl(Ui.Find(Of Button)(f, "btnOk"))
+                                                             End Sub)
+                               Ui.CallPrivate(frm, "spd2_ButtonClicked", Ui.Find(Of FpSpread)(frm, "spd2"), New EditorNotifyEventArgs(Nothing, Nothing, 0, 0))
+                               drv.Check()
+                               drv.Answer(DialogResult.Yes, DialogResult.OK, DialogResult.OK)
+                               Ui.PressKey(frm, Keys.F5)
+                               Ui.Pump(Function() frm.Enabled, 60000, "the update to end")
+                               Ui.PumpFor(300)
+                               drv.Check()
+                           End Using
+                       End Sub)
+                Dim r32 As DataTable = TestEnv.Query("SELECT HIN_CD FROM R32_HIN_TUISEKI WHERE KAISYA_CD = @p0 AND URI_DATA_NO = 450002 AND MEI_SEQ = 2 AND TUISEKI_CD = 'T1'", TestEnv.KaiCd)
+                Assert.Equal(1, r32.Rows.Count)
+                Assert.Equal("R0001", CStr(r32.Rows(0)("HIN_CD")))
+            Finally
+                TestEnv.Exec("DELETE FROM R32_HIN_TUISEKI WHERE KAISYA_CD = @p0 AND URI_DATA_NO = 450002", TestEnv.KaiCd)
+                TestEnv.Exec("DELETE FROM R31_SOUKO_HIN WHERE KAISYA_CD = @p0 AND URI_DATA_NO = 450002 AND DENKU_CD = '810'", TestEnv.KaiCd)
+                TestEnv.Exec("DELETE FROM D13_URI_HENKYAK WHERE KAISYA_CD = @p0 AND DATA_NO = 450002", TestEnv.KaiCd)
+                TestEnv.Exec("DELETE FROM D12_URI_BD WHERE KAISYA_CD = @p0 AND DATA_NO = 450002", TestEnv.KaiCd)
+                TestEnv.Exec("DELETE FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND DATA_NO = 450002", TestEnv.KaiCd)
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub TitleMenu_FontSizeBig_EnlargesTheScreenAndKeepsTheSize()
             Try
                 Ui.Run(Sub()
