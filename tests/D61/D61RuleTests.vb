@@ -7,7 +7,8 @@ Namespace D61
     ''' <summary>
     ''' The checks that the D61 jobs rest on: the harmless mistakes of a new repair slip (its own
     ''' messages, nothing saved), the sales slip number that is not there, the
-    ''' lending information that a sales slip brings, and a finished repair without an end date.
+    ''' lending information that a sales slip brings, and a finished repair without an end date or
+    ''' with one past the order-input bound.
     ''' </summary>
     <Collection("D61")>
     Public Class D61RuleTests
@@ -66,6 +67,30 @@ Namespace D61
                            F5_Refuses(s, "修理期間の終了日を入力して下さい。")
                        End Using
                    End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub FinishedRepair_EndDateAfterTheOrderInputBound_IsRefused()
+            ' 入力可能年月日至（受発注） 30 days on, the general 入力可能年月日至 stays 2099/12/31.
+            Const sel As String = " WHERE KAISYA_CD = @p0 AND PG_ID = '' AND TAN_CD = '' AND UNYO_KEY = 'INP_MAX_YMD_JYUHTU'"
+            Dim org As String = CStr(TestEnv.Query("SELECT UNYO_VAL FROM C15_UNYO" & sel, TestEnv.KaiCd).Rows(0)(0))
+            Dim bound As Date = Date.Today.AddDays(30)
+            TestEnv.Exec("UPDATE C15_UNYO SET UNYO_VAL = @p1" & sel, TestEnv.KaiCd, bound.ToString("yyyyMMdd"))
+            Try
+                Ui.Run(Sub()
+                           Using s As New D61Screen
+                               s.Enter("txtUriDenNo", "")
+                               s.Type("txtHinCd", D61Env.Hin)
+                               s.Type("txtSoukoCd", D61Env.Souko)
+                               s.State("radRepMaint_End")
+                               Ui.Find(Of Ctl_GcColorDate)(s.Form, "txtRepYmdTo").Value = bound.AddDays(30)
+                               F5_Refuses(s, "修理期間の終了日には、受発注入力可能年月日至(" & bound.ToString("yyyy/MM/dd") & ")以下の日付のみ入力可能です。")
+                           End Using
+                       End Sub)
+            Finally
+                TestEnv.Exec("UPDATE C15_UNYO SET UNYO_VAL = @p1" & sel, TestEnv.KaiCd, org)
+                FK01.FK01_GetUnyoInfoComm("")
+            End Try
         End Sub
 
         <Fact>
