@@ -1046,11 +1046,11 @@ namespace MiteRio
 
                 if (Hd.SIME_TYPE == FKDef.genmSimeType.Tudo)
                 {
-                    Ani_ProgressRev1.Text = "都度";
+                    lblSimeType.Text = "都度";
                 }
                 else
                 {
-                    Ani_ProgressRev1.Text = "月締";
+                    lblSimeType.Text = "月締";
                 }
                 lblTokskNm1.Text = Hd.TOKSK_NM1;
                 lblTokskNm2.Text = Hd.TOKSK_NM2;

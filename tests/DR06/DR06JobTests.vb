@@ -56,6 +56,25 @@ Namespace DR06
         End Sub
 
         <Fact>
+        Public Sub ClosingType_IsTheShownVersions()
+            ' The order was entered for a per-slip (都度) customer, then changed once it closed monthly.
+            TestEnv.Exec("UPDATE DR06_JYU_HD_LOG SET SIME_TYPE = 2 WHERE KAISYA_CD = @p0 AND JDATA_NO = 600601 AND MNT_YMD = '2026-11-25 09:00:00'", TestEnv.KaiCd)
+            Try
+                Ui.Run(Sub()
+                           Using s = Open()
+                               s.EnterNo("600601")
+                               s.Driver.Check()
+                               Assert.Equal("月締", s.Label("lblSimeType"))
+                               Assert.Equal("1:新規", s.Move("btnMoveFirst"))
+                               Assert.Equal("都度", s.Label("lblSimeType"))
+                           End Using
+                       End Sub)
+            Finally
+                TestEnv.Exec("UPDATE DR06_JYU_HD_LOG SET SIME_TYPE = 0 WHERE KAISYA_CD = @p0 AND JDATA_NO = 600601 AND MNT_YMD = '2026-11-25 09:00:00'", TestEnv.KaiCd)
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub DeletedOrder_ShowsItsVersionsUpToTheDeletion_WithTheNotice()
             Ui.Run(Sub()
                        Using s = Open()
