@@ -549,7 +549,7 @@ Module MDL_LU41_002
                 Case JuniKoumoku.Uri
                     WT_SB.AppendLine(" IsNull(SUM(ZEIOFF), 0) AS ZEN_ALL ")
                 Case JuniKoumoku.Ara
-                    WT_SB.AppendLine(" IsNull((SUM(UB.ZEIOFF)-SUM(UB.GENKA)), 0) AS ZEN_ALL ")
+                    WT_SB.AppendLine(" IsNull((SUM(UB.ZEIOFF)-SUM(UB.GEN_ZEIOFF)), 0) AS ZEN_ALL ")
                 Case JuniKoumoku.Sur
                     WT_SB.AppendLine(" IsNull(SUM(SUR), 0) AS ZEN_ALL ")
             End Select

@@ -64,6 +64,31 @@ Namespace LU41
         End Sub
 
         <Fact>
+        Public Sub Ranking_ByGrossProfit_TakesThePriorYearTotalOnTheSameCost()
+            ' June 2025's cost of LU4101 with tax (16,500) beside the cost without it (15,000).
+            TestEnv.Exec("UPDATE D12_URI_BD SET GENKA = 16500 WHERE KAISYA_CD = @p0 AND DATA_NO = 54004", TestEnv.KaiCd)
+            Try
+                Ui.Run(Sub()
+                           Using s As New LU41Screen
+                               s.Conditions(0, 0, "20260601", "20260630")
+                               s.Ctl(Of RadioButton)("radAra").Checked = True
+                               s.Search()
+                               s.Driver.Check()
+                               Assert.Equal("", s.Driver.AllMessages())
+                               Dim zen As New List(Of String)
+                               For r As Integer = 0 To s.Sheet.RowCount - 1
+                                   If s.Sheet.Cells(r, 1).Text = "その他" OrElse s.Sheet.Cells(r, 1).Text = "合計" Then zen.Add(s.Sheet.Cells(r, 1).Text & "/" & s.Sheet.Cells(r, 8).Text.Trim)
+                               Next
+                               ' LU4101's prior gross profit, 20,000 - 15,000, is all of last year's.
+                               Assert.Equal("その他/0 | 合計/5,000", String.Join(" | ", zen))
+                           End Using
+                       End Sub)
+            Finally
+                TestEnv.Exec("UPDATE D12_URI_BD SET GENKA = 15000 WHERE KAISYA_CD = @p0 AND DATA_NO = 54004", TestEnv.KaiCd)
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub DetailSettings_OkKeepsTheOrderAndListsAgain()
             Ui.Run(Sub()
                        Using s As New LU41Screen
