@@ -463,7 +463,7 @@ Module MDL_LU41_002
                     WT_SB.Replace("##売上データ追加結合テーブル", " ")
                     WT_SB.Replace("##グループ化コード", " UH.BUKA_CD ")
                     If m_Joken.JigyouCd <> "" Then
-                        WT_SB.Replace("##抜粋条件", " UH.JIGYO_CD = '" & SqlEsc(m_Joken.JigyouCd) & "' AND ")
+                        WT_SB.Replace("##抜粋条件", " UH.JIGYOU_CD = '" & SqlEsc(m_Joken.JigyouCd) & "' AND ")
                     Else
                         WT_SB.Replace("##抜粋条件", "")
                     End If
@@ -641,7 +641,7 @@ Module MDL_LU41_002
                 Case SyukeiTaisyo.Buka
                     WT_SB.Replace("##売上データ追加結合テーブル", " ")
                     If m_Joken.JigyouCd <> "" Then
-                        WT_SB.Replace("##抜粋条件", " UH.JIGYO_CD = '" & SqlEsc(m_Joken.JigyouCd) & "' AND ")
+                        WT_SB.Replace("##抜粋条件", " UH.JIGYOU_CD = '" & SqlEsc(m_Joken.JigyouCd) & "' AND ")
                     Else
                         WT_SB.Replace("##抜粋条件", "")
                     End If

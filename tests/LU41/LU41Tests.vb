@@ -89,6 +89,21 @@ Namespace LU41
         End Sub
 
         <Fact>
+        Public Sub Ranking_ByDepartmentOfAnOffice_ListsTheDepartments()
+            Ui.Run(Sub()
+                       Using s As New LU41Screen
+                           ' 売上部課, of the office 01 (本社).
+                           s.Conditions(0, 6, "20260601", "20260630")
+                           s.Ctl(Of Control)("txtBunrui").Text = "01"
+                           Dim rows As String = s.Search()
+                           s.Driver.Check()
+                           Assert.Equal("", s.Driver.AllMessages())
+                           Assert.Contains("0001/営業部/", rows)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub DetailSettings_OkKeepsTheOrderAndListsAgain()
             Ui.Run(Sub()
                        Using s As New LU41Screen
