@@ -236,4 +236,15 @@ Module MDL_Menu_001
         Return True
     End Function
 
+    ''' <summary>
+    ''' 削除のパスワード: the password that 会社データ削除 and テストデータ削除 ask for, from the
+    ''' settings file FkHb.ini, section [MENU], key DelPassword ("" when it is missing, which no
+    ''' typed password matches).
+    ''' </summary>
+    Public Function GetDelPassword() As String
+        Dim strVal As String = ""
+        Com05.Com05_IniGet(Path.Combine(gstrExeDirNm, "FkHb.ini"), "MENU", "DelPassword", strVal)
+        Return strVal
+    End Function
+
 End Module

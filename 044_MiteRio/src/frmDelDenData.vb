@@ -11,9 +11,6 @@ Public Class frmDelDenData
 
     Private Const C_MSGBOX_TITLE As String = "メインメニュー"
 
-    ''' <summary>削除のパスワード（会社データ削除と同じ）</summary>
-    Private Const C_PASSWORD As String = "@MAGIC@"
-
     ''' <summary>伝票・伝票から作る記録のテーブル名（D または R と 2 桁の数字で始まる）</summary>
     Private Shared ReadOnly m_rgxDenTable As New Regex("^[DR][0-9]{2}_", RegexOptions.IgnoreCase)
 
@@ -67,7 +64,7 @@ Public Class frmDelDenData
             PO_Focus = txtPassword
             Return "パスワードを入力してください"
         End If
-        If txtPassword.Text.ToUpper <> C_PASSWORD.ToUpper Then
+        If txtPassword.Text <> GetDelPassword() Then '会社データ削除と同じパスワード
             PO_Focus = txtPassword
             Return "パスワードが違います。"
         End If

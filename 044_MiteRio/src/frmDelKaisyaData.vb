@@ -156,7 +156,7 @@ Public Class frmDelKaisyaData
                 Me.ActiveControl = Me.txtPassword
                 blnRet = False
                 Exit Sub
-            ElseIf (Me.txtPassword.Text.ToUpper) <> ("@MAGIC@").ToUpper Then
+            ElseIf Me.txtPassword.Text <> GetDelPassword() Then
                 If MessageBox.Show("パスワードが違います。" & vbCrLf & "もう一度入力しますか？", "メインメニュー", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
                     Me.ActiveControl = Me.txtPassword
                     blnRet = False

@@ -39,6 +39,8 @@ Public Module MenuEnv
         ExeDir = Path.Combine(WorkDir, "bin")
         Directory.CreateDirectory(ExeDir)
         Directory.CreateDirectory(Path.Combine(WorkDir, "Manual"))
+        ' The settings file's password of the delete dialogs (FkHb.ini [MENU] DelPassword).
+        File.WriteAllText(Path.Combine(ExeDir, "FkHb.ini"), "[MENU]" & vbCrLf & "DelPassword=@MAGIC@" & vbCrLf)
 
         TestEnv.SetStartValues(Tanmatu, TanmatuName, "C00", ExeDir, WorkDir)
         FK01.gcnnMain = TestEnv.Connect()

@@ -578,6 +578,26 @@ Public Class MenuTests
     End Sub
 
     <Fact>
+    Public Sub CompanyDataDelete_AsksForThePasswordOfTheSettingsFile()
+        ' FkHb.ini's password as it is written: not another one, not in another case.
+        File.WriteAllText(Path.Combine(MenuEnv.ExeDir, "FkHb.ini"), "[MENU]" & vbCrLf & "DelPassword=Kesu-01" & vbCrLf)
+        MenuEnv.AddTestKaisya()
+        Run(Sub()
+                Using md As New ModalDriver
+                    md.Answer(DialogResult.No, DialogResult.No, DialogResult.Yes, DialogResult.Yes)
+                    For Each pw As String In New String() {"@MAGIC@", "kesu-01", "Kesu-01"}
+                        Dim f As New frmDelKaisyaData
+                        f.Show()
+                        DelKaisya(f, MenuEnv.TestKaiCd, pw)
+                    Next
+                    Assert.Equal(2, md.Messages.FindAll(Function(m) m.StartsWith("パスワードが違います")).Count)
+                    Assert.Contains("の会社データを削除しました", md.AllMessages())
+                    Assert.Equal(0, TestEnv.Query("SELECT KAISYA_CD FROM M02_KAISYA WHERE KAISYA_CD = @p0", MenuEnv.TestKaiCd).Rows.Count)
+                End Using
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub TestDataDelete_ChecksBeforeDeleting()
         ' On the tests' own company, so that no other terminal's row is in the way.
         MenuEnv.AddTestKaisya()
@@ -590,6 +610,8 @@ Public Class MenuTests
                     Member(Of TextBox)(f, "txtPassword").Text = "WRONG"
                     Assert.Equal("パスワードが違います。", f.CheckDelete(focus))
                     Member(Of TextBox)(f, "txtPassword").Text = "@magic@"
+                    Assert.Equal("パスワードが違います。", f.CheckDelete(focus))
+                    Member(Of TextBox)(f, "txtPassword").Text = "@MAGIC@"
                     Assert.Equal("", f.CheckDelete(focus))
 
                     Dim scr As Form = MenuEnv.ShowScreen("M61")
