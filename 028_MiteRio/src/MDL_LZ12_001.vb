@@ -1425,7 +1425,7 @@ Module MDL_LZ12_001
         ' The opening sum starts after gunyZAIKO_KAISI_YMD only for CyoboZaiko. For EigyoZaiko it
         ' covers everything before KikanFr.
         If PI_GetTo = False Then
-            If gunyZAIKO_KJN = FKDef.genmZaikoKjn.HaitYmd Then
+            If gunyZAIKO_KJN = FKDef.genmZaikoKjn.DenYmd Then
                 If m_Joken.ZaikoHyoji = ZaikoHyouji.CyoboZaiko Then        '20090305　追加
                     strSQL.AppendLine("RUI.DEN_YMD > '" & gunyZAIKO_KAISI_YMD & "' AND ")
                 End If
@@ -1441,7 +1441,7 @@ Module MDL_LZ12_001
         Else
             ' The closing sum always starts after gunyZAIKO_KAISI_YMD, leaving that day itself
             ' out, and includes KikanTo.
-            If gunyZAIKO_KJN = FKDef.genmZaikoKjn.HaitYmd Then
+            If gunyZAIKO_KJN = FKDef.genmZaikoKjn.DenYmd Then
                 strSQL.AppendLine("RUI.DEN_YMD > '" & gunyZAIKO_KAISI_YMD & "' AND ")
                 strSQL.AppendLine("RUI.DEN_YMD <= '" & EscSql(m_Joken.KikanTo) & "' AND ")
             Else

@@ -67,6 +67,20 @@ Namespace LZ12
         End Sub
 
         <Fact>
+        Public Sub Search_FromASlipsDeliveryDay_CarriesTheSlipOver()
+            Ui.Run(Sub()
+                       Using s As New LZ12Screen
+                           s.Search("A0001", "A0001")
+                           Dim closing As Decimal = CDec(s.Sheet.Cells(s.Sheet.RowCount - 1, 12).Value)
+                           ' Slip 1101 of 12/01 (delivered 12/02) is before a period from 12/02: in its carry-over.
+                           s.Search("A0001", "A0001", "2026/12/02", "2026/12/31")
+                           Assert.Equal(-1, RowOf(s, "1101"))
+                           Assert.Equal(closing, CDec(s.Sheet.Cells(s.Sheet.RowCount - 1, 12).Value))
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub Print_FillsTheTemplateAndPreviewsIt()
             Ui.Run(Sub()
                        Using s As New LZ12Screen
