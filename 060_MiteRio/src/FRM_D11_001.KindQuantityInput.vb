@@ -109,6 +109,10 @@ Partial Public Class FRM_D11_001
                 With .Fld(fldId.GENTANKA)
                     WW_JTNKA_TNKG = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
+                '受注原価税込
+                With .Fld(fldId.GENTANKA)
+                    WW_JTNKA_TNKI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
+                End With
                 '契約料（税抜）
                 With .Fld(fldId.TANKA)
                     WW_KEIYAKU_RYOUG = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
