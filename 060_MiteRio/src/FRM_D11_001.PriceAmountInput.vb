@@ -197,10 +197,10 @@ Partial Public Class FRM_D11_001
                 WK_KikanKbn_meiSed = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(58).Dan, .Fld(58).Retu)
                 WK_KikanTnk_Kb = ""
 
-                ' The period end comes from the header end-date box and falls back to the
-                ' reference start date when the box is empty, so start and end passed to the
-                ' lookup are then the same date.
-                WK_MEI_END_YMD_FR = txtKikanEndYmd.Text
+                ' The period end is the line's own end date, else the header end-date box, and
+                ' falls back to the reference start date when both are empty, so start and end
+                ' passed to the lookup are then the same date.
+                WK_MEI_END_YMD_FR = If(WK_MEI_END_YMD <> "", WK_MEI_END_YMD, txtKikanEndYmd.Text)
                 If WK_MEI_END_YMD_FR = "" Then
                     WK_MEI_END_YMD_FR = m_KjnDate.StartYmd
                 End If
