@@ -700,6 +700,67 @@ Namespace D11
                    End Sub)
         End Sub
 
+        <Fact>
+        Public Sub RentalLine_ItsOwnEndDate_PricesItForItsPeriod()
+            Ui.Run(Sub()
+                       D11Data.Seed()
+                       Using s As New D11Screen
+                           s.Enter("txtTokskCd", D11Data.Toksk)
+                           s.Driver.Answer(DialogResult.Yes)
+                           s.Enter("txtKikanEndYmd", Today.AddDays(6).ToString("yyyyMMdd"))
+                           s.GoCell(0, "HIN_CD")
+                           s.TypeInCell("R0002")
+                           s.GoCell(0, "SUR")
+                           s.TypeInCell(1D)
+                           Assert.Equal(6000D, CDec(s.Cell(0, "TANKA")))
+                           ' The line's own 終了日 three weeks on: its 1か月, 2,000 a day times 6.
+                           s.GoCell(0, "MEI_END_YMD")
+                           s.TypeInCell(Today.AddDays(20).ToString("yyyyMMdd"))
+                           s.Driver.Check()
+                           Assert.Equal("1か月", CStr(s.Cell(0, "KIKAN")).Trim())
+                           Assert.Equal(12000D, CDec(s.Cell(0, "TANKA")))
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub RentalLine_KindSetBackToRentalOnATaxInclusiveSlip_KeepsItsCost()
+            Try
+                Ui.Run(Sub()
+                           D11Data.Seed()
+                           ' D11001 on 伝票毎内税 for this test.
+                           TestEnv.Exec("UPDATE M32_TOKSK SET TAX_PROC_FL = @p2 WHERE KAISYA_CD = @p0 AND TOKSK_CD = @p1", TestEnv.KaiCd, D11Data.Toksk, CInt(FKDef.genmTaxProcFl.DenUti))
+                           Using s As New D11Screen
+                               ' The kind picked in its list, then the cell left (the grid takes the editor's value as it hides it).
+                               Dim kind = Sub(PI_Kind As String)
+                                              s.GoCell(0, "HIN_SYU_RM")
+                                              Dim ed As GrapeCity.Win.Editors.GcComboBox = CType(s.Editor, GrapeCity.Win.Editors.GcComboBox)
+                                              ed.Text = PI_Kind
+                                              ed.Modified = True
+                                              Ui.CallPrivate(s.Form, "HideEditor", True)
+                                              Ui.PumpFor(100)
+                                          End Sub
+                               s.Enter("txtTokskCd", D11Data.Toksk)
+                               s.GoCell(0, "HIN_CD")
+                               s.TypeInCell("R0002")
+                               s.GoCell(0, "SUR")
+                               s.TypeInCell(1D)
+                               ' The kind set to 販売, the cost typed, the kind back to 貸出 (a rental for the whole period).
+                               kind("販売")
+                               Assert.Equal(CInt(FKDef.genmHinSyuBnr.Hanbai), CInt(s.Cell(0, "HIN_SYU_BNR")))
+                               s.GoCell(0, "GENTANKA")
+                               s.TypeInCell(1500D)
+                               kind("貸出")
+                               s.Driver.Check()
+                               Assert.Equal(CInt(FKDef.genmHinSyuBnr.Rent_Ikkatu), CInt(s.Cell(0, "HIN_SYU_BNR")))
+                               Assert.Equal(1500D, CDec(s.Cell(0, "GENTANKA")))
+                           End Using
+                       End Sub)
+            Finally
+                TestEnv.Exec("UPDATE M32_TOKSK SET TAX_PROC_FL = 0 WHERE KAISYA_CD = @p0 AND TOKSK_CD = @p1", TestEnv.KaiCd, D11Data.Toksk)
+            End Try
+        End Sub
+
     End Class
 
 End Namespace
