@@ -1568,9 +1568,9 @@ Module DeliveryData
             ' commits an empty transaction and returns success.
             For i As Integer = 0 To PI_List.Count - 1
                 If PI_List(i).NEW_KBN = 1 Then
-                    ' A new line may only be inserted when the check returns Ret_NoData.
-                    ' Ret_DataArean is reported as another terminal having inserted the row since
-                    ' the search; any other value is reported as a read error.
+                    ' A new line may only be inserted when the check returns C_ERROR_NOTFOUND.
+                    ' C_NORMAL is reported as another terminal having inserted the row since the
+                    ' search; any other value is reported as a read error.
                     RtnChk = Exist_D91_HAISO(PI_List(i), PO_ErrMsg)
                     If RtnChk = Com01Rtn.C_NORMAL Then
                         PO_ErrMsg = PI_List(i).MESSAGE & "のデータは作業中に他の端末より同時更新されました。" & vbCrLf & "再検索して値を再設定してから更新してください。"
@@ -1646,8 +1646,8 @@ Module DeliveryData
                 Else
                     '# 存在確認（配送）
                     RtnChk = Exist_D91_HAISO(PI_List(i), PO_ErrMsg)
-                    ' Ret_NoData means the row read at search time has since been deleted. Any
-                    ' value other than Ret_DataArean stops the save.
+                    ' C_ERROR_NOTFOUND means the row read at search time has since been deleted.
+                    ' Any value other than C_NORMAL (the row exists) stops the save.
                     If RtnChk <> Com01Rtn.C_NORMAL Then
                         If RtnChk = Com01Rtn.C_ERROR_NOTFOUND Then
                             PO_ErrMsg = PI_List(i).MESSAGE & "のデータは他の端末より削除されました。" & vbCrLf & "再検索して値を再設定してから更新してください。"
@@ -1748,8 +1748,8 @@ Module DeliveryData
             ds = New DataSet
             Rtn = FK01.gcnnMain.ExecuteAdapter(strSql, ds, "")
 
-            ' Result mapping: Ok with at least one row gives Ret_Normal. Inv gives Ret_NoData. Ok
-            ' with no rows, any other error and an exception all leave Ret_Err.
+            ' Result mapping: Ok with at least one row gives C_NORMAL. Inv gives C_ERROR_NOTFOUND.
+            ' Ok with no rows, any other error and an exception all leave C_ERROR.
             Select Case Rtn
                 Case Com01Def.Com01Err.Ok
                     If ds.Tables(0).Rows.Count > 0 Then

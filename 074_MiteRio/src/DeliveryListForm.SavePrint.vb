@@ -491,8 +491,8 @@ Partial Public Class DeliveryListForm
             m_frmSyori = New FRM_COM09_001(Me, True, {m_DocNm & " データ出力中"})
             m_frmSyori.SetBarValue(1, 0, 0)
 
-            ' Only the delivery/pickup list (type 0) has a builder here. For other types, PRT_MODE
-            ' keeps its default of 0.
+            ' Only the delivery/pickup list (type 0) has a builder here. Any other type returns an
+            ' error, so the caller stops before fetching a document that was never built.
             If PI_PrintType = 0 Then
                 PRT_MODE = PrintData_Haiso(PI_PrintType, PI_ForExcel)
             Else
