@@ -103,6 +103,9 @@ Partial Public Class ProductMasterForm
                                     typHin.KAZEI_SIRCD = .Cells(lngRow, 44).Text     '課税仕入区分
                                     typHin.HIRI_SUR = .Cells(lngRow, 46).Value          '日割数
                                     typHin.LEAD_TIME = .Cells(lngRow, 47).Value         'リードタイム
+                                    ' 発注ロット数 has no list column, so a stored row keeps the value it was read with
+                                    ' (row i of the sheet holds m_hinData(i)).
+                                    If typHin.KousinSiji = MstDef.defKousin.Upd Then typHin.HATU_LOTTO = m_hinData(lngRow).HATU_LOTTO
                                     typHin.KNG_HSU_FL = .Cells(lngRow, 34).Value
                                     typHin.KAKERITU_YOUHI = .Cells(lngRow, 36).Value '掛け率区分
                                     typHin.TANA_HOU = .Cells(lngRow, 40).Value      '棚卸方法
