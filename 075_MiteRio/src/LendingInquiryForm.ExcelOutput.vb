@@ -223,7 +223,10 @@ Partial Public Class LendingInquiryForm
 
             '得意先
             If m_Joken.TokskCd <> "" Then
-                strJokenText = "得意先：" & txtTokskCd.Text & " " & lblTokskRm.Text
+                If strJokenText.Trim <> "" Then
+                    strJokenText += ","
+                End If
+                strJokenText += "得意先：" & txtTokskCd.Text & " " & lblTokskRm.Text
             End If
 
             ''条件

@@ -109,6 +109,26 @@ Namespace LG03
         End Sub
 
         <Fact>
+        Public Sub F10_ConditionLine_KeepsTheNameWithTheCustomer()
+            Ui.Run(Sub()
+                       Using s As New LG03Screen
+                           s.Ctl(Of Control)("txtTokskCd").Text = "LG0001"
+                           s.Search("2026/12/01", "radKikan1Week")
+                           Dim file As String = Path.Combine(LG.LgEnv.WorkDir, "lg03_cond.xlsx")
+                           IO.File.Delete(file)
+                           LG.LgEnv.SaveAs(file)
+                           Ui.PressKey(s.Form, Keys.F10)
+                           Ui.Pump(Function() IO.File.Exists(file), 20000, "the saved sheet")
+                           Ui.PumpFor(300)
+                           Using pkg As New ExcelPackage(New FileInfo(file))
+                               Dim cond As String = CStr(pkg.Workbook.Worksheets(1).Cells("B4").Value)
+                               Assert.StartsWith("出力条件：" & ChrW(12288) & "商品名：LG試験" & ChrW(12288) & "含む ,得意先：LG0001", cond)
+                           End Using
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub Mistakes_GiveTheCodesMessages()
             Ui.Run(Sub()
                        Using s As New LG03Screen
