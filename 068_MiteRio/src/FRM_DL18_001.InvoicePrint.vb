@@ -61,11 +61,6 @@ Partial Public Class FRM_DL18_001
                         m_frmSyori.CountUp(0)
                         ' Let the progress form process a Cancel click before the flag is checked.
                         System.Windows.Forms.Application.DoEvents()
-
-                        If m_frmSyori.CancelClicked = True Then
-                            PO_ErrMsg = "処理を中止しました。"
-                            Exit Function
-                        End If
                     End If
 
                     If PI_PDFSavePath <> "" Then
@@ -75,6 +70,12 @@ Partial Public Class FRM_DL18_001
                         ' SEQSK_NM1, then URI_KIN. It needs at least one SeqInfo row for the code;
                         ' otherwise drSeqsk(0) throws and the run returns -255.
                         .Report.SavePdf(PI_PDFSavePath & "\" & m_nowDocNm & "_" & m_Joken.SimeYmd & "_" & CStr(m_drSeqsk("SEQSK_CD")).Trim & CStr(drSeqsk(0)("SEQSK_NM1")).Trim & "_" & CStr(m_drSeqsk("URI_KIN")).Trim & ".pdf")
+                    End If
+
+                    ' A Cancel stops the run after the finished customer's PDF has been saved.
+                    If m_frmSyori.CancelClicked = True Then
+                        PO_ErrMsg = "処理を中止しました。"
+                        Exit Function
                     End If
                 Next
                 .Report.End()

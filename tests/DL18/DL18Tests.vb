@@ -226,6 +226,49 @@ Namespace DL18
         End Sub
 
         <Fact>
+        Public Sub F11_CancelAfterACustomerKeepsThatCustomersPdf()
+            Dim dir As String = Path.Combine(FK01.gstrMyTmpDirNm, "pdf_" & Guid.NewGuid().ToString("N"))
+            Directory.CreateDirectory(dir)
+            Ui.Run(Sub()
+                       Using drv As New ModalDriver
+                           Dim f As FRM_DL18_001 = OpenAndSearch()
+                           Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, f.Name, "PDFPath", dir)
+                           drv.Answer(DialogResult.Yes)
+                           ' OK on the folder dialog, then 中止 (confirmed) once the output's progress shows.
+                           Dim okDone As Boolean = False
+                           Dim tm As New Timer With {.Interval = 1}
+                           AddHandler tm.Tick, Sub()
+                                                   For Each w As Form In Application.OpenForms
+                                                       If w Is f OrElse Not w.Visible Then Continue For
+                                                       If TypeOf w Is FRM_COM09_001 AndAlso Ui.Member(Of Label())(w, "m_lblStep")(0).Text = "データ出力中" Then
+                                                           tm.Stop()
+                                                           Ui.Find(Of Button)(w, "btnCancel").PerformClick()
+                                                           Exit For
+                                                       End If
+                                                       Dim ok As Button = w.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text = "OK")
+                                                       If ok IsNot Nothing AndAlso Not okDone Then
+                                                           okDone = True
+                                                           ok.PerformClick()
+                                                           Exit For
+                                                       End If
+                                                   Next
+                                               End Sub
+                           tm.Start()
+                           f.btnF11.PerformClick()
+                           Ui.PumpFor(100)
+                           tm.Dispose()
+                           drv.Check()
+                           Assert.Equal("処理を中止してもよろしいですか？ / 処理を中止しました。", drv.AllMessages())
+                           SlipEnv.Close(f)
+                       End Using
+                   End Sub)
+            Dim pdfs As String() = Directory.GetFiles(dir, "*.pdf").Select(Function(p) Path.GetFileName(p)).ToArray()
+            Assert.Single(pdfs)
+            Assert.StartsWith("請求書_20261130_DL1801請求商事株式会社_2420", pdfs(0))
+            Assert.Equal(0, SeiqFl())
+        End Sub
+
+        <Fact>
         Public Sub F9_WritesTheChosenCustomersToCsv()
             Dim csv As String = Path.Combine(FK01.gstrMyTmpDirNm, "dl18_" & Guid.NewGuid().ToString("N") & ".csv")
             Ui.Run(Sub()
