@@ -174,7 +174,6 @@ Public Class FRM_M59_002
     Private Function GetData(ByRef PO_List As List(Of CLS_M59_KouseiHin.gtypKouseiHinBd), ByRef PO_ErrMsg As String) As Integer
         Dim intRtn As Integer
         Dim lstSet As New List(Of CLS_M59_KouseiHin.gtypKouseiHin)
-        Dim strLastCd As String = Nothing
 
         PO_ErrMsg = ""
         PO_List = New List(Of CLS_M59_KouseiHin.gtypKouseiHinBd)
@@ -187,10 +186,7 @@ Public Class FRM_M59_002
             If PO_ErrMsg = "" Then PO_ErrMsg = "セット品マスタの読み込みに失敗しました。"
             Return C_ERROR
         End If
-        ' GetKouseiHin adds the set once per row read; each copy holds the whole set.
         For Each typSet As CLS_M59_KouseiHin.gtypKouseiHin In lstSet
-            If typSet.KANSEIHIN_CD = strLastCd Then Continue For
-            strLastCd = typSet.KANSEIHIN_CD
             m_dicSetNm(typSet.KANSEIHIN_CD) = Trim(typSet.KANSEIHIN_Nm & " " & typSet.KANSEIHIN_Nm2)
             For Each typBd As CLS_M59_KouseiHin.gtypKouseiHinBd In typSet.bd
                 typBd.KANSEIHIN_CD = typSet.KANSEIHIN_CD

@@ -173,16 +173,16 @@ Public Class CLS_M59_KouseiHin
                     SetToStruct(KouseiRow, KouseiStruct)
                     KouseiRow = ds.Tables(0).Rows(RCnt)
                     SetToStructBd(KouseiRow, KouseiStruct)
+
+                    ' Once a set: the copy in the list shares bd, which takes the set's later rows.
+                    'リスト追加
+                    PO_DataList.Add(KouseiStruct)
                 Else
                     ''ボディ情報
                     KouseiRow = ds.Tables(0).Rows(RCnt)
                     SetToStructBd(KouseiRow, KouseiStruct)
 
                 End If
-
-
-                'リスト追加
-                PO_DataList.Add(KouseiStruct)
 
             Next
             ds.Dispose()

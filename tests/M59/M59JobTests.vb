@@ -166,6 +166,8 @@ Namespace M59
                            Assert.Equal("S0001", CStr(ws.Cells("A5").Value))
                            Assert.Equal("A0001", CStr(ws.Cells("D5").Value))
                            Assert.Equal("A0002", CStr(ws.Cells("D6").Value))
+                           ' The set once: no line after its two components.
+                           Assert.Null(ws.Cells("D7").Value)
                            Assert.Equal(1, CInt(ws.Cells("C5").Value))
                            Assert.Equal(2, CInt(ws.Cells("C6").Value))
                            Assert.Equal(2D, CDec(ws.Cells("H5").Value))
