@@ -180,6 +180,7 @@ namespace MiteRio
 					case FKDef.genmTaxProcFl.DenMeisaiSoto:
 					case FKDef.genmTaxProcFl.DenMeisaiUti:
 					case FKDef.genmTaxProcFl.DenSoto:
+					case FKDef.genmTaxProcFl.DenUti:
 						{
 							// 受注ヘッダ
 							// 外消し
@@ -509,6 +510,7 @@ namespace MiteRio
 					case FKDef.genmTaxProcFl.DenMeisaiSoto:
 					case FKDef.genmTaxProcFl.DenMeisaiUti:
 					case FKDef.genmTaxProcFl.DenSoto:
+					case FKDef.genmTaxProcFl.DenUti:
 						{
 							// 受注ヘッダ
 							// 外消し

@@ -75,6 +75,26 @@ Namespace DR06
         End Sub
 
         <Fact>
+        Public Sub CurrentOrder_PerSlipInnerTax_ShowsItsTax()
+            ' The current order turned 伝票毎－内税: 1,300 with its tax of 130 inside.
+            TestEnv.Exec("UPDATE D06_JYU_HD SET TAX_PROC_FL = 2 WHERE KAISYA_CD = @p0 AND JDATA_NO = 600601", TestEnv.KaiCd)
+            Try
+                Ui.Run(Sub()
+                           Using s = Open()
+                               s.EnterNo("600601")
+                               s.Driver.Check()
+                               Assert.Equal("3", s.Label("lblRirekiCnt"))
+                               Assert.Equal("内税計", s.Label("lblZeiSum_Title"))
+                               Assert.Equal("130", s.Label("lblZeiSum"))
+                               Assert.Equal("1,300", s.Label("lblGokeiKin"))
+                           End Using
+                       End Sub)
+            Finally
+                TestEnv.Exec("UPDATE D06_JYU_HD SET TAX_PROC_FL = 1 WHERE KAISYA_CD = @p0 AND JDATA_NO = 600601", TestEnv.KaiCd)
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub DeletedOrder_ShowsItsVersionsUpToTheDeletion_WithTheNotice()
             Ui.Run(Sub()
                        Using s = Open()
