@@ -968,9 +968,10 @@ Module SlipPrintQuery
             strUnyoInfo = ""
             '区分を印字する
             FK01_GetUnyoInfoOne("DL11", "", "INJI_KUBUN_KISAI", strUnyoInfo, strDefault, "", "", "")
+            ' A missing value keeps the off that Initialize set, as for INJI_TAXINVOICE_NO below.
             If strUnyoInfo = "0" Then
                 m_Joken.injiKubunKisai = False
-            Else
+            ElseIf strUnyoInfo <> "" Then
                 m_Joken.injiKubunKisai = True
             End If
 
@@ -979,7 +980,7 @@ Module SlipPrintQuery
             FK01_GetUnyoInfoOne("DL11", "", "INJI_TAXINVOICE_NO", strUnyoInfo, strDefault, "", "", "")
             If strUnyoInfo = "0" Then
                 m_Joken.injiTaxInvoiceNo = False
-            Else
+            ElseIf strUnyoInfo <> "" Then
                 m_Joken.injiTaxInvoiceNo = True
             End If
 

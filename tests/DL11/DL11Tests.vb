@@ -169,6 +169,32 @@ Namespace DL11
         End Sub
 
         <Fact>
+        Public Sub Detail_WithNoStoredOutputForm_ShowsTheKubunAndRegistrationNoPrintsOff()
+            ' A new user: no stored 区分記載 or 登録番号 setting, so the dialog shows the defaults (off).
+            TestEnv.Exec("DELETE FROM C15_UNYO WHERE KAISYA_CD = @p0 AND PG_ID = 'DL11' AND UNYO_KEY IN ('INJI_KUBUN_KISAI', 'INJI_TAXINVOICE_NO')", TestEnv.KaiCd)
+            Dim kubun As Boolean = True
+            Dim tourokuNo As Boolean = True
+            Ui.Run(Sub()
+                       Using drv As New ModalDriver
+                           Dim f As DeliveryDocumentPrintForm = OpenAndSearch()
+                           drv.When(Of FRM_DL11_002)(
+                               Sub(d)
+                                   kubun = Ui.Find(Of CheckBox)(d, "chkInjiKubunKisai").Checked
+                                   tourokuNo = Ui.Find(Of CheckBox)(d, "chkInjiTaxInvoiceNo").Checked
+                                   Ui.Find(Of Button)(d, "btnCancel").PerformClick()
+                               End Sub)
+                           Ctl(Of Button)(f, "btnSyosai").PerformClick()
+                           Ui.PumpFor(100)
+                           drv.Check()
+                           Assert.True(drv.ScriptsDone)
+                           SlipEnv.Close(f)
+                       End Using
+                   End Sub)
+            Assert.False(kubun)
+            Assert.False(tourokuNo)
+        End Sub
+
+        <Fact>
         Public Sub F10_PrintsTheCheckedDocumentsAndMarksTheSlipsIssued()
             Dim docs As New List(Of String)
             Ui.Run(Sub()
