@@ -903,9 +903,8 @@ Module MDL_LU43_002
     End Function
     ''' <summary>
     ''' This is the same FROM builder as MakeSql_JoinTbl_Uri_1, but filtered by KikanFr2 and
-    ''' KikanTo2. Here only DENKU_CD 591 is excluded, and that test sits in the join's ON clause. So
-    ''' DENKU_CD 590 lines are counted, and headers with no remaining body stay in BB with NULL body
-    ''' columns.
+    ''' KikanTo2. Here the DENKU_CD 590 and 591 tests sit in the join's ON clause, so headers with
+    ''' no remaining body stay in BB with NULL body columns.
     ''' </summary>
     Public Function MakeSql_JoinTbl_Uri_2(ByRef PO_Sql As String) As String
 
@@ -921,7 +920,7 @@ Module MDL_LU43_002
                     L_Sql += " M32_TOKSK AS TK " & vbCrLf
                     L_Sql += " LEFT JOIN(" & vbCrLf
                     L_Sql += " SELECT H.KAISYA_CD,H.TOKSK_CD,H.JIGYOU_CD,B.DENKU_CD,B.ZEIOFF,B.SUR,B.HIN_CD,H.TAN_CD,B.GEN_ZEIOFF,B.HIN_SYU_CD  FROM D11_URI_HD AS H " & vbCrLf
-                    L_Sql += " LEFT JOIN D12_URI_BD AS B ON B.DENKU_CD <> '591'  AND B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
+                    L_Sql += " LEFT JOIN D12_URI_BD AS B ON B.DENKU_CD <> '590' AND B.DENKU_CD <> '591'  AND B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
                     L_Sql += " WHERE " & vbCrLf
                     L_Sql += " H.KEIJO_FL = 1 " & vbCrLf
                     '日付
@@ -946,7 +945,7 @@ Module MDL_LU43_002
                     L_Sql += " M32_TOKSK AS TK " & vbCrLf
                     L_Sql += "LEFT JOIN(" & vbCrLf
                     L_Sql += "SELECT H.KAISYA_CD,H.TOKSK_CD,H.JIGYOU_CD,B.DENKU_CD,B.ZEIOFF,B.SUR,B.HIN_CD,H.TAN_CD,B.GEN_ZEIOFF,B.HIN_SYU_CD  FROM D11_URI_HD AS H " & vbCrLf
-                    L_Sql += " LEFT JOIN D12_URI_BD AS B ON B.DENKU_CD <> '591'  AND B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
+                    L_Sql += " LEFT JOIN D12_URI_BD AS B ON B.DENKU_CD <> '590' AND B.DENKU_CD <> '591'  AND B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
                     L_Sql += " WHERE " & vbCrLf
                     L_Sql += " H.KEIJO_FL = 1 " & vbCrLf
 
@@ -974,7 +973,7 @@ Module MDL_LU43_002
                     L_Sql += " M52_HIN AS HN " & vbCrLf
                     L_Sql += "LEFT JOIN(" & vbCrLf
                     L_Sql += "SELECT H.KAISYA_CD,H.TOKSK_CD,H.JIGYOU_CD,B.DENKU_CD,B.ZEIOFF,B.SUR,B.HIN_CD,H.TAN_CD,B.GEN_ZEIOFF,B.HIN_SYU_CD  FROM D11_URI_HD AS H " & vbCrLf
-                    L_Sql += " LEFT JOIN D12_URI_BD AS B ON B.DENKU_CD <> '591'  AND B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
+                    L_Sql += " LEFT JOIN D12_URI_BD AS B ON B.DENKU_CD <> '590' AND B.DENKU_CD <> '591'  AND B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
                     L_Sql += " WHERE " & vbCrLf
                     L_Sql += " H.KEIJO_FL = 1 " & vbCrLf
                     '日付
@@ -1000,7 +999,7 @@ Module MDL_LU43_002
                         L_Sql += "LEFT JOIN M52_HIN AS HN ON HNB1.HIN_BNR_CD = HN.HIN_BNR_CD1 AND HN.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
                         L_Sql += "LEFT JOIN(" & vbCrLf
                         L_Sql += "SELECT H.KAISYA_CD,H.TOKSK_CD,H.JIGYOU_CD,B.DENKU_CD,B.ZEIOFF,B.SUR,B.HIN_CD,H.TAN_CD,B.GEN_ZEIOFF,B.HIN_SYU_CD  FROM D11_URI_HD AS H " & vbCrLf
-                        L_Sql += " LEFT JOIN D12_URI_BD AS B ON B.DENKU_CD <> '591'  AND B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
+                        L_Sql += " LEFT JOIN D12_URI_BD AS B ON B.DENKU_CD <> '590' AND B.DENKU_CD <> '591'  AND B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
                         L_Sql += " WHERE " & vbCrLf
                         L_Sql += " H.KEIJO_FL = 1 " & vbCrLf
                         '日付
@@ -1020,7 +1019,7 @@ Module MDL_LU43_002
                         L_Sql += "LEFT JOIN M52_HIN AS HN ON HNB2.HIN_BNR_CD = HN.HIN_BNR_CD2 AND HN.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
                         L_Sql += "LEFT JOIN(" & vbCrLf
                         L_Sql += "SELECT H.KAISYA_CD,H.TOKSK_CD,H.JIGYOU_CD,B.DENKU_CD,B.ZEIOFF,B.SUR,B.HIN_CD,H.TAN_CD,B.GEN_ZEIOFF,B.HIN_SYU_CD  FROM D11_URI_HD AS H " & vbCrLf
-                        L_Sql += " LEFT JOIN D12_URI_BD AS B ON B.DENKU_CD <> '591'  AND B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
+                        L_Sql += " LEFT JOIN D12_URI_BD AS B ON B.DENKU_CD <> '590' AND B.DENKU_CD <> '591'  AND B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
                         L_Sql += " WHERE " & vbCrLf
                         L_Sql += " H.KEIJO_FL = 1 " & vbCrLf
 
@@ -1041,7 +1040,7 @@ Module MDL_LU43_002
                         L_Sql += "LEFT JOIN M52_HIN AS HN ON HNB3.HIN_BNR_CD = HN.HIN_BNR_CD3 AND HN.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
                         L_Sql += "LEFT JOIN(" & vbCrLf
                         L_Sql += "SELECT H.KAISYA_CD,H.TOKSK_CD,H.JIGYOU_CD,B.DENKU_CD,B.ZEIOFF,B.SUR,B.HIN_CD,H.TAN_CD,B.GEN_ZEIOFF,B.HIN_SYU_CD  FROM D11_URI_HD AS H " & vbCrLf
-                        L_Sql += " LEFT JOIN D12_URI_BD AS B ON B.DENKU_CD <> '591'  AND B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
+                        L_Sql += " LEFT JOIN D12_URI_BD AS B ON B.DENKU_CD <> '590' AND B.DENKU_CD <> '591'  AND B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
                         L_Sql += " WHERE " & vbCrLf
                         L_Sql += " H.KEIJO_FL = 1 " & vbCrLf
 
@@ -1069,7 +1068,7 @@ Module MDL_LU43_002
                     L_Sql += " M29_TANTO AS TN " & vbCrLf
                     L_Sql += "LEFT JOIN(" & vbCrLf
                     L_Sql += "SELECT H.KAISYA_CD,H.TOKSK_CD,H.JIGYOU_CD,B.DENKU_CD,B.ZEIOFF,B.SUR,B.HIN_CD,H.TAN_CD,B.GEN_ZEIOFF,B.HIN_SYU_CD  FROM D11_URI_HD AS H " & vbCrLf
-                    L_Sql += " LEFT JOIN D12_URI_BD AS B ON B.DENKU_CD <> '591'  AND B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
+                    L_Sql += " LEFT JOIN D12_URI_BD AS B ON B.DENKU_CD <> '590' AND B.DENKU_CD <> '591'  AND B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
                     L_Sql += " WHERE " & vbCrLf
                     L_Sql += " H.KEIJO_FL = 1 " & vbCrLf
 
@@ -1095,7 +1094,7 @@ Module MDL_LU43_002
                     L_Sql += " D11_URI_HD AS H "
                     ''売上SQL作成
 
-                    L_Sql += " LEFT JOIN D12_URI_BD AS BB ON BB.DENKU_CD <> '591'  AND BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
+                    L_Sql += " LEFT JOIN D12_URI_BD AS BB ON BB.DENKU_CD <> '590' AND BB.DENKU_CD <> '591'  AND BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
 
                     L_Sql += "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
                     L_Sql += "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
@@ -1117,7 +1116,7 @@ Module MDL_LU43_002
                     L_Sql += " D11_URI_HD AS H "
                     ''売上SQL作成
 
-                    L_Sql += " LEFT JOIN D12_URI_BD AS BB ON BB.DENKU_CD <> '591'  AND BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
+                    L_Sql += " LEFT JOIN D12_URI_BD AS BB ON BB.DENKU_CD <> '590' AND BB.DENKU_CD <> '591'  AND BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
 
                     L_Sql += "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
                     L_Sql += "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
@@ -1132,7 +1131,7 @@ Module MDL_LU43_002
                     L_Sql += " D11_URI_HD AS H "
                     ''売上SQL作成
 
-                    L_Sql += " LEFT JOIN D12_URI_BD AS BB ON BB.DENKU_CD <> '591'  AND BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
+                    L_Sql += " LEFT JOIN D12_URI_BD AS BB ON BB.DENKU_CD <> '590' AND BB.DENKU_CD <> '591'  AND BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
 
                     L_Sql += "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
                     L_Sql += "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
@@ -1146,7 +1145,7 @@ Module MDL_LU43_002
                     L_Sql += " D11_URI_HD AS H "
                     ''売上SQL作成
 
-                    L_Sql += " LEFT JOIN D12_URI_BD AS BB ON BB.DENKU_CD <> '591'  AND BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
+                    L_Sql += " LEFT JOIN D12_URI_BD AS BB ON BB.DENKU_CD <> '590' AND BB.DENKU_CD <> '591'  AND BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
 
                     L_Sql += "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
                     L_Sql += "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
@@ -1166,7 +1165,7 @@ Module MDL_LU43_002
                     L_Sql += " D11_URI_HD AS H "
                     ''売上SQL作成
 
-                    L_Sql += " LEFT JOIN D12_URI_BD AS BB ON BB.DENKU_CD <> '591'  AND BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
+                    L_Sql += " LEFT JOIN D12_URI_BD AS BB ON BB.DENKU_CD <> '590' AND BB.DENKU_CD <> '591'  AND BB.DATA_NO = H.DATA_NO AND BB.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
 
                     L_Sql += "LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
                     L_Sql += "LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = BB.HIN_CD AND HN.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
@@ -1181,7 +1180,7 @@ Module MDL_LU43_002
                     L_Sql += " M32_TOKSK AS TK " & vbCrLf
                     L_Sql += " LEFT JOIN(" & vbCrLf
                     L_Sql += " SELECT H.KAISYA_CD,H.TOKSK_CD,H.JIGYOU_CD,B.DENKU_CD,B.ZEIOFF,B.SUR,B.HIN_CD,H.TAN_CD,B.GEN_ZEIOFF,B.HIN_SYU_CD  FROM D11_URI_HD AS H " & vbCrLf
-                    L_Sql += " LEFT JOIN D12_URI_BD AS B ON B.DENKU_CD <> '591'  AND B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
+                    L_Sql += " LEFT JOIN D12_URI_BD AS B ON B.DENKU_CD <> '590' AND B.DENKU_CD <> '591'  AND B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "' " & vbCrLf
                     L_Sql += " WHERE " & vbCrLf
                     L_Sql += " H.KEIJO_FL = 1 " & vbCrLf
 

@@ -133,6 +133,23 @@ Namespace LU43
         End Sub
 
         <Fact>
+        Public Sub Print_Tok_Period2LeavesTheTaxLineOut()
+            ' A slip of period 2: a sale of 1,000 (cost 600) and its tax line (590) of 100.
+            TestEnv.Exec("INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, TOKSK_CD, TAN_CD, JIGYOU_CD, KEIJO_FL) VALUES (@p0, 43002, 43002, '20300415', 'LU8301', '9999', '01', 1)", TestEnv.KaiCd)
+            TestEnv.Exec("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_SYU_CD, SUR, ZEIOFF, GEN_ZEIOFF) VALUES (@p0, 43002, 1, 1, '510', 'A0001', '001', 1, 1000, 600), (@p0, 43002, 2, 2, '590', '', '', 0, 100, 0)", TestEnv.KaiCd)
+            Try
+                Dim c As List(Of String) = PrintToBook("radTok", "LU8301", "LU8301", False, "20300401")
+                ' 純売上額2 (Q) and 粗利額2 (R) of the customer: the tax line counts in neither.
+                Assert.Contains("M11=1000", c)
+                Assert.Contains("Q11=1000", c)
+                Assert.Contains("R11=400", c)
+            Finally
+                TestEnv.Exec("DELETE FROM D12_URI_BD WHERE KAISYA_CD = @p0 AND DATA_NO = 43002", TestEnv.KaiCd)
+                TestEnv.Exec("DELETE FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND DATA_NO = 43002", TestEnv.KaiCd)
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub Print_TokHin_TitledAsItselfWithAPagePerCustomerOnlyWithKaiPage()
             For Each kai As Boolean In {True, False}
                 Dim c As List(Of String) = PrintToBook("radTokHin", "LU8301", "LU8302", kai, "")
