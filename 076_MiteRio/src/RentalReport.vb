@@ -698,10 +698,13 @@ Module RentalReport
                         W_aLine.KOUSEI_SUR = 0
                         W_aLine.ZAIKO_YOUHI = CInt(W_ds_First.Tables(0).Rows(L).Item("ZAIKO_YOUHI"))
                         W_aLine.KANSEIHIN_CD = ""
+                        If W_aLine.ZAIKO_YOUHI <> 0 AndAlso GetMaxStKaznYmd(W_aLine.HIN_CD, W_aLine.ST_KAZN_YMD_MAX, PO_ErrMsg) <> 0 Then
+                            Exit Function
+                        End If
 
                         m_TaisyoHinCd.Add(W_aLine)
-                        ' Initialize clears every field, including ST_KAZN_YMD_MAX, which this
-                        ' branch does not set itself.
+                        ' Initialize clears every field, including ST_KAZN_YMD_MAX, so the next
+                        ' line starts without this product's latest stock-take date.
                         W_aLine.Initialize()
                     End If
 
@@ -759,6 +762,9 @@ Module RentalReport
                         W_aLine.KOUSEI_SUR = CDec(W_ds_Second.Tables(0).Rows(L2).Item("KOUSEI_SUR"))
                         W_aLine.ZAIKO_YOUHI = CInt(W_ds_Second.Tables(0).Rows(L2).Item("ZAIKO_YOUHI"))
                         W_aLine.KANSEIHIN_CD = W_ds_Second.Tables(0).Rows(L2).Item("KANSEIHIN_CD").ToString.Trim()
+                        If W_aLine.ZAIKO_YOUHI <> 0 AndAlso GetMaxStKaznYmd(W_aLine.HIN_CD, W_aLine.ST_KAZN_YMD_MAX, PO_ErrMsg) <> 0 Then
+                            Exit Function
+                        End If
 
                         m_TaisyoHinCd.Add(W_aLine)
                         W_aLine.Initialize()

@@ -74,6 +74,25 @@ Namespace LG04
         End Sub
 
         <Fact>
+        Public Sub Search_LeavesOutAProductWhoseStockTakeIsOnThePeriodStart()
+            Ui.Run(Sub()
+                       Using s As New LG04Screen
+                           ' LG001's stock was taken on 12/01 at warehouse 0001: from 12/01 its figures are not calculated.
+                           TestEnv.Exec("INSERT INTO M53_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, ST_KAZN_YMD, INPMAN) VALUES (@p0, '0001', 'LG001', '20261201', @p1)", TestEnv.KaiCd, TestEnv.InpMan)
+                           Try
+                               s.Search("2026/12/01")
+                               s.Driver.Check()
+                               Assert.Equal("1|0|LG001", s.Cells(RowLG001, 0, 3))
+                               Assert.Equal("0|0|0|0|0|0|0|0", s.Cells(RowLG001, 6, 8))
+                               Assert.Equal("0|0|LG002", s.Cells(RowLG001 + 2, 0, 3))
+                           Finally
+                               TestEnv.Exec("DELETE FROM M53_SOUKO_HIN WHERE KAISYA_CD = @p0 AND HIN_CD = 'LG001'", TestEnv.KaiCd)
+                           End Try
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub Search_DayCellsShowTheirQuantitiesWhole()
             ' R0001 of db/data.sql from 12/01 (-12 expected on some days): every day cell's text fits its column.
             Ui.Run(Sub()
