@@ -33,7 +33,7 @@ Partial Public Class FRM_DL18_001
 
                 ' Without a PDF path every customer goes into one report; with a path each
                 ' customer gets its own report, ended and saved as a PDF at the bottom of the
-                ' loop.
+                ' loop. A customer already marked printed gets neither.
                 If PI_PDFSavePath = "" Then
                     .Report.Start(ReportMode.Speed, m_nowDocNm)
                     .Report.File()
@@ -42,7 +42,8 @@ Partial Public Class FRM_DL18_001
                 ' loop does not disturb the iteration.
                 For Each m_drSeqsk In m_dtPrintOn.Select("", "SEQSK_CD ASC")
                     If CInt(m_drSeqsk("Sumi")) = 1 Then
-                        'anything
+                        ' No report was started for it, so none is ended or saved as its PDF.
+                        Continue For
                     Else
                         If PI_PDFSavePath <> "" Then
                             .Report.Start(ReportMode.Speed, m_nowDocNm & CStr(m_drSeqsk("SEQSK_CD")))
