@@ -351,12 +351,12 @@ Public Class CLS_M59_KouseiHin
         strSQL_Main &= " H.INPMAN,  "
         strSQL_Main &= " H.CNTER,  "
         ' The LEFT JOIN to M60 keeps a set that has no components. Such a set comes back as one
-        ' row with LINE_NO 0, HIN_CD '' and KOUSEI_SUR 0, while the B_HN name columns are NULL.
+        ' row with LINE_NO 0 and HIN_CD, the names and KOUSEI_SUR empty or 0.
         strSQL_Main &= " IsNull(B.LINE_NO, 0) AS LINE_NO, "
         strSQL_Main &= " IsNull(B.HIN_CD, '') AS HIN_CD, "
-        strSQL_Main &= " B_HN.HIN_NM AS HIN_NM,  "
-        strSQL_Main &= " B_HN.HIN_NM2 AS HIN_NM2,  "
-        strSQL_Main &= " B_HN.TANI_NM AS TANI_NM,  "
+        strSQL_Main &= " IsNull(B_HN.HIN_NM, '') AS HIN_NM,  "
+        strSQL_Main &= " IsNull(B_HN.HIN_NM2, '') AS HIN_NM2,  "
+        strSQL_Main &= " IsNull(B_HN.TANI_NM, '') AS TANI_NM,  "
         strSQL_Main &= " IsNull(B_SO.SOUKO_RM, '') AS SOUKO_RM,  "
         strSQL_Main &= " IsNull(B.KOUSEI_SUR, 0) AS KOUSEI_SUR "
         'From
@@ -1352,11 +1352,7 @@ Public Class CLS_M59_KouseiHin
                 PO_ErrMsg = "商品マスタの読み込みに失敗しました。"
                 Exit Try
             ElseIf intRtn = Com01Def.Com01Err.Inv Then
-                rtn = 15
-                ds.Dispose()
-                ds = Nothing
-                'データがない
-                Exit Try
+                'データがない (no components: only the set product itself is reset below)
             End If
 
             ' Products are updated in HIN_CD order. The first failure exits with earlier products

@@ -36,6 +36,26 @@ Namespace M59
         End Sub
 
         <Fact>
+        Public Sub ShowAndDelete_SetWithNoComponents_ResetsTheSetProduct()
+            Ui.Run(Sub()
+                       M59Env.Seed()
+                       TestEnv.Exec("INSERT INTO M59_KOUSEI_HIN_H (KAISYA_CD, KANSEIHIN_CD, KOUSEIHIN_FL, INPMAN, CNTER) VALUES (@p0, 'S0002', 2, '9999', 0)", TestEnv.KaiCd)
+                       TestEnv.Exec("UPDATE M52_HIN SET SET_OYAKO_FL = 1 WHERE KAISYA_CD = @p0 AND HIN_CD = 'S0002'", TestEnv.KaiCd)
+                       Using s As New M59Screen
+                           s.Confirm("S0002")
+                           s.Driver.Check()
+                           Assert.True(s.Driver.Messages.Count = 0, s.Driver.AllMessages())
+                           Assert.Equal("修正", s.Mode)
+                           s.Driver.Answer(DialogResult.Yes)
+                           s.Key(Keys.F9)
+                           s.Driver.Check()
+                           Assert.Equal(0, TestEnv.Query("SELECT 1 FROM M59_KOUSEI_HIN_H WHERE KAISYA_CD = @p0 AND KANSEIHIN_CD = 'S0002'", TestEnv.KaiCd).Rows.Count)
+                           Assert.Equal(0, M59Env.OyakoFl("S0002"))
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub Save_RefusesBadComponents_AndWritesNothing()
             Ui.Run(Sub()
                        M59Env.Seed()
