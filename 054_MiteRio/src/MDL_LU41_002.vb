@@ -277,8 +277,9 @@ Module MDL_LU41_002
                 WT_SB.AppendLine(" TK.TOKSK_CD = UH.TOKSK_CD AND TK.KAISYA_CD = UH.KAISYA_CD ")
 
                 ' The HN alias joined here is the one the Hin case's HIN_BNR_CD1 condition refers
-                ' to.
-                If m_Joken.HinBnrCd1 <> "" Then
+                ' to. It is joined for that case alone: HinBnr1 joins HN itself, and the code
+                ' stays in m_Joken after the grouping is changed.
+                If .Syukei = SyukeiTaisyo.Hin AndAlso m_Joken.HinBnrCd1 <> "" Then
                     WT_SB.AppendLine(" INNER JOIN M52_HIN AS HN ON ")
                     WT_SB.AppendLine(" HN.HIN_CD = UB.HIN_CD AND HN.KAISYA_CD = UB.KAISYA_CD ")
                 End If
@@ -566,7 +567,7 @@ Module MDL_LU41_002
             End If
             WT_SB.AppendLine(" TK.TOKSK_CD = UH.TOKSK_CD AND TK.KAISYA_CD = UH.KAISYA_CD ")
 
-            If m_Joken.HinBnrCd1 <> "" Then
+            If .Syukei = SyukeiTaisyo.Hin AndAlso m_Joken.HinBnrCd1 <> "" Then
                 WT_SB.AppendLine(" INNER JOIN M52_HIN AS HN ON ")
                 WT_SB.AppendLine(" HN.HIN_CD = UB.HIN_CD AND HN.KAISYA_CD = UB.KAISYA_CD ")
             End If

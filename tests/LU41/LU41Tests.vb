@@ -104,6 +104,23 @@ Namespace LU41
         End Sub
 
         <Fact>
+        Public Sub Ranking_ByProductGroupAfterProductsOfAGroup_ListsTheGroups()
+            Ui.Run(Sub()
+                       Using s As New LU41Screen
+                           ' 商品 of the group 01 (文具) first, then 大分類, whose 分類 box is read-only.
+                           s.Conditions(0, 3, "20260601", "20260630")
+                           s.Ctl(Of Control)("txtBunrui").Text = "01"
+                           Assert.Contains("A0001/", s.Search())
+                           s.Conditions(0, 4, "20260601", "20260630")
+                           Dim rows As String = s.Search()
+                           s.Driver.Check()
+                           Assert.Equal("", s.Driver.AllMessages())
+                           Assert.Contains("01/文具/", rows)
+                       End Using
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub DetailSettings_OkKeepsTheOrderAndListsAgain()
             Ui.Run(Sub()
                        Using s As New LU41Screen
