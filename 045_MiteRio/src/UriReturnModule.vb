@@ -1056,6 +1056,10 @@ Module UriReturnModule
                                                                                 henkDataNo, _
                                                                                 PO_ErrMsg)
 
+                                                If iDbRtn <> RTN_OK Then
+                                                    Exit Try
+                                                End If
+
                                             End If
                                         Next
                                     Next
@@ -1212,7 +1216,10 @@ Module UriReturnModule
             ' Clearing the flag after Commit keeps Finally from rolling back. Every Exit Try
             ' before this point leaves the flag set, so all deletes and inserts of the run are
             ' undone together.
-            FK01.gcnnMain.Commit()
+            If FK01.gcnnMain.Commit() <> Com01Def.Com01Err.Ok Then
+                PO_ErrMsg = "トランザクションの確定に失敗しました。"
+                Exit Try
+            End If
             blnBeginTran = False
 
             iRtn = RTN_OK

@@ -220,6 +220,52 @@ Namespace D13
         End Sub
 
         <Fact>
+        Public Sub History_ASetsReturnStaysWhenAComponentsReturnCannotBeDeleted()
+            ' The rental set of Components_ShowsTheSetsComponents (2 sets), returned once (450911)
+            ' with its components' returns (450912, 450913); another terminal holds 450913.
+            TestEnv.Exec("INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, START_YMD, HAIT_YMD, END_YMD, SEQSK_CD, TOKSK_CD, TOKSK_NM1, TAN_CD, JIGYOU_CD, INPMAN) VALUES (@p0, 450002, 450002, '20261201', '20261201', '20261201', '20261225', 'D13001', 'D13001', N'林工務店', '9999', '01', '9999')", TestEnv.KaiCd)
+            For Each r As Object() In New Object()() {New Object() {1, "R0002", 1, 0D, 450911, 0}, New Object() {2, "R0001", 2, 1D, 450912, 450911}, New Object() {3, "R0003", 2, 1D, 450913, 450911}}
+                TestEnv.Exec("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_SYU_CD, SOUKO_CD, SUR, SET_OYAKO_FL, SET_MEI_SEQ, KOUSEI_SUR, MEI_START_YMD, MEI_END_YMD) VALUES (@p0, 450002, @p1, @p1, '510', @p2, '001', '0001', 2, @p3, 1, @p4, '20261201', '20261225')", TestEnv.KaiCd, r(0), r(1), r(2), r(3))
+                TestEnv.Exec("INSERT INTO D13_URI_HENKYAK (KAISYA_CD, HENK_DATA_NO, OYA_HENK_DATA_NO, DATA_NO, MEI_SEQ, HENK_YMD, HENK_SUR, INPMAN) VALUES (@p0, @p1, @p2, 450002, @p3, '20261210', 1, '9999')", TestEnv.KaiCd, r(4), r(5), r(0))
+            Next
+            Dim other As Com01 = TestEnv.Connect()
+            Try
+                Assert.Equal(Com01Def.Com01Err.Ok, other.BeginTrans())
+                Assert.Equal(Com01Def.Com01Err.Ok, other.RunSql("UPDATE D13_URI_HENKYAK SET HENK_SUR = HENK_SUR WHERE KAISYA_CD = @p0 AND HENK_DATA_NO = 450913", 0, TestEnv.KaiCd))
+                Ui.Run(Sub()
+                           Using frm As ReturnInputForm = Open(), drv As New ModalDriver
+                               Ui.Find(Of Ctl_GcColorDate)(frm, "txtMeiEndYmd_Fr").Value = #12/25/2026#
+                               Ui.Find(Of Ctl_GcColorDate)(frm, "txtMeiEndYmd_To").Value = #12/25/2026#
+                               Ui.Find(Of Ctl_GcColorText)(frm, "txtDenNo").Text = "450002"
+                               Ui.ClickControl(Ui.Find(Of Button)(frm, "btnSearch"))
+                               Assert.Equal("R0002", CStr(Sheet(frm).Cells(0, 3).Value))
+                               drv.When(Of FRM_D13_002)(Sub(f)
+                                                            Ui.Find(Of FpSpread)(f, "spd1").ActiveSheet.Cells(0, 2).Value = True
+                                                            Ui.ClickControl(Ui.Find(Of Button)(f, "btnOk"))
+                                                        End Sub)
+                               Ui.PressKey(frm, Keys.F8)
+                               drv.Check()
+                               drv.Answer(DialogResult.Yes)
+                               Ui.PressKey(frm, Keys.F5)
+                               Ui.Pump(Function() frm.Enabled, 60000, "the update to end")
+                               Ui.PumpFor(300)
+                               drv.Check()
+                               Assert.Contains("他で処理中のため、更新処理ができませんでした。", drv.AllMessages())
+                           End Using
+                       End Sub)
+                other.RollBack()
+                ' Nothing of the failed update is kept: the set's return and both components' returns stay.
+                Assert.Equal(3, TestEnv.Query("SELECT HENK_DATA_NO FROM D13_URI_HENKYAK WHERE KAISYA_CD = @p0 AND DATA_NO = 450002", TestEnv.KaiCd).Rows.Count)
+            Finally
+                other.RollBack()
+                other.Close()
+                TestEnv.Exec("DELETE FROM D13_URI_HENKYAK WHERE KAISYA_CD = @p0 AND DATA_NO = 450002", TestEnv.KaiCd)
+                TestEnv.Exec("DELETE FROM D12_URI_BD WHERE KAISYA_CD = @p0 AND DATA_NO = 450002", TestEnv.KaiCd)
+                TestEnv.Exec("DELETE FROM D11_URI_HD WHERE KAISYA_CD = @p0 AND DATA_NO = 450002", TestEnv.KaiCd)
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub TitleMenu_FontSizeBig_EnlargesTheScreenAndKeepsTheSize()
             Try
                 Ui.Run(Sub()
