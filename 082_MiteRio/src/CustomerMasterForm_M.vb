@@ -60,7 +60,7 @@ Partial Public Class CustomerMasterForm
                 End With
                 m_curEditor = txtItiranStr
                 ' txtItiranKm is emptied so that, in Append mode, it collects only the reading
-                ' typed during this edit. For column 3, CellUpdateFromEditor adds it to column 7.
+                ' typed during this edit. For column 3, CellUpdateFromEditor puts it in column 7.
                 txtItiranKm.Text = ""
                 ImeComp.SetReadingStringOutput(txtItiranStr, New ReadingStringOutput(txtItiranKm, ReadingStringOutputMode.Append))
             Case 4
@@ -575,10 +575,10 @@ Partial Public Class CustomerMasterForm
                                 .Cells(m_curRow, m_rmCol).Text = txtRm.Text
                             End If
 
-                            ' The reading collected during this edit is appended to the kana
-                            ' already in column 7. For example, kana "AB" plus reading "CD" gives
-                            ' "ABCD".
-                            txtItiranKm.Text = .Cells(m_curRow, 7).Text & txtItiranKm.Text
+                            ' The reading collected during this edit replaces the kana in column
+                            ' 7, as the detail view's name box does. With no reading (nothing
+                            ' typed through the IME), column 7 keeps its kana.
+                            If txtItiranKm.Text = "" Then txtItiranKm.Text = .Cells(m_curRow, 7).Text
                             .Cells(m_curRow, 7).Text = txtItiranKm.Text
 
                             ' Column 62 is filled from the name only while column 107 is empty.

@@ -151,6 +151,30 @@ Namespace M32
         End Sub
 
         <Fact>
+        Public Sub List_NameRetypedThroughTheIme_KanaIsTheNewReading()
+            Ui.Run(Sub()
+                       M32Env.Seed()
+                       Using s As New M32Screen
+                           s.Key(Keys.F8)
+                           s.Search("radSearchCd", "T32")
+                           s.Sheet.SetActiveCell(0, CustomerMasterForm.enmCol.Nm1)
+                           Ui.CallPrivate(s.Form, "ShowEditor", 0, CInt(CustomerMasterForm.enmCol.Nm1))
+                           Dim ed As Control = Ui.Member(Of Control)(s.Form, "m_curEditor")
+                           ed.Text = "鈴木商事"
+                           ' The reading that the IME leaves for the typed name (there is no IME here).
+                           Ui.Member(Of Control)(s.Form, "txtItiranKm").Text = "ｽｽﾞｷｼｮｳｼﾞ"
+                           Ui.PressKey(ed, Keys.Enter)
+                           Ui.PumpFor(50)
+                           s.Key(Keys.F5)
+                           s.Driver.Check()
+                           Assert.True(s.Driver.Messages.Count = 0, s.Driver.AllMessages())
+                       End Using
+                       Assert.Equal("鈴木商事", CStr(M32Env.Saved(M32Env.CdA, "TOKSK_NM1")))
+                       Assert.Equal("ｽｽﾞｷｼｮｳｼﾞ", CStr(M32Env.Saved(M32Env.CdA, "TOKSK_KM")))
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub F10_TextOutput_WritesTheCustomersOfTheRange()
             Ui.Run(Sub()
                        M32Env.Seed()
