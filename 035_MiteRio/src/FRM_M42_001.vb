@@ -1967,7 +1967,7 @@ Exit_Sub:
                     txtItiranKm.Text = ""
                     ' Reading output is appended, so txtItiranKm is cleared first. Otherwise the
                     ' reading from an earlier edit would be carried into this one. For column 3,
-                    ' CellUpdateFromEditor adds this reading onto column 7.
+                    ' CellUpdateFromEditor puts this reading in column 7.
                     ImeComp.SetReadingStringOutput(txtItiranStr, New GrapeCity.Win.Editors.ReadingStringOutput(txtItiranKm, GrapeCity.Win.Editors.ReadingStringOutputMode.Append))
                 Case 4
                     With txtNm2
@@ -2366,10 +2366,10 @@ Exit_Sub:
                                 txtRm.Text = Trim(m_curEditor.Text)
                                 .Cells(m_curRow, m_rmCol).Text = txtRm.Text
                             End If
-                            ' The new reading is appended to the existing column 7 text rather
-                            ' than replacing it. For example, "AB" plus a reading of "C" gives
-                            ' "ABC".
-                            txtItiranKm.Text = .Cells(m_curRow, 7).Text + txtItiranKm.Text
+                            ' The reading collected during this edit replaces the kana in column
+                            ' 7, as the detail view's name box does. With no reading (nothing
+                            ' typed through the IME), column 7 keeps its kana.
+                            If txtItiranKm.Text = "" Then txtItiranKm.Text = .Cells(m_curRow, 7).Text
                             .Cells(m_curRow, 7).Text = txtItiranKm.Text
                             ' Column 66 is defaulted from the name only while column 92 is empty.
                             ' This is the same test that decides whether column 2 gets an editor.

@@ -152,6 +152,30 @@ Namespace M42
         End Sub
 
         <Fact>
+        Public Sub List_NameRetypedThroughTheIme_KanaIsTheNewReading()
+            Ui.Run(Sub()
+                       M42Env.Seed()
+                       Using s As New M42Screen
+                           s.Key(Keys.F8)
+                           s.Search("radSearchCd", "T42")
+                           s.Sheet.SetActiveCell(0, FRM_M42_001.enmCol.Nm1)
+                           Ui.CallPrivate(s.Form, "ShowEditor", 0, CInt(FRM_M42_001.enmCol.Nm1))
+                           Dim ed As Control = Ui.Member(Of Control)(s.Form, "m_curEditor")
+                           ed.Text = "鈴木商事"
+                           ' The reading that the IME leaves for the typed name (there is no IME here).
+                           Ui.Member(Of Control)(s.Form, "txtItiranKm").Text = "ｽｽﾞｷｼｮｳｼﾞ"
+                           Ui.PressKey(ed, Keys.Enter)
+                           Ui.PumpFor(50)
+                           s.Key(Keys.F5)
+                           s.Driver.Check()
+                           Assert.True(s.Driver.Messages.Count = 0, s.Driver.AllMessages())
+                       End Using
+                       Assert.Equal("鈴木商事", CStr(M42Env.Saved(M42Env.CdA, "SIRSK_NM1")))
+                       Assert.Equal("ｽｽﾞｷｼｮｳｼﾞ", CStr(M42Env.Saved(M42Env.CdA, "SIRSK_KM")))
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub Detail_F6Yes_DiscardsTheChange()
             Ui.Run(Sub()
                        M42Env.Seed()
