@@ -51,7 +51,7 @@ Partial Public Class ProductMasterForm
                     txtItiranKm.Text = ""
 
                     ' Only the column 4 edit sends its IME reading to txtItiranKm. The box is
-                    ' cleared first so a reading from an earlier edit is not added to column 6 on
+                    ' cleared first so a reading from an earlier edit is not put in column 6 on
                     ' write-back.
                     ImeComp.SetReadingStringOutput(txtItiranStr, New GrapeCity.Win.Editors.ReadingStringOutput(txtItiranKm))
 
@@ -478,10 +478,11 @@ Partial Public Class ProductMasterForm
                                     .Cells(m_curRow, m_rmCol).Text = txtRm.Text
                                 End If
                                 ' The IME reading collected in txtItiranKm while column 4 was
-                                ' edited is appended to the existing text of column 6. For
-                                ' example, "AB" plus a reading of "CD" gives "ABCD". This runs
-                                ' only when the name cell actually changed.
-                                txtItiranKm.Text = .Cells(m_curRow, 6).Text & txtItiranKm.Text
+                                ' edited replaces the kana in column 6, as the detail view's name
+                                ' box does. With no reading (nothing typed through the IME),
+                                ' column 6 keeps its kana. This runs only when the name cell
+                                ' actually changed.
+                                If txtItiranKm.Text = "" Then txtItiranKm.Text = .Cells(m_curRow, 6).Text
                                 .Cells(m_curRow, 6).Text = txtItiranKm.Text
                             End If
 

@@ -170,6 +170,30 @@ Namespace M52
         End Sub
 
         <Fact>
+        Public Sub List_NameRetypedThroughTheIme_KanaIsTheNewReading()
+            Ui.Run(Sub()
+                       M52Env.Seed()
+                       Using s As New M52Screen
+                           s.Key(Keys.F8)
+                           s.Ctl(Of RadioButton)("radSearchCd").Checked = True
+                           s.SetText("txtJoken", "T52A")
+                           s.Ctl(Of Button)("btnHyoji").PerformClick()
+                           s.WaitIdle("the list")
+                           Ui.CallPrivate(s.Form, "ShowEditor", 0, CInt(ProductMasterForm.enmCol.Nm1))
+                           s.Ctl(Of Control)("txtItiranStr").Text = "テスト脚立改"
+                           ' The reading that the IME leaves for the typed name (there is no IME here).
+                           s.Ctl(Of Control)("txtItiranKm").Text = "ﾃｽﾄｷﾔﾀﾂｶｲ"
+                           Ui.CallPrivate(s.Form, "HideEditor", True)
+                           s.Key(Keys.F5)
+                           s.Driver.Check()
+                           Assert.True(s.Driver.Messages.Count = 0, s.Driver.AllMessages())
+                       End Using
+                       Assert.Equal("テスト脚立改", CStr(M52Env.HinValue("T52A", "HIN_NM")))
+                       Assert.Equal("ﾃｽﾄｷﾔﾀﾂｶｲ", CStr(M52Env.HinValue("T52A", "HIN_KM")))
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub Output_F10_TextExport_WritesTheProducts()
             Ui.Run(Sub()
                        M52Env.Seed()
