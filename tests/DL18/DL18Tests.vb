@@ -189,9 +189,13 @@ Namespace DL18
         End Sub
 
         <Fact>
-        Public Sub F11_SavesAPdfPerDocumentAndMarksTheCustomerIssued()
+        Public Sub F11_SavesAPdfPerDocumentAndMarksTheCustomerIssued_AndAnOutputAgainSkipsIt()
             Dim dir As String = Path.Combine(FK01.gstrMyTmpDirNm, "pdf_" & Guid.NewGuid().ToString("N"))
+            Dim again As String = dir & "_again"
             Directory.CreateDirectory(dir)
+            Directory.CreateDirectory(again)
+            Dim args As Object() = {"", again}
+            Dim rtn As Object = Nothing
             Ui.Run(Sub()
                        Using drv As New ModalDriver
                            Dim f As FRM_DL18_001 = OpenAndSearch()
@@ -213,6 +217,8 @@ Namespace DL18
                            f.btnF11.PerformClick()
                            Ui.PumpFor(100)
                            tm.Dispose()
+                           ' The table of that output, its one customer marked printed, output again as PDFs.
+                           rtn = Ui.CallPrivate(f, "PrintData", args)
                            drv.Check()
                            Assert.Equal("", drv.AllMessages())
                            SlipEnv.Close(f)
@@ -223,6 +229,9 @@ Namespace DL18
             Assert.StartsWith("請求書 控_20261130_DL1801請求商事株式会社_2420", pdfs(0))
             Assert.StartsWith("請求書_20261130_DL1801請求商事株式会社_2420", pdfs(1))
             Assert.Equal(1, SeiqFl())
+            Assert.Equal(0, CInt(rtn))
+            Assert.Equal("", CStr(args(0)))
+            Assert.Empty(Directory.GetFiles(again, "*.pdf").Select(Function(p) Path.GetFileName(p)))
         End Sub
 
         <Fact>
@@ -266,48 +275,6 @@ Namespace DL18
             Assert.Single(pdfs)
             Assert.StartsWith("請求書_20261130_DL1801請求商事株式会社_2420", pdfs(0))
             Assert.Equal(0, SeiqFl())
-        End Sub
-
-        <Fact>
-        Public Sub PdfOutputAgainOnTheSameTableSavesNoPdfForTheCustomersAlreadyPrinted()
-            Dim dir As String = Path.Combine(FK01.gstrMyTmpDirNm, "pdf_" & Guid.NewGuid().ToString("N"))
-            Dim again As String = dir & "_again"
-            Directory.CreateDirectory(dir)
-            Directory.CreateDirectory(again)
-            Dim args As Object() = {"", again}
-            Dim rtn As Object = Nothing
-            Ui.Run(Sub()
-                       Using drv As New ModalDriver
-                           Dim f As FRM_DL18_001 = OpenAndSearch()
-                           Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, f.Name, "PDFPath", dir)
-                           ' F11 as F11_SavesAPdfPerDocumentAndMarksTheCustomerIssued: OK on the folder dialog.
-                           Dim tm As New Timer With {.Interval = 100}
-                           AddHandler tm.Tick, Sub()
-                                                   For Each w As Form In Application.OpenForms
-                                                       If w Is f OrElse Not w.Visible Then Continue For
-                                                       Dim ok As Button = w.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text = "OK")
-                                                       If ok IsNot Nothing Then
-                                                           tm.Stop()
-                                                           ok.PerformClick()
-                                                           Exit For
-                                                       End If
-                                                   Next
-                                               End Sub
-                           tm.Start()
-                           f.btnF11.PerformClick()
-                           Ui.PumpFor(100)
-                           tm.Dispose()
-                           ' The table of that output, its one customer marked printed, output again as PDFs.
-                           rtn = Ui.CallPrivate(f, "PrintData", args)
-                           drv.Check()
-                           Assert.Equal("", drv.AllMessages())
-                           SlipEnv.Close(f)
-                       End Using
-                   End Sub)
-            Assert.Equal(0, CInt(rtn))
-            Assert.Equal("", CStr(args(0)))
-            Assert.Equal(2, Directory.GetFiles(dir, "*.pdf").Length)
-            Assert.Empty(Directory.GetFiles(again, "*.pdf").Select(Function(p) Path.GetFileName(p)))
         End Sub
 
         <Fact>

@@ -146,7 +146,7 @@ Namespace M52
         End Sub
 
         <Fact>
-        Public Sub List_F5_UpdateKeepsTheOrderLot()
+        Public Sub List_F5_UpdateKeepsTheOrderLotAndTakesTheNewReading()
             Ui.Run(Sub()
                        M52Env.Seed()
                        TestEnv.Exec("UPDATE M52_HIN SET HATU_LOTTO = 12 WHERE KAISYA_CD = @p0 AND HIN_CD = 'T52A'", TestEnv.KaiCd)
@@ -159,28 +159,6 @@ Namespace M52
                            ' The name of T52A (row 0) edited in its cell, as the list's editor writes it back.
                            Ui.CallPrivate(s.Form, "ShowEditor", 0, CInt(ProductMasterForm.enmCol.Nm1))
                            s.Ctl(Of Control)("txtItiranStr").Text = "テスト脚立改"
-                           Ui.CallPrivate(s.Form, "HideEditor", True)
-                           s.Key(Keys.F5)
-                           s.Driver.Check()
-                           Assert.Equal("テスト脚立改", CStr(M52Env.HinValue("T52A", "HIN_NM")))
-                           ' The list has no order lot column; the stored lot stays.
-                           Assert.Equal(12.0, CDbl(M52Env.HinValue("T52A", "HATU_LOTTO")))
-                       End Using
-                   End Sub)
-        End Sub
-
-        <Fact>
-        Public Sub List_NameRetypedThroughTheIme_KanaIsTheNewReading()
-            Ui.Run(Sub()
-                       M52Env.Seed()
-                       Using s As New M52Screen
-                           s.Key(Keys.F8)
-                           s.Ctl(Of RadioButton)("radSearchCd").Checked = True
-                           s.SetText("txtJoken", "T52A")
-                           s.Ctl(Of Button)("btnHyoji").PerformClick()
-                           s.WaitIdle("the list")
-                           Ui.CallPrivate(s.Form, "ShowEditor", 0, CInt(ProductMasterForm.enmCol.Nm1))
-                           s.Ctl(Of Control)("txtItiranStr").Text = "テスト脚立改"
                            ' The reading that the IME leaves for the typed name (there is no IME here).
                            s.Ctl(Of Control)("txtItiranKm").Text = "ﾃｽﾄｷﾔﾀﾂｶｲ"
                            Ui.CallPrivate(s.Form, "HideEditor", True)
@@ -189,7 +167,10 @@ Namespace M52
                            Assert.True(s.Driver.Messages.Count = 0, s.Driver.AllMessages())
                        End Using
                        Assert.Equal("テスト脚立改", CStr(M52Env.HinValue("T52A", "HIN_NM")))
+                       ' The new reading replaces the kana.
                        Assert.Equal("ﾃｽﾄｷﾔﾀﾂｶｲ", CStr(M52Env.HinValue("T52A", "HIN_KM")))
+                       ' The list has no order lot column; the stored lot stays.
+                       Assert.Equal(12.0, CDbl(M52Env.HinValue("T52A", "HATU_LOTTO")))
                    End Sub)
         End Sub
 
